@@ -1,0 +1,136 @@
+#Region " Imports "
+
+Imports GalviNor.Integration.Framework.BaseFramework.Controller
+Imports GalviNor.Integration.Framework.BaseFramework.Model
+Imports GalviNor.Integration.LanguageResources
+Imports GalviNor.Util
+Imports GalviNor.Util.Form
+Imports GalviNor.Util.Form.DefaultBehavior
+
+#End Region
+
+Namespace BaseFramework.View
+
+    ''' <summary>
+    ''' Base for equipment forms. It adds delete and rename through IEquipmentForm, and leaves the
+    ''' base-case and proposed-case refresh to subclasses.
+    ''' </summary>
+    Public MustInherit Class AEquipmentForm
+        Inherits AResultsForm
+        Implements IEquipmentForm
+
+#Region " Fields "
+
+        Protected mobjHighlightManager As New HighlightManager
+
+#End Region
+
+#Region " Methods "
+
+#Region " Constructor \ Destructor "
+
+        Protected Sub New(ByRef Controller As AComplexUtilityController,
+                  ByRef ModelBase As AUtilityModel,
+                  ByRef ModelProposed As AUtilityModel)
+
+            MyBase.New(Controller, ModelBase, ModelProposed)
+        End Sub
+
+#End Region
+
+#Region " Event Handler "
+
+        ''' <summary>
+        ''' Override this method, not Delete1. Calls through the interface reach it too. The form's
+        ''' Name is the argument, and nothing happens while dg is Nothing.
+        ''' </summary>
+        Protected Overridable Sub Delete(sender As Object, e As EventArgs)
+            If dg Is Nothing Then Exit Sub
+            dg.Delete(Me.Name)
+        End Sub
+
+        ''' <summary>
+        ''' This stays private and only forwards, so an override of Delete also takes effect when
+        ''' the form is used as IEquipmentForm.
+        ''' </summary>
+        Private Sub Delete1(sender As Object, e As EventArgs) Implements IEquipmentForm.Delete
+            Call Delete(sender, e)
+        End Sub
+
+        ''' <summary>
+        ''' Same pattern as Delete: override this one. Rename1 forwards to it.
+        ''' </summary>
+        Protected Overridable Sub Rename(sender As Object, e As EventArgs)
+            If dg Is Nothing Then Exit Sub
+            dg.Rename(Me.Name)
+        End Sub
+
+        Private Sub Rename1(sender As Object, e As EventArgs) Implements IEquipmentForm.Rename
+            Call Rename(sender, e)
+        End Sub
+
+#End Region
+
+#End Region
+
+#Region " Properties "
+
+        Public Overrides ReadOnly Property ModelBase As AUtilityModel
+            Get
+                Return mobjModelBase
+            End Get
+        End Property
+        Public Overrides ReadOnly Property ModelProposed As AUtilityModel
+            Get
+                Return mobjModelProposed
+            End Get
+        End Property
+
+#End Region
+
+#Region " Methods "
+
+        Public MustOverride Sub InitializeControls(IsProposed As Boolean)
+        Public MustOverride Sub RefreshBaseEquipment()
+        Public MustOverride Sub RefreshProposedEquipment()
+        Public MustOverride Sub SetControlsEnableStatus(IsEnabled As Boolean, IsProposed As Boolean)
+        Public MustOverride Sub SomethingChanged(sender As Object, e As EventArgs)
+        Public MustOverride Function ValidateEquipment(IsProposed As Boolean) As Boolean
+        Public MustOverride Sub UpdateControlsStatus()
+
+        ''' <summary>
+        ''' Return moves focus to the next tab-stop control, forward, searching nested controls and
+        ''' wrapping at the end. It does not insert the key. Any other key is dropped unless
+        ''' IsValidDigit accepts it.
+        ''' </summary>
+        Protected Sub OnKeyPressed(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+            If e.KeyChar = Microsoft.VisualBasic.ChrW(Keys.Return) Then
+                e.Handled = True
+                If TypeOf sender Is Control Then
+                    Dim c As Control
+                    c = sender
+                    SelectNextControl(c, True, True, True, True)
+                End If
+            Else
+                If Not IsValidDigit(e.KeyChar) Then
+                    e.Handled = True
+                End If
+            End If
+        End Sub
+
+        ''' <summary>
+        ''' Each case refreshes on its own, so a base-case change does not redraw the proposed side.
+        ''' </summary>
+        Private Sub OnBaseEquipmentChanged(sender As Object, e As EquipmentChangedEventArgs)
+            Call RefreshBaseEquipment()
+        End Sub
+
+        Private Sub OnProposedequipmentChanged(sender As Object, e As EquipmentChangedEventArgs)
+            Call RefreshProposedEquipment()
+        End Sub
+
+#End Region
+
+    End Class
+
+End Namespace

@@ -1,0 +1,19 @@
+Imports GalviNor.Integration.Framework.HeatExchange
+Imports GalviNor.Integration.Framework.HeatExchange.Stream
+Imports GalviNor.Integration.Framework.HeatExchange.Stream.Exchanger
+Imports GalviNor.Util
+Imports GalviNor.Units
+
+Namespace BaseFramework.WpfBinding.Converter
+Public Class HotSideFlowConverter
+    Inherits HotSideConverter
+
+    ''' <summary>
+    ''' Returns the hot-side flow rate, or MassFlow.Null when no exchanger is given.
+    ''' </summary>
+    Protected Overrides Function GetHotSideProperty(ByRef Exchanger As AHRExchanger) As AMeasure
+        If (Exchanger Is Nothing) Then Return MassFlow.Null
+        Return Exchanger.HotSide.FlowRate.Clone()
+    End Function
+End Class
+End Namespace

@@ -1,0 +1,75 @@
+Namespace Boiler_Room.Blowdown_System
+Partial Class frmBlowdown
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents lblBaseFlashUsedBy As System.Windows.Forms.Label
+    Friend WithEvents cboBaseDestination As System.Windows.Forms.ComboBox
+    Friend WithEvents cboBaseFlashUtilisation As System.Windows.Forms.ComboBox
+    Friend WithEvents lblXBaseFlashUtilisation As System.Windows.Forms.Label
+    Friend WithEvents txtBaseTemperatureBeforeHeatRecovery As System.Windows.Forms.TextBox
+    Friend WithEvents lblXTemperatureBeforeHeatRecovery As System.Windows.Forms.Label
+    Friend WithEvents chkBaseInsulated As System.Windows.Forms.CheckBox
+    Friend WithEvents cboProposedDestination As System.Windows.Forms.ComboBox
+    Friend WithEvents cboProposedFlashUtilisation As System.Windows.Forms.ComboBox
+    Friend WithEvents txtProposedTemperatureBeforeHeatRecovery As System.Windows.Forms.TextBox
+    Friend WithEvents chkProposedInsulated As System.Windows.Forms.CheckBox
+    Friend WithEvents lblXInitialTemperature As System.Windows.Forms.Label
+    Friend WithEvents lblXFlowrate As System.Windows.Forms.Label
+    Friend WithEvents txtBaseInitialTemperature As System.Windows.Forms.TextBox
+    Friend WithEvents txtbaseFlowRate As System.Windows.Forms.TextBox
+    Friend WithEvents txtProposedInitialTemperature As System.Windows.Forms.TextBox
+    Friend WithEvents txtProposedFlowRate As System.Windows.Forms.TextBox
+    Friend WithEvents UcBaseFlashStreamLink As GalviNor.Integration.Framework.BaseFramework.CustomControl.ucStreamLink
+    Friend WithEvents UcBaseLiquidStreamLink As GalviNor.Integration.Framework.BaseFramework.CustomControl.ucStreamLink
+    Friend WithEvents UcProposedFlashStreamLink As GalviNor.Integration.Framework.BaseFramework.CustomControl.ucStreamLink
+    Friend WithEvents UcProposedLiquidStreamLink As GalviNor.Integration.Framework.BaseFramework.CustomControl.ucStreamLink
+    Friend WithEvents picStream As System.Windows.Forms.PictureBox
+    Friend WithEvents cmdBaseShowDeaerator As System.Windows.Forms.Button
+    Friend WithEvents cmdProposedShowDeaerator As System.Windows.Forms.Button
+    Friend WithEvents UcCollapsiblePanel2 As BaseFramework.CustomControl.ucCollapsiblePanel
+    Friend WithEvents PanelBoilerConnectedToThisBlowdown As System.Windows.Forms.Panel
+    Friend WithEvents ProposedBoilers As BaseFramework.CustomControl.CheckableEquipments
+    Friend WithEvents BaseBoilers As BaseFramework.CustomControl.CheckableEquipments
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents UcCollapsiblePanel4 As BaseFramework.CustomControl.ucCollapsiblePanel
+    Friend WithEvents PanelPipeInsulated As System.Windows.Forms.Panel
+    Friend WithEvents Label36 As System.Windows.Forms.Label
+    Friend WithEvents PanelTemperatureBeforeHeatRecovery As System.Windows.Forms.Panel
+    Friend WithEvents PanelStreamNameFlashStream As System.Windows.Forms.Panel
+    Friend WithEvents PanelStreamNameLiquid As System.Windows.Forms.Panel
+    Friend WithEvents PanelFlashStreamHeatRecovery As System.Windows.Forms.Panel
+    Friend WithEvents PanelDeaeratorName As System.Windows.Forms.Panel
+    Friend WithEvents PanelInitialTemperature As System.Windows.Forms.Panel
+    Friend WithEvents UcCoolInitialTemperature As BaseFramework.CustomControl.ucCoolCombobox
+    Friend WithEvents PanelFlowRate As System.Windows.Forms.Panel
+    Friend WithEvents UcCoolFlowrate As BaseFramework.CustomControl.ucCoolCombobox
+    Friend WithEvents UcCoolTemperatureBeforeHeatRecovery As BaseFramework.CustomControl.ucCoolCombobox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents PictureBox2 As System.Windows.Forms.PictureBox
+    Friend WithEvents PictureBox3 As System.Windows.Forms.PictureBox
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents FlowLayoutPanel2 As System.Windows.Forms.FlowLayoutPanel
+    Friend WithEvents PanelEnergyRecoveryInLiquid As System.Windows.Forms.Panel
+    Friend WithEvents chkProposedEnergyRecoveredInLiquid As System.Windows.Forms.CheckBox
+    Friend WithEvents chkBaseEnergyRecoveredInLiquid As System.Windows.Forms.CheckBox
+    Friend WithEvents lblxEnergyRecoveredInLiquid As System.Windows.Forms.Label
+    Friend WithEvents UcCollapsiblePanel1 As BaseFramework.CustomControl.ucCollapsiblePanel
+    Friend WithEvents UcCollapsiblePanel5 As BaseFramework.CustomControl.ucCollapsiblePanel
+    Friend WithEvents PanelUseBaseCaseHeatExchangerFHR As System.Windows.Forms.Panel
+    Friend WithEvents cmdFlashHxDefinition As System.Windows.Forms.Button
+    Friend WithEvents cbFlashDefineHxToBeReuse As System.Windows.Forms.CheckBox
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents PanelUseBaseCaseHeatExchangerLHR As System.Windows.Forms.Panel
+    Friend WithEvents cmdLiquidHxDefinition As System.Windows.Forms.Button
+    Friend WithEvents cbLiquidDefineHxToBeReuse As System.Windows.Forms.CheckBox
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents HelpProvider1 As System.Windows.Forms.HelpProvider
+    Friend WithEvents cmdHelpBoilerAssociatedToBlowdown As System.Windows.Forms.PictureBox
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents cmdHelpPipeInsulated As System.Windows.Forms.PictureBox
+    Friend WithEvents cmdHelpFlowRate As System.Windows.Forms.PictureBox
+    Friend WithEvents cmdHelpTempBeforeHeatRecovery As System.Windows.Forms.PictureBox
+    Friend WithEvents cmdHelpInitialTemp As System.Windows.Forms.PictureBox
+    Friend WithEvents cmdHelpUseBaseCaseFlashHeatRecovery As System.Windows.Forms.PictureBox
+End Class
+End Namespace

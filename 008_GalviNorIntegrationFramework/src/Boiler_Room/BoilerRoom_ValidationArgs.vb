@@ -1,0 +1,4 @@
+Namespace Boiler_Room
+
+
+End Namespace

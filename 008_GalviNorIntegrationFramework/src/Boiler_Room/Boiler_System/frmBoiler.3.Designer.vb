@@ -1,0 +1,73 @@
+Namespace Boiler_Room.Boiler_System
+Partial Class frmBoiler
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents cboCOType As BaseFramework.CustomControl.ucCoolCombobox
+    Friend WithEvents txtProposedCO As System.Windows.Forms.TextBox
+    Friend WithEvents PanelSuperheat As System.Windows.Forms.Panel
+    Friend WithEvents ucCoolSuperheatUnit As BaseFramework.CustomControl.ucCoolCombobox
+    Friend WithEvents lblXSuperheat As System.Windows.Forms.Label
+    Friend WithEvents txtBaseSuperheat As System.Windows.Forms.TextBox
+    Friend WithEvents txtProposedSuperheat As System.Windows.Forms.TextBox
+    Friend WithEvents PanelBlowdownRate As System.Windows.Forms.Panel
+    Friend WithEvents ucCoolBlowdownRateUnit As BaseFramework.CustomControl.ucCoolCombobox
+    Friend WithEvents lblXBlowdown As System.Windows.Forms.Label
+    Friend WithEvents txtBaseBlowdownPercent As System.Windows.Forms.TextBox
+    Friend WithEvents txtProposedBlowdownPercent As System.Windows.Forms.TextBox
+    Friend WithEvents txtBaseCO As System.Windows.Forms.TextBox
+    Friend WithEvents PanelFlueGasTemperatureBeforeAirHeater As System.Windows.Forms.Panel
+    Friend WithEvents ucCoolFlueGasTemperatureBeforeAirHeaterUnit As BaseFramework.CustomControl.ucCoolCombobox
+    Friend WithEvents lblXFlueGasTemperatureBeforeAirHeater As System.Windows.Forms.Label
+    Friend WithEvents txtBaseFlueGasTemperatureBeforeAirHeater As System.Windows.Forms.TextBox
+    Friend WithEvents txtProposedFlueGasTemperatureBeforeAirHeater As System.Windows.Forms.TextBox
+    Friend WithEvents lblXFlueGas As System.Windows.Forms.Label
+    Friend WithEvents lblXCombustionAir As System.Windows.Forms.Label
+    Friend WithEvents HelpProvider1 As System.Windows.Forms.HelpProvider
+    Friend WithEvents cmdHelpSuperHeat As System.Windows.Forms.PictureBox
+    Friend WithEvents cmdHelpBlowdownRate As System.Windows.Forms.PictureBox
+    Friend WithEvents cmdHelpSteamLoadVariationAppliedToThisBoiler As System.Windows.Forms.PictureBox
+    Friend WithEvents cmdHelpFuelType As System.Windows.Forms.PictureBox
+    Friend WithEvents cmdHelpOperatingHours As System.Windows.Forms.PictureBox
+    Friend WithEvents cmdHelpBoilerCapacity As System.Windows.Forms.PictureBox
+    Friend WithEvents cmdHelpSteamTemp As System.Windows.Forms.PictureBox
+    Friend WithEvents cmdHelpSteamProduction As System.Windows.Forms.PictureBox
+    Friend WithEvents cmdHelpOperatingPressure As System.Windows.Forms.PictureBox
+    Friend WithEvents cmdHelpTempBeforeFeedwaterEconomizer As System.Windows.Forms.PictureBox
+    Friend WithEvents cmdHelpCombustionAirInitialTemp As System.Windows.Forms.PictureBox
+    Friend WithEvents cmdHelpFlueGasTempBeforeAirHeater As System.Windows.Forms.PictureBox
+    Friend WithEvents cmdHelpRelativeHumidityAtInitialTemp As System.Windows.Forms.PictureBox
+    Friend WithEvents cmdHelpEconomizerForFeedwaterPreheating As System.Windows.Forms.PictureBox
+    Friend WithEvents cmdHelpBaseExcessAir As System.Windows.Forms.PictureBox
+    Friend WithEvents cmdHelpFlueGasFinalTemp As System.Windows.Forms.PictureBox
+    Friend WithEvents cmdHelpBaseCO As System.Windows.Forms.PictureBox
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents UcEquipmentBar1 As BaseFramework.CustomControl.ucEquipmentBar
+    Friend WithEvents PanelProcessSteamReduction As System.Windows.Forms.Panel
+    Friend WithEvents PictureBox3 As System.Windows.Forms.PictureBox
+    Friend WithEvents ucCoolProcessSteamReduction As BaseFramework.CustomControl.ucCoolCombobox
+    Friend WithEvents lblXProcessSteamReduction As System.Windows.Forms.Label
+    Friend WithEvents txtProposedProcessSteamReduction As System.Windows.Forms.TextBox
+    Friend WithEvents UcCollapsiblePanel5 As BaseFramework.CustomControl.ucCollapsiblePanel
+    Friend WithEvents PanelDeaeratorName As System.Windows.Forms.Panel
+    Friend WithEvents cmdHelpDeaeratorName As System.Windows.Forms.PictureBox
+    Friend WithEvents cmdBaseShowDeaerator As System.Windows.Forms.Button
+    Friend WithEvents cmdProposedShowDeaerator As System.Windows.Forms.Button
+    Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
+    Friend WithEvents cboProposedDeaeratorName As System.Windows.Forms.ComboBox
+    Friend WithEvents cboBaseDeaeratorName As System.Windows.Forms.ComboBox
+    Friend WithEvents lblXDeaeratorName As System.Windows.Forms.Label
+    Friend WithEvents PanelDeaeratorOperatingTemperature As System.Windows.Forms.Panel
+    Friend WithEvents cmdHelpDeaeratorOperatingTemperature As System.Windows.Forms.PictureBox
+    Friend WithEvents ucCoolDeaeratorOperatingTemperatureUnit As BaseFramework.CustomControl.ucCoolCombobox
+    Friend WithEvents lblXDeaeratorOperatingTemperature As System.Windows.Forms.Label
+    Friend WithEvents txtBaseDeaeratorOperatingTemperature As System.Windows.Forms.TextBox
+    Friend WithEvents txtProposedDeaeratorOperatingTemperature As System.Windows.Forms.TextBox
+    Friend WithEvents PanelDeaeratorOperatingPressure As System.Windows.Forms.Panel
+    Friend WithEvents cmdHelpDeaeratorOperatingPressure As System.Windows.Forms.PictureBox
+    Friend WithEvents ucCoolDeaeratorOperatingPressureUnit As BaseFramework.CustomControl.ucCoolCombobox
+    Friend WithEvents lblXDeaeratorOperatingPressure As System.Windows.Forms.Label
+    Friend WithEvents PanelCondensateReturnTemperature As System.Windows.Forms.Panel
+    Friend WithEvents cmdHelpCondensateReturnTemp As System.Windows.Forms.PictureBox
+    Friend WithEvents ucCoolCondensateReturnTemperature As BaseFramework.CustomControl.ucCoolCombobox
+End Class
+End Namespace

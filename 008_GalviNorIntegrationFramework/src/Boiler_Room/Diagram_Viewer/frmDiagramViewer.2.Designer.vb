@@ -1,0 +1,76 @@
+Namespace Boiler_Room.Diagram_Viewer
+Partial Class frmDiagramViewer
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents MenuStrip1 As System.Windows.Forms.MenuStrip
+    Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PanelFuelType As System.Windows.Forms.Panel
+    Friend WithEvents cmdHelpFuelType As System.Windows.Forms.PictureBox
+    Friend WithEvents cmdBaseShowGeneralInfo As System.Windows.Forms.Button
+    Friend WithEvents cboBaseFuelType As System.Windows.Forms.ComboBox
+    Friend WithEvents lblXFuelType As System.Windows.Forms.Label
+    Friend WithEvents PanelSteamProduction As System.Windows.Forms.Panel
+    Friend WithEvents cmdHelpSteamProduction As System.Windows.Forms.PictureBox
+    Friend WithEvents ucCoolSteamProductionUnit As GalviNor.Integration.Framework.BaseFramework.CustomControl.ucCoolCombobox
+    Friend WithEvents lblXSteamProduced As System.Windows.Forms.Label
+    Friend WithEvents txtBaseSteamProduced As System.Windows.Forms.TextBox
+    Friend WithEvents PanelOperatingHours As System.Windows.Forms.Panel
+    Friend WithEvents cmdHelpOperatingHours As System.Windows.Forms.PictureBox
+    Friend WithEvents lblXOperatingHours As System.Windows.Forms.Label
+    Friend WithEvents txtBaseOperatingHours As System.Windows.Forms.TextBox
+    Friend WithEvents txtBaseBoilerCapacity As System.Windows.Forms.TextBox
+    Friend WithEvents lblXCapacity As System.Windows.Forms.Label
+    Friend WithEvents UcCoolBoilerCapacityUnit As GalviNor.Integration.Framework.BaseFramework.CustomControl.ucCoolCombobox
+    Friend WithEvents cmdHelpBoilerCapacity As System.Windows.Forms.PictureBox
+    Friend WithEvents PanelBoilerCapacity As System.Windows.Forms.Panel
+    Friend WithEvents PanelFlueGasO2 As System.Windows.Forms.Panel
+    Friend WithEvents cmdHelpBaseExcessAir As System.Windows.Forms.PictureBox
+    Friend WithEvents lblXExcessair As System.Windows.Forms.Label
+    Friend WithEvents txtBaseExcessAir As System.Windows.Forms.TextBox
+    Friend WithEvents PanelFlueGasCO As System.Windows.Forms.Panel
+    Friend WithEvents cmdHelpBaseCO As System.Windows.Forms.PictureBox
+    Friend WithEvents lblXCombustionCO As System.Windows.Forms.Label
+    Friend WithEvents txtBaseCO As System.Windows.Forms.TextBox
+    Friend WithEvents PanelFlueGasFinalTemperature As System.Windows.Forms.Panel
+    Friend WithEvents cmdHelpFlueGasFinalTemp As System.Windows.Forms.PictureBox
+    Friend WithEvents lblXFluegasTemperatureAfter As System.Windows.Forms.Label
+    Friend WithEvents txtBaseFlueGasFinalTemperature As System.Windows.Forms.TextBox
+    Friend WithEvents ucCoolOperatingHoursUnit As GalviNor.Integration.Framework.BaseFramework.CustomControl.ucCoolCombobox
+    Friend WithEvents ucCoolExcessAirUnit As GalviNor.Integration.Framework.BaseFramework.CustomControl.ucCoolCombobox
+    Friend WithEvents cboCOType As GalviNor.Integration.Framework.BaseFramework.CustomControl.ucCoolCombobox
+    Friend WithEvents ucCoolFlueGasFinalTemperatureUnit As GalviNor.Integration.Framework.BaseFramework.CustomControl.ucCoolCombobox
+    Friend WithEvents PanelOperatingTemperature As System.Windows.Forms.Panel
+    Friend WithEvents cmdHelpOperatingPressure As System.Windows.Forms.PictureBox
+    Friend WithEvents lblXOperatingPressure As System.Windows.Forms.Label
+    Friend WithEvents txtBaseOperatingPressure As System.Windows.Forms.TextBox
+    Friend WithEvents PanelSuperheat As System.Windows.Forms.Panel
+    Friend WithEvents cmdHelpSuperHeat As System.Windows.Forms.PictureBox
+    Friend WithEvents lblXSuperheat As System.Windows.Forms.Label
+    Friend WithEvents txtBaseSuperheat As System.Windows.Forms.TextBox
+    Friend WithEvents PanelSaturationTemperature As System.Windows.Forms.Panel
+    Friend WithEvents cmdHelpSteamTemp As System.Windows.Forms.PictureBox
+    Friend WithEvents lblXSteamtemperature As System.Windows.Forms.Label
+    Friend WithEvents ucCoolOperatingPressureUnit As GalviNor.Integration.Framework.BaseFramework.CustomControl.ucCoolCombobox
+    Friend WithEvents ucCoolSuperheatUnit As GalviNor.Integration.Framework.BaseFramework.CustomControl.ucCoolCombobox
+    Friend WithEvents ucCoolSaturationTemperatureUnit As GalviNor.Integration.Framework.BaseFramework.CustomControl.ucCoolCombobox
+    Friend WithEvents PanelDeaeratorName As System.Windows.Forms.Panel
+    Friend WithEvents cmdHelpDeaeratorName As System.Windows.Forms.PictureBox
+    Friend WithEvents cmdBaseShowDeaerator As System.Windows.Forms.Button
+    Friend WithEvents cboBaseDeaeratorName As System.Windows.Forms.ComboBox
+    Friend WithEvents lblXDeaeratorName As System.Windows.Forms.Label
+    Friend WithEvents PanelDeaeratorOperatingTemperature As System.Windows.Forms.Panel
+    Friend WithEvents ucCoolDeaeratorOperatingTemperatureUnit As GalviNor.Integration.Framework.BaseFramework.CustomControl.ucCoolCombobox
+    Friend WithEvents cmdHelpDeaeratorOperatingTemperature As System.Windows.Forms.PictureBox
+    Friend WithEvents lblXDeaeratorOperatingTemperature As System.Windows.Forms.Label
+    Friend WithEvents txtBaseDeaeratorOperatingTemperature As System.Windows.Forms.TextBox
+    Friend WithEvents PanelDeaeratorOperatingPressure As System.Windows.Forms.Panel
+    Friend WithEvents cmdHelpDeaeratorOperatingPressure As System.Windows.Forms.PictureBox
+    Friend WithEvents lblXDeaeratorOperatingPressure As System.Windows.Forms.Label
+    Friend WithEvents txtBaseDeaeratorPressure As System.Windows.Forms.TextBox
+    Friend WithEvents PanelFeedwaterName As System.Windows.Forms.Panel
+    Friend WithEvents cmdHelpFeedwaterName As System.Windows.Forms.PictureBox
+    Friend WithEvents cmdBaseShowFeedWater As System.Windows.Forms.Button
+    Friend WithEvents cboBaseFeedWaterName As System.Windows.Forms.ComboBox
+End Class
+End Namespace

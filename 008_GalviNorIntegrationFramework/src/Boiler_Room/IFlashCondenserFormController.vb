@@ -1,0 +1,21 @@
+Imports GalviNor.Integration.Framework.Boiler_Room.FlashCondenser_System
+
+Namespace Boiler_Room
+Public Interface IFlashCondenserFormController
+    Inherits IGenericFormController, IStreamViewer
+
+    ''' <summary>
+    ''' Default property, so the controller can be indexed directly, as controller(True), to get one
+    ''' case's flash condensers.
+    ''' </summary>
+    Default ReadOnly Property FlashCondensers(ByVal IsProposed As Boolean) As FlashCondenser_System.FlashCondensers
+
+    Function FlashCondenserCalculateActualResults(ByVal FlashCondenser As IFlashCondenser, ByVal IsProposed As Boolean) As structFlashCondenserActualResults
+    ''' <summary>
+    ''' OpenBeside defaults to False when omitted.
+    ''' </summary>
+    Sub ShowHeatRecovery(ByVal StreamName As String, Optional ByVal OpenBeside As Boolean = False)
+    Function GenerateHeatRecoveryStreamsNames(ByVal IsProposed As Boolean) As IEnumerable(Of String)
+
+End Interface
+End Namespace

@@ -1,0 +1,11 @@
+Namespace Compression
+''' <summary>
+''' Adds a per-equipment check, taken by name, type and case, to the utility results tunnel.
+''' </summary>
+Public Interface ICompressionResultsBuilderToControllerTunnel
+    Inherits BaseFramework.Controller.IUtilityResultsBuilderToControllerTunnel
+
+    Function CanShowHeatRecoveryResults(ByVal EquipmentName As String, ByVal EquipmentType As BaseFramework.BaseEquipmentType, ByVal IsProposed As Boolean) As Boolean
+
+End Interface
+End Namespace

@@ -1,0 +1,83 @@
+Namespace Compression
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
+Partial Class frmCompressor
+    Inherits BaseFramework.View.AEquipmentForm
+
+    Friend WithEvents tbProposedAverageAirLeakPerc As System.Windows.Forms.TextBox
+    Friend WithEvents tbProposedAverageAirIntake As System.Windows.Forms.TextBox
+    Friend WithEvents tbBasePressureDropInletFilter As System.Windows.Forms.TextBox
+    Friend WithEvents Label114 As System.Windows.Forms.Label
+    Friend WithEvents tbProposedPressureDropInletFilter As System.Windows.Forms.TextBox
+    Friend WithEvents tbBaseAverageAirLeakACFM As System.Windows.Forms.TextBox
+    Friend WithEvents tbProposedAverageAirLeakACFM As System.Windows.Forms.TextBox
+    Friend WithEvents tbProposedOperatingHours As System.Windows.Forms.TextBox
+    Friend WithEvents Label125 As System.Windows.Forms.Label
+    Friend WithEvents tbBaseOperatingHours As System.Windows.Forms.TextBox
+    Friend WithEvents panelProposedGasType As Panel
+    Friend WithEvents tbBaseCompressibilityFactor As TextBox
+    Friend WithEvents Label40 As Label
+    Friend WithEvents tbProposedCompressibilityFactor As TextBox
+    Friend WithEvents tbBaseSpecificHeatRatio As TextBox
+    Friend WithEvents Label132 As Label
+    Friend WithEvents tbProposedSpecificHeatRatio As TextBox
+    Friend WithEvents tbBaseTemperatureAfterAftercooler As TextBox
+    Friend WithEvents Label133 As Label
+    Friend WithEvents tbProposedTemperatureAfterAftercooler As TextBox
+    Friend WithEvents Label137 As Label
+    Friend WithEvents tbBaseAdiabaticEfficiency As TextBox
+    Friend WithEvents Label28 As Label
+    Friend WithEvents tbBasePolytropicEfficiency As TextBox
+    Friend WithEvents tbProposedAdiabaticEfficiency As TextBox
+    Friend WithEvents cbProposedBasedOnBaseCase As CheckBox
+    Friend WithEvents panelAftercooler As Panel
+    Friend WithEvents flpAllStage As FlowLayoutPanel
+    Friend WithEvents panelOilCooler As Panel
+    Friend WithEvents PanelResults As BaseFramework.CustomControl.ucCollapsiblePanel
+    Friend WithEvents UcCollapsiblePanel4 As BaseFramework.CustomControl.ucCollapsiblePanel
+    Friend WithEvents Panel8 As Panel
+    Friend WithEvents PanelMotorSize As Panel
+    Friend WithEvents Panel4 As Panel
+    Friend WithEvents Panel13 As Panel
+    Friend WithEvents Panel14 As Panel
+    Friend WithEvents Panel15 As Panel
+    Friend WithEvents Panel11 As Panel
+    Friend WithEvents Panel12 As Panel
+    Friend WithEvents Panel16 As Panel
+    Friend WithEvents Panel19 As Panel
+    Friend WithEvents Panel20 As Panel
+    Friend WithEvents Panel17 As Panel
+    Friend WithEvents Panel18 As Panel
+    Friend WithEvents Panel21 As Panel
+    Friend WithEvents FlowLayoutPanel3 As FlowLayoutPanel
+    Friend WithEvents Panel22 As Panel
+    Friend WithEvents Label3 As Label
+    Friend WithEvents panelUnregulatedGasUsage As Panel
+    Friend WithEvents PanelOptions As BaseFramework.CustomControl.ucCollapsiblePanel
+    Friend WithEvents PanelBlowoffLoadPercentage As Panel
+    Friend WithEvents Panel28 As Panel
+    Friend WithEvents Panel29 As Panel
+    Friend WithEvents PanelOilReturnTemperature As Panel
+    Friend WithEvents PanelTemperatureAfterIntercoolers As Panel
+    Friend WithEvents Panel26 As Panel
+    Friend WithEvents PanelPressureDropInIntercoolers As Panel
+    Friend WithEvents Panel24 As Panel
+    Friend WithEvents UcCollapsiblePanel3 As BaseFramework.CustomControl.ucCollapsiblePanel
+    Friend WithEvents Panel31 As Panel
+    Friend WithEvents Panel32 As Panel
+    Friend WithEvents PanelCompressorDischargeTemperature As Panel
+    Friend WithEvents Panel34 As Panel
+    Friend WithEvents Panel35 As Panel
+    Friend WithEvents Panel36 As Panel
+    Friend WithEvents Panel37 As Panel
+    Friend WithEvents Panel38 As Panel
+    Friend WithEvents Label4 As Label
+    Friend WithEvents Label2 As Label
+    Friend WithEvents PanelAirLeakReduction As Panel
+    Friend WithEvents Label7 As Label
+    Friend WithEvents PanelRegulatedGasUsageReduction As Panel
+    Friend WithEvents Label11 As Label
+    Friend WithEvents Panel5 As Panel
+    Friend WithEvents Label5 As Label
+    Friend WithEvents UcCollapsiblePanel5 As BaseFramework.CustomControl.ucCollapsiblePanel
+End Class
+End Namespace

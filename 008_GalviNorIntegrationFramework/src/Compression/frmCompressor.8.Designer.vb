@@ -1,0 +1,7 @@
+Namespace Compression
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class frmCompressor
+    Inherits GalviNor.Integration.Framework.BaseFramework.View.AEquipmentForm
+
+End Class
+End Namespace

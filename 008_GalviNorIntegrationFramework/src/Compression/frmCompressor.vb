@@ -1,0 +1,6 @@
+Namespace Compression
+Partial Public Class frmCompressor
+    Implements ICompressionForm
+
+End Class
+End Namespace

@@ -1,0 +1,6 @@
+Namespace Compression
+Partial Class frmCoolingSystem
+    Implements ICompressionForm
+
+End Class
+End Namespace

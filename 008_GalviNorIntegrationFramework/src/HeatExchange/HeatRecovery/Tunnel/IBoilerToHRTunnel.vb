@@ -1,0 +1,23 @@
+Imports GalviNor.Integration.Framework.HeatExchange.HeatExchanger
+Imports System.Collections.Generic
+Imports GalviNor.Integration.Framework.HeatExchange.Stream
+
+Namespace HeatExchange.HeatRecovery.Tunnel
+
+    ''' <summary>
+    ''' Boiler side of the link to heat recovery. The inherited model hash code shows when generated
+    ''' feedwater lists are out of date.
+    ''' </summary>
+    Public Interface IBoilerToHRTunnel
+        Inherits IUtilityControllerToHRTunnel
+
+        Function CreateNewFeedwaterStream() As BaseFramework.CustomControl.StructInput
+        Function GenerateFeedwaterStreamNames(ByVal IsProposed As Boolean) As List(Of String)
+        ''' <summary>
+        ''' Generation takes the case flag, while CreateNewFeedwaterStream does not.
+        ''' </summary>
+        Function GenerateHeatExchangers(ByVal IsProposed As Boolean) As ExchangerList
+
+    End Interface
+
+End Namespace

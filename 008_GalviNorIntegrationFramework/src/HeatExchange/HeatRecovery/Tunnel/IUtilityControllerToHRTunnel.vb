@@ -1,0 +1,12 @@
+Namespace HeatExchange.HeatRecovery.Tunnel
+    ''' <summary>
+    ''' Base for the boiler and furnace tunnels, so their hash code comes from here.
+    ''' </summary>
+    Public Interface IUtilityControllerToHRTunnel
+        Inherits BaseFramework.Controller.IInterControllerTunnel
+
+        'Used in tunnel to generate new feedwater streams lists. When the Hashcode changes, the list is cleared and regenerated
+        Function GetHeatRecoveryModelHashCode(ByVal IsProposed As Boolean) As Integer
+
+    End Interface
+End Namespace

@@ -1,0 +1,6 @@
+''' <summary>
+''' This class holds no members and sets no tab style.
+''' </summary>
+Public Class HeatRecoveryTabControlStyles
+
+End Class

@@ -1,0 +1,50 @@
+Namespace Refrigeration
+    ''' <summary>
+    ''' Typed list of desuperheaters for the refrigeration part of the heat-integration analysis.
+    ''' </summary>
+    <Serializable()> Public Class Desuperheaters
+        Inherits BaseFramework.EquipmentList(Of Desuperheater)
+
+#Region " Constructors "
+
+        ''' <summary>
+        ''' Default constructor
+        ''' </summary>
+        ''' <remarks></remarks>
+        Public Sub New()
+
+        End Sub
+
+        ''' <summary>
+        ''' Copy Constructor
+        ''' </summary>
+        ''' <param name="Desuperheaters"></param>
+        ''' <remarks></remarks>
+        Public Sub New(ByVal Desuperheaters As Desuperheaters)
+            Me.New()
+
+            ' A Nothing source gives an empty list instead of an exception.
+            If (Desuperheaters Is Nothing) Then Exit Sub
+
+            For Each Equipment As Desuperheater In Desuperheaters
+                ' Each item is copied with CopyReferences True, so the copies keep their stream
+                ' names.
+                Me.Add(New Desuperheater(Equipment, True))
+            Next
+        End Sub
+
+#End Region
+
+        Public Overrides Function GetHashCode() As Integer
+            Dim HashCode As Integer
+            HashCode = marrList.GetHashCode
+            For Each Equipment As Desuperheater In marrList
+                ' Nothing entries are skipped. XOR ignores order, so the same items in any order
+                ' hash alike.
+                If (Not Equipment Is Nothing) Then
+                    HashCode = HashCode Xor Equipment.GetHashCode
+                End If
+            Next
+        End Function
+    End Class
+End Namespace

@@ -1,0 +1,16 @@
+Namespace Refrigeration
+    ''' <summary>
+    ''' Both checks take the same key: equipment name, equipment type and case.
+    ''' </summary>
+    Public Interface IRefrigerationResultsBuilderToControllerTunnel
+        Inherits BaseFramework.Controller.IUtilityResultsBuilderToControllerTunnel
+
+        Function CanShowHeatRecoveryResults(ByVal EquipmentName As String, ByVal EquipmentType As BaseFramework.BaseEquipmentType, ByVal IsProposed As Boolean) As Boolean
+        ''' <summary>
+        ''' The potential and heat recovery results are checked separately, so either may be shown
+        ''' alone.
+        ''' </summary>
+        Function CanShowPotentialResults(ByVal EquipmentName As String, ByVal EquipmentType As BaseFramework.BaseEquipmentType, ByVal IsProposed As Boolean) As Boolean
+
+    End Interface
+End Namespace

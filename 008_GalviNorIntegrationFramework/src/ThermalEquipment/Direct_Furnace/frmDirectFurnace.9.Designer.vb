@@ -1,0 +1,74 @@
+Namespace ThermalEquipment.Direct_Furnace
+Partial Class frmDirectFurnace
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents cmdHelpElectricRatedPower As System.Windows.Forms.PictureBox
+    Friend WithEvents ucCoolElectricRatedPowerUnit As BaseFramework.CustomControl.ucCoolCombobox
+    Friend WithEvents lblXElectricRatedPower As System.Windows.Forms.Label
+    Friend WithEvents txtBaseElectricRatedPower As System.Windows.Forms.TextBox
+    Friend WithEvents txtProposedElectricRatedPower As System.Windows.Forms.TextBox
+    Friend WithEvents Panel44 As System.Windows.Forms.Panel
+    Friend WithEvents cmdHelpElectricRatedPowerPercentage As System.Windows.Forms.PictureBox
+    Friend WithEvents ucCoolElectricRatedPowerPercentage As BaseFramework.CustomControl.ucCoolCombobox
+    Friend WithEvents lblXElectricRatedPowerPercentage As System.Windows.Forms.Label
+    Friend WithEvents txtBaseElectricRatedPowerPercentage As System.Windows.Forms.TextBox
+    Friend WithEvents txtProposedElectricRatedPowerPercentage As System.Windows.Forms.TextBox
+    Friend WithEvents UcCollapsiblePanelInjection As BaseFramework.CustomControl.ucCollapsiblePanel
+    Friend WithEvents Panel43 As Panel
+    Friend WithEvents chkProposedIsO2Injected As CheckBox
+    Friend WithEvents chkBaseIsO2Injected As CheckBox
+    Friend WithEvents cmdHelpHasO2Injected As PictureBox
+    Friend WithEvents lblXIsO2Injected As Label
+    Friend WithEvents Panel45 As Panel
+    Friend WithEvents chkProposedIsAirInjected As CheckBox
+    Friend WithEvents chkBaseIsAirInjected As CheckBox
+    Friend WithEvents cmdHelpHasAirInjected As PictureBox
+    Friend WithEvents lblXIsAirInjected As Label
+    Friend WithEvents Panel48 As Panel
+    Friend WithEvents cmdHelpAirInjectionPreheating As PictureBox
+    Friend WithEvents lblXAirInjectionPreheating As Label
+    Friend WithEvents Panel54 As Panel
+    Friend WithEvents cmdHelpO2InjectionFlowRate As PictureBox
+    Friend WithEvents UcCoolO2InjectionFlowrate As BaseFramework.CustomControl.ucCoolCombobox
+    Friend WithEvents lblXO2InjectionFlowrate As Label
+    Friend WithEvents txtBaseO2InjectionFlowrate As TextBox
+    Friend WithEvents txtProposedO2injectionFlowrate As TextBox
+    Friend WithEvents Panel55 As Panel
+    Friend WithEvents cmdHelpO2InjectionPurity As PictureBox
+    Friend WithEvents UcCoolO2InjectionPurity As BaseFramework.CustomControl.ucCoolCombobox
+    Friend WithEvents lblXO2InjectionPurity As Label
+    Friend WithEvents txtBaseO2InjectionPurity As TextBox
+    Friend WithEvents txtProposedO2injectionPurity As TextBox
+    Friend WithEvents Panel56 As Panel
+    Friend WithEvents cmdHelpO2InjectionTemperature As PictureBox
+    Friend WithEvents UcCoolO2InjectionTemperature As BaseFramework.CustomControl.ucCoolCombobox
+    Friend WithEvents lblXO2InjectionTemperature As Label
+    Friend WithEvents txtBaseO2InjectionTemperature As TextBox
+    Friend WithEvents txtProposedO2injectionTemperature As TextBox
+    Friend WithEvents Panel51 As Panel
+    Friend WithEvents cmdHelpAirInjectionFlowRate As PictureBox
+    Friend WithEvents UcCoolAirInjectionFlowrate As BaseFramework.CustomControl.ucCoolCombobox
+    Friend WithEvents lblXAirInjectionFlowrate As Label
+    Friend WithEvents txtBaseAirInjectionFlowrate As TextBox
+    Friend WithEvents txtProposedAirInjectionFlowrate As TextBox
+    Friend WithEvents Panel50 As Panel
+    Friend WithEvents cmdHelpAirInjectionAbsoluteHumidity As PictureBox
+    Friend WithEvents UcCoolAirInjectionAbsoluteHumidity As BaseFramework.CustomControl.ucCoolCombobox
+    Friend WithEvents txtBaseAirInjectionAbsoluteHumidity As TextBox
+    Friend WithEvents txtProposedAirInjectionAbsoluteHumidity As TextBox
+    Friend WithEvents Panel47 As Panel
+    Friend WithEvents cmdHelpAirInjectionTemperature As PictureBox
+    Friend WithEvents UcCoolAirInjectionTemperature As BaseFramework.CustomControl.ucCoolCombobox
+    Friend WithEvents lblXAirInjectionTemperature As Label
+    Friend WithEvents txtBaseAirInjectionTemperature As TextBox
+    Friend WithEvents txtProposedAirInjectionTemperature As TextBox
+    Friend WithEvents UcCollapsiblePanelWalls As BaseFramework.CustomControl.ucCollapsiblePanel
+    Friend WithEvents Panel213 As Panel
+    Friend WithEvents cmdHelpWallAverageTemperatureSurface As PictureBox
+    Friend WithEvents UcCoolWallsAverageTemperatureSurfaceUnit As BaseFramework.CustomControl.ucCoolCombobox
+    Friend WithEvents lblXWallsAverageTemperatureSurface As Label
+    Friend WithEvents txtBaseWallsAverageTemperatureSurface As TextBox
+    Friend WithEvents txtProposedWallsAverageTemperatureSurface As TextBox
+    Friend WithEvents Panel201 As Panel
+End Class
+End Namespace

@@ -1,0 +1,80 @@
+Namespace ThermalEquipment.Direct_Furnace
+Partial Class ucAdditionalMaterial
+    Inherits System.Windows.Forms.UserControl
+
+    Friend WithEvents Panel98 As System.Windows.Forms.Panel
+    Friend WithEvents cmdHelpCOReleased As System.Windows.Forms.PictureBox
+    Friend WithEvents UcCoolCOReleased As GalviNor.Integration.Framework.BaseFramework.CustomControl.ucCoolCombobox
+    Friend WithEvents lblXCOReleased As System.Windows.Forms.Label
+    Friend WithEvents txtBaseCOReleased As System.Windows.Forms.TextBox
+    Friend WithEvents txtProposedCOReleased As System.Windows.Forms.TextBox
+    Friend WithEvents Panel99 As System.Windows.Forms.Panel
+    Friend WithEvents cmdHelpO2Released As System.Windows.Forms.PictureBox
+    Friend WithEvents UcCoolO2Released As GalviNor.Integration.Framework.BaseFramework.CustomControl.ucCoolCombobox
+    Friend WithEvents lblXO2Released As System.Windows.Forms.Label
+    Friend WithEvents txtBaseO2Released As System.Windows.Forms.TextBox
+    Friend WithEvents txtProposedO2Released As System.Windows.Forms.TextBox
+    Friend WithEvents Panel100 As System.Windows.Forms.Panel
+    Friend WithEvents cmdHelpCO2Released As System.Windows.Forms.PictureBox
+    Friend WithEvents UcCoolCO2Released As GalviNor.Integration.Framework.BaseFramework.CustomControl.ucCoolCombobox
+    Friend WithEvents lblXCO2Released As System.Windows.Forms.Label
+    Friend WithEvents txtBaseCO2Released As System.Windows.Forms.TextBox
+    Friend WithEvents txtProposedCO2Released As System.Windows.Forms.TextBox
+    Friend WithEvents Panel95 As System.Windows.Forms.Panel
+    Friend WithEvents cmdHelpMaterialInEndProduct As System.Windows.Forms.PictureBox
+    Friend WithEvents UcCoolPercentageFoundInEndProduct As GalviNor.Integration.Framework.BaseFramework.CustomControl.ucCoolCombobox
+    Friend WithEvents lblXPercentageFoundInEndProduct As System.Windows.Forms.Label
+    Friend WithEvents txtBasePercentageFoundInEndProduct As System.Windows.Forms.TextBox
+    Friend WithEvents txtProposedPercentageFoundInEndProduct As System.Windows.Forms.TextBox
+    Friend WithEvents Panel96 As System.Windows.Forms.Panel
+    Friend WithEvents cmdHelpEnergyReleased As System.Windows.Forms.PictureBox
+    Friend WithEvents UcCoolEnergyReactingMaterial As GalviNor.Integration.Framework.BaseFramework.CustomControl.ucCoolCombobox
+    Friend WithEvents lblXEnergyReactingMaterial As System.Windows.Forms.Label
+    Friend WithEvents txtBaseEnergyReactingMaterial As System.Windows.Forms.TextBox
+    Friend WithEvents txtProposedEnergyReactingMaterial As System.Windows.Forms.TextBox
+    Friend WithEvents Panel97 As System.Windows.Forms.Panel
+    Friend WithEvents cmdHelpMaterialReacting As System.Windows.Forms.PictureBox
+    Friend WithEvents UcCoolMaterialReactingPercentage As GalviNor.Integration.Framework.BaseFramework.CustomControl.ucCoolCombobox
+    Friend WithEvents lblXMaterialReactingPercentage As System.Windows.Forms.Label
+    Friend WithEvents txtBaseMaterialReactingPercentage As System.Windows.Forms.TextBox
+    Friend WithEvents txtProposedMaterialReactingPercentage As System.Windows.Forms.TextBox
+    Friend WithEvents Panel94 As System.Windows.Forms.Panel
+    Friend WithEvents cmdHelpCPIn As System.Windows.Forms.PictureBox
+    Friend WithEvents UcCoolCp As GalviNor.Integration.Framework.BaseFramework.CustomControl.ucCoolCombobox
+    Friend WithEvents lblXCp As System.Windows.Forms.Label
+    Friend WithEvents txtBaseCp As System.Windows.Forms.TextBox
+    Friend WithEvents txtProposedCp As System.Windows.Forms.TextBox
+    Friend WithEvents Panel93 As System.Windows.Forms.Panel
+    Friend WithEvents cmdHelpHumidityIn As System.Windows.Forms.PictureBox
+    Friend WithEvents UcCoolHumidity As GalviNor.Integration.Framework.BaseFramework.CustomControl.ucCoolCombobox
+    Friend WithEvents txtBaseHumidity As System.Windows.Forms.TextBox
+    Friend WithEvents txtProposedHumidity As System.Windows.Forms.TextBox
+    Friend WithEvents Panel92 As System.Windows.Forms.Panel
+    Friend WithEvents cmdHelpTemperatureIn As System.Windows.Forms.PictureBox
+    Friend WithEvents UcCoolTemperature As GalviNor.Integration.Framework.BaseFramework.CustomControl.ucCoolCombobox
+    Friend WithEvents lblXTemperature As System.Windows.Forms.Label
+    Friend WithEvents txtBaseTemperature As System.Windows.Forms.TextBox
+    Friend WithEvents txtProposedTemperature As System.Windows.Forms.TextBox
+    Friend WithEvents Panel86 As System.Windows.Forms.Panel
+    Friend WithEvents cmdHelpMaterialType As System.Windows.Forms.PictureBox
+    Friend WithEvents lblXCategory As System.Windows.Forms.Label
+    Friend WithEvents cboBaseCategory As System.Windows.Forms.ComboBox
+    Friend WithEvents cboProposedCategory As System.Windows.Forms.ComboBox
+    Friend WithEvents Panel87 As System.Windows.Forms.Panel
+    Friend WithEvents cmdHelpFlowRateIn As System.Windows.Forms.PictureBox
+    Friend WithEvents UcCoolFlowrate As GalviNor.Integration.Framework.BaseFramework.CustomControl.ucCoolCombobox
+    Friend WithEvents lblXFlowrate As System.Windows.Forms.Label
+    Friend WithEvents txtBaseFlowrate As System.Windows.Forms.TextBox
+    Friend WithEvents txtProposedFlowrate As System.Windows.Forms.TextBox
+    Friend WithEvents Panel89 As System.Windows.Forms.Panel
+    Friend WithEvents chkProposedIsFusing As System.Windows.Forms.CheckBox
+    Friend WithEvents chkBaseIsFusing As System.Windows.Forms.CheckBox
+    Friend WithEvents cmdHelpIsFusing As System.Windows.Forms.PictureBox
+    Friend WithEvents lblXIsFusing As System.Windows.Forms.Label
+    Friend WithEvents Panel90 As System.Windows.Forms.Panel
+    Friend WithEvents cmdHelpFusingLatentHeat As System.Windows.Forms.PictureBox
+    Friend WithEvents UcCoolFusingLatentHeat As GalviNor.Integration.Framework.BaseFramework.CustomControl.ucCoolCombobox
+    Friend WithEvents lblXFusingLatentHeat As System.Windows.Forms.Label
+
+End Class
+End Namespace

@@ -1,0 +1,8 @@
+Namespace ThermalEquipment.Indirect_Dryer
+    ''' <summary>
+    ''' The only member is 1. A default-initialized value is 0 and matches no name.
+    ''' </summary>
+    <CLSCompliant(True)> Public Enum enumIndirectDryer
+        Name = 1
+    End Enum
+End Namespace

@@ -1,0 +1,76 @@
+Imports GalviNor.Integration.Framework.BaseFramework.CustomControl
+
+Partial Class frmDiagramViewerComp
+  Inherits System.Windows.Forms.Form
+
+  Friend WithEvents PanelTemperatureAfterAftercooler As System.Windows.Forms.Panel
+  Friend WithEvents UcCoolTemperatureAfterAftercooler As ucCoolCombobox
+  Friend WithEvents LabelTemperatureAfterAftercooler As System.Windows.Forms.Label
+  Friend WithEvents tbBaseTemperatureAfterAftercooler As System.Windows.Forms.TextBox
+  Friend WithEvents PanelCalculationMethod As System.Windows.Forms.Panel
+  Friend WithEvents cboBaseCalculationMethod As System.Windows.Forms.ComboBox
+  Friend WithEvents cmdHelpCalculationMethodBasedOn As System.Windows.Forms.PictureBox
+  Friend WithEvents LabelCalculationMethod As System.Windows.Forms.Label
+  Friend WithEvents PanelCompressorCapacity As System.Windows.Forms.Panel
+  Friend WithEvents cmdHelpCompressorCapacity As System.Windows.Forms.PictureBox
+  Friend WithEvents UcCoolCompressorCapacity As ucCoolCombobox
+  Friend WithEvents LabelCompressorCapacity As System.Windows.Forms.Label
+  Friend WithEvents tbBaseCompressorCapacity As System.Windows.Forms.TextBox
+  Friend WithEvents PanelMotorSize As System.Windows.Forms.Panel
+  Friend WithEvents cmdHelpMotorSize As System.Windows.Forms.PictureBox
+  Friend WithEvents LabelMotorSize As System.Windows.Forms.Label
+  Friend WithEvents tbBaseMotorSize As System.Windows.Forms.TextBox
+  Friend WithEvents PanelMotorEfficiency As System.Windows.Forms.Panel
+  Friend WithEvents cmdHelpMotorEfficiency As System.Windows.Forms.PictureBox
+  Friend WithEvents LabelMotorEfficiency As System.Windows.Forms.Label
+  Friend WithEvents cmdBaseEdit As System.Windows.Forms.Button
+  Friend WithEvents UcCoolMotorEfficiency As ucCoolCombobox
+  Friend WithEvents tbBaseMotorEfficiency As System.Windows.Forms.TextBox
+  Friend WithEvents UcCoolOilReturnTemperature As ucCoolCombobox
+  Friend WithEvents UcCoolMotorSize As ucCoolCombobox
+  Friend WithEvents cboBaseNbStages As System.Windows.Forms.NumericUpDown
+  Friend WithEvents PanelInitialPressure As System.Windows.Forms.Panel
+  Friend WithEvents cmdHelpCompressorInletPressure As System.Windows.Forms.PictureBox
+  Friend WithEvents UcCoolInitialPressure As ucCoolCombobox
+  Friend WithEvents LabelInitialPressure As System.Windows.Forms.Label
+  Friend WithEvents tbBaseInitialPressure As System.Windows.Forms.TextBox
+  Friend WithEvents PanelAmbiantAirTemperature As System.Windows.Forms.Panel
+  Friend WithEvents cmdHelpAmbientAirGasTemperature As System.Windows.Forms.PictureBox
+  Friend WithEvents UcCoolAmbientAirTemperature As ucCoolCombobox
+  Friend WithEvents LabelAmbiantAirTemperature As System.Windows.Forms.Label
+  Friend WithEvents tbBaseAmbiantAirTemperature As System.Windows.Forms.TextBox
+  Friend WithEvents Panel4 As System.Windows.Forms.Panel
+  Friend WithEvents cmdHelpPolytropicEfficiencyAtFullLoad As System.Windows.Forms.PictureBox
+  Friend WithEvents LabelPolytropicEfficiency As System.Windows.Forms.Label
+  Friend WithEvents tbBasePolytropicEfficiency As System.Windows.Forms.TextBox
+  Friend WithEvents Panel3 As System.Windows.Forms.Panel
+  Friend WithEvents cboBaseModulationStrategy As System.Windows.Forms.ComboBox
+  Friend WithEvents cmdHelpModulationStrategy As System.Windows.Forms.PictureBox
+  Friend WithEvents LabelModulationStrategy As System.Windows.Forms.Label
+  Friend WithEvents UcCollapsiblePanelCondition As ucCollapsiblePanel
+  Friend WithEvents PanelAirLeakPerc As System.Windows.Forms.Panel
+  Friend WithEvents tbBaseAverageAirLeakPerc As System.Windows.Forms.TextBox
+  Friend WithEvents cmdHelpAverageAirGasLeakPourc As System.Windows.Forms.PictureBox
+  Friend WithEvents LabelAirLeakPerc As System.Windows.Forms.Label
+  Friend WithEvents PanelPourcentageTimeStop As System.Windows.Forms.Panel
+  Friend WithEvents tbBasePercentageTimeStop As System.Windows.Forms.TextBox
+  Friend WithEvents cmdHelpPercentageTimeStop As System.Windows.Forms.PictureBox
+  Friend WithEvents LabelPourcentageTimeStop As System.Windows.Forms.Label
+  Friend WithEvents PanelAverageLoad As System.Windows.Forms.Panel
+  Friend WithEvents tbBaseAverageLoad As System.Windows.Forms.TextBox
+  Friend WithEvents cmdHelpAverageLoadDuringOperation As System.Windows.Forms.PictureBox
+  Friend WithEvents LabelAverageLoad As System.Windows.Forms.Label
+  Friend WithEvents UcCollapsiblePanelOutput As ucCollapsiblePanel
+  Friend WithEvents PanelDischargePressure As System.Windows.Forms.Panel
+  Friend WithEvents cmdHelpCompressorDischargePressure As System.Windows.Forms.PictureBox
+  Friend WithEvents UcCoolDischargePressure As ucCoolCombobox
+  Friend WithEvents lbBaseCompressorDischargePressure As System.Windows.Forms.Label
+  Friend WithEvents tbBaseDischargePressure As System.Windows.Forms.TextBox
+  Friend WithEvents PanelDischargeTemperature As System.Windows.Forms.Panel
+  Friend WithEvents cmdHelpCompressorDischargeTemperature As System.Windows.Forms.PictureBox
+  Friend WithEvents UcCoolCompressorDischargeTemperature As ucCoolCombobox
+  Friend WithEvents LabelDischargeTemperature As System.Windows.Forms.Label
+  Friend WithEvents tbBaseCompressorDischargeTemperature As System.Windows.Forms.TextBox
+  Friend WithEvents UcCoolCombobox2 As ucCoolCombobox
+  Friend WithEvents UcCoolCombobox1 As ucCoolCombobox
+End Class
