@@ -7,7 +7,7 @@ Imports GalviNor.Integration.Framework.BaseFramework
 Imports GalviNor.Units
 Imports GalviNor.Util
 Imports GalviNor.Util.Form.DefaultBehavior
-Imports MigraDoc.DocumentObjectModel
+Imports MigraDocCore.DocumentObjectModel
 
 #End Region ' Imports
 

@@ -77,7 +77,7 @@ XmlInclude(GetType(ThermalEquipment.Economizer.FurnaceEconomizer)),
 XmlInclude(GetType(BaseEquipmentRoom)),
 CLSCompliant(True)>
 Public MustInherit Class BaseEquipment
-    Implements IEquipment, IPropertyChanged, IComparable, IDisposable 
+    Implements IEquipment, IPropertyChanged, IComparable, IDisposable, IComparer(Of IEquipment)
     
     Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements Model.IPropertyChanged.PropertyChanged
 
@@ -650,6 +650,15 @@ End Class
         Get
             Return MyBase.IsReadOnly
         End Get
+    End Property
+
+    Default Public Shadows Property Item(ByVal index As Integer) As T Implements IList(Of T).Item
+        Get
+            Return CType(MyBase.Item(index), T)
+        End Get
+        Set(ByVal value As T)
+            MyBase.Item(index) = value
+        End Set
     End Property
 
     Public Sub New()

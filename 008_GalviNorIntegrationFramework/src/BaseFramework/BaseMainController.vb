@@ -27,8 +27,9 @@ Imports GalviNor.Util
 Namespace BaseFramework
 
     ''' <summary>
-    ''' Abstract controller behind IController. Derived classes supply the main form, docking
-    ''' manager, module controllers, unit defaults and every IController operation. This class
+    ''' Abstract main controller, an IController like the module controllers under it. Derived
+    ''' classes supply the main form, docking manager, module controllers, unit defaults and every
+    ''' operation declared MustOverride. This class
     ''' supplies the project-level events and the shared type-to-image lookups, which need no
     ''' instance.
     ''' </summary>
@@ -47,27 +48,29 @@ Namespace BaseFramework
         ''' here.
         ''' </summary>
         <XmlIgnore()>
-        Public MustOverride ReadOnly Property MainForm As System.Windows.Forms.Form Implements IController.MainForm
-        Public MustOverride ReadOnly Property DockingManager As SandDockManager Implements IController.DockingManager
+        Public MustOverride ReadOnly Property MainForm As System.Windows.Forms.Form
+        Public MustOverride ReadOnly Property DockingManager As SandDockManager
 
         <XmlIgnore()>
-        Public MustOverride ReadOnly Property HelpProvider As System.Windows.Forms.HelpProvider Implements IController.HelpProvider
+        Public MustOverride ReadOnly Property HelpProvider As System.Windows.Forms.HelpProvider
         <XmlIgnore()>
-        Public MustOverride Property ProcessStreamController As ProcessStreamController Implements IController.ProcessStreamController
-        Public MustOverride Property ThermalEquipmentController As ThermalEquipmentController Implements IController.ThermalEquipmentController
-        Public MustOverride Property RefrigerationController As RefrigerationController Implements IController.RefrigerationController
-        Public MustOverride Property CompressionController As CompressionController Implements IController.CompressionController
-        Public MustOverride Property ModuleGlobalController As AnalyseGlobaleController Implements IController.ModuleGlobalController
-        Public MustOverride Property PinchIIController As PinchIIController Implements IController.PinchIIController
+        Public MustOverride Property ProcessStreamController As ProcessStreamController
+        Public MustOverride Property BoilerController As Boiler_Room.BoilerRoomController
+        Public MustOverride Property HeatRecoveryController As HeatExchange.HeatRecovery.HeatRecoveryController
+        Public MustOverride Property ThermalEquipmentController As ThermalEquipmentController
+        Public MustOverride Property RefrigerationController As RefrigerationController
+        Public MustOverride Property CompressionController As CompressionController
+        Public MustOverride Property ModuleGlobalController As AnalyseGlobaleController
+        Public MustOverride Property PinchIIController As PinchIIController
 
-        Public MustOverride Property GeneralInformations As GeneralInformations Implements IController.GeneralInformations
-        Public MustOverride Property CurrentFormIsPrintable() As Boolean Implements IController.CurrentFormIsPrintable
-        Public MustOverride Property ColorTheme As ColorThemeType Implements IController.ColorTheme
-        Public MustOverride Property Admin As Boolean Implements IController.Admin
-        Public MustOverride Property DebugTrace As Boolean Implements IController.DebugTrace
+        Public MustOverride Property GeneralInformations As GeneralInformations
+        Public MustOverride Property CurrentFormIsPrintable() As Boolean
+        Public MustOverride Property ColorTheme As ColorThemeType
+        Public MustOverride Property Admin As Boolean
+        Public MustOverride Property DebugTrace As Boolean
 
         <XmlIgnore()>
-        Public MustOverride Property Language() As LanguageResources.LanguageSelection Implements IController.Language
+        Public MustOverride Property Language() As LanguageResources.LanguageSelection
 #End Region
 #Region "Methods"
 
@@ -160,12 +163,12 @@ Namespace BaseFramework
 
         ''' <summary>Raised when user change General Information. Not raised when copying module to propose and opposite.</summary>
         Public Event GeneralInformationChanged()
-        Public Sub RaiseGeneralInformationChanged() Implements IController.RaiseGeneralInformationChanged
+        Public Sub RaiseGeneralInformationChanged()
             RaiseEvent GeneralInformationChanged()
         End Sub
 
         Public Event SettingOptionsChanged()
-        Public Sub RaiseSettingOptionsChanged() Implements IController.RaiseSettingOptionsChanged
+        Public Sub RaiseSettingOptionsChanged()
             RaiseEvent SettingOptionsChanged()
         End Sub
 
@@ -175,7 +178,7 @@ Namespace BaseFramework
         ''' <summary>
         ''' OpenBeside is False unless the caller passes it explicitly.
         ''' </summary>
-        Public Sub RaiseNodeMouseClick(ByVal NodeName As String, ByVal NodeTag As String, Optional ByVal OpenBeside As Boolean = False) Implements IController.RaiseNodeMouseClick
+        Public Sub RaiseNodeMouseClick(ByVal NodeName As String, ByVal NodeTag As String, Optional ByVal OpenBeside As Boolean = False)
             RaiseEvent NodeMouseClick(NodeName, NodeTag, OpenBeside)
         End Sub
 
@@ -527,186 +530,182 @@ Namespace BaseFramework
 
 #Region "Public Method"
 
-        Public MustOverride Sub ShowMain() Implements IController.ShowMain
-        Public MustOverride Sub ShowPlantInformation() Implements IController.ShowPlantInformation
-        Public MustOverride Sub ShowRefrigeration() Implements IController.ShowRefrigeration
-        Public MustOverride Sub ShowCompressedAir() Implements IController.ShowCompressedAir
-        Public MustOverride Sub ShowProcessStream() Implements IController.ShowProcessStream
-        Public MustOverride Sub ShowProcessHeaters() Implements IController.ShowProcessHeaters
-        Public MustOverride Sub ShowBoiler() Implements IController.ShowBoiler
-        Public MustOverride Sub ShowModuleGlobal() Implements IController.ShowModuleGlobal
-        Public MustOverride Sub ShowHelpFile() Implements IController.ShowHelpFile
+        Public MustOverride Sub ShowMain()
+        Public MustOverride Sub ShowPlantInformation()
+        Public MustOverride Sub ShowRefrigeration()
+        Public MustOverride Sub ShowCompressedAir()
+        Public MustOverride Sub ShowProcessStream()
+        Public MustOverride Sub ShowProcessHeaters()
+        Public MustOverride Sub ShowBoiler()
+        Public MustOverride Sub ShowModuleGlobal()
+        Public MustOverride Sub ShowHelpFile()
         ''' <summary>
         ''' VB requires an override to declare the same default values as the Optional parameters it
         ''' overrides. Implementations must therefore keep TabIndex = 0 here, EquipmentName = "" on
         ''' the report methods, and True on RemoveItemFromErrorLog.
         ''' </summary>
-        Public MustOverride Sub ShowGeneralInformations(Optional ByVal TabIndex As Integer = 0) Implements IController.ShowGeneralInformations
-        Public MustOverride Sub ShowHeatRecoveryEquipment(ByVal EquipmentName As String) Implements IController.ShowHeatRecoveryEquipment
-        Public MustOverride Sub ShowHeatRecoveryStream(ByVal Name As String) Implements IController.ShowHeatRecoveryStream
-        Public MustOverride Sub ShowOptionsDialog(ByVal sender As Object, ByVal e As System.EventArgs) Implements IController.ShowOptionsDialog
-        Public MustOverride Function NeedSaving() As System.Windows.Forms.DialogResult Implements IController.NeedSaving
-        Public MustOverride Sub SelectNavigationPaneTab(ByVal Tab As enumModuleType) Implements IController.SelectNavigationPaneTab
-        Public MustOverride Function ChangeSelectedTab(ByVal TabName As String) As Boolean Implements IController.ChangeSelectedTab
+        Public MustOverride Sub ShowGeneralInformations(Optional ByVal TabIndex As Integer = 0)
+        Public MustOverride Sub ShowHeatRecoveryEquipment(ByVal EquipmentName As String)
+        Public MustOverride Sub ShowHeatRecoveryStream(ByVal Name As String)
+        Public MustOverride Sub ShowOptionsDialog(ByVal sender As Object, ByVal e As System.EventArgs)
+        Public MustOverride Function NeedSaving() As System.Windows.Forms.DialogResult
+        Public MustOverride Sub SelectNavigationPaneTab(ByVal Tab As enumModuleType)
+        Public MustOverride Function ChangeSelectedTab(ByVal TabName As String) As Boolean
 
         ''' <summary>Add all items in the stack to the current Errors collection</summary>
         ''' <param name="ValidationItems">Stack of class Validation.Item</param>
-        Public MustOverride Sub AddErrorLog(ByVal ValidationItems As System.Collections.Generic.Stack(Of ValidationItem)) Implements IController.AddErrorLog
+        Public MustOverride Sub AddErrorLog(ByVal ValidationItems As System.Collections.Generic.Stack(Of ValidationItem))
 
         ''' <summary> Remove error with same ObjectType.</summary>
-        Public MustOverride Sub CleanUpErrorLog(ByVal ObjectType As BaseEquipmentType) Implements IController.CleanUpErrorLog
+        Public MustOverride Sub CleanUpErrorLog(ByVal ObjectType As BaseEquipmentType)
 
         ''' <summary> Check if error collection contain error from module.</summary>
         Public MustOverride Function IsErrorLogContainErrorFrom(ByVal ModuleType As BaseEquipmentType) As Boolean
         ''' <summary>
-        ''' This method and IsErrorLogContainErrorFrom are not IController members, so they can be
-        ''' reached only through a BaseMainController reference. InBase and InProposed both default
-        ''' to True.
+        ''' InBase and InProposed both default to True.
         ''' </summary>
         Public MustOverride Sub RemoveItemFromErrorLog(ByVal Name As String, Optional ByVal InBase As Boolean = True, Optional ByVal InProposed As Boolean = True)
 
-        Public MustOverride Sub Serialize() Implements IController.Serialize
-        Public MustOverride Sub Deserialize() Implements IController.Deserialize
+        Public MustOverride Sub Serialize()
+        Public MustOverride Sub Deserialize()
 
         ''' <summary>
         ''' IsProposed, here and in the members below, picks the proposed data set over the base
         ''' one. These are the same two sets the copy events move data between.
         ''' </summary>
-        Public MustOverride Function GenerateHeatingEquipmentList(ByVal EquipmentName As String, ByVal IsProposed As Boolean) As List(Of String) Implements IController.GenerateHeatingEquipmentList
+        Public MustOverride Function GenerateHeatingEquipmentList(ByVal EquipmentName As String, ByVal IsProposed As Boolean) As List(Of String)
 
-        Public MustOverride Function GenerateAvailableHeatingEquipments(ByVal IsProposed As Boolean) As List(Of AHRExchanger) Implements IController.GenerateAvailableHeatingEquipments
+        Public MustOverride Function GenerateAvailableHeatingEquipments(ByVal IsProposed As Boolean) As List(Of AHRExchanger)
 
-        Public MustOverride Function CalculateMaxTemperature(ByVal StreamName As String, ByVal EquipmentName As String, ByVal IsProposed As Boolean) As Temperature Implements IController.CalculateMaxTemperature
-        Public MustOverride Function CalculateNTU(ByVal EquipmentName As String) As Temperature Implements IController.CalculateNTU
+        Public MustOverride Function CalculateMaxTemperature(ByVal StreamName As String, ByVal EquipmentName As String, ByVal IsProposed As Boolean) As Temperature
+        Public MustOverride Function CalculateNTU(ByVal EquipmentName As String) As Temperature
 
-        Public MustOverride Function CalculateFeedWaterFlow(ByVal StreamName As String, ByVal IsProposed As Boolean) As GalviNor.Units.MassFlow Implements IController.CalculateFeedWaterFlow
-        Public MustOverride Function CalculateFeedWaterMakeupFlow(ByVal StreamName As String, ByVal IsProposed As Boolean) As GalviNor.Units.MassFlow Implements IController.CalculateFeedWaterMakeupFlow
-        Public MustOverride Function CalculateCombustionAirFlow(ByVal StreamName As String, ByVal IsProposed As Boolean) As GalviNor.Units.MassFlow Implements IController.CalculateCombustionAirFlow
+        Public MustOverride Function CalculateFeedWaterFlow(ByVal StreamName As String, ByVal IsProposed As Boolean) As GalviNor.Units.MassFlow
+        Public MustOverride Function CalculateFeedWaterMakeupFlow(ByVal StreamName As String, ByVal IsProposed As Boolean) As GalviNor.Units.MassFlow
+        Public MustOverride Function CalculateCombustionAirFlow(ByVal StreamName As String, ByVal IsProposed As Boolean) As GalviNor.Units.MassFlow
 
-        Public MustOverride Sub CopyProjectBaseToProposed() Implements IController.CopyProjectBaseToProposed
-        Public MustOverride Sub CopyProjectProposedToBase() Implements IController.CopyProjectProposedToBase
-        Public MustOverride Sub CopyStreamBaseToProposed(ByVal StreamName As String) Implements IController.CopyStreamBaseToProposed
-        Public MustOverride Sub CopyStreamProposedToBase(ByVal StreamName As String) Implements IController.CopyStreamProposedToBase
+        Public MustOverride Sub CopyProjectBaseToProposed()
+        Public MustOverride Sub CopyProjectProposedToBase()
+        Public MustOverride Sub CopyStreamBaseToProposed(ByVal StreamName As String)
+        Public MustOverride Sub CopyStreamProposedToBase(ByVal StreamName As String)
 
-        Public MustOverride Sub RenameStreamExchanger(ByVal OldName As String, ByVal NewName As String, ByVal IsProposed As Boolean) Implements IController.RenameStreamExchanger
+        Public MustOverride Sub RenameStreamExchanger(ByVal OldName As String, ByVal NewName As String, ByVal IsProposed As Boolean)
 
-        Public MustOverride Function FindFocusOwner(ByVal Form As System.Windows.Forms.Form) As IController Implements IController.FindFocusOwner
+        Public MustOverride Function FindFocusOwner(ByVal Form As System.Windows.Forms.Form) As IController
 
-        Public MustOverride Function IsValidName(ByVal Name As String, ByVal IsProposed As Boolean) As Boolean Implements IController.IsValidName
-        Public MustOverride Sub FocusFormChanged(ByVal myFrm As System.Windows.Forms.Form) Implements IController.FocusFormChanged
+        Public MustOverride Function IsValidName(ByVal Name As String, ByVal IsProposed As Boolean) As Boolean
+        Public MustOverride Sub FocusFormChanged(ByVal myFrm As System.Windows.Forms.Form)
         ''' <summary>
-        ''' Each FocusFormChanged overload implements its own IController overload. Only this one
-        ''' receives the printable flag directly.
+        ''' Only this overload receives the printable flag directly.
         ''' </summary>
-        Public MustOverride Sub FocusFormChanged(ByVal myFrm As System.Windows.Forms.Form, ByVal IsPrintable As Boolean) Implements IController.FocusFormChanged
-        Public MustOverride Function GetUtilityHeatRecoveryNode() As TreeNode Implements IController.GetUtilityHeatRecoveryNode
+        Public MustOverride Sub FocusFormChanged(ByVal myFrm As System.Windows.Forms.Form, ByVal IsPrintable As Boolean)
+        Public MustOverride Function GetUtilityHeatRecoveryNode() As TreeNode
 
-        Public MustOverride Sub NewProject() Implements IController.NewProject
-        Public MustOverride Sub OpenProject() Implements IController.OpenProject
-        Public MustOverride Sub CreateNewEquipment(ByVal EquipmentType As BaseEquipmentType) Implements IController.CreateNewEquipment
-        Public MustOverride Sub CreateNewHeatRecoveryStream() Implements IController.CreateNewHeatRecoveryStream
+        Public MustOverride Sub NewProject()
+        Public MustOverride Sub OpenProject()
+        Public MustOverride Sub CreateNewEquipment(ByVal EquipmentType As BaseEquipmentType)
+        Public MustOverride Sub CreateNewHeatRecoveryStream()
 
-        Public MustOverride Function GetRecentProjectsList() As List(Of String) Implements IController.GetRecentProjectsList
-        Public MustOverride Sub OpenPreviousFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Implements IController.OpenPreviousFile_Click
+        Public MustOverride Function GetRecentProjectsList() As List(Of String)
+        Public MustOverride Sub OpenPreviousFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
-        Public MustOverride Sub RefreshTrees() Implements IController.RefreshTrees
-        Public MustOverride Sub RefreshDisabledEquipment(ByVal FromModule As BaseEquipmentType) Implements IController.RefreshDisabledEquipment
+        Public MustOverride Sub RefreshTrees()
+        Public MustOverride Sub RefreshDisabledEquipment(ByVal FromModule As BaseEquipmentType)
 
-        Public MustOverride Function GetAllHeatRecoveryStreams(ByVal IsProposed As Boolean) As HeatRecoveryStreams Implements IController.GetAllHeatRecoveryStreams
-        Public MustOverride Function GetHeatRecoveryStream(ByVal Name As String, ByVal IsProposed As Boolean) As HeatRecoveryStream Implements IController.GetHeatRecoveryStream
+        Public MustOverride Function GetAllHeatRecoveryStreams(ByVal IsProposed As Boolean) As HeatRecoveryStreams
+        Public MustOverride Function GetHeatRecoveryStream(ByVal Name As String, ByVal IsProposed As Boolean) As HeatRecoveryStream
 
-        Public MustOverride Sub UpdateHeatRecoveryStream(ByVal Stream As HeatRecoveryStream, ByVal IsProposed As Boolean) Implements IController.UpdateHeatRecoveryStream
+        Public MustOverride Sub UpdateHeatRecoveryStream(ByVal Stream As HeatRecoveryStream, ByVal IsProposed As Boolean)
         ''' <summary>
-        ''' One overload takes the stream object and the other takes only its name; each implements
-        ''' its own IController overload.
+        ''' One overload takes the stream object and the other takes only its name.
         ''' </summary>
-        Public MustOverride Sub UpdateHeatRecoveryStream(ByVal StreamName As String, ByVal IsProposed As Boolean) Implements IController.UpdateHeatRecoveryStream
-        Public MustOverride Sub HeatRecoveryStreamUpdated(ByVal Name As String, ByVal Stream As HeatRecoveryStream, ByVal IsProposed As Boolean) Implements IController.HeatRecoveryStreamUpdated
+        Public MustOverride Sub UpdateHeatRecoveryStream(ByVal StreamName As String, ByVal IsProposed As Boolean)
+        Public MustOverride Sub HeatRecoveryStreamUpdated(ByVal Name As String, ByVal Stream As HeatRecoveryStream, ByVal IsProposed As Boolean)
 
-        Public MustOverride Sub UpdateNTUCalculator(ByVal EquipmentName As String) Implements IController.UpdateNTUCalculator
+        Public MustOverride Sub UpdateNTUCalculator(ByVal EquipmentName As String)
 
-        Public MustOverride Sub DeleteHeatRecoveryStream(ByVal StreamName As String, ByVal IsProposed As Boolean) Implements IController.DeleteHeatRecoveryStream
-        Public MustOverride Sub RemoveDivisionFrom(ByVal DivisionName As String, ByVal StreamName As String, ByVal IsProposed As Boolean) Implements IController.RemoveDivisionFrom
-        Public MustOverride Sub RemoveDivisionFromAllStream(ByVal DivisionName As String, ByVal IsProposed As Boolean) Implements IController.RemoveDivisionFromAllStream
-        Public MustOverride Sub OnHeatRecoveryStreamDeleted(ByVal StreamName As String, ByVal IsProposed As Boolean) Implements IController.OnHeatRecoveryStreamDeleted
-        Public MustOverride Sub OnHeatRecoveryStreamRenamed(ByVal OldName As String, ByVal NewName As String, ByVal IsProposed As Boolean) Implements IController.OnHeatRecoveryStreamRenamed
-        Public MustOverride Function GenerateHeatRecoveryStreamsNames(ByVal IsProposed As Boolean) As List(Of String) Implements IController.GenerateHeatRecoveryStreamsNames
+        Public MustOverride Sub DeleteHeatRecoveryStream(ByVal StreamName As String, ByVal IsProposed As Boolean)
+        Public MustOverride Sub RemoveDivisionFrom(ByVal DivisionName As String, ByVal StreamName As String, ByVal IsProposed As Boolean)
+        Public MustOverride Sub RemoveDivisionFromAllStream(ByVal DivisionName As String, ByVal IsProposed As Boolean)
+        Public MustOverride Sub OnHeatRecoveryStreamDeleted(ByVal StreamName As String, ByVal IsProposed As Boolean)
+        Public MustOverride Sub OnHeatRecoveryStreamRenamed(ByVal OldName As String, ByVal NewName As String, ByVal IsProposed As Boolean)
+        Public MustOverride Function GenerateHeatRecoveryStreamsNames(ByVal IsProposed As Boolean) As List(Of String)
 
-        Public MustOverride Function GenerateContextMenu_LevelRoom(ByVal RoomType As BaseEquipmentType) As CustomContextMenuStrip Implements IController.GenerateContextMenu_LevelRoom
-        Public MustOverride Function GenerateContextMenu_LevelCollection(ByVal CollectionType As BaseEquipmentType, ByVal ModuleType As BaseEquipmentType) As CustomContextMenuStrip Implements IController.GenerateContextMenu_LevelCollection
-        Public MustOverride Function GenerateContextMenu_LevelEquipment(ByVal EquipmentName As String, ByVal ModuleType As BaseEquipmentType, Optional ByVal IsRenameEnabled As Boolean = True) As CustomContextMenuStrip Implements IController.GenerateContextMenu_LevelEquipment
+        Public MustOverride Function GenerateContextMenu_LevelRoom(ByVal RoomType As BaseEquipmentType) As CustomContextMenuStrip
+        Public MustOverride Function GenerateContextMenu_LevelCollection(ByVal CollectionType As BaseEquipmentType, ByVal ModuleType As BaseEquipmentType) As CustomContextMenuStrip
+        Public MustOverride Function GenerateContextMenu_LevelEquipment(ByVal EquipmentName As String, ByVal ModuleType As BaseEquipmentType, Optional ByVal IsRenameEnabled As Boolean = True) As CustomContextMenuStrip
 
-        Public MustOverride Function GetEquipmentFrom(ByVal ModuleType As enumModuleType, ByVal EquipmentName As String, ByVal IsProposed As Boolean) As BaseEquipment Implements IController.GetEquipmentFrom
+        Public MustOverride Function GetEquipmentFrom(ByVal ModuleType As enumModuleType, ByVal EquipmentName As String, ByVal IsProposed As Boolean) As BaseEquipment
 
-        Public MustOverride Function GetEquipment(ByVal Name As String, ByVal IsProposed As Boolean) As BaseEquipment Implements IController.GetEquipment
-        Public MustOverride Function ExtractHeatExchangers(ByVal EnabledModules As List(Of Parser.structModuleSelection)) As ExchangerList Implements IController.ExtractHeatExchangers
-        Public MustOverride Sub ImportModules_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Implements IController.ImportModules_Click
-        Public MustOverride Sub AddLoadingProgressBar(ByVal ProgressBar As TD.SandBar.ProgressBarItem, ByVal StatusValue As String) Implements IController.AddLoadingProgressBar
-        Public MustOverride Sub RemoveLoadingProgressBar(ByVal ProgressBar As TD.SandBar.ProgressBarItem) Implements IController.RemoveLoadingProgressBar
+        Public MustOverride Function GetEquipment(ByVal Name As String, ByVal IsProposed As Boolean) As BaseEquipment
+        Public MustOverride Function ExtractHeatExchangers(ByVal EnabledModules As List(Of Parser.structModuleSelection)) As ExchangerList
+        Public MustOverride Sub ImportModules_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        Public MustOverride Sub AddLoadingProgressBar(ByVal ProgressBar As TD.SandBar.ProgressBarItem, ByVal StatusValue As String)
+        Public MustOverride Sub RemoveLoadingProgressBar(ByVal ProgressBar As TD.SandBar.ProgressBarItem)
 
-        Public MustOverride Sub SaveDialog() Implements IController.SaveDialog
+        Public MustOverride Sub SaveDialog()
 
 
-        Public MustOverride Sub CloseTabbedDocument(ByVal Name As String) Implements IController.CloseTabbedDocument
-        Public MustOverride Sub RenameTabbedDocument(ByVal OldName As String, ByVal NewName As String) Implements IController.RenameTabbedDocument
-        Public MustOverride Sub CloseAllTabbedDocument() Implements IController.CloseAllTabbedDocument
+        Public MustOverride Sub CloseTabbedDocument(ByVal Name As String)
+        Public MustOverride Sub RenameTabbedDocument(ByVal OldName As String, ByVal NewName As String)
+        Public MustOverride Sub CloseAllTabbedDocument()
 
-        Public MustOverride Function FindEquipmentController(ByVal EquipmentName As String) As IEquipmentsController Implements IController.FindEquipmentController
+        Public MustOverride Function FindEquipmentController(ByVal EquipmentName As String) As IEquipmentsController
 
-        Public MustOverride Function UseNTUMethod(ByVal EquipmentName As String) As Boolean Implements IController.UseNTUMethod
+        Public MustOverride Function UseNTUMethod(ByVal EquipmentName As String) As Boolean
 
-        Public MustOverride Function IsTabbedDocumentVisible(ByVal TabName As String) As Boolean Implements IController.IsTabbedDocumentVisible
+        Public MustOverride Function IsTabbedDocumentVisible(ByVal TabName As String) As Boolean
 
-        Public MustOverride Function GetHelpFilePath() As String Implements IController.GetHelpFilePath
+        Public MustOverride Function GetHelpFilePath() As String
 
-        Public MustOverride Sub PrintReport(ByVal ReportType As enumReportType, Optional ByVal EquipmentName As String = "") Implements IController.PrintReport
-        Public MustOverride Sub ShowPdfReport(ByVal ReportType As enumReportType, Optional ByVal EquipmentName As String = "") Implements IController.ShowPdfReport
+        Public MustOverride Sub PrintReport(ByVal ReportType As enumReportType, Optional ByVal EquipmentName As String = "")
+        Public MustOverride Sub ShowPdfReport(ByVal ReportType As enumReportType, Optional ByVal EquipmentName As String = "")
 
-        Public MustOverride Sub RestoreDefaultUnitsSetting() Implements IController.RestoreDefaultUnitsSetting
-        Public MustOverride Sub RestoreSIUnitsSetting() Implements IController.RestoreSIUnitsSetting
-        Public MustOverride Sub RestoreImperialUnitsSetting() Implements IController.RestoreImperialUnitsSetting
-        Public MustOverride Function SetFileAssociation() As Boolean Implements IController.SetFileAssociation
+        Public MustOverride Sub RestoreDefaultUnitsSetting()
+        Public MustOverride Sub RestoreSIUnitsSetting()
+        Public MustOverride Sub RestoreImperialUnitsSetting()
+        Public MustOverride Function SetFileAssociation() As Boolean
 
-        Public MustOverride Sub SetLanguage(ByVal Language As LanguageSelection) Implements IController.SetLanguage
+        Public MustOverride Sub SetLanguage(ByVal Language As LanguageSelection)
 #End Region
-        Public MustOverride Property DefaultUnitTemperature() As Temperature Implements IController.DefaultUnitTemperature
-        Public MustOverride Property DefaultUnitDeltaTemperature() As DeltaTemperature Implements IController.DefaultUnitDeltaTemperature
-        Public MustOverride Property DefaultUnitPressure() As Pressure Implements IController.DefaultUnitPressure
-        Public MustOverride Property DefaultUnitSurface() As Surface Implements IController.DefaultUnitSurface
-        Public MustOverride Property DefaultUnitSurfaceCost() As SurfaceCost Implements IController.DefaultUnitSurfaceCost
-        Public MustOverride Property DefaultUnitPressureDrop() As PressureDrop Implements IController.DefaultUnitPressureDrop
-        Public MustOverride Property DefaultUnitDensity() As Density Implements IController.DefaultUnitDensity
-        Public MustOverride Property DefaultUnitElectricPower() As ElectricPower Implements IController.DefaultUnitElectricPower
-        Public MustOverride Property DefaultUnitEnergyCost() As EnergyCost Implements IController.DefaultUnitEnergyCost
-        Public MustOverride Property DefaultUnitCoolingLoad() As CoolingLoad Implements IController.DefaultUnitCoolingLoad
-        Public MustOverride Property DefaultUnitMassFlow() As MassFlow Implements IController.DefaultUnitMassFlow
-        Public MustOverride Property DefaultUnitMolecularWeight() As MolecularWeight Implements IController.DefaultUnitMolecularWeight
-        Public MustOverride Property DefaultUnitHeatLoad() As HeatLoad Implements IController.DefaultUnitHeatLoad
-        Public MustOverride Property DefaultUnitHeatTransferCoefficient() As HeatTransferCoefficient Implements IController.DefaultUnitHeatTransferCoefficient
-        Public MustOverride Property DefaultUnitLatentHeat() As LatentHeat Implements IController.DefaultUnitLatentHeat
-        Public MustOverride Property DefaultUnitLength() As Length Implements IController.DefaultUnitLength
-        Public MustOverride Property DefaultUnitSpecificHeat() As SpecificHeat Implements IController.DefaultUnitSpecificHeat
-        Public MustOverride Property DefaultUnitSpecificConsumptionCompressedAir() As SpecificConsumptionCompressedAir Implements IController.DefaultUnitSpecificConsumptionCompressedAir
-        Public MustOverride Property DefaultUnitSteamProduction() As SteamProduction Implements IController.DefaultUnitSteamProduction
-        Public MustOverride Property DefaultUnitSpecificConsumptionRefrigeration() As SpecificConsumptionRefrigeration Implements IController.DefaultUnitSpecificConsumptionRefrigeration
-        Public MustOverride Property DefaultUnitVolumeFlowLiquid() As VolumeFlowLiquid Implements IController.DefaultUnitVolumeFlowLiquid
-        Public MustOverride Property DefaultUnitVolumeFlowGas() As VolumeFlowGas Implements IController.DefaultUnitVolumeFlowGas
-        Public MustOverride Property DefaultUnitMassCost() As MassCost Implements IController.DefaultUnitMassCost
-        Public MustOverride Property DefaultUnitMass() As Mass Implements IController.DefaultUnitMass
-        Public MustOverride Property DefaultUnitFuelConsumption() As FuelConsumption Implements IController.DefaultUnitFuelConsumption
-        Public MustOverride Property DefaultUnitMassCostTime() As MassCostTime Implements IController.DefaultUnitMassCostTime
-        Public MustOverride Property DefaultUnitHumidity() As AirSteam.Units.Humidity Implements IController.DefaultUnitHumidity
-        Public MustOverride Property DefaultUnitDryWet() As DryWet Implements IController.DefaultUnitDryWet
-        Public MustOverride Property DefaultUnitHeatLoadPerMass() As HeatLoadPerMass Implements IController.DefaultUnitHeatLoadPerMass
-        Public MustOverride Property DefaultUnitHeatCapacityFlowRate() As HeatCapacityFlowRate Implements IController.DefaultUnitHeatCapacityFlowRate
+        Public MustOverride Property DefaultUnitTemperature() As Temperature
+        Public MustOverride Property DefaultUnitDeltaTemperature() As DeltaTemperature
+        Public MustOverride Property DefaultUnitPressure() As Pressure
+        Public MustOverride Property DefaultUnitSurface() As Surface
+        Public MustOverride Property DefaultUnitSurfaceCost() As SurfaceCost
+        Public MustOverride Property DefaultUnitPressureDrop() As PressureDrop
+        Public MustOverride Property DefaultUnitDensity() As Density
+        Public MustOverride Property DefaultUnitElectricPower() As ElectricPower
+        Public MustOverride Property DefaultUnitEnergyCost() As EnergyCost
+        Public MustOverride Property DefaultUnitCoolingLoad() As CoolingLoad
+        Public MustOverride Property DefaultUnitMassFlow() As MassFlow
+        Public MustOverride Property DefaultUnitMolecularWeight() As MolecularWeight
+        Public MustOverride Property DefaultUnitHeatLoad() As HeatLoad
+        Public MustOverride Property DefaultUnitHeatTransferCoefficient() As HeatTransferCoefficient
+        Public MustOverride Property DefaultUnitLatentHeat() As LatentHeat
+        Public MustOverride Property DefaultUnitLength() As Length
+        Public MustOverride Property DefaultUnitSpecificHeat() As SpecificHeat
+        Public MustOverride Property DefaultUnitSpecificConsumptionCompressedAir() As SpecificConsumptionCompressedAir
+        Public MustOverride Property DefaultUnitSteamProduction() As SteamProduction
+        Public MustOverride Property DefaultUnitSpecificConsumptionRefrigeration() As SpecificConsumptionRefrigeration
+        Public MustOverride Property DefaultUnitVolumeFlowLiquid() As VolumeFlowLiquid
+        Public MustOverride Property DefaultUnitVolumeFlowGas() As VolumeFlowGas
+        Public MustOverride Property DefaultUnitMassCost() As MassCost
+        Public MustOverride Property DefaultUnitMass() As Mass
+        Public MustOverride Property DefaultUnitFuelConsumption() As FuelConsumption
+        Public MustOverride Property DefaultUnitMassCostTime() As MassCostTime
+        Public MustOverride Property DefaultUnitHumidity() As AirSteam.Units.Humidity
+        Public MustOverride Property DefaultUnitDryWet() As DryWet
+        Public MustOverride Property DefaultUnitHeatLoadPerMass() As HeatLoadPerMass
+        Public MustOverride Property DefaultUnitHeatCapacityFlowRate() As HeatCapacityFlowRate
 
-        Public MustOverride ReadOnly Property DefaultUnits As SerializableSortedList(Of enumUnitType, AUnit) Implements IController.DefaultUnits
+        Public MustOverride ReadOnly Property DefaultUnits As SerializableSortedList(Of enumUnitType, AUnit)
 
         ''' <summary>
         ''' Default makes this the class indexer, so controller(GetType(A), GetType(B)) returns the
         ''' tunnel between two controller types without naming the property.
         ''' </summary>
-        Default Public MustOverride ReadOnly Property GetInterControllerTunnel(ByVal From As Type, ByVal [To] As Type) As Controller.IInterControllerTunnel Implements IController.GetInterControllerTunnel
+        Default Public MustOverride ReadOnly Property GetInterControllerTunnel(ByVal From As Type, ByVal [To] As Type) As Controller.IInterControllerTunnel
 #End Region
 
     End Class

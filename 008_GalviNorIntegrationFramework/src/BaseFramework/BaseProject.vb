@@ -13,7 +13,7 @@ Namespace BaseFramework
         ''' IEquipmentRoom that is not a BaseEquipmentRoom.
         ''' </summary>
         <Xml.Serialization.XmlIgnore()> _
-        Public Property BaseRoom() As BaseEquipmentRoom
+        Public Property BaseRoom() As BaseEquipmentRoom Implements IProject.BaseRoom
             Get
                 Return CType(mobjEquipmentRoom, BaseEquipmentRoom)
             End Get
@@ -23,7 +23,7 @@ Namespace BaseFramework
         End Property
 
         <Xml.Serialization.XmlIgnore()> _
-        Public Property ProposedRoom() As BaseEquipmentRoom
+        Public Property ProposedRoom() As BaseEquipmentRoom Implements IProject.ProposedRoom
             Get
                 Return CType(mobjProposedRoom, BaseEquipmentRoom)
             End Get

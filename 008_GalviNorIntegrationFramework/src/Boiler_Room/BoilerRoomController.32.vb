@@ -5,7 +5,7 @@ Imports GalviNor.Integration.Framework.BaseFramework.CustomControl
 Imports GalviNor.Integration.Framework.BaseFramework.ISubBoilerroomCtrl
 Imports GalviNor.Units
 Imports GalviNor.Util
-Imports MigraDoc.DocumentObjectModel
+Imports MigraDocCore.DocumentObjectModel
 
 Namespace Boiler_Room
 <Serializable()> Partial Public Class BoilerRoomController

@@ -7,7 +7,7 @@ Imports GalviNor.Integration.Framework.BaseFramework.Reporting
 Imports GalviNor.Integration.LanguageResources
 Imports GalviNor.Physics.Refrigerants
 Imports GalviNor.Physics.Refrigerants.Properties
-Imports MigraDoc.DocumentObjectModel
+Imports MigraDocCore.DocumentObjectModel
 Imports GalviNor.Integration.Framework.BaseFramework.CustomControl
 #End Region ' Imports
 
@@ -30,7 +30,7 @@ Namespace Boiler_Room
         ''' Document is passed ByRef and reassigned, so the caller's variable also ends up holding
         ''' the returned document.
         ''' </summary>
-        Public Overrides Function BuildReport(ByRef Document As MigraDoc.DocumentObjectModel.Document) As MigraDoc.DocumentObjectModel.Document
+        Public Overrides Function BuildReport(ByRef Document As MigraDocCore.DocumentObjectModel.Document) As MigraDocCore.DocumentObjectModel.Document
             If mobjBoilerRoomProject.BaseBoilerroom Is Nothing And _
                 mobjBoilerRoomProject.ProposedBoilerroom Is Nothing Then
                 Return Document
@@ -69,9 +69,9 @@ Namespace Boiler_Room
 
             Return Document
         End Function
-        Public Function DefineResultsSummaryReport(ByRef Document As MigraDoc.DocumentObjectModel.Document, _
+        Public Function DefineResultsSummaryReport(ByRef Document As MigraDocCore.DocumentObjectModel.Document, _
                                                    ByVal EquipmentName As String, _
-                                                   Optional ByVal ReportType As enumReportType = enumReportType.ProjectReport) As MigraDoc.DocumentObjectModel.Document
+                                                   Optional ByVal ReportType As enumReportType = enumReportType.ProjectReport) As MigraDocCore.DocumentObjectModel.Document
 
 
             'Declaration

@@ -17,11 +17,11 @@ Partial Public Class BoilerRoomController
     ''' table row is an InputLine holding a label, a unit, the current value and the proposed value.
     ''' Util.FormatNumber(Decimal.MaxValue) fills any slot that has nothing to show.
     ''' </summary>
-    Private Function BoilerGenerateReport(ByRef Document As MigraDoc.DocumentObjectModel.Document,
+    Private Function BoilerGenerateReport(ByRef Document As MigraDocCore.DocumentObjectModel.Document,
                                               ByVal BoilerName As String,
-                                              ByVal ReportType As enumReportType) As MigraDoc.DocumentObjectModel.Document
+                                              ByVal ReportType As enumReportType) As MigraDocCore.DocumentObjectModel.Document
 
-        Dim CurParagraph As MigraDoc.DocumentObjectModel.Paragraph = Nothing
+        Dim CurParagraph As MigraDocCore.DocumentObjectModel.Paragraph = Nothing
 
         Dim CurListAbstractLineNode As List(Of AbstractLineNode)
         Dim objBaseBoiler As Boiler = Nothing

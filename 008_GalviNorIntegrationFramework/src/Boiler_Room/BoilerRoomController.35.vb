@@ -10,7 +10,7 @@ Imports GalviNor.Units
 Imports GalviNor.Util
 Imports GalviNor.Integration.LanguageResources
 Imports System.Text
-Imports MigraDoc.DocumentObjectModel
+Imports MigraDocCore.DocumentObjectModel
 
 Namespace Boiler_Room
     <Serializable()>

@@ -27,9 +27,9 @@ Namespace Boiler_Room
         ''' returns Document. The document must already have a section. If the name matches no unit
         ''' in either setup, Document comes back unchanged.
         ''' </summary>
-        Private Function FlashCondenserGenerateReport(ByRef Document As MigraDoc.DocumentObjectModel.Document, ByVal FlashCondenserName As String, ByVal ReportType As GalviNor.Integration.Framework.BaseFramework.Reporting.enumReportType) As MigraDoc.DocumentObjectModel.Document
+        Private Function FlashCondenserGenerateReport(ByRef Document As MigraDocCore.DocumentObjectModel.Document, ByVal FlashCondenserName As String, ByVal ReportType As GalviNor.Integration.Framework.BaseFramework.Reporting.enumReportType) As MigraDocCore.DocumentObjectModel.Document
 
-            Dim Title As MigraDoc.DocumentObjectModel.Paragraph = Nothing
+            Dim Title As MigraDocCore.DocumentObjectModel.Paragraph = Nothing
 
             'BoilerRoom Base elements
             Dim baseFlash As FlashCondenser = Nothing

@@ -1,7 +1,7 @@
 Imports GalviNor.Integration.Framework.BaseFramework.Reporting
 Imports GalviNor.Integration.Framework.BaseFramework.Reporting.ReportUtil
 Imports GalviNor.Integration.LanguageResources.ResourcesUtil
-Imports MigraDoc.DocumentObjectModel
+Imports MigraDocCore.DocumentObjectModel
 Imports GalviNor.Integration.Framework.BaseFramework.CustomControl.AbstractLineNode
 Imports GalviNor.Integration.Framework.BaseFramework
 Imports GalviNor.Units

@@ -13,7 +13,7 @@ Imports GalviNor.Integration.LanguageResources
 Imports GalviNor.Units
 Imports GalviNor.Util
 Imports GalviNor.Util.UtilModule
-Imports MigraDoc.DocumentObjectModel
+Imports MigraDocCore.DocumentObjectModel
 
 #End Region
 Namespace Compression

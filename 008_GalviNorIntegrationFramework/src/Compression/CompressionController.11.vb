@@ -10,8 +10,8 @@ Imports GalviNor.Integration.Framework.BaseFramework
 Imports System.Text
 Imports GalviNor.Integration.Framework.BaseFramework.Controller
 
-Imports MigraDoc.DocumentObjectModel
-Imports MigraDoc.DocumentObjectModel.Tables
+Imports MigraDocCore.DocumentObjectModel
+Imports MigraDocCore.DocumentObjectModel.Tables
 
 Imports myResources = GalviNor.Integration.Framework.My.Resources
 

@@ -8,7 +8,7 @@ Imports GalviNor.Units
 Imports GalviNor.Util
 Imports GalviNor.Util.Collections
 Imports GalviNor.Util.UtilModule
-Imports MigraDoc.DocumentObjectModel
+Imports MigraDocCore.DocumentObjectModel
 Namespace Compression
     Partial Public Class CompressionResultsBuilder
         Inherits AResultsBuilder

@@ -16,7 +16,7 @@ Namespace Compression
         'Controller object
         Private mobjCompressionController As CompressionController
         Private dg As DataGridTableStyle
-        Dim mobjHighlightManager As Util.HighlightManager
+        Dim mobjHighlightManager As Util.Form.HighlightManager
         'Model objects
         Dim mobjModelBase, mobjModelProposed As AUtilityModel
 

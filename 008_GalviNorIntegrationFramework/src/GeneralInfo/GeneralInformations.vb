@@ -16,7 +16,7 @@ Imports GalviNor.Units
 Imports GalviNor.Integration.LanguageResources.ResourcesUtil
 Imports GalviNor.Util.Form
 Imports GalviNor.Util.UtilModule
-Imports MigraDoc.DocumentObjectModel
+Imports MigraDocCore.DocumentObjectModel
 
 #End Region
 
@@ -915,8 +915,8 @@ Namespace GeneralInfo
             Dim Colonne As Tables.Column
             Dim Row As Tables.Row
             Dim objCell As Tables.Cell
-            Dim ColorWhite As MigraDoc.DocumentObjectModel.Color = MigraDoc.DocumentObjectModel.Colors.White
-            Dim ColorLigthGray As MigraDoc.DocumentObjectModel.Color = MigraDoc.DocumentObjectModel.Colors.LightGray
+            Dim ColorWhite As MigraDocCore.DocumentObjectModel.Color = MigraDocCore.DocumentObjectModel.Colors.White
+            Dim ColorLigthGray As MigraDocCore.DocumentObjectModel.Color = MigraDocCore.DocumentObjectModel.Colors.LightGray
 
             table.Borders.Width = 0
 
@@ -1003,8 +1003,8 @@ Namespace GeneralInfo
             Dim Colonne As Tables.Column
             Dim Row As Tables.Row
             Dim objCell As Tables.Cell
-            Dim ColorWhite As MigraDoc.DocumentObjectModel.Color = MigraDoc.DocumentObjectModel.Colors.White
-            Dim ColorLigthGray As MigraDoc.DocumentObjectModel.Color = MigraDoc.DocumentObjectModel.Colors.LightGray
+            Dim ColorWhite As MigraDocCore.DocumentObjectModel.Color = MigraDocCore.DocumentObjectModel.Colors.White
+            Dim ColorLigthGray As MigraDocCore.DocumentObjectModel.Color = MigraDocCore.DocumentObjectModel.Colors.LightGray
 
             table.Borders.Width = 0.75
 

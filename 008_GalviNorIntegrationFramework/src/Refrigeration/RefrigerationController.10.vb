@@ -8,8 +8,8 @@ Imports System.ComponentModel.Design
 Imports GalviNor.Util
 Imports GalviNor.Units
 Imports System.Data
-Imports MigraDoc.DocumentObjectModel
-Imports MigraDoc.DocumentObjectModel.Tables
+Imports MigraDocCore.DocumentObjectModel
+Imports MigraDocCore.DocumentObjectModel.Tables
 Imports GalviNor.Integration.Framework.BaseFramework.Reporting
 Imports GalviNor.Integration.Framework.BaseFramework.CustomControl
 Imports GalviNor.Integration.LanguageResources

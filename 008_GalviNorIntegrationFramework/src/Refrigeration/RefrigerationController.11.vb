@@ -5,7 +5,7 @@ Imports GalviNor.Integration.Framework.BaseFramework.Reporting
 Imports GalviNor.Integration.LanguageResources
 Imports GalviNor.Units
 Imports GalviNor.Util
-Imports MigraDoc.DocumentObjectModel
+Imports MigraDocCore.DocumentObjectModel
 
 Namespace Refrigeration
     Partial Public Class RefrigerationController

@@ -1,4 +1,4 @@
-Imports MigraDoc.DocumentObjectModel
+Imports MigraDocCore.DocumentObjectModel
 Imports GalviNor.Util
 Imports GalviNor.Units
 Imports GalviNor.Integration.LanguageResources

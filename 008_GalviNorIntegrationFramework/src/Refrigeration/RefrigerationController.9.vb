@@ -28,11 +28,11 @@ Partial Public Class RefrigerationController
     ''' Document is updated in place through ByRef and is also returned. When neither model has a
     ''' compressor with this name, it comes back untouched.
     ''' </summary>
-    Private Function BuildCompressorReport(ByRef Document As MigraDoc.DocumentObjectModel.Document,
+    Private Function BuildCompressorReport(ByRef Document As MigraDocCore.DocumentObjectModel.Document,
                                             ByVal EquipmentName As String,
-                                            Optional ByVal ReportType As enumReportType = enumReportType.ProjectReport) As MigraDoc.DocumentObjectModel.Document
+                                            Optional ByVal ReportType As enumReportType = enumReportType.ProjectReport) As MigraDocCore.DocumentObjectModel.Document
 
-        Dim par As MigraDoc.DocumentObjectModel.Paragraph = Nothing
+        Dim par As MigraDocCore.DocumentObjectModel.Paragraph = Nothing
         Dim listInput As List(Of InputLine)
         Dim listResults As List(Of AbstractLineNode)
         Dim equip As BaseEquipment

@@ -13,9 +13,9 @@ Imports GalviNor.Integration.Framework.BaseFramework
 Imports GalviNor.Integration.Framework.BaseFramework.Controller
 Imports GalviNor.Integration.Framework.HeatExchange.HeatRecovery.Tunnel
 
-Imports MigraDoc.DocumentObjectModel
+Imports MigraDocCore.DocumentObjectModel
 
-Imports MigraDoc.DocumentObjectModel.Tables
+Imports MigraDocCore.DocumentObjectModel.Tables
 
 Imports WF = System.Windows.Forms
 

@@ -30,7 +30,7 @@ Namespace ThermalEquipment
         ''' Writes one input table per opening index with base and proposed values side by side. It
         ''' then writes one results table with the loss per opening and the total.
         ''' </summary>
-        Private Shared Sub GenerateOpeningsReport(ByRef Document As MigraDoc.DocumentObjectModel.Document, _
+        Private Shared Sub GenerateOpeningsReport(ByRef Document As MigraDocCore.DocumentObjectModel.Document, _
                                              ByVal Base As IDirectFurnace, ByVal Proposed As IDirectFurnace, _
                                              BaseResults As structDirectFurnaceLossesResults, ByVal ProposedResults As structDirectFurnaceLossesResults, _
                                              ByVal UnitManager As AUnitManager)
@@ -42,7 +42,7 @@ Namespace ThermalEquipment
             ' manager.
             If UnitManager Is Nothing Then Exit Sub
 
-            Dim objParagraph As MigraDoc.DocumentObjectModel.Paragraph = Nothing
+            Dim objParagraph As MigraDocCore.DocumentObjectModel.Paragraph = Nothing
             Dim objInputLine As InputLine
             Dim objUnit As AMeasure.Unit = Nothing
             Dim objList As New List(Of InputLine)
@@ -237,8 +237,8 @@ Namespace ThermalEquipment
         ''' Document is passed ByVal, so the reassignment at the end does not reach the caller. Only
         ''' changes made to the object it refers to do.
         ''' </summary>
-        Private Shared Sub GenerateFurnaceActualReport(ByVal Document As MigraDoc.DocumentObjectModel.Document, ByVal BaseReport As structDirectFurnaceActualResults, ByVal ProposedReport As structDirectFurnaceActualResults, ByVal UnitManager As AUnitManager)
-            Dim objParagraph As MigraDoc.DocumentObjectModel.Paragraph = Nothing
+        Private Shared Sub GenerateFurnaceActualReport(ByVal Document As MigraDocCore.DocumentObjectModel.Document, ByVal BaseReport As structDirectFurnaceActualResults, ByVal ProposedReport As structDirectFurnaceActualResults, ByVal UnitManager As AUnitManager)
+            Dim objParagraph As MigraDocCore.DocumentObjectModel.Paragraph = Nothing
             Dim objLineNodes As List(Of AbstractLineNode) = New List(Of AbstractLineNode)
             Dim Furnaceresultline As structDirectFurnaceLineNodes = New structDirectFurnaceLineNodes(BaseReport, ProposedReport, UnitManager)
 
@@ -318,10 +318,10 @@ Namespace ThermalEquipment
         ''' <param name="Name"></param>
         ''' <returns></returns>
         ''' <remarks></remarks>
-        Private Function FurnaceEconomizerGenerateReport(ByVal Document As MigraDoc.DocumentObjectModel.Document, ByVal Name As String) As MigraDoc.DocumentObjectModel.Document
+        Private Function FurnaceEconomizerGenerateReport(ByVal Document As MigraDocCore.DocumentObjectModel.Document, ByVal Name As String) As MigraDocCore.DocumentObjectModel.Document
             ' Looks up the economizer by name in both models. Either side may lack it, and that
             ' side is then passed on as Nothing.
-            Dim objParagraph As MigraDoc.DocumentObjectModel.Paragraph = Nothing
+            Dim objParagraph As MigraDocCore.DocumentObjectModel.Paragraph = Nothing
             Dim objEconomizerBase As IFurnaceEconomizer = Nothing
             Dim objEconomizerProposed As IFurnaceEconomizer = Nothing
 

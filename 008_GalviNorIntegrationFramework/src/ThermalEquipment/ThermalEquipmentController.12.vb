@@ -5,7 +5,7 @@ Imports GalviNor.Integration.Framework.BaseFramework.Reporting
 Imports GalviNor.Integration.Framework.ThermalEquipment.Direct_Furnace
 Imports GalviNor.Integration.Framework.ThermalEquipment.Economizer
 Imports GalviNor.Integration.LanguageResources
-Imports MigraDoc.DocumentObjectModel
+Imports MigraDocCore.DocumentObjectModel
 Imports GalviNor.Integration.Framework.ThermalEquipment.Direct_Furnace.frmFurnaceResults
 Imports GalviNor.Integration.Framework.HeatRecoveryEquipment
 Imports GalviNor.Integration.Framework.Utility
@@ -306,7 +306,7 @@ Partial Public Class ThermalEquipmentController
         Return False
     End Function
 
-    Public Overrides Function BuildReport(ByRef Document As MigraDoc.DocumentObjectModel.Document) As MigraDoc.DocumentObjectModel.Document
+    Public Overrides Function BuildReport(ByRef Document As MigraDocCore.DocumentObjectModel.Document) As MigraDocCore.DocumentObjectModel.Document
         ' When both models are Nothing, the document is returned with nothing added.
         If mobjModelBase Is Nothing And mobjModelProposed Is Nothing Then
             Return Document

@@ -27,7 +27,7 @@ Namespace ThermalEquipment
         ''' side by side. Either design may be Nothing, but not both. Document is ByRef because each
         ''' table build returns a document that replaces it, and the caller sees that result.
         ''' </summary>
-        Private Shared Sub GenerateBurnerReport(ByRef Document As MigraDoc.DocumentObjectModel.Document, ByVal Base As Direct_Furnace.IDirectFurnace,
+        Private Shared Sub GenerateBurnerReport(ByRef Document As MigraDocCore.DocumentObjectModel.Document, ByVal Base As Direct_Furnace.IDirectFurnace,
                                         ByVal Proposed As Direct_Furnace.IDirectFurnace, ByVal UnitManager As AUnitManager)
             ' With neither design there is nothing to compare. Both operands are evaluated, which
             ' is harmless here because they are plain null checks.
@@ -37,7 +37,7 @@ Namespace ThermalEquipment
             ' section is written without it.
             If UnitManager Is Nothing Then Exit Sub
 
-            Dim ParaVar As MigraDoc.DocumentObjectModel.Paragraph = Nothing
+            Dim ParaVar As MigraDocCore.DocumentObjectModel.Paragraph = Nothing
             Dim Line As InputLine
             Dim Unit As AMeasure.Unit = Nothing
             Dim ToAdd As List(Of InputLine)

@@ -12,7 +12,7 @@ Namespace ThermalEquipment
         ''' cases. Document is ByRef because the table builder returns a document, and that document
         ''' is handed back to the caller.
         ''' </summary>
-        Private Shared Sub GenerateGasInjectionReport(ByRef Document As MigraDoc.DocumentObjectModel.Document, _
+        Private Shared Sub GenerateGasInjectionReport(ByRef Document As MigraDocCore.DocumentObjectModel.Document, _
                                                       ByVal Base As IDirectFurnace, _
                                                       ByVal Proposed As IDirectFurnace, _
                                                       ByVal UnitManager As BaseFramework.Controller.AUnitManager)
@@ -25,7 +25,7 @@ Namespace ThermalEquipment
             ' rather than printed in default units.
             If UnitManager Is Nothing Then Exit Sub
 
-            Dim Paragraph As MigraDoc.DocumentObjectModel.Paragraph = Nothing
+            Dim Paragraph As MigraDocCore.DocumentObjectModel.Paragraph = Nothing
             Dim InputLine As BaseFramework.Reporting.InputLine
             Dim Unit As Units.AMeasure.Unit = Nothing
 

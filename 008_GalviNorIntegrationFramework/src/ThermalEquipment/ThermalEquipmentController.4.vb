@@ -7,7 +7,7 @@ Imports GalviNor.Integration.Framework.BaseFramework.Reporting.Sections
 Imports GalviNor.Integration.LanguageResources
 Imports GalviNor.Util
 Imports GalviNor.Units
-Imports MigraDoc.DocumentObjectModel
+Imports MigraDocCore.DocumentObjectModel
 Imports System.Text
 Imports GalviNor.Integration.Framework.ThermalEquipment.Direct_Furnace
 Imports GalviNor.Integration.Framework.Modules.Natural_Gas_Power_and_Heat.Controller

@@ -13,8 +13,8 @@ Imports GalviNor.CustomControls
 Imports GalviNor.Integration.BaseFramework.ImportExport.Data
 Imports GalviNor.Integration.Framework.ThermalEquipment.Regenerators
 Imports GalviNor.Util
-Imports MigraDoc.DocumentObjectModel
-Imports MigraDoc.RtfRendering
+Imports MigraDocCore.DocumentObjectModel
+Imports MigraDocCore.RtfRendering
 Imports GalviNor.Integration.Framework.BaseFramework.Units
 Imports GalviNor.Combustion.PhysicalClasses.InternalProcessData.External
 Imports GalviNor.Integration.LanguageResources
@@ -47,7 +47,7 @@ Partial Public Class ThermalEquipmentController
         ' With neither furnace there is nothing to report, so no heading or table is added.
         If UnitManager Is Nothing Then Exit Sub
 
-        Dim Document_Paragraph As MigraDoc.DocumentObjectModel.Paragraph = Nothing
+        Dim Document_Paragraph As MigraDocCore.DocumentObjectModel.Paragraph = Nothing
         Dim Document_Line As GalviNor.Integration.Framework.BaseFramework.Reporting.InputLine
         Dim Document_Unit As GalviNor.Units.AMeasure.Unit = Nothing
         ' Rows are collected first so that the table is built in a single call once all three

@@ -14,7 +14,7 @@ Namespace ThermalEquipment
         ''' value and proposed value. Document is ByRef because the table builder returns the
         ''' document, and that result replaces the caller's reference.
         ''' </summary>
-        Private Shared Sub GenerateByProductsReport(ByRef Document As MigraDoc.DocumentObjectModel.Document,
+        Private Shared Sub GenerateByProductsReport(ByRef Document As MigraDocCore.DocumentObjectModel.Document,
                                                     Base As Direct_Furnace.IDirectFurnace,
                                                     Proposed As Direct_Furnace.IDirectFurnace,
                                                     UnitManager As BaseFramework.Controller.AUnitManager)
@@ -25,7 +25,7 @@ Namespace ThermalEquipment
             If Base Is Nothing And Proposed Is Nothing Then Exit Sub
 
             ' The paragraph is kept only to add the line break after the heading.
-            Dim paragraph As MigraDoc.DocumentObjectModel.Paragraph = Nothing
+            Dim paragraph As MigraDocCore.DocumentObjectModel.Paragraph = Nothing
 
             Dim InputLine As Reporting.InputLine
             ' The same variable is reassigned before every measured row, so each row's symbol and

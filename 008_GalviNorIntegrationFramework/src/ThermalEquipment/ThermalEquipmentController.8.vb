@@ -33,7 +33,7 @@ Partial Public Class ThermalEquipmentController
     ''' both. Document is ByRef because each table build returns a document that is stored back into
     ''' it.
     ''' </summary>
-    Private Shared Sub GenerateAdditionalMaterialReport(ByRef Document As MigraDoc.DocumentObjectModel.Document, _
+    Private Shared Sub GenerateAdditionalMaterialReport(ByRef Document As MigraDocCore.DocumentObjectModel.Document, _
                                                         ByVal Base As Direct_Furnace.IDirectFurnace, _
                                                         ByVal Proposed As IDirectFurnace, _
                                                         ByVal UnitManager As AUnitManager)
@@ -42,7 +42,7 @@ Partial Public Class ThermalEquipmentController
         If Base Is Nothing And Proposed Is Nothing Then Exit Sub
         If UnitManager Is Nothing Then Exit Sub
 
-        Dim Sub_Section As MigraDoc.DocumentObjectModel.Paragraph = Nothing
+        Dim Sub_Section As MigraDocCore.DocumentObjectModel.Paragraph = Nothing
 
         Dim InputLine As InputLine
         Dim InputUnit As GalviNor.Units.AMeasure.Unit = Nothing

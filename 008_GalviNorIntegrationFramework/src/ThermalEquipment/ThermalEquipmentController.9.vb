@@ -9,7 +9,7 @@ Imports GalviNor.Physics.Combustion
 Imports GalviNor.Util
 Imports GalviNor.Integration.LanguageResources
 Imports GalviNor.Util.CollectionDictionary
-Imports MigraDoc.DocumentObjectModel
+Imports MigraDocCore.DocumentObjectModel
 
 
 #End Region
@@ -30,7 +30,7 @@ Namespace ThermalEquipment
 		''' table per circuit, then one table with each circuit's losses and the total. Document is
 		''' ByRef because each table call returns a document that replaces it.
 		''' </summary>
-		Private Shared Sub GenerateCoolingSystemLossesReport(ByRef Document As MigraDoc.DocumentObjectModel.Document,
+		Private Shared Sub GenerateCoolingSystemLossesReport(ByRef Document As MigraDocCore.DocumentObjectModel.Document,
 												 ByVal Base As IDirectFurnace,
 												 ByVal Proposed As IDirectFurnace,
 												 ByVal BaseResults As structDirectFurnaceLossesResults,

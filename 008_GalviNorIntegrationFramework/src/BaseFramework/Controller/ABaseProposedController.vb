@@ -26,7 +26,7 @@ Namespace BaseFramework.Controller
         ''' Overload of ContainEquipment that also takes IsProposed; IsNameAlreadyUsed and the other
         ''' case-specific members below take the same flag.
         ''' </summary>
-        Public MustOverride Function ContainEquipment(ByVal Name As String, ByVal IsProposed As Boolean) As Boolean Implements IBaseProposedController.ContainEquipment
+        Public Overloads MustOverride Function ContainEquipment(ByVal Name As String, ByVal IsProposed As Boolean) As Boolean Implements IBaseProposedController.ContainEquipment
         ''' <summary>
         ''' Create the toolbar of the controller and add it to the specified toolbar manager
         ''' </summary>
@@ -40,7 +40,7 @@ Namespace BaseFramework.Controller
         Public MustOverride Sub CopyEquipmentBaseToProposed(ByVal EquipmentName As String, ByVal isBulkCopying As Boolean) Implements IBaseProposedController.CopyEquipmentBaseToProposed
         Public MustOverride Sub CopyEquipmentProposedToBase(ByVal EquipmentName As String, ByVal isBulkCopying As Boolean) Implements IBaseProposedController.CopyEquipmentProposedToBase
         Public MustOverride Sub CopyProposedToBase(ByVal CopyHeatRecovery As Boolean) Implements IBaseProposedController.CopyProposedToBase
-        Public MustOverride Sub Delete(ByVal Name As String, ByVal DeleteInBase As Boolean, ByVal DeleteInProposed As Boolean) Implements IBaseProposedController.Delete
+        Public Overloads MustOverride Sub Delete(ByVal Name As String, ByVal DeleteInBase As Boolean, ByVal DeleteInProposed As Boolean) Implements IBaseProposedController.Delete
         Public MustOverride Function GetEquipment(ByVal Name As String, ByVal IsProposed As Boolean) As BaseEquipment Implements IBaseProposedController.GetEquipment
         Public MustOverride Function IsValidName(ByVal Name As String, ByVal IsProposed As Boolean) As Boolean Implements IBaseProposedController.IsValidName
         Public MustOverride Sub UpdateEquipment(ByVal Equipment As BaseEquipment, ByVal IsProposed As Boolean, Optional ByVal CheckIfEqual As Boolean = True) Implements IBaseProposedController.UpdateEquipment

@@ -763,9 +763,9 @@ Public MustInherit Class AComplexUtilityController
     ''' <param name="EquipmentType">:Cooler or compressor</param>
     ''' <returns>Document</returns>
     ''' <remarks></remarks>
-    Public Overrides Function BuildEquipmentsReport(ByRef Document As MigraDoc.DocumentObjectModel.Document, EquipmentType As Integration.Framework.BaseFramework.Model.BaseEquipmentType) As MigraDoc.DocumentObjectModel.Document
+    Public Overrides Function BuildEquipmentsReport(ByRef Document As MigraDocCore.DocumentObjectModel.Document, EquipmentType As Integration.Framework.BaseFramework.BaseEquipmentType) As MigraDocCore.DocumentObjectModel.Document
         'Basecase
-        For Each Equipment As Integration.Framework.BaseFramework.Model.BaseEquipment In mobjModelBase.Equipments
+        For Each Equipment As Integration.Framework.BaseFramework.BaseEquipment In mobjModelBase.Equipments
             ' Base equipment is reported first, one report per equipment of the type, each
             ' followed by a page break.
             If Equipment.EquipmentType = EquipmentType Then
@@ -776,7 +776,7 @@ Public MustInherit Class AComplexUtilityController
         Next
 
         'Proposed Case
-        For Each Equipment As Integration.Framework.BaseFramework.Model.BaseEquipment In mobjModelProposed.Equipments
+        For Each Equipment As Integration.Framework.BaseFramework.BaseEquipment In mobjModelProposed.Equipments
             ' Equipment present in both cases is reported once, through the base loop. And
             ' evaluates both operands.
             If Equipment.EquipmentType = EquipmentType And Not mobjModelBase.Equipments.Contains(Equipment.Name) Then

@@ -11,6 +11,7 @@ Namespace BaseFramework.Controller
         Implements IEquipmentsController
         Implements IReportEquipmentsController
         Implements IUIFormManagerController
+        Implements IMinimumUIFormController
 
         ''' <summary>
         ''' Backing fields for the lazy properties below; InitializeResultsBuilder and
@@ -40,9 +41,9 @@ Namespace BaseFramework.Controller
         Public MustOverride Function ValidateAll(Optional ByVal ErrorStack As System.Collections.Generic.Stack(Of ValidationItem) = Nothing) As System.Collections.Generic.Stack(Of ValidationItem) _
                 Implements BaseFramework.Controller.IEquipmentsController.ValidateAll
 
-        Public MustOverride Function BuildEquipmentReport(ByRef Document As MigraDoc.DocumentObjectModel.Document, ByVal EquipmentName As String) As MigraDoc.DocumentObjectModel.Document Implements BaseFramework.Controller.IReportEquipmentsController.BuildEquipmentReport
+        Public MustOverride Function BuildEquipmentReport(ByRef Document As MigraDocCore.DocumentObjectModel.Document, ByVal EquipmentName As String) As MigraDocCore.DocumentObjectModel.Document Implements BaseFramework.Controller.IReportEquipmentsController.BuildEquipmentReport
 
-        Public MustOverride Function BuildEquipmentsReport(ByRef Document As MigraDoc.DocumentObjectModel.Document, ByVal EquipmentType As BaseFramework.BaseEquipmentType) As MigraDoc.DocumentObjectModel.Document Implements BaseFramework.Controller.IReportEquipmentsController.BuildEquipmentsReport
+        Public MustOverride Function BuildEquipmentsReport(ByRef Document As MigraDocCore.DocumentObjectModel.Document, ByVal EquipmentType As BaseFramework.BaseEquipmentType) As MigraDocCore.DocumentObjectModel.Document Implements BaseFramework.Controller.IReportEquipmentsController.BuildEquipmentsReport
 
         Public MustOverride Sub DeleteAll() Implements BaseFramework.Controller.IEquipmentsController.DeleteAll
         Public MustOverride Sub DeleteCollection(ByVal CollectionType As BaseFramework.BaseEquipmentType) Implements BaseFramework.Controller.IEquipmentsController.DeleteCollection
@@ -89,7 +90,7 @@ Namespace BaseFramework.Controller
         ''' This property is not XmlIgnore'd, so serializing the controller reads this getter and
         ''' can create the unit manager as a side effect.
         ''' </summary>
-        Public Property UnitManager() As AUnitManager Implements Controller.IEquipmentsController.UnitManager
+        Public Property UnitManager() As AUnitManager Implements Controller.IEquipmentsController.UnitManager, IMinimumUIFormController.UnitManager
             Get
                 If mobjUnitManager Is Nothing Then
                     Me.InitializeUnitManager()
@@ -103,7 +104,7 @@ Namespace BaseFramework.Controller
             End Set
         End Property
 
-        Public ReadOnly Property HelpFilePath() As String
+        Public ReadOnly Property HelpFilePath() As String Implements IMinimumUIFormController.HelpFilePath
             Get
                 ' Callers get an empty path, not an error, when there is no main controller.
                 If _MainController Is Nothing Then
@@ -143,7 +144,7 @@ Namespace BaseFramework.Controller
 
 #End Region
 
-        Public Sub AddErrorLog(ByVal ValidationItems As System.Collections.Generic.Stack(Of Controller.ValidationItem)) Implements Controller.IEquipmentsController.AddErrorLog
+        Public Sub AddErrorLog(ByVal ValidationItems As System.Collections.Generic.Stack(Of ValidationItem)) Implements Controller.IEquipmentsController.AddErrorLog
             ' Without a main controller the validation items are dropped silently.
             If _MainController Is Nothing Then
                 Exit Sub

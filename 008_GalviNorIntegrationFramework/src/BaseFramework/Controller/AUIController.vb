@@ -51,7 +51,7 @@ Partial Public MustInherit Class AUIController
     ''' <param name="Document"></param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public MustOverride Function BuildReport(ByRef Document As MigraDoc.DocumentObjectModel.Document) As MigraDoc.DocumentObjectModel.Document Implements IReportController.BuildReport
+    Public MustOverride Function BuildReport(ByRef Document As MigraDocCore.DocumentObjectModel.Document) As MigraDocCore.DocumentObjectModel.Document Implements IReportController.BuildReport
     Public MustOverride Function CreateControllerToolBox(Optional ByVal Reinitialize As Boolean = False) As ucToolBox Implements IUIToolboxController.CreateControllerToolBox
     Public MustOverride Function InitializeControllerTree() As Control Implements IUITreeController.InitializeControllerTree
     Public MustOverride Sub RefreshControllerToolBox() Implements IUIToolboxController.RefreshControllerToolBox

@@ -17,7 +17,7 @@ Namespace BaseFramework.Controller
 
 #Region "Class variables"
         <CLSCompliant(False)>
-        Protected mobjMainController As Controller.BaseMainController
+        Protected mobjMainController As BaseMainController
 #End Region
 
 #Region "Class Properties"
@@ -26,8 +26,8 @@ Namespace BaseFramework.Controller
         ''' call AddEventHandlers afterwards. To switch controllers, call RemoveEventHandlers first,
         ''' or the old controller keeps calling this manager.
         ''' </summary>
-        <XmlIgnore(), CLSCompliant(False)> Public WriteOnly Property MainController As Controller.BaseMainController
-            Set(value As Controller.BaseMainController)
+        <XmlIgnore(), CLSCompliant(False)> Public WriteOnly Property MainController As BaseMainController
+            Set(value As BaseMainController)
                 mobjMainController = value
             End Set
         End Property
@@ -163,8 +163,8 @@ Namespace BaseFramework.Controller
         ''' <summary>
         ''' The meaning of Field is defined by each derived manager.
         ''' </summary>
-        Public MustOverride Function GetUnitFor(ByVal EquipmentType As BaseFramework.BaseEquipmentType, ByVal Field As Integer) As AUnit
-        Public MustOverride Sub SetUnitFor(ByVal EquipmentType As BaseFramework.BaseEquipmentType, ByVal Field As Integer, ByVal Value As AUnit)
+        Public MustOverride Function GetUnitFor(ByVal EquipmentType As BaseFramework.BaseEquipmentType, ByVal Field As Integer) As AUnit Implements IUnitManager.GetUnitFor
+        Public MustOverride Sub SetUnitFor(ByVal EquipmentType As BaseFramework.BaseEquipmentType, ByVal Field As Integer, ByVal Value As AUnit) Implements IUnitManager.SetUnitFor
         Public MustOverride Sub InitializeUnits()
 #End Region
 

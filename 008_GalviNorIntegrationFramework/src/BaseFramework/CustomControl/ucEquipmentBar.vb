@@ -6,7 +6,7 @@ Imports GalviNor.Util.Image
 
 Namespace BaseFramework.CustomControl
 Public Class ucEquipmentBar
-  Implements IMultiLangualForm, IRenderControl
+  Implements IMultiLangualForm, IRenderControl, IForm
 
 
   ''' <summary>

@@ -6,9 +6,9 @@ Imports GalviNor.Units
 Imports GalviNor.Util
 Imports GalviNor.Util.Collections
 
-Imports MigraDoc.DocumentObjectModel
-Imports MigraDoc.DocumentObjectModel.Styles
-Imports MigraDoc.DocumentObjectModel.Tables
+Imports MigraDocCore.DocumentObjectModel
+Imports MigraDocCore.DocumentObjectModel.Styles
+Imports MigraDocCore.DocumentObjectModel.Tables
 
 #End Region
 
@@ -59,7 +59,7 @@ Namespace BaseFramework.Reporting
         Public Function BuildTable_Input(ByRef Document As Document, Inputs As List(Of InputLine)) As Document
             If Inputs Is Nothing Then Return Document
 
-            Dim tbl As New MigraDoc.DocumentObjectModel.Tables.Table
+            Dim tbl As New MigraDocCore.DocumentObjectModel.Tables.Table
 
             ' Set table Format
             tbl.Borders.Width = TABLE_BORDER_WIDTH
@@ -111,7 +111,7 @@ Namespace BaseFramework.Reporting
         Public Function BuildTable_BoilerConnection(ByRef Document As Document, Inputs As List(Of InputLine)) As Document
             If Inputs Is Nothing Then Return Document
 
-            Dim tbl As New MigraDoc.DocumentObjectModel.Tables.Table
+            Dim tbl As New MigraDocCore.DocumentObjectModel.Tables.Table
 
             ' Set table Format
             tbl.Borders.Width = TABLE_BORDER_WIDTH
@@ -156,7 +156,7 @@ Namespace BaseFramework.Reporting
         Public Function BuildTable_Results(ByRef Document As Document, Results As List(Of AbstractLineNode)) As Document
             If Results Is Nothing Then Return Document
 
-            Dim tbl As New MigraDoc.DocumentObjectModel.Tables.Table
+            Dim tbl As New MigraDocCore.DocumentObjectModel.Tables.Table
 
             ' Set table Format
             tbl.Borders.Width = TABLE_BORDER_WIDTH
@@ -310,7 +310,7 @@ Namespace BaseFramework.Reporting
         Public Function BuildTable_HeatRecoveryInput(ByRef Document As Document, Inputs As List(Of InputLine)) As Document
             If Inputs Is Nothing Then Return Document
 
-            Dim tbl As New MigraDoc.DocumentObjectModel.Tables.Table
+            Dim tbl As New MigraDocCore.DocumentObjectModel.Tables.Table
 
             ' Set table Format
             tbl.Borders.Width = TABLE_BORDER_WIDTH
@@ -375,7 +375,7 @@ Namespace BaseFramework.Reporting
         Public Function BuildTable_HeatingSequenceInput(ByRef Document As Document, Inputs As List(Of HeatingSequenceLine), BaseTin As String, ProposedTin As String) As Document
             If Inputs Is Nothing Then Return Document
 
-            Dim tbl As New MigraDoc.DocumentObjectModel.Tables.Table
+            Dim tbl As New MigraDocCore.DocumentObjectModel.Tables.Table
 
             ' Set table Format
             tbl.Borders.Width = TABLE_BORDER_WIDTH
@@ -458,7 +458,7 @@ Namespace BaseFramework.Reporting
         Public Function BuildTable_CoolingSystemConnection(ByRef Document As Document, Inputs As Dictionary(Of String, List(Of InputConnectionLine))) As Document
             If Inputs Is Nothing Then Return Document
 
-            Dim tbl As New MigraDoc.DocumentObjectModel.Tables.Table
+            Dim tbl As New MigraDocCore.DocumentObjectModel.Tables.Table
 
             ' Set table Format
             tbl.Borders.Width = TABLE_BORDER_WIDTH
@@ -542,7 +542,7 @@ Namespace BaseFramework.Reporting
         Public Function BuildTable_HeatExchangers(ByRef Document As Document, Inputs As List(Of HeatExchangerLine), DefaultUnits As SerializableSortedList(Of GalviNor.Units.enumUnitType, AUnit)) As Document
             If Inputs Is Nothing Then Return Document
 
-            Dim tbl As New MigraDoc.DocumentObjectModel.Tables.Table
+            Dim tbl As New MigraDocCore.DocumentObjectModel.Tables.Table
 
             ' Set table Format
             tbl.Borders.Width = TABLE_BORDER_WIDTH
@@ -651,7 +651,7 @@ Namespace BaseFramework.Reporting
         Public Function BuildTable_UnmatchedStreams(ByRef Document As Document, Inputs As List(Of UnmatchedStreamLine), DefaultUnits As SerializableSortedList(Of GalviNor.Units.enumUnitType, AUnit), AreHotStreams As Boolean) As Document
             If Inputs Is Nothing Then Return Document
 
-            Dim tbl As New MigraDoc.DocumentObjectModel.Tables.Table
+            Dim tbl As New MigraDocCore.DocumentObjectModel.Tables.Table
 
             'Add title
             Dim title As String
@@ -717,7 +717,7 @@ Namespace BaseFramework.Reporting
         Public Function BuildTable_ListOfStreams(ByRef Document As Document, Inputs As List(Of ListOfStreamLine), DefaultUnits As SerializableSortedList(Of GalviNor.Units.enumUnitType, AUnit)) As Document
             If Inputs Is Nothing Then Return Document
 
-            Dim tbl As New MigraDoc.DocumentObjectModel.Tables.Table
+            Dim tbl As New MigraDocCore.DocumentObjectModel.Tables.Table
 
             ' Set table Format
             tbl.Borders.Width = TABLE_BORDER_WIDTH
@@ -772,7 +772,7 @@ Namespace BaseFramework.Reporting
         Public Function BuildTable_DiagnosisExchangers(ByRef Document As Document, Inputs As List(Of DiagnosisExchangerLine), DefaultUnits As SerializableSortedList(Of GalviNor.Units.enumUnitType, AUnit)) As Document
             If Inputs Is Nothing Then Return Document
 
-            Dim tbl As New MigraDoc.DocumentObjectModel.Tables.Table
+            Dim tbl As New MigraDocCore.DocumentObjectModel.Tables.Table
 
             ' Set table Format
             tbl.Borders.Width = TABLE_BORDER_WIDTH
@@ -821,7 +821,7 @@ Namespace BaseFramework.Reporting
 
 
         Private Function BuildLegend_ProcessData(ByRef Document As Document) As Document
-            Dim tbl As New MigraDoc.DocumentObjectModel.Tables.Table
+            Dim tbl As New MigraDocCore.DocumentObjectModel.Tables.Table
 
             ' Set table Format
             tbl.TopPadding = 5
@@ -835,7 +835,7 @@ Namespace BaseFramework.Reporting
             ' Add header Row
             Dim row As Row
             Dim cell As Cell
-            Dim p As MigraDoc.DocumentObjectModel.Paragraph
+            Dim p As MigraDocCore.DocumentObjectModel.Paragraph
             row = tbl.AddRow
             row.VerticalAlignment = VerticalAlignment.Center
             cell = row.Cells(0)
@@ -868,7 +868,7 @@ Namespace BaseFramework.Reporting
         End Function
 
         Private Function BuildLegend_Effluent(ByRef Document As Document) As Document
-            Dim tbl As New MigraDoc.DocumentObjectModel.Tables.Table
+            Dim tbl As New MigraDocCore.DocumentObjectModel.Tables.Table
 
             ' Set table Format
             tbl.TopPadding = 5
@@ -879,7 +879,7 @@ Namespace BaseFramework.Reporting
             ' Add header Row
             Dim row As Row
             Dim cell As Cell
-            Dim p As MigraDoc.DocumentObjectModel.Paragraph
+            Dim p As MigraDocCore.DocumentObjectModel.Paragraph
             row = tbl.AddRow
             row.VerticalAlignment = VerticalAlignment.Center
             cell = row.Cells(0)
@@ -906,7 +906,7 @@ Namespace BaseFramework.Reporting
         Public Function BuildTable_ProcessHeatingCoolingResults(ByRef Document As Document, Results As List(Of AbstractLineNode)) As Document
             If Results Is Nothing Then Return Document
 
-            Dim tbl As New MigraDoc.DocumentObjectModel.Tables.Table
+            Dim tbl As New MigraDocCore.DocumentObjectModel.Tables.Table
 
             ' Set table Format
             tbl.Borders.Width = TABLE_BORDER_WIDTH

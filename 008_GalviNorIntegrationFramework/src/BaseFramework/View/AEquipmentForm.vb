@@ -42,11 +42,11 @@ Namespace BaseFramework.View
 
         ''' <summary>
         ''' Override this method, not Delete1. Calls through the interface reach it too. The form's
-        ''' Name is the argument, and nothing happens while dg is Nothing.
+        ''' Name is the argument, and nothing happens while the controller is Nothing.
         ''' </summary>
         Protected Overridable Sub Delete(sender As Object, e As EventArgs)
-            If dg Is Nothing Then Exit Sub
-            dg.Delete(Me.Name)
+            If mobjController Is Nothing Then Exit Sub
+            mobjController.Delete(Me.Name)
         End Sub
 
         ''' <summary>
@@ -61,8 +61,8 @@ Namespace BaseFramework.View
         ''' Same pattern as Delete: override this one. Rename1 forwards to it.
         ''' </summary>
         Protected Overridable Sub Rename(sender As Object, e As EventArgs)
-            If dg Is Nothing Then Exit Sub
-            dg.Rename(Me.Name)
+            If mobjController Is Nothing Then Exit Sub
+            mobjController.Rename(Me.Name)
         End Sub
 
         Private Sub Rename1(sender As Object, e As EventArgs) Implements IEquipmentForm.Rename
@@ -85,6 +85,9 @@ Namespace BaseFramework.View
                 Return mobjModelProposed
             End Get
         End Property
+
+        Public MustOverride Property EquipmentBase() As BaseEquipment Implements IEquipmentForm.EquipmentBase
+        Public MustOverride Property EquipmentProposed() As BaseEquipment Implements IEquipmentForm.EquipmentProposed
 
 #End Region
 

@@ -42,6 +42,12 @@ Namespace BaseFramework.View
         End Sub
 
         ''' <summary>
+        ''' Overrides leave the handlers their AddEventHandlers joined.
+        ''' </summary>
+        Protected Overridable Sub RemoveEventHandlers() Implements IForm.RemoveEventHandlers
+        End Sub
+
+        ''' <summary>
         ''' The form's colours are set first, then the child controls are recoloured for the same
         ''' theme.
         ''' </summary>

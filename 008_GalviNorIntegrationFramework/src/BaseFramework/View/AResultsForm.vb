@@ -44,13 +44,13 @@ Namespace BaseFramework.View
         ''' layout resumes, the form takes focus and the results refresh if flagged.
         ''' </summary>
         Protected Sub OnFormEnter(sender As Object, e As EventArgs) Handles Me.Enter
-            If dg Is Nothing Then Exit Sub
+            If mobjController Is Nothing Then Exit Sub
 
-            If Not dg.IsEquipmentTabVisibile(Me.Name) Then
+            If Not mobjController.IsEquipmentTabVisibile(Me.Name) Then
                 Me.SuspendLayout()
             Else
                 Me.ResumeLayout()
-                dg.FormFocus(Me)
+                mobjController.FormFocus(Me)
                 If mboolMustBeRefresh Then RefreshResults()
             End If
         End Sub
@@ -89,6 +89,7 @@ Namespace BaseFramework.View
         Public MustOverride Sub ShowHelp(sender As Object, e As EventArgs) Implements IHelpForm.ShowHelp
         Public MustOverride Sub UpdateHelpInfo() Implements IHelpForm.UpdateHelpInfo
         Public MustOverride Sub RefreshResults() Implements IResultsForm.RefreshResults
+        Public MustOverride Sub UpdateFormLabels() Implements IMultiLangualForm.UpdateFormLabels
 
 #End Region
 

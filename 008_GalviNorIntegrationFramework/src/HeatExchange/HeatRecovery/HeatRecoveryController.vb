@@ -816,7 +816,7 @@ Namespace HeatExchange.HeatRecovery
         ''' <summary>
         ''' An unknown name leaves the document unchanged.
         ''' </summary>
-        Public Overrides Function BuildEquipmentReport(ByRef Document As MigraDoc.DocumentObjectModel.Document, ByVal EquipmentName As String) As MigraDoc.DocumentObjectModel.Document
+        Public Overrides Function BuildEquipmentReport(ByRef Document As MigraDocCore.DocumentObjectModel.Document, ByVal EquipmentName As String) As MigraDocCore.DocumentObjectModel.Document
             Dim objEquipment As BaseEquipment
 
             objEquipment = mobjModelBase.Equipments.Find(EquipmentName)
@@ -837,7 +837,7 @@ Namespace HeatExchange.HeatRecovery
             End If
         End Function
 
-        Public Overrides Function BuildEquipmentsReport(ByRef Document As MigraDoc.DocumentObjectModel.Document, ByVal EquipmentType As BaseEquipmentType) As MigraDoc.DocumentObjectModel.Document
+        Public Overrides Function BuildEquipmentsReport(ByRef Document As MigraDocCore.DocumentObjectModel.Document, ByVal EquipmentType As BaseEquipmentType) As MigraDocCore.DocumentObjectModel.Document
             Dim objBaseHE As BaseEquipment
             ' Base streams come first. Proposed streams follow only when base lacks their name, so
             ' a stream in both scenarios is reported once.
@@ -860,8 +860,8 @@ Namespace HeatExchange.HeatRecovery
             Return Document
         End Function
 
-        Private Function BuildFeedwaterStreamReport(ByRef Document As MigraDoc.DocumentObjectModel.Document, ByVal FeedwaterName As String, Optional ByVal ReportType As enumReportType = enumReportType.ProjectReport) As MigraDoc.DocumentObjectModel.Document
-            Dim objPar As MigraDoc.DocumentObjectModel.Paragraph = Nothing
+        Private Function BuildFeedwaterStreamReport(ByRef Document As MigraDocCore.DocumentObjectModel.Document, ByVal FeedwaterName As String, Optional ByVal ReportType As enumReportType = enumReportType.ProjectReport) As MigraDocCore.DocumentObjectModel.Document
+            Dim objPar As MigraDocCore.DocumentObjectModel.Paragraph = Nothing
             Dim lstInputLine As List(Of InputLine) = Nothing
             Dim lstLines As List(Of AbstractLineNode) = Nothing
 
@@ -979,8 +979,8 @@ Namespace HeatExchange.HeatRecovery
         End Function
 
 
-        Private Function BuildHeatRecoveryStreamReport(ByRef Document As MigraDoc.DocumentObjectModel.Document, ByVal EquipmentName As String, Optional ByVal ReportType As enumReportType = enumReportType.ProjectReport) As MigraDoc.DocumentObjectModel.Document
-            Dim objPar As MigraDoc.DocumentObjectModel.Paragraph = Nothing
+        Private Function BuildHeatRecoveryStreamReport(ByRef Document As MigraDocCore.DocumentObjectModel.Document, ByVal EquipmentName As String, Optional ByVal ReportType As enumReportType = enumReportType.ProjectReport) As MigraDocCore.DocumentObjectModel.Document
+            Dim objPar As MigraDocCore.DocumentObjectModel.Paragraph = Nothing
             Dim lstInputLine As List(Of InputLine) = Nothing
             Dim lstLines As List(Of AbstractLineNode) = Nothing
             Dim objStreamBase As HeatRecoveryStream = mobjModelBase.Equipments.Find(EquipmentName)
@@ -1100,8 +1100,8 @@ Namespace HeatExchange.HeatRecovery
             Return Document
         End Function
 
-        Private Function BuildPreheatingSequenceSection(ByRef Document As MigraDoc.DocumentObjectModel.Document, ByVal SectionHeader As String, ByVal BaseStream As HeatRecoveryStream, ByVal ProposedStream As HeatRecoveryStream) As MigraDoc.DocumentObjectModel.Document
-            Dim objPar As MigraDoc.DocumentObjectModel.Paragraph = Nothing
+        Private Function BuildPreheatingSequenceSection(ByRef Document As MigraDocCore.DocumentObjectModel.Document, ByVal SectionHeader As String, ByVal BaseStream As HeatRecoveryStream, ByVal ProposedStream As HeatRecoveryStream) As MigraDocCore.DocumentObjectModel.Document
+            Dim objPar As MigraDocCore.DocumentObjectModel.Paragraph = Nothing
             Dim objRefTemperature As AUnit = mobjUnitManager.GetUnitFor(BaseEquipmentType.HEAT_RECOVERY_STREAM, enumUnitType_HR._Temperature)
             Dim objRefFlowrate As AUnit = mobjUnitManager.GetUnitFor(BaseEquipmentType.HEAT_RECOVERY_STREAM, enumUnitType_HR._MassFlow)
             ' Heat load is always reported in kW, whatever the unit manager holds.
@@ -1220,7 +1220,7 @@ Namespace HeatExchange.HeatRecovery
         ''' <summary>
         ''' The full report writes nothing from here.
         ''' </summary>
-        Public Overrides Function BuildReport(ByRef Document As MigraDoc.DocumentObjectModel.Document) As MigraDoc.DocumentObjectModel.Document
+        Public Overrides Function BuildReport(ByRef Document As MigraDocCore.DocumentObjectModel.Document) As MigraDocCore.DocumentObjectModel.Document
             Return Document
         End Function
 #End Region

@@ -7,7 +7,7 @@ Imports GalviNor.Integration.Framework.HeatExchange.HeatExchanger
 Imports GalviNor.Integration.Framework.HeatExchange.Stream
 Imports GalviNor.Units
 Imports GalviNor.Util
-Imports MigraDoc.DocumentObjectModel
+Imports MigraDocCore.DocumentObjectModel
 Imports GalviNor.Integration.LanguageResources
 Imports GalviNor.Util.Collections
 Namespace HeatExchange.PinchI

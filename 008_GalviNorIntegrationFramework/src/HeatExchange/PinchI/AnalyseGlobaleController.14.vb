@@ -16,7 +16,7 @@ Imports GalviNor.Util.Collections
 Imports GalviNor.Units
 Imports GalviNor.Integration.LanguageResources
 
-Imports MigraDoc.DocumentObjectModel
+Imports MigraDocCore.DocumentObjectModel
 
 
 #End Region

@@ -3,7 +3,7 @@ Imports GalviNor.Integration.Framework.BaseFramework.Controller
 Imports GalviNor.Integration.Framework.HeatExchange.PinchII.Model
 Imports GalviNor.Integration.Framework.HeatExchange.PinchII.NetworkForm
 Imports GalviNor.Integration.Framework.HeatExchange.PinchII.NetworksTree
-Imports MigraDoc.DocumentObjectModel
+Imports MigraDocCore.DocumentObjectModel
 Imports System.IO
 
 
@@ -505,7 +505,7 @@ Namespace HeatExchange.PinchII
 		''' on their analysis type, and only the heat-exchanger type gets a diagnosis section.
 		''' </summary>
 		Public Overloads Function BuildSingleNetworkReport(ByRef Document As Document, Network As ANetwork, Optional ReportType As BaseFramework.Reporting.enumReportType = BaseFramework.Reporting.enumReportType.ProjectReport) As Document
-			Dim parCurrentParagraph As MigraDoc.DocumentObjectModel.Paragraph = Nothing
+			Dim parCurrentParagraph As MigraDocCore.DocumentObjectModel.Paragraph = Nothing
 
 			parCurrentParagraph = Document.LastSection.AddParagraph(LanguageResources.ResourcesUtil.GetString(8019), "Equipments")
 			parCurrentParagraph.AddLineBreak()
@@ -563,7 +563,7 @@ Namespace HeatExchange.PinchII
 		End Function
 
 		Private Function BuildDesignStreamsTableReport(document As Document, network As ANetwork) As Document
-			Dim parCurrentParagraph As MigraDoc.DocumentObjectModel.Paragraph = Nothing
+			Dim parCurrentParagraph As MigraDocCore.DocumentObjectModel.Paragraph = Nothing
 			parCurrentParagraph = document.LastSection.AddParagraph(LanguageResources.ResourcesUtil.GetString(14179), "Equipment sub section")
 			parCurrentParagraph.AddLineBreak()
 			parCurrentParagraph = document.LastSection.AddParagraph(STR_LOREM_IPSUM)
@@ -573,7 +573,7 @@ Namespace HeatExchange.PinchII
 		End Function
 
 		Private Function buildNetworkGridReport(ByVal document As Document, ByVal network As ANetwork) As Document
-			Dim parCurrentParagraph As MigraDoc.DocumentObjectModel.Paragraph = Nothing
+			Dim parCurrentParagraph As MigraDocCore.DocumentObjectModel.Paragraph = Nothing
 			Dim objResultLine As BaseFramework.Reporting.DiagnosisExchangerLine
 
 			' Get path of the temp file
@@ -631,7 +631,7 @@ Namespace HeatExchange.PinchII
 		End Function
 
 		Private Function BuildEconomicReport(ByVal document As Document, ByVal network As ANetwork) As Document
-			Dim parCurrentParagraph As MigraDoc.DocumentObjectModel.Paragraph = Nothing
+			Dim parCurrentParagraph As MigraDocCore.DocumentObjectModel.Paragraph = Nothing
 			parCurrentParagraph = document.LastSection.AddParagraph(LanguageResources.ResourcesUtil.GetString(13258), "Equipment sub section")
 			parCurrentParagraph.AddLineBreak()
 			parCurrentParagraph = document.LastSection.AddParagraph(STR_LOREM_IPSUM)
@@ -640,7 +640,7 @@ Namespace HeatExchange.PinchII
 		End Function
 
 		Private Function BuildTargetingExchangersReport(document As Document, network As ANetwork) As Document
-			Dim parCurrentParagraph As MigraDoc.DocumentObjectModel.Paragraph = Nothing
+			Dim parCurrentParagraph As MigraDocCore.DocumentObjectModel.Paragraph = Nothing
 			parCurrentParagraph = document.LastSection.AddParagraph(LanguageResources.ResourcesUtil.GetString(14131), "Equipment sub section")
 			parCurrentParagraph.AddLineBreak()
 			parCurrentParagraph = document.LastSection.AddParagraph(STR_LOREM_IPSUM)
@@ -650,7 +650,7 @@ Namespace HeatExchange.PinchII
 		End Function
 
 		Private Function BuildDiagnosisExchangerReport(ByVal Document As Document, ByVal Network As ANetwork) As Document
-			Dim parCurrentParagraph As MigraDoc.DocumentObjectModel.Paragraph = Nothing
+			Dim parCurrentParagraph As MigraDocCore.DocumentObjectModel.Paragraph = Nothing
 			parCurrentParagraph = Document.LastSection.AddParagraph(LanguageResources.ResourcesUtil.GetString(13289), "Equipment sub section")
 			parCurrentParagraph.AddLineBreak()
 			parCurrentParagraph = Document.LastSection.AddParagraph(STR_LOREM_IPSUM)
@@ -660,7 +660,7 @@ Namespace HeatExchange.PinchII
 		End Function
 
 		Private Function BuildTargetingStreamsReport(document As Document, network As ANetwork) As Document
-			Dim parCurrentParagraph As MigraDoc.DocumentObjectModel.Paragraph = Nothing
+			Dim parCurrentParagraph As MigraDocCore.DocumentObjectModel.Paragraph = Nothing
 			parCurrentParagraph = document.LastSection.AddParagraph(LanguageResources.ResourcesUtil.GetString(14133), "Equipment sub section")
 			parCurrentParagraph.AddLineBreak()
 			parCurrentParagraph = document.LastSection.AddParagraph(STR_LOREM_IPSUM)
@@ -674,7 +674,7 @@ Namespace HeatExchange.PinchII
 		''' effluent streams were included.
 		''' </summary>
 		Private Function BuildCompositeCurveReport(ByVal Document As Document, ByVal Network As ANetwork) As Document
-			Dim parCurrentParagraph As MigraDoc.DocumentObjectModel.Paragraph = Nothing
+			Dim parCurrentParagraph As MigraDocCore.DocumentObjectModel.Paragraph = Nothing
 			Dim objResultLine As BaseFramework.Reporting.DiagnosisExchangerLine
 			parCurrentParagraph = Document.LastSection.AddParagraph(LanguageResources.ResourcesUtil.GetString(7000), "Equipment sub section")
 			parCurrentParagraph.AddLineBreak()
@@ -709,7 +709,7 @@ Namespace HeatExchange.PinchII
 
 
 		Private Function BuildGrandCompositeCurveReport(ByVal Document As Document, ByVal Network As ANetwork) As Document
-			Dim parCurrentParagraph As MigraDoc.DocumentObjectModel.Paragraph = Nothing
+			Dim parCurrentParagraph As MigraDocCore.DocumentObjectModel.Paragraph = Nothing
 			Dim objResultLine As BaseFramework.Reporting.DiagnosisExchangerLine
 			parCurrentParagraph = Document.LastSection.AddParagraph(LanguageResources.ResourcesUtil.GetString(7003), "Equipment sub section")
 			parCurrentParagraph.AddLineBreak()
@@ -724,7 +724,7 @@ Namespace HeatExchange.PinchII
 		End Function
 
 		Private Function BuildResultsReport(ByVal Document As Document, ByVal Network As ANetwork) As Document
-			Dim parCurrentParagraph As MigraDoc.DocumentObjectModel.Paragraph = Nothing
+			Dim parCurrentParagraph As MigraDocCore.DocumentObjectModel.Paragraph = Nothing
 			parCurrentParagraph = Document.LastSection.AddParagraph(LanguageResources.ResourcesUtil.GetString(13204), "Equipment sub section")
 			parCurrentParagraph.AddLineBreak()
 			parCurrentParagraph = Document.LastSection.AddParagraph(STR_LOREM_IPSUM)

@@ -1,11 +1,11 @@
 ' ReSharper disable InconsistentNaming
 Imports System.Drawing.Printing
-Imports MigraDoc.DocumentObjectModel
+Imports MigraDocCore.DocumentObjectModel
 Imports GalviNor.Integration.Framework.Boiler_Room.Boilerroom_System
 Imports GalviNor.Integration.Framework.BaseFramework.View.Forms
 Imports GalviNor.Integration.LanguageResources
 Imports GalviNor.Integration.Framework.BaseFramework.Report.Helper
-Imports MigraDoc.RtfRendering
+Imports MigraDocCore.RtfRendering
 Imports GalviNor.Integration.Framework.BaseFramework.Report.Other
 Imports GalviNor.Integration.Framework.ThermalEquipment.ChargeMaterials
 Imports GalviNor.Integration.Framework.BaseFramework.View

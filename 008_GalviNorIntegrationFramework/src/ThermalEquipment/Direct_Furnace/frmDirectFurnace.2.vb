@@ -6,8 +6,8 @@ Imports GalviNor.Integration.Framework.BaseFramework.View.Navigation
 Imports GalviNor.Integration.Framework.Boiler_Room.Boilerroom_System
 Imports GalviNor.Integration.Framework.ThermalEquipment.Direct_Furnace
 Imports GalviNor.Util.Form
-Imports MigraDoc.DocumentObjectModel
-Imports MigraDoc.DocumentObjectModel.Styles
+Imports MigraDocCore.DocumentObjectModel
+Imports MigraDocCore.DocumentObjectModel.Styles
 
 Namespace ThermalEquipment.Direct_Furnace
     Partial Public Class frmDirectFurnace

@@ -1,5 +1,5 @@
 Imports Microsoft.Office.Interop
-Imports MigraDoc.DocumentObjectModel
+Imports MigraDocCore.DocumentObjectModel
 Imports System.IO
 Imports GalviNor.Integration.Framework.HeatExchange.Stream
 

@@ -1,6 +1,6 @@
 Imports GalviNor.Integration.Framework.HeatExchange.PinchII.Controller
 Imports GalviNor.Units
-Imports MigraDoc.DocumentObjectModel
+Imports MigraDocCore.DocumentObjectModel
 
 Namespace HeatExchange.PinchII.Model
     Partial Public Class GAMSSolverService
