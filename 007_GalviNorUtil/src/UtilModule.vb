@@ -20,6 +20,11 @@ Public Module UtilModule
 
     Private Const NONE_CAPTION As Integer = 903
 
+    ''' <summary>
+    ''' The no-value sentinel (see above), for values that have not been calculated.
+    ''' </summary>
+    Public Const DECIMAL_NULL_VALUE As Decimal = Decimal.MaxValue
+
 
 #Region "Testing value functions"
 
@@ -483,6 +488,17 @@ Public Module UtilModule
             Return ValueIfNullable
         End If
         Return Value
+    End Function
+
+    ''' <summary>
+    ''' Join a formatted value and its unit symbol, separated by a space: ("kW", "12.5") gives "12.5 kW".
+    ''' </summary>
+    ''' <param name="Symbol">Unit symbol</param>
+    ''' <param name="Value">Formatted value</param>
+    ''' <returns>Value followed by the symbol</returns>
+    ''' <remarks></remarks>
+    Public Function JoinString(ByVal Symbol As String, ByVal Value As String) As String
+        Return Value & " " & Symbol
     End Function
 
     ''' <summary>
@@ -1175,7 +1191,7 @@ Public Module UtilModule
         ' members of EventHandlerList by name. If a name is not found, GetProperty or GetField
         ' returns Nothing and the following GetValue call throws.
         Dim evtMulticastProp As System.Reflection.PropertyInfo = ctrl.[GetType]().GetProperty("Events", System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.NonPublic)
-        Dim evtList As ComponentModel.EventHandlerList = DirectCast(evtMulticastProp.GetValue(ctrl, Nothing), ComponentModel.EventHandlerList)
+        Dim evtList As System.ComponentModel.EventHandlerList = DirectCast(evtMulticastProp.GetValue(ctrl, Nothing), System.ComponentModel.EventHandlerList)
         Dim evtHeadField As FieldInfo = evtList.[GetType]().GetField("head", System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.NonPublic)
 
         ' Handlers are gathered into a dictionary first and removed afterwards, so the linked
@@ -1247,7 +1263,7 @@ Public Module UtilModule
             Exit Sub
         End If
 
-        Dim list As ComponentModel.EventHandlerList = DirectCast(Prop.GetValue(Value, Nothing), ComponentModel.EventHandlerList)
+        Dim list As System.ComponentModel.EventHandlerList = DirectCast(Prop.GetValue(Value, Nothing), System.ComponentModel.EventHandlerList)
         Dim field As FieldInfo = list.[GetType]().GetField("head", System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.NonPublic)
 
         Dim evtHandlersDict As New Dictionary(Of Object, [Delegate]())()
