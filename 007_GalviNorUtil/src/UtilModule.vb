@@ -1188,11 +1188,11 @@ Public Module UtilModule
         End If
 
         ' Reads the non-public Events property and the private head, handler, key and next
-        ' members of EventHandlerList by name. If a name is not found, GetProperty or GetField
-        ' returns Nothing and the following GetValue call throws.
+        ' members of EventHandlerList by name (see GetEventListField). If a name is not found,
+        ' GetProperty or GetField returns Nothing and the following GetValue call throws.
         Dim evtMulticastProp As System.Reflection.PropertyInfo = ctrl.[GetType]().GetProperty("Events", System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.NonPublic)
         Dim evtList As System.ComponentModel.EventHandlerList = DirectCast(evtMulticastProp.GetValue(ctrl, Nothing), System.ComponentModel.EventHandlerList)
-        Dim evtHeadField As FieldInfo = evtList.[GetType]().GetField("head", System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.NonPublic)
+        Dim evtHeadField As FieldInfo = GetEventListField(evtList.[GetType](), "head")
 
         ' Handlers are gathered into a dictionary first and removed afterwards, so the linked
         ' entries are not altered while they are still being walked.
@@ -1204,9 +1204,9 @@ Public Module UtilModule
 
         Dim eventEntryType As Type = eventEntry.[GetType]()
 
-        Dim eventEntryHandlerField As FieldInfo = eventEntryType.GetField("handler", System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.NonPublic)
-        Dim eventEntryKeyField As FieldInfo = eventEntryType.GetField("key", System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.NonPublic)
-        Dim eventEntryNextField As FieldInfo = eventEntryType.GetField("next", System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.NonPublic)
+        Dim eventEntryHandlerField As FieldInfo = GetEventListField(eventEntryType, "handler")
+        Dim eventEntryKeyField As FieldInfo = GetEventListField(eventEntryType, "key")
+        Dim eventEntryNextField As FieldInfo = GetEventListField(eventEntryType, "next")
 
         HelpAddEntry(eventHandlersDict, eventEntry, eventEntryHandlerField, eventEntryKeyField, eventEntryNextField)
 
@@ -1220,6 +1220,15 @@ Public Module UtilModule
         Next
 
     End Sub
+
+    ''' <summary>
+    ''' Private field of EventHandlerList or of its entries. The .NET Framework names them head,
+    ''' handler, key and next; Mono names them _head, _handler, _key and _next.
+    ''' </summary>
+    Private Function GetEventListField(ByVal Type As Type, ByVal Name As String) As FieldInfo
+        Dim Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
+        Return If(Type.GetField(Name, Flags), Type.GetField("_" & Name, Flags))
+    End Function
 
     ''' <summary>
     ''' Recurses once per entry along the next chain, so stack depth equals the number of
@@ -1264,7 +1273,7 @@ Public Module UtilModule
         End If
 
         Dim list As System.ComponentModel.EventHandlerList = DirectCast(Prop.GetValue(Value, Nothing), System.ComponentModel.EventHandlerList)
-        Dim field As FieldInfo = list.[GetType]().GetField("head", System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.NonPublic)
+        Dim field As FieldInfo = GetEventListField(list.[GetType](), "head")
 
         Dim evtHandlersDict As New Dictionary(Of Object, [Delegate]())()
         Dim evtEntry As Object = field.GetValue(list)
@@ -1273,9 +1282,9 @@ Public Module UtilModule
         End If
         Dim type As Type = evtEntry.[GetType]()
 
-        Dim fiHandler As FieldInfo = type.GetField("handler", System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.NonPublic)
-        Dim fiKey As FieldInfo = type.GetField("key", System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.NonPublic)
-        Dim fiNext As FieldInfo = type.GetField("next", System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.NonPublic)
+        Dim fiHandler As FieldInfo = GetEventListField(type, "handler")
+        Dim fiKey As FieldInfo = GetEventListField(type, "key")
+        Dim fiNext As FieldInfo = GetEventListField(type, "next")
 
         HelpAddEntry(evtHandlersDict, evtEntry, fiHandler, fiKey, fiNext)
 

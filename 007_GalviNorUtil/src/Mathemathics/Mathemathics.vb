@@ -8,7 +8,7 @@ Public Module Mathemathics
     Public Function Floor(Number As Decimal, Digit As Integer) As Decimal
         ' Math.Floor on the scaled value rounds toward negative infinity, so negative inputs move
         ' further from zero.
-        Return Math.Floor(Number * (10 * Digit)) / (10 * Digit)
+        Return Math.Floor(Number * CDec(10 ^ Digit)) / CDec(10 ^ Digit)
     End Function
 
     ''' <summary>
