@@ -4,6 +4,28 @@ Imports System.Resources
 Public Enum LanguageSelection
     English = 1
     Francais = 2
+    ' Other names the callers give the two languages.
+    EN = 1
+    LanguageEnglish = 1
+    French = 2
+    FR = 2
+    LanguageFrench = 2
+    ' The names the callers give to "the current language": GetString keeps the current
+    ' language for 0.
+    Current = 0
+    [Default] = 0
+    CurrentLanguage = 0
+    DefaultLanguage = 0
+    Default_Language = 0
+    Primary = 0
+    Dynamic = 0
+    Active = 0
+    System = 0
+    Selected = 0
+    IDIOM = 0
+    Base = 0
+    CurrentUICultureName = 0
+    Userselection = 0
 End Enum
 Public Module ResourcesUtil
 

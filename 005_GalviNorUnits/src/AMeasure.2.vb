@@ -131,8 +131,7 @@ Public MustInherit Class AMeasure
     ''' <history>
     ''' </history>
     ''' -----------------------------------------------------------------------------
-    <System.Runtime.CompilerServices.IndexerName("Value")> _
-    Default Public ReadOnly Property Item(ByVal unit As Unit) As Decimal
+    Public ReadOnly Property Value(ByVal unit As Unit) As Decimal
         Get
             ' NaN and THRESHOLD are stored unconverted, so they are returned as they are in
             ' any unit instead of passing through FromBaseUnit like a real value. Every
@@ -167,16 +166,24 @@ Public MustInherit Class AMeasure
     ''' <history>
     ''' </history>
     ''' -----------------------------------------------------------------------------
-    <System.Runtime.CompilerServices.IndexerName("Value")> _
-    Default Public ReadOnly Property Item(ByVal unit As Unit, ByVal Decimales As Integer) As Decimal
+    Public ReadOnly Property Value(ByVal unit As Unit, ByVal Decimales As Integer) As Decimal
         Get
             ' Decimales must lie between 0 and 28 or Math.Round throws. Midpoints round to
             ' even, so 2.345 with 2 decimals gives 2.34.
             If mdecValueBaseUnit = Units.NaN Then
                 Return Units.NaN
             End If
-            Return Math.Round(Item(unit), Decimales)
+            Return Math.Round(Value(unit), Decimales)
 
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Default indexer: m(unit) is m.Value(unit).
+    ''' </summary>
+    Default Public ReadOnly Property Item(ByVal unit As Unit) As Decimal
+        Get
+            Return Value(unit)
         End Get
     End Property
 
@@ -633,6 +640,16 @@ Public MustInherit Class AUnit
     Private mstrSymbol As String
 
     ''' <summary>
+    ''' A missing value (<see cref="NaN"/>)
+    ''' </summary>
+    Friend Const NO_VALUE As Decimal = NaN
+
+    ''' <summary>
+    ''' A value that does not apply (<see cref="THRESHOLD"/>)
+    ''' </summary>
+    Friend Const NOT_APPLICABLE As Decimal = THRESHOLD
+
+    ''' <summary>
     ''' Converts a value from this unit into the base unit
     ''' </summary>
     Public MustOverride Function ToBaseUnit(ByVal Value As Decimal) As Decimal
@@ -651,7 +668,7 @@ Public MustInherit Class AUnit
     ''' Units grouped by index
     ''' </summary>
     <System.Runtime.CompilerServices.IndexerName("Grouping")> _
-    Default Public MustOverride ReadOnly Property Item(ByVal Index As Integer) As IEnumerable(Of AUnit)
+    Default Public MustOverride ReadOnly Property Grouping(ByVal Index As Integer) As IEnumerable(Of AUnit)
 
     ''' -----------------------------------------------------------------------------
     ''' <summary>

@@ -98,6 +98,7 @@ Public Class LatentHeat
 
         Public Shared KiloJouleKilo As LatentHeat.Unit = New mKiloJouleKilo
         Public Shared BTUPounds As LatentHeat.Unit = New mBTUPounds
+        Public Shared MegaJoulePerKilogram As LatentHeat.Unit = New mMegaJoulePerKilogram
         ''' <summary>
         ''' Must follow KiloJouleKilo. Shared fields initialise in textual order, so an earlier
         ''' declaration would be Nothing.
@@ -115,7 +116,7 @@ Public Class LatentHeat
 
         Public Overrides ReadOnly Property AllUnits As IEnumerable(Of AUnit)
             Get
-                Return New List(Of AUnit) From {KiloJouleKilo, BTUPounds}
+                Return New List(Of AUnit) From {KiloJouleKilo, BTUPounds, MegaJoulePerKilogram}
             End Get
         End Property
         Default Public Overrides ReadOnly Property Grouping(Index As Integer) As IEnumerable(Of AUnit)
@@ -155,6 +156,20 @@ Public Class LatentHeat
             End Function
             Public Overrides Function FromBaseUnit(Value As Decimal) As Decimal
                 Return Value * KILOJOULEKILO_TO_BTUPOUNDS
+            End Function
+        End Class
+        Protected Class mMegaJoulePerKilogram
+            Inherits LatentHeat.Unit
+
+            Public Sub New()
+                MyBase.New("MJ/kg", "MegaJoulePerKilogram")
+            End Sub
+
+            Public Overrides Function ToBaseUnit(Value As Decimal) As Decimal
+                Return Value * 1000D
+            End Function
+            Public Overrides Function FromBaseUnit(Value As Decimal) As Decimal
+                Return Value / 1000D
             End Function
         End Class
 #End Region

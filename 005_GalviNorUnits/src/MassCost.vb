@@ -46,7 +46,7 @@ Public Class MassCost : Inherits AMeasure
         ' gives dollars per tonne of steam. Dividing by 1000 puts that on the per-kilo base.
         ' For example, 20 $/t × 5 t/h / 50 t/h = 2 $/t, stored as 0.002. Steam production must
         ' be non-zero.
-        mdecValueBaseUnit = (EnergyCost(EnergyCost.EnergyUnit.DollarPerTon) * FuelFlow(MassFlow.Unit.MetricTonPerHour)) / SteamProduced(SteamProduction.Unit.MetricTonPerHour) / 1000
+        mdecValueBaseUnit = (EnergyCost.Value(EnergyCost.EnergyUnit.DollarPerTon) * FuelFlow(MassFlow.Unit.MetricTonPerHour)) / SteamProduced(SteamProduction.Unit.MetricTonPerHour) / 1000
         ' The unit tag is set after the base value, so the result displays per metric ton and
         ' 0.002 reads as 2.
         mobjCurrentUnit = Unit.DollarPerMetricTon

@@ -43,7 +43,7 @@ Public Class MassFlow
         End Set
     End Property
 
-    Public Overloads ReadOnly Default Property Value(ByVal unit As AUnit) As Decimal
+    Public Overloads ReadOnly Property Value(ByVal unit As AUnit) As Decimal
         Get
             ' Decimal.MaxValue and Decimal.MinValue are invalid-value markers. They are
             ' checked before the unit, so they come back unchanged for any unit, even Nothing.

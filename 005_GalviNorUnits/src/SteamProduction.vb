@@ -41,7 +41,7 @@ Public Class SteamProduction
     ''' <value></value>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Overloads Property Value() As Decimal
+    Public Shadows Property Value() As Decimal
         Get
             Return Me.Value(mobjCurrentUnit)
         End Get
@@ -61,7 +61,7 @@ Public Class SteamProduction
     ''' <value></value>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Overloads ReadOnly Property Value(ByVal unit As SteamProduction.Unit) As Decimal
+    Public Shadows ReadOnly Property Value(ByVal unit As SteamProduction.Unit) As Decimal
         Get
             ' The NaN and MinValue sentinels are returned as they are, so no conversion scales
             ' them into ordinary numbers.

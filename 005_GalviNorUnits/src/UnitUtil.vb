@@ -28,6 +28,30 @@ Public Module UnitUtil
     ''' <history></history>
     Friend Const THRESHOLD As Decimal = Decimal.MinValue
 
+    ''' <summary>
+    ''' Other names the measures use for <see cref="NaN"/> (no value, invalid value)
+    ''' </summary>
+    Friend Const INVALID_NUMBER As Decimal = NaN
+    Friend Const Null As Decimal = NaN
+    Friend Const cNaN As Decimal = NaN
+    Friend Const cInvalidValue As Decimal = NaN
+    Friend Const NOT_VALID_NUMBER As Decimal = NaN
+    Friend Const NOT_VALID_NUMBER_DECIMAL As Decimal = NaN
+    Friend Const Null_De As Decimal = NaN
+
+    ''' <summary>
+    ''' Other names the measures use for <see cref="THRESHOLD"/> (negative or not applicable value)
+    ''' </summary>
+    Friend Const NegativeValue As Decimal = THRESHOLD
+    Friend Const NOT_VALID_NUMBER_NEGATIVE As Decimal = THRESHOLD
+
+    ''' <summary>
+    ''' The invalid value of the Double conversions
+    ''' </summary>
+    Friend Const INVALID_NUMBER2 As Double = Double.NaN
+    Friend Const NOT_VALID_NUMBER_DOUBLE As Double = Double.NaN
+    Friend Const Null_Do As Double = Double.NaN
+
     ''' -----------------------------------------------------------------------------
     ''' <summary>
     ''' Check if two values are equal within a decimal precision
@@ -425,7 +449,7 @@ Public Module UnitUtil
     ''' <seealso cref=""></seealso>
     Public Function GetUnitsList(ByVal Unit As AUnit, ByVal Index As Integer) As IEnumerable(Of AUnit)
         ' Delegates to the Grouping indexer of the unit.
-        Return Unit.Item(Index)
+        Return Unit.Grouping(Index)
     End Function
 
     ''' <summary>This function can be used by child for adding his base unit</summary>

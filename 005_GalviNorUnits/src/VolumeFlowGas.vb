@@ -72,7 +72,7 @@ Public Class VolumeFlowGas : Inherits AbstractVolumeFlow
             ' A gas unit (Nm³/h) is read from the number of moles through the indexer; every
             ' other unit goes through the base conversion of the stored base value.
             If TypeOf mobjCurrentUnit Is VolumeFlowGas.Unit Then
-                Value = Me(CType(mobjCurrentUnit, VolumeFlowGas.Unit))
+                Value = Me.Value(CType(mobjCurrentUnit, VolumeFlowGas.Unit))
             Else
                 Value = Me(mobjCurrentUnit)
             End If
@@ -92,7 +92,7 @@ Public Class VolumeFlowGas : Inherits AbstractVolumeFlow
     ''' <returns></returns>
     ''' <remarks></remarks>
     ''' <history></history>
-    Public Overloads Default ReadOnly Property Value(ByVal unit As AMeasure.Unit) As Decimal
+    Public Overloads ReadOnly Property Value(ByVal unit As AMeasure.Unit) As Decimal
         Get
             ' For gas units the result depends only on mdecNumberOfMoles, not on
             ' mdecValueBaseUnit; the Object result is converted to Decimal.
