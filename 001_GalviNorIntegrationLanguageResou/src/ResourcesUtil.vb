@@ -29,6 +29,11 @@ Public Enum LanguageSelection
 End Enum
 Public Module ResourcesUtil
 
+    ''' <summary>
+    ''' The word a copied equipment's name ends with ("name - Copy")
+    ''' </summary>
+    Public Const STR_COPY As Integer = 14162
+
     Private _CurrentLanguage As LanguageSelection = LanguageSelection.Francais
 
     Public Function GetLanguage() As LanguageSelection
