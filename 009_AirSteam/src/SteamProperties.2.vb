@@ -369,7 +369,6 @@ Partial Public Class SteamProperties
         ' starts at 0 in steps of 0.35. Otherwise it starts at 0 in steps of 0.4. These tests
         ' compare Decimal values exactly.
         If Temperature <= 647.3D And Pression * 100000 < 22120000 Then
-            '!!!!!!!!!!! Attention: je n'arrive pas à compiler ça. on va essayer de la proposer comme valeur d'entrée
             SaturationTemperature(Pression)
             Xgq = 1.185D
             DEp = 0.01D

@@ -159,7 +159,7 @@ Partial Public Class SteamProperties
             For I2 = 1 To n(i)
                 sum3 = 0.0
                 sum4 = 0.0
-                For l2 = 1 To l(i)
+                For l2 As Integer = 1 To l(i)
                     sum3 = sum3 + X(i, l2) * BB(i, l2) * XX ^ X(i, l2)
                     sum4 = sum4 + BB(i, l2) * XX ^ X(i, l2)
                 Next
@@ -229,7 +229,7 @@ Partial Public Class SteamProperties
             For I2 = 1 To n(i)
                 sum3 = 0.0
                 sum4 = 0.0
-                For l2 = 1 To l(i)
+                For l2 As Integer = 1 To l(i)
                     sum3 += X(i, l2) * BB(i, l2) * XX ^ X(i, l2)
                     sum4 += BB(i, l2) * XX ^ X(i, l2)
                 Next

@@ -5,7 +5,6 @@ Imports System.Runtime.InteropServices
 ''' instance wrapper (Ent_*, Cp*) around a Shared function. The mixture functions and .NET callers
 ''' use the Shared versions.
 ''' </summary>
-<ClassInterface(ClassInterfaceType.None)> _
 <ComClass()> Public Class ThermodynamicProperties
 
     ''' <summary>

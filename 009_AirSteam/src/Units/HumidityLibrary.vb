@@ -21,6 +21,27 @@ Namespace Units
             End If
         End Sub
 
+        ''' <summary>
+        ''' Fill the combo with the units of one grouping (0 all, 1 relative, 2 absolute) and select DefaultUnit
+        ''' </summary>
+        Public Sub FeedHumidityToCombobox(ByVal Combo As System.Windows.Forms.ComboBox, ByVal Grouping As Integer, ByVal DefaultUnit As Humidity.Unit)
+            If Combo Is Nothing Then Exit Sub
+
+            Combo.Items.Clear()
+            Dim ListOfUnit As New List(Of AUnit)(Humidity.Unit.BaseUnit.Grouping(Grouping))
+            For Each objUnit As AUnit In ListOfUnit
+                Combo.Items.Add(objUnit)
+            Next
+
+            If DefaultUnit IsNot Nothing AndAlso ListOfUnit.Contains(DefaultUnit) Then
+                Combo.SelectedItem = DefaultUnit
+            ElseIf ListOfUnit.Count > 0 Then
+                Combo.SelectedItem = ListOfUnit(0)
+            End If
+
+            AdjustDropDownWidth(Combo)
+        End Sub
+
         <Obsolete()>
         Public Sub FeedIsAbsoluteHumidityCombobox(ByVal Combo As System.Windows.Forms.ComboBox, Optional ByVal DefaultValue As Humidity.Unit = Nothing)
             ' Fill the combo with the absolute/relative choices
