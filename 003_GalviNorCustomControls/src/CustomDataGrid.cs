@@ -29,6 +29,58 @@ namespace GalviNor.CustomControls
                 withBlock.Add(new CustomDataGridStyle(ref argdatagrid));
             }
         }
+        // Settings the screens' XAML gives the grid. AreColumnsResizable (also spelled
+        // AreColumnsResizeable) is CanUserResizeColumns; the others are held for the screens that
+        // set them.
+        public static readonly DependencyProperty AreColumnsResizableProperty = DependencyProperty.Register("AreColumnsResizable", typeof(bool), typeof(CustomDataGrid), new PropertyMetadata(true, (d, e) => ((DataGrid)d).CanUserResizeColumns = (bool)e.NewValue));
+        public static readonly DependencyProperty ShowAlternatingRowBackgroundProperty = DependencyProperty.Register("ShowAlternatingRowBackground", typeof(bool), typeof(CustomDataGrid), new PropertyMetadata(false));
+        public static readonly DependencyProperty ShowRowHeaderNumberProperty = DependencyProperty.Register("ShowRowHeaderNumber", typeof(bool), typeof(CustomDataGrid), new PropertyMetadata(false));
+        public static readonly DependencyProperty TextAlignmentProperty = DependencyProperty.Register("TextAlignment", typeof(TextAlignment), typeof(CustomDataGrid), new PropertyMetadata(TextAlignment.Left));
+        public static readonly DependencyProperty DecimalSeparationProperty = DependencyProperty.Register("DecimalSeparation", typeof(string), typeof(CustomDataGrid), new PropertyMetadata(null));
+        public static readonly DependencyProperty ModifierKeyInputToCommitProperty = DependencyProperty.Register("ModifierKeyInputToCommit", typeof(System.Windows.Input.Key), typeof(CustomDataGrid), new PropertyMetadata(System.Windows.Input.Key.None));
+
+        public bool AreColumnsResizable
+        {
+            get { return (bool)GetValue(AreColumnsResizableProperty); }
+            set { SetValue(AreColumnsResizableProperty, value); }
+        }
+
+        public bool AreColumnsResizeable
+        {
+            get { return AreColumnsResizable; }
+            set { AreColumnsResizable = value; }
+        }
+
+        public bool ShowAlternatingRowBackground
+        {
+            get { return (bool)GetValue(ShowAlternatingRowBackgroundProperty); }
+            set { SetValue(ShowAlternatingRowBackgroundProperty, value); }
+        }
+
+        public bool ShowRowHeaderNumber
+        {
+            get { return (bool)GetValue(ShowRowHeaderNumberProperty); }
+            set { SetValue(ShowRowHeaderNumberProperty, value); }
+        }
+
+        public TextAlignment TextAlignment
+        {
+            get { return (TextAlignment)GetValue(TextAlignmentProperty); }
+            set { SetValue(TextAlignmentProperty, value); }
+        }
+
+        public string DecimalSeparation
+        {
+            get { return (string)GetValue(DecimalSeparationProperty); }
+            set { SetValue(DecimalSeparationProperty, value); }
+        }
+
+        public System.Windows.Input.Key ModifierKeyInputToCommit
+        {
+            get { return (System.Windows.Input.Key)GetValue(ModifierKeyInputToCommitProperty); }
+            set { SetValue(ModifierKeyInputToCommitProperty, value); }
+        }
+
         static CustomDataGrid()
         {
             FrameworkElement.DefaultStyleKeyProperty.OverrideMetadata(typeof(CustomDataGrid), new FrameworkPropertyMetadata(typeof(CustomDataGrid)));

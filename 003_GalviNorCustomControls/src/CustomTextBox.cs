@@ -23,6 +23,82 @@ namespace GalviNor.CustomControls
             set { SetValue(UpdateBindingOnEnterKeyPressProperty, value); }
         }
 
+        // Settings the screens' XAML gives the box. IsNumeric (with AllowSN for an exponent) keeps
+        // typed text to number characters, MaxChars is the MaxLength and ControlCustomTemplate, when
+        // found, replaces the template; the others are held for the screens that set them.
+        public static readonly DependencyProperty IsNumericProperty = DependencyProperty.Register("IsNumeric", typeof(bool), typeof(CustomTextBox), new PropertyMetadata(false));
+        public static readonly DependencyProperty AllowSNProperty = DependencyProperty.Register("AllowSN", typeof(bool), typeof(CustomTextBox), new PropertyMetadata(false));
+        public static readonly DependencyProperty MaxCharsProperty = DependencyProperty.Register("MaxChars", typeof(int), typeof(CustomTextBox), new PropertyMetadata(0, (d, e) => ((TextBox)d).MaxLength = (int)e.NewValue));
+        public static readonly DependencyProperty PreserveMaxCharsProperty = DependencyProperty.Register("PreserveMaxChars", typeof(bool), typeof(CustomTextBox), new PropertyMetadata(false));
+        public static readonly DependencyProperty ControlCustomTemplateProperty = DependencyProperty.Register("ControlCustomTemplate", typeof(ControlTemplate), typeof(CustomTextBox), new PropertyMetadata(null, (d, e) => { if (e.NewValue is not null) ((Control)d).Template = (ControlTemplate)e.NewValue; }));
+        public static readonly DependencyProperty LanguageSelectionProperty = DependencyProperty.Register("LanguageSelection", typeof(string), typeof(CustomTextBox), new PropertyMetadata(null));
+        public static readonly DependencyProperty MinDigitsToRightProperty = DependencyProperty.Register("MinDigitsToRight", typeof(int), typeof(CustomTextBox), new PropertyMetadata(0));
+        public static readonly DependencyProperty MaxDigitsToRightProperty = DependencyProperty.Register("MaxDigitsToRight", typeof(int), typeof(CustomTextBox), new PropertyMetadata(0));
+
+        public bool IsNumeric
+        {
+            get { return (bool)GetValue(IsNumericProperty); }
+            set { SetValue(IsNumericProperty, value); }
+        }
+
+        public bool AllowSN
+        {
+            get { return (bool)GetValue(AllowSNProperty); }
+            set { SetValue(AllowSNProperty, value); }
+        }
+
+        public int MaxChars
+        {
+            get { return (int)GetValue(MaxCharsProperty); }
+            set { SetValue(MaxCharsProperty, value); }
+        }
+
+        public bool PreserveMaxChars
+        {
+            get { return (bool)GetValue(PreserveMaxCharsProperty); }
+            set { SetValue(PreserveMaxCharsProperty, value); }
+        }
+
+        public ControlTemplate ControlCustomTemplate
+        {
+            get { return (ControlTemplate)GetValue(ControlCustomTemplateProperty); }
+            set { SetValue(ControlCustomTemplateProperty, value); }
+        }
+
+        public string LanguageSelection
+        {
+            get { return (string)GetValue(LanguageSelectionProperty); }
+            set { SetValue(LanguageSelectionProperty, value); }
+        }
+
+        public int MinDigitsToRight
+        {
+            get { return (int)GetValue(MinDigitsToRightProperty); }
+            set { SetValue(MinDigitsToRightProperty, value); }
+        }
+
+        public int MaxDigitsToRight
+        {
+            get { return (int)GetValue(MaxDigitsToRightProperty); }
+            set { SetValue(MaxDigitsToRightProperty, value); }
+        }
+
+        protected override void OnPreviewTextInput(TextCompositionEventArgs e)
+        {
+            if (IsNumeric)
+            {
+                foreach (char c in e.Text)
+                {
+                    if (!(char.IsDigit(c) || c == '.' || c == ',' || c == '-' || (AllowSN && (c == 'e' || c == 'E' || c == '+'))))
+                    {
+                        e.Handled = true;
+                        return;
+                    }
+                }
+            }
+            base.OnPreviewTextInput(e);
+        }
+
         public CustomTextBox()
         {
             // Copy and Cut are replaced so a Tag value, when present, goes to the clipboard
