@@ -212,9 +212,9 @@ Public Module CombustionUtil
 
     Public Function CombustionairCOToShortString(CombustionAirCO As CombustionAirCO) As String
         Select Case CombustionAirCO
-            Case Combustion.CombustionAirCO.COInFlueGasDry
+            Case GalviNor.Combustion.CombustionAirCO.COInFlueGasDry
                 Return Language.Language.GetString(1717)
-            Case Combustion.CombustionAirCO.COInFlueGasWet
+            Case GalviNor.Combustion.CombustionAirCO.COInFlueGasWet
                 Return Language.Language.GetString(1718)
             Case Else
                 Return Language.Language.GetString(1717)
@@ -226,7 +226,7 @@ Public Module CombustionUtil
     ''' Unmatched strings go to Enum.Parse, which throws for unknown names. So unlike
     ''' ParseExcessAirCalculation, this parser does not fall back silently.
     ''' </summary>
-    Public Function ParseCombustionAirCO(value As String) As Combustion.CombustionAirCO
+    Public Function ParseCombustionAirCO(value As String) As GalviNor.Combustion.CombustionAirCO
         Select Case value
             Case CombustionairCOtoString(CombustionAirCO.COInFlueGasDry), CombustionairCOToShortString(CombustionAirCO.COInFlueGasDry)
                 Return CombustionAirCO.COInFlueGasDry

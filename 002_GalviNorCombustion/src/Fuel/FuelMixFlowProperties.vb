@@ -58,7 +58,6 @@ Namespace Fuel
     ''' </summary>
     Public Sub New(fuelMix As IFuel, flow As AbstractVolumeFlow)
       '' Default Constructor
-      Me = Nothing
       If fuelMix Is Nothing Then
         Throw New ArgumentNullException("fuelmix")
       End If
@@ -70,7 +69,6 @@ Namespace Fuel
 
     Private Sub New(value As FuelMixFlowProperties)
       '' Copy Constructor
-      Me = Nothing
       Fuel = DirectCast(value.Fuel.Clone(), AFuel)
       Me.Flow = DirectCast(value.Flow.Clone(), AbstractVolumeFlow)
       Me.CO2 = DirectCast(value.CO2.Clone(), Co2Ratio)

@@ -35,7 +35,7 @@ Namespace Fuel
         ''' <summary>
         ''' The fuel is cloned, so later changes to the caller's fuel leave this mix unchanged.
         ''' </summary>
-        Public Sub New(ByVal fuelMix As Combustion.Fuel.IFuel, ByVal percentageMix As Decimal)
+        Public Sub New(ByVal fuelMix As IFuel, ByVal percentageMix As Decimal)
             MyClass.New()
             ' A Nothing fuel is rejected before any field is set.
             If fuelMix Is Nothing Then Throw New ArgumentNullException("fuelmix")

@@ -90,7 +90,6 @@ Namespace Fuel
 
     Public Sub New(ByVal carbon As Decimal, ByVal hydrogen As Decimal, ByVal oxygen As Decimal, ByVal sulphur As Decimal, ByVal nitrogen As Decimal, ByVal ash As Decimal, ByVal water As Decimal)
       ' Default Constructor
-      Me = Nothing
       Me.Carbon = carbon
       Me.Hydrogen = hydrogen
       Me.Oxygen = oxygen
@@ -102,7 +101,6 @@ Namespace Fuel
 
     Private Sub New(ByVal value As FuelProperties)
       '' copy constructor
-      Me = Nothing
       Carbon = value.Carbon
       Hydrogen = value.Hydrogen
       Oxygen = value.Oxygen

@@ -156,7 +156,7 @@ Namespace Fuel
         Public Overrides Function GetHashCode() As Integer
             Dim HashCode As Integer = MyBase.GetHashCode()
             ' XOR makes the hash independent of component order.
-            For Each Fuel In Me.MixList
+            For Each Fuel As FuelMixPercentProperties In Me.MixList
                 HashCode = HashCode Xor Fuel.GetHashCode()
             Next
             Return HashCode
@@ -168,7 +168,7 @@ Namespace Fuel
             ' Components at 60 (HHV 50) and 40 (HHV 40) give 0.6 × 50 + 0.4 × 40 = 46.
             Dim Percent As Decimal = Me._Fuels.CalculateTotalPercent()
             If Percent > 0 Then
-                For Each Fuel In Me._Fuels
+                For Each Fuel As FuelMixPercentProperties In Me._Fuels
                     ' One component without a valid value makes the whole blend invalid, and -1 is
                     ' returned.
                     If Not Units.Co2Ratio.IsValidNumber(Fuel.Fuel.CO2) Then Return New Units.Co2Ratio(CType(-1, [Decimal]), CalculateHHV(), Units.Co2Ratio.Co2RatioUnit.KilogramPerKilogram)
@@ -183,7 +183,7 @@ Namespace Fuel
             Dim Percent As Decimal = Me._Fuels.CalculateTotalPercent()
             ' An empty list or a zero total gives 0.
             If Percent > 0 Then
-                For Each Fuel In Me._Fuels
+                For Each Fuel As FuelMixPercentProperties In Me._Fuels
                     If Not CombustionUtil.IsValidNumber(Fuel.Fuel.HHV) Then Return New Units.LatentHeat(CType(-1, [Decimal]), Units.LatentHeat.Unit.MegaJoulePerKilogram)
                     HHV += Fuel.Fuel.HHV.Value(Units.LatentHeat.Unit.MegaJoulePerKilogram) * (Fuel.Percentage / Percent)
                 Next
@@ -195,7 +195,7 @@ Namespace Fuel
             If Me._Fuels Is Nothing Then Return New Units.LatentHeat(0, Units.LatentHeat.Unit.MegaJoulePerKilogram)
             Dim Percent As Decimal = Me._Fuels.CalculateTotalPercent()
             If Percent > 0 Then
-                For Each Fuel In Me._Fuels
+                For Each Fuel As FuelMixPercentProperties In Me._Fuels
                     If Not CombustionUtil.IsValidNumber(CType(Fuel.Fuel, IFuel).LHV) Then Return New Units.LatentHeat(CType(-1, [Decimal]), Units.LatentHeat.Unit.MegaJoulePerKilogram)
                     LHV += (CType(Fuel.Fuel, IFuel).LHV.Value(Units.LatentHeat.Unit.MegaJoulePerKilogram) * Fuel.Percentage) / Percent
                 Next
@@ -207,7 +207,7 @@ Namespace Fuel
             If Me._Fuels Is Nothing Then Return New Units.Density(Density, Units.Density.Unit.KiloPerCubicMeter)
             Dim Percent As Decimal = Me._Fuels.CalculateTotalPercent()
             If Percent > 0 Then
-                For Each Fuel In Me._Fuels
+                For Each Fuel As FuelMixPercentProperties In Me._Fuels
                     If Not CombustionUtil.IsValidNumber(Fuel.Fuel.Density) Then Return New Units.Density(CType(-1, [Decimal]), Units.Density.Unit.KiloPerCubicMeter)
                     Density += Fuel.Fuel.Density.Value(Units.Density.Unit.KiloPerCubicMeter) * (Fuel.Percentage / Percent)
                 Next
@@ -218,7 +218,7 @@ Namespace Fuel
             Dim Cost As Decimal = 0
             Dim Percent As Decimal = Me._Fuels.CalculateTotalPercent()
             If Percent > 0 Then
-                For Each Fuel In Me._Fuels
+                For Each Fuel As FuelMixPercentProperties In Me._Fuels
                     ' An invalid component cost yields EnergyCost.Null instead of a partial blend.
                     If Not Units.EnergyCost.IsValidNumber(Fuel.Fuel.Cost) Then Return Units.EnergyCost.Null
                     Cost += Fuel.Fuel.Cost.Value(Units.EnergyCost.EnergyUnit.DollarPerGigaJoule) * (Fuel.Percentage / Percent)

@@ -91,7 +91,7 @@ Namespace Boiler_Room
                         hlPrev = Units.UnitUtil.UnitMin({hlPrev, hlHXDuty})
                     End If
 
-                    objHXResults = HeatExchange.PinchI.Energy.CalculHeatExchanger(tHRTOut, _
+                    objHXResults = Combustion.CalculateAirHeater.CalculHeatExchanger(tHRTOut, _
                                                                           New Units.Temperature(100, Units.Temperature.Unit.Celsius), _
                                                                           hlHXDuty, _
                                                                           deltataPrev, _
@@ -248,7 +248,7 @@ Namespace Boiler_Room
                     End If
                     ' The hot target is 0 °C, so only the 2.5 °C approach and the cold-side duty
                     ' limit how far the liquid is cooled.
-                    objHXResults = HeatExchange.PinchI.Energy.CalculHeatExchanger(tHRTOut, _
+                    objHXResults = Combustion.CalculateAirHeater.CalculHeatExchanger(tHRTOut, _
                                                                                  New Units.Temperature(0, Units.Temperature.Unit.Celsius), _
                                                                                  hlHXDuty, _
                                                                                  New Units.DeltaTemperature(2.5D, Units.DeltaTemperature.Unit.Celsius), _
@@ -410,7 +410,7 @@ Namespace Boiler_Room
                         End If
 
                         If MaxTemperature Then
-                            objCondenserHEResult = HeatExchange.PinchI.Energy.CalculHeatExchanger(tDef, _
+                            objCondenserHEResult = Combustion.CalculateAirHeater.CalculHeatExchanger(tDef, _
                                                                                              TOut, _
                                                                                              hl, _
                                                                                              New Units.DeltaTemperature(2.5D, Units.DeltaTemperature.Unit.Celsius), _
@@ -422,7 +422,7 @@ Namespace Boiler_Room
                             ' In the normal case the hot supply is one degree above TOut, so the
                             ' hot stream spans exactly 1 °C. For example, a TOut of 100 gives a
                             ' supply of 101 °C.
-                            objCondenserHEResult = HeatExchange.PinchI.Energy.CalculHeatExchanger(New Units.Temperature(TOut.Value(Units.Temperature.Unit.Celsius) + 1, Units.Temperature.Unit.Celsius), _
+                            objCondenserHEResult = Combustion.CalculateAirHeater.CalculHeatExchanger(New Units.Temperature(TOut.Value(Units.Temperature.Unit.Celsius) + 1, Units.Temperature.Unit.Celsius), _
                                                                                              TOut, _
                                                                                              hl, _
                                                                                              New Units.DeltaTemperature(2.5D, Units.DeltaTemperature.Unit.Celsius), _

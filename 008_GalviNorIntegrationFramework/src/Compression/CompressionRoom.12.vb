@@ -159,7 +159,7 @@ Namespace Compression
 
                 ' The temperature difference is split evenly between the two ends. A deltaTHX of
                 ' 10 °C gives a 5 °C approach on each side.
-                hxResults = HeatExchange.PinchI.Energy.CalculHeatExchanger(New Temperature(Results.InitialCoolingWaterTemperatureWithHR), _
+                hxResults = CalculateAirHeater.CalculHeatExchanger(New Temperature(Results.InitialCoolingWaterTemperatureWithHR), _
                                                                            New Temperature(Results.FinalCoolingWaterTemperatureWithHR), _
                                                                            New HeatLoad(Results.EnergyAvailable), _
                                                                            New DeltaTemperature(deltaTHX / 2, DeltaTemperature.Unit.Celsius), _
@@ -199,7 +199,7 @@ Namespace Compression
                     ' instead of this exchanger's outlet, so TMax is the highest cold-side
                     ' temperature reachable.
                     heatLoad = New HeatLoad(stream.FlowRate, stream.Substance.Cp, stream.FinalTemperature, tempIn)
-                    hxResults = HeatExchange.PinchI.Energy.CalculHeatExchanger(New Temperature(Results.InitialCoolingWaterTemperatureWithHR), _
+                    hxResults = CalculateAirHeater.CalculHeatExchanger(New Temperature(Results.InitialCoolingWaterTemperatureWithHR), _
                                                                                New Temperature(weightedTemp / totalFlow, Temperature.Unit.Celsius), _
                                                                                New HeatLoad(Results.EnergyAvailable), _
                                                                                New DeltaTemperature(deltaTHX / 2, DeltaTemperature.Unit.Celsius), _

@@ -223,7 +223,7 @@ Namespace ThermalEquipment
                 End If
 
                 'Can we exchange more heat, compared to the available power of the exchanger ?
-                CalculatedCHX = HeatExchange.PinchI.Energy.CalculHeatExchanger(ReturnValue.Temperature,
+                CalculatedCHX = CalculateAirHeater.CalculHeatExchanger(ReturnValue.Temperature,
                                                                              DewPoint,
                                                                              StreamPower,
                                                                              New Units.DeltaTemperature(10, Units.DeltaTemperature.Unit.Celsius),
@@ -260,7 +260,7 @@ Namespace ThermalEquipment
                     ' Despite the name this is a heat load: the drop in saturated enthalpy from
                     ' the dew point to 10 degrees above the outlet floor, times dry flow.
                     Dim DewPointTemperatureAfterCooling As New Units.HeatLoad((AirSteam.EnthalpyRelativeHumidity(DewPoint.Value(Units.Temperature.Unit.Celsius), 1) - AirSteam.EnthalpyRelativeHumidity(FluegasOutputTemperature.Value(Units.Temperature.Unit.Celsius) + 10, 1)) * ReturnValue.Flow1.Value(Units.MassFlow.Unit.KiloPerSecond), Units.HeatLoad.Unit.KiloWatt)
-                    Dim ExchangerResultAtSatPoint As Combustion.HeatExchangerCalculationResults = HeatExchange.PinchI.Energy.CalculHeatExchanger(DewPoint, New Units.Temperature(FluegasOutputTemperature.Value(Units.Temperature.Unit.Celsius) + 10, Units.Temperature.Unit.Celsius), DewPointTemperatureAfterCooling, New Units.DeltaTemperature(0, Units.DeltaTemperature.Unit.Celsius), ExchangerCTin, StreamTemperatureMaxOUt, ExchangerPower, New Units.DeltaTemperature(0, Units.DeltaTemperature.Unit.Celsius))
+                    Dim ExchangerResultAtSatPoint As Combustion.HeatExchangerCalculationResults = CalculateAirHeater.CalculHeatExchanger(DewPoint, New Units.Temperature(FluegasOutputTemperature.Value(Units.Temperature.Unit.Celsius) + 10, Units.Temperature.Unit.Celsius), DewPointTemperatureAfterCooling, New Units.DeltaTemperature(0, Units.DeltaTemperature.Unit.Celsius), ExchangerCTin, StreamTemperatureMaxOUt, ExchangerPower, New Units.DeltaTemperature(0, Units.DeltaTemperature.Unit.Celsius))
                     ' The cold-side maximum is the cold target reached over the saturated stage
                     ' plus the temperature rise found in the first exchanger calculation.
                     Economizer.StreamMaxTemperature = New Units.Temperature(ExchangerResultAtSatPoint.CalculatedTargetTemperatureColdStream + TemperatureDifferential, Units.Temperature.Unit.Celsius)

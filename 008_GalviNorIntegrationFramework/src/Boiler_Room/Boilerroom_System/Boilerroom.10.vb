@@ -110,7 +110,7 @@ Partial Public Class Boilerroom
 
                 'Dry Economizer part
                 'calculate the heat exchange required adding a 5 degree Celsius supplemental delta
-                HeatExchange = PinchI.Energy.CalculHeatExchanger(FlueGasProperty.GasTemperature, _
+                HeatExchange = CalculateAirHeater.CalculHeatExchanger(FlueGasProperty.GasTemperature, _
                                                                     FluegasDewPoint, _
                                                                     HeatGained, _
                                                                     New DeltaTemperature(5, DeltaTemperature.Unit.Celsius), _
@@ -139,7 +139,7 @@ Partial Public Class Boilerroom
                 HeatReycploedFromExchanger = New HeatLoad(heatEx.ColdSide.FlowRate, ProcessStream.Substance.Cp, ValidTargetTemperatureProcessStream, NewTTMGS)
 
                 'dry part of the Economizer
-                HeatExchange = PinchI.Energy.CalculHeatExchanger(FlueGasProperty.GasTemperature, FluegasDewPoint, HeatGained, New DeltaTemperature(5, DeltaTemperature.Unit.Celsius), NewTTMGS, ValidTargetTemperatureProcessStream, HeatReycploedFromExchanger, New DeltaTemperature(5, DeltaTemperature.Unit.Celsius))
+                HeatExchange = CalculateAirHeater.CalculHeatExchanger(FlueGasProperty.GasTemperature, FluegasDewPoint, HeatGained, New DeltaTemperature(5, DeltaTemperature.Unit.Celsius), NewTTMGS, ValidTargetTemperatureProcessStream, HeatReycploedFromExchanger, New DeltaTemperature(5, DeltaTemperature.Unit.Celsius))
 
                 ' Heat the condensing part must give the stream between its inlet and the handover
                 ' point.
@@ -153,7 +153,7 @@ Partial Public Class Boilerroom
                 Dim HeatNeededForHx As New HeatLoad((AirProp.EnthalpyRelativeHumidity(FluegasDewPoint.Value(Temperature.Unit.Celsius), 1) - AirProp.EnthalpyRelativeHumidity(CapHexEquivalentOutToAchieveHeatedCoilIn.Value(Temperature.Unit.Celsius), 1)) * FlueGasProperty.DryGasFlow.Value(MassFlow.Unit.KiloPerSecond), HeatLoad.Unit.KiloWatt)
 
                 'Capped heat transfer
-                HeatExchangeCapped = PinchI.Energy.CalculHeatExchanger(FluegasDewPoint, CapHexEquivalentOutToAchieveHeatedCoilIn, HeatNeededForHx, _
+                HeatExchangeCapped = CalculateAirHeater.CalculHeatExchanger(FluegasDewPoint, CapHexEquivalentOutToAchieveHeatedCoilIn, HeatNeededForHx, _
                                                   New DeltaTemperature(5, DeltaTemperature.Unit.Celsius), _
                                                   ProcessStreamHeatingMaxInTemperature, NewTTMGS, HeatNeeded, _
                                                   New DeltaTemperature(5, DeltaTemperature.Unit.Celsius))
@@ -179,7 +179,7 @@ Partial Public Class Boilerroom
                         CapHexEquivalentOutToAchieveHeatedCoilIn = New Temperature(HeatExchangeCapped.CalculatedTargetTemperatureHotStream, Temperature.Unit.Celsius)
                         HeatNeededForHx = New HeatLoad((AirProp.EnthalpyRelativeHumidity(FluegasDewPoint.Value(Temperature.Unit.Celsius), 1) - AirProp.EnthalpyRelativeHumidity(CapHexEquivalentOutToAchieveHeatedCoilIn.Value(Temperature.Unit.Celsius), 1)) * FlueGasProperty.DryGasFlow.Value(MassFlow.Unit.KiloPerSecond), HeatLoad.Unit.KiloWatt)
 
-                        HeatExchangeCapped = PinchI.Energy.CalculHeatExchanger(FluegasDewPoint, CapHexEquivalentOutToAchieveHeatedCoilIn, HeatNeededForHx,
+                        HeatExchangeCapped = CalculateAirHeater.CalculHeatExchanger(FluegasDewPoint, CapHexEquivalentOutToAchieveHeatedCoilIn, HeatNeededForHx,
                                                               New DeltaTemperature(5, DeltaTemperature.Unit.Celsius),
                                                               ProcessStreamHeatingMaxInTemperature, NewTTMGS, HeatNeeded,
                                                               New DeltaTemperature(5, DeltaTemperature.Unit.Celsius))

@@ -323,7 +323,7 @@ Namespace Boiler_Room.Boilerroom_System
                         ' to final temperature, times the dry gas flow. Example: a ratio of 18 kg
                         ' dry gas per kg fuel at 0.1 kg/s fuel gives 1.8 kg/s.
                         StdEconEnergyExchanged = New HeatLoad(((AirProp.EnthalpyAbsoluteHumidity(Boiler.Combustion.FlueGasTemperatureBeforeFeedwaterEconomizer.Value(Temperature.Unit.Celsius), Boiler.Combustion.AbsoluteHumidityFluegas()) - AirProp.EnthalpyAbsoluteHumidity(Boiler.Combustion.FlueGasFinalTemperature.Value(Temperature.Unit.Celsius), Boiler.Combustion.AbsoluteHumidityFluegas())) * EquivDryFlow), HeatLoad.Unit.KiloWatt)
-                        HeatExchangerCalculationResults = HeatExchange.PinchI.Energy.CalculHeatExchanger(Boiler.Combustion.FlueGasTemperatureBeforeFeedwaterEconomizer, Boiler.Combustion.FlueGasFinalTemperature, StdEconEnergyExchanged, New DeltaTemperature(10, DeltaTemperature.Unit.Celsius), BFWTemp, Boiler.MaxBFWTemperature, selHeatLoad, New DeltaTemperature(5, DeltaTemperature.Unit.Celsius))
+                        HeatExchangerCalculationResults = CalculateAirHeater.CalculHeatExchanger(Boiler.Combustion.FlueGasTemperatureBeforeFeedwaterEconomizer, Boiler.Combustion.FlueGasFinalTemperature, StdEconEnergyExchanged, New DeltaTemperature(10, DeltaTemperature.Unit.Celsius), BFWTemp, Boiler.MaxBFWTemperature, selHeatLoad, New DeltaTemperature(5, DeltaTemperature.Unit.Celsius))
                         mdblEnergyExchangedInStdEcono = HeatExchangerCalculationResults.EnergyExchanged
                         mboolCalcul = True
                     Else

@@ -1,12 +1,11 @@
 Imports GalviNor.Units
 
-Namespace HeatExchange.PinchI
     ''' <summary>
     ''' Public structure to calcule LMTD for PinchI
     ''' </summary>
     ''' <remarks></remarks>
     <CLSCompliant(True)>
-    Public Structure CalculHeatExchangerResult
+    Public Structure HeatExchangerCalculationResults
 
         ''' <summary>
         ''' Mean logarithmic temperature difference in PinchI procedure 
@@ -48,7 +47,7 @@ Namespace HeatExchange.PinchI
         ''' The complexe value for calcule if tick off is posible or not.
         ''' </summary>
         ''' <remarks></remarks>
-        Public PotentialTickOff As enumTickOff
+        Public PotentialTickOff As TickOff
 
         ''' <summary>
         ''' Structure for calculating the logarithmic mean temperature difference for Pinch analysis
@@ -66,4 +65,3 @@ Namespace HeatExchange.PinchI
             EnergyExchanged = New HeatLoad(Temperature, HeatLoad.Unit.KiloWatt)
         End Sub
     End Structure
-End Namespace
