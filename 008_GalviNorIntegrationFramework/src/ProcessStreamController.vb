@@ -11,7 +11,7 @@ Imports GalviNor.Util
 
 <Serializable()> _
 Public Class ProcessStreamController
-	Implements IControllerStream, IDisposable
+	Implements IControllerStream, IDisposable, BaseFramework.IFormModule
 
     Event FormFocused(ByVal SelectedForm As IForm) Implements IControllerStream.FormFocused
 
@@ -308,7 +308,7 @@ Public Class ProcessStreamController
     ''' <param name="ErrorStack">ErrorStack that contain all the error found for the current object</param>
     ''' <returns>ErrorStack that contain all the error found for the current object</returns>
     ''' <remarks></remarks>
-    Public Function ValidateAll(Optional ByVal ErrorStack As Stack(Of ValidationItem) = Nothing) As Stack(Of ValidationItem) Implements BaseFramework.IValidateEquipment.ValidateAll
+    Public Function ValidateAll(Optional ByVal ErrorStack As Stack(Of ValidationItem) = Nothing) As Stack(Of ValidationItem)
         ' Only the call that creates the stack writes it to the main log. A caller that passes its
         ' own stack collects these errors without a second log entry.
         Dim MainStack As Boolean = False
@@ -351,7 +351,7 @@ Public Class ProcessStreamController
     End Function
 
     Public Function GenerateModuleToolBar(ByVal DisplayName As Boolean, ByVal DisplaySeparator As Boolean, Optional ByRef CurrentToolBar As CustomControl.Divelements.SandBar.ToolBar = Nothing) As CustomControl.Divelements.SandBar.ToolBar Implements BaseFramework.IFormModule.GenerateModuleToolBar
-        Return New TD.SandBar.ToolBar
+        Return New BaseFramework.CustomControl.Divelements.SandBar.ToolBar
     End Function
 
     Public Sub UpdateStream(ByVal NewName As String, ByVal Stream As ProcessStream, ByVal IsProposed As Boolean) Implements Controller.IControllerStream.UpdateStream

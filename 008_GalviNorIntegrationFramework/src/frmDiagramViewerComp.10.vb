@@ -287,13 +287,13 @@ Partial Class frmDiagramViewerComp
     End Sub
 
 #Region "IMultiLanguage"
-    Public Sub RefreshResults() Implements BaseFramework.View.IMultiLangualForm.RefreshResults
+    Public Sub RefreshResults()
         ' Result refresh is delegated to the inner compressor form.
         mobjFormCompressor.RefreshResults()
     End Sub
 #End Region
 
-    Public Overloads Sub ChangeRender(ByVal Theme As Util.Form.ColorThemeType) Implements BaseFramework.View.IForm.ChangeRender
+    Public Overloads Sub ChangeRender(ByVal Theme As Util.Form.ColorThemeType)
 
         Me.BackColor = Util.Form.ColorTheme.WindowColor(Theme)
         Me.ForeColor = Util.Form.ColorTheme.ForeColor(Theme)

@@ -182,7 +182,7 @@ Partial Public Class frmDiagramViewerComp
     ''' equipment, before the controls are disabled.
     ''' </summary>
     Public Sub InitializeControls() _
-    Implements IForm.InitializeControls
+
 
         Dim t As String = ""
 

@@ -305,7 +305,7 @@ Partial Public Class frmDiagramViewerComp
     ''' Locks or unlocks the compressor inputs with the flag held True throughout. The cooler stage,
     ''' cooling type and cooling system combos are not touched, so they keep their state.
     ''' </summary>
-    Sub SetControlsEnableStatus(IsEnabled As Boolean) Implements IForm.SetControlsEnableStatus
+    Sub SetControlsEnableStatus(IsEnabled As Boolean)
         mboolIsDisplayingInBase = True
         cboBaseCompressorType.Enabled = IsEnabled
         cboBaseNbStages.Enabled = IsEnabled

@@ -205,7 +205,7 @@ Partial Public Class frmDiagramViewerComp
     ''' Every label and panel header is re-read from ResourcesUtil, so calling this again after a
     ''' language change relabels the whole form.
     ''' </summary>
-    Public Sub UpdateFormLabels()
+    Public Sub UpdateFormLabels() Implements BaseFramework.View.IMultiLangualForm.UpdateFormLabels
         LabelProposedBasedOnBaseCase.Text = ResourcesUtil.GetString(STR_SAME_GAS_NETWORK)
         LabelUnregulatedGasUsage.Text = ResourcesUtil.GetString(STR_UNREGULATED_GAS_USAGE)
         LabelRegulatedGasUsageReduction.Text = ResourcesUtil.GetString(STR_REGULATED_GAS_REDUCTION)

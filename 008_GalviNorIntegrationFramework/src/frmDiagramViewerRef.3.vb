@@ -27,7 +27,7 @@ Partial Public Class frmDiagramViewerRef
     ''' proposed values when showBase is False, then the diagram image and its labels, then labels,
     ''' help and colours.
     ''' </summary>
-    Public Sub RefreshForm() Implements View.IForm.RefreshForm
+    Public Sub RefreshForm() Implements View.IForm.RefreshForm, BaseFramework.View.IForm.RefreshForm
         ' A refresh during a rename is skipped entirely, so no values, diagram or labels are
         ' updated.
         If mboolIsRenaming Then

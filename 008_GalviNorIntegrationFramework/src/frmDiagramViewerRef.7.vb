@@ -157,7 +157,7 @@ Partial Public Class frmDiagramViewerRef
     ''' Sets the form's own colours first, then themes the equipment bar and the four collapsible
     ''' panels.
     ''' </summary>
-    Public Sub ChangeRender(ByVal Theme As GalviNor.Util.Form.ColorThemeType) Implements IForm.ChangeRender
+    Public Sub ChangeRender(ByVal Theme As GalviNor.Util.Form.ColorThemeType)
         Me.BackColor = GalviNor.Util.Form.ColorTheme.WindowColor(Theme)
         Me.ForeColor = GalviNor.Util.Form.ColorTheme.ForeColor(Theme)
         ColorTheme.ApplyThemeTo(UcEquipmentBar1, Theme)

@@ -60,15 +60,6 @@ Namespace BaseFramework
     End Interface
 
     ''' <summary>
-    ''' A form that checks what is typed in it, for each case and for both.
-    ''' </summary>
-    Public Interface IValidateForm
-        Function ValidateBase(Optional ByVal ValidationItems As Stack(Of ValidationItem) = Nothing) As Stack(Of ValidationItem)
-        Function ValidateProposed(Optional ByVal ValidationItems As Stack(Of ValidationItem) = Nothing) As Stack(Of ValidationItem)
-        Function ValidateForm(Optional ByVal ValidationItems As Stack(Of ValidationItem) = Nothing) As Stack(Of ValidationItem)
-    End Interface
-
-    ''' <summary>
     ''' The units an equipment form shows for each of its fields.
     ''' </summary>
     Public Interface IUnitManager

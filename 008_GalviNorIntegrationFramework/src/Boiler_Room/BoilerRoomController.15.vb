@@ -278,7 +278,7 @@ Namespace Boiler_Room
             If Not CurrentToolBar Is Nothing Then
                 NewToolBar = CurrentToolBar
             Else
-                NewToolBar = New TD.SandBar.ToolBar
+                NewToolBar = New BaseFramework.CustomControl.Divelements.SandBar.ToolBar
             End If
             ' Clearing first prevents a rebuild from duplicating buttons on a reused toolbar.
             NewToolBar.Items.Clear()

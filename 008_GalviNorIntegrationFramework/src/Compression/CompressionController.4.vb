@@ -219,7 +219,7 @@ Partial Public Class CompressionController
         If CurrentToolBar IsNot Nothing Then
             ControllerToolBar = CurrentToolBar
         Else
-            ControllerToolBar = New TD.SandBar.ToolBar
+            ControllerToolBar = New BaseFramework.CustomControl.Divelements.SandBar.ToolBar
         End If
 
         ControllerToolBar.Items.Clear()

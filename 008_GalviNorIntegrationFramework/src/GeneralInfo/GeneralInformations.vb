@@ -587,7 +587,7 @@ Namespace GeneralInfo
                 currentModuleToolBar = CurrentToolBar
             Else
 
-                currentModuleToolBar = New TD.SandBar.ToolBar
+                currentModuleToolBar = New BaseFramework.CustomControl.Divelements.SandBar.ToolBar
             End If
 
 

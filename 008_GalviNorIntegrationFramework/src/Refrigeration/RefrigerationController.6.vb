@@ -34,7 +34,7 @@ Namespace Refrigeration
             If CurrentToolBar IsNot Nothing Then
                 NewToolBar = CurrentToolBar
             Else
-                NewToolBar = New TD.SandBar.ToolBar
+                NewToolBar = New BaseFramework.CustomControl.Divelements.SandBar.ToolBar
             End If
 
             ' Clearing removes any earlier buttons, so calling this again does not add a second

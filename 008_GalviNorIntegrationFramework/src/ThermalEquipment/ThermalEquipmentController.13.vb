@@ -282,7 +282,7 @@ Namespace ThermalEquipment
             If CurrentToolBar IsNot Nothing Then
                 lsbrToolBar = CurrentToolBar
             Else
-                lsbrToolBar = New TD.SandBar.ToolBar
+                lsbrToolBar = New BaseFramework.CustomControl.Divelements.SandBar.ToolBar
             End If
 
 

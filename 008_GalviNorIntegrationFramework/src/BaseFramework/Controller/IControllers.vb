@@ -128,3 +128,35 @@ Namespace BaseFramework.Controller
     End Interface
 
 End Namespace
+
+Namespace BaseFramework.Controller
+
+    ''' <summary>
+    ''' The controller of the process streams of the base and proposed cases.
+    ''' </summary>
+    Public Interface IControllerStream
+        Inherits IDisposable
+        Event ArborescenceChanged()
+        Event FormFocused(ByVal SelectedForm As View.IForm)
+        Event NewEquipmentCreated(ByVal Name As String, ByVal Equipment As BaseEquipment, ByVal CurrentForm As View.IForm, ByVal KeepInitalValue As Boolean)
+        Property BaseStreams() As HeatExchange.Stream.ProcessStreams
+        Property ProposedStreams() As HeatExchange.Stream.ProcessStreams
+        Property NewDivisionIndex() As Integer
+        Function ContainEquipment(ByVal Name As String) As Boolean
+        Sub Delete(ByVal frmName As String)
+        Sub Delete(ByVal Name As String, ByVal IsProposed As Boolean)
+        Sub FormFocus(ByVal myFrm As View.IForm)
+        Function GenerateExistOnlyInBaseList() As List(Of Form)
+        Function GenerateExistOnlyInProposedList() As List(Of Form)
+        Function GetEquipment(ByVal Name As String, ByVal IsProposed As Boolean) As BaseEquipment
+        Sub InitializedControllerEventHandlers()
+        Function IsContainForm(ByVal frmName As String) As Boolean
+        Function IsValidName(ByVal Name As String, ByVal isProposed As Boolean) As Boolean
+        Sub RemoveControllerEventHandlers()
+        Sub Rename(ByVal frmName As String)
+        Sub Rename(ByVal OldName As String, ByVal NewName As String, ByVal IsProposed As Boolean)
+        Sub ShowHeatRecoveryEquipment(ByVal EquipmentName As String)
+        Sub UpdateStream(ByVal NewName As String, ByVal Stream As HeatExchange.Stream.ProcessStream, ByVal IsProposed As Boolean)
+    End Interface
+
+End Namespace

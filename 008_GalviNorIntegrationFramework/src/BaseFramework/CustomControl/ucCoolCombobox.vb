@@ -65,7 +65,7 @@ Public Class ucCoolCombobox
         End Get
     End Property
     Private menumColorTheme As ColorThemeType
-    Public Property ColorTheme() As ColorThemeType Implements IRenderControl.ColorTheme
+    Public Property ColorTheme() As ColorThemeType
         Get
             Return Me.menumColorTheme
         End Get
@@ -131,7 +131,7 @@ Category("Appearance")> Public Property TextAlign As System.Drawing.ContentAlign
 
         Me.Button1.ForeColor = Me.ForeColor
     End Sub
-    Public Sub ChangeRender(ByVal Theme As ColorThemeType)
+    Public Sub ChangeRender(ByVal Theme As ColorThemeType) Implements IRenderControl.ChangeRender
         Me.Button1.BackColor = GalviNor.Util.Form.ColorTheme.Heading2_BackColor2(Theme)
         Me.Button1.InnerBorderColor = GalviNor.Util.Form.ColorTheme.Heading2_BorderColor(Theme)
         Me.Button1.OuterBorderColor = Drawing.Color.Transparent

@@ -14,6 +14,7 @@ Namespace BaseFramework.View
     ''' A form whose texts follow the language chosen.
     ''' </summary>
     Public Interface IMultiLangualForm
+        Inherits IForm
         Sub UpdateFormLabels()
     End Interface
 

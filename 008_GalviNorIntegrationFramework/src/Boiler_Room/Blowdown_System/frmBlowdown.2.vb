@@ -177,7 +177,7 @@ Partial Public Class frmBlowdown
         End Set
     End Property
 
-    ReadOnly Property IsPrintable As Boolean Implements BaseFramework.View.IForm.IsPrintable
+    ReadOnly Property IsPrintable As Boolean
         Get
             Return mboolIsPrintable
         End Get
@@ -229,7 +229,7 @@ Partial Public Class frmBlowdown
 #End Region
 #Region "Load Values and references"
 
-    Public Sub ReloadObject(ByVal IsProposed As Boolean) Implements IBoilerForm.ReloadObject
+    Public Sub ReloadObject(ByVal IsProposed As Boolean) Implements Boiler_Room.Boilerroom_System.IBoilerForm.ReloadObject
         If (Not IsProposed) Then
             'Load Base
             mobjBaseBlowdown = mobjController.Project.BaseBoilerroom.Blowdowns(mintBaseBoilerRoomIndex)
@@ -242,19 +242,19 @@ Partial Public Class frmBlowdown
     End Sub
 #End Region
 
-    Public Sub PrintReport() Implements BaseFramework.View.IForm.PrintReport
+    Public Sub PrintReport() Implements BaseFramework.View.IReportBuilderForm.PrintReport
         ' The report is keyed by the form's Name, so Name must match what the controller expects.
         mobjController.PrintEquipmentReport(Me.Name)
     End Sub
 
-    Public Sub ShowPdfReport() Implements BaseFramework.View.IForm.ShowPdfReport
+    Public Sub ShowPdfReport() Implements BaseFramework.View.IReportBuilderForm.ShowPdfReport
         mobjController.ShowEquipmentPdfReport(Me.Name)
     End Sub
 
 #Region "Update Information To Form"
 
 
-    Public Sub RefreshForm() Implements IBoilerForm.RefreshForm
+    Public Sub RefreshForm() Implements IBoilerForm.RefreshForm, BaseFramework.View.IForm.RefreshForm
         ' Nothing is refreshed while the tab is hidden, so values may be stale until the next call
         ' with the tab visible.
         If mobjController.IsTabbedDocumentVisible(Me.Name) Then

@@ -217,7 +217,7 @@ Partial Public Class frmBoiler
     ''' <summary>
     ''' Prints the form UI.
     ''' </summary>
-    Public Sub PrintReport() Implements BaseFramework.View.IHelpForm.PrintReport
+    Public Sub PrintReport() Implements BaseFramework.View.IReportBuilderForm.PrintReport
         ' The report is picked by the form's Name, so renaming the form changes which equipment
         ' report is printed.
         Me.mobjController.PrintEquipmentReport(Me.Name)
@@ -226,7 +226,7 @@ Partial Public Class frmBoiler
     ''' <summary>
     ''' Shows a PDF report of the form UI.
     ''' </summary>
-    Public Sub ShowPdfReport() Implements BaseFramework.View.IHelpForm.ShowPdfReport
+    Public Sub ShowPdfReport() Implements BaseFramework.View.IReportBuilderForm.ShowPdfReport
         ' The PDF report is picked by the form's Name in the same way as the printed report.
         Me.mobjController.ShowEquipmentPdfReport(Me.Name)
     End Sub

@@ -147,7 +147,7 @@ Partial Public Class frmDeaerator
         End Set
     End Property
 
-    Public ReadOnly Property IsPrintable As Boolean Implements IBoilerForm(Of Deaerator).IsPrintable, IMultiLangualForm.IsPrintable
+    Public ReadOnly Property IsPrintable As Boolean Implements IBoilerForm(Of Deaerator).IsPrintable
         Get
             Return mboolIsPrintable
         End Get
@@ -276,7 +276,7 @@ Partial Public Class frmDeaerator
 
 #Region "Methods"
 
-    Public Sub RefreshForm() Implements IBoilerForm(Of Deaerator).RefreshForm
+    Public Sub RefreshForm() Implements IBoilerForm(Of Deaerator).RefreshForm, BaseFramework.View.IForm.RefreshForm
         ' Validation and both refreshes run without recalculating, and the results are computed
         ' once at the end.
         mboolRefreshCalculations = False

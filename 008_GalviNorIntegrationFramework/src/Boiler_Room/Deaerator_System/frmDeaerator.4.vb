@@ -389,7 +389,7 @@ Partial Public Class frmDeaerator
             End While
         End If
     End Sub
-    Public Function ValidateForm(Optional ByVal ValidationItems As Stack(Of ValidationItem) = Nothing) As Stack(Of ValidationItem) Implements IForm.ValidateForm
+    Public Function ValidateForm(Optional ByVal ValidationItems As Stack(Of ValidationItem) = Nothing) As Stack(Of ValidationItem) Implements Boiler_Room.Boilerroom_System.IBoilerForm.ValidateForm
         If ValidationItems Is Nothing Then ValidationItems = New Stack(Of ValidationItem)
 
         ' Base is validated before proposed, and both add to the same stack, so proposed items end
@@ -404,7 +404,7 @@ Partial Public Class frmDeaerator
     ''' Validates the Deaerator with the supplied properties. Usually called when the form is about to close.
     ''' </summary>
     ''' <remarks></remarks>
-    Public Function ValidateBase(Optional ByVal ValidationItems As Stack(Of ValidationItem) = Nothing) As Stack(Of ValidationItem) Implements IBoilerForm.ValidateBase
+    Public Function ValidateBase(Optional ByVal ValidationItems As Stack(Of ValidationItem) = Nothing) As Stack(Of ValidationItem) Implements Boiler_Room.Boilerroom_System.IBoilerForm.ValidateBase
         If ValidationItems Is Nothing Then ValidationItems = New Stack(Of ValidationItem)
         ' With no base deaerator the stack is returned unchanged, and no ValidationError event is
         ' raised.
@@ -419,7 +419,7 @@ Partial Public Class frmDeaerator
         Return ValidationItems
     End Function
 
-    Public Function ValidateProposed(Optional ByVal ValidationItems As Stack(Of ValidationItem) = Nothing) As Stack(Of ValidationItem) Implements IBoilerForm.ValidateProposed
+    Public Function ValidateProposed(Optional ByVal ValidationItems As Stack(Of ValidationItem) = Nothing) As Stack(Of ValidationItem) Implements Boiler_Room.Boilerroom_System.IBoilerForm.ValidateProposed
         If ValidationItems Is Nothing Then ValidationItems = New Stack(Of ValidationItem)
         ' With no proposed deaerator the stack is returned unchanged, and no ValidationError event
         ' is raised.

@@ -191,11 +191,11 @@ Partial Public Class frmDeaerator
         util.Form.ColorTheme.RefreshControlBackColor(Me, Theme)
     End Sub
 
-    Sub PrintReport() Implements IForm.PrintReport
+    Sub PrintReport() Implements BaseFramework.View.IReportBuilderForm.PrintReport
         ' MyBase.Name is the form's name, the same value Rename and Delete pass.
         mobjController.PrintEquipmentReport(MyBase.Name)
     End Sub
-    Sub ShowPdfReport() Implements IForm.ShowPdfReport
+    Sub ShowPdfReport() Implements BaseFramework.View.IReportBuilderForm.ShowPdfReport
         mobjController.ShowEquipmentPdfReport(MyBase.Name)
     End Sub
 #End Region

@@ -98,7 +98,7 @@ Partial Public Class frmDiagramViewer
     ''' Labels and help texts are set before the data is refreshed, so that text is in the current
     ''' language when values and results are filled in.
     ''' </summary>
-    Public Sub RefreshForm()
+    Public Sub RefreshForm() Implements BaseFramework.View.IForm.RefreshForm
         Call UpdateFormLabels()
         Call UpdateHelpInfo()
         Call RefreshBase()

@@ -152,7 +152,7 @@ Partial Public Class frmEconomizer
         End Set
     End Property
 
-    Public ReadOnly Property IsPrintable As Boolean Implements Framework.BaseFramework.View.IForm.IsPrintable
+    Public ReadOnly Property IsPrintable As Boolean
         Get
             Return mboolIsPrintable
         End Get
@@ -234,7 +234,7 @@ Partial Public Class frmEconomizer
 
 #Region "Refresh"
 
-    Public Sub RefreshForm()
+    Public Sub RefreshForm() Implements BaseFramework.View.IForm.RefreshForm
 
         ' When the document tab is hidden, nothing is refreshed, calculated or validated.
         If Not mobjController.IsTabbedDocumentVisible(Me.Name) Then Return

@@ -164,7 +164,7 @@ Partial Public Class frmFlashCondenser
 #End Region
 
 #Region "IForm"
-    Public Property IsLoading As Boolean Implements BaseFramework.View.IForm.IsLoading
+    Public Property IsLoading As Boolean
         Get
             Return Me.mboolIsLoading
         End Get
@@ -289,7 +289,7 @@ Partial Public Class frmFlashCondenser
     ''' Refresh the content of this form
     ''' </summary>
     ''' <remarks></remarks>
-    Public Sub RefreshForm()
+    Public Sub RefreshForm() Implements BaseFramework.View.IForm.RefreshForm
         ' While the tab is hidden nothing is refreshed, and the copy combobox keeps its old state.
         If Not mobjController.IsTabbedDocumentVisible(Me.Name) Then Exit Sub
         UpdateFormLabels()
@@ -684,7 +684,7 @@ Partial Public Class frmFlashCondenser
     ''' </summary>
     ''' <param name="ColorTheme">Color theme to be applied</param>
     ''' <remarks></remarks>
-    Public Sub ChangeRender(ByVal ColorTheme As ColorThemeType) Implements View.IMultiLangualForm.ChangeRender
+    Public Sub ChangeRender(ByVal ColorTheme As ColorThemeType)
         ' Only FlowLayoutPanel3 and the equipment bar get the full theme. The rest of the form
         ' gets back colours only.
         Me.BackColor = GalviNor.Util.Form.ColorTheme.WindowColor(ColorTheme)
@@ -700,7 +700,7 @@ Partial Public Class frmFlashCondenser
     ''' errors first. ValidationError can be raised twice, and the second event carries both sides'
     ''' items.
     ''' </summary>
-    Public Function ValidateForm(Optional ByVal ValidationErrors As Stack(Of ValidationItem) = Nothing) As Stack(Of ValidationItem) Implements IBoilerForm.ValidateForm
+    Public Function ValidateForm(Optional ByVal ValidationErrors As Stack(Of ValidationItem) = Nothing) As Stack(Of ValidationItem) Implements Boiler_Room.Boilerroom_System.IBoilerForm.ValidateForm
 
         If ValidationErrors Is Nothing Then ValidationErrors = New Stack(Of ValidationItem)
         ' The return value must be kept, because ValidateEquipment may hand back a different stack

@@ -197,11 +197,11 @@ Namespace Boiler_Room.FlashCondenser_System
             Help.ShowHelp(Me, lstrHelpFilePath, HelpNavigator.Topic, lstrName)
         End Sub
 
-        Public Sub PrintReport() Implements IForm.PrintReport
+        Public Sub PrintReport() Implements BaseFramework.View.IReportBuilderForm.PrintReport
             mobjController.PrintEquipmentReport(Me.Name)
         End Sub
 
-        Public Sub ShowPdfReport() Implements IForm.ShowPdfReport
+        Public Sub ShowPdfReport() Implements BaseFramework.View.IReportBuilderForm.ShowPdfReport
             mobjController.ShowEquipmentPdfReport(Name)
         End Sub
 

@@ -168,7 +168,7 @@ Namespace Boiler_Room.WaterHeater_System
             End Get
         End Property
 
-        Public Property IsLoading() As Boolean Implements BaseFramework.View.IForm.IsLoading
+        Public Property IsLoading() As Boolean
             Get
                 Return mboolIsloading
             End Get
@@ -177,7 +177,7 @@ Namespace Boiler_Room.WaterHeater_System
             End Set
         End Property
 
-        Public ReadOnly Property IsPrintable() As Boolean Implements BaseFramework.View.IForm.IsPrintable
+        Public ReadOnly Property IsPrintable() As Boolean
             Get
                 Return Me.mboolIsPrintable
             End Get

@@ -14,7 +14,7 @@ Partial Class frmWaterHeater
     ''' Wires all control events once. AddHandler does not check for an existing subscription, so a
     ''' second call makes every handler run twice per event.
     ''' </summary>
-    Public Overloads Sub AddEventHandlers()
+    Public Overloads Sub AddEventHandlers() Implements BaseFramework.View.IForm.AddEventHandlers
 
 
         'Non base related
@@ -204,7 +204,7 @@ Partial Class frmWaterHeater
     Private Sub Form_Enter(sender As Object, e As EventArgs)
         Me.OnGotFocus(e)
     End Sub
-    Public Sub RemoveEventHandlers() Implements GalviNor.Integration.Framework.Boiler_Room.Boilerroom_System.IBoilerForm(Of Boiler_Room.WaterHeater_System.WaterHeater).RemoveEventHandlers
+    Public Sub RemoveEventHandlers() Implements GalviNor.Integration.Framework.Boiler_Room.Boilerroom_System.IBoilerForm(Of Boiler_Room.WaterHeater_System.WaterHeater).RemoveEventHandlers, BaseFramework.View.IForm.RemoveEventHandlers
 
     End Sub
 
@@ -327,13 +327,13 @@ Partial Class frmWaterHeater
     End Sub
 
 
-    Public Sub PrintReport() Implements GalviNor.Integration.Framework.BaseFramework.View.IForm.PrintReport
+    Public Sub PrintReport() Implements BaseFramework.View.IReportBuilderForm.PrintReport
         ' The form's Name identifies which equipment report the controller prints, so renaming the
         ' form changes what is asked for.
         mobjController.PrintEquipmentReport(Me.Name)
     End Sub
 
-    Public Sub ShowPdfReport()
+    Public Sub ShowPdfReport() Implements BaseFramework.View.IReportBuilderForm.ShowPdfReport
         ' The PDF report is identified by the form's Name in the same way as PrintReport.
         mobjController.ShowEquipmentPdfReport(Me.Name)
     End Sub

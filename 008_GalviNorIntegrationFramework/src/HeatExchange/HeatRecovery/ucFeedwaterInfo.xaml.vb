@@ -84,7 +84,7 @@ Partial Public Class ucFeedwaterInfo
             Me.SetValue(LinkedDeaeratorsProperty, value)
         End Set
     End Property
-    Public Sub ChangeRender(ByVal Theme As ColorThemeType) Implements BaseFramework.View.IMultiLangualForm.ChangeRender
+    Public Sub ChangeRender(ByVal Theme As ColorThemeType)
 
     End Sub
 
@@ -127,7 +127,7 @@ Partial Public Class ucFeedwaterInfo
 
         End If
     End Sub
-    Public Sub UpdateFormLabels() Implements BaseFramework.View.IMultiLangualForm.UpdateFormLabel
+    Public Sub UpdateFormLabels() Implements BaseFramework.View.IMultiLangualForm.UpdateFormLabels
 
         lbBoilerLinkedTo.Text = ResourcesUtil.GetString(STR_BOILER_LINKED_TO, LanguageSelection.Default)
         lbDeaeratorLinkedTo.Text = ResourcesUtil.GetString(STR_DEAERATOR_LINKED_TO, LanguageSelection.Default)

@@ -262,7 +262,7 @@ Namespace HeatExchange.HeatRecovery
 #End Region
 
 #Region "Action"
-        Public Sub RefreshForm()
+        Public Sub RefreshForm() Implements BaseFramework.View.IForm.RefreshForm
 
         End Sub
 

@@ -105,7 +105,7 @@ Namespace HeatExchange.HeatRecovery
 #End Region
 
 #Region "Public Sub Method"
-        Public Sub ChangeRender(Theme As Util.Form.ColorThemeType) Implements IMultiLangualForm.ChangeRender
+        Public Sub ChangeRender(Theme As Util.Form.ColorThemeType)
             'Not use here because converter use dynamicresource
         End Sub
 #End Region
@@ -199,7 +199,7 @@ Namespace HeatExchange.HeatRecovery
             mboolIsLoading = boolCurrentValue
         End Sub
 
-        Public Sub RemoveEventHandlers() Implements IView.RemoveEventHandlers
+        Public Sub RemoveEventHandlers() Implements IView.RemoveEventHandlers, BaseFramework.View.IForm.RemoveEventHandlers
 
         End Sub
         Public Sub RefreshForm() Implements IMultiLangualForm.RefreshForm
@@ -255,7 +255,7 @@ Namespace HeatExchange.HeatRecovery
             End If
         End Sub
 
-        Public Sub UpdateFormLabels()
+        Public Sub UpdateFormLabels() Implements BaseFramework.View.IMultiLangualForm.UpdateFormLabels
 
             lbStream.Text = GetString(STR_STREAM)
             lbFlowrate.Text = GetString(STR_FLOWRATE)

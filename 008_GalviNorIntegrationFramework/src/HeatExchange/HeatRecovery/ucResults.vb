@@ -23,7 +23,7 @@ Namespace HeatExchange.HeatRecovery
         ''' <summary>
         ''' Called on load and on every model or unit change, so it must be safe to repeat.
         ''' </summary>
-        Public MustOverride Sub RefreshForm()
+        Public MustOverride Sub RefreshForm() Implements BaseFramework.View.IForm.RefreshForm
 
 #Region " Constructor "
 

@@ -889,11 +889,11 @@ Public Class frmModuleGlobal
     ''' <summary>
     ''' Report printing and the PDF view are both delegated to the controller.
     ''' </summary>
-    Public Sub PrintReport()
+    Public Sub PrintReport() Implements BaseFramework.View.IReportBuilderForm.PrintReport
         mobjController.PrintReport()
     End Sub
 
-    Public Sub ShowPdfReport()
+    Public Sub ShowPdfReport() Implements BaseFramework.View.IReportBuilderForm.ShowPdfReport
         mobjController.ShowPdfReport()
     End Sub
 

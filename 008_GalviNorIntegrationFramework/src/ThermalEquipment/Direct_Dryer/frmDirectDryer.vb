@@ -89,7 +89,7 @@ Namespace ThermalEquipment.Direct_Dryer
             mintProposedRoomIndex = value
         End Set
     End Property
-    Public ReadOnly Property IsPrintable() As Boolean Implements IForm.IsPrintable
+    Public ReadOnly Property IsPrintable() As Boolean
         Get
             Return Me.mboolIsPrintable
         End Get
@@ -113,7 +113,7 @@ Namespace ThermalEquipment.Direct_Dryer
 #End Region
 
 #Region " Methods "
-    Public Sub ChangeRender(ByVal Theme As GalviNor.Util.Form.ColorThemeType) Implements GalviNor.Integration.Framework.BaseFramework.View.IForm.ChangeRender
+    Public Sub ChangeRender(ByVal Theme As GalviNor.Util.Form.ColorThemeType)
 #If DEBUG = False Then
         Try
 #End If
@@ -156,7 +156,7 @@ Namespace ThermalEquipment.Direct_Dryer
 #End If
     End Sub
 
-    Public Sub RefreshBase() Implements GalviNor.Integration.Framework.BaseFramework.View.IForm.RefreshBase
+    Public Sub RefreshBase() Implements Boiler_Room.Boilerroom_System.IBoilerForm.RefreshBase
 #If DEBUG = False Then
         Try
 #End If
@@ -171,7 +171,7 @@ Namespace ThermalEquipment.Direct_Dryer
     ''' <summary>
     ''' Fills the data in the for from the proposed dataset of the equipment.
     ''' </summary>
-    Public Sub RefreshProposed() Implements GalviNor.Integration.Framework.BaseFramework.View.IForm.RefreshProposed
+    Public Sub RefreshProposed() Implements Boiler_Room.Boilerroom_System.IBoilerForm.RefreshProposed
 #If DEBUG = False Then
         Try
 #End If
@@ -184,7 +184,7 @@ Namespace ThermalEquipment.Direct_Dryer
     End Sub
 
 
-    Public Sub ReloadObject(ByVal IsProposed As Boolean) Implements GalviNor.Integration.Framework.BaseFramework.View.IForm.ReloadObject
+    Public Sub ReloadObject(ByVal IsProposed As Boolean) Implements Boiler_Room.Boilerroom_System.IBoilerForm.ReloadObject
 
     End Sub
 
@@ -212,12 +212,12 @@ Namespace ThermalEquipment.Direct_Dryer
 #End If
     End Sub
 
-    Public Sub PrintReport() Implements GalviNor.Integration.Framework.BaseFramework.View.IForm.PrintReport
+    Public Sub PrintReport() Implements BaseFramework.View.IReportBuilderForm.PrintReport
 
     End Sub
 
 
-    Public Sub ShowPdfReport() Implements GalviNor.Integration.Framework.BaseFramework.View.IForm.ShowPdfReport
+    Public Sub ShowPdfReport() Implements BaseFramework.View.IReportBuilderForm.ShowPdfReport
 
     End Sub
 

@@ -16,7 +16,7 @@ Public Class frmAdditionalMaterial
     ''' <summary>
     ''' Raised after a panel edit with the validation stack of the case that changed.
     ''' </summary>
-    Public Event RefreshingValidation As EventHandler(Of ValidationStackEventArgs) Implements IValidateEquipment.RefreshingValidation
+    Public Event RefreshingValidation As EventHandler(Of ValidationStackEventArgs)
 
 #End Region
 
@@ -479,7 +479,7 @@ Public Class frmAdditionalMaterial
     ''' <summary>
     ''' To validate the Base 
     ''' </summary>
-    Public Function ValidateBase(Optional ByVal ValidationItems As Stack(Of ValidationItem) = Nothing) As Stack(Of ValidationItem) Implements IValidateEquipment.ValidateBase
+    Public Function ValidateBase(Optional ByVal ValidationItems As Stack(Of ValidationItem) = Nothing) As Stack(Of ValidationItem)
         ' A missing stack is replaced by a new one. The result is the stack returned by
         ' ValidateEquipment, which may be a different object from the one passed in.
         If ValidationItems Is Nothing Then ValidationItems = New Stack(Of ValidationItem)
@@ -500,14 +500,14 @@ Public Class frmAdditionalMaterial
     ''' <summary>
     ''' Method to validate the form
     ''' </summary>
-    Public Function ValidateForm(Optional ByVal ValidationItems As Stack(Of BaseFramework.ValidationItem) = Nothing) As Stack(Of ValidationItem) Implements IValidateEquipment.ValidateForm
+    Public Function ValidateForm(Optional ByVal ValidationItems As Stack(Of BaseFramework.ValidationItem) = Nothing) As Stack(Of ValidationItem)
         ' Runs the base case first and then the proposed case on the stack passed in.
         ValidateBase(ValidationItems)
         ValidateProposed(ValidationItems)
         Return ValidationItems
     End Function
 
-    Public Function ValidateProposed(Optional ByVal ValidationItems As Stack(Of ValidationItem) = Nothing) As Stack(Of ValidationItem) Implements IValidateEquipment.ValidateProposed
+    Public Function ValidateProposed(Optional ByVal ValidationItems As Stack(Of ValidationItem) = Nothing) As Stack(Of ValidationItem)
         If ValidationItems Is Nothing Then ValidationItems = New Stack(Of ValidationItem)
         If mobjProposedDirectFurnace IsNot Nothing Then
             ValidationItems = mobjProposedDirectFurnace.ValidateEquipment(ResourcesUtil.GetString(901, LanguageSelection.DefaultLanguage), ValidationItems)
@@ -638,7 +638,7 @@ Public Class frmAdditionalMaterial
     ''' Applies the theme to the containers and spinners on this form. Each material panel themes
     ''' its own controls.
     ''' </summary>
-    Public Sub ChangeRender(ByVal Theme As Util.Form.ColorThemeType) Implements IMultiLangualForm.ChangeRender
+    Public Sub ChangeRender(ByVal Theme As Util.Form.ColorThemeType)
         BackColor = Util.Form.ColorTheme.WindowColor(Theme)
         ForeColor = Util.Form.ColorTheme.ForeColor(Theme)
         Util.Form.ColorTheme.ApplyThemeTo(Me.Panel1, Theme)

@@ -145,7 +145,7 @@ Public Class frmByProducts
     ''' </summary>
     ''' <remarks>
     ''' </remarks>
-    Public Sub RefreshForm()
+    Public Sub RefreshForm() Implements BaseFramework.View.IForm.RefreshForm
         RefreshBase()
         RefreshProposed()
 

@@ -199,14 +199,14 @@ Namespace ThermalEquipment.Direct_Furnace
         ''' Print the pdf.
         ''' </summary>
         ''' <remarks>This is the default printing method for the form. If the report class has a specific print method, this method should overridden.</remarks>
-        Public Sub PrintReport() Implements IMultiLangualForm.PrintReport
+        Public Sub PrintReport() Implements BaseFramework.View.IReportBuilderForm.PrintReport
         End Sub
 
         ''' <summary>
         ''' Shows the pdf.
         ''' </summary>
         ''' <remarks>This is the default pdf visualization method for the form. If the report class has a specific pdf visualization method, this method should overridden.</remarks>
-        Public Sub ShowPdfReport() Implements IMultiLangualForm.ShowPdfReport
+        Public Sub ShowPdfReport() Implements BaseFramework.View.IReportBuilderForm.ShowPdfReport
         End Sub
 
         ''' <summary>
@@ -247,7 +247,7 @@ Namespace ThermalEquipment.Direct_Furnace
         ''' Reload the object from the GUI
         ''' </summary>
         ''' <remarks>the IsProposed value of the form should be set before calling this method</remarks>
-        Public Sub ReloadObject(ByVal IsProposed As Boolean) Implements BaseFramework.View.IForm.ReloadObject
+        Public Sub ReloadObject(ByVal IsProposed As Boolean) Implements Boiler_Room.Boilerroom_System.IBoilerForm.ReloadObject
             'Refresh the base object
             RefreshBase()
             'Refresh the proposed object

@@ -12,7 +12,7 @@ Partial Public Class frmDirectFurnace
     ''' fresh stack. With no base furnace nothing is checked, but ValidationError is still raised
     ''' with the stack as passed or newly created.
     ''' </summary>
-    Public Function ValidateBase(Optional ByVal ValidationItems As Stack(Of BaseFramework.ValidationItem) = Nothing) As Stack(Of BaseFramework.ValidationItem) Implements BaseFramework.IValidateForm.ValidateBase
+    Public Function ValidateBase(Optional ByVal ValidationItems As Stack(Of BaseFramework.ValidationItem) = Nothing) As Stack(Of BaseFramework.ValidationItem) Implements Boiler_Room.Boilerroom_System.IBoilerForm.ValidateBase
         If (ValidationItems Is Nothing) Then
             ValidationItems = New Stack(Of BaseFramework.ValidationItem)
         End If
@@ -72,7 +72,7 @@ Partial Public Class frmDirectFurnace
     ''' Runs base before proposed with the same argument, so ValidationError is raised twice, base
     ''' side first.
     ''' </summary>
-    Public Function ValidateForm(Optional ByVal ValidationItems As Stack(Of BaseFramework.ValidationItem) = Nothing) As Stack(Of BaseFramework.ValidationItem) Implements BaseFramework.IValidateForm.ValidateForm
+    Public Function ValidateForm(Optional ByVal ValidationItems As Stack(Of BaseFramework.ValidationItem) = Nothing) As Stack(Of BaseFramework.ValidationItem) Implements Boiler_Room.Boilerroom_System.IBoilerForm.ValidateForm
         ValidateBase(ValidationItems)
         ValidateProposed(ValidationItems)
         Return ValidationItems
@@ -82,7 +82,7 @@ Partial Public Class frmDirectFurnace
     ''' section refreshes pass True to select the proposed-side fields, each again on its own copy
     ''' of the stack.
     ''' </summary>
-    Public Function ValidateProposed(Optional ByVal ValidationItems As Stack(Of BaseFramework.ValidationItem) = Nothing) As Stack(Of BaseFramework.ValidationItem) Implements BaseFramework.IValidateForm.ValidateProposed
+    Public Function ValidateProposed(Optional ByVal ValidationItems As Stack(Of BaseFramework.ValidationItem) = Nothing) As Stack(Of BaseFramework.ValidationItem) Implements Boiler_Room.Boilerroom_System.IBoilerForm.ValidateProposed
         If (ValidationItems Is Nothing) Then
             ValidationItems = New Stack(Of BaseFramework.ValidationItem)
         End If

@@ -26,7 +26,7 @@ Partial Public Class frmDirectFurnace
 
 #Region "Methods"
 
-    Public Sub ChangeRender(ByVal Theme As Util.Form.ColorThemeType) Implements BaseFramework.View.IForm.ChangeRender
+    Public Sub ChangeRender(ByVal Theme As Util.Form.ColorThemeType)
         BackColor = Util.Form.ColorTheme.WindowColor(Theme)
         ForeColor = Util.Form.ColorTheme.ForeColor(Theme)
 
@@ -46,7 +46,7 @@ Partial Public Class frmDirectFurnace
         Util.Form.ColorTheme.RefreshControlBackColor(Me, Theme)
     End Sub
 
-    Public Sub ReloadFuels() Implements BaseFramework.View.IForm.ReloadFuels
+    Public Sub ReloadFuels()
         ' Skips the reload while loading is in progress.
         If IsLoading Then Return
         ' The flag stays raised while all three burner lists are refilled, and RefreshForm runs

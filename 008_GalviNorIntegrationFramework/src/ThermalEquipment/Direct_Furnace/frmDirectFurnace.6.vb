@@ -20,7 +20,7 @@ Namespace ThermalEquipment.Direct_Furnace
         ''' control field. No handler wired here fires before this call, so values written into the
         ''' controls earlier do not reach the equipment handlers.
         ''' </summary>
-        Public Sub AddEventHandlers()
+        Public Sub AddEventHandlers() Implements BaseFramework.View.IForm.AddEventHandlers
 
             'BASE EQUIPMENT DATA
             'txt

@@ -221,7 +221,7 @@ Partial Public Class frmDirectFurnace
 	''' <summary>
 	''' With no base object, the base controls are disabled and the general fields cleared.
 	''' </summary>
-	Public Sub RefreshForm()
+	Public Sub RefreshForm() Implements BaseFramework.View.IForm.RefreshForm
 		If mboolIsLoading Then Exit Sub
 
 		If mobjBaseDirectFurnace IsNot Nothing Then

@@ -162,19 +162,19 @@ Public Partial Class frmFurnaceResults
     End Sub
 #End Region
 
-    Public Sub UpdateFormLabels()
+    Public Sub UpdateFormLabels() Implements BaseFramework.View.IMultiLangualForm.UpdateFormLabels
 
     End Sub
 
-    Public Sub UpdateHelpInfo()
+    Public Sub UpdateHelpInfo() Implements BaseFramework.View.IHelpForm.UpdateHelpInfo
 
     End Sub
 
-    Public Sub ShowHelp(sender As Object, e As EventArgs)
+    Public Sub ShowHelp(sender As Object, e As EventArgs) Implements BaseFramework.View.IHelpForm.ShowHelp
 
     End Sub
 
-    Public Sub RefreshForm()
+    Public Sub RefreshForm() Implements BaseFramework.View.IForm.RefreshForm
 
     End Sub
 
@@ -221,11 +221,11 @@ Public Partial Class frmFurnaceResults
 
 #Region "Updating Functions"
 
-    Public Sub PrintReport()
+    Public Sub PrintReport() Implements BaseFramework.View.IReportBuilderForm.PrintReport
 
     End Sub
 
-    Public Sub ShowPdfReport()
+    Public Sub ShowPdfReport() Implements BaseFramework.View.IReportBuilderForm.ShowPdfReport
 
     End Sub
 

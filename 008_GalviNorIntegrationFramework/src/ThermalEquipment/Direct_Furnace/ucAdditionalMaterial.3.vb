@@ -287,7 +287,7 @@ Namespace ThermalEquipment.Direct_Furnace
         ''' Base is redrawn before proposed. Both also rewrite the index label, so the label ends up
         ''' with the same text either way.
         ''' </summary>
-        Public Sub RefreshForm() Implements ICustomForm.RefreshForm
+        Public Sub RefreshForm() Implements BaseFramework.View.IForm.RefreshForm
             RefreshBase()
             RefreshProposed()
         End Sub

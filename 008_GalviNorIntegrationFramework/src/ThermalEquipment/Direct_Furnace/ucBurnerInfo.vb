@@ -503,7 +503,7 @@ Public Class ucBurnerInfo
     End Sub
 #End Region
 
-    Public Sub RefreshForm()
+    Public Sub RefreshForm() Implements BaseFramework.View.IForm.RefreshForm
         RefreshBase()
         RefreshProposed()
     End Sub

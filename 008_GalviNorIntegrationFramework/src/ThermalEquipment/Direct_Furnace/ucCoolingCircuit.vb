@@ -483,7 +483,7 @@ Public Class ucCoolingCircuit
     ''' Updates the Screen's information on the screen.
     ''' </summary>
     ''' <remarks></remarks>
-    Public Sub RefreshForm()
+    Public Sub RefreshForm() Implements BaseFramework.View.IForm.RefreshForm
 
         ' The base side is refreshed before the proposed side. Both also set the title.
         Me.RefreshBase()

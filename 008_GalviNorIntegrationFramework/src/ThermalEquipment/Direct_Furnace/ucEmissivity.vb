@@ -254,7 +254,7 @@ Public Class ucEmissivity
     End Sub
 
 
-    Public Sub RefreshForm()
+    Public Sub RefreshForm() Implements BaseFramework.View.IForm.RefreshForm
         RefreshBase()
         RefreshProposed()
     End Sub

@@ -84,7 +84,7 @@ Public Class ucOpening
         End Set
     End Property
 
-    Public Property Controller() As IMinimumUIFormController       Implements IForm.Controller
+    Public Property Controller() As IMinimumUIFormController
         Get
             Return mobjController
         End Get
@@ -96,7 +96,7 @@ Public Class ucOpening
     ''' Turning this off disables the base boxes and, through RefreshBase, empties them. Turning it
     ''' on again refills them from Base.
     ''' </summary>
-    Public Property EnableBase() As Boolean                     Implements IForm.EnableBase
+    Public Property EnableBase() As Boolean
         Get
             Return mboolEnableBase
         End Get
@@ -110,7 +110,7 @@ Public Class ucOpening
     ''' Turning this off disables the proposed boxes and, through RefreshProposed, empties them.
     ''' Turning it on again refills them from Proposed.
     ''' </summary>
-    Public Property EnableProposed() As Boolean                  Implements IForm.EnableProposed
+    Public Property EnableProposed() As Boolean
         Get
             Return mboolEnableProposed
         End Get
@@ -135,7 +135,7 @@ Public Class ucOpening
     ''' Call once. Each call adds every event handler again, so a second call would raise
     ''' ObjectUpdated twice per edit.
     ''' </summary>
-    Public Sub Initialize(ByVal Controller As IMinimumUIFormController, ByVal Index As Integer) Implements IForm.Initialize
+    Public Sub Initialize(ByVal Controller As IMinimumUIFormController, ByVal Index As Integer)
         mboolIsLoading = True
         mobjController = Controller
 
@@ -158,7 +158,7 @@ Public Class ucOpening
         RefreshBase()
         RefreshProposed()
     End Sub
-    Public Sub RefreshBase() Implements IForm.RefreshBase
+    Public Sub RefreshBase()
         ' Returns without refreshing during Initialize or while another refresh or unit change is
         ' running.
         If mboolIsLoading Then Return
@@ -211,7 +211,7 @@ Public Class ucOpening
 
         mboolIsLoading = False
     End Sub
-    Public Sub RefreshProposed() Implements IForm.RefreshProposed
+    Public Sub RefreshProposed()
         If mboolIsLoading Then Return
         mboolIsLoading = True
 

@@ -322,7 +322,7 @@ Public Class frmEconomizer
         End If
     End Sub
 
-    Public Sub RefreshBase() Implements IForm.RefreshBase
+    Public Sub RefreshBase() Implements Boiler_Room.Boilerroom_System.IBoilerForm.RefreshBase
         If mobjController.IsEquipmentTabVisibile(Me.Name) Then
             mboolIsLoading = True
             If mobjBaseEconomizer IsNot Nothing Then
@@ -351,7 +351,7 @@ Public Class frmEconomizer
         End If
     End Sub
 
-    Public Sub RefreshProposed() Implements IForm.RefreshProposed
+    Public Sub RefreshProposed() Implements Boiler_Room.Boilerroom_System.IBoilerForm.RefreshProposed
         If mobjController.IsEquipmentTabVisibile(Me.Name) Then
             mboolIsLoading = True
             If mobjProposedEconomizer IsNot Nothing Then
@@ -1071,12 +1071,12 @@ Public Class frmEconomizer
 
 #Region "Toolbar Options -> IPrintable"
 
-    Public Sub PrintReport() Implements IForm.PrintReport
+    Public Sub PrintReport() Implements BaseFramework.View.IReportBuilderForm.PrintReport
         mobjController.PrintEquipmentReport(Me.Name)
 
     End Sub
 
-    Public Sub ShowPdfReport() Implements IForm.ShowPdfReport
+    Public Sub ShowPdfReport() Implements BaseFramework.View.IReportBuilderForm.ShowPdfReport
         mobjController.ShowEquipmentPdfReport(Me.Name)
 
     End Sub
