@@ -59,9 +59,9 @@ Namespace BestFit
         ''' psi. Each read of this property builds a new ZBrentBounds. A gas fit call reads the band
         ''' properties up to six times, two per band tested.
         ''' </summary>
-        Public Overrides ReadOnly Property GasValidityRange1 As Tools.ZBrentBounds
+        Public Overrides ReadOnly Property GasValidityRange1 As ZBrentBounds
             Get
-                Return New Tools.ZBrentBounds(Util.PsiTokPa(2.5D), Util.PsiTokPa(60D))
+                Return New ZBrentBounds(Util.PsiTokPa(2.5D), Util.PsiTokPa(60D))
             End Get
         End Property
 
@@ -69,18 +69,18 @@ Namespace BestFit
         ''' Starts at 60, where band 1 ends. The shared point goes to band 1 by the test order in
         ''' the fits.
         ''' </summary>
-        Public Overrides ReadOnly Property GasValidityRange2 As Tools.ZBrentBounds
+        Public Overrides ReadOnly Property GasValidityRange2 As ZBrentBounds
             Get
-                Return New Tools.ZBrentBounds(Util.PsiTokPa(60D), Util.PsiTokPa(280D))
+                Return New ZBrentBounds(Util.PsiTokPa(60D), Util.PsiTokPa(280D))
             End Get
         End Property
 
         ''' <summary>
         ''' Starts at 280, where band 2 ends, and ends at 370, the last gas grid pressure.
         ''' </summary>
-        Public Overrides ReadOnly Property GasValidityRange3 As Tools.ZBrentBounds
+        Public Overrides ReadOnly Property GasValidityRange3 As ZBrentBounds
             Get
-                Return New Tools.ZBrentBounds(Util.PsiTokPa(280D), Util.PsiTokPa(370D))
+                Return New ZBrentBounds(Util.PsiTokPa(280D), Util.PsiTokPa(370D))
             End Get
         End Property
 
@@ -102,9 +102,9 @@ Namespace BestFit
         ''' <summary>
         ''' One band over 2.5 to 370 psi, the same span as the three gas bands together.
         ''' </summary>
-        Public Overrides ReadOnly Property LiquidValidityRange As Tools.ZBrentBounds
+        Public Overrides ReadOnly Property LiquidValidityRange As ZBrentBounds
             Get
-                Return New Tools.ZBrentBounds(Util.PsiTokPa(2.5D), Util.PsiTokPa(370D))
+                Return New ZBrentBounds(Util.PsiTokPa(2.5D), Util.PsiTokPa(370D))
             End Get
         End Property
 #End Region

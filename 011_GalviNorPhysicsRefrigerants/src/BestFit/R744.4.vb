@@ -11,7 +11,7 @@ Partial Public Class R744
     ' <returns>Entropy in kJ/kg.K</returns>
     Public Function EntropyGasUsingEnthalpy(P As Decimal, Hg As Decimal) As Decimal
         ' The interpolation below receives pressure in psi, not the kPa the caller passed.
-        P = GalviNor.Physics.Refrigerants.BestFit.Util.kPaToPsi(P)
+        P = Util.kPaToPsi(P)
 
         ' Enthalpy is passed unconverted; CDec throws OverflowException if the result is NaN or
         ' infinity.

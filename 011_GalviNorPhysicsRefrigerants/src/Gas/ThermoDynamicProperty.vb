@@ -21,5 +21,25 @@ Namespace Gas
         Sg = &H34
 
         Other = 9999
+
+        ' Other names the calculator and the program use for the properties above. 0 is none.
+        None = 0
+        Pressure = P
+        Pressure_kPa = P
+        Temperature = T
+        Temperature_C = T
+        SuperheatTemperature = T
+        H = Hg
+        Enthalpy = Hg
+        Rho = Dg
+        k = Cg
+        Mu = Vg
+        SaturationPressure_kPa = PSatg
+        SaturationTemperature = TSatg
+        SaturationTemperature_C = TSatg
+        PolytropicFactor = Kg
+        Z = Zg
+        S = Sg
+        Entropy = Sg
     End Enum
 End Namespace

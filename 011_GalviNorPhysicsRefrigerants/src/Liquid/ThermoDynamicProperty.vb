@@ -18,5 +18,16 @@ Namespace Liquid
         Sl = 9
 
         Other = 9999
+
+        ' Other names the program uses for the properties above.
+        Pressure_kPa = P
+        Temperature = T
+        Temperature_C = T
+        H = Hl
+        Enthalpy = Hl
+        LiquidEnthalpy = Hl
+        SaturationPressure_kPa = PSatl
+        SaturationTemperature_C = TSatl
+        Entropy = Sl
     End Enum
 End Namespace
