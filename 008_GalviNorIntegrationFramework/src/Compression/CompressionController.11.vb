@@ -21,10 +21,6 @@ Namespace Compression
         Implements ICompressionResultsBuilderToControllerTunnel
 
 #Region "String IDs"
-        Private Const STR_RESULTS_SUMMARY As Integer = 1081
-        Private Const STR_HEAT_RECOVERY_SMALL As Integer = 5011
-        Private Const STR_COMPRESSOR As Integer = 2200
-        Private Const STR_COOLING_SYSTEM As Integer = 3071
 
 #End Region
 

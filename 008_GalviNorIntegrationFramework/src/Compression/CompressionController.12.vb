@@ -29,12 +29,6 @@ Partial Public Class CompressionController
 
 #Region "Fields"
 #Region "STRING CONSTANTS"
-    ''' <summary>
-    ''' Resource ids passed to ResourcesUtil.GetString. The compressed-air results string is also
-    ''' compared against item names in ShowControllerTreeItem.
-    ''' </summary>
-    Private Const STR_RESULTS_SUMMARY As Integer = 1081
-    Private Const STR_COMPRESSORS As Integer = 2051
 
 #End Region
 #End Region

@@ -27,31 +27,6 @@ Partial Public Class CompressionController
     Inherits AComplexUtilityController
     Implements ICompressionResultsBuilderToControllerTunnel
 #Region "LanguageCloseBracketnstances"
-    ''' <summary>
-    ''' Resource string IDs for LanguageResources.ResourcesUtil.GetString. Each value must match an
-    ''' entry in the resource table, so renumbering one changes the text shown.
-    ''' </summary>
-    Private Const STR_COMPRESSED_AIR As Int32 = 524
-    Private Const STR_RESULTS_SUMMARY As Int32 = 1081
-    Private Const STR_NEW_HEAT_RECOVERY_DOTS As Int32 = 1100
-    Private Const STR_HEAT_RECOVERY_SMALL As Int32 = 5011
-    Private Const STR_RESULTS_SUMMARY_SMALL As Int32 = 2065
-    Private Const STR_NEW_COMPRESSOR_DOTS As Int32 = 2066
-    Private Const STR_COMPRESSOR As Int32 = 2200
-    Private Const STR_DIALBOX_FOR_INDIRECT_HEAT_RECOVERY_COOLING_SYSTEM_THE_COOLING_TYPE_MUST_BE_WATER As Int32 = 3059
-    Private Const STR_DIALBOXCHOICE_UNLINKED As Int32 = 3060
-    Private Const STR_DIALBOXCHOICE_OF_THIS_COOLING_SYSTEM As Int32 = 3061
-    Private Const STR_DIALBOXCHOICE_SET_COOLING_TYPE_OF_CENTRALIZED_AFTERCOOLER As Int32 = 3062
-    Private Const STR_DIALBOXCHOICE_AS_WATER As Int32 = 3063
-    Private Const STR_DIALBOXCHOICE_SET_AFTERCOOLER_COOLING_TYPE_OF As Int32 = 3064
-    Private Const STR_DIALBOXCHOICE_TO_WATER As Int32 = 3065
-    Private Const STR_DIALBOXCHOICE_SET_INTERCOOLER_COOLING_TYPE_OF_STAGE As Int32 = 3066
-    Private Const STR_DIALBOXCHOICE_OF_COMPRESSOR As Int32 = 3067
-    Private Const STR_DIALBOXCHOICE_SET_OIL_COOLER_COOLING_TYPE_OF As Int32 = 3068
-    Private Const STR_DIALBOX_LET_THE_COOLING_SYSTEM_AS_DIRECT_HEAT_RECOVERY As Int32 = 3069
-    Private Const STR_DIALBOXCHOICE_SET_COOLING_SYSTEM_AS_INDIRECT_HEAT_RECOVERY_AND_UNLINKED_EVRY_EQUIPMENT_OF_THIS_COOLING_SYSTEM As Int32 = 3070
-    Private Const STR_COOLING_SYSTEM_SMALL As Int32 = 3074
-    Private Const STR_NEW_COOLING_SYSTEM_DOTS As Int32 = 3075
 
 #End Region
     ''' <summary>

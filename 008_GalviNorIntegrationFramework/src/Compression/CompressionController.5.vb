@@ -15,12 +15,6 @@ Namespace Compression
         Inherits AComplexUtilityController
         Implements Compression.ICompressionResultsBuilderToControllerTunnel
 
-        ''' <summary>
-        ''' Resource id of the bracket text put between a compressor name and an intercooler stage
-        ''' index. The combined label is what IsIntercoolerCoolingTypeValid splits apart again, so
-        ''' both places must keep building it the same way.
-        ''' </summary>
-        Private Const STR_BRACKET_INTER As Integer = 3117
 
         ''' <summary>
         ''' This function verifies that the cooling type of the compressor's AFTERCOOLER stage matches the cooling type of the cooling system.

@@ -20,21 +20,13 @@ Namespace Compression
 
 #Region " Constant "
 
-        Private Const STR_PROCESS_STREAM_INIT_TEMP As Int32 = 1319
 
-        Private Const STR_PROCESS_STREAM_FINAL_TEMP As Int32 = 1320
 
-        Private Const STR_PROCESS_STREAM_FLOW_RATE As Int32 = 1321
 
-        Private Const STR_STREAM_NAME As Integer = 1324
 
-        Private Const STR_TMAX_PROCESS_STREAM As Int32 = 2035
 
-        Private Const STR_BASE_SMALL As Int32 = 3101
 
-        Private Const STR_PROPOSED_SMALL As Int32 = 3102
 
-        Private Const STR_BRACKET_INTER As Int32 = 3117
 
 #End Region
 

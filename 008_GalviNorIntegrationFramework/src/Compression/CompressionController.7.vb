@@ -11,25 +11,6 @@ Namespace Compression
 
 #Region "   Declarations"
 
-        ''' <summary>
-        ''' Resource ids passed to LanguageResources for localized prompts and titles.
-        ''' </summary>
-        Private Const STR_MESS_BOX_ENTER_NEW_NAME = 1034
-        Private Const STR_MESS_BOX_RENAMING = 1035
-        Private Const STR_MESS_BOX_NEW_NAME_ALREADY_IN_USE = 1036
-        Private Const STR_MESS_BOX_DELETE = 1061
-        Private Const STR_MESS_BOX_DELETE_TITLE = 1062
-        Private Const STR_MESS_BOX_DELETE_ALL_COMPRESSOR = 2046
-        Private Const STR_DIALBOX_NAME_OF_NEW_COMPRESSOR = 3103
-        Private Const STR_DIALBOX_NEW_COMPRESSOR_TITLE = 3104
-        Private Const STR_DIALBOX_NAME_OF_NEW_CENTRALIZED_AFTERCOOLER = 3105
-        Private Const STR_DIALBOX_ADD_CENTRALIZED_AFTERCOOLER_TITLE = 3106
-        Private Const STR_DIALBOX_NAME_OF_NEW_COOLING_SYSTEM = 3107
-        Private Const STR_DIALBOX_NEW_COOLING_SYSTEM_TITLE = 3108
-        Private Const STR_MESS_BOX_DELETE_COMPRESSED_AIR_ROOM = 3111
-        Private Const STR_MESS_BOX_DELETE_ALL_COOLING_SYSTEMS = 3112
-        Private Const STR_WARNING = 3120
-        Private Const STR_COPY = 14162
 
 #End Region
 

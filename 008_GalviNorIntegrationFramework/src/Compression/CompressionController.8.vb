@@ -24,9 +24,6 @@ Namespace Compression
         Public Const STR_UNMATCHED_AIRCOOLING As Integer = 3002
         Public Const STR_UNMATCHED_WATERCOOLING As Integer = 3003
         Public Const STR_LABEL_HOTOIL As Integer = 3004
-        Private Const STR_BASE_SMALL As Integer = 3101
-        Private Const STR_PROPOSED_SMALL As Integer = 3102
-        Private Const STR_COMPRESSOR_COOLING_WATER As Integer = 3114
 #End Region 'Constants
 
         Public Overrides Sub CopyProposedToBase(ByVal CopyHeatRecovery As Boolean)

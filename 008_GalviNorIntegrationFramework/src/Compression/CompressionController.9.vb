@@ -14,8 +14,6 @@ Namespace Compression
 #End Region
 
 #Region "Reporting Fields"
-        Private Const STR_COMPRESSED_AIR_RESULTS As Integer = 3113
-        Private Const STR_COMPRESSED_AIR_SYSTEM As Integer = 3121
 #End Region
 
 #Region "Heat Source Calculations"

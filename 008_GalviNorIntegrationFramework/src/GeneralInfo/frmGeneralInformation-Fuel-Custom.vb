@@ -35,14 +35,6 @@ Partial Public Class frmGeneralInformation
         ''' through its control references reach the shared controls, but assigning a field on an
         ''' element read from the list does not persist.
         ''' </summary>
-        Property Name As String
-        Property chk As CheckBox
-        Property cmdEdit As GradientButton
-        Property cmdDelete As GradientButton
-        Property lblCost As Label
-        Property cboUnits As ucCoolCombobox
-        Property lblHHV As Label
-        Property lblLHV As Label
 
     End Structure
 
@@ -492,7 +484,7 @@ Partial Public Class frmGeneralInformation
 #End Region
 #End Region
 
-    Private Sub ChangeRender(ByVal ColorTheme As Util.Form.ColorThemeType) Implements Util.Form.IRenderControl.ChangeRender
+    Private Sub ChangeRender(ByVal ColorTheme As Util.Form.ColorThemeType)
         Me.BackColor = Util.Form.ColorTheme.WindowColor(ColorTheme)
     End Sub
 

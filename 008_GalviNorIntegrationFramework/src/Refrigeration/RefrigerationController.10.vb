@@ -21,9 +21,6 @@ Partial Public Class RefrigerationController
 
 #Region "Resource Constants"
     
-    Private Const STR_STREAM_NAME As Int32 = 1324
-    Private Const STR_DESUPERHEATER As Int32 = 2061
-    Private Const STR_OIL_COOLER As Int32 = 2062
 #End Region
 
 #Region "Report, functions and variables"

@@ -16,19 +16,6 @@ Namespace Refrigeration
 
 #Region " Constants "
 
-        ''' <summary>
-        ''' Resource string IDs passed to ResourcesUtil.GetString. In the toolbox, the resolved text
-        ''' is both the label and the dictionary key, so two IDs that resolve to the same text in
-        ''' the primary language would make Dictionary.Add throw.
-        ''' </summary>
-        Private Const STR_RESULTS_SUMMARY As Int32 = 1081
-        Private Const STR_STREAM_NAME As Int32 = 1324
-        Private Const STR_HEAT_RECOVERY_SMALL As Int32 = 5011
-        Private Const STR_DESUPERHEATER As Int32 = 2061
-        Private Const STR_OIL_COOLER As Int32 = 2062
-        Private Const STR_SUBCOOLER As Int32 = 2063
-        Private Const STR_SUPERCHARGER As Int32 = 2064
-        Private Const STR_COMPRESSOR As Int32 = 2200
 
 #End Region
 

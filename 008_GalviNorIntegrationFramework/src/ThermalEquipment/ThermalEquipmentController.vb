@@ -80,9 +80,6 @@ Namespace ThermalEquipment
         Private Const STR_PRODUCTION_RESULTS As Integer = 11007
         Private Const STR_ENERGY_CONSUMPTION_RESULTS As Integer = 10016
         Private Const STR_ENERGY_CONSUMPTION_PER_SOURCE_RESULTS As Integer = 11008
-        Private Const STR_FOSSIL_FUEL As Integer = 10017
-        Private Const STR_ELECTRICITY As Integer = 10018
-        Private Const STR_STEAM As Integer = 10019
         Private Const STR_OTHER_FUELS As Integer = 10020
         Private Const STR_ENERGY_USAGE_EFFICIENCY As Integer = 11009
         ''' <summary>
@@ -91,10 +88,6 @@ Namespace ThermalEquipment
         Private Const STR_SPECIFIC_ENERGY_CONSUMPTION As String = "Specific energy consumption"
         Private Const STR_WALLS_LOSSES As Integer = 10014
         Private Const STR_OPENING_LOSSES As Integer = 10015
-        Private Const STR_CO2_EMISSIONS As Integer = 10041
-        Private Const STR_CO2_SPECIFIC_EMISSIONS As Integer = 11010
-        Private Const STR_ANNUAL_ENERGY_COST As Integer = 11011
-        Private Const STR_ANNUAL_ENERGY_COST_PER_SOURCE As Integer = 11012
         Private Const STR_TOTAL_ENERGY_AVAILABLE As Integer = 11013
         Private Const STR_ENERGY_AVAILABLE_IN_FLUEGASES As Integer = 10026
         Private Const STR_ENERGY_AVAILABLE_IN_PRODUCT As Integer = 10031
@@ -113,8 +106,6 @@ Namespace ThermalEquipment
         Private Const STR_INDIRECTOVEN As Integer = 11021
         Private Const STR_PLEASE_ENTER_ANOTHER_NAME As Integer = 1036
         Private Const STR_NEW_NAME_INVALID As Integer = 1048
-        Private Const STR_EXPAND As Integer = 904
-        Private Const STR_COST_PER_YEAR As Integer = 109
         Private Const STR_STREAM_LOAD As Integer = 10202
         Private Const STR_STREAM_OTHER_AIR As Integer = 10203
         Private Const STR_STREAM_COMBUSTION_AIR As Integer = 10204

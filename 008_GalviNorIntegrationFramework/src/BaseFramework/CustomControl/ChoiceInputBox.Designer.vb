@@ -25,8 +25,8 @@ Partial Class ChoiceInputBox
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.TableLayoutPanel1 = New System.Windows.Forms.TableLayoutPanel()
-        Me.Cancel_Button = New GalviNor.Util.Form.GradientButton()
-        Me.OK_Button = New GalviNor.Util.Form.GradientButton()
+        Me.Cancel_Button = New GalviNor.Integration.Framework.BaseFramework.CustomControl.GradientButton()
+        Me.OK_Button = New GalviNor.Integration.Framework.BaseFramework.CustomControl.GradientButton()
         Me.Label1 = New System.Windows.Forms.Label()
         Me.TextBox1 = New System.Windows.Forms.TextBox()
         Me.panelBaseProposed = New System.Windows.Forms.Panel()
@@ -187,8 +187,8 @@ Partial Class ChoiceInputBox
     Friend WithEvents rbBoth As System.Windows.Forms.RadioButton
     Friend WithEvents rbProposedCase As System.Windows.Forms.RadioButton
     Friend WithEvents rbBaseCase As System.Windows.Forms.RadioButton
-    Friend WithEvents Cancel_Button As GalviNor.Util.Form.GradientButton
-    Friend WithEvents OK_Button As GalviNor.Util.Form.GradientButton
+    Friend WithEvents Cancel_Button As GalviNor.Integration.Framework.BaseFramework.CustomControl.GradientButton
+    Friend WithEvents OK_Button As GalviNor.Integration.Framework.BaseFramework.CustomControl.GradientButton
     Friend WithEvents cboChoices As System.Windows.Forms.ComboBox
 
 End Class

@@ -27,7 +27,7 @@ Partial Class FinishDialogBox
   <System.Diagnostics.DebuggerStepThrough()> _
   Private Sub InitializeComponent()
     Me.Panel1 = New System.Windows.Forms.Panel()
-    Me.cmdFinish = New GalviNor.Integration.Framework.BaseFramework.WPFInteroperability.GradientButton()
+    Me.cmdFinish = New GalviNor.Integration.Framework.BaseFramework.CustomControl.GradientButton()
     Me.SuspendLayout()
     '
     'Panel1
@@ -70,7 +70,7 @@ Partial Class FinishDialogBox
 
   End Sub
   Friend WithEvents Panel1 As System.Windows.Forms.Panel
-  Friend WithEvents cmdFinish As BaseFramework.WPFInteroperability.GradientButton
+  Friend WithEvents cmdFinish As BaseFramework.CustomControl.GradientButton
   Const STR_OK As Int32 = 3604
 
 End Class

@@ -12,11 +12,9 @@ Partial Public Class frmBlowdown
     ''' </summary>
     Private mintBaseBoilerRoomIndex As Integer = -1
     Private mintProposedBoilerRoomIndex As Integer = -1
-    Private Event ObjectUpdated As EventHandler(Of UpdateEquipmentArg(Of Blowdown)) Implements IBoilerForm(Of Blowdown).ValueUpdated
     Public Event ValidationError As EventHandler(Of ValidationArgs) Implements IBoilerForm.ValidationError
     Private mboolIsLoading As Boolean = True
     Private mboolIsUpdating As Boolean = False
-    Private Event BoilerLinkUpdated As EventHandler(Of LinkUpdatedArg) Implements IBoilerLinkForm.ConnectorLinkUpdated
     Private menumTheme As Util.Form.ColorThemeType = Util.Form.ColorThemeType.eLight
     Private mstrHelpFilePath As String = ""
     Private mintBoilersChecked As Integer = 0

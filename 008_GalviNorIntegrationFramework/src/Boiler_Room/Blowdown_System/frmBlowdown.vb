@@ -196,10 +196,6 @@ Namespace Boiler_Room.Blowdown_System
         ''' </summary>
         Private Event ObjectUpdated As EventHandler(Of UpdateEquipmentArg(Of Blowdown)) Implements IBoilerForm(Of Blowdown).ObjectUpdated
 
-        ''' <summary>
-        ''' Indicates if this object has some connection errors. If so, give access to link form
-        ''' </summary>
-        Private Event ValidationError As EventHandler(Of ValidationArgs) Implements IBoilerForm(Of Blowdown).ValidationError
 
         ''' <summary>
         '''   Generate when Link is Updated 

@@ -13,14 +13,6 @@ Partial Public Class frmBoiler
 #Region "Members"
 
 #Region "Constant Members"
-    Private Const STR_EXCESS_AIR As Integer = 1024
-    ''' <summary>
-    ''' Int32 and Integer are the same type in VB.NET, so these IDs are interchangeable with the
-    ''' others.
-    ''' </summary>
-    Private Const STR_DEAERATOR_OPERATING_TEMPERATURE As Int32 = 1502
-    Private Const STR_DEAERATOR_OPERATING_PRESSURE As Int32 = 1503
-    Private Const STR_PERCENT_MAKEUP_WATER As Int32 = 1704
 
 #End Region
 

@@ -41,10 +41,7 @@ Partial Public Class frmDeaerator
 #End Region 'Variables
 
 #Region "Events"
-    Public Event ValidationError As EventHandler(Of ValidationArgs) Implements Boilerroom_System.IBoilerForm(Of Deaerator).ValidationError
 
-    Private Event ObjectUpdated As EventHandler(Of UpdateEquipmentArg(Of Deaerator)) Implements IBoilerForm(Of Deaerator).ValueUpdated
-    Private Event BoilerLinkUpdated As EventHandler(Of LinkUpdatedArg) Implements IBoilerLinkForm.ConnectorLinkUpdated
 
 #End Region 'Events
 

@@ -49,7 +49,6 @@ Partial Public Class frmEconomizer
 #Region "Propreties"
 
     Public Event ValidationError As EventHandler(Of ValidationArgs) Implements IBoilerForm.ValidationError
-    Private Event ObjectUpdated As EventHandler(Of UpdateEquipmentArg(Of Economizer)) Implements IBoilerForm(Of Economizer).ValueUpdated
 
     Public Property BaseRoomIndex As Integer
         Get

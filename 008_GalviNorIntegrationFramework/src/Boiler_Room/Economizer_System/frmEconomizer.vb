@@ -113,12 +113,6 @@ Namespace Boiler_Room.Economizer_System
 #End Region
 
 #Region "Properties"
-        ''' <summary>
-        ''' Triggered when an error occur while updating any values.
-        ''' This error would be trigger through the controller
-        ''' </summary>
-        ''' <remarks></remarks>
-        Public Event ValidationError As EventHandler(Of ValidationArgs) Implements IBoilerForm(Of Economizer).ValidationError
 
         ''' <summary>
         ''' Object Updated Event

@@ -72,7 +72,6 @@ Partial Class frmFlashCondenser
 
 #End Region
 
-    Private Event ObjectUpdated As System.EventHandler(Of GalviNor.Integration.Framework.Boiler_Room.Boilerroom_System.UpdateEquipmentArg(Of FlashCondenser)) Implements GalviNor.Integration.Framework.Boiler_Room.Boilerroom_System.IBoilerForm(Of FlashCondenser).ValueUpdated
 
 End Class
 End Namespace

@@ -106,11 +106,6 @@ Partial Public Class frmFlashCondenser
 
 
     ''' <summary>
-    ''' The event is Private but implements the interface event, so outside code can subscribe to it
-    ''' only through an IBoilerForm(Of FlashCondenser) reference.
-    ''' </summary>
-    Private Event ObjectUpdated As EventHandler(Of UpdateEquipmentArg(Of FlashCondenser)) Implements IBoilerForm(Of FlashCondenser).ObjectUpdated
-    ''' <summary>
     ''' Like ObjectUpdated, this event can be reached only through the IBoilerForm interface, not
     ''' through the form's own type.
     ''' </summary>

@@ -22,11 +22,6 @@ Namespace Boiler_Room.WaterHeater_System
     Partial Public Class frmWaterHeater
         Inherits System.Windows.Forms.Form
         Implements Boilerroom_System.IBoilerForm, Boilerroom_System.IBoilerForm(Of WaterHeater), Boilerroom_System.IBoilerForm(Of BoilerCombustion), BaseFramework.View.IForm, BaseFramework.View.IMultiLangualForm, BaseFramework.View.IHelpForm
-        ''' <summary>
-        ''' Raised after WaterHeaterUpdated from BaseEquipmentChanged and ProposedEquipmentChanged,
-        ''' carrying that side's Combustion object.
-        ''' </summary>
-        Private Event CombustionUpdated As EventHandler(Of UpdateEquipmentArg(Of BoilerCombustion)) Implements Boilerroom_System.IBoilerForm(Of BoilerCombustion).ValueUpdated
 
         Private mintBaseBoilerRoomIndex As Integer = -1
         Private mintProposedBoilerRoomIndex As Integer = -1

@@ -59,6 +59,5 @@ Partial Class frmWaterHeater
     Friend WithEvents ucCoolExcessAirUnit As BaseFramework.CustomControl.ucCoolCombobox
     Friend WithEvents LineCondensate As BaseFramework.CustomControl.ucLineNode
 
-    Private Event WaterHeaterUpdated As EventHandler(Of Boilerroom_System.UpdateEquipmentArg(Of WaterHeater)) Implements Boilerroom_System.IBoilerForm(Of WaterHeater).ValueUpdated
 End Class
 End Namespace

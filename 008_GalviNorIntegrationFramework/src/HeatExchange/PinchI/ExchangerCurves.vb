@@ -170,10 +170,6 @@ Namespace HeatExchange.PinchI
         Private Const STR_NO_HOT_STREAM As Integer = 7031
         Private Const STR_NO_COLD_STREAM As Integer = 7035
         ''' <summary>
-        ''' ControlChars.NewLine is the two-character carriage-return plus line-feed sequence.
-        ''' </summary>
-        Private Const NEW_LINE As String = ControlChars.NewLine
-        ''' <summary>
         ''' This value differs from the class name ExchangerCurves. Because it is a public Const,
         ''' other assemblies that reference it compile the literal into their own code, so they must
         ''' be rebuilt if it changes.

@@ -27,12 +27,6 @@ Namespace ThermalEquipment.Direct_Furnace
         Dim mobjTabList As TabControl.TabPageCollection = New TabControl.TabPageCollection(mobjOtherTabControl)
 
 #Region "Events Handler"
-        Public Event ValidationError As EventHandler(Of Boilerroom_System.ValidationArgs) Implements Boilerroom_System.IBoilerForm(Of DirectFurnace).ValidationError
-        ''' <summary>
-        ''' Although the event is Private, it implements ValueUpdated, so subscribers reach it
-        ''' through the IBoilerForm interface rather than through the form itself.
-        ''' </summary>
-        Private Event UpdateObject As EventHandler(Of Boilerroom_System.UpdateEquipmentArg(Of DirectFurnace)) Implements Boilerroom_System.IBoilerForm(Of DirectFurnace).ValueUpdated
 
 #End Region
 

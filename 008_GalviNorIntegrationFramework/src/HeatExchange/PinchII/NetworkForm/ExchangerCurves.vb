@@ -93,21 +93,10 @@ Partial Public Class ExchangerCurves
     ''' <remarks></remarks>
     Private Const _TypeCaseAnalysed As enumCaseAnalysed = enumCaseAnalysed.BaseCase
 
-    ''' <summary>
-    ''' These are plain integer identifiers, not text, and the numbering has gaps, so no identifier
-    ''' can be worked out by adding an offset to another one.
-    ''' </summary>
-    Private Const STR_CROSS_PINCH As Int32 = 940
-    Private Const STR_MATCH_PENALTY As Int32 = 941
     Private Const STR_COMPOSITE As Int32 = 942
     Private Const STR_GRAND_COMPOSITE As Int32 = 943
     Private Const STR_SUPER_TARGET_HOT As Int32 = 944
     Private Const STR_SUPER_TARGET_COLD As Int32 = 945
-    Private Const STR_DUTY As Int32 = 13049
-    Private Const STR_HOT_STREAM As Int32 = 966
-    Private Const STR_COLD_STREAM As Int32 = 967
-    Private Const STR_INIT_TEMP As Int32 = 1304
-    Private Const STR_FINAL_TEMP As Int32 = 1413
     Private Const STR_MINIMUM_TEMP_APPROACH_TMIN As Int32 = 3508
     Private Const STR_COMPOSITE_CURVES As Int32 = 7000
     Private Const STR_HEAT_LOAD As Int32 = 7001
@@ -117,14 +106,12 @@ Partial Public Class ExchangerCurves
     Private Const STR_MINIMUM_HOT_UTILITY As Int32 = 7005
     Private Const STR_SUPER_TARGET_COLD_UTILITY_CURVE As Int32 = 7006
     Private Const STR_MINIMUM_COLD_UTILITY As Int32 = 7007
-    Private Const STR_EXCHANGER As Int32 = 7008
     Private Const STR_CASE_ANALYSED As Int32 = 7009
     Private Const STR_CURVE_TYPE As Int32 = 7010
     Private Const STR_HOT_COMPOSITE As Int32 = 7011
     Private Const STR_COLD_COMPOSITE As Int32 = 7012
     Private Const STR_PINCH_LOCATION As Int32 = 7013
     Private Const STR_TMIN_RANGE As Int32 = 7014
-    Private Const STR_TO As Int32 = 7015
     Private Const STR_STEP_INTERVAL As Int32 = 7016
     Private Const STR_CURVE_NOT_AVAILABLE As Int32 = 7017
     Private Const STR_VIEW_SELECTED_STREAMS As Int32 = 7018
@@ -135,7 +122,6 @@ Partial Public Class ExchangerCurves
     Private Const STR_VIEW_SELECTED_EXCHANGER As Int32 = 7023
     Private Const STR_VIEW_ALL_EXCHANGERS As Int32 = 7024
     Private Const STR_EXCHANGERS As Int32 = 7025
-    Private Const STR_STREAMS As Int32 = 7026
     Private Const STR_RESET_ZOOM As Int32 = 7027
     Private Const STR_CURSOR_LINE As Int32 = 7028
     Private Const STR_HOT_STREAMS As Int32 = 7029
