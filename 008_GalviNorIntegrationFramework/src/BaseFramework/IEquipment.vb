@@ -44,11 +44,9 @@ Namespace BaseFramework
     End Interface
 
     ''' <summary>
-    ''' The calculated results of an equipment; SetAllResults puts one value (the "not calculated"
-    ''' mark) in every result.
+    ''' The calculated results of an equipment, as a room's CalculateEquipment returns them.
     ''' </summary>
     Public Interface IEquipmentResults
-        Sub SetAllResults(ByVal Value As Decimal)
     End Interface
 
     ''' <summary>

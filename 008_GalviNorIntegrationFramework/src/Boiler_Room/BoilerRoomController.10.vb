@@ -434,12 +434,12 @@ Namespace Boiler_Room
 
         End Sub
 
-        Public Function GenerateFeedwaterStreamNames(ByVal IsProposed As Boolean) As List(Of String)
+        Public Function GenerateFeedwaterStreamNames(ByVal IsProposed As Boolean) As List(Of String) Implements IBoilerFormController.GenerateFeedwaterStreamNames
             ' Returns an empty list, not Nothing, when there is no tunnel.
             If (HeatRecoveryTunnel Is Nothing) Then Return New List(Of String)
             Return HeatRecoveryTunnel.GenerateFeedwaterStreamNames(IsProposed)
         End Function
-        Public Sub ShowHeatRecoveryStream(ByVal Name As String) Implements IHRToBoilerTunnel.ShowHeatRecoveryStream
+        Public Sub ShowHeatRecoveryStream(ByVal Name As String) Implements IHRToBoilerTunnel.ShowHeatRecoveryStream, IBoilerFormController.ShowHeatRecoveryStream
             If (HeatRecoveryTunnel Is Nothing) Then Exit Sub
             HeatRecoveryTunnel.ShowHeatRecoveryStream(Name)
         End Sub

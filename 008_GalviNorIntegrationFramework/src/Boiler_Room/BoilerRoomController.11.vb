@@ -11,7 +11,7 @@ Imports GalviNor.Units
 Imports GalviNor.Util
 
 Namespace Boiler_Room
-<Serializable()> Partial Public Class BoilerRoomController
+Partial Public Class BoilerRoomController
     Inherits BaseFramework.Controller.AUtilityController
     Implements IHRToBoilerTunnel, IDeaeratorFormController, IEconomizerFormController, IBoilerFormController, IWaterheaterFormController, IFlashCondenserFormController
 
@@ -363,7 +363,7 @@ Namespace Boiler_Room
         End Try
     End Function
 
-    Public Sub BoilerConvertCO(ByVal Boiler As Boiler_System.IBoiler, ByVal NewValue As CombustionAirCO)
+    Public Sub BoilerConvertCO(ByVal Boiler As Boiler_System.IBoiler, ByVal NewValue As CombustionAirCO) Implements IBoilerFormController.BoilerConvertCO
         If Boiler Is Nothing Then Exit Sub
         If Not Boiler.IsUsingCombustion Then Exit Sub
 

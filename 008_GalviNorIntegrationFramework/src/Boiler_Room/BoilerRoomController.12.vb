@@ -19,7 +19,6 @@ Imports GalviNor.Integration.LanguageResources
 #End Region ' Imports
 
 Namespace Boiler_Room
-	<Serializable()> _
 	Partial Public Class BoilerRoomController
 		Inherits AUtilityController
 		Implements IHRToBoilerTunnel, IDeaeratorFormController, IEconomizerFormController, IBoilerFormController, IWaterheaterFormController, IFlashCondenserFormController

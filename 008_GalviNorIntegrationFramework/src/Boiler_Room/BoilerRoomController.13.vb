@@ -23,7 +23,6 @@ Namespace Boiler_Room
     ''' <remarks>
     ''' Inherits the AUtilityController class.
     ''' </remarks>
-    <Serializable()> _
     Partial Public Class BoilerRoomController
         Inherits AUtilityController
 
@@ -225,7 +224,7 @@ Namespace Boiler_Room
         ''' Copy a single equipment from Proposed to Base.
         ''' </summary>
         ''' <remarks></remarks>
-        Public Overrides Sub CopyEquipmentProposedToBase(ByVal EquipmentName As String, ByVal isBulkCopying As Boolean)
+        Public Overrides Sub CopyEquipmentProposedToBase(ByVal EquipmentName As String, ByVal isBulkCopying As Boolean) Implements IBoilerFormController.CopyEquipmentProposedtoBase
             Dim typ As BaseEquipmentType = mobjBoilerRoomProject.ProposedBoilerroom.FindEquipmentType(EquipmentName)
             Dim IndexInList As Integer = -1
 

@@ -16,7 +16,6 @@ Imports GalviNor.Integration.LanguageResources
 Imports GalviNor.Integration.LanguageResources.ResourcesUtil
 
 Namespace Boiler_Room
-<Serializable()>
 Partial Public Class BoilerRoomController
     Inherits BaseFramework.Controller.AUtilityController
     Implements IHRToBoilerTunnel

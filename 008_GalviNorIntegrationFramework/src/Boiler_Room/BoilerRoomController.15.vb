@@ -4,7 +4,7 @@ Imports GalviNor.Integration.LanguageResources
 Imports GalviNor.Util.Form
 
 Namespace Boiler_Room
-    <Serializable()> Partial Public Class BoilerRoomController
+    Partial Public Class BoilerRoomController
         Inherits AUtilityController
         Implements IHRToBoilerTunnel _
             , IDeaeratorFormController _

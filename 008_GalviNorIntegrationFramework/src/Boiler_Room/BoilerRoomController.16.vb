@@ -22,7 +22,6 @@ Imports GalviNor.Integration.Framework.Boiler_Room.Boiler_System.WaterHeater_Sys
 Imports System.Linq
 
 Namespace Boiler_Room
-    <Serializable()> _
     Partial Public Class BoilerRoomController
         Inherits AUtilityController
         Implements IHRToBoilerTunnel, IDeaeratorFormController, IEconomizerFormController, _
@@ -184,7 +183,7 @@ Namespace Boiler_Room
         ''' Returns Nothing when there is no project or no room for the design. The index is passed
         ''' to the collection without a range check.
         ''' </summary>
-        Public Function GetBoiler(ByVal Index As Integer, ByVal IsProposed As Boolean) As Boiler_System.Boiler Implements IDeaeratorFormController.GetBoiler
+        Public Function GetBoiler(ByVal Index As Integer, ByVal IsProposed As Boolean) As Boiler_System.Boiler Implements IDeaeratorFormController.GetBoiler, IBoilerFormController.GetBoiler
             Dim mobjBoiler As IBoiler = Nothing
             If mobjBoilerRoomProject Is Nothing Then Return DirectCast(mobjBoiler, Boiler_System.Boiler)
             Dim mobjBoilerRoom As Boilerroom = mobjBoilerRoomProject(IsProposed)
@@ -195,7 +194,7 @@ Namespace Boiler_Room
         ''' <summary>
         ''' Returns an empty list when the project or room is missing.
         ''' </summary>
-        Public Function GenerateDeaeratorNameList(ByVal IsProposed As Boolean) As IEnumerable(Of String) Implements IDeaeratorFormController.GenerateDeaeratorNameList
+        Public Function GenerateDeaeratorNameList(ByVal IsProposed As Boolean) As IEnumerable(Of String) Implements IDeaeratorFormController.GenerateDeaeratorNameList, IBoilerFormController.GenerateDeaeratorNameList
             Dim mcolNameList As New List(Of String)
             If mobjBoilerRoomProject Is Nothing Then Return mcolNameList
             Dim mobjBoilerRoom As Boilerroom = mobjBoilerRoomProject(IsProposed)
@@ -204,7 +203,7 @@ Namespace Boiler_Room
             Return mcolNameList
         End Function
 
-        Public Function CalculateBoilerFeedwaterFinalTemperature(ByVal Boiler As IBoiler, ByVal IsProposed As Boolean) As Temperature Implements IDeaeratorFormController.CalculateBoilerFeedwaterFinalTemperature
+        Public Function CalculateBoilerFeedwaterFinalTemperature(ByVal Boiler As IBoiler, ByVal IsProposed As Boolean) As Temperature Implements IDeaeratorFormController.CalculateBoilerFeedwaterFinalTemperature, IBoilerFormController.CalculateBoilerFeedwaterFinalTemperature
             ' Decimal.MaxValue is returned when there is no project or no boiler room for the
             ' requested design.
             Dim mResult As New Temperature(Decimal.MaxValue)
@@ -232,7 +231,7 @@ Namespace Boiler_Room
         ''' Returns -1 when the project or room is missing; otherwise returns the collection's
         ''' IndexOf result.
         ''' </summary>
-        Public Function GetDeaeratorIndex(ByVal Name As String, ByVal IsProposed As Boolean) As Integer Implements IFlashCondenserFormController.GetDeaeratorIndex
+        Public Function GetDeaeratorIndex(ByVal Name As String, ByVal IsProposed As Boolean) As Integer Implements IFlashCondenserFormController.GetDeaeratorIndex, IBoilerFormController.GetDeaeratorIndex
             Dim mintIndex As Integer = -1
             If mobjBoilerRoomProject Is Nothing Then Return mintIndex
             Dim mobjBoilerRoom As Boilerroom = mobjBoilerRoomProject(IsProposed)

@@ -18,7 +18,6 @@ Imports GalviNor.Integration.Framework.BaseFramework
 Imports GalviNor.Integration.Framework.BaseFramework.Controller
 #End Region
 Namespace Boiler_Room
-    <Serializable()> _
     Partial Public Class BoilerRoomController
         Inherits AUtilityController
         Implements IHRToBoilerTunnel

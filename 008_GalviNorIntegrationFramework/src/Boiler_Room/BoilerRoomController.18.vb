@@ -18,7 +18,6 @@ Imports GalviNor.Util.Collections
 Imports GalviNor.Combustion
 
 Namespace Boiler_Room
-	<Serializable()> _
 	Partial Public Class BoilerRoomController
 		Inherits AUtilityController
 		Implements IHRToBoilerTunnel

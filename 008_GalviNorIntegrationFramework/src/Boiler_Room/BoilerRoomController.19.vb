@@ -13,7 +13,6 @@ Imports GalviNor.Integration.LanguageResources
 
 
 Namespace Boiler_Room
-	<Serializable()> _
 	Partial Public Class BoilerRoomController
 		Inherits AUtilityController
 		Implements IHRToBoilerTunnel, IDeaeratorFormController, IEconomizerFormController, IBoilerFormController, IWaterheaterFormController, IFlashCondenserFormController

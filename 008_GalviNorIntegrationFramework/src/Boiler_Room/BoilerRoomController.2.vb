@@ -4,7 +4,6 @@ Imports GalviNor.Utilities
 Imports GalviNor.Integration.Framework.Boiler_Room.Boiler_System.IBoiler
 
 Namespace Boiler_Room
-    <System.Serializable()>
     Partial Public Class BoilerRoomController
         Inherits BaseFramework.Controller.AUtilityController
         Implements IHRToBoilerTunnel, _
@@ -80,7 +79,7 @@ Namespace Boiler_Room
         ''' <summary>
         ''' Both scenarios are cleared, along with the cached actual boiler results.
         ''' </summary>
-        Public Sub ResetBoilerResultCache()
+        Public Sub ResetBoilerResultCache() Implements IBoilerFormController.ResetBoilerResultCache
             ResetCache(False)
             ResetCache(True)
             mobjCalculBoilerCache = New BaseFramework.CachedValue(Of structBoilerActualResults)()
@@ -226,7 +225,7 @@ Namespace Boiler_Room
         ''' Caches are reset first, so the boiler list and heat recovery stream recalculate from
         ''' current data.
         ''' </summary>
-        Public Sub BoilerChildForm_LinkUpdated(ByVal LinkName As String, ByVal IsProposed As Boolean) Implements IHRToBoilerTunnel.LinkUpdated
+        Public Sub BoilerChildForm_LinkUpdated(ByVal LinkName As String, ByVal IsProposed As Boolean) Implements IHRToBoilerTunnel.LinkUpdated, IBoilerFormController.BoilerChildForm_LinkUpdated
             ResetCache(IsProposed)
             BoilerListChanged(IsProposed, "")
             UpdateHeatRecoveryStream(LinkName, IsProposed)

@@ -18,7 +18,6 @@ Imports GalviNor.Units
 Imports GalviNor.Util
 
 Namespace Boiler_Room
-<Serializable()>
 Partial Public Class BoilerRoomController
     Inherits AUtilityController
     Implements IHRToBoilerTunnel
@@ -298,7 +297,7 @@ Partial Public Class BoilerRoomController
         Return Exchanger
     End Function
 
-    Public Function BoilerFeedWaterTemperatureFromDeaeratorIfPresent(ByVal Boiler As IBoiler, ByVal IsProposed As Boolean) As Temperature Implements IHRToBoilerTunnel.BoilerFeedWaterTemperatureFromDeaeratorIfPresent
+    Public Function BoilerFeedWaterTemperatureFromDeaeratorIfPresent(ByVal Boiler As IBoiler, ByVal IsProposed As Boolean) As Temperature Implements IHRToBoilerTunnel.BoilerFeedWaterTemperatureFromDeaeratorIfPresent, IBoilerFormController.BoilerFeedWaterTemperatureFromDeaeratorIfPresent
 
         Return mobjBoilerRoomProject.Item(IsProposed).BoilerFeedWaterTemperatureFromDeaeratorIfPresent(Boiler)
 

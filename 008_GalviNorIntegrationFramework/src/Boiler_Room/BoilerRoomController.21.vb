@@ -12,7 +12,6 @@ Imports GalviNor.Integration.Framework.Boiler_Room.Makeup_System
 Imports GalviNor.Integration.Framework.HeatExchange
 
 Namespace Boiler_Room
-    <Serializable()> _
     Partial Public Class BoilerRoomController
         Inherits BaseFramework.Controller.AUtilityController
         Implements IHRToBoilerTunnel, IDeaeratorFormController, IEconomizerFormController, IBoilerFormController, IWaterheaterFormController, IFlashCondenserFormController

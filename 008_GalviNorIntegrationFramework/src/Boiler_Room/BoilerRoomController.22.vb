@@ -21,7 +21,6 @@ Namespace Boiler_Room
 
 #End Region ' Public Nested Classes
 
-    <Serializable()> _
     Partial Public Class BoilerRoomController
         Inherits BaseFramework.Controller.AUtilityController
         Implements IHRToBoilerTunnel, IDeaeratorFormController, IEconomizerFormController, IBoilerFormController, IWaterheaterFormController, IFlashCondenserFormController
@@ -32,7 +31,7 @@ Namespace Boiler_Room
          ''' combustion are set to -1.
          ''' </summary>
          Public Function BoilerCalculateActualResult(ByVal Boiler As IBoiler,
-                                              ByVal IsProposed As Boolean) As structBoilerActualResults
+                                              ByVal IsProposed As Boolean) As structBoilerActualResults Implements IBoilerFormController.BoilerCalculateActualResult
             ' The cache key is the general-information hash XORed with the hash of the boilerroom
             ' being calculated, so a change on either side gives a different key.
             Dim hash As Integer = _MainController.GeneralInformations.GetHashCode

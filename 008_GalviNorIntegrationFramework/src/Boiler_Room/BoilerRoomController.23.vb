@@ -1,7 +1,6 @@
 Imports ENUMS = GalviNor.Integration.Framework.Boiler_Room.Boilerroom_System
 
 Namespace Boiler_Room
-    <Serializable()>
     Partial Public Class BoilerRoomController
         Inherits BaseFramework.Controller.AUtilityController
         Implements IHRToBoilerTunnel, IDeaeratorFormController, IEconomizerFormController, IBoilerFormController, IWaterheaterFormController, IFlashCondenserFormController

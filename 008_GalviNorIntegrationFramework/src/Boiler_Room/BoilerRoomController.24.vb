@@ -15,7 +15,6 @@ Imports GalviNor.Physics.Refrigerants
 Imports GalviNor.Units
 
 Namespace Boiler_Room
-    <Serializable()>
     Partial Public Class BoilerRoomController
         Inherits BaseFramework.Controller.AUtilityController
         Implements IHRToBoilerTunnel, IDeaeratorFormController, IEconomizerFormController, IBoilerFormController, IWaterheaterFormController, IFlashCondenserFormController

@@ -10,7 +10,6 @@ Imports GalviNor.Units
 Imports GalviNor.Integration.Framework.BaseFramework.CustomControl
 
 Namespace Boiler_Room
-<Serializable()> _
 Partial Public Class BoilerRoomController
     Inherits AUtilityController
     Implements IHRToBoilerTunnel

@@ -8,7 +8,6 @@ Namespace Boiler_Room
     ''' <summary>
     '''  Boiler steam producer
     ''' </summary>
-    <Serializable()>
     Partial Public Class BoilerRoomController : Inherits AUtilityController
         Implements IHRToBoilerTunnel, IDeaeratorFormController, IEconomizerFormController, IBoilerFormController, IWaterheaterFormController, IFlashCondenserFormController
 

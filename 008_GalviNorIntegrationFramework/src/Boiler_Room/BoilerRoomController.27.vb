@@ -1,5 +1,4 @@
 Namespace Boiler_Room
-    <Serializable>
     Partial Public Class BoilerRoomController
         Inherits BaseFramework.Controller.AUtilityController
         Implements Boiler_Room.IHRToBoilerTunnel

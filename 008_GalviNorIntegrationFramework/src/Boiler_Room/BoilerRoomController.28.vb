@@ -17,7 +17,6 @@ Imports GalviNor.Integration.Framework.Boiler_Room.Blowdown_System
 Imports GalviNor.Units.Temperature
 
 Namespace Boiler_Room
-    <Serializable()>
     Partial Public Class BoilerRoomController
         Inherits AUtilityController
         Implements IHRToBoilerTunnel, IDeaeratorFormController, IEconomizerFormController, IBoilerFormController, IWaterheaterFormController, IFlashCondenserFormController

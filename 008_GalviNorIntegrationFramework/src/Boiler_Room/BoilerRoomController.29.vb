@@ -10,7 +10,6 @@ Imports GalviNor.Integration.Framework.Boiler_Room.Waterheater_System
 
 Imports GalviNor.Integration.Framework.BaseFramework.CustomControl
 Namespace Boiler_Room
-    <Serializable()>
     Partial Public Class BoilerRoomController
         Inherits GalviNor.Integration.Framework.BaseFramework.Controller.AUtilityController
         Implements IHRToBoilerTunnel

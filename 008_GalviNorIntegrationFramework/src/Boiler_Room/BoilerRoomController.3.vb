@@ -5,7 +5,6 @@ Imports GalviNor.Integration.Framework.BaseFramework
 Imports GalviNor.Integration.Framework.BaseFramework.Controller
 
 Namespace Boiler_Room
-	<Serializable>
 	Partial Public Class BoilerRoomController
 		Inherits AUtilityController
 		Implements IHRToBoilerTunnel, IDeaeratorFormController, IEconomizerFormController,

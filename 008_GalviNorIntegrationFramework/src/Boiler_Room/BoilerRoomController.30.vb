@@ -19,7 +19,6 @@ Imports GalviNor.Units
 Imports GalviNor.Combustion.Fuel
 
 Namespace Boiler_Room
-	<Serializable()> _
 	Partial Public Class BoilerRoomController
 		Inherits AUtilityController 
 		Implements IHRToBoilerTunnel, IDeaeratorFormController, IEconomizerFormController, IBoilerFormController, IWaterheaterFormController, IFlashCondenserFormController

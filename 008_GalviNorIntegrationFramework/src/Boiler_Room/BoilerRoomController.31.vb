@@ -16,7 +16,6 @@ Namespace Boiler_Room
     ''' <summary>
     ''' Boiler room controller.
     ''' </summary>
-    <Serializable()>
     Partial Public Class BoilerRoomController
         Inherits BaseFramework.Controller.AUtilityController
         Implements IHRToBoilerTunnel

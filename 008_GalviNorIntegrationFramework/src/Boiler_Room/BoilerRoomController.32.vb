@@ -8,7 +8,7 @@ Imports GalviNor.Util
 Imports MigraDocCore.DocumentObjectModel
 
 Namespace Boiler_Room
-<Serializable()> Partial Public Class BoilerRoomController
+Partial Public Class BoilerRoomController
     Inherits AUtilityController
     Implements IHRToBoilerTunnel, IDeaeratorFormController, IEconomizerFormController, IBoilerFormController, IWaterheaterFormController, IFlashCondenserFormController
 #Region "IWaterheaterFormController"

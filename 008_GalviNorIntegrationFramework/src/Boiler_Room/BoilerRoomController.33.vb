@@ -16,7 +16,6 @@ Namespace Boiler_Room
     ''' Boiler room data 
     ''' Boiler room assumption
     ''' </summary>
-    <Serializable()>
     Partial Public Class BoilerRoomController
         Inherits BaseFramework.Controller.AUtilityController
         Implements IHRToBoilerTunnel,

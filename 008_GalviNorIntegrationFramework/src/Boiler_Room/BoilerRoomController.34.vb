@@ -5,7 +5,6 @@ Imports GalviNor.Integration.Framework.Boiler_Room.Boiler_System
 Imports GalviNor.Integration.LanguageResources.LanguageSelection
 
 Namespace Boiler_Room
-<Serializable()>
 Partial Public Class BoilerRoomController
     Inherits GalviNor.Integration.Framework.BaseFramework.Controller.AUtilityController
     Implements IHRToBoilerTunnel, IDeaeratorFormController, IEconomizerFormController, IBoilerFormController, IWaterheaterFormController, IFlashCondenserFormController

@@ -15,7 +15,6 @@ Imports GalviNor.Integration.Framework.Boiler_Room.FlashCondenser_System
 Imports GalviNor.Integration.Framework.Boiler_Room.Deaerator_System
 
 Namespace Boiler_Room
-    <System.Serializable()>
     Partial Public Class BoilerRoomController
         Inherits GalviNor.Integration.Framework.BaseFramework.Controller.AUtilityController
         Implements IHRToBoilerTunnel, IDeaeratorFormController, IEconomizerFormController, IBoilerFormController, IWaterheaterFormController, IFlashCondenserFormController

@@ -13,7 +13,6 @@ Imports GalviNor.Units
 Imports GalviNor.Util
 
 Namespace Boiler_Room
-    <Serializable>
     Partial Public Class BoilerRoomController
         Inherits AUtilityController
         Implements IHRToBoilerTunnel

@@ -14,7 +14,6 @@ Namespace Boiler_Room
     ''' <summary>
     ''' Implementation of the <see cref="BaseFramework.Controller.AUtilityController">AUtilityController</see> for the Boiler Room
     ''' </summary>
-    <Global.System.Serializable()>
     Partial Public Class BoilerRoomController
         Inherits BaseFramework.Controller.AUtilityController
         Implements IHRToBoilerTunnel, IDeaeratorFormController, IEconomizerFormController, IBoilerFormController, IWaterheaterFormController, IFlashCondenserFormController

@@ -18,7 +18,6 @@ Imports GalviNor.Util.Collections
 #Region "class Header"
 
 Namespace Boiler_Room
-    <Serializable()> _
     Public Partial Class BoilerRoomController
         Inherits AUtilityController
         Implements IHRToBoilerTunnel

@@ -3,7 +3,6 @@ Imports GalviNor.Util
 Imports GalviNor.Integration.LanguageResources
 
 Namespace Boiler_Room
-    <Serializable>
     Partial Public Class BoilerRoomController
         Inherits BaseFramework.Controller.AUtilityController 'Extends the AUtilityController, that provide base services destinated at communication with BaseFramework.
         Implements IHRToBoilerTunnel

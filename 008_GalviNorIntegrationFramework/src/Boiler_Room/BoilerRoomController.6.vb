@@ -10,7 +10,6 @@ Imports GalviNor.Util.UtilModule
 
 Namespace Boiler_Room
 
-    <Serializable()>
     Partial Public Class BoilerRoomController
         Inherits BaseFramework.Controller.AUtilityController
         Implements IHRToBoilerTunnel, IDeaeratorFormController,

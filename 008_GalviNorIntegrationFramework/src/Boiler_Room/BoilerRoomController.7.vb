@@ -1,7 +1,6 @@
 Imports GalviNor.Integration.Framework.BaseFramework
 
 Namespace Boiler_Room
-<Serializable()>
 Partial Public Class BoilerRoomController
     Inherits GalviNor.Integration.Framework.BaseFramework.Controller.AUtilityController
 
@@ -22,7 +21,7 @@ Partial Public Class BoilerRoomController
 #Region "Methods"
 
 #Region "Public"
-    Public Function AddNewDeaerator(Optional ByVal FeedwaterName As String = "") As CustomControl.StructInput
+    Public Function AddNewDeaerator(Optional ByVal FeedwaterName As String = "") As CustomControl.StructInput Implements IBoilerFormController.AddNewDeaerator
         Dim Name As String = ""
         Dim Res As New GalviNor.Integration.Framework.BaseFramework.CustomControl.StructInput
         ' The loop only repeats after an invalid name when the user answers Yes to retry. An empty
@@ -418,7 +417,7 @@ Partial Public Class BoilerRoomController
         Return New Units.Temperature(-1D)
     End Function
 
-    Public Sub ShowGeneralInformation(ByVal TabIndex As Integer) Implements GalviNor.Integration.Framework.Boiler_Room.IHRToBoilerTunnel.ShowGeneralInformation
+    Public Sub ShowGeneralInformation(ByVal TabIndex As Integer) Implements GalviNor.Integration.Framework.Boiler_Room.IHRToBoilerTunnel.ShowGeneralInformation, IBoilerFormController.ShowGeneralInformation
         _MainController.ShowGeneralInformations(TabIndex)
     End Sub
 

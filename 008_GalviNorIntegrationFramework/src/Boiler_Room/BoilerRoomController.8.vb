@@ -14,7 +14,6 @@ Imports GalviNor.Integration.Framework.HeatExchange.HeatExchanger.NTU
 Imports GalviNor.Integration.Framework.HeatExchange.Stream.Exchanger
 
 Namespace Boiler_Room
-<Serializable>
 Partial Public Class BoilerRoomController
     Inherits AUtilityController
     Implements IHRToBoilerTunnel

@@ -1,6 +1,5 @@
 Namespace Boiler_Room
 
-    <Serializable()>
     Partial Public Class BoilerRoomController
         Inherits BaseFramework.Controller.AUtilityController
         Implements Boiler_Room.IHRToBoilerTunnel, IDeaeratorFormController, IEconomizerFormController, IBoilerFormController, IWaterheaterFormController, IFlashCondenserFormController

@@ -8,7 +8,6 @@ Imports GalviNor.Units
 Imports GalviNor.Util.UtilModule
 
 Namespace Boiler_Room
-    <Serializable()>
     Partial Public Class BoilerRoomController
         Inherits BaseFramework.Controller.AUtilityController
         Implements IHRToBoilerTunnel, IDeaeratorFormController, IEconomizerFormController, IBoilerFormController, IWaterheaterFormController, IFlashCondenserFormController

@@ -14,7 +14,6 @@ Imports GalviNor.Integration.Framework.Boiler_Room.Boilerroom_System
 
 Namespace Boiler_Room
 
-    <Serializable()>
     Partial Public Class BoilerRoomController
         Inherits AUtilityController
         Implements IHRToBoilerTunnel, IDeaeratorFormController, IEconomizerFormController, IBoilerFormController, IWaterheaterFormController, IFlashCondenserFormController
@@ -105,7 +104,7 @@ Namespace Boiler_Room
         ''' Returns Nothing when no main controller is attached. Otherwise the main controller
         ''' resolves the heat-recovery controller from the requester type and the target type.
         ''' </summary>
-        Public ReadOnly Property HeatRecoveryTunnel As HeatExchange.HeatRecovery.Tunnel.IBoilerToHRTunnel
+        Public ReadOnly Property HeatRecoveryTunnel As HeatExchange.HeatRecovery.Tunnel.IBoilerToHRTunnel Implements IBoilerFormController.HeatRecoveryTunnel
             Get
                 If _MainController Is Nothing Then
                     Return Nothing
@@ -284,7 +283,7 @@ Namespace Boiler_Room
             _MainController.CurrentFormIsPrintable = dlg.IsPrintable
             marrForms.Add(ResourcesUtil.GetString(1033), New Equipmentform(dlg, dlg))
         End Sub
-        Public Sub LoadDiagram(ByRef diagramViewer As frmDiagramViewer, ByVal Name As String, ByRef boilerFrm As frmBoiler, ByRef baseBoiler As IBoiler, ByRef baseDeaerator As IDeaerator, ByRef BaseFeedwater As FeedwaterStream, ByRef ProposedBoiler As IBoiler, ByRef ProposedDeaerator As IDeaerator, ByRef ProposedFeedwater As FeedwaterStream)
+        Public Sub LoadDiagram(ByRef diagramViewer As frmDiagramViewer, ByVal Name As String, ByRef boilerFrm As frmBoiler, ByRef baseBoiler As IBoiler, ByRef baseDeaerator As IDeaerator, ByRef BaseFeedwater As FeedwaterStream, ByRef ProposedBoiler As IBoiler, ByRef ProposedDeaerator As IDeaerator, ByRef ProposedFeedwater As FeedwaterStream) Implements IBoilerFormController.LoadDiagram
             ' Returns without showing anything while the flag is set.
             If mboolIsLoadingBoiler Then
                 Exit Sub

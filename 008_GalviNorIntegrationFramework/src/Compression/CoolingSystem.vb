@@ -100,7 +100,7 @@ Namespace Compression
         ''' Used to match the stream name but does not build a reference
         ''' </summary>
         <XmlIgnore()>
-        Public Property StreamName As String
+        Public Property StreamName As String Implements HeatExchange.HeatRecovery.IHeatRecoveryEquipment.StreamName
             Get
                 Return mstrStreamName
             End Get
@@ -200,7 +200,7 @@ Namespace Compression
         ''' This property is not serialized. The list exists only while results are present.
         ''' </summary>
         <XmlIgnore()>
-        Public ReadOnly Property EquipmentNotRequiredList() As List(Of String) Implements IHeatRecoveryEquipmentResults.EquipmentNotRequiredList
+        Public ReadOnly Property EquipmentNotRequiredList() As List(Of String)
 
             Get
 
@@ -838,7 +838,7 @@ Namespace Compression
         ''' difference.
         ''' </summary>
         <XmlIgnore()>
-        Public ReadOnly Property LMTD As DeltaTemperature Implements IHeatRecoveryEquipmentResults.LMTD
+        Public ReadOnly Property LMTD As DeltaTemperature
 
             Get
 
@@ -856,7 +856,7 @@ Namespace Compression
 
 #Region "IPinchElement"
 
-        Public Property Tin As Temperature
+        Public Property Tin As Temperature Implements HeatExchange.HeatRecovery.IHeatRecoveryExchanger.Tin
 
             Get
 
@@ -876,7 +876,7 @@ Namespace Compression
 
         End Property
 
-        Public Property Tout As Temperature
+        Public Property Tout As Temperature Implements HeatExchange.HeatRecovery.IHeatRecoveryExchanger.Tout
             Get
                 If mboolIsDirectHeatRecovery Then
                     ' Any invalid input among the four measures makes the result Null rather than
@@ -947,7 +947,7 @@ Namespace Compression
 
         End Property
 
-        Public Property Flowrate As Decimal
+        Public Property Flowrate As Decimal Implements HeatExchange.HeatRecovery.IHeatRecoveryExchanger.Flowrate
 
             Get
 

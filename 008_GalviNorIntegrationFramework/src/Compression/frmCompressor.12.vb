@@ -19,7 +19,6 @@ Imports GalviNor.Integration.LanguageResources.FormatNumberGlobalizationManager
 Imports GalviNor.Util.Constant
 
 Namespace Compression
-<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class frmCompressor
     Inherits AEquipmentForm
     Implements ICompressionForm

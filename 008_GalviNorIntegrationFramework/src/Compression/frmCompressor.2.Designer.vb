@@ -1,5 +1,4 @@
 Namespace Compression
-<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
 Partial Class frmCompressor
     Inherits BaseFramework.View.AEquipmentForm
 

@@ -30,7 +30,7 @@ Namespace Compression
         ''' Shadows hides the base member, so code holding the form as AEquipmentForm reaches the
         ''' base property, not this one.
         ''' </summary>
-        Public Shadows Property ModelBase() As AUtilityModel Implements ICompressionForm.ModelBase
+        Public Shadows Property ModelBase() As AUtilityModel
             Get
                 Return mobjModelBase
             End Get
@@ -42,7 +42,7 @@ Namespace Compression
             End Set
         End Property
 
-        Public Shadows Property ModelProposed() As AUtilityModel Implements ICompressionForm.ModelProposed
+        Public Shadows Property ModelProposed() As AUtilityModel
             Get
                 Return mobjModelProposed
             End Get

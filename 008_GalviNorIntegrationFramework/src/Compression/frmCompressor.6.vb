@@ -42,7 +42,7 @@ Partial Public Class frmCompressor
         End If
     End Sub
 
-    Public Sub SomethingChangedDiagram() Implements ICompressionForm.SomethingChangedDiagram
+    Public Sub SomethingChangedDiagram()
         ' Only the base flags are set, so base edits are ignored while the diagram updates, but
         ' proposed edits are still handled. Each stage control gets the same notice.
         mboolIsDisplayingInBase = True
@@ -52,7 +52,7 @@ Partial Public Class frmCompressor
         Next
     End Sub
 
-    Public Sub SomethingChangedDiagramDone() Implements ICompressionForm.SomethingChangedDiagramDone
+    Public Sub SomethingChangedDiagramDone()
         mboolIsDisplayingInBase = False
         mboolSomethingChangingInBase = False
         For Each AStage As ucCompressorStage In panelAftercooler.Controls

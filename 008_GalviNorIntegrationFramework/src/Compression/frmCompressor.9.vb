@@ -3,7 +3,6 @@ Imports GalviNor.Integration.LanguageResources
 Imports GalviNor.Util
 
 Namespace Compression
-<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
 Partial Public Class frmCompressor
 
     Inherits GalviNor.Integration.Framework.BaseFramework.View.AEquipmentForm

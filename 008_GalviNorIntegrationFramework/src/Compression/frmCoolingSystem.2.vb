@@ -10,7 +10,7 @@ Public Partial Class frmCoolingSystem
 
 #Region "Properties"
 
-    Public Overloads Property ModelBase() As BaseFramework.Model.AUtilityModel Implements ICompressionForm.ModelBase
+    Public Overloads Property ModelBase() As BaseFramework.Model.AUtilityModel
         Get
             Return mobjModelBase
         End Get
@@ -22,7 +22,7 @@ Public Partial Class frmCoolingSystem
         End Set
     End Property
 
-    Public Overloads Property ModelProposed() As BaseFramework.Model.AUtilityModel Implements ICompressionForm.ModelProposed
+    Public Overloads Property ModelProposed() As BaseFramework.Model.AUtilityModel
         Get
             Return mobjModelProposed
         End Get
@@ -31,7 +31,7 @@ Public Partial Class frmCoolingSystem
             AddEventHandlers()
         End Set
     End Property
-    Public Overrides Property EquipmentBase() As BaseEquipment Implements ICompressionForm.EquipmentBase
+    Public Overrides Property EquipmentBase() As BaseEquipment
         Get
             If mobjBaseEquip Is Nothing Then
                 Return Nothing
@@ -46,7 +46,7 @@ Public Partial Class frmCoolingSystem
         End Set
     End Property
 
-    Public Overrides Property EquipmentProposed() As BaseEquipment Implements ICompressionForm.EquipmentProposed
+    Public Overrides Property EquipmentProposed() As BaseEquipment
         Get
             If mobjProposedEquip Is Nothing Then
                 Return Nothing

@@ -1,5 +1,4 @@
 Namespace Compression
-<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class frmCoolingSystem
     Inherits GalviNor.Integration.Framework.BaseFramework.View.AUtilityEquipmentForm
     Implements ICompressionForm

@@ -1,5 +1,4 @@
 Namespace Compression
-<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class frmCoolingSystem
     Inherits GalviNor.Integration.Framework.BaseFramework.View.AUtilityEquipmentForm
     Implements ICompressionForm
@@ -10,7 +9,7 @@ Partial Class frmCoolingSystem
     ''' checked for this equipment. Does nothing while mboolListIsHaveBeenChanged is set or when no
     ''' base equipment is loaded.
     ''' </summary>
-    Public Sub RefreshBaseOilcooler_CompressorsList() Implements ICompressionForm.RefreshBaseOilcooler_CompressorsList
+    Public Sub RefreshBaseOilcooler_CompressorsList()
         If mboolListIsHaveBeenChanged Then Return
 
         ' With this flag set, SomethingChanged ignores events raised while the list is filled.
@@ -45,7 +44,7 @@ Partial Class frmCoolingSystem
     ''' Same steps as the base oil-cooler refresh, for the proposed equipment, under
     ''' mboolIsDisplayingInProposed.
     ''' </summary>
-    Public Sub RefreshProposedOilcooler_CompressorsList() Implements ICompressionForm.RefreshProposedOilcooler_CompressorsList
+    Public Sub RefreshProposedOilcooler_CompressorsList()
         If mboolListIsHaveBeenChanged Then Return
 
         mboolIsDisplayingInProposed = True
@@ -73,7 +72,7 @@ Partial Class frmCoolingSystem
     ''' Same steps as the oil-cooler refresh, for intercoolers; the unit lookup uses 9 instead of
     ''' 11.
     ''' </summary>
-    Public Sub RefreshBaseIntercooler_CompressorsList() Implements ICompressionForm.RefreshBaseIntercooler_CompressorsList
+    Public Sub RefreshBaseIntercooler_CompressorsList()
         If mboolListIsHaveBeenChanged Then Return
 
         mboolIsDisplayingInBase = True
@@ -104,7 +103,7 @@ Partial Class frmCoolingSystem
     ''' Proposed counterpart of the intercooler refresh, using the proposed flag and True for the
     ''' model selection.
     ''' </summary>
-    Public Sub RefreshProposedIntercooler_CompressorsList() Implements ICompressionForm.RefreshProposedIntercooler_CompressorsList
+    Public Sub RefreshProposedIntercooler_CompressorsList()
         If mboolListIsHaveBeenChanged Then Return
 
         mboolIsDisplayingInProposed = True

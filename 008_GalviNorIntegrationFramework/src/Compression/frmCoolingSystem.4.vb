@@ -3,7 +3,6 @@ Imports GalviNor.Integration.Framework.BaseFramework.Parser
 Imports GalviNor.Units
 
 Namespace Compression
-    <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
     Partial Public Class frmCoolingSystem
         Inherits GalviNor.Integration.Framework.BaseFramework.View.AUtilityEquipmentForm
         Implements ICompressionForm

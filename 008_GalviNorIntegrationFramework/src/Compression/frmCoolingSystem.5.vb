@@ -2,7 +2,6 @@ Imports GalviNor.Integration.Framework.BaseFramework
 Imports GalviNor.Integration.Framework.BaseFramework.Model
 
 Namespace Compression
-<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class frmCoolingSystem
     Inherits BaseFramework.View.AUtilityEquipmentForm
     Implements ICompressionForm

@@ -32,7 +32,7 @@ Namespace Refrigeration
 
     ''' <summary>Name of the stream that needs the energy from the desuperheater.</summary>
     Private mstrStreamName As String = ""
-    Public Property StreamName As String
+    Public Property StreamName As String Implements HeatExchange.HeatRecovery.IHeatRecoveryEquipment.StreamName
            
             Get
               If IsNullOrEmptyString(mstrStreamName) Then Return ""
@@ -96,7 +96,7 @@ Namespace Refrigeration
     ''' Calculated outputs only. They are excluded from XML and rebuilt by the calculation, and the
     ''' properties below read and write through this object.
     ''' </summary>
-    <XmlIgnore()> Public Property DesuperheaterResults() As DesuperheaterResults Implements HeatRecovery.IHeatRecoveryEquipmentResults.DesuperheaterResults
+    <XmlIgnore()> Public Property DesuperheaterResults() As DesuperheaterResults
       Get
         Return mobjDesuperheaterResults
       End Get
@@ -110,7 +110,7 @@ Namespace Refrigeration
     ''' it is held in kilowatts.
     ''' </summary>
     <XmlIgnore()> Public Property Energy_condensing_desuperheater As Decimal _
-    Implements HeatRecovery.IHeatRecoveryEquipmentResults.Energy_condensing_desuperheater
+
       Get
         ' -1 means "not calculated". Every result getter in this region returns this sentinel
         ' (False for the flag) while the results object is absent. Every setter creates that
@@ -137,7 +137,7 @@ Namespace Refrigeration
     End Property
 
     <XmlIgnore()> Public Property Desuperheating_QRecovery As Decimal _
-             Implements HeatRecovery.IHeatRecoveryEquipmentResults.Desuperheating_QRecovery
+
       Get
         If mobjDesuperheaterResults Is Nothing Then Return -1
         Return mobjDesuperheaterResults.Desuperheating_QRecovery
@@ -148,7 +148,7 @@ Namespace Refrigeration
       End Set
     End Property
     <XmlIgnore()> Public Property Mass_flow_condensing_desuperheater As MassFlow _
-      Implements HeatRecovery.IHeatRecoveryEquipmentResults.Mass_flow_condensing_desuperheater
+
       Get
         If mobjDesuperheaterResults Is Nothing Then Return New MassFlow(-1)
         Return mobjDesuperheaterResults.Mass_flow_condensing_desuperheater
@@ -163,7 +163,7 @@ Namespace Refrigeration
 
 
     <XmlIgnore()> Public Property ToutStream As Decimal _
-      Implements HeatRecovery.IHeatRecoveryEquipmentResults.ToutStream
+
       Get
         If mobjDesuperheaterResults Is Nothing Then Return -1
         Return mobjDesuperheaterResults.ToutStream
@@ -203,7 +203,7 @@ Namespace Refrigeration
     End Property
 
     <XmlIgnore()> Public Property TinStream As Decimal _
-      Implements HeatRecovery.IHeatRecoveryEquipmentResults.TinStream
+
       Get
         If mobjDesuperheaterResults Is Nothing Then Return -1
         Return mobjDesuperheaterResults.TinStream
@@ -216,7 +216,7 @@ Namespace Refrigeration
     ''' <summary>
     ''' Heat Recovery
     ''' </summary>
-    <XmlIgnore()> Public Property HeatRecovery As HeatLoad Implements HeatRecovery.IHeatRecoveryEquipmentResults.Energy
+    <XmlIgnore()> Public Property HeatRecovery As HeatLoad Implements HeatRecovery.IHeatRecoveryEquipmentResults.HeatRecovery
       Get
         If mobjDesuperheaterResults Is Nothing Then Return New HeatLoad(-1)
         Return mobjDesuperheaterResults.Energy
@@ -240,7 +240,7 @@ Namespace Refrigeration
     End Property
 
     <XmlIgnore()> Public Property T2_SatRC As Temperature _
-       Implements HeatRecovery.IHeatRecoveryEquipmentResults.T2_SatRC
+
       Get
         If mobjDesuperheaterResults Is Nothing Then Return New Temperature(-1)
         Return mobjDesuperheaterResults.T2_SatRC
@@ -264,7 +264,7 @@ Namespace Refrigeration
     End Property
 
     <XmlIgnore()> Public Property EnergyAvailableFromRefrigerant As HeatLoad _
-       Implements HeatRecovery.IHeatRecoveryEquipmentResults.EnergyAvailableFromRefrigerant
+
       Get
         If mobjDesuperheaterResults Is Nothing Then Return New HeatLoad(-1)
         Return mobjDesuperheaterResults.EnergyAvailableFromRefrigerant
@@ -276,7 +276,7 @@ Namespace Refrigeration
     End Property
 
     <XmlIgnore()> Public Property EnergyCondensingTemperature As HeatLoad _
-     Implements HeatRecovery.IHeatRecoveryEquipmentResults.EnergyCondensingTemperature
+
       Get
         If mobjDesuperheaterResults Is Nothing Then Return New HeatLoad(-1)
         Return mobjDesuperheaterResults.EnergyCondensingTemperature
@@ -288,7 +288,7 @@ Namespace Refrigeration
     End Property
 
     <XmlIgnore()> Public Property TIntermediate As Decimal _
- Implements HeatRecovery.IHeatRecoveryEquipmentResults.TIntermediate
+
       Get
         If mobjDesuperheaterResults Is Nothing Then Return -1
         Return mobjDesuperheaterResults.TIntermediate
@@ -300,7 +300,7 @@ Namespace Refrigeration
     End Property
 
     <XmlIgnore()> Public Property Mass_Flow_Remaining As Decimal _
-       Implements HeatRecovery.IHeatRecoveryEquipmentResults.Mass_Flow_Remaining
+
       Get
         If mobjDesuperheaterResults Is Nothing Then Return -1
         Return mobjDesuperheaterResults.Mass_Flow_Remaining
@@ -313,7 +313,7 @@ Namespace Refrigeration
 
 
     <XmlIgnore()> Public Property P2_min As Decimal _
-            Implements HeatRecovery.IHeatRecoveryEquipmentResults.P2_min
+
       Get
         If mobjDesuperheaterResults Is Nothing Then Return -1
         Return mobjDesuperheaterResults.P2_min
@@ -325,7 +325,7 @@ Namespace Refrigeration
     End Property
 
     <XmlIgnore()> Public Property CanLookForDesuperheatersLink As Boolean _
-            Implements HeatRecovery.IHeatRecoveryEquipmentResults.CanLookForDesuperheatersLink
+
       Get
         If mobjDesuperheaterResults Is Nothing Then Return False
         Return mobjDesuperheaterResults.CanLookForDesuperheatersLink
@@ -337,7 +337,7 @@ Namespace Refrigeration
     End Property
 
     <XmlIgnore()> Public Property EnergyRemainingCondensingDesup As HeatLoad _
-       Implements HeatRecovery.IHeatRecoveryEquipmentResults.EnergyRemainingCondensingDesup
+
       Get
         If mobjDesuperheaterResults Is Nothing Then Return New HeatLoad(-1)
         Return mobjDesuperheaterResults.EnergyRemainingCondensingDesup

@@ -118,7 +118,7 @@ Namespace Refrigeration
         ''' <value></value>
         ''' <returns></returns>
         ''' <remarks></remarks>
-        <XmlIgnore()> Public Property QReduction_cond() As Decimal Implements IHeatRecoveryEquipmentResults.QReduction_cond
+        <XmlIgnore()> Public Property QReduction_cond() As Decimal
             Get
                 ' -1 means no results yet. Callers have to check for it because it is not a real
                 ' value.
@@ -175,7 +175,7 @@ Namespace Refrigeration
         ''' <value></value>
         ''' <returns></returns>
         ''' <remarks>Alias</remarks>
-        <XmlIgnore()> Public Property Tout() As Units.Temperature
+        <XmlIgnore()> Public Property Tout() As Units.Temperature Implements HeatExchange.HeatRecovery.IHeatRecoveryExchanger.Tout
             Get
                 If (Not mobjOilcoolerResults Is Nothing) Then
                     ' Tout is the final oil temperature, converted from the Celsius number stored
@@ -309,7 +309,7 @@ Namespace Refrigeration
         ''' <value></value>
         ''' <returns></returns>
         ''' <remarks>Alias</remarks>
-        <XmlIgnore()> Public Property Tin() As Units.Temperature
+        <XmlIgnore()> Public Property Tin() As Units.Temperature Implements HeatExchange.HeatRecovery.IHeatRecoveryExchanger.Tin
             Get
                 If (Not mobjOilcoolerResults Is Nothing) Then
                     ' Tin is the refrigerant discharge temperature Tdisch_rc. This is a different
@@ -339,7 +339,7 @@ Namespace Refrigeration
         ''' <value></value>
         ''' <returns></returns>
         ''' <remarks></remarks>
-        <XmlIgnore()> Public Property Flowrate() As Decimal
+        <XmlIgnore()> Public Property Flowrate() As Decimal Implements HeatExchange.HeatRecovery.IHeatRecoveryExchanger.Flowrate
             Get
                 If (Not mobjOilcoolerResults Is Nothing) Then
                     ' An invalid stored flow returns -1 and skips the conversion.

@@ -378,7 +378,7 @@ Namespace Refrigeration
         ''' Resets all the results and set them to the Value specified.
         ''' </summary>
         ''' <param name="Value">The value to be used</param>
-        Public Sub SetAllResults(Value As Decimal) Implements IEquipmentResults.SetAllResults
+        Public Sub SetAllResults(Value As Decimal)
             ' Each result field must appear here, in the copy constructor, in GetHashCode and in
             ' Equals. A field left out of one of them keeps its previous value on reset, is not
             ' copied, or is ignored when comparing.

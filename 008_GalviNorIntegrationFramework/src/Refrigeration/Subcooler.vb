@@ -41,7 +41,7 @@ Namespace Refrigeration
             End Set
         End Property
 
-        Public Property StreamName() As String
+        Public Property StreamName() As String Implements HeatExchange.HeatRecovery.IHeatRecoveryEquipment.StreamName
             Get
                 Return mstrStreamName
             End Get
@@ -94,7 +94,7 @@ Namespace Refrigeration
         ''' Setters create that object on first write, so any single result can be assigned without
         ''' preparing it.
         ''' </summary>
-        Public Property Tout() As Units.Temperature
+        Public Property Tout() As Units.Temperature Implements HeatExchange.HeatRecovery.IHeatRecoveryExchanger.Tout
             Get
                 If mobjSubcoolerResults IsNot Nothing Then
                     Return New Units.Temperature(mobjSubcoolerResults.Tout)
@@ -170,7 +170,7 @@ Namespace Refrigeration
         End Property
 
         <System.Xml.Serialization.XmlIgnore()> _
-        Public Property EnergyPotential() As Units.HeatLoad Implements IHeatRecoveryEquipmentResults.EnergyPotential
+        Public Property EnergyPotential() As Units.HeatLoad
             Get
                 If mobjSubcoolerResults IsNot Nothing Then
                     Return mobjSubcoolerResults.EnergyPotential
@@ -240,7 +240,7 @@ Namespace Refrigeration
 
 
         <System.Xml.Serialization.XmlIgnore()> _
-        Public Property Flowrate() As Decimal
+        Public Property Flowrate() As Decimal Implements HeatExchange.HeatRecovery.IHeatRecoveryExchanger.Flowrate
             Get
                 If mobjSubcoolerResults IsNot Nothing Then
                     Return mobjSubcoolerResults.RefrigerantFlowRate

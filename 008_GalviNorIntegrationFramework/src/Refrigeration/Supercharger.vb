@@ -52,7 +52,7 @@ Namespace Refrigeration
             End Set
         End Property
 
-        Public Property StreamName() As String
+        Public Property StreamName() As String Implements HeatExchange.HeatRecovery.IHeatRecoveryEquipment.StreamName
             Get
                 Return mstrStreamName
             End Get
@@ -254,7 +254,7 @@ Namespace Refrigeration
         End Property
 
         <System.Xml.Serialization.XmlIgnore()> _
-        Public Property HeatRecovery() As HeatLoad Implements IHeatRecoveryEquipmentResults.Energy
+        Public Property HeatRecovery() As HeatLoad Implements IHeatRecoveryEquipmentResults.HeatRecovery
             Get
                 If Not mobjSuperchargerResults Is Nothing Then
                     Return mobjSuperchargerResults.Energy

@@ -2,7 +2,6 @@ Imports GalviNor.Util
 Imports GalviNor.Integration.LanguageResources
 
 Namespace Refrigeration
-<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class frmCompressor
     Inherits BaseFramework.View.AEquipmentForm
     Implements IRefrigerationForm

@@ -11,7 +11,6 @@ Namespace Refrigeration
 ''' form that handle specific refrigeration components
 ''' </summary>
 ''' <remarks></remarks>
-<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class frmCompressor
     Inherits BaseFramework.View.AEquipmentForm
     Implements IRefrigerationForm

@@ -9,7 +9,6 @@ Namespace Refrigeration
 ''' <summary>
 ''' Form that displays a Compressor for the Refrigeration technology
 ''' </summary>
-<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class frmCompressor
     Inherits View.AEquipmentForm
     Implements IRefrigerationForm

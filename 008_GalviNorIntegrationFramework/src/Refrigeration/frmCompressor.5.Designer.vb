@@ -1,5 +1,4 @@
 Namespace Refrigeration
-<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class frmCompressor
     Inherits GalviNor.Integration.Framework.BaseFramework.View.AEquipmentForm
 

@@ -1,5 +1,4 @@
 Namespace Refrigeration
-<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
 Partial Class frmCompressor
     Inherits Integration.Framework.BaseFramework.View.AEquipmentForm
 

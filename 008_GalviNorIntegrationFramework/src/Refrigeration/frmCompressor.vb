@@ -16,7 +16,7 @@ Partial Public Class frmCompressor
     ''' It gets or sets the base model
     ''' </summary>
     ''' <remarks></remarks>
-    Public Shadows Property ModelBase() As Model.AUtilityModel Implements IRefrigerationForm.ModelBase
+    Public Shadows Property ModelBase() As Model.AUtilityModel
         Get
             Return mobjModelBase
         End Get
@@ -35,7 +35,7 @@ Partial Public Class frmCompressor
     ''' It gets or sets the proposed model
     ''' </summary>
     ''' <remarks></remarks>
-    Public Shadows Property ModelProposed() As Model.AUtilityModel Implements IRefrigerationForm.ModelProposed
+    Public Shadows Property ModelProposed() As Model.AUtilityModel
         Get
             Return mobjModelProposed
         End Get

@@ -18,7 +18,7 @@ Public Class frmDesuperheater
     ''' The model must be stored before RefreshBaseEquipment, which reads mobjModelBase to find this
     ''' form's equipment by name.
     ''' </summary>
-    Public Shadows Property ModelBase As Model.AUtilityModel Implements IRefrigerationForm.ModelBase
+    Public Shadows Property ModelBase As Model.AUtilityModel
         Get
             Return mobjModelBase
         End Get
@@ -32,7 +32,7 @@ Public Class frmDesuperheater
     ''' <summary>
     ''' As for the base case, the model is stored before the proposed equipment is looked up.
     ''' </summary>
-    Public Shadows Property ModelProposed As Model.AUtilityModel Implements IRefrigerationForm.ModelProposed
+    Public Shadows Property ModelProposed As Model.AUtilityModel
         Get
             Return mobjModelProposed
         End Get
@@ -98,7 +98,7 @@ Public Class frmDesuperheater
     ''' The ΔTmin unit is read from slot 1 for desuperheaters. DeltaTHXUnitChanged writes the same
     ''' slot, so both boxes show the unit in the combobox.
     ''' </summary>
-    Public Overrides Sub RefreshForm() Implements IRefrigerationForm.RefreshForm
+    Public Overrides Sub RefreshForm()
         Dim baseUnit As AUnit
         baseUnit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.DESUPERHEATER, 1)
         UcCoolDeltaTHX.ComboBox1.SelectedItem = baseUnit
@@ -148,7 +148,7 @@ Public Class frmDesuperheater
         GalviNor.Util.Form.ColorTheme.RefreshControlBackColor(Me, mobjController.MainController.ColorTheme)
 
     End Sub
-    Public Overrides Sub RefreshBaseEquipment() Implements IRefrigerationForm.RefreshBaseEquipment
+    Public Overrides Sub RefreshBaseEquipment()
         Dim objBackup As BaseEquipment = Nothing
         Dim strEquipName As String
 
@@ -202,7 +202,7 @@ Public Class frmDesuperheater
         UpdateControlsStatus()
 
     End Sub
-    Public Overrides Sub RefreshProposedEquipment() Implements IRefrigerationForm.RefreshProposedEquipment
+    Public Overrides Sub RefreshProposedEquipment()
         Dim strEquipName As String = Me.Name
         Dim objBackup As BaseEquipment = Nothing
 
@@ -248,7 +248,7 @@ Public Class frmDesuperheater
     ''' For example, with room A, B, C, offered A and B, and B naming this one: all three are
     ''' listed, B is checked and C is disabled.
     ''' </summary>
-    Public Sub RefreshBaseCompressorsList() Implements IRefrigerationForm.RefreshBaseCompressorsList
+    Public Sub RefreshBaseCompressorsList()
         ' While this flag is set, SomethingChanged and DeltaTHXUnitChanged ignore base events. The
         ' checked-changed handlers below do not test it.
         mboolIsDisplayingInBase = True
@@ -290,7 +290,7 @@ Public Class frmDesuperheater
         mboolIsDisplayingInBase = False
     End Sub
 
-    Public Sub RefreshProposedCompressorsList() Implements IRefrigerationForm.RefreshProposedCompressorsList
+    Public Sub RefreshProposedCompressorsList()
         mboolIsDisplayingInProposed = True
 
         If Not Me.mobjProposedEquip Is Nothing Then
@@ -330,7 +330,7 @@ Public Class frmDesuperheater
     ''' This works like the compressor list, with one difference: another desuperheater is checked
     ''' when its CondenserName is this desuperheater's name.
     ''' </summary>
-    Public Sub RefreshBaseDesuperheaterList() Implements IRefrigerationForm.RefreshBaseDesuperheaterList
+    Public Sub RefreshBaseDesuperheaterList()
         mboolIsDisplayingInBase = True
 
         If Not Me.mobjBaseEquip Is Nothing Then
@@ -369,7 +369,7 @@ Public Class frmDesuperheater
         mboolIsDisplayingInBase = False
     End Sub
 
-    Public Sub RefreshProposedDesuperheaterList() Implements IRefrigerationForm.RefreshProposedDesuperheaterList
+    Public Sub RefreshProposedDesuperheaterList()
         mboolIsDisplayingInProposed = True
 
         If Not Me.mobjProposedEquip Is Nothing Then
@@ -425,7 +425,7 @@ Public Class frmDesuperheater
     ''' The reuse checkbox and the Hx definition button exist only on the proposed side.
     ''' </summary>
     Public Overrides Sub SetControlsEnableStatus(ByVal IsEnabled As Boolean, _
-                                                    ByVal IsProposed As Boolean) Implements IRefrigerationForm.SetControlsEnableStatus
+                                                    ByVal IsProposed As Boolean)
         'We don't update control's value with an empty equipment
         'here. Because if change of status, we will update in
         'RefreshEquipment
@@ -485,7 +485,7 @@ Public Class frmDesuperheater
     ''' This runs after SetControlsEnableStatus in both refresh methods, so it has the last word on
     ''' these controls.
     ''' </summary>
-    Public Overrides Sub UpdateControlsStatus() Implements IRefrigerationForm.UpdateControlsStatus
+    Public Overrides Sub UpdateControlsStatus()
         If Not mobjBaseEquip Is Nothing Then
             Me.tbBaseDeltaTHX.Visible = mobjBaseEquip.IsFieldVisible(enumDesuperheater.MinimumTemperatureApproach)
         End If
@@ -512,7 +512,7 @@ Public Class frmDesuperheater
         End If
     End Sub
 
-    Public Overrides Sub UpdateFormLabels() Implements IRefrigerationForm.UpdateFormLabel
+    Public Overrides Sub UpdateFormLabels()
 
         UcCollapsiblePanel2.HeaderTitle = GetString(STR_CONNECTION)
         UcCollapsiblePanel2.HeaderCol2 = GetString(STR_BASE_CASE)
@@ -553,7 +553,7 @@ Public Class frmDesuperheater
     ''' The F1 keyword on each panel and the Tag on its help icon use the same string, so both paths
     ''' open the same topic. The path from the main controller replaces the one set in the designer.
     ''' </summary>
-    Public Overrides Sub UpdateHelpInfo() Implements IRefrigerationForm.UpdateHelpInfo
+    Public Overrides Sub UpdateHelpInfo()
         HelpProvider1.HelpNamespace = mobjController.MainController.GetHelpFilePath
         ' cmdHelpCompressorAssociatedToDesup
         HelpProvider1.SetHelpNavigator(Panel11, HelpNavigator.Topic)
@@ -594,7 +594,7 @@ Public Class frmDesuperheater
     ''' <summary>
     ''' The base theme is applied first, then the flow panel and the equipment bar are themed.
     ''' </summary>
-    Public Overloads Sub ChangeRender(ByVal ColorTheme As GalviNor.Util.Form.ColorThemeType) Implements IRefrigerationForm.ChangeRender
+    Public Overloads Sub ChangeRender(ByVal ColorTheme As GalviNor.Util.Form.ColorThemeType)
         MyBase.ChangeRender(ColorTheme)
         GalviNor.Util.Form.ColorTheme.ApplyThemeTo(FlowLayoutPanel2, ColorTheme)
         GalviNor.Util.Form.ColorTheme.ApplyThemeTo(UcEquipmentBar1, ColorTheme)
@@ -620,7 +620,7 @@ Public Class frmDesuperheater
     ''' While this equipment's tab is hidden, nothing is calculated. mboolMustBeRefresh records that
     ''' the lines are stale.
     ''' </summary>
-    Public Overrides Sub RefreshPotentialResults() Implements IRefrigerationForm.RefreshPotentialResults
+    Public Overrides Sub RefreshPotentialResults()
         If Not mobjController.IsEquipmentTabVisibile(Me.Name) Then
             mboolMustBeRefresh = True
             Exit Sub
@@ -644,7 +644,7 @@ Public Class frmDesuperheater
         LineRefrigerantFlowRate.Node = mobjController.ResultsBuilder.BuildLine(24, Me.Name)
         mboolMustBeRefresh = False
     End Sub
-    Public Overrides Sub RefreshHeatRecoveryResults() Implements IRefrigerationForm.RefreshHeatRecoveryResults
+    Public Overrides Sub RefreshHeatRecoveryResults()
         If Not mobjController.IsEquipmentTabVisibile(Me.Name) Then
             mboolMustBeRefresh = True
             Exit Sub

@@ -47,7 +47,7 @@ Public Class frmRefrigerationResults
     ''' <summary>
     ''' Recharge les informations générales du projet.
     ''' </summary>
-    Public Sub RefreshGeneralInformations() Implements IRefrigerationForm.RefreshGeneralInformations
+    Public Sub RefreshGeneralInformations()
         ' While True, UpdateGeneralInformations ignores the text changes made here, so filling the
         ' boxes does not write back to the model.
         mboolIsDisplaying = True

@@ -503,7 +503,7 @@ Public Class frmSubcooler
     ''' <summary>
     ''' Themes the content flow panel and the equipment bar after the base form's own render.
     ''' </summary>
-    Public Overloads Sub ChangeRender(ByVal ColorTheme As ColorThemeType) Implements IRefrigerationForm.ChangeRender
+    Public Overloads Sub ChangeRender(ByVal ColorTheme As ColorThemeType)
         MyBase.ChangeRender(ColorTheme)
 
         GalviNor.Util.Form.ColorTheme.ApplyThemeTo(FlowLayoutPanel3, ColorTheme)

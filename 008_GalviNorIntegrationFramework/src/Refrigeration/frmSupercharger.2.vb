@@ -15,7 +15,7 @@ Namespace Refrigeration
 
 #Region "Methods"
 
-        Public Sub RefreshProposedCompressorsList() Implements IRefrigerationForm.RefreshProposedCompressorsList
+        Public Sub RefreshProposedCompressorsList()
             ' The flag is raised before any list is touched and lowered only after the last one is
             ' assigned, so every assignment below happens while it is True.
             mboolIsDisplayingInProposed = True
@@ -54,7 +54,7 @@ Namespace Refrigeration
             End If
             mboolIsDisplayingInProposed = False
         End Sub
-        Public Sub RefreshBaseDesuperheaterList() Implements IRefrigerationForm.RefreshBaseDesuperheaterList
+        Public Sub RefreshBaseDesuperheaterList()
             mboolIsDisplayingInBase = True
             If Not mobjBaseEquip Is Nothing Then
                 Dim aAllItems As New List(Of String)
@@ -87,7 +87,7 @@ Namespace Refrigeration
             End If
             mboolIsDisplayingInBase = False
         End Sub
-        Public Sub RefreshProposedDesuperheaterList() Implements IRefrigerationForm.RefreshProposedDesuperheaterList
+        Public Sub RefreshProposedDesuperheaterList()
             mboolIsDisplayingInProposed = True
             If Not mobjProposedEquip Is Nothing Then
                 Dim aAllItems As New List(Of String)
@@ -391,7 +391,7 @@ Namespace Refrigeration
         ''' <summary>
         ''' The base theme is applied first. The two containers are then themed here explicitly.
         ''' </summary>
-        Public Overloads Sub ChangeRender(ColorTheme As Util.Form.ColorThemeType) Implements IRefrigerationForm.ChangeRender
+        Public Overloads Sub ChangeRender(ColorTheme As Util.Form.ColorThemeType)
             MyBase.ChangeRender(ColorTheme)
             ApplyThemeTo(FlowLayoutPanel2, ColorTheme)
             ApplyThemeTo(UcEquipmentBar1, ColorTheme)

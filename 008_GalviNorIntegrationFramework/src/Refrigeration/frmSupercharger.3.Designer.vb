@@ -1,5 +1,4 @@
 Namespace Refrigeration
-<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
 Partial Class frmSupercharger
     Inherits BaseFramework.View.AUtilityEquipmentForm
 

@@ -1,5 +1,4 @@
 Namespace Refrigeration
-<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class frmSupercharger
     Inherits GalviNor.Integration.Framework.BaseFramework.View.AUtilityEquipmentForm
     Implements IRefrigerationForm

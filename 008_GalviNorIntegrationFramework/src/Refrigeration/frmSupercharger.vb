@@ -231,7 +231,7 @@ Partial Public Class frmSupercharger
     ''' Setting the model hooks up handlers, reloads the base equipment and then refreshes the form,
     ''' so assign it only after the form is initialized.
     ''' </summary>
-    Public Shadows Property ModelBase As AUtilityModel Implements IRefrigerationForm.ModelBase
+    Public Shadows Property ModelBase As AUtilityModel
         Get
             Return mobjModelBase
         End Get
@@ -243,7 +243,7 @@ Partial Public Class frmSupercharger
         End Set
     End Property
 
-    Public Shadows Property ModelProposed As AUtilityModel Implements IRefrigerationForm.ModelProposed
+    Public Shadows Property ModelProposed As AUtilityModel
         Get
             Return mobjModelProposed
         End Get

@@ -153,7 +153,7 @@ Namespace BaseFramework.Controller
             _MainController.AddErrorLog(ValidationItems)
         End Sub
 
-        Public Sub PrintEquipmentReport(ByVal EquipmentName As String) Implements Controller.IEquipmentsController.PrintEquipmentReport
+        Public Sub PrintEquipmentReport(ByVal EquipmentName As String) Implements Controller.IReportEquipmentsController.PrintEquipmentReport
             If _MainController Is Nothing Then
                 Exit Sub
             End If

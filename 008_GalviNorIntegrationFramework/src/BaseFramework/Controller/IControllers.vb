@@ -38,7 +38,6 @@ Namespace BaseFramework.Controller
         Sub DeleteAll()
         Sub DeleteCollection(ByVal CollectionType As BaseEquipmentType)
         Function IsEquipmentTabVisibile(ByVal EquipmentName As String) As Boolean
-        Sub PrintEquipmentReport(ByVal EquipmentName As String)
         Sub Rename(ByVal OldName As String)
         Sub Rename(ByVal OldName As String, ByVal NewName As String)
         Sub ShowEquipment(ByVal EquipmentName As String)
@@ -54,6 +53,7 @@ Namespace BaseFramework.Controller
         Function BuildEquipmentReport(ByRef Document As MigraDocCore.DocumentObjectModel.Document, ByVal EquipmentName As String) As MigraDocCore.DocumentObjectModel.Document
         Function BuildEquipmentsReport(ByRef Document As MigraDocCore.DocumentObjectModel.Document, ByVal EquipmentType As BaseEquipmentType) As MigraDocCore.DocumentObjectModel.Document
         Sub ShowEquipmentPdfReport(ByVal EquipmentName As String)
+        Sub PrintEquipmentReport(ByVal EquipmentName As String)
     End Interface
 
     Public Interface IUIController

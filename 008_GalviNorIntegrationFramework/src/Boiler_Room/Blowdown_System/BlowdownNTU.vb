@@ -6,6 +6,7 @@ Imports GalviNor.Integration.Framework.Boiler_Room.Boilerroom_System
 Imports GalviNor.Integration.Framework.HeatExchange
 Imports GalviNor.Integration.Framework.HeatExchange.HeatExchanger
 Imports GalviNor.Integration.Framework.HeatExchange.HeatExchanger.NTU
+Imports GalviNor.Integration.Framework.Boiler_Room.Boiler_Room_Model
 Namespace Boiler_Room.Blowdown_System
     ''' <summary>
     ''' Blowdown heat-recovery stream described by NTU inputs; a Blowdown owns two of these, one for
@@ -41,7 +42,7 @@ Namespace Boiler_Room.Blowdown_System
                 mdecCp = Value
             End Set
         End Property
-        Public Property Flowrate As Decimal Implements IBoilerHeatRecoveryEquipment.Flowrate
+        Public Property Flowrate As Decimal Implements IBoilerHeatRecoveryEquipment.Flowrate, HeatExchange.HeatRecovery.IHeatRecoveryExchanger.Flowrate
             Get
                 Return mdecFlowrate
             End Get

@@ -2,7 +2,9 @@ Imports GalviNor.Integration.Framework.HeatExchange.HeatExchanger.NTU
 Imports GalviNor.Units
 Namespace HeatExchange.HeatRecovery
     Public Interface IHeatRecoveryEquipmentResults
-        Inherits INTUEquipment
+        Inherits INTUEquipment, IHeatRecoveryEquipment
+
+        Property HeatRecovery As HeatLoad
 
 
         ''' <summary>

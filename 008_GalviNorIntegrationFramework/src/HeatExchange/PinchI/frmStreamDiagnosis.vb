@@ -445,7 +445,7 @@ Public Class frmStreamDiagnosis
 	''' Validate all value on this form
 	''' </summary>
 	''' <remarks></remarks>
-	Public Sub ValidateForm() Implements IForm.ValidateForm
+	Public Sub ValidateForm()
 		' The update is published under FORM_NAME.
 		mobjController.PublishUpdate(Me.FORM_NAME)
 	End Sub

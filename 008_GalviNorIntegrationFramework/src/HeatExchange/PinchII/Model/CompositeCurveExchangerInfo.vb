@@ -6,7 +6,7 @@ Namespace HeatExchange.PinchII.Model
     ''' </summary>
     ''' <remarks></remarks>
     Public Structure CompositeCurveExchangerInfo
-        Implements GalviNor.Integration.INameAndID
+        Implements INameAndID
 
         ''' <summary>
         ''' Exchanger's id.

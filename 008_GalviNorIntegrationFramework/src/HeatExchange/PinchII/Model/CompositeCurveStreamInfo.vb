@@ -146,7 +146,7 @@ Namespace HeatExchange.PinchII.Model
     End Structure
 
     Public Structure ExchangerDiagnosis
-        Implements System.ICloneable, GalviNor.Integration.INameAndID, System.IDisposable
+        Implements System.ICloneable, INameAndID, System.IDisposable
 
         Public Property GUID As Guid Implements INameAndID.GUID
 

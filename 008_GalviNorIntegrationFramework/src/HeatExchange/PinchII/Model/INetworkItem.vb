@@ -1,0 +1,18 @@
+Namespace HeatExchange.PinchII.Model
+
+    ''' <summary>
+    ''' An item of a network (stream, exchanger, connector), known by its GUID.
+    ''' </summary>
+    Public Interface INetworkItem
+        Inherits BaseFramework.IEquipment
+    End Interface
+
+    ''' <summary>
+    ''' A connector of the network diagram: the data of a diagram node. It tells its changes and
+    ''' is released with the node.
+    ''' </summary>
+    Public Interface IConnector
+        Inherits BaseFramework.IEquipment, BaseFramework.Model.IPropertyChanged, IDisposable
+    End Interface
+
+End Namespace
