@@ -20,10 +20,6 @@ Namespace Compression
         Implements ICompressionResultsBuilderToControllerTunnel
 
 #Region "Constants"
-        Public Const STR_COMPRESSOR_STAGE As Integer = 3001
-        Public Const STR_UNMATCHED_AIRCOOLING As Integer = 3002
-        Public Const STR_UNMATCHED_WATERCOOLING As Integer = 3003
-        Public Const STR_LABEL_HOTOIL As Integer = 3004
 #End Region 'Constants
 
         Public Overrides Sub CopyProposedToBase(ByVal CopyHeatRecovery As Boolean)

@@ -24,7 +24,7 @@ Imports GalviNor.Integration.LanguageResources
 Namespace Compression
 
 	Partial Public Class CompressionRoom
-		Inherits AEquipmentRoom
+		Inherits BaseFramework.AEquipmentRoom
 
 #Region "Const"
 

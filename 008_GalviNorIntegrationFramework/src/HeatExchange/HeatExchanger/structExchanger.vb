@@ -12,7 +12,7 @@ Imports GalviNor.Units
 Namespace HeatExchange.HeatExchanger
 
 
-    Structure structExchanger
+    Public Structure structExchanger
 
 #Region "Public variables"
         Dim Selected As Boolean
