@@ -284,7 +284,7 @@ Namespace Boiler_Room
             Return New Units.MassFlow(-1)
 
         End Function
-        Public Function GetCondensateReturnFlowrate(ByVal FeedwaterName As String, ByVal IsProposed As Boolean) As Units.MassFlow
+        Public Function GetCondensateReturnFlowrate(ByVal FeedwaterName As String, ByVal IsProposed As Boolean) As Units.MassFlow Implements Boiler_Room.IHRToBoilerTunnel.GetCondensateReturnFlowrate
             ' These lookups have no exception handling. Only a missing project or room is turned
             ' into Null.
             If mobjBoilerRoomProject Is Nothing Then Return Units.MassFlow.Null
@@ -292,7 +292,7 @@ Namespace Boiler_Room
             If objBoilerRoom Is Nothing Then Return Units.MassFlow.Null
             Return objBoilerRoom.FeedWaterCondensateFlow(Me.HeatRecoveryTunnel.GetFeedwaterStream(FeedwaterName, IsProposed), IsProposed)
         End Function
-        Public Function GetMakeUpFlowrate(ByVal FeedwaterName As String, ByVal IsProposed As Boolean) As Units.MassFlow
+        Public Function GetMakeUpFlowrate(ByVal FeedwaterName As String, ByVal IsProposed As Boolean) As Units.MassFlow Implements Boiler_Room.IHRToBoilerTunnel.GetMakeUpFlowrate
             If mobjBoilerRoomProject Is Nothing Then Return Units.MassFlow.Null
             Dim objBoilerRoom As Boilerroom_System.Boilerroom = mobjBoilerRoomProject.Item(IsProposed)
             If objBoilerRoom Is Nothing Then Return Units.MassFlow.Null
@@ -374,7 +374,7 @@ Namespace Boiler_Room
             Return Nothing
 
         End Function
-        Public Function GetHeatRecoveryStream(ByVal Name As String, ByVal IsProposed As Boolean) As HeatExchange.Stream.HeatRecoveryStream Implements IHRToBoilerTunnel.GetHeatRecoveryStream
+        Public Function GetHeatRecoveryStream(ByVal Name As String, ByVal IsProposed As Boolean) As HeatExchange.Stream.HeatRecoveryStream Implements IStreamViewer.GetHeatRecoveryStream
             If (_MainController Is Nothing) Then Return Nothing
 
             Return _MainController.GetHeatRecoveryStream(Name, IsProposed)
@@ -434,12 +434,12 @@ Namespace Boiler_Room
 
         End Sub
 
-        Public Function GenerateFeedwaterStreamNames(ByVal IsProposed As Boolean) As List(Of String) Implements IBoilerFormController.GenerateFeedwaterStreamNames
+        Public Function GenerateFeedwaterStreamNames(ByVal IsProposed As Boolean) As List(Of String) Implements IBoilerFormController.GenerateFeedwaterStreamNames, Boiler_Room.IStreamViewer.GenerateFeedwaterStreamNames
             ' Returns an empty list, not Nothing, when there is no tunnel.
             If (HeatRecoveryTunnel Is Nothing) Then Return New List(Of String)
             Return HeatRecoveryTunnel.GenerateFeedwaterStreamNames(IsProposed)
         End Function
-        Public Sub ShowHeatRecoveryStream(ByVal Name As String) Implements IHRToBoilerTunnel.ShowHeatRecoveryStream, IBoilerFormController.ShowHeatRecoveryStream
+        Public Sub ShowHeatRecoveryStream(ByVal Name As String) Implements IStreamViewer.ShowHeatRecoveryStream, IBoilerFormController.ShowHeatRecoveryStream
             If (HeatRecoveryTunnel Is Nothing) Then Exit Sub
             HeatRecoveryTunnel.ShowHeatRecoveryStream(Name)
         End Sub

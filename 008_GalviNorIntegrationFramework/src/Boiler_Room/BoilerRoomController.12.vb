@@ -106,7 +106,7 @@ Namespace Boiler_Room
 #End Region
 
 #Region "Sub"
-		Public Overrides Sub CopyAsNewEquipment(equipmentName As String)
+		Public Overrides Sub CopyAsNewEquipment(equipmentName As String) Implements Boiler_Room.IGenericFormController.CopyAsNewEquipment
 			Dim eType = mobjBoilerRoomProject.BaseBoilerroom.FindEquipmentType(equipmentName)
 			' Types other than boiler and water heater are ignored.
 			Select Case eType
@@ -207,7 +207,7 @@ Namespace Boiler_Room
 		''' </summary>
 		''' <param name="EquipmentName">The name of the equipment</param>
 		''' <remarks></remarks>
-		Public Overrides Sub CopyEquipmentBaseToProposed(ByVal EquipmentName As String, ByVal isBulkCopying As Boolean)
+		Public Overrides Sub CopyEquipmentBaseToProposed(ByVal EquipmentName As String, ByVal isBulkCopying As Boolean) Implements Boiler_Room.IGenericFormController.CopyEquipmentBaseToProposed
 			Dim baseIdx As Integer = -1
 			Dim proposedIdx As Integer
 			Dim baseStreams As HeatExchange.Stream.HeatRecoveryStream = Nothing

@@ -157,7 +157,7 @@ Namespace Boiler_Room
         ''' </summary>
         ''' <param name="Name">Equipment name to be deleted.</param>
         ''' <remarks></remarks>
-        Public Overrides Sub Delete(ByVal Name As String)
+        Public Overrides Sub Delete(ByVal Name As String) Implements Boiler_Room.IGenericFormController.Delete
 
 
             ' The dialog is shown only when the equipment has an open form or the deaerator dialog
@@ -446,7 +446,7 @@ Namespace Boiler_Room
         ''' </summary>
         ''' <param name="frmName"></param>
         ''' <remarks></remarks>
-        Public Sub Print(ByVal frmName As String)
+        Public Sub Print(ByVal frmName As String) Implements Boiler_Room.IGenericFormController.Print
             ' An unknown form name prints nothing and raises no error.
             If Me.marrForms.ContainsKey(frmName) Then
                 Dim frm As Equipmentform = CType(Me.marrForms(frmName), Equipmentform)
@@ -459,7 +459,7 @@ Namespace Boiler_Room
         ''' </summary>
         ''' <param name="frmName"></param>
         ''' <remarks></remarks>
-        Public Sub PrintPDF(ByVal frmName As String)
+        Public Sub PrintPDF(ByVal frmName As String) Implements Boiler_Room.IGenericFormController.PrintPDF
             ' An unknown form name shows no report and raises no error.
             If Me.marrForms.ContainsKey(frmName) Then
                 Dim frm As Equipmentform = CType(Me.marrForms(frmName), Equipmentform)

@@ -512,7 +512,7 @@ Partial Public Class BoilerRoomController
     ''' <summary>
     ''' Update data state if view object of this model is close.
     ''' </summary>
-    Public Sub FormClosed(ByVal Name As String)
+    Public Sub FormClosed(ByVal Name As String) Implements Boiler_Room.IGenericFormController.FormClosed
         ' Returns quietly when marrForms is Nothing.
         If marrForms Is Nothing Then Exit Sub
         If marrForms.Contains(Name) Then

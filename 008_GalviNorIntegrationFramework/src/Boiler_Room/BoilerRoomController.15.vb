@@ -102,7 +102,7 @@ Namespace Boiler_Room
         ''' </summary>
         ''' <param name="OldName"></param>
         ''' <remarks></remarks>
-        Public Overrides Sub Rename(OldName As String)
+        Public Overrides Sub Rename(OldName As String) Implements Boiler_Room.IGenericFormController.Rename
             ' Rename(OldName, NewName) reads marrForms(OldName) without checking, so the key is
             ' confirmed here first. A name with no entry is ignored without any message.
             If marrForms.ContainsKey(OldName) Then

@@ -154,11 +154,11 @@ Namespace Boiler_Room
         ''' <summary>
         ''' Does nothing when no main controller is attached.
         ''' </summary>
-        Public Sub UpdateHeatRecoveryStream(ByVal Name As String, ByVal IsProposed As Boolean) Implements IHRToBoilerTunnel.UpdateHeatRecoveryStream
+        Public Sub UpdateHeatRecoveryStream(ByVal Name As String, ByVal IsProposed As Boolean) Implements IStreamViewer.UpdateHeatRecoveryStream
             If _MainController Is Nothing Then Return
             _MainController.UpdateHeatRecoveryStream(Name, IsProposed)
         End Sub
-        Public Sub UpdateHeatRecoveryStream(ByVal Stream As HeatRecoveryStream, ByVal IsProposed As Boolean) Implements IHRToBoilerTunnel.UpdateHeatRecoveryStream
+        Public Sub UpdateHeatRecoveryStream(ByVal Stream As HeatRecoveryStream, ByVal IsProposed As Boolean) Implements IStreamViewer.UpdateHeatRecoveryStream
             If _MainController Is Nothing Then Return
             _MainController.UpdateHeatRecoveryStream(Stream, IsProposed)
         End Sub

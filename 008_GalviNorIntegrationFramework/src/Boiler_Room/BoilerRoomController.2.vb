@@ -79,7 +79,7 @@ Namespace Boiler_Room
         ''' <summary>
         ''' Both scenarios are cleared, along with the cached actual boiler results.
         ''' </summary>
-        Public Sub ResetBoilerResultCache() Implements IBoilerFormController.ResetBoilerResultCache
+        Public Sub ResetBoilerResultCache() Implements IBoilerFormController.ResetBoilerResultCache, Boiler_Room.IWaterheaterFormController.ResetBoilerResultCache
             ResetCache(False)
             ResetCache(True)
             mobjCalculBoilerCache = New BaseFramework.CachedValue(Of structBoilerActualResults)()

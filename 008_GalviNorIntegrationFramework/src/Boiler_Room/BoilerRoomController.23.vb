@@ -339,7 +339,7 @@ Namespace Boiler_Room
         ''' <param name="Heater"></param>
         ''' <returns>Returns the results. All units are in -1 If the result could not be calculated correctly.</returns>
         ''' <remarks></remarks>
-        Public Function WaterheaterCalculateActualResults(ByVal Heater As WaterHeater_System.IWaterHeater, ByVal IsProposed As Boolean) As structWaterHeaterActualResults
+        Public Function WaterheaterCalculateActualResults(ByVal Heater As WaterHeater_System.IWaterHeater, ByVal IsProposed As Boolean) As structWaterHeaterActualResults Implements Boiler_Room.IWaterheaterFormController.WaterheaterCalculateActualResults
             ' Returns the reset values for a null heater. The combustion settings below are
             ' written to the heater before its validity is checked.
             WaterheaterCalculateActualResults = structWaterHeaterActualResults.Reset

@@ -202,7 +202,7 @@ Namespace Boiler_Room
 
 		End Sub
 
-		Public Sub Deaerator_FeedWaterLinkUpdated(ByVal IsProposed As Boolean)
+		Public Sub Deaerator_FeedWaterLinkUpdated(ByVal IsProposed As Boolean) Implements Boiler_Room.IDeaeratorFormController.Deaerator_FeedWaterLinkUpdated
 			DeaeratorListChanged(IsProposed)
 		End Sub
 
@@ -294,7 +294,7 @@ Namespace Boiler_Room
 
 #Region " Economizer studies functions "
 
-		Public Sub AddNextEconomizer(ByVal Name As String, ByVal frm As Boilerroom_System.IBoilerForm, ByVal IsProposed As Boolean)
+		Public Sub AddNextEconomizer(ByVal Name As String, ByVal frm As Boilerroom_System.IBoilerForm, ByVal IsProposed As Boolean) Implements Boiler_Room.IEconomizerFormController.AddNextEconomizer
 			' An empty name means there is no economizer to link.
 			If Name = String.Empty Then Return
 

@@ -329,7 +329,7 @@ Namespace Boiler_Room
         End Function
 #End Region
 #Region "Handles new instanc of Heatrecoverystream"
-        Public Sub AddNewHeatRecoveryStream()
+        Public Sub AddNewHeatRecoveryStream() Implements Boiler_Room.IGenericFormController.AddNewHeatRecoveryStream
             ' Does nothing when no main controller is attached.
             If _MainController Is Nothing Then Exit Sub
             _MainController.CreateNewHeatRecoveryStream()

@@ -110,7 +110,7 @@ Partial Public Class BoilerRoomController
         Return AddNewEconomizer()
     End Function
 
-    Public Function AddNewEconomizer() As CustomControl.StructInput
+    Public Function AddNewEconomizer() As CustomControl.StructInput Implements Boiler_Room.IEconomizerFormController.AddNewEconomizer
         Dim Name As String = ""
         Dim Res As New GalviNor.Integration.Framework.BaseFramework.CustomControl.StructInput
 
@@ -288,7 +288,7 @@ Partial Public Class BoilerRoomController
         _MainController.CreateNewHeatRecoveryStream()
     End Sub
 
-    Public Overrides Function CalculateTMax(StreamName As String, EquipmentName As String, ByVal IsProposedCase As Boolean) As Units.Temperature
+    Public Overrides Function CalculateTMax(StreamName As String, EquipmentName As String, ByVal IsProposedCase As Boolean) As Units.Temperature Implements IHRToUtilityControllerTunnel.CalculateTMax
         ' GetMaxTemperature gives a value in Celsius.
         Return New Units.Temperature(GetMaxTemperature(StreamName, EquipmentName, IsProposedCase), Units.Temperature.Unit.Celsius)
     End Function
@@ -417,7 +417,7 @@ Partial Public Class BoilerRoomController
         Return New Units.Temperature(-1D)
     End Function
 
-    Public Sub ShowGeneralInformation(ByVal TabIndex As Integer) Implements GalviNor.Integration.Framework.Boiler_Room.IHRToBoilerTunnel.ShowGeneralInformation, IBoilerFormController.ShowGeneralInformation
+    Public Sub ShowGeneralInformation(ByVal TabIndex As Integer) Implements GalviNor.Integration.Framework.Boiler_Room.IWaterheaterFormController.ShowGeneralInformation, IBoilerFormController.ShowGeneralInformation
         _MainController.ShowGeneralInformations(TabIndex)
     End Sub
 
@@ -437,7 +437,7 @@ Partial Public Class BoilerRoomController
         _MainController.ShowHeatRecoveryStream(StreamName)
     End Sub
 
-    Public Overrides Sub ShowEquipment(EquipmentName As String)
+    Public Overrides Sub ShowEquipment(EquipmentName As String) Implements Boiler_Room.IGenericFormController.ShowEquipment
         Me.LoadEquipment(EquipmentName, False, True)
     End Sub
 

@@ -69,7 +69,7 @@ Namespace Boiler_Room
         ''' This is read through the main controller and is not saved with the boiler project.
         ''' </summary>
         <XmlIgnore()>
-        Public ReadOnly Property GeneralInformations As GeneralInfo.GeneralInformations
+        Public ReadOnly Property GeneralInformations As GeneralInfo.GeneralInformations Implements Boiler_Room.IWaterheaterFormController.GeneralInformations
             Get
                 Return _MainController.GeneralInformations
             End Get
@@ -220,7 +220,7 @@ Namespace Boiler_Room
 
 #End Region
 
-        Public Function IsTabbedDocumentVisible(ByVal Name As String) As Boolean
+        Public Function IsTabbedDocumentVisible(ByVal Name As String) As Boolean Implements Boiler_Room.IGenericFormController.IsTabbedDocumentVisible
             If _MainController Is Nothing Then
                 Return False
             Else

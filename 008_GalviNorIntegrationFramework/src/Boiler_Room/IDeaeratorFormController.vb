@@ -1,4 +1,5 @@
 Imports GalviNor.Integration.Framework.Boiler_Room.Boilerroom_System
+Imports GalviNor.Integration.Framework.Boiler_Room.Boiler_System
 Imports GalviNor.Integration.Framework.Boiler_Room.Deaerator_System
 Imports GalviNor.Integration.Framework.HeatExchange.Stream
 Imports GalviNor.Units
@@ -24,5 +25,9 @@ Public Interface IDeaeratorFormController
     Sub UpdateBoilerList(ByVal frm As frmDeaerator, ByVal IsProposed As Boolean)
 
 
+    Function GetBoiler(ByVal Index As Integer, ByVal IsProposed As Boolean) As Boiler_System.Boiler
+    Function GenerateDeaeratorNameList(ByVal IsProposed As Boolean) As IEnumerable(Of String)
+    Function CalculateBoilerFeedwaterFinalTemperature(ByVal Boiler As IBoiler, ByVal IsProposed As Boolean) As Temperature
+    Function GetFeedWaterIndex(ByVal Name As String, ByVal IsProposed As Boolean) As Integer
 End Interface
 End Namespace

@@ -23,5 +23,6 @@ Public Interface IEconomizerFormController
     Function EconomizerCalculateActualResults(ByVal Economizer As IEconomizer, ByVal Stream As HeatRecoveryStream, ByVal BoilerOrDeaeratorChecked As Boolean, ByVal IsProposed As Boolean) As structEconomizerActualResults
     Function IsEconomizerLinkedToConnector(ByVal Economizer As IEconomizer, ByVal IsProposed As Boolean) As Boolean
 
+    ReadOnly Property Economizers(ByVal IsProposed As Boolean) As Economizers
 End Interface
 End Namespace

@@ -1,4 +1,6 @@
 Imports GalviNor.Integration.Framework.Boiler_Room.FlashCondenser_System
+Imports GalviNor.Integration.Framework.Boiler_Room.Boiler_System
+Imports GalviNor.Integration.Framework.Boiler_Room.Deaerator_System
 
 Namespace Boiler_Room
 Public Interface IFlashCondenserFormController
@@ -17,5 +19,11 @@ Public Interface IFlashCondenserFormController
     Sub ShowHeatRecovery(ByVal StreamName As String, Optional ByVal OpenBeside As Boolean = False)
     Function GenerateHeatRecoveryStreamsNames(ByVal IsProposed As Boolean) As IEnumerable(Of String)
 
+    Function GetDeaeratorIndex(ByVal Name As String, ByVal IsProposed As Boolean) As Integer
+    Function GetDeaerator(ByVal index As Integer, ByVal IsProposed As Boolean) As Deaerator
+    Function GetDeaerator(ByVal Name As String, ByVal IsProposed As Boolean) As Deaerator
+    Function CondenserTargetTemperature(ByVal FlashCondenser As FlashCondenser_System.IFlashCondenser, ByVal IsProposed As Boolean, ByVal MaxTemperature As Boolean) As Decimal
+    Function FlashCondenserHeatExchange(ByVal FlashCondenser As FlashCondenser_System.IFlashCondenser, ByVal IsProposed As Boolean, ByVal MaxTemperature As Boolean) As Combustion.HeatExchangerCalculationResults
+    Function CondensateLiquidHeatExchange(ByVal FlashCondenser As FlashCondenser_System.IFlashCondenser, ByVal IsProposed As Boolean) As Decimal
 End Interface
 End Namespace

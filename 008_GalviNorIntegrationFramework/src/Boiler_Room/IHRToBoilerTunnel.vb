@@ -18,5 +18,11 @@ Public Interface IHRToBoilerTunnel
     ''' IsLinked chooses whether the equipment is linked to or unlinked from the feedwater.
     ''' </summary>
     Sub LinkEquipmentToFeedwater(ByVal EquipmentName As String, ByVal FeedwaterName As String, ByVal IsLinked As Boolean, ByVal IsProposed As Boolean)
+    Function GetEquipment(ByVal Name As String, ByVal IsProposed As Boolean) As BaseEquipment
+    Sub LinkUpdated(ByVal LinkName As String, ByVal IsProposed As Boolean)
+    Function BoilerFeedWaterTemperatureFromDeaeratorIfPresent(ByVal Boiler As IBoiler, ByVal IsProposed As Boolean) As Temperature
+    Function BlowdownFlashHeatExchange(ByVal Blowdown As Blowdown_System.IBlowdown, ByVal IsProposed As Boolean, ByVal MaxTemperature As Boolean) As Combustion.HeatExchangerCalculationResults
+    Function BlowdownColdStreamTemperatureOut(ByVal Blowdown As Blowdown_System.IBlowdown, ByVal IsProposed As Boolean, ByVal MaxTemperature As Boolean) As Decimal
+    Function BlowdownLiquidHeatExchange(ByVal Blowdown As Blowdown_System.IBlowdown, ByVal IsProposed As Boolean, ByVal MaxTemperature As Boolean) As Combustion.HeatExchangerCalculationResults
 End Interface
 End Namespace

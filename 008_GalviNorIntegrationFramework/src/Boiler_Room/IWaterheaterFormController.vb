@@ -1,4 +1,5 @@
 Imports GalviNor.Integration.Framework.GeneralInfo
+Imports GalviNor.Integration.Framework.BaseFramework.CustomControl
 Namespace Boiler_Room
 Public Interface IWaterheaterFormController
     Inherits IGenericFormController
@@ -12,5 +13,9 @@ Public Interface IWaterheaterFormController
     ''' </summary>
     Function WaterheaterCalculateActualResults(ByVal Heater As WaterHeater_System.IWaterHeater, ByVal IsProposed As Boolean) As structWaterHeaterActualResults
 
+    Function GenerateWaterheaterFuelConsumption() As MeasureLineNode
+    Function GenerateWaterheaterCO2Emission() As MeasureLineNode
+    Function GenerateWaterheaterAnnualFuelCost() As StringLineNode
+    Function GenerateWaterCondensate() As AbstractLineNode
 End Interface
 End Namespace

@@ -175,7 +175,7 @@ Partial Public Class frmBlowdown
         End Set
     End Property
 
-    ReadOnly Property IsPrintable As Boolean
+    ReadOnly Property IsPrintable As Boolean Implements Boiler_Room.Boilerroom_System.IBoilerForm.IsPrintable
         Get
             Return mboolIsPrintable
         End Get
@@ -252,7 +252,7 @@ Partial Public Class frmBlowdown
 #Region "Update Information To Form"
 
 
-    Public Sub RefreshForm() Implements IBoilerForm.RefreshForm, BaseFramework.View.IForm.RefreshForm
+    Public Sub RefreshForm() Implements IBoilerForm.RefreshForm
         ' Nothing is refreshed while the tab is hidden, so values may be stale until the next call
         ' with the tab visible.
         If mobjController.IsTabbedDocumentVisible(Me.Name) Then

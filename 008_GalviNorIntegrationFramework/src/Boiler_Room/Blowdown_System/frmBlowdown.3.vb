@@ -384,7 +384,7 @@ Partial Public Class frmBlowdown
     ''' Both cases push onto one stack, so the proposed items sit above the base items. Each case
     ''' raises its own ValidationError, and the second event carries the combined stack.
     ''' </summary>
-    Function ValidateForm(Optional ByVal ValidationItems As Stack(Of BaseFramework.ValidationItem) = Nothing) As Stack(Of BaseFramework.ValidationItem)
+    Function ValidateForm(Optional ByVal ValidationItems As Stack(Of BaseFramework.ValidationItem) = Nothing) As Stack(Of BaseFramework.ValidationItem) Implements Boiler_Room.Boilerroom_System.IBoilerForm.ValidateForm
 
         If ValidationItems Is Nothing Then ValidationItems = New Stack(Of BaseFramework.ValidationItem)
         ValidationItems = ValidateBase(ValidationItems)

@@ -194,7 +194,7 @@ Namespace Boiler_Room.Blowdown_System
         ''' <summary>
         '''   Generate when Object is Updated
         ''' </summary>
-        Private Event ObjectUpdated As EventHandler(Of UpdateEquipmentArg(Of Blowdown)) Implements IBoilerForm(Of Blowdown).ObjectUpdated
+        Private Event ObjectUpdated As EventHandler(Of UpdateEquipmentArg(Of Blowdown)) Implements IBoilerForm(Of Blowdown).ValueUpdated
 
 
         ''' <summary>

@@ -267,7 +267,7 @@ Namespace Boiler_Room.Boiler_System
         ''' Reports the proposed boiler with flag True. Unlike the combustion path, it does not
         ''' check whether the index is -1 or the boiler is Nothing.
         ''' </summary>
-        Public Sub ProposedChanged(ByVal sender As Object) Implements IBoilerForm(Of Boiler).ProposedChanged
+        Public Sub ProposedChanged(ByVal sender As Object)
             RaiseEvent BoilerUpdated(sender, New UpdateEquipmentArg(Of Boiler)(mintProposedBoilerRoomIndex, mobjProposedBoiler, True))
         End Sub
 #End Region

@@ -199,7 +199,7 @@ Namespace Boiler_Room.Boiler_System
             End Set
         End Property
 
-        Public Property BaseRoomIndex As Integer
+        Public Property BaseRoomIndex As Integer Implements Boiler_Room.Boilerroom_System.IBoilerForm.BaseRoomIndex
             Get
                 Return mintBaseBoilerRoomIndex
             End Get
@@ -208,7 +208,7 @@ Namespace Boiler_Room.Boiler_System
             End Set
         End Property
 
-        Public Property ProposedRoomIndex As Integer
+        Public Property ProposedRoomIndex As Integer Implements Boiler_Room.Boilerroom_System.IBoilerForm.ProposedRoomIndex
             Get
                 Return mintProposedBoilerRoomIndex
             End Get
@@ -238,7 +238,7 @@ Namespace Boiler_Room.Boiler_System
         End Property
 
         Protected mboolIsPrintable As Boolean = True
-        Public ReadOnly Property IsPrintable As Boolean
+        Public ReadOnly Property IsPrintable As Boolean Implements Boiler_Room.Boilerroom_System.IBoilerForm.IsPrintable
             Get
                 Return mboolIsPrintable
             End Get
@@ -354,7 +354,7 @@ Namespace Boiler_Room.Boiler_System
             mintProposedFeedwaterHashCode = -1
         End Sub
 
-        Public Sub ReloadObject(ByVal IsProposed As Boolean)
+        Public Sub ReloadObject(ByVal IsProposed As Boolean) Implements Boiler_Room.Boilerroom_System.IBoilerForm.ReloadObject
             'Update the copy 
             If Not IsProposed Then
                 ' -1 marks a side's hash as unknown, so its cached results are recalculated on

@@ -135,7 +135,7 @@ Namespace Boiler_Room.Boiler_System
         ''' selects the base case). No is selected when there is no base boiler or it has no
         ''' deaerator. The drop-down width is adjusted only after all items are added.
         ''' </summary>
-        Public Sub InitializeBaseDeaeratorList() Implements IBoilerForm.InitializeBaseDeaeratorList
+        Public Sub InitializeBaseDeaeratorList()
             cboBaseDeaeratorName.Items.Clear()
             cboBaseDeaeratorName.Items.Add(ResourcesUtil.GetString(ValidationMessages.Yes))
             cboBaseDeaeratorName.Items.Add(ResourcesUtil.GetString(ValidationMessages.No))
@@ -154,7 +154,7 @@ Namespace Boiler_Room.Boiler_System
         ''' <summary>
         ''' Same layout as the base list, but filled with the proposed deaerator names (True).
         ''' </summary>
-        Public Sub InitializeProposedDeaeratorList() Implements IBoilerForm.InitializeProposedDeaeratorList
+        Public Sub InitializeProposedDeaeratorList()
             cboProposedDeaeratorName.Items.Clear()
             cboProposedDeaeratorName.Items.Add(ResourcesUtil.GetString(ValidationMessages.Yes))
             cboProposedDeaeratorName.Items.Add(ResourcesUtil.GetString(ValidationMessages.No))
@@ -175,7 +175,7 @@ Namespace Boiler_Room.Boiler_System
         ''' comes from the boiler when there is no deaerator and from the deaerator when there is
         ''' one. Items.Clear drops the old selection, so without a base boiler nothing is selected.
         ''' </summary>
-        Public Sub RefreshBaseFeedWaterList() Implements IBoilerForm.RefreshBaseFeedWaterList
+        Public Sub RefreshBaseFeedWaterList()
 
             cboBaseFeedWaterName.Items.Clear()
             cboBaseFeedWaterName.Items.Add(ResourcesUtil.GetString(ValidationMessages.No))
@@ -221,7 +221,7 @@ Namespace Boiler_Room.Boiler_System
         ''' are unchanged. Both labels use the steam temperature unit, and when no unit is set they
         ''' fall back to the base temperature unit.
         ''' </summary>
-        Public Sub CalculateActualResults() Implements IBoilerForm.CalculateActualResults
+        Public Sub CalculateActualResults()
             Dim UnitTemp As Units.Temperature.Unit = CType(mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, BoilerUnitType.SteamTemperature), Units.Temperature.Unit)
             If UnitTemp Is Nothing Then UnitTemp = Units.Temperature.Unit.BaseUnit
 
@@ -297,7 +297,7 @@ Namespace Boiler_Room.Boiler_System
         ''' No-op without a proposed boiler. The load-variation box is unchecked with the loading
         ''' flag raised. The special-case flag and the cache are then cleared directly.
         ''' </summary>
-        Public Sub ResetPrimaryBoiler() Implements IBoilerForm.ResetPrimaryBoiler
+        Public Sub ResetPrimaryBoiler()
             If mobjProposedBoiler Is Nothing Then Exit Sub
             mboolIsLoading = True
             chkProposedLoadVariation.Checked = False

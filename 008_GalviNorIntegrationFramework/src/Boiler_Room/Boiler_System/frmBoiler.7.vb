@@ -132,7 +132,7 @@ Namespace Boiler_Room.Boiler_System
         ''' One method serves both interface types, so a diagram refresh reloads both cases
         ''' whichever interface the caller holds.
         ''' </summary>
-        Public Sub UpdateDiagram() Implements IBoilerForm(Of Boiler).UpdateDiagram, IBoilerForm(Of BoilerCombustion).UpdateDiagram
+        Public Sub UpdateDiagram()
             RefreshBase()
             RefreshProposed()
         End Sub

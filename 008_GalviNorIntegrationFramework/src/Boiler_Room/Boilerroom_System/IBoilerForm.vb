@@ -5,7 +5,15 @@ Namespace Boiler_Room.Boilerroom_System
 ''' can be gathered in a single stack.
 ''' </summary>
 Public Interface IBoilerForm
-    Inherits BaseFramework.View.IReportBuilderForm
+    Inherits BaseFramework.View.IReportBuilderForm, BaseFramework.View.IForm
+
+    Event ValidationError As EventHandler(Of ValidationArgs)
+    Property IsLoading As Boolean
+    ReadOnly Property IsPrintable As Boolean
+    ReadOnly Property IsBaseValid As Boolean
+    ReadOnly Property IsProposedValid As Boolean
+    Property BaseRoomIndex As Integer
+    Property ProposedRoomIndex As Integer
 
     Sub RefreshBase()
     Sub RefreshProposed()

@@ -273,7 +273,7 @@ Partial Public Class frmDeaerator
 
 #Region "Methods"
 
-    Public Sub RefreshForm() Implements IBoilerForm(Of Deaerator).RefreshForm, BaseFramework.View.IForm.RefreshForm
+    Public Sub RefreshForm() Implements IBoilerForm(Of Deaerator).RefreshForm
         ' Validation and both refreshes run without recalculating, and the results are computed
         ' once at the end.
         mboolRefreshCalculations = False
@@ -290,7 +290,7 @@ Partial Public Class frmDeaerator
         ucEquipmentbar1.UpdateCopyCombobox(Not mobjBaseDeaerator Is Nothing, Not mobjProposedDeaerator Is Nothing)
     End Sub
 
-    Public Sub RefreshBase()
+    Public Sub RefreshBase() Implements Boiler_Room.Boilerroom_System.IBoilerForm.RefreshBase
         mboolIsLoading = True
         ' The stream list is rebuilt before the stored name is selected, so the name can match an
         ' item.
@@ -360,7 +360,7 @@ Partial Public Class frmDeaerator
         GalviNor.Util.Form.ColorTheme.RefreshControlBackColor(Me, mobjController.ColorTheme)
     End Sub
 
-    Public Sub RefreshProposed()
+    Public Sub RefreshProposed() Implements Boiler_Room.Boilerroom_System.IBoilerForm.RefreshProposed
         mboolIsLoading = True
 
 

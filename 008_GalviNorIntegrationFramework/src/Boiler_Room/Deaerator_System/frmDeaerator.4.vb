@@ -316,7 +316,7 @@ Partial Public Class frmDeaerator
         ' case with no deaerator contributes an empty string.
         Return DirectCast(mobjController, ICanAddNewFeedwater).AddNewFeedWater(strBase, strProposed)
     End Function
-    Public Sub ReloadObject(ByVal IsProposed As Boolean)
+    Public Sub ReloadObject(ByVal IsProposed As Boolean) Implements Boiler_Room.Boilerroom_System.IBoilerForm.ReloadObject
         If Not IsProposed Then
             ' An index of -1 means no boiler room is selected for that case. The deaerator is then
             ' Nothing, and the controls are reset before the refresh.

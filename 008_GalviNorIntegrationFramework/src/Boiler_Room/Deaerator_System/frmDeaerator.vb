@@ -117,7 +117,7 @@ Partial Public Class frmDeaerator
     ''' contracts. Renaming or retyping one means updating its Implements clause to match.
     ''' </summary>
     Public Event ValidationError As EventHandler(Of ValidationArgs) Implements IBoilerForm.ValidationError
-    Public Event ObjectUpdated As EventHandler(Of UpdateEquipmentArg(Of Deaerator)) Implements IBoilerForm(Of Deaerator).ObjectUpdated
+    Public Event ObjectUpdated As EventHandler(Of UpdateEquipmentArg(Of Deaerator)) Implements IBoilerForm(Of Deaerator).ValueUpdated
     Public Event BoilerLinkUpdated As EventHandler(Of LinkUpdatedArg) Implements IBoilerLinkForm.BoilerLinkUpdated
 
     ''' <summary>

@@ -50,7 +50,7 @@ Partial Public Class frmEconomizer
 
     Public Event ValidationError As EventHandler(Of ValidationArgs) Implements IBoilerForm.ValidationError
 
-    Public Property BaseRoomIndex As Integer
+    Public Property BaseRoomIndex As Integer Implements Boiler_Room.Boilerroom_System.IBoilerForm.BaseRoomIndex
         Get
             Return mintBaseBoilerRoomIndex
         End Get
@@ -59,7 +59,7 @@ Partial Public Class frmEconomizer
         End Set
     End Property
 
-    Public Property ProposedRoomIndex As Integer
+    Public Property ProposedRoomIndex As Integer Implements Boiler_Room.Boilerroom_System.IBoilerForm.ProposedRoomIndex
         Get
             Return mintProposedBoilerRoomIndex
         End Get
@@ -72,7 +72,7 @@ Partial Public Class frmEconomizer
     ''' Validates first, which also raises ValidationError. While loading, validation returns early,
     ''' so this can report a stale IsValid.
     ''' </summary>
-    Public ReadOnly Property IsBaseValid As Boolean
+    Public ReadOnly Property IsBaseValid As Boolean Implements Boiler_Room.Boilerroom_System.IBoilerForm.IsBaseValid
         Get
             Call ValidateBase()
 
@@ -85,7 +85,7 @@ Partial Public Class frmEconomizer
         End Get
     End Property
 
-    Public ReadOnly Property IsProposedValid As Boolean
+    Public ReadOnly Property IsProposedValid As Boolean Implements Boiler_Room.Boilerroom_System.IBoilerForm.IsProposedValid
         Get
             Call ValidateProposed()
 
@@ -151,7 +151,7 @@ Partial Public Class frmEconomizer
         End Set
     End Property
 
-    Public ReadOnly Property IsPrintable As Boolean
+    Public ReadOnly Property IsPrintable As Boolean Implements Boiler_Room.Boilerroom_System.IBoilerForm.IsPrintable
         Get
             Return mboolIsPrintable
         End Get
@@ -257,7 +257,7 @@ Partial Public Class frmEconomizer
 
     End Sub
 
-    Public Sub RefreshBase()
+    Public Sub RefreshBase() Implements Boiler_Room.Boilerroom_System.IBoilerForm.RefreshBase
 
         If Not mobjController.IsTabbedDocumentVisible(Me.Name) Then Return
 
@@ -329,7 +329,7 @@ Partial Public Class frmEconomizer
     End Sub
 
 
-    Public Sub RefreshProposed()
+    Public Sub RefreshProposed() Implements Boiler_Room.Boilerroom_System.IBoilerForm.RefreshProposed
 
         If Not mobjController.IsTabbedDocumentVisible(Me.Name) Then Return
 
@@ -513,7 +513,7 @@ Partial Public Class frmEconomizer
 
     End Function
 
-    Public Sub ReloadObject(IsProposed As Boolean)
+    Public Sub ReloadObject(IsProposed As Boolean) Implements Boiler_Room.Boilerroom_System.IBoilerForm.ReloadObject
         If Not IsProposed Then
 
             ' Unlike the Base setter, stores the controller's object without Clone() and leaves
@@ -536,7 +536,7 @@ Partial Public Class frmEconomizer
     ''' While loading, returns the argument as given, which is Nothing when called without one, and
     ''' raises no event.
     ''' </summary>
-    Public Function ValidateBase(Optional ValidationItems As Stack(Of BaseFramework.ValidationItem) = Nothing) As Stack(Of BaseFramework.ValidationItem)
+    Public Function ValidateBase(Optional ValidationItems As Stack(Of BaseFramework.ValidationItem) = Nothing) As Stack(Of BaseFramework.ValidationItem) Implements Boiler_Room.Boilerroom_System.IBoilerForm.ValidateBase
         If mboolIsLoading Then Return ValidationItems
 
         If ValidationItems Is Nothing Then ValidationItems = New Stack(Of BaseFramework.ValidationItem)

@@ -118,7 +118,7 @@ Namespace Boiler_Room.Economizer_System
         ''' Object Updated Event
         ''' </summary>
         ''' <remarks></remarks>
-        Public Event ObjectUpdated As EventHandler(Of UpdateEquipmentArg(Of Economizer)) Implements IBoilerForm(Of Economizer).ObjectUpdated
+        Public Event ObjectUpdated As EventHandler(Of UpdateEquipmentArg(Of Economizer)) Implements IBoilerForm(Of Economizer).ValueUpdated
 
         ''' <summary>
         '''  Triggered when a condensing economizer link has been updated

@@ -164,7 +164,7 @@ Partial Public Class frmFlashCondenser
 #End Region
 
 #Region "IForm"
-    Public Property IsLoading As Boolean
+    Public Property IsLoading As Boolean Implements Boiler_Room.Boilerroom_System.IBoilerForm.IsLoading
         Get
             Return Me.mboolIsLoading
         End Get
@@ -226,7 +226,7 @@ Partial Public Class frmFlashCondenser
         End Set
     End Property
 
-    Public ReadOnly Property IsPrintable As Boolean
+    Public ReadOnly Property IsPrintable As Boolean Implements Boiler_Room.Boilerroom_System.IBoilerForm.IsPrintable
         Get
             Return mboolIsPrintable
         End Get
@@ -272,7 +272,7 @@ Partial Public Class frmFlashCondenser
 
 #Region "public functions"
 
-    Public Sub ReloadObject(ByVal IsProposed As Boolean)
+    Public Sub ReloadObject(ByVal IsProposed As Boolean) Implements Boiler_Room.Boilerroom_System.IBoilerForm.ReloadObject
         If Not IsProposed Then
             ' The controller is indexed by a Boolean that is False only for room index 0.
             mobjBaseFlashCondenser = mobjController(Me.mintBaseBoilerRoomIndex <> 0)
@@ -304,7 +304,7 @@ Partial Public Class frmFlashCondenser
     ''' Refresh base controls
     ''' </summary>
     ''' <remarks></remarks>
-    Public Sub RefreshBase()
+    Public Sub RefreshBase() Implements Boiler_Room.Boilerroom_System.IBoilerForm.RefreshBase
         Dim liquidflowunit As AbstractVolumeFlow.Unit
         Dim flashflowunit As SteamProduction.Unit
 
@@ -441,7 +441,7 @@ Partial Public Class frmFlashCondenser
     ''' Refresh proposed controls
     ''' </summary>
     ''' <remarks></remarks>
-    Public Sub RefreshProposed()
+    Public Sub RefreshProposed() Implements Boiler_Room.Boilerroom_System.IBoilerForm.RefreshProposed
         Dim liquidflowunit As AMeasure.Unit
         Dim flashflowunit As SteamProduction.Unit
         Dim defaultTempUnit As AUnit
@@ -714,7 +714,7 @@ Partial Public Class frmFlashCondenser
     ''' <summary>
     ''' Returns the stack unchanged and raises no event when there is no base condenser.
     ''' </summary>
-    Public Function ValidateBase(Optional ByVal ValidationItems As Stack(Of ValidationItem) = Nothing) As Stack(Of ValidationItem)
+    Public Function ValidateBase(Optional ByVal ValidationItems As Stack(Of ValidationItem) = Nothing) As Stack(Of ValidationItem) Implements Boiler_Room.Boilerroom_System.IBoilerForm.ValidateBase
 
         If ValidationItems Is Nothing Then ValidationItems = New Stack(Of ValidationItem)
         If mobjBaseFlashCondenser Is Nothing Then Return ValidationItems
@@ -730,7 +730,7 @@ Partial Public Class frmFlashCondenser
     ''' <summary>
     ''' Returns the stack unchanged and raises no event when there is no proposed condenser.
     ''' </summary>
-    Public Function ValidateProposed(Optional ByVal ValidationItems As Stack(Of ValidationItem) = Nothing) As Stack(Of ValidationItem)
+    Public Function ValidateProposed(Optional ByVal ValidationItems As Stack(Of ValidationItem) = Nothing) As Stack(Of ValidationItem) Implements Boiler_Room.Boilerroom_System.IBoilerForm.ValidateProposed
 
         If ValidationItems Is Nothing Then ValidationItems = New Stack(Of ValidationItem)
         If mobjProposedFlashCondenser Is Nothing Then Return ValidationItems

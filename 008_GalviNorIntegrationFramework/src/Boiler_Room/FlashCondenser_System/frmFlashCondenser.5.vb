@@ -18,7 +18,7 @@ Namespace Boiler_Room.FlashCondenser_System
         Implements IBoilerForm(Of FlashCondenser), IForm, IMultiLangualForm, IHelpForm
 
 #Region " Event Implementation "
-        Public Event ObjectUpdated As EventHandler(Of UpdateEquipmentArg(Of FlashCondenser)) Implements IBoilerForm(Of FlashCondenser).ObjectUpdated
+        Public Event ObjectUpdated As EventHandler(Of UpdateEquipmentArg(Of FlashCondenser)) Implements IBoilerForm(Of FlashCondenser).ValueUpdated
 #End Region
 
 

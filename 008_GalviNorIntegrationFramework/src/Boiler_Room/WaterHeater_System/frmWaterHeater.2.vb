@@ -163,7 +163,7 @@ Namespace Boiler_Room.WaterHeater_System
             End Get
         End Property
 
-        Public Property IsLoading() As Boolean
+        Public Property IsLoading() As Boolean Implements Boiler_Room.Boilerroom_System.IBoilerForm.IsLoading
             Get
                 Return mboolIsloading
             End Get
@@ -172,7 +172,7 @@ Namespace Boiler_Room.WaterHeater_System
             End Set
         End Property
 
-        Public ReadOnly Property IsPrintable() As Boolean
+        Public ReadOnly Property IsPrintable() As Boolean Implements Boiler_Room.Boilerroom_System.IBoilerForm.IsPrintable
             Get
                 Return Me.mboolIsPrintable
             End Get

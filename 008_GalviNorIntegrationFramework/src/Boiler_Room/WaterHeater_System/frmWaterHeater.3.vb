@@ -22,7 +22,7 @@ Namespace Boiler_Room.WaterHeater_System
         ''' which this form uses throughout to mean "missing". It returns at once when that case's
         ''' heater has not been created.
         ''' </summary>
-        Public Sub ValidateGeneralInformation(IsProposed As Boolean) Implements Boilerroom_System.IBoilerForm(Of WaterHeater).ValidateGeneralInformation
+        Public Sub ValidateGeneralInformation(IsProposed As Boolean)
             If IsProposed And mobjProposedWaterHeater Is Nothing Then
                 Exit Sub
             ElseIf Not IsProposed And mobjBaseWaterHeater Is Nothing Then
@@ -125,7 +125,7 @@ Namespace Boiler_Room.WaterHeater_System
         ''' combustion air and excess air into mobjBaseWaterHeater. Every unparsable field becomes
         ''' Decimal.MaxValue with the selected unit attached.
         ''' </summary>
-        Public Sub ValidateBaseCombustionEfficiency() Implements Boilerroom_System.IBoilerForm.ValidateBaseCombustionEfficiency
+        Public Sub ValidateBaseCombustionEfficiency()
             Dim TRUnit As Units.Temperature.Unit
             Dim TCUnit As Units.Temperature.Unit
             Dim CRUnit As Units.SpecificHeat.Unit
@@ -301,7 +301,7 @@ Namespace Boiler_Room.WaterHeater_System
         ''' Reads the base case's optional radiation-loss inputs: surface, surface temperature,
         ''' emissivity and ambient temperature.
         ''' </summary>
-        Public Sub ValidateBaseOptionalInformation() Implements Boilerroom_System.IBoilerForm.ValidateBaseOptionalInformation
+        Public Sub ValidateBaseOptionalInformation()
             Dim RSUnit As Units.Surface.Unit
             Dim RTUnit As Units.Temperature.Unit
             Dim TAUnit As Units.Temperature.Unit
@@ -356,7 +356,7 @@ Namespace Boiler_Room.WaterHeater_System
         ''' Proposed-case counterpart of ValidateBaseCombustionEfficiency. It uses the same shared
         ''' unit selectors and the same missing-value rule, and writes to mobjProposedWaterHeater.
         ''' </summary>
-        Public Sub ValidateProposedCombustionEfficiency() Implements Boilerroom_System.IBoilerForm.ValidateProposedCombustionEfficiency
+        Public Sub ValidateProposedCombustionEfficiency()
             Dim TRUnit As Units.Temperature.Unit
             Dim TCUnit As Units.Temperature.Unit
             Dim CRUnit As Units.SpecificHeat.Unit
@@ -520,7 +520,7 @@ Namespace Boiler_Room.WaterHeater_System
         ''' Proposed-case counterpart of ValidateBaseOptionalInformation. It reads the same shared
         ''' unit selectors and checkbox.
         ''' </summary>
-        Public Sub ValidateProposedOptionalInformation() Implements Boilerroom_System.IBoilerForm.ValidateProposedOptionalInformation
+        Public Sub ValidateProposedOptionalInformation()
             Dim RSUnit As Units.Surface.Unit
             Dim RTUnit As Units.Temperature.Unit
             Dim TAUnit As Units.Temperature.Unit

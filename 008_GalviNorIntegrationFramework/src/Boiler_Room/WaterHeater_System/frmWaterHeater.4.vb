@@ -338,7 +338,7 @@ Partial Class frmWaterHeater
         mobjController.ShowEquipmentPdfReport(Me.Name)
     End Sub
 
-    Public Sub RefreshBase()
+    Public Sub RefreshBase() Implements Boiler_Room.Boilerroom_System.IBoilerForm.RefreshBase
         ' The loading flag stays set through the section refreshes and CalculateActualResults.
         ' Without a Try/Finally, an exception in between leaves it True.
         mboolIsloading = True
@@ -360,7 +360,7 @@ Partial Class frmWaterHeater
         Util.Form.ColorTheme.RefreshControlBackColor(Me, mobjController.ColorTheme)
     End Sub
 
-    Public Sub RefreshProposed()
+    Public Sub RefreshProposed() Implements Boiler_Room.Boilerroom_System.IBoilerForm.RefreshProposed
         ' Same sequence as RefreshBase but for the proposed side. Keep the two in step when adding
         ' a section.
         mboolIsloading = True

@@ -71,7 +71,7 @@ Partial Public Class frmWaterHeater
     ''' The base heater's content type wins whenever it exists. If neither heater exists,
     ''' menumContent keeps its previous value.
     ''' </summary>
-    Public Sub ReloadObject(ByVal IsProposed As Boolean)
+    Public Sub ReloadObject(ByVal IsProposed As Boolean) Implements Boiler_Room.Boilerroom_System.IBoilerForm.ReloadObject
         If Not (mobjBaseWaterHeater Is Nothing) Then
             menumContent = mobjBaseWaterHeater.ContentType
         ElseIf Not (mobjProposedWaterHeater Is Nothing) Then

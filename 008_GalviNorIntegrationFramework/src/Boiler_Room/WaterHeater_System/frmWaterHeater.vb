@@ -169,7 +169,7 @@ Partial Public Class frmWaterHeater
     ''' Fired when the calling form updated the database
     ''' </summary>
     ''' <remarks></remarks>
-    Public Event WaterHeaterUpdated As EventHandler(Of UpdateEquipmentArg(Of WaterHeater)) Implements IBoilerForm(Of WaterHeater).Updated
+    Public Event WaterHeaterUpdated As EventHandler(Of UpdateEquipmentArg(Of WaterHeater)) Implements IBoilerForm(Of WaterHeater).ValueUpdated
 
     ''' <summary>
     ''' The form implements Updated from two generic interfaces, IBoilerForm(Of WaterHeater) and
@@ -177,7 +177,7 @@ Partial Public Class frmWaterHeater
     ''' WaterHeaterUpdated never reaches handlers attached through IBoilerForm(Of
     ''' BoilerCombustion).Updated, and the reverse.
     ''' </summary>
-    Public Event CombustionUpdated As EventHandler(Of UpdateEquipmentArg(Of BoilerCombustion)) Implements IBoilerForm(Of BoilerCombustion).Updated
+    Public Event CombustionUpdated As EventHandler(Of UpdateEquipmentArg(Of BoilerCombustion)) Implements IBoilerForm(Of BoilerCombustion).ValueUpdated
 
 
 #Region "Private attributes"

@@ -89,7 +89,7 @@ Namespace ThermalEquipment.Direct_Dryer
             mintProposedRoomIndex = value
         End Set
     End Property
-    Public ReadOnly Property IsPrintable() As Boolean
+    Public ReadOnly Property IsPrintable() As Boolean Implements Boiler_Room.Boilerroom_System.IBoilerForm.IsPrintable
         Get
             Return Me.mboolIsPrintable
         End Get

@@ -20,7 +20,7 @@ Partial Public Class frmDirectFurnace
     ''' Copies the base wall inputs from the form into the base furnace. Exits without changes when
     ''' no base furnace is set.
     ''' </summary>
-    Private Sub ValidateBaseWallsInformation() Implements IBoilerForm(Of DirectFurnace).ValidateBaseWallsInformation
+    Private Sub ValidateBaseWallsInformation()
 
         If mobjBaseDirectFurnace Is Nothing Then Exit Sub
 
@@ -79,7 +79,7 @@ Partial Public Class frmDirectFurnace
     ''' Copies the proposed wall inputs into the proposed furnace, using the same rules as the base
     ''' side.
     ''' </summary>
-    Private Sub ValidateProposedWallsInformation() Implements IBoilerForm(Of DirectFurnace).ValidateProposedWallsInformation
+    Private Sub ValidateProposedWallsInformation()
 
         If mobjProposedDirectFurnace Is Nothing Then Exit Sub
 
@@ -130,7 +130,7 @@ Partial Public Class frmDirectFurnace
     ''' <summary>
     ''' Validates the base openings through their controls; exits when no base furnace is set.
     ''' </summary>
-    Private Sub ValidateBaseRadiationInformation() Implements IBoilerForm(Of DirectFurnace).ValidateBaseRadiationInformation
+    Private Sub ValidateBaseRadiationInformation()
 
         If mobjBaseDirectFurnace Is Nothing Then Exit Sub
 
@@ -154,7 +154,7 @@ Partial Public Class frmDirectFurnace
     ''' Validates the proposed openings through their controls; exits when no proposed furnace is
     ''' set.
     ''' </summary>
-    Private Sub ValidateProposedRadiationInformation() Implements IBoilerForm(Of DirectFurnace).ValidateProposedRadiationInformation
+    Private Sub ValidateProposedRadiationInformation()
 
         If mobjProposedDirectFurnace Is Nothing Then Exit Sub
 
@@ -176,7 +176,7 @@ Partial Public Class frmDirectFurnace
     ''' Copies the base flue gas temperature and the O2, CO and H2 percentages into the base
     ''' furnace. A missing unit selection falls back to the base unit.
     ''' </summary>
-    Private Sub ValidateBaseFluegasInformation() Implements IBoilerForm(Of DirectFurnace).ValidateBaseFluegasInformation
+    Private Sub ValidateBaseFluegasInformation()
 
         If mobjBaseDirectFurnace Is Nothing Then Exit Sub
 
@@ -226,7 +226,7 @@ Partial Public Class frmDirectFurnace
     ''' <summary>
     ''' Copies the proposed flue gas inputs, using the same parse and unit rules as the base side.
     ''' </summary>
-    Private Sub ValidateProposedFluegasInformation() Implements IBoilerForm(Of DirectFurnace).ValidateProposedFluegasInformation
+    Private Sub ValidateProposedFluegasInformation()
 
         If mobjProposedDirectFurnace Is Nothing Then Exit Sub
 
@@ -275,7 +275,7 @@ Partial Public Class frmDirectFurnace
     ''' <summary>
     ''' Computes base and proposed results, then fills the side-by-side lines and the losses report.
     ''' </summary>
-    Private Sub CalculateActualResults() Implements IBoilerForm(Of DirectFurnace).CalculateActualResults
+    Private Sub CalculateActualResults()
 
         Dim objBaseThermalEquipmentRoom As ThermalEquipmentRoom = mobjController.ModelBase.Room
         Dim objProposedThermalEquipmentRoom As ThermalEquipmentRoom = mobjController.ModelProposed.Room

@@ -90,7 +90,7 @@ Partial Public Class frmDirectFurnace
     ''' Carries the furnace through UpdateEquipmentArg(Of DirectFurnace), so the argument type
     ''' follows the generic type of the interface, not IDirectFurnace.
     ''' </summary>
-    Public Event UpdateObject As EventHandler(Of UpdateEquipmentArg(Of DirectFurnace)) Implements IBoilerForm(Of DirectFurnace).UpdateObject
+    Public Event UpdateObject As EventHandler(Of UpdateEquipmentArg(Of DirectFurnace)) Implements IBoilerForm(Of DirectFurnace).ValueUpdated
 
     ''' <summary>
     ''' The base and proposed models are held through IDirectFurnace, while the form's interface is

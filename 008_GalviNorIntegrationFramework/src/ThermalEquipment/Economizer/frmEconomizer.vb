@@ -252,7 +252,7 @@ Public Class frmEconomizer
 
 #Region "IPrintable"
     Private mboolIsPrintable As Boolean = True
-    Public ReadOnly Property IsPrintable As Boolean
+    Public ReadOnly Property IsPrintable As Boolean Implements Boiler_Room.Boilerroom_System.IBoilerForm.IsPrintable
         Get
             Return mboolIsPrintable
         End Get
