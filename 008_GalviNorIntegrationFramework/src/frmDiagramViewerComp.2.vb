@@ -10,7 +10,7 @@ Imports GalviNor.Integration.Framework.BaseFramework.Room
 Imports GalviNor.Util
 
 Partial Public Class frmDiagramViewerComp
-    Inherits Form
+    Inherits System.Windows.Forms.Form
     Implements IForm, IMultiLangualForm
 
     Private mobjFormCompressor As Compression.frmCompressor = Nothing 'To send back the modification chart and cooler

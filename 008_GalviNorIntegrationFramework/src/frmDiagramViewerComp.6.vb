@@ -6,7 +6,7 @@ Imports GalviNor.Integration.Framework.BaseFramework.Parser
 Imports GalviNor.Integration.LanguageResources
 
 Partial Public Class frmDiagramViewerComp
-    Inherits Form
+    Inherits System.Windows.Forms.Form
 
     ''' <summary>
     ''' One set of controls serves both cases: showBase picks whether the base or the proposed

@@ -158,7 +158,7 @@ Namespace Boiler_Room
             If _MainController Is Nothing Then Return
             _MainController.UpdateHeatRecoveryStream(Name, IsProposed)
         End Sub
-        Public Sub UpdateHeatRecoveryStream(ByVal Stream As HeatRecoveryStream, ByVal IsProposed As Boolean) Implements IStreamViewer.UpdateHeatRecoveryStream
+        Public Sub UpdateHeatRecoveryStream(ByVal Stream As HeatRecoveryStream, ByVal IsProposed As Boolean)
             If _MainController Is Nothing Then Return
             _MainController.UpdateHeatRecoveryStream(Stream, IsProposed)
         End Sub

@@ -192,7 +192,7 @@ Partial Public Class BoilerRoomController
         _MainController.HeatRecoveryController.CopyEquipmentProposedToBase(Name, False)
     End Sub
 
-    Public Function AddNewFeedWater(Optional ByVal BaseDeaeratorName As String = "", Optional ByVal ProposedDeaeratorName As String = "") As CustomControl.StructInput
+    Public Function AddNewFeedWater(Optional ByVal BaseDeaeratorName As String = "", Optional ByVal ProposedDeaeratorName As String = "") As CustomControl.StructInput Implements Boiler_Room.ICanAddNewFeedwater.AddNewFeedWater
         Dim Res As GalviNor.Integration.Framework.BaseFramework.CustomControl.StructInput
         Res = HeatRecoveryTunnel.CreateNewFeedwaterStream
         ' An empty name means no stream was created, so no deaerator is linked.

@@ -460,7 +460,7 @@ Namespace Boiler_Room
         ''' The caption carries the steam-boiler resource prefix. For example, the name "B1" gives
         ''' "&lt;prefix&gt; - B1", while Name keeps the bare "B1".
         ''' </summary>
-        Private Shared Sub SetFormDefaultValues(ByVal frm As Form, ByVal Name As String)
+        Private Shared Sub SetFormDefaultValues(ByVal frm As System.Windows.Forms.Form, ByVal Name As String)
             frm.Text = ResourcesUtil.GetString(STR_STEAM_BOILER) & " - " & Name
             frm.Name = Name
             frm.FormBorderStyle = FormBorderStyle.Sizable

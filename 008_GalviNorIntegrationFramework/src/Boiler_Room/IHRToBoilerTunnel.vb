@@ -1,4 +1,5 @@
 Imports GalviNor.Integration.Framework.BaseFramework
+Imports GalviNor.Integration.Framework.Boiler_Room.Boiler_System
 Imports GalviNor.Integration.Framework.HeatExchange.HeatRecovery.Tunnel
 Imports GalviNor.Units
 

@@ -6,7 +6,6 @@ Imports GalviNor.Integration.Framework.Boiler_Room.Boilerroom_System
 Imports GalviNor.Integration.Framework.HeatExchange
 Imports GalviNor.Integration.Framework.HeatExchange.HeatExchanger
 Imports GalviNor.Integration.Framework.HeatExchange.HeatExchanger.NTU
-Imports GalviNor.Integration.Framework.Boiler_Room.Boiler_Room_Model
 Namespace Boiler_Room.Blowdown_System
     ''' <summary>
     ''' Blowdown heat-recovery stream described by NTU inputs; a Blowdown owns two of these, one for

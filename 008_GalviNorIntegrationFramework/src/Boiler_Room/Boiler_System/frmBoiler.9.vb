@@ -8,7 +8,7 @@ Imports GalviNor.Util
 
 Namespace Boiler_Room.Boiler_System
     Partial Public Class frmBoiler
-        Inherits Form
+        Inherits System.Windows.Forms.Form
         Implements Boilerroom_System.IBoilerForm, Boilerroom_System.IBoilerForm(Of Boiler), Boilerroom_System.IBoilerForm(Of BoilerCombustion_System.BoilerCombustion), BaseFramework.View.IForm, BaseFramework.View.IMultiLangualForm, BaseFramework.View.IHelpForm
 
 #Region "Private properties"

@@ -29,7 +29,6 @@ Partial Public Class frmDeaerator
 
     Private mintBoilersChecked As Integer = 0
     Private mintProposedBoilersChecked As Integer = 0
-    Private mobjHelpInfoStrategy As IHelpInfoStrategy
     ''' <summary>
     ''' RefreshForm clears this so that RefreshBase and RefreshProposed skip CalculateActualResults,
     ''' which then runs only once at the end.

@@ -118,7 +118,7 @@ Partial Public Class frmDeaerator
     ''' </summary>
     Public Event ValidationError As EventHandler(Of ValidationArgs) Implements IBoilerForm.ValidationError
     Public Event ObjectUpdated As EventHandler(Of UpdateEquipmentArg(Of Deaerator)) Implements IBoilerForm(Of Deaerator).ValueUpdated
-    Public Event BoilerLinkUpdated As EventHandler(Of LinkUpdatedArg) Implements IBoilerLinkForm.BoilerLinkUpdated
+    Public Event BoilerLinkUpdated As EventHandler(Of LinkUpdatedArg)
 
     ''' <summary>
     ''' Base and proposed cases each have their own field, matching the paired base and proposed

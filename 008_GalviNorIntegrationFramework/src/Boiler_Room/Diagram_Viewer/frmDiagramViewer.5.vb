@@ -5,7 +5,7 @@ Imports GalviNor.Integration.LanguageResources
 
 Namespace Boiler_Room.Diagram_Viewer
     Partial Public Class frmDiagramViewer
-        Inherits Form
+        Inherits System.Windows.Forms.Form
         Implements IForm
         Implements IMultiLangualForm
 

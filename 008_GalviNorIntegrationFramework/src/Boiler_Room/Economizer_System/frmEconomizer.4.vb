@@ -151,7 +151,7 @@ Partial Public Class frmEconomizer
     End Sub
 #End Region
 #Region " Implements IBoilerLinkForm "
-    Private Sub BoilerList_StatusChanged() Implements IBoilerLinkForm.StatusChanged
+    Private Sub BoilerList_StatusChanged()
         'Retrieve base list connections
         Dim list As List(Of String)
         list = BaseConnectors.CheckedItems
@@ -196,7 +196,7 @@ Partial Public Class frmEconomizer
     End Sub
 #End Region
 #Region " Implements IEconomizerLinkForm "
-    Private Sub mEconomizerListForm_StatusChanged() Implements IEconomizerLinkForm.StatusChanged
+    Private Sub mEconomizerListForm_StatusChanged()
         'Retrieve list connections
         Dim list As List(Of String)
         'Retrieve base list connections

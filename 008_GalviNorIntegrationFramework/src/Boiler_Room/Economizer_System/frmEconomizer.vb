@@ -124,13 +124,13 @@ Namespace Boiler_Room.Economizer_System
         '''  Triggered when a condensing economizer link has been updated
         ''' </summary>
         ''' <remarks></remarks>
-        Public Event ConnectorLinkUpdated As EventHandler(Of LinkUpdatedArg) Implements IBoilerLinkForm.ConnectorLinkUpdated
+        Public Event ConnectorLinkUpdated As EventHandler(Of LinkUpdatedArg)
 
         ''' <summary>
         ''' Triggered when a economizer link has been updated
         ''' </summary>
         ''' <remarks></remarks>
-        Public Event EconomizerLinkUpdated As EventHandler(Of LinkUpdatedArg) Implements IEconomizerLinkForm.EconomizerLinkUpdated
+        Public Event EconomizerLinkUpdated As EventHandler(Of LinkUpdatedArg)
 
 #End Region
 

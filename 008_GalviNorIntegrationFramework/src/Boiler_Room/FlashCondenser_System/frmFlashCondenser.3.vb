@@ -10,7 +10,7 @@ Imports Integration.Framework.BaseFramework.Controls
 Imports System.Data.OleDb
 Namespace Boiler_Room.FlashCondenser_System
 Partial Public Class frmFlashCondenser
-    Inherits Form
+    Inherits System.Windows.Forms.Form
     Implements IBoilerForm
     Implements IBoilerForm(Of FlashCondenser)
     Implements BaseFramework.View.IForm

@@ -4,7 +4,7 @@ Imports GalviNor.Util
 
 Namespace Boiler_Room.WaterHeater_System
 Partial Public Class frmWaterHeater
-    Inherits Form
+    Inherits System.Windows.Forms.Form
 
 #Region "Methods Refresh Controls"
 

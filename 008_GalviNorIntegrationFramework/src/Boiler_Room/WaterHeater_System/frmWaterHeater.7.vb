@@ -8,7 +8,7 @@ Imports GalviNor.Integration.Framework.UnitsSystem
 
 Namespace Boiler_Room.WaterHeater_System
     Partial Public Class frmWaterHeater
-        Inherits Form
+        Inherits System.Windows.Forms.Form
 #Region "Implements IHelpForm"
 
 #End Region

@@ -20,7 +20,7 @@ Namespace HeatExchange.HeatRecovery
 
 End Namespace
 
-Namespace Boiler_Room.Boiler_Room_Model
+Namespace Boiler_Room
 
     ''' <summary>
     ''' An equipment of the boiler room whose exchanger heats the feedwater; Flowrate is the flow

@@ -10,7 +10,7 @@ Imports GalviNor.Util
 
 Namespace ThermalEquipment.Direct_Furnace
     Partial Public Class frmDirectFurnace
-        Inherits Form
+        Inherits System.Windows.Forms.Form
         Implements IBoilerForm(Of DirectFurnace)
         Implements IForm
         Implements IMultiLangualForm

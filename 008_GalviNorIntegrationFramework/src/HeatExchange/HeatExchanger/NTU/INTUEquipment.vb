@@ -5,7 +5,7 @@ Namespace HeatExchange.HeatExchanger.NTU
     ''' </summary>
     <CLSCompliant(True)>
     Public Interface INTUEquipment
-        Inherits HeatRecovery.IHeatRecoveryExchanger
+        Inherits HeatRecovery.IHeatRecoveryExchanger, HeatRecovery.IHeatRecoveryEquipment
 
         Property NTUCalculator As NTUCalculator
 

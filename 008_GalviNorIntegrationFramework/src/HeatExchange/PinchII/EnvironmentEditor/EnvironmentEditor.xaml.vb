@@ -82,11 +82,11 @@ Namespace HeatExchange.PinchII.EnvironmentEditor
 
         Private Shared ReadOnly UnitManagerProperty As DependencyProperty = DependencyProperty.Register("UnitManager", GetType(PinchIIUnitManager), GetType(EnvironmentEditor))
 
-        Public Property EffluenttStream As Stream
+        Public Property EffluenttStream As Modeling.Stream
             Get
-                Return CType(Me.GetValue(EffluentStreamProperty), Stream)
+                Return CType(Me.GetValue(EffluentStreamProperty), Modeling.Stream)
             End Get
-            Set(ByVal value As Stream)
+            Set(ByVal value As Modeling.Stream)
                 Me.SetValue(EffluentStreamProperty, value)
             End Set
         End Property

@@ -26,7 +26,7 @@ Namespace HeatExchange.PinchII.GoXam
             MyBase.Category = "StreamLink"
         End Sub
 
-        Public Sub New(ByVal data As Stream)
+        Public Sub New(ByVal data As Model.Stream)
             MyBase.New(data)
             ' The category selects the stream link template.
             MyBase.Category = "StreamLink"

@@ -238,7 +238,7 @@ Namespace HeatExchange.PinchII.Model
         ''' Finds the exchanger attached to startStream, or to the stream after it. It reports which
         ''' side the exchanger sits on and that side's inlet and outlet temperatures.
         ''' </summary>
-        Private Function GetNextExchanger(ByRef network As GalviNor.Integration.Framework.HeatExchange.PinchII.Model.ADesignNetwork, ByVal startStream As GalviNor.Integration.Framework.HeatExchange.Stream) As ExchangerInfos
+        Private Function GetNextExchanger(ByRef network As GalviNor.Integration.Framework.HeatExchange.PinchII.Model.ADesignNetwork, ByVal startStream As GalviNor.Integration.Framework.HeatExchange.PinchII.Model.Stream) As ExchangerInfos
             Dim nextExchanger As Exchanger = Nothing
             Dim nextStreams As New List(Of Stream)
             Dim previousStreams As New List(Of Stream)

@@ -297,7 +297,7 @@ Partial Public Class Plotter
     ''' </summary>
     ''' <param name="stream">The stream.</param>
     ''' <param name="fileExtension">The extension format to wich save the screenshot.</param>
-    Public Sub SaveScreenshotToStream(ByVal stream As Stream, ByVal fileExtension As String) Implements IPlotterView.SaveScreenshotToStream
+    Public Sub SaveScreenshotToStream(ByVal stream As System.IO.Stream, ByVal fileExtension As String) Implements IPlotterView.SaveScreenshotToStream
         plotter.SaveScreenshotToStream(stream, fileExtension)
     End Sub
 
