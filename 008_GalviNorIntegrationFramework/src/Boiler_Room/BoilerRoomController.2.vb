@@ -1,7 +1,6 @@
 Imports GalviNor.Units.Temp
 Imports GalviNor.Util
 Imports GalviNor.Utilities
-Imports GalviNor.Integration.Framework.Boiler_Room.Boiler_System.IBoiler
 
 Namespace Boiler_Room
     Partial Public Class BoilerRoomController

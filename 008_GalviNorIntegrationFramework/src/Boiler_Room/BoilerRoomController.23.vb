@@ -287,7 +287,7 @@ Namespace Boiler_Room
         ''' <remarks></remarks>
         Public Function DeaeratorCalculateActualResults(ByVal Deaerator As Deaerator_System.IDeaerator, _
                                                                 ByVal AtLeastOneBoilerChecked As Boolean, _
-                                                                ByVal IsProposed As Boolean) As structDeaeratorActualResults
+                                                                ByVal IsProposed As Boolean) As structDeaeratorActualResults Implements IDeaeratorFormController.DeaeratorCalculateActualResults
 
             ' Results stay at their reset values unless the deaerator is valid, a boiler is
             ' checked and a feed water name is set.

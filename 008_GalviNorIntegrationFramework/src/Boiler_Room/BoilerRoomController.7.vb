@@ -288,7 +288,7 @@ Partial Public Class BoilerRoomController
         _MainController.CreateNewHeatRecoveryStream()
     End Sub
 
-    Public Overrides Function CalculateTMax(StreamName As String, EquipmentName As String, ByVal IsProposedCase As Boolean) As Units.Temperature Implements IHRToUtilityControllerTunnel.CalculateTMax
+    Public Overrides Function CalculateTMax(StreamName As String, EquipmentName As String, ByVal IsProposedCase As Boolean) As Units.Temperature Implements HeatExchange.HeatRecovery.Tunnel.IHRToUtilityControllerTunnel.CalculateTMax
         ' GetMaxTemperature gives a value in Celsius.
         Return New Units.Temperature(GetMaxTemperature(StreamName, EquipmentName, IsProposedCase), Units.Temperature.Unit.Celsius)
     End Function

@@ -35,11 +35,8 @@ Namespace Boiler_Room
         Private marrBaseDecimalCache As CachedValue(Of Decimal)
         Private marrProposedDecimalCache As CachedValue(Of Decimal)
 
-        Protected marrExpandedTreeNodes As List(Of TreeNode)
-
         Private marrRefTreeNodes As New List(Of TreeNode)
         Private marrRefMenuItem As New List(Of ToolStripMenuItem)
-        Protected WithEvents mobjDockingManager As DockingManager
 
         Public Property Project As BoilerroomProject
             Get

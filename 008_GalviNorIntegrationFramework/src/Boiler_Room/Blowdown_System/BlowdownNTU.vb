@@ -41,7 +41,7 @@ Namespace Boiler_Room.Blowdown_System
                 mdecCp = Value
             End Set
         End Property
-        Public Property Flowrate As Decimal Implements IBoilerHeatRecoveryEquipment.Flowrate, HeatExchange.HeatRecovery.IHeatRecoveryExchanger.Flowrate
+        Public Property Flowrate As Decimal Implements IBoilerHeatRecoveryEquipment.Flowrate
             Get
                 Return mdecFlowrate
             End Get

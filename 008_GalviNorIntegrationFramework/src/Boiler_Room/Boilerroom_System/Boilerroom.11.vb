@@ -242,7 +242,7 @@ Namespace Boiler_Room.Boilerroom_System
 
 #Region "Combustion Air"
 
-        Public Function CombustionAirHumidFlow(ByVal Boiler As IBoiler, ByVal IsProposed As Boolean) As MassFlow
+        Public Overloads Function CombustionAirHumidFlow(ByVal Boiler As IBoiler, ByVal IsProposed As Boolean) As MassFlow
             ' Decimal.MaxValue marks a failed or missing result for callers.
             If Boiler Is Nothing Then
                 Return New MassFlow(Decimal.MaxValue)

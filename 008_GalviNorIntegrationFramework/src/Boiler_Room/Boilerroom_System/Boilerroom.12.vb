@@ -123,7 +123,7 @@ Namespace Boiler_Room.Boilerroom_System
         ''' <param name="IsProposed">True if the recovery is for the proposed scenario. </param>
 
         ''' <returns>  The combustion air heat recovery. </returns>
-        Public Function CombustionAirHeatRecovery(ByVal Boiler As IBoiler, ByVal IsProposed As Boolean) As HeatLoad
+        Public Overloads Function CombustionAirHeatRecovery(ByVal Boiler As IBoiler, ByVal IsProposed As Boolean) As HeatLoad
             ' A missing or invalid boiler gives Decimal.MaxValue, the no-result value, so it is
             ' kept apart from a real zero recovery.
             If Boiler Is Nothing Then Return New HeatLoad(Decimal.MaxValue)

@@ -438,7 +438,7 @@ Namespace Boiler_Room.Boilerroom_System
         ''' The value of possible heat that could be collected from the blowdown's 
         ''' flash.
         ''' </returns>
-        Public Function BlowdownEnergyFlash(ByVal Blowdown As IBlowdown) As HeatLoad
+        Public Overloads Function BlowdownEnergyFlash(ByVal Blowdown As IBlowdown) As HeatLoad
             Dim TF As Temperature
             If Blowdown Is Nothing Then Return New HeatLoad(-1)
             If Not Blowdown.IsValid Then Return New HeatLoad(-1)

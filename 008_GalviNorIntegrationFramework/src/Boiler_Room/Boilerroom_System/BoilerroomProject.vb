@@ -1,4 +1,3 @@
-Imports GalviNor.Integration.Framework.Boiler_Room.Boiler_System.IBoiler
 Imports GalviNor.Util
 Imports GalviNor.Integration.Framework.Boiler_Room.Deaerator_System
 Imports GalviNor.Integration.Framework.BaseFramework

@@ -116,7 +116,7 @@ Public Class FlashCondenser
         End Set
     End Property
 
-    Public Property FlashStreamName As String Implements IFlashCondenser.FlashStreamName
+    Public Property FlashStreamName As String Implements IFlashCondenser.StreamName
         Get
             Return mstrFlashStreamName
         End Get

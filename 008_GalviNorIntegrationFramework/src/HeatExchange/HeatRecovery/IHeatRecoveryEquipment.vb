@@ -23,11 +23,10 @@ End Namespace
 Namespace Boiler_Room
 
     ''' <summary>
-    ''' An equipment of the boiler room whose exchanger heats the feedwater; Flowrate is the flow
-    ''' through that exchanger.
+    ''' An equipment of the boiler room whose exchanger heats the feedwater.
     ''' </summary>
     Public Interface IBoilerHeatRecoveryEquipment
-        Property Flowrate As Decimal
+        Inherits HeatExchange.HeatRecovery.IHeatRecoveryExchanger
     End Interface
 
 End Namespace
