@@ -20,6 +20,9 @@ Namespace ThermalEquipment
         Function CanCopyStreamFromBaseToProposed(ByVal StreamName As String) As Boolean
         Function CanCopyStreamFromProposedToBase(ByVal StreamName As String) As Boolean
 
+        Function GetHeatRecoveryStream(Name As String, IsProposed As Boolean) As HeatExchange.Stream.HeatRecoveryStream
+        Sub AddNewHeatRecoveryStream()
+        Sub ShowHeatRecovery(Name As String)
     End Interface
 
 End Namespace

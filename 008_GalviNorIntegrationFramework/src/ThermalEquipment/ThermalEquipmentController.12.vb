@@ -19,7 +19,7 @@ Imports GalviNor.Util
 
 Namespace ThermalEquipment
 Partial Public Class ThermalEquipmentController
-    Inherits AComplexUtilityController
+    Inherits BaseFramework.Controller.AComplexUtilityController
     Implements IHRToFurnaceTunnel
 
 #Region "Report"

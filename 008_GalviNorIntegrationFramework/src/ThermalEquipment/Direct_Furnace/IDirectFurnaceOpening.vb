@@ -5,7 +5,7 @@ Imports System.Xml.Serialization
 Namespace ThermalEquipment.Direct_Furnace
     <XmlInclude(GetType(DirectFurnaceOpening))>
     <CLSCompliant(True)> Public Interface IDirectFurnaceOpening
-        Inherits IValidateEquipment
+        Inherits IValidateEquipment, ICloneable
         Property OpeningSurface() As Surface
         Property TemperatureInside() As Temperature
         Property AmbientTemperature() As Temperature

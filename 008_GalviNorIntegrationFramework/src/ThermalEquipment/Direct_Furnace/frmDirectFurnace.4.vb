@@ -13,7 +13,7 @@ Imports GalviNor.Integration.LanguageResources
 Namespace ThermalEquipment.Direct_Furnace
 Partial Public Class frmDirectFurnace
     Inherits System.Windows.Forms.Form
-    Implements IBoilerForm(Of DirectFurnace), BaseFramework.View.IForm, BaseFramework.View.IMultiLangualForm, BaseFramework.View.IHelpForm
+    Implements Boiler_Room.Boilerroom_System.IBoilerForm(Of DirectFurnace), BaseFramework.View.IForm, BaseFramework.View.IMultiLangualForm, BaseFramework.View.IHelpForm
 
 #Region "Constants - STR"
 #End Region

@@ -18,7 +18,7 @@ Namespace ThermalEquipment.Direct_Furnace
 <CLSCompliant(True)> _
 Public Class ucOpening
     Inherits System.Windows.Forms.UserControl
-    Implements IMultiLangualForm
+    Implements IMultiLangualForm, IDForm(Of IDirectFurnaceOpening)
 
 #Region "Control Labels"
     ''' <summary>

@@ -3,7 +3,7 @@ Namespace ThermalEquipment.ThermalEquipment_Room
     ''' Declares no members of its own; all result state comes from IEquipmentResults.
     ''' </summary>
     Public Class ThermalEquipmentResults
-        Inherits BaseFramework.IEquipmentResults
+        Implements BaseFramework.IEquipmentResults
 
 #Region "Variables"
 
