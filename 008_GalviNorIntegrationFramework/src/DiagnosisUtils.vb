@@ -64,7 +64,7 @@ Public Class GraphInfo
     Public ChartArea As ChartArea
     Public ClientIndex As Int32
     Public CurveType As Parser.CurveType
-    Public GuideLineOrientation As GuideLine.GuideLineOrientation
+    Public GuideLineOrientation As HeatExchange.PinchI.GuideLine.GuideLineOrientation
     Public IsCursorLineVisible As Boolean
     Public IsXYAnnotationVisible As Boolean
     Public IsStreamsAnnotationVisible As Boolean

@@ -102,7 +102,7 @@ Public Class frmCompressionResults
     ''' Change background color of directly inherited controls as ucPanel, UserControl, etc.
     ''' </summary>
     ''' <remarks>Change Render on all tab changed</remarks>
-    Public Sub ChangeRender(ByVal ColorTheme As GalviNor.Util.Form.ColorThemeType) Implements IView.ChangeRender
+    Public Sub ChangeRender(ByVal ColorTheme As GalviNor.Util.Form.ColorThemeType)
         Me.BackColor = GalviNor.Util.Form.ColorTheme.WindowColor(ColorTheme)
         Me.ForeColor = GalviNor.Util.Form.ColorTheme.ForeColor(ColorTheme)
 

@@ -204,7 +204,7 @@ Partial Class frmWaterHeater
     Private Sub Form_Enter(sender As Object, e As EventArgs)
         Me.OnGotFocus(e)
     End Sub
-    Public Sub RemoveEventHandlers() Implements GalviNor.Integration.Framework.Boiler_Room.Boilerroom_System.IBoilerForm(Of Boiler_Room.WaterHeater_System.WaterHeater).RemoveEventHandlers, BaseFramework.View.IForm.RemoveEventHandlers
+    Public Sub RemoveEventHandlers() Implements GalviNor.Integration.Framework.Boiler_Room.Boilerroom_System.IBoilerForm(Of Boiler_Room.WaterHeater_System.WaterHeater).RemoveEventHandlers
 
     End Sub
 

@@ -199,7 +199,7 @@ Namespace HeatExchange.HeatRecovery
             mboolIsLoading = boolCurrentValue
         End Sub
 
-        Public Sub RemoveEventHandlers() Implements IView.RemoveEventHandlers, BaseFramework.View.IForm.RemoveEventHandlers
+        Public Sub RemoveEventHandlers() Implements BaseFramework.View.IForm.RemoveEventHandlers
 
         End Sub
         Public Sub RefreshForm() Implements IMultiLangualForm.RefreshForm
