@@ -85,7 +85,7 @@ Public Class GraphInfo
         Me.ChartArea = New ChartArea
         Me.Chart.ChartAreas.Add(Me.ChartArea)
         ' All overlays start off: guide lines disabled and no cursor line or annotations.
-        GuideLineOrientation = GuideLine.GuideLineOrientation.Disabled
+        GuideLineOrientation = HeatExchange.PinchI.GuideLine.GuideLineOrientation.Disabled
         IsCursorLineVisible = False
         IsXYAnnotationVisible = False
         IsStreamsAnnotationVisible = False

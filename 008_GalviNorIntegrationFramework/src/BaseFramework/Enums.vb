@@ -124,3 +124,29 @@ Namespace BaseFramework.Reporting
     End Enum
 
 End Namespace
+
+Namespace BaseFramework
+
+    ''' <summary>
+    ''' The part of a utility system a heat source comes from, for grouping the exchangers taken
+    ''' from the modules (boiler flue gas above or below condensation, blowdown flash or liquid,
+    ''' flash condenser, boiler preheater, compressor air or oil, refrigeration superheat,
+    ''' condensing, hot oil, remaining oil energy).
+    ''' </summary>
+    Public Enum enumSystemSelection
+        None = 0
+        FluegasAbove
+        FlueGasBelow
+        BlowdownFlash
+        BlowdownLiquid
+        FlashCondenser
+        BoilerPreheater
+        CompressorAir
+        CompressorOil
+        Superheated
+        Condensing
+        HotOil
+        RemainingEnergyOil
+    End Enum
+
+End Namespace

@@ -3,12 +3,6 @@ Namespace HeatExchange.PinchI
     ''' Handles the different orientation options, enanbled through the Pinch GUI.
     ''' </summary>
     Public Module GuideLine
-        Public Enum GuideLineOrientation
-            Disabled = 0
-            Vertical = 1
-            Horizontal = 2
-        End Enum
-
         Private Const STR_HORIZONTAL As Int32 = 7033
         Private Const STR_VERTICAL As Int32 = 7032
         Private Const STR_DISABLED As Int32 = 7034
