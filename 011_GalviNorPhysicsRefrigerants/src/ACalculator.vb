@@ -106,7 +106,17 @@ Public MustInherit Class ACalculator
             If Double.IsNaN(fa) Or Double.IsNaN(fb) Then Return Util.NaN
             If fa = 0 Then Return CDec(a)
             If fb = 0 Then Return CDec(b)
-            If (fa > 0 And fb > 0) Or (fa < 0 And fb < 0) Then Return Util.NaN
+            If (fa > 0 And fb > 0) Or (fa < 0 And fb < 0) Then
+                ' A bound found by an earlier search lies within its tolerance of the root: the
+                ' sign changes just past it.
+                Dim Step1 As Double = 2 * ZBRENT_TOLERANCE * Math.Max(1, Math.Abs(b))
+                Dim Past As Double = Residual(b + Step1)
+                If Not Double.IsNaN(Past) And Math.Sign(Past) <> Math.Sign(fb) Then Return CDec(b)
+                Step1 = 2 * ZBRENT_TOLERANCE * Math.Max(1, Math.Abs(a))
+                Past = Residual(a - Step1)
+                If Not Double.IsNaN(Past) And Math.Sign(Past) <> Math.Sign(fa) Then Return CDec(a)
+                Return Util.NaN
+            End If
 
             fc = fb
             For Iteration As Integer = 1 To ZBRENT_MAX_ITERATIONS
