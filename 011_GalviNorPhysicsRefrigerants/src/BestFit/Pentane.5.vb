@@ -3,8 +3,8 @@ Namespace BestFit
         Inherits ARefrigerantBestFit
 
         ''' <summary>
-        ''' Gas entropy (kJ/(kg K)). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the gas ranges.
+        ''' Gas entropy (kJ/(kg K)), P in kPa and T in K. Decimal.MaxValue when an input is invalid or
+        ''' P is outside the gas ranges.
         ''' </summary>
         Public Overrides Function EntropyGas(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
@@ -46,8 +46,8 @@ Namespace BestFit
         End Function
 
         ''' <summary>
-        ''' Ratio of specific heats Cp/Cv of the gas. P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the gas ranges.
+        ''' Ratio of specific heats Cp/Cv of the gas, P in kPa and T in K. Decimal.MaxValue when an
+        ''' input is invalid or P is outside the gas ranges.
         ''' </summary>
         Public Overrides Function KFactorGas(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue

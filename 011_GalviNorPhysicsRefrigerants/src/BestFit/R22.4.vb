@@ -3,8 +3,8 @@ Namespace BestFit
         Inherits ARefrigerantBestFit
 
         ''' <summary>
-        ''' Gas thermal conductivity (W/(m K)). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the gas ranges.
+        ''' Gas thermal conductivity (W/(m K)), P in kPa and T in K. Decimal.MaxValue when an input is
+        ''' invalid or P is outside the gas ranges.
         ''' </summary>
         Public Overrides Function ConductivityGas(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
@@ -49,8 +49,8 @@ Namespace BestFit
         End Function
 
         ''' <summary>
-        ''' Gas density (kg/m³). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the gas ranges.
+        ''' Gas density (kg/m³), P in kPa and T in K. Decimal.MaxValue when an input is invalid or P
+        ''' is outside the gas ranges.
         ''' </summary>
         Public Overrides Function DensityGas(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
@@ -95,8 +95,8 @@ Namespace BestFit
         End Function
 
         ''' <summary>
-        ''' Gas entropy (kJ/(kg K)). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the gas ranges.
+        ''' Gas entropy (kJ/(kg K)), P in kPa and T in K. Decimal.MaxValue when an input is invalid or
+        ''' P is outside the gas ranges.
         ''' </summary>
         Public Overrides Function EntropyGas(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
@@ -141,8 +141,8 @@ Namespace BestFit
         End Function
 
         ''' <summary>
-        ''' Ratio of specific heats Cp/Cv of the gas. P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the gas ranges.
+        ''' Ratio of specific heats Cp/Cv of the gas, P in kPa and T in K. Decimal.MaxValue when an
+        ''' input is invalid or P is outside the gas ranges.
         ''' </summary>
         Public Overrides Function KFactorGas(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
@@ -187,8 +187,8 @@ Namespace BestFit
         End Function
 
         ''' <summary>
-        ''' Gas viscosity (µPa s). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the gas ranges.
+        ''' Gas viscosity (µPa s), P in kPa and T in K. Decimal.MaxValue when an input is invalid or P
+        ''' is outside the gas ranges.
         ''' </summary>
         Public Overrides Function ViscosityGas(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
@@ -256,8 +256,8 @@ Namespace BestFit
         End Function
 
         ''' <summary>
-        ''' Liquid enthalpy (kJ/kg). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the liquid ranges.
+        ''' Liquid enthalpy (kJ/kg), P in kPa and T in K. Decimal.MaxValue when an input is invalid or
+        ''' P is outside the liquid ranges.
         ''' </summary>
         Public Overrides Function EnthalpyLiquid(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
@@ -278,8 +278,8 @@ Namespace BestFit
         End Function
 
         ''' <summary>
-        ''' Liquid viscosity (µPa s). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the liquid ranges.
+        ''' Liquid viscosity (µPa s), P in kPa and T in K. Decimal.MaxValue when an input is invalid
+        ''' or P is outside the liquid ranges.
         ''' </summary>
         Public Overrides Function ViscosityLiquid(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
@@ -300,8 +300,8 @@ Namespace BestFit
         End Function
 
         ''' <summary>
-        ''' Liquid entropy (kJ/(kg K)). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the liquid ranges.
+        ''' Liquid entropy (kJ/(kg K)), P in kPa and T in K. Decimal.MaxValue when an input is invalid
+        ''' or P is outside the liquid ranges.
         ''' </summary>
         Public Overrides Function EntropyLiquid(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue

@@ -3,8 +3,8 @@ Namespace BestFit
         Inherits ARefrigerantBestFit
 
         ''' <summary>
-        ''' Gas thermal conductivity (W/(m K)). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the gas ranges.
+        ''' Gas thermal conductivity (W/(m K)), P in kPa and T in K. Decimal.MaxValue when an input is
+        ''' invalid or P is outside the gas ranges.
         ''' </summary>
         Public Overrides Function ConductivityGas(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
@@ -49,8 +49,8 @@ Namespace BestFit
         End Function
 
         ''' <summary>
-        ''' Gas density (kg/m³). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the gas ranges.
+        ''' Gas density (kg/m³), P in kPa and T in K. Decimal.MaxValue when an input is invalid or P
+        ''' is outside the gas ranges.
         ''' </summary>
         Public Overrides Function DensityGas(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
@@ -95,8 +95,8 @@ Namespace BestFit
         End Function
 
         ''' <summary>
-        ''' Ratio of specific heats Cp/Cv of the gas. P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the gas ranges.
+        ''' Ratio of specific heats Cp/Cv of the gas, P in kPa and T in K. Decimal.MaxValue when an
+        ''' input is invalid or P is outside the gas ranges.
         ''' </summary>
         Public Overrides Function KFactorGas(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
@@ -141,8 +141,8 @@ Namespace BestFit
         End Function
 
         ''' <summary>
-        ''' Liquid thermal conductivity (W/(m K)). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the liquid ranges.
+        ''' Liquid thermal conductivity (W/(m K)), P in kPa and T in K. Decimal.MaxValue when an input
+        ''' is invalid or P is outside the liquid ranges.
         ''' </summary>
         Public Overrides Function ConductivityLiquid(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue

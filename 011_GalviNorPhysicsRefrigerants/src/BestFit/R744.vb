@@ -70,7 +70,7 @@ Partial Public Class R744
 
     Public Overrides ReadOnly Property MolarMass() As Decimal
         Get
-            Return 102.032D
+            Return 44.0098D
         End Get
     End Property
 
