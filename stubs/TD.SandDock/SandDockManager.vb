@@ -38,8 +38,17 @@ Namespace TD.SandDock
                 value.Controls.Add(mobjDocumentArea)
                 ' At the front, so it is docked last and fills what the edges leave.
                 mobjDocumentArea.BringToFront()
+                ' The documents take the place of an MDI form's client area, which would cover them.
+                For Each objClient As MdiClient In value.Controls.OfType(Of MdiClient)()
+                    objClient.Visible = False
+                Next
+                AddHandler value.ControlAdded, AddressOf DockSystemContainer_ControlAdded
             End Set
         End Property
+
+        Private Sub DockSystemContainer_ControlAdded(ByVal sender As Object, ByVal e As ControlEventArgs)
+            If TypeOf e.Control Is MdiClient Then e.Control.Visible = False
+        End Sub
 
         Public Property OwnerForm() As Form
             Get
