@@ -111,8 +111,8 @@ Namespace BestFit
         End Function
 
         ''' <summary>
-        ''' Gas thermal conductivity (W/(m K)). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the gas ranges.
+        ''' Gas thermal conductivity (W/(m K)), P in kPa and T in K. Decimal.MaxValue when an input is
+        ''' invalid or P is outside the gas ranges.
         ''' </summary>
         Public Overrides Function ConductivityGas(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
@@ -154,8 +154,8 @@ Namespace BestFit
         End Function
 
         ''' <summary>
-        ''' Gas density (kg/m³). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the gas ranges.
+        ''' Gas density (kg/m³), P in kPa and T in K. Decimal.MaxValue when an input is invalid or P
+        ''' is outside the gas ranges.
         ''' </summary>
         Public Overrides Function DensityGas(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
@@ -197,8 +197,8 @@ Namespace BestFit
         End Function
 
         ''' <summary>
-        ''' Gas enthalpy (kJ/kg). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the gas ranges.
+        ''' Gas enthalpy (kJ/kg), P in kPa and T in K. Decimal.MaxValue when an input is invalid or P
+        ''' is outside the gas ranges.
         ''' </summary>
         Public Overrides Function EnthalpyGas(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
@@ -240,8 +240,8 @@ Namespace BestFit
         End Function
 
         ''' <summary>
-        ''' Gas entropy (kJ/(kg K)). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the gas ranges.
+        ''' Gas entropy (kJ/(kg K)), P in kPa and T in K. Decimal.MaxValue when an input is invalid or
+        ''' P is outside the gas ranges.
         ''' </summary>
         Public Overrides Function EntropyGas(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
@@ -283,51 +283,51 @@ Namespace BestFit
         End Function
 
         ''' <summary>
-        ''' Ratio of specific heats Cp/Cv of the gas. P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the gas ranges.
+        ''' Ratio of specific heats Cp/Cv of the gas, P in kPa and T in K. Decimal.MaxValue when an
+        ''' input is invalid or P is outside the gas ranges.
         ''' </summary>
         Public Overrides Function KFactorGas(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
             If P >= GasValidityRange1.LowerBounds And P <= GasValidityRange1.UpperBounds Then
-                Return CDec(3.428598993314589 + 0.011147069710326312 * P + 1.2704659450790552E-05 * P ^ 2 _
-                            + 5.163270756516882E-09 * P ^ 3 + 1.1940825313734875E-12 * P ^ 4 + 3.7228722680766765E-16 * P ^ 5 _
-                            - 1.934767801244507E-19 * P ^ 6 - 0.040092274926543846 * T - 0.00019504907114534405 * P * T _
-                            - 1.8666839549870202E-07 * P ^ 2 * T - 5.931391207083889E-11 * P ^ 3 * T - 1.0346745981634151E-14 * P ^ 4 * T _
-                            - 5.388476368718993E-19 * P ^ 5 * T + 0.0003455393457147712 * T ^ 2 + 1.4287604402248812E-06 * P * T ^ 2 _
-                            + 1.045093365530243E-09 * P ^ 2 * T ^ 2 + 2.3049714403728617E-13 * P ^ 3 * T ^ 2 + 2.0568795829110258E-17 * P ^ 4 * T ^ 2 _
-                            - 1.7239896566238022E-06 * T ^ 3 - 5.371235904645892E-09 * P * T ^ 3 - 2.631781112935292E-12 * P ^ 2 * T ^ 3 _
-                            - 3.0085535661735287E-16 * P ^ 3 * T ^ 3 + 5.037449435599436E-09 * T ^ 4 + 1.025733071148173E-11 * P * T ^ 4 _
-                            + 2.5080716102034522E-15 * P ^ 2 * T ^ 4 - 8.023903134613447E-12 * T ^ 5 - 7.913372550799786E-15 * P * T ^ 5 _
-                            + 5.390728241967878E-15 * T ^ 6)
+                Return CDec(3.4104260354867124 + 0.010997929691292705 * P + 1.2401407206108666E-05 * P ^ 2 _
+                            + 4.957427915482373E-09 * P ^ 3 + 1.1288426256605964E-12 * P ^ 4 + 3.600955715612491E-16 * P ^ 5 _
+                            - 1.8899665497974155E-19 * P ^ 6 - 0.03957457312843634 * T - 0.00019170844705153952 * P * T _
+                            - 1.815058653781011E-07 * P ^ 2 * T - 5.6711102237193304E-11 * P ^ 3 * T - 9.774504565321828E-15 * P ^ 4 * T _
+                            - 5.125328705822425E-19 * P ^ 5 * T + 0.00033946918455511843 * T ^ 2 + 1.3991539746955004E-06 * P * T ^ 2 _
+                            + 1.0123011586623585E-09 * P ^ 2 * T ^ 2 + 2.1950607785774213E-13 * P ^ 3 * T ^ 2 + 1.9372579414179444E-17 * P ^ 4 * T ^ 2 _
+                            - 1.6864787580732424E-06 * T ^ 3 - 5.241335496063367E-09 * P * T ^ 3 - 2.539576916271902E-12 * P ^ 2 * T ^ 3 _
+                            - 2.854170474374176E-16 * P ^ 3 * T ^ 3 + 4.908541344524705E-09 * T ^ 4 + 9.97489785249336E-12 * P * T ^ 4 _
+                            + 2.4111899348635756E-15 * P ^ 2 * T ^ 4 - 7.790191866845141E-12 * T ^ 5 - 7.669720210484795E-15 * P * T ^ 5 _
+                            + 5.215986232628882E-15 * T ^ 6)
             ElseIf P >= GasValidityRange2.LowerBounds And P <= GasValidityRange2.UpperBounds Then
-                Return CDec(26.85591311208745 + 0.047680173458596244 * P + 3.0712232359727006E-05 * P ^ 2 _
-                            + 7.88565935620587E-09 * P ^ 3 + 9.196994523009223E-13 * P ^ 4 + 6.072205062850746E-17 * P ^ 5 _
-                            + 4.869459988210649E-22 * P ^ 6 - 0.6254756855306024 * T - 0.0009299817291458603 * P * T _
-                            - 4.616968832837083E-07 * P ^ 2 * T - 8.716426618337844E-11 * P ^ 3 * T - 6.931727767133182E-15 * P ^ 4 * T _
-                            - 2.094347405271545E-19 * P ^ 5 * T + 0.006383164247996438 * T ^ 2 + 7.2792211403631795E-06 * P * T ^ 2 _
-                            + 2.604768284419676E-09 * P ^ 2 * T ^ 2 + 3.225677884589366E-13 * P ^ 3 * T ^ 2 + 1.2913070370091767E-17 * P ^ 4 * T ^ 2 _
-                            - 3.462105058985638E-05 * T ^ 3 - 2.8421084163529075E-08 * P * T ^ 3 - 6.528085098316801E-12 * P ^ 2 * T ^ 3 _
-                            - 3.9856501159091496E-16 * P ^ 3 * T ^ 3 + 1.0491154264135818E-07 * T ^ 4 + 5.523318242106468E-11 * P * T ^ 4 _
-                            + 6.12730489761418E-15 * P ^ 2 * T ^ 4 - 1.68240735145542E-10 * T ^ 5 - 4.270749653839993E-14 * P * T ^ 5 _
-                            + 1.1152076806811276E-13 * T ^ 6)
+                Return CDec(25.879988567767757 + 0.04535071754085028 * P + 2.9113078936034186E-05 * P ^ 2 _
+                            + 7.385460539962525E-09 * P ^ 3 + 8.424296886847398E-13 * P ^ 4 + 4.636818140670165E-17 * P ^ 5 _
+                            + 1.419851761382123E-21 * P ^ 6 - 0.597941549491271 * T - 0.0008801079865433302 * P * T _
+                            - 4.353367835419313E-07 * P ^ 2 * T - 8.115127565889497E-11 * P ^ 3 * T - 6.184765907984376E-15 * P ^ 4 * T _
+                            - 1.7984622798286924E-19 * P ^ 5 * T + 0.006069375981580152 * T ^ 2 + 6.858089620766232E-06 * P * T ^ 2 _
+                            + 2.4435603718439456E-09 * P ^ 2 * T ^ 2 + 2.9779885665109566E-13 * P ^ 3 * T ^ 2 + 1.1432085755327914E-17 * P ^ 4 * T ^ 2 _
+                            - 3.2761092963338986E-05 * T ^ 3 - 2.6665968142905356E-08 * P * T ^ 3 - 6.091641538365853E-12 * P ^ 2 * T ^ 3 _
+                            - 3.6494775094967484E-16 * P ^ 3 * T ^ 3 + 9.883926216593824E-08 * T ^ 4 + 5.1615551645969874E-11 * P * T ^ 4 _
+                            + 5.686409032966623E-15 * P ^ 2 * T ^ 4 - 1.5785557725869403E-10 * T ^ 5 - 3.9753094315800596E-14 * P * T ^ 5 _
+                            + 1.0423398579636224E-13 * T ^ 6)
             ElseIf P >= GasValidityRange3.LowerBounds And P <= GasValidityRange3.UpperBounds Then
-                Return CDec(4924.917268031874 + 3.1910795709810835 * P + 0.0008383368341693282 * P ^ 2 _
-                            + 1.1477097897054365E-07 * P ^ 3 + 8.979184652437396E-12 * P ^ 4 + 4.044147195188484E-16 * P ^ 5 _
-                            + 1.3349517668292714E-20 * P ^ 6 - 112.90509073264646 * T - 0.06044481611203628 * P * T _
-                            - 1.2607484160560947E-05 * P ^ 2 * T - 1.2973326548933103E-09 * P ^ 3 * T - 6.895902157395952E-14 * P ^ 4 * T _
-                            - 1.8303101534656344E-18 * P ^ 5 * T + 1.0732835534759266 * T ^ 2 + 0.0004557861184635256 * P * T ^ 2 _
-                            + 7.090810387159949E-08 * P ^ 2 * T ^ 2 + 4.893625059090264E-12 * P ^ 3 * T ^ 2 + 1.3727681343654867E-16 * P ^ 4 * T ^ 2 _
-                            - 0.005413558326706827 * T ^ 3 - 1.7106917645419543E-06 * P * T ^ 3 - 1.7688796636653474E-10 * P ^ 2 * T ^ 3 _
-                            - 6.20560202436525E-15 * P ^ 3 * T ^ 3 + 1.528139416164298E-05 * T ^ 4 + 3.1971934548751627E-09 * P * T ^ 4 _
-                            + 1.654767035220045E-13 * P ^ 2 * T ^ 4 - 2.2892497962123304E-08 * T ^ 5 - 2.3821522708038553E-12 * P * T ^ 5 _
-                            + 1.4222729742395143E-11 * T ^ 6)
+                Return CDec(3357.0428023460036 + 2.2294216560704716 * P + 0.0005857357663335119 * P ^ 2 _
+                            + 7.742498831670787E-08 * P ^ 3 + 5.547805633013868E-12 * P ^ 4 + 2.1334741140238153E-16 * P ^ 5 _
+                            + 4.898805690938899E-21 * P ^ 6 - 76.97555025754045 * T - 0.04199841498397993 * P * T _
+                            - 8.692822157012232E-06 * P ^ 2 * T - 8.539687887740816E-10 * P ^ 3 * T - 4.088944547633425E-14 * P ^ 4 * T _
+                            - 8.600218027561485E-19 * P ^ 5 * T + 0.7312013907544722 * T ^ 2 + 0.0003145323277421385 * P * T ^ 2 _
+                            + 4.815018113208562E-08 * P ^ 2 * T ^ 2 + 3.1324132896998524E-12 * P ^ 3 * T ^ 2 + 7.65694505084071E-17 * P ^ 4 * T ^ 2 _
+                            - 0.003681325058047004 * T ^ 3 - 1.1707209841548115E-06 * P * T ^ 3 - 1.1801791981659042E-10 * P ^ 2 * T ^ 3 _
+                            - 3.8347985553171885E-15 * P ^ 3 * T ^ 3 + 1.0360130500293788E-05 * T ^ 4 + 2.1662170511123212E-09 * P * T ^ 4 _
+                            + 1.0811034291609227E-13 * P ^ 2 * T ^ 4 - 1.5453339784468118E-08 * T ^ 5 - 1.594732520529123E-12 * P * T ^ 5 _
+                            + 9.546253146976709E-12 * T ^ 6)
             End If
             Return Decimal.MaxValue
         End Function
 
         ''' <summary>
-        ''' Gas viscosity (µPa s). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the gas ranges.
+        ''' Gas viscosity (µPa s), P in kPa and T in K. Decimal.MaxValue when an input is invalid or P
+        ''' is outside the gas ranges.
         ''' </summary>
         Public Overrides Function ViscosityGas(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
@@ -395,73 +395,98 @@ Namespace BestFit
         End Function
 
         ''' <summary>
-        ''' Liquid thermal conductivity (W/(m K)). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the liquid range.
+        ''' Liquid thermal conductivity (W/(m K)), P in kPa and T in K. Decimal.MaxValue when an input
+        ''' is invalid or P is outside the liquid range.
         ''' </summary>
         Public Overrides Function ConductivityLiquid(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
             If P < LiquidValidityRange.LowerBounds Or P > LiquidValidityRange.UpperBounds Then Return Decimal.MaxValue
-            Return CDec(0.30951948863754064 + 9.545090016285471E-05 * P + 5.475258957999376E-09 * P ^ 2 _
-                        + 8.633446274830326E-14 * P ^ 3 + 3.049348190730964E-17 * P ^ 4 - 0.0012018896398929956 * T _
-                        - 1.3720928042341262E-06 * P * T - 5.624055707428167E-11 * P ^ 2 * T - 1.7596119612074617E-15 * P ^ 3 * T _
-                        + 5.1218661125886395E-06 * T ^ 2 + 6.574730731003043E-09 * P * T ^ 2 + 1.588299799045611E-13 * P ^ 2 * T ^ 2 _
-                        - 1.88712451141882E-08 * T ^ 3 - 1.0577727989823012E-11 * P * T ^ 3 + 2.0741744890494793E-11 * T ^ 4)
+            Return CDec(0.6114438070567839 - 0.00045134729373046 * P - 5.720083663805435E-07 * P ^ 2 _
+                        - 8.152501279373397E-11 * P ^ 3 - 1.5389106584663622E-16 * P ^ 4 + 1.8305611724155245E-19 * P ^ 5 _
+                        + 7.816833206587051E-24 * P ^ 6 - 0.012816713879925997 * T + 9.970285518574752E-06 * P * T _
+                        + 9.790643064625994E-09 * P ^ 2 * T + 8.609770200183359E-13 * P ^ 3 * T - 1.40706192924878E-17 * P ^ 4 * T _
+                        - 1.2543918842962861E-21 * P ^ 5 * T + 0.00018888754855214232 * T ^ 2 - 7.791952156814434E-08 * P * T ^ 2 _
+                        - 5.917320302167637E-11 * P ^ 2 * T ^ 2 - 2.5598863010926356E-15 * P ^ 3 * T ^ 2 + 7.289540939198164E-20 * P ^ 4 * T ^ 2 _
+                        - 1.5483248341630635E-06 * T ^ 3 + 2.3618871870661613E-10 * P * T ^ 3 + 1.4496354523031104E-13 * P ^ 2 * T ^ 3 _
+                        + 1.4830735128477316E-18 * P ^ 3 * T ^ 3 + 7.08416028272598E-09 * T ^ 4 - 9.789128491110982E-14 * P * T ^ 4 _
+                        - 1.1173317811954174E-16 * P ^ 2 * T ^ 4 - 1.7169128218037185E-11 * T ^ 5 - 4.968160169973843E-16 * P * T ^ 5 _
+                        + 1.7165229990594302E-14 * T ^ 6)
         End Function
 
         ''' <summary>
-        ''' Liquid density (kg/m³). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the liquid range.
+        ''' Liquid density (kg/m³), P in kPa and T in K. Decimal.MaxValue when an input is invalid or
+        ''' P is outside the liquid range.
         ''' </summary>
         Public Overrides Function DensityLiquid(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
             If P < LiquidValidityRange.LowerBounds Or P > LiquidValidityRange.UpperBounds Then Return Decimal.MaxValue
-            Return CDec(651.625954235444 + 0.10355804104393583 * P - 1.2786891993912484E-05 * P ^ 2 _
-                        - 1.2997040625334053E-09 * P ^ 3 + 5.677346533306228E-14 * P ^ 4 - 1.0917114619272315 * T _
-                        - 0.001471037173047244 * P * T + 1.032421890915471E-07 * P ^ 2 * T + 2.1668580374898452E-12 * P ^ 3 * T _
-                        + 0.006100810008149666 * T ^ 2 + 7.100482043961709E-06 * P * T ^ 2 - 1.5661509383594028E-10 * P ^ 2 * T ^ 2 _
-                        - 2.290193258031007E-05 * T ^ 3 - 1.1826692075603722E-08 * P * T ^ 3 + 2.579990614452164E-08 * T ^ 4)
+            Return CDec(1876.2947614302943 - 2.269225361078313 * P - 0.0026668795152525724 * P ^ 2 _
+                        - 4.0103920834044793E-07 * P ^ 3 - 6.5274865525381485E-12 * P ^ 4 + 3.443831671959725E-16 * P ^ 5 _
+                        + 2.6122904196352778E-20 * P ^ 6 - 43.35163894462773 * T + 0.0532404616129157 * P * T _
+                        + 4.702904653787048E-05 * P ^ 2 * T + 4.572628916296747E-09 * P ^ 3 * T + 9.228798445160266E-15 * P ^ 4 * T _
+                        - 3.0788393225202275E-18 * P ^ 5 * T + 0.6554501964429182 * T ^ 2 - 0.0004635647239581053 * P * T ^ 2 _
+                        - 2.9777725833491626E-07 * P ^ 2 * T ^ 2 - 1.599887237865879E-11 * P ^ 3 * T ^ 2 + 1.1313304162310138E-16 * P ^ 4 * T ^ 2 _
+                        - 0.005387155883726968 * T ^ 3 + 1.7987024606889756E-06 * P * T ^ 3 + 7.907684446580958E-10 * P ^ 2 * T ^ 3 _
+                        + 1.585896860237654E-14 * P ^ 3 * T ^ 3 + 2.475097081405693E-05 * T ^ 4 - 2.7712410789701356E-09 * P * T ^ 4 _
+                        - 7.208188792564558E-13 * P ^ 2 * T ^ 4 - 6.023146207147493E-08 * T ^ 5 + 6.480580020882047E-13 * P * T ^ 5 _
+                        + 6.046535023708128E-11 * T ^ 6)
         End Function
 
         ''' <summary>
-        ''' Liquid enthalpy (kJ/kg). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the liquid range.
+        ''' Liquid enthalpy (kJ/kg), P in kPa and T in K. Decimal.MaxValue when an input is invalid or
+        ''' P is outside the liquid range.
         ''' </summary>
         Public Overrides Function EnthalpyLiquid(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
             If P < LiquidValidityRange.LowerBounds Or P > LiquidValidityRange.UpperBounds Then Return Decimal.MaxValue
-            Return CDec(-469.5569216635416 - 0.367891761178186 * P - 3.076654771235922E-05 * P ^ 2 _
-                        - 1.3661730810837008E-09 * P ^ 3 - 1.799314172181437E-13 * P ^ 4 + 4.799552697910071 * T _
-                        + 0.005676869911986309 * P * T + 3.6339625820963384E-07 * P ^ 2 * T + 1.4413897045200245E-11 * P ^ 3 * T _
-                        - 0.0276918593309144 * T ^ 2 - 2.9216184222443625E-05 * P * T ^ 2 - 1.108258088552455E-09 * P ^ 2 * T ^ 2 _
-                        + 0.0001097433576215562 * T ^ 3 + 5.0468126400208065E-08 * P * T ^ 3 - 1.4065109945125484E-07 * T ^ 4)
+            Return CDec(-2274.2790026317907 + 3.091046287483854 * P + 0.004460921210000021 * P ^ 2 _
+                        + 7.976626377795383E-07 * P ^ 3 + 2.8212442395973517E-11 * P ^ 4 - 8.617953964993543E-17 * P ^ 5 _
+                        - 4.887490087968364E-20 * P ^ 6 + 73.31666638331916 * T - 0.07221929914412326 * P * T _
+                        - 8.016518534742219E-05 * P ^ 2 * T - 9.62258947040978E-09 * P ^ 3 * T - 1.6883005098976444E-13 * P ^ 4 * T _
+                        + 3.6377502322403475E-18 * P ^ 5 * T - 1.1035995220463504 * T ^ 2 + 0.0006193759317990136 * P * T ^ 2 _
+                        + 5.191490608366551E-07 * P ^ 2 * T ^ 2 + 3.656103395612645E-11 * P ^ 3 * T ^ 2 + 1.3278894794192392E-16 * P ^ 4 * T ^ 2 _
+                        + 0.0090388526147546 * T ^ 3 - 2.3036253505638615E-06 * P * T ^ 3 - 1.4183445882017016E-09 * P ^ 2 * T ^ 3 _
+                        - 4.201925999412888E-14 * P ^ 3 * T ^ 3 - 4.13972473424295E-05 * T ^ 4 + 3.069234586419097E-09 * P * T ^ 4 _
+                        + 1.3452753275850962E-12 * P ^ 2 * T ^ 4 + 1.0053151389959111E-07 * T ^ 5 + 3.0437482605483865E-13 * P * T ^ 5 _
+                        - 1.0085266314246697E-10 * T ^ 6)
         End Function
 
         ''' <summary>
-        ''' Liquid viscosity (µPa s). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the liquid range.
+        ''' Liquid viscosity (µPa s), P in kPa and T in K. Decimal.MaxValue when an input is invalid
+        ''' or P is outside the liquid range.
         ''' </summary>
         Public Overrides Function ViscosityLiquid(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
             If P < LiquidValidityRange.LowerBounds Or P > LiquidValidityRange.UpperBounds Then Return Decimal.MaxValue
-            Return CDec(15827.273260117625 + 4.715192990969395 * P + 0.0007411953702281813 * P ^ 2 _
-                        + 5.157578229312586E-08 * P ^ 3 + 1.3223349927284904E-12 * P ^ 4 - 300.8339286977448 * T _
-                        - 0.07366681227724547 * P * T - 7.674238947841195E-06 * P ^ 2 * T - 2.6510360773817677E-10 * P ^ 3 * T _
-                        + 2.204794974716255 * T ^ 2 + 0.00038178449899019517 * P * T ^ 2 + 1.977252374164801E-08 * P ^ 2 * T ^ 2 _
-                        - 0.0072831019271822044 * T ^ 3 - 6.564820773726308E-07 * P * T ^ 3 + 9.091701710488737E-06 * T ^ 4)
+            Return CDec(76061.01839523265 + 32.2954027088513 * P + 0.009025901282493904 * P ^ 2 _
+                        + 1.7019813618038624E-06 * P ^ 3 + 1.9265547152384639E-10 * P ^ 4 + 1.0439128315329276E-14 * P ^ 5 _
+                        + 2.1063433812839577E-19 * P ^ 6 - 2301.299627974012 * T - 0.9113562990078001 * P * T _
+                        - 0.00021136001378229037 * P ^ 2 * T - 2.9637862822847946E-08 * P ^ 3 * T - 2.1431305915888995E-12 * P ^ 4 * T _
+                        - 5.600918186013634E-17 * P ^ 5 * T + 29.65408943212407 * T ^ 2 + 0.01023681809549155 * P * T ^ 2 _
+                        + 1.8288889791031401E-06 * P ^ 2 * T ^ 2 + 1.6885035410759614E-10 * P ^ 3 * T ^ 2 + 5.881053945773619E-15 * P ^ 4 * T ^ 2 _
+                        - 0.20644970818422217 * T ^ 3 - 5.719263791346509E-05 * P * T ^ 3 - 6.941370793671979E-09 * P ^ 2 * T ^ 3 _
+                        - 3.156734384694875E-13 * P ^ 3 * T ^ 3 + 0.0008150661053195733 * T ^ 4 + 1.58894787367345E-07 * P * T ^ 4 _
+                        + 9.762550009732173E-12 * P ^ 2 * T ^ 4 - 1.7248972051400992E-06 * T ^ 5 - 1.7558701530600428E-10 * P * T ^ 5 _
+                        + 1.525437671975664E-09 * T ^ 6)
         End Function
 
         ''' <summary>
-        ''' Liquid entropy (kJ/(kg K)). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the liquid range.
+        ''' Liquid entropy (kJ/(kg K)), P in kPa and T in K. Decimal.MaxValue when an input is invalid
+        ''' or P is outside the liquid range.
         ''' </summary>
         Public Overrides Function EntropyLiquid(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
             If P < LiquidValidityRange.LowerBounds Or P > LiquidValidityRange.UpperBounds Then Return Decimal.MaxValue
-            Return CDec(-4.311100364126098 - 0.0014140292942764175 * P - 1.4280725951766318E-07 * P ^ 2 _
-                        - 8.274241836337644E-12 * P ^ 3 - 7.120966734786911E-16 * P ^ 4 + 0.05005647579347279 * T _
-                        + 2.199069647206218E-05 * P * T + 1.6574937753083376E-09 * P ^ 2 * T + 6.798799959964365E-14 * P ^ 3 * T _
-                        - 0.0002632261214601041 * T ^ 2 - 1.144999536358587E-07 * P * T ^ 2 - 4.915493357965414E-12 * P ^ 2 * T ^ 2 _
-                        + 8.27444250859643E-07 * T ^ 3 + 1.995747922352026E-10 * P * T ^ 3 - 1.0025040294013094E-09 * T ^ 4)
+            Return CDec(-11.045928433817691 + 0.009765930787761416 * P + 1.4580911452068067E-05 * P ^ 2 _
+                        + 2.6138326986284658E-09 * P ^ 3 + 9.115354961414132E-14 * P ^ 4 - 4.852915709787735E-19 * P ^ 5 _
+                        - 1.6767219160496536E-22 * P ^ 6 + 0.3025475616524974 * T - 0.00022598091855956131 * P * T _
+                        - 2.61323307924243E-07 * P ^ 2 * T - 3.140179548381378E-11 * P ^ 3 * T - 5.290005233098565E-16 * P ^ 4 * T _
+                        + 1.325864043756363E-20 * P ^ 5 * T - 0.004181421630167229 * T ^ 2 + 1.9024550033768544E-06 * P * T ^ 2 _
+                        + 1.685302751727417E-09 * P ^ 2 * T ^ 2 + 1.1841772421063335E-13 * P ^ 3 * T ^ 2 + 3.4408266814384745E-19 * P ^ 4 * T ^ 2 _
+                        + 3.2988234382268514E-05 * T ^ 3 - 6.794518982939129E-09 * P * T ^ 3 - 4.572885087870556E-12 * P ^ 2 * T ^ 3 _
+                        - 1.340082741859547E-16 * P ^ 3 * T ^ 3 - 1.4808019323448214E-07 * T ^ 4 + 7.831041436939633E-12 * P * T ^ 4 _
+                        + 4.2833135762745514E-15 * P ^ 2 * T ^ 4 + 3.5496905304820876E-10 * T ^ 5 + 3.611242053956026E-15 * P * T ^ 5 _
+                        - 3.5292217403402235E-13 * T ^ 6)
         End Function
 
 #End Region

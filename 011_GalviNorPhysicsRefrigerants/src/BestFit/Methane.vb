@@ -111,8 +111,8 @@ Namespace BestFit
         End Function
 
         ''' <summary>
-        ''' Gas thermal conductivity (W/(m K)). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the gas ranges.
+        ''' Gas thermal conductivity (W/(m K)), P in kPa and T in K. Decimal.MaxValue when an input is
+        ''' invalid or P is outside the gas ranges.
         ''' </summary>
         Public Overrides Function ConductivityGas(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
@@ -154,8 +154,8 @@ Namespace BestFit
         End Function
 
         ''' <summary>
-        ''' Gas density (kg/m³). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the gas ranges.
+        ''' Gas density (kg/m³), P in kPa and T in K. Decimal.MaxValue when an input is invalid or P
+        ''' is outside the gas ranges.
         ''' </summary>
         Public Overrides Function DensityGas(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
@@ -197,8 +197,8 @@ Namespace BestFit
         End Function
 
         ''' <summary>
-        ''' Gas enthalpy (kJ/kg). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the gas ranges.
+        ''' Gas enthalpy (kJ/kg), P in kPa and T in K. Decimal.MaxValue when an input is invalid or P
+        ''' is outside the gas ranges.
         ''' </summary>
         Public Overrides Function EnthalpyGas(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
@@ -240,8 +240,8 @@ Namespace BestFit
         End Function
 
         ''' <summary>
-        ''' Gas entropy (kJ/(kg K)). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the gas ranges.
+        ''' Gas entropy (kJ/(kg K)), P in kPa and T in K. Decimal.MaxValue when an input is invalid or
+        ''' P is outside the gas ranges.
         ''' </summary>
         Public Overrides Function EntropyGas(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
@@ -283,51 +283,51 @@ Namespace BestFit
         End Function
 
         ''' <summary>
-        ''' Ratio of specific heats Cp/Cv of the gas. P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the gas ranges.
+        ''' Ratio of specific heats Cp/Cv of the gas, P in kPa and T in K. Decimal.MaxValue when an
+        ''' input is invalid or P is outside the gas ranges.
         ''' </summary>
         Public Overrides Function KFactorGas(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
             If P >= GasValidityRange1.LowerBounds And P <= GasValidityRange1.UpperBounds Then
-                Return CDec(2.1393555040058927 + 0.008412363577038841 * P + 1.0108892038572653E-05 * P ^ 2 _
-                            + 4.085098924572194E-09 * P ^ 3 + 1.090150431157348E-12 * P ^ 4 + 2.0959755550005603E-16 * P ^ 5 _
-                            + 1.589961819481361E-20 * P ^ 6 - 0.018865681386012596 * T - 0.0002053792205755121 * P * T _
-                            - 2.1169581815493772E-07 * P ^ 2 * T - 6.870542987157158E-11 * P ^ 3 * T - 1.3450073611794617E-14 * P ^ 4 * T _
-                            - 1.3466643010501016E-18 * P ^ 5 * T + 0.000266590212672594 * T ^ 2 + 2.137251194932564E-06 * P * T ^ 2 _
-                            + 1.6916363101418198E-09 * P ^ 2 * T ^ 2 + 3.903400131073846E-13 * P ^ 3 * T ^ 2 + 4.1528504101407136E-17 * P ^ 4 * T ^ 2 _
-                            - 2.21861808433946E-06 * T ^ 3 - 1.1475649240182638E-08 * P * T ^ 3 - 6.082491221082068E-12 * P ^ 2 * T ^ 3 _
-                            - 7.468128337139973E-16 * P ^ 3 * T ^ 3 + 1.044194361805769E-08 * T ^ 4 + 3.130734798045122E-11 * P * T ^ 4 _
-                            + 8.276942678748902E-15 * P ^ 2 * T ^ 4 - 2.5946672062752774E-11 * T ^ 5 - 3.4442806514655836E-14 * P * T ^ 5 _
-                            + 2.6519489110027764E-14 * T ^ 6)
+                Return CDec(2.127496581489792 + 0.008196918574467933 * P + 9.666689901140924E-06 * P ^ 2 _
+                            + 3.8225125006308235E-09 * P ^ 3 + 9.858386445931022E-13 * P ^ 4 + 2.0201282776725593E-16 * P ^ 5 _
+                            - 7.855106229510729E-21 * P ^ 6 - 0.01826526153373811 * T - 0.00019833332278629596 * P * T _
+                            - 2.0097884860770203E-07 * P ^ 2 * T - 6.378710806506177E-11 * P ^ 3 * T - 1.2167692452180844E-14 * P ^ 4 * T _
+                            - 1.1024899350461575E-18 * P ^ 5 * T + 0.0002548823728438043 * T ^ 2 + 2.047089663651168E-06 * P * T ^ 2 _
+                            + 1.5949131242182417E-09 * P ^ 2 * T ^ 2 + 3.5978076887450466E-13 * P ^ 3 * T ^ 2 + 3.7015637982346096E-17 * P ^ 4 * T ^ 2 _
+                            - 2.1035438147254017E-06 * T ^ 3 - 1.0909653085785892E-08 * P * T ^ 3 - 5.696680489238925E-12 * P ^ 2 * T ^ 3 _
+                            - 6.830641387378367E-16 * P ^ 3 * T ^ 3 + 9.83284004541485E-09 * T ^ 4 + 2.955971628026946E-11 * P * T ^ 4 _
+                            + 7.702035248067942E-15 * P ^ 2 * T ^ 4 - 2.4286509824871104E-11 * T ^ 5 - 3.231457089211254E-14 * P * T ^ 5 _
+                            + 2.4688299547383483E-14 * T ^ 6)
             ElseIf P >= GasValidityRange2.LowerBounds And P <= GasValidityRange2.UpperBounds Then
-                Return CDec(14.20494791280043 + 0.03345974696289034 * P + 2.257556764753176E-05 * P ^ 2 _
-                            + 5.632279322072889E-09 * P ^ 3 + 6.632400906884782E-13 * P ^ 4 + 4.2110753270598537E-17 * P ^ 5 _
-                            + 1.4972067577715188E-21 * P ^ 6 - 0.48286632381574585 * T - 0.0009459270488908358 * P * T _
-                            - 4.871949708814495E-07 * P ^ 2 * T - 8.99993662682904E-11 * P ^ 3 * T - 7.217626608738409E-15 * P ^ 4 * T _
-                            - 2.481423075498393E-19 * P ^ 5 * T + 0.007528541271339338 * T ^ 2 + 1.0732764619545803E-05 * P * T ^ 2 _
-                            + 3.940332047421291E-09 * P ^ 2 * T ^ 2 + 4.79958456136526E-13 * P ^ 3 * T ^ 2 + 1.9817502837292278E-17 * P ^ 4 * T ^ 2 _
-                            - 6.150051702113209E-05 * T ^ 3 - 6.050569211175935E-08 * P * T ^ 3 - 1.4124778380271338E-11 * P ^ 2 * T ^ 3 _
-                            - 8.545891095529461E-16 * P ^ 3 * T ^ 3 + 2.770435595930359E-07 * T ^ 4 + 1.689528243601976E-10 * P * T ^ 4 _
-                            + 1.892069150101338E-14 * P ^ 2 * T ^ 4 - 6.531292331682778E-10 * T ^ 5 - 1.868074859511598E-13 * P * T ^ 5 _
-                            + 6.304023093300714E-13 * T ^ 6)
+                Return CDec(13.287719652700847 + 0.0310733530260013 * P + 2.0639995684037657E-05 * P ^ 2 _
+                            + 5.015353958762258E-09 * P ^ 3 + 5.654093507770543E-13 * P ^ 4 + 3.409582227156382E-17 * P ^ 5 _
+                            + 1.2403180662602383E-21 * P ^ 6 - 0.4440522633417489 * T - 0.0008685074492255408 * P * T _
+                            - 4.4073951135628476E-07 * P ^ 2 * T - 7.924175676457984E-11 * P ^ 3 * T - 6.087407790282171E-15 * P ^ 4 * T _
+                            - 2.0061089771933288E-19 * P ^ 5 * T + 0.006868094893178361 * T ^ 2 + 9.758070739179924E-06 * P * T ^ 2 _
+                            + 3.5293595225857726E-09 * P ^ 2 * T ^ 2 + 4.180873531538932E-13 * P ^ 3 * T ^ 2 + 1.6551109688686326E-17 * P ^ 4 * T ^ 2 _
+                            - 5.569818706081696E-05 * T ^ 3 - 5.4527737938378975E-08 * P * T ^ 3 - 1.253336939854494E-11 * P ^ 2 * T ^ 3 _
+                            - 7.368792790323619E-16 * P ^ 3 * T ^ 3 + 2.491977491861101E-07 * T ^ 4 + 1.5103058948300285E-10 * P * T ^ 4 _
+                            + 1.6639997233817514E-14 * P ^ 2 * T ^ 4 - 5.837136527646867E-10 * T ^ 5 - 1.657338662087265E-13 * P * T ^ 5 _
+                            + 5.599890522455139E-13 * T ^ 6)
             ElseIf P >= GasValidityRange3.LowerBounds And P <= GasValidityRange3.UpperBounds Then
-                Return CDec(1260.1505795661992 + 1.0325035870638617 * P + 0.00033207514648651094 * P ^ 2 _
-                            + 5.3193949865674594E-08 * P ^ 3 + 5.609621309617761E-12 * P ^ 4 + 2.577073215930168E-16 * P ^ 5 _
-                            + 3.0833343979613324E-20 * P ^ 6 - 44.48239807667871 * T - 0.029797021752908933 * P * T _
-                            - 7.513199290591575E-06 * P ^ 2 * T - 9.367095537481421E-10 * P ^ 3 * T - 6.306968115557507E-14 * P ^ 4 * T _
-                            - 3.1895096145228213E-18 * P ^ 5 * T + 0.6475665228033146 * T ^ 2 + 0.0003401446690429982 * P * T ^ 2 _
-                            + 6.38580646361305E-08 * P ^ 2 * T ^ 2 + 5.4053412514825875E-12 * P ^ 3 * T ^ 2 + 2.2286602253106784E-16 * P ^ 4 * T ^ 2 _
-                            - 0.0049691810301513 * T ^ 3 - 1.9245183725450336E-06 * P * T ^ 3 - 2.4058546236602517E-10 * P ^ 2 * T ^ 3 _
-                            - 1.0892928844314285E-14 * P ^ 3 * T ^ 3 + 2.120852846855934E-05 * T ^ 4 + 5.402934598677919E-09 * P * T ^ 4 _
-                            + 3.4285746763976395E-13 * P ^ 2 * T ^ 4 - 4.7768413249785004E-08 * T ^ 5 - 6.04188477800995E-12 * P * T ^ 5 _
-                            + 4.441658812990032E-11 * T ^ 6)
+                Return CDec(768.9103110488151 + 0.6596293432635804 * P + 0.0002091469244518201 * P ^ 2 _
+                            + 3.1150802017796E-08 * P ^ 3 + 2.4761638841225473E-12 * P ^ 4 + 1.1256968834218576E-16 * P ^ 5 _
+                            + 3.2055041505141896E-21 * P ^ 6 - 27.183588353861413 * T - 0.018771462985880217 * P * T _
+                            - 4.600047082857563E-06 * P ^ 2 * T - 5.065021579114859E-10 * P ^ 3 * T - 2.7289845388631062E-14 * P ^ 4 * T _
+                            - 6.926433110659757E-19 * P ^ 5 * T + 0.3952706937983757 * T ^ 2 + 0.00021076062203158593 * P * T ^ 2 _
+                            + 3.758701310093506E-08 * P ^ 2 * T ^ 2 + 2.737115116036103E-12 * P ^ 3 * T ^ 2 + 7.653934242026924E-17 * P ^ 4 * T ^ 2 _
+                            - 0.0030196364629228277 * T ^ 3 - 1.1674637720031613E-06 * P * T ^ 3 - 1.3535819263562394E-10 * P ^ 2 * T ^ 3 _
+                            - 4.934977829167168E-15 * P ^ 3 * T ^ 3 + 1.2784648800481954E-05 * T ^ 4 + 3.193186953891717E-09 * P * T ^ 4 _
+                            + 1.8156306022491234E-13 * P ^ 2 * T ^ 4 - 2.8456642275834952E-08 * T ^ 5 - 3.4539293701495163E-12 * P * T ^ 5 _
+                            + 2.6033648673043947E-11 * T ^ 6)
             End If
             Return Decimal.MaxValue
         End Function
 
         ''' <summary>
-        ''' Gas viscosity (µPa s). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the gas ranges.
+        ''' Gas viscosity (µPa s), P in kPa and T in K. Decimal.MaxValue when an input is invalid or P
+        ''' is outside the gas ranges.
         ''' </summary>
         Public Overrides Function ViscosityGas(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
@@ -395,73 +395,98 @@ Namespace BestFit
         End Function
 
         ''' <summary>
-        ''' Liquid thermal conductivity (W/(m K)). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the liquid range.
+        ''' Liquid thermal conductivity (W/(m K)), P in kPa and T in K. Decimal.MaxValue when an input
+        ''' is invalid or P is outside the liquid range.
         ''' </summary>
         Public Overrides Function ConductivityLiquid(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
             If P < LiquidValidityRange.LowerBounds Or P > LiquidValidityRange.UpperBounds Then Return Decimal.MaxValue
-            Return CDec(0.31463530620879904 - 4.324221891840143E-05 * P - 4.3152983823031515E-08 * P ^ 2 _
-                        - 2.4619000020505063E-12 * P ^ 3 + 7.052594648404077E-17 * P ^ 4 - 0.001555148593352267 * T _
-                        + 9.580479207366728E-07 * P * T + 5.460772109025394E-10 * P ^ 2 * T + 8.184625702272271E-15 * P ^ 3 * T _
-                        + 9.718187706735039E-06 * T ^ 2 - 5.73926538319745E-09 * P * T ^ 2 - 1.5149297022194705E-12 * P ^ 2 * T ^ 2 _
-                        - 7.822927328926874E-08 * T ^ 3 + 6.5808240816864294E-12 * P * T ^ 3 + 1.9542907279981784E-10 * T ^ 4)
+            Return CDec(0.14377782306848536 - 0.0014891564713695575 * P - 1.2959706593801316E-06 * P ^ 2 _
+                        - 1.9322394768222154E-10 * P ^ 3 - 1.5852768641998096E-14 * P ^ 4 - 1.9281474582339894E-18 * P ^ 5 _
+                        - 6.889794507776484E-23 * P ^ 6 + 0.0102666578750942 * T + 6.087527430203734E-05 * P * T _
+                        + 3.841068380431605E-08 * P ^ 2 * T + 4.608219789010394E-12 * P ^ 3 * T + 3.5268383338418646E-16 * P ^ 4 * T _
+                        + 1.9001324964406846E-20 * P ^ 5 * T - 0.000322338999819273 * T ^ 2 - 1.0077700952069237E-06 * P * T ^ 2 _
+                        - 4.405710900052682E-10 * P ^ 2 * T ^ 2 - 3.987981571046874E-14 * P ^ 3 * T ^ 2 - 1.871087530377973E-18 * P ^ 4 * T ^ 2 _
+                        + 4.819715017407902E-06 * T ^ 3 + 8.541312644195333E-09 * P * T ^ 3 + 2.3498847583921742E-12 * P ^ 2 * T ^ 3 _
+                        + 1.2256098775547976E-16 * P ^ 3 * T ^ 3 - 4.006027237617536E-08 * T ^ 4 - 3.738127720702642E-11 * P * T ^ 4 _
+                        - 4.9497673098023474E-15 * P ^ 2 * T ^ 4 + 1.753570593628216E-10 * T ^ 5 + 6.778703456010028E-14 * P * T ^ 5 _
+                        - 3.166575386700391E-13 * T ^ 6)
         End Function
 
         ''' <summary>
-        ''' Liquid density (kg/m³). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the liquid range.
+        ''' Liquid density (kg/m³), P in kPa and T in K. Decimal.MaxValue when an input is invalid or
+        ''' P is outside the liquid range.
         ''' </summary>
         Public Overrides Function DensityLiquid(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
             If P < LiquidValidityRange.LowerBounds Or P > LiquidValidityRange.UpperBounds Then Return Decimal.MaxValue
-            Return CDec(432.31074622365475 - 0.2126867248857016 * P - 0.00011213422309562901 * P ^ 2 _
-                        - 7.457875117231861E-09 * P ^ 3 + 5.1602941008579824E-14 * P ^ 4 + 0.9603432544969914 * T _
-                        + 0.004994474825362915 * P * T + 1.5275260274796E-06 * P ^ 2 * T + 3.7679429661032255E-11 * P ^ 3 * T _
-                        - 0.01424118998662332 * T ^ 2 - 3.6651477856442416E-05 * P * T ^ 2 - 4.85937675442213E-09 * P ^ 2 * T ^ 2 _
-                        + 4.614328186106749E-05 * T ^ 3 + 8.210140795668018E-08 * P * T ^ 3 - 2.66415220719805E-08 * T ^ 4)
+            Return CDec(-423.11139280115844 - 3.9656561540937587 * P - 0.003240512687465804 * P ^ 2 _
+                        - 4.3833164084145465E-07 * P ^ 3 - 4.2587275319364536E-11 * P ^ 4 - 6.391674501161153E-15 * P ^ 5 _
+                        - 2.3464123601625127E-19 * P ^ 6 + 62.33091575496081 * T + 0.1688314887886727 * P * T _
+                        + 9.905783277828996E-05 * P ^ 2 * T + 1.1547040280990548E-08 * P ^ 3 * T + 1.0691231171028178E-12 * P ^ 4 * T _
+                        + 6.378804639979706E-17 * P ^ 5 * T - 1.6877114777780868 * T ^ 2 - 0.0029283565210330006 * P * T ^ 2 _
+                        - 1.1877033212990841E-06 * P ^ 2 * T ^ 2 - 1.1040166172859251E-10 * P ^ 3 * T ^ 2 - 5.998116099409141E-15 * P ^ 4 * T ^ 2 _
+                        + 0.02374447181921698 * T ^ 3 + 2.6067992095031733E-05 * P * T ^ 3 + 6.680097556844944E-09 * P ^ 2 * T ^ 3 _
+                        + 3.6686498954378044E-13 * P ^ 3 * T ^ 3 - 0.0001868909067397194 * T ^ 4 - 1.1948727215092046E-07 * P * T ^ 4 _
+                        - 1.4839773086189036E-11 * P ^ 2 * T ^ 4 + 7.799520775795893E-07 * T ^ 5 + 2.251362551868592E-10 * P * T ^ 5 _
+                        - 1.348898394685177E-09 * T ^ 6)
         End Function
 
         ''' <summary>
-        ''' Liquid enthalpy (kJ/kg). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the liquid range.
+        ''' Liquid enthalpy (kJ/kg), P in kPa and T in K. Decimal.MaxValue when an input is invalid or
+        ''' P is outside the liquid range.
         ''' </summary>
         Public Overrides Function EnthalpyLiquid(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
             If P < LiquidValidityRange.LowerBounds Or P > LiquidValidityRange.UpperBounds Then Return Decimal.MaxValue
-            Return CDec(-458.34504936893813 + 0.14871103568053384 * P + 0.00020114793632037197 * P ^ 2 _
-                        + 1.5098554127580697E-08 * P ^ 3 - 1.8604685860487484E-13 * P ^ 4 + 9.166648613435152 * T _
-                        - 0.0028132707662975403 * P * T - 2.5554256130913535E-06 * P ^ 2 * T - 6.45267456892805E-11 * P ^ 3 * T _
-                        - 0.1005065546874388 * T ^ 2 + 1.1353318184487048E-05 * P * T ^ 2 + 7.107116154784748E-09 * P ^ 2 * T ^ 2 _
-                        + 0.0006759394005898551 * T ^ 3 + 1.4517872151607324E-08 * P * T ^ 3 - 1.6248800455979056E-06 * T ^ 4)
+            Return CDec(3908.550155574339 + 16.139379645036048 * P + 0.013370246042181736 * P ^ 2 _
+                        + 2.6210407034183525E-06 * P ^ 3 + 2.6440436849276734E-10 * P ^ 4 + 2.105014744332972E-14 * P ^ 5 _
+                        + 6.026123100379739E-19 * P ^ 6 - 247.8539620788676 * T - 0.694126582261224 * P * T _
+                        - 0.00042302427021027964 * P ^ 2 * T - 6.425694552875423E-08 * P ^ 3 * T - 4.898650589822083E-12 * P ^ 4 * T _
+                        - 1.896640977952579E-16 * P ^ 5 * T + 6.184666696501499 * T ^ 2 + 0.011980779097752227 * P * T ^ 2 _
+                        + 5.107907632410238E-06 * P ^ 2 * T ^ 2 + 5.428110674706333E-10 * P ^ 3 * T ^ 2 + 2.256147779731012E-14 * P ^ 4 * T ^ 2 _
+                        - 0.08120677446877839 * T ^ 3 - 0.00010417234761471882 * P * T ^ 3 - 2.8006100487945858E-08 * P ^ 2 * T ^ 3 _
+                        - 1.568742138174552E-12 * P ^ 3 * T ^ 3 + 0.0005986812548867855 * T ^ 4 + 4.5774040422073007E-07 * P * T ^ 4 _
+                        + 5.890585246738932E-11 * P ^ 2 * T ^ 4 - 2.3508069100124314E-06 * T ^ 5 - 8.144676380613035E-10 * P * T ^ 5 _
+                        + 3.8437222744609826E-09 * T ^ 6)
         End Function
 
         ''' <summary>
-        ''' Liquid viscosity (µPa s). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the liquid range.
+        ''' Liquid viscosity (µPa s), P in kPa and T in K. Decimal.MaxValue when an input is invalid
+        ''' or P is outside the liquid range.
         ''' </summary>
         Public Overrides Function ViscosityLiquid(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
             If P < LiquidValidityRange.LowerBounds Or P > LiquidValidityRange.UpperBounds Then Return Decimal.MaxValue
-            Return CDec(6213.160228244178 + 1.5866415230796451 * P + 0.0002648253232371641 * P ^ 2 _
-                        + 2.3484635822945856E-08 * P ^ 3 + 8.026854271179765E-13 * P ^ 4 - 180.54663948325137 * T _
-                        - 0.04011847601078547 * P * T - 4.58950420587732E-06 * P ^ 2 * T - 2.0199306476548463E-10 * P ^ 3 * T _
-                        + 2.0536090067401966 * T ^ 2 + 0.00033761695307872965 * P * T ^ 2 + 1.9715053195518754E-08 * P ^ 2 * T ^ 2 _
-                        - 0.010627191450824382 * T ^ 3 - 9.450470284437601E-07 * P * T ^ 3 + 2.0933940608998897E-05 * T ^ 4)
+            Return CDec(25959.36258181126 + 9.304921237329655 * P + 0.0023816832287126694 * P ^ 2 _
+                        + 4.802689061154628E-07 * P ^ 3 + 6.472894203176919E-11 * P ^ 4 + 4.536142216821041E-15 * P ^ 5 _
+                        + 1.2377181386068754E-19 * P ^ 6 - 1196.5129610988865 * T - 0.4168321856937834 * P * T _
+                        - 9.225741184453887E-05 * P ^ 2 * T - 1.4055814329971401E-08 * P ^ 3 * T - 1.2133399772323159E-12 * P ^ 4 * T _
+                        - 4.092313837782969E-17 * P ^ 5 * T + 23.732116482337474 * T ^ 2 + 0.007448076084922036 * P * T ^ 2 _
+                        + 1.3114831744313437E-06 * P ^ 2 * T ^ 2 + 1.3339775658218067E-10 * P ^ 3 * T ^ 2 + 5.576438276958748E-15 * P ^ 4 * T ^ 2 _
+                        - 0.25606143621328603 * T ^ 3 - 6.632239731627686E-05 * P * T ^ 3 - 8.14327741904787E-09 * P ^ 2 * T ^ 3 _
+                        - 4.1324817777188555E-13 * P ^ 3 * T ^ 3 + 0.0015751855186339943 * T ^ 4 + 2.9421003482473835E-07 * P * T ^ 4 _
+                        + 1.8690695682852478E-11 * P ^ 2 * T ^ 4 - 5.2175748580253135E-06 * T ^ 5 - 5.200227285919847E-10 * P * T ^ 5 _
+                        + 7.250569709034893E-09 * T ^ 6)
         End Function
 
         ''' <summary>
-        ''' Liquid entropy (kJ/(kg K)). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the liquid range.
+        ''' Liquid entropy (kJ/(kg K)), P in kPa and T in K. Decimal.MaxValue when an input is invalid
+        ''' or P is outside the liquid range.
         ''' </summary>
         Public Overrides Function EntropyLiquid(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
             If P < LiquidValidityRange.LowerBounds Or P > LiquidValidityRange.UpperBounds Then Return Decimal.MaxValue
-            Return CDec(-6.397460491067878 + 0.0003824340922490376 * P + 9.678254616750535E-07 * P ^ 2 _
-                        + 7.132011142134074E-11 * P ^ 3 - 1.2208611700840496E-15 * P ^ 4 + 0.13063666547876426 * T _
-                        - 4.727690596347069E-06 * P * T - 1.1909714831130498E-08 * P ^ 2 * T - 2.7230376380093575E-13 * P ^ 3 * T _
-                        - 0.001208961102885725 * T ^ 2 - 2.6851544249162922E-08 * P * T ^ 2 + 3.093781612664776E-11 * P ^ 2 * T ^ 2 _
-                        + 6.492345182196306E-06 * T ^ 3 + 3.2104062312777057E-10 * P * T ^ 3 - 1.3833046107759375E-08 * T ^ 4)
+            Return CDec(15.377276878588589 + 0.08541266888048053 * P + 7.133407370791426E-05 * P ^ 2 _
+                        + 1.407134995945121E-08 * P ^ 3 + 1.4170255852301077E-12 * P ^ 4 + 1.1138165187063323E-16 * P ^ 5 _
+                        + 3.1623232615167478E-21 * P ^ 6 - 1.1574916316807682 * T - 0.0036703706241823235 * P * T _
+                        - 2.2552371497796235E-06 * P ^ 2 * T - 3.4406539530560797E-10 * P ^ 3 * T - 2.610455794058571E-14 * P ^ 4 * T _
+                        - 1.0003143170973394E-18 * P ^ 5 * T + 0.030440625203816955 * T ^ 2 + 6.327336337626361E-05 * P * T ^ 2 _
+                        + 2.7195688554759E-08 * P ^ 2 * T ^ 2 + 2.8968748495710583E-12 * P ^ 3 * T ^ 2 + 1.196769279391039E-16 * P ^ 4 * T ^ 2 _
+                        - 0.0004077165474102459 * T ^ 3 - 5.493573232917211E-07 * P * T ^ 3 - 1.4883710737077651E-10 * P ^ 2 * T ^ 3 _
+                        - 8.342268088738514E-15 * P ^ 3 * T ^ 3 + 3.036361000689158E-06 * T ^ 4 + 2.4099804371251585E-09 * P * T ^ 4 _
+                        + 3.123522094984098E-13 * P ^ 2 * T ^ 4 - 1.1996532545228085E-08 * T ^ 5 - 4.280844830148306E-12 * P * T ^ 5 _
+                        + 1.9697668707321074E-11 * T ^ 6)
         End Function
 
 #End Region

@@ -110,8 +110,8 @@ Namespace BestFit
         End Function
 
         ''' <summary>
-        ''' Gas thermal conductivity (W/(m K)). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the gas ranges.
+        ''' Gas thermal conductivity (W/(m K)), P in kPa and T in K. Decimal.MaxValue when an input is
+        ''' invalid or P is outside the gas ranges.
         ''' </summary>
         Public Overrides Function ConductivityGas(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
@@ -153,8 +153,8 @@ Namespace BestFit
         End Function
 
         ''' <summary>
-        ''' Gas density (kg/m³). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the gas ranges.
+        ''' Gas density (kg/m³), P in kPa and T in K. Decimal.MaxValue when an input is invalid or P
+        ''' is outside the gas ranges.
         ''' </summary>
         Public Overrides Function DensityGas(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
@@ -196,8 +196,8 @@ Namespace BestFit
         End Function
 
         ''' <summary>
-        ''' Gas enthalpy (kJ/kg). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the gas ranges.
+        ''' Gas enthalpy (kJ/kg), P in kPa and T in K. Decimal.MaxValue when an input is invalid or P
+        ''' is outside the gas ranges.
         ''' </summary>
         Public Overrides Function EnthalpyGas(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
@@ -239,8 +239,8 @@ Namespace BestFit
         End Function
 
         ''' <summary>
-        ''' Gas entropy (kJ/(kg K)). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the gas ranges.
+        ''' Gas entropy (kJ/(kg K)), P in kPa and T in K. Decimal.MaxValue when an input is invalid or
+        ''' P is outside the gas ranges.
         ''' </summary>
         Public Overrides Function EntropyGas(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
@@ -282,51 +282,51 @@ Namespace BestFit
         End Function
 
         ''' <summary>
-        ''' Ratio of specific heats Cp/Cv of the gas. P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the gas ranges.
+        ''' Ratio of specific heats Cp/Cv of the gas, P in kPa and T in K. Decimal.MaxValue when an
+        ''' input is invalid or P is outside the gas ranges.
         ''' </summary>
         Public Overrides Function KFactorGas(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
             If P >= GasValidityRange1.LowerBounds And P <= GasValidityRange1.UpperBounds Then
-                Return CDec(1.2241690511149317 + 0.004384332119631757 * P + 1.0936133046579013E-05 * P ^ 2 _
-                            + 7.080407971334033E-09 * P ^ 3 + 5.598480503337162E-13 * P ^ 4 + 7.491181121212154E-16 * P ^ 5 _
-                            - 1.1393502867685693E-19 * P ^ 6 - 0.0009686172653235337 * T - 5.718344468621671E-05 * P * T _
-                            - 1.2842250054408317E-07 * P ^ 2 * T - 6.119809973082097E-11 * P ^ 3 * T - 4.960091512889715E-15 * P ^ 4 * T _
-                            - 1.9800120398236577E-18 * P ^ 5 * T + 5.3076969745393095E-06 * T ^ 2 + 3.2364874133389356E-07 * P * T ^ 2 _
-                            + 5.743665383208372E-10 * P ^ 2 * T ^ 2 + 1.783458344529608E-13 * P ^ 3 * T ^ 2 + 9.800409507301716E-18 * P ^ 4 * T ^ 2 _
-                            - 2.1825631778431753E-08 * T ^ 3 - 9.632671228359793E-10 * P * T ^ 3 - 1.1530798662108436E-12 * P ^ 2 * T ^ 3 _
-                            - 1.753840262340003E-16 * P ^ 3 * T ^ 3 + 5.6357007889145976E-11 * T ^ 4 + 1.4815133481477626E-12 * P * T ^ 4 _
-                            + 8.738011745810705E-16 * P ^ 2 * T ^ 4 - 8.165078857032753E-14 * T ^ 5 - 9.3157589093244E-16 * P * T ^ 5 _
-                            + 5.0659761361508546E-17 * T ^ 6)
+                Return CDec(1.2435826747109129 + 0.004189377371912968 * P + 1.0565668115648151E-05 * P ^ 2 _
+                            + 7.015950989985206E-09 * P ^ 3 + 7.058774480622366E-13 * P ^ 4 + 5.094519119900273E-16 * P ^ 5 _
+                            - 4.3297059757008776E-20 * P ^ 6 - 0.00138140234472191 * T - 5.407942134039807E-05 * P * T _
+                            - 1.2406391603690864E-07 * P ^ 2 * T - 6.114534798388195E-11 * P ^ 3 * T - 5.1930304723813926E-15 * P ^ 4 * T _
+                            - 1.4711748004294894E-18 * P ^ 5 * T + 8.991368511753775E-06 * T ^ 2 + 3.0431586075854964E-07 * P * T ^ 2 _
+                            + 5.559444529798044E-10 * P ^ 2 * T ^ 2 + 1.7924445741696933E-13 * P ^ 3 * T ^ 2 + 9.394878919139137E-18 * P ^ 4 * T ^ 2 _
+                            - 3.948025955412982E-08 * T ^ 3 - 9.046991289149816E-10 * P * T ^ 3 - 1.1201245474104409E-12 * P ^ 2 * T ^ 3 _
+                            - 1.7688459708319224E-16 * P ^ 3 * T ^ 3 + 1.0425131359172664E-10 * T ^ 4 + 1.395839718270615E-12 * P * T ^ 4 _
+                            + 8.530507820826836E-16 * P ^ 2 * T ^ 4 - 1.513086884367942E-13 * T ^ 5 - 8.837221402098879E-16 * P * T ^ 5 _
+                            + 9.303562967457433E-17 * T ^ 6)
             ElseIf P >= GasValidityRange2.LowerBounds And P <= GasValidityRange2.UpperBounds Then
-                Return CDec(16.773054207406425 + 0.09149449088926864 * P + 6.706493977826475E-05 * P ^ 2 _
-                            + 1.970926047883211E-08 * P ^ 3 + 2.721684808777374E-12 * P ^ 4 + 2.15895104415289E-16 * P ^ 5 _
-                            - 9.07925970449761E-22 * P ^ 6 - 0.4116634208384061 * T - 0.001486998991128211 * P * T _
-                            - 8.331870376304579E-07 * P ^ 2 * T - 1.7991305708232365E-10 * P ^ 3 * T - 1.6897937658602743E-14 * P ^ 4 * T _
-                            - 5.701723135412391E-19 * P ^ 5 * T + 0.004115412672957536 * T ^ 2 + 9.626638661491382E-06 * P * T ^ 2 _
-                            + 3.8787546699304585E-09 * P ^ 2 * T ^ 2 + 5.495457567461651E-13 * P ^ 3 * T ^ 2 + 2.569176189378011E-17 * P ^ 4 * T ^ 2 _
-                            - 2.0728528214365014E-05 * T ^ 3 - 3.098098827160634E-08 * P * T ^ 3 - 8.015532755626654E-12 * P ^ 2 * T ^ 3 _
-                            - 5.595904062966636E-16 * P ^ 3 * T ^ 3 + 5.64631713537184E-08 * T ^ 4 + 4.9555010728381866E-11 * P * T ^ 4 _
-                            + 6.2008522671495625E-15 * P ^ 2 * T ^ 4 - 7.967739600147628E-11 * T ^ 5 - 3.15233202708266E-14 * P * T ^ 5 _
-                            + 4.5801510747352474E-14 * T ^ 6)
+                Return CDec(17.158359036380222 + 0.08999446638788997 * P + 6.388049891887521E-05 * P ^ 2 _
+                            + 1.8445502664027497E-08 * P ^ 3 + 2.5306066952368286E-12 * P ^ 4 + 1.5476339203253153E-16 * P ^ 5 _
+                            + 5.557452663986443E-21 * P ^ 6 - 0.4144478243646986 * T - 0.0014516537113448966 * P * T _
+                            - 7.895854563518083E-07 * P ^ 2 * T - 1.6780679837395516E-10 * P ^ 3 * T - 1.5154850816509585E-14 * P ^ 4 * T _
+                            - 4.939977844567226E-19 * P ^ 5 * T + 0.004093815440768752 * T ^ 2 + 9.333102342964751E-06 * P * T ^ 2 _
+                            + 3.658796391065084E-09 * P ^ 2 * T ^ 2 + 5.086882641029505E-13 * P ^ 3 * T ^ 2 + 2.2883170971732552E-17 * P ^ 4 * T ^ 2 _
+                            - 2.042866195050826E-05 * T ^ 3 - 2.984654234478449E-08 * P * T ^ 3 - 7.524214813812214E-12 * P ^ 2 * T ^ 3 _
+                            - 5.141718633475731E-16 * P ^ 3 * T ^ 3 + 5.5217007635528016E-08 * T ^ 4 + 4.7458391428482425E-11 * P * T ^ 4 _
+                            + 5.7913405326440226E-15 * P ^ 2 * T ^ 4 - 7.739557732932309E-11 * T ^ 5 - 3.0020227597322326E-14 * P * T ^ 5 _
+                            + 4.422164676958718E-14 * T ^ 6)
             ElseIf P >= GasValidityRange3.LowerBounds And P <= GasValidityRange3.UpperBounds Then
-                Return CDec(9714.664391805694 + 6.898523125024338 * P + 0.002087196483825934 * P ^ 2 _
-                            + 3.2986668255131004E-07 * P ^ 3 + 2.9027751709058742E-11 * P ^ 4 + 1.4437016680006325E-15 * P ^ 5 _
-                            + 5.0523606272721257E-20 * P ^ 6 - 180.32705154862458 * T - 0.1069184683468583 * P * T _
-                            - 2.571539091162213E-05 * P ^ 2 * T - 3.0388947595361685E-09 * P ^ 3 * T - 1.8063366226337616E-13 * P ^ 4 * T _
-                            - 5.140296744004302E-18 * P ^ 5 * T + 1.3920153460226232 * T ^ 2 + 0.0006605017781251856 * P * T ^ 2 _
-                            + 1.1847486458276239E-07 * P ^ 2 * T ^ 2 + 9.336133854045313E-12 * P ^ 3 * T ^ 2 + 2.885116490521805E-16 * P ^ 4 * T ^ 2 _
-                            - 0.005717420464231011 * T ^ 3 - 2.033058166673766E-06 * P * T ^ 3 - 2.420387102612075E-10 * P ^ 2 * T ^ 3 _
-                            - 9.612206762941702E-15 * P ^ 3 * T ^ 3 + 1.3174842360999346E-05 * T ^ 4 + 3.118549578890362E-09 * P * T ^ 4 _
-                            + 1.8525627492828995E-13 * P ^ 2 * T ^ 4 - 1.6146669879023055E-08 * T ^ 5 - 1.9078540662532287E-12 * P * T ^ 5 _
-                            + 8.221969676194344E-12 * T ^ 6)
+                Return CDec(6956.641281620655 + 5.009343575647706 * P + 0.001527561279776451 * P ^ 2 _
+                            + 2.357550563042942E-07 * P ^ 3 + 1.9004844058446052E-11 * P ^ 4 + 8.702640271844471E-16 * P ^ 5 _
+                            + 1.4473071340060015E-20 * P ^ 6 - 129.0256416335276 * T - 0.07744980479735404 * P * T _
+                            - 1.8653319500681705E-05 * P ^ 2 * T - 2.1267967340861377E-09 * P ^ 3 * T - 1.158230972862192E-13 * P ^ 4 * T _
+                            - 2.5887623733917535E-18 * P ^ 5 * T + 0.994994520842734 * T ^ 2 + 0.00047676043552716626 * P * T ^ 2 _
+                            + 8.499928829098367E-08 * P ^ 2 * T ^ 2 + 6.398784484041814E-12 * P ^ 3 * T ^ 2 + 1.7523554560806276E-16 * P ^ 4 * T ^ 2 _
+                            - 0.00408097035627553 * T ^ 3 - 1.46040325427663E-06 * P * T ^ 3 - 1.7146531355622443E-10 * P ^ 2 * T ^ 3 _
+                            - 6.410592650101304E-15 * P ^ 3 * T ^ 3 + 9.385305202146976E-06 * T ^ 4 + 2.226320647413238E-09 * P * T ^ 4 _
+                            + 1.2925781825711458E-13 * P ^ 2 * T ^ 4 - 1.1471447962747687E-08 * T ^ 5 - 1.3515122425242929E-12 * P * T ^ 5 _
+                            + 5.820678150814922E-12 * T ^ 6)
             End If
             Return Decimal.MaxValue
         End Function
 
         ''' <summary>
-        ''' Gas viscosity (µPa s). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the gas ranges.
+        ''' Gas viscosity (µPa s), P in kPa and T in K. Decimal.MaxValue when an input is invalid or P
+        ''' is outside the gas ranges.
         ''' </summary>
         Public Overrides Function ViscosityGas(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
@@ -394,73 +394,98 @@ Namespace BestFit
         End Function
 
         ''' <summary>
-        ''' Liquid thermal conductivity (W/(m K)). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the liquid range.
+        ''' Liquid thermal conductivity (W/(m K)), P in kPa and T in K. Decimal.MaxValue when an input
+        ''' is invalid or P is outside the liquid range.
         ''' </summary>
         Public Overrides Function ConductivityLiquid(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
             If P < LiquidValidityRange.LowerBounds Or P > LiquidValidityRange.UpperBounds Then Return Decimal.MaxValue
-            Return CDec(0.20677440996324006 + 7.139589804662754E-05 * P + 1.033808885045196E-09 * P ^ 2 _
-                        + 4.080370625852927E-15 * P ^ 3 + 4.0049040770741016E-17 * P ^ 4 - 0.0006224675252214554 * T _
-                        - 8.047479377295492E-07 * P * T - 1.551928092067558E-11 * P ^ 2 * T - 1.1799915328508577E-15 * P ^ 3 * T _
-                        + 1.8326047440817032E-06 * T ^ 2 + 3.0477645096652705E-09 * P * T ^ 2 + 5.036915088830895E-14 * P ^ 2 * T ^ 2 _
-                        - 4.958624928210438E-09 * T ^ 3 - 3.894244776680181E-12 * P * T ^ 3 + 3.5304343391280926E-12 * T ^ 4)
+            Return CDec(0.5387990224448088 - 0.0004459802896617472 * P - 6.101068126542646E-07 * P ^ 2 _
+                        - 8.373615180483251E-11 * P ^ 3 - 2.594987320184491E-16 * P ^ 4 + 7.130659506233511E-20 * P ^ 5 _
+                        + 6.116707171700787E-24 * P ^ 6 - 0.009796072358004804 * T + 7.467438582463938E-06 * P * T _
+                        + 8.154652939717967E-09 * P ^ 2 * T + 7.310685004070763E-13 * P ^ 3 * T - 4.587008342345141E-18 * P ^ 4 * T _
+                        - 4.490492877910031E-22 * P ^ 5 * T + 0.00010648949807529171 * T ^ 2 - 4.588851375300058E-08 * P * T ^ 2 _
+                        - 3.9516734275036763E-11 * P ^ 2 * T ^ 2 - 1.9865991839492035E-15 * P ^ 3 * T ^ 2 + 2.0624980864499073E-20 * P ^ 4 * T ^ 2 _
+                        - 6.356569886842011E-07 * T ^ 3 + 1.2098723858897915E-10 * P * T ^ 3 + 8.145052287098966E-14 * P ^ 2 * T ^ 3 _
+                        + 1.5888872108687847E-18 * P ^ 3 * T ^ 3 + 2.120473678875613E-09 * T ^ 4 - 1.0656319308303806E-13 * P * T ^ 4 _
+                        - 5.911268111369702E-17 * P ^ 2 * T ^ 4 - 3.75159676168256E-12 * T ^ 5 - 2.7876299805825823E-17 * P * T ^ 5 _
+                        + 2.741598089029278E-15 * T ^ 6)
         End Function
 
         ''' <summary>
-        ''' Liquid density (kg/m³). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the liquid range.
+        ''' Liquid density (kg/m³), P in kPa and T in K. Decimal.MaxValue when an input is invalid or
+        ''' P is outside the liquid range.
         ''' </summary>
         Public Overrides Function DensityLiquid(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
             If P < LiquidValidityRange.LowerBounds Or P > LiquidValidityRange.UpperBounds Then Return Decimal.MaxValue
-            Return CDec(1593.7669700362164 + 0.287005606838439 * P - 6.745407631871247E-05 * P ^ 2 _
-                        - 4.7390212702637715E-09 * P ^ 3 + 3.036425546873844E-13 * P ^ 4 - 2.222340017683129 * T _
-                        - 0.003269314124307982 * P * T + 4.1048942148986804E-07 * P ^ 2 * T + 5.419830484013111E-12 * P ^ 3 * T _
-                        + 0.009305065276625129 * T ^ 2 + 1.277971968382052E-05 * P * T ^ 2 - 5.20729294857629E-10 * P ^ 2 * T ^ 2 _
-                        - 2.5631606200325223E-05 * T ^ 3 - 1.72358302935805E-08 * P * T ^ 3 + 1.956151956441756E-08 * T ^ 4)
+            Return CDec(7140.862586134405 - 8.754524203085122 * P - 0.011324954608833995 * P ^ 2 _
+                        - 1.6235358094119674E-06 * P ^ 3 - 2.579515777229307E-11 * P ^ 4 - 8.081698778263361E-16 * P ^ 5 _
+                        + 6.391437719068235E-20 * P ^ 6 - 141.24929954386414 * T + 0.153752296623141 * P * T _
+                        + 0.00015446903132143656 * P ^ 2 * T + 1.493878644786635E-08 * P ^ 3 * T + 1.2113075673478978E-13 * P ^ 4 * T _
+                        + 6.210893460718487E-19 * P ^ 5 * T + 1.5586662671044271 * T ^ 2 - 0.0010224536059463764 * P * T ^ 2 _
+                        - 7.708038343305517E-07 * P ^ 2 * T ^ 2 - 4.443245104369669E-11 * P ^ 3 * T ^ 2 - 9.827791281067876E-17 * P ^ 4 * T ^ 2 _
+                        - 0.009288825666433218 * T ^ 3 + 3.1423449860842407E-06 * P * T ^ 3 + 1.660956954462227E-09 * P ^ 2 * T ^ 3 _
+                        + 4.223133912371577E-14 * P ^ 3 * T ^ 3 + 3.09633845309445E-05 * T ^ 4 - 4.224918735651905E-09 * P * T ^ 4 _
+                        - 1.2953903947438109E-12 * P ^ 2 * T ^ 4 - 5.4722381208898684E-08 * T ^ 5 + 1.6593797021766316E-12 * P * T ^ 5 _
+                        + 3.994593215809197E-11 * T ^ 6)
         End Function
 
         ''' <summary>
-        ''' Liquid enthalpy (kJ/kg). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the liquid range.
+        ''' Liquid enthalpy (kJ/kg), P in kPa and T in K. Decimal.MaxValue when an input is invalid or
+        ''' P is outside the liquid range.
         ''' </summary>
         Public Overrides Function EnthalpyLiquid(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
             If P < LiquidValidityRange.LowerBounds Or P > LiquidValidityRange.UpperBounds Then Return Decimal.MaxValue
-            Return CDec(-422.63162613881354 - 0.35355767033314944 * P - 1.8272081537645614E-05 * P ^ 2 _
-                        - 1.1221688055713477E-09 * P ^ 3 - 2.5346992951658127E-13 * P ^ 4 + 5.379449328770375 * T _
-                        + 0.00420660644297027 * P * T + 2.0399162666855968E-07 * P ^ 2 * T + 1.1372950210779246E-11 * P ^ 3 * T _
-                        - 0.02338264157152707 * T ^ 2 - 1.678147102682938E-05 * P * T ^ 2 - 5.446873282305662E-10 * P ^ 2 * T ^ 2 _
-                        + 5.915990996488973E-05 * T ^ 3 + 2.250544147822524E-08 * P * T ^ 3 - 5.536514066115881E-08 * T ^ 4)
+            Return CDec(-3258.2333772740453 + 5.113715200741057 * P + 0.007380209992256735 * P ^ 2 _
+                        + 1.3334370107183947E-06 * P ^ 3 + 5.67357905736545E-11 * P ^ 4 + 1.4495984058025396E-15 * P ^ 5 _
+                        - 4.770304641825708E-20 * P ^ 6 + 83.08633797425524 * T - 0.0919956578450857 * P * T _
+                        - 0.00010338004327980642 * P ^ 2 * T - 1.3064113052130259E-08 * P ^ 3 * T - 3.523674927922674E-13 * P ^ 4 * T _
+                        - 2.852938309717644E-18 * P ^ 5 * T - 0.9060086138146689 * T ^ 2 + 0.0006312200380004692 * P * T ^ 2 _
+                        + 5.320928661336757E-07 * P ^ 2 * T ^ 2 + 4.188957803106513E-11 * P ^ 3 * T ^ 2 + 5.182753060482272E-16 * P ^ 4 * T ^ 2 _
+                        + 0.005372076504531603 * T ^ 3 - 2.0288510668070656E-06 * P * T ^ 3 - 1.1894217013082547E-09 * P ^ 2 * T ^ 3 _
+                        - 4.372276903373258E-14 * P ^ 3 * T ^ 3 - 1.7913499085922437E-05 * T ^ 4 + 2.9442492422273897E-09 * P * T ^ 4 _
+                        + 9.700627786230495E-13 * P ^ 2 * T ^ 4 + 3.1752598970846265E-08 * T ^ 5 - 1.3968170552003008E-12 * P * T ^ 5 _
+                        - 2.331230644187669E-11 * T ^ 6)
         End Function
 
         ''' <summary>
-        ''' Liquid viscosity (µPa s). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the liquid range.
+        ''' Liquid viscosity (µPa s), P in kPa and T in K. Decimal.MaxValue when an input is invalid
+        ''' or P is outside the liquid range.
         ''' </summary>
         Public Overrides Function ViscosityLiquid(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
             If P < LiquidValidityRange.LowerBounds Or P > LiquidValidityRange.UpperBounds Then Return Decimal.MaxValue
-            Return CDec(91768.9484192322 + 28.69533642813202 * P + 0.004585285213394843 * P ^ 2 _
-                        + 3.246240582305959E-07 * P ^ 3 + 8.474861687478068E-12 * P ^ 4 - 1348.1177993052083 * T _
-                        - 0.33820397906287325 * P * T - 3.5883225098901977E-05 * P ^ 2 * T - 1.2636947101587925E-09 * P ^ 3 * T _
-                        + 7.548719068276971 * T ^ 2 + 0.00132486505167563 * P * T ^ 2 + 7.000687471370003E-08 * P ^ 2 * T ^ 2 _
-                        - 0.018970742574928773 * T ^ 3 - 1.7251559286361895E-06 * P * T ^ 3 + 1.7989044449587457E-05 * T ^ 4)
+            Return CDec(603675.7360632452 + 274.0779356696097 * P + 0.07986469966019148 * P ^ 2 _
+                        + 1.5408998355482742E-05 * P ^ 3 + 1.7652713222560858E-09 * P ^ 4 + 9.777163695064299E-14 * P ^ 5 _
+                        + 2.0235718783673997E-18 * P ^ 6 - 13965.405810689464 * T - 5.760503826642632 * P * T _
+                        - 0.0013807585252945105 * P ^ 2 * T - 1.9836622034595461E-07 * P ^ 3 * T - 1.4671110678965502E-11 * P ^ 4 * T _
+                        - 3.949631079598038E-16 * P ^ 5 * T + 136.4242891169474 * T ^ 2 + 0.048279122094167765 * P * T ^ 2 _
+                        + 8.868340160561128E-06 * P ^ 2 * T ^ 2 + 8.412877337324771E-10 * P ^ 3 * T ^ 2 + 3.0221729702585776E-14 * P ^ 4 * T ^ 2 _
+                        - 0.7171773551129651 * T ^ 3 - 0.0002016521371344921 * P * T ^ 3 - 2.5099869127470912E-08 * P ^ 2 * T ^ 3 _
+                        - 1.1772753424094225E-12 * P ^ 3 * T ^ 3 + 0.0021340048455844585 * T ^ 4 + 4.196908474175143E-07 * P * T ^ 4 _
+                        + 2.6431409745274428E-11 * P ^ 2 * T ^ 4 - 3.4013823712911225E-06 * T ^ 5 - 3.4816332021779347E-10 * P * T ^ 5 _
+                        + 2.2656764422766366E-09 * T ^ 6)
         End Function
 
         ''' <summary>
-        ''' Liquid entropy (kJ/(kg K)). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the liquid range.
+        ''' Liquid entropy (kJ/(kg K)), P in kPa and T in K. Decimal.MaxValue when an input is invalid
+        ''' or P is outside the liquid range.
         ''' </summary>
         Public Overrides Function EntropyLiquid(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
             If P < LiquidValidityRange.LowerBounds Or P > LiquidValidityRange.UpperBounds Then Return Decimal.MaxValue
-            Return CDec(-3.3317525186301444 - 0.0012268851146883697 * P - 1.0228661901661483E-07 * P ^ 2 _
-                        - 8.18212280162236E-12 * P ^ 3 - 8.739855021124567E-16 * P ^ 4 + 0.04403087549000066 * T _
-                        + 1.474923034235332E-05 * P * T + 1.0013098097740857E-09 * P ^ 2 * T + 5.244994604845987E-14 * P ^ 3 * T _
-                        - 0.00019686126385607972 * T ^ 2 - 5.9457097484090475E-08 * P * T ^ 2 - 2.4217852306631632E-12 * P ^ 2 * T ^ 2 _
-                        + 4.555438057808256E-07 * T ^ 3 + 8.033054562816125E-11 * P * T ^ 3 - 4.1161406276632873E-10 * T ^ 4)
+            Return CDec(-12.41754113484967 + 0.013373902435907168 * P + 1.9961790337756287E-05 * P ^ 2 _
+                        + 3.6147688250568326E-09 * P ^ 3 + 1.5169442896740963E-13 * P ^ 4 + 3.591025316723438E-18 * P ^ 5 _
+                        - 1.4231512119475112E-22 * P ^ 6 + 0.28961228847679177 * T - 0.00023857876906684906 * P * T _
+                        - 2.7898778112406516E-07 * P ^ 2 * T - 3.529247259955836E-11 * P ^ 3 * T - 9.279489994862265E-16 * P ^ 4 * T _
+                        - 6.102752352113973E-21 * P ^ 5 * T - 0.002949598000962896 * T ^ 2 + 1.6152749452712493E-06 * P * T ^ 2 _
+                        + 1.4313794839950462E-09 * P ^ 2 * T ^ 2 + 1.1256621665590546E-13 * P ^ 3 * T ^ 2 + 1.3300142494499733E-18 * P ^ 4 * T ^ 2 _
+                        + 1.6816666995736576E-05 * T ^ 3 - 5.075843576179316E-09 * P * T ^ 3 - 3.1850602805043323E-12 * P ^ 2 * T ^ 3 _
+                        - 1.1653050369438582E-16 * P ^ 3 * T ^ 3 - 5.474151468036383E-08 * T ^ 4 + 7.046271303797996E-12 * P * T ^ 4 _
+                        + 2.5801244742756555E-15 * P ^ 2 * T ^ 4 + 9.5480383867231E-11 * T ^ 5 - 2.964746659730613E-15 * P * T ^ 5 _
+                        - 6.931556236116436E-14 * T ^ 6)
         End Function
 
 #End Region

@@ -112,8 +112,8 @@ Namespace BestFit
         End Function
 
         ''' <summary>
-        ''' Gas thermal conductivity (W/(m K)). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the gas ranges.
+        ''' Gas thermal conductivity (W/(m K)), P in kPa and T in K. Decimal.MaxValue when an input is
+        ''' invalid or P is outside the gas ranges.
         ''' </summary>
         Public Overrides Function ConductivityGas(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
@@ -155,8 +155,8 @@ Namespace BestFit
         End Function
 
         ''' <summary>
-        ''' Gas density (kg/m³). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the gas ranges.
+        ''' Gas density (kg/m³), P in kPa and T in K. Decimal.MaxValue when an input is invalid or P
+        ''' is outside the gas ranges.
         ''' </summary>
         Public Overrides Function DensityGas(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
@@ -198,8 +198,8 @@ Namespace BestFit
         End Function
 
         ''' <summary>
-        ''' Gas enthalpy (kJ/kg). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the gas ranges.
+        ''' Gas enthalpy (kJ/kg), P in kPa and T in K. Decimal.MaxValue when an input is invalid or P
+        ''' is outside the gas ranges.
         ''' </summary>
         Public Overrides Function EnthalpyGas(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
@@ -241,8 +241,8 @@ Namespace BestFit
         End Function
 
         ''' <summary>
-        ''' Gas entropy (kJ/(kg K)). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the gas ranges.
+        ''' Gas entropy (kJ/(kg K)), P in kPa and T in K. Decimal.MaxValue when an input is invalid or
+        ''' P is outside the gas ranges.
         ''' </summary>
         Public Overrides Function EntropyGas(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
@@ -284,51 +284,51 @@ Namespace BestFit
         End Function
 
         ''' <summary>
-        ''' Ratio of specific heats Cp/Cv of the gas. P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the gas ranges.
+        ''' Ratio of specific heats Cp/Cv of the gas, P in kPa and T in K. Decimal.MaxValue when an
+        ''' input is invalid or P is outside the gas ranges.
         ''' </summary>
         Public Overrides Function KFactorGas(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
             If P >= GasValidityRange1.LowerBounds And P <= GasValidityRange1.UpperBounds Then
-                Return CDec(1.4792369220829251 + 0.005293934349844216 * P + 1.0788135073819655E-05 * P ^ 2 _
-                            + 6.658633189886082E-09 * P ^ 3 + 1.7199579567935068E-12 * P ^ 4 + 1.0384053960048238E-16 * P ^ 5 _
-                            + 3.80587851987781E-20 * P ^ 6 - 0.00564944370432802 * T - 7.73378570386022E-05 * P * T _
-                            - 1.3619377953553052E-07 * P ^ 2 * T - 6.502142183685716E-11 * P ^ 3 * T - 1.1228664252530024E-14 * P ^ 4 * T _
-                            - 4.725222581485347E-19 * P ^ 5 * T + 4.518297759069525E-05 * T ^ 2 + 4.827470371421444E-07 * P * T ^ 2 _
-                            + 6.570180532739163E-10 * P ^ 2 * T ^ 2 + 2.1306821429905273E-13 * P ^ 3 * T ^ 2 + 1.8556265258557818E-17 * P ^ 4 * T ^ 2 _
-                            - 2.1492386698656438E-07 * T ^ 3 - 1.5656021157687379E-09 * P * T ^ 3 - 1.4276826368008013E-12 * P ^ 2 * T ^ 3 _
-                            - 2.340372162953761E-16 * P ^ 3 * T ^ 3 + 5.921541936645083E-10 * T ^ 4 + 2.599725135311946E-12 * P * T ^ 4 _
-                            + 1.1746816726559263E-15 * P ^ 2 * T ^ 4 - 8.770113155555472E-13 * T ^ 5 - 1.7534214874152995E-15 * P * T ^ 5 _
-                            + 5.415905032721294E-16 * T ^ 6)
+                Return CDec(1.4584292193330448 + 0.005051403878304911 * P + 1.030417859706035E-05 * P ^ 2 _
+                            + 6.320384956137723E-09 * P ^ 3 + 1.5901419041738251E-12 * P ^ 4 + 8.399809484478224E-17 * P ^ 5 _
+                            + 3.8390227493114745E-20 * P ^ 6 - 0.005132372550726836 * T - 7.277615081276216E-05 * P * T _
+                            - 1.291829539178044E-07 * P ^ 2 * T - 6.132600032335467E-11 * P ^ 3 * T - 1.0292937903731715E-14 * P ^ 4 * T _
+                            - 4.06557382733628E-19 * P ^ 5 * T + 3.9912250152184476E-05 * T ^ 2 + 4.486781694824023E-07 * P * T ^ 2 _
+                            + 6.190246445540475E-10 * P ^ 2 * T ^ 2 + 1.9964777598966788E-13 * P ^ 3 * T ^ 2 + 1.6882954333846255E-17 * P ^ 4 * T ^ 2 _
+                            - 1.8666978222077188E-07 * T ^ 3 - 1.4392236569782702E-09 * P * T ^ 3 - 1.3363796707218837E-12 * P ^ 2 * T ^ 3 _
+                            - 2.178445819363277E-16 * P ^ 3 * T ^ 3 + 5.080361823761982E-10 * T ^ 4 + 2.3667293637171902E-12 * P * T ^ 4 _
+                            + 1.0925818767354206E-15 * P ^ 2 * T ^ 4 - 7.449813154152535E-13 * T ^ 5 - 1.5825323054750641E-15 * P * T ^ 5 _
+                            + 4.561507115908513E-16 * T ^ 6)
             ElseIf P >= GasValidityRange2.LowerBounds And P <= GasValidityRange2.UpperBounds Then
-                Return CDec(28.026713677992884 + 0.070093277788366 * P + 5.170025289144065E-05 * P ^ 2 _
-                            + 1.568206028878363E-08 * P ^ 3 + 2.184476449095009E-12 * P ^ 4 + 1.597388987168142E-16 * P ^ 5 _
-                            + 2.053294309186693E-21 * P ^ 6 - 0.6035758112691121 * T - 0.0012103031922056022 * P * T _
-                            - 6.848794903254461E-07 * P ^ 2 * T - 1.523328218707506E-10 * P ^ 3 * T - 1.4270246775785452E-14 * P ^ 4 * T _
-                            - 4.910637681549001E-19 * P ^ 5 * T + 0.00557007914342733 * T ^ 2 + 8.336873296969014E-06 * P * T ^ 2 _
-                            + 3.399422068281542E-09 * P ^ 2 * T ^ 2 + 4.943306827770814E-13 * P ^ 3 * T ^ 2 + 2.314723608044703E-17 * P ^ 4 * T ^ 2 _
-                            - 2.7064993588121372E-05 * T ^ 3 - 2.8566195023126777E-08 * P * T ^ 3 - 7.486675472675945E-12 * P ^ 2 * T ^ 3 _
-                            - 5.350103663039713E-16 * P ^ 3 * T ^ 3 + 7.306934375915761E-08 * T ^ 4 + 4.865747723805284E-11 * P * T ^ 4 _
-                            + 6.169849203446075E-15 * P ^ 2 * T ^ 4 - 1.0402337509429698E-10 * T ^ 5 - 3.2958430195207744E-14 * P * T ^ 5 _
-                            + 6.106434264997334E-14 * T ^ 6)
+                Return CDec(27.01190356090441 + 0.06700329799834433 * P + 4.879547804214412E-05 * P ^ 2 _
+                            + 1.4619944141802944E-08 * P ^ 3 + 1.9544966146224185E-12 * P ^ 4 + 1.5725984569263096E-16 * P ^ 5 _
+                            - 1.883434220764525E-21 * P ^ 6 - 0.5777495884624989 * T - 0.0011504656577196203 * P * T _
+                            - 6.431446718385849E-07 * P ^ 2 * T - 1.4085361690711715E-10 * P ^ 3 * T - 1.2908747561240754E-14 * P ^ 4 * T _
+                            - 4.230147944203474E-19 * P ^ 5 * T + 0.0053055133999084 * T ^ 2 + 7.88404818863414E-06 * P * T ^ 2 _
+                            + 3.1755821866486115E-09 * P ^ 2 * T ^ 2 + 4.545433509197399E-13 * P ^ 3 * T ^ 2 + 2.076053857100805E-17 * P ^ 4 * T ^ 2 _
+                            - 2.566024013155967E-05 * T ^ 3 - 2.68833387455105E-08 * P * T ^ 3 - 6.958566961169082E-12 * P ^ 2 * T ^ 3 _
+                            - 4.891079197690916E-16 * P ^ 3 * T ^ 3 + 6.897268358171218E-08 * T ^ 4 + 4.5578488778124006E-11 * P * T ^ 4 _
+                            + 5.706478213349751E-15 * P ^ 2 * T ^ 4 - 9.778013304725011E-11 * T ^ 5 - 3.073496794872383E-14 * P * T ^ 5 _
+                            + 5.716932927275222E-14 * T ^ 6)
             ElseIf P >= GasValidityRange3.LowerBounds And P <= GasValidityRange3.UpperBounds Then
-                Return CDec(6197.810293500118 + 4.6747635027935 * P + 0.0014619419779614126 * P ^ 2 _
-                            + 2.3617781340456125E-07 * P ^ 3 + 2.1455305380459212E-11 * P ^ 4 + 1.1026347596596707E-15 * P ^ 5 _
-                            + 4.255704211949712E-20 * P ^ 6 - 123.72939162975644 * T - 0.07750544303912103 * P * T _
-                            - 1.9222285259460272E-05 * P ^ 2 * T - 2.3266056474250194E-09 * P ^ 3 * T - 1.4284757600595026E-13 * P ^ 4 * T _
-                            - 4.302264116546087E-18 * P ^ 5 * T + 1.025956666236609 * T ^ 2 + 0.0005118083340491816 * P * T ^ 2 _
-                            + 9.45228224058099E-08 * P ^ 2 * T ^ 2 + 7.642370700247531E-12 * P ^ 3 * T ^ 2 + 2.455621333119826E-16 * P ^ 4 * T ^ 2 _
-                            - 0.004520971846578815 * T ^ 3 - 1.6829885763143853E-06 * P * T ^ 3 - 2.0612045943555135E-10 * P ^ 2 * T ^ 3 _
-                            - 8.422888301950961E-15 * P ^ 3 * T ^ 3 + 1.1164516473557867E-05 * T ^ 4 + 2.7566217640179433E-09 * P * T ^ 4 _
-                            + 1.6844587388711078E-13 * P ^ 2 * T ^ 4 - 1.4648878104950542E-08 * T ^ 5 - 1.8001968239138732E-12 * P * T ^ 5 _
-                            + 7.978871081232747E-12 * T ^ 6)
+                Return CDec(4366.148692831149 + 3.3722640876026593 * P + 0.0010588436980143124 * P ^ 2 _
+                            + 1.654983931001327E-07 * P ^ 3 + 1.369991460005465E-11 * P ^ 4 + 6.150707522779129E-16 * P ^ 5 _
+                            + 1.5466175383842328E-20 * P ^ 6 - 87.22704286894079 * T - 0.05570628813786692 * P * T _
+                            - 1.3766337768676096E-05 * P ^ 2 * T - 1.5934586277569867E-09 * P ^ 3 * T - 8.83437732521468E-14 * P ^ 4 * T _
+                            - 2.120164654686396E-18 * P ^ 5 * T + 0.7233028543082711 * T ^ 2 + 0.0003660308199587655 * P * T ^ 2 _
+                            + 6.680274798613032E-08 * P ^ 2 * T ^ 2 + 5.107429518595912E-12 * P ^ 3 * T ^ 2 + 1.4393636503809633E-16 * P ^ 4 * T ^ 2 _
+                            - 0.0031845678792383754 * T ^ 3 - 1.1959226897475374E-06 * P * T ^ 3 - 1.434784654305729E-10 * P ^ 2 * T ^ 3 _
+                            - 5.460989719079665E-15 * P ^ 3 * T ^ 3 + 7.84976125012623E-06 * T ^ 4 + 1.9433559602605E-09 * P * T ^ 4 _
+                            + 1.1517908584697267E-13 * P ^ 2 * T ^ 4 - 1.0269541212166994E-08 * T ^ 5 - 1.2569186749084785E-12 * P * T ^ 5 _
+                            + 5.570677402358077E-12 * T ^ 6)
             End If
             Return Decimal.MaxValue
         End Function
 
         ''' <summary>
-        ''' Gas viscosity (µPa s). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the gas ranges.
+        ''' Gas viscosity (µPa s), P in kPa and T in K. Decimal.MaxValue when an input is invalid or P
+        ''' is outside the gas ranges.
         ''' </summary>
         Public Overrides Function ViscosityGas(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
@@ -396,73 +396,98 @@ Namespace BestFit
         End Function
 
         ''' <summary>
-        ''' Liquid thermal conductivity (W/(m K)). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the liquid range.
+        ''' Liquid thermal conductivity (W/(m K)), P in kPa and T in K. Decimal.MaxValue when an input
+        ''' is invalid or P is outside the liquid range.
         ''' </summary>
         Public Overrides Function ConductivityLiquid(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
             If P < LiquidValidityRange.LowerBounds Or P > LiquidValidityRange.UpperBounds Then Return Decimal.MaxValue
-            Return CDec(0.20867009822702884 + 0.00010203555517616624 * P + 6.845916181827885E-09 * P ^ 2 _
-                        + 3.7143546094990886E-13 * P ^ 3 + 5.689686627188615E-17 * P ^ 4 - 0.0010594141891623013 * T _
-                        - 1.2577868430868182E-06 * P * T - 6.437710395772627E-11 * P ^ 2 * T - 3.0040642377685864E-15 * P ^ 3 * T _
-                        + 5.104074087884568E-06 * T ^ 2 + 5.188704551230925E-09 * P * T ^ 2 + 1.581721245890834E-13 * P ^ 2 * T ^ 2 _
-                        - 1.5355177724913118E-08 * T ^ 3 - 7.190152833281587E-12 * P * T ^ 3 + 1.5374847801957078E-11 * T ^ 4)
+            Return CDec(1.1626035346082484 - 0.0002198549948900144 * P - 6.750347802677251E-07 * P ^ 2 _
+                        - 8.099824980071318E-11 * P ^ 3 + 6.336742348293071E-15 * P ^ 4 + 7.55842244902743E-19 * P ^ 5 _
+                        + 2.835957940681887E-23 * P ^ 6 - 0.029285270429593096 * T + 1.3951122119266629E-06 * P * T _
+                        + 8.825890758198174E-09 * P ^ 2 * T + 5.064058291720859E-13 * P ^ 3 * T - 7.795319110152003E-17 * P ^ 4 * T _
+                        - 3.828590909125926E-21 * P ^ 5 * T + 0.000351016431676671 * T ^ 2 + 2.242557988486294E-08 * P * T ^ 2 _
+                        - 3.839582669848518E-11 * P ^ 2 * T ^ 2 - 4.154645786321306E-17 * P ^ 3 * T ^ 2 + 2.149565923065368E-19 * P ^ 4 * T ^ 2 _
+                        - 2.2618690518610856E-06 * T ^ 3 - 2.6703407260528546E-10 * P * T ^ 3 + 5.645089153779011E-14 * P ^ 2 * T ^ 3 _
+                        - 2.753999630649302E-18 * P ^ 3 * T ^ 3 + 8.168099799457606E-09 * T ^ 4 + 9.82987998890787E-13 * P * T ^ 4 _
+                        - 3.560385372585455E-18 * P ^ 2 * T ^ 4 - 1.567332654968672E-11 * T ^ 5 - 1.2265421468894067E-15 * P * T ^ 5 _
+                        + 1.2468539685304041E-14 * T ^ 6)
         End Function
 
         ''' <summary>
-        ''' Liquid density (kg/m³). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the liquid range.
+        ''' Liquid density (kg/m³), P in kPa and T in K. Decimal.MaxValue when an input is invalid or
+        ''' P is outside the liquid range.
         ''' </summary>
         Public Overrides Function DensityLiquid(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
             If P < LiquidValidityRange.LowerBounds Or P > LiquidValidityRange.UpperBounds Then Return Decimal.MaxValue
-            Return CDec(1449.4694999357325 + 0.37865137446957564 * P - 4.590698719498635E-05 * P ^ 2 _
-                        - 3.8010669342927735E-09 * P ^ 3 + 3.634677502825083E-13 * P ^ 4 - 3.478813091325553 * T _
-                        - 0.004677059932869536 * P * T + 2.779557786475121E-07 * P ^ 2 * T + 1.0386151552505242E-12 * P ^ 3 * T _
-                        + 0.019789835957265092 * T ^ 2 + 1.9630984948571325E-05 * P * T ^ 2 - 2.7926605569192336E-10 * P ^ 2 * T ^ 2 _
-                        - 6.043673306824058E-05 * T ^ 3 - 2.817792196108106E-08 * P * T ^ 3 + 6.125831287942535E-08 * T ^ 4)
+            Return CDec(18791.06601863847 - 7.096800108538532 * P - 0.0146576989757257 * P ^ 2 _
+                        - 1.9676310050791935E-06 * P ^ 3 + 7.399508257721812E-11 * P ^ 4 + 1.1218684148056186E-14 * P ^ 5 _
+                        + 5.046972408162023E-19 * P ^ 6 - 495.2900744168537 * T + 0.09656374827390528 * P * T _
+                        + 0.000201266552173001 * P ^ 2 * T + 1.534677979811556E-08 * P ^ 3 * T - 1.059281736189429E-12 * P ^ 4 * T _
+                        - 6.012434563992334E-17 * P ^ 5 * T + 5.981080245449829 * T ^ 2 - 0.00023978165869617657 * P * T ^ 2 _
+                        - 9.583600161529945E-07 * P ^ 2 * T ^ 2 - 2.6233222597256887E-11 * P ^ 3 * T ^ 2 + 3.147498040993998E-15 * P ^ 4 * T ^ 2 _
+                        - 0.03861612481665206 * T ^ 3 - 1.9390021919857464E-06 * P * T ^ 3 + 1.7609151782727567E-09 * P ^ 2 * T ^ 3 _
+                        - 1.4779893046693837E-14 * P ^ 3 * T ^ 3 + 0.0001398021911656898 * T ^ 4 + 1.1364431904756214E-08 * P * T ^ 4 _
+                        - 8.392564324014658E-13 * P ^ 2 * T ^ 4 - 2.6897129023884283E-07 * T ^ 5 - 1.6538582425316888E-11 * P * T ^ 5 _
+                        + 2.1460246588801621E-10 * T ^ 6)
         End Function
 
         ''' <summary>
-        ''' Liquid enthalpy (kJ/kg). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the liquid range.
+        ''' Liquid enthalpy (kJ/kg), P in kPa and T in K. Decimal.MaxValue when an input is invalid or
+        ''' P is outside the liquid range.
         ''' </summary>
         Public Overrides Function EnthalpyLiquid(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
             If P < LiquidValidityRange.LowerBounds Or P > LiquidValidityRange.UpperBounds Then Return Decimal.MaxValue
-            Return CDec(-224.31858991354315 - 0.3501079740849065 * P - 3.496368432416285E-05 * P ^ 2 _
-                        - 2.463083802755316E-09 * P ^ 3 - 2.5971372918554626E-13 * P ^ 4 + 3.7551264214789493 * T _
-                        + 0.00454222944735476 * P * T + 3.464314235103228E-07 * P ^ 2 * T + 1.67634471205925E-11 * P ^ 3 * T _
-                        - 0.020674454183946044 * T ^ 2 - 1.9688833358402456E-05 * P * T ^ 2 - 8.677663612572461E-10 * P ^ 2 * T ^ 2 _
-                        + 6.572549570610588E-05 * T ^ 3 + 2.8594511616443244E-08 * P * T ^ 3 - 7.178094168651521E-08 * T ^ 4)
+            Return CDec(-5504.518642927676 + 1.526496604118848 * P + 0.004841171048012724 * P ^ 2 _
+                        + 8.401733757602443E-07 * P ^ 3 + 2.6579707495829453E-12 * P ^ 4 - 3.0871000383522167E-15 * P ^ 5 _
+                        - 1.8297791407787137E-19 * P ^ 6 + 159.43508555737128 * T - 0.016258047304091784 * P * T _
+                        - 6.811672199541053E-05 * P ^ 2 * T - 7.508467501795242E-09 * P ^ 3 * T + 1.5275779975518522E-13 * P ^ 4 * T _
+                        + 1.85803123447034E-17 * P ^ 5 * T - 1.9259805503558365 * T ^ 2 - 3.7096044580187075E-05 * P * T ^ 2 _
+                        + 3.3565482582337886E-07 * P ^ 2 * T ^ 2 + 1.8689841938547187E-11 * P ^ 3 * T ^ 2 - 6.998131663080044E-16 * P ^ 4 * T ^ 2 _
+                        + 0.012448057157277415 * T ^ 3 + 1.0619352942116999E-06 * P * T ^ 3 - 6.539727713476519E-10 * P ^ 2 * T ^ 3 _
+                        - 8.298051675990085E-15 * P ^ 3 * T ^ 3 - 4.511669715950872E-05 * T ^ 4 - 4.502648622120179E-09 * P * T ^ 4 _
+                        + 3.656713635787926E-13 * P ^ 2 * T ^ 4 + 8.693001901749118E-08 * T ^ 5 + 5.992163301152287E-12 * P * T ^ 5 _
+                        - 6.949928089418537E-11 * T ^ 6)
         End Function
 
         ''' <summary>
-        ''' Liquid viscosity (µPa s). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the liquid range.
+        ''' Liquid viscosity (µPa s), P in kPa and T in K. Decimal.MaxValue when an input is invalid
+        ''' or P is outside the liquid range.
         ''' </summary>
         Public Overrides Function ViscosityLiquid(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
             If P < LiquidValidityRange.LowerBounds Or P > LiquidValidityRange.UpperBounds Then Return Decimal.MaxValue
-            Return CDec(67086.74418744644 + 19.934829657090358 * P + 0.003116678489823348 * P ^ 2 _
-                        + 2.1218074857421208E-07 * P ^ 3 + 5.498382975110629E-12 * P ^ 4 - 1054.6677148334013 * T _
-                        - 0.2526794192185709 * P * T - 2.6163792784767372E-05 * P ^ 2 * T - 8.903693035349272E-10 * P ^ 3 * T _
-                        + 6.325803191555861 * T ^ 2 + 0.001064040082567845 * P * T ^ 2 + 5.478880840586703E-08 * P ^ 2 * T ^ 2 _
-                        - 0.017037954091885254 * T ^ 3 - 1.488924642707211E-06 * P * T ^ 3 + 1.7321482598401527E-05 * T ^ 4)
+            Return CDec(427964.5940076548 + 179.4044212285163 * P + 0.05034724274148228 * P ^ 2 _
+                        + 9.742030816191175E-06 * P ^ 3 + 1.1394612642697805E-09 * P ^ 4 + 6.238148307237445E-14 * P ^ 5 _
+                        + 1.333409157974901E-18 * P ^ 6 - 10602.641097310052 * T - 4.074986979582162 * P * T _
+                        - 0.0009474250587527308 * P ^ 2 * T - 1.3662451554676526E-07 * P ^ 3 * T - 1.0235081679162735E-11 * P ^ 4 * T _
+                        - 2.738406119862645E-16 * P ^ 5 * T + 111.05463937819822 * T ^ 2 + 0.03691585428745906 * P * T ^ 2 _
+                        + 6.615116035648695E-06 * P ^ 2 * T ^ 2 + 6.297055920676858E-10 * P ^ 3 * T ^ 2 + 2.2794622845638472E-14 * P ^ 4 * T ^ 2 _
+                        - 0.6265662130392478 * T ^ 3 - 0.00016668114008213048 * P * T ^ 3 - 2.0330237503020856E-08 * P ^ 2 * T ^ 3 _
+                        - 9.560171158657956E-13 * P ^ 3 * T ^ 3 + 0.0020024944398124773 * T ^ 4 + 3.750161329472107E-07 * P * T ^ 4 _
+                        + 2.322351437362573E-11 * P ^ 2 * T ^ 4 - 3.4304770700296017E-06 * T ^ 5 - 3.3629206723390276E-10 * P * T ^ 5 _
+                        + 2.4573349931064565E-09 * T ^ 6)
         End Function
 
         ''' <summary>
-        ''' Liquid entropy (kJ/(kg K)). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the liquid range.
+        ''' Liquid entropy (kJ/(kg K)), P in kPa and T in K. Decimal.MaxValue when an input is invalid
+        ''' or P is outside the liquid range.
         ''' </summary>
         Public Overrides Function EntropyLiquid(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
             If P < LiquidValidityRange.LowerBounds Or P > LiquidValidityRange.UpperBounds Then Return Decimal.MaxValue
-            Return CDec(-1.6218769728547668 - 0.0011009119977851713 * P - 1.2144922340660496E-07 * P ^ 2 _
-                        - 8.99288711014527E-12 * P ^ 3 - 8.116047646424676E-16 * P ^ 4 + 0.024159826737426185 * T _
-                        + 1.43024032057859E-05 * P * T + 1.1833595609325513E-09 * P ^ 2 * T + 5.6724214440343466E-14 * P ^ 3 * T _
-                        - 0.00011252874739990706 * T ^ 2 - 6.217562423008835E-08 * P * T ^ 2 - 2.9120416502734485E-12 * P ^ 2 * T ^ 2 _
-                        + 3.0126567789525563E-07 * T ^ 3 + 9.043711687073282E-11 * P * T ^ 3 - 3.0953241398740253E-10 * T ^ 4)
+            Return CDec(-17.429204206427755 + 0.004147126624057072 * P + 1.4021062802992031E-05 * P ^ 2 _
+                        + 2.440756693717885E-09 * P ^ 3 + 6.6289591138284734E-15 * P ^ 4 - 9.175156750162784E-18 * P ^ 5 _
+                        - 5.398270373383682E-22 * P ^ 6 + 0.48923145065543816 * T - 4.0417205165607576E-05 * P * T _
+                        - 1.96831770107623E-07 * P ^ 2 * T - 2.1733292752374323E-11 * P ^ 3 * T + 4.606143693876131E-16 * P ^ 4 * T _
+                        + 5.507249645037058E-20 * P ^ 5 * T - 0.005792817251205753 * T ^ 2 - 1.7282329973724605E-07 * P * T ^ 2 _
+                        + 9.660587222644358E-10 * P ^ 2 * T ^ 2 + 5.359577666648712E-14 * P ^ 3 * T ^ 2 - 2.0851751591873337E-18 * P ^ 4 * T ^ 2 _
+                        + 3.7144950095443924E-05 * T ^ 3 + 3.3950486697987617E-09 * P * T ^ 3 - 1.8668330857483863E-12 * P ^ 2 * T ^ 3 _
+                        - 2.257023204467187E-17 * P ^ 3 * T ^ 3 - 1.3409066662871967E-07 * T ^ 4 - 1.3817987780567584E-11 * P * T ^ 4 _
+                        + 1.0186028666320488E-15 * P ^ 2 * T ^ 4 + 2.5771408291042497E-10 * T ^ 5 + 1.8107283992046207E-14 * P * T ^ 5 _
+                        - 2.0568214607494064E-13 * T ^ 6)
         End Function
 
 #End Region

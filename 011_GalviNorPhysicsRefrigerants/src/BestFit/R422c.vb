@@ -112,8 +112,8 @@ Namespace BestFit
         End Function
 
         ''' <summary>
-        ''' Gas thermal conductivity (W/(m K)). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the gas ranges.
+        ''' Gas thermal conductivity (W/(m K)), P in kPa and T in K. Decimal.MaxValue when an input is
+        ''' invalid or P is outside the gas ranges.
         ''' </summary>
         Public Overrides Function ConductivityGas(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
@@ -155,8 +155,8 @@ Namespace BestFit
         End Function
 
         ''' <summary>
-        ''' Gas density (kg/m³). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the gas ranges.
+        ''' Gas density (kg/m³), P in kPa and T in K. Decimal.MaxValue when an input is invalid or P
+        ''' is outside the gas ranges.
         ''' </summary>
         Public Overrides Function DensityGas(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
@@ -198,8 +198,8 @@ Namespace BestFit
         End Function
 
         ''' <summary>
-        ''' Gas enthalpy (kJ/kg). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the gas ranges.
+        ''' Gas enthalpy (kJ/kg), P in kPa and T in K. Decimal.MaxValue when an input is invalid or P
+        ''' is outside the gas ranges.
         ''' </summary>
         Public Overrides Function EnthalpyGas(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
@@ -241,8 +241,8 @@ Namespace BestFit
         End Function
 
         ''' <summary>
-        ''' Gas entropy (kJ/(kg K)). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the gas ranges.
+        ''' Gas entropy (kJ/(kg K)), P in kPa and T in K. Decimal.MaxValue when an input is invalid or
+        ''' P is outside the gas ranges.
         ''' </summary>
         Public Overrides Function EntropyGas(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
@@ -284,51 +284,51 @@ Namespace BestFit
         End Function
 
         ''' <summary>
-        ''' Ratio of specific heats Cp/Cv of the gas. P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the gas ranges.
+        ''' Ratio of specific heats Cp/Cv of the gas, P in kPa and T in K. Decimal.MaxValue when an
+        ''' input is invalid or P is outside the gas ranges.
         ''' </summary>
         Public Overrides Function KFactorGas(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
             If P >= GasValidityRange1.LowerBounds And P <= GasValidityRange1.UpperBounds Then
-                Return CDec(1.5155821426642342 + 0.006033021010603263 * P + 1.134334098070555E-05 * P ^ 2 _
-                            + 6.5635536658389785E-09 * P ^ 3 + 1.8267342989089616E-12 * P ^ 4 + 1.7239766440232545E-16 * P ^ 5 _
-                            + 3.9895173243843917E-22 * P ^ 6 - 0.0074852414963571924 * T - 9.231259934963522E-05 * P * T _
-                            - 1.4420321335535162E-07 * P ^ 2 * T - 6.445750903970948E-11 * P ^ 3 * T - 1.211515977437218E-14 * P ^ 4 * T _
-                            - 5.571343824421474E-19 * P ^ 5 * T + 6.578193997903462E-05 * T ^ 2 + 5.963876385366882E-07 * P * T ^ 2 _
-                            + 6.994264586035578E-10 * P ^ 2 * T ^ 2 + 2.1270722415553798E-13 * P ^ 3 * T ^ 2 + 2.0103075454348093E-17 * P ^ 4 * T ^ 2 _
-                            - 3.2743965716524427E-07 * T ^ 3 - 1.9829130346743656E-09 * P * T ^ 3 - 1.5264944766288382E-12 * P ^ 2 * T ^ 3 _
-                            - 2.35383515331587E-16 * P ^ 3 * T ^ 3 + 9.260503242848277E-10 * T ^ 4 + 3.35053143436321E-12 * P * T ^ 4 _
-                            + 1.260661965148151E-15 * P ^ 2 * T ^ 4 - 1.3946945050189817E-12 * T ^ 5 - 2.285997421528859E-15 * P * T ^ 5 _
-                            + 8.709599888734741E-16 * T ^ 6)
+                Return CDec(1.5084762060496233 + 0.00591734682100764 * P + 1.1020591832770406E-05 * P ^ 2 _
+                            + 6.299648990864524E-09 * P ^ 3 + 1.7220373392895159E-12 * P ^ 4 + 1.5502722591628949E-16 * P ^ 5 _
+                            + 3.0993774975475647E-22 * P ^ 6 - 0.00729043619138862 * T - 9.003101761453767E-05 * P * T _
+                            - 1.3947279378606212E-07 * P ^ 2 * T - 6.158701097783761E-11 * P ^ 3 * T - 1.1357198312237599E-14 * P ^ 4 * T _
+                            - 4.979077140820785E-19 * P ^ 5 * T + 6.363531166185604E-05 * T ^ 2 + 5.786423286806933E-07 * P * T ^ 2 _
+                            + 6.735393097836445E-10 * P ^ 2 * T ^ 2 + 2.023132806683278E-13 * P ^ 3 * T ^ 2 + 1.8740473113575265E-17 * P ^ 4 * T ^ 2 _
+                            - 3.1517971887337824E-07 * T ^ 3 - 1.9147514428680916E-09 * P * T ^ 3 - 1.4637644086367306E-12 * P ^ 2 * T ^ 3 _
+                            - 2.228630743727576E-16 * P ^ 3 * T ^ 3 + 8.875820630306078E-10 * T ^ 4 + 3.2210207275656444E-12 * P * T ^ 4 _
+                            + 1.2038458739816127E-15 * P ^ 2 * T ^ 4 - 1.331589883986858E-12 * T ^ 5 - 2.188486845124686E-15 * P * T ^ 5 _
+                            + 8.285608941164883E-16 * T ^ 6)
             ElseIf P >= GasValidityRange2.LowerBounds And P <= GasValidityRange2.UpperBounds Then
-                Return CDec(28.264588198105958 + 0.06209376390509101 * P + 4.765337517133818E-05 * P ^ 2 _
-                            + 1.4839999527451581E-08 * P ^ 3 + 2.0841015859534587E-12 * P ^ 4 + 1.441938498837034E-16 * P ^ 5 _
-                            + 3.8435919219335135E-21 * P ^ 6 - 0.5921678591025239 * T - 0.0010703167320270791 * P * T _
-                            - 6.286413344866714E-07 * P ^ 2 * T - 1.4313100593888487E-10 * P ^ 3 * T - 1.3406944832153892E-14 * P ^ 4 * T _
-                            - 4.667178720977553E-19 * P ^ 5 * T + 0.005337409873698013 * T ^ 2 + 7.357519727195148E-06 * P * T ^ 2 _
-                            + 3.105680612601383E-09 * P ^ 2 * T ^ 2 + 4.606730475539128E-13 * P ^ 3 * T ^ 2 + 2.1590145876998237E-17 * P ^ 4 * T ^ 2 _
-                            - 2.5427870441152803E-05 * T ^ 3 - 2.514838543837146E-08 * P * T ^ 3 - 6.8038527114994005E-12 * P ^ 2 * T ^ 3 _
-                            - 4.945442245959425E-16 * P ^ 3 * T ^ 3 + 6.751155402076083E-08 * T ^ 4 + 4.2710521558801524E-11 * P * T ^ 4 _
-                            + 5.575161128669968E-15 * P ^ 2 * T ^ 4 - 9.47357315408852E-11 * T ^ 5 - 2.8832076180864115E-14 * P * T ^ 5 _
-                            + 5.4912478144852146E-14 * T ^ 6)
+                Return CDec(26.68775636433547 + 0.05860888151663733 * P + 4.4756274102917355E-05 * P ^ 2 _
+                            + 1.3763923755265279E-08 * P ^ 3 + 1.8948227993056697E-12 * P ^ 4 + 1.2758413883582115E-16 * P ^ 5 _
+                            + 3.2410465475056103E-21 * P ^ 6 - 0.5558585420993176 * T - 0.001005317531358569 * P * T _
+                            - 5.872209101193421E-07 * P ^ 2 * T - 1.3199947373714002E-10 * P ^ 3 * T - 1.211564611487244E-14 * P ^ 4 * T _
+                            - 4.0966718992046447E-19 * P ^ 5 * T + 0.004993269559257587 * T ^ 2 + 6.879462600859935E-06 * P * T ^ 2 _
+                            + 2.8861004652493165E-09 * P ^ 2 * T ^ 2 + 4.224954756683727E-13 * P ^ 3 * T ^ 2 + 1.9390651134298685E-17 * P ^ 4 * T ^ 2 _
+                            - 2.3709321029206852E-05 * T ^ 3 - 2.3413331451684156E-08 * P * T ^ 3 - 6.29154567842852E-12 * P ^ 2 * T ^ 3 _
+                            - 4.51094198460059E-16 * P ^ 3 * T ^ 3 + 6.274148769776729E-08 * T ^ 4 + 3.95995164663E-11 * P * T ^ 4 _
+                            + 5.13073527204844E-15 * P ^ 2 * T ^ 4 - 8.775548517839585E-11 * T ^ 5 - 2.6625055620502346E-14 * P * T ^ 5 _
+                            + 5.0703160744311166E-14 * T ^ 6)
             ElseIf P >= GasValidityRange3.LowerBounds And P <= GasValidityRange3.UpperBounds Then
-                Return CDec(6292.283773741983 + 4.746554672406827 * P + 0.0014799085539141145 * P ^ 2 _
-                            + 2.4096946345310363E-07 * P ^ 3 + 2.2288835593649606E-11 * P ^ 4 + 1.1808109107401655E-15 * P ^ 5 _
-                            + 4.5901874107472413E-20 * P ^ 6 - 124.47414485932948 * T - 0.07794882843691484 * P * T _
-                            - 1.9317866190938937E-05 * P ^ 2 * T - 2.361498602540293E-09 * P ^ 3 * T - 1.4803359624987389E-13 * P ^ 4 * T _
-                            - 4.574278907150324E-18 * P ^ 5 * T + 1.022723354336754 * T ^ 2 + 0.000510093009571457 * P * T ^ 2 _
-                            + 9.434584187134244E-08 * P ^ 2 * T ^ 2 + 7.721520876242653E-12 * P ^ 3 * T ^ 2 + 2.537490603572777E-16 * P ^ 4 * T ^ 2 _
-                            - 0.004465963702808242 * T ^ 3 - 1.6629984403009922E-06 * P * T ^ 3 - 2.0442960758673454E-10 * P ^ 2 * T ^ 3 _
-                            - 8.475479850093461E-15 * P ^ 3 * T ^ 3 + 1.0930558854448824E-05 * T ^ 4 + 2.701852859623821E-09 * P * T ^ 4 _
-                            + 1.660865905649906E-13 * P ^ 2 * T ^ 4 - 1.4217308875792935E-08 * T ^ 5 - 1.750997791384427E-12 * P * T ^ 5 _
-                            + 7.678527826887126E-12 * T ^ 6)
+                Return CDec(4379.654075222761 + 3.3775572362341166 * P + 0.0010548719007299496 * P ^ 2 _
+                            + 1.6606153171580056E-07 * P ^ 3 + 1.4014851671801064E-11 * P ^ 4 + 6.447300415297704E-16 * P ^ 5 _
+                            + 1.5630979856447712E-20 * P ^ 6 - 86.67081057159305 * T - 0.05523948181850723 * P * T _
+                            - 1.3612756797060796E-05 * P ^ 2 * T - 1.5904952604628597E-09 * P ^ 3 * T - 8.996347884175655E-14 * P ^ 4 * T _
+                            - 2.182016147155968E-18 * P ^ 5 * T + 0.7118754986546257 * T ^ 2 + 0.0003595435996219003 * P * T ^ 2 _
+                            + 6.559403357217394E-08 * P ^ 2 * T ^ 2 + 5.071799346483209E-12 * P ^ 3 * T ^ 2 + 1.4553573969500017E-16 * P ^ 4 * T ^ 2 _
+                            - 0.0031047554256354638 * T ^ 3 - 1.1642420514805226E-06 * P * T ^ 3 - 1.3994431758429385E-10 * P ^ 2 * T ^ 3 _
+                            - 5.393196336332165E-15 * P ^ 3 * T ^ 3 + 7.58216572593089E-06 * T ^ 4 + 1.87587163750527E-09 * P * T ^ 4 _
+                            + 1.1161925866016763E-13 * P ^ 2 * T ^ 4 - 9.829695946998937E-09 * T ^ 5 - 1.2035105770465318E-12 * P * T ^ 5 _
+                            + 5.285141818626919E-12 * T ^ 6)
             End If
             Return Decimal.MaxValue
         End Function
 
         ''' <summary>
-        ''' Gas viscosity (µPa s). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the gas ranges.
+        ''' Gas viscosity (µPa s), P in kPa and T in K. Decimal.MaxValue when an input is invalid or P
+        ''' is outside the gas ranges.
         ''' </summary>
         Public Overrides Function ViscosityGas(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
@@ -396,73 +396,98 @@ Namespace BestFit
         End Function
 
         ''' <summary>
-        ''' Liquid thermal conductivity (W/(m K)). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the liquid range.
+        ''' Liquid thermal conductivity (W/(m K)), P in kPa and T in K. Decimal.MaxValue when an input
+        ''' is invalid or P is outside the liquid range.
         ''' </summary>
         Public Overrides Function ConductivityLiquid(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
             If P < LiquidValidityRange.LowerBounds Or P > LiquidValidityRange.UpperBounds Then Return Decimal.MaxValue
-            Return CDec(0.19206969352743006 + 9.204209109205866E-05 * P + 3.7119168422341657E-09 * P ^ 2 _
-                        + 6.995316177869559E-14 * P ^ 3 + 5.059902278730318E-17 * P ^ 4 - 0.0007751092068738135 * T _
-                        - 1.1049977321324379E-06 * P * T - 3.683196846936447E-11 * P ^ 2 * T - 1.7812451881252156E-15 * P ^ 3 * T _
-                        + 3.145939583368717E-06 * T ^ 2 + 4.441928472890908E-09 * P * T ^ 2 + 9.802829607302901E-14 * P ^ 2 * T ^ 2 _
-                        - 9.25808574600363E-09 * T ^ 3 - 6.008323508061664E-12 * P * T ^ 3 + 8.411917111903919E-12 * T ^ 4)
+            Return CDec(0.6279235982479389 - 0.0006267974643448133 * P - 8.714029711725547E-07 * P ^ 2 _
+                        - 1.2931543423515242E-10 * P ^ 3 - 1.2898800039026952E-16 * P ^ 4 + 2.5147833518331444E-19 * P ^ 5 _
+                        + 1.4521439362410393E-23 * P ^ 6 - 0.01390696872305127 * T + 1.1352297942681146E-05 * P * T _
+                        + 1.2472320678905634E-08 * P ^ 2 * T + 1.185015531619251E-12 * P ^ 3 * T - 1.500569723867322E-17 * P ^ 4 * T _
+                        - 1.4568546894477645E-21 * P ^ 5 * T + 0.00016659661578393592 * T ^ 2 - 7.489854316216911E-08 * P * T ^ 2 _
+                        - 6.424349882242012E-11 * P ^ 2 * T ^ 2 - 3.2750896098043986E-15 * P ^ 3 * T ^ 2 + 6.281225778740324E-20 * P ^ 4 * T ^ 2 _
+                        - 1.084377971060014E-06 * T ^ 3 + 2.0801045840120295E-10 * P * T ^ 3 + 1.3893651848190626E-13 * P ^ 2 * T ^ 3 _
+                        + 2.4263335049573993E-18 * P ^ 3 * T ^ 3 + 3.9488939129118894E-09 * T ^ 4 - 1.7452540266075605E-13 * P * T ^ 4 _
+                        - 1.0303049893762102E-16 * P ^ 2 * T ^ 4 - 7.629275647145594E-12 * T ^ 5 - 1.0086680028788413E-16 * P * T ^ 5 _
+                        + 6.095054336440424E-15 * T ^ 6)
         End Function
 
         ''' <summary>
-        ''' Liquid density (kg/m³). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the liquid range.
+        ''' Liquid density (kg/m³), P in kPa and T in K. Decimal.MaxValue when an input is invalid or
+        ''' P is outside the liquid range.
         ''' </summary>
         Public Overrides Function DensityLiquid(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
             If P < LiquidValidityRange.LowerBounds Or P > LiquidValidityRange.UpperBounds Then Return Decimal.MaxValue
-            Return CDec(1630.7650139446591 + 0.3864384839817974 * P - 8.297721818644394E-05 * P ^ 2 _
-                        - 7.116221813327508E-09 * P ^ 3 + 4.0426453504022707E-13 * P ^ 4 - 3.0795871086639104 * T _
-                        - 0.004627287246298944 * P * T + 5.563274262065457E-07 * P ^ 2 * T + 1.0441479286557361E-11 * P ^ 3 * T _
-                        + 0.015918650170251625 * T ^ 2 + 1.8948780813412762E-05 * P * T ^ 2 - 7.781660290753377E-10 * P ^ 2 * T ^ 2 _
-                        - 4.792245323125147E-05 * T ^ 3 - 2.6790750457518657E-08 * P * T ^ 3 + 4.528345410580485E-08 * T ^ 4)
+            Return CDec(9739.57994915938 - 14.726669933011713 * P - 0.019162646485958133 * P ^ 2 _
+                        - 2.9999487402719277E-06 * P ^ 3 - 5.0404764481939974E-11 * P ^ 4 + 8.062993838013152E-16 * P ^ 5 _
+                        + 2.084241586810558E-19 * P ^ 6 - 229.99265589381466 * T + 0.28139198712465535 * P * T _
+                        + 0.00028112390872451646 * P ^ 2 * T + 2.9308428744123597E-08 * P ^ 3 * T + 1.6510617671771479E-13 * P ^ 4 * T _
+                        - 1.0821024598290281E-17 * P ^ 5 * T + 2.7864542347472527 * T ^ 2 - 0.0020305013112554104 * P * T ^ 2 _
+                        - 1.501475683406759E-06 * P ^ 2 * T ^ 2 - 9.108072146352335E-11 * P ^ 3 * T ^ 2 + 1.5418951338596326E-16 * P ^ 4 * T ^ 2 _
+                        - 0.018143487270713465 * T ^ 3 + 6.741139207702319E-06 * P * T ^ 3 + 3.4369001116451786E-09 * P ^ 2 * T ^ 3 _
+                        + 8.759377862895175E-14 * P ^ 3 * T ^ 3 + 6.614652585376435E-05 * T ^ 4 - 9.68712261414092E-09 * P * T ^ 4 _
+                        - 2.8109302438635798E-12 * P ^ 2 * T ^ 4 - 1.2792591854127366E-07 * T ^ 5 + 3.887077185564414E-12 * P * T ^ 5 _
+                        + 1.0230355344270442E-10 * T ^ 6)
         End Function
 
         ''' <summary>
-        ''' Liquid enthalpy (kJ/kg). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the liquid range.
+        ''' Liquid enthalpy (kJ/kg), P in kPa and T in K. Decimal.MaxValue when an input is invalid or
+        ''' P is outside the liquid range.
         ''' </summary>
         Public Overrides Function EnthalpyLiquid(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
             If P < LiquidValidityRange.LowerBounds Or P > LiquidValidityRange.UpperBounds Then Return Decimal.MaxValue
-            Return CDec(-168.2859589241988 - 0.26703471281475377 * P - 2.0042739537753724E-05 * P ^ 2 _
-                        - 1.1669294588288246E-09 * P ^ 3 - 2.0283785201131987E-13 * P ^ 4 + 2.7435778694779724 * T _
-                        + 0.0034085616234284526 * P * T + 2.1073896973169812E-07 * P ^ 2 * T + 1.054970844779111E-11 * P ^ 3 * T _
-                        - 0.013162127301765431 * T ^ 2 - 1.4559096776901862E-05 * P * T ^ 2 - 5.563371876528301E-10 * P ^ 2 * T ^ 2 _
-                        + 4.1470962065154214E-05 * T ^ 3 + 2.0879396611984916E-08 * P * T ^ 3 - 4.403656752506183E-08 * T ^ 4)
+            Return CDec(-2034.0342631192636 + 3.260197582158916 * P + 0.005109998541966451 * P ^ 2 _
+                        + 9.809336649057592E-07 * P ^ 3 + 4.0773464938155055E-11 * P ^ 4 + 5.251937354326815E-16 * P ^ 5 _
+                        - 6.376850652842792E-20 * P ^ 6 + 58.56220015938878 * T - 0.06263198766884732 * P * T _
+                        - 7.66120554039981E-05 * P ^ 2 * T - 1.015201118910027E-08 * P ^ 3 * T - 2.45407761045447E-13 * P ^ 4 * T _
+                        + 8.81494393533874E-19 * P ^ 5 * T - 0.7052797860618718 * T ^ 2 + 0.0004529369078939587 * P * T ^ 2 _
+                        + 4.196771542464443E-07 * P ^ 2 * T ^ 2 + 3.397528787380858E-11 * P ^ 3 * T ^ 2 + 3.158873617420947E-16 * P ^ 4 * T ^ 2 _
+                        + 0.00458891014307258 * T ^ 3 - 1.496305414701184E-06 * P * T ^ 3 - 9.902576649946513E-10 * P ^ 2 * T ^ 3 _
+                        - 3.626869416440352E-14 * P ^ 3 * T ^ 3 - 1.672609658357733E-05 * T ^ 4 + 2.09770599369006E-09 * P * T ^ 4 _
+                        + 8.413921774999417E-13 * P ^ 2 * T ^ 4 + 3.237012070896973E-08 * T ^ 5 - 7.427618723063238E-13 * P * T ^ 5 _
+                        - 2.593662294548995E-11 * T ^ 6)
         End Function
 
         ''' <summary>
-        ''' Liquid viscosity (µPa s). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the liquid range.
+        ''' Liquid viscosity (µPa s), P in kPa and T in K. Decimal.MaxValue when an input is invalid
+        ''' or P is outside the liquid range.
         ''' </summary>
         Public Overrides Function ViscosityLiquid(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
             If P < LiquidValidityRange.LowerBounds Or P > LiquidValidityRange.UpperBounds Then Return Decimal.MaxValue
-            Return CDec(196844.66882679297 + 68.09475821348212 * P + 0.010739894374827832 * P ^ 2 _
-                        + 7.2104293618692E-07 * P ^ 3 + 1.7131626687421296E-11 * P ^ 4 - 3143.275702981768 * T _
-                        - 0.8501080715686689 * P * T - 8.851650494794224E-05 * P ^ 2 * T - 2.9406006914741743E-09 * P ^ 3 * T _
-                        + 18.996271750231156 * T ^ 2 + 0.0035251879956737456 * P * T ^ 2 + 1.8178659883305535E-07 * P ^ 2 * T ^ 2 _
-                        - 0.051294966741222484 * T ^ 3 - 4.856088045118302E-06 * P * T ^ 3 + 5.20956678987433E-05 * T ^ 4)
+            Return CDec(1685254.5617338028 + 895.5797674224743 * P + 0.2739972542819574 * P ^ 2 _
+                        + 5.1830032845155974E-05 * P ^ 3 + 5.665757969692145E-09 * P ^ 4 + 2.9526850658769786E-13 * P ^ 5 _
+                        + 5.78489778446075E-18 * P ^ 6 - 42498.68772994001 * T - 20.013284203138863 * P * T _
+                        - 0.0049821368651265935 * P ^ 2 * T - 7.00900791004299E-07 * P ^ 3 * T - 4.953183284463372E-11 * P ^ 4 * T _
+                        - 1.25797945876382E-15 * P ^ 5 * T + 450.21150847515423 * T ^ 2 + 0.17831093154047786 * P * T ^ 2 _
+                        + 3.371281376709884E-05 * P ^ 2 * T ^ 2 + 3.1277882746448586E-09 * P ^ 3 * T ^ 2 + 1.0744288059379673E-13 * P ^ 4 * T ^ 2 _
+                        - 2.5575229246590876 * T ^ 3 - 0.0007916276770489885 * P * T ^ 3 - 1.0065579853820534E-07 * P ^ 2 * T ^ 3 _
+                        - 4.611071500494463E-12 * P ^ 3 * T ^ 3 + 0.008201902209450069 * T ^ 4 + 1.7510057130656249E-06 * P * T ^ 4 _
+                        + 1.1192324391839072E-10 * P ^ 2 * T ^ 4 - 1.4060640642409963E-05 * T ^ 5 - 1.5435476688730556E-09 * P * T ^ 5 _
+                        + 1.0056551507437124E-08 * T ^ 6)
         End Function
 
         ''' <summary>
-        ''' Liquid entropy (kJ/(kg K)). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the liquid range.
+        ''' Liquid entropy (kJ/(kg K)), P in kPa and T in K. Decimal.MaxValue when an input is invalid
+        ''' or P is outside the liquid range.
         ''' </summary>
         Public Overrides Function EntropyLiquid(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
             If P < LiquidValidityRange.LowerBounds Or P > LiquidValidityRange.UpperBounds Then Return Decimal.MaxValue
-            Return CDec(-1.5108152029862845 - 0.0008710292208649361 * P - 8.145215968004833E-08 * P ^ 2 _
-                        - 5.703973007681648E-12 * P ^ 3 - 6.640993133209158E-16 * P ^ 4 + 0.02227157206562844 * T _
-                        + 1.117398164618157E-05 * P * T + 8.200515459995428E-10 * P ^ 2 * T + 4.0717250034813156E-14 * P ^ 3 * T _
-                        - 9.728684939060011E-05 * T ^ 2 - 4.8039207137053644E-08 * P * T ^ 2 - 2.0772349440020573E-12 * P ^ 2 * T ^ 2 _
-                        + 2.479459579743972E-07 * T ^ 3 + 6.920465285515342E-11 * P * T ^ 3 - 2.457949399668221E-10 * T ^ 4)
+            Return CDec(-7.311185092842224 + 0.009156479801834155 * P + 1.4674784913300633E-05 * P ^ 2 _
+                        + 2.8253183019332565E-09 * P ^ 3 + 1.1678107522744387E-13 * P ^ 4 + 1.3350443759867432E-18 * P ^ 5 _
+                        - 1.911703996803446E-22 * P ^ 6 + 0.19467098973716873 * T - 0.00017491861359619578 * P * T _
+                        - 2.1970232193359584E-07 * P ^ 2 * T - 2.917955322059098E-11 * P ^ 3 * T - 6.944401395561363E-16 * P ^ 4 * T _
+                        + 3.4912842298989855E-21 * P ^ 5 * T - 0.0022216008094980834 * T ^ 2 + 1.252839501880305E-06 * P * T ^ 2 _
+                        + 1.2010132777118808E-09 * P ^ 2 * T ^ 2 + 9.731467652762368E-14 * P ^ 3 * T ^ 2 + 8.687997130251265E-19 * P ^ 4 * T ^ 2 _
+                        + 1.4122467281528265E-05 * T ^ 3 - 4.065772144198326E-09 * P * T ^ 3 - 2.824904421994998E-12 * P ^ 2 * T ^ 3 _
+                        - 1.032583457418726E-16 * P ^ 3 * T ^ 3 - 5.085602281409729E-08 * T ^ 4 + 5.467325667484278E-12 * P * T ^ 4 _
+                        + 2.3881413028543354E-15 * P ^ 2 * T ^ 4 + 9.767566739172019E-11 * T ^ 5 - 1.5990879605817057E-15 * P * T ^ 5 _
+                        - 7.785976970885696E-14 * T ^ 6)
         End Function
 
 #End Region

@@ -111,8 +111,8 @@ Namespace BestFit
         End Function
 
         ''' <summary>
-        ''' Gas thermal conductivity (W/(m K)). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the gas ranges.
+        ''' Gas thermal conductivity (W/(m K)), P in kPa and T in K. Decimal.MaxValue when an input is
+        ''' invalid or P is outside the gas ranges.
         ''' </summary>
         Public Overrides Function ConductivityGas(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
@@ -154,8 +154,8 @@ Namespace BestFit
         End Function
 
         ''' <summary>
-        ''' Gas density (kg/m³). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the gas ranges.
+        ''' Gas density (kg/m³), P in kPa and T in K. Decimal.MaxValue when an input is invalid or P
+        ''' is outside the gas ranges.
         ''' </summary>
         Public Overrides Function DensityGas(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
@@ -197,8 +197,8 @@ Namespace BestFit
         End Function
 
         ''' <summary>
-        ''' Gas enthalpy (kJ/kg). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the gas ranges.
+        ''' Gas enthalpy (kJ/kg), P in kPa and T in K. Decimal.MaxValue when an input is invalid or P
+        ''' is outside the gas ranges.
         ''' </summary>
         Public Overrides Function EnthalpyGas(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
@@ -240,8 +240,8 @@ Namespace BestFit
         End Function
 
         ''' <summary>
-        ''' Gas entropy (kJ/(kg K)). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the gas ranges.
+        ''' Gas entropy (kJ/(kg K)), P in kPa and T in K. Decimal.MaxValue when an input is invalid or
+        ''' P is outside the gas ranges.
         ''' </summary>
         Public Overrides Function EntropyGas(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
@@ -283,51 +283,51 @@ Namespace BestFit
         End Function
 
         ''' <summary>
-        ''' Ratio of specific heats Cp/Cv of the gas. P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the gas ranges.
+        ''' Ratio of specific heats Cp/Cv of the gas, P in kPa and T in K. Decimal.MaxValue when an
+        ''' input is invalid or P is outside the gas ranges.
         ''' </summary>
         Public Overrides Function KFactorGas(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
             If P >= GasValidityRange1.LowerBounds And P <= GasValidityRange1.UpperBounds Then
-                Return CDec(1.5764754482959873 + 0.0037598117291284885 * P + 3.7227755949608246E-06 * P ^ 2 _
-                            + 1.3894458792556703E-09 * P ^ 3 + 9.4613275055088E-13 * P ^ 4 - 1.124656183446544E-15 * P ^ 5 _
-                            + 5.378311197383644E-19 * P ^ 6 - 0.0033982413459278673 * T - 4.396397546155857E-05 * P * T _
-                            - 4.0144836504026155E-08 * P ^ 2 * T - 1.3930936774180927E-11 * P ^ 3 * T - 2.3938921246141495E-15 * P ^ 4 * T _
-                            + 1.4962493999951157E-18 * P ^ 5 * T + 2.439510330075904E-05 * T ^ 2 + 2.2240838792955263E-07 * P * T ^ 2 _
-                            + 1.6783930991546932E-10 * P ^ 2 * T ^ 2 + 4.2924375382890916E-14 * P ^ 3 * T ^ 2 + 1.1116854179859277E-18 * P ^ 4 * T ^ 2 _
-                            - 1.0717820955992131E-07 * T ^ 3 - 5.889809184931698E-10 * P * T ^ 3 - 3.195259809262129E-13 * P ^ 2 * T ^ 3 _
-                            - 4.226411202204669E-17 * P ^ 3 * T ^ 3 + 2.663773564031605E-10 * T ^ 4 + 8.028436246779646E-13 * P * T ^ 4 _
-                            + 2.319625188503594E-16 * P ^ 2 * T ^ 4 - 3.5033082528201654E-13 * T ^ 5 - 4.465459507465051E-16 * P * T ^ 5 _
-                            + 1.903745925923003E-16 * T ^ 6)
+                Return CDec(1.5750046086272853 + 0.003681156507981036 * P + 3.5949900966064955E-06 * P ^ 2 _
+                            + 1.3483333115996332E-09 * P ^ 3 + 9.39014409934047E-13 * P ^ 4 - 1.1303048475767646E-15 * P ^ 5 _
+                            + 5.370494080305447E-19 * P ^ 6 - 0.003350489820155737 * T - 4.2633609553280474E-05 * P * T _
+                            - 3.8537997435539385E-08 * P ^ 2 * T - 1.3530626316230804E-11 * P ^ 3 * T - 2.3279605135868487E-15 * P ^ 4 * T _
+                            + 1.5134138719527612E-18 * P ^ 5 * T + 2.3845164419757167E-05 * T ^ 2 + 2.1351607306959013E-07 * P * T ^ 2 _
+                            + 1.6027595008741858E-10 * P ^ 2 * T ^ 2 + 4.1601139792752505E-14 * P ^ 3 * T ^ 2 + 9.82899719059074E-19 * P ^ 4 * T ^ 2 _
+                            - 1.0408108701850214E-07 * T ^ 3 - 5.595760763177789E-10 * P * T ^ 3 - 3.037084448966767E-13 * P ^ 2 * T ^ 3 _
+                            - 4.0796737326164436E-17 * P ^ 3 * T ^ 3 + 2.5710027059753716E-10 * T ^ 4 + 7.546729450577872E-13 * P * T ^ 4 _
+                            + 2.1955262573768403E-16 * P ^ 2 * T ^ 4 - 3.360912344730695E-13 * T ^ 5 - 4.15232834642435E-16 * P * T ^ 5 _
+                            + 1.815409494924966E-16 * T ^ 6)
             ElseIf P >= GasValidityRange2.LowerBounds And P <= GasValidityRange2.UpperBounds Then
-                Return CDec(12.338343670634607 + 0.015469208462915525 * P + 7.564556068978622E-06 * P ^ 2 _
-                            + 1.4344790424964698E-09 * P ^ 3 + 8.505194514073393E-14 * P ^ 4 + 1.3643131704868062E-17 * P ^ 5 _
-                            - 7.749151845981801E-22 * P ^ 6 - 0.20229232315355056 * T - 0.00022371415947238475 * P * T _
-                            - 8.558812457963783E-08 * P ^ 2 * T - 1.1787341617814035E-11 * P ^ 3 * T - 6.164036058493284E-16 * P ^ 4 * T _
-                            - 2.4987451251743828E-20 * P ^ 5 * T + 0.0015489396982405414 * T ^ 2 + 1.3196081089209584E-06 * P * T ^ 2 _
-                            + 3.6519692254767366E-10 * P ^ 2 * T ^ 2 + 3.3125584915931566E-14 * P ^ 3 * T ^ 2 + 9.736552787632957E-19 * P ^ 4 * T ^ 2 _
-                            - 6.311545044294609E-06 * T ^ 3 - 3.915480559613589E-09 * P * T ^ 3 - 6.957668720378726E-13 * P ^ 2 * T ^ 3 _
-                            - 3.1504097723552114E-17 * P ^ 3 * T ^ 3 + 1.4405403548063007E-08 * T ^ 4 + 5.812211965992427E-12 * P * T ^ 4 _
-                            + 4.989864034980051E-16 * P ^ 2 * T ^ 4 - 1.7457741630142405E-11 * T ^ 5 - 3.44513564004429E-15 * P * T ^ 5 _
-                            + 8.776591195110946E-15 * T ^ 6)
+                Return CDec(13.026352754028155 + 0.01487463654686004 * P + 7.284341813375137E-06 * P ^ 2 _
+                            + 1.2495004061999362E-09 * P ^ 3 + 9.406747095389634E-14 * P ^ 4 + 5.624327166286376E-18 * P ^ 5 _
+                            + 4.116575005649792E-22 * P ^ 6 - 0.21212660346690076 * T - 0.00021404338161680697 * P * T _
+                            - 8.109294712467166E-08 * P ^ 2 * T - 1.0371410059287159E-11 * P ^ 3 * T - 5.541341783355219E-16 * P ^ 4 * T _
+                            - 2.294990976693768E-20 * P ^ 5 * T + 0.0016038660231863238 * T ^ 2 + 1.2550754579583452E-06 * P * T ^ 2 _
+                            + 3.4134225516362015E-10 * P ^ 2 * T ^ 2 + 2.896562006165387E-14 * P ^ 3 * T ^ 2 + 8.674787767673983E-19 * P ^ 4 * T ^ 2 _
+                            - 6.45634481986368E-06 * T ^ 3 - 3.6993116698259475E-09 * P * T ^ 3 - 6.419395243384384E-13 * P ^ 2 * T ^ 3 _
+                            - 2.7369961715371656E-17 * P ^ 3 * T ^ 3 + 1.456356211660086E-08 * T ^ 4 + 5.451571690207012E-12 * P * T ^ 4 _
+                            + 4.546812887703666E-16 * P ^ 2 * T ^ 4 - 1.7448211150247907E-11 * T ^ 5 - 3.2063220916840808E-15 * P * T ^ 5 _
+                            + 8.673730160177678E-15 * T ^ 6)
             ElseIf P >= GasValidityRange3.LowerBounds And P <= GasValidityRange3.UpperBounds Then
-                Return CDec(141.39686779186007 + 0.12908574205858214 * P + 3.7951337865944406E-05 * P ^ 2 _
-                            + 4.192026721990917E-09 * P ^ 3 + 1.9526755000653915E-13 * P ^ 4 + 5.176799678965227E-18 * P ^ 5 _
-                            + 4.1659822538726585E-23 * P ^ 6 - 2.8225030558746385 * T - 0.0019979140361293035 * P * T _
-                            - 4.389564151157542E-07 * P ^ 2 * T - 3.482022739562686E-11 * P ^ 3 * T - 1.1033411910544726E-15 * P ^ 4 * T _
-                            - 1.3890047100119893E-20 * P ^ 5 * T + 0.023181363342808778 * T ^ 2 + 1.2213741643083914E-05 * P * T ^ 2 _
-                            + 1.8894532027852413E-09 * P ^ 2 * T ^ 2 + 9.665748482504296E-14 * P ^ 3 * T ^ 2 + 1.5403262335439335E-18 * P ^ 4 * T ^ 2 _
-                            - 9.954615197431934E-05 * T ^ 3 - 3.684596406684255E-08 * P * T ^ 3 - 3.591623038550009E-12 * P ^ 2 * T ^ 3 _
-                            - 8.941125306285868E-17 * P ^ 3 * T ^ 3 + 2.3615094056512665E-07 * T ^ 4 + 5.489709996538741E-11 * P * T ^ 4 _
-                            + 2.5454960716213694E-15 * P ^ 2 * T ^ 4 - 2.939251984806805E-10 * T ^ 5 - 3.2350651643828934E-14 * P * T ^ 5 _
-                            + 1.5017912252348604E-13 * T ^ 6)
+                Return CDec(109.23665685688533 + 0.11687098309744134 * P + 3.531193053125138E-05 * P ^ 2 _
+                            + 3.873192555439634E-09 * P ^ 3 + 1.607191034809053E-13 * P ^ 4 + 7.59617398369766E-18 * P ^ 5 _
+                            - 1.4911382385025008E-22 * P ^ 6 - 2.263739877424071 * T - 0.0018118504851615234 * P * T _
+                            - 4.067084564251937E-07 * P ^ 2 * T - 3.156913680250305E-11 * P ^ 3 * T - 1.0191769039205138E-15 * P ^ 4 * T _
+                            - 1.1852260121523538E-20 * P ^ 5 * T + 0.019121433242134698 * T ^ 2 + 1.1085168141602285E-05 * P * T ^ 2 _
+                            + 1.739157097281804E-09 * P ^ 2 * T ^ 2 + 8.768203223974864E-14 * P ^ 3 * T ^ 2 + 1.405141096975263E-18 * P ^ 4 * T ^ 2 _
+                            - 8.377328577668087E-05 * T ^ 3 - 3.342462310033259E-08 * P * T ^ 3 - 3.2893012659220975E-12 * P ^ 2 * T ^ 3 _
+                            - 8.102072673199717E-17 * P ^ 3 * T ^ 3 + 2.0160795940709248E-07 * T ^ 4 + 4.974145908253341E-11 * P * T ^ 4 _
+                            + 2.3216889998241537E-15 * P ^ 2 * T ^ 4 - 2.5354128893228456E-10 * T ^ 5 - 2.9268463961554577E-14 * P * T ^ 5 _
+                            + 1.3051806050631524E-13 * T ^ 6)
             End If
             Return Decimal.MaxValue
         End Function
 
         ''' <summary>
-        ''' Gas viscosity (µPa s). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the gas ranges.
+        ''' Gas viscosity (µPa s), P in kPa and T in K. Decimal.MaxValue when an input is invalid or P
+        ''' is outside the gas ranges.
         ''' </summary>
         Public Overrides Function ViscosityGas(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
@@ -395,73 +395,98 @@ Namespace BestFit
         End Function
 
         ''' <summary>
-        ''' Liquid thermal conductivity (W/(m K)). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the liquid range.
+        ''' Liquid thermal conductivity (W/(m K)), P in kPa and T in K. Decimal.MaxValue when an input
+        ''' is invalid or P is outside the liquid range.
         ''' </summary>
         Public Overrides Function ConductivityLiquid(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
             If P < LiquidValidityRange.LowerBounds Or P > LiquidValidityRange.UpperBounds Then Return Decimal.MaxValue
-            Return CDec(0.9986690002332149 + 4.4187535243289315E-05 * P + 2.307507275724319E-09 * P ^ 2 _
-                        + 1.2611408838231761E-13 * P ^ 3 + 9.138449492591116E-18 * P ^ 4 - 0.0014368631666895476 * T _
-                        - 5.250731063576135E-07 * P * T - 2.137678633797455E-11 * P ^ 2 * T - 7.631250909779541E-16 * P ^ 3 * T _
-                        - 9.101809678712537E-07 * T ^ 2 + 2.0874411754239465E-09 * P * T ^ 2 + 4.98263483688691E-14 * P ^ 2 * T ^ 2 _
-                        + 2.101181606715973E-09 * T ^ 3 - 2.780436419400615E-12 * P * T ^ 3 - 7.376928578867643E-12 * T ^ 4)
+            Return CDec(1.1639344408267265 + 1.8379946852747956E-05 * P - 4.717671305871396E-08 * P ^ 2 _
+                        - 3.3101163917680532E-12 * P ^ 3 + 3.357887773061793E-16 * P ^ 4 + 2.2994582797667537E-20 * P ^ 5 _
+                        + 6.935103704811218E-25 * P ^ 6 - 0.005940250384818577 * T - 7.808668215388686E-07 * P * T _
+                        + 5.449196226549336E-10 * P ^ 2 * T + 1.288979215488085E-14 * P ^ 3 * T - 3.499243332090451E-18 * P ^ 4 * T _
+                        - 1.1120096723531882E-22 * P ^ 5 * T + 4.9655887337971836E-05 * T ^ 2 + 1.0041372666202502E-08 * P * T ^ 2 _
+                        - 1.978263417622008E-12 * P ^ 2 * T ^ 2 + 4.865129758963202E-17 * P ^ 3 * T ^ 2 + 8.6204274532163E-21 * P ^ 4 * T ^ 2 _
+                        - 2.9724640493455874E-07 * T ^ 3 - 5.712518070692457E-11 * P * T ^ 3 + 1.8034216601637262E-15 * P ^ 2 * T ^ 3 _
+                        - 1.8978472967422578E-19 * P ^ 3 * T ^ 3 + 9.77853800476102E-10 * T ^ 4 + 1.512922408405136E-13 * P * T ^ 4 _
+                        + 1.6498392985274309E-18 * P ^ 2 * T ^ 4 - 1.7090813880532942E-12 * T ^ 5 - 1.5275554298782713E-16 * P * T ^ 5 _
+                        + 1.2204652411283154E-15 * T ^ 6)
         End Function
 
         ''' <summary>
-        ''' Liquid density (kg/m³). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the liquid range.
+        ''' Liquid density (kg/m³), P in kPa and T in K. Decimal.MaxValue when an input is invalid or
+        ''' P is outside the liquid range.
         ''' </summary>
         Public Overrides Function DensityLiquid(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
             If P < LiquidValidityRange.LowerBounds Or P > LiquidValidityRange.UpperBounds Then Return Decimal.MaxValue
-            Return CDec(750.9441876102173 + 0.026340207985969387 * P + 4.2879789744984726E-07 * P ^ 2 _
-                        + 3.730409475520392E-11 * P ^ 3 + 6.845560849409931E-15 * P ^ 4 - 0.2860957877146564 * T _
-                        - 0.0003169512813592982 * P * T - 6.7352632493220105E-09 * P ^ 2 * T - 3.9471132251639193E-13 * P ^ 3 * T _
-                        - 0.0006673059033894664 * T ^ 2 + 1.280475058112588E-06 * P * T ^ 2 + 2.1139396760121337E-11 * P ^ 2 * T ^ 2 _
-                        + 2.0852691000363994E-06 * T ^ 3 - 1.7389790597422851E-09 * P * T ^ 3 - 5.10564802749043E-09 * T ^ 4)
+            Return CDec(1155.942180813703 + 0.0017842353406480904 * P - 7.585646841603311E-05 * P ^ 2 _
+                        - 6.045833329512409E-09 * P ^ 3 + 3.810143078526986E-13 * P ^ 4 + 2.883940186413994E-17 * P ^ 5 _
+                        + 9.757787794285496E-22 * P ^ 6 - 6.827603136935744 * T - 0.0005862667610790674 * P * T _
+                        + 9.2249801482932E-07 * P ^ 2 * T + 3.4759237712559633E-11 * P ^ 3 * T - 4.191826484208081E-15 * P ^ 4 * T _
+                        - 1.445737272650123E-19 * P ^ 5 * T + 0.06558013358759915 * T ^ 2 + 9.796810637124085E-06 * P * T ^ 2 _
+                        - 3.736556942193185E-09 * P ^ 2 * T ^ 2 + 2.4030914362293355E-15 * P ^ 3 * T ^ 2 + 1.070157789090914E-17 * P ^ 4 * T ^ 2 _
+                        - 0.00039136885898354826 * T ^ 3 - 6.21998306414216E-08 * P * T ^ 3 + 5.110932365472324E-12 * P ^ 2 * T ^ 3 _
+                        - 1.8010521897928445E-16 * P ^ 3 * T ^ 3 + 1.2948683452566676E-06 * T ^ 4 + 1.750093652315699E-10 * P * T ^ 4 _
+                        - 2.6661262435952253E-16 * P ^ 2 * T ^ 4 - 2.273495185383517E-09 * T ^ 5 - 1.8361027746925163E-13 * P * T ^ 5 _
+                        + 1.6359240171620374E-12 * T ^ 6)
         End Function
 
         ''' <summary>
-        ''' Liquid enthalpy (kJ/kg). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the liquid range.
+        ''' Liquid enthalpy (kJ/kg), P in kPa and T in K. Decimal.MaxValue when an input is invalid or
+        ''' P is outside the liquid range.
         ''' </summary>
         Public Overrides Function EnthalpyLiquid(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
             If P < LiquidValidityRange.LowerBounds Or P > LiquidValidityRange.UpperBounds Then Return Decimal.MaxValue
-            Return CDec(-722.8289305413739 - 0.35628360327434755 * P - 2.0333511719181375E-05 * P ^ 2 _
-                        - 1.0846176386061578E-09 * P ^ 3 - 8.918440398744717E-14 * P ^ 4 + 2.762828812673447 * T _
-                        + 0.004323688622040481 * P * T + 1.970719407554292E-07 * P ^ 2 * T + 7.10691459841207E-12 * P ^ 3 * T _
-                        - 0.0012340647023283925 * T ^ 2 - 1.7467719087934848E-05 * P * T ^ 2 - 4.750411341542764E-10 * P ^ 2 * T ^ 2 _
-                        + 1.421007792666105E-05 * T ^ 3 + 2.3596052482273407E-08 * P * T ^ 3 - 5.39859991669046E-09 * T ^ 4)
+            Return CDec(-4048.0204929361803 + 0.5453910418685095 * P + 0.0014601887235224163 * P ^ 2 _
+                        + 1.5536320299640668E-07 * P ^ 3 - 2.1647024195734497E-12 * P ^ 4 - 3.969499419804081E-16 * P ^ 5 _
+                        - 1.608852674112083E-20 * P ^ 6 + 94.0295545056255 * T - 0.00290158073458482 * P * T _
+                        - 1.885613728575607E-05 * P ^ 2 * T - 1.2231864462871788E-09 * P ^ 3 * T + 3.9746440197592546E-14 * P ^ 4 * T _
+                        + 2.1391656654294397E-18 * P ^ 5 * T - 1.038298065881585 * T ^ 2 - 5.239157279443952E-05 * P * T ^ 2 _
+                        + 8.482930160299287E-08 * P ^ 2 * T ^ 2 + 2.451586076933101E-12 * P ^ 3 * T ^ 2 - 1.2496260179249034E-16 * P ^ 4 * T ^ 2 _
+                        + 0.0062561385185658245 * T ^ 3 + 5.566251372655342E-07 * P * T ^ 3 - 1.4858385093504145E-10 * P ^ 2 * T ^ 3 _
+                        - 1.6398472714373917E-16 * P ^ 3 * T ^ 3 - 2.098724230133592E-05 * T ^ 4 - 1.8889419751821374E-09 * P * T ^ 4 _
+                        + 6.988099124491634E-14 * P ^ 2 * T ^ 4 + 3.7337991741446625E-08 * T ^ 5 + 2.1887223746357042E-12 * P * T ^ 5 _
+                        - 2.7474544015849988E-11 * T ^ 6)
         End Function
 
         ''' <summary>
-        ''' Liquid viscosity (µPa s). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the liquid range.
+        ''' Liquid viscosity (µPa s), P in kPa and T in K. Decimal.MaxValue when an input is invalid
+        ''' or P is outside the liquid range.
         ''' </summary>
         Public Overrides Function ViscosityLiquid(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
             If P < LiquidValidityRange.LowerBounds Or P > LiquidValidityRange.UpperBounds Then Return Decimal.MaxValue
-            Return CDec(33668.538613288314 + 5.8205919902628604 * P + 0.0006170829271431646 * P ^ 2 _
-                        + 2.9445101194840414E-08 * P ^ 3 + 5.838781933963642E-13 * P ^ 4 - 480.14699754799835 * T _
-                        - 0.06879885606668375 * P * T - 4.8548366463581194E-06 * P ^ 2 * T - 1.1720206616330343E-10 * P ^ 3 * T _
-                        + 2.6298015669489305 * T ^ 2 + 0.00027035912121922413 * P * T ^ 2 + 9.541238789768157E-09 * P ^ 2 * T ^ 2 _
-                        - 0.006495368856351265 * T ^ 3 - 3.533155810797386E-07 * P * T ^ 3 + 6.074785663940637E-06 * T ^ 4)
+            Return CDec(183891.65667855623 + 42.91842258290792 * P + 0.007653460944446514 * P ^ 2 _
+                        + 1.0466801029594485E-06 * P ^ 3 + 9.042061433649912E-11 * P ^ 4 + 3.522260834250966E-15 * P ^ 5 _
+                        + 5.818221733828941E-20 * P ^ 6 - 4121.731349503919 * T - 0.9052310461393988 * P * T _
+                        - 0.0001358857127009329 * P ^ 2 * T - 1.3879428465824562E-08 * P ^ 3 * T - 7.605563411397904E-13 * P ^ 4 * T _
+                        - 1.4644805168518285E-17 * P ^ 5 * T + 39.25393917555742 * T ^ 2 + 0.0076201350115661795 * P * T ^ 2 _
+                        + 8.934289623444884E-07 * P ^ 2 * T ^ 2 + 6.03132009888098E-11 * P ^ 3 * T ^ 2 + 1.5884445042041831E-15 * P ^ 4 * T ^ 2 _
+                        - 0.20206737526392435 * T ^ 3 - 3.1991569029901173E-05 * P * T ^ 3 - 2.581871320368109E-09 * P ^ 2 * T ^ 3 _
+                        - 8.618351726845172E-14 * P ^ 3 * T ^ 3 + 0.0005908267958546615 * T ^ 4 + 6.69682914455948E-08 * P * T ^ 4 _
+                        + 2.7703998518128014E-12 * P ^ 2 * T ^ 4 - 9.280832591534156E-07 * T ^ 5 - 5.590689229584055E-11 * P * T ^ 5 _
+                        + 6.107957626090977E-10 * T ^ 6)
         End Function
 
         ''' <summary>
-        ''' Liquid entropy (kJ/(kg K)). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the liquid range.
+        ''' Liquid entropy (kJ/(kg K)), P in kPa and T in K. Decimal.MaxValue when an input is invalid
+        ''' or P is outside the liquid range.
         ''' </summary>
         Public Overrides Function EntropyLiquid(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
             If P < LiquidValidityRange.LowerBounds Or P > LiquidValidityRange.UpperBounds Then Return Decimal.MaxValue
-            Return CDec(-5.6401801255867685 - 0.0009812822621307652 * P - 6.12483398136037E-08 * P ^ 2 _
-                        - 3.3141994451276407E-12 * P ^ 3 - 2.4264507272257687E-16 * P ^ 4 + 0.03907905855621594 * T _
-                        + 1.185351352862881E-05 * P * T + 5.808760602486992E-10 * P ^ 2 * T + 2.0493983075997385E-14 * P ^ 3 * T _
-                        - 9.167567465236402E-05 * T ^ 2 - 4.793656354211807E-08 * P * T ^ 2 - 1.3743790957233893E-12 * P ^ 2 * T ^ 2 _
-                        + 1.6611253846568918E-07 * T ^ 3 + 6.471071191854777E-11 * P * T ^ 3 - 1.038755991358393E-10 * T ^ 4)
+            Return CDec(-14.640381627852477 + 0.0013059142181273819 * P + 3.811105178894289E-06 * P ^ 2 _
+                        + 4.0679091337982547E-10 * P ^ 3 - 5.833106667210527E-15 * P ^ 4 - 1.0581411430534298E-18 * P ^ 5 _
+                        - 4.2625608565743755E-23 * P ^ 6 + 0.2852351939345172 * T - 5.03614924005585E-06 * P * T _
+                        - 4.909738175169326E-08 * P ^ 2 * T - 3.1890321647470045E-12 * P ^ 3 * T + 1.0619650013455954E-16 * P ^ 4 * T _
+                        + 5.69102626238508E-21 * P ^ 5 * T - 0.0028798334117201584 * T ^ 2 - 1.596560365765336E-07 * P * T ^ 2 _
+                        + 2.1994633475025914E-10 * P ^ 2 * T ^ 2 + 6.308430954941661E-15 * P ^ 3 * T ^ 2 - 3.330355411024034E-19 * P ^ 4 * T ^ 2 _
+                        + 1.6898933007200267E-05 * T ^ 3 + 1.555663059990238E-09 * P * T ^ 3 - 3.817859024161092E-13 * P ^ 2 * T ^ 3 _
+                        - 2.0614900858708182E-19 * P ^ 3 * T ^ 3 - 5.62001790767617E-08 * T ^ 4 - 5.160104251168887E-12 * P * T ^ 4 _
+                        + 1.7415050009832418E-16 * P ^ 2 * T ^ 4 + 9.957797992309781E-11 * T ^ 5 + 5.9167538592911066E-15 * P * T ^ 5 _
+                        - 7.310200168124976E-14 * T ^ 6)
         End Function
 
 #End Region

@@ -5,8 +5,8 @@ Namespace BestFit
         Inherits ARefrigerantBestFit
 
         ''' <summary>
-        ''' Gas density (kg/m³). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the gas ranges.
+        ''' Gas density (kg/m³), P in kPa and T in K. Decimal.MaxValue when an input is invalid or P
+        ''' is outside the gas ranges.
         ''' </summary>
         Public Overrides Function DensityGas(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
@@ -42,8 +42,8 @@ Namespace BestFit
         End Function
 
         ''' <summary>
-        ''' Gas enthalpy (kJ/kg). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the gas ranges.
+        ''' Gas enthalpy (kJ/kg), P in kPa and T in K. Decimal.MaxValue when an input is invalid or P
+        ''' is outside the gas ranges.
         ''' </summary>
         Public Overrides Function EnthalpyGas(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
@@ -79,8 +79,8 @@ Namespace BestFit
         End Function
 
         ''' <summary>
-        ''' Gas viscosity (µPa s). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the gas ranges.
+        ''' Gas viscosity (µPa s), P in kPa and T in K. Decimal.MaxValue when an input is invalid or P
+        ''' is outside the gas ranges.
         ''' </summary>
         Public Overrides Function ViscosityGas(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
@@ -116,35 +116,35 @@ Namespace BestFit
         End Function
 
         ''' <summary>
-        ''' Ratio of specific heats Cp/Cv of the gas. P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the gas ranges.
+        ''' Ratio of specific heats Cp/Cv of the gas, P in kPa and T in K. Decimal.MaxValue when an
+        ''' input is invalid or P is outside the gas ranges.
         ''' </summary>
         Public Overrides Function KFactorGas(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
             If P >= GasValidityRange1.LowerBounds And P <= GasValidityRange1.UpperBounds Then
                 P = Util.kPaToPsi(P)
-                Return CDec(866.2135357220789 + 3.3091300810642625 * P + 0.004305831691053035 * P ^ 2 _
-                            + 2.6802788044250773E-06 * P ^ 3 + 9.345139590786357E-10 * P ^ 4 + 1.909815871364077E-13 * P ^ 5 _
-                            + 1.7670051405672883E-17 * P ^ 6 - 19.19684478449497 * T - 0.059084107870425874 * P * T _
-                            - 6.03375660537151E-05 * P ^ 2 * T - 2.8203632604604158E-08 * P ^ 3 * T - 6.7025372228183275E-12 * P ^ 4 * T _
-                            - 7.023613107140836E-16 * P ^ 5 * T + 0.17576753966356723 * T ^ 2 + 0.00041910317667645324 * P * T ^ 2 _
-                            + 3.1599171792998754E-07 * P ^ 2 * T ^ 2 + 9.892276919564837E-11 * P ^ 3 * T ^ 2 + 1.2023605733721729E-14 * P ^ 4 * T ^ 2 _
-                            - 0.0008500084178273339 * T ^ 3 - 1.4764726510836131E-06 * P * T ^ 3 - 7.331350955288082E-10 * P ^ 2 * T ^ 3 _
-                            - 1.156260112160447E-13 * P ^ 3 * T ^ 3 + 2.290708896195036E-06 * T ^ 4 + 2.58424453896591E-09 * P * T ^ 4 _
-                            + 6.359455870033125E-13 * P ^ 2 * T ^ 4 - 3.263247455952613E-09 * T ^ 5 - 1.7985185916033578E-12 * P * T ^ 5 _
-                            + 1.9207034556043737E-12 * T ^ 6)
+                Return CDec(656.9051528409315 + 2.5684244001896723 * P + 0.0033329943502296406 * P ^ 2 _
+                            + 2.016217358497188E-06 * P ^ 3 + 6.683855134287301E-10 * P ^ 4 + 1.2651926120567108E-13 * P ^ 5 _
+                            + 8.539482652928589E-18 * P ^ 6 - 14.512024065322159 * T - 0.04553477929088249 * P * T _
+                            - 4.619982313641451E-05 * P ^ 2 * T - 2.0920317532663442E-08 * P ^ 3 * T - 4.7054360146919825E-12 * P ^ 4 * T _
+                            - 4.399314268177859E-16 * P ^ 5 * T + 0.132481224419333 * T ^ 2 + 0.00032071413111817143 * P * T ^ 2 _
+                            + 2.3935177074038477E-07 * P ^ 2 * T ^ 2 + 7.233633125458996E-11 * P ^ 3 * T ^ 2 + 8.242207957916154E-15 * P ^ 4 * T ^ 2 _
+                            - 0.0006386179909019423 * T ^ 3 - 1.121804052406116E-06 * P * T ^ 3 - 5.493474555159159E-10 * P ^ 2 * T ^ 3 _
+                            - 8.32753685937173E-14 * P ^ 3 * T ^ 3 + 1.715060179106634E-06 * T ^ 4 + 1.94929317375276E-09 * P * T ^ 4 _
+                            + 4.713250691272417E-13 * P ^ 2 * T ^ 4 - 2.4341648885664367E-09 * T ^ 5 - 1.346664356825905E-12 * P * T ^ 5 _
+                            + 1.4271154566079292E-12 * T ^ 6)
             ElseIf P >= GasValidityRange2.LowerBounds And P <= GasValidityRange3.UpperBounds Then
                 P = Util.kPaToPsi(P)
-                Return CDec(5765967.871253598 - 39983.865498155064 * P + 117.8038241089271 * P ^ 2 _
-                            - 0.18588555415823926 * P ^ 3 + 0.0001673601882375272 * P ^ 4 - 8.151778693313988E-08 * P ^ 5 _
-                            + 1.7034598479764396E-11 * P ^ 6 + 8772.772810195436 * T - 62.97933717146155 * P * T _
-                            + 0.15606275347846224 * P ^ 2 * T - 0.00021101012608067298 * P ^ 3 * T + 1.4276012257556374E-07 * P ^ 4 * T _
-                            - 4.267934644408992E-11 * P ^ 5 * T + 21.022928810288818 * T ^ 2 - 0.058425356017446584 * P * T ^ 2 _
-                            + 0.00017683616012040433 * P ^ 2 * T ^ 2 - 1.6103946061510634E-07 * P ^ 3 * T ^ 2 + 8.072978125903775E-11 * P ^ 4 * T ^ 2 _
-                            - 0.02576242028869261 * T ^ 3 - 0.0001417407994811973 * P * T ^ 3 + 9.265198845793317E-08 * P ^ 2 * T ^ 3 _
-                            - 1.2966871054145865E-10 * P ^ 3 * T ^ 3 + 0.0001404770343759923 * T ^ 4 + 7.199742156805133E-08 * P * T ^ 4 _
-                            + 1.8367670394365883E-10 * P ^ 2 * T ^ 4 - 1.8510414421080583E-07 * T ^ 5 - 2.223573190383208E-10 * P * T ^ 5 _
-                            + 1.738905905596559E-10 * T ^ 6)
+                Return CDec(7964.041789692605 + 16.770327723791514 * P + 0.08434815891808027 * P ^ 2 _
+                            - 8.546965831503686E-05 * P ^ 3 + 9.583532029525355E-08 * P ^ 4 - 3.7098757598843815E-11 * P ^ 5 _
+                            + 9.886603762683847E-15 * P ^ 6 - 171.0890692725073 * T - 0.6426149730033882 * P * T _
+                            - 0.00025120894434115535 * P ^ 2 * T - 2.8653634280283126E-07 * P ^ 3 * T - 4.0619366981888416E-11 * P ^ 4 * T _
+                            - 5.079074941319329E-14 * P ^ 5 * T + 1.9475493348645792 * T ^ 2 + 0.004012726793286403 * P * T ^ 2 _
+                            + 2.082914946827325E-06 * P ^ 2 * T ^ 2 + 9.648881413914065E-10 * P ^ 3 * T ^ 2 + 3.6766719390258865E-13 * P ^ 4 * T ^ 2 _
+                            - 0.010220852237006946 * T ^ 3 - 1.4021415026402907E-05 * P * T ^ 3 - 6.094726830219626E-09 * P ^ 2 * T ^ 3 _
+                            - 2.055520711517921E-12 * P ^ 3 * T ^ 3 + 2.8937574562039748E-05 * T ^ 4 + 2.6004945378629805E-08 * P * T ^ 4 _
+                            + 7.81544478282639E-12 * P ^ 2 * T ^ 4 - 4.3307854463466895E-08 * T ^ 5 - 2.134178747646822E-11 * P * T ^ 5 _
+                            + 2.7665789114326686E-11 * T ^ 6)
             ElseIf P >= SuperCriticalRange.LowerBounds And P <= SuperCriticalRange.UpperBounds Then
                 P = Util.kPaToPsi(P)
                 Return CDec(14966.39188082448 - 13.273165592612886 * P + 0.010789829645507064 * P ^ 2 _
@@ -162,23 +162,23 @@ Namespace BestFit
         End Function
 
         ''' <summary>
-        ''' Liquid density (kg/m³). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the liquid ranges.
+        ''' Liquid density (kg/m³), P in kPa and T in K. Decimal.MaxValue when an input is invalid or
+        ''' P is outside the liquid ranges.
         ''' </summary>
         Public Overrides Function DensityLiquid(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
             If P >= LiquidValidityRange.LowerBounds And P <= LiquidValidityRange.UpperBounds Then
                 P = Util.kPaToPsi(P)
-                Return CDec(-15385.98276567635 - 0.6694807522658586 * P - 0.00019830148898959885 * P ^ 2 _
-                            + 1.192852550663806E-07 * P ^ 3 - 1.9876759117623296E-11 * P ^ 4 - 1.285205217236261E-14 * P ^ 5 _
-                            + 9.963083507733197E-18 * P ^ 6 + 429.6318983188664 * T + 0.014720965504633535 * P * T _
-                            + 2.934124309913534E-06 * P ^ 2 * T - 1.4495234987646418E-09 * P ^ 3 * T + 2.4918337230963927E-13 * P ^ 4 * T _
-                            - 1.6427743966451143E-17 * P ^ 5 * T - 4.671392010828748 * T ^ 2 - 0.00012870780972406703 * P * T ^ 2 _
-                            - 1.59576298790245E-08 * P ^ 2 * T ^ 2 + 5.656926585364803E-12 * P ^ 3 * T ^ 2 - 4.971345160007309E-16 * P ^ 4 * T ^ 2 _
-                            + 0.0270882459770101 * T ^ 3 + 5.594921846288982E-07 * P * T ^ 3 + 3.778387948304557E-11 * P ^ 2 * T ^ 3 _
-                            - 7.311143612774578E-15 * P ^ 3 * T ^ 3 - 8.85199937419731E-05 * T ^ 4 - 1.2096299550171584E-09 * P * T ^ 4 _
-                            - 3.26648397479485E-14 * P ^ 2 * T ^ 4 + 1.5460787189628356E-07 * T ^ 5 + 1.0408666387128175E-12 * P * T ^ 5 _
-                            - 1.1290039750931985E-10 * T ^ 6)
+                Return CDec(-36570.68750832637 - 1.553522947059662 * P - 0.00044857598010438035 * P ^ 2 _
+                            + 2.804751124849472E-07 * P ^ 3 - 4.992597136843534E-11 * P ^ 4 - 2.913813764406524E-14 * P ^ 5 _
+                            + 2.4061392913795908E-17 * P ^ 6 + 994.752841273724 * T + 0.034108457645683855 * P * T _
+                            + 6.590347458803131E-06 * P ^ 2 * T - 3.3898063572332374E-09 * P ^ 3 * T + 6.064788213991255E-13 * P ^ 4 * T _
+                            - 4.8381455719067127E-17 * P ^ 5 * T - 10.82385105824146 * T ^ 2 - 0.0002977527445517898 * P * T ^ 2 _
+                            - 3.554196057309218E-08 * P ^ 2 * T ^ 2 + 1.3158524044873922E-11 * P ^ 3 * T ^ 2 - 1.1817215479592067E-15 * P ^ 4 * T ^ 2 _
+                            + 0.06274610972851662 * T ^ 3 + 1.29226728618434E-06 * P * T ^ 3 + 8.329870277557011E-11 * P ^ 2 * T ^ 3 _
+                            - 1.6946969961423527E-14 * P ^ 3 * T ^ 3 - 0.00020499438246985907 * T ^ 4 - 2.789353708993295E-09 * P * T ^ 4 _
+                            - 7.104909558365568E-14 * P ^ 2 * T ^ 4 + 3.579674098442421E-07 * T ^ 5 + 2.396205762348849E-12 * P * T ^ 5 _
+                            - 2.6137351675358427E-10 * T ^ 6)
             ElseIf P >= SuperCriticalRange.LowerBounds And P <= SuperCriticalRange.UpperBounds Then
                 P = Util.kPaToPsi(P)
                 Return CDec(InterpolationHelper.InterpolateR744SuperCricital(CDbl(P), CDbl(T), 5))
@@ -187,8 +187,8 @@ Namespace BestFit
         End Function
 
         ''' <summary>
-        ''' Liquid enthalpy (kJ/kg). P in kPa, T in K; Decimal.MaxValue when an input is invalid or P is
-        ''' outside the liquid ranges.
+        ''' Liquid enthalpy (kJ/kg), P in kPa and T in K. Decimal.MaxValue when an input is invalid or
+        ''' P is outside the liquid ranges.
         ''' </summary>
         Public Overrides Function EnthalpyLiquid(ByVal P As Decimal, ByVal T As Decimal) As Decimal
             If Not Util.IsValidNumber(P) Or Not Util.IsValidNumber(T) Then Return Decimal.MaxValue
