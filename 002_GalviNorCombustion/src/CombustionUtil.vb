@@ -271,14 +271,14 @@ Public Module CombustionUtil
                     If Not IsValidNumber(nitrogen) Then Return NaN
 
                     If Not excessAir.Equals(-100D) Then
-                        ' For example, nitrogen 7.83 and excess air 20 give 2.682 * 7.83 * 20
+                        ' For example, nitrogen 78.3 and excess air 20 give 0.2682 * 78.3 * 20
                         ' / 120 = 3.50001.
-                        o2Dry = 2.682D * nitrogen * excessAir / (100 + excessAir)
+                        o2Dry = 0.2682D * nitrogen * excessAir / (100 + excessAir)
                     Else
                         ' An excess air of exactly -100 would make the denominator zero, so
                         ' 100.1 is used instead. ExcessAirToO2Wet uses 100.01, so the two
                         ' paths give different results at -100.
-                        o2Dry = 2.682D * nitrogen * excessAir / (100.1D + excessAir)
+                        o2Dry = 0.2682D * nitrogen * excessAir / (100.1D + excessAir)
                     End If
 
                     Return o2Dry
@@ -292,10 +292,10 @@ Public Module CombustionUtil
 
                     ' Nitrogen is not validated here. If the denominator is zero or a marker,
                     ' the result is 0 rather than NaN.
-                    If IsValidDenominator(2.682D * nitrogen - o2Dry) Then
+                    If IsValidDenominator(0.2682D * nitrogen - o2Dry) Then
                         ' This is the inverse of ExcessAirToO2Dry: 100 * 3.50001 / (21.00006 -
                         ' 3.50001) = 20.
-                        excessAir = 100 * o2Dry / (2.682D * nitrogen - o2Dry)
+                        excessAir = 100 * o2Dry / (0.2682D * nitrogen - o2Dry)
                     Else
                         excessAir = 0
                     End If
@@ -342,9 +342,9 @@ Public Module CombustionUtil
                     If Not IsValidNumber(nitrogen) Then Return NaN
 
                     If IsValidDenominator(100 + excessAir) Then
-                        o2Dry = 2.682D * nitrogen * excessAir / (100 + excessAir)
+                        o2Dry = 0.2682D * nitrogen * excessAir / (100 + excessAir)
                     Else
-                        o2Dry = 2.682D * nitrogen * excessAir / (100.01D + excessAir)
+                        o2Dry = 0.2682D * nitrogen * excessAir / (100.01D + excessAir)
                     End If
 
                     ' The dry value from the lines above is made wet with the same formula as
@@ -372,10 +372,10 @@ Public Module CombustionUtil
 
                     ' Unlike O2DryToExcessAir, a zero denominator here is nudged by 1E-4, so a
                     ' value is still computed instead of returning 0.
-                    If IsValidDenominator(2.682D * nitrogen - o2Dry) Then
-                        excessAir = 100 * o2Dry / (2.682D * nitrogen - o2Dry)
+                    If IsValidDenominator(0.2682D * nitrogen - o2Dry) Then
+                        excessAir = 100 * o2Dry / (0.2682D * nitrogen - o2Dry)
                     Else
-                        excessAir = 100 * o2Dry / (2.682D * nitrogen - o2Dry + 0.0001D)
+                        excessAir = 100 * o2Dry / (0.2682D * nitrogen - o2Dry + 0.0001D)
                     End If
 
                     Return excessAir

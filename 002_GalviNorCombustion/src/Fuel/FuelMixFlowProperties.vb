@@ -35,7 +35,7 @@ Namespace Fuel
     ''' </summary>
     Public ReadOnly Property FlowKps() As Decimal
       Get
-        Return Flow.Value(AbstractVolumeFlow.Unit.KiloPerSecond)
+        Return Flow.Value(DirectCast(AbstractVolumeFlow.Unit.KiloPerSecond, AbstractVolumeFlow.Unit))
       End Get
     End Property
 
