@@ -18,8 +18,8 @@ Imports GalviNor.Units.UnitUtil
 
 Partial Public Class frmDiagramViewerRef
     Inherits System.Windows.Forms.Form
-    Implements View.IForm
-    Implements View.IMultiLangualForm
+    Implements BaseFramework.View.IForm
+    Implements BaseFramework.View.IMultiLangualForm
 
 #Region "IForm"
     ''' <summary>
@@ -27,7 +27,7 @@ Partial Public Class frmDiagramViewerRef
     ''' proposed values when showBase is False, then the diagram image and its labels, then labels,
     ''' help and colours.
     ''' </summary>
-    Public Sub RefreshForm() Implements View.IForm.RefreshForm, BaseFramework.View.IForm.RefreshForm
+    Public Sub RefreshForm() Implements BaseFramework.View.IForm.RefreshForm
         ' A refresh during a rename is skipped entirely, so no values, diagram or labels are
         ' updated.
         If mboolIsRenaming Then

@@ -15,12 +15,14 @@ Namespace BaseFramework.Controller
     ''' GetInterControllerTunnel(From, To).
     ''' </summary>
     Public Interface IInterControllerTunnel
+        Inherits ITunnel
     End Interface
 
     ''' <summary>
     ''' What a module's results builder may ask of its controller.
     ''' </summary>
     Public Interface IUtilityResultsBuilderToControllerTunnel
+        Inherits IResultsBuilderToControllerTunnel
     End Interface
 
     ''' <summary>
@@ -157,6 +159,23 @@ Namespace BaseFramework.Controller
         Sub Rename(ByVal OldName As String, ByVal NewName As String, ByVal IsProposed As Boolean)
         Sub ShowHeatRecoveryEquipment(ByVal EquipmentName As String)
         Sub UpdateStream(ByVal NewName As String, ByVal Stream As HeatExchange.Stream.ProcessStream, ByVal IsProposed As Boolean)
+    End Interface
+
+End Namespace
+
+Namespace BaseFramework.Controller
+
+    ''' <summary>
+    ''' A way from a model, view or builder to its controller.
+    ''' </summary>
+    Public Interface ITunnel
+    End Interface
+
+    ''' <summary>
+    ''' What a results builder may ask of its controller.
+    ''' </summary>
+    Public Interface IResultsBuilderToControllerTunnel
+        Inherits ITunnel
     End Interface
 
 End Namespace

@@ -48,7 +48,6 @@ Namespace HeatExchange.HeatRecovery
         Private Disposed As Boolean = False
         Private WithEvents mobjModelBase As HeatRecoveryModel
         Private WithEvents mobjModelProposed As HeatRecoveryModel
-        Private mobjDockingManager As DockingManager
         Private marrExpandedTreeNodes As ArrayList
         Private mobjHeatRecoveryTreeNode As TreeNode
         Private mobjRoom As Object

@@ -6,7 +6,7 @@ Imports GalviNor.Integration.Framework.HeatExchange.Stream.BoilerStreams
 Imports GalviNor.Integration.Framework.HeatExchange.Stream.Exchanger
 Imports GalviNor.Integration.Framework.HeatExchange.Stream.FurnaceStreams
 Imports GalviNor.Integration.Framework.HeatExchange.Stream
-Imports GalviNor.Integration.Framework.Boiler_Room
+Imports GalviNor.Integration.Framework.Boiler_Room.Boiler_Room_Model
 Imports System.Text
 Imports GalviNor.Integration.Framework.ThermalEquipment.Direct_Furnace
 Imports GalviNor.Integration.Framework.Boiler_Room

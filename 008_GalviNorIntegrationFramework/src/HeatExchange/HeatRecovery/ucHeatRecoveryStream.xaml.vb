@@ -76,7 +76,7 @@ Partial Public Class ucHeatRecoveryStream
         PopulateTabsControl()
     End Sub
 
-    Private Sub IRenderControl_ChangeRender(ByVal theme As ColorThemeType) Implements IRenderControl.ChangeRender
+    Private Sub IRenderControl_ChangeRender(ByVal theme As ColorThemeType)
 
     End Sub
 

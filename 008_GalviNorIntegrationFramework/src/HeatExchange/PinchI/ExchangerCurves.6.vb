@@ -28,8 +28,6 @@ Partial Public Class ExchangerCurves
 
     Private Const NEW_LINE As String = vbCrLf
 
-    Public Property Streams As Stream.ProcessStreams
-
     ''' <summary>
     ''' Marks pinch points whose Courbe2Y equals a shifted end temperature of the first two streams.
     ''' Streams must hold at least two entries and arrPinchPoints at least four, since indices 0 to

@@ -16,7 +16,7 @@ Imports System.Deployment.Internal.CodeSigning
 Namespace HeatExchange.PinchI
 Partial Public Class ExchangerGrid
     Inherits System.Windows.Forms.UserControl
-    Implements IRenderControl
+    Implements GalviNor.Util.Form.IRenderControl
 
 #Region " Constants "
 

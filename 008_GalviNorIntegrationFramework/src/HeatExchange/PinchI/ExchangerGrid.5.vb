@@ -442,14 +442,14 @@ Partial Public Class ExchangerGrid
         End Select
     End Sub
 
-    Public Sub Sort(ColumnIndex As Integer, SortOrder As System.Windows.Forms.SortOrder) Implements GalviNor.Util.Form.IRenderControl.Sort
+    Public Sub Sort(ColumnIndex As Integer, SortOrder As System.Windows.Forms.SortOrder)
         HxGrid.Sort(ColumnIndex, SortOrder)
     End Sub
 
     ''' <summary>
     ''' Clearing reinitializes the whole grid rather than just emptying its rows.
     ''' </summary>
-    Public Sub ClearList() Implements GalviNor.Util.Form.IRenderControl.ClearList
+    Public Sub ClearList()
         InitializeGrid()
     End Sub
 

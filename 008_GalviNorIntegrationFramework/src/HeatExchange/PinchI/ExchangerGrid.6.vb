@@ -19,7 +19,7 @@ Namespace HeatExchange.PinchI
 		''' </summary>
 		''' <param name="ErrorStack"></param>
 		''' <remarks></remarks>
-		Public Sub UpdateInvalidTextbox(ByVal ErrorStack As Stack(Of Integration.Framework.BaseFramework.ValidationItem)) Implements Util.Form.IRenderControl.UpdateInvalidTextbox
+		Public Sub UpdateInvalidTextbox(ByVal ErrorStack As Stack(Of Integration.Framework.BaseFramework.ValidationItem))
 			' Only the two data modes have the name and unit columns that are coloured here.
 			If menumExchangerGridMode <> enumExchangerGridMode.Data_WithDTMin And menumExchangerGridMode <> enumExchangerGridMode.Data_WithoutDTMin Then Exit Sub
 			If HxGrid.TableModel Is Nothing Then Exit Sub
@@ -116,7 +116,7 @@ Namespace HeatExchange.PinchI
 		''' </summary>
 		''' <param name="ErrorStack"></param>
 		''' <remarks></remarks>
-		Public Sub UpdateInvalidDeltaT(ByVal ErrorStack As Stack(Of Integration.Framework.BaseFramework.ValidationItem)) Implements Util.Form.IRenderControl.UpdateInvalidDeltaT
+		Public Sub UpdateInvalidDeltaT(ByVal ErrorStack As Stack(Of Integration.Framework.BaseFramework.ValidationItem))
 			Dim StackCopy As New Stack(Of Integration.Framework.BaseFramework.ValidationItem)
 			Dim It As New Integration.Framework.BaseFramework.ValidationItem
 			' The box is reset first, so it turns red only when the current stack still holds the

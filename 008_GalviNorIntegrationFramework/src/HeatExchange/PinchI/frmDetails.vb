@@ -155,7 +155,7 @@ Public Class frmDetails
     ''' Only the window background and the close button follow the theme. The panels keep the hot
     ''' and cold curve colours.
     ''' </summary>
-    Private Sub ChangeRender(ByVal ColorTheme As ColorThemeType) Implements IRenderControl.ChangeRender
+    Private Sub ChangeRender(ByVal ColorTheme As ColorThemeType)
         Me.BackColor = Util.Form.ColorTheme.WindowColor(ColorTheme)
         Util.Form.ColorTheme.ApplyThemeTo(cmdClose, ColorTheme)
     End Sub

@@ -133,7 +133,7 @@ Public Class frmModuleGlobal
         RefreshControlStatus()
     End Sub
 
-    Private Sub AddEventHandlers() Implements View.IForm.AddEventHandlers
+    Private Sub AddEventHandlers() Implements BaseFramework.View.IForm.AddEventHandlers
         AddHandler UcEquipmentBar1.ShowPdfReport, AddressOf ShowPdfReport
         AddHandler UcEquipmentBar1.Print, AddressOf PrintReport
 
@@ -202,7 +202,7 @@ Public Class frmModuleGlobal
         End If
     End Sub
 
-    Private Sub RemoveEventHandlers() Implements View.IForm.RemoveEventHandlers
+    Private Sub RemoveEventHandlers() Implements BaseFramework.View.IForm.RemoveEventHandlers
         'Event raised when the main controller registers a change
         If mobjController.MainController IsNot Nothing Then
 

@@ -16,7 +16,7 @@ Namespace HeatExchange.Stream.Exchanger
     <Serializable>
     Public Class Exchangers
         Inherits SerializableLinkedList(Of AHRExchanger)
-        Implements IStreamElement, INotifyCollectionChanged
+        Implements IStreamElement, INotifyCollectionChanged, INotifyPropertyChanged
 
 #Region "Events"
         Public Event CollectionChanged As NotifyCollectionChangedEventHandler Implements System.Collections.Specialized.INotifyCollectionChanged.CollectionChanged
@@ -192,7 +192,7 @@ Namespace HeatExchange.Stream.Exchanger
             Return False
         End Function
 
-        Protected Sub NotifyPropertyChanged(ByVal info As [String]) Implements IPropertyChanged.NotifyPropertyChanged
+        Protected Sub NotifyPropertyChanged(ByVal info As [String])
             RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(info))
         End Sub
 
@@ -287,7 +287,7 @@ Namespace HeatExchange.Stream.Exchanger
         ''' Re-raises an exchanger's change under the same property name, with this list as the
         ''' sender.
         ''' </summary>
-        Protected Sub OnPropertyChanged(ByVal sender As Object, ByVal e As PropertyChangedEventArgs) Implements IPropertyChanged.OnPropertyChanged
+        Protected Sub OnPropertyChanged(ByVal sender As Object, ByVal e As PropertyChangedEventArgs)
             Call NotifyPropertyChanged(e.PropertyName)
         End Sub
 #End Region
