@@ -35,7 +35,7 @@ Namespace HeatExchange.Stream
 
 #Region " Interface Properties "
 
-        Public Property CanBeDisplayed As Boolean Implements IStreamElement.CanBeDisplayed
+        Public Property CanBeDisplayed As Boolean
             Get
                 Return _CanBeDisplayed
             End Get
@@ -48,9 +48,9 @@ Namespace HeatExchange.Stream
         ''' Defines whether or not an heat exchange equipement is allowed to change the phase state of the stream
         ''' </summary>
         ''' <remarks>A heat exchange equipement changes the state of a hot HeatingCoolingMode stream to warm but will not change the sate</remarks>
-        Public Property CanChangeState As Boolean Implements IStreamElement.CanChangeState
+        Public Property CanChangeState As Boolean
 
-        Public Property FinalTemperature As Temperature Implements IStreamElement.FinalTemperature
+        Public Property FinalTemperature As Temperature
             Get
                 Return _FinalTemperature
             End Get
@@ -69,7 +69,7 @@ Namespace HeatExchange.Stream
             End Set
         End Property : Private _FinalTemperature As Temperature
 
-        Public Property FlowRate As MassFlow Implements IStreamElement.FlowRate
+        Public Property FlowRate As MassFlow
             Get
                 Return _FlowRate
             End Get
@@ -80,7 +80,7 @@ Namespace HeatExchange.Stream
             End Set
         End Property : Private _FlowRate As MassFlow
 
-        Public Overridable Property InitialTemperature As Temperature Implements IStreamElement.InitialTemperature
+        Public Overridable Property InitialTemperature As Temperature
             Get
                 Return _InitialTemperature
             End Get
@@ -97,7 +97,7 @@ Namespace HeatExchange.Stream
             End Set
         End Property : Protected _InitialTemperature As Temperature
 
-        Public Overridable Property Substance As ASubstance Implements IStreamElement.Substance
+        Public Overridable Property Substance As ASubstance
             Get
                 Return _Substance
             End Get

@@ -1,3 +1,4 @@
+Imports GalviNor.Units
 Imports System.ComponentModel
 Imports System.Xml.Serialization
 Imports GalviNor.Integration.Framework.BaseFramework

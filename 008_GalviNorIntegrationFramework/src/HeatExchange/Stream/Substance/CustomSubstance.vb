@@ -1,4 +1,5 @@
 Option Strict On
+Imports GalviNor.Units
 Imports System.Xml.Serialization
 Imports GalviNor.Integration.Framework.HeatExchange.Stream.Substance.SubstancesInventory
 
