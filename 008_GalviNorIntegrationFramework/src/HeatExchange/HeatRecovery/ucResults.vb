@@ -24,6 +24,7 @@ Namespace HeatExchange.HeatRecovery
         ''' Called on load and on every model or unit change, so it must be safe to repeat.
         ''' </summary>
         Public MustOverride Sub RefreshForm() Implements BaseFramework.View.IForm.RefreshForm
+        Protected MustOverride Sub UpdateFormLabels() Implements BaseFramework.View.IMultiLangualForm.UpdateFormLabels
 
 #Region " Constructor "
 
