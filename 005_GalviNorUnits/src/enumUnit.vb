@@ -9,6 +9,9 @@ Public Enum enumUnit
     [Percentage] = 3
     t_per_h = 4
     kg_per_min = 5
+    ' The system of a flow: SI reads it in kg/s, US in cfm.
+    SI = kg_per_s
+    US = CFM
 
     'Pressure Unit
     psig = 25
