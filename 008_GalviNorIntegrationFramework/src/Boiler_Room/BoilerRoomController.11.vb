@@ -213,7 +213,7 @@ Partial Public Class BoilerRoomController
                 _FuelFlow /= 3600D
             End If
 
-            If Not IsValidNumber(_FuelFlow) Then Return -1
+            If Not UtilModule.IsValidNumber(_FuelFlow) Then Return -1
             ' Combustion result: kg/h × operating hours = kg per year.
             Return _FuelFlow * Boiler.OperatingHours
 

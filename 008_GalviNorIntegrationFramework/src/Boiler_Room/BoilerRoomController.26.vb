@@ -92,7 +92,7 @@ Namespace Boiler_Room
                     If RoomBoiler.IsValid = False Then Return -1
                     ' If IsValidNumber rejects the running sum, it restarts from zero. The earlier
                     ' boilers' share is then dropped rather than carried into the total.
-                    If IsValidNumber(roomCost) = False Then roomCost = 0
+                    If UtilModule.IsValidNumber(roomCost) = False Then roomCost = 0
                     roomCost += CalculateBoilerAnnualFuelCost(RoomBoiler, IsProposed)
                 Next
                 Return roomCost
@@ -117,8 +117,8 @@ Namespace Boiler_Room
             ' Each room total is computed twice, once for its own cell and once for the
             ' difference. The difference is taken from the raw numbers, not from the formatted
             ' strings.
-            FuelAnnualCost.Base = FormatNumber(Me.RoomFuelCostPerYear(False), Format, Nothing)
-            FuelAnnualCost.Proposed = FormatNumber(Me.RoomFuelCostPerYear(True), Format, Nothing)
+            FuelAnnualCost.Base = UtilModule.FormatNumber(Me.RoomFuelCostPerYear(False), Format, Nothing)
+            FuelAnnualCost.Proposed = UtilModule.FormatNumber(Me.RoomFuelCostPerYear(True), Format, Nothing)
             FuelAnnualCost.Difference = FormatDifferenceResults(Me.RoomFuelCostPerYear(False), Me.RoomFuelCostPerYear(True), Format)
 
             For Each BaseBoiler In mobjBoilerRoomProject.BaseBoilerroom.Boilers
@@ -128,16 +128,16 @@ Namespace Boiler_Room
                 FuelCost.TopicLinked = True
                 FuelCost.Unit = LanguageResources.ResourcesUtil.GetString(STR_COST_PER_YR)
 
-                FuelCost.Base = FormatNumber(Me.CalculateBoilerAnnualFuelCost(BaseBoiler, False), Format, Nothing)
+                FuelCost.Base = UtilModule.FormatNumber(Me.CalculateBoilerAnnualFuelCost(BaseBoiler, False), Format, Nothing)
                 Boiler = mobjBoilerRoomProject.ProposedBoilerroom.Boilers.Find(BaseBoiler.Name)
                 If (Boiler Is Nothing) Then
                     ' The not-available marker is formatted with precision 1 rather than Format.
                     ' Both the proposed value and the difference are marked, because no difference
                     ' exists without a matching boiler.
-                    FuelCost.Proposed = FormatNumber(-1, 1, Nothing)
-                    FuelCost.Difference = FormatNumber(-1, 1, Nothing)
+                    FuelCost.Proposed = UtilModule.FormatNumber(-1, 1, Nothing)
+                    FuelCost.Difference = UtilModule.FormatNumber(-1, 1, Nothing)
                 Else
-                    FuelCost.Proposed = FormatNumber(Me.CalculateBoilerAnnualFuelCost(Boiler, True), Format, Nothing)
+                    FuelCost.Proposed = UtilModule.FormatNumber(Me.CalculateBoilerAnnualFuelCost(Boiler, True), Format, Nothing)
                     FuelCost.Difference = FormatDifferenceResults(Me.CalculateBoilerAnnualFuelCost(BaseBoiler, False), Me.CalculateBoilerAnnualFuelCost(Boiler, True), Format)
                 End If
             Next
@@ -148,9 +148,9 @@ Namespace Boiler_Room
                     FuelCost.Topic = Boiler.Name
                     FuelCost.TopicLinked = True
                     FuelCost.Unit = LanguageResources.ResourcesUtil.GetString(STR_COST_PER_YR)
-                    FuelCost.Base = FormatNumber(-1, 1, Nothing)
-                    FuelCost.Proposed = FormatNumber(Me.CalculateBoilerAnnualFuelCost(Boiler, True), Format, Nothing)
-                    FuelCost.Difference = FormatNumber(-1, 1, Nothing)
+                    FuelCost.Base = UtilModule.FormatNumber(-1, 1, Nothing)
+                    FuelCost.Proposed = UtilModule.FormatNumber(Me.CalculateBoilerAnnualFuelCost(Boiler, True), Format, Nothing)
+                    FuelCost.Difference = UtilModule.FormatNumber(-1, 1, Nothing)
                 End If
             Next
             Return FuelAnnualCost
@@ -223,8 +223,8 @@ Namespace Boiler_Room
             CO2Rate.Unit = LanguageResources.ResourcesUtil.GetString(STR_T_PER_YR)
             ' Emissions are read in metric tons per year to match the STR_T_PER_YR unit label set
             ' on the row.
-            CO2Rate.Base = FormatNumber(mobjBoilerRoomProject.BaseBoilerroom.CO2Emissions(False).Value(Units.MassFlow.Unit.MetricTonPerYear), Format, Nothing)
-            CO2Rate.Proposed = FormatNumber(mobjBoilerRoomProject.ProposedBoilerroom.CO2Emissions(True).Value(Units.MassFlow.Unit.MetricTonPerYear), Format, Nothing)
+            CO2Rate.Base = UtilModule.FormatNumber(mobjBoilerRoomProject.BaseBoilerroom.CO2Emissions(False).Value(Units.MassFlow.Unit.MetricTonPerYear), Format, Nothing)
+            CO2Rate.Proposed = UtilModule.FormatNumber(mobjBoilerRoomProject.ProposedBoilerroom.CO2Emissions(True).Value(Units.MassFlow.Unit.MetricTonPerYear), Format, Nothing)
             CO2Rate.Difference = FormatDifferenceResults(Me.mobjBoilerRoomProject.BaseBoilerroom.CO2Emissions(False).Value(Units.MassFlow.Unit.MetricTonPerYear), Me.mobjBoilerRoomProject.ProposedBoilerroom.CO2Emissions(True).Value(Units.MassFlow.Unit.MetricTonPerYear), Format)
 
             For Each BaseBoiler In mobjBoilerRoomProject.BaseBoilerroom.Boilers
@@ -236,8 +236,8 @@ Namespace Boiler_Room
                 BoilerCO2Rate.Base = mobjBoilerRoomProject.BaseBoilerroom.BoilerAnnualCO2Emissions(BaseBoiler, False).FormatNumber(Format, Nothing)
                 Boiler = mobjBoilerRoomProject.ProposedBoilerroom.Boilers.Find(BaseBoiler.Name)
                 If (Boiler Is Nothing) Then
-                    BoilerCO2Rate.Proposed = FormatNumber(-1, 1, Nothing)
-                    BoilerCO2Rate.Difference = FormatNumber(-1, 1, Nothing)
+                    BoilerCO2Rate.Proposed = UtilModule.FormatNumber(-1, 1, Nothing)
+                    BoilerCO2Rate.Difference = UtilModule.FormatNumber(-1, 1, Nothing)
                 Else
                     BoilerCO2Rate.Proposed = mobjBoilerRoomProject.ProposedBoilerroom.BoilerAnnualCO2Emissions(Boiler, True).FormatNumber(Format, Nothing)
                     ' The child difference is proposed minus base, taken on the measures before
@@ -252,9 +252,9 @@ Namespace Boiler_Room
                     BoilerCO2Rate.Topic = Boiler.Name
                     BoilerCO2Rate.TopicLinked = True
                     BoilerCO2Rate.Unit = LanguageResources.ResourcesUtil.GetString(STR_T_PER_YR)
-                    BoilerCO2Rate.Base = FormatNumber(-1, 1, Nothing)
+                    BoilerCO2Rate.Base = UtilModule.FormatNumber(-1, 1, Nothing)
                     BoilerCO2Rate.Proposed = mobjBoilerRoomProject.ProposedBoilerroom.BoilerAnnualCO2Emissions(Boiler, True).FormatNumber(Format, Nothing)
-                    BoilerCO2Rate.Difference = FormatNumber(-1, 1, Nothing)
+                    BoilerCO2Rate.Difference = UtilModule.FormatNumber(-1, 1, Nothing)
                 End If
             Next
             ' Water heaters are listed under the same CO2 total after all boilers. They are
@@ -269,8 +269,8 @@ Namespace Boiler_Room
                 BoilerCO2Rate.Base = mobjBoilerRoomProject.BaseBoilerroom.WaterHeaterAnnualCO2Emissions(BaseWaterHeater).FormatNumber(Format, Nothing)
                 WaterHeater = mobjBoilerRoomProject.ProposedBoilerroom.WaterHeaters.Find(BaseWaterHeater.Name)
                 If (WaterHeater Is Nothing) Then
-                    BoilerCO2Rate.Proposed = FormatNumber(-1, 1, Nothing)
-                    BoilerCO2Rate.Difference = FormatNumber(-1, 1, Nothing)
+                    BoilerCO2Rate.Proposed = UtilModule.FormatNumber(-1, 1, Nothing)
+                    BoilerCO2Rate.Difference = UtilModule.FormatNumber(-1, 1, Nothing)
                 Else
                     BoilerCO2Rate.Proposed = mobjBoilerRoomProject.ProposedBoilerroom.WaterHeaterAnnualCO2Emissions(WaterHeater).FormatNumber(Format, Nothing)
                     BoilerCO2Rate.Difference = mobjBoilerRoomProject.ProposedBoilerroom.WaterHeaterAnnualCO2Emissions(WaterHeater).Substract(Me.mobjBoilerRoomProject.BaseBoilerroom.WaterHeaterAnnualCO2Emissions(BaseWaterHeater)).FormatNumber(Format, Nothing)
@@ -285,9 +285,9 @@ Namespace Boiler_Room
                     BoilerCO2Rate.Topic = WaterHeater.Name
                     BoilerCO2Rate.TopicLinked = True
                     BoilerCO2Rate.Unit = LanguageResources.ResourcesUtil.GetString(STR_T_PER_YR)
-                    BoilerCO2Rate.Base = FormatNumber(-1, 1, Nothing)
+                    BoilerCO2Rate.Base = UtilModule.FormatNumber(-1, 1, Nothing)
                     BoilerCO2Rate.Proposed = mobjBoilerRoomProject.ProposedBoilerroom.WaterHeaterAnnualCO2Emissions(WaterHeater).FormatNumber(Format, Nothing)
-                    BoilerCO2Rate.Difference = FormatNumber(-1, 1, Nothing)
+                    BoilerCO2Rate.Difference = UtilModule.FormatNumber(-1, 1, Nothing)
                 End If
             Next
             Return CO2Rate

@@ -228,8 +228,8 @@ Namespace Boiler_Room
             ' Header row for the room-wide efficiency in percent. Base, proposed and difference
             ' are all formatted to one decimal, so 84.26 and 85.31 display as 84.3 and 85.3.
             lEfficiencyHeader = New StringLineNode(ResourcesUtil.GetString(1905), "%",
-                                                   FormatNumber(lBase, 1),
-                                                   FormatNumber(lProposed, 1),
+                                                   UtilModule.FormatNumber(lBase, 1),
+                                                   UtilModule.FormatNumber(lProposed, 1),
                                                    FormatDifferenceResults(lBase, lProposed, 1),
                                                    1)
 
@@ -265,8 +265,8 @@ Namespace Boiler_Room
                 ' unit. The header has already turned the totals into strings, so overwriting them
                 ' here does not change the header.
                 lEfficiencyValue = New StringLineNode(lWaterheater.Name, "%",
-                                FormatNumber(lBase, 1),
-                                FormatNumber(lProposed, 1),
+                                UtilModule.FormatNumber(lBase, 1),
+                                UtilModule.FormatNumber(lProposed, 1),
                                 FormatDifferenceResults(lBase, lProposed, 1),
                                 1)
 
@@ -286,8 +286,8 @@ Namespace Boiler_Room
                     End If
 
                     lEfficiencyValue = New StringLineNode(lProposedWaterheater.Name, "%",
-                                        FormatNumber(Decimal.MaxValue, 1),
-                                        FormatNumber(lProposed, 1),
+                                        UtilModule.FormatNumber(Decimal.MaxValue, 1),
+                                        UtilModule.FormatNumber(lProposed, 1),
                                         FormatDifferenceResults(Decimal.MaxValue, lProposed, 1),
                                         1)
 

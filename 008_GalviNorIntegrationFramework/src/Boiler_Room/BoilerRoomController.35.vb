@@ -30,8 +30,8 @@ Namespace Boiler_Room
             Dim proposedBlowdown As Blowdown_System.Blowdown = Nothing
 
             Dim res As New List(Of AbstractLineNode)
-            Dim strActualFlowRate As String = FormatNumber(Decimal.MaxValue, 1)
-            Dim strProposedFlowRate As String = FormatNumber(Decimal.MaxValue, 1)
+            Dim strActualFlowRate As String = UtilModule.FormatNumber(Decimal.MaxValue, 1)
+            Dim strProposedFlowRate As String = UtilModule.FormatNumber(Decimal.MaxValue, 1)
 
             '****************************
             'Get proce and propose object from name
@@ -148,15 +148,15 @@ Namespace Boiler_Room
             If baseDeaerator Is Nothing Then ' only proposed
                 ' The name falls back to the placeholder when the proposed deaerator has no feed
                 ' water name.
-                Dim strFeedWatername As String = FormatNumber(Decimal.MaxValue, 1)
+                Dim strFeedWatername As String = UtilModule.FormatNumber(Decimal.MaxValue, 1)
                 'Proposed temperature
                 Dim unitTemperature As AMeasure.Unit = DirectCast(mobjUnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DEAERATOR, Temperature.ePhysicalProperty), AMeasure.Unit)
                 ' Temperature is converted to the unit set for deaerators and shown with no
                 ' decimals.
                 lNumber = New InputLine(ResourcesUtil.GetString(1502), _
                                               unitTemperature.Symbol, _
-                                              FormatNumber(Decimal.MaxValue, 1), _
-                                              FormatNumber(proposedDeaerator.Temperature.Value(unitTemperature), 0))
+                                              UtilModule.FormatNumber(Decimal.MaxValue, 1), _
+                                              UtilModule.FormatNumber(proposedDeaerator.Temperature.Value(unitTemperature), 0))
                 listInputLine.Add(lNumber)
 
                 'Proposed pression
@@ -166,50 +166,50 @@ Namespace Boiler_Room
                 Dim propressEquipmentPression As New Pressure(proposedDeaerator.CalculatePression().Value(unitPression), DirectCast(unitPression, Pressure.Unit))
                 lNumber = New InputLine(ResourcesUtil.GetString(1503), _
                                         unitPression.Symbol, _
-                                        FormatNumber(Decimal.MaxValue, 1), _
-                                        FormatNumber(propressEquipmentPression.Value(unitPression), 0))
+                                        UtilModule.FormatNumber(Decimal.MaxValue, 1), _
+                                        UtilModule.FormatNumber(propressEquipmentPression.Value(unitPression), 0))
                 listInputLine.Add(lNumber)
                 ' Feed water
                 If Not IsNullOrEmptyString(proposedDeaerator.FeedWaterName) Then strFeedWatername = proposedDeaerator.FeedWaterName
                 ' Feed water is text only, so the unit column holds the placeholder.
                 lNumber = New InputLine(ResourcesUtil.GetString(1228), _
-                                        FormatNumber(Decimal.MaxValue, 1), _
-                                        FormatNumber(Decimal.MaxValue, 1), _
+                                        UtilModule.FormatNumber(Decimal.MaxValue, 1), _
+                                        UtilModule.FormatNumber(Decimal.MaxValue, 1), _
                                         strFeedWatername)
                 listInputLine.Add(lNumber)
             ElseIf proposedDeaerator Is Nothing Then ' only base
-                Dim strFeedWatername As String = FormatNumber(Decimal.MaxValue, 1)
+                Dim strFeedWatername As String = UtilModule.FormatNumber(Decimal.MaxValue, 1)
                 'Actual temperature
                 Dim unitTemperature As AMeasure.Unit = DirectCast(mobjUnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DEAERATOR, Temperature.ePhysicalProperty), AMeasure.Unit)
                 lNumber = New InputLine(ResourcesUtil.GetString(1502), _
                                               unitTemperature.Symbol, _
-                                              FormatNumber(baseDeaerator.Temperature.Value(unitTemperature), 0), _
-                                              FormatNumber(Decimal.MaxValue, 1))
+                                              UtilModule.FormatNumber(baseDeaerator.Temperature.Value(unitTemperature), 0), _
+                                              UtilModule.FormatNumber(Decimal.MaxValue, 1))
                 listInputLine.Add(lNumber)
                 'Actual pression
                 Dim unitPression As AMeasure.Unit = DirectCast(mobjUnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DEAERATOR, Pressure.ePhysicalProperty), AMeasure.Unit)
                 Dim realdeaeratorPression As New Pressure(baseDeaerator.CalculatePression().Value(unitPression), DirectCast(unitPression, Pressure.Unit))
                 lNumber = New InputLine(ResourcesUtil.GetString(1503), _
                                         unitPression.Symbol, _
-                                        FormatNumber(realdeaeratorPression.Value(unitPression), 0), _
-                                        FormatNumber(Decimal.MaxValue, 1))
+                                        UtilModule.FormatNumber(realdeaeratorPression.Value(unitPression), 0), _
+                                        UtilModule.FormatNumber(Decimal.MaxValue, 1))
                 listInputLine.Add(lNumber)
                 ' Feed water
                 If Not IsNullOrEmptyString(baseDeaerator.FeedWaterName) Then strFeedWatername = baseDeaerator.FeedWaterName
                 lNumber = New InputLine(ResourcesUtil.GetString(1228), _
-                                        FormatNumber(Decimal.MaxValue, 1), _
+                                        UtilModule.FormatNumber(Decimal.MaxValue, 1), _
                                         strFeedWatername, _
-                                        FormatNumber(Decimal.MaxValue, 1))
+                                        UtilModule.FormatNumber(Decimal.MaxValue, 1))
                 listInputLine.Add(lNumber)
             Else
                 ' Each side has its own fallback, so one empty name does not blank the other.
-                Dim strFeedWatername As String = FormatNumber(Decimal.MaxValue, 1)
-                Dim strFeedWatername2 As String = FormatNumber(Decimal.MaxValue, 1)
+                Dim strFeedWatername As String = UtilModule.FormatNumber(Decimal.MaxValue, 1)
+                Dim strFeedWatername2 As String = UtilModule.FormatNumber(Decimal.MaxValue, 1)
                 ' Actual temperature
                 Dim unitTemperature As AMeasure.Unit = DirectCast(mobjUnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DEAERATOR, Temperature.ePhysicalProperty), AMeasure.Unit)
                 lNumber = New InputLine(ResourcesUtil.GetString(1502), _
                                               unitTemperature.Symbol, _
-                                              FormatNumber(baseDeaerator.Temperature.Value(unitTemperature), 0), _
+                                              UtilModule.FormatNumber(baseDeaerator.Temperature.Value(unitTemperature), 0), _
                                               UnitUtil.FormatNumber(proposedDeaerator.Temperature, 0))
                 listInputLine.Add(lNumber)
                 'Proposed pression
@@ -221,8 +221,8 @@ Namespace Boiler_Room
 
                 lNumber = New InputLine(ResourcesUtil.GetString(1503), _
                                         unitPression.Symbol, _
-                                        FormatNumber(realBasedeaeratorPression.Value(unitPression), 0), _
-                                        FormatNumber(realPropressDeaeratorPression.Value(unitPression), 0))
+                                        UtilModule.FormatNumber(realBasedeaeratorPression.Value(unitPression), 0), _
+                                        UtilModule.FormatNumber(realPropressDeaeratorPression.Value(unitPression), 0))
                 listInputLine.Add(lNumber)
                 ' Actual feed water
                 If Not IsNullOrEmptyString(baseDeaerator.FeedWaterName) Then strFeedWatername = baseDeaerator.FeedWaterName
@@ -231,7 +231,7 @@ Namespace Boiler_Room
                 ' The unit column stays empty. The base and proposed names fill the last two
                 ' columns.
                 lNumber = New InputLine(ResourcesUtil.GetString(1228), _
-                                         FormatNumber(Decimal.MaxValue, 1), _
+                                         UtilModule.FormatNumber(Decimal.MaxValue, 1), _
                                          strFeedWatername, _
                                          strFeedWatername2)
                 listInputLine.Add(lNumber)
@@ -345,19 +345,19 @@ Namespace Boiler_Room
                 ' Only proposed: the stream name goes in the last column, and the unit and base
                 ' columns hold the placeholder.
                 listInputLine.Add(New InputLine(ResourcesUtil.GetString(1324), _
-                                                 FormatNumber(Decimal.MaxValue, 1), _
-                                                 FormatNumber(Decimal.MaxValue, 1), _
+                                                 UtilModule.FormatNumber(Decimal.MaxValue, 1), _
+                                                 UtilModule.FormatNumber(Decimal.MaxValue, 1), _
                                                  GalviNor.Util.UtilModule.FormatString(proposedEconomizer.StreamName, "", "---")))
             ElseIf proposedEconomizer Is Nothing Then
                 ' Only base: the stream name goes in the base column, and the proposed column
                 ' holds the placeholder.
                 listInputLine.Add(New InputLine(ResourcesUtil.GetString(1324), _
-                                                 FormatNumber(Decimal.MaxValue, 1), _
+                                                 UtilModule.FormatNumber(Decimal.MaxValue, 1), _
                                                  GalviNor.Util.UtilModule.FormatString(baseEconomizer.StreamName, "", "---"), _
-                                                 FormatNumber(Decimal.MaxValue, 1)))
+                                                 UtilModule.FormatNumber(Decimal.MaxValue, 1)))
             Else
                 listInputLine.Add(New InputLine(ResourcesUtil.GetString(1324), _
-                                                 FormatNumber(Decimal.MaxValue, 1), _
+                                                 UtilModule.FormatNumber(Decimal.MaxValue, 1), _
                                                  GalviNor.Util.UtilModule.FormatString(baseEconomizer.StreamName, "", "---"), _
                                                  GalviNor.Util.UtilModule.FormatString(proposedEconomizer.StreamName, "", "---")))
             End If

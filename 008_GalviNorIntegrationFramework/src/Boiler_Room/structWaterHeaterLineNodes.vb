@@ -53,8 +53,8 @@ Public Structure structWaterHeaterLineNodes
         ' current regional number settings, so 87.26 shows as "87.3" with one decimal where the
         ' period is the decimal separator.
         linenode = New StringLineNode(ResourcesUtil.GetString(STR_EFFICIENCY), "%",
-                                                  FormatNumber(Base.Efficiency, 1),
-                                                  FormatNumber(Proposed.Efficiency, 1), FormatDifferenceResults(Base.Efficiency, Proposed.Efficiency, 1), 1)
+                                                  UtilModule.FormatNumber(Base.Efficiency, 1),
+                                                  UtilModule.FormatNumber(Proposed.Efficiency, 1), FormatDifferenceResults(Base.Efficiency, Proposed.Efficiency, 1), 1)
         Efficiency = linenode
 
 
@@ -133,8 +133,8 @@ Public Structure structWaterHeaterLineNodes
         ' Cost is a text row shown with no decimals. Its unit label comes from resources, not from
         ' the unit manager, so the user cannot pick its units.
         linenode = New StringLineNode(ResourcesUtil.GetString(STR_ANNUAL_FUEL_COST), ResourcesUtil.GetString(STR_COST_PER_YR),
-                                                  FormatNumber(Base.AnnualCost, 0),
-                                                  FormatNumber(Proposed.AnnualCost, 0), FormatDifferenceResults(Base.AnnualCost, Proposed.AnnualCost, 0), 0)
+                                                  UtilModule.FormatNumber(Base.AnnualCost, 0),
+                                                  UtilModule.FormatNumber(Proposed.AnnualCost, 0), FormatDifferenceResults(Base.AnnualCost, Proposed.AnnualCost, 0), 0)
         AnnualCost = linenode
 
         unit = Controller.UnitManager.GetUnitFor(BaseEquipmentType.WATERHEATER, 31)
@@ -161,8 +161,8 @@ Public Structure structWaterHeaterLineNodes
 
 
         linenode = New StringLineNode(ResourcesUtil.GetString(STR_EFFICIENCY), "%",
-                                                  FormatNumber(Base.Efficiency, 1),
-                                                  FormatNumber(Proposed.Efficiency, 1), FormatDifferenceResults(Base.Efficiency, Proposed.Efficiency, 1), 1)
+                                                  UtilModule.FormatNumber(Base.Efficiency, 1),
+                                                  UtilModule.FormatNumber(Proposed.Efficiency, 1), FormatDifferenceResults(Base.Efficiency, Proposed.Efficiency, 1), 1)
         Efficiency = linenode
 
 
@@ -224,8 +224,8 @@ Public Structure structWaterHeaterLineNodes
 
         unit = Controller.UnitManager.GetUnitFor(BaseEquipmentType.WATERHEATER, 23)
         linenode = New StringLineNode(ResourcesUtil.GetString(STR_ANNUAL_FUEL_COST), ResourcesUtil.GetString(STR_COST_PER_YR),
-                     FormatNumber(Base.AnnualFuelCost, 0),
-                     FormatNumber(Proposed.AnnualFuelCost, 0), FormatDifferenceResults(Base.AnnualFuelCost, Proposed.AnnualFuelCost, 0), 0)
+                     UtilModule.FormatNumber(Base.AnnualFuelCost, 0),
+                     UtilModule.FormatNumber(Proposed.AnnualFuelCost, 0), FormatDifferenceResults(Base.AnnualFuelCost, Proposed.AnnualFuelCost, 0), 0)
         AnnualCost = linenode
 
     End Sub

@@ -105,7 +105,7 @@ Namespace ThermalEquipment
 
                     ' A furnace with zero dry flow still adds its vapor flow but no enthalpy,
                     ' because the humidity ratio would divide by zero.
-                    If IsValidDenominator(Furnace_FlueGasLosses.FlueGases_MassFlowrate_Dry) Then
+                    If UtilModule.IsValidDenominator(Furnace_FlueGasLosses.FlueGases_MassFlowrate_Dry) Then
                         Enthalpy += FluegasFlow * AirSteam.EnthalpyAbsoluteHumidity(Furnace.FluegasTemperature.Value(Units.Temperature.Unit.Celsius), (Furnace_FlueGasLosses.FlueGases_MassFlowrate_Humid - Furnace_FlueGasLosses.FlueGases_MassFlowrate_Dry) / Furnace_FlueGasLosses.FlueGases_MassFlowrate_Dry)
                     End If
                 End If

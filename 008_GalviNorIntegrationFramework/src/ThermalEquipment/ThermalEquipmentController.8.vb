@@ -1,4 +1,5 @@
 Imports System.Collections.Generic
+Imports GalviNor.Util
 Imports GalviNor.Integration.LanguageResources
 Imports GalviNor.Integration.Framework.ThermalEquipment
 Imports GalviNor.Integration.Framework.ThermalEquipment.Furnace

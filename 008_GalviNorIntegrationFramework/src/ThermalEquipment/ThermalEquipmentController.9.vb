@@ -93,7 +93,7 @@ Namespace ThermalEquipment
 					'only write again labels if multiple cooling systems
 					If BaseCount > 1 Or ProposedCount > 1 Then
 						' Circuits are numbered from 1 in the report, so index 0 shows as 1.
-						CoolingSystemsParagraph = Document.LastSection.AddParagraph(ResourcesUtil.GetString(10706, LanguageSelection.Current) & " " & FormatNumber(i + 1, 0, Nothing), "Equipment sub section")
+						CoolingSystemsParagraph = Document.LastSection.AddParagraph(ResourcesUtil.GetString(10706, LanguageSelection.Current) & " " & UtilModule.FormatNumber(i + 1, 0, Nothing), "Equipment sub section")
 						CoolingSystemsParagraph.AddLineBreak()
 					End If
 
@@ -102,20 +102,20 @@ Namespace ThermalEquipment
 					Units = UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, DirectFurnanceUnitTypes.UT_TemperatureDeltaTin)
 					' Temperatures are shown with no decimals and the flow with two.
 					dataLine = New InputLine(ResourcesUtil.GetString(10708, LanguageSelection.Current), Units.Symbol,
-											 FormatNumber(Base.CoolingCircuits(i).TemperatureIn.Value(Units), 0, Nothing),
-											 FormatNumber(Proposed.CoolingCircuits(i).TemperatureIn.Value(Units), 0, Nothing))
+											 UtilModule.FormatNumber(Base.CoolingCircuits(i).TemperatureIn.Value(Units), 0, Nothing),
+											 UtilModule.FormatNumber(Proposed.CoolingCircuits(i).TemperatureIn.Value(Units), 0, Nothing))
 					CoolingSystemsLineList.Add(dataLine)
 
 					Units = UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, DirectFurnanceUnitTypes.UT_TemperatureDeltaTout)
 					dataLine = New InputLine(ResourcesUtil.GetString(10710, LanguageSelection.Current), Units.Symbol,
-											 FormatNumber(Base.CoolingCircuits(i).TemperatureOut.Value(Units), 0, Nothing),
-											 FormatNumber(Proposed.CoolingCircuits(i).TemperatureOut.Value(Units), 0, Nothing))
+											 UtilModule.FormatNumber(Base.CoolingCircuits(i).TemperatureOut.Value(Units), 0, Nothing),
+											 UtilModule.FormatNumber(Proposed.CoolingCircuits(i).TemperatureOut.Value(Units), 0, Nothing))
 					CoolingSystemsLineList.Add(dataLine)
 
 					Units = UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, DirectFurnanceUnitTypes.UT_VolumeFlow)
 					dataLine = New InputLine(ResourcesUtil.GetString(10709, LanguageSelection.Current), Units.Symbol,
-											 FormatNumber(Base.CoolingCircuits(i).Flowrate.Value(Units), 2, Nothing),
-											 FormatNumber(Proposed.CoolingCircuits(i).Flowrate.Value(Units), 2, Nothing))
+											 UtilModule.FormatNumber(Base.CoolingCircuits(i).Flowrate.Value(Units), 2, Nothing),
+											 UtilModule.FormatNumber(Proposed.CoolingCircuits(i).Flowrate.Value(Units), 2, Nothing))
 					CoolingSystemsLineList.Add(dataLine)
 
 					If CoolingSystemsLineList.Count > 0 Then
@@ -128,24 +128,24 @@ Namespace ThermalEquipment
 
 					CoolingSystemsLineList = New List(Of InputLine)
 					If BaseCount > 1 Then
-						CoolingSystemsParagraph = Document.LastSection.AddParagraph(ResourcesUtil.GetString(10706, LanguageSelection.Current) & " " & FormatNumber(i + 1, 0, Nothing), "Equipment sub section")
+						CoolingSystemsParagraph = Document.LastSection.AddParagraph(ResourcesUtil.GetString(10706, LanguageSelection.Current) & " " & UtilModule.FormatNumber(i + 1, 0, Nothing), "Equipment sub section")
 						CoolingSystemsParagraph.AddLineBreak()
 					End If
 
 					'inputs
 					Units = UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, DirectFurnanceUnitTypes.UT_TemperatureDeltaTin)
 					dataLine = New InputLine(ResourcesUtil.GetString(10708, LanguageSelection.Current), Units.Symbol,
-											 FormatNumber(Base.CoolingCircuits(i).TemperatureIn.Value(Units), 0, Nothing), "")
+											 UtilModule.FormatNumber(Base.CoolingCircuits(i).TemperatureIn.Value(Units), 0, Nothing), "")
 					CoolingSystemsLineList.Add(dataLine)
 
 					Units = UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, DirectFurnanceUnitTypes.UT_TemperatureDeltaTout)
 					dataLine = New InputLine(ResourcesUtil.GetString(10710, LanguageSelection.Current), Units.Symbol,
-											  FormatNumber(Base.CoolingCircuits(i).TemperatureOut.Value(Units), 0, Nothing), "")
+											  UtilModule.FormatNumber(Base.CoolingCircuits(i).TemperatureOut.Value(Units), 0, Nothing), "")
 					CoolingSystemsLineList.Add(dataLine)
 
 					Units = UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, DirectFurnanceUnitTypes.UT_VolumeFlow)
 					dataLine = New InputLine(ResourcesUtil.GetString(10709, LanguageSelection.Current), Units.Symbol,
-											  FormatNumber(Base.CoolingCircuits(i).Flowrate.Value(Units), 2, Nothing), "")
+											  UtilModule.FormatNumber(Base.CoolingCircuits(i).Flowrate.Value(Units), 2, Nothing), "")
 					CoolingSystemsLineList.Add(dataLine)
 
 					If CoolingSystemsLineList.Count > 0 Then
@@ -155,7 +155,7 @@ Namespace ThermalEquipment
 				ElseIf i <= ProposedCount - 1 Then
 					CoolingSystemsLineList = New List(Of InputLine)
 					If ProposedCount > 1 Then
-						CoolingSystemsParagraph = Document.LastSection.AddParagraph(ResourcesUtil.GetString(10706, LanguageSelection.Current) & " " & FormatNumber(i + 1, 0, Nothing), "Equipment sub section")
+						CoolingSystemsParagraph = Document.LastSection.AddParagraph(ResourcesUtil.GetString(10706, LanguageSelection.Current) & " " & UtilModule.FormatNumber(i + 1, 0, Nothing), "Equipment sub section")
 						CoolingSystemsParagraph.AddLineBreak()
 					End If
 
@@ -163,19 +163,19 @@ Namespace ThermalEquipment
 					Units = UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, DirectFurnanceUnitTypes.UT_TemperatureDeltaTin)
 					dataLine = New InputLine(ResourcesUtil.GetString(10708, LanguageSelection.Current), Units.Symbol,
 											  "",
-											 FormatNumber(Proposed.CoolingCircuits(i).TemperatureIn.Value(Units), 0, Nothing))
+											 UtilModule.FormatNumber(Proposed.CoolingCircuits(i).TemperatureIn.Value(Units), 0, Nothing))
 					CoolingSystemsLineList.Add(dataLine)
 
 					Units = UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, DirectFurnanceUnitTypes.UT_TemperatureDeltaTout)
 					dataLine = New InputLine(ResourcesUtil.GetString(10710, LanguageSelection.Current), Units.Symbol,
 											  "",
-											 FormatNumber(Proposed.CoolingCircuits(i).TemperatureOut.Value(Units), 0, Nothing))
+											 UtilModule.FormatNumber(Proposed.CoolingCircuits(i).TemperatureOut.Value(Units), 0, Nothing))
 					CoolingSystemsLineList.Add(dataLine)
 
 					Units = UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, DirectFurnanceUnitTypes.UT_VolumeFlow)
 					dataLine = New InputLine(ResourcesUtil.GetString(10709, LanguageSelection.Current), Units.Symbol,
 											  "",
-											 FormatNumber(Proposed.CoolingCircuits(i).Flowrate.Value(Units), 2, Nothing))
+											 UtilModule.FormatNumber(Proposed.CoolingCircuits(i).Flowrate.Value(Units), 2, Nothing))
 					CoolingSystemsLineList.Add(dataLine)
 
 					If CoolingSystemsLineList.Count > 0 Then
@@ -219,23 +219,23 @@ Namespace ThermalEquipment
 
 					' The row label reuses the circuit heading with the same 1-based number, so
 					' each loss matches its input table above.
-					BaseResultsLine = New InputLine(ResourcesUtil.GetString(10706, LanguageSelection.Current) & " " & FormatNumber(j + 1, 0, Nothing), Units.Symbol,
-																  FormatNumber(BaseResults.LossesCoolingCircuits(j).Value(Units), 1, Nothing),
-																  FormatNumber(ProposedResults.LossesCoolingCircuits(j).Value(Units), 1, Nothing))
+					BaseResultsLine = New InputLine(ResourcesUtil.GetString(10706, LanguageSelection.Current) & " " & UtilModule.FormatNumber(j + 1, 0, Nothing), Units.Symbol,
+																  UtilModule.FormatNumber(BaseResults.LossesCoolingCircuits(j).Value(Units), 1, Nothing),
+																  UtilModule.FormatNumber(ProposedResults.LossesCoolingCircuits(j).Value(Units), 1, Nothing))
 					CoolingSystemsLineList.Add(BaseResultsLine)
 
 				ElseIf j <= BaseCount - 1 Then
 
-					BaseResultsLine = New InputLine(ResourcesUtil.GetString(10706, LanguageSelection.Current) & " " & FormatNumber(j + 1, 0, Nothing), Units.Symbol,
-																  FormatNumber(BaseResults.LossesCoolingCircuits(j).Value(Units), 1, Nothing),
+					BaseResultsLine = New InputLine(ResourcesUtil.GetString(10706, LanguageSelection.Current) & " " & UtilModule.FormatNumber(j + 1, 0, Nothing), Units.Symbol,
+																  UtilModule.FormatNumber(BaseResults.LossesCoolingCircuits(j).Value(Units), 1, Nothing),
 																  "")
 					CoolingSystemsLineList.Add(BaseResultsLine)
 
 				ElseIf j <= ProposedCount - 1 Then
 
-					BaseResultsLine = New InputLine(ResourcesUtil.GetString(10706, LanguageSelection.Current) & " " & FormatNumber(j + 1, 0, Nothing), Units.Symbol,
+					BaseResultsLine = New InputLine(ResourcesUtil.GetString(10706, LanguageSelection.Current) & " " & UtilModule.FormatNumber(j + 1, 0, Nothing), Units.Symbol,
 													 "",
-													 FormatNumber(ProposedResults.LossesCoolingCircuits(j).Value(Units), 1, Nothing))
+													 UtilModule.FormatNumber(ProposedResults.LossesCoolingCircuits(j).Value(Units), 1, Nothing))
 					CoolingSystemsLineList.Add(BaseResultsLine)
 
 				End If
@@ -245,8 +245,8 @@ Namespace ThermalEquipment
 
 			'add the total cooling losses
 			BaseResultsLine = New InputLine(ResourcesUtil.GetString(10007, LanguageSelection.Current), Units.Symbol,
-																   FormatNumber(BaseResults.TotalCoolingCircuitLosses.Value(Units), 1, Nothing),
-																   FormatNumber(ProposedResults.TotalCoolingCircuitLosses.Value(Units), 1, Nothing))
+																   UtilModule.FormatNumber(BaseResults.TotalCoolingCircuitLosses.Value(Units), 1, Nothing),
+																   UtilModule.FormatNumber(ProposedResults.TotalCoolingCircuitLosses.Value(Units), 1, Nothing))
 			' The total row reads both result structures whichever furnace is present, unlike the
 			' per-circuit rows above.
 			CoolingSystemsLineList.Add(BaseResultsLine)

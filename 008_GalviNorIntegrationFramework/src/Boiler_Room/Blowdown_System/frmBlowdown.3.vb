@@ -57,12 +57,12 @@ Partial Public Class frmBlowdown
 
                 ' The flow rate comes from the base boiler room's calculation for this blowdown,
                 ' not from a stored field, and is shown with one decimal.
-                txtbaseFlowRate.Text = FormatNumber(mobjController.Project.BaseBoilerroom.BlowdownFlow(mobjBaseBlowdown).Value(wobjUnit), 1, Nothing)
+                txtbaseFlowRate.Text = UnitUtil.FormatNumber(mobjController.Project.BaseBoilerroom.BlowdownFlow(mobjBaseBlowdown).Value(wobjUnit), 1, Nothing)
 
                 chkBaseInsulated.Checked = mobjBaseBlowdown.IsInsulated
                 chkBaseEnergyRecoveredInLiquid.Checked = mobjBaseBlowdown.IsLiquidEnergyRecovered
 
-                txtBaseTemperatureBeforeHeatRecovery.Text = FormatNumber(mobjBaseBlowdown.TemperatureBeforeHeatRecovery, 1, Nothing)
+                txtBaseTemperatureBeforeHeatRecovery.Text = UnitUtil.FormatNumber(mobjBaseBlowdown.TemperatureBeforeHeatRecovery, 1, Nothing)
 
             End If
             ' An insulated blowdown disables both temperature textboxes, because further down its
@@ -127,7 +127,7 @@ Partial Public Class frmBlowdown
                         mboolIsLoading = False
                     End If
 
-                    txtBaseInitialTemperature.Text = FormatNumber(wobjTemperature.Value(wobjTempUnit), 1, Nothing)
+                    txtBaseInitialTemperature.Text = UtilModule.FormatNumber(wobjTemperature.Value(wobjTempUnit), 1, Nothing)
 
                     ' An insulated blowdown always takes the inlet temperature as its
                     ' before-recovery temperature, so the stored value follows the inlet on every
@@ -145,7 +145,7 @@ Partial Public Class frmBlowdown
                         End If
 
                         mobjBaseBlowdown.TemperatureBeforeHeatRecovery = New Temperature(wobjTemperature)
-                        txtBaseTemperatureBeforeHeatRecovery.Text = FormatNumber(wobjTemperature.Value(wobjTempUnitBefore), 1, Nothing)
+                        txtBaseTemperatureBeforeHeatRecovery.Text = UtilModule.FormatNumber(wobjTemperature.Value(wobjTempUnitBefore), 1, Nothing)
                     Else
 
                         Dim wobjTempUnitBefore As AUnit
@@ -223,7 +223,7 @@ Partial Public Class frmBlowdown
                     UcCoolFlowrate.ComboBox1.SelectedItem = wobjUnit
                     mboolIsLoading = False
                 End If
-                txtProposedFlowRate.Text = FormatNumber(mobjController.Project.ProposedBoilerroom.BlowdownFlow(mobjProposedBlowdown).Value(wobjUnit), 1, Nothing)
+                txtProposedFlowRate.Text = UnitUtil.FormatNumber(mobjController.Project.ProposedBoilerroom.BlowdownFlow(mobjProposedBlowdown).Value(wobjUnit), 1, Nothing)
 
                 chkProposedInsulated.Checked = mobjProposedBlowdown.IsInsulated
                 chkProposedEnergyRecoveredInLiquid.Checked = mobjProposedBlowdown.IsLiquidEnergyRecovered
@@ -231,7 +231,7 @@ Partial Public Class frmBlowdown
                 cbFlashDefineHxToBeReuse.Checked = mobjProposedBlowdown.BlowdownFlash.UseNTUMethod
                 cbLiquidDefineHxToBeReuse.Checked = mobjProposedBlowdown.BlowdownLiquid.UseNTUMethod
 
-                txtProposedTemperatureBeforeHeatRecovery.Text = FormatNumber(mobjProposedBlowdown.TemperatureBeforeHeatRecovery, 1, Nothing)
+                txtProposedTemperatureBeforeHeatRecovery.Text = UnitUtil.FormatNumber(mobjProposedBlowdown.TemperatureBeforeHeatRecovery, 1, Nothing)
 
             End If
             ProposedTemperatureBeforeHeatRecoveryEnabled(Not mobjProposedBlowdown.IsInsulated)
@@ -276,7 +276,7 @@ Partial Public Class frmBlowdown
 
                     Dim wobjTemperature As Temperature
                     wobjTemperature = mobjController.Project.ProposedBoilerroom.BlowdownTemperatureIn(mobjProposedBlowdown)
-                    txtProposedInitialTemperature.Text = FormatNumber(wobjTemperature.Value(wobjTempUnit), 1, Nothing)
+                    txtProposedInitialTemperature.Text = UtilModule.FormatNumber(wobjTemperature.Value(wobjTempUnit), 1, Nothing)
 
                     If mobjProposedBlowdown.IsInsulated Then
 
@@ -291,7 +291,7 @@ Partial Public Class frmBlowdown
                         End If
 
                         mobjProposedBlowdown.TemperatureBeforeHeatRecovery = New Temperature(wobjTemperature.Value)
-                        txtProposedTemperatureBeforeHeatRecovery.Text = FormatNumber(wobjTemperature.Value(wobjTempUnitBefore), 1, Nothing)
+                        txtProposedTemperatureBeforeHeatRecovery.Text = UtilModule.FormatNumber(wobjTemperature.Value(wobjTempUnitBefore), 1, Nothing)
                     Else
 
                         Dim wobjTempUnitBefore As AUnit

@@ -4,6 +4,7 @@ Imports GalviNor.Integration.Framework.BaseFramework
 Imports GalviNor.Integration.Framework.Boiler_Room.Boilerroom_System
 Imports GalviNor.Util.Form
 Imports GalviNor.Integration.LanguageResources
+Imports Constants = GalviNor.Util.Constants
 
 Namespace Boiler_Room.Blowdown_System
 Partial Public Class frmBlowdown

@@ -348,7 +348,7 @@ Namespace Boiler_Room.BoilerCombustion_System
                         ' The minimum, maximum and unit symbol are passed as format arguments to
                         ' the resource text, and the decimal places come from the unit's
                         ' DecimalPrecisionBonus.
-                        ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), ResourcesUtil.GetString(STR_COMBUSTION_AIR_RELATIVE_HUMIDITY_OUT_OF_RANGE, FormatNumber(MinHumidity.Value(BoundUnit), BoundUnit.DecimalPrecisionBonus), FormatNumber(MaxHumidity.Value(BoundUnit), BoundUnit.DecimalPrecisionBonus), BoundUnit.Symbol), enumSeverity.Errors, 14, BaseEquipmentType.NONE))
+                        ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), ResourcesUtil.GetString(STR_COMBUSTION_AIR_RELATIVE_HUMIDITY_OUT_OF_RANGE, UtilModule.FormatNumber(MinHumidity.Value(BoundUnit), BoundUnit.DecimalPrecisionBonus), UtilModule.FormatNumber(MaxHumidity.Value(BoundUnit), BoundUnit.DecimalPrecisionBonus), BoundUnit.Symbol), enumSeverity.Errors, 14, BaseEquipmentType.NONE))
                         Me.IsValid = False
                     End If
                 Else
@@ -367,7 +367,7 @@ Namespace Boiler_Room.BoilerCombustion_System
                     Dim decMax As Decimal = 1000
 
                     If Me.FlueGasO2Percentage < decMin Or Me.FlueGasO2Percentage > decMax Then
-                        ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), String.Concat(ResourcesUtil.GetString(STR_FLUE_GAS_TEMP_OUTSIDE_EXPECTED_RANGE), FormatNumber(decMin, 0), ResourcesUtil.GetString(994), FormatNumber(decMax, 0), ")."), enumSeverity.Errors, eImport.eFlueGAnalO2, BaseEquipmentType.NONE))
+                        ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), String.Concat(ResourcesUtil.GetString(STR_FLUE_GAS_TEMP_OUTSIDE_EXPECTED_RANGE), UtilModule.FormatNumber(decMin, 0), ResourcesUtil.GetString(994), UtilModule.FormatNumber(decMax, 0), ")."), enumSeverity.Errors, eImport.eFlueGAnalO2, BaseEquipmentType.NONE))
                         Me.IsValid = False
                     End If
                 Else
@@ -403,7 +403,7 @@ Namespace Boiler_Room.BoilerCombustion_System
                 If Me.FlueGasFinalTemperature > FlueGasAfterEco_MaximumTemperature Then
                     BoundMeasure = UnitUtil.SymbolToUnit(Me.FlueGasFinalTemperature.CurrentUnitSymbol, Temperature.Unit.BaseUnit)
                     If BoundMeasure Is Nothing Then BoundMeasure = Temperature.Unit.BaseUnit
-                    ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), String.Concat(ResourcesUtil.GetString(STR_FLUE_GAS_TEMP_AFTER_ECONOMIZER_OUTSIDE_EXPECTED_RANGE), FormatNumber(FlueGasAfterEco_MinimumTemperature.Value(BoundMeasure), 0), ResourcesUtil.GetString(994), FormatNumber(FlueGasAfterEco_MaximumTemperature.Value(BoundMeasure), 0), " ", BoundMeasure.Symbol, ")."), enumSeverity.Errors, eImport.eFlueGFinalT, BaseEquipmentType.NONE))
+                    ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), String.Concat(ResourcesUtil.GetString(STR_FLUE_GAS_TEMP_AFTER_ECONOMIZER_OUTSIDE_EXPECTED_RANGE), UtilModule.FormatNumber(FlueGasAfterEco_MinimumTemperature.Value(BoundMeasure), 0), ResourcesUtil.GetString(994), UtilModule.FormatNumber(FlueGasAfterEco_MaximumTemperature.Value(BoundMeasure), 0), " ", BoundMeasure.Symbol, ")."), enumSeverity.Errors, eImport.eFlueGFinalT, BaseEquipmentType.NONE))
                     Me.IsValid = False
                 ElseIf Me.FlueGasFinalTemperature < FlueGasAfterEco_MinimumTemperature Then
                     BoundMeasure = UnitUtil.SymbolToUnit(Me.FlueGasFinalTemperature.CurrentUnitSymbol, Temperature.Unit.BaseUnit)

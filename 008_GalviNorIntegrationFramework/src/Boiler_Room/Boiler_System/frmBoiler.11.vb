@@ -7,6 +7,7 @@ Imports GalviNor.Integration.Framework.BaseFramework
 Imports GalviNor.Integration.Framework.BaseFramework.View
 Imports GalviNor.Integration.Framework.Boiler_Room.Boilerroom_System
 Imports GalviNor.Integration.Framework.Boiler_Room.BoilerCombustion_System
+Imports Constants = GalviNor.Util.Constants
 
 Namespace Boiler_Room.Boiler_System
 Partial Public Class frmBoiler

@@ -119,10 +119,10 @@ Partial Public Class frmBoiler
                     ' Temperature is shown with no decimals and pressure with two.
                     ' ValidateDeaeratorInformation parses this text back, so a stored 105.6
                     ' becomes 106 at the next validation while the temperature radio is checked.
-                    Me.txtBaseDeaeratorOperatingTemperature.Text = FormatNumber(Me.mobjBaseDeaerator.Temperature.Value(objTemperatureUnit), 0)
+                    Me.txtBaseDeaeratorOperatingTemperature.Text = UtilModule.FormatNumber(Me.mobjBaseDeaerator.Temperature.Value(objTemperatureUnit), 0)
 
                     Me.txtBaseDeaeratorPressure.Enabled = Not Me.mobjBaseDeaerator.IsTemperatureSelected
-                    Me.txtBaseDeaeratorPressure.Text = FormatNumber(Me.mobjBaseDeaerator.Pressure.Value(objPressureUnit), 2)
+                    Me.txtBaseDeaeratorPressure.Text = UtilModule.FormatNumber(Me.mobjBaseDeaerator.Pressure.Value(objPressureUnit), 2)
 
                     Me.mboolIsLoading = False
                 End If
@@ -190,7 +190,7 @@ Partial Public Class frmBoiler
                     Me.radioProposedTemperature.Checked = Me.mobjProposedDeaerator.IsTemperatureSelected
                     Me.radioProposedPressure.Checked = Not Me.mobjProposedDeaerator.IsTemperatureSelected
                     Me.txtProposedDeaeratorOperatingTemperature.Enabled = Me.mobjProposedDeaerator.IsTemperatureSelected
-                    Me.txtProposedDeaeratorOperatingTemperature.Text = FormatNumber(Me.mobjProposedDeaerator.Temperature.Value(objTemperatureUnit), 0)
+                    Me.txtProposedDeaeratorOperatingTemperature.Text = UtilModule.FormatNumber(Me.mobjProposedDeaerator.Temperature.Value(objTemperatureUnit), 0)
 
                     Me.txtProposedDeaeratorPressure.Enabled = Not Me.mobjProposedDeaerator.IsTemperatureSelected
                     ' On this side the pressure box background follows its enabled state, so a
@@ -200,7 +200,7 @@ Partial Public Class frmBoiler
                     Else
                         Me.txtProposedDeaeratorPressure.BackColor = SystemColors.Control
                     End If
-                    Me.txtProposedDeaeratorPressure.Text = FormatNumber(Me.mobjProposedDeaerator.Pressure.Value(objPressureUnit), 2)
+                    Me.txtProposedDeaeratorPressure.Text = UtilModule.FormatNumber(Me.mobjProposedDeaerator.Pressure.Value(objPressureUnit), 2)
                     Me.mboolIsLoading = False
                 End If
 
@@ -464,19 +464,19 @@ Partial Public Class frmBoiler
                 If Not IsNullOrEmptyString((mobjBaseFeedwater.CondensateReturnName)) Then objCondensateReturnStream = Me.mobjController.HeatRecoveryTunnel.GetCondensateReturnStream(False, mobjBaseFeedwater.CondensateReturnName, mobjBaseFeedwater.Name)
 
                 If objMakeupStream IsNot Nothing Then
-                    Me.txtBaseMakeUpWaterInitialTemp.Text = FormatNumber(objMakeupStream.InitialTemperature.Value(objMakeupWaterTemperatureUnit), 1)
+                    Me.txtBaseMakeUpWaterInitialTemp.Text = UtilModule.FormatNumber(objMakeupStream.InitialTemperature.Value(objMakeupWaterTemperatureUnit), 1)
                 Else
                     ' A missing stream shows -1 with no decimals, while a found temperature shows
                     ' one decimal, e.g. 15.24 as 15.2.
-                    Me.txtBaseMakeUpWaterInitialTemp.Text = FormatNumber(-1D, 0)
+                    Me.txtBaseMakeUpWaterInitialTemp.Text = UtilModule.FormatNumber(-1D, 0)
                 End If
                 'BOILER_MAKEUPWATER_PERCENTAGE
-                Me.txtBaseMakeupPercent.Text = FormatNumber(mobjBaseFeedwater.MakeUpPercentage, 1)
+                Me.txtBaseMakeupPercent.Text = UtilModule.FormatNumber(mobjBaseFeedwater.MakeUpPercentage, 1)
                 ''BOILER_CONDENSATE_RETURN_TEMPERATURE
                 If objCondensateReturnStream IsNot Nothing Then
-                    Me.txtBaseCondensateTemperature.Text = FormatNumber(objCondensateReturnStream.InitialTemperature.Value(objCondensateReturnTemperatureUnit), 1)
+                    Me.txtBaseCondensateTemperature.Text = UtilModule.FormatNumber(objCondensateReturnStream.InitialTemperature.Value(objCondensateReturnTemperatureUnit), 1)
                 Else
-                    Me.txtBaseCondensateTemperature.Text = FormatNumber(-1D, 0)
+                    Me.txtBaseCondensateTemperature.Text = UtilModule.FormatNumber(-1D, 0)
                 End If
 
             Else
@@ -567,17 +567,17 @@ Partial Public Class frmBoiler
                 If Not IsNullOrEmptyString((mobjProposedFeedwater.CondensateReturnName)) Then objCondensateReturnStream = Me.mobjController.HeatRecoveryTunnel.GetCondensateReturnStream(True, mobjProposedFeedwater.CondensateReturnName, mobjProposedFeedwater.Name)
 
                 If Not objMakeupStream Is Nothing Then
-                    Me.txtProposedMakeUpWaterInitialTemp.Text = FormatNumber(objMakeupStream.InitialTemperature.Value(objMakeupWaterTemperatureUnit), 1)
+                    Me.txtProposedMakeUpWaterInitialTemp.Text = UtilModule.FormatNumber(objMakeupStream.InitialTemperature.Value(objMakeupWaterTemperatureUnit), 1)
                 Else
-                    Me.txtProposedMakeUpWaterInitialTemp.Text = FormatNumber(-1D, 0)
+                    Me.txtProposedMakeUpWaterInitialTemp.Text = UtilModule.FormatNumber(-1D, 0)
                 End If
                 'BOILER_MAKEUPWATER_PERCENTAGE
-                Me.txtProposedMakeupPercent.Text = FormatNumber(mobjProposedFeedwater.MakeUpPercentage, 1)
+                Me.txtProposedMakeupPercent.Text = UtilModule.FormatNumber(mobjProposedFeedwater.MakeUpPercentage, 1)
                 ''BOILER_CONDENSATE_RETURN_TEMPERATURE
                 If Not objCondensateReturnStream Is Nothing Then
-                    Me.txtProposedCondensateTemperature.Text = FormatNumber(objCondensateReturnStream.InitialTemperature.Value(objCondensateReturnTemperatureUnit), 1)
+                    Me.txtProposedCondensateTemperature.Text = UtilModule.FormatNumber(objCondensateReturnStream.InitialTemperature.Value(objCondensateReturnTemperatureUnit), 1)
                 Else
-                    Me.txtProposedCondensateTemperature.Text = FormatNumber(-1D, 0)
+                    Me.txtProposedCondensateTemperature.Text = UtilModule.FormatNumber(-1D, 0)
                 End If
             Else
                 ' No Feedwater 

@@ -132,7 +132,7 @@ Partial Public Class frmBoiler
         End If
 
         If (Not mobjBaseBoiler Is Nothing AndAlso Not mobjBaseBoiler.SteamTemperature() Is Nothing) Then
-            lblBaseSteamTemperature.Text = FormatNumber(mobjBaseBoiler.SteamTemperature().Value(objSteamTemperatureUnit), 0)
+            lblBaseSteamTemperature.Text = UtilModule.FormatNumber(mobjBaseBoiler.SteamTemperature().Value(objSteamTemperatureUnit), 0)
         End If
 
         ' RefreshForm refreshes the proposed side after this one. So when a proposed boiler
@@ -144,18 +144,18 @@ Partial Public Class frmBoiler
         ' Units are matched by Denotation, not by instance. bar and barG show two decimals, so
         ' 10.456 shows as 10.46; every other pressure unit shows one, giving 10.5.
         If objPressureUnit.Denotation = Pressure.Unit.bar.Denotation Or objPressureUnit.Denotation = Pressure.Unit.barG.Denotation Then
-            txtBaseOperatingPressure.Text = FormatNumber(mobjBaseBoiler.OperatingPressure.Value(objPressureUnit), 2)
+            txtBaseOperatingPressure.Text = UtilModule.FormatNumber(mobjBaseBoiler.OperatingPressure.Value(objPressureUnit), 2)
         Else
-            txtBaseOperatingPressure.Text = FormatNumber(mobjBaseBoiler.OperatingPressure.Value(objPressureUnit), 1)
+            txtBaseOperatingPressure.Text = UtilModule.FormatNumber(mobjBaseBoiler.OperatingPressure.Value(objPressureUnit), 1)
         End If
 
-        txtBaseSuperheat.Text = FormatNumber(mobjBaseBoiler.Superheat.Value(objSuperheatUnit), 1)
-        txtBaseBlowdownPercent.Text = FormatNumber(mobjBaseBoiler.BlowdownRate, 1)
-        txtBaseOperatingHours.Text = FormatNumber(mobjBaseBoiler.OperatingHours, 0)
+        txtBaseSuperheat.Text = UtilModule.FormatNumber(mobjBaseBoiler.Superheat.Value(objSuperheatUnit), 1)
+        txtBaseBlowdownPercent.Text = UtilModule.FormatNumber(mobjBaseBoiler.BlowdownRate, 1)
+        txtBaseOperatingHours.Text = UtilModule.FormatNumber(mobjBaseBoiler.OperatingHours, 0)
         ' Decimals are 1 plus the unit's DecimalPrecisionBonus. A bonus of 2 gives three decimals,
         ' for example 12.345.
-        txtBaseBoilerCapacity.Text = FormatNumber(mobjBaseBoiler.Capacity.Value(objSteamProductionUnit), 1 + objSteamProductionUnit.DecimalPrecisionBonus)
-        txtBaseSteamProduced.Text = FormatNumber(mobjBaseBoiler.SteamProduced.Value(objProducedSteamUnit), 1 + objProducedSteamUnit.DecimalPrecisionBonus)
+        txtBaseBoilerCapacity.Text = UtilModule.FormatNumber(mobjBaseBoiler.Capacity.Value(objSteamProductionUnit), 1 + objSteamProductionUnit.DecimalPrecisionBonus)
+        txtBaseSteamProduced.Text = UtilModule.FormatNumber(mobjBaseBoiler.SteamProduced.Value(objProducedSteamUnit), 1 + objProducedSteamUnit.DecimalPrecisionBonus)
     End Sub
 
     ''' <summary>
@@ -194,17 +194,17 @@ Partial Public Class frmBoiler
         txtBaseWaterHeaterTargetTemperature.Enabled = mobjBaseBoiler.HasWaterHeater
 
         If (mobjBaseBoiler.HasWaterHeater) Then
-            txtBaseWaterHeaterTargetTemperature.Text = FormatNumber(mobjBaseBoiler.WaterHeaterTargetTemperature.Value(objWaterHeaterTargetTempUnit), 1)
+            txtBaseWaterHeaterTargetTemperature.Text = UtilModule.FormatNumber(mobjBaseBoiler.WaterHeaterTargetTemperature.Value(objWaterHeaterTargetTempUnit), 1)
         Else
             txtBaseWaterHeaterTargetTemperature.Text = ""
         End If
 
-        txtBaseSoothBlowing.Text = FormatNumber(mobjBaseBoiler.SoothBlowing.Value(objSoothBlowingUnit), 2)
+        txtBaseSoothBlowing.Text = UtilModule.FormatNumber(mobjBaseBoiler.SoothBlowing.Value(objSoothBlowingUnit), 2)
         ' The ratio is shown as stored, without conversion. Its unit is only reflected by the
         ' selector set above.
-        txtBasePulverization.Text = FormatNumber(mobjBaseBoiler.PulverizationRatio, 2)
-        txtBaseOtherRelativeSteamUsage.Text = FormatNumber(mobjBaseBoiler.OtherRelativeSteamUsage, 2)
-        txtBaseOtherConstantSteamUsage.Text = FormatNumber(mobjBaseBoiler.OtherConstantSteamUsage.Value(objOtherConstantSteamUsageUnit), 2)
+        txtBasePulverization.Text = UtilModule.FormatNumber(mobjBaseBoiler.PulverizationRatio, 2)
+        txtBaseOtherRelativeSteamUsage.Text = UtilModule.FormatNumber(mobjBaseBoiler.OtherRelativeSteamUsage, 2)
+        txtBaseOtherConstantSteamUsage.Text = UtilModule.FormatNumber(mobjBaseBoiler.OtherConstantSteamUsage.Value(objOtherConstantSteamUsageUnit), 2)
     End Sub
 
     ''' <summary>
@@ -236,15 +236,15 @@ Partial Public Class frmBoiler
         txtProposedWaterHeaterTargetTemperature.Enabled = mobjProposedBoiler.HasWaterHeater
 
         If (mobjProposedBoiler.HasWaterHeater) Then
-            txtProposedWaterHeaterTargetTemperature.Text = FormatNumber(mobjProposedBoiler.WaterHeaterTargetTemperature.Value(objWaterHeaterTargetTempUnit), 1)
+            txtProposedWaterHeaterTargetTemperature.Text = UtilModule.FormatNumber(mobjProposedBoiler.WaterHeaterTargetTemperature.Value(objWaterHeaterTargetTempUnit), 1)
         Else
             txtProposedWaterHeaterTargetTemperature.Text = ""
         End If
 
-        txtProposedSoothBlowing.Text = FormatNumber(mobjProposedBoiler.SoothBlowing.Value(objSoothBlowingUnit), 2)
-        txtProposedPulverization.Text = FormatNumber(mobjProposedBoiler.PulverizationRatio, 2)
-        txtProposedOtherRelativeSteamUsage.Text = FormatNumber(mobjProposedBoiler.OtherRelativeSteamUsage, 2)
-        txtProposedOtherConstantSteamUsage.Text = FormatNumber(mobjProposedBoiler.OtherConstantSteamUsage.Value(objOtherConstantSteamUsageUnit), 2)
+        txtProposedSoothBlowing.Text = UtilModule.FormatNumber(mobjProposedBoiler.SoothBlowing.Value(objSoothBlowingUnit), 2)
+        txtProposedPulverization.Text = UtilModule.FormatNumber(mobjProposedBoiler.PulverizationRatio, 2)
+        txtProposedOtherRelativeSteamUsage.Text = UtilModule.FormatNumber(mobjProposedBoiler.OtherRelativeSteamUsage, 2)
+        txtProposedOtherConstantSteamUsage.Text = UtilModule.FormatNumber(mobjProposedBoiler.OtherConstantSteamUsage.Value(objOtherConstantSteamUsageUnit), 2)
 
     End Sub
 
@@ -304,21 +304,21 @@ Partial Public Class frmBoiler
         ' leaves the text unchanged.
         Select Case mobjBaseBoiler.Combustion.ExcessAirCalculation
             Case ExcessAirCalculation.ExcessAir
-                txtBaseExcessAir.Text = FormatNumber(mobjBaseBoiler.Combustion.ExcessAir, 1)
+                txtBaseExcessAir.Text = UtilModule.FormatNumber(mobjBaseBoiler.Combustion.ExcessAir, 1)
             Case ExcessAirCalculation.FlueGasO2Percentage, ExcessAirCalculation.ExcessO2
-                txtBaseExcessAir.Text = FormatNumber(mobjBaseBoiler.Combustion.FlueGasO2Percentage, 2)
+                txtBaseExcessAir.Text = UtilModule.FormatNumber(mobjBaseBoiler.Combustion.FlueGasO2Percentage, 2)
         End Select
 
-        txtBaseFlueGasFinalTemperature.Text = FormatNumber(mobjBaseBoiler.Combustion.FlueGasFinalTemperature.Value(objFlueGasFinalTemperatureUnit), 1)
-        txtBaseCombustionAirInitialTemperature.Text = FormatNumber(mobjBaseBoiler.Combustion.InitialTemperature.Value(objInitialTemperatureUnit), 1)
+        txtBaseFlueGasFinalTemperature.Text = UtilModule.FormatNumber(mobjBaseBoiler.Combustion.FlueGasFinalTemperature.Value(objFlueGasFinalTemperatureUnit), 1)
+        txtBaseCombustionAirInitialTemperature.Text = UtilModule.FormatNumber(mobjBaseBoiler.Combustion.InitialTemperature.Value(objInitialTemperatureUnit), 1)
         ' Decimals here are the bonus alone, so a bonus of 0 shows a whole number.
-        txtBaseCombustionAirHumidity.Text = FormatNumber(mobjBaseBoiler.Combustion.Humidity.Value(objCombustionAirHumidityUnit), objCombustionAirHumidityUnit.DecimalPrecisionBonus)
-        txtBaseFlueGasTemperatureBeforeAirHeater.Text = FormatNumber(mobjBaseBoiler.Combustion.FlueGasTemperatureBeforeAirHeater.Value(objFlueGasTempBeforeAirHeaterUnit), 1)
-        txtBaseFlueGasTemperatureBeforeFeedwater.Text = FormatNumber(mobjBaseBoiler.Combustion.FlueGasTemperatureBeforeFeedwaterEconomizer.Value(objFlueGasTempBeforeFeedWaterUnit), 1)
+        txtBaseCombustionAirHumidity.Text = UtilModule.FormatNumber(mobjBaseBoiler.Combustion.Humidity.Value(objCombustionAirHumidityUnit), objCombustionAirHumidityUnit.DecimalPrecisionBonus)
+        txtBaseFlueGasTemperatureBeforeAirHeater.Text = UtilModule.FormatNumber(mobjBaseBoiler.Combustion.FlueGasTemperatureBeforeAirHeater.Value(objFlueGasTempBeforeAirHeaterUnit), 1)
+        txtBaseFlueGasTemperatureBeforeFeedwater.Text = UnitUtil.FormatNumber(mobjBaseBoiler.Combustion.FlueGasTemperatureBeforeFeedwaterEconomizer.Value(objFlueGasTempBeforeFeedWaterUnit), 1)
         chkBaseEconomizerInstalled.Checked = mobjBaseBoiler.Combustion.IsUsingFeedwaterPreheater
 
         cboCOType.ComboBox1.SelectedItem = CombustionairCOToShortString(mobjBaseBoiler.Combustion.COLevelType)
-        txtBaseCO.Text = FormatNumber(mobjBaseBoiler.Combustion.COLevel, 1)
+        txtBaseCO.Text = UtilModule.FormatNumber(mobjBaseBoiler.Combustion.COLevel, 1)
 
     End Sub
     ''' <summary>
@@ -448,7 +448,7 @@ Partial Public Class frmBoiler
         End If
 
         If (Not mobjProposedBoiler Is Nothing AndAlso Not mobjProposedBoiler.SteamTemperature() Is Nothing) Then
-            lblProposedSteamTemperature.Text = FormatNumber(mobjProposedBoiler.SteamTemperature().Value(objSteamTemperatureUnit), 0)
+            lblProposedSteamTemperature.Text = UtilModule.FormatNumber(mobjProposedBoiler.SteamTemperature().Value(objSteamTemperatureUnit), 0)
         End If
 
         Me.Text = "Boiler (" & mobjProposedBoiler.Name & ")"
@@ -459,12 +459,12 @@ Partial Public Class frmBoiler
 
         ' Same rounding as the base side: two decimals for bar and barG, one for every other unit.
         If objPressureUnit.Denotation = Pressure.Unit.bar.Denotation Or objPressureUnit.Denotation = Pressure.Unit.barG.Denotation Then
-            txtProposedOperatingPressure.Text = FormatNumber(mobjProposedBoiler.OperatingPressure.Value(objPressureUnit), 2)
+            txtProposedOperatingPressure.Text = UtilModule.FormatNumber(mobjProposedBoiler.OperatingPressure.Value(objPressureUnit), 2)
         Else
-            txtProposedOperatingPressure.Text = FormatNumber(mobjProposedBoiler.OperatingPressure.Value(objPressureUnit), 1)
+            txtProposedOperatingPressure.Text = UtilModule.FormatNumber(mobjProposedBoiler.OperatingPressure.Value(objPressureUnit), 1)
         End If
-        txtProposedSuperheat.Text = FormatNumber(mobjProposedBoiler.Superheat.Value(objSuperheatUnit), 1)
-        txtProposedBlowdownPercent.Text = FormatNumber(mobjProposedBoiler.BlowdownRate, 1)
+        txtProposedSuperheat.Text = UtilModule.FormatNumber(mobjProposedBoiler.Superheat.Value(objSuperheatUnit), 1)
+        txtProposedBlowdownPercent.Text = UtilModule.FormatNumber(mobjProposedBoiler.BlowdownRate, 1)
 
 
         ' The load-variation case swaps which inputs are editable. Steam produced and capacity can
@@ -474,28 +474,28 @@ Partial Public Class frmBoiler
         txtProposedBoilerCapacity.Enabled = Not mobjProposedBoiler.IsSpecialCase
         txtProposedProcessSteamReduction.Enabled = mobjProposedBoiler.IsSpecialCase
 
-        txtProposedOperatingHours.Text = FormatNumber(mobjProposedBoiler.OperatingHours, 0)
+        txtProposedOperatingHours.Text = UtilModule.FormatNumber(mobjProposedBoiler.OperatingHours, 0)
 
-        txtProposedBoilerCapacity.Text = FormatNumber(mobjProposedBoiler.Capacity.Value(objSteamProductionUnit), 1 + objSteamProductionUnit.DecimalPrecisionBonus)
+        txtProposedBoilerCapacity.Text = UtilModule.FormatNumber(mobjProposedBoiler.Capacity.Value(objSteamProductionUnit), 1 + objSteamProductionUnit.DecimalPrecisionBonus)
 
         ' For example, a bonus of 1 shows 2.35 for a stored 2.346.
         Dim intDecimalsPrecision As Integer = 1 + objProcessSteamReductionUnit.DecimalPrecisionBonus
         ' The reduction text is only written in the load-variation case. Otherwise it keeps its
         ' previous text while disabled.
         If (mobjProposedBoiler.IsSpecialCase) Then
-            If (IsValidNumber(mobjProposedBoiler.ProcessSteamReduction)) Then
-                txtProposedProcessSteamReduction.Text = FormatNumber(mobjProposedBoiler.ProcessSteamReduction.Value(objProcessSteamReductionUnit), intDecimalsPrecision)
+            If (UnitUtil.IsValidNumber(mobjProposedBoiler.ProcessSteamReduction)) Then
+                txtProposedProcessSteamReduction.Text = UtilModule.FormatNumber(mobjProposedBoiler.ProcessSteamReduction.Value(objProcessSteamReductionUnit), intDecimalsPrecision)
             Else
                 ' An invalid stored reduction shows as 0.0 with one decimal, whatever the unit's
                 ' precision bonus.
-                txtProposedProcessSteamReduction.Text = FormatNumber(0D, 1)
+                txtProposedProcessSteamReduction.Text = UtilModule.FormatNumber(0D, 1)
             End If
         End If
 
         ' The same variable is reused, now based on the produced-steam unit, so its precision is
         ' independent of the reduction unit above.
         intDecimalsPrecision = 1 + objProducedSteamUnit.DecimalPrecisionBonus
-        txtProposedSteamProduced.Text = FormatNumber(mobjProposedBoiler.SteamProduced.Value(objProducedSteamUnit), intDecimalsPrecision)
+        txtProposedSteamProduced.Text = UtilModule.FormatNumber(mobjProposedBoiler.SteamProduced.Value(objProducedSteamUnit), intDecimalsPrecision)
 
     End Sub
 #End Region

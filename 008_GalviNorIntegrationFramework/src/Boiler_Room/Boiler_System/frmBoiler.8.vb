@@ -45,7 +45,7 @@ Partial Public Class frmBoiler
         ' only the stored unit changes, not the quantity. For example, 2 t/h becomes 2000 kg/h.
         mobjProposedBoiler.ProcessSteamReduction = New Units.SteamProduction(mobjProposedBoiler.ProcessSteamReduction.Value(objUnit), mobjProposedBoiler.ProcessSteamReduction.Enthalpie, objUnit)
         mboolIsLoading = True
-        Me.txtProposedProcessSteamReduction.Text = FormatNumber(mobjProposedBoiler.ProcessSteamReduction.Value(objUnit))
+        Me.txtProposedProcessSteamReduction.Text = UtilModule.FormatNumber(mobjProposedBoiler.ProcessSteamReduction.Value(objUnit))
         mboolIsLoading = False
         RefreshProposed()
     End Sub
@@ -209,23 +209,23 @@ Partial Public Class frmBoiler
             ' feedwater preheater is used, otherwise the plain final flue gas temperature.
             If mobjBaseBoiler.Combustion.IsUsingEconomizerAirPreheating Then
                 If UnitUtil.IsValidNumber(mobjBaseBoiler.Combustion.EconomizerAirPreheatingFluegasTemperature) Then
-                    Me.txtBaseFlueGasFinalTemperature.Text = FormatNumber(mobjBaseBoiler.Combustion.EconomizerAirPreheatingFluegasTemperature.Value(objFluegasTempUnit))
+                    Me.txtBaseFlueGasFinalTemperature.Text = UtilModule.FormatNumber(mobjBaseBoiler.Combustion.EconomizerAirPreheatingFluegasTemperature.Value(objFluegasTempUnit))
                     boolIsFluegasTempChanged = True
                 End If
             ElseIf mobjBaseBoiler.Combustion.IsUsingFeedwaterPreheater Then
                 If UnitUtil.IsValidNumber(mobjBaseBoiler.BoilerFeedWaterFinalTemperature) Then
-                    Me.txtBaseFlueGasFinalTemperature.Text = FormatNumber(mobjBaseBoiler.BoilerFeedWaterFinalTemperature.Value(objFluegasTempUnit))
+                    Me.txtBaseFlueGasFinalTemperature.Text = UtilModule.FormatNumber(mobjBaseBoiler.BoilerFeedWaterFinalTemperature.Value(objFluegasTempUnit))
                     boolIsFluegasTempChanged = True
                 End If
             Else
                 If UnitUtil.IsValidNumber(mobjBaseBoiler.Combustion.FlueGasFinalTemperature) Then
-                    Me.txtBaseFlueGasFinalTemperature.Text = FormatNumber(mobjBaseBoiler.Combustion.FlueGasFinalTemperature.Value(objFluegasTempUnit))
+                    Me.txtBaseFlueGasFinalTemperature.Text = UtilModule.FormatNumber(mobjBaseBoiler.Combustion.FlueGasFinalTemperature.Value(objFluegasTempUnit))
                     boolIsFluegasTempChanged = True
                 End If
             End If
             ' When no valid temperature exists on the chosen path, this value is written instead,
             ' so the box never keeps the number from a previously displayed path.
-            If Not boolIsFluegasTempChanged Then Me.txtBaseFlueGasFinalTemperature.Text = FormatNumber(Decimal.MaxValue)
+            If Not boolIsFluegasTempChanged Then Me.txtBaseFlueGasFinalTemperature.Text = UtilModule.FormatNumber(Decimal.MaxValue)
             mboolIsLoading = False
         End If
         BaseCboEquipmentChanged(sender, e)
@@ -375,21 +375,21 @@ Partial Public Class frmBoiler
             If objFluegasTempUnit Is Nothing Then objFluegasTempUnit = Units.Temperature.Unit.BaseUnit
             If mobjProposedBoiler.Combustion.IsUsingEconomizerAirPreheating Then
                 If UnitUtil.IsValidNumber(mobjProposedBoiler.Combustion.EconomizerAirPreheatingFluegasTemperature) Then
-                    Me.txtProposedFlueGasFinalTemperature.Text = FormatNumber(mobjProposedBoiler.Combustion.EconomizerAirPreheatingFluegasTemperature.Value(objFluegasTempUnit))
+                    Me.txtProposedFlueGasFinalTemperature.Text = UtilModule.FormatNumber(mobjProposedBoiler.Combustion.EconomizerAirPreheatingFluegasTemperature.Value(objFluegasTempUnit))
                     boolIsFluegasTempChanged = True
                 End If
             ElseIf mobjProposedBoiler.Combustion.IsUsingFeedwaterPreheater Then
                 If UnitUtil.IsValidNumber(mobjProposedBoiler.BoilerFeedWaterFinalTemperature) Then
-                    Me.txtProposedFlueGasFinalTemperature.Text = FormatNumber(mobjProposedBoiler.BoilerFeedWaterFinalTemperature.Value(objFluegasTempUnit))
+                    Me.txtProposedFlueGasFinalTemperature.Text = UtilModule.FormatNumber(mobjProposedBoiler.BoilerFeedWaterFinalTemperature.Value(objFluegasTempUnit))
                     boolIsFluegasTempChanged = True
                 End If
             Else
                 If UnitUtil.IsValidNumber(mobjProposedBoiler.Combustion.FlueGasFinalTemperature) Then
-                    Me.txtProposedFlueGasFinalTemperature.Text = FormatNumber(mobjProposedBoiler.Combustion.FlueGasFinalTemperature.Value(objFluegasTempUnit))
+                    Me.txtProposedFlueGasFinalTemperature.Text = UtilModule.FormatNumber(mobjProposedBoiler.Combustion.FlueGasFinalTemperature.Value(objFluegasTempUnit))
                     boolIsFluegasTempChanged = True
                 End If
             End If
-            If Not boolIsFluegasTempChanged Then Me.txtProposedFlueGasFinalTemperature.Text = FormatNumber(Decimal.MaxValue)
+            If Not boolIsFluegasTempChanged Then Me.txtProposedFlueGasFinalTemperature.Text = UtilModule.FormatNumber(Decimal.MaxValue)
             mboolIsLoading = False
         End If
         ProposedCboEquipmentChanged(sender, e)
@@ -476,8 +476,8 @@ Partial Public Class frmBoiler
         Dim objUnit As Units.SteamProduction.Unit = CType(Me.ucCoolSteamProductionUnit.ComboBox1.SelectedItem, Units.SteamProduction.Unit)
         If objUnit Is Nothing Then objUnit = Units.SteamProduction.Unit.BaseUnit
         Dim intDigit As Integer = 1
-        Me.txtProposedSteamProduced.Text = FormatNumber(mobjProposedBoiler.SteamProduced.Value(objUnit), intDigit)
-        Me.txtProposedBoilerCapacity.Text = FormatNumber(mobjProposedBoiler.Capacity.Value(objUnit), intDigit)
+        Me.txtProposedSteamProduced.Text = UtilModule.FormatNumber(mobjProposedBoiler.SteamProduced.Value(objUnit), intDigit)
+        Me.txtProposedBoilerCapacity.Text = UtilModule.FormatNumber(mobjProposedBoiler.Capacity.Value(objUnit), intDigit)
     End Sub
 
 

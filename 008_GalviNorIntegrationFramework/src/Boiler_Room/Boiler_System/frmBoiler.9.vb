@@ -295,7 +295,7 @@ Namespace Boiler_Room.Boiler_System
                             ' The field shows the value rounded to 1 decimal, and the parse below
                             ' reads that text back. For example, a computed 105.47 is stored as
                             ' 105.5.
-                            txtProposedWaterHeaterTargetTemperature.Text = FormatNumber(mobjProposedBoiler.WaterHeaterTargetTemperature.Value(enuWaterHeaterTargetTemperatureUnit), 1)
+                            txtProposedWaterHeaterTargetTemperature.Text = UtilModule.FormatNumber(mobjProposedBoiler.WaterHeaterTargetTemperature.Value(enuWaterHeaterTargetTemperatureUnit), 1)
                         End If
                     End If
                 End If
@@ -354,7 +354,7 @@ Namespace Boiler_Room.Boiler_System
                     If IsNullOrEmptyString(txtBaseWaterHeaterTargetTemperature.Text) Or txtBaseWaterHeaterTargetTemperature.Text = "---" Then
                         If Not IsNullOrEmptyString(mobjBaseBoiler.FeedWaterName) Or Not IsNullOrEmptyString(mobjBaseBoiler.DeaeratorName) Then
                             mobjBaseBoiler.WaterHeaterTargetTemperature = New Temperature(mobjController.CalculateBoilerFeedwaterFinalTemperature(mobjBaseBoiler, False).Value(enuWaterHeaterTargetTemperatureUnit), enuWaterHeaterTargetTemperatureUnit)
-                            txtBaseWaterHeaterTargetTemperature.Text = FormatNumber(mobjBaseBoiler.WaterHeaterTargetTemperature.Value(enuWaterHeaterTargetTemperatureUnit), 1)
+                            txtBaseWaterHeaterTargetTemperature.Text = UtilModule.FormatNumber(mobjBaseBoiler.WaterHeaterTargetTemperature.Value(enuWaterHeaterTargetTemperatureUnit), 1)
                         End If
                     End If
                 End If

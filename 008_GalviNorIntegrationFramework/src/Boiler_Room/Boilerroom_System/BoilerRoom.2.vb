@@ -42,7 +42,7 @@ Namespace Boiler_Room.Boilerroom_System
 						' A special-case boiler with no ModifiedProduction falls back to its
 						' adjusted feedwater flow.
 						If myBoiler.IsSpecialCase And Not ModifiedProduction Is Nothing Then
-							If IsValidDenominator(1.0 - myBoiler.BlowdownRate / 100) Then
+							If UtilModule.IsValidDenominator(1.0 - myBoiler.BlowdownRate / 100) Then
 								' Steam produced is feedwater less blowdown, so 10 t/h of steam at
 								' 5 % blowdown needs 10 / 0.95 ≈ 10.53 t/h of feedwater.
 								dblSteamFlowingThroughDeaerator = dblSteamFlowingThroughDeaerator + ModifiedProduction.Value(SteamProduction.Unit.MetricTonPerHour) / (1.0 - myBoiler.BlowdownRate / 100)
@@ -91,7 +91,7 @@ Namespace Boiler_Room.Boilerroom_System
 					If Not myBoiler.IsValid Then Return New SteamProduction(-1)
 					If myBoiler.DeaeratorName.Equals(Deaerator.Name) Then
 						If myBoiler.IsSpecialCase Then
-							If IsValidDenominator(1.0 - myBoiler.BlowdownRate / 100) Then
+							If UtilModule.IsValidDenominator(1.0 - myBoiler.BlowdownRate / 100) Then
 								dblSteamFlowingThroughDeaerator = dblSteamFlowingThroughDeaerator + myBoiler.SteamProduced.Value(SteamProduction.Unit.MetricTonPerHour) / (1.0 - myBoiler.BlowdownRate / 100)
 							Else
 								dblSteamFlowingThroughDeaerator = dblSteamFlowingThroughDeaerator + myBoiler.SteamProduced.Value(SteamProduction.Unit.MetricTonPerHour) / (1.0 - myBoiler.BlowdownRate / 100.001)
@@ -143,7 +143,7 @@ Namespace Boiler_Room.Boilerroom_System
 			If deaerator.VentEstimationMethod = VentFlowEstimation.None Then Return New SteamProduction(0.0, 2257, SteamProduction.Unit.MetricTonPerHour)
 
 			If deaerator.VentEstimationMethod = VentFlowEstimation.HalfKilo Or deaerator.VentEstimationMethod = VentFlowEstimation.TwoKilo Or deaerator.VentEstimationMethod = VentFlowEstimation.SpecificValue Then
-				If IsValidNumber(Flow.Value(MassFlow.Unit.KiloPerSecond)) Then
+				If UtilModule.IsValidNumber(Flow.Value(MassFlow.Unit.KiloPerSecond)) Then
 					If deaerator.VentEstimationMethod = VentFlowEstimation.HalfKilo Then
 						' HalfKilo vents 0.5 kg per tonne of feedwater, so 20 t/h gives 10 kg/h.
 						' TwoKilo and SpecificValue apply 2 and SpecificValue kg per tonne in the
@@ -164,7 +164,7 @@ Namespace Boiler_Room.Boilerroom_System
 			Else
 				Dim dblNominaleDiametre As Decimal = ConvertDeaeratorOrificeDiametreToNominalMillimetre(deaerator.VentDiametre)
 				'' Calculation of the Vent Flow From the Deaerator
-				If deaerator.VentEstimationMethod = VentFlowEstimation.Orifice And IsValidDenominator(dblNominaleDiametre) Then
+				If deaerator.VentEstimationMethod = VentFlowEstimation.Orifice And UtilModule.IsValidDenominator(dblNominaleDiametre) Then
 					bIsOrificeCalculated = True
 					' Beta is the orifice diameter over the vent's nominal diameter, so a 25 mm
 					' orifice on a 50 mm vent gives 0.5. It is 1.0 for the pipe method or a zero
@@ -175,27 +175,27 @@ Namespace Boiler_Room.Boilerroom_System
 				End If
 				' This is gauge over absolute pressure, so 0.5 barG over 1.51325 bar gives about
 				' 0.33. It stays 0 when the absolute pressure is unusable.
-				If IsValidDenominator(deaerator.CalculatePression.Value(Pressure.Unit.bar)) Then
+				If UtilModule.IsValidDenominator(deaerator.CalculatePression.Value(Pressure.Unit.bar)) Then
 					dblOrificePressure = deaerator.CalculatePression.Value(Pressure.Unit.barG) / deaerator.CalculatePression.Value(Pressure.Unit.bar)
 				End If
 
 				' The vent diameter is raised to one third, so 64 mm gives 0.066 / 4 = 0.0165.
-				If IsValidDenominator(dblNominaleDiametre ^ 0.33333333333333337) Then
+				If UtilModule.IsValidDenominator(dblNominaleDiametre ^ 0.33333333333333337) Then
 					dblFlowCoefficient = 0.066 / dblNominaleDiametre ^ 0.33333333333333337
 				End If
 
 				' With beta at 1.0 this denominator is zero, so the friction factor stays 0 unless
 				' an orifice is used.
-				If IsValidDenominator((1 - dblOrificeBeta ^ 4) ^ 0.5) Then
+				If UtilModule.IsValidDenominator((1 - dblOrificeBeta ^ 4) ^ 0.5) Then
 					dblTotalFrictionFactor = dblOrificeBeta / (1 - dblOrificeBeta ^ 4) ^ 0.5
 				End If
 
-				If bIsOrificeCalculated And IsValidDenominator(dblTotalFrictionFactor ^ 2 * dblOrificeBeta ^ 4) Then
+				If bIsOrificeCalculated And UtilModule.IsValidDenominator(dblTotalFrictionFactor ^ 2 * dblOrificeBeta ^ 4) Then
 					dblLengthCorrectionParameter = (1 - dblOrificeBeta ^ 2) / (dblTotalFrictionFactor ^ 2 * dblOrificeBeta ^ 4)
 				End If
 
 
-				If IsValidDenominator(dblNominaleDiametre / 1000 + 0.5 + 1 + dblLengthCorrectionParameter) Then
+				If UtilModule.IsValidDenominator(dblNominaleDiametre / 1000 + 0.5 + 1 + dblLengthCorrectionParameter) Then
 					dblPipeVentDimetreCorrelationParametre = (dblFlowCoefficient * deaerator.VentLength.Value(Length.Unit.Metre)) / (dblNominaleDiametre / 1000) + 0.5 + 1 + dblLengthCorrectionParameter
 				End If
 
@@ -211,11 +211,11 @@ Namespace Boiler_Room.Boilerroom_System
 					dblPipeLossExponentConstant = -0.001285344 * dblPipeVentDimetreCorrelationParametre ^ 2 + 0.025368159 * dblPipeVentDimetreCorrelationParametre + 0.59008179
 				End If
 
-				If IsValidDenominator(-dblPipeVentFlowRateDimetreCorrelationParametre * dblOrificePressure + 1) Then
+				If UtilModule.IsValidDenominator(-dblPipeVentFlowRateDimetreCorrelationParametre * dblOrificePressure + 1) Then
 					dblPressureInfluenceCoefficient = (1 - dblPipeLossExponentConstant) / -dblPipeVentFlowRateDimetreCorrelationParametre * dblOrificePressure + 1
 				End If
 
-				If IsValidDenominator(dblPipeVentDimetreCorrelationParametre * deaerator.Temperature.Value(Temperature.Unit.Kelvin) * 0.6206896551724137931034482759D) Then
+				If UtilModule.IsValidDenominator(dblPipeVentDimetreCorrelationParametre * deaerator.Temperature.Value(Temperature.Unit.Kelvin) * 0.6206896551724137931034482759D) Then
 					dblPressureTemperatureTerm = ((deaerator.CalculatePression.Value(Pressure.Unit.barG) * deaerator.CalculatePression.Value(Pressure.Unit.bar)) / (dblPipeVentDimetreCorrelationParametre * deaerator.Temperature.Value(Temperature.Unit.Kelvin) * 0.6206896551724137931034482759D)) ^ 0.5
 				End If
 				' Dividing by the specific volume of steam at 100 °C and 1.01325 bar turns the
@@ -262,7 +262,7 @@ Namespace Boiler_Room.Boilerroom_System
 
 					' If that temperature is unusable or not above zero, make-up and condensate
 					' temperatures are blended instead.
-					If Not IsValidNumber(dblTemperatureMakeUpAndCondensateEntrance) Or dblTemperatureMakeUpAndCondensateEntrance <= 0.0 Then
+					If Not UtilModule.IsValidNumber(dblTemperatureMakeUpAndCondensateEntrance) Or dblTemperatureMakeUpAndCondensateEntrance <= 0.0 Then
 						myMakeUpStream = Me.mobjController.HeatRecoveryTunnel.GetMakeUpStream(IsProposed, "", Deaerator.FeedWaterName)
 						' The final temperature is used when valid, otherwise the temperature
 						' before recovery.
@@ -279,7 +279,7 @@ Namespace Boiler_Room.Boilerroom_System
 							dblCondensateTemperature = myCondensateReturnStream.InitialTemperature.Value(Temperature.Unit.Celsius)
 						End If
 
-						If AreValidNumbers(dblCondensateTemperature, dblMakeUpTemperature) And dblCondensateTemperature > 0.0 And dblMakeUpTemperature > 0.0 Then
+						If UtilModule.AreValidNumbers(dblCondensateTemperature, dblMakeUpTemperature) And dblCondensateTemperature > 0.0 And dblMakeUpTemperature > 0.0 Then
 							' The blend is weighted by make-up share, so 30 % make-up at 15 °C
 							' with condensate at 80 °C gives 60.5 °C.
 							dblTemperatureMakeUpAndCondensateEntrance = (myFeedwaterStream.MakeUpPercentage * dblMakeUpTemperature + (100 - myFeedwaterStream.MakeUpPercentage) * dblCondensateTemperature) / 100
@@ -309,7 +309,7 @@ Namespace Boiler_Room.Boilerroom_System
 				Do
 					iLoop = iLoop + 1
 					dblPreviousSteam = dblDeaeratorSteamUsed
-					If IsValidDenominator(dblEnthalpie) Then
+					If UtilModule.IsValidDenominator(dblEnthalpie) Then
 						dblDeaeratorSteamUsed = dblEnthalpieDifference * dblFlow / dblEnthalpie
 					Else
 						dblDeaeratorSteamUsed = 0.0
@@ -345,7 +345,7 @@ Namespace Boiler_Room.Boilerroom_System
 			' total.
 			For Each Deaerator In marrDeaerators
 				dblDeaeratorSteamLoad = DeaeratorTotalEnergy(Deaerator, IsProposed).Value(HeatLoad.Unit.KiloWatt)
-				If Not IsValidNumber(dblDeaeratorSteamLoad) Then Return New HeatLoad(-1)
+				If Not UtilModule.IsValidNumber(dblDeaeratorSteamLoad) Then Return New HeatLoad(-1)
 				dblTotalSteamLoad = dblTotalSteamLoad + dblDeaeratorSteamLoad
 			Next
 			Return New HeatLoad(dblTotalSteamLoad, HeatLoad.Unit.KiloWatt)
@@ -367,9 +367,9 @@ Namespace Boiler_Room.Boilerroom_System
 			Dim RatioEnergy As Decimal = -1.0
 			Dim dblBoilerProduction As Decimal = Me.BoilerFuelEnergy(IsProposed).Value(HeatLoad.Unit.KiloWatt)
 			Dim dblDeaeratorRecovery As Decimal = Me.DeaeratorTotalEnergy(IsProposed).Value(HeatLoad.Unit.KiloWatt)
-			If Not AreValidNumbers(dblBoilerProduction, dblDeaeratorRecovery) Then Return -1.0
-			If Not IsValidDenominator(dblDeaeratorRecovery) Then Return -1.0
-			If Not IsValidDenominator(dblBoilerProduction - dblDeaeratorRecovery) Then Return -1.0
+			If Not UtilModule.AreValidNumbers(dblBoilerProduction, dblDeaeratorRecovery) Then Return -1.0
+			If Not UtilModule.IsValidDenominator(dblDeaeratorRecovery) Then Return -1.0
+			If Not UtilModule.IsValidDenominator(dblBoilerProduction - dblDeaeratorRecovery) Then Return -1.0
 			RatioEnergy = ((1 + dblDeaeratorRecovery / dblBoilerProduction) * dblBoilerProduction) _
 			/ (dblBoilerProduction - dblDeaeratorRecovery)
 			Return RatioEnergy
@@ -409,7 +409,7 @@ Namespace Boiler_Room.Boilerroom_System
 				Dim dblSteamEnthalpy As Decimal = 0.0
 				dblSteamEnthalpy = Deaerator.SteamEnthalpie()
 				' A zero steam enthalpy or unusable energy gives -1 rather than dividing.
-				If IsValidNumber(dblPotentialEnergy) And Not dblSteamEnthalpy.Equals(0.0) Then
+				If UtilModule.IsValidNumber(dblPotentialEnergy) And Not dblSteamEnthalpy.Equals(0.0) Then
 					' kW × 3600 s/h / (kJ/kg × 1000 kg/t) gives t/h. For 1000 kW at 2257 kJ/kg
 					' that is about 1.595 t/h.
 					dblPotentialSteam = (dblPotentialEnergy * 3600) / (dblSteamEnthalpy * 1000)

@@ -443,7 +443,7 @@ Namespace Boiler_Room.Boilerroom_System
             ' IsValidDenominator guards 1 - BlowdownRate/100. When it rejects the value, the rate
             ' is divided by 100.001 instead, so a 100% rate leaves about 0.00001 as the divisor.
             ' That gives a very large but finite flow instead of a division by zero.
-            If IsValidDenominator(1 - (Boiler.BlowdownRate / 100)) Then
+            If UtilModule.IsValidDenominator(1 - (Boiler.BlowdownRate / 100)) Then
                 ' Feedwater is the steam plus the blowdown share of the feed. For example, 10 kg/s
                 ' of steam at a 5% blowdown rate gives 10 / 0.95 = 10.53 kg/s of feedwater.
                 FeedWaterFlow = New MassFlow((TotalSteamToUse.Value(SteamProduction.Unit.KiloPerSecond)) / (1 - (Boiler.BlowdownRate / 100)), MassFlow.Unit.KiloPerSecond)
@@ -509,7 +509,7 @@ Namespace Boiler_Room.Boilerroom_System
             Dim numSteamUserConsump As Decimal = BoilerSteamtoSteamUsers(objBoiler, IsProposed).Value(SteamProduction.Unit.MetricTonPerHour)
 
             ' If either figure is invalid, the Decimal.MaxValue no-result value is returned.
-            If Not AreValidNumbers(numSteamProduction, numSteamUserConsump) Then Return New SteamProduction(Decimal.MaxValue)
+            If Not UtilModule.AreValidNumbers(numSteamProduction, numSteamUserConsump) Then Return New SteamProduction(Decimal.MaxValue)
 
             Dim objTemperature As Temperature = mobjController.CalculateBoilerFeedwaterFinalTemperature(objBoiler, IsProposed)
             ' The net is not clamped, so users consuming more than production give a negative net

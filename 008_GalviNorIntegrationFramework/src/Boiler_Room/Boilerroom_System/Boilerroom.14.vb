@@ -232,7 +232,7 @@ Namespace Boiler_Room.Boilerroom_System
             Dim decEnergy As Decimal 'KWatt
             For Each objBoiler As IBoiler In marrBoilers
                 decEnergy = BoilerFuelEnergy(objBoiler, IsProposed).Value(HeatLoad.Unit.KiloWatt)
-                If IsValidNumber(decEnergy) = False Then
+                If UtilModule.IsValidNumber(decEnergy) = False Then
                     Return New HeatLoad(-1)
                 Else
                     totalEnergy += decEnergy
@@ -281,7 +281,7 @@ Namespace Boiler_Room.Boilerroom_System
                 decSteamTemperature = BoilerFeedWaterTemperatureFromDeaeratorIfPresent(Boiler).Value(Temperature.Unit.Celsius)
             End If
 
-            If IsValidNumber(decSteamTemperature) = False Then
+            If UtilModule.IsValidNumber(decSteamTemperature) = False Then
                 Return New HeatLoad(0.0, HeatLoad.Unit.KiloWatt)
             End If
             ' A zero feedwater temperature is replaced by 106 °C rather than being used as 0 °C.
@@ -340,7 +340,7 @@ Namespace Boiler_Room.Boilerroom_System
             Dim objFuelEnergy As HeatLoad = BoilerFuelEnergy(Boiler, IsProposed, FeedwaterFlow)
             Dim decFuelFlow As Decimal = -1
             ' And evaluates both operands, so the HHV is read even when the energy check fails.
-            If UnitUtil.IsValidNumber(objFuelEnergy) And IsValidDenominator(Boiler.Combustion.Efficiency.HHV.Value(LatentHeat.Unit.KiloJouleKilo)) Then
+            If UnitUtil.IsValidNumber(objFuelEnergy) And UtilModule.IsValidDenominator(Boiler.Combustion.Efficiency.HHV.Value(LatentHeat.Unit.KiloJouleKilo)) Then
                 decFuelFlow = objFuelEnergy.Value(HeatLoad.Unit.KiloWatt) / Boiler.Combustion.Efficiency.HHV.Value(LatentHeat.Unit.KiloJouleKilo) ' Kg/s
             End If
             Return New MassFlow(decFuelFlow, MassFlow.Unit.KiloPerSecond)
@@ -352,7 +352,7 @@ Namespace Boiler_Room.Boilerroom_System
         Public Function BoilerFuelFlow(ByVal Boiler As IBoiler, ByVal IsProposed As Boolean) As MassFlow
             Dim objFuelEnergy As HeatLoad = BoilerFuelEnergy(Boiler, IsProposed)
             Dim decFuelFlow As Decimal = -1
-            If UnitUtil.IsValidNumber(objFuelEnergy) And IsValidDenominator(Boiler.Combustion.Efficiency.HHV.Value(LatentHeat.Unit.KiloJouleKilo)) Then
+            If UnitUtil.IsValidNumber(objFuelEnergy) And UtilModule.IsValidDenominator(Boiler.Combustion.Efficiency.HHV.Value(LatentHeat.Unit.KiloJouleKilo)) Then
                 decFuelFlow = objFuelEnergy.Value(HeatLoad.Unit.KiloWatt) / Boiler.Combustion.Efficiency.HHV.Value(LatentHeat.Unit.KiloJouleKilo)
             End If
             Return New MassFlow(decFuelFlow, MassFlow.Unit.KiloPerSecond)

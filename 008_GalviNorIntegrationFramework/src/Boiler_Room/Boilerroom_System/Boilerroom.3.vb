@@ -81,7 +81,7 @@ Namespace Boiler_Room.Boilerroom_System
                 End If
                 ' The two sums are added only when both pass AreValidNumbers. Otherwise the result
                 ' is the -1 sentinel.
-                If AreValidNumbers(HeatTotal, BlowdownFlashHeat) Then
+                If UtilModule.AreValidNumbers(HeatTotal, BlowdownFlashHeat) Then
                     DeaeratorFlashTotal = HeatTotal + BlowdownFlashHeat
                 Else
                     DeaeratorFlashTotal = -1

@@ -131,7 +131,7 @@ Namespace Boiler_Room.Boilerroom_System
                         Dim tmpBoilerFuelFlow As Decimal = BoilerFuelFlow(Boiler, IsProposed).Value(MassFlow.Unit.MetricTonPerHour)
                         Dim tmpHrsOfOperation As Decimal = Boiler.OperatingHours
 
-                        If AreValidNumbers(tmpCO2MassFlow, tmpBoilerFuelFlow, tmpHrsOfOperation) Then
+                        If UtilModule.AreValidNumbers(tmpCO2MassFlow, tmpBoilerFuelFlow, tmpHrsOfOperation) Then
                             tmpCO2EmissionPerYear = tmpCO2MassFlow * tmpBoilerFuelFlow * tmpHrsOfOperation
                         Else
                             tmpCO2EmissionPerYear = -1
@@ -146,7 +146,7 @@ Namespace Boiler_Room.Boilerroom_System
                         Dim tmpHrsOfOperation As Decimal = Boiler.OperatingHours
                         Dim tmpElectricityEmissionsRatio As Decimal = mobjController.GeneralInformations.ElectricityCO2EmissionRatio.Value(Co2Ratio.Co2RatioUnit.KiloPerKiloWattHour)
 
-                        If AreValidNumbers(tmpElectricityEmissionsRatio, tmpBoilerFuelFlow, tmpHrsOfOperation) Then
+                        If UtilModule.AreValidNumbers(tmpElectricityEmissionsRatio, tmpBoilerFuelFlow, tmpHrsOfOperation) Then
                             tmpCO2EmissionPerYear = tmpElectricityEmissionsRatio * tmpBoilerFuelFlow * tmpHrsOfOperation / 1000
                         Else
                             tmpCO2EmissionPerYear = -1
@@ -196,7 +196,7 @@ Namespace Boiler_Room.Boilerroom_System
                         Dim tmpBoilerFuelFlow As Decimal = WaterHeaterFuelFlow(Heater).Value(MassFlow.Unit.MetricTonPerHour)
                         Dim tmpHrsOfOperation As Decimal = Heater.OperatingHours
 
-                        If AreValidNumbers(tmpCO2MassFlow, tmpBoilerFuelFlow, tmpHrsOfOperation) Then
+                        If UtilModule.AreValidNumbers(tmpCO2MassFlow, tmpBoilerFuelFlow, tmpHrsOfOperation) Then
                             tmpCO2EmissionPerYear = tmpCO2MassFlow * tmpBoilerFuelFlow * tmpHrsOfOperation
                         Else
                             tmpCO2EmissionPerYear = -1
@@ -208,7 +208,7 @@ Namespace Boiler_Room.Boilerroom_System
                         Dim tmpHrsOfOperation As Decimal = Heater.OperatingHours / 8760 'convert hours to years
                         Dim tmpElectricityCostperKW As Decimal = Fuels.Electricity.Cost.Value(EnergyCost.EnergyUnit.DollarPerKiloWattHour)
 
-                        If AreValidNumbers(tmpElectricityCostperKW, tmpBoilerFuelFlow, tmpHrsOfOperation) Then
+                        If UtilModule.AreValidNumbers(tmpElectricityCostperKW, tmpBoilerFuelFlow, tmpHrsOfOperation) Then
                             tmpCO2EmissionPerYear = tmpElectricityCostperKW * tmpBoilerFuelFlow * tmpHrsOfOperation
                         Else
                             tmpCO2EmissionPerYear = -1
@@ -239,7 +239,7 @@ Namespace Boiler_Room.Boilerroom_System
             ElseIf Not Heater.IsValid Then
                 Return New MassFlow(-1, MassFlow.Unit.BaseUnit)
 
-            ElseIf Not IsValidNumber(Heater.OperatingHours) Then
+            ElseIf Not UtilModule.IsValidNumber(Heater.OperatingHours) Then
                 Return New MassFlow(-1, MassFlow.Unit.BaseUnit)
             Else
 
@@ -271,7 +271,7 @@ Namespace Boiler_Room.Boilerroom_System
             Dim tmpFuelFlow As Decimal = -1
             ' And evaluates both sides, so the HHV is always read here, even when the heat flow is
             ' invalid.
-            If IsValidNumber(tmpHeatFlow) And IsValidDenominator(Heater.Combustion.Efficiency.HHV.Value(LatentHeat.Unit.KiloJouleKilo)) Then
+            If UnitUtil.IsValidNumber(tmpHeatFlow) And UtilModule.IsValidDenominator(Heater.Combustion.Efficiency.HHV.Value(LatentHeat.Unit.KiloJouleKilo)) Then
 #Disable Warning BC42016 ' Conversion implicite de "Decimal" en "KiloPerSecond".
                 ' kW divided by kJ/kg gives kg/s. For example, 500 kW / 50000 kJ/kg = 0.01 kg/s.
                 ' If either check fails, the flow stays -1.
@@ -317,12 +317,12 @@ Namespace Boiler_Room.Boilerroom_System
                 Dim needToUpdateHeatFlow As Boolean = False
 
                 'we have all the information to find out the results
-                If AreValidNumbers(Heater.FlowTemperatureReturn, Heater.FlowTemperatureOut) And IsValidDenominator(heaterEfficiency) Then
+                If UnitUtil.AreValidNumbers(Heater.FlowTemperatureReturn, Heater.FlowTemperatureOut) And UtilModule.IsValidDenominator(heaterEfficiency) Then
 
                     ' For oil the enthalpy is Cp × temperature in °C, so both ends are measured
                     ' from 0 °C and only their difference matters.
                     If Heater.ContentType = enumWaterHeaterContentType.Oil Then
-                        If AreValidNumbers(Heater.FlowCpIn, Heater.FlowCpOut) Then
+                        If UnitUtil.AreValidNumbers(Heater.FlowCpIn, Heater.FlowCpOut) Then
                             enthalpyOut = Heater.FlowCpOut.Value(SpecificHeat.Unit.KiloJoulePerKilogramCelsius) * Heater.FlowTemperatureOut.Value(Temperature.Unit.Celsius)
                             enthalpyReturn = Heater.FlowCpIn.Value(SpecificHeat.Unit.KiloJoulePerKilogramCelsius) * Heater.FlowTemperatureReturn.Value(Temperature.Unit.Celsius)
                         Else
@@ -334,7 +334,7 @@ Namespace Boiler_Room.Boilerroom_System
                         If (Heater.Direct And Not Heater.LoopWithExchanger) Or (Heater.Direct = False) Then
                             'calculate enthalpyout based on supply temperature and Cp based on Temperature In
                             'calculate enthalpyreturn based on DHW return temp Cp based on monthly temperature
-                            If IsValidNumber(Heater.MakeupWaterTemperature) And IsValidNumber(Heater.ReturnPercentage) Then
+                            If UnitUtil.IsValidNumber(Heater.MakeupWaterTemperature) And UtilModule.IsValidNumber(Heater.ReturnPercentage) Then
                                 ' A return percentage outside 0 to 100 leaves both enthalpies at
                                 ' 0, so the result is 0 kW rather than the -1 failure value.
                                 If Heater.ReturnPercentage >= 0 And Heater.ReturnPercentage <= 100 Then
@@ -455,7 +455,7 @@ Namespace Boiler_Room.Boilerroom_System
             Else
                 Dim fuelcost As Decimal = -1
 
-                If IsValidNumber(FuelCostPerKilo) Then
+                If UnitUtil.IsValidNumber(FuelCostPerKilo) Then
                     If Heater.IsUsingCombustion Then
                         fuelcost = CalculateWaterheaterAnnualFuelFlow(Heater) * FuelCostPerKilo.Value(MassCost.Unit.DollarPerKilo)
                     Else ' if not regular fuel, then electricity
@@ -536,7 +536,7 @@ Namespace Boiler_Room.Boilerroom_System
 
                 ' Humidity is kg of water per kg of dry flue gas, e.g. 0.022 / 0.17 ≈ 0.13. A zero
                 ' dry flow sets every property to zero instead of dividing.
-                If IsValidDenominator(tmpFluegasFlow) Then
+                If UtilModule.IsValidDenominator(tmpFluegasFlow) Then
                     'Calculating Humidity and setting FluegasProperties.Humidity
                     fluegasProp.Humidity = tmpFluegasH2OFlow / tmpFluegasFlow
 
@@ -601,7 +601,7 @@ Namespace Boiler_Room.Boilerroom_System
                     flow = waterheater.Flow.Value(MassFlow.Unit.MetricTonPerHour)
                     heaterEfficiency = waterheater.Combustion.Efficiency.FuelToSteamEfficiency
 
-                    If AreValidNumbers(flow, heaterEfficiency) Then
+                    If UtilModule.AreValidNumbers(flow, heaterEfficiency) Then
                         totalFlow += flow
                         ' This is a flow-weighted average of the fuel-to-steam efficiencies, in
                         ' percent. For example, 2 t/h at 80% and 6 t/h at 90% give (160 + 540) / 8
@@ -610,7 +610,7 @@ Namespace Boiler_Room.Boilerroom_System
                     End If
                 Next
 
-                If IsValidDenominator(totalFlow) Then
+                If UtilModule.IsValidDenominator(totalFlow) Then
                     'Final result - Fuel to Steam efficiency. (in percentage)
                     Return totalFlowfuelEnergy / totalFlow
                 Else
@@ -653,7 +653,7 @@ Namespace Boiler_Room.Boilerroom_System
                 Dim tmpHeatLoad As New HeatLoad(-1)
 
                 'Main Calculation
-                If AreValidNumbers(FuelFlow, FluegasFlow) Then
+                If UnitUtil.AreValidNumbers(FuelFlow, FluegasFlow) Then
                     ' The energy is taken at the 20 °C reference only when both fuel flow and flue
                     ' gas flow are valid. Otherwise it is -1.
                     tmpHeatLoad = WaterheaterRawFluegasProperties(Heater).CalculateEnergyAt20Celsius()
@@ -674,7 +674,7 @@ Namespace Boiler_Room.Boilerroom_System
 
             ' A Nothing or invalid heater yields -1 from the annual flow, so the heater is not
             ' touched on that path.
-            If Not IsValidNumber(AnnualMassflow) Then
+            If Not UtilModule.IsValidNumber(AnnualMassflow) Then
                 Return New FuelConsumption(-1)
             Else
                 'Annual fuel energy in Gigajoule
@@ -701,7 +701,7 @@ Namespace Boiler_Room.Boilerroom_System
                 Try
                     Dim massrate As Decimal = WaterHeaterFuelFlow(Heater).Value(MassFlow.Unit.KiloPerSecond)
 
-                    If Not IsValidNumber(massrate) Then
+                    If Not UtilModule.IsValidNumber(massrate) Then
                         Return -1
                     End If
 

@@ -412,7 +412,7 @@ Namespace Boiler_Room.Boilerroom_System
                     Dim TotDeaeratorSteamUsed As Decimal = DeaeratorTotalSteamUsed(theDeaerator, IsProposed).Value(SteamProduction.Unit.MetricTonPerHour)
                     ' Each value is checked before it is added, so one sentinel value stops the
                     ' sum instead of overflowing it.
-                    If AreValidNumbers(MassFlow, TotDeaeratorSteamUsed) = False Then Return New SteamProduction(Decimal.MaxValue)
+                    If UtilModule.AreValidNumbers(MassFlow, TotDeaeratorSteamUsed) = False Then Return New SteamProduction(Decimal.MaxValue)
                     MassFlow += TotDeaeratorSteamUsed
                     ' Enthalpy is accumulated as flow times enthalpy so it can be averaged by mass
                     ' below.
@@ -450,11 +450,11 @@ Namespace Boiler_Room.Boilerroom_System
                 ' so the two values stay comparable.
                 Dim RecoveredSteam As Decimal = DeaeratorRecoveredSteam(Deaerator, ModifiedProduction).Value(SteamProduction.Unit.MetricTonPerHour)
 
-                If UnitUtil.IsValidNumber(TotDeaeratorSteamUsed) And IsValidNumber(RecoveredSteam) Then
+                If UnitUtil.IsValidNumber(TotDeaeratorSteamUsed) And UtilModule.IsValidNumber(RecoveredSteam) Then
                     ' Utility steam is the part of the deaerator's total use that recovered steam
                     ' does not cover. Both values are in metric tons per hour.
                     Dim ExportedMass As Decimal = TotDeaeratorSteamUsed.Value(SteamProduction.Unit.MetricTonPerHour) - RecoveredSteam
-                    If IsValidNumber(ExportedMass) Then
+                    If UtilModule.IsValidNumber(ExportedMass) Then
                         ' Recovered steam can exceed the total use, and then the utility demand is
                         ' zero. For example, 3 t/h used minus 4 t/h recovered gives 0, not -1.
                         If ExportedMass < 0 Then ExportedMass = 0
@@ -481,10 +481,10 @@ Namespace Boiler_Room.Boilerroom_System
                 ' without one.
                 Dim RecoveredSteam As Decimal = DeaeratorRecoveredSteam(Deaerator, Nothing).Value(SteamProduction.Unit.MetricTonPerHour)
 
-                If UnitUtil.IsValidNumber(TotDeaeratorSteamUsed) And IsValidNumber(RecoveredSteam) Then
+                If UnitUtil.IsValidNumber(TotDeaeratorSteamUsed) And UtilModule.IsValidNumber(RecoveredSteam) Then
                     Dim ExportedMass As Decimal = TotDeaeratorSteamUsed.Value(SteamProduction.Unit.MetricTonPerHour) - RecoveredSteam
 
-                    If IsValidNumber(ExportedMass) Then
+                    If UtilModule.IsValidNumber(ExportedMass) Then
                         If ExportedMass < 0 Then ExportedMass = 0
                         Return New SteamProduction(ExportedMass, Deaerator.SteamEnthalpie, SteamProduction.Unit.MetricTonPerHour)
                     Else
@@ -516,7 +516,7 @@ Namespace Boiler_Room.Boilerroom_System
 
                 For Each theDeaerator As IDeaerator In marrDeaerators
                     If theDeaerator.IsValid = False Then Return New SteamProduction(Decimal.MaxValue)
-                    If IsValidNumber(MassFlow) = False Then MassFlow = 0
+                    If UtilModule.IsValidNumber(MassFlow) = False Then MassFlow = 0
 
                     Dim TotDeaeratorSteamUsed As SteamProduction = DeaeratorUtilitySteamUsed(theDeaerator, IsProposed)
                     If UnitUtil.IsValidNumber(TotDeaeratorSteamUsed) Then
@@ -574,7 +574,7 @@ Namespace Boiler_Room.Boilerroom_System
                     Dim result As Decimal = DeaeratorRecoveredEnergy(deaerator, Nothing)
                     ' Both the running sum and the new term are checked, so a sentinel from one
                     ' deaerator stops the loop.
-                    If AreValidNumbers(recoveryEnergy, result) = False Then
+                    If UtilModule.AreValidNumbers(recoveryEnergy, result) = False Then
                         Return Decimal.MaxValue
                     End If
                     recoveryEnergy += result

@@ -156,7 +156,7 @@ Namespace Boiler_Room.Boilerroom_System
                         BoilerFlowchange = BRBBoiler.SteamProduced.Value(SteamProduction.Unit.MetricTonPerHour)
 
                         dblSoothblowingSteamConsumption = BRBBoiler.SoothBlowing.Value(SteamProduction.Unit.MetricTonPerHour)
-                        If IsValidNumber(dblSoothblowingSteamConsumption) Then
+                        If UtilModule.IsValidNumber(dblSoothblowingSteamConsumption) Then
 
                             BRBTotalSoothblowingSteamUsed += dblSoothblowingSteamConsumption
                             ' After each term is added, the holder is set back to Decimal.MaxValue
@@ -164,14 +164,14 @@ Namespace Boiler_Room.Boilerroom_System
                             dblSoothblowingSteamConsumption = Decimal.MaxValue
                         End If
                         dblSoothblowingSteamConsumption = BRBBoiler.OtherConstantSteamUsage.Value(SteamProduction.Unit.MetricTonPerHour)
-                        If IsValidNumber(dblSoothblowingSteamConsumption) Then
+                        If UtilModule.IsValidNumber(dblSoothblowingSteamConsumption) Then
                             BRBTotalSoothblowingSteamUsed += dblSoothblowingSteamConsumption
                             dblSoothblowingSteamConsumption = Decimal.MaxValue
                         End If
                         ' Relative usage is a percentage of the boiler's steam production.
                         ' Example: 2% of 50 t/h is 1 t/h.
                         dblSoothblowingSteamConsumption = (BRBBoiler.OtherRelativeSteamUsage * BoilerFlowchange / 100)
-                        If IsValidNumber(dblSoothblowingSteamConsumption) Then
+                        If UtilModule.IsValidNumber(dblSoothblowingSteamConsumption) Then
                             BRBTotalSoothblowingSteamUsed += dblSoothblowingSteamConsumption
                             dblSoothblowingSteamConsumption = Decimal.MaxValue
                         End If
@@ -184,7 +184,7 @@ Namespace Boiler_Room.Boilerroom_System
 
                             If BRBBoiler.HasWaterHeater Then
                                 dblSoothblowingSteamConsumption = Me.BaseBoilerroom.WaterHeaterSteamConsumption(BRBBoiler, BRBBoiler.SteamProduced).Value(SteamProduction.Unit.MetricTonPerHour)
-                                If IsValidNumber(dblSoothblowingSteamConsumption) Then
+                                If UtilModule.IsValidNumber(dblSoothblowingSteamConsumption) Then
                                     BRBTotalSoothblowingSteamUsed += dblSoothblowingSteamConsumption
                                     dblSoothblowingSteamConsumption = Decimal.MaxValue
                                 End If
@@ -192,7 +192,7 @@ Namespace Boiler_Room.Boilerroom_System
 
                             If BRBBoiler.Combustion.IsUsingSteamPreheating = True Then
                                 dblSoothblowingSteamConsumption = BoilerRoomController.CalculateSteamFlowrateForAirPreheater(BRBBoiler.Combustion, fBaseboilerFuelFlowrate).Value(SteamProduction.Unit.MetricTonPerHour)
-                                If IsValidNumber(dblSoothblowingSteamConsumption) Then
+                                If UtilModule.IsValidNumber(dblSoothblowingSteamConsumption) Then
                                     BRBTotalSoothblowingSteamUsed += dblSoothblowingSteamConsumption
                                     dblSoothblowingSteamConsumption = Decimal.MaxValue
                                 End If
@@ -201,7 +201,7 @@ Namespace Boiler_Room.Boilerroom_System
                     Else
                         BRBTotalSoothblowingSteamUsed += BRBBoiler.SoothBlowing.Value(SteamProduction.Unit.MetricTonPerHour) + BRBBoiler.OtherConstantSteamUsage.Value(SteamProduction.Unit.MetricTonPerHour)
                         BRBSpecialCaseBoiler = BRBBoiler.Name
-                        If IsValidNumber(dblSoothblowingSteamConsumption) Then
+                        If UtilModule.IsValidNumber(dblSoothblowingSteamConsumption) Then
                             BRBTotalSoothblowingSteamUsed += dblSoothblowingSteamConsumption
                             dblSoothblowingSteamConsumption = Decimal.MaxValue
                         End If
@@ -220,18 +220,18 @@ Namespace Boiler_Room.Boilerroom_System
                         End If
 
                         dblSoothblowingSteamConsumption = PRBBoiler.SoothBlowing.Value(SteamProduction.Unit.MetricTonPerHour)
-                        If IsValidNumber(dblSoothblowingSteamConsumption) Then
+                        If UtilModule.IsValidNumber(dblSoothblowingSteamConsumption) Then
                             dblProposedTotalSoothblowingFromBoilersToDeaerator += dblSoothblowingSteamConsumption
                             dblSoothblowingSteamConsumption = Decimal.MaxValue
                         End If
 
                         dblSoothblowingSteamConsumption = PRBBoiler.OtherConstantSteamUsage.Value(SteamProduction.Unit.MetricTonPerHour)
-                        If IsValidNumber(dblSoothblowingSteamConsumption) Then
+                        If UtilModule.IsValidNumber(dblSoothblowingSteamConsumption) Then
                             dblProposedTotalSoothblowingFromBoilersToDeaerator += dblSoothblowingSteamConsumption
                             dblSoothblowingSteamConsumption = Decimal.MaxValue
                         End If
                         dblSoothblowingSteamConsumption = (PRBBoiler.OtherRelativeSteamUsage * BoilerFlowchange) / 100
-                        If IsValidNumber(dblSoothblowingSteamConsumption) Then
+                        If UtilModule.IsValidNumber(dblSoothblowingSteamConsumption) Then
                             dblProposedTotalSoothblowingFromBoilersToDeaerator += dblSoothblowingSteamConsumption
                             dblSoothblowingSteamConsumption = Decimal.MaxValue
                         End If
@@ -242,7 +242,7 @@ Namespace Boiler_Room.Boilerroom_System
 
                             If PRBBoiler.HasWaterHeater Then
                                 dblSoothblowingSteamConsumption = Me.ProposedBoilerroom.WaterHeaterSteamConsumption(PRBBoiler, PRBBoiler.SteamProduced).Value(SteamProduction.Unit.MetricTonPerHour)
-                                If IsValidNumber(dblSoothblowingSteamConsumption) Then
+                                If UtilModule.IsValidNumber(dblSoothblowingSteamConsumption) Then
                                     dblProposedTotalSoothblowingFromBoilersToDeaerator += dblSoothblowingSteamConsumption
                                     dblSoothblowingSteamConsumption = Decimal.MaxValue
                                 End If
@@ -250,7 +250,7 @@ Namespace Boiler_Room.Boilerroom_System
 
                             If PRBBoiler.Combustion.IsUsingSteamPreheating = True Then
                                 dblSoothblowingSteamConsumption = BoilerRoomController.CalculateSteamFlowrateForAirPreheater(PRBBoiler.Combustion, fProposedBoilerFuelFlowrate).Value(SteamProduction.Unit.MetricTonPerHour)
-                                If IsValidNumber(dblSoothblowingSteamConsumption) Then
+                                If UtilModule.IsValidNumber(dblSoothblowingSteamConsumption) Then
                                     dblProposedTotalSoothblowingFromBoilersToDeaerator += dblSoothblowingSteamConsumption
                                     dblSoothblowingSteamConsumption = Decimal.MaxValue
                                 End If
@@ -264,7 +264,7 @@ Namespace Boiler_Room.Boilerroom_System
                         dblProposedTotalSoothblowingFromBoilersToDeaerator += PRBBoiler.SoothBlowing.Value(SteamProduction.Unit.MetricTonPerHour) + PRBBoiler.OtherConstantSteamUsage.Value(SteamProduction.Unit.MetricTonPerHour)
 
                         BRBSpecialCaseBoiler = PRBBoiler.Name
-                        If IsValidNumber(dblSoothblowingSteamConsumption) Then
+                        If UtilModule.IsValidNumber(dblSoothblowingSteamConsumption) Then
                             dblProposedTotalSoothblowingFromBoilersToDeaerator += dblSoothblowingSteamConsumption
                             dblSoothblowingSteamConsumption = Decimal.MaxValue
                         End If
@@ -345,7 +345,7 @@ Namespace Boiler_Room.Boilerroom_System
                 dblProductionValueNotBalance = dblFixedSteamFlow
 
                 ' If any input is invalid, this block is skipped and the method returns 0.
-                If AreValidNumbers(BaseBoilerroom.TotalSteamToProcess(False).Value(SteamProduction.Unit.MetricTonPerHour), _
+                If UtilModule.AreValidNumbers(BaseBoilerroom.TotalSteamToProcess(False).Value(SteamProduction.Unit.MetricTonPerHour), _
                                    PRBBoilerForDeaerator.ProcessSteamReduction.Value(SteamProduction.Unit.MetricTonPerHour), _
                                    dblProposedTotalProcessSteamIncreaed, TotalBaseSteamToDeaerators, PRBTotalDeaeratorUtilitySteam, _
                                    PRBOtherProcessSteamChanged, _
@@ -359,7 +359,7 @@ Namespace Boiler_Room.Boilerroom_System
                         PRBOtherProcessSteamChanged - BRBSteamFlowrateCausedWaterHeaterForDeaerator - BRBSteamFlowrateCausedBoilerAirPreheaterForDeaerator
 
                     ' Returns 0 rather than throwing when the difference is not a valid number.
-                    If Not IsValidNumber(PRBProcessSteamIncreased) Then
+                    If Not UtilModule.IsValidNumber(PRBProcessSteamIncreased) Then
                         Return 0
                     End If
 
@@ -443,7 +443,7 @@ Namespace Boiler_Room.Boilerroom_System
 
                         ' Invalid intermediate values end the calculation with 0 rather than an
                         ' exception.
-                        If Not AreValidNumbers(S0, PRBSteamFlowrateCausedWaterHeaterForDeaerator, PRBSteamFlowrateCausedBoilerAirPreheaterForDeaerator) Then Return 0
+                        If Not UtilModule.AreValidNumbers(S0, PRBSteamFlowrateCausedWaterHeaterForDeaerator, PRBSteamFlowrateCausedBoilerAirPreheaterForDeaerator) Then Return 0
 
                         A1 = X2 - (dblProductionValueNotBalance + (X2 * dblProposedSteamMakeupForDeaeratorBoiler) + _
                                    dblProposedSteamUsageofFuelForDeaerator + S0 + PRBSteamFlowrateCausedWaterHeaterForDeaerator + _
@@ -575,7 +575,7 @@ Namespace Boiler_Room.Boilerroom_System
 
                         If PRBHasDeaeratorFlag Then
                             S0 = ProposedBoilerroom.DeaeratorUtilitySteamUsed(PRBDeaeratorForBoiler, True, TemporaryBoilerCapacity).Value(SteamProduction.Unit.MetricTonPerHour)
-                            If Not IsValidNumber(S0) Then Return 0
+                            If Not UtilModule.IsValidNumber(S0) Then Return 0
 
                             ' In both branches the loop measures the error against
                             ' dblFixedSteamFlow. PRBProcessSteamIncreased only seeds the first

@@ -4,6 +4,7 @@ Imports GalviNor.Integration.Framework.BaseFramework.CustomControl
 Imports GalviNor.Integration.Framework.Boiler_Room.Boilerroom_System
 Imports GalviNor.Integration.Framework.BaseFramework.View
 Imports GalviNor.Util
+Imports Constants = GalviNor.Util.Constants
 
 Namespace Boiler_Room.Deaerator_System
 Partial Public Class frmDeaerator

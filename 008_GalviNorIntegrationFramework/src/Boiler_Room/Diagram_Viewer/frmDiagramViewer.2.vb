@@ -96,18 +96,18 @@ Partial Public Class frmDiagramViewer
         If showBase And mobjBaseBoiler IsNot Nothing Then
             If steamBaseResult.SteamTemperature IsNot Nothing Then
                 If Not UnitUtil.IsValidNumber(steamBaseResult.SteamTemperature) Then
-                    lblBaseSteamTemperature.Text = FormatNumber(mobjBaseBoiler.SaturationSteamTemperature.value(resultUnit), 0)
+                    lblBaseSteamTemperature.Text = UtilModule.FormatNumber(mobjBaseBoiler.SaturationSteamTemperature.value(resultUnit), 0)
                 Else
-                    lblBaseSteamTemperature.Text = FormatNumber(steamBaseResult.SteamTemperature.value(resultUnit), 0)
+                    lblBaseSteamTemperature.Text = UnitUtil.FormatNumber(steamBaseResult.SteamTemperature.value(resultUnit), 0)
                 End If
             End If
         End If
         If showBase = False And mobjProposedBoiler IsNot Nothing Then
             If steamProposedResult.SteamTemperature IsNot Nothing Then
                 If Not UnitUtil.IsValidNumber(steamProposedResult.SteamTemperature) Then
-                    lblBaseSteamTemperature.Text = FormatNumber(mobjProposedBoiler.SaturationSteamTemperature.value(resultUnit), 0)
+                    lblBaseSteamTemperature.Text = UtilModule.FormatNumber(mobjProposedBoiler.SaturationSteamTemperature.value(resultUnit), 0)
                 Else
-                    lblBaseSteamTemperature.Text = FormatNumber(steamProposedResult.SteamTemperature.value(resultUnit), 0)
+                    lblBaseSteamTemperature.Text = UnitUtil.FormatNumber(steamProposedResult.SteamTemperature.value(resultUnit), 0)
                 End If
             End If
         End If

@@ -66,29 +66,29 @@ Namespace Boiler_Room.Diagram_Viewer
 
             ' Steam temperature is shown in the saturation temperature unit with no decimals. The
             ' label keeps its old text when there is no boiler or no temperature.
-            If mobjProposedBoiler IsNot Nothing AndAlso mobjProposedBoiler.SteamTemperature IsNot Nothing Then lblBaseSteamTemperature.Text = FormatNumber(mobjProposedBoiler.SteamTemperature.Value(oSaturationTempUnit), 0)
+            If mobjProposedBoiler IsNot Nothing AndAlso mobjProposedBoiler.SteamTemperature IsNot Nothing Then lblBaseSteamTemperature.Text = UtilModule.FormatNumber(mobjProposedBoiler.SteamTemperature.Value(oSaturationTempUnit), 0)
             chkProposedLoadVariation.Checked = mobjProposedBoiler.IsSpecialCase
             Me.cboBaseFuelType.SelectedItem = mobjProposedBoiler.Fuel.Name
             ' Bar and barG show two decimals and every other pressure unit shows one, so 7.456 bar
             ' reads 7.46 and 108.43 psi reads 108.4. The match is on Denotation, not on the unit
             ' instance.
             If oPressureUnit.Denotation = GalviNor.Units.Pressure.Unit.bar.Denotation Or oPressureUnit.Denotation = GalviNor.Units.Pressure.Unit.barG.Denotation Then
-                txtBaseOperatingPressure.Text = FormatNumber(mobjProposedBoiler.OperatingPressure.Value(oPressureUnit), 2)
+                txtBaseOperatingPressure.Text = UtilModule.FormatNumber(mobjProposedBoiler.OperatingPressure.Value(oPressureUnit), 2)
             Else
-                txtBaseOperatingPressure.Text = FormatNumber(mobjProposedBoiler.OperatingPressure.Value(oPressureUnit), 1)
+                txtBaseOperatingPressure.Text = UtilModule.FormatNumber(mobjProposedBoiler.OperatingPressure.Value(oPressureUnit), 1)
             End If
             ' In the special (load variation) case, steam produced and capacity are locked and
             ' process steam reduction is editable. Otherwise it is the reverse.
             txtBaseSteamProduced.Enabled = Not mobjProposedBoiler.IsSpecialCase
             txtBaseBoilerCapacity.Enabled = Not mobjProposedBoiler.IsSpecialCase
             txtProposedProcessSteamReduction.Enabled = mobjProposedBoiler.IsSpecialCase
-            txtBaseSuperheat.Text = FormatNumber(mobjProposedBoiler.Superheat.Value(oSuperheatUnit), 1)
-            txtBaseBlowdownPercent.Text = FormatNumber(mobjProposedBoiler.BlowdownRate, 1)
-            txtBaseOperatingHours.Text = FormatNumber(mobjProposedBoiler.OperatingHours, 0)
+            txtBaseSuperheat.Text = UtilModule.FormatNumber(mobjProposedBoiler.Superheat.Value(oSuperheatUnit), 1)
+            txtBaseBlowdownPercent.Text = UtilModule.FormatNumber(mobjProposedBoiler.BlowdownRate, 1)
+            txtBaseOperatingHours.Text = UtilModule.FormatNumber(mobjProposedBoiler.OperatingHours, 0)
             ' Decimals are DecimalPrecisionBonus + 1, so a unit with a bonus of 1 shows 12.345 as
             ' 12.35.
-            txtBaseBoilerCapacity.Text = FormatNumber(mobjProposedBoiler.Capacity.Value(oBoilerCapacityUnit), oBoilerCapacityUnit.DecimalPrecisionBonus + 1)
-            txtBaseSteamProduced.Text = FormatNumber(mobjProposedBoiler.SteamProduced.Value(oSteamProductionUnit), oSteamProductionUnit.DecimalPrecisionBonus + 1)
+            txtBaseBoilerCapacity.Text = UtilModule.FormatNumber(mobjProposedBoiler.Capacity.Value(oBoilerCapacityUnit), oBoilerCapacityUnit.DecimalPrecisionBonus + 1)
+            txtBaseSteamProduced.Text = UtilModule.FormatNumber(mobjProposedBoiler.SteamProduced.Value(oSteamProductionUnit), oSteamProductionUnit.DecimalPrecisionBonus + 1)
             ' This unit comes straight from the combo, not from the UnitManager. The combo needs a
             ' selection, or reading DecimalPrecisionBonus throws.
             Dim oProcessSteamReductionUnit As Units.SteamProduction.Unit = Me.ucCoolProcessSteamReduction.ComboBox1.SelectedItem
@@ -96,11 +96,11 @@ Namespace Boiler_Room.Diagram_Viewer
             ' Outside the special case, the reduction text box is neither updated nor cleared.
             If mobjProposedBoiler.IsSpecialCase Then
                 If Units.UnitUtil.IsValidNumber(mobjProposedBoiler.ProcessSteamReduction) Then
-                    txtProposedProcessSteamReduction.Text = FormatNumber(mobjProposedBoiler.ProcessSteamReduction.Value(oProcessSteamReductionUnit), iDecimalPrecision)
+                    txtProposedProcessSteamReduction.Text = UtilModule.FormatNumber(mobjProposedBoiler.ProcessSteamReduction.Value(oProcessSteamReductionUnit), iDecimalPrecision)
                 Else
                     ' A value that is not a valid number is shown as 0.0 with one decimal,
                     ' whatever the unit's precision.
-                    txtProposedProcessSteamReduction.Text = FormatNumber(Decimal.Zero, 1)
+                    txtProposedProcessSteamReduction.Text = UtilModule.FormatNumber(Decimal.Zero, 1)
                 End If
             End If
         End Sub
@@ -158,20 +158,20 @@ Namespace Boiler_Room.Diagram_Viewer
                     ' Excess air shows one decimal. The FlueGasO2 and OptimumExcessAir modes both
                     ' show O2 percent with two decimals. Any other mode leaves the text unchanged.
                     Case Combustion.ExcessAirCalculation.ExcessAir
-                        txtBaseExcessAir.Text = FormatNumber(mobjBaseBoiler.Combustion.ExcessAir, 1)
+                        txtBaseExcessAir.Text = UtilModule.FormatNumber(mobjBaseBoiler.Combustion.ExcessAir, 1)
                     Case Combustion.ExcessAirCalculation.FlueGasO2, Combustion.ExcessAirCalculation.OptimumExcessAir
-                        txtBaseExcessAir.Text = FormatNumber(mobjBaseBoiler.Combustion.FlueGasO2Percentage, 2)
+                        txtBaseExcessAir.Text = UtilModule.FormatNumber(mobjBaseBoiler.Combustion.FlueGasO2Percentage, 2)
                 End Select
-                txtBaseFlueGasFinalTemperature.Text = FormatNumber(mobjBaseBoiler.Combustion.FlueGasFinalTemperature.Value(oFinalTemperatureUnit), 1)
-                txtBaseCombustionAirInitialTemperature.Text = FormatNumber(mobjBaseBoiler.Combustion.InitialTemperature.Value(oTemperatureUnit), 1)
+                txtBaseFlueGasFinalTemperature.Text = UtilModule.FormatNumber(mobjBaseBoiler.Combustion.FlueGasFinalTemperature.Value(oFinalTemperatureUnit), 1)
+                txtBaseCombustionAirInitialTemperature.Text = UtilModule.FormatNumber(mobjBaseBoiler.Combustion.InitialTemperature.Value(oTemperatureUnit), 1)
                 ' Humidity uses DecimalPrecisionBonus alone, without the +1 the steam values get,
                 ' so a bonus of 0 shows whole numbers.
-                txtBaseCombustionAirHumidity.Text = FormatNumber(mobjBaseBoiler.Combustion.Humidity.Value(oHumidityUnit), oHumidityUnit.DecimalPrecisionBonus)
-                txtBaseFlueGasTemperatureBeforeAirHeater.Text = FormatNumber(mobjBaseBoiler.Combustion.FlueGasTemperatureBeforeAirHeater.Value(oAirHeaterTemperatureUnit), 1)
+                txtBaseCombustionAirHumidity.Text = UtilModule.FormatNumber(mobjBaseBoiler.Combustion.Humidity.Value(oHumidityUnit), oHumidityUnit.DecimalPrecisionBonus)
+                txtBaseFlueGasTemperatureBeforeAirHeater.Text = UtilModule.FormatNumber(mobjBaseBoiler.Combustion.FlueGasTemperatureBeforeAirHeater.Value(oAirHeaterTemperatureUnit), 1)
                 Me.chkBaseEconomizerInstalled.Checked = mobjBaseBoiler.Combustion.IsUsingFeedwaterPreheater
-                txtBaseFlueGasTemperatureBeforeFeedwater.Text = FormatNumber(mobjBaseBoiler.Combustion.FlueGasTemperatureBeforeFeedwaterEconomizer.Value(oPreheaterTemperatureUnit), 1)
+                txtBaseFlueGasTemperatureBeforeFeedwater.Text = UnitUtil.FormatNumber(mobjBaseBoiler.Combustion.FlueGasTemperatureBeforeFeedwaterEconomizer.Value(oPreheaterTemperatureUnit), 1)
                 cboCOType.ComboBox1.SelectedItem = Combustion.CombustionUtil.CombustionairCOToShortString(mobjBaseBoiler.Combustion.COLevelType)
-                txtBaseCO.Text = FormatNumber(mobjBaseBoiler.Combustion.COLevel, 1)
+                txtBaseCO.Text = UtilModule.FormatNumber(mobjBaseBoiler.Combustion.COLevel, 1)
             End If
         End Sub
 
@@ -225,18 +225,18 @@ Namespace Boiler_Room.Diagram_Viewer
                 ucCoolExcessAirUnit.ComboBox1.SelectedItem = Combustion.CombustionUtil.ExcessAirCalculationToShortString(mobjProposedBoiler.Combustion.ExcessAirCalculation)
                 Select Case mobjProposedBoiler.Combustion.ExcessAirCalculation
                     Case Combustion.ExcessAirCalculation.ExcessAir
-                        txtBaseExcessAir.Text = FormatNumber(mobjProposedBoiler.Combustion.ExcessAir, 1)
+                        txtBaseExcessAir.Text = UtilModule.FormatNumber(mobjProposedBoiler.Combustion.ExcessAir, 1)
                     Case Combustion.ExcessAirCalculation.FlueGasO2, Combustion.ExcessAirCalculation.OptimumExcessAir
-                        txtBaseExcessAir.Text = FormatNumber(mobjProposedBoiler.Combustion.FlueGasO2Percentage, 2)
+                        txtBaseExcessAir.Text = UtilModule.FormatNumber(mobjProposedBoiler.Combustion.FlueGasO2Percentage, 2)
                 End Select
-                txtBaseFlueGasFinalTemperature.Text = FormatNumber(mobjProposedBoiler.Combustion.FlueGasFinalTemperature.Value(oFinalTemperatureUnit), 1)
-                txtBaseCombustionAirInitialTemperature.Text = FormatNumber(mobjProposedBoiler.Combustion.InitialTemperature.Value(oTemperatureUnit), 1)
-                txtBaseCombustionAirHumidity.Text = FormatNumber(mobjProposedBoiler.Combustion.Humidity.Value(oHumidityUnit), oHumidityUnit.DecimalPrecisionBonus)
+                txtBaseFlueGasFinalTemperature.Text = UtilModule.FormatNumber(mobjProposedBoiler.Combustion.FlueGasFinalTemperature.Value(oFinalTemperatureUnit), 1)
+                txtBaseCombustionAirInitialTemperature.Text = UtilModule.FormatNumber(mobjProposedBoiler.Combustion.InitialTemperature.Value(oTemperatureUnit), 1)
+                txtBaseCombustionAirHumidity.Text = UtilModule.FormatNumber(mobjProposedBoiler.Combustion.Humidity.Value(oHumidityUnit), oHumidityUnit.DecimalPrecisionBonus)
                 cboCOType.ComboBox1.SelectedItem = Combustion.CombustionUtil.CombustionairCOToShortString(mobjProposedBoiler.Combustion.COLevelType)
-                txtBaseCO.Text = FormatNumber(mobjProposedBoiler.Combustion.COLevel, 1)
-                txtBaseFlueGasTemperatureBeforeAirHeater.Text = FormatNumber(mobjProposedBoiler.Combustion.FlueGasTemperatureBeforeAirHeater.Value(oAirHeaterTemperatureUnit), 1)
+                txtBaseCO.Text = UtilModule.FormatNumber(mobjProposedBoiler.Combustion.COLevel, 1)
+                txtBaseFlueGasTemperatureBeforeAirHeater.Text = UtilModule.FormatNumber(mobjProposedBoiler.Combustion.FlueGasTemperatureBeforeAirHeater.Value(oAirHeaterTemperatureUnit), 1)
                 Me.chkBaseEconomizerInstalled.Checked = mobjProposedBoiler.Combustion.IsUsingFeedwaterPreheater
-                txtBaseFlueGasTemperatureBeforeFeedwater.Text = FormatNumber(mobjProposedBoiler.Combustion.FlueGasTemperatureBeforeFeedwaterEconomizer.Value(oEconomizerTemperatureUnit), 1)
+                txtBaseFlueGasTemperatureBeforeFeedwater.Text = UnitUtil.FormatNumber(mobjProposedBoiler.Combustion.FlueGasTemperatureBeforeFeedwaterEconomizer.Value(oEconomizerTemperatureUnit), 1)
             End If
         End Sub
 
@@ -336,9 +336,9 @@ Namespace Boiler_Room.Diagram_Viewer
                         radioBaseTemperature.Checked = mobjBaseDeaerator.IsTemperatureSelected
                         radioBasePressure.Checked = Not mobjBaseDeaerator.IsTemperatureSelected
                         txtBaseDeaeratorOperatingTemperature.Enabled = mobjBaseDeaerator.IsTemperatureSelected
-                        txtBaseDeaeratorOperatingTemperature.Text = FormatNumber(mobjBaseDeaerator.Temperature.Value(oTemperatureUnit), 0)
+                        txtBaseDeaeratorOperatingTemperature.Text = UtilModule.FormatNumber(mobjBaseDeaerator.Temperature.Value(oTemperatureUnit), 0)
                         txtBaseDeaeratorPressure.Enabled = Not mobjBaseDeaerator.IsTemperatureSelected
-                        txtBaseDeaeratorPressure.Text = FormatNumber(mobjBaseDeaerator.Pressure.Value(oPressureUnit), 2)
+                        txtBaseDeaeratorPressure.Text = UtilModule.FormatNumber(mobjBaseDeaerator.Pressure.Value(oPressureUnit), 2)
                         mboolIsLoading = False
                     Else
                         ' A deaerator is named but not loaded, so both boxes are emptied and

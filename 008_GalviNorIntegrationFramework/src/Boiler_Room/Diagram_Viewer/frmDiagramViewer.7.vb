@@ -191,20 +191,20 @@ Partial Public Class frmDiagramViewer
                     If UnitUtil.IsValidNumber(mobjBaseBoiler.Combustion.EconomizerAirPreheatingFluegasTemperature) Then
                         ' Values are converted to the unit picked in the combo and shown with one
                         ' decimal. For example, 148.26 is displayed as "148.3".
-                        txtBaseFlueGasFinalTemperature.Text = FormatNumber(mobjBaseBoiler.Combustion.EconomizerAirPreheatingFluegasTemperature.Value(objUnit), 1, Nothing)
+                        txtBaseFlueGasFinalTemperature.Text = UtilModule.FormatNumber(mobjBaseBoiler.Combustion.EconomizerAirPreheatingFluegasTemperature.Value(objUnit), 1, Nothing)
                         boolSet = True
                     End If
 
                 Else
                     If mobjBaseBoiler.Combustion.IsUsingFeedwaterPreheater Then
                         If UnitUtil.IsValidNumber(mobjBaseBoiler.BoilerFeedWaterFinalTemperature) Then
-                            txtBaseFlueGasFinalTemperature.Text = FormatNumber(mobjBaseBoiler.BoilerFeedWaterFinalTemperature.Value(objUnit), 1, Nothing)
+                            txtBaseFlueGasFinalTemperature.Text = UtilModule.FormatNumber(mobjBaseBoiler.BoilerFeedWaterFinalTemperature.Value(objUnit), 1, Nothing)
                             boolSet = True
                         End If
 
                     Else
                         If UnitUtil.IsValidNumber(mobjBaseBoiler.Combustion.FlueGasFinalTemperature) Then
-                            txtBaseFlueGasFinalTemperature.Text = FormatNumber(mobjBaseBoiler.Combustion.FlueGasFinalTemperature.Value(objUnit), 1, Nothing)
+                            txtBaseFlueGasFinalTemperature.Text = UtilModule.FormatNumber(mobjBaseBoiler.Combustion.FlueGasFinalTemperature.Value(objUnit), 1, Nothing)
                             boolSet = True
                         End If
 
@@ -213,7 +213,7 @@ Partial Public Class frmDiagramViewer
                 ' If none of the candidate temperatures is a valid number, Decimal.MaxValue is
                 ' written, formatted with one decimal.
                 If Not boolSet Then
-                    txtBaseFlueGasFinalTemperature.Text = FormatNumber(Decimal.MaxValue, 1, Nothing)
+                    txtBaseFlueGasFinalTemperature.Text = UtilModule.FormatNumber(Decimal.MaxValue, 1, Nothing)
                 End If
                 mboolIsLoading = False
             End If
@@ -228,27 +228,27 @@ Partial Public Class frmDiagramViewer
 
                 If mobjProposedBoiler.Combustion.IsUsingEconomizerAirPreheating Then
                     If UnitUtil.IsValidNumber(mobjProposedBoiler.Combustion.EconomizerAirPreheatingFluegasTemperature) Then
-                        txtBaseFlueGasFinalTemperature.Text = FormatNumber(mobjProposedBoiler.Combustion.EconomizerAirPreheatingFluegasTemperature.Value(objUnit), 1, Nothing)
+                        txtBaseFlueGasFinalTemperature.Text = UtilModule.FormatNumber(mobjProposedBoiler.Combustion.EconomizerAirPreheatingFluegasTemperature.Value(objUnit), 1, Nothing)
                         boolSet = True
                     End If
 
                 Else
                     If mobjProposedBoiler.Combustion.IsUsingFeedwaterPreheater Then
                         If UnitUtil.IsValidNumber(mobjProposedBoiler.BoilerFeedWaterFinalTemperature) Then
-                            txtBaseFlueGasFinalTemperature.Text = FormatNumber(mobjProposedBoiler.BoilerFeedWaterFinalTemperature.Value(objUnit), 1, Nothing)
+                            txtBaseFlueGasFinalTemperature.Text = UtilModule.FormatNumber(mobjProposedBoiler.BoilerFeedWaterFinalTemperature.Value(objUnit), 1, Nothing)
                             boolSet = True
                         End If
 
                     Else
                         If UnitUtil.IsValidNumber(mobjProposedBoiler.Combustion.FlueGasFinalTemperature) Then
-                            txtBaseFlueGasFinalTemperature.Text = FormatNumber(mobjProposedBoiler.Combustion.FlueGasFinalTemperature.Value(objUnit), 1, Nothing)
+                            txtBaseFlueGasFinalTemperature.Text = UtilModule.FormatNumber(mobjProposedBoiler.Combustion.FlueGasFinalTemperature.Value(objUnit), 1, Nothing)
                             boolSet = True
                         End If
 
                     End If
                 End If
                 If Not boolSet Then
-                    txtBaseFlueGasFinalTemperature.Text = FormatNumber(Decimal.MaxValue, 1, Nothing)
+                    txtBaseFlueGasFinalTemperature.Text = UtilModule.FormatNumber(Decimal.MaxValue, 1, Nothing)
                 End If
                 mboolIsLoading = False
             End If
@@ -282,7 +282,7 @@ Partial Public Class frmDiagramViewer
             mboolIsLoading = True
             ' The text box is written under the loading flag so its change event does not treat
             ' the converted number as user input.
-            txtProposedProcessSteamReduction.Text = FormatNumber(mobjProposedBoiler.ProcessSteamReduction.Value(objUnit), 1, Nothing)
+            txtProposedProcessSteamReduction.Text = UtilModule.FormatNumber(mobjProposedBoiler.ProcessSteamReduction.Value(objUnit), 1, Nothing)
             mboolIsLoading = False
             RefreshForm()
         End If
@@ -306,7 +306,7 @@ Partial Public Class frmDiagramViewer
             mobjBaseBoiler.Capacity = New SteamProduction(mobjBaseBoiler.Capacity.Value(objUnit), mobjBaseBoiler.Capacity.Enthalpie(), objUnit)
 
             mboolIsLoading = True
-            txtBaseBoilerCapacity.Text = FormatNumber(mobjBaseBoiler.Capacity.Value(objUnit), 1, Nothing)
+            txtBaseBoilerCapacity.Text = UtilModule.FormatNumber(mobjBaseBoiler.Capacity.Value(objUnit), 1, Nothing)
             mboolIsLoading = False
             RefreshForm()
         End If
@@ -329,7 +329,7 @@ Partial Public Class frmDiagramViewer
             mobjBaseBoiler.SteamProduced = New SteamProduction(mobjBaseBoiler.SteamProduced.Value(objUnit), mobjBaseBoiler.SteamProduced.Enthalpie(), objUnit)
 
             mboolIsLoading = True
-            txtBaseSteamProduced.Text = FormatNumber(mobjBaseBoiler.SteamProduced.Value(objUnit), 1, Nothing)
+            txtBaseSteamProduced.Text = UtilModule.FormatNumber(mobjBaseBoiler.SteamProduced.Value(objUnit), 1, Nothing)
             mboolIsLoading = False
             RefreshBase()
         End If

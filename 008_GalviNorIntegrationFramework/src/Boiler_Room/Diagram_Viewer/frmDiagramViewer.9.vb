@@ -16,6 +16,7 @@ Imports GalviNor.Integration.Framework.BaseFramework
 Imports GoWPF = Northwoods.GoWPF
 Imports JABacnetServerService.JAWSServer
 Imports GalviNor.Integration.Framework.BaseFramework.BacnetManager
+Imports Constants = GalviNor.Util.Constants
 
 #End Region ' Imports
 

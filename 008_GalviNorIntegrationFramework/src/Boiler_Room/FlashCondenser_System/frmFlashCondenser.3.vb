@@ -43,14 +43,14 @@ Partial Public Class frmFlashCondenser
                     ' If no unit is selected, KiloPerMinute is used.
                     If tempVolumeFlowUnit Is Nothing Then tempVolumeFlowUnit = AbstractVolumeFlow.Unit.KiloPerMinute
                     Dim dblFlowrate As Decimal = CType(New VolumeFlowLiquid(objSteamFindSteam.Value(SteamProduction.Unit.MetricTonPerHour), dblDencity, AbstractVolumeFlow.Unit.MetricTonPerHour), AbstractVolumeFlow).Value(tempVolumeFlowUnit)
-                    txtBaseLiquidFlow.Text = FormatNumber(dblFlowrate, 2)
+                    txtBaseLiquidFlow.Text = UtilModule.FormatNumber(dblFlowrate, 2)
                     ' The flow that is not used by this method is filled with Decimal.MaxValue.
-                    txtBaseFlashFlow.Text = FormatNumber(Decimal.MaxValue, 1)
+                    txtBaseFlashFlow.Text = UtilModule.FormatNumber(Decimal.MaxValue, 1)
                     'Valeur de base 
                 Case enumEstimationMethod.SteamFlowRate
 
-                    txtBaseLiquidFlow.Text = FormatNumber(Decimal.MaxValue, 1)
-                    txtBaseFlashFlow.Text = FormatNumber(5, 2)
+                    txtBaseLiquidFlow.Text = UtilModule.FormatNumber(Decimal.MaxValue, 1)
+                    txtBaseFlashFlow.Text = UtilModule.FormatNumber(5, 2)
                     'Valeur de base 
             End Select
             mboolIsLoading = False
@@ -89,15 +89,15 @@ Partial Public Class frmFlashCondenser
                     Dim tempVolumeFlowUnit As AbstractVolumeFlow.Unit = CType(UcCoolLiquidFlowrate.ComboBox1.SelectedItem, AbstractVolumeFlow.Unit)
                     If tempVolumeFlowUnit Is Nothing Then tempVolumeFlowUnit = AbstractVolumeFlow.Unit.KiloPerMinute
                     Dim dblFlowrate As Decimal = CType(New VolumeFlowLiquid(objSteamFindSteam.Value(SteamProduction.Unit.MetricTonPerHour), dblDencity, AbstractVolumeFlow.Unit.MetricTonPerHour), AbstractVolumeFlow).Value(tempVolumeFlowUnit)
-                    txtProposedLiquidFlow.Text = FormatNumber(dblFlowrate, 2)
-                    txtProposedFlashFlow.Text = FormatNumber(Decimal.MaxValue, 1)
+                    txtProposedLiquidFlow.Text = UtilModule.FormatNumber(dblFlowrate, 2)
+                    txtProposedFlashFlow.Text = UtilModule.FormatNumber(Decimal.MaxValue, 1)
                     'Valeur de base 
                 Case enumEstimationMethod.SteamFlowRate
 
-                    txtProposedLiquidFlow.Text = FormatNumber(Decimal.MaxValue, 1)
+                    txtProposedLiquidFlow.Text = UtilModule.FormatNumber(Decimal.MaxValue, 1)
                     ' Unlike the base side, the proposed default flash flow comes from the model's
                     ' LiquidToFlashFlow, in t/h.
-                    txtProposedFlashFlow.Text = FormatNumber(mobjProposedFlashCondenser.LiquidToFlashFlow().Value(SteamProduction.Unit.MetricTonPerHour), 2)
+                    txtProposedFlashFlow.Text = UtilModule.FormatNumber(mobjProposedFlashCondenser.LiquidToFlashFlow().Value(SteamProduction.Unit.MetricTonPerHour), 2)
                     'Valeur de base 
             End Select
             mboolIsLoading = False

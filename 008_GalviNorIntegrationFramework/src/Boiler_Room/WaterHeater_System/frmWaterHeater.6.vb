@@ -11,6 +11,7 @@ Imports GalviNor.Physics.Fuels
 Imports GalviNor.Integration.Framework.Boiler_Room.Common
 Imports GalviNor.Combustion.Combustion_System.Combustor.Heater
 Imports GalviNor.Integration.LanguageResources
+Imports Constants = GalviNor.Util.Constants
 Namespace Boiler_Room.WaterHeater_System
 Partial Public Class frmWaterHeater
     Inherits System.Windows.Forms.Form

@@ -102,7 +102,7 @@ Namespace ThermalEquipment.Direct_Furnace
                     ' If the entered symbol can't be resolved, the message falls back to the base
                     ' unit so a symbol is always printed.
                     If CurrentUnit Is Nothing Then CurrentUnit = Temperature.Unit.BaseUnit
-                    ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_FURNANCETEMPERATURE_BETWEEN, FormatNumber(ValueMinimum.Value(CurrentUnit)), FormatNumber(ValueMaximum.Value(CurrentUnit)), CurrentUnit.Symbol), enumSeverity.Errors, 1))
+                    ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_FURNANCETEMPERATURE_BETWEEN, UtilModule.FormatNumber(ValueMinimum.Value(CurrentUnit)), UtilModule.FormatNumber(ValueMaximum.Value(CurrentUnit)), CurrentUnit.Symbol), enumSeverity.Errors, 1))
                     IsValid = False
                 End If
             Else
@@ -116,7 +116,7 @@ Namespace ThermalEquipment.Direct_Furnace
                 If mobjFurnacePressure > ValueMaximum Or mobjFurnacePressure < ValueMinimum Then
                     CurrentUnit = UnitUtil.SymbolToUnit(mobjFurnacePressure.CurrentUnitSymbol, Pressure.Unit.Baseunit)
                     If CurrentUnit Is Nothing Then CurrentUnit = Pressure.Unit.Baseunit
-                    ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_FURNANCEPRESSURE_BETWEEN, FormatNumber(ValueMinimum.Value(CurrentUnit)), FormatNumber(ValueMaximum.Value(CurrentUnit)), CurrentUnit.Symbol), enumSeverity.Errors, 2))
+                    ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_FURNANCEPRESSURE_BETWEEN, UtilModule.FormatNumber(ValueMinimum.Value(CurrentUnit)), UtilModule.FormatNumber(ValueMaximum.Value(CurrentUnit)), CurrentUnit.Symbol), enumSeverity.Errors, 2))
                     IsValid = False
                 End If
             Else
@@ -132,7 +132,7 @@ Namespace ThermalEquipment.Direct_Furnace
                 ' inclusive. A value of 8760 passes and 8761 fails.
                 decMax = 24 * 365
                 If mdecOperatingHours > decMax Or mdecOperatingHours < decMin Then
-                    ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_OPERATING_HOURS_BETWEEN, FormatNumber(decMin), FormatNumber(decMax)), enumSeverity.Errors, 3))
+                    ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_OPERATING_HOURS_BETWEEN, UtilModule.FormatNumber(decMin), UtilModule.FormatNumber(decMax)), enumSeverity.Errors, 3))
                     IsValid = False
                 End If
             Else
@@ -153,7 +153,7 @@ Namespace ThermalEquipment.Direct_Furnace
                         ' The unit falls back when the entered symbol can't be resolved, so the
                         ' message always has a symbol to print.
                         If CurrentUnit Is Nothing Then CurrentUnit = Temperature.Unit.BaseUnit
-                        ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_AIR_INJECTION_TEMPERATURE_BETWEEN, FormatNumber(ValueMinimum.Value(CurrentUnit)), FormatNumber(ValueMaximum.Value(CurrentUnit)), CurrentUnit.Symbol), enumSeverity.Errors, 16))
+                        ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_AIR_INJECTION_TEMPERATURE_BETWEEN, UtilModule.FormatNumber(ValueMinimum.Value(CurrentUnit)), UtilModule.FormatNumber(ValueMaximum.Value(CurrentUnit)), CurrentUnit.Symbol), enumSeverity.Errors, 16))
                         IsValid = False
                     End If
                 Else
@@ -182,7 +182,7 @@ Namespace ThermalEquipment.Direct_Furnace
                         ' Humidity limits are small fractions, so they're formatted with the
                         ' unit's DecimalPrecisionBonus digits instead of the default used for the
                         ' other limits.
-                        ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_AIR_INJECTION_HUMIDITY_BETWEEN, FormatNumber(Humtemp_min.Value(CurrentUnit), CurrentUnit.DecimalPrecisionBonus), FormatNumber(Humtemp_max.Value(CurrentUnit), CurrentUnit.DecimalPrecisionBonus), CurrentUnit.Symbol), enumSeverity.Errors, 19))
+                        ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_AIR_INJECTION_HUMIDITY_BETWEEN, UtilModule.FormatNumber(Humtemp_min.Value(CurrentUnit), CurrentUnit.DecimalPrecisionBonus), UtilModule.FormatNumber(Humtemp_max.Value(CurrentUnit), CurrentUnit.DecimalPrecisionBonus), CurrentUnit.Symbol), enumSeverity.Errors, 19))
                         IsValid = False
                     End If
                 Else
@@ -199,7 +199,7 @@ Namespace ThermalEquipment.Direct_Furnace
                         ' If the symbol can't be resolved, the limit is shown in kilograms per
                         ' second.
                         If CurrentUnit Is Nothing Then CurrentUnit = MassFlow.Unit.KiloPerSecond
-                        ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_AIR_INJECTION_FLOWRATE_HIGHER_THAN, FormatNumber(ValueMinimum.Value(CurrentUnit)), CurrentUnit.Symbol), enumSeverity.Errors, 20))
+                        ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_AIR_INJECTION_FLOWRATE_HIGHER_THAN, UtilModule.FormatNumber(ValueMinimum.Value(CurrentUnit)), CurrentUnit.Symbol), enumSeverity.Errors, 20))
                         IsValid = False
                     End If
                 Else
@@ -218,7 +218,7 @@ Namespace ThermalEquipment.Direct_Furnace
                     If Me.mobjO2InjectionTemperature > ValueMaximum Or Me.mobjO2InjectionTemperature < ValueMinimum Then
                         CurrentUnit = UnitUtil.SymbolToUnit(Me.mobjO2InjectionTemperature.CurrentUnitSymbol, Temperature.Unit.Celsius)
                         If CurrentUnit Is Nothing Then CurrentUnit = Temperature.Unit.Celsius
-                        ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_O2_INJECTION_TEMPERATURE_BETWEEN, FormatNumber(ValueMinimum.Value(CurrentUnit)), FormatNumber(ValueMaximum.Value(CurrentUnit)), CurrentUnit.Symbol), enumSeverity.Errors, 22))
+                        ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_O2_INJECTION_TEMPERATURE_BETWEEN, UtilModule.FormatNumber(ValueMinimum.Value(CurrentUnit)), UtilModule.FormatNumber(ValueMaximum.Value(CurrentUnit)), CurrentUnit.Symbol), enumSeverity.Errors, 22))
                         IsValid = False
                     End If
                 Else
@@ -233,7 +233,7 @@ Namespace ThermalEquipment.Direct_Furnace
                     If Me.mobjO2InjectionFlowrate < ValueMinimum Then
                         CurrentUnit = UnitUtil.SymbolToUnit(Me.mobjO2InjectionFlowrate.CurrentUnitSymbol, MassFlow.Unit.BaseUnit)
                         If CurrentUnit Is Nothing Then CurrentUnit = MassFlow.Unit.KiloPerSecond
-                        ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_O2_INJECTION_FLOWRATE_HIGHER_THAN, FormatNumber(ValueMinimum.Value(CurrentUnit)), CurrentUnit.Symbol), enumSeverity.Errors, 24))
+                        ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_O2_INJECTION_FLOWRATE_HIGHER_THAN, UtilModule.FormatNumber(ValueMinimum.Value(CurrentUnit)), CurrentUnit.Symbol), enumSeverity.Errors, 24))
                         IsValid = False
                     End If
                 Else
@@ -250,7 +250,7 @@ Namespace ThermalEquipment.Direct_Furnace
                     ' Purity is a plain percentage, not a unit object, so both limits are
                     ' inclusive (0 and 100 pass) and "%" is passed as the symbol.
                     If mdecO2InjectionPurity > decMax Or mdecO2InjectionPurity < decMin Then
-                        ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_O2_INJECTION_PURITY_BETWEEN, FormatNumber(decMin), FormatNumber(decMax), "%"), enumSeverity.Errors, 21))
+                        ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_O2_INJECTION_PURITY_BETWEEN, UtilModule.FormatNumber(decMin), UtilModule.FormatNumber(decMax), "%"), enumSeverity.Errors, 21))
                         IsValid = False
                     End If
                 Else

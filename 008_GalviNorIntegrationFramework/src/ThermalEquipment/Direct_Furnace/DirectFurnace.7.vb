@@ -35,7 +35,7 @@ Namespace ThermalEquipment.Direct_Furnace
             'fusing
             If mboolIsFusing Then
                 'latent heat
-                If IsValidNumber(mobjFusingLatentHeat) Then
+                If UnitUtil.IsValidNumber(mobjFusingLatentHeat) Then
                     objMinValue = New LatentHeat(0D, LatentHeat.Unit.KiloJouleKilo)
                     ' The comparison is strict, so a latent heat of exactly zero passes.
                     If mobjFusingLatentHeat < objMinValue Then
@@ -45,14 +45,14 @@ Namespace ThermalEquipment.Direct_Furnace
                         objUnit = SymbolToUnit(mobjFusingLatentHeat.CurrentUnitSymbol, LatentHeat.Unit.BaseUnit)
                         If objUnit Is Nothing Then objUnit = LatentHeat.Unit.KiloJouleKilo
                         ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_FUSING_LATENT_HEAT_HIGHER_THAN, _
-                                                                                    FormatNumber(objMinValue.Value(objUnit), 0), objUnit.Symbol), enumSeverity.Errors, 31, BaseEquipmentType.NONE))
+                                                                                    GalviNor.Util.UtilModule.FormatNumber(objMinValue.Value(objUnit), 0), objUnit.Symbol), enumSeverity.Errors, 31, BaseEquipmentType.NONE))
                         IsValid = False
                     End If
                 Else
                     ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_FUSING_LATENT_HEAT_INVALID), enumSeverity.Errors, 31, BaseEquipmentType.NONE))
                     IsValid = False
                 End If
-                If IsValidNumber(mobjFusingTemperature) Then
+                If UnitUtil.IsValidNumber(mobjFusingTemperature) Then
                     objMinValue = New Temperature(25, Temperature.Unit.Celsius)
                     objMaxValue = New Temperature(2000, Temperature.Unit.Celsius)
                     ' Both bounds are inclusive, so 25 and 2000 °C pass. The message shows them
@@ -62,7 +62,7 @@ Namespace ThermalEquipment.Direct_Furnace
                         objUnit = SymbolToUnit(mobjFusingTemperature.CurrentUnitSymbol, Temperature.Unit.BaseUnit)
                         If objUnit Is Nothing Then objUnit = Temperature.Unit.Celsius
                         ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_FUSING_TEMPERATURE_BETWEEN, _
-                                                                                    FormatNumber(objMinValue.Value(objUnit), 0), FormatNumber(objMaxValue.Value(objUnit), 0), objUnit.Symbol), enumSeverity.Errors, 32, BaseEquipmentType.NONE))
+                                                                                    GalviNor.Util.UtilModule.FormatNumber(objMinValue.Value(objUnit), 0), GalviNor.Util.UtilModule.FormatNumber(objMaxValue.Value(objUnit), 0), objUnit.Symbol), enumSeverity.Errors, 32, BaseEquipmentType.NONE))
                         IsValid = False
                     End If
                 Else
@@ -72,14 +72,14 @@ Namespace ThermalEquipment.Direct_Furnace
             End If
 
             'flow load in
-            If IsValidNumber(mobjFlowLoadIn) Then
+            If UnitUtil.IsValidNumber(mobjFlowLoadIn) Then
                 objMinValue = New MassFlow(0D, MassFlow.Unit.KiloPerSecond)
                 ' Zero flow passes; only a negative flow is an error.
                 If mobjFlowLoadIn < objMinValue Then
                     objUnit = SymbolToUnit(mobjFlowLoadIn.CurrentUnitSymbol, MassFlow.Unit.BaseUnit)
                     If objUnit Is Nothing Then objUnit = MassFlow.Unit.KiloPerSecond
                     ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_FLOW_LOAD_IN_HIGHER_THAN, _
-                                                                                FormatNumber(objMinValue.Value(objUnit), 0), objUnit.Symbol), enumSeverity.Errors, 33, BaseEquipmentType.NONE))
+                                                                                GalviNor.Util.UtilModule.FormatNumber(objMinValue.Value(objUnit), 0), objUnit.Symbol), enumSeverity.Errors, 33, BaseEquipmentType.NONE))
                     IsValid = False
                 End If
             Else
@@ -87,13 +87,13 @@ Namespace ThermalEquipment.Direct_Furnace
                 IsValid = False
             End If
             'flow load out
-            If IsValidNumber(mobjFlowLoadOut) Then
+            If UnitUtil.IsValidNumber(mobjFlowLoadOut) Then
                 objMinValue = New MassFlow(0D, MassFlow.Unit.KiloPerSecond)
                 If mobjFlowLoadOut < objMinValue Then
                     objUnit = SymbolToUnit(mobjFlowLoadOut.CurrentUnitSymbol, MassFlow.Unit.KiloPerSecond)
                     If objUnit Is Nothing Then objUnit = MassFlow.Unit.KiloPerSecond
                     ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_FLOW_LOAD_OUT_HIGHER_THAN, _
-                                                                                FormatNumber(objMinValue.Value(objUnit), 0), objUnit.Symbol), enumSeverity.Errors, 34, BaseEquipmentType.NONE))
+                                                                                GalviNor.Util.UtilModule.FormatNumber(objMinValue.Value(objUnit), 0), objUnit.Symbol), enumSeverity.Errors, 34, BaseEquipmentType.NONE))
                     IsValid = False
                 End If
             Else
@@ -101,7 +101,7 @@ Namespace ThermalEquipment.Direct_Furnace
                 IsValid = False
             End If
             'temp in
-            If IsValidNumber(mobjTemperatureIn) Then
+            If UnitUtil.IsValidNumber(mobjTemperatureIn) Then
                 ' There is only a lower bound: any inlet temperature of -20 °C or more passes. In
                 ' Fahrenheit the message would show -4.
                 objMinValue = New Temperature(-20, Temperature.Unit.Celsius)
@@ -109,7 +109,7 @@ Namespace ThermalEquipment.Direct_Furnace
                     objUnit = SymbolToUnit(mobjTemperatureIn.CurrentUnitSymbol, Temperature.Unit.BaseUnit)
                     If objUnit Is Nothing Then objUnit = Temperature.Unit.Celsius
                     ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_TEMPERATURE_IN_HIGHER_THAN, _
-                                                                                FormatNumber(objMinValue.Value(objUnit), 0), objUnit.Symbol), enumSeverity.Errors, 35, BaseEquipmentType.NONE))
+                                                                                GalviNor.Util.UtilModule.FormatNumber(objMinValue.Value(objUnit), 0), objUnit.Symbol), enumSeverity.Errors, 35, BaseEquipmentType.NONE))
                     IsValid = False
                 End If
             Else
@@ -117,7 +117,7 @@ Namespace ThermalEquipment.Direct_Furnace
                 IsValid = False
             End If
             'temp out
-            If IsValidNumber(mobjTemperatureOut) Then
+            If UnitUtil.IsValidNumber(mobjTemperatureOut) Then
                 objMinValue = New Temperature(25, Temperature.Unit.Celsius)
                 objMaxValue = New Temperature(2000, Temperature.Unit.Celsius)
                 ' Same inclusive 25 to 2000 °C range as the fusing temperature, with no relation
@@ -126,7 +126,7 @@ Namespace ThermalEquipment.Direct_Furnace
                     objUnit = SymbolToUnit(mobjTemperatureOut.CurrentUnitSymbol, Temperature.Unit.Celsius)
                     If objUnit Is Nothing Then objUnit = Temperature.Unit.Celsius
                     ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_TEMPERATURE_OUT_BETWEEN, _
-                                                                                FormatNumber(objMinValue.Value(objUnit), 0), FormatNumber(objMaxValue.Value(objUnit), 0), objUnit.Symbol), enumSeverity.Errors, 37, BaseEquipmentType.NONE))
+                                                                                GalviNor.Util.UtilModule.FormatNumber(objMinValue.Value(objUnit), 0), GalviNor.Util.UtilModule.FormatNumber(objMaxValue.Value(objUnit), 0), objUnit.Symbol), enumSeverity.Errors, 37, BaseEquipmentType.NONE))
                     IsValid = False
                 End If
             Else
@@ -134,7 +134,7 @@ Namespace ThermalEquipment.Direct_Furnace
                 IsValid = False
             End If
             'humidity in
-            If IsValidNumber(mobjHumidityIn) Then
+            If UnitUtil.IsValidNumber(mobjHumidityIn) Then
                 ' The limits are set in the Wet unit and converted to the value's current unit
                 ' only for the message text.
                 objMinValue = New DryWet(0D, DryWet.Unit.Wet)
@@ -145,7 +145,7 @@ Namespace ThermalEquipment.Direct_Furnace
                     ' Humidity limits are printed with one decimal, e.g. 0.0 and 100.0, unlike the
                     ' whole numbers used for the other fields.
                     ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_HUMIDITY_IN_BETWEEN, _
-                                                                                FormatNumber(objMinValue.Value(objUnit), 1), FormatNumber(objMaxValue.Value(objUnit), 1), objUnit.Symbol), enumSeverity.Errors, 38, BaseEquipmentType.NONE))
+                                                                                GalviNor.Util.UtilModule.FormatNumber(objMinValue.Value(objUnit), 1), GalviNor.Util.UtilModule.FormatNumber(objMaxValue.Value(objUnit), 1), objUnit.Symbol), enumSeverity.Errors, 38, BaseEquipmentType.NONE))
                     IsValid = False
                 End If
             Else
@@ -153,14 +153,14 @@ Namespace ThermalEquipment.Direct_Furnace
                 IsValid = False
             End If
             'humidity out
-            If IsValidNumber(mobjHumidityOut) Then
+            If UnitUtil.IsValidNumber(mobjHumidityOut) Then
                 objMinValue = New DryWet(0D, DryWet.Unit.Wet)
                 objMaxValue = New DryWet(100, DryWet.Unit.Wet)
                 If mobjHumidityOut > objMaxValue Or mobjHumidityOut < objMinValue Then
                     objUnit = SymbolToUnit(mobjHumidityOut.CurrentUnitSymbol, DryWet.Unit.BaseUnit)
                     If objUnit Is Nothing Then objUnit = DryWet.Unit.Wet
                     ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_HUMIDITY_OUT_BETWEEN, _
-                                                                                FormatNumber(objMinValue.Value(objUnit), 1), FormatNumber(objMaxValue.Value(objUnit), 1), objUnit.Symbol), enumSeverity.Errors, 39, BaseEquipmentType.NONE))
+                                                                                GalviNor.Util.UtilModule.FormatNumber(objMinValue.Value(objUnit), 1), GalviNor.Util.UtilModule.FormatNumber(objMaxValue.Value(objUnit), 1), objUnit.Symbol), enumSeverity.Errors, 39, BaseEquipmentType.NONE))
                     IsValid = False
                 End If
             Else
@@ -168,7 +168,7 @@ Namespace ThermalEquipment.Direct_Furnace
                 IsValid = False
             End If
             'relations between humidity in and humidityout
-            If AreValidNumbers(mobjHumidityIn, mobjHumidityOut) Then
+            If UnitUtil.AreValidNumbers(mobjHumidityIn, mobjHumidityOut) Then
                 ' This is only a warning and leaves IsValid unchanged. Equal humidities pass. It
                 ' runs only when both values are numbers, so an invalid humidity is not reported a
                 ' second time here. It reuses code 39 from humidity out.
@@ -178,14 +178,14 @@ Namespace ThermalEquipment.Direct_Furnace
             End If
 
             'cp in
-            If IsValidNumber(mobjCpIn) Then
+            If UnitUtil.IsValidNumber(mobjCpIn) Then
                 ' Zero specific heat passes; only a negative value is an error.
                 objMinValue = New SpecificHeat(0D, SpecificHeat.Unit.KiloJoulePerKilogramCelsius)
                 If mobjCpIn < objMinValue Then
                     objUnit = SymbolToUnit(mobjCpIn.CurrentUnitSymbol, SpecificHeat.Unit.BaseUnit)
                     If objUnit Is Nothing Then objUnit = SpecificHeat.Unit.KiloJoulePerKilogramCelsius
                     ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_CP_IN_HIGHER_THAN, _
-                                                                                FormatNumber(objMinValue.Value(objUnit), 0), objUnit.Symbol), enumSeverity.Errors, 40, BaseEquipmentType.NONE))
+                                                                                GalviNor.Util.UtilModule.FormatNumber(objMinValue.Value(objUnit), 0), objUnit.Symbol), enumSeverity.Errors, 40, BaseEquipmentType.NONE))
                     IsValid = False
                 End If
             Else
@@ -194,13 +194,13 @@ Namespace ThermalEquipment.Direct_Furnace
             End If
 
             'cp out 
-            If IsValidNumber(mobjCpOut) Then
+            If UnitUtil.IsValidNumber(mobjCpOut) Then
                 objMinValue = New SpecificHeat(0D, SpecificHeat.Unit.KiloJoulePerKilogramCelsius)
                 If mobjCpOut < objMinValue Then
                     objUnit = SymbolToUnit(mobjCpOut.CurrentUnitSymbol, SpecificHeat.Unit.BaseUnit)
                     If objUnit Is Nothing Then objUnit = SpecificHeat.Unit.KiloJoulePerKilogramCelsius
                     ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_CP_OUT_HIGHER_THAN, _
-                                                                                FormatNumber(objMinValue.Value(objUnit), 0), objUnit.Symbol), enumSeverity.Errors, 41, BaseEquipmentType.NONE))
+                                                                                GalviNor.Util.UtilModule.FormatNumber(objMinValue.Value(objUnit), 0), objUnit.Symbol), enumSeverity.Errors, 41, BaseEquipmentType.NONE))
                     IsValid = False
                 End If
             Else
@@ -209,14 +209,14 @@ Namespace ThermalEquipment.Direct_Furnace
             End If
 
             'material reacting percentage
-            If IsValidNumber(mdecMaterialPercentageReacting) Then
+            If GalviNor.Util.UtilModule.IsValidNumber(mdecMaterialPercentageReacting) Then
                 ' The bounds are inclusive, so 0 and 100 pass. The format string adds the percent
                 ' sign itself, so no unit symbol is passed.
                 Dim decMin As Decimal = 0D
                 Dim decMax As Decimal = 100D
                 If mdecMaterialPercentageReacting > decMax Or mdecMaterialPercentageReacting < decMin Then
                     ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_MATERIAL_REACTING_PERCENTAGE_BETWEEN, _
-                                                                                FormatNumber(decMin, 0), FormatNumber(decMax, 0)), enumSeverity.Errors, 42, BaseEquipmentType.NONE))
+                                                                                GalviNor.Util.UtilModule.FormatNumber(decMin, 0), GalviNor.Util.UtilModule.FormatNumber(decMax, 0)), enumSeverity.Errors, 42, BaseEquipmentType.NONE))
                     IsValid = False
                 End If
             Else
@@ -224,26 +224,26 @@ Namespace ThermalEquipment.Direct_Furnace
                 IsValid = False
             End If
             'material energy released
-            If IsValidNumber(mobjMaterialEnergyReleased) Then
+            If UnitUtil.IsValidNumber(mobjMaterialEnergyReleased) Then
 
             Else
                 ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_MATERIAL_ENERGY_RELEASED_INVALID), enumSeverity.Errors, 43, BaseEquipmentType.NONE))
                 IsValid = False
             End If
 
-            If IsValidNumber(mdecCOReleased, True) Then
+            If GalviNor.Util.UtilModule.IsValidNumber(mdecCOReleased, True) Then
 
             Else
                 ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_CO_INVALID), enumSeverity.Errors, 45, BaseEquipmentType.NONE))
                 IsValid = False
             End If
-            If IsValidNumber(mdecCO2Released, True) Then
+            If GalviNor.Util.UtilModule.IsValidNumber(mdecCO2Released, True) Then
 
             Else
                 ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_CO2_INVALID), enumSeverity.Errors, 46, BaseEquipmentType.NONE))
                 IsValid = False
             End If
-            If IsValidNumber(mdecO2Released, True) Then
+            If GalviNor.Util.UtilModule.IsValidNumber(mdecO2Released, True) Then
 
             Else
                 ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_O2_INVALID), enumSeverity.Errors, 47, BaseEquipmentType.NONE))

@@ -342,7 +342,7 @@ Namespace ThermalEquipment.Direct_Furnace
                         ' the out-of-range message for a field share the same code, 51 here.
                         ErrorStack.Push(New BaseFramework.ValidationItem(NameSuffix, _
                                                                          ResourcesUtil.GetString(STR_FUSING_LATENT_HEAT_HIGHER_THAN, _
-                                                                                                 FormatNumber(objLowerBound.Value(CType(objUnit, AMeasure.Unit)), 1, Nothing), _
+                                                                                                 UtilModule.FormatNumber(objLowerBound.Value(CType(objUnit, AMeasure.Unit)), 1, Nothing), _
                                                                                                  objUnit.Symbol), _
                                                                          BaseFramework.enumSeverity.Errors, 51))
                         mboolIsValid = False
@@ -363,8 +363,8 @@ Namespace ThermalEquipment.Direct_Furnace
                         If objUnit Is Nothing Then objUnit = Temperature.Unit.Celsius
                         ErrorStack.Push(New BaseFramework.ValidationItem(NameSuffix, _
                                                                          ResourcesUtil.GetString(STR_FUSING_TEMPERATURE_BETWEEN, _
-                                                                                                 FormatNumber(objLowerBound.Value(CType(objUnit, AMeasure.Unit)), 1, Nothing), _
-                                                                                                 FormatNumber(objHigherBound.Value(CType(objUnit, AMeasure.Unit)), 1, Nothing), _
+                                                                                                 UtilModule.FormatNumber(objLowerBound.Value(CType(objUnit, AMeasure.Unit)), 1, Nothing), _
+                                                                                                 UtilModule.FormatNumber(objHigherBound.Value(CType(objUnit, AMeasure.Unit)), 1, Nothing), _
                                                                                                  objUnit.Symbol), _
                                                                          BaseFramework.enumSeverity.Errors, 52))
                         mboolIsValid = False
@@ -386,7 +386,7 @@ Namespace ThermalEquipment.Direct_Furnace
                     If objUnit Is Nothing Then objUnit = MassFlow.Unit.KiloPerSecond
                     ErrorStack.Push(New BaseFramework.ValidationItem(NameSuffix, _
                                                                      ResourcesUtil.GetString(STR_FLOW_HIGHER_THAN, _
-                                                                                             FormatNumber(objLowerBound.Value(CType(objUnit, AMeasure.Unit)), 1, Nothing), _
+                                                                                             UtilModule.FormatNumber(objLowerBound.Value(CType(objUnit, AMeasure.Unit)), 1, Nothing), _
                                                                                              objUnit.Symbol), _
                                                                      BaseFramework.enumSeverity.Errors, 53))
                     mboolIsValid = False
@@ -405,7 +405,7 @@ Namespace ThermalEquipment.Direct_Furnace
                     If objUnit Is Nothing Then objUnit = Temperature.Unit.Celsius
                     ErrorStack.Push(New BaseFramework.ValidationItem(NameSuffix, _
                                                                      ResourcesUtil.GetString(STR_TEMPERATURE_IN_HIGHER_THAN, _
-                                                                                             FormatNumber(objLowerBound.Value(CType(objUnit, AMeasure.Unit)), 1, Nothing), _
+                                                                                             UtilModule.FormatNumber(objLowerBound.Value(CType(objUnit, AMeasure.Unit)), 1, Nothing), _
                                                                                              objUnit.Symbol), _
                                                                      BaseFramework.enumSeverity.Errors, 54))
                     mboolIsValid = False
@@ -426,8 +426,8 @@ Namespace ThermalEquipment.Direct_Furnace
                     If objUnit Is Nothing Then objUnit = DryWet.Unit.Wet
                     ErrorStack.Push(New BaseFramework.ValidationItem(NameSuffix, _
                                                                      ResourcesUtil.GetString(STR_HUMIDITY_IN_BETWEEN, _
-                                                                                             FormatNumber(objLowerBound.Value(CType(objUnit, AMeasure.Unit)), 1, Nothing), _
-                                                                                             FormatNumber(objHigherBound.Value(CType(objUnit, AMeasure.Unit)), 1, Nothing), _
+                                                                                             UtilModule.FormatNumber(objLowerBound.Value(CType(objUnit, AMeasure.Unit)), 1, Nothing), _
+                                                                                             UtilModule.FormatNumber(objHigherBound.Value(CType(objUnit, AMeasure.Unit)), 1, Nothing), _
                                                                                              objUnit.Symbol), _
                                                                      BaseFramework.enumSeverity.Errors, 55))
                     mboolIsValid = False
@@ -446,7 +446,7 @@ Namespace ThermalEquipment.Direct_Furnace
                     If objUnit Is Nothing Then objUnit = SpecificHeat.Unit.KiloJoulePerKilogramCelsius
                     ErrorStack.Push(New BaseFramework.ValidationItem(NameSuffix, _
                                                                      ResourcesUtil.GetString(STR_CP_IN_HIGHER_THAN, _
-                                                                                             FormatNumber(objLowerBound.Value(CType(objUnit, AMeasure.Unit)), 1, Nothing), _
+                                                                                             UtilModule.FormatNumber(objLowerBound.Value(CType(objUnit, AMeasure.Unit)), 1, Nothing), _
                                                                                              objUnit.Symbol), _
                                                                      BaseFramework.enumSeverity.Errors, 56))
                     mboolIsValid = False
@@ -468,8 +468,8 @@ Namespace ThermalEquipment.Direct_Furnace
                 If mdecReactingPercentage > decHigherBound Or mdecReactingPercentage < decLowerBound Then
                     ErrorStack.Push(New BaseFramework.ValidationItem(NameSuffix, _
                                                                      ResourcesUtil.GetString(STR_MATERIAL_REACTING_PERCENTAGE_BETWEEN, _
-                                                                                             FormatNumber(decLowerBound, 1, Nothing), _
-                                                                                             FormatNumber(decHigherBound, 1, Nothing)), _
+                                                                                             UtilModule.FormatNumber(decLowerBound, 1, Nothing), _
+                                                                                             UtilModule.FormatNumber(decHigherBound, 1, Nothing)), _
                                                                      BaseFramework.enumSeverity.Errors, 57))
                     mboolIsValid = False
                 End If
@@ -496,8 +496,8 @@ Namespace ThermalEquipment.Direct_Furnace
                 If mdecPercentageFoundInFinalProduct > decHigherBound Or mdecPercentageFoundInFinalProduct < decLowerBound Then
                     ErrorStack.Push(New BaseFramework.ValidationItem(NameSuffix, _
                                                                      ResourcesUtil.GetString(STR_PERCENTAGE_REACTING_FOUND_IN_FINAL_PRODUCT_BETWEEN, _
-                                                                                             FormatNumber(decLowerBound, 1, Nothing), _
-                                                                                             FormatNumber(decHigherBound, 1, Nothing)), _
+                                                                                             UtilModule.FormatNumber(decLowerBound, 1, Nothing), _
+                                                                                             UtilModule.FormatNumber(decHigherBound, 1, Nothing)), _
                                                                      BaseFramework.enumSeverity.Errors, 59))
                     mboolIsValid = False
                 End If

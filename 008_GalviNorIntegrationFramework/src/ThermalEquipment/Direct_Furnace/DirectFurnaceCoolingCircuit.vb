@@ -99,16 +99,16 @@ Namespace ThermalEquipment.Direct_Furnace
                     objTemperatureUnit = UnitUtil.SymbolToUnit(mobjTemperatureIn.CurrentUnitSymbol, Temperature.Unit.BaseUnit)
                     ErrorStack.Push(New BaseFramework.ValidationItem(NameSuffix, _
                                                    ResourcesUtil.GetString(STR_TEMPERATURE_IN_BETWEEN, _
-                                                       New String() {FormatNumber(mintIndex, 0), _
-                                                                     FormatNumber(objTemperatureMin.Value(objTemperatureUnit), 1), _
-                                                                     FormatNumber(objTemperatureMax.Value(objTemperatureUnit), 1), objTemperatureUnit.Symbol}), _
+                                                       New String() {UtilModule.FormatNumber(mintIndex, 0), _
+                                                                     UtilModule.FormatNumber(objTemperatureMin.Value(objTemperatureUnit), 1), _
+                                                                     UtilModule.FormatNumber(objTemperatureMax.Value(objTemperatureUnit), 1), objTemperatureUnit.Symbol}), _
                                                                      BaseFramework.enumSeverity.Errors, 73))
                     mboolIsValid = False
                 End If
             Else
                 ErrorStack.Push(New BaseFramework.ValidationItem(NameSuffix, _
                                              ResourcesUtil.GetString(STR_TEMPERATURE_IN_INVALID, _
-                                                 New String() {FormatNumber(mintIndex, 0)}), _
+                                                 New String() {UtilModule.FormatNumber(mintIndex, 0)}), _
                                                  BaseFramework.enumSeverity.Errors, 73))
                 mboolIsValid = False
             End If
@@ -124,8 +124,8 @@ Namespace ThermalEquipment.Direct_Furnace
                     objTemperatureUnit = UnitUtil.SymbolToUnit(mobjFlowrate.CurrentUnitSymbol, VolumeFlowLiquid.Unit.BaseUnit)
                     ErrorStack.Push(New BaseFramework.ValidationItem(NameSuffix, _
                                                    ResourcesUtil.GetString(STR_FLOWRATE_HIGHER_THAN, _
-                                                       New String() {FormatNumber(mintIndex, 0), _
-                                                                     FormatNumber(objTemperatureMin.Value(objTemperatureUnit), 1), _
+                                                       New String() {UtilModule.FormatNumber(mintIndex, 0), _
+                                                                     UtilModule.FormatNumber(objTemperatureMin.Value(objTemperatureUnit), 1), _
                                                                      objTemperatureUnit.Symbol}), _
                                                                      BaseFramework.enumSeverity.Errors, 74))
                     mboolIsValid = False
@@ -133,7 +133,7 @@ Namespace ThermalEquipment.Direct_Furnace
             Else
                 ErrorStack.Push(New BaseFramework.ValidationItem(NameSuffix, _
                                              ResourcesUtil.GetString(STR_FLOWRATE_INVALID, _
-                                                 New String() {FormatNumber(mintIndex, 0)}), _
+                                                 New String() {UtilModule.FormatNumber(mintIndex, 0)}), _
                                                  BaseFramework.enumSeverity.Errors, 74))
                 mboolIsValid = False
             End If
@@ -147,16 +147,16 @@ Namespace ThermalEquipment.Direct_Furnace
                     objTemperatureUnit = UnitUtil.SymbolToUnit(mobjTemperatureOut.CurrentUnitSymbol, Temperature.Unit.BaseUnit)
                     ErrorStack.Push(New BaseFramework.ValidationItem(NameSuffix, _
                                                    ResourcesUtil.GetString(STR_TEMPERATURE_OUT_BETWEEN, _
-                                                       New String() {FormatNumber(mintIndex, 0), _
-                                                                     FormatNumber(objTemperatureMin.Value(objTemperatureUnit), 1), _
-                                                                     FormatNumber(objTemperatureMax.Value(objTemperatureUnit), 1), objTemperatureUnit.Symbol}), _
+                                                       New String() {UtilModule.FormatNumber(mintIndex, 0), _
+                                                                     UtilModule.FormatNumber(objTemperatureMin.Value(objTemperatureUnit), 1), _
+                                                                     UtilModule.FormatNumber(objTemperatureMax.Value(objTemperatureUnit), 1), objTemperatureUnit.Symbol}), _
                                                                      BaseFramework.enumSeverity.Errors, 75))
                     mboolIsValid = False
                 End If
             Else
                 ErrorStack.Push(New BaseFramework.ValidationItem(NameSuffix, _
                                              ResourcesUtil.GetString(STR_TEMPERATURE_OUT_INVALID, _
-                                                 New String() {FormatNumber(mintIndex, 0)}), _
+                                                 New String() {UtilModule.FormatNumber(mintIndex, 0)}), _
                                                  BaseFramework.enumSeverity.Errors, 75))
                 mboolIsValid = False
             End If

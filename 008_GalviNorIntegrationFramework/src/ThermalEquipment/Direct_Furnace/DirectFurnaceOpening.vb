@@ -205,7 +205,7 @@ Namespace ThermalEquipment.Direct_Furnace
             lintResult = lintResult Xor (mdecFormFactor.GetHashCode + 17)
             ' The percentage is scaled to a whole number before mixing, e.g. 100 becomes 100 * 100
             ' + 23 = 10023; a value that fails IsValidNumber mixes in Integer.MaxValue instead.
-            If IsValidNumber(mdecPercentageTimeOpen) Then
+            If UtilModule.IsValidNumber(mdecPercentageTimeOpen) Then
                 lintResult = CInt(lintResult Xor CLng((mdecPercentageTimeOpen * 100) + 23))
             Else
                 lintResult = lintResult Xor Integer.MaxValue
@@ -246,8 +246,8 @@ Namespace ThermalEquipment.Direct_Furnace
                     If lUnit Is Nothing Then lUnit = Surface.Unit.SquareMetre
                     ErrorStack.Push(New ValidationItem(NameSuffix,
                                                         ResourcesUtil.GetString(STR_OPENING_SURFACE_HIGHER_THAN,
-                                                                      FormatNumber(mintIndex),
-                                                                      FormatNumber(lMeasureBottom.Value(lUnit)),
+                                                                      UtilModule.FormatNumber(mintIndex),
+                                                                      UtilModule.FormatNumber(lMeasureBottom.Value(lUnit)),
                                                                       lUnit.Symbol),
                                                         enumSeverity.Errors,
                                                                       81,
@@ -257,7 +257,7 @@ Namespace ThermalEquipment.Direct_Furnace
             Else
                 ErrorStack.Push(New ValidationItem(NameSuffix,
                                                 ResourcesUtil.GetString(STR_OPENING_SURFACE_INVALID,
-                                                                      FormatNumber(mintIndex)),
+                                                                      UtilModule.FormatNumber(mintIndex)),
                                                 enumSeverity.Errors,
                                                                       81,
                                                                       BaseEquipmentType.None))
@@ -276,9 +276,9 @@ Namespace ThermalEquipment.Direct_Furnace
                     If lUnit Is Nothing Then lUnit = Temperature.Unit.Celsius
                     ErrorStack.Push(New ValidationItem(NameSuffix,
                                                         ResourcesUtil.GetString(STR_TEMPERATURE_INSIDE_BETWEEN,
-                                                                      FormatNumber(mintIndex),
-                                                                      FormatNumber(lMeasureBottom.Value(lUnit)),
-                                                                      FormatNumber(lMeasureUp.Value(lUnit)),
+                                                                      UtilModule.FormatNumber(mintIndex),
+                                                                      UtilModule.FormatNumber(lMeasureBottom.Value(lUnit)),
+                                                                      UtilModule.FormatNumber(lMeasureUp.Value(lUnit)),
                                                                       lUnit.Symbol),
                                                         enumSeverity.Errors,
                                                         82,
@@ -288,7 +288,7 @@ Namespace ThermalEquipment.Direct_Furnace
             Else
                 ErrorStack.Push(New ValidationItem(NameSuffix,
                                                 ResourcesUtil.GetString(STR_TEMPERATURE_INSIDE_INVALID,
-                                                                      FormatNumber(mintIndex)),
+                                                                      UtilModule.FormatNumber(mintIndex)),
                                                 enumSeverity.Errors,
                                                         82,
                                                         BaseEquipmentType.None))
@@ -305,9 +305,9 @@ Namespace ThermalEquipment.Direct_Furnace
                     If lUnit Is Nothing Then lUnit = Temperature.Unit.Celsius
                     ErrorStack.Push(New ValidationItem(NameSuffix,
                                                         ResourcesUtil.GetString(STR_AMBIENT_TEMPERATURE_BETWEEN,
-                                                                      FormatNumber(mintIndex),
-                                                                      FormatNumber(lMeasureBottom.Value(lUnit)),
-                                                                      FormatNumber(lMeasureUp.Value(lUnit)),
+                                                                      UtilModule.FormatNumber(mintIndex),
+                                                                      UtilModule.FormatNumber(lMeasureBottom.Value(lUnit)),
+                                                                      UtilModule.FormatNumber(lMeasureUp.Value(lUnit)),
                                                                       lUnit.Symbol),
                                                         enumSeverity.Errors,
                                                         83,
@@ -317,7 +317,7 @@ Namespace ThermalEquipment.Direct_Furnace
             Else
                 ErrorStack.Push(New ValidationItem(NameSuffix,
                                                 ResourcesUtil.GetString(STR_AMBIENT_TEMPERATURE_INVALID,
-                                                                      FormatNumber(mintIndex)),
+                                                                      UtilModule.FormatNumber(mintIndex)),
                                                 enumSeverity.Errors,
                                                         83,
                                                         BaseEquipmentType.None))
@@ -326,15 +326,15 @@ Namespace ThermalEquipment.Direct_Furnace
 
             ' Form factor is a plain fraction, 0 to 1 inclusive, so no unit is shown in the
             ' message.
-            If IsValidNumber(mdecFormFactor) Then
+            If UtilModule.IsValidNumber(mdecFormFactor) Then
                 ldecValueDownDefault = 0D
                 ldecValueUpDefault = 1D
                 If mdecFormFactor > ldecValueUpDefault Or mdecFormFactor < ldecValueDownDefault Then
                     ErrorStack.Push(New ValidationItem(NameSuffix,
                                                         ResourcesUtil.GetString(STR_FORM_FACTOR_BETWEEN,
-                                                                      FormatNumber(mintIndex),
-                                                                      FormatNumber(ldecValueDownDefault),
-                                                                      FormatNumber(ldecValueUpDefault)),
+                                                                      UtilModule.FormatNumber(mintIndex),
+                                                                      UtilModule.FormatNumber(ldecValueDownDefault),
+                                                                      UtilModule.FormatNumber(ldecValueUpDefault)),
                                                         enumSeverity.Errors,
                                                         85,
                                                         BaseEquipmentType.None))
@@ -343,7 +343,7 @@ Namespace ThermalEquipment.Direct_Furnace
             Else
                 ErrorStack.Push(New ValidationItem(NameSuffix,
                                                 ResourcesUtil.GetString(STR_FORM_FACTOR_INVALID,
-                                                                      FormatNumber(mintIndex)),
+                                                                      UtilModule.FormatNumber(mintIndex)),
                                                 enumSeverity.Errors,
                                                         85,
                                                         BaseEquipmentType.None))
@@ -352,15 +352,15 @@ Namespace ThermalEquipment.Direct_Furnace
 
             ' Percentage is on a 0–100 scale, both ends inclusive, not a 0–1 fraction: 50 means
             ' open half the time.
-            If IsValidNumber(mdecPercentageTimeOpen) Then
+            If UtilModule.IsValidNumber(mdecPercentageTimeOpen) Then
                 ldecValueDownDefault = 0D
                 ldecValueUpDefault = 100D
                 If mdecPercentageTimeOpen > ldecValueUpDefault Or mdecPercentageTimeOpen < ldecValueDownDefault Then
                     ErrorStack.Push(New ValidationItem(NameSuffix,
                                                         ResourcesUtil.GetString(STR_PERCENTAGE_TIME_OPEN_BETWEEN,
-                                                                      FormatNumber(mintIndex),
-                                                                      FormatNumber(ldecValueDownDefault),
-                                                                      FormatNumber(ldecValueUpDefault)),
+                                                                      UtilModule.FormatNumber(mintIndex),
+                                                                      UtilModule.FormatNumber(ldecValueDownDefault),
+                                                                      UtilModule.FormatNumber(ldecValueUpDefault)),
                                                         enumSeverity.Errors,
                         86,
                         BaseEquipmentType.None))
@@ -369,7 +369,7 @@ Namespace ThermalEquipment.Direct_Furnace
             Else
                 ErrorStack.Push(New ValidationItem(NameSuffix,
                                                 ResourcesUtil.GetString(STR_PERCENTAGE_TIME_OPEN_INVALID,
-                                                                      FormatNumber(mintIndex)),
+                                                                      UtilModule.FormatNumber(mintIndex)),
                                                 enumSeverity.Errors,
                         86,
                         BaseEquipmentType.None))

@@ -513,7 +513,7 @@ Public Class FurnaceEnergyBalance_ChargeMaterialAndAdditionalMaterial
 
         ' Charge Material --------- 
         ' Dry charge in input - Mass flowrate [kg/sec] {Dry charge in input - Mass flowrate = Flow load IN * (1 - Humidity IN/100)} & Moisture in input - Mass flowrate = (Flow load IN * Humidity IN) / 100
-        If AreValidNumbers(New Decimal() {decChargeMaterial_FlowrateIn_KgPerSec, decChargeMaterial_HumidityIn}) Then
+        If UtilModule.AreValidNumbers(New Decimal() {decChargeMaterial_FlowrateIn_KgPerSec, decChargeMaterial_HumidityIn}) Then
             ' Example: 2 kg/sec at 10 % wet humidity gives 1.8 kg/sec dry and 0.2 kg/sec moisture.
             ' Humidity above 100 makes the dry flow negative.
             mdecChargeMaterial_DryChargeInInput_MassFlowrate = decChargeMaterial_FlowrateIn_KgPerSec * (1 - decChargeMaterial_HumidityIn / 100)
@@ -526,7 +526,7 @@ Public Class FurnaceEnergyBalance_ChargeMaterialAndAdditionalMaterial
         End If
 
         ' Reaction energy - [kW/(kg/sec)] { Reaction energy = Dry Charge in Input * (% Reacting / 100) * Energy released }
-        If AreValidNumbers(New Decimal() {decMaterial_ReactingPercentage, mdecChargeMaterial_DryChargeInInput_MassFlowrate, decMaterial_EnergyReleased}) Then
+        If UtilModule.AreValidNumbers(New Decimal() {decMaterial_ReactingPercentage, mdecChargeMaterial_DryChargeInInput_MassFlowrate, decMaterial_EnergyReleased}) Then
             ' Sign rule: a positive result is endothermic (absorbed) and a negative one is
             ' exothermic. kg/sec × kJ/kg gives kW. Example: 50 % reacting × 1.8 kg/sec × −2000
             ' kJ/kg = −1800, so Exo = 1800 and Endo = 0.
@@ -561,7 +561,7 @@ Public Class FurnaceEnergyBalance_ChargeMaterialAndAdditionalMaterial
 
                 ' Calculate the moisture and dry flow rates for additional materials.
                 ' Retrieve the flow rate for the material.
-                If AreValidNumbers(New Decimal() {decAdditionalMaterial_DryFlowrate, decAdditionalMaterial_MoistureInFlowrate}) Then
+                If UtilModule.AreValidNumbers(New Decimal() {decAdditionalMaterial_DryFlowrate, decAdditionalMaterial_MoistureInFlowrate}) Then
                     ' Humidity is a percentage on the wet basis, from 0 to 100. Example: 0.5
                     ' kg/sec at 20 % gives 0.4 kg/sec dry.
                     decProduct_DryFlowrate = decAdditionalMaterial_DryFlowrate * (1 - decAdditionalMaterial_MoistureInFlowrate / 100)
@@ -570,7 +570,7 @@ Public Class FurnaceEnergyBalance_ChargeMaterialAndAdditionalMaterial
                 End If
 
                 ' Subtract the dry flowrate of the material retrieved from the entire flow rate to get the moisture value.
-                If AreValidNumbers(New Decimal() {decAdditionalMaterial_DryFlowrate, decProduct_DryFlowrate}) Then
+                If UtilModule.AreValidNumbers(New Decimal() {decAdditionalMaterial_DryFlowrate, decProduct_DryFlowrate}) Then
                     ' The moisture is the wet flow minus the dry flow. Example: 0.5 − 0.4 = 0.1
                     ' kg/sec. This value feeds the evaporation energy and the moisture total.
                     decWaterEvaporated_CpWater = decAdditionalMaterial_DryFlowrate - decProduct_DryFlowrate
@@ -579,7 +579,7 @@ Public Class FurnaceEnergyBalance_ChargeMaterialAndAdditionalMaterial
                 End If
 
                 ' Sum the moisture evaporation totals.
-                If AreValidNumbers(New Decimal() {mdecAdditionalMaterial_MoistureEvaporation_MassFlowrate_Total, decWaterEvaporated_CpWater, mdecAdditionalMaterial_Dry_MassFlowrate_Total, decProduct_DryFlowrate}) Then
+                If UtilModule.AreValidNumbers(New Decimal() {mdecAdditionalMaterial_MoistureEvaporation_MassFlowrate_Total, decWaterEvaporated_CpWater, mdecAdditionalMaterial_Dry_MassFlowrate_Total, decProduct_DryFlowrate}) Then
                     mdecAdditionalMaterial_MoistureEvaporation_MassFlowrate_Total += decWaterEvaporated_CpWater
                     mdecAdditionalMaterial_Dry_MassFlowrate_Total += decProduct_DryFlowrate
                 Else
@@ -591,7 +591,7 @@ Public Class FurnaceEnergyBalance_ChargeMaterialAndAdditionalMaterial
                 decAdditionalMaterial_TemperatureIn_K = CType(AdditionalInformation.TemperatureIn, AMeasure).Value(Temperature.Unit.Kelvin)
 
                 ' Calculate the material evaporation energy for the current material 'H2O %.
-                If AreValidNumbers(New Decimal() {decWaterEvaporated_CpWater, Convert.ToDecimal(AirSteam.ThermodynamicProperties.Enthalpy_H2O(decTemperatureOutputFlueGas_K)), decAdditionalMaterial_TemperatureIn_K, mdecAdditionalMaterial_MoistureEvaporation_Energy_Total}) Then
+                If UtilModule.AreValidNumbers(New Decimal() {decWaterEvaporated_CpWater, Convert.ToDecimal(AirSteam.ThermodynamicProperties.Enthalpy_H2O(decTemperatureOutputFlueGas_K)), decAdditionalMaterial_TemperatureIn_K, mdecAdditionalMaterial_MoistureEvaporation_Energy_Total}) Then
                     ' Per kilogram, the water is heated as liquid from its inlet temperature to
                     ' 100 °C (4.18 kJ/(kg·K) × (373.15 − T in)), and the Enthalpy_H2O difference
                     ' between the output flue gas temperature and 373.15 K is added. That
@@ -616,7 +616,7 @@ Public Class FurnaceEnergyBalance_ChargeMaterialAndAdditionalMaterial
 
                 ' Calculate the energy additional material product factor.
                 ' This is the leftover material in product.
-                If AreValidNumbers(New Decimal() {decProduct_DryFlowrate, vTemp_PercentageFoundInProduct, mdecProduct_AdditionalMaterialInProduct_MassFlowrate_Total}) Then
+                If UtilModule.AreValidNumbers(New Decimal() {decProduct_DryFlowrate, vTemp_PercentageFoundInProduct, mdecProduct_AdditionalMaterialInProduct_MassFlowrate_Total}) Then
                     ' This is the share of this material's dry flow that remains in the product.
                     ' Example: 0.4 × 25 / 100 = 0.1 kg/sec. The total is later subtracted from the
                     ' product dry flow to get the charge part of the product.
@@ -629,7 +629,7 @@ Public Class FurnaceEnergyBalance_ChargeMaterialAndAdditionalMaterial
                 End If
 
                 ' Calculate the reaction energy for the material.
-                If AreValidNumbers(New Decimal() {decProduct_DryFlowrate, decAdditionalMaterial_DryMaterialPercentReacting, decAdditionalMaterial_ReactionEnergyEachMaterial,
+                If UtilModule.AreValidNumbers(New Decimal() {decProduct_DryFlowrate, decAdditionalMaterial_DryMaterialPercentReacting, decAdditionalMaterial_ReactionEnergyEachMaterial,
                                                    mdecAdditionalMaterial_ReactionEnergy_Total, mdecAdditionalMaterial_ReactionEnergy_Endo_Total, mdecAdditionalMaterial_ReactionEnergy_Exo_Total}) Then
                     ' Get the percentage for the material that reacts.
                     decAdditionalMaterial_DryMaterialReacting = decProduct_DryFlowrate * decAdditionalMaterial_DryMaterialPercentReacting / 100
@@ -662,7 +662,7 @@ Public Class FurnaceEnergyBalance_ChargeMaterialAndAdditionalMaterial
                     decAdditionalMaterial_Fusing_FusingTemperature_K = CType(AdditionalInformation.FusingTemperature, AMeasure).Value(Temperature.Unit.Kelvin)
 
                     ' Perform the sensile fusion calculation.
-                    If AreValidNumbers(New Decimal() {decProduct_DryFlowrate, decAdditionalMaterial_Fusing_LatentHeat, decAdditionalMaterial_Cp, decAdditionalMaterial_Fusing_FusingTemperature_K, decAdditionalMaterial_TemperatureIn_K}) Then
+                    If UtilModule.AreValidNumbers(New Decimal() {decProduct_DryFlowrate, decAdditionalMaterial_Fusing_LatentHeat, decAdditionalMaterial_Cp, decAdditionalMaterial_Fusing_FusingTemperature_K, decAdditionalMaterial_TemperatureIn_K}) Then
                         ' A fusing additional material is heated only to its own fusing
                         ' temperature and then fused. Example: 0.4 × (200 + 1.0 × (1273.15 −
                         ' 298.15)) = 0.4 × 1175 = 470 kW.
@@ -672,7 +672,7 @@ Public Class FurnaceEnergyBalance_ChargeMaterialAndAdditionalMaterial
                     End If
                 Else
                     ' Calculate the sensile energy for the material.
-                    If AreValidNumbers(New Decimal() {decProduct_DryFlowrate, decAdditionalMaterial_Cp, decChargeMaterial_TemperatureOut_K, decAdditionalMaterial_TemperatureIn_K}) Then
+                    If UtilModule.AreValidNumbers(New Decimal() {decProduct_DryFlowrate, decAdditionalMaterial_Cp, decChargeMaterial_TemperatureOut_K, decAdditionalMaterial_TemperatureIn_K}) Then
                         ' A non-fusing additional material is heated to the charge outlet
                         ' temperature, not to a temperature of its own.
                         decAdditionalMaterial_SensibleFusionEnergy = decProduct_DryFlowrate * decAdditionalMaterial_Cp * (decChargeMaterial_TemperatureOut_K - decAdditionalMaterial_TemperatureIn_K)
@@ -682,7 +682,7 @@ Public Class FurnaceEnergyBalance_ChargeMaterialAndAdditionalMaterial
                 End If
 
                 ' A single failed material sets the sensible and fusion total to Decimal.MaxValue.
-                If IsValidNumber(decAdditionalMaterial_SensibleFusionEnergy) Then
+                If UtilModule.IsValidNumber(decAdditionalMaterial_SensibleFusionEnergy) Then
                     mdecAdditionalMaterial_SensibleFusionEnergy_Total += decAdditionalMaterial_SensibleFusionEnergy
                 Else
                     mdecAdditionalMaterial_SensibleFusionEnergy_Total = Decimal.MaxValue
@@ -699,7 +699,7 @@ Public Class FurnaceEnergyBalance_ChargeMaterialAndAdditionalMaterial
         End If
 
         ' Add the energy exchange values together.
-        If AreValidNumbers(New Decimal() {mdecAdditionalMaterial_ReactionEnergy_Total, mdecAdditionalMaterial_SensibleFusionEnergy_Total}) Then
+        If UtilModule.AreValidNumbers(New Decimal() {mdecAdditionalMaterial_ReactionEnergy_Total, mdecAdditionalMaterial_SensibleFusionEnergy_Total}) Then
             ' The additional material total is reaction plus sensible/fusion plus moisture
             ' evaporation. Because reaction keeps its sign, exothermic material lowers this total.
             mdecAdditionalMaterial_TotalEnergyExchanged_Total = mdecAdditionalMaterial_ReactionEnergy_Total + mdecAdditionalMaterial_SensibleFusionEnergy_Total + mdecAdditionalMaterial_MoistureEvaporation_Energy_Total
@@ -709,7 +709,7 @@ Public Class FurnaceEnergyBalance_ChargeMaterialAndAdditionalMaterial
 
         ' Product ----------
         ' Dry - Mass flowrate [kg/sec] { Dry - Mass flowrate = Flow load OUT * (1 - Humidity OUT / 100)} & Moisture - Mass flowrate = (Humidity OUT * Flow load OUT) / 100
-        If AreValidNumbers(New Decimal() {decChargeMaterial_FlowrateOut_KgPerSec, decProduct_HumidityOut}) Then
+        If UtilModule.AreValidNumbers(New Decimal() {decChargeMaterial_FlowrateOut_KgPerSec, decProduct_HumidityOut}) Then
             mdecProduct_Dry_MassFlowrate = decChargeMaterial_FlowrateOut_KgPerSec * (1 - decProduct_HumidityOut / 100)
             mdecProduct_Moisture_MassFlowrate = (decProduct_HumidityOut * decChargeMaterial_FlowrateOut_KgPerSec) / 100
         Else
@@ -718,7 +718,7 @@ Public Class FurnaceEnergyBalance_ChargeMaterialAndAdditionalMaterial
         End If
 
         ' Total - Mass flowrate [kg/sec] { Total - Mass flowrate = Dry - Mass flowrate + Moisture - Mass flowrate }
-        If AreValidNumbers(New Decimal() {Product_Dry_MassFlowrate, Product_Moisture_MassFlowrate}) Then
+        If UtilModule.AreValidNumbers(New Decimal() {Product_Dry_MassFlowrate, Product_Moisture_MassFlowrate}) Then
             ' When both parts are valid this equals Flow load OUT, since the dry and moisture
             ' shares add back to 100 %.
             mdecProduct_MassFlowrate_Total = Product_Dry_MassFlowrate + Product_Moisture_MassFlowrate
@@ -727,7 +727,7 @@ Public Class FurnaceEnergyBalance_ChargeMaterialAndAdditionalMaterial
         End If
 
         ' Dry charge in product - Mass flowrate [kg/sec] { Dry charge in product - Mass flowrate = Dry - Mass flowrate - Additional material in product - Mass flowrate }
-        If AreValidNumbers(New Decimal() {mdecProduct_Dry_MassFlowrate, mdecProduct_AdditionalMaterialInProduct_MassFlowrate_Total}) Then
+        If UtilModule.AreValidNumbers(New Decimal() {mdecProduct_Dry_MassFlowrate, mdecProduct_AdditionalMaterialInProduct_MassFlowrate_Total}) Then
             ' This goes negative when additional material left in the product exceeds the product
             ' dry flow. No bound is applied.
             mdecProduct_DryChargeInProduct_MassFlowrate = mdecProduct_Dry_MassFlowrate - mdecProduct_AdditionalMaterialInProduct_MassFlowrate_Total
@@ -736,8 +736,8 @@ Public Class FurnaceEnergyBalance_ChargeMaterialAndAdditionalMaterial
         End If
 
         ' Dry charge consumed [%] { 100 * (Dry charge in input - Dry charge in product) / Dry charge in input }
-        If IsValidNumber(mdecProduct_DryChargeInProduct_MassFlowrate) Then
-            If IsValidDenominator(mdecChargeMaterial_DryChargeInInput_MassFlowrate) Then
+        If UtilModule.IsValidNumber(mdecProduct_DryChargeInProduct_MassFlowrate) Then
+            If UtilModule.IsValidDenominator(mdecChargeMaterial_DryChargeInInput_MassFlowrate) Then
                 ' This is the percent of input dry charge not found in the product. Example: (1.8
                 ' − 1.2) / 1.8 × 100 = 33.33 %. A zero or invalid input dry flow gives 0 instead
                 ' of a division.
@@ -750,7 +750,7 @@ Public Class FurnaceEnergyBalance_ChargeMaterialAndAdditionalMaterial
         End If
 
         ' Water evaporated - Mass flowrate [kg/sec] { Water evaporated - Mass flowrate = Moisture in input - Mass flowrate - Moisture OUT }
-        If AreValidNumbers(New Decimal() {mdecChargeMaterial_MoistureInInput_MassFlowrate, mdecProduct_Moisture_MassFlowrate}) Then
+        If UtilModule.AreValidNumbers(New Decimal() {mdecChargeMaterial_MoistureInInput_MassFlowrate, mdecProduct_Moisture_MassFlowrate}) Then
             ' This is negative when the product leaves with more moisture than the charge brought
             ' in. The evaporation energy then comes out negative too. Example: 0.2 − 0.05 = 0.15
             ' kg/sec.
@@ -761,7 +761,7 @@ Public Class FurnaceEnergyBalance_ChargeMaterialAndAdditionalMaterial
 
         ' Calculate chargeMaterial Evaporation Energy
         ' Evaporation energy [kW/(kg/sec)].
-        If AreValidNumbers(New Decimal() {ChargeMaterial_WaterEvaporated_MassFlowrate, Convert.ToDecimal(AirSteam.ThermodynamicProperties.Enthalpy_H2O(decTemperatureOutputFlueGas_K)), decChargeMaterial_TemperatureIn_K}) Then
+        If UtilModule.AreValidNumbers(New Decimal() {ChargeMaterial_WaterEvaporated_MassFlowrate, Convert.ToDecimal(AirSteam.ThermodynamicProperties.Enthalpy_H2O(decTemperatureOutputFlueGas_K)), decChargeMaterial_TemperatureIn_K}) Then
             ' This is the same evaporation formula used for each additional material, applied here
             ' to the charge. Both use the output flue gas temperature, not the furnace
             ' temperature, so change them together.
@@ -784,14 +784,14 @@ Public Class FurnaceEnergyBalance_ChargeMaterialAndAdditionalMaterial
                 decChargeMaterial_Fusing_FusingTemperature_K = CType(Furnace.FusingTemperature, AMeasure).Value(Temperature.Unit.Kelvin)
 
                 ' Solid_2 Sensible - Energy [kW/(fraction of kg/sec)] { Dry charge in input - Mass flowrate * Cp IN * (Temperature fusing - Temperature IN) }
-                If AreValidNumbers(New Decimal() {mdecChargeMaterial_DryChargeInInput_MassFlowrate, decChargeMaterial_CpIn, decChargeMaterial_Fusing_FusingTemperature_K, decChargeMaterial_TemperatureIn_K}) Then
+                If UtilModule.AreValidNumbers(New Decimal() {mdecChargeMaterial_DryChargeInInput_MassFlowrate, decChargeMaterial_CpIn, decChargeMaterial_Fusing_FusingTemperature_K, decChargeMaterial_TemperatureIn_K}) Then
                     decEnergyPotential_Sensible_2 = mdecChargeMaterial_DryChargeInInput_MassFlowrate * decChargeMaterial_CpIn * (decChargeMaterial_Fusing_FusingTemperature_K - decChargeMaterial_TemperatureIn_K)
                 Else
                     decEnergyPotential_Sensible_2 = Decimal.MaxValue
                 End If
 
                 ' Solid_1 Sensible and fusion - Energy [kW/(fraction of kg/sec)] { Sensible - Energy + Latent heat of fusion * Dry charge in input - Mass flowrate } 
-                If AreValidNumbers(New Decimal() {decEnergyPotential_Sensible_2, ChargeMaterial_DryChargeInInput_MassFlowrate, decChargeMaterial_Fusing_LatentHeat}) Then
+                If UtilModule.AreValidNumbers(New Decimal() {decEnergyPotential_Sensible_2, ChargeMaterial_DryChargeInInput_MassFlowrate, decChargeMaterial_Fusing_LatentHeat}) Then
                     ' Example: 1.8 kg/sec × 0.8 × (1473.15 − 298.15) = 1692 kW, plus 1.8 × 250 =
                     ' 450 kW of fusion, gives 2142 kW.
                     mdecChargeMaterial_SensibleFusionEnergy = decEnergyPotential_Sensible_2 + (ChargeMaterial_DryChargeInInput_MassFlowrate * decChargeMaterial_Fusing_LatentHeat)
@@ -802,7 +802,7 @@ Public Class FurnaceEnergyBalance_ChargeMaterialAndAdditionalMaterial
                 ' Solid_3
                 ' Dry - Energy [kW/(fraction of kg/sec)] {Dry - Mass flowrate * Cp OUT * (Temperature OUT - Temperature fusing) }
                 ' Moisture, Dry Fraction = Dry - Energy
-                If AreValidNumbers(New Decimal() {mdecProduct_Dry_MassFlowrate, decChargeMaterial_CpOut, decChargeMaterial_TemperatureOut_K, decChargeMaterial_Fusing_FusingTemperature_K}) Then
+                If UtilModule.AreValidNumbers(New Decimal() {mdecProduct_Dry_MassFlowrate, decChargeMaterial_CpOut, decChargeMaterial_TemperatureOut_K, decChargeMaterial_Fusing_FusingTemperature_K}) Then
                     ' Moisture energy is 0 for dry system
                     mdecProduct_MoistureEnergy = 0.0
                     ' Energy calculation for the fraction of product that is dry.
@@ -819,7 +819,7 @@ Public Class FurnaceEnergyBalance_ChargeMaterialAndAdditionalMaterial
                 ' BUG 3603 : sensible energy to be calculated with moisture inlet and outlet
                 ' Solid_2 Sensible - Energy [kW/(fraction of kg/sec)] { Dry charge in input - Mass flowrate * Cp IN * (Temperature out - Temperature IN) + Moisture - Mass flowrate * 4.18 * (Temperature out - Temperature IN) }
                 ' for non fusing
-                If AreValidNumbers(New Decimal() {mdecChargeMaterial_DryChargeInInput_MassFlowrate, decChargeMaterial_CpIn, mdecProduct_Moisture_MassFlowrate, decChargeMaterial_TemperatureOut_K, decChargeMaterial_TemperatureIn_K}) Then
+                If UtilModule.AreValidNumbers(New Decimal() {mdecChargeMaterial_DryChargeInInput_MassFlowrate, decChargeMaterial_CpIn, mdecProduct_Moisture_MassFlowrate, decChargeMaterial_TemperatureOut_K, decChargeMaterial_TemperatureIn_K}) Then
                     ' Both terms span T in to T out. The dry part uses the input dry flow with Cp
                     ' IN, and the moisture part uses the product moisture flow with 4.18
                     ' kJ/(kg·K). Example: 1.8 × 0.8 × 200 + 0.05 × 4.18 × 200 = 288 + 41.8 =
@@ -846,7 +846,7 @@ Public Class FurnaceEnergyBalance_ChargeMaterialAndAdditionalMaterial
             ' Moisture energy = 0
             ' Dry - Energy [kW/(fraction of kg/sec)] { Flow load OUT * Cp OUT * (Temperature OUT - 373.15) }
             ' Refer to BUG 1018
-            If AreValidNumbers(New Decimal() {decChargeMaterial_CpOut, decChargeMaterial_CpIn, decChargeMaterial_FlowrateIn_KgPerSec, decChargeMaterial_TemperatureOut_K, decChargeMaterial_TemperatureIn_K}) Then
+            If UtilModule.AreValidNumbers(New Decimal() {decChargeMaterial_CpOut, decChargeMaterial_CpIn, decChargeMaterial_FlowrateIn_KgPerSec, decChargeMaterial_TemperatureOut_K, decChargeMaterial_TemperatureIn_K}) Then
                 ' The outlet temperature is higher than the maximum that can be retrieved from the data table.
                 ' Therefore in this case a fomula is given to determine the latent heat.
                 If decChargeMaterial_TemperatureOut_K >= 373.15D Then
@@ -866,7 +866,7 @@ Public Class FurnaceEnergyBalance_ChargeMaterialAndAdditionalMaterial
             mdecChargeMaterial_SensibleFusionEnergy = decEnergyPotential_Sensible_2
 
             ' if Product temperature is 100 C (373.15 K) and above
-            If AreValidNumbers(New Decimal() {decChargeMaterial_FlowrateOut_KgPerSec, decChargeMaterial_CpOut, decChargeMaterial_TemperatureOut_K}) Then
+            If UtilModule.AreValidNumbers(New Decimal() {decChargeMaterial_FlowrateOut_KgPerSec, decChargeMaterial_CpOut, decChargeMaterial_TemperatureOut_K}) Then
                 If decChargeMaterial_TemperatureOut_K >= 373.15D Then
 
                     mdecProduct_MoistureEnergy = 0
@@ -892,7 +892,7 @@ Public Class FurnaceEnergyBalance_ChargeMaterialAndAdditionalMaterial
 
         ' Energy Exchanged -----
         ' Energy absorbed [kW/(kg/sec)] { Energy absorbed = Energy evaporation + Energy sensible and fusion + Energy reaction endo }
-        If AreValidNumbers(New Decimal() {mdecChargeMaterial_EvaporationEnergy, mdecChargeMaterial_SensibleFusionEnergy, mdecChargeMaterial_ReactionEnergy_Endo}) Then
+        If UtilModule.AreValidNumbers(New Decimal() {mdecChargeMaterial_EvaporationEnergy, mdecChargeMaterial_SensibleFusionEnergy, mdecChargeMaterial_ReactionEnergy_Endo}) Then
             ' Only the endothermic part is added here. The exothermic part is taken off in the
             ' next step, so a strongly exothermic charge can give a negative total exchange.
             mdecChargeMaterial_EnergyAbsorbed = mdecChargeMaterial_EvaporationEnergy + mdecChargeMaterial_SensibleFusionEnergy + mdecChargeMaterial_ReactionEnergy_Endo
@@ -901,7 +901,7 @@ Public Class FurnaceEnergyBalance_ChargeMaterialAndAdditionalMaterial
         End If
 
         ' Energy exchanged - Total [kW/(kg/sec)]  {Energy exchanged - Total = Energy absorbed - Reaction energy exo}
-        If AreValidNumbers(New Decimal() {mdecChargeMaterial_EnergyAbsorbed, mdecChargeMaterial_ReactionEnergy_Exo}) Then
+        If UtilModule.AreValidNumbers(New Decimal() {mdecChargeMaterial_EnergyAbsorbed, mdecChargeMaterial_ReactionEnergy_Exo}) Then
             mdecChargeMaterial_EnergyExchanged_Total = mdecChargeMaterial_EnergyAbsorbed - mdecChargeMaterial_ReactionEnergy_Exo
         Else
             mdecChargeMaterial_EnergyExchanged_Total = Decimal.MaxValue
@@ -909,21 +909,21 @@ Public Class FurnaceEnergyBalance_ChargeMaterialAndAdditionalMaterial
 
         ' Summary -----
         ' [Exo]
-        If AreValidNumbers(New Decimal() {mdecChargeMaterial_ReactionEnergy_Exo, mdecAdditionalMaterial_ReactionEnergy_Exo_Total}) Then
+        If UtilModule.AreValidNumbers(New Decimal() {mdecChargeMaterial_ReactionEnergy_Exo, mdecAdditionalMaterial_ReactionEnergy_Exo_Total}) Then
             mdecEnergy_Exo = mdecChargeMaterial_ReactionEnergy_Exo + mdecAdditionalMaterial_ReactionEnergy_Exo_Total
         Else
             mdecEnergy_Exo = Decimal.MaxValue
         End If
 
         ' [Endo]
-        If AreValidNumbers(New Decimal() {mdecChargeMaterial_ReactionEnergy_Endo, mdecAdditionalMaterial_ReactionEnergy_Endo_Total}) Then
+        If UtilModule.AreValidNumbers(New Decimal() {mdecChargeMaterial_ReactionEnergy_Endo, mdecAdditionalMaterial_ReactionEnergy_Endo_Total}) Then
             mdecEnergy_Endo = mdecChargeMaterial_ReactionEnergy_Endo + mdecAdditionalMaterial_ReactionEnergy_Endo_Total
         Else
             mdecEnergy_Endo = Decimal.MaxValue
         End If
 
         ' [Reaction] = Energy Endo - Energy Exo
-        If AreValidNumbers(New Decimal() {mdecEnergy_Endo, mdecEnergy_Exo}) Then
+        If UtilModule.AreValidNumbers(New Decimal() {mdecEnergy_Endo, mdecEnergy_Exo}) Then
             ' A positive result means net endothermic. Exo and Endo are both positive magnitudes,
             ' so the difference restores the sign.
             mdecEnergy_Reaction = mdecEnergy_Endo - mdecEnergy_Exo
@@ -932,14 +932,14 @@ Public Class FurnaceEnergyBalance_ChargeMaterialAndAdditionalMaterial
         End If
 
         ' [Evaporation] = Charge Material Evaporation Energy + Additional Material Moisture Evaporation Energy
-        If AreValidNumbers(New Decimal() {mdecChargeMaterial_EvaporationEnergy, mdecAdditionalMaterial_MoistureEvaporation_Energy_Total}) Then
+        If UtilModule.AreValidNumbers(New Decimal() {mdecChargeMaterial_EvaporationEnergy, mdecAdditionalMaterial_MoistureEvaporation_Energy_Total}) Then
             mdecEnergy_Evaporation = mdecChargeMaterial_EvaporationEnergy + mdecAdditionalMaterial_MoistureEvaporation_Energy_Total
         Else
             mdecEnergy_Evaporation = Decimal.MaxValue
         End If
 
         ' [Sensible and fusion]
-        If AreValidNumbers(New Decimal() {mdecChargeMaterial_SensibleFusionEnergy, mdecAdditionalMaterial_SensibleFusionEnergy_Total, mdecProduct_Energy_Total}) Then
+        If UtilModule.AreValidNumbers(New Decimal() {mdecChargeMaterial_SensibleFusionEnergy, mdecAdditionalMaterial_SensibleFusionEnergy_Total, mdecProduct_Energy_Total}) Then
             ' The product energy is part of the sensible and fusion sum. This is why the branches
             ' above set it to zero wherever the charge term already covers the heating.
             mdecEnergy_SensibleFusion = mdecChargeMaterial_SensibleFusionEnergy + Me.AdditionalMaterial_SensibleFusionEnergy_Total + mdecProduct_Energy_Total
@@ -948,7 +948,7 @@ Public Class FurnaceEnergyBalance_ChargeMaterialAndAdditionalMaterial
         End If
 
         ' Energy absorbed [kW/(kg/sec)]
-        If AreValidNumbers(New Decimal() {mdecEnergy_Endo, mdecEnergy_Evaporation, mdecEnergy_SensibleFusion}) Then
+        If UtilModule.AreValidNumbers(New Decimal() {mdecEnergy_Endo, mdecEnergy_Evaporation, mdecEnergy_SensibleFusion}) Then
             ' Exo is not subtracted here. This total counts energy absorbed only, whereas
             ' Energy_Reaction carries the net.
             mdecEnergyAbsorbed_Charge_AddMat_Prod_Total = mdecEnergy_Endo + mdecEnergy_Evaporation + mdecEnergy_SensibleFusion
@@ -963,7 +963,7 @@ Public Class FurnaceEnergyBalance_ChargeMaterialAndAdditionalMaterial
             ' Check if the material is fusing
             If Furnace.IsFusing = True Then
                 ' Latent (Product) = Dry - Mass flowrate * Latent heat of fusion
-                If AreValidNumbers(New Decimal() {mdecProduct_Dry_MassFlowrate, decChargeMaterial_Fusing_LatentHeat}) Then
+                If UtilModule.AreValidNumbers(New Decimal() {mdecProduct_Dry_MassFlowrate, decChargeMaterial_Fusing_LatentHeat}) Then
                     ' This uses the fusing latent heat read in the first Solid/IsFusing block. The
                     ' conditions match, so the value is always set when this runs.
                     mdecEnergyPotential_Latent_Product = mdecProduct_Dry_MassFlowrate * decChargeMaterial_Fusing_LatentHeat
@@ -973,7 +973,7 @@ Public Class FurnaceEnergyBalance_ChargeMaterialAndAdditionalMaterial
 
                 ' Sensible (Product) = Dry - Mass flowrate * (Cp OUT * (Temperature OUT - Temperature fusing) + Cp IN * (Temperature fusing -  298.15))
                 ' This represents the energy from the start to reference then to fusing and then finally to output temperature
-                If AreValidNumbers(New Decimal() {mdecProduct_Dry_MassFlowrate, decChargeMaterial_CpOut, decChargeMaterial_TemperatureOut_K, decChargeMaterial_Fusing_FusingTemperature_K, decChargeMaterial_CpIn,
+                If UtilModule.AreValidNumbers(New Decimal() {mdecProduct_Dry_MassFlowrate, decChargeMaterial_CpOut, decChargeMaterial_TemperatureOut_K, decChargeMaterial_Fusing_FusingTemperature_K, decChargeMaterial_CpIn,
                                                     decChargeMaterial_Fusing_FusingTemperature_K}) Then
                     ' The energy potential is taken from the 298.15 K reference. CpIn covers the
                     ' range up to the fusing temperature and CpOut covers the range above it.
@@ -994,7 +994,7 @@ Public Class FurnaceEnergyBalance_ChargeMaterialAndAdditionalMaterial
                 mdecEnergyPotential_Latent_Product = 0.0
 
                 ' Sensible (Product) = Dry - Mass flowrate * Cp OUT * (Temperature OUT - 298.15) + Moisture - Mass flowrate * 4.18 * (Temperature OUT - 298.15)
-                If AreValidNumbers(New Decimal() {mdecProduct_Dry_MassFlowrate, decChargeMaterial_CpOut, decChargeMaterial_TemperatureOut_K, mdecProduct_Moisture_MassFlowrate, decChargeMaterial_TemperatureOut_K}) Then
+                If UtilModule.AreValidNumbers(New Decimal() {mdecProduct_Dry_MassFlowrate, decChargeMaterial_CpOut, decChargeMaterial_TemperatureOut_K, mdecProduct_Moisture_MassFlowrate, decChargeMaterial_TemperatureOut_K}) Then
                     ' The reference is 298.15 K. An outlet below it gives a negative sensible
                     ' potential for both dry and moisture flow.
                     mdecEnergyPotential_Sensible_Product = (mdecProduct_Dry_MassFlowrate * decChargeMaterial_CpOut * (decChargeMaterial_TemperatureOut_K - 298.15D)) + (mdecProduct_Moisture_MassFlowrate * 4.18D * (decChargeMaterial_TemperatureOut_K - 298.15D))
@@ -1009,7 +1009,7 @@ Public Class FurnaceEnergyBalance_ChargeMaterialAndAdditionalMaterial
             mdecEnergyPotential_Latent_Product = 0.0
 
             ' Sensible (Product) = Total - Mass flowrate * Cp OUT * (Temperature OUT - 298.15)
-            If AreValidNumbers(New Decimal() {mdecProduct_MassFlowrate_Total, decChargeMaterial_CpOut, decChargeMaterial_TemperatureOut_K}) Then
+            If UtilModule.AreValidNumbers(New Decimal() {mdecProduct_MassFlowrate_Total, decChargeMaterial_CpOut, decChargeMaterial_TemperatureOut_K}) Then
                 ' For non-solids the total outlet flow, moisture included, uses one Cp OUT from
                 ' 298.15 K.
                 mdecEnergyPotential_Sensible_Product = mdecProduct_MassFlowrate_Total * decChargeMaterial_CpOut * (decChargeMaterial_TemperatureOut_K - 298.15D)
@@ -1021,7 +1021,7 @@ Public Class FurnaceEnergyBalance_ChargeMaterialAndAdditionalMaterial
 
         ' Product
         ' Product = Latent + Sensible
-        If AreValidNumbers(New Decimal() {mdecEnergyPotential_Latent_Product, mdecEnergyPotential_Sensible_Product}) Then
+        If UtilModule.AreValidNumbers(New Decimal() {mdecEnergyPotential_Latent_Product, mdecEnergyPotential_Sensible_Product}) Then
             mdecEnergyPotential_Product = mdecEnergyPotential_Latent_Product + mdecEnergyPotential_Sensible_Product
         Else
             mdecEnergyPotential_Product = Decimal.MaxValue
@@ -1047,14 +1047,14 @@ Public Class FurnaceEnergyBalance_ChargeMaterialAndAdditionalMaterial
                 vTemp_ByProductHeatCapacitySolid = CType(Furnace.ByProductHeatCapacitySolid, AMeasure).Value(SpecificHeat.Unit.KiloJoulePerKilogramCelsius)
 
                 ' Latent (Slag)  = Mass flowrate OUT * Latent energy of fusing
-                If AreValidNumbers(New Decimal() {vTemp_ByProductFlowrate, vTemp_ByProduct_FusingLatentHeat}) Then
+                If UtilModule.AreValidNumbers(New Decimal() {vTemp_ByProductFlowrate, vTemp_ByProduct_FusingLatentHeat}) Then
                     mdecEnergyPotential_Latent_Slag = vTemp_ByProductFlowrate * vTemp_ByProduct_FusingLatentHeat
                 Else
                     mdecEnergyPotential_Latent_Slag = Decimal.MaxValue
                 End If
 
                 ' Sensible (Slag) = Mass flowrate OUT * ( (Specific heat for the FUSING TEMPERATURE) * (Temp OUT - FUSING TEMP) + (specific heat capacity for a solid * ( FUSING TEMP - standard Temp) )
-                If AreValidNumbers(New Decimal() {vTemp_ByProductFlowrate, vTemp_ByProductHeatCapacityOutlet, vTemp_ByProductTemperature_K, vTemp_ByProductFusionTemperature_K, vTemp_ByProductHeatCapacitySolid, vTemp_ByProductFusionTemperature_K}) Then
+                If UtilModule.AreValidNumbers(New Decimal() {vTemp_ByProductFlowrate, vTemp_ByProductHeatCapacityOutlet, vTemp_ByProductTemperature_K, vTemp_ByProductFusionTemperature_K, vTemp_ByProductHeatCapacitySolid, vTemp_ByProductFusionTemperature_K}) Then
                     ' Example: 0.2 kg/sec × (1.2 × (1773.15 − 1573.15) + 0.9 × (1573.15 − 298.15))
                     ' = 0.2 × (240 + 1147.5) = 277.5 kW.
                     mdecEnergyPotential_Sensible_Slag = vTemp_ByProductFlowrate * ((vTemp_ByProductHeatCapacityOutlet * (vTemp_ByProductTemperature_K - vTemp_ByProductFusionTemperature_K)) + vTemp_ByProductHeatCapacitySolid * ((vTemp_ByProductFusionTemperature_K) - 298.15D))
@@ -1068,7 +1068,7 @@ Public Class FurnaceEnergyBalance_ChargeMaterialAndAdditionalMaterial
                 ' Latent (Slag)
                 mdecEnergyPotential_Latent_Slag = 0.0
                 ' Sensible (Slag) = Byproduct flowrate * Byproduct heat capacity gas * (Byproduct Temperature - 298.15)
-                If AreValidNumbers(New Decimal() {vTemp_ByProductFlowrate, vTemp_ByProductHeatCapacityOutlet, vTemp_ByProductTemperature_K}) Then
+                If UtilModule.AreValidNumbers(New Decimal() {vTemp_ByProductFlowrate, vTemp_ByProductHeatCapacityOutlet, vTemp_ByProductTemperature_K}) Then
                     ' A non-fusing by-product uses the outlet heat capacity over the whole range
                     ' from 298.15 K, with no latent part.
                     mdecEnergyPotential_Sensible_Slag = vTemp_ByProductFlowrate * vTemp_ByProductHeatCapacityOutlet * (vTemp_ByProductTemperature_K - 298.15D)
@@ -1084,7 +1084,7 @@ Public Class FurnaceEnergyBalance_ChargeMaterialAndAdditionalMaterial
 
         ' Slag
         ' Slag = Latent + Sensible
-        If AreValidNumbers(New Decimal() {mdecEnergyPotential_Latent_Slag, mdecEnergyPotential_Sensible_Slag}) Then
+        If UtilModule.AreValidNumbers(New Decimal() {mdecEnergyPotential_Latent_Slag, mdecEnergyPotential_Sensible_Slag}) Then
             mdecEnergyPotential_Slag = mdecEnergyPotential_Latent_Slag + mdecEnergyPotential_Sensible_Slag
         Else
             mdecEnergyPotential_Slag = Decimal.MaxValue

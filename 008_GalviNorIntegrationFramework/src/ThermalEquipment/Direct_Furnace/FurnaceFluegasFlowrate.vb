@@ -3,6 +3,7 @@ Imports GalviNor.Units
 Imports GalviNor.Util
 Imports GalviNor.Util.UtilModule
 Imports GalviNor.Units.UnitUtil
+Imports Constants = GalviNor.Integration.Framework.BaseFramework.Constants
 
 Namespace ThermalEquipment.Direct_Furnace
 
@@ -348,7 +349,7 @@ Namespace ThermalEquipment.Direct_Furnace
             ' ====================================================================================B_Vector(0)=
             ' Calculation of B_vector values
             ' Molar flowrate of Carbon elements injected in the furnace (either from fuel or material)
-            If AreValidNumbers(FurnaceMassBalance.C_FuelAndOxidizer_MolarFlowrate, FurnaceMassBalance.C_Mat_MolarFlowrate_Tot) Then
+            If UtilModule.AreValidNumbers(FurnaceMassBalance.C_FuelAndOxidizer_MolarFlowrate, FurnaceMassBalance.C_Mat_MolarFlowrate_Tot) Then
                 B_Vector(0) = FurnaceMassBalance.C_FuelAndOxidizer_MolarFlowrate + FurnaceMassBalance.C_Mat_MolarFlowrate_Tot
             Else
                 mboolIsValid = False
@@ -357,7 +358,7 @@ Namespace ThermalEquipment.Direct_Furnace
 
             ' ====================================================================================B_Vector(1)=
             ' Molar flowrate of Nitrogen elements injected in the furnace (either from fuel or material)
-            If AreValidNumbers(FurnaceMassBalance.N_FuelAndOxidizer_MolarFlowRate, FurnaceMassBalance.N_OtherGasVap_MolarFlowrate, 0D) Then
+            If UtilModule.AreValidNumbers(FurnaceMassBalance.N_FuelAndOxidizer_MolarFlowRate, FurnaceMassBalance.N_OtherGasVap_MolarFlowrate, 0D) Then
                 ' Nitrogen atoms are turned into N2 molecules. For example, 10 mol/s of N atoms
                 ' gives 5 mol/s of N2.
                 B_Vector(1) = 0.5D * (FurnaceMassBalance.N_FuelAndOxidizer_MolarFlowRate + FurnaceMassBalance.N_OtherGasVap_MolarFlowrate - 0D)
@@ -368,8 +369,8 @@ Namespace ThermalEquipment.Direct_Furnace
 
             ' ====================================================================================B_Vector(2)=
             ' Molar flowrate of Hydrogen elements injected in the furnace (either from fuel or material)
-            If AreValidNumbers(FurnaceMassBalance.H_FuelAndOxidizer_MolarFlowrate, FurnaceMassBalance.H_Material_MolarFlowrate_Total, FurnaceMassBalance.H_OtherGasVap_MolarFlowrate) And
-             IsValidNumber(Furnace.FluegasPercentageH2) AndAlso IsValidDenominator(1 + Furnace.FluegasPercentageH2.Value(DryWet.Unit.Dry) * 0D / 100) Then
+            If UtilModule.AreValidNumbers(FurnaceMassBalance.H_FuelAndOxidizer_MolarFlowrate, FurnaceMassBalance.H_Material_MolarFlowrate_Total, FurnaceMassBalance.H_OtherGasVap_MolarFlowrate) And
+             UnitUtil.IsValidNumber(Furnace.FluegasPercentageH2) AndAlso UtilModule.IsValidDenominator(1 + Furnace.FluegasPercentageH2.Value(DryWet.Unit.Dry) * 0D / 100) Then
                 ' The denominator works out to 1, because the H2 term is multiplied by zero. So
                 ' this is half the hydrogen atom flow, expressed as H2O or H2 molecules. For
                 ' example, 8 mol/s of H gives 4.
@@ -381,7 +382,7 @@ Namespace ThermalEquipment.Direct_Furnace
 
             ' ====================================================================================B_Vector(3)=
             ' Molar flowrate of Oxygen elements injected in the furnace (either from fuel or material)
-            If AreValidNumbers(FurnaceMassBalance.O_FuelAndOxidizer_MolarFlowRate, FurnaceMassBalance.C_FromFuel_MolarFlowrate_Sum,
+            If UtilModule.AreValidNumbers(FurnaceMassBalance.O_FuelAndOxidizer_MolarFlowRate, FurnaceMassBalance.C_FromFuel_MolarFlowrate_Sum,
                              FurnaceMassBalance.CO_Material_MolarFlowrate_Total, FurnaceMassBalance.O2_Material_MolarFlowrate_Total, FurnaceMassBalance.H2O_Material_MolarFlowrate_Total,
                                  FurnaceMassBalance.Steam_MolarFlowrate, FurnaceMassBalance.O2_InInjectedAir_MolarFlowrate, FurnaceMassBalance.H2O_InInjectedAir_MolarFlowrate,
                                          FurnaceMassBalance.O2_InInjectedOxygen_MolarFlowrate, 0D, FurnaceMassBalance.S_FuelAndOxidizer_MolarFlowRate) Then
@@ -398,7 +399,7 @@ Namespace ThermalEquipment.Direct_Furnace
             End If
 
             ' ====================================================================================B_Vector(4)=
-            If AreValidNumbers(mdecN_SO2_MolarFlowrate_FlueGases, 0D, FurnaceMassBalance.CO_Material_MolarFlowrate_Total, FurnaceMassBalance.CO2_Material_MolarFlowrate_Total,
+            If UtilModule.AreValidNumbers(mdecN_SO2_MolarFlowrate_FlueGases, 0D, FurnaceMassBalance.CO_Material_MolarFlowrate_Total, FurnaceMassBalance.CO2_Material_MolarFlowrate_Total,
                                FurnaceMassBalance.N2_InInjectedAir_MolarFlowrate, FurnaceMassBalance.N2_InInjectedOxygen_MolarFlowrate,
                                FurnaceMassBalance.C_FuelAndOxidizer_MolarFlowrate, FurnaceMassBalance.N_FuelAndOxidizer_MolarFlowRate) Then
                 ' The SO2 flow read here is the value left by the previous call, or zero on a new
@@ -429,7 +430,7 @@ Namespace ThermalEquipment.Direct_Furnace
 
             ' Together with the check above, this is the only validation of FluegasPercentageH2
             ' before it is used in rows 2 and 4.
-            If IsValidDenominator(1 + Furnace.FluegasPercentageH2.Value(DryWet.Unit.Dry) * 0D / 100) Then
+            If UtilModule.IsValidDenominator(1 + Furnace.FluegasPercentageH2.Value(DryWet.Unit.Dry) * 0D / 100) Then
                 ' Water carried in by infiltrated air is moved to the left side, hence the minus
                 ' sign.
                 A_Matrix(2, 3) = -decX_H2O_InjectedAir / (1 + Furnace.FluegasPercentageH2.Value(DryWet.Unit.Dry) * 0D / 100)
@@ -441,7 +442,7 @@ Namespace ThermalEquipment.Direct_Furnace
                 Exit Sub
             End If
 
-            If AreValidNumbers(Furnace.FluegasPercentageCO, Furnace.FluegasPercentageO2) Then
+            If UnitUtil.AreValidNumbers(Furnace.FluegasPercentageCO, Furnace.FluegasPercentageO2) Then
                 ' The zero factors make this evaluate to 1, meaning one oxygen atom per H2O
                 ' molecule.
                 A_Matrix(3, 2) = 1 - Furnace.FluegasPercentageCO.Value(DryWet.Unit.Dry) * 0D / 100 + 2 * Furnace.FluegasPercentageO2.Value(DryWet.Unit.Dry) * 0D / 100
@@ -452,7 +453,7 @@ Namespace ThermalEquipment.Direct_Furnace
 
             ' A_matrix((3),(3)) = Row3:  contribution from H2O. Contribution from H2 is already accounted for in the main H2O mass balance
             '                              from general O mass equation is  2* O2 + 1* H2O 
-            If AreValidNumbers(decX_O2_InjectedAir, decX_H2O_InjectedAir) Then
+            If UtilModule.AreValidNumbers(decX_O2_InjectedAir, decX_H2O_InjectedAir) Then
                 ' Oxygen brought by infiltrated air. With an O2 fraction of 0.21 and an H2O
                 ' fraction of 0.01, this gives -0.43.
                 A_Matrix(3, 3) = -2 * decX_O2_InjectedAir - decX_H2O_InjectedAir
@@ -461,7 +462,7 @@ Namespace ThermalEquipment.Direct_Furnace
                 Exit Sub
             End If
 
-            If AreValidNumbers(Furnace.FluegasPercentageH2, Furnace.FluegasPercentageCO) Then
+            If UnitUtil.AreValidNumbers(Furnace.FluegasPercentageH2, Furnace.FluegasPercentageCO) Then
                 ' This equals 2·O2 − CO, because CO2 was replaced through the carbon row. At 3 %
                 ' O2 and 0.1 % CO it gives 0.06 − 0.001 = 0.059.
                 A_Matrix(3, 4) = 2 * Furnace.FluegasPercentageO2.Value(DryWet.Unit.Dry) / 100 - Furnace.FluegasPercentageCO.Value(DryWet.Unit.Dry) / 100
@@ -517,7 +518,7 @@ Namespace ThermalEquipment.Direct_Furnace
             End If
 
             ' Calculation of the molar flow of infiltrated air and of the total dry flue gases
-            If IsValidDenominator(DeterminantVal) Then
+            If UtilModule.IsValidDenominator(DeterminantVal) Then
                 ' Cramer's rule. Continuing the example above with D = {5, 10}: air = (5·3 − 10·1)
                 ' / 5 = 1 and dry = (10·2 − 5·1) / 5 = 3.
                 mdecN_InfiltratedAir_MolarFlowrate = (D_Vector(0) * C_Matrix(1, 1) - D_Vector(1) * C_Matrix(0, 1)) / DeterminantVal
@@ -620,35 +621,35 @@ Namespace ThermalEquipment.Direct_Furnace
             ' Builds one text line per result, with each value shown to six decimals and lines
             ' ended by Constants.CR.
             Dim strText As String = ""
-            strText = strText & "Molar flowrate of CO2 in the stack, mole/sec =" & FormatNumber(mdecN_CO2_MolarFlowrate_FlueGases, 6, FormatProvider) & Constants.CR
-            strText = strText & "Molar flowrate of N2 in the stack, mole/sec =" & FormatNumber(mdecN_N2_MolarFlowrate_FlueGases, 6, FormatProvider) & Constants.CR
-            strText = strText & "Molar flowrate of SO2 in the stack, mole/sec =" & FormatNumber(mdecN_SO2_MolarFlowrate_FlueGases, 6, FormatProvider) & Constants.CR
+            strText = strText & "Molar flowrate of CO2 in the stack, mole/sec =" & UtilModule.FormatNumber(mdecN_CO2_MolarFlowrate_FlueGases, 6, FormatProvider) & Constants.CR
+            strText = strText & "Molar flowrate of N2 in the stack, mole/sec =" & UtilModule.FormatNumber(mdecN_N2_MolarFlowrate_FlueGases, 6, FormatProvider) & Constants.CR
+            strText = strText & "Molar flowrate of SO2 in the stack, mole/sec =" & UtilModule.FormatNumber(mdecN_SO2_MolarFlowrate_FlueGases, 6, FormatProvider) & Constants.CR
 
-            strText = strText & "Molar flowrate of H2O in the stack, mole/sec =" & FormatNumber(mdecN_H2O_MolarFlowrate_FlueGases, 6, FormatProvider) & Constants.CR
-            strText = strText & "Molar flowrate of Air infiltrating into the furnace in the stack, mole/sec =" & FormatNumber(mdecN_InfiltratedAir_MolarFlowrate, 6, FormatProvider) & Constants.CR
-            strText = strText & "Molar flowrate of dry flue gases in the stack, mole/sec =" & FormatNumber(mdecN_TotalDryFlueGases_MolarFlowrate, 6, FormatProvider) & Constants.CR
-            strText = strText & "Molar flowrate of humid flue gases in the stack, mole/sec. =" & FormatNumber(mdecN_TotalHumidFlueGases_MolarFlowrate, 6, FormatProvider) & Constants.CR
+            strText = strText & "Molar flowrate of H2O in the stack, mole/sec =" & UtilModule.FormatNumber(mdecN_H2O_MolarFlowrate_FlueGases, 6, FormatProvider) & Constants.CR
+            strText = strText & "Molar flowrate of Air infiltrating into the furnace in the stack, mole/sec =" & UtilModule.FormatNumber(mdecN_InfiltratedAir_MolarFlowrate, 6, FormatProvider) & Constants.CR
+            strText = strText & "Molar flowrate of dry flue gases in the stack, mole/sec =" & UtilModule.FormatNumber(mdecN_TotalDryFlueGases_MolarFlowrate, 6, FormatProvider) & Constants.CR
+            strText = strText & "Molar flowrate of humid flue gases in the stack, mole/sec. =" & UtilModule.FormatNumber(mdecN_TotalHumidFlueGases_MolarFlowrate, 6, FormatProvider) & Constants.CR
 
-            strText = strText & "Molar flowrate of O2 in the stack, mole/sec =" & FormatNumber(mdecN_O2_MolarFlowrate_FlueGases, 6, FormatProvider) & Constants.CR
-            strText = strText & "Molar fraction of O2 in flue gases, dry basis =" & FormatNumber(mdecX_O2_FlueGases_Dry, 6, FormatProvider) & Constants.CR
-            strText = strText & "Molar fraction of O2 in flue gases, humid basis =" & FormatNumber(mdecX_O2_FlueGases_Humid, 6, FormatProvider) & Constants.CR
+            strText = strText & "Molar flowrate of O2 in the stack, mole/sec =" & UtilModule.FormatNumber(mdecN_O2_MolarFlowrate_FlueGases, 6, FormatProvider) & Constants.CR
+            strText = strText & "Molar fraction of O2 in flue gases, dry basis =" & UtilModule.FormatNumber(mdecX_O2_FlueGases_Dry, 6, FormatProvider) & Constants.CR
+            strText = strText & "Molar fraction of O2 in flue gases, humid basis =" & UtilModule.FormatNumber(mdecX_O2_FlueGases_Humid, 6, FormatProvider) & Constants.CR
 
-            strText = strText & "Molar fraction of N2 in flue gases, dry basis =" & FormatNumber(mdecX_N2_FlueGases_Dry, 6, FormatProvider) & Constants.CR
-            strText = strText & "Molar fraction of N2 in flue gases, humid basis =" & FormatNumber(mdecX_N2_FlueGases_Humid, 6, FormatProvider) & Constants.CR
+            strText = strText & "Molar fraction of N2 in flue gases, dry basis =" & UtilModule.FormatNumber(mdecX_N2_FlueGases_Dry, 6, FormatProvider) & Constants.CR
+            strText = strText & "Molar fraction of N2 in flue gases, humid basis =" & UtilModule.FormatNumber(mdecX_N2_FlueGases_Humid, 6, FormatProvider) & Constants.CR
 
-            strText = strText & "Molar fraction of CO2 in flue gases, dry basis =" & FormatNumber(mdecX_CO2_FlueGases_Dry, 6, FormatProvider) & Constants.CR
-            strText = strText & "Molar fraction of CO2 in flue gases, humid basis =" & FormatNumber(mdecX_CO2_FlueGases_Humid, 6, FormatProvider) & Constants.CR
-            strText = strText & "X_H2O_FlueGases_Dry=" & FormatNumber(mdecX_H2O_FlueGases_Dry, 6, FormatProvider) & Constants.CR
-            strText = strText & "Molar fraction of H2O in flue gases, humid basis =" & FormatNumber(mdecX_H2O_FlueGases_Humid, 6, FormatProvider) & Constants.CR
-            strText = strText & "Molar flowrate of CO in the stack, mole/sec =" & FormatNumber(mdecN_CO_MolarFlowrate_FlueGases, 6, FormatProvider) & Constants.CR
-            strText = strText & "Molar fraction of CO in flue gases, dry basis =" & FormatNumber(mdecX_CO_FlueGases_Dry, 6, FormatProvider) & Constants.CR
-            strText = strText & "Molar fraction of CO in flue gases, humid basis =" & FormatNumber(mdecX_CO_FlueGases_Humid, 6, FormatProvider) & Constants.CR
+            strText = strText & "Molar fraction of CO2 in flue gases, dry basis =" & UtilModule.FormatNumber(mdecX_CO2_FlueGases_Dry, 6, FormatProvider) & Constants.CR
+            strText = strText & "Molar fraction of CO2 in flue gases, humid basis =" & UtilModule.FormatNumber(mdecX_CO2_FlueGases_Humid, 6, FormatProvider) & Constants.CR
+            strText = strText & "X_H2O_FlueGases_Dry=" & UtilModule.FormatNumber(mdecX_H2O_FlueGases_Dry, 6, FormatProvider) & Constants.CR
+            strText = strText & "Molar fraction of H2O in flue gases, humid basis =" & UtilModule.FormatNumber(mdecX_H2O_FlueGases_Humid, 6, FormatProvider) & Constants.CR
+            strText = strText & "Molar flowrate of CO in the stack, mole/sec =" & UtilModule.FormatNumber(mdecN_CO_MolarFlowrate_FlueGases, 6, FormatProvider) & Constants.CR
+            strText = strText & "Molar fraction of CO in flue gases, dry basis =" & UtilModule.FormatNumber(mdecX_CO_FlueGases_Dry, 6, FormatProvider) & Constants.CR
+            strText = strText & "Molar fraction of CO in flue gases, humid basis =" & UtilModule.FormatNumber(mdecX_CO_FlueGases_Humid, 6, FormatProvider) & Constants.CR
 
-            strText = strText & "Molar flowrate of H2 in the stack, mole/sec =" & FormatNumber(mdecN_H2_MolarFlowrate_FlueGases, 6, FormatProvider) & Constants.CR
-            strText = strText & "Molar fraction of H2 in flue gases, dry basis =" & FormatNumber(mdecX_H2_FlueGases_Dry, 6, FormatProvider) & Constants.CR
-            strText = strText & "Molar fraction of H2 in flue gases, humid basis =" & FormatNumber(mdecX_H2_FlueGases_Humid, 6, FormatProvider) & Constants.CR
-            strText = strText & "Molar fraction of SO2 in flue gases, dry basis =" & FormatNumber(mdecX_SO2_FlueGases_Dry, 6, FormatProvider) & Constants.CR
-            strText = strText & "Molar fraction of SO2 in flue gases, humid basis =" & FormatNumber(mdecX_SO2_FlueGases_Humid, 6, FormatProvider) & Constants.CR
+            strText = strText & "Molar flowrate of H2 in the stack, mole/sec =" & UtilModule.FormatNumber(mdecN_H2_MolarFlowrate_FlueGases, 6, FormatProvider) & Constants.CR
+            strText = strText & "Molar fraction of H2 in flue gases, dry basis =" & UtilModule.FormatNumber(mdecX_H2_FlueGases_Dry, 6, FormatProvider) & Constants.CR
+            strText = strText & "Molar fraction of H2 in flue gases, humid basis =" & UtilModule.FormatNumber(mdecX_H2_FlueGases_Humid, 6, FormatProvider) & Constants.CR
+            strText = strText & "Molar fraction of SO2 in flue gases, dry basis =" & UtilModule.FormatNumber(mdecX_SO2_FlueGases_Dry, 6, FormatProvider) & Constants.CR
+            strText = strText & "Molar fraction of SO2 in flue gases, humid basis =" & UtilModule.FormatNumber(mdecX_SO2_FlueGases_Humid, 6, FormatProvider) & Constants.CR
 
             Return strText
         End Function

@@ -346,7 +346,7 @@ Namespace ThermalEquipment.Direct_Furnace
                         + (FurnaceFlueGasesFlowrate.X_H2O_FlueGases_Humid * 18.0152D)
             'Sensible Losses
             'Molar Values for Calcs
-            If IsValidDenominator(mdecFlueGases_MolarMass_Dry) Then
+            If UtilModule.IsValidDenominator(mdecFlueGases_MolarMass_Dry) Then
                 ' These are mass fractions despite the name: w_i = x_i·M_i/M_mix. Example: x_N2 =
                 ' 0.80 with M_mix = 30 g/mol gives 0.80·28.0134/30 ≈ 0.747. The property functions
                 ' below receive these values. An invalid molar mass zeroes all of them.
@@ -365,7 +365,7 @@ Namespace ThermalEquipment.Direct_Furnace
                 decFlueGases_MoleFraction2_H2O_Dry = 0
             End If
 
-            If IsValidDenominator(mdecFlueGases_MolarMass_Humid) Then
+            If UtilModule.IsValidDenominator(mdecFlueGases_MolarMass_Humid) Then
                 decFlueGases_MoleFraction2_N2_Wet = (28.0134D / mdecFlueGases_MolarMass_Humid) * FurnaceFlueGasesFlowrate.X_N2_FlueGases_Humid
                 decFlueGases_MoleFraction2_CO2_Wet = (44.0098D / mdecFlueGases_MolarMass_Humid) * FurnaceFlueGasesFlowrate.X_CO2_FlueGases_Humid
                 decFlueGases_MoleFraction2_CO_Wet = (28.0104D / mdecFlueGases_MolarMass_Humid) * FurnaceFlueGasesFlowrate.X_CO_FlueGases_Humid
@@ -421,7 +421,7 @@ Namespace ThermalEquipment.Direct_Furnace
             ' Mass of the cold gas in kg: the dry mass plus only the saturated vapour (18.0152
             ' g/mol over 1000).
             Dim decFlueGases_MassFlowrate_Humid_Cold As Decimal = FlueGases_MassFlowrate_Dry + ((mdecFlueGases_MoistureMolarFlowrate_ReferenceColdTemperature * 18.0152D) / 1000)
-            If IsValidDenominator(mdecFlueGases_MassFlowrate_Dry) Then
+            If UtilModule.IsValidDenominator(mdecFlueGases_MassFlowrate_Dry) Then
                 decFlueGases_MoleFraction_N2_Dry = ((FurnaceFlueGasesFlowrate.N_N2_MolarFlowrate_FlueGases * 0.0280134D) / mdecFlueGases_MassFlowrate_Dry)
                 decFlueGases_MoleFraction_CO2_Dry = ((FurnaceFlueGasesFlowrate.N_CO2_MolarFlowrate_FlueGases * 0.0440098D) / mdecFlueGases_MassFlowrate_Dry)
                 decFlueGases_MoleFraction_CO_Dry = ((FurnaceFlueGasesFlowrate.N_CO_MolarFlowrate_FlueGases * 0.0280104D) / mdecFlueGases_MassFlowrate_Dry)
@@ -439,7 +439,7 @@ Namespace ThermalEquipment.Direct_Furnace
             ' Component moles times kg/mol, divided by the cold humid mass, give mass fractions of
             ' the cold gas, with H2O limited to the saturated vapour. A zero or invalid mass
             ' zeroes them all.
-            If IsValidDenominator(decFlueGases_MassFlowrate_Humid_Cold) Then
+            If UtilModule.IsValidDenominator(decFlueGases_MassFlowrate_Humid_Cold) Then
                 decFlueGases_MoleFraction_N2_Wet = ((FurnaceFlueGasesFlowrate.N_N2_MolarFlowrate_FlueGases * 0.0280134D) / decFlueGases_MassFlowrate_Humid_Cold)
                 decFlueGases_MoleFraction_CO2_Wet = ((FurnaceFlueGasesFlowrate.N_CO2_MolarFlowrate_FlueGases * 0.0440098D) / decFlueGases_MassFlowrate_Humid_Cold)
                 decFlueGases_MoleFraction_CO_Wet = ((FurnaceFlueGasesFlowrate.N_CO_MolarFlowrate_FlueGases * 0.0280104D) / decFlueGases_MassFlowrate_Humid_Cold)

@@ -7,6 +7,7 @@ Imports GalviNor.Util
 Imports GalviNor.Util.Form
 Imports GalviNor.Units
 Imports GalviNor.Util.Form.DefaultBehavior
+Imports Constants = GalviNor.Util.Constants
 
 
 Namespace ThermalEquipment.Direct_Furnace
@@ -954,16 +955,16 @@ Public Class frmByProducts
             ' Temperatures are shown with no decimals and the other values with two. Since every
             ' edit writes all boxes back, a stored 812.6 shown as "813" becomes 813 after the next
             ' edit of any base field.
-            txtBaseByProductTemperature.Text = FormatNumber(mobjBaseDirectFurnace.ByProductTemperature.Value(objTemperatureUnit), 0)
-            txtBaseByProductSpecificHeatOutlet.Text = FormatNumber(mobjBaseDirectFurnace.ByProductHeatCapacityOutlet.Value(objSpecificHeatOutletUnit), 2)
-            txtBaseByProductFlowrate.Text = FormatNumber(mobjBaseDirectFurnace.ByProductFlowrate.Value(objMassFlowUnit), 2)
+            txtBaseByProductTemperature.Text = UtilModule.FormatNumber(mobjBaseDirectFurnace.ByProductTemperature.Value(objTemperatureUnit), 0)
+            txtBaseByProductSpecificHeatOutlet.Text = UtilModule.FormatNumber(mobjBaseDirectFurnace.ByProductHeatCapacityOutlet.Value(objSpecificHeatOutletUnit), 2)
+            txtBaseByProductFlowrate.Text = UtilModule.FormatNumber(mobjBaseDirectFurnace.ByProductFlowrate.Value(objMassFlowUnit), 2)
             If mobjBaseDirectFurnace.ByProductCategory = enumFurnaceMaterialFusionType.Fusion Then
                 txtBaseByProductFusingLatentHeat.Enabled = True
                 txtBaseByProductFusingTemperature.Enabled = True
                 txtBaseByProductSpecificHeatSolid.Enabled = True
-                txtBaseByProductFusingLatentHeat.Text = FormatNumber(mobjBaseDirectFurnace.ByProductFusingLatentHeat.Value(objLatentHeatUnit), 2)
-                txtBaseByProductFusingTemperature.Text = FormatNumber(mobjBaseDirectFurnace.ByProductFusionTemperature.Value(objFusionTemperatureUnit), 0)
-                txtBaseByProductSpecificHeatSolid.Text = FormatNumber(mobjBaseDirectFurnace.ByProductHeatCapacitySolid.Value(objSpecificHeatSolidUnit), 2)
+                txtBaseByProductFusingLatentHeat.Text = UtilModule.FormatNumber(mobjBaseDirectFurnace.ByProductFusingLatentHeat.Value(objLatentHeatUnit), 2)
+                txtBaseByProductFusingTemperature.Text = UtilModule.FormatNumber(mobjBaseDirectFurnace.ByProductFusionTemperature.Value(objFusionTemperatureUnit), 0)
+                txtBaseByProductSpecificHeatSolid.Text = UtilModule.FormatNumber(mobjBaseDirectFurnace.ByProductHeatCapacitySolid.Value(objSpecificHeatSolidUnit), 2)
             Else
                 txtBaseByProductFusingLatentHeat.Enabled = False
                 txtBaseByProductFusingTemperature.Enabled = False
@@ -1021,16 +1022,16 @@ Public Class frmByProducts
         Else
             txtProposedByProductDescription.Text = mobjProposedDirectFurnace.ByProductDescription
             cboProposedByProductCategory.SelectedItem = DirectFurnaceEnumFunctions.FurnaceMaterialFusionTypeToString(mobjProposedDirectFurnace.ByProductCategory)
-            txtProposedByProductTemperature.Text = FormatNumber(mobjProposedDirectFurnace.ByProductTemperature.Value(objTemperatureUnit), 0)
-            txtProposedByProductSpecificHeatOutlet.Text = FormatNumber(mobjProposedDirectFurnace.ByProductHeatCapacityOutlet.Value(objSpecificHeatOutletUnit), 2)
-            txtProposedByProductFlowrate.Text = FormatNumber(mobjProposedDirectFurnace.ByProductFlowrate.Value(objMassFlowUnit), 2)
+            txtProposedByProductTemperature.Text = UtilModule.FormatNumber(mobjProposedDirectFurnace.ByProductTemperature.Value(objTemperatureUnit), 0)
+            txtProposedByProductSpecificHeatOutlet.Text = UtilModule.FormatNumber(mobjProposedDirectFurnace.ByProductHeatCapacityOutlet.Value(objSpecificHeatOutletUnit), 2)
+            txtProposedByProductFlowrate.Text = UtilModule.FormatNumber(mobjProposedDirectFurnace.ByProductFlowrate.Value(objMassFlowUnit), 2)
             If mobjProposedDirectFurnace.ByProductCategory = enumFurnaceMaterialFusionType.Fusion Then
                 txtProposedByProductFusingLatentHeat.Enabled = True
                 txtProposedByProductFusingTemperature.Enabled = True
                 txtProposedByProductSpecificHeatSolid.Enabled = True
-                txtProposedByProductFusingLatentHeat.Text = FormatNumber(mobjProposedDirectFurnace.ByProductFusingLatentHeat.Value(objLatentHeatUnit), 2)
-                txtProposedByProductFusingTemperature.Text = FormatNumber(mobjProposedDirectFurnace.ByProductFusionTemperature.Value(objFusionTemperatureUnit), 0)
-                txtProposedByProductSpecificHeatSolid.Text = FormatNumber(mobjProposedDirectFurnace.ByProductHeatCapacitySolid.Value(objSpecificHeatSolidUnit), 2)
+                txtProposedByProductFusingLatentHeat.Text = UtilModule.FormatNumber(mobjProposedDirectFurnace.ByProductFusingLatentHeat.Value(objLatentHeatUnit), 2)
+                txtProposedByProductFusingTemperature.Text = UtilModule.FormatNumber(mobjProposedDirectFurnace.ByProductFusionTemperature.Value(objFusionTemperatureUnit), 0)
+                txtProposedByProductSpecificHeatSolid.Text = UtilModule.FormatNumber(mobjProposedDirectFurnace.ByProductHeatCapacitySolid.Value(objSpecificHeatSolidUnit), 2)
             Else
                 txtProposedByProductFusingLatentHeat.Enabled = False
                 txtProposedByProductFusingTemperature.Enabled = False

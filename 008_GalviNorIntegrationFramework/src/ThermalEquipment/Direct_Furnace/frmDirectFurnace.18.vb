@@ -1,5 +1,6 @@
 Imports GalviNor.Integration.Framework.BaseFramework
 Imports GalviNor.Util
+Imports Constants = GalviNor.Util.Constants
 
 Namespace ThermalEquipment.Direct_Furnace
 Partial Public Class frmDirectFurnace

@@ -361,8 +361,8 @@ Partial Public Class frmDirectFurnace
 			txtBaseDescription.Text = mobjBaseDirectFurnace.Description
 			' Rounded to a whole number for display. Because validation parses the text back, the
 			' next edit stores the rounded value; for example, 1234.6 becomes 1235.
-			txtBaseFurnaceTemperature.Text = FormatNumber(mobjBaseDirectFurnace.FurnaceTemperature.Value(TemperatureDefaultUnit), 0)
-			txtBaseOperatingHours.Text = FormatNumber(mobjBaseDirectFurnace.OperatingHours, 0)
+			txtBaseFurnaceTemperature.Text = UtilModule.FormatNumber(mobjBaseDirectFurnace.FurnaceTemperature.Value(TemperatureDefaultUnit), 0)
+			txtBaseOperatingHours.Text = UtilModule.FormatNumber(mobjBaseDirectFurnace.OperatingHours, 0)
 			' The spinner shows at most 3. Setting a NumericUpDown Value outside Minimum..Maximum
 			' throws, so other counts display 3. For example, 5 burners show 3, and a count below
 			' Minimum also shows 3.
@@ -401,8 +401,8 @@ Partial Public Class frmDirectFurnace
 			If TemperatureDefaultUnit Is Nothing Then TemperatureDefaultUnit = Temperature.Unit.BaseUnit
 
 			txtProposedDescription.Text = mobjProposedDirectFurnace.Description
-			txtProposedFurnaceTemperature.Text = FormatNumber(mobjProposedDirectFurnace.FurnaceTemperature.Value(TemperatureDefaultUnit), 0)
-			txtProposedOperatingHours.Text = FormatNumber(mobjProposedDirectFurnace.OperatingHours, 0)
+			txtProposedFurnaceTemperature.Text = UtilModule.FormatNumber(mobjProposedDirectFurnace.FurnaceTemperature.Value(TemperatureDefaultUnit), 0)
+			txtProposedOperatingHours.Text = UtilModule.FormatNumber(mobjProposedDirectFurnace.OperatingHours, 0)
 			If mobjProposedDirectFurnace.Burners.Count >= txtProposedNbFossilFuel.Minimum And mobjProposedDirectFurnace.Burners.Count <= 3 Then
 				txtProposedNbFossilFuel.Value = mobjProposedDirectFurnace.Burners.Count
 			Else
@@ -555,22 +555,22 @@ Partial Public Class frmDirectFurnace
 
 		If mobjBaseDirectFurnace IsNot Nothing Then
 			If mobjBaseDirectFurnace.IsInjectingAir And mobjBaseDirectFurnace.HasGasInjection Then
-				txtBaseAirInjectionTemperature.Text = FormatNumber(mobjBaseDirectFurnace.AirInjectionTemperature.Value(AirInjectionTemperatureDefaultUnit), 0)
+				txtBaseAirInjectionTemperature.Text = UtilModule.FormatNumber(mobjBaseDirectFurnace.AirInjectionTemperature.Value(AirInjectionTemperatureDefaultUnit), 0)
 				' Humidity decimals come from the chosen unit, so small-magnitude units keep
 				' enough digits.
-				txtBaseAirInjectionAbsoluteHumidity.Text = FormatNumber(mobjBaseDirectFurnace.AirInjectionAbsoluteHumidity.Value(AirInjectionAbsoluteHumidityDefaultUnit), AirInjectionAbsoluteHumidityDefaultUnit.DecimalPrecisionBonus)
+				txtBaseAirInjectionAbsoluteHumidity.Text = UtilModule.FormatNumber(mobjBaseDirectFurnace.AirInjectionAbsoluteHumidity.Value(AirInjectionAbsoluteHumidityDefaultUnit), AirInjectionAbsoluteHumidityDefaultUnit.DecimalPrecisionBonus)
 				' Air flow shows 2 decimals, while O2 flow shows 0 and purity 2, so reading back
 				' rounds each accordingly.
-				txtBaseAirInjectionFlowrate.Text = FormatNumber(mobjBaseDirectFurnace.AirInjectionFlowrate.Value(AirInjectionFlowrateDefaultUnit), 2)
+				txtBaseAirInjectionFlowrate.Text = UtilModule.FormatNumber(mobjBaseDirectFurnace.AirInjectionFlowrate.Value(AirInjectionFlowrateDefaultUnit), 2)
 			Else
 				txtBaseAirInjectionAbsoluteHumidity.Text = ""
 				txtBaseAirInjectionFlowrate.Text = ""
 				txtBaseAirInjectionTemperature.Text = ""
 			End If
 			If mobjBaseDirectFurnace.IsInjectingO2 And mobjBaseDirectFurnace.HasGasInjection Then
-				txtBaseO2InjectionPurity.Text = FormatNumber(mobjBaseDirectFurnace.O2InjectionPurity, 2)
-				txtBaseO2InjectionTemperature.Text = FormatNumber(mobjBaseDirectFurnace.O2InjectionTemperature.Value(O2InjectionTemperatureDefaultUnit), 0)
-				txtBaseO2InjectionFlowrate.Text = FormatNumber(mobjBaseDirectFurnace.O2InjectionFlowrate.Value(O2InjectionFlowrateDefaultUnit), 0)
+				txtBaseO2InjectionPurity.Text = UtilModule.FormatNumber(mobjBaseDirectFurnace.O2InjectionPurity, 2)
+				txtBaseO2InjectionTemperature.Text = UtilModule.FormatNumber(mobjBaseDirectFurnace.O2InjectionTemperature.Value(O2InjectionTemperatureDefaultUnit), 0)
+				txtBaseO2InjectionFlowrate.Text = UtilModule.FormatNumber(mobjBaseDirectFurnace.O2InjectionFlowrate.Value(O2InjectionFlowrateDefaultUnit), 0)
 			Else
 				txtBaseO2InjectionFlowrate.Text = ""
 				txtBaseO2InjectionPurity.Text = ""
@@ -579,18 +579,18 @@ Partial Public Class frmDirectFurnace
 		End If
 		If mobjProposedDirectFurnace IsNot Nothing Then
 			If mobjProposedDirectFurnace.IsInjectingAir And mobjProposedDirectFurnace.HasGasInjection Then
-				txtProposedAirInjectionTemperature.Text = FormatNumber(mobjProposedDirectFurnace.AirInjectionTemperature.Value(AirInjectionTemperatureDefaultUnit), 0)
-				txtProposedAirInjectionAbsoluteHumidity.Text = FormatNumber(mobjProposedDirectFurnace.AirInjectionAbsoluteHumidity.Value(AirInjectionAbsoluteHumidityDefaultUnit), AirInjectionAbsoluteHumidityDefaultUnit.DecimalPrecisionBonus)
-				txtProposedAirInjectionFlowrate.Text = FormatNumber(mobjProposedDirectFurnace.AirInjectionFlowrate.Value(AirInjectionFlowrateDefaultUnit), 2)
+				txtProposedAirInjectionTemperature.Text = UtilModule.FormatNumber(mobjProposedDirectFurnace.AirInjectionTemperature.Value(AirInjectionTemperatureDefaultUnit), 0)
+				txtProposedAirInjectionAbsoluteHumidity.Text = UtilModule.FormatNumber(mobjProposedDirectFurnace.AirInjectionAbsoluteHumidity.Value(AirInjectionAbsoluteHumidityDefaultUnit), AirInjectionAbsoluteHumidityDefaultUnit.DecimalPrecisionBonus)
+				txtProposedAirInjectionFlowrate.Text = UtilModule.FormatNumber(mobjProposedDirectFurnace.AirInjectionFlowrate.Value(AirInjectionFlowrateDefaultUnit), 2)
 			Else
 				txtProposedAirInjectionAbsoluteHumidity.Text = ""
 				txtProposedAirInjectionFlowrate.Text = ""
 				txtProposedAirInjectionTemperature.Text = ""
 			End If
 			If mobjProposedDirectFurnace.IsInjectingO2 And mobjProposedDirectFurnace.HasGasInjection Then
-				txtProposedO2injectionFlowrate.Text = FormatNumber(mobjProposedDirectFurnace.O2InjectionFlowrate.Value(O2InjectionFlowrateDefaultUnit), 0)
-				txtProposedO2injectionTemperature.Text = FormatNumber(mobjProposedDirectFurnace.O2InjectionTemperature.Value(O2InjectionTemperatureDefaultUnit), 0)
-				txtProposedO2injectionPurity.Text = FormatNumber(mobjProposedDirectFurnace.O2InjectionPurity, 2)
+				txtProposedO2injectionFlowrate.Text = UtilModule.FormatNumber(mobjProposedDirectFurnace.O2InjectionFlowrate.Value(O2InjectionFlowrateDefaultUnit), 0)
+				txtProposedO2injectionTemperature.Text = UtilModule.FormatNumber(mobjProposedDirectFurnace.O2InjectionTemperature.Value(O2InjectionTemperatureDefaultUnit), 0)
+				txtProposedO2injectionPurity.Text = UtilModule.FormatNumber(mobjProposedDirectFurnace.O2InjectionPurity, 2)
 			Else
 				txtProposedO2injectionFlowrate.Text = ""
 				txtProposedO2injectionPurity.Text = ""

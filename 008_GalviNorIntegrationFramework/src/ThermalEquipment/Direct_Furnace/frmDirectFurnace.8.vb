@@ -59,34 +59,34 @@ Namespace ThermalEquipment.Direct_Furnace
             ' last written to them.
             If mobjBaseDirectFurnace IsNot Nothing Then
                 'Electricity
-                txtBaseElectricRatedPower.Text = FormatNumber(mobjBaseDirectFurnace.ElectricRatedPower.Value(EURate_Elect), 0 + EURate_Elect.DecimalPrecisionBonus)
+                txtBaseElectricRatedPower.Text = UtilModule.FormatNumber(mobjBaseDirectFurnace.ElectricRatedPower.Value(EURate_Elect), 0 + EURate_Elect.DecimalPrecisionBonus)
                 ' Calling FormatNumber without a digit count uses the regional default number of
                 ' decimals.
-                txtBaseElectricRatedPowerPercentage.Text = FormatNumber(mobjBaseDirectFurnace.ElectricRatedPowerPercentage)
+                txtBaseElectricRatedPowerPercentage.Text = UtilModule.FormatNumber(mobjBaseDirectFurnace.ElectricRatedPowerPercentage)
                 'Steam
-                txtBaseSteamFlowrate.Text = FormatNumber(mobjBaseDirectFurnace.SteamFlowRate.Value(EU_Steamflow), 0 + EU_Steamflow.DecimalPrecisionBonus)
+                txtBaseSteamFlowrate.Text = UtilModule.FormatNumber(mobjBaseDirectFurnace.SteamFlowRate.Value(EU_Steamflow), 0 + EU_Steamflow.DecimalPrecisionBonus)
                 ' Steam pressure and superheat always show whole numbers and take no precision
                 ' bonus from their unit.
-                txtBaseSteamPressure.Text = FormatNumber(mobjBaseDirectFurnace.SteamPressure.Value(EUPressureBigBoiler), 0)
-                txtBaseSteamSuperheat.Text = FormatNumber(mobjBaseDirectFurnace.SteamSuperheat.Value(EUTemperatureDelta), 0)
-                txtBaseSteamProductionEfficiency.Text = FormatNumber(mobjBaseDirectFurnace.SteamEfficiency)
+                txtBaseSteamPressure.Text = UtilModule.FormatNumber(mobjBaseDirectFurnace.SteamPressure.Value(EUPressureBigBoiler), 0)
+                txtBaseSteamSuperheat.Text = UtilModule.FormatNumber(mobjBaseDirectFurnace.SteamSuperheat.Value(EUTemperatureDelta), 0)
+                txtBaseSteamProductionEfficiency.Text = UtilModule.FormatNumber(mobjBaseDirectFurnace.SteamEfficiency)
 
                 'Other
-                txtBaseOtherEnergy.Text = FormatNumber(mobjBaseDirectFurnace.OtherEnergySources.Value(EUEnergyRate), 2)
+                txtBaseOtherEnergy.Text = UtilModule.FormatNumber(mobjBaseDirectFurnace.OtherEnergySources.Value(EUEnergyRate), 2)
             End If
 
             If mobjProposedDirectFurnace IsNot Nothing Then
                 'Electricity
-                txtProposedElectricRatedPower.Text = FormatNumber(mobjProposedDirectFurnace.ElectricRatedPower.Value(EURate_Elect), 0 + EURate_Elect.DecimalPrecisionBonus)
-                txtProposedElectricRatedPowerPercentage.Text = FormatNumber(mobjProposedDirectFurnace.ElectricRatedPowerPercentage)
+                txtProposedElectricRatedPower.Text = UtilModule.FormatNumber(mobjProposedDirectFurnace.ElectricRatedPower.Value(EURate_Elect), 0 + EURate_Elect.DecimalPrecisionBonus)
+                txtProposedElectricRatedPowerPercentage.Text = UtilModule.FormatNumber(mobjProposedDirectFurnace.ElectricRatedPowerPercentage)
                 'Steam
-                txtProposedSteamFlowrate.Text = FormatNumber(mobjProposedDirectFurnace.SteamFlowRate.Value(EU_Steamflow), 0 + EU_Steamflow.DecimalPrecisionBonus)
-                txtProposedSteamPressure.Text = FormatNumber(mobjProposedDirectFurnace.SteamPressure.Value(EUPressureBigBoiler), 0)
-                txtProposedSteamSuperheat.Text = FormatNumber(mobjProposedDirectFurnace.SteamSuperheat.Value(EUTemperatureDelta), 0)
-                txtProposedSteamProductionEfficiency.Text = FormatNumber(mobjProposedDirectFurnace.SteamEfficiency)
+                txtProposedSteamFlowrate.Text = UtilModule.FormatNumber(mobjProposedDirectFurnace.SteamFlowRate.Value(EU_Steamflow), 0 + EU_Steamflow.DecimalPrecisionBonus)
+                txtProposedSteamPressure.Text = UtilModule.FormatNumber(mobjProposedDirectFurnace.SteamPressure.Value(EUPressureBigBoiler), 0)
+                txtProposedSteamSuperheat.Text = UtilModule.FormatNumber(mobjProposedDirectFurnace.SteamSuperheat.Value(EUTemperatureDelta), 0)
+                txtProposedSteamProductionEfficiency.Text = UtilModule.FormatNumber(mobjProposedDirectFurnace.SteamEfficiency)
 
                 'Other
-                txtProposedOtherEnergy.Text = FormatNumber(mobjProposedDirectFurnace.OtherEnergySources.Value(EUEnergyRate), 2)
+                txtProposedOtherEnergy.Text = UtilModule.FormatNumber(mobjProposedDirectFurnace.OtherEnergySources.Value(EUEnergyRate), 2)
 
             End If
         End Sub
@@ -404,8 +404,8 @@ Namespace ThermalEquipment.Direct_Furnace
                 If mobjBaseDirectFurnace.IsFusing Then
                     ' Latent heat shows 2 decimals and fusing temperature shows whole numbers,
                     ' with no precision bonus for either.
-                    txtBaseFusingLatentHeat.Text = FormatNumber(mobjBaseDirectFurnace.FusingLatentHeat.Value(H_Unit_Base), 2)
-                    txtBaseFusingTemperature.Text = FormatNumber(mobjBaseDirectFurnace.FusingTemperature.Value(TEMPERATURE_Unit_Base), 0)
+                    txtBaseFusingLatentHeat.Text = UtilModule.FormatNumber(mobjBaseDirectFurnace.FusingLatentHeat.Value(H_Unit_Base), 2)
+                    txtBaseFusingTemperature.Text = UtilModule.FormatNumber(mobjBaseDirectFurnace.FusingTemperature.Value(TEMPERATURE_Unit_Base), 0)
 
 
                 Else
@@ -414,26 +414,26 @@ Namespace ThermalEquipment.Direct_Furnace
                 End If
                 ' Load flows start from 2 decimals plus the unit's bonus. For example, a unit with
                 ' a bonus of 1 shows 3 decimals.
-                txtBaseLoadFlowIn.Text = FormatNumber(mobjBaseDirectFurnace.FlowLoadIn.Value(Massflow_Unit_BaseIn), 2 + Massflow_Unit_BaseIn.DecimalPrecisionBonus)
-                txtBaseLoadFlowOut.Text = FormatNumber(mobjBaseDirectFurnace.FlowLoadOut.Value(Massflow_Unit_BaseOut), 2 + Massflow_Unit_BaseOut.DecimalPrecisionBonus)
+                txtBaseLoadFlowIn.Text = UtilModule.FormatNumber(mobjBaseDirectFurnace.FlowLoadIn.Value(Massflow_Unit_BaseIn), 2 + Massflow_Unit_BaseIn.DecimalPrecisionBonus)
+                txtBaseLoadFlowOut.Text = UtilModule.FormatNumber(mobjBaseDirectFurnace.FlowLoadOut.Value(Massflow_Unit_BaseOut), 2 + Massflow_Unit_BaseOut.DecimalPrecisionBonus)
                 ' Inlet and outlet temperatures are converted separately, so each can be in its
                 ' own unit.
-                txtBaseTemperatureIn.Text = FormatNumber(mobjBaseDirectFurnace.TemperatureIn.Value(Temp_Unit_BaseIn), 0)
+                txtBaseTemperatureIn.Text = UtilModule.FormatNumber(mobjBaseDirectFurnace.TemperatureIn.Value(Temp_Unit_BaseIn), 0)
 
-                txtBaseTemperatureOut.Text = FormatNumber(mobjBaseDirectFurnace.TemperatureOut.Value(Temp_Unit_BaseOut), 0)
+                txtBaseTemperatureOut.Text = UtilModule.FormatNumber(mobjBaseDirectFurnace.TemperatureOut.Value(Temp_Unit_BaseOut), 0)
                 ' Humidity and Cp in and out also each follow their own unit selector and show 2
                 ' decimals.
-                txtBaseHumidityIn.Text = FormatNumber(mobjBaseDirectFurnace.HumidityIn.Value(H_Unit_BaseIn), 2)
-                txtBaseHumidityOut.Text = FormatNumber(mobjBaseDirectFurnace.HumidityOut.Value(H_Unit_BaseOut), 2)
-                txtBaseCpIn.Text = FormatNumber(mobjBaseDirectFurnace.CpIn.Value(Cp_Unit_Base_In), 2)
-                txtBaseCpOut.Text = FormatNumber(mobjBaseDirectFurnace.CpOut.Value(Cp_Unit_Base_Out), 2)
+                txtBaseHumidityIn.Text = UtilModule.FormatNumber(mobjBaseDirectFurnace.HumidityIn.Value(H_Unit_BaseIn), 2)
+                txtBaseHumidityOut.Text = UtilModule.FormatNumber(mobjBaseDirectFurnace.HumidityOut.Value(H_Unit_BaseOut), 2)
+                txtBaseCpIn.Text = UtilModule.FormatNumber(mobjBaseDirectFurnace.CpIn.Value(Cp_Unit_Base_In), 2)
+                txtBaseCpOut.Text = UtilModule.FormatNumber(mobjBaseDirectFurnace.CpOut.Value(Cp_Unit_Base_Out), 2)
                 ' The reacting percentage and the CO, CO2 and O2 values are plain numbers. They
                 ' are formatted with the regional default decimals and no unit conversion.
-                txtBaseMaterialReactingPercentage.Text = FormatNumber(mobjBaseDirectFurnace.MaterialPercentageReacting)
-                txtBaseMaterialEnergyReleased.Text = FormatNumber(mobjBaseDirectFurnace.MaterialEnergyReleased.Value(EnergyRate_Unit_Base), 2)
-                txtBaseCOReleased.Text = FormatNumber(mobjBaseDirectFurnace.COReleased)
-                txtBaseCO2Released.Text = FormatNumber(mobjBaseDirectFurnace.CO2Released)
-                txtBaseO2Released.Text = FormatNumber(mobjBaseDirectFurnace.O2Released)
+                txtBaseMaterialReactingPercentage.Text = UtilModule.FormatNumber(mobjBaseDirectFurnace.MaterialPercentageReacting)
+                txtBaseMaterialEnergyReleased.Text = UtilModule.FormatNumber(mobjBaseDirectFurnace.MaterialEnergyReleased.Value(EnergyRate_Unit_Base), 2)
+                txtBaseCOReleased.Text = UtilModule.FormatNumber(mobjBaseDirectFurnace.COReleased)
+                txtBaseCO2Released.Text = UtilModule.FormatNumber(mobjBaseDirectFurnace.CO2Released)
+                txtBaseO2Released.Text = UtilModule.FormatNumber(mobjBaseDirectFurnace.O2Released)
                 ' The energy-exchanged fields are enabled only when some of the material reacts. A
                 ' zero or negative percentage disables them, but their values are still written
                 ' above.

@@ -97,8 +97,8 @@ Namespace ThermalEquipment.Direct_Furnace
                 If mobjProposedDirectFurnace.IsFusing Then
                     ' Latent heat keeps two decimals, while temperatures are rounded to whole
                     ' degrees by FormatNumber with 0 digits. For example, 451.6 shows as 452.
-                    txtProposedFusingLatentHeat.Text = FormatNumber(mobjProposedDirectFurnace.FusingLatentHeat.Value(objEnthalpyFusingLatentHeatUnit), 2)
-                    txtProposedFusingTemperature.Text = FormatNumber(mobjProposedDirectFurnace.FusingTemperature.Value(objTemperatureFusingUnit), 0)
+                    txtProposedFusingLatentHeat.Text = UtilModule.FormatNumber(mobjProposedDirectFurnace.FusingLatentHeat.Value(objEnthalpyFusingLatentHeatUnit), 2)
+                    txtProposedFusingTemperature.Text = UtilModule.FormatNumber(mobjProposedDirectFurnace.FusingTemperature.Value(objTemperatureFusingUnit), 0)
                 Else
                     txtProposedFusingLatentHeat.Text = ""
                     txtProposedFusingTemperature.Text = ""
@@ -106,24 +106,24 @@ Namespace ThermalEquipment.Direct_Furnace
 
                 ' Flows keep two decimals in the selected mass-flow unit. In and out read separate
                 ' unit combos, so the two flows can be shown in different units.
-                txtProposedLoadFlowIn.Text = FormatNumber(mobjProposedDirectFurnace.FlowLoadIn.Value(objFlowLoadInUnit), 2)
-                txtProposedLoadFlowOut.Text = FormatNumber(mobjProposedDirectFurnace.FlowLoadOut.Value(objFlowLoadOutUnit), 2)
-                txtProposedTemperatureIn.Text = FormatNumber(mobjProposedDirectFurnace.TemperatureIn.Value(objTemperatureInUnit), 0)
-                txtProposedTemperatureOut.Text = FormatNumber(mobjProposedDirectFurnace.TemperatureOut.Value(objTemperatureOutUnit), 0)
+                txtProposedLoadFlowIn.Text = UtilModule.FormatNumber(mobjProposedDirectFurnace.FlowLoadIn.Value(objFlowLoadInUnit), 2)
+                txtProposedLoadFlowOut.Text = UtilModule.FormatNumber(mobjProposedDirectFurnace.FlowLoadOut.Value(objFlowLoadOutUnit), 2)
+                txtProposedTemperatureIn.Text = UtilModule.FormatNumber(mobjProposedDirectFurnace.TemperatureIn.Value(objTemperatureInUnit), 0)
+                txtProposedTemperatureOut.Text = UtilModule.FormatNumber(mobjProposedDirectFurnace.TemperatureOut.Value(objTemperatureOutUnit), 0)
 
-                txtProposedHumidityIn.Text = FormatNumber(mobjProposedDirectFurnace.HumidityIn.Value(objHumidityLoadInUnit), 2)
-                txtProposedHumidityOut.Text = FormatNumber(mobjProposedDirectFurnace.HumidityOut.Value(objHumidityLoadOutUnit), 2)
+                txtProposedHumidityIn.Text = UtilModule.FormatNumber(mobjProposedDirectFurnace.HumidityIn.Value(objHumidityLoadInUnit), 2)
+                txtProposedHumidityOut.Text = UtilModule.FormatNumber(mobjProposedDirectFurnace.HumidityOut.Value(objHumidityLoadOutUnit), 2)
 
-                txtProposedCpIn.Text = FormatNumber(mobjProposedDirectFurnace.CpIn.Value(objCpInUnit), 2)
-                txtProposedCpOut.Text = FormatNumber(mobjProposedDirectFurnace.CpOut.Value(objCpOutUnit), 2)
+                txtProposedCpIn.Text = UtilModule.FormatNumber(mobjProposedDirectFurnace.CpIn.Value(objCpInUnit), 2)
+                txtProposedCpOut.Text = UtilModule.FormatNumber(mobjProposedDirectFurnace.CpOut.Value(objCpOutUnit), 2)
 
                 ' The reacting percentage and the CO, CO2 and O2 values have no unit control. They
                 ' are shown as stored, rounded to two decimals.
-                txtProposedMaterialReactingPercentage.Text = FormatNumber(mobjProposedDirectFurnace.MaterialPercentageReacting, 2)
-                txtProposedMaterialEnergyReleased.Text = FormatNumber(mobjProposedDirectFurnace.MaterialEnergyReleased.Value(objEnthalpyMaterialEnergyReleasedUnit), 2)
-                txtProposedCOReleased.Text = FormatNumber(mobjProposedDirectFurnace.COReleased, 2)
-                txtProposedCO2Released.Text = FormatNumber(mobjProposedDirectFurnace.CO2Released, 2)
-                txtProposedO2Released.Text = FormatNumber(mobjProposedDirectFurnace.O2Released, 2)
+                txtProposedMaterialReactingPercentage.Text = UtilModule.FormatNumber(mobjProposedDirectFurnace.MaterialPercentageReacting, 2)
+                txtProposedMaterialEnergyReleased.Text = UtilModule.FormatNumber(mobjProposedDirectFurnace.MaterialEnergyReleased.Value(objEnthalpyMaterialEnergyReleasedUnit), 2)
+                txtProposedCOReleased.Text = UtilModule.FormatNumber(mobjProposedDirectFurnace.COReleased, 2)
+                txtProposedCO2Released.Text = UtilModule.FormatNumber(mobjProposedDirectFurnace.CO2Released, 2)
+                txtProposedO2Released.Text = UtilModule.FormatNumber(mobjProposedDirectFurnace.O2Released, 2)
 
                 ' The energy-exchanged fields are enabled only when some material reacts, so a
                 ' percentage of 0 or below disables them. Their values are still written above in
@@ -594,9 +594,9 @@ Namespace ThermalEquipment.Direct_Furnace
                 Dim objAmbientTemperatureUnit As Temperature.Unit = CType(UcCoolWallsAmbientTemperatureUnit.ComboBox1.SelectedItem, Temperature.Unit)
                 If objAmbientTemperatureUnit Is Nothing Then objAmbientTemperatureUnit = Temperature.Unit.BaseUnit
 
-                txtBaseWallsCoveringSurface.Text = FormatNumber(mobjBaseDirectFurnace.WallsCoveringSurface.Value(objSurfaceTotalUnit), 2)
-                txtBaseWallsAverageTemperatureSurface.Text = FormatNumber(mobjBaseDirectFurnace.WallsAverageTemperatureSurface.Value(objSurfaceAverageUnit), 0)
-                txtBaseWallsAmbientTemperature.Text = FormatNumber(mobjBaseDirectFurnace.WallsAmbientTemperature.Value(objAmbientTemperatureUnit), 0)
+                txtBaseWallsCoveringSurface.Text = UtilModule.FormatNumber(mobjBaseDirectFurnace.WallsCoveringSurface.Value(objSurfaceTotalUnit), 2)
+                txtBaseWallsAverageTemperatureSurface.Text = UtilModule.FormatNumber(mobjBaseDirectFurnace.WallsAverageTemperatureSurface.Value(objSurfaceAverageUnit), 0)
+                txtBaseWallsAmbientTemperature.Text = UtilModule.FormatNumber(mobjBaseDirectFurnace.WallsAmbientTemperature.Value(objAmbientTemperatureUnit), 0)
 
                 ' UcEmissivityWall serves both the base and the proposed walls. It is initialized,
                 ' with no circuit index, by whichever wall refresh reaches it first.
@@ -637,9 +637,9 @@ Namespace ThermalEquipment.Direct_Furnace
                 Dim objAmbientTemperatureUnit As Temperature.Unit = CType(UcCoolWallsAmbientTemperatureUnit.ComboBox1.SelectedItem, Temperature.Unit)
                 If objAmbientTemperatureUnit Is Nothing Then objAmbientTemperatureUnit = Temperature.Unit.BaseUnit
 
-                txtProposedWallsCoveringSurface.Text = FormatNumber(mobjProposedDirectFurnace.WallsCoveringSurface.Value(objSurfaceTotalUnit), 2)
-                txtProposedWallsAverageTemperatureSurface.Text = FormatNumber(mobjProposedDirectFurnace.WallsAverageTemperatureSurface.Value(objSurfaceAverageUnit), 0)
-                txtProposedWallsAmbientTemperature.Text = FormatNumber(mobjProposedDirectFurnace.WallsAmbientTemperature.Value(objAmbientTemperatureUnit), 0)
+                txtProposedWallsCoveringSurface.Text = UtilModule.FormatNumber(mobjProposedDirectFurnace.WallsCoveringSurface.Value(objSurfaceTotalUnit), 2)
+                txtProposedWallsAverageTemperatureSurface.Text = UtilModule.FormatNumber(mobjProposedDirectFurnace.WallsAverageTemperatureSurface.Value(objSurfaceAverageUnit), 0)
+                txtProposedWallsAmbientTemperature.Text = UtilModule.FormatNumber(mobjProposedDirectFurnace.WallsAmbientTemperature.Value(objAmbientTemperatureUnit), 0)
 
                 If UcEmissivityWall.Controller Is Nothing Then UcEmissivityWall.Initialize(mobjController)
                 ' Same bracketing as the base side: the three proposed values are set while

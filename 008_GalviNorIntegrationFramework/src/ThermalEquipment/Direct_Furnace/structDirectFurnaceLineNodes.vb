@@ -88,39 +88,39 @@ Namespace ThermalEquipment.Direct_Furnace
         Public Sub New(ByVal Baseresults As structDirectFurnaceActualResults, ByVal ProposedResults As structDirectFurnaceActualResults, ByVal UnitManager As GalviNor.Integration.Framework.BaseFramework.Controller.AUnitManager)
 
             'Results
-            OverallEfficiency = New StringLineNode(ResourcesUtil.GetString(STR_OVERALL_EFFICIENCY), "%", FormatNumber(Baseresults.OverallEfficiency, 1), FormatNumber(ProposedResults.OverallEfficiency, 1), FormatDifferenceResults(Baseresults.OverallEfficiency, ProposedResults.OverallEfficiency, 1), 1)
+            OverallEfficiency = New StringLineNode(ResourcesUtil.GetString(STR_OVERALL_EFFICIENCY), "%", UtilModule.FormatNumber(Baseresults.OverallEfficiency, 1), UtilModule.FormatNumber(ProposedResults.OverallEfficiency, 1), FormatDifferenceResults(Baseresults.OverallEfficiency, ProposedResults.OverallEfficiency, 1), 1)
 
             ' The base, proposed and difference strings use the same digit count as the trailing
             ' precision argument, so change all four together. Loss rows use 2 digits, so 12.346
             ' shows as 12.35.
-            EnergyLosses = New StringLineNode(ResourcesUtil.GetString(STR_ENERGY_LOSSES), "%", FormatNumber(Baseresults.PercentageEnergyLosses, 2), FormatNumber(ProposedResults.PercentageEnergyLosses, 2), FormatDifferenceResults(Baseresults.PercentageEnergyLosses, ProposedResults.PercentageEnergyLosses, 2), 2)
+            EnergyLosses = New StringLineNode(ResourcesUtil.GetString(STR_ENERGY_LOSSES), "%", UtilModule.FormatNumber(Baseresults.PercentageEnergyLosses, 2), UtilModule.FormatNumber(ProposedResults.PercentageEnergyLosses, 2), FormatDifferenceResults(Baseresults.PercentageEnergyLosses, ProposedResults.PercentageEnergyLosses, 2), 2)
             ' tmp, subtmp and subsubtmp are reused for every row. Each node must be attached with
             ' Nodes.Add before its variable is given the next New.
             Dim tmp As AbstractLineNode
-            tmp = New StringLineNode(ResourcesUtil.GetString(STR_DRYGAS_LOSSES), "%", FormatNumber(Baseresults.PercentageDryGasLosses, 2), FormatNumber(ProposedResults.PercentageDryGasLosses, 2), FormatDifferenceResults(Baseresults.PercentageDryGasLosses, ProposedResults.PercentageDryGasLosses, 2), 2)
+            tmp = New StringLineNode(ResourcesUtil.GetString(STR_DRYGAS_LOSSES), "%", UtilModule.FormatNumber(Baseresults.PercentageDryGasLosses, 2), UtilModule.FormatNumber(ProposedResults.PercentageDryGasLosses, 2), FormatDifferenceResults(Baseresults.PercentageDryGasLosses, ProposedResults.PercentageDryGasLosses, 2), 2)
             ' Loss sub-rows are listed under EnergyLosses in the order they are added here, from
             ' dry gas through to other losses.
             EnergyLosses.Nodes.Add(tmp)
 
-            tmp = New StringLineNode(ResourcesUtil.GetString(STR_WETGAS_LOSSES), "%", FormatNumber(Baseresults.PercentageWetGasLosses, 2), FormatNumber(ProposedResults.PercentageWetGasLosses, 2), FormatDifferenceResults(Baseresults.PercentageWetGasLosses, ProposedResults.PercentageWetGasLosses, 2), 2)
+            tmp = New StringLineNode(ResourcesUtil.GetString(STR_WETGAS_LOSSES), "%", UtilModule.FormatNumber(Baseresults.PercentageWetGasLosses, 2), UtilModule.FormatNumber(ProposedResults.PercentageWetGasLosses, 2), FormatDifferenceResults(Baseresults.PercentageWetGasLosses, ProposedResults.PercentageWetGasLosses, 2), 2)
             EnergyLosses.Nodes.Add(tmp)
 
-            tmp = New StringLineNode(ResourcesUtil.GetString(STR_CO_LOSSES), "%", FormatNumber(Baseresults.PercentageCOLosses, 2), FormatNumber(ProposedResults.PercentageCOLosses, 2), FormatDifferenceResults(Baseresults.PercentageCOLosses, ProposedResults.PercentageCOLosses, 2), 2)
+            tmp = New StringLineNode(ResourcesUtil.GetString(STR_CO_LOSSES), "%", UtilModule.FormatNumber(Baseresults.PercentageCOLosses, 2), UtilModule.FormatNumber(ProposedResults.PercentageCOLosses, 2), FormatDifferenceResults(Baseresults.PercentageCOLosses, ProposedResults.PercentageCOLosses, 2), 2)
             EnergyLosses.Nodes.Add(tmp)
 
-            tmp = New StringLineNode(ResourcesUtil.GetString(STR_H2_LOSSES), "%", FormatNumber(Baseresults.PercentageH2Losses, 2), FormatNumber(ProposedResults.PercentageH2Losses, 2), FormatDifferenceResults(Baseresults.PercentageH2Losses, ProposedResults.PercentageH2Losses, 2), 2)
+            tmp = New StringLineNode(ResourcesUtil.GetString(STR_H2_LOSSES), "%", UtilModule.FormatNumber(Baseresults.PercentageH2Losses, 2), UtilModule.FormatNumber(ProposedResults.PercentageH2Losses, 2), FormatDifferenceResults(Baseresults.PercentageH2Losses, ProposedResults.PercentageH2Losses, 2), 2)
             EnergyLosses.Nodes.Add(tmp)
 
-            tmp = New StringLineNode(ResourcesUtil.GetString(STR_COOLINGCIRCUIT_LOSSES), "%", FormatNumber(Baseresults.PercentageCoolingCircuitLosses, 2), FormatNumber(ProposedResults.PercentageCoolingCircuitLosses, 2), FormatDifferenceResults(Baseresults.PercentageCoolingCircuitLosses, ProposedResults.PercentageCoolingCircuitLosses, 2), 2)
+            tmp = New StringLineNode(ResourcesUtil.GetString(STR_COOLINGCIRCUIT_LOSSES), "%", UtilModule.FormatNumber(Baseresults.PercentageCoolingCircuitLosses, 2), UtilModule.FormatNumber(ProposedResults.PercentageCoolingCircuitLosses, 2), FormatDifferenceResults(Baseresults.PercentageCoolingCircuitLosses, ProposedResults.PercentageCoolingCircuitLosses, 2), 2)
             EnergyLosses.Nodes.Add(tmp)
 
-            tmp = New StringLineNode(ResourcesUtil.GetString(STR_WALLS_LOSSES), "%", FormatNumber(Baseresults.PercentageWallsLosses, 2), FormatNumber(ProposedResults.PercentageWallsLosses, 2), FormatDifferenceResults(Baseresults.PercentageWallsLosses, ProposedResults.PercentageWallsLosses, 2), 2)
+            tmp = New StringLineNode(ResourcesUtil.GetString(STR_WALLS_LOSSES), "%", UtilModule.FormatNumber(Baseresults.PercentageWallsLosses, 2), UtilModule.FormatNumber(ProposedResults.PercentageWallsLosses, 2), FormatDifferenceResults(Baseresults.PercentageWallsLosses, ProposedResults.PercentageWallsLosses, 2), 2)
             EnergyLosses.Nodes.Add(tmp)
 
-            tmp = New StringLineNode(ResourcesUtil.GetString(STR_OPENING_LOSSES), "%", FormatNumber(Baseresults.PercentageOpeningLosses, 2), FormatNumber(ProposedResults.PercentageOpeningLosses, 2), FormatDifferenceResults(Baseresults.PercentageOpeningLosses, ProposedResults.PercentageOpeningLosses, 2), 2)
+            tmp = New StringLineNode(ResourcesUtil.GetString(STR_OPENING_LOSSES), "%", UtilModule.FormatNumber(Baseresults.PercentageOpeningLosses, 2), UtilModule.FormatNumber(ProposedResults.PercentageOpeningLosses, 2), FormatDifferenceResults(Baseresults.PercentageOpeningLosses, ProposedResults.PercentageOpeningLosses, 2), 2)
             EnergyLosses.Nodes.Add(tmp)
 
-            tmp = New StringLineNode(ResourcesUtil.GetString(STR_OTHER_LOSSES), "%", FormatNumber(Baseresults.OtherLosses, 2), FormatNumber(ProposedResults.OtherLosses, 2), FormatDifferenceResults(Baseresults.OtherLosses, ProposedResults.OtherLosses, 2), 2)
+            tmp = New StringLineNode(ResourcesUtil.GetString(STR_OTHER_LOSSES), "%", UtilModule.FormatNumber(Baseresults.OtherLosses, 2), UtilModule.FormatNumber(ProposedResults.OtherLosses, 2), FormatDifferenceResults(Baseresults.OtherLosses, ProposedResults.OtherLosses, 2), 2)
             EnergyLosses.Nodes.Add(tmp)
 
             ' From here tmp holds a group parent. Its children are attached first, and the parent
@@ -183,8 +183,8 @@ Namespace ThermalEquipment.Direct_Furnace
             ' Humidity is a plain percentage string and is not converted by the unit manager.
             ' Children appear in the order of the Add calls, so this row sits between the flue gas
             ' temperature and the dew point.
-            subsubtmp = New StringLineNode(ResourcesUtil.GetString(STR_FLUEGAS_ABSOLUTE_HUMIDITY), "%", FormatNumber(Baseresults.FluegasAbsoluteHumidity, 2), _
-                        FormatNumber(ProposedResults.FluegasAbsoluteHumidity, 2), FormatDifferenceResults(Baseresults.FluegasAbsoluteHumidity, ProposedResults.FluegasAbsoluteHumidity, 2), 2)
+            subsubtmp = New StringLineNode(ResourcesUtil.GetString(STR_FLUEGAS_ABSOLUTE_HUMIDITY), "%", UtilModule.FormatNumber(Baseresults.FluegasAbsoluteHumidity, 2), _
+                        UtilModule.FormatNumber(ProposedResults.FluegasAbsoluteHumidity, 2), FormatDifferenceResults(Baseresults.FluegasAbsoluteHumidity, ProposedResults.FluegasAbsoluteHumidity, 2), 2)
             tmp.Nodes.Add(subsubtmp)
 
             subtmp = New MeasureLineNode(ResourcesUtil.GetString(STR_FLEUGAS_DEWPOINT), UnitManager.GetUnitFor( _
@@ -243,18 +243,18 @@ Namespace ThermalEquipment.Direct_Furnace
             ' Costs are formatted with 0 digits, so each column is rounded to whole currency
             ' units. For example, 150.6 shows as 151. The label and all children of this group use
             ' the yearly cost string.
-            tmp = New StringLineNode(ResourcesUtil.GetString(STR_OPERATION_COST), ResourcesUtil.GetString(STR_DOLLAR_PER_YEAR), FormatNumber(Baseresults.CostAnnualOperating, 0), FormatNumber(ProposedResults.CostAnnualOperating, 0), FormatDifferenceResults(Baseresults.CostAnnualOperating, ProposedResults.CostAnnualOperating, 0), 0)
+            tmp = New StringLineNode(ResourcesUtil.GetString(STR_OPERATION_COST), ResourcesUtil.GetString(STR_DOLLAR_PER_YEAR), UtilModule.FormatNumber(Baseresults.CostAnnualOperating, 0), UtilModule.FormatNumber(ProposedResults.CostAnnualOperating, 0), FormatDifferenceResults(Baseresults.CostAnnualOperating, ProposedResults.CostAnnualOperating, 0), 0)
 
             subtmp = New StringLineNode(ResourcesUtil.GetString(STR_FOSSILFUEL_CONSUMPTION), ResourcesUtil.GetString(STR_DOLLAR_PER_YEAR), _
-                    FormatNumber(Baseresults.CostAnnualFossilFuel, 0), FormatNumber(ProposedResults.CostAnnualFossilFuel, 0), FormatDifferenceResults(Baseresults.CostAnnualFossilFuel, ProposedResults.CostAnnualFossilFuel, 0), 0)
+                    UtilModule.FormatNumber(Baseresults.CostAnnualFossilFuel, 0), UtilModule.FormatNumber(ProposedResults.CostAnnualFossilFuel, 0), FormatDifferenceResults(Baseresults.CostAnnualFossilFuel, ProposedResults.CostAnnualFossilFuel, 0), 0)
             tmp.Nodes.Add(subtmp)
 
             subtmp = New StringLineNode(ResourcesUtil.GetString(STR_ELECTRICITY_COST), ResourcesUtil.GetString(STR_DOLLAR_PER_YEAR), _
-                    FormatNumber(Baseresults.CostAnnualElectricity, 0), FormatNumber(ProposedResults.CostAnnualElectricity, 0), FormatDifferenceResults(Baseresults.CostAnnualElectricity, ProposedResults.CostAnnualElectricity, 0), 0)
+                    UtilModule.FormatNumber(Baseresults.CostAnnualElectricity, 0), UtilModule.FormatNumber(ProposedResults.CostAnnualElectricity, 0), FormatDifferenceResults(Baseresults.CostAnnualElectricity, ProposedResults.CostAnnualElectricity, 0), 0)
             tmp.Nodes.Add(subtmp)
 
             subtmp = New StringLineNode(ResourcesUtil.GetString(STR_STEAM_COST), ResourcesUtil.GetString(STR_DOLLAR_PER_YEAR), _
-                    FormatNumber(Baseresults.CostAnnualSteam, 0), FormatNumber(ProposedResults.CostAnnualSteam, 0), FormatDifferenceResults(Baseresults.CostAnnualSteam, ProposedResults.CostAnnualSteam, 0), 0)
+                    UtilModule.FormatNumber(Baseresults.CostAnnualSteam, 0), UtilModule.FormatNumber(ProposedResults.CostAnnualSteam, 0), FormatDifferenceResults(Baseresults.CostAnnualSteam, ProposedResults.CostAnnualSteam, 0), 0)
             tmp.Nodes.Add(subtmp)
 
             ' The precision given to the constructor is the mass-cost unit's
@@ -287,7 +287,7 @@ Namespace ThermalEquipment.Direct_Furnace
             ' CO2 per ton stays a string row in ton per ton with 2 digits, so it does not follow
             ' the unit chosen for the parent row.
             subtmp = New StringLineNode(ResourcesUtil.GetString(STR_CO2EMISSION_PER_TON), ResourcesUtil.GetString(STR_TON_PER_TON), _
-                        FormatNumber(Baseresults.EmissionCO2PerTonOfProduct, 2), FormatNumber(ProposedResults.EmissionCO2PerTonOfProduct, 2), FormatDifferenceResults(Baseresults.EmissionCO2PerTonOfProduct, ProposedResults.EmissionCO2PerTonOfProduct, 2), 2)
+                        UtilModule.FormatNumber(Baseresults.EmissionCO2PerTonOfProduct, 2), UtilModule.FormatNumber(ProposedResults.EmissionCO2PerTonOfProduct, 2), FormatDifferenceResults(Baseresults.EmissionCO2PerTonOfProduct, ProposedResults.EmissionCO2PerTonOfProduct, 2), 2)
             tmp.Nodes.Add(subtmp)
 
             CO2Emission = tmp

@@ -6,6 +6,7 @@ Imports GalviNor.Integration.Framework.BaseFramework.View
 Imports GalviNor.Units
 Imports GalviNor.Integration.LanguageResources
 Imports GalviNor.Util
+Imports Constants = GalviNor.Util.Constants
 Namespace ThermalEquipment.Direct_Furnace
 Partial Public Class ucAdditionalMaterial
     Inherits System.Windows.Forms.UserControl

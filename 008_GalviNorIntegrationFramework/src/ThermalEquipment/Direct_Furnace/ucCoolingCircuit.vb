@@ -5,6 +5,7 @@ Imports GalviNor.Integration.Framework.BaseFramework.CustomControl
 Imports GalviNor.Integration.LanguageResources
 Imports GalviNor.Units
 Imports GalviNor.Util
+Imports Constants = GalviNor.Util.Constants
 
 
 Namespace ThermalEquipment.Direct_Furnace

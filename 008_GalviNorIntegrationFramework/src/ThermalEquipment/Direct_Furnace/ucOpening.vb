@@ -8,6 +8,7 @@ Imports GalviNor.Util.Form
 Imports GalviNor.Units
 
 Imports GalviNor.Integration.LanguageResources
+Imports Constants = GalviNor.Util.Constants
 
 
 Namespace ThermalEquipment.Direct_Furnace
@@ -201,11 +202,11 @@ Public Class ucOpening
             ' Temperatures and percentage are shown with 0 decimals, form factor with 2, surface
             ' with 1. For example, 21.6 degrees shows as 22. Validating writes the shown text back
             ' when a box loses focus, so the stored value becomes the rounded one.
-            txtBaseOpening1AmbientTemperature.Text = FormatNumber(mobjBaseOpening.AmbientTemperature.Value(objTemperatureUnit), 0, Nothing)
-            txtBaseOpening1FormFactor.Text = FormatNumber(mobjBaseOpening.FormFactor, 2, Nothing)
-            txtBaseOpening1Surface.Text = FormatNumber(mobjBaseOpening.OpeningSurface.Value(objSurfaceUnit), 1, Nothing)
-            txtBaseOpening1PercentageTimeOpen.Text = FormatNumber(mobjBaseOpening.PercentageTimeOpen, 0, Nothing)
-            txtBaseOpening1TemperatureInside.Text = FormatNumber(mobjBaseOpening.TemperatureInside.Value(objOpeningTemperatureInsideUnit), 0, Nothing)
+            txtBaseOpening1AmbientTemperature.Text = UtilModule.FormatNumber(mobjBaseOpening.AmbientTemperature.Value(objTemperatureUnit), 0, Nothing)
+            txtBaseOpening1FormFactor.Text = UtilModule.FormatNumber(mobjBaseOpening.FormFactor, 2, Nothing)
+            txtBaseOpening1Surface.Text = UtilModule.FormatNumber(mobjBaseOpening.OpeningSurface.Value(objSurfaceUnit), 1, Nothing)
+            txtBaseOpening1PercentageTimeOpen.Text = UtilModule.FormatNumber(mobjBaseOpening.PercentageTimeOpen, 0, Nothing)
+            txtBaseOpening1TemperatureInside.Text = UtilModule.FormatNumber(mobjBaseOpening.TemperatureInside.Value(objOpeningTemperatureInsideUnit), 0, Nothing)
         End If
 
 
@@ -243,11 +244,11 @@ Public Class ucOpening
             If objOpeningTemperatureInsideUnit Is Nothing Then objOpeningTemperatureInsideUnit = Temperature.Unit.BaseUnit
 
 
-            txtProposedOpening1AmbientTemperature.Text = FormatNumber(mobjProposedOpening.AmbientTemperature.Value(objTemperatureUnit), 0, Nothing)
-            txtProposedOpening1FormFactor.Text = FormatNumber(mobjProposedOpening.FormFactor, 2, Nothing)
-            txtProposedOpening1Surface.Text = FormatNumber(mobjProposedOpening.OpeningSurface.Value(objSurfaceUnit), 1, Nothing)
-            txtProposedOpening1PercentageTimeOpen.Text = FormatNumber(mobjProposedOpening.PercentageTimeOpen, 0, Nothing)
-            txtProposedOpening1TemperatureInside.Text = FormatNumber(mobjProposedOpening.TemperatureInside.Value(objOpeningTemperatureInsideUnit), 0, Nothing)
+            txtProposedOpening1AmbientTemperature.Text = UtilModule.FormatNumber(mobjProposedOpening.AmbientTemperature.Value(objTemperatureUnit), 0, Nothing)
+            txtProposedOpening1FormFactor.Text = UtilModule.FormatNumber(mobjProposedOpening.FormFactor, 2, Nothing)
+            txtProposedOpening1Surface.Text = UtilModule.FormatNumber(mobjProposedOpening.OpeningSurface.Value(objSurfaceUnit), 1, Nothing)
+            txtProposedOpening1PercentageTimeOpen.Text = UtilModule.FormatNumber(mobjProposedOpening.PercentageTimeOpen, 0, Nothing)
+            txtProposedOpening1TemperatureInside.Text = UtilModule.FormatNumber(mobjProposedOpening.TemperatureInside.Value(objOpeningTemperatureInsideUnit), 0, Nothing)
         End If
 
         mboolIsLoading = False
@@ -556,9 +557,9 @@ Public Class ucOpening
         ' The title is the STR_TITLE text with the index appended. Base's index wins over
         ' Proposed's. If neither index is above 0, the previous title text stays.
         If mobjBaseOpening IsNot Nothing AndAlso mobjBaseOpening.Index > 0 Then
-            lblXTitle.Text = ResourcesUtil.GetString(STR_TITLE, LanguageSelection.Current) & FormatNumber(mobjBaseOpening.Index, 0, Nothing)
+            lblXTitle.Text = ResourcesUtil.GetString(STR_TITLE, LanguageSelection.Current) & UtilModule.FormatNumber(mobjBaseOpening.Index, 0, Nothing)
         ElseIf mobjProposedOpening IsNot Nothing AndAlso mobjProposedOpening.Index > 0 Then
-            lblXTitle.Text = ResourcesUtil.GetString(STR_TITLE, LanguageSelection.Current) & FormatNumber(mobjProposedOpening.Index, 0, Nothing)
+            lblXTitle.Text = ResourcesUtil.GetString(STR_TITLE, LanguageSelection.Current) & UtilModule.FormatNumber(mobjProposedOpening.Index, 0, Nothing)
         End If
 
         lblXOpening1Surface.Text = ResourcesUtil.GetString(STR_SURFACE, LanguageSelection.Current)

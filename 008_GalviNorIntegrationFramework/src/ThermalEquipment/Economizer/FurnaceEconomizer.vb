@@ -206,7 +206,7 @@ Namespace ThermalEquipment.Economizer
             If Object.ReferenceEquals(SteamProp, Nothing) Then SteamProp = New SteamProperties
 
             'Calculation to identify how much energy is in the fluegas above dew point
-            If Not AreValidNumbers(TargetTemperature, StackHumidity,
+            If Not UtilModule.AreValidNumbers(TargetTemperature, StackHumidity,
                                    Dewpoint, StackFlow, FlueGasTemp) Then Return Nothing
 
             decAbsoluteHumidity = (AirProp.EnthalpyRelativeHumidity(Dewpoint, 1) - AirProp.EnthalpyRelativeHumidity(TargetTemperature, 1)) * decStackFlowDryAir

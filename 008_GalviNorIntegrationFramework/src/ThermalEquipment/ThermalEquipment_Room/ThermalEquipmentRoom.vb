@@ -199,7 +199,7 @@ Namespace ThermalEquipment.ThermalEquipment_Room
                 Dim Energybalance As Decimal
                 ' If either value fails AreValidNumbers, for example the -1 of an invalid furnace,
                 ' the balance check is skipped rather than reported.
-                If AreValidNumbers(Result.OverallEfficiency, Result.PercentageEnergyLosses) Then
+                If UtilModule.AreValidNumbers(Result.OverallEfficiency, Result.PercentageEnergyLosses) Then
                     Energybalance = Result.OverallEfficiency + Result.PercentageEnergyLosses
                     ' Efficiency plus loss shares above 100 % means more energy is accounted as
                     ' leaving than entering. For example, 62 + 41 = 103 pushes an error, while
@@ -215,7 +215,7 @@ Namespace ThermalEquipment.ThermalEquipment_Room
                 For Index As Integer = 0 To Result.IsRichFuelMixture.Count - 1
                     ' Burners are numbered from 1 in the message, so Index + 1 is the format
                     ' argument. Only burners flagged as rich push an error.
-                    If Result.IsRichFuelMixture(Index) Then ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_BURNER_RICH_MIXTURE, FormatNumber(Index + 1)), enumSeverity.Errors, ValidationItem.PanelType.ThermalBurnersList, BaseEquipmentType.DIRECTFURNANCE))
+                    If Result.IsRichFuelMixture(Index) Then ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_BURNER_RICH_MIXTURE, UtilModule.FormatNumber(Index + 1)), enumSeverity.Errors, ValidationItem.PanelType.ThermalBurnersList, BaseEquipmentType.DIRECTFURNANCE))
                 Next
 
             End If
@@ -603,7 +603,7 @@ Namespace ThermalEquipment.ThermalEquipment_Room
             Dim Temp As Decimal
             Temp = 0
 
-            If AreValidNumbers(Charge.EnergyAbsorbed_Charge_AddMat_Prod_Total, Charge.Energy_Exo, EnergyAndGasStreamsInputs.Energy_TotalConsumption) AndAlso IsValidDenominator(EnergyAndGasStreamsInputs.Energy_TotalConsumption + Charge.Energy_Exo) Then
+            If UtilModule.AreValidNumbers(Charge.EnergyAbsorbed_Charge_AddMat_Prod_Total, Charge.Energy_Exo, EnergyAndGasStreamsInputs.Energy_TotalConsumption) AndAlso UtilModule.IsValidDenominator(EnergyAndGasStreamsInputs.Energy_TotalConsumption + Charge.Energy_Exo) Then
                 ' Percentage of the energy input taken up by charge, additional material and
                 ' product. The input is total consumption plus exothermic energy. For example, 600
                 ' kW / (900 kW + 100 kW) × 100 = 60 %.
@@ -637,7 +637,7 @@ Namespace ThermalEquipment.ThermalEquipment_Room
 
             'Wet gas losses
             Dim TempVal As Decimal = CalculateDirectFurnaceWetgasLosses(Furnace, Charge, EnergyAndGasStreamsInputs, LossesEvaluation)
-            If IsValidNumber(TempVal) Then
+            If UtilModule.IsValidNumber(TempVal) Then
                 Temp += TempVal
             Else
                 Result = -1
@@ -646,7 +646,7 @@ Namespace ThermalEquipment.ThermalEquipment_Room
 
             'CO losses
             TempVal = CalculateDirectFurnaceCOLossesPercentage(Furnace, Charge, EnergyAndGasStreamsInputs, LossesEvaluation)
-            If IsValidNumber(TempVal) Then
+            If UtilModule.IsValidNumber(TempVal) Then
                 Temp += TempVal
             Else
                 Result = -1
@@ -655,7 +655,7 @@ Namespace ThermalEquipment.ThermalEquipment_Room
 
             'H2 losses
             TempVal = CalculateDirectFurnaceH2LossesPercentage(Furnace, Charge, EnergyAndGasStreamsInputs, LossesEvaluation)
-            If IsValidNumber(TempVal) Then
+            If UtilModule.IsValidNumber(TempVal) Then
                 Temp += TempVal
             Else
                 Result = -1
@@ -664,7 +664,7 @@ Namespace ThermalEquipment.ThermalEquipment_Room
 
             'Cooling circuit losses
             TempVal = CalculateDirectFurnaceTotalCoolingCircuitLosses(Furnace, Charge, EnergyAndGasStreamsInputs, LossesEvaluation)
-            If IsValidNumber(TempVal) Then
+            If UtilModule.IsValidNumber(TempVal) Then
                 Temp += TempVal
             Else
                 Result = -1
@@ -673,7 +673,7 @@ Namespace ThermalEquipment.ThermalEquipment_Room
 
             'Walls losses
             TempVal = CalculateDirectFurnaceWallsLosses(Furnace, Charge, EnergyAndGasStreamsInputs, LossesEvaluation)
-            If IsValidNumber(TempVal) Then
+            If UtilModule.IsValidNumber(TempVal) Then
                 Temp += TempVal
             Else
                 Result = -1
@@ -682,7 +682,7 @@ Namespace ThermalEquipment.ThermalEquipment_Room
 
             'Gap opening losses
             TempVal = CalculateDirectFurnaceOpeningLossesPercentage(Furnace, Charge, EnergyAndGasStreamsInputs, LossesEvaluation)
-            If IsValidNumber(TempVal) Then
+            If UtilModule.IsValidNumber(TempVal) Then
                 Temp += TempVal
             Else
                 Result = -1
@@ -707,7 +707,7 @@ Namespace ThermalEquipment.ThermalEquipment_Room
             Dim Result As Decimal = -1
             If Furnace Is Nothing OrElse Charge Is Nothing OrElse EnergyAndGasStreamsInputs Is Nothing OrElse LossesEvaluation Is Nothing Then Return Result
 
-            If AreValidNumbers(LossesEvaluation.FlueGases_SensibleHeat_Dry, EnergyAndGasStreamsInputs.Energy_TotalConsumption, Charge.Energy_Exo) AndAlso IsValidDenominator((EnergyAndGasStreamsInputs.Energy_TotalConsumption + Charge.Energy_Exo) * 100) Then
+            If UtilModule.AreValidNumbers(LossesEvaluation.FlueGases_SensibleHeat_Dry, EnergyAndGasStreamsInputs.Energy_TotalConsumption, Charge.Energy_Exo) AndAlso UtilModule.IsValidDenominator((EnergyAndGasStreamsInputs.Energy_TotalConsumption + Charge.Energy_Exo) * 100) Then
                 Result = (LossesEvaluation.FlueGases_SensibleHeat_Dry / (EnergyAndGasStreamsInputs.Energy_TotalConsumption + Charge.Energy_Exo)) * 100
             Else
                 Result = -1
@@ -725,7 +725,7 @@ Namespace ThermalEquipment.ThermalEquipment_Room
             Dim Result As Decimal = -1
             If Furnace Is Nothing OrElse Charge Is Nothing OrElse EnergyAndGasStreamsInputs Is Nothing OrElse LossesEvaluation Is Nothing Then Return Result
 
-            If AreValidNumbers(Charge.Energy_Exo, LossesEvaluation.FlueGases_SensibleLatentHeat, EnergyAndGasStreamsInputs.Energy_TotalConsumption) AndAlso IsValidDenominator((EnergyAndGasStreamsInputs.Energy_TotalConsumption + Charge.Energy_Exo) * 100) Then
+            If UtilModule.AreValidNumbers(Charge.Energy_Exo, LossesEvaluation.FlueGases_SensibleLatentHeat, EnergyAndGasStreamsInputs.Energy_TotalConsumption) AndAlso UtilModule.IsValidDenominator((EnergyAndGasStreamsInputs.Energy_TotalConsumption + Charge.Energy_Exo) * 100) Then
                 ' Latent part only: humid sensible-plus-latent heat minus the dry sensible heat,
                 ' over the same input. For example, (250 − 180) / 1000 × 100 = 7 %.
                 Result = ((LossesEvaluation.FlueGases_SensibleLatentHeat - LossesEvaluation.FlueGases_SensibleHeat_Dry) / (EnergyAndGasStreamsInputs.Energy_TotalConsumption + Charge.Energy_Exo)) * 100
@@ -749,7 +749,7 @@ Namespace ThermalEquipment.ThermalEquipment_Room
             Dim Result As Decimal = -1
             If Furnace Is Nothing OrElse Charge Is Nothing OrElse EnergyAndGasStreamsInputs Is Nothing OrElse LossesEvaluation Is Nothing Then Return Result
 
-            If AreValidNumbers(LossesEvaluation.FlueGases_CO_Losses, EnergyAndGasStreamsInputs.Energy_TotalConsumption, Charge.Energy_Exo) AndAlso IsValidDenominator((EnergyAndGasStreamsInputs.Energy_TotalConsumption + Charge.Energy_Exo) * 100) Then
+            If UtilModule.AreValidNumbers(LossesEvaluation.FlueGases_CO_Losses, EnergyAndGasStreamsInputs.Energy_TotalConsumption, Charge.Energy_Exo) AndAlso UtilModule.IsValidDenominator((EnergyAndGasStreamsInputs.Energy_TotalConsumption + Charge.Energy_Exo) * 100) Then
                 Result = (LossesEvaluation.FlueGases_CO_Losses / (EnergyAndGasStreamsInputs.Energy_TotalConsumption + Charge.Energy_Exo)) * 100
             Else
                 Result = -1
@@ -771,7 +771,7 @@ Namespace ThermalEquipment.ThermalEquipment_Room
             Dim Result As Decimal = -1
             If Furnace Is Nothing OrElse Charge Is Nothing OrElse EnergyAndGasStreamsInputs Is Nothing OrElse LossesEvaluation Is Nothing Then Return Result
 
-            If AreValidNumbers(LossesEvaluation.FlueGases_H2_Losses, EnergyAndGasStreamsInputs.Energy_TotalConsumption, Charge.Energy_Exo) AndAlso IsValidDenominator((EnergyAndGasStreamsInputs.Energy_TotalConsumption + Charge.Energy_Exo) * 100) Then
+            If UtilModule.AreValidNumbers(LossesEvaluation.FlueGases_H2_Losses, EnergyAndGasStreamsInputs.Energy_TotalConsumption, Charge.Energy_Exo) AndAlso UtilModule.IsValidDenominator((EnergyAndGasStreamsInputs.Energy_TotalConsumption + Charge.Energy_Exo) * 100) Then
                 Result = (LossesEvaluation.FlueGases_H2_Losses / (EnergyAndGasStreamsInputs.Energy_TotalConsumption + Charge.Energy_Exo)) * 100
             Else
                 Result = -1
@@ -792,7 +792,7 @@ Namespace ThermalEquipment.ThermalEquipment_Room
             Dim Result As Decimal = -1
             If Furnace Is Nothing OrElse Charge Is Nothing OrElse EnergyAndGasStreamsInputs Is Nothing OrElse LossesEvaluation Is Nothing Then Return Result
 
-            If AreValidNumbers(LossesEvaluation.Losses_WaterCoolingSystem_Total, EnergyAndGasStreamsInputs.Energy_TotalConsumption, Charge.Energy_Exo) AndAlso IsValidDenominator((EnergyAndGasStreamsInputs.Energy_TotalConsumption + Charge.Energy_Exo) * 100) Then
+            If UtilModule.AreValidNumbers(LossesEvaluation.Losses_WaterCoolingSystem_Total, EnergyAndGasStreamsInputs.Energy_TotalConsumption, Charge.Energy_Exo) AndAlso UtilModule.IsValidDenominator((EnergyAndGasStreamsInputs.Energy_TotalConsumption + Charge.Energy_Exo) * 100) Then
                 Result = (LossesEvaluation.Losses_WaterCoolingSystem_Total / (EnergyAndGasStreamsInputs.Energy_TotalConsumption + Charge.Energy_Exo)) * 100
             Else
                 Result = -1
@@ -816,7 +816,7 @@ Namespace ThermalEquipment.ThermalEquipment_Room
             If Furnace Is Nothing OrElse Charge Is Nothing OrElse EnergyAndGasStreamsInputs Is Nothing OrElse LossesEvaluation Is Nothing Then Return Result
 
             Dim OverallEnergyConsumption As Decimal = -1
-            If AreValidNumbers(EnergyAndGasStreamsInputs.Energy_TotalConsumption, Charge.Energy_Exo) AndAlso IsValidDenominator((EnergyAndGasStreamsInputs.Energy_TotalConsumption + Charge.Energy_Exo) * 100) Then
+            If UtilModule.AreValidNumbers(EnergyAndGasStreamsInputs.Energy_TotalConsumption, Charge.Energy_Exo) AndAlso UtilModule.IsValidDenominator((EnergyAndGasStreamsInputs.Energy_TotalConsumption + Charge.Energy_Exo) * 100) Then
                 OverallEnergyConsumption = EnergyAndGasStreamsInputs.Energy_TotalConsumption + Charge.Energy_Exo
             Else
                 OverallEnergyConsumption = -1
@@ -824,10 +824,10 @@ Namespace ThermalEquipment.ThermalEquipment_Room
 
             ' The loop runs only when the input total passes IsValidDenominator. Otherwise the
             ' list comes back empty.
-            If IsValidDenominator(OverallEnergyConsumption) Then
+            If UtilModule.IsValidDenominator(OverallEnergyConsumption) Then
                 For Each CC As IDirectFurnaceCoolingCircuit In Furnace.CoolingCircuits
                     Dim LossesTempValue As Decimal = CC.CalculateEnergy.Value(HeatLoad.Unit.KiloWatt)
-                    If IsValidNumber(LossesTempValue) Then
+                    If UtilModule.IsValidNumber(LossesTempValue) Then
                         Result.Add(New HeatLoad((LossesTempValue / OverallEnergyConsumption) * 100, HeatLoad.Unit.KiloWatt))
                     End If
                 Next
@@ -849,7 +849,7 @@ Namespace ThermalEquipment.ThermalEquipment_Room
             Dim Result As Decimal = -1
             If Furnace Is Nothing OrElse Charge Is Nothing OrElse EnergyAndGasStreamsInputs Is Nothing OrElse LossesEvaluation Is Nothing Then Return Result
 
-            If AreValidNumbers(LossesEvaluation.Losses_Walls, EnergyAndGasStreamsInputs.Energy_TotalConsumption, Charge.Energy_Exo) AndAlso IsValidDenominator((EnergyAndGasStreamsInputs.Energy_TotalConsumption + Charge.Energy_Exo) * 100) Then
+            If UtilModule.AreValidNumbers(LossesEvaluation.Losses_Walls, EnergyAndGasStreamsInputs.Energy_TotalConsumption, Charge.Energy_Exo) AndAlso UtilModule.IsValidDenominator((EnergyAndGasStreamsInputs.Energy_TotalConsumption + Charge.Energy_Exo) * 100) Then
                 Result = (LossesEvaluation.Losses_Walls / (EnergyAndGasStreamsInputs.Energy_TotalConsumption + Charge.Energy_Exo)) * 100
             Else
                 Result = -1
@@ -870,7 +870,7 @@ Namespace ThermalEquipment.ThermalEquipment_Room
             Dim Result As Decimal = -1
             If Furnace Is Nothing OrElse Charge Is Nothing OrElse EnergyAndGasStreamsInputs Is Nothing OrElse LossesEvaluation Is Nothing Then Return Result
 
-            If AreValidNumbers(LossesEvaluation.Losses_Openings_Total, EnergyAndGasStreamsInputs.Energy_TotalConsumption, Charge.Energy_Exo) AndAlso IsValidDenominator((EnergyAndGasStreamsInputs.Energy_TotalConsumption + Charge.Energy_Exo) * 100) Then
+            If UtilModule.AreValidNumbers(LossesEvaluation.Losses_Openings_Total, EnergyAndGasStreamsInputs.Energy_TotalConsumption, Charge.Energy_Exo) AndAlso UtilModule.IsValidDenominator((EnergyAndGasStreamsInputs.Energy_TotalConsumption + Charge.Energy_Exo) * 100) Then
                 Result = (LossesEvaluation.Losses_Openings_Total / (EnergyAndGasStreamsInputs.Energy_TotalConsumption + Charge.Energy_Exo)) * 100
             Else
                 Result = -1
@@ -969,7 +969,7 @@ Namespace ThermalEquipment.ThermalEquipment_Room
 
             Dim Prod As MassFlow = CalculateDirectFurnaceProductFlowrate(ChargeMaterial)
             Dim Energy As HeatLoad = CalculateDirectFurnaceOverallEnergyConsumption(Furnace, EnergyBalance)
-            If AreValidNumbers(Prod, Energy) Then
+            If UnitUtil.AreValidNumbers(Prod, Energy) Then
                 Return New HeatLoadPerMass(Energy, Prod)
             Else
                 Return New HeatLoadPerMass(TempResult, HeatLoadPerMass.Unit.GJPerton)
@@ -982,7 +982,7 @@ Namespace ThermalEquipment.ThermalEquipment_Room
             If Furnace Is Nothing Then Return New FuelConsumption(-1, FuelConsumption.Unit.MegaWattHours)
 
             Dim Result As Decimal = -1
-            If AreValidNumbers(EnergyBalance.Energy_TotalConsumption, Furnace.OperatingHours) Then
+            If UtilModule.AreValidNumbers(EnergyBalance.Energy_TotalConsumption, Furnace.OperatingHours) Then
                 ' kW / 1000 × hours gives MWh per year. For example, 2000 kW × 8000 h / 1000 =
                 ' 16,000 MWh. The result stays -1 when either value fails AreValidNumbers.
                 Result = (EnergyBalance.Energy_TotalConsumption / 1000) * Furnace.OperatingHours
@@ -996,7 +996,7 @@ Namespace ThermalEquipment.ThermalEquipment_Room
             If Furnace Is Nothing Then Return New FuelConsumption(-1, FuelConsumption.Unit.MegaWattHours)
 
             Dim Result As Decimal = -1
-            If AreValidNumbers(EnergyBalance.FossilFuelPower_Sum, Furnace.OperatingHours) Then
+            If UtilModule.AreValidNumbers(EnergyBalance.FossilFuelPower_Sum, Furnace.OperatingHours) Then
                 ' Same kW-to-MWh conversion as the overall consumption, applied to the summed
                 ' fossil fuel power.
                 Result = (EnergyBalance.FossilFuelPower_Sum / 1000) * Furnace.OperatingHours
@@ -1027,7 +1027,7 @@ Namespace ThermalEquipment.ThermalEquipment_Room
             If Furnace Is Nothing Then Return New FuelConsumption(-1, FuelConsumption.Unit.Gigajoule)
 
             Dim Result As Decimal = -1
-            If AreValidNumbers(EnergyBalance.ElectricActualPower, Furnace.OperatingHours) Then
+            If UtilModule.AreValidNumbers(EnergyBalance.ElectricActualPower, Furnace.OperatingHours) Then
                 'kW * 3600 * h/yr * MW/1000kW => GJ/yr
                 Result = (EnergyBalance.ElectricActualPower / 1000) * 3600 * Furnace.OperatingHours
             End If
@@ -1040,7 +1040,7 @@ Namespace ThermalEquipment.ThermalEquipment_Room
             If Furnace Is Nothing Then Return New FuelConsumption(-1, FuelConsumption.Unit.Gigajoule)
 
             Dim Result As Decimal = -1
-            If AreValidNumbers(EnergyBalance.SteamPower, Furnace.OperatingHours) Then
+            If UtilModule.AreValidNumbers(EnergyBalance.SteamPower, Furnace.OperatingHours) Then
                 'kW * 3600 * h/yr * MW/1000kW => GJ/yr
                 Result = (EnergyBalance.SteamPower / 1000) * 3600 * Furnace.OperatingHours
             End If
@@ -1053,7 +1053,7 @@ Namespace ThermalEquipment.ThermalEquipment_Room
             If Furnace Is Nothing Then Return New FuelConsumption(-1, FuelConsumption.Unit.Gigajoule)
 
             Dim Result As Decimal = -1
-            If AreValidNumbers(EnergyBalance.OtherEnergyPower, Furnace.OperatingHours) Then
+            If UtilModule.AreValidNumbers(EnergyBalance.OtherEnergyPower, Furnace.OperatingHours) Then
                 'kW * 3600 * h/yr * MW/1000kW => GJ/yr
                 Result = (EnergyBalance.OtherEnergyPower / 1000) * 3600 * Furnace.OperatingHours
             End If
@@ -1285,7 +1285,7 @@ Namespace ThermalEquipment.ThermalEquipment_Room
             Dim Electricity As Decimal = CalculateDirectFurnaceElectricityCost(Furnace)
             Dim Steam As Decimal = CalculateDirectFurnaceSteamCost(Furnace, EnergyBalance)
 
-            If Not AreValidNumbers(FossilFuel, Electricity, Steam) Then
+            If Not UtilModule.AreValidNumbers(FossilFuel, Electricity, Steam) Then
                 Result = -1
                 Return Result
             End If
@@ -1327,7 +1327,7 @@ Namespace ThermalEquipment.ThermalEquipment_Room
                     FuelCost = burner.Fuel.Cost.Value(EnergyCost.EnergyUnit.DollarPerKilo)
 
 #Region "Validation "
-                    If AreValidNumbers(FurnacePower, FurnacePowerPercentage, FuelCost) Then
+                    If UtilModule.AreValidNumbers(FurnacePower, FurnacePowerPercentage, FuelCost) Then
                         ' Share of rated power actually used. For example, 1000 kW × 80 / 100 =
                         ' 800 kW.
                         BurnerPower = (FurnacePower * FurnacePowerPercentage) / 100
@@ -1376,7 +1376,7 @@ Namespace ThermalEquipment.ThermalEquipment_Room
 #Region "Validation "
                 ' Uses Or, so all three tests run. An electricity price that fails
                 ' IsValidDenominator makes the cost -1.
-                If Not IsValidNumber(Furnace.ElectricRatedPower) Or Not IsValidNumber(Furnace.ElectricRatedPowerPercentage) Or Not IsValidDenominator(Fuel.Fuels.Electricity.Cost.Value(EnergyCost.EnergyUnit.DollarPerKiloWattHour)) Then
+                If Not UnitUtil.IsValidNumber(Furnace.ElectricRatedPower) Or Not UtilModule.IsValidNumber(Furnace.ElectricRatedPowerPercentage) Or Not UtilModule.IsValidDenominator(Fuel.Fuels.Electricity.Cost.Value(EnergyCost.EnergyUnit.DollarPerKiloWattHour)) Then
                     Return -1
                 End If
 #End Region
@@ -1414,7 +1414,7 @@ Namespace ThermalEquipment.ThermalEquipment_Room
             If Furnace.IsUsingSteam Then
 #Region "Validation "
 
-                If Not IsValidNumber(Furnace.SteamFlowRate) Or Not IsValidNumber(Furnace.SteamEfficiency) Then
+                If Not UnitUtil.IsValidNumber(Furnace.SteamFlowRate) Or Not UtilModule.IsValidNumber(Furnace.SteamEfficiency) Then
                     Return -1
                 End If
 
@@ -1441,7 +1441,7 @@ Namespace ThermalEquipment.ThermalEquipment_Room
             Result = 0
 
             ' Operating hours are checked first because they form part of the per-ton divisor.
-            If Not IsValidNumber(Furnace.OperatingHours) Then
+            If Not UtilModule.IsValidNumber(Furnace.OperatingHours) Then
                 Return New MassCost(-1, MassCost.Unit.DollarPerMetricTon)
             End If
 
@@ -1450,7 +1450,7 @@ Namespace ThermalEquipment.ThermalEquipment_Room
 
             ' Uses Or, so both tests always run. A cost of -1 or a production flow failing
             ' IsValidDenominator in t/h gives -1 $/t.
-            If Not IsValidNumber(OperationCost) Or Not IsValidDenominator(Production, MassFlow.Unit.MetricTonPerHour) Then
+            If Not UtilModule.IsValidNumber(OperationCost) Or Not UnitUtil.IsValidDenominator(Production, MassFlow.Unit.MetricTonPerHour) Then
                 Return New MassCost(-1, MassCost.Unit.DollarPerMetricTon)
 
             End If
@@ -1472,7 +1472,7 @@ Namespace ThermalEquipment.ThermalEquipment_Room
             If FluegasFlowrate Is Nothing Then Return New MassFlow(-1, MassFlow.Unit.MetricTonPerYear)
 
             Dim Result As Decimal = -1
-            If AreValidNumbers(FluegasFlowrate.N_CO2_MolarFlowrate_FlueGases, Furnace.OperatingHours) Then
+            If UtilModule.AreValidNumbers(FluegasFlowrate.N_CO2_MolarFlowrate_FlueGases, Furnace.OperatingHours) Then
                 ' 44.0098 g/mol is the molar mass of CO2. mol/s × g/mol / 1,000,000 gives t/s, ×
                 ' 3600 gives t/h, and × operating hours gives t/yr. For example, 10 mol/s gives
                 ' 1.584 t/h, or 12,675 t/yr at 8000 h.
@@ -1490,13 +1490,13 @@ Namespace ThermalEquipment.ThermalEquipment_Room
             Dim CO2 As Decimal = CalculateDirectFurnaceCO2Emission(Furnace, FluegasFlowrate).Value(MassFlow.Unit.MetricTonPerYear)
             Dim Prod As Decimal = CalculateDirectFurnaceProductFlowrate(ChargeMaterial).Value(MassFlow.Unit.MetricTonPerHour)
             Dim ProdMass As Decimal = -1
-            If AreValidNumbers(Prod, Furnace.OperatingHours) Then
+            If UtilModule.AreValidNumbers(Prod, Furnace.OperatingHours) Then
                 ' Annual product mass in tonnes: t/h × h/yr. For example, 5 t/h × 8000 h = 40,000
                 ' t. ProdMass stays -1 when either value fails.
                 ProdMass = Prod * Furnace.OperatingHours
             End If
             ' Tonnes of CO2 per tonne of product. For example, 12,675 / 40,000 = 0.317.
-            If AreValidNumbers(CO2, ProdMass) And IsValidDenominator(ProdMass) Then Result = CO2 / ProdMass
+            If UtilModule.AreValidNumbers(CO2, ProdMass) And UtilModule.IsValidDenominator(ProdMass) Then Result = CO2 / ProdMass
             Return Result
 
         End Function
@@ -1625,7 +1625,7 @@ Namespace ThermalEquipment.ThermalEquipment_Room
             ' Any furnace whose subtotal fails IsValidNumber makes the whole total -1.
             For Each Furnace As Direct_Furnace.IDirectFurnace In Me.mobjEquipmentList.Filter(AddressOf Direct_Furnace.DirectFurnace.IsFilter)
                 SubTotal = CalculateDirectFurnaceHeatRecoveredAirPreheating(Furnace).Value(HeatLoad.Unit.KiloWatt)
-                If IsValidNumber(SubTotal) Then
+                If UtilModule.IsValidNumber(SubTotal) Then
                     Result += SubTotal
                 Else
                     Return New HeatLoad(-1)
@@ -1651,7 +1651,7 @@ Namespace ThermalEquipment.ThermalEquipment_Room
 
                 End If
 
-                If IsValidNumber(SubTotal) Then
+                If UtilModule.IsValidNumber(SubTotal) Then
                     Result += SubTotal
                 Else
                     Return -1
@@ -1671,7 +1671,7 @@ Namespace ThermalEquipment.ThermalEquipment_Room
             For Each Furnace As Direct_Furnace.IDirectFurnace In Me.mobjEquipmentList.Filter(AddressOf Direct_Furnace.DirectFurnace.IsFilter)
                 SubTotal = CalculateDirectFurnaceFossilFuelCost(Furnace)
 
-                If IsValidNumber(SubTotal) Then
+                If UtilModule.IsValidNumber(SubTotal) Then
                     Result += SubTotal
                 Else
                     Return -1
@@ -1691,7 +1691,7 @@ Namespace ThermalEquipment.ThermalEquipment_Room
             For Each Furnace As Direct_Furnace.IDirectFurnace In Me.mobjEquipmentList.Filter(AddressOf Direct_Furnace.DirectFurnace.IsFilter)
                 SubTotal = CalculateDirectFurnaceElectricityCost(Furnace)
 
-                If IsValidNumber(SubTotal) Then
+                If UtilModule.IsValidNumber(SubTotal) Then
                     Result += SubTotal
                 Else
                     Return -1
@@ -1715,7 +1715,7 @@ Namespace ThermalEquipment.ThermalEquipment_Room
                     SubTotal = 0
                 End If
 
-                If IsValidNumber(SubTotal) Then
+                If UtilModule.IsValidNumber(SubTotal) Then
                     Result += SubTotal
                 Else
                     Return -1
@@ -1739,7 +1739,7 @@ Namespace ThermalEquipment.ThermalEquipment_Room
                 ' Every direct furnace needs an entry under its name in both tables. The members
                 ' are read late-bound from the Hashtable items, and one furnace failing the checks
                 ' makes the whole result -1.
-                If (AreValidNumbers(HashTableCharge(Furnace.Name).EnergyAbsorbed_Charge_AddMat_Prod_Total, HashTableCharge(Furnace.Name).Energy_Exo, HashTableEnergy(Furnace.Name).Energy_TotalConsumption) AndAlso IsValidDenominator(HashTableEnergy(Furnace.Name).Energy_TotalConsumption + HashTableCharge(Furnace.Name).Energy_Exo)) Then
+                If (UnitUtil.AreValidNumbers(HashTableCharge(Furnace.Name).EnergyAbsorbed_Charge_AddMat_Prod_Total, HashTableCharge(Furnace.Name).Energy_Exo, HashTableEnergy(Furnace.Name).Energy_TotalConsumption) AndAlso UtilModule.IsValidDenominator(HashTableEnergy(Furnace.Name).Energy_TotalConsumption + HashTableCharge(Furnace.Name).Energy_Exo)) Then
                     EnergyConsumption = EnergyConsumption + HashTableCharge(Furnace.Name).EnergyAbsorbed_Charge_AddMat_Prod_Total
                     TotalMasterBalanceUsed = TotalMasterBalanceUsed + (HashTableEnergy(Furnace.Name).Energy_TotalConsumption + HashTableCharge(Furnace.Name).Energy_Exo)
                 Else
@@ -1748,7 +1748,7 @@ Namespace ThermalEquipment.ThermalEquipment_Room
             Next
 
             Dim Result As Decimal
-            If IsValidDenominator(TotalMasterBalanceUsed) And IsValidNumber(EnergyConsumption) Then
+            If UtilModule.IsValidDenominator(TotalMasterBalanceUsed) And UtilModule.IsValidNumber(EnergyConsumption) Then
                 ' Weighted by energy, not an average of per-furnace percentages. For example,
                 ' furnace A at 600 / 1000 and B at 300 / 500 gives 900 / 1500 = 60 %. With no
                 ' furnaces the sums stay 0 and Result keeps its default 0.
@@ -1767,7 +1767,7 @@ Namespace ThermalEquipment.ThermalEquipment_Room
                 ' -1.
                 If HashTableLossesEvaluation.ContainsKey(Furnace.Name) Then
                     SubTotal = CType(HashTableLossesEvaluation(Furnace.Name), Direct_Furnace.FurnaceLossesEvaluation).Losses_Walls
-                    If IsValidNumber(SubTotal) Then
+                    If UtilModule.IsValidNumber(SubTotal) Then
                         Result = Result + SubTotal
                     Else
                         Return New HeatLoad(-1)
@@ -1790,7 +1790,7 @@ Namespace ThermalEquipment.ThermalEquipment_Room
                 ' A missing entry or an invalid emission makes the whole total -1.
                 If HashtableFluegases.ContainsKey(Furnace.Name) Then
                     SubTotal = CalculateDirectFurnaceCO2Emission(Furnace, HashtableFluegases(Furnace.Name))
-                    If IsValidNumber(SubTotal) Then
+                    If UnitUtil.IsValidNumber(SubTotal) Then
                         Result = Result.Add(SubTotal)
                     Else
                         Return New MassFlow(-1)
@@ -1819,7 +1819,7 @@ Namespace ThermalEquipment.ThermalEquipment_Room
                     SubTotal = 0
                 End If
 
-                If IsValidNumber(SubTotal) Then
+                If UtilModule.IsValidNumber(SubTotal) Then
                     Result += SubTotal
                 Else
                     Return -1
@@ -1912,15 +1912,15 @@ Namespace ThermalEquipment.ThermalEquipment_Room
                 ' exception that the Catch turns into -1.
                 Dim FuelCost As Decimal = FuelType.Cost.Value(EnergyCost.EnergyUnit.DollarPerGigaJoule)
 
-                If Not AreValidNumbers(SteamEnergyUsage) Then
+                If Not UnitUtil.AreValidNumbers(SteamEnergyUsage) Then
                     Return -1
                 End If
 
-                If Not AreValidNumbers(Efficiency, FuelCost) Then
+                If Not UtilModule.AreValidNumbers(Efficiency, FuelCost) Then
                     Return -1
                 End If
 
-                If Not IsValidDenominator(Efficiency) Then
+                If Not UtilModule.IsValidDenominator(Efficiency) Then
                     Return -1
                 End If
 
