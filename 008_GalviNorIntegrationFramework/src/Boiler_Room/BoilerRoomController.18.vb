@@ -130,9 +130,9 @@ Namespace Boiler_Room
                 If objBoiler.IsUsingCombustion Then
                     Dim objAirProp As New AirProperties
                     'Other Heat Recovery
-                    If objBoiler.Combustion.IsUsingOtherHeatRecovery Then
+                    If objBoiler.Combustion.IsUsingOtherHeatRecoveryAirPreheating Then
                         decHot = objBoiler.Combustion.InitialTemperature.Clone
-                        decCold = objBoiler.Combustion.OtherHeatRecoveryFinalTemperature.Clone
+                        decCold = objBoiler.Combustion.OtherHeatRecoveryAirPreheatingFinalTemperature.Clone
                         ' Duty is the recovery ratio, read as a kW value, scaled by fuel flow in
                         ' kg/s. For example, a ratio of 40 with 0.5 kg/s gives 20 kW. No
                         ' minimum-duty filter applies in this branch.
@@ -150,7 +150,7 @@ Namespace Boiler_Room
 
                             structTemp.ColdStreamName = objBoiler.Name & " " & LanguageResources.ResourcesUtil.GetString(STR_COMBUSTIONAIR).ToLower
                             structTemp.ColdInitialTemperature = objBoiler.Combustion.InitialTemperature.Value(Temperature.Unit.Celsius)
-                            structTemp.ColdFinalTemperature = objBoiler.Combustion.OtherHeatRecoveryFinalTemperature.Value(Temperature.Unit.Celsius)
+                            structTemp.ColdFinalTemperature = objBoiler.Combustion.OtherHeatRecoveryAirPreheatingFinalTemperature.Value(Temperature.Unit.Celsius)
                             structTemp.ColdFluidType = HeatExchange.Stream.StreamType.enumStreamType.CombustionAir
 
                             structTemp.IsInfoComplete = True
@@ -162,9 +162,9 @@ Namespace Boiler_Room
                         End If
                     End If
                     'Steam air preheating
-                    If objBoiler.Combustion.IsUsingSteamPreheating Then
-                        decHot = objBoiler.Combustion.SteamAirPreheaterInitialTemperature.Clone
-                        decCold = objBoiler.Combustion.SteamPreheatingFinalTemperature.Clone
+                    If objBoiler.Combustion.IsUsingSteamAirPreheating Then
+                        decHot = objBoiler.Combustion.SteamAirPreheatingInitialTemperature.Clone
+                        decCold = objBoiler.Combustion.SteamAirPreheatingFinalTemperature.Clone
                         ' Steam consumption comes from the project's proposed or base boiler room,
                         ' chosen by IsProposed, rather than from the Room argument.
                         If IsProposed Then
@@ -196,7 +196,7 @@ Namespace Boiler_Room
                     End If
                     'Air Preheater economizer
                     If objBoiler.Combustion.IsUsingEconomizerAirPreheating Then
-                        decHot = objBoiler.Combustion.EconomizerAirPreheaterInitialTemperature.Clone
+                        decHot = objBoiler.Combustion.EconomizerAirPreheatingInitialTemperature.Clone
                         decCold = objBoiler.Combustion.CalculateAirHeaterEconomizerAirFinalTemperature.Clone
                         Dim decFluegasIn As New Temperature(objBoiler.Combustion.InitialTemperature)
                         ' The flue gas outlet temperature comes from a shared calculation on the
@@ -237,7 +237,7 @@ Namespace Boiler_Room
                     End If
 
                     'Feed water preheating
-                    If objBoiler.Combustion.IsUsingFeedwaterPreheater Then
+                    If objBoiler.Combustion.IsUsingLoadPreheater Then
                         ' The hot side is flue gas from its supply to its calculated target
                         ' temperature. The cold side is feedwater, using the matching cold-stream
                         ' values from the same result.

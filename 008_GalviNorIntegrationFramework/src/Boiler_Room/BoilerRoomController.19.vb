@@ -236,7 +236,7 @@ Namespace Boiler_Room
 					' named, is entered as unmatched waste heat.
 					If HeatRecoveryDevice.FlashUtilisation = Boilerroom_System.enumFlashUtilisation.FlashNotRecovered Or _
 					(HeatRecoveryDevice.FlashUtilisation = Boilerroom_System.enumFlashUtilisation.OtherHeatRecovery _
-					And (HeatRecoveryDevice.FlashStreamName = "")) Then
+					And (HeatRecoveryDevice.StreamName = "")) Then
 						' Only blowdown hotter than 100 °C is considered, water's boiling point at
 						' atmospheric pressure.
 						If Units.UnitUtil.AreValidNumbers(HeatRecoveryDevice.TemperatureBeforeFlash, _
@@ -252,7 +252,7 @@ Namespace Boiler_Room
 
 								OutputExchanger = New HeatExchange.HeatExchanger.structExchanger(
 								 String.Concat(ResourcesUtil.GetString(STR_FLASH, LanguageSelection.Current), ResourcesUtil.GetString(STR_BLOWDOWN_FLASH_SUFFIX, LanguageSelection.Current)), HROutput, FlashHotMinimumInitialtemp,
-								 FlashHotMinimumFinalTemp, HeatRecoveryDevice.FlashStreamName, StreamType.enumStreamType.UtilityWasteHeat, IsProposed, HeatRecoveryDevice.Name)
+								 FlashHotMinimumFinalTemp, HeatRecoveryDevice.StreamName, StreamType.enumStreamType.UtilityWasteHeat, IsProposed, HeatRecoveryDevice.Name)
 								OutputExchanger.ExchangerName = HeatRecoveryDevice.Name
 								OutputExchanger.IsExtractedExchanger = True
 								OutputExchanger.IsUnmatchedStream = True
@@ -265,7 +265,7 @@ Namespace Boiler_Room
 					Else
 						' With a named stream, the hot start temperature and the duty come from
 						' that stream's exchanger entry for this device.
-						CorrespodingColdstream = GetHeatRecoveryStream(HeatRecoveryDevice.FlashStreamName, IsProposed)
+						CorrespodingColdstream = GetHeatRecoveryStream(HeatRecoveryDevice.StreamName, IsProposed)
 						If CorrespodingColdstream IsNot Nothing AndAlso CorrespodingColdstream.IsValid Then
 							FlashHotMinimumInitialtemp = CorrespodingColdstream.GetExchangerTin(HeatRecoveryDevice.Name)
 							Dim ExchangerToFlash As HeatExchange.Stream.Exchanger.AHRExchanger = Nothing
@@ -291,7 +291,7 @@ Namespace Boiler_Room
 								 HROutput >= HeatExchange.PinchI.AnalyseGlobaleController.MINIMUM_DUTY_ENERGY Then
 									OutputExchanger = New HeatExchange.HeatExchanger.structExchanger(
 									 String.Concat(ResourcesUtil.GetString(STR_FLASH, LanguageSelection.Current), ResourcesUtil.GetString(STR_BLOWDOWN_FLASH_SUFFIX, LanguageSelection.Current)), HROutput, FlashHotMinimumInitialtemp,
-									 FlashHotMinimumFinalTemp, HeatRecoveryDevice.FlashStreamName, StreamType.enumStreamType.UtilityWasteHeat, IsProposed, HeatRecoveryDevice.Name)
+									 FlashHotMinimumFinalTemp, HeatRecoveryDevice.StreamName, StreamType.enumStreamType.UtilityWasteHeat, IsProposed, HeatRecoveryDevice.Name)
 									OutputExchanger.ExchangerName = HeatRecoveryDevice.Name
 									OutputExchanger.ColdInitialTemperature = ActualEnergies2.SupplyTemperatureColdStream
 									OutputExchanger.ColdFinalTemperature = ActualEnergies2.CalculatedTargetTemperatureColdStream

@@ -132,7 +132,7 @@ Partial Public Class BoilerRoomController
             '2) Le boiler chauffe l'eau d'alimentation ET en même temps étant la cible pour le chauffage du dégazeur (deuxième if)
             '3) Le boiler chauffe l'eau d'alimentation seulement avec un dégazeur
             '4) Le boiler chauffe l'eau d'alimentation et un dégazeur sans être la cible de chauffage
-            If boilerHeater.Combustion.IsUsingFeedwaterPreheater Then       'Cas 1
+            If boilerHeater.Combustion.IsUsingLoadPreheater Then       'Cas 1
                 ' With a feedwater preheater, heating starts at the economizer's calculated
                 ' cold-stream target temperature, not at the feedwater stream temperature.
                 Dim result As HeatExchangerCalculationResults = Room.BoilerStandardEconomizerHeatExchanger(boilerHeater, IsProposed, -1D)

@@ -144,8 +144,8 @@ Namespace Boiler_Room
 
                 ' Every utilisation other than OtherHeatRecovery takes the deaerator branch.
                 If FlashCondenser.FlashUtilisation = enumFlashUtilisation.OtherHeatRecovery Then
-                    result.FlashStream = GetHeatRecoveryStream(FlashCondenser.FlashStreamName, IsProposed)
-                    result.FlashStreamName = FlashCondenser.FlashStreamName
+                    result.FlashStream = GetHeatRecoveryStream(FlashCondenser.StreamName, IsProposed)
+                    result.FlashStreamName = FlashCondenser.StreamName
 
                     ' A missing or invalid stream leaves flow, temperatures, recovery and
                     ' remaining energy at their reset values. The stream name is still reported.

@@ -269,9 +269,9 @@ Partial Public Class BoilerRoomController
             ' CurUnit must be set here, because the inlet temperature row below takes its symbol
             ' from it.
             CurUnit = mobjUnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILER, 11)
-            If objProposedBoiler.Combustion.IsUsingFeedwaterPreheater Then
+            If objProposedBoiler.Combustion.IsUsingLoadPreheater Then
                 Proposed_HasFeedwaterPreeheater = LanguageResources.ResourcesUtil.GetString(Enums.Utility.STR_YES)
-                Proposed_InletFeedwaterTemperature = Util.FormatNumber(objProposedBoiler.Combustion.FlueGasTemperatureBeforeFeedwaterEconomizer.Value(CurUnit))
+                Proposed_InletFeedwaterTemperature = Util.FormatNumber(objProposedBoiler.Combustion.FlueGasTemperatureBeforeLoadPreheater.Value(CurUnit))
             Else
                 Proposed_InletFeedwaterTemperature = Util.FormatNumber(Decimal.MaxValue)
             End If
@@ -282,7 +282,7 @@ Partial Public Class BoilerRoomController
 
             ' When no preheater is in use, the inlet temperature row is skipped rather than shown
             ' with a placeholder.
-            If objProposedBoiler.Combustion.IsUsingFeedwaterPreheater Then
+            If objProposedBoiler.Combustion.IsUsingLoadPreheater Then
                 CurInputLine = New InputLine(LanguageResources.ResourcesUtil.GetString(1222), CurUnit.Symbol, Util.FormatNumber(Decimal.MaxValue), Proposed_InletFeedwaterTemperature)
                 InputList.Add(CurInputLine)
             End If
@@ -306,9 +306,9 @@ Partial Public Class BoilerRoomController
 
             CurUnit = mobjUnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILER, 11)
 
-            If objBaseBoiler.Combustion.IsUsingFeedwaterPreheater Then
+            If objBaseBoiler.Combustion.IsUsingLoadPreheater Then
                 Base_HasFeedwaterPreeheater = LanguageResources.ResourcesUtil.GetString(Enums.Utility.STR_YES)
-                Base_InletFeedwaterTemperature = Util.FormatNumber(objBaseBoiler.Combustion.FlueGasTemperatureBeforeFeedwaterEconomizer.Value(CurUnit))
+                Base_InletFeedwaterTemperature = Util.FormatNumber(objBaseBoiler.Combustion.FlueGasTemperatureBeforeLoadPreheater.Value(CurUnit))
             Else
                 Base_InletFeedwaterTemperature = Util.FormatNumber(Decimal.MaxValue)
             End If
@@ -316,7 +316,7 @@ Partial Public Class BoilerRoomController
             CurInputLine = New InputLine(LanguageResources.ResourcesUtil.GetString(1220), Util.FormatNumber(Decimal.MaxValue), Base_HasFeedwaterPreeheater, Util.FormatNumber(Decimal.MaxValue))
             InputList.Add(CurInputLine)
 
-            If objBaseBoiler.Combustion.IsUsingFeedwaterPreheater Then
+            If objBaseBoiler.Combustion.IsUsingLoadPreheater Then
                 CurInputLine = New InputLine(LanguageResources.ResourcesUtil.GetString(1222), CurUnit.Symbol, Base_InletFeedwaterTemperature, Util.FormatNumber(Decimal.MaxValue))
                 InputList.Add(CurInputLine)
             End If
@@ -343,16 +343,16 @@ Partial Public Class BoilerRoomController
 
             CurUnit = mobjUnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILER, 11)
 
-            If objBaseBoiler.Combustion.IsUsingFeedwaterPreheater Then
+            If objBaseBoiler.Combustion.IsUsingLoadPreheater Then
                 Base_HasFeedwaterPreeheater = LanguageResources.ResourcesUtil.GetString(Enums.Utility.STR_YES)
-                Base_InletFeedwaterTemperature = Util.FormatNumber(objBaseBoiler.Combustion.FlueGasTemperatureBeforeFeedwaterEconomizer.Value(CurUnit))
+                Base_InletFeedwaterTemperature = Util.FormatNumber(objBaseBoiler.Combustion.FlueGasTemperatureBeforeLoadPreheater.Value(CurUnit))
             Else
                 Base_InletFeedwaterTemperature = Util.FormatNumber(Decimal.MaxValue)
             End If
 
-            If objProposedBoiler.Combustion.IsUsingFeedwaterPreheater Then
+            If objProposedBoiler.Combustion.IsUsingLoadPreheater Then
                 Proposed_HasFeedwaterPreeheater = LanguageResources.ResourcesUtil.GetString(Enums.Utility.STR_YES)
-                Proposed_InletFeedwaterTemperature = Util.FormatNumber(objProposedBoiler.Combustion.FlueGasTemperatureBeforeFeedwaterEconomizer.Value(CurUnit))
+                Proposed_InletFeedwaterTemperature = Util.FormatNumber(objProposedBoiler.Combustion.FlueGasTemperatureBeforeLoadPreheater.Value(CurUnit))
             Else
                 Proposed_InletFeedwaterTemperature = Util.FormatNumber(Decimal.MaxValue)
             End If
@@ -363,7 +363,7 @@ Partial Public Class BoilerRoomController
             CurUnit = mobjUnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILER, 11)
             ' The inlet temperature row appears if either side has a preheater. The side without
             ' one keeps the placeholder set above.
-            If objBaseBoiler.Combustion.IsUsingFeedwaterPreheater Or objProposedBoiler.Combustion.IsUsingFeedwaterPreheater Then
+            If objBaseBoiler.Combustion.IsUsingLoadPreheater Or objProposedBoiler.Combustion.IsUsingLoadPreheater Then
                 CurInputLine = New InputLine(LanguageResources.ResourcesUtil.GetString(1222), CurUnit.Symbol, Base_InletFeedwaterTemperature, Proposed_InletFeedwaterTemperature)
                 InputList.Add(CurInputLine)
             End If

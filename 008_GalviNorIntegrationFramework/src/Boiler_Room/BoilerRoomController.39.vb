@@ -138,7 +138,7 @@ Namespace Boiler_Room
                 End If
             Next
             For Each lobjFlashCondenser As IFlashCondenser In lobjBoilerRoom.FlashCondensers
-                If IsNullOrEmptyString(lobjFlashCondenser.FlashStreamName) Then
+                If IsNullOrEmptyString(lobjFlashCondenser.StreamName) Then
                     Dim lobjEquipement As BaseEquipment = lobjFlashCondenser.Clone()
                     lobjExchanger = New EquipmentExchanger(lobjEquipement, _
                                                       New Temperature(Decimal.MaxValue), _

@@ -276,7 +276,7 @@ Partial Public Class BoilerRoomController
             Dim flc As FlashCondenser_System.IFlashCondenser = oflashcondenser
             ' A flash condenser tied to a deaerator is left out. So is one whose flash is not used
             ' for other heat recovery.
-            If (GalviNor.Util.UtilModule.IsNullOrEmptyString(flc.FlashStreamName) Or flc.FlashStreamName.Equals(StreamName)) And flc.FlashUtilisation = Boilerroom_System.enumFlashUtilisation.OtherHeatRecovery And flc.DeaeratorName.Equals("") Then
+            If (GalviNor.Util.UtilModule.IsNullOrEmptyString(flc.StreamName) Or flc.StreamName.Equals(StreamName)) And flc.FlashUtilisation = Boilerroom_System.enumFlashUtilisation.OtherHeatRecovery And flc.DeaeratorName.Equals("") Then
                 Result.Add(flc.Name)
             End If
         Next

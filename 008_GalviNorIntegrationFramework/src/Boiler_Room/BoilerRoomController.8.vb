@@ -49,8 +49,8 @@ Partial Public Class BoilerRoomController
                 End If
             Next
             For Each _flash As FlashCondenser_System.IFlashCondenser In boilerroom.FlashCondensers
-                If (_flash.FlashStreamName = Name) Then
-                    _flash.FlashStreamName = ""
+                If (_flash.StreamName = Name) Then
+                    _flash.StreamName = ""
                 End If
             Next
             For Each _blowdown As Blowdown_System.IBlowdown In boilerroom.Blowdowns
@@ -74,8 +74,8 @@ Partial Public Class BoilerRoomController
                 Next
                 'update FlashCondenser that use this stream
                 For Each _flash As FlashCondenser_System.IFlashCondenser In boilerroom.FlashCondensers
-                    If (_flash.FlashStreamName = Name) Then
-                        _flash.FlashStreamName = ""
+                    If (_flash.StreamName = Name) Then
+                        _flash.StreamName = ""
                     End If
                 Next
                 'update blowdown
@@ -121,8 +121,8 @@ Partial Public Class BoilerRoomController
                     End If
                 Next
                 For Each _flash As FlashCondenser_System.IFlashCondenser In boilerroom.FlashCondensers
-                    If (_flash.FlashStreamName = Name) Then
-                        _flash.FlashStreamName = Stream.Name
+                    If (_flash.StreamName = Name) Then
+                        _flash.StreamName = Stream.Name
                     End If
                 Next
                 For Each _blowdown As Blowdown_System.IBlowdown In boilerroom.Blowdowns

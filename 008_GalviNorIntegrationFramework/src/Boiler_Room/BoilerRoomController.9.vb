@@ -344,7 +344,7 @@ Namespace Boiler_Room
                 Dim objStream As HeatExchange.Stream.HeatRecoveryStream = Nothing
                 Dim objExch As HeatExchange.Stream.Exchanger.AHRExchanger = Nothing
                 ' The stream is looked up through _MainController, not through this controller.
-                objStream = _MainController.GetHeatRecoveryStream(FlashCondenser.FlashStreamName, IsProposed)
+                objStream = _MainController.GetHeatRecoveryStream(FlashCondenser.StreamName, IsProposed)
                 'Get Exchanger Object
                 If objStream Is Nothing Then Return objCondenserHEResult
                 ' The condenser's exchanger is keyed by its Name alone, with no suffix.

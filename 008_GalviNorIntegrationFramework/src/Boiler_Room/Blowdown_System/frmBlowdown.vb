@@ -178,6 +178,11 @@ Namespace Boiler_Room.Blowdown_System
         Private mobjProposedBlowdown As IBlowdown
 
         ''' <summary>
+        ''' Controller of the boiler room that opened this form
+        ''' </summary>
+        Private mobjController As BoilerRoomController
+
+        ''' <summary>
         ''' Unit Manager for Form
         ''' </summary>
         Private mobjUnitManager As BaseFramework.IUnitManager

@@ -130,7 +130,7 @@ Namespace Boiler_Room.BoilerCombustion_System
             ExcessAir = 17.4
             ' With O2 as the driver, ValidateEquipment checks FlueGasO2Percentage and ignores
             ' ExcessAir.
-            ExcessAirCalculation = ExcessAirCalculation.O2
+            ExcessAirCalculation = ExcessAirCalculation.O2InFlueGasDry
 
         End Sub
 
@@ -215,20 +215,20 @@ Namespace Boiler_Room.BoilerCombustion_System
             End If
 
             ' *** Flue Gas Temperature After Economizer ***
-            If Me.IsUsingOtherHeatRecovery = True Then
+            If Me.IsUsingOtherHeatRecoveryAirPreheating = True Then
 
-                If UnitUtil.IsValidNumber(Me.OtherHeatRecoveryFinalTemperature) Then
+                If UnitUtil.IsValidNumber(Me.OtherHeatRecoveryAirPreheatingFinalTemperature) Then
 
                     MinimumTemperature = New Temperature(-50, Temperature.Unit.Celsius)
                     MaximumTemperature = New Temperature(800, Temperature.Unit.Celsius)
-                    If Me.OtherHeatRecoveryFinalTemperature > MaximumTemperature Then
-                        BoundMeasure = UnitUtil.SymbolToUnit(Me.OtherHeatRecoveryFinalTemperature.CurrentUnitSymbol, Temperature.Unit.BaseUnit)
+                    If Me.OtherHeatRecoveryAirPreheatingFinalTemperature > MaximumTemperature Then
+                        BoundMeasure = UnitUtil.SymbolToUnit(Me.OtherHeatRecoveryAirPreheatingFinalTemperature.CurrentUnitSymbol, Temperature.Unit.BaseUnit)
                         If BoundMeasure Is Nothing Then BoundMeasure = Temperature.Unit.BaseUnit
                         ' The codes 15 and 13 are shared by all three preheater kinds, so their
                         ' items carry the same code.
                         ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), String.Concat(ResourcesUtil.GetString(STR_COMBUSTION_AIR_FINAL_TEMP_LOWER_THAN), " ", MaximumTemperature.Value(BoundMeasure), BoundMeasure.Symbol), enumSeverity.Errors, 15, BaseEquipmentType.NONE))
                         Me.IsValid = False
-                    ElseIf Me.OtherHeatRecoveryFinalTemperature < MinimumTemperature Then
+                    ElseIf Me.OtherHeatRecoveryAirPreheatingFinalTemperature < MinimumTemperature Then
                         BoundMeasure = UnitUtil.SymbolToUnit(OtherHeatRecoveryFinalTemperature.CurrentUnitSymbol, Temperature.Unit.BaseUnit)
                         If BoundMeasure Is Nothing Then BoundMeasure = Temperature.Unit.BaseUnit
                         ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), String.Concat(ResourcesUtil.GetString(STR_COMBUSTION_AIR_FINAL_TEMP_HIGHER_THAN_), " ", MinimumTemperature.Value(BoundMeasure), BoundMeasure.Symbol), enumSeverity.Errors, 15, BaseEquipmentType.NONE))
@@ -237,7 +237,7 @@ Namespace Boiler_Room.BoilerCombustion_System
 
                     ' The preheater outlet must not be colder than its inlet. This runs even when
                     ' the range check above already failed, so one field can push two items.
-                    If Me.OtherHeatRecoveryFinalTemperature < Me.OtherHeatRecoveryAirPreheaterInitialTemperature Then
+                    If Me.OtherHeatRecoveryAirPreheatingFinalTemperature < Me.OtherHeatRecoveryAirPreheatingInitialTemperature Then
                         ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), ResourcesUtil.GetString(STR_COMBUSTION_AIR_INIT_TEMP_HIGHER_THAN_FINAL_TEMP), enumSeverity.Errors, 13, BaseEquipmentType.NONE))
                         Me.IsValid = False
                     End If
@@ -249,24 +249,24 @@ Namespace Boiler_Room.BoilerCombustion_System
             End If
 
 
-            If Me.IsUsingSteamPreheating = True Then
-                If UnitUtil.IsValidNumber(Me.SteamPreheatingFinalTemperature) Then
+            If Me.IsUsingSteamAirPreheating = True Then
+                If UnitUtil.IsValidNumber(Me.SteamAirPreheatingFinalTemperature) Then
 
                     MinimumTemperature = New Temperature(-50, Temperature.Unit.Celsius)
                     MaximumTemperature = New Temperature(800, Temperature.Unit.Celsius)
-                    If Me.SteamPreheatingFinalTemperature > MaximumTemperature Then
-                        BoundMeasure = UnitUtil.SymbolToUnit(Me.SteamPreheatingFinalTemperature.CurrentUnitSymbol, Temperature.Unit.BaseUnit)
+                    If Me.SteamAirPreheatingFinalTemperature > MaximumTemperature Then
+                        BoundMeasure = UnitUtil.SymbolToUnit(Me.SteamAirPreheatingFinalTemperature.CurrentUnitSymbol, Temperature.Unit.BaseUnit)
                         If BoundMeasure Is Nothing Then BoundMeasure = Temperature.Unit.BaseUnit
                         ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), String.Concat(ResourcesUtil.GetString(STR_COMBUSTION_AIR_FINAL_TEMP_LOWER_THAN), " ", MaximumTemperature.Value(BoundMeasure), BoundMeasure.Symbol), enumSeverity.Errors, 15, BaseEquipmentType.NONE))
                         Me.IsValid = False
-                    ElseIf Me.SteamPreheatingFinalTemperature < MinimumTemperature Then
-                        BoundMeasure = UnitUtil.SymbolToUnit(Me.SteamPreheatingFinalTemperature.CurrentUnitSymbol, Temperature.Unit.BaseUnit)
+                    ElseIf Me.SteamAirPreheatingFinalTemperature < MinimumTemperature Then
+                        BoundMeasure = UnitUtil.SymbolToUnit(Me.SteamAirPreheatingFinalTemperature.CurrentUnitSymbol, Temperature.Unit.BaseUnit)
                         If BoundMeasure Is Nothing Then BoundMeasure = Temperature.Unit.BaseUnit
                         ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), String.Concat(ResourcesUtil.GetString(STR_COMBUSTION_AIR_FINAL_TEMP_HIGHER_THAN_), " ", MinimumTemperature.Value(BoundMeasure), BoundMeasure.Symbol), enumSeverity.Errors, 15, BaseEquipmentType.NONE))
                         Me.IsValid = False
                     End If
 
-                    If Me.SteamPreheatingFinalTemperature < Me.SteamAirPreheaterInitialTemperature Then
+                    If Me.SteamAirPreheatingFinalTemperature < Me.SteamAirPreheatingInitialTemperature Then
                         ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), ResourcesUtil.GetString(STR_COMBUSTION_AIR_INIT_TEMP_HIGHER_THAN_FINAL_TEMP), enumSeverity.Errors, 13, BaseEquipmentType.NONE))
                         Me.IsValid = False
                     End If
@@ -297,7 +297,7 @@ Namespace Boiler_Room.BoilerCombustion_System
                             Me.IsValid = False
                         End If
 
-                        If Me.EconomizerAirPreheatingFluegasTemperature < Me.EconomizerAirPreheaterInitialTemperature Then
+                        If Me.EconomizerAirPreheatingFluegasTemperature < Me.EconomizerAirPreheatingInitialTemperature Then
                             ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), ResourcesUtil.GetString(STR_COMBUSTION_AIR_INIT_TEMP_HIGHER_THAN_FINAL_TEMP), enumSeverity.Errors, 13, BaseEquipmentType.NONE))
                             Me.IsValid = False
                         End If
@@ -323,7 +323,7 @@ Namespace Boiler_Room.BoilerCombustion_System
                             Me.IsValid = False
                         End If
 
-                        If Me.EconomizerAirPreheatingAirTemperature < Me.EconomizerAirPreheaterInitialTemperature Then
+                        If Me.EconomizerAirPreheatingAirTemperature < Me.EconomizerAirPreheatingInitialTemperature Then
                             ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), ResourcesUtil.GetString(STR_COMBUSTION_AIR_INIT_TEMP_HIGHER_THAN_FINAL_TEMP), enumSeverity.Errors, 13, BaseEquipmentType.NONE))
                             Me.IsValid = False
                         End If
@@ -417,8 +417,8 @@ Namespace Boiler_Room.BoilerCombustion_System
             End If
 
             ' *** Flue Gas Temperature Be From Water Heating ***
-            If UnitUtil.AreValidNumbers(Me.FlueGasTemperatureBeforeFeedwaterEconomizer, Me.FlueGasTemperatureBeforeAirHeater) Then
-                If Me.FlueGasTemperatureBeforeFeedwaterEconomizer < Me.FlueGasTemperatureBeforeAirHeater Then
+            If UnitUtil.AreValidNumbers(Me.FlueGasTemperatureBeforeLoadPreheater, Me.FlueGasTemperatureBeforeAirHeater) Then
+                If Me.FlueGasTemperatureBeforeLoadPreheater < Me.FlueGasTemperatureBeforeAirHeater Then
                     ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), ResourcesUtil.GetString(STR_TEMP_BEFORE_AIRHEATER), enumSeverity.Errors, eImport.eFGTemperatureBeforeAC, BaseEquipmentType.NONE))
                     Me.IsValid = False
                 End If

@@ -983,7 +983,7 @@ Namespace Boiler_Room.Boiler_System
 
             ' Load Preheater
             If Not mobjCombustion.FluegasFinalTemperature.Value(Temperature.Unit.Celsius).Equals(B.Combustion.FlueGasFinalTemperature.Value(Temperature.Unit.Celsius)) Then Return False
-            If Not mobjCombustion.FlueGasTemperatureBeforeLoadPreheater.Value(Temperature.Unit.Celsius).Equals(B.Combustion.FlueGasTemperatureBeforeFeedwaterEconomizer.Value(Temperature.Unit.Celsius)) Then Return False
+            If Not mobjCombustion.FlueGasTemperatureBeforeLoadPreheater.Value(Temperature.Unit.Celsius).Equals(B.Combustion.FlueGasTemperatureBeforeLoadPreheater.Value(Temperature.Unit.Celsius)) Then Return False
             'BFW Preheat
             If Not mboolHasDeaeratorInPlace.Equals(B.HasDeaeratorInPlace) Then Return False
 
@@ -1315,8 +1315,8 @@ Namespace Boiler_Room.Boiler_System
             ' The flue-gas checks apply only to fuel-fired boilers.
             If IsUsingCombustion Then
                 'LOAD PRE HEATER
-                If Combustion.IsUsingFeedwaterPreheater Then
-                    If (UnitUtil.IsValidNumber(Combustion.FlueGasTemperatureBeforeFeedwaterEconomizer) Or UnitUtil.IsValidNumber(Combustion.FlueGasFinalTemperature)) And
+                If Combustion.IsUsingLoadPreheater Then
+                    If (UnitUtil.IsValidNumber(Combustion.FlueGasTemperatureBeforeLoadPreheater) Or UnitUtil.IsValidNumber(Combustion.FlueGasFinalTemperature)) And
                             UnitUtil.IsValidNumber(OperatingPressure) Then
                         IntervalMinimum = New Temperature(0D, Temperature.Unit.Celsius)
                         IntervalMaximum = New Temperature(1000D, Temperature.Unit.Celsius)
@@ -1326,15 +1326,15 @@ Namespace Boiler_Room.Boiler_System
                         ' a minimum of 215 °C.
                         Dim SecureTemp As New Temperature(SaturationSteamTemperature().Value(Temperature.Unit.Celsius) + 15D, Temperature.Unit.Celsius)
 
-                        CorrectUnit = CType(UnitUtil.SymbolToUnit(Combustion.FlueGasTemperatureBeforeFeedwaterEconomizer.CurrentUnitSymbol, Temperature.Unit.BaseUnit), AMeasure.Unit)
+                        CorrectUnit = CType(UnitUtil.SymbolToUnit(Combustion.FlueGasTemperatureBeforeLoadPreheater.CurrentUnitSymbol, Temperature.Unit.BaseUnit), AMeasure.Unit)
 
-                        If Combustion.FlueGasTemperatureBeforeFeedwaterEconomizer < IntervalMinimum Or Combustion.FlueGasTemperatureBeforeFeedwaterEconomizer > IntervalMaximum Then
+                        If Combustion.FlueGasTemperatureBeforeLoadPreheater < IntervalMinimum Or Combustion.FlueGasTemperatureBeforeLoadPreheater > IntervalMaximum Then
 
                             ErrorStack.Push(New BaseFramework.ValidationItem(Name & NameSuffix, ResourcesUtil.GetString(STR_FLUE_GAS_TEMP_BEFORE_ECONOMIZER_OUTSIDE_EXPECTED_RANGE) & UtilModule.FormatNumber(IntervalMinimum.Value(CorrectUnit), 0) & ResourcesUtil.GetString(994) & UtilModule.FormatNumber(IntervalMaximum.Value(CorrectUnit), 0) & " " & CorrectUnit.Symbol & ")." _
                                 , enumSeverity.Errors, 11))
                             IsValid = False
 
-                        ElseIf Combustion.FlueGasTemperatureBeforeFeedwaterEconomizer < SecureTemp Then
+                        ElseIf Combustion.FlueGasTemperatureBeforeLoadPreheater < SecureTemp Then
                             IntervalMinimum = SecureTemp
                             IntervalMaximum = New Temperature(1000D, Temperature.Unit.Celsius)
                             ErrorStack.Push(New BaseFramework.ValidationItem(Name & NameSuffix, ResourcesUtil.GetString(STR_FLUE_GAS_TEMP_BEFORE_ECONOMIZER_OUTSIDE_EXPECTED_RANGE) & UtilModule.FormatNumber(IntervalMinimum.Value(CorrectUnit), 0) & ResourcesUtil.GetString(994) & UtilModule.FormatNumber(IntervalMaximum.Value(CorrectUnit), 0) & " " & CorrectUnit.Symbol & ")." _
@@ -1342,7 +1342,7 @@ Namespace Boiler_Room.Boiler_System
                             IsValid = False
                         Else
                             If UnitUtil.IsValidNumber(Combustion.FlueGasFinalTemperature) Then
-                                If Combustion.FlueGasFinalTemperature > Combustion.FlueGasTemperatureBeforeFeedwaterEconomizer And Combustion.IsUsingFeedwaterPreheater Then
+                                If Combustion.FlueGasFinalTemperature > Combustion.FlueGasTemperatureBeforeLoadPreheater And Combustion.IsUsingLoadPreheater Then
                                     ErrorStack.Push(New BaseFramework.ValidationItem(Name & NameSuffix, ResourcesUtil.GetString(STR_FLUE_GAS_TEMP_BEFORE_ECONOMIZER_MUST_BE_HIGHER_THEN_AFTER_ECONOMIZER),
                                                     enumSeverity.Errors, 11))
                                     IsValid = False
@@ -1360,7 +1360,7 @@ Namespace Boiler_Room.Boiler_System
                             ' plus 100 °C, for example above 300 °C at 200 °C saturation. Warnings
                             ' do not clear IsValid.
                             Dim FlueGasAfterPreheater As New Temperature(TemperatureOut.Value(Temperature.Unit.Celsius) + 100D, Temperature.Unit.Celsius)
-                            If Combustion.IsUsingFeedwaterPreheater Then If Combustion.FlueGasTemperatureBeforeFeedwaterEconomizer > FlueGasAfterPreheater Then FlueGasTemperaturePreheatingEvaluation = True
+                            If Combustion.IsUsingLoadPreheater Then If Combustion.FlueGasTemperatureBeforeLoadPreheater > FlueGasAfterPreheater Then FlueGasTemperaturePreheatingEvaluation = True
 
                             If Combustion.IsUsingPreheating Then
                                 If Combustion.FlueGasFinalTemperature > FlueGasAfterPreheater Or Combustion.FlueGasTemperatureBeforeAirHeater > FlueGasAfterPreheater Then FlueGasTemperaturePreheatingEvaluation = True
@@ -1502,10 +1502,10 @@ Namespace Boiler_Room.Boiler_System
             IsValid = IsValid And mobjCombustion.IsValid
 
             ' Check Temperature FlueGas before Economizer is not smaller then Saturated steam
-            If UnitUtil.AreValidNumbers(Combustion.FlueGasTemperatureBeforeFeedwaterEconomizer, SaturationSteamTemperature()) Then
+            If UnitUtil.AreValidNumbers(Combustion.FlueGasTemperatureBeforeLoadPreheater, SaturationSteamTemperature()) Then
                 ' This check runs for every boiler type. Flue gas before the economizer that is
                 ' not above saturation is an error.
-                If Not (Combustion.FlueGasTemperatureBeforeFeedwaterEconomizer > SaturationSteamTemperature()) Then
+                If Not (Combustion.FlueGasTemperatureBeforeLoadPreheater > SaturationSteamTemperature()) Then
                     CorrectUnit = CType(UnitUtil.SymbolToUnit(Combustion.FlueGasFinalTemperature.CurrentUnitSymbol, Temperature.Unit.BaseUnit), AMeasure.Unit)
                     IntervalMinimum = New Temperature(SteamTemperature())
                     ErrorStack.Push(New BaseFramework.ValidationItem(Name & NameSuffix, ResourcesUtil.GetString(STR_FLUEGAS_TEMPERATURE_TOO_LOW) & UtilModule.FormatNumber(IntervalMinimum.Value(CorrectUnit), 1) & " " & CorrectUnit.Symbol,

@@ -53,9 +53,9 @@ Partial Public Class frmBoiler
             ' If the boiler is not using combustion, the preheater flag is forced to False
             ' regardless of the checkbox.
             If ((mobjBaseBoiler IsNot Nothing) AndAlso mobjBaseBoiler.IsUsingCombustion) Then
-                mobjBaseBoiler.Combustion.IsUsingFeedwaterPreheater = chkBaseEconomizerInstalled.Checked
+                mobjBaseBoiler.Combustion.IsUsingLoadPreheater = chkBaseEconomizerInstalled.Checked
             ElseIf (mobjBaseBoiler IsNot Nothing) Then
-                mobjBaseBoiler.Combustion.IsUsingFeedwaterPreheater = False
+                mobjBaseBoiler.Combustion.IsUsingLoadPreheater = False
             End If
             If (mobjBaseBoiler IsNot Nothing) AndAlso mobjBaseBoiler.IsUsingCombustion Then
                 If Not Decimal.TryParse(txtBaseCombustionAirInitialTemperature.Text, intOut) Then
@@ -64,9 +64,9 @@ Partial Public Class frmBoiler
                     mobjBaseBoiler.Combustion.InitialTemperature = New Temperature(intOut, CombustionAirInitialTemperature)
                 End If
                 If Not Decimal.TryParse(txtBaseFlueGasTemperatureBeforeFeedwater.Text, intOut) Then
-                    mobjBaseBoiler.Combustion.FlueGasTemperatureBeforeFeedwaterEconomizer = New Temperature(-1, FlueGasTemperatureBeforeFeedwaterUnit)
+                    mobjBaseBoiler.Combustion.FlueGasTemperatureBeforeLoadPreheater = New Temperature(-1, FlueGasTemperatureBeforeFeedwaterUnit)
                 Else
-                    mobjBaseBoiler.Combustion.FlueGasTemperatureBeforeFeedwaterEconomizer = New Temperature(intOut, FlueGasTemperatureBeforeFeedwaterUnit)
+                    mobjBaseBoiler.Combustion.FlueGasTemperatureBeforeLoadPreheater = New Temperature(intOut, FlueGasTemperatureBeforeFeedwaterUnit)
                 End If
                 If Not Decimal.TryParse(txtBaseFlueGasTemperatureBeforeAirHeater.Text, intOut) Then
                     mobjBaseBoiler.Combustion.FlueGasTemperatureBeforeAirHeater = New Temperature(-1, FlueGasTemperatureBeforeAirHeaterUnit)
@@ -127,9 +127,9 @@ Partial Public Class frmBoiler
             End If
         Else
             If ((mobjProposedBoiler IsNot Nothing) AndAlso mobjProposedBoiler.IsUsingCombustion) Then
-                mobjProposedBoiler.Combustion.IsUsingFeedwaterPreheater = chkProposedEconomizerInstalled.Checked
+                mobjProposedBoiler.Combustion.IsUsingLoadPreheater = chkProposedEconomizerInstalled.Checked
             ElseIf (mobjProposedBoiler IsNot Nothing) Then
-                mobjProposedBoiler.Combustion.IsUsingFeedwaterPreheater = False
+                mobjProposedBoiler.Combustion.IsUsingLoadPreheater = False
             End If
             If Not Decimal.TryParse(txtProposedCombustionAirInitialTemperature.Text, intOut) Then
                 mobjProposedBoiler.Combustion.InitialTemperature = New Temperature(-1, CombustionAirInitialTemperature)
@@ -161,9 +161,9 @@ Partial Public Class frmBoiler
                 mobjProposedBoiler.Combustion.FlueGasTemperatureBeforeAirHeater = New Temperature(intOut, FlueGasTemperatureBeforeAirHeaterUnit)
             End If
             If Not Decimal.TryParse(txtProposedFlueGasTemperatureBeforeFeedwater.Text, intOut) Then
-                mobjProposedBoiler.Combustion.FlueGasTemperatureBeforeFeedwaterEconomizer = New Temperature(-1, FlueGasTemperatureBeforeFeedwaterUnit)
+                mobjProposedBoiler.Combustion.FlueGasTemperatureBeforeLoadPreheater = New Temperature(-1, FlueGasTemperatureBeforeFeedwaterUnit)
             Else
-                mobjProposedBoiler.Combustion.FlueGasTemperatureBeforeFeedwaterEconomizer = New Temperature(intOut, FlueGasTemperatureBeforeFeedwaterUnit)
+                mobjProposedBoiler.Combustion.FlueGasTemperatureBeforeLoadPreheater = New Temperature(intOut, FlueGasTemperatureBeforeFeedwaterUnit)
             End If
             If Not mobjProposedBoiler.Combustion.IsFluegasFinalTemperatureReadOnly Then
                 If Not Decimal.TryParse(txtProposedFlueGasFinalTemperature.Text, intOut) Then

@@ -75,7 +75,7 @@ Partial Public Class frmBoiler
                     Me.txtBaseFlueGasTemperatureBeforeFeedwater.Enabled = True
                     ' The before-air-heater temperature is only editable when a feedwater
                     ' preheater is in use, and only on the read-only-final path.
-                    Me.txtBaseFlueGasTemperatureBeforeAirHeater.Enabled = Me.mobjBaseBoiler.Combustion.IsUsingFeedwaterPreheater
+                    Me.txtBaseFlueGasTemperatureBeforeAirHeater.Enabled = Me.mobjBaseBoiler.Combustion.IsUsingLoadPreheater
                 Else
                     Me.txtBaseFlueGasFinalTemperature.Enabled = True
                     Me.txtBaseFlueGasTemperatureBeforeFeedwater.Enabled = False
@@ -124,7 +124,7 @@ Partial Public Class frmBoiler
                 If Me.mobjProposedBoiler.Combustion.IsFluegasFinalTemperatureReadOnly Then
                     Me.txtProposedFlueGasFinalTemperature.Enabled = False
                     Me.txtProposedFlueGasTemperatureBeforeFeedwater.Enabled = True
-                    Me.txtProposedFlueGasTemperatureBeforeAirHeater.Enabled = Me.mobjProposedBoiler.Combustion.IsUsingFeedwaterPreheater
+                    Me.txtProposedFlueGasTemperatureBeforeAirHeater.Enabled = Me.mobjProposedBoiler.Combustion.IsUsingLoadPreheater
                 Else
                     Me.txtProposedFlueGasFinalTemperature.Enabled = True
                     Me.txtProposedFlueGasTemperatureBeforeFeedwater.Enabled = False

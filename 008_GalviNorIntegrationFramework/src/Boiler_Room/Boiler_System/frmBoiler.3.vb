@@ -305,7 +305,7 @@ Partial Public Class frmBoiler
         Select Case mobjBaseBoiler.Combustion.ExcessAirCalculation
             Case ExcessAirCalculation.ExcessAir
                 txtBaseExcessAir.Text = UtilModule.FormatNumber(mobjBaseBoiler.Combustion.ExcessAir, 1)
-            Case ExcessAirCalculation.FlueGasO2Percentage, ExcessAirCalculation.ExcessO2
+            Case ExcessAirCalculation.O2InFlueGasDry, ExcessAirCalculation.O2InFlueGasWet
                 txtBaseExcessAir.Text = UtilModule.FormatNumber(mobjBaseBoiler.Combustion.FlueGasO2Percentage, 2)
         End Select
 
@@ -314,8 +314,8 @@ Partial Public Class frmBoiler
         ' Decimals here are the bonus alone, so a bonus of 0 shows a whole number.
         txtBaseCombustionAirHumidity.Text = UtilModule.FormatNumber(mobjBaseBoiler.Combustion.Humidity.Value(objCombustionAirHumidityUnit), objCombustionAirHumidityUnit.DecimalPrecisionBonus)
         txtBaseFlueGasTemperatureBeforeAirHeater.Text = UtilModule.FormatNumber(mobjBaseBoiler.Combustion.FlueGasTemperatureBeforeAirHeater.Value(objFlueGasTempBeforeAirHeaterUnit), 1)
-        txtBaseFlueGasTemperatureBeforeFeedwater.Text = UnitUtil.FormatNumber(mobjBaseBoiler.Combustion.FlueGasTemperatureBeforeFeedwaterEconomizer.Value(objFlueGasTempBeforeFeedWaterUnit), 1)
-        chkBaseEconomizerInstalled.Checked = mobjBaseBoiler.Combustion.IsUsingFeedwaterPreheater
+        txtBaseFlueGasTemperatureBeforeFeedwater.Text = UnitUtil.FormatNumber(mobjBaseBoiler.Combustion.FlueGasTemperatureBeforeLoadPreheater.Value(objFlueGasTempBeforeFeedWaterUnit), 1)
+        chkBaseEconomizerInstalled.Checked = mobjBaseBoiler.Combustion.IsUsingLoadPreheater
 
         cboCOType.ComboBox1.SelectedItem = CombustionairCOToShortString(mobjBaseBoiler.Combustion.COLevelType)
         txtBaseCO.Text = UtilModule.FormatNumber(mobjBaseBoiler.Combustion.COLevel, 1)

@@ -77,9 +77,9 @@ Namespace Boiler_Room.Boiler_System
             ' 2 decimals. Any other mode leaves the text unchanged.
             ucCoolExcessAirUnit.ComboBox1.SelectedItem = CombustionUtil.ExcessAirCalculationToShortString(mobjProposedBoiler.Combustion.ExcessAirCalculation)
             Select Case mobjProposedBoiler.Combustion.ExcessAirCalculation
-                Case ExcessAirCalculation.UseExcessAir
+                Case ExcessAirCalculation.ExcessAir
                     txtProposedExcessAir.Text = UtilModule.FormatNumber(mobjProposedBoiler.Combustion.ExcessAir, 1)
-                Case ExcessAirCalculation.UseOxygenLevel, ExcessAirCalculation.UseFuelRate
+                Case ExcessAirCalculation.O2InFlueGasDry, ExcessAirCalculation.O2InFlueGasWet
                     txtProposedExcessAir.Text = UtilModule.FormatNumber(mobjProposedBoiler.Combustion.FlueGasO2Percentage, 2)
             End Select
 
@@ -92,8 +92,8 @@ Namespace Boiler_Room.Boiler_System
             txtProposedCombustionAirHumidity.Text = UtilModule.FormatNumber(mobjProposedBoiler.Combustion.Humidity.Value(UnitHumidity), UnitHumidity.DecimalPrecisionBonus)
             txtProposedFlueGasTemperatureBeforeAirHeater.Text = UtilModule.FormatNumber(mobjProposedBoiler.Combustion.FlueGasTemperatureBeforeAirHeater.Value(UnitTempFGBeforeAirHeater), 1)
             txtProposedFlueGasFinalTemperature.Text = UtilModule.FormatNumber(mobjProposedBoiler.Combustion.FlueGasFinalTemperature.Value(UnitTempFGFinal), 1)
-            txtProposedFlueGasTemperatureBeforeFeedwater.Text = UtilModule.FormatNumber(mobjProposedBoiler.Combustion.FlueGasTemperatureBeforeFeedwaterEconomizer.Value(UnitTempFG), 1)
-            chkProposedEconomizerInstalled.Checked = mobjProposedBoiler.Combustion.IsUsingFeedwaterPreheater
+            txtProposedFlueGasTemperatureBeforeFeedwater.Text = UtilModule.FormatNumber(mobjProposedBoiler.Combustion.FlueGasTemperatureBeforeLoadPreheater.Value(UnitTempFG), 1)
+            chkProposedEconomizerInstalled.Checked = mobjProposedBoiler.Combustion.IsUsingLoadPreheater
             cboCOType.ComboBox1.SelectedItem = CombustionUtil.CombustionairCOToShortString(mobjProposedBoiler.Combustion.COLevelType)
 
             txtProposedCO.Text = UtilModule.FormatNumber(mobjProposedBoiler.Combustion.COLevel, 1)

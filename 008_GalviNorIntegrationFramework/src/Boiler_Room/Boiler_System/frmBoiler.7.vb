@@ -230,9 +230,9 @@ Namespace Boiler_Room.Boiler_System
         Private Sub InitializeCboExcessAir()
             With Me.ucCoolExcessAirUnit.ComboBox1
                 .Items.Clear()
-                .Items.Add(CombustionUtil.ExcessAirCalculationToShortString(ExcessAirCalculation.LambdaMinusOneAverage))
-                .Items.Add(CombustionUtil.ExcessAirCalculationToShortString(ExcessAirCalculation.LambdaMinusOneInstantaneous))
-                .Items.Add(CombustionUtil.ExcessAirCalculationToShortString(ExcessAirCalculation.LambdaStoichiometric))
+                .Items.Add(CombustionUtil.ExcessAirCalculationToShortString(ExcessAirCalculation.ExcessAir))
+                .Items.Add(CombustionUtil.ExcessAirCalculationToShortString(ExcessAirCalculation.O2InFlueGasDry))
+                .Items.Add(CombustionUtil.ExcessAirCalculationToShortString(ExcessAirCalculation.O2InFlueGasWet))
             End With
             ' Widens the drop-down after the items exist, so the longest label fits.
             AdjustDropDownWidth(Me.ucCoolExcessAirUnit.ComboBox1)

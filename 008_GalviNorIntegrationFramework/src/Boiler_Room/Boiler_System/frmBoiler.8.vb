@@ -200,7 +200,7 @@ Partial Public Class frmBoiler
             Dim boolIsFluegasTempChanged As Boolean = False
             ' The guard is set before this assignment and before the text box writes, so the text
             ' change events do not feed the displayed value back into the boiler.
-            mobjBaseBoiler.Combustion.IsUsingFeedwaterPreheater = Me.chkBaseEconomizerInstalled.Checked
+            mobjBaseBoiler.Combustion.IsUsingLoadPreheater = Me.chkBaseEconomizerInstalled.Checked
 
             Dim objFluegasTempUnit As Units.Temperature.Unit = CType(Me.ucCoolFlueGasFinalTemperatureUnit.ComboBox1.SelectedItem, Units.Temperature.Unit)
             If objFluegasTempUnit Is Nothing Then objFluegasTempUnit = Units.Temperature.Unit.BaseUnit
@@ -212,7 +212,7 @@ Partial Public Class frmBoiler
                     Me.txtBaseFlueGasFinalTemperature.Text = UtilModule.FormatNumber(mobjBaseBoiler.Combustion.EconomizerAirPreheatingFluegasTemperature.Value(objFluegasTempUnit))
                     boolIsFluegasTempChanged = True
                 End If
-            ElseIf mobjBaseBoiler.Combustion.IsUsingFeedwaterPreheater Then
+            ElseIf mobjBaseBoiler.Combustion.IsUsingLoadPreheater Then
                 If UnitUtil.IsValidNumber(mobjBaseBoiler.BoilerFeedWaterFinalTemperature) Then
                     Me.txtBaseFlueGasFinalTemperature.Text = UtilModule.FormatNumber(mobjBaseBoiler.BoilerFeedWaterFinalTemperature.Value(objFluegasTempUnit))
                     boolIsFluegasTempChanged = True
@@ -369,7 +369,7 @@ Partial Public Class frmBoiler
         If mobjProposedBoiler IsNot Nothing AndAlso mobjProposedBoiler.IsUsingCombustion Then
             mboolIsLoading = True
             Dim boolIsFluegasTempChanged As Boolean = False
-            mobjProposedBoiler.Combustion.IsUsingFeedwaterPreheater = Me.chkProposedEconomizerInstalled.Checked
+            mobjProposedBoiler.Combustion.IsUsingLoadPreheater = Me.chkProposedEconomizerInstalled.Checked
 
             Dim objFluegasTempUnit As Units.Temperature.Unit = CType(Me.ucCoolFlueGasFinalTemperatureUnit.ComboBox1.SelectedItem, Units.Temperature.Unit)
             If objFluegasTempUnit Is Nothing Then objFluegasTempUnit = Units.Temperature.Unit.BaseUnit
@@ -378,7 +378,7 @@ Partial Public Class frmBoiler
                     Me.txtProposedFlueGasFinalTemperature.Text = UtilModule.FormatNumber(mobjProposedBoiler.Combustion.EconomizerAirPreheatingFluegasTemperature.Value(objFluegasTempUnit))
                     boolIsFluegasTempChanged = True
                 End If
-            ElseIf mobjProposedBoiler.Combustion.IsUsingFeedwaterPreheater Then
+            ElseIf mobjProposedBoiler.Combustion.IsUsingLoadPreheater Then
                 If UnitUtil.IsValidNumber(mobjProposedBoiler.BoilerFeedWaterFinalTemperature) Then
                     Me.txtProposedFlueGasFinalTemperature.Text = UtilModule.FormatNumber(mobjProposedBoiler.BoilerFeedWaterFinalTemperature.Value(objFluegasTempUnit))
                     boolIsFluegasTempChanged = True

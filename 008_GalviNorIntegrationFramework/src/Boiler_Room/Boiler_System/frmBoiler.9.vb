@@ -71,12 +71,12 @@ Namespace Boiler_Room.Boiler_System
                     If Not objFeedwaterFuel Is Nothing Then
                         mobjBaseBoiler.Fuel = objFeedwaterFuel
                         mobjBaseBoiler.Combustion.Fuel = objFeedwaterFuel
-                        mobjBaseBoiler.Combustion.IsUsingFeedwaterPreheater = False
+                        mobjBaseBoiler.Combustion.IsUsingLoadPreheater = False
                         mobjBaseBoiler.Combustion.ExcessAir = 17.4D
                         ' 248 °C is converted into the unit shown in the flue gas combo box, so
                         ' the stored value matches what the user sees. For example, with °F
                         ' selected it is stored as 478.4 °F.
-                        mobjBaseBoiler.Combustion.FlueGasTemperatureBeforeFeedwaterEconomizer = New Temperature(New Temperature(248, Temperature.Unit.Celsius).Value(enuFlueGasTemperatureUnit), enuFlueGasTemperatureUnit)
+                        mobjBaseBoiler.Combustion.FlueGasTemperatureBeforeLoadPreheater = New Temperature(New Temperature(248, Temperature.Unit.Celsius).Value(enuFlueGasTemperatureUnit), enuFlueGasTemperatureUnit)
                         RefreshBaseCombustionEfficiency()
                     End If
                 Else
@@ -165,10 +165,10 @@ Namespace Boiler_Room.Boiler_System
                     Dim enuFlueGasTemperatureUnit As Temperature.Unit = ucCoolFlueGasTemperatureBeforeFeedwaterUnit.ComboBox1.SelectedItem
                     If Not objFeedwaterFuel Is Nothing Then
                         mobjProposedBoiler.Fuel = objFeedwaterFuel
-                        mobjProposedBoiler.Combustion.IsUsingFeedwaterPreheater = False
+                        mobjProposedBoiler.Combustion.IsUsingLoadPreheater = False
                         mobjProposedBoiler.Combustion.Fuel = objFeedwaterFuel
                         mobjProposedBoiler.Combustion.ExcessAir = 17.4D
-                        mobjProposedBoiler.Combustion.FlueGasTemperatureBeforeFeedwaterEconomizer = New Temperature(New Temperature(248, Temperature.Unit.Celsius).Value(enuFlueGasTemperatureUnit), enuFlueGasTemperatureUnit)
+                        mobjProposedBoiler.Combustion.FlueGasTemperatureBeforeLoadPreheater = New Temperature(New Temperature(248, Temperature.Unit.Celsius).Value(enuFlueGasTemperatureUnit), enuFlueGasTemperatureUnit)
                         RefreshProposedCombustionEfficiency()
                     End If
                 Else

@@ -403,8 +403,8 @@ Namespace Boiler_Room.Boilerroom_System
 
 
    For Each objFlashCondenser As FlashCondenser_System.IFlashCondenser In marrFlashCondensers
-    If Not GetHeatRecoveryStreamNames.Contains(objFlashCondenser.FlashStreamName) Then
-     GetHeatRecoveryStreamNames.Add(objFlashCondenser.FlashStreamName)
+    If Not GetHeatRecoveryStreamNames.Contains(objFlashCondenser.StreamName) Then
+     GetHeatRecoveryStreamNames.Add(objFlashCondenser.StreamName)
     End If
    Next
   End Function

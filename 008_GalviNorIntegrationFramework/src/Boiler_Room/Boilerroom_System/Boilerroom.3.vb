@@ -247,7 +247,7 @@ Namespace Boiler_Room.Boilerroom_System
                 End If
             Next
             For Each lFlashCondenser As IFlashCondenser In marrFlashCondensers
-                If IsNullOrEmptyString(lFlashCondenser.FlashStreamName) Then
+                If IsNullOrEmptyString(lFlashCondenser.StreamName) Then
                     larrRetVal.Add(lFlashCondenser.Name & ResourcesUtil.GetString(908, LanguageSelection.Default))
                 End If
             Next

@@ -75,7 +75,7 @@ Partial Public Class Boilerroom
             If Not FlashCondenser.IsValid Then Return New HeatLoad(Decimal.MaxValue)
             ' Undefined only when both the flash stream name and the deaerator name are empty.
             ' Either one alone is enough to continue.
-            If IsNullOrEmptyString(FlashCondenser.FlashStreamName) And IsNullOrEmptyString(FlashCondenser.DeaeratorName) Then Return New HeatLoad(Decimal.MaxValue)
+            If IsNullOrEmptyString(FlashCondenser.StreamName) And IsNullOrEmptyString(FlashCondenser.DeaeratorName) Then Return New HeatLoad(Decimal.MaxValue)
 
             If FlashCondenser.FlashUtilisation = enumFlashUtilisation.SentToDeaerator Then
                 objDeaerator = (marrDeaerators.Find(FlashCondenser.DeaeratorName))
@@ -89,7 +89,7 @@ Partial Public Class Boilerroom
 
                 Return FlashCondenserEnergy(FlashCondenser, Temp)
             Else
-                heatRecoveryStream = mobjController.GetHeatRecoveryStream(FlashCondenser.FlashStreamName, IsProposed)
+                heatRecoveryStream = mobjController.GetHeatRecoveryStream(FlashCondenser.StreamName, IsProposed)
                 If heatRecoveryStream Is Nothing Then Return New HeatLoad(Decimal.MaxValue)
 
 
@@ -155,7 +155,7 @@ Partial Public Class Boilerroom
         Try
             If FlashCondenser Is Nothing Then Return New HeatLoad(Decimal.MaxValue)
             If Not FlashCondenser.IsValid Then Return New HeatLoad(Decimal.MaxValue)
-            If IsNullOrEmptyString(FlashCondenser.FlashStreamName) And IsNullOrEmptyString(FlashCondenser.DeaeratorName) Then Return New HeatLoad(Decimal.MaxValue)
+            If IsNullOrEmptyString(FlashCondenser.StreamName) And IsNullOrEmptyString(FlashCondenser.DeaeratorName) Then Return New HeatLoad(Decimal.MaxValue)
 
             Dim HeatRecovery As New HeatLoad(Decimal.MaxValue)
             Dim RemainEnergy As New HeatLoad(Decimal.MaxValue)

@@ -27,6 +27,11 @@ Namespace Boiler_Room.Boilerroom_System
 
 #Region "Variable defintiion "
 
+        ''' <summary>
+        ''' Controller of the room, set by the controller that owns it; not saved with the room.
+        ''' </summary>
+        <NonSerialized()> Friend mobjController As BoilerRoomController
+
         Private marrBlowdowns As Blowdowns
         Private marrBoilers As Boilers
         Private marrWaterHeaters As WaterHeaters

@@ -177,7 +177,7 @@ Namespace Boiler_Room.Boilerroom_System
                         End If
 
 
-                        If BRBBoiler.HasWaterHeater Or BRBBoiler.Combustion.IsUsingSteamPreheating = True Then
+                        If BRBBoiler.HasWaterHeater Or BRBBoiler.Combustion.IsUsingSteamAirPreheating = True Then
                             ' Fuel flow is taken for a feed flow of 1 / (1 - blowdown/100) t/h.
                             ' Example: 5% blowdown gives about 1.0526 t/h.
                             Dim fBaseboilerFuelFlowrate As MassFlow = Me.BaseBoilerroom.BoilerFuelFlow(BRBBoiler, New MassFlow((1 / (1 - (BRBBoiler.BlowdownRate / 100))), MassFlow.Unit.MetricTonPerHour), False)
@@ -190,7 +190,7 @@ Namespace Boiler_Room.Boilerroom_System
                                 End If
                             End If
 
-                            If BRBBoiler.Combustion.IsUsingSteamPreheating = True Then
+                            If BRBBoiler.Combustion.IsUsingSteamAirPreheating = True Then
                                 dblSoothblowingSteamConsumption = BoilerRoomController.CalculateSteamFlowrateForAirPreheater(BRBBoiler.Combustion, fBaseboilerFuelFlowrate).Value(SteamProduction.Unit.MetricTonPerHour)
                                 If UtilModule.IsValidNumber(dblSoothblowingSteamConsumption) Then
                                     BRBTotalSoothblowingSteamUsed += dblSoothblowingSteamConsumption
@@ -237,7 +237,7 @@ Namespace Boiler_Room.Boilerroom_System
                         End If
 
 
-                        If PRBBoiler.HasWaterHeater Or PRBBoiler.Combustion.IsUsingSteamPreheating = True Then
+                        If PRBBoiler.HasWaterHeater Or PRBBoiler.Combustion.IsUsingSteamAirPreheating = True Then
                             Dim fProposedBoilerFuelFlowrate As MassFlow = Me.ProposedBoilerroom.BoilerFuelFlow(PRBBoiler, New MassFlow((1 / (1 - (PRBBoiler.BlowdownRate / 100))), MassFlow.Unit.MetricTonPerHour), True)
 
                             If PRBBoiler.HasWaterHeater Then
@@ -248,7 +248,7 @@ Namespace Boiler_Room.Boilerroom_System
                                 End If
                             End If
 
-                            If PRBBoiler.Combustion.IsUsingSteamPreheating = True Then
+                            If PRBBoiler.Combustion.IsUsingSteamAirPreheating = True Then
                                 dblSoothblowingSteamConsumption = BoilerRoomController.CalculateSteamFlowrateForAirPreheater(PRBBoiler.Combustion, fProposedBoilerFuelFlowrate).Value(SteamProduction.Unit.MetricTonPerHour)
                                 If UtilModule.IsValidNumber(dblSoothblowingSteamConsumption) Then
                                     dblProposedTotalSoothblowingFromBoilersToDeaerator += dblSoothblowingSteamConsumption

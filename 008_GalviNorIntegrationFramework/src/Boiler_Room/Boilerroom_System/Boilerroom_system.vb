@@ -300,7 +300,7 @@ Namespace Boiler_Room.Boilerroom_System
                     Return HeatExchangerCalculationResults
                 End If
 
-                If Boiler.Combustion.IsUsingFeedwaterPreheater = False Then
+                If Boiler.Combustion.IsUsingLoadPreheater = False Then
                     ' With no preheater, nothing is exchanged. The target temperatures stay at the
                     ' inlet values and LMTD is -1.
                     mdblEnergyExchangedInStdEcono = New HeatLoad(0, HeatLoad.Unit.KiloWatt)
@@ -322,8 +322,8 @@ Namespace Boiler_Room.Boilerroom_System
                         ' The exchanged heat is the flue gas enthalpy drop from before-economizer
                         ' to final temperature, times the dry gas flow. Example: a ratio of 18 kg
                         ' dry gas per kg fuel at 0.1 kg/s fuel gives 1.8 kg/s.
-                        StdEconEnergyExchanged = New HeatLoad(((AirProp.EnthalpyAbsoluteHumidity(Boiler.Combustion.FlueGasTemperatureBeforeFeedwaterEconomizer.Value(Temperature.Unit.Celsius), Boiler.Combustion.AbsoluteHumidityFluegas()) - AirProp.EnthalpyAbsoluteHumidity(Boiler.Combustion.FlueGasFinalTemperature.Value(Temperature.Unit.Celsius), Boiler.Combustion.AbsoluteHumidityFluegas())) * EquivDryFlow), HeatLoad.Unit.KiloWatt)
-                        HeatExchangerCalculationResults = CalculateAirHeater.CalculHeatExchanger(Boiler.Combustion.FlueGasTemperatureBeforeFeedwaterEconomizer, Boiler.Combustion.FlueGasFinalTemperature, StdEconEnergyExchanged, New DeltaTemperature(10, DeltaTemperature.Unit.Celsius), BFWTemp, Boiler.MaxBFWTemperature, selHeatLoad, New DeltaTemperature(5, DeltaTemperature.Unit.Celsius))
+                        StdEconEnergyExchanged = New HeatLoad(((AirProp.EnthalpyAbsoluteHumidity(Boiler.Combustion.FlueGasTemperatureBeforeLoadPreheater.Value(Temperature.Unit.Celsius), Boiler.Combustion.AbsoluteHumidityFluegas()) - AirProp.EnthalpyAbsoluteHumidity(Boiler.Combustion.FlueGasFinalTemperature.Value(Temperature.Unit.Celsius), Boiler.Combustion.AbsoluteHumidityFluegas())) * EquivDryFlow), HeatLoad.Unit.KiloWatt)
+                        HeatExchangerCalculationResults = CalculateAirHeater.CalculHeatExchanger(Boiler.Combustion.FlueGasTemperatureBeforeLoadPreheater, Boiler.Combustion.FlueGasFinalTemperature, StdEconEnergyExchanged, New DeltaTemperature(10, DeltaTemperature.Unit.Celsius), BFWTemp, Boiler.MaxBFWTemperature, selHeatLoad, New DeltaTemperature(5, DeltaTemperature.Unit.Celsius))
                         mdblEnergyExchangedInStdEcono = HeatExchangerCalculationResults.EnergyExchanged
                         mboolCalcul = True
                     Else

@@ -38,7 +38,7 @@ Namespace Boiler_Room.BoilerCombustion_System
     ''' The combustion of a boiler or water heater: it checks its data and its ashes.
     ''' </summary>
     Public Interface IBoilerCombustion
-        Inherits BaseFramework.IValidateEquipment, ICloneable
+        Inherits GalviNor.Combustion.ICombustion, BaseFramework.IValidateEquipment
         Function ValidateAshes(ByVal NameSuffix As String, Optional ByVal ErrorStack As Stack(Of BaseFramework.ValidationItem) = Nothing) As Stack(Of BaseFramework.ValidationItem)
     End Interface
 

@@ -46,11 +46,11 @@ Partial Public Class frmDiagramViewer
         ' base boiler.
         If showBase Then
             If mobjBaseBoiler IsNot Nothing Then
-                InitializePanel(mobjBaseBoiler IsNot Nothing And mobjBaseBoiler.Combustion.IsUsingFeedwaterPreheater)
+                InitializePanel(mobjBaseBoiler IsNot Nothing And mobjBaseBoiler.Combustion.IsUsingLoadPreheater)
             End If
         Else
             If mobjProposedBoiler IsNot Nothing Then
-                InitializePanel(mobjProposedBoiler IsNot Nothing And mobjProposedBoiler.Combustion.IsUsingFeedwaterPreheater)
+                InitializePanel(mobjProposedBoiler IsNot Nothing And mobjProposedBoiler.Combustion.IsUsingLoadPreheater)
             End If
         End If
 

@@ -283,14 +283,14 @@ Partial Public Class frmDiagramViewer
             If mobjBaseBoiler IsNot Nothing Then
                 ' InitializePanel receives True only when the shown boiler uses a feedwater
                 ' preheater.
-                InitializePanel(mobjBaseBoiler IsNot Nothing And mobjBaseBoiler.Combustion.IsUsingFeedwaterPreheater)
+                InitializePanel(mobjBaseBoiler IsNot Nothing And mobjBaseBoiler.Combustion.IsUsingLoadPreheater)
 
             End If
 
         Else
 
             If mobjProposedBoiler IsNot Nothing Then
-                InitializePanel(mobjProposedBoiler IsNot Nothing And mobjProposedBoiler.Combustion.IsUsingFeedwaterPreheater)
+                InitializePanel(mobjProposedBoiler IsNot Nothing And mobjProposedBoiler.Combustion.IsUsingLoadPreheater)
 
             End If
 

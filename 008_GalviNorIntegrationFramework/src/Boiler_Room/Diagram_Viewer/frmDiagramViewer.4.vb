@@ -23,9 +23,9 @@ Partial Public Class frmDiagramViewer
     ''' </summary>
     Private Sub InitializeCboExcessAir()
         Me.ucCoolExcessAirUnit.ComboBox1.Items.Clear()
-        Me.ucCoolExcessAirUnit.ComboBox1.Items.Add(CombustionUtil.ExcessAirCalculationToShortString(ExcessAirCalculation.O2))
-        Me.ucCoolExcessAirUnit.ComboBox1.Items.Add(CombustionUtil.ExcessAirCalculationToShortString(ExcessAirCalculation.CO2))
-        Me.ucCoolExcessAirUnit.ComboBox1.Items.Add(CombustionUtil.ExcessAirCalculationToShortString(ExcessAirCalculation.Lambda))
+        Me.ucCoolExcessAirUnit.ComboBox1.Items.Add(CombustionUtil.ExcessAirCalculationToShortString(ExcessAirCalculation.ExcessAir))
+        Me.ucCoolExcessAirUnit.ComboBox1.Items.Add(CombustionUtil.ExcessAirCalculationToShortString(ExcessAirCalculation.O2InFlueGasDry))
+        Me.ucCoolExcessAirUnit.ComboBox1.Items.Add(CombustionUtil.ExcessAirCalculationToShortString(ExcessAirCalculation.O2InFlueGasWet))
         ' The width is adjusted after the items are added so that it fits the longest entry.
         UtilModule.AdjustDropDownWidth(Me.ucCoolExcessAirUnit.ComboBox1)
     End Sub

@@ -159,7 +159,7 @@ Namespace Boiler_Room.Diagram_Viewer
                     ' show O2 percent with two decimals. Any other mode leaves the text unchanged.
                     Case Combustion.ExcessAirCalculation.ExcessAir
                         txtBaseExcessAir.Text = UtilModule.FormatNumber(mobjBaseBoiler.Combustion.ExcessAir, 1)
-                    Case Combustion.ExcessAirCalculation.FlueGasO2, Combustion.ExcessAirCalculation.OptimumExcessAir
+                    Case Combustion.ExcessAirCalculation.O2InFlueGasDry, Combustion.ExcessAirCalculation.O2InFlueGasWet
                         txtBaseExcessAir.Text = UtilModule.FormatNumber(mobjBaseBoiler.Combustion.FlueGasO2Percentage, 2)
                 End Select
                 txtBaseFlueGasFinalTemperature.Text = UtilModule.FormatNumber(mobjBaseBoiler.Combustion.FlueGasFinalTemperature.Value(oFinalTemperatureUnit), 1)
@@ -168,8 +168,8 @@ Namespace Boiler_Room.Diagram_Viewer
                 ' so a bonus of 0 shows whole numbers.
                 txtBaseCombustionAirHumidity.Text = UtilModule.FormatNumber(mobjBaseBoiler.Combustion.Humidity.Value(oHumidityUnit), oHumidityUnit.DecimalPrecisionBonus)
                 txtBaseFlueGasTemperatureBeforeAirHeater.Text = UtilModule.FormatNumber(mobjBaseBoiler.Combustion.FlueGasTemperatureBeforeAirHeater.Value(oAirHeaterTemperatureUnit), 1)
-                Me.chkBaseEconomizerInstalled.Checked = mobjBaseBoiler.Combustion.IsUsingFeedwaterPreheater
-                txtBaseFlueGasTemperatureBeforeFeedwater.Text = UnitUtil.FormatNumber(mobjBaseBoiler.Combustion.FlueGasTemperatureBeforeFeedwaterEconomizer.Value(oPreheaterTemperatureUnit), 1)
+                Me.chkBaseEconomizerInstalled.Checked = mobjBaseBoiler.Combustion.IsUsingLoadPreheater
+                txtBaseFlueGasTemperatureBeforeFeedwater.Text = UnitUtil.FormatNumber(mobjBaseBoiler.Combustion.FlueGasTemperatureBeforeLoadPreheater.Value(oPreheaterTemperatureUnit), 1)
                 cboCOType.ComboBox1.SelectedItem = Combustion.CombustionUtil.CombustionairCOToShortString(mobjBaseBoiler.Combustion.COLevelType)
                 txtBaseCO.Text = UtilModule.FormatNumber(mobjBaseBoiler.Combustion.COLevel, 1)
             End If
@@ -226,7 +226,7 @@ Namespace Boiler_Room.Diagram_Viewer
                 Select Case mobjProposedBoiler.Combustion.ExcessAirCalculation
                     Case Combustion.ExcessAirCalculation.ExcessAir
                         txtBaseExcessAir.Text = UtilModule.FormatNumber(mobjProposedBoiler.Combustion.ExcessAir, 1)
-                    Case Combustion.ExcessAirCalculation.FlueGasO2, Combustion.ExcessAirCalculation.OptimumExcessAir
+                    Case Combustion.ExcessAirCalculation.O2InFlueGasDry, Combustion.ExcessAirCalculation.O2InFlueGasWet
                         txtBaseExcessAir.Text = UtilModule.FormatNumber(mobjProposedBoiler.Combustion.FlueGasO2Percentage, 2)
                 End Select
                 txtBaseFlueGasFinalTemperature.Text = UtilModule.FormatNumber(mobjProposedBoiler.Combustion.FlueGasFinalTemperature.Value(oFinalTemperatureUnit), 1)
@@ -235,8 +235,8 @@ Namespace Boiler_Room.Diagram_Viewer
                 cboCOType.ComboBox1.SelectedItem = Combustion.CombustionUtil.CombustionairCOToShortString(mobjProposedBoiler.Combustion.COLevelType)
                 txtBaseCO.Text = UtilModule.FormatNumber(mobjProposedBoiler.Combustion.COLevel, 1)
                 txtBaseFlueGasTemperatureBeforeAirHeater.Text = UtilModule.FormatNumber(mobjProposedBoiler.Combustion.FlueGasTemperatureBeforeAirHeater.Value(oAirHeaterTemperatureUnit), 1)
-                Me.chkBaseEconomizerInstalled.Checked = mobjProposedBoiler.Combustion.IsUsingFeedwaterPreheater
-                txtBaseFlueGasTemperatureBeforeFeedwater.Text = UnitUtil.FormatNumber(mobjProposedBoiler.Combustion.FlueGasTemperatureBeforeFeedwaterEconomizer.Value(oEconomizerTemperatureUnit), 1)
+                Me.chkBaseEconomizerInstalled.Checked = mobjProposedBoiler.Combustion.IsUsingLoadPreheater
+                txtBaseFlueGasTemperatureBeforeFeedwater.Text = UnitUtil.FormatNumber(mobjProposedBoiler.Combustion.FlueGasTemperatureBeforeLoadPreheater.Value(oEconomizerTemperatureUnit), 1)
             End If
         End Sub
 

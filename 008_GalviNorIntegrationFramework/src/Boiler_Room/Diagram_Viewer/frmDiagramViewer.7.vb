@@ -182,7 +182,7 @@ Partial Public Class frmDiagramViewer
 
                 ' The checkbox is written to the model first, because the
                 ' IsUsingFeedwaterPreheater test below reads the new value.
-                mobjBaseBoiler.Combustion.IsUsingFeedwaterPreheater = chkBaseEconomizerInstalled.Checked
+                mobjBaseBoiler.Combustion.IsUsingLoadPreheater = chkBaseEconomizerInstalled.Checked
                 Dim objUnit = DirectCast(ucCoolFlueGasFinalTemperatureUnit.ComboBox1.SelectedItem, Temperature.Unit)
                 ' An empty unit selection falls back to the temperature base unit.
                 If objUnit Is Nothing Then objUnit = Temperature.Unit.BaseUnit
@@ -196,7 +196,7 @@ Partial Public Class frmDiagramViewer
                     End If
 
                 Else
-                    If mobjBaseBoiler.Combustion.IsUsingFeedwaterPreheater Then
+                    If mobjBaseBoiler.Combustion.IsUsingLoadPreheater Then
                         If UnitUtil.IsValidNumber(mobjBaseBoiler.BoilerFeedWaterFinalTemperature) Then
                             txtBaseFlueGasFinalTemperature.Text = UtilModule.FormatNumber(mobjBaseBoiler.BoilerFeedWaterFinalTemperature.Value(objUnit), 1, Nothing)
                             boolSet = True
@@ -222,7 +222,7 @@ Partial Public Class frmDiagramViewer
                 mboolIsLoading = True
                 Dim boolSet As Boolean = False
 
-                mobjProposedBoiler.Combustion.IsUsingFeedwaterPreheater = chkBaseEconomizerInstalled.Checked
+                mobjProposedBoiler.Combustion.IsUsingLoadPreheater = chkBaseEconomizerInstalled.Checked
                 Dim objUnit = DirectCast(ucCoolFlueGasFinalTemperatureUnit.ComboBox1.SelectedItem, Temperature.Unit)
                 If objUnit Is Nothing Then objUnit = Temperature.Unit.BaseUnit
 
@@ -233,7 +233,7 @@ Partial Public Class frmDiagramViewer
                     End If
 
                 Else
-                    If mobjProposedBoiler.Combustion.IsUsingFeedwaterPreheater Then
+                    If mobjProposedBoiler.Combustion.IsUsingLoadPreheater Then
                         If UnitUtil.IsValidNumber(mobjProposedBoiler.BoilerFeedWaterFinalTemperature) Then
                             txtBaseFlueGasFinalTemperature.Text = UtilModule.FormatNumber(mobjProposedBoiler.BoilerFeedWaterFinalTemperature.Value(objUnit), 1, Nothing)
                             boolSet = True

@@ -70,12 +70,12 @@ Partial Public Class frmDiagramViewer
                 If mobjFuel IsNot Nothing Then
                     Me.mobjBaseBoiler.Fuel = mobjFuel
                     Me.mobjBaseBoiler.Combustion.Fuel = mobjFuel
-                    Me.mobjBaseBoiler.Combustion.IsUsingFeedwaterPreheater = False
+                    Me.mobjBaseBoiler.Combustion.IsUsingLoadPreheater = False
                     Me.mobjBaseBoiler.Combustion.ExcessAir = 17.4D
                     ' The 248 °C default is converted to the unit chosen in the combo and stored
                     ' in that unit, so it shows in the user's unit. In Fahrenheit this stores
                     ' 478.4 °F.
-                    Me.mobjBaseBoiler.Combustion.FlueGasTemperatureBeforeFeedwaterEconomizer = New Units.Temperature(New Units.Temperature(248, Units.Temperature.Unit.Celsius).Value(mobjECTUnit), mobjECTUnit)
+                    Me.mobjBaseBoiler.Combustion.FlueGasTemperatureBeforeLoadPreheater = New Units.Temperature(New Units.Temperature(248, Units.Temperature.Unit.Celsius).Value(mobjECTUnit), mobjECTUnit)
                     RefreshBaseCombustionEfficiency()
                 End If
             Else
@@ -161,10 +161,10 @@ Partial Public Class frmDiagramViewer
                 Dim mobjECTUnit As Units.Temperature.Unit = ucCoolFlueGasTemperatureBeforeFeedwaterUnit.ComboBox1.SelectedItem
                 If mobjFuel IsNot Nothing Then
                     Me.mobjProposedBoiler.Fuel = mobjFuel
-                    Me.mobjProposedBoiler.Combustion.IsUsingFeedwaterPreheater = False
+                    Me.mobjProposedBoiler.Combustion.IsUsingLoadPreheater = False
                     Me.mobjProposedBoiler.Combustion.Fuel = mobjFuel
                     Me.mobjProposedBoiler.Combustion.ExcessAir = 17.4D
-                    Me.mobjProposedBoiler.Combustion.FlueGasTemperatureBeforeFeedwaterEconomizer = New Units.Temperature(New Units.Temperature(248, Units.Temperature.Unit.Celsius).Value(mobjECTUnit), mobjECTUnit)
+                    Me.mobjProposedBoiler.Combustion.FlueGasTemperatureBeforeLoadPreheater = New Units.Temperature(New Units.Temperature(248, Units.Temperature.Unit.Celsius).Value(mobjECTUnit), mobjECTUnit)
                     RefreshProposedCombustionEfficiency()
                 End If
             Else

@@ -323,9 +323,9 @@ Partial Public Class frmDiagramViewer
                 End If
 
                 If Decimal.TryParse(txtBaseFlueGasTemperatureBeforeFeedwater.Text, number) = False Then
-                    mobjBaseBoiler.Combustion.FlueGasTemperatureBeforeFeedwaterEconomizer = New Temperature(Decimal.MaxValue, btfbfwUnit)
+                    mobjBaseBoiler.Combustion.FlueGasTemperatureBeforeLoadPreheater = New Temperature(Decimal.MaxValue, btfbfwUnit)
                 Else
-                    mobjBaseBoiler.Combustion.FlueGasTemperatureBeforeFeedwaterEconomizer = New Temperature(number, btfbfwUnit)
+                    mobjBaseBoiler.Combustion.FlueGasTemperatureBeforeLoadPreheater = New Temperature(number, btfbfwUnit)
                 End If
 
                 If Decimal.TryParse(txtBaseFlueGasTemperatureBeforeAirHeater.Text, number) = False Then
@@ -362,7 +362,7 @@ Partial Public Class frmDiagramViewer
                 ' The same text box feeds two properties. With the RICHARDS method selected, it is
                 ' stored as excess air; with any other method, it is stored as the flue gas O2
                 ' percentage.
-                If ucCoolExcessAirUnit.ComboBox1.SelectedItem = CombustionUtil.ExcessAirCalculationToShortString(ExcessAirCalculation.RICHARDS) Then
+                If ucCoolExcessAirUnit.ComboBox1.SelectedItem = CombustionUtil.ExcessAirCalculationToShortString(ExcessAirCalculation.ExcessAir) Then
                     If Decimal.TryParse(txtBaseExcessAir.Text, number) = False Then
                         mobjBaseBoiler.Combustion.ExcessAir = Decimal.MaxValue
                     Else
@@ -397,9 +397,9 @@ Partial Public Class frmDiagramViewer
                 End If
 
                 If Decimal.TryParse(txtBaseFlueGasTemperatureBeforeFeedwater.Text, number) = False Then
-                    mobjProposedBoiler.Combustion.FlueGasTemperatureBeforeFeedwaterEconomizer = New Temperature(Decimal.MaxValue, btfbfwUnit)
+                    mobjProposedBoiler.Combustion.FlueGasTemperatureBeforeLoadPreheater = New Temperature(Decimal.MaxValue, btfbfwUnit)
                 Else
-                    mobjProposedBoiler.Combustion.FlueGasTemperatureBeforeFeedwaterEconomizer = New Temperature(number, btfbfwUnit)
+                    mobjProposedBoiler.Combustion.FlueGasTemperatureBeforeLoadPreheater = New Temperature(number, btfbfwUnit)
                 End If
 
                 If Decimal.TryParse(txtBaseFlueGasTemperatureBeforeAirHeater.Text, number) = False Then
@@ -431,7 +431,7 @@ Partial Public Class frmDiagramViewer
                     End If
                 End If
 
-                If ucCoolExcessAirUnit.ComboBox1.SelectedItem = CombustionUtil.ExcessAirCalculationToShortString(ExcessAirCalculation.RICHARDS) Then
+                If ucCoolExcessAirUnit.ComboBox1.SelectedItem = CombustionUtil.ExcessAirCalculationToShortString(ExcessAirCalculation.ExcessAir) Then
                     If Decimal.TryParse(txtBaseExcessAir.Text, number) = False Then
                         mobjProposedBoiler.Combustion.ExcessAir = Decimal.MaxValue
                     Else
@@ -508,7 +508,7 @@ Partial Public Class frmDiagramViewer
                 If mobjBaseBoiler.Combustion.IsFluegasFinalTemperatureReadOnly Then
                     txtBaseFlueGasFinalTemperature.Enabled = False
                     txtBaseFlueGasTemperatureBeforeFeedwater.Enabled = True
-                    txtBaseFlueGasTemperatureBeforeAirHeater.Enabled = mobjBaseBoiler.Combustion.IsUsingFeedwaterPreheater
+                    txtBaseFlueGasTemperatureBeforeAirHeater.Enabled = mobjBaseBoiler.Combustion.IsUsingLoadPreheater
                 Else
                     txtBaseFlueGasFinalTemperature.Enabled = True
                     txtBaseFlueGasTemperatureBeforeFeedwater.Enabled = False
@@ -558,7 +558,7 @@ Partial Public Class frmDiagramViewer
                 If mobjProposedBoiler.Combustion.IsFluegasFinalTemperatureReadOnly Then
                     txtBaseFlueGasFinalTemperature.Enabled = False
                     txtBaseFlueGasTemperatureBeforeFeedwater.Enabled = True
-                    txtBaseFlueGasTemperatureBeforeAirHeater.Enabled = mobjProposedBoiler.Combustion.IsUsingFeedwaterPreheater
+                    txtBaseFlueGasTemperatureBeforeAirHeater.Enabled = mobjProposedBoiler.Combustion.IsUsingLoadPreheater
                 Else
                     txtBaseFlueGasFinalTemperature.Enabled = True
                     txtBaseFlueGasTemperatureBeforeFeedwater.Enabled = False

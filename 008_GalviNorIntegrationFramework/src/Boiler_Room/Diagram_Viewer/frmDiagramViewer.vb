@@ -185,6 +185,7 @@ Partial Public Class frmDiagramViewer
 
 #Region "Attributes"
 
+    Private mobjController As BoilerRoomController 'Controller of the boiler room
     Private BoilerForm As frmBoiler 'Boiler diagram form with old drawing engine
 
     Private mobjBaseBoiler As IBoiler 'Boiler for base case

@@ -6,7 +6,7 @@ Namespace Boiler_Room.Economizer_System
 ''' </summary>
 <CLSCompliant(True)>
 Public Interface IEconomizer
-    Inherits IBoilerHeatRecoveryEquipment, BaseFramework.IValidateEquipment, HeatExchange.HeatExchanger.NTU.INTUEquipment, Boilerroom_System.IEconomizerConnector
+    Inherits BaseFramework.IEquipment, IBoilerHeatRecoveryEquipment, BaseFramework.IValidateEquipment, HeatExchange.HeatExchanger.NTU.INTUEquipment, Boilerroom_System.IEconomizerConnector
 
     ReadOnly Property EconomizerType() As enumEconomizerType
     ''' <summary>

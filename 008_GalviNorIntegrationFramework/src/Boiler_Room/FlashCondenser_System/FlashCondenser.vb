@@ -246,7 +246,7 @@ Public Class FlashCondenser
         ' Without references, the copy is left linked to no deaerator and no flash stream.
         If CopyReferences Then
             mstrDeaeratorName = FlashCondenser.DeaeratorName
-            mstrFlashStreamName = FlashCondenser.FlashStreamName
+            mstrFlashStreamName = FlashCondenser.StreamName
         Else
             mstrDeaeratorName = ""
             mstrFlashStreamName = ""

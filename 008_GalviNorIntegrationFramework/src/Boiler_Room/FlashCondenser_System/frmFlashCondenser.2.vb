@@ -565,14 +565,14 @@ Partial Public Class frmFlashCondenser
             If mobjBaseFlashCondenser Is Nothing Then Exit Sub
 
             UcBaseStreamLink.StreamsList = mobjController.GenerateHeatRecoveryStreamsNames(False)
-            UcBaseStreamLink.StreamName = mobjBaseFlashCondenser.FlashStreamName
+            UcBaseStreamLink.StreamName = mobjBaseFlashCondenser.StreamName
 
         Else
 
             If mobjProposedFlashCondenser Is Nothing Then Exit Sub
 
             UcProposedStreamLink.StreamsList = mobjController.GenerateHeatRecoveryStreamsNames(True)
-            UcProposedStreamLink.StreamName = mobjProposedFlashCondenser.FlashStreamName
+            UcProposedStreamLink.StreamName = mobjProposedFlashCondenser.StreamName
 
         End If
 

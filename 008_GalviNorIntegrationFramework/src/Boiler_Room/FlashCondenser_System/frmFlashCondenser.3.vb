@@ -291,7 +291,7 @@ Partial Public Class frmFlashCondenser
 
                 ' This check runs after the one above and can disable the button again. Reuse
                 ' needs flash stream names on both the base and proposed condensers.
-                If (mobjBaseFlashCondenser Is Nothing OrElse IsNullOrEmptyString(mobjBaseFlashCondenser.FlashStreamName)) Or IsNullOrEmptyString(mobjProposedFlashCondenser.FlashStreamName) Then
+                If (mobjBaseFlashCondenser Is Nothing OrElse IsNullOrEmptyString(mobjBaseFlashCondenser.StreamName)) Or IsNullOrEmptyString(mobjProposedFlashCondenser.StreamName) Then
                     cbDefineHxToBeReuse.Enabled = False
                     cmdHxDefinition.Enabled = False
                 Else
@@ -435,7 +435,7 @@ Partial Public Class frmFlashCondenser
         For Each streamName As String In marrBaseStreamNames
             cboBaseDestination.Items.Add(streamName)
         Next
-        cboBaseDestination.SelectedItem = mobjBaseFlashCondenser.FlashStreamName
+        cboBaseDestination.SelectedItem = mobjBaseFlashCondenser.StreamName
     End Sub
 
     Private Sub InitializeComboProposedStreams()
@@ -443,7 +443,7 @@ Partial Public Class frmFlashCondenser
         For Each streamName As String In marrProposedStreamNames
             cboProposedDestination.Items.Add(streamName)
         Next
-        cboProposedDestination.SelectedItem = mobjProposedFlashCondenser.FlashStreamName
+        cboProposedDestination.SelectedItem = mobjProposedFlashCondenser.StreamName
     End Sub
 
 #End Region

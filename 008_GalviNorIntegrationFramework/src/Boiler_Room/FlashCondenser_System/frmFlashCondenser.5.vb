@@ -73,7 +73,7 @@ Namespace Boiler_Room.FlashCondenser_System
                             Case ResourcesUtil.GetString(902)  'New Heat Recovery
                                 mobjController.AddNewHeatRecoveryStream()
                             Case Else
-                                mobjBaseFlashCondenser.FlashStreamName = Name
+                                mobjBaseFlashCondenser.StreamName = Name
                                 ' A flash condenser sends its flash to one destination, so the
                                 ' deaerator link is cleared when a heat recovery stream is chosen.
                                 mobjBaseFlashCondenser.DeaeratorName = ""
@@ -98,7 +98,7 @@ Namespace Boiler_Room.FlashCondenser_System
                             Case ResourcesUtil.GetString(902)  'New Heat Recovery
                                 mobjController.AddNewHeatRecoveryStream()
                             Case Else
-                                mobjProposedFlashCondenser.FlashStreamName = Name
+                                mobjProposedFlashCondenser.StreamName = Name
                                 mobjProposedFlashCondenser.DeaeratorName = ""
                                 RaiseEvent ObjectUpdated(Me, New UpdateEquipmentArg(Of FlashCondenser)(mintBaseBoilerRoomIndex, DirectCast(mobjProposedFlashCondenser, FlashCondenser), True))
                                 mobjController.ShowHeatRecovery(Name, False)
@@ -125,7 +125,7 @@ Namespace Boiler_Room.FlashCondenser_System
                             Return
                         End If
                     Case enumFlashUtilisation.OtherHeatRecovery
-                        If mobjBaseFlashCondenser.FlashStreamName = Name Then
+                        If mobjBaseFlashCondenser.StreamName = Name Then
                             mobjController.ShowHeatRecovery(Name, False)
                             Return
                         End If
@@ -138,7 +138,7 @@ Namespace Boiler_Room.FlashCondenser_System
                             mobjController.ShowEquipment(Name)
                         End If
                     Case enumFlashUtilisation.OtherHeatRecovery
-                        If mobjProposedFlashCondenser.FlashStreamName = Name Then
+                        If mobjProposedFlashCondenser.StreamName = Name Then
                             mobjController.ShowHeatRecovery(Name, False)
                         End If
                 End Select

@@ -387,14 +387,14 @@ Namespace Boiler_Room.WaterHeater_System
 
         Private Sub InitializeCboExcessAir()
             Me.ucCoolExcessAirUnit.ComboBox1.Items.Clear()
-            Me.ucCoolExcessAirUnit.ComboBox1.Items.Add(CombustionUtil.ExcessAirCalculationToShortString(ExcessAirCalculation.CO))
-            Me.ucCoolExcessAirUnit.ComboBox1.Items.Add(CombustionUtil.ExcessAirCalculationToShortString(ExcessAirCalculation.O2))
-            Me.ucCoolExcessAirUnit.ComboBox1.Items.Add(CombustionUtil.ExcessAirCalculationToShortString(ExcessAirCalculation.LAMBDA))
+            Me.ucCoolExcessAirUnit.ComboBox1.Items.Add(CombustionUtil.ExcessAirCalculationToShortString(ExcessAirCalculation.ExcessAir))
+            Me.ucCoolExcessAirUnit.ComboBox1.Items.Add(CombustionUtil.ExcessAirCalculationToShortString(ExcessAirCalculation.O2InFlueGasDry))
+            Me.ucCoolExcessAirUnit.ComboBox1.Items.Add(CombustionUtil.ExcessAirCalculationToShortString(ExcessAirCalculation.O2InFlueGasWet))
 
             ' With no heaters CO is preselected. Otherwise the base heater's method wins, and the
             ' proposed one is used only when there is no base.
             If mobjBaseWaterHeater Is Nothing And mobjProposedWaterHeater Is Nothing Then
-                Me.ucCoolExcessAirUnit.ComboBox1.SelectedItem = CombustionUtil.ExcessAirCalculationToShortString(ExcessAirCalculation.CO)
+                Me.ucCoolExcessAirUnit.ComboBox1.SelectedItem = CombustionUtil.ExcessAirCalculationToShortString(ExcessAirCalculation.ExcessAir)
             Else
                 If Not mobjBaseWaterHeater Is Nothing Then
                     Me.ucCoolExcessAirUnit.ComboBox1.SelectedItem = CombustionUtil.ExcessAirCalculationToShortString(mobjBaseWaterHeater.Combustion.ExcessAirCalculation)

@@ -283,7 +283,7 @@ Namespace Boiler_Room.WaterHeater_System
 
             ' The excess-air unit combo, shared by both cases, decides which of ExcessAir or
             ' FlueGasO2Percentage receives the typed number. The other property is not touched.
-            If ucCoolExcessAirUnit.ComboBox1.SelectedItem = CombustionUtil.ExcessAirCalculationToShortString(ExcessAirCalculation.PercentageO2) Then
+            If ucCoolExcessAirUnit.ComboBox1.SelectedItem = CombustionUtil.ExcessAirCalculationToShortString(ExcessAirCalculation.ExcessAir) Then
                 If Decimal.TryParse(txtBaseExcessAir.Text, dblValue) Then
                     mobjBaseWaterHeater.Combustion.ExcessAir = dblValue
                 Else
@@ -502,7 +502,7 @@ Namespace Boiler_Room.WaterHeater_System
 
             ' The shared excess-air unit decides whether the typed value goes to ExcessAir or
             ' FlueGasO2Percentage. The other property is left as it was.
-            If ucCoolExcessAirUnit.ComboBox1.SelectedItem = CombustionUtil.ExcessAirCalculationToShortString(ExcessAirCalculation.PercentageO2) Then
+            If ucCoolExcessAirUnit.ComboBox1.SelectedItem = CombustionUtil.ExcessAirCalculationToShortString(ExcessAirCalculation.ExcessAir) Then
                 If Decimal.TryParse(txtProposedExcessAir.Text, dblValue) Then
                     mobjProposedWaterHeater.Combustion.ExcessAir = dblValue
                 Else
