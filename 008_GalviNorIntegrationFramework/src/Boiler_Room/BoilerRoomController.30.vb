@@ -41,10 +41,10 @@ Namespace Boiler_Room
 			rootNode = New MeasureLineNode("Steam production")
 
 			rootNode.Topic = ResourcesUtil.GetString(STR_STEAM_USERS_SOOTHBLOWING)
-			rootNode.Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.BOILERROOMRESULTS, BoilerRoomResults.STEAM_USERS_SOOTHBLOWING_CONSUMPTION)
+			rootNode.Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.BOILERROOMRESULTS, Boilerroom_System.enumBoilerResults.SteamUsersSoothBlowing)
 			rootNode.DecimalPrecision = i
 			rootNode.UnitsList = GalviNor.Units.SteamProduction.Unit.BaseUnit.Grouping(1)
-			rootNode.Tag = BoilerRoomResults.STEAM_USERS_SOOTHBLOWING_CONSUMPTION
+			rootNode.Tag = Boilerroom_System.enumBoilerResults.SteamUsersSoothBlowing
 			' The root totals come from the boilerroom itself rather than from summing the child
 			' rows, so -1 markers never enter the total.
 			rootNode.Base = mobjBoilerRoomProject.BaseBoilerroom.SteamUsersSoothblowingConsumption()
@@ -61,7 +61,7 @@ Namespace Boiler_Room
 				lineNode.TopicLinked = True
 				lineNode.DecimalPrecision = i
 				lineNode.UnitsList = GalviNor.Units.SteamProduction.Unit.BaseUnit.Grouping(1)
-				lineNode.Tag = BoilerRoomResults.STEAM_USERS_SOOTHBLOWING_CONSUMPTION
+				lineNode.Tag = Boilerroom_System.enumBoilerResults.SteamUsersSoothBlowing
 				lineNode.Base = Me.mobjBoilerRoomProject.BaseBoilerroom.BoilerSoothBlowingConsumption(boiler)
 				'Search for a proposed boiler with a name similar to base:
 				boiler = Me.mobjBoilerRoomProject.ProposedBoilerroom.Boilers.Find(boiler.Name)
@@ -90,7 +90,7 @@ Namespace Boiler_Room
 					lineNode.TopicLinked = True
 					lineNode.DecimalPrecision = i
 					lineNode.UnitsList = GalviNor.Units.SteamProduction.Unit.BaseUnit.Grouping(1)
-					lineNode.Tag = BoilerRoomResults.STEAM_USERS_SOOTHBLOWING_CONSUMPTION
+					lineNode.Tag = Boilerroom_System.enumBoilerResults.SteamUsersSoothBlowing
 					' A proposed-only boiler has no base counterpart, so its base side gets the -1
 					' not-applicable marker.
 					lineNode.Base = New GalviNor.Units.SteamProduction(-1)
@@ -114,10 +114,10 @@ Namespace Boiler_Room
 			rootNode = New MeasureLineNode("Steam production")
 
 			rootNode.Topic = ResourcesUtil.GetString(STR_STEAM_USERS_ATOMIZATION)
-			rootNode.Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.BOILERROOMRESULTS, BoilerRoomResults.STEAM_USERS_ATOMIZATION_CONSUMPTION)
+			rootNode.Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.BOILERROOMRESULTS, Boilerroom_System.enumBoilerResults.SteamUsersAtomization)
 			rootNode.DecimalPrecision = i
 			rootNode.UnitsList = GalviNor.Units.SteamProduction.Unit.BaseUnit.Grouping(1)
-			rootNode.Tag = BoilerRoomResults.STEAM_USERS_ATOMIZATION_CONSUMPTION
+			rootNode.Tag = Boilerroom_System.enumBoilerResults.SteamUsersAtomization
 			' Every call on the base boilerroom passes False and every call on the proposed one
 			' passes True. Keep that pairing when adding calls, or a design will be evaluated with
 			' the other side's flag.
@@ -133,7 +133,7 @@ Namespace Boiler_Room
 				lineNode.TopicLinked = True
 				lineNode.DecimalPrecision = i
 				lineNode.UnitsList = GalviNor.Units.SteamProduction.Unit.BaseUnit.Grouping(1)
-				lineNode.Tag = BoilerRoomResults.STEAM_USERS_ATOMIZATION_CONSUMPTION
+				lineNode.Tag = Boilerroom_System.enumBoilerResults.SteamUsersAtomization
 				' Atomization steam is computed from this boiler's fuel flow, so the flow is taken
 				' from the same boilerroom and with the same flag as the consumption call that
 				' follows.
@@ -161,7 +161,7 @@ Namespace Boiler_Room
 					lineNode.TopicLinked = True
 					lineNode.DecimalPrecision = i
 					lineNode.UnitsList = GalviNor.Units.SteamProduction.Unit.BaseUnit.Grouping(1)
-					lineNode.Tag = BoilerRoomResults.STEAM_USERS_ATOMIZATION_CONSUMPTION
+					lineNode.Tag = Boilerroom_System.enumBoilerResults.SteamUsersAtomization
 					lineNode.Base = New GalviNor.Units.SteamProduction(-1)
 					fuelFlow = Me.mobjBoilerRoomProject.ProposedBoilerroom.BoilerFuelFlow(boiler, True)
 					lineNode.Proposed = Me.mobjBoilerRoomProject.ProposedBoilerroom.BoilerAtomizationConsumption(boiler, fuelFlow)
@@ -182,10 +182,10 @@ Namespace Boiler_Room
 			rootNode = New MeasureLineNode("Steam production")
 
 			rootNode.Topic = ResourcesUtil.GetString(STR_STEAM_USERS_OTHER_USERS)
-			rootNode.Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.BOILERROOMRESULTS, BoilerRoomResults.STEAM_USERS_OTHER_STEAM_USERS_CONSUMPTION)
+			rootNode.Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.BOILERROOMRESULTS, Boilerroom_System.enumBoilerResults.SteamUsersOtherSteamUsers)
 			rootNode.DecimalPrecision = i
 			rootNode.UnitsList = GalviNor.Units.SteamProduction.Unit.BaseUnit.Grouping(1)
-			rootNode.Tag = BoilerRoomResults.STEAM_USERS_OTHER_STEAM_USERS_CONSUMPTION
+			rootNode.Tag = Boilerroom_System.enumBoilerResults.SteamUsersOtherSteamUsers
 			rootNode.Base = mobjBoilerRoomProject.BaseBoilerroom.SteamUsersOtherSteamUsersConsumption()
 			rootNode.Proposed = mobjBoilerRoomProject.ProposedBoilerroom.SteamUsersOtherSteamUsersConsumption()
 			'------------------------------------------------------------------
@@ -198,7 +198,7 @@ Namespace Boiler_Room
 				lineNode.TopicLinked = True
 				lineNode.DecimalPrecision = i
 				lineNode.UnitsList = GalviNor.Units.SteamProduction.Unit.BaseUnit.Grouping(1)
-				lineNode.Tag = BoilerRoomResults.STEAM_USERS_OTHER_STEAM_USERS_CONSUMPTION
+				lineNode.Tag = Boilerroom_System.enumBoilerResults.SteamUsersOtherSteamUsers
 				lineNode.Base = Me.mobjBoilerRoomProject.BaseBoilerroom.BoilerOtherSteamUsersConsumption(boiler)
 				'Search for a proposed boiler with a name similar to base:
 				boiler = Me.mobjBoilerRoomProject.ProposedBoilerroom.Boilers.Find(boiler.Name)
@@ -221,7 +221,7 @@ Namespace Boiler_Room
 					lineNode.DecimalPrecision = i
 					lineNode.TopicLinked = True
 					lineNode.UnitsList = GalviNor.Units.SteamProduction.Unit.BaseUnit.Grouping(1)
-					lineNode.Tag = BoilerRoomResults.STEAM_USERS_OTHER_STEAM_USERS_CONSUMPTION
+					lineNode.Tag = Boilerroom_System.enumBoilerResults.SteamUsersOtherSteamUsers
 					lineNode.Base = New GalviNor.Units.SteamProduction(-1)
 					lineNode.Proposed = Me.mobjBoilerRoomProject.ProposedBoilerroom.BoilerOtherSteamUsersConsumption(boiler)
 					rootNode.Nodes.Add(lineNode)
@@ -246,7 +246,7 @@ Namespace Boiler_Room
 			rootNode.Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.BOILERROOMRESULTS, 27)
 			rootNode.DecimalPrecision = i
 			rootNode.UnitsList = GalviNor.Units.HeatLoad.Unit.BaseUnit.Grouping(2)
-			rootNode.Tag = BoilerRoomResults.REMAINING_ENERGY
+			rootNode.Tag = Boilerroom_System.enumBoilerResults.RemainingEnergyAvailable
 			rootNode.Base = mobjBoilerRoomProject.BaseBoilerroom.RemainingEnergyAvailable(False)
 			rootNode.Proposed = mobjBoilerRoomProject.ProposedBoilerroom.RemainingEnergyAvailable(True)
 			childNode = GenerateRemainingEnergyAvailable_FlueGasCooledTo20()
@@ -272,7 +272,7 @@ Namespace Boiler_Room
 			rootNode.Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.BOILERROOMRESULTS, 28)
 			rootNode.DecimalPrecision = i
 			rootNode.UnitsList = GalviNor.Units.HeatLoad.Unit.BaseUnit.Grouping(2)
-			rootNode.Tag = BoilerRoomResults.FLUE_GAS_COOLED_TO_20
+			rootNode.Tag = Boilerroom_System.enumBoilerResults.RemainingEnergyAvailableFluegas
 			rootNode.Base = mobjBoilerRoomProject.BaseBoilerroom.RemainingEnergy_FlueGasCooledTo20(False)
 			rootNode.Proposed = mobjBoilerRoomProject.ProposedBoilerroom.RemainingEnergy_FlueGasCooledTo20(True)
 			For Each boiler In Me.mobjBoilerRoomProject.BaseBoilerroom.Boilers
@@ -286,7 +286,7 @@ Namespace Boiler_Room
 				lineNode.Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.BOILERROOMRESULTS, 28)
 				lineNode.DecimalPrecision = i
 				lineNode.UnitsList = GalviNor.Units.HeatLoad.Unit.BaseUnit.Grouping(2)
-				lineNode.Tag = BoilerRoomResults.FLUE_GAS_COOLED_TO_20
+				lineNode.Tag = Boilerroom_System.enumBoilerResults.RemainingEnergyAvailableFluegas
 				' Electric boilers produce no flue gas, so their flue-gas row is marked -1 instead
 				' of being computed.
 				If Fuels.IsFuelElectric(boiler.Fuel) Then
@@ -318,7 +318,7 @@ Namespace Boiler_Room
 					lineNode.Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.BOILERROOMRESULTS, 28)
 					lineNode.DecimalPrecision = i
 					lineNode.UnitsList = GalviNor.Units.HeatLoad.Unit.BaseUnit.Grouping(2)
-					lineNode.Tag = BoilerRoomResults.FLUE_GAS_COOLED_TO_20
+					lineNode.Tag = Boilerroom_System.enumBoilerResults.RemainingEnergyAvailableFluegas
 					lineNode.Base = New GalviNor.Units.HeatLoad(-1)
 					If Fuels.IsFuelElectric(boiler.Fuel) Then
 
@@ -346,7 +346,7 @@ Namespace Boiler_Room
 			rootNode.Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.BOILERROOMRESULTS, 29)
 			rootNode.DecimalPrecision = i
 			rootNode.UnitsList = GalviNor.Units.HeatLoad.Unit.BaseUnit.Grouping(2)
-			rootNode.Tag = BoilerRoomResults.BLOWDOWN_COOLED_TO_20
+			rootNode.Tag = Boilerroom_System.enumBoilerResults.RemainingEnergyAvailableBlowdown
 			rootNode.Base = mobjBoilerRoomProject.BaseBoilerroom.RemainingEnergy_BlowdownCooledTo20(False)
 			rootNode.Proposed = mobjBoilerRoomProject.ProposedBoilerroom.RemainingEnergy_BlowdownCooledTo20(True)
 			For Each boiler In Me.mobjBoilerRoomProject.BaseBoilerroom.Boilers
@@ -358,7 +358,7 @@ Namespace Boiler_Room
 				lineNode.Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.BOILERROOMRESULTS, 29)
 				lineNode.DecimalPrecision = i
 				lineNode.UnitsList = GalviNor.Units.HeatLoad.Unit.BaseUnit.Grouping(2)
-				lineNode.Tag = BoilerRoomResults.BLOWDOWN_COOLED_TO_20
+				lineNode.Tag = Boilerroom_System.enumBoilerResults.RemainingEnergyAvailableBlowdown
 				' There is no electric-fuel check here, unlike the flue-gas rows, so blowdown
 				' energy is requested for every matched boiler.
 				lineNode.Base = Me.mobjBoilerRoomProject.BaseBoilerroom.RemainingEnergy_BlowdownCooledTo20(boiler, False)
@@ -381,7 +381,7 @@ Namespace Boiler_Room
 					lineNode.Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.BOILERROOMRESULTS, 29)
 					lineNode.DecimalPrecision = i
 					lineNode.UnitsList = GalviNor.Units.HeatLoad.Unit.BaseUnit.Grouping(2)
-					lineNode.Tag = BoilerRoomResults.BLOWDOWN_COOLED_TO_20
+					lineNode.Tag = Boilerroom_System.enumBoilerResults.RemainingEnergyAvailableBlowdown
 					lineNode.Base = New GalviNor.Units.HeatLoad(-1)
 					lineNode.Proposed = Me.mobjBoilerRoomProject.ProposedBoilerroom.RemainingEnergy_BlowdownCooledTo20(boiler, True)
 				End If

@@ -34,10 +34,10 @@ Namespace Boiler_Room
             ' children need not add up to it.
             Dim feedwaterNode As New BaseFramework.CustomControl.MeasureLineNode("Mass flow") With {
                  .Topic = ResourcesUtil.GetString(STR_TOTAL_FLOW_RATE),
-                 .Unit = mobjUnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILERROOMRESULTS, BoilerRoomOutputVariables.TOTAL_FLOWRATE),
+                 .Unit = mobjUnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILERROOMRESULTS, Boilerroom_System.enumBoilerResults.FeedwaterTotalFlowRate),
                  .DecimalPrecision = DECIMAL_PRECISION,
                  .UnitsList = Units.MassFlow.Unit.BaseUnit.Grouping(1),
-                 .Tag = BoilerRoomOutputVariables.TOTAL_FLOWRATE,
+                 .Tag = Boilerroom_System.enumBoilerResults.FeedwaterTotalFlowRate,
                  .Base = mobjBoilerRoomProject.BaseBoilerroom.FeedWaterTotalFlowRate(False),
                  .Proposed = mobjBoilerRoomProject.ProposedBoilerroom.FeedWaterTotalFlowRate(True)}
             ' Rows follow base stream order first; streams that exist only in the proposed boiler
@@ -48,10 +48,10 @@ Namespace Boiler_Room
                 feedwaterNode.Nodes.Add(node)
                 node.Topic = streamName
                 node.TopicLinked = True
-                node.Unit = mobjUnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILERROOMRESULTS, BoilerRoomOutputVariables.TOTAL_FLOWRATE)
+                node.Unit = mobjUnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILERROOMRESULTS, Boilerroom_System.enumBoilerResults.FeedwaterTotalFlowRate)
                 node.DecimalPrecision = DECIMAL_PRECISION
                 node.UnitsList = Units.MassFlow.Unit.BaseUnit.Grouping(1)
-                node.Tag = BoilerRoomOutputVariables.TOTAL_FLOWRATE
+                node.Tag = Boilerroom_System.enumBoilerResults.FeedwaterTotalFlowRate
                 node.Base = mobjBoilerRoomProject.BaseBoilerroom.FeedWaterTotalFlowRate(streamName, False)
                 ' A base stream absent from the proposed list gets -1 as its proposed value
                 ' instead of a lookup, so the proposed query is only made with names it knows.
@@ -70,10 +70,10 @@ Namespace Boiler_Room
                     feedwaterNode.Nodes.Add(node)
                     node.Topic = streamName
                     node.TopicLinked = True
-                    node.Unit = mobjUnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILERROOMRESULTS, BoilerRoomOutputVariables.TOTAL_FLOWRATE)
+                    node.Unit = mobjUnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILERROOMRESULTS, Boilerroom_System.enumBoilerResults.FeedwaterTotalFlowRate)
                     node.DecimalPrecision = DECIMAL_PRECISION
                     node.UnitsList = Units.MassFlow.Unit.BaseUnit.Grouping(1)
-                    node.Tag = BoilerRoomOutputVariables.TOTAL_FLOWRATE
+                    node.Tag = Boilerroom_System.enumBoilerResults.FeedwaterTotalFlowRate
                     node.Base = New Units.MassFlow(-1)
                     node.Proposed = mobjBoilerRoomProject.ProposedBoilerroom.FeedWaterTotalFlowRate(streamName, True)
                 End If
@@ -93,10 +93,10 @@ Namespace Boiler_Room
             Dim feedWaterStream As Framework.HeatExchange.Stream.BoilerStreams.FeedwaterStream = Nothing
             feedwaterNode.Topic = ResourcesUtil.GetString(STR_MAKEUP_FLOW_RATE)
             feedwaterNode.Unit = mobjUnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILERROOMRESULTS,
-                     BoilerRoomOutputVariables.MAKEUP_FLOWRATE)
+                     Boilerroom_System.enumBoilerResults.FeedwaterMakeupflowrate)
             feedwaterNode.DecimalPrecision = DECIMAL_PRECISION
             feedwaterNode.UnitsList = Units.MassFlow.Unit.BaseUnit.Grouping(1)
-            feedwaterNode.Tag = BoilerRoomOutputVariables.MAKEUP_FLOWRATE
+            feedwaterNode.Tag = Boilerroom_System.enumBoilerResults.FeedwaterMakeupflowrate
             feedwaterNode.Base = mobjBoilerRoomProject.BaseBoilerroom.FeedWaterMakeupFlow(False)
             feedwaterNode.Proposed = mobjBoilerRoomProject.ProposedBoilerroom.FeedWaterMakeupFlow(True)
             For Each streamName As String In HeatRecoveryTunnel.GenerateFeedwaterStreamNames(False)
@@ -112,10 +112,10 @@ Namespace Boiler_Room
                     node.Topic = feedWaterStream.Name
                     node.TopicLinked = True
                     node.Unit = mobjUnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILERROOMRESULTS,
-                                BoilerRoomOutputVariables.MAKEUP_FLOWRATE)
+                                Boilerroom_System.enumBoilerResults.FeedwaterMakeupflowrate)
                     node.DecimalPrecision = DECIMAL_PRECISION
                     node.UnitsList = Units.MassFlow.Unit.BaseUnit.Grouping(1)
-                    node.Tag = BoilerRoomOutputVariables.MAKEUP_FLOWRATE
+                    node.Tag = Boilerroom_System.enumBoilerResults.FeedwaterMakeupflowrate
                     node.Base = mobjBoilerRoomProject.BaseBoilerroom.FeedWaterMakeupFlow(feedWaterStream, False)
                     ' This reassignment overwrites the base stream, so the base value above must
                     ' be read before it; from here on the variable holds the proposed stream.
@@ -137,10 +137,10 @@ Namespace Boiler_Room
                         node.Topic = streamName
                         node.TopicLinked = True
                         node.Unit = mobjUnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILERROOMRESULTS,
-                                    BoilerRoomOutputVariables.MAKEUP_FLOWRATE)
+                                    Boilerroom_System.enumBoilerResults.FeedwaterMakeupflowrate)
                         node.DecimalPrecision = DECIMAL_PRECISION
                         node.UnitsList = Units.MassFlow.Unit.BaseUnit.Grouping(1)
-                        node.Tag = BoilerRoomOutputVariables.MAKEUP_FLOWRATE
+                        node.Tag = Boilerroom_System.enumBoilerResults.FeedwaterMakeupflowrate
                         node.Base = New Units.MassFlow(-1)
                         node.Proposed = mobjBoilerRoomProject.ProposedBoilerroom.FeedWaterMakeupFlow(feedWaterStream,
                                                                                                      True)
@@ -163,10 +163,10 @@ Namespace Boiler_Room
             Dim mainFeedWaterStream As Framework.HeatExchange.Stream.BoilerStreams.FeedwaterStream = Nothing
             feedwaterNode.Topic = ResourcesUtil.GetString(STR_CONDENSATE_RETURN_FLOW_RATE)
             feedwaterNode.Unit = mobjUnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILERROOMRESULTS,
-                     BoilerRoomOutputVariables.COND_RETURNED_FLOWRATE)
+                     Boilerroom_System.enumBoilerResults.FeedwaterCondensateReturnFlowrate)
             feedwaterNode.DecimalPrecision = DECIMAL_PRECISION
             feedwaterNode.UnitsList = Units.MassFlow.Unit.BaseUnit.Grouping(1)
-            feedwaterNode.Tag = BoilerRoomOutputVariables.COND_RETURNED_FLOWRATE
+            feedwaterNode.Tag = Boilerroom_System.enumBoilerResults.FeedwaterCondensateReturnFlowrate
             feedwaterNode.Base = mobjBoilerRoomProject.BaseBoilerroom.FeedWaterCondensateFlow(False)
             feedwaterNode.Proposed = mobjBoilerRoomProject.ProposedBoilerroom.FeedWaterCondensateFlow(True)
             For Each streamName As String In HeatRecoveryTunnel.GenerateFeedwaterStreamNames(False)
@@ -179,10 +179,10 @@ Namespace Boiler_Room
                     node.Topic = streamName
                     node.TopicLinked = True
                     node.Unit = mobjUnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILERROOMRESULTS,
-                                BoilerRoomOutputVariables.COND_RETURNED_FLOWRATE)
+                                Boilerroom_System.enumBoilerResults.FeedwaterCondensateReturnFlowrate)
                     node.DecimalPrecision = DECIMAL_PRECISION
                     node.UnitsList = Units.MassFlow.Unit.BaseUnit.Grouping(1)
-                    node.Tag = BoilerRoomOutputVariables.COND_RETURNED_FLOWRATE
+                    node.Tag = Boilerroom_System.enumBoilerResults.FeedwaterCondensateReturnFlowrate
                     node.Base = mobjBoilerRoomProject.BaseBoilerroom.FeedWaterCondensateFlow(mainFeedWaterStream, False)
                     feedWaterStream = HeatRecoveryTunnel.GetFeedwaterStream(streamName, True)
                     If (feedWaterStream Is Nothing) Then
@@ -204,10 +204,10 @@ Namespace Boiler_Room
                         node.Topic = streamName
                         node.TopicLinked = True
                         node.Unit = mobjUnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILERROOMRESULTS,
-                                    BoilerRoomOutputVariables.COND_RETURNED_FLOWRATE)
+                                    Boilerroom_System.enumBoilerResults.FeedwaterCondensateReturnFlowrate)
                         node.DecimalPrecision = DECIMAL_PRECISION
                         node.UnitsList = Units.MassFlow.Unit.BaseUnit.Grouping(1)
-                        node.Tag = BoilerRoomOutputVariables.COND_RETURNED_FLOWRATE
+                        node.Tag = Boilerroom_System.enumBoilerResults.FeedwaterCondensateReturnFlowrate
                         node.Base = New Units.MassFlow(-1)
                         node.Proposed = mobjBoilerRoomProject.ProposedBoilerroom.FeedWaterCondensateFlow(
                                             mainFeedWaterStream, True)
@@ -227,10 +227,10 @@ Namespace Boiler_Room
             Dim node As BaseFramework.CustomControl.MeasureLineNode
             Dim feedwaterNode As New BaseFramework.CustomControl.MeasureLineNode("Heat load")
             feedwaterNode.Topic = ResourcesUtil.GetString(STR_HEAT_RECOVERY)
-            feedwaterNode.Unit = mobjUnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILERROOMRESULTS, BoilerRoomOutputVariables.HEAT_RECOVERY)
+            feedwaterNode.Unit = mobjUnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILERROOMRESULTS, Boilerroom_System.enumBoilerResults.FeedwaterHeatRecovery)
             feedwaterNode.DecimalPrecision = DECIMAL_PRECISION
             feedwaterNode.UnitsList = Units.HeatLoad.Unit.BaseUnit.Grouping(2)
-            feedwaterNode.Tag = BoilerRoomOutputVariables.HEAT_RECOVERY
+            feedwaterNode.Tag = Boilerroom_System.enumBoilerResults.FeedwaterHeatRecovery
             feedwaterNode.Base = mobjBoilerRoomProject.BaseBoilerroom.FeedWaterHeatRecovery(False)
             feedwaterNode.Proposed = mobjBoilerRoomProject.ProposedBoilerroom.FeedWaterHeatRecovery(True)
             For Each streamName As String In HeatRecoveryTunnel.GenerateFeedwaterStreamNames(False)
@@ -238,10 +238,10 @@ Namespace Boiler_Room
                 feedwaterNode.Nodes.Add(node)
                 node.Topic = streamName
                 node.TopicLinked = True
-                node.Unit = mobjUnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILERROOMRESULTS, BoilerRoomOutputVariables.HEAT_RECOVERY)
+                node.Unit = mobjUnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILERROOMRESULTS, Boilerroom_System.enumBoilerResults.FeedwaterHeatRecovery)
                 node.DecimalPrecision = DECIMAL_PRECISION
                 node.UnitsList = Units.HeatLoad.Unit.BaseUnit.Grouping(2)
-                node.Tag = BoilerRoomOutputVariables.HEAT_RECOVERY
+                node.Tag = Boilerroom_System.enumBoilerResults.FeedwaterHeatRecovery
                 node.Base = mobjBoilerRoomProject.BaseBoilerroom.FeedWaterHeatRecovery(streamName, False)
                 If (HeatRecoveryTunnel.GenerateFeedwaterStreamNames(True).Contains(streamName)) Then
                     node.Proposed = mobjBoilerRoomProject.ProposedBoilerroom.FeedWaterHeatRecovery(streamName, True)
@@ -258,11 +258,11 @@ Namespace Boiler_Room
                     feedwaterNode.Nodes.Add(node)
                     node.Topic = streamName
                     node.TopicLinked = True
-                    node.Unit = mobjUnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILERROOMRESULTS, BoilerRoomOutputVariables.HEAT_RECOVERY)
+                    node.Unit = mobjUnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILERROOMRESULTS, Boilerroom_System.enumBoilerResults.FeedwaterHeatRecovery)
                     node.Base = New Units.HeatLoad(-1)
                     node.DecimalPrecision = DECIMAL_PRECISION
                     node.UnitsList = Units.HeatLoad.Unit.BaseUnit.Grouping(2)
-                    node.Tag = BoilerRoomOutputVariables.HEAT_RECOVERY
+                    node.Tag = Boilerroom_System.enumBoilerResults.FeedwaterHeatRecovery
                     node.Proposed = mobjBoilerRoomProject.ProposedBoilerroom.FeedWaterHeatRecovery(streamName, True)
                 End If
             Next
@@ -279,10 +279,10 @@ Namespace Boiler_Room
             Dim node As BaseFramework.CustomControl.MeasureLineNode
             Dim feedwaterNode As New BaseFramework.CustomControl.MeasureLineNode("Temperature")
             feedwaterNode.Topic = ResourcesUtil.GetString(STR_FINAL_TEMP)
-            feedwaterNode.Unit = mobjUnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILERROOMRESULTS, BoilerRoomOutputVariables.FINAL_TEMPERATURE)
+            feedwaterNode.Unit = mobjUnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILERROOMRESULTS, Boilerroom_System.enumBoilerResults.FeedwaterFinalTemperature)
             feedwaterNode.DecimalPrecision = DECIMAL_PRECISION
             feedwaterNode.UnitsList = Units.Temperature.Unit.BaseUnit.Grouping(1)
-            feedwaterNode.Tag = BoilerRoomOutputVariables.FINAL_TEMPERATURE
+            feedwaterNode.Tag = Boilerroom_System.enumBoilerResults.FeedwaterFinalTemperature
             feedwaterNode.Base = mobjBoilerRoomProject.BaseBoilerroom.FeedWaterFinalTemperature(False)
             feedwaterNode.Proposed = mobjBoilerRoomProject.ProposedBoilerroom.FeedWaterFinalTemperature(True)
             For Each streamName As String In HeatRecoveryTunnel.GenerateFeedwaterStreamNames(False)
@@ -290,10 +290,10 @@ Namespace Boiler_Room
                 feedwaterNode.Nodes.Add(node)
                 node.Topic = streamName
                 node.TopicLinked = True
-                node.Unit = mobjUnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILERROOMRESULTS, BoilerRoomOutputVariables.FINAL_TEMPERATURE)
+                node.Unit = mobjUnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILERROOMRESULTS, Boilerroom_System.enumBoilerResults.FeedwaterFinalTemperature)
                 node.DecimalPrecision = DECIMAL_PRECISION
                 node.UnitsList = Units.Temperature.Unit.BaseUnit.Grouping(1)
-                node.Tag = BoilerRoomOutputVariables.FINAL_TEMPERATURE
+                node.Tag = Boilerroom_System.enumBoilerResults.FeedwaterFinalTemperature
                 node.Base = mobjBoilerRoomProject.BaseBoilerroom.FeedWaterFinalTemperature(streamName, False)
                 If (HeatRecoveryTunnel.GenerateFeedwaterStreamNames(True).Contains(streamName)) Then
                     node.Proposed = mobjBoilerRoomProject.ProposedBoilerroom.FeedWaterFinalTemperature(streamName, True)
@@ -310,10 +310,10 @@ Namespace Boiler_Room
                     feedwaterNode.Nodes.Add(node)
                     node.Topic = streamName
                     node.TopicLinked = True
-                    node.Unit = mobjUnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILERROOMRESULTS, BoilerRoomOutputVariables.FINAL_TEMPERATURE)
+                    node.Unit = mobjUnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILERROOMRESULTS, Boilerroom_System.enumBoilerResults.FeedwaterFinalTemperature)
                     node.DecimalPrecision = DECIMAL_PRECISION
                     node.UnitsList = Units.Temperature.Unit.BaseUnit.Grouping(1)
-                    node.Tag = BoilerRoomOutputVariables.FINAL_TEMPERATURE
+                    node.Tag = Boilerroom_System.enumBoilerResults.FeedwaterFinalTemperature
                     node.Base = New Units.Temperature(-1)
                     node.Proposed = mobjBoilerRoomProject.ProposedBoilerroom.FeedWaterFinalTemperature(streamName, True)
                 End If
@@ -338,10 +338,10 @@ Namespace Boiler_Room
             Dim node As BaseFramework.CustomControl.AbstractLineNode
             combustionNode = New BaseFramework.CustomControl.MeasureLineNode("Heat load")
             combustionNode.Topic = ResourcesUtil.GetString(STR_COMBUSTION_AIR_SMALL)
-            combustionNode.Unit = mobjUnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILERROOMRESULTS, BoilerRoomOutputVariables.COMBUSTION_AIR)
+            combustionNode.Unit = mobjUnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILERROOMRESULTS, Boilerroom_System.enumBoilerResults.CombustionAir)
             combustionNode.DecimalPrecision = DECIMAL_PRECISION
             combustionNode.UnitsList = Units.HeatLoad.Unit.BaseUnit.Grouping(2)
-            combustionNode.Tag = BoilerRoomOutputVariables.COMBUSTION_AIR
+            combustionNode.Tag = Boilerroom_System.enumBoilerResults.CombustionAir
             combustionNode.Base = mobjBoilerRoomProject.BaseBoilerroom.CombustionAirHeatRecovery(False)
             combustionNode.Proposed = mobjBoilerRoomProject.ProposedBoilerroom.CombustionAirHeatRecovery(True)
 
@@ -382,10 +382,10 @@ Namespace Boiler_Room
             combustionNode = New BaseFramework.CustomControl.MeasureLineNode("Mass flow")
             combustionNode.Topic = ResourcesUtil.GetString(STR_FLOW_RATE)
             combustionNode.Unit = mobjUnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILERROOMRESULTS,
-                     BoilerRoomOutputVariables.COMBUSTION_AIR_FLOW_RATE)
+                     Boilerroom_System.enumBoilerResults.CombustionAirFlowRate)
             combustionNode.DecimalPrecision = DECIMAL_PRECISION
             combustionNode.UnitsList = Units.MassFlow.Unit.BaseUnit.Grouping(1)
-            combustionNode.Tag = BoilerRoomOutputVariables.COMBUSTION_AIR_FLOW_RATE
+            combustionNode.Tag = Boilerroom_System.enumBoilerResults.CombustionAirFlowRate
             combustionNode.Base = mobjBoilerRoomProject.BaseBoilerroom.CombustionAirHumidFlow(False)
             combustionNode.Proposed = mobjBoilerRoomProject.ProposedBoilerroom.CombustionAirHumidFlow(True)
             ' Every item in Boilers must be a Boiler_System.Boiler, otherwise the For Each cast
@@ -396,10 +396,10 @@ Namespace Boiler_Room
                 node.Topic = baseBoiler.Name
                 node.TopicLinked = True
                 node.Unit = mobjUnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILERROOMRESULTS,
-                             BoilerRoomOutputVariables.COMBUSTION_AIR_FLOW_RATE)
+                             Boilerroom_System.enumBoilerResults.CombustionAirFlowRate)
                 node.DecimalPrecision = DECIMAL_PRECISION
                 node.UnitsList = Units.MassFlow.Unit.BaseUnit.Grouping(1)
-                node.Tag = BoilerRoomOutputVariables.COMBUSTION_AIR_FLOW_RATE
+                node.Tag = Boilerroom_System.enumBoilerResults.CombustionAirFlowRate
 
                 ' Electric boilers get -1 instead of a combustion air flow, on either side of the
                 ' comparison.
@@ -442,10 +442,10 @@ Namespace Boiler_Room
                     node.Topic = addedBoiler.Name
                     node.TopicLinked = True
                     node.Unit = mobjUnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILERROOMRESULTS,
-                                    BoilerRoomOutputVariables.COMBUSTION_AIR_FLOW_RATE)
+                                    Boilerroom_System.enumBoilerResults.CombustionAirFlowRate)
                     node.DecimalPrecision = DECIMAL_PRECISION
                     node.UnitsList = Units.MassFlow.Unit.BaseUnit.Grouping(1)
-                    node.Tag = BoilerRoomOutputVariables.COMBUSTION_AIR_FLOW_RATE
+                    node.Tag = Boilerroom_System.enumBoilerResults.CombustionAirFlowRate
                     ' The base side of an added boiler is always -1, even when it burns fuel.
                     node.Base = New Units.MassFlow(-1)
                     If Fuel.Fuels.IsFuelElectric(addedBoiler.Fuel) Then

@@ -45,13 +45,13 @@ Namespace ThermalEquipment.Direct_Furnace
 
                     ' FormatNumber with 0 decimals rounds the converted limits to whole numbers in
                     ' the message.
-                    ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_FLUEGAS_TEMPERATURE_BETWEEN, FormatNumber(objBegin.Value(currentSymbol), 0), FormatNumber(objEnd.Value(currentSymbol), 0), currentSymbol.Symbol), enumSeverity.Errors, CInt(BaseFramework.enumProperty.FLUEGAS_TEMPERATURE_INPUT), BaseEquipmentType.NONE))
+                    ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_FLUEGAS_TEMPERATURE_BETWEEN, FormatNumber(objBegin.Value(currentSymbol), 0), FormatNumber(objEnd.Value(currentSymbol), 0), currentSymbol.Symbol), enumSeverity.Errors, CInt(enumDirectFurnace.FluegasTemperature_Form), BaseEquipmentType.NONE))
                     IsValid = False
                 End If
             Else
                 ' A value that is not a valid number gets the plain "invalid" message, and the
                 ' range check is skipped, so a field never produces both errors.
-                ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_FLUEGAS_TEMPERATURE_INVALID), enumSeverity.Errors, CInt(BaseFramework.enumProperty.FLUEGAS_TEMPERATURE_INPUT), BaseEquipmentType.NONE))
+                ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_FLUEGAS_TEMPERATURE_INVALID), enumSeverity.Errors, CInt(enumDirectFurnace.FluegasTemperature_Form), BaseEquipmentType.NONE))
                 IsValid = False
             End If
 
@@ -65,11 +65,11 @@ Namespace ThermalEquipment.Direct_Furnace
                     currentSymbol = UnitUtil.SymbolToUnit(CType(mobjFluegasPercentageCO, AMeasure).CurrentUnitSymbol, DryWet.Unit.BaseUnit)
                     If currentSymbol Is Nothing Then currentSymbol = DryWet.Unit.Dry
 
-                    ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_FLUEGAS_FLUEGAS_PERCENTAGE_O2_BETWEEN, FormatNumber(objBegin.Value(currentSymbol), 0), FormatNumber(objEnd.Value(currentSymbol), 0), currentSymbol.Symbol), enumSeverity.Errors, CInt(BaseFramework.enumProperty.FLUEGAS_PERCENTAGE_O2_INPUT), BaseEquipmentType.NONE))
+                    ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_FLUEGAS_FLUEGAS_PERCENTAGE_O2_BETWEEN, FormatNumber(objBegin.Value(currentSymbol), 0), FormatNumber(objEnd.Value(currentSymbol), 0), currentSymbol.Symbol), enumSeverity.Errors, CInt(enumDirectFurnace.FluegasO2), BaseEquipmentType.NONE))
                     IsValid = False
                 End If
             Else
-                ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_FLUEGAS_FLUEGAS_PERCENTAGE_O2_INVALID), enumSeverity.Errors, CInt(BaseFramework.enumProperty.FLUEGAS_PERCENTAGE_O2_INPUT), BaseEquipmentType.NONE))
+                ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_FLUEGAS_FLUEGAS_PERCENTAGE_O2_INVALID), enumSeverity.Errors, CInt(enumDirectFurnace.FluegasO2), BaseEquipmentType.NONE))
                 IsValid = False
             End If
 
@@ -82,11 +82,11 @@ Namespace ThermalEquipment.Direct_Furnace
                     currentSymbol = UnitUtil.SymbolToUnit(CType(mobjFluegasPercentageCO, AMeasure).CurrentUnitSymbol, DryWet.Unit.BaseUnit)
                     If currentSymbol Is Nothing Then currentSymbol = DryWet.Unit.Dry
 
-                    ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_FLUEGAS_FLUEGAS_PERCENTAGE_CO_BETWEEN, FormatNumber(objBegin.Value(currentSymbol), 0), FormatNumber(objEnd.Value(currentSymbol), 0), currentSymbol.Symbol), enumSeverity.Errors, CInt(BaseFramework.enumProperty.FLUEGAS_PERCENTAGE_CO_INPUT), BaseEquipmentType.NONE))
+                    ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_FLUEGAS_FLUEGAS_PERCENTAGE_CO_BETWEEN, FormatNumber(objBegin.Value(currentSymbol), 0), FormatNumber(objEnd.Value(currentSymbol), 0), currentSymbol.Symbol), enumSeverity.Errors, CInt(enumDirectFurnace.FluegasCO), BaseEquipmentType.NONE))
                     IsValid = False
                 End If
             Else
-                ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_FLUEGAS_FLUEGAS_PERCENTAGE_CO_INVALID), enumSeverity.Errors, CInt(BaseFramework.enumProperty.FLUEGAS_PERCENTAGE_CO_INPUT), BaseEquipmentType.NONE))
+                ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_FLUEGAS_FLUEGAS_PERCENTAGE_CO_INVALID), enumSeverity.Errors, CInt(enumDirectFurnace.FluegasCO), BaseEquipmentType.NONE))
                 IsValid = False
             End If
 
@@ -98,11 +98,11 @@ Namespace ThermalEquipment.Direct_Furnace
                     currentSymbol = UnitUtil.SymbolToUnit(CType(mobjFluegasPercentageCO, AMeasure).CurrentUnitSymbol, DryWet.Unit.BaseUnit)
                     If currentSymbol Is Nothing Then currentSymbol = DryWet.Unit.Dry
 
-                    ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_FLUEGAS_FLUEGAS_PERCENTAGE_H2_BETWEEN, FormatNumber(objBegin.Value(currentSymbol), 0), FormatNumber(objEnd.Value(currentSymbol), 0), currentSymbol.Symbol), enumSeverity.Errors, CInt(BaseFramework.enumProperty.FLUEGAS_PERCENTAGE_H2_INPUT), BaseEquipmentType.NONE))
+                    ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_FLUEGAS_FLUEGAS_PERCENTAGE_H2_BETWEEN, FormatNumber(objBegin.Value(currentSymbol), 0), FormatNumber(objEnd.Value(currentSymbol), 0), currentSymbol.Symbol), enumSeverity.Errors, CInt(enumDirectFurnace.FluegasH2), BaseEquipmentType.NONE))
                     IsValid = False
                 End If
             Else
-                ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_FLUEGAS_FLUEGAS_PERCENTAGE_H2_INVALID), enumSeverity.Errors, CInt(BaseFramework.enumProperty.FLUEGAS_PERCENTAGE_H2_INPUT), BaseEquipmentType.NONE))
+                ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_FLUEGAS_FLUEGAS_PERCENTAGE_H2_INVALID), enumSeverity.Errors, CInt(enumDirectFurnace.FluegasH2), BaseEquipmentType.NONE))
                 IsValid = False
             End If
 
@@ -114,11 +114,11 @@ Namespace ThermalEquipment.Direct_Furnace
                     currentSymbol = UnitUtil.SymbolToUnit(CType(mobjFluegasPercentageCO, AMeasure).CurrentUnitSymbol, DryWet.Unit.BaseUnit)
                     If currentSymbol Is Nothing Then currentSymbol = DryWet.Unit.Dry
 
-                    ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_FLUEGAS_FLUEGAS_PERCENTAGE_CO2_BETWEEN, FormatNumber(objBegin.Value(currentSymbol), 0), FormatNumber(objEnd.Value(currentSymbol), 0), currentSymbol.Symbol), enumSeverity.Errors, CInt(BaseFramework.enumProperty.FLUEGAS_PERCENTAGE_CO2_INPUT), BaseEquipmentType.NONE))
+                    ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_FLUEGAS_FLUEGAS_PERCENTAGE_CO2_BETWEEN, FormatNumber(objBegin.Value(currentSymbol), 0), FormatNumber(objEnd.Value(currentSymbol), 0), currentSymbol.Symbol), enumSeverity.Errors, CInt(enumDirectFurnace.FluegasCO2), BaseEquipmentType.NONE))
                     IsValid = False
                 End If
             Else
-                ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_FLUEGAS_FLUEGAS_PERCENTAGE_CO2_INVALID), enumSeverity.Errors, CInt(BaseFramework.enumProperty.FLUEGAS_PERCENTAGE_CO2_INPUT), BaseEquipmentType.NONE))
+                ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_FLUEGAS_FLUEGAS_PERCENTAGE_CO2_INVALID), enumSeverity.Errors, CInt(enumDirectFurnace.FluegasCO2), BaseEquipmentType.NONE))
                 IsValid = False
             End If
 
@@ -130,11 +130,11 @@ Namespace ThermalEquipment.Direct_Furnace
                     currentSymbol = UnitUtil.SymbolToUnit(CType(mobjFluegasPercentageCO, AMeasure).CurrentUnitSymbol, DryWet.Unit.BaseUnit)
                     If currentSymbol Is Nothing Then currentSymbol = DryWet.Unit.Dry
 
-                    ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_FLUEGAS_FLUEGAS_PERCENTAGE_H2O_BETWEEN, FormatNumber(objBegin.Value(currentSymbol), 0), FormatNumber(objEnd.Value(currentSymbol), 0), currentSymbol.Symbol), enumSeverity.Errors, CInt(BaseFramework.enumProperty.FLUEGAS_PERCENTAGE_H2O_INPUT), BaseEquipmentType.NONE))
+                    ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_FLUEGAS_FLUEGAS_PERCENTAGE_H2O_BETWEEN, FormatNumber(objBegin.Value(currentSymbol), 0), FormatNumber(objEnd.Value(currentSymbol), 0), currentSymbol.Symbol), enumSeverity.Errors, CInt(enumDirectFurnace.FluegasH2O), BaseEquipmentType.NONE))
                     IsValid = False
                 End If
             Else
-                ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_FLUEGAS_FLUEGAS_PERCENTAGE_H2O_INVALID), enumSeverity.Errors, CInt(BaseFramework.enumProperty.FLUEGAS_PERCENTAGE_H2O_INPUT), BaseEquipmentType.NONE))
+                ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_FLUEGAS_FLUEGAS_PERCENTAGE_H2O_INVALID), enumSeverity.Errors, CInt(enumDirectFurnace.FluegasH2O), BaseEquipmentType.NONE))
                 IsValid = False
             End If
         End Sub

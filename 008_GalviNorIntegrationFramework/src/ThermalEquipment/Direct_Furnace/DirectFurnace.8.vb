@@ -65,11 +65,11 @@ Namespace ThermalEquipment.Direct_Furnace
                     ' If the symbol cannot be resolved, Celsius is used so the message still
                     ' carries a unit.
                     If objOldUnit Is Nothing Then objOldUnit = Temperature.Unit.Celsius
-                    ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_BYPRODUCT_TEMPERATURE_BETWEEN, FormatNumber(objTemp.Value(objOldUnit), 0, Nothing), FormatNumber(objMaxValue.Value(objOldUnit), 0, Nothing), objOldUnit.Symbol), enumSeverity.Errors, ValidationItem.enumErrorCode.DF_BP_TEMPERATURE, BaseEquipmentType.NONE))
+                    ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_BYPRODUCT_TEMPERATURE_BETWEEN, FormatNumber(objTemp.Value(objOldUnit), 0, Nothing), FormatNumber(objMaxValue.Value(objOldUnit), 0, Nothing), objOldUnit.Symbol), enumSeverity.Errors, enumDirectFurnace.ByProductTemperature_Form, BaseEquipmentType.NONE))
                     IsValid = False
                 End If
             Else
-                ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_BYPRODUCT_TEMPERATURE_INVALID), enumSeverity.Errors, ValidationItem.enumErrorCode.DF_BP_TEMPERATURE, BaseEquipmentType.NONE))
+                ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_BYPRODUCT_TEMPERATURE_INVALID), enumSeverity.Errors, enumDirectFurnace.ByProductTemperature_Form, BaseEquipmentType.NONE))
                 IsValid = False
             End If
 
@@ -79,11 +79,11 @@ Namespace ThermalEquipment.Direct_Furnace
                 objTemp = New SpecificHeat(0, SpecificHeat.Unit.KiloJoulePerKilogramCelsius)
                 If mobjByProductHeatCapacityOutlet < objTemp Then
                     objOldUnit = UnitUtil.SymbolToUnit(mobjByProductHeatCapacityOutlet.CurrentUnitSymbol, SpecificHeat.Unit.BaseUnit)
-                    ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_BYPRODUCT_FUSION_SPECIFICHEAT_GREATER_THAN, FormatNumber(objTemp.Value(objOldUnit), 0, Nothing), objOldUnit.Symbol), enumSeverity.Errors, ValidationItem.enumErrorCode.DF_BP_SPECIFIC_HEAT, BaseEquipmentType.NONE))
+                    ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_BYPRODUCT_FUSION_SPECIFICHEAT_GREATER_THAN, FormatNumber(objTemp.Value(objOldUnit), 0, Nothing), objOldUnit.Symbol), enumSeverity.Errors, enumDirectFurnace.ByProductSpecificHeatOutlet, BaseEquipmentType.NONE))
                     IsValid = False
                 End If
             Else
-                ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_BYPRODUCT_FUSION_SPECIFICHEAT_INVALID), enumSeverity.Errors, ValidationItem.enumErrorCode.DF_BP_FUSION_SPECIFIC_HEAT, BaseEquipmentType.NONE))
+                ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_BYPRODUCT_FUSION_SPECIFICHEAT_INVALID), enumSeverity.Errors, enumDirectFurnace.ByProductSpecificHeatOutlet, BaseEquipmentType.NONE))
                 IsValid = False
             End If
 
@@ -94,11 +94,11 @@ Namespace ThermalEquipment.Direct_Furnace
                 objTemp = New MassFlow(0, MassFlow.Unit.KiloPerMinute)
                 If mobjByProductFlowrate < objTemp Then
                     objOldUnit = UnitUtil.SymbolToUnit(mobjByProductFlowrate.CurrentUnitSymbol, MassFlow.Unit.BaseUnit)
-                    ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_BYPRODUCT_FLOWRATE_GREATER_THAN, FormatNumber(objTemp.Value(objOldUnit), 0, Nothing), objOldUnit.Symbol), enumSeverity.Errors, ValidationItem.enumErrorCode.DF_BP_FLOWRATE, BaseEquipmentType.NONE))
+                    ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_BYPRODUCT_FLOWRATE_GREATER_THAN, FormatNumber(objTemp.Value(objOldUnit), 0, Nothing), objOldUnit.Symbol), enumSeverity.Errors, enumDirectFurnace.ByProductFlowrate_Form, BaseEquipmentType.NONE))
                     IsValid = False
                 End If
             Else
-                ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_BYPRODUCT_FLOWRATE_INVALID), enumSeverity.Errors, ValidationItem.enumErrorCode.DF_BP_FLOWRATE, BaseEquipmentType.NONE))
+                ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_BYPRODUCT_FLOWRATE_INVALID), enumSeverity.Errors, enumDirectFurnace.ByProductFlowrate_Form, BaseEquipmentType.NONE))
                 IsValid = False
             End If
 
@@ -111,11 +111,11 @@ Namespace ThermalEquipment.Direct_Furnace
                     objTemp = New LatentHeat(0, LatentHeat.Unit.KiloJouleKilo)
                     If mobjByProductFusingLatentHeat < objTemp Then
                         objOldUnit = UnitUtil.SymbolToUnit(mobjByProductFusingLatentHeat.CurrentUnitSymbol, LatentHeat.Unit.BaseUnit)
-                        ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_BYPRODUCT_FUSION_LATENTHEAT_GREATER_THAN, FormatNumber(objTemp.Value(objOldUnit), 0, Nothing), objOldUnit.Symbol), enumSeverity.Errors, ValidationItem.enumErrorCode.DF_BP_FUSION_LATENT_HEAT, BaseEquipmentType.NONE))
+                        ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_BYPRODUCT_FUSION_LATENTHEAT_GREATER_THAN, FormatNumber(objTemp.Value(objOldUnit), 0, Nothing), objOldUnit.Symbol), enumSeverity.Errors, enumDirectFurnace.ByProductFusingLatentHeat, BaseEquipmentType.NONE))
                         IsValid = False
                     End If
                 Else
-                    ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_BYPRODUCT_FUSION_LATENTHEAT_INVALID), enumSeverity.Errors, ValidationItem.enumErrorCode.DF_BP_FUSION_LATENT_HEAT, BaseEquipmentType.NONE))
+                    ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_BYPRODUCT_FUSION_LATENTHEAT_INVALID), enumSeverity.Errors, enumDirectFurnace.ByProductFusingLatentHeat, BaseEquipmentType.NONE))
                     IsValid = False
                 End If
 
@@ -128,11 +128,11 @@ Namespace ThermalEquipment.Direct_Furnace
                     If mobjByProductFusionTemperature > objMaxValue Or mobjByProductFusionTemperature < objTemp Then
                         objOldUnit = UnitUtil.SymbolToUnit(mobjByProductFusionTemperature.CurrentUnitSymbol, Temperature.Unit.BaseUnit)
                         If objOldUnit Is Nothing Then objOldUnit = Temperature.Unit.Celsius
-                        ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_BYPRODUCT_FUSION_MELTINGPOINT_BETWEEN, FormatNumber(objTemp.Value(objOldUnit, 0), 1, Nothing), FormatNumber(objMaxValue.Value(objOldUnit), 0, Nothing), objOldUnit.Symbol), enumSeverity.Errors, ValidationItem.enumErrorCode.DF_BP_FUSION_MELTING_POINT, BaseEquipmentType.NONE))
+                        ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_BYPRODUCT_FUSION_MELTINGPOINT_BETWEEN, FormatNumber(objTemp.Value(objOldUnit, 0), 1, Nothing), FormatNumber(objMaxValue.Value(objOldUnit), 0, Nothing), objOldUnit.Symbol), enumSeverity.Errors, enumDirectFurnace.ByProductMeltingPoint, BaseEquipmentType.NONE))
                         IsValid = False
                     End If
                 Else
-                    ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_BYPRODUCT_FUSION_MELTINGPOINT_INVALID), enumSeverity.Errors, ValidationItem.enumErrorCode.DF_BP_FUSION_MELTING_POINT, BaseEquipmentType.NONE))
+                    ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_BYPRODUCT_FUSION_MELTINGPOINT_INVALID), enumSeverity.Errors, enumDirectFurnace.ByProductMeltingPoint, BaseEquipmentType.NONE))
                     IsValid = False
                 End If
 
@@ -142,11 +142,11 @@ Namespace ThermalEquipment.Direct_Furnace
                     objTemp = New SpecificHeat(0, SpecificHeat.Unit.KiloJoulePerKilogramCelsius)
                     If mobjByProductHeatCapacitySolid < objTemp Then
                         objOldUnit = UnitUtil.SymbolToUnit(mobjByProductHeatCapacitySolid.CurrentUnitSymbol, SpecificHeat.Unit.BaseUnit)
-                        ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_BYPRODUCT_SPECIFICHEAT_GREATER_THAN, FormatNumber(objTemp.Value(objOldUnit), 0, Nothing), objOldUnit.Symbol), enumSeverity.Errors, ValidationItem.enumErrorCode.DF_BP_SPECIFIC_HEAT, BaseEquipmentType.NONE))
+                        ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_BYPRODUCT_SPECIFICHEAT_GREATER_THAN, FormatNumber(objTemp.Value(objOldUnit), 0, Nothing), objOldUnit.Symbol), enumSeverity.Errors, enumDirectFurnace.ByProductSpecificHeatSolid, BaseEquipmentType.NONE))
                         IsValid = False
                     End If
                 Else
-                    ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_BYPRODUCT_SPECIFICHEAT_INVALID), enumSeverity.Errors, ValidationItem.enumErrorCode.DF_BP_SPECIFIC_HEAT, BaseEquipmentType.NONE))
+                    ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_BYPRODUCT_SPECIFICHEAT_INVALID), enumSeverity.Errors, enumDirectFurnace.ByProductSpecificHeatSolid, BaseEquipmentType.NONE))
                     IsValid = False
                 End If
             End If
@@ -167,11 +167,11 @@ Namespace ThermalEquipment.Direct_Furnace
                     objTemp = New Surface(0, Surface.Unit.SquareMetre)
                     If mobjWallsCoveringSurface < objTemp Then
                         objOldUnit = UnitUtil.SymbolToUnit(mobjWallsCoveringSurface.CurrentUnitSymbol, Surface.Unit.Baseunit)
-                        ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_WALLS_SURFACE_HIGHER_THAN, FormatNumber(objTemp.Value(objOldUnit), 0, Nothing), objOldUnit.Symbol), enumSeverity.Errors, ValidationItem.enumErrorCode.DF_WALLS_SURFACE, BaseEquipmentType.NONE))
+                        ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_WALLS_SURFACE_HIGHER_THAN, FormatNumber(objTemp.Value(objOldUnit), 0, Nothing), objOldUnit.Symbol), enumSeverity.Errors, enumDirectFurnace.WallsCoveringSurface, BaseEquipmentType.NONE))
                         IsValid = False
                     End If
                 Else
-                    ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_WALLS_SURFACE_INVALID), enumSeverity.Errors, ValidationItem.enumErrorCode.DF_WALLS_SURFACE, BaseEquipmentType.NONE))
+                    ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_WALLS_SURFACE_INVALID), enumSeverity.Errors, enumDirectFurnace.WallsCoveringSurface, BaseEquipmentType.NONE))
                     IsValid = False
                 End If
 
@@ -181,11 +181,11 @@ Namespace ThermalEquipment.Direct_Furnace
                     objTemp = New Temperature(0, Temperature.Unit.Celsius)
                     If mobjWallsAverageTemperatureSurface < objTemp Then
                         objOldUnit = UnitUtil.SymbolToUnit(mobjWallsAverageTemperatureSurface.CurrentUnitSymbol, Temperature.Unit.BaseUnit)
-                        ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_WALLS_AVERAGE_TEMPERATURE_SURFACE_GREATER_THAN, FormatNumber(objTemp.Value(objOldUnit), 0, Nothing), objOldUnit.Symbol), enumSeverity.Errors, ValidationItem.enumErrorCode.DF_WALLS_AVERAGE_TEMPERATURE, BaseEquipmentType.NONE))
+                        ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_WALLS_AVERAGE_TEMPERATURE_SURFACE_GREATER_THAN, FormatNumber(objTemp.Value(objOldUnit), 0, Nothing), objOldUnit.Symbol), enumSeverity.Errors, enumDirectFurnace.WallsAverageTemperatureSurface, BaseEquipmentType.NONE))
                         IsValid = False
                     End If
                 Else
-                    ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_WALLS_AVERAGE_TEMPERATURE_SURFACE_INVALID), enumSeverity.Errors, ValidationItem.enumErrorCode.DF_WALLS_AVERAGE_TEMPERATURE, BaseEquipmentType.NONE))
+                    ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_WALLS_AVERAGE_TEMPERATURE_SURFACE_INVALID), enumSeverity.Errors, enumDirectFurnace.WallsAverageTemperatureSurface, BaseEquipmentType.NONE))
                     IsValid = False
                 End If
 
@@ -196,11 +196,11 @@ Namespace ThermalEquipment.Direct_Furnace
                     objTemp = New Temperature(-20, Temperature.Unit.Celsius)
                     If mobjWallsAmbientTemperature < objTemp Then
                         objOldUnit = UnitUtil.SymbolToUnit(mobjWallsAmbientTemperature.CurrentUnitSymbol, Temperature.Unit.Celsius)
-                        ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_WALLS_AMBIENT_TEMPERATURE_GREATER_THAN, FormatNumber(objTemp.Value(objOldUnit), 0, Nothing), objOldUnit.Symbol), enumSeverity.Errors, ValidationItem.enumErrorCode.DF_WALLS_AMBIENT_TEMPERATURE, BaseEquipmentType.NONE))
+                        ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_WALLS_AMBIENT_TEMPERATURE_GREATER_THAN, FormatNumber(objTemp.Value(objOldUnit), 0, Nothing), objOldUnit.Symbol), enumSeverity.Errors, enumDirectFurnace.WallsAmbientTemperature, BaseEquipmentType.NONE))
                         IsValid = False
                     End If
                 Else
-                    ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_WALLS_AMBIENT_TEMPERATURE_INVALID), enumSeverity.Errors, ValidationItem.enumErrorCode.DF_WALLS_AMBIENT_TEMPERATURE, BaseEquipmentType.NONE))
+                    ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_WALLS_AMBIENT_TEMPERATURE_INVALID), enumSeverity.Errors, enumDirectFurnace.WallsAmbientTemperature, BaseEquipmentType.NONE))
                     IsValid = False
                 End If
 
@@ -211,11 +211,11 @@ Namespace ThermalEquipment.Direct_Furnace
                     MinDecNbr = 0
                     MaxDecNbr = 1
                     If mdecWallsEmissivity > MaxDecNbr Or mdecWallsEmissivity < MinDecNbr Then
-                        ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_WALLS_EMISSIVITY_BETWEEN, FormatNumber(MinDecNbr, 0, Nothing), FormatNumber(MaxDecNbr, 0, Nothing)), enumSeverity.Errors, ValidationItem.enumErrorCode.DF_WALLS_EMISSIVITY, BaseEquipmentType.NONE))
+                        ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_WALLS_EMISSIVITY_BETWEEN, FormatNumber(MinDecNbr, 0, Nothing), FormatNumber(MaxDecNbr, 0, Nothing)), enumSeverity.Errors, enumDirectFurnace.WallsEmissivity, BaseEquipmentType.NONE))
                         IsValid = False
                     End If
                 Else
-                    ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_WALLS_EMISSIVITY_INVALID), enumSeverity.Errors, ValidationItem.enumErrorCode.DF_WALLS_EMISSIVITY, BaseEquipmentType.NONE))
+                    ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_WALLS_EMISSIVITY_INVALID), enumSeverity.Errors, enumDirectFurnace.WallsEmissivity, BaseEquipmentType.NONE))
                     IsValid = False
                 End If
 
@@ -226,11 +226,11 @@ Namespace ThermalEquipment.Direct_Furnace
                     MinDecNbr = 1
                     MaxDecNbr = 50
                     If mdecWallsConvectionCoefficient > MaxDecNbr Or mdecWallsConvectionCoefficient < MinDecNbr Then
-                        ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_WALLS_CONVECTION_COEFFICIENT_BETWEEN, FormatNumber(MinDecNbr, 0, Nothing), FormatNumber(MaxDecNbr, 0, Nothing)), enumSeverity.Errors, ValidationItem.enumErrorCode.DF_WALLS_CONVECTION_COEFFICIENT, BaseEquipmentType.NONE))
+                        ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_WALLS_CONVECTION_COEFFICIENT_BETWEEN, FormatNumber(MinDecNbr, 0, Nothing), FormatNumber(MaxDecNbr, 0, Nothing)), enumSeverity.Errors, enumDirectFurnace.WallsConvectionCoefficient, BaseEquipmentType.NONE))
                         IsValid = False
                     End If
                 Else
-                    ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_WALLS_CONVECTION_COEFFICIENT_INVALID), enumSeverity.Errors, ValidationItem.enumErrorCode.DF_WALLS_CONVECTION_COEFFICIENT, BaseEquipmentType.NONE))
+                    ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_WALLS_CONVECTION_COEFFICIENT_INVALID), enumSeverity.Errors, enumDirectFurnace.WallsConvectionCoefficient, BaseEquipmentType.NONE))
                     IsValid = False
                 End If
             End If

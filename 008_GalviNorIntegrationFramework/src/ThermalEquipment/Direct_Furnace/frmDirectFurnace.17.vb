@@ -381,11 +381,11 @@ Partial Public Class frmDirectFurnace
             While ErrorStack.Count > 0
                 mValidationItem = ErrorStack.Pop()
                 Select Case mValidationItem.PropertyID
-                    Case BaseFramework.ValidationProperty.AirInjectionTemperature
+                    Case enumDirectFurnace.AirInjectionTemperature
                         txtProposedAirInjectionTemperature.ForeColor = GalviNor.Util.Constants.INVALID_FORECOLOR
-                    Case BaseFramework.ValidationProperty.AirInjectionFlowrate
+                    Case enumDirectFurnace.AirInjectionFlowrate
                         txtProposedAirInjectionFlowrate.ForeColor = GalviNor.Util.Constants.INVALID_FORECOLOR
-                    Case BaseFramework.ValidationProperty.AirInjectionAbsoluteHumidity
+                    Case enumDirectFurnace.AirInjectionAbsoluteHumidity
                         txtProposedAirInjectionAbsoluteHumidity.ForeColor = GalviNor.Util.Constants.INVALID_FORECOLOR
                 End Select
             End While
@@ -396,11 +396,11 @@ Partial Public Class frmDirectFurnace
             While ErrorStack.Count > 0
                 mValidationItem = ErrorStack.Pop()
                 Select Case mValidationItem.PropertyID
-                    Case BaseFramework.ValidationProperty.AirInjectionTemperature
+                    Case enumDirectFurnace.AirInjectionTemperature
                         txtBaseAirInjectionTemperature.ForeColor = GalviNor.Util.Constants.INVALID_FORECOLOR
-                    Case BaseFramework.ValidationProperty.AirInjectionFlowrate
+                    Case enumDirectFurnace.AirInjectionFlowrate
                         txtBaseAirInjectionFlowrate.ForeColor = GalviNor.Util.Constants.INVALID_FORECOLOR
-                    Case BaseFramework.ValidationProperty.AirInjectionAbsoluteHumidity
+                    Case enumDirectFurnace.AirInjectionAbsoluteHumidity
                         txtBaseAirInjectionAbsoluteHumidity.ForeColor = GalviNor.Util.Constants.INVALID_FORECOLOR
                 End Select
             End While
@@ -415,11 +415,11 @@ Partial Public Class frmDirectFurnace
             While ErrorStack.Count > 0
                 mValidationItem = ErrorStack.Pop()
                 Select Case mValidationItem.PropertyID
-                    Case BaseFramework.ValidationProperty.O2InjectionPurity
+                    Case enumDirectFurnace.O2InjectionPurity
                         txtProposedO2injectionPurity.ForeColor = GalviNor.Util.Constants.INVALID_FORECOLOR
-                    Case BaseFramework.ValidationProperty.O2InjectionTemperature
+                    Case enumDirectFurnace.O2InjectionTemperature
                         txtProposedO2injectionTemperature.ForeColor = GalviNor.Util.Constants.INVALID_FORECOLOR
-                    Case BaseFramework.ValidationProperty.O2InjectionFlowrate
+                    Case enumDirectFurnace.O2InjectionFlowrate
                         txtProposedO2injectionFlowrate.ForeColor = GalviNor.Util.Constants.INVALID_FORECOLOR
                 End Select
             End While
@@ -430,11 +430,11 @@ Partial Public Class frmDirectFurnace
             While ErrorStack.Count > 0
                 mValidationItem = ErrorStack.Pop()
                 Select Case mValidationItem.PropertyID
-                    Case BaseFramework.ValidationProperty.O2InjectionPurity
+                    Case enumDirectFurnace.O2InjectionPurity
                         txtBaseO2InjectionPurity.ForeColor = GalviNor.Util.Constants.INVALID_FORECOLOR
-                    Case BaseFramework.ValidationProperty.O2InjectionTemperature
+                    Case enumDirectFurnace.O2InjectionTemperature
                         txtBaseO2InjectionTemperature.ForeColor = GalviNor.Util.Constants.INVALID_FORECOLOR
-                    Case BaseFramework.ValidationProperty.O2InjectionFlowrate
+                    Case enumDirectFurnace.O2InjectionFlowrate
                         txtBaseO2InjectionFlowrate.ForeColor = GalviNor.Util.Constants.INVALID_FORECOLOR
                 End Select
             End While
@@ -448,7 +448,7 @@ Partial Public Class frmDirectFurnace
                 mValidationItem = ErrorStack.Pop()
                 Select Case mValidationItem.PropertyID
                     ' Either property marks the same single field.
-                    Case BaseFramework.ValidationProperty.OtherEnergySources, BaseFramework.ValidationProperty.EnergySourceMode
+                    Case enumDirectFurnace.OtherEnergySource, enumDirectFurnace.OtherEnergySource
                         txtProposedOtherEnergy.ForeColor = GalviNor.Util.Constants.INVALID_FORECOLOR
                 End Select
             End While
@@ -457,7 +457,7 @@ Partial Public Class frmDirectFurnace
             While ErrorStack.Count > 0
                 mValidationItem = ErrorStack.Pop()
                 Select Case mValidationItem.PropertyID
-                    Case BaseFramework.ValidationProperty.OtherEnergySources, BaseFramework.ValidationProperty.EnergySourceMode
+                    Case enumDirectFurnace.OtherEnergySource, enumDirectFurnace.OtherEnergySource
                         txtBaseOtherEnergy.ForeColor = GalviNor.Util.Constants.INVALID_FORECOLOR
                 End Select
             End While
@@ -471,9 +471,9 @@ Partial Public Class frmDirectFurnace
             While ErrorStack.Count > 0
                 mValidationItem = ErrorStack.Pop()
                 Select Case mValidationItem.PropertyID
-                    Case BaseFramework.ValidationProperty.ElectricRatedPower
+                    Case enumDirectFurnace.ElectricRatedPower
                         txtProposedElectricRatedPower.ForeColor = GalviNor.Util.Constants.INVALID_FORECOLOR
-                    Case BaseFramework.ValidationProperty.ElectricRatedPowerPercentage
+                    Case enumDirectFurnace.ElectricRatedPowerPercentage
                         txtProposedElectricRatedPowerPercentage.ForeColor = GalviNor.Util.Constants.INVALID_FORECOLOR
                 End Select
             End While
@@ -483,9 +483,9 @@ Partial Public Class frmDirectFurnace
             While ErrorStack.Count > 0
                 mValidationItem = ErrorStack.Pop()
                 Select Case mValidationItem.PropertyID
-                    Case BaseFramework.ValidationProperty.ElectricRatedPower
+                    Case enumDirectFurnace.ElectricRatedPower
                         txtBaseElectricRatedPower.ForeColor = GalviNor.Util.Constants.INVALID_FORECOLOR
-                    Case BaseFramework.ValidationProperty.ElectricRatedPowerPercentage
+                    Case enumDirectFurnace.ElectricRatedPowerPercentage
                         txtBaseElectricRatedPowerPercentage.ForeColor = GalviNor.Util.Constants.INVALID_FORECOLOR
                 End Select
             End While

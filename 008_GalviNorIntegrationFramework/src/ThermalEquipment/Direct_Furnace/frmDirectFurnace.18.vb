@@ -27,13 +27,13 @@ Partial Public Class frmDirectFurnace
             While ErrorStack.Count > 0
                 tempVI = ErrorStack.Pop
                 Select Case tempVI.PropertyID
-                    Case VariableIndex.SteamFlowrate
+                    Case enumDirectFurnace.SteamFlowrate
                         txtProposedSteamFlowrate.ForeColor = Constants.INVALID_FORECOLOR
-                    Case VariableIndex.SteamPressure
+                    Case enumDirectFurnace.SteamPressure
                         txtProposedSteamPressure.ForeColor = Constants.INVALID_FORECOLOR
-                    Case VariableIndex.SteamSuperheat
+                    Case enumDirectFurnace.SteamSuperheat
                         txtProposedSteamSuperheat.ForeColor = Constants.INVALID_FORECOLOR
-                    Case VariableIndex.SteamProductionEfficiency
+                    Case enumDirectFurnace.SteamProductionEfficiency
                         txtProposedSteamProductionEfficiency.ForeColor = Constants.INVALID_FORECOLOR
                 End Select
             End While
@@ -47,13 +47,13 @@ Partial Public Class frmDirectFurnace
             While ErrorStack.Count > 0
                 tempVI = ErrorStack.Pop
                 Select Case tempVI.PropertyID
-                    Case VariableIndex.SteamFlowrate
+                    Case enumDirectFurnace.SteamFlowrate
                         txtBaseSteamFlowrate.ForeColor = Constants.INVALID_FORECOLOR
-                    Case VariableIndex.SteamPressure
+                    Case enumDirectFurnace.SteamPressure
                         txtBaseSteamPressure.ForeColor = Constants.INVALID_FORECOLOR
-                    Case VariableIndex.SteamSuperheat
+                    Case enumDirectFurnace.SteamSuperheat
                         txtBaseSteamSuperheat.ForeColor = Constants.INVALID_FORECOLOR
-                    Case VariableIndex.SteamProductionEfficiency
+                    Case enumDirectFurnace.SteamProductionEfficiency
                         txtBaseSteamProductionEfficiency.ForeColor = Constants.INVALID_FORECOLOR
                 End Select
             End While
@@ -74,17 +74,15 @@ Partial Public Class frmDirectFurnace
             While ErrorStack.Count > 0
                 tempVI = ErrorStack.Pop
                 Select Case tempVI.PropertyID
-                    ' The enum member is WallsCoveringsSurface, while the box is named
-                    ' WallsCoveringSurface.
-                    Case VariableIndex.WallsCoveringsSurface
+                    Case enumDirectFurnace.WallsCoveringSurface
                         txtProposedWallsCoveringSurface.ForeColor = Constants.INVALID_FORECOLOR
-                    Case VariableIndex.WallsAmbientTemperature
+                    Case enumDirectFurnace.WallsAmbientTemperature
                         txtProposedWallsAmbientTemperature.ForeColor = Constants.INVALID_FORECOLOR
-                    Case VariableIndex.WallsAverageTemperatureSurface
+                    Case enumDirectFurnace.WallsAverageTemperatureSurface
                         txtProposedWallsAverageTemperatureSurface.ForeColor = Constants.INVALID_FORECOLOR
-                    Case VariableIndex.WallsEmissivity
+                    Case enumDirectFurnace.WallsEmissivity
                         UcEmissivityWall.txtProposedWallsEmissivity.ForeColor = Constants.INVALID_FORECOLOR
-                    Case VariableIndex.WallsConvectionCoefficient
+                    Case enumDirectFurnace.WallsConvectionCoefficient
                         UcEmissivityWall.txtProposedWallsConvectionCoefficient.ForeColor = Constants.INVALID_FORECOLOR
                 End Select
             End While
@@ -97,15 +95,15 @@ Partial Public Class frmDirectFurnace
             While ErrorStack.Count > 0
                 tempVI = ErrorStack.Pop
                 Select Case tempVI.PropertyID
-                    Case VariableIndex.WallsCoveringsSurface
+                    Case enumDirectFurnace.WallsCoveringSurface
                         txtBaseWallsCoveringSurface.ForeColor = Constants.INVALID_FORECOLOR
-                    Case VariableIndex.WallsAmbientTemperature
+                    Case enumDirectFurnace.WallsAmbientTemperature
                         txtBaseWallsAmbientTemperature.ForeColor = Constants.INVALID_FORECOLOR
-                    Case VariableIndex.WallsAverageTemperatureSurface
+                    Case enumDirectFurnace.WallsAverageTemperatureSurface
                         txtBaseWallsAverageTemperatureSurface.ForeColor = Constants.INVALID_FORECOLOR
-                    Case VariableIndex.WallsEmissivity
+                    Case enumDirectFurnace.WallsEmissivity
                         UcEmissivityWall.txtBaseWallsEmissivity.ForeColor = Constants.INVALID_FORECOLOR
-                    Case VariableIndex.WallsConvectionCoefficient
+                    Case enumDirectFurnace.WallsConvectionCoefficient
                         UcEmissivityWall.txtBaseWallsConvectionCoefficient.ForeColor = Constants.INVALID_FORECOLOR
                 End Select
             End While
@@ -138,7 +136,7 @@ Partial Public Class frmDirectFurnace
                 tempVI = ErrorStack.Pop
                 ' Items for any other property are popped and discarded, so this stack should
                 ' carry only burner errors.
-                If (tempVI.PropertyID = VariableIndex.BurnerMassRatio) Then
+                If (tempVI.PropertyID = enumDirectFurnace.FuelMassRatio) Then
                     ' Replace removes every occurrence of Pre1 and Post1, not only the leading and
                     ' trailing ones. String.Replace throws on an empty search string, so a
                     ' template that starts with "{" or ends with "}" makes this line throw. A null
@@ -171,7 +169,7 @@ Partial Public Class frmDirectFurnace
             UcFossilFuel3.txtBaseFuel1MassRatio.ForeColor = Constants.VALID_FORECOLOR
             While ErrorStack.Count > 0
                 tempVI = ErrorStack.Pop
-                If (tempVI.PropertyID = VariableIndex.BurnerMassRatio) Then
+                If (tempVI.PropertyID = enumDirectFurnace.FuelMassRatio) Then
                     tempVI.Comment = tempVI.Comment.Replace(Pre1, "").Replace(Post1, "")
                     Dim BurnerNum As Integer = -1
                     If Integer.TryParse(tempVI.Comment, BurnerNum) Then
@@ -202,17 +200,17 @@ Partial Public Class frmDirectFurnace
             While ErrorStack.Count > 0
                 tempVI = ErrorStack.Pop
                 Select Case tempVI.PropertyID
-                    Case VariableIndex.FluegasO2
+                    Case enumDirectFurnace.FluegasO2
                         txtProposedFluegasO2.ForeColor = Constants.INVALID_FORECOLOR
-                    Case VariableIndex.FluegasCO
+                    Case enumDirectFurnace.FluegasCO
                         txtProposedFluegasCO.ForeColor = Constants.INVALID_FORECOLOR
-                    Case VariableIndex.FluegasH2
+                    Case enumDirectFurnace.FluegasH2
                         txtProposedFluegasH2.ForeColor = Constants.INVALID_FORECOLOR
-                    Case VariableIndex.FluegasTemperature
+                    Case enumDirectFurnace.FluegasTemperature_Form
                         txtProposedFluegasTemperature.ForeColor = Constants.INVALID_FORECOLOR
                     ' FluegasNumber has no box on this form, so its items are consumed without
                     ' changing any colour.
-                    Case VariableIndex.FluegasNumber
+                    Case enumDirectFurnace.FluegasH2O
                 End Select
             End While
         Else
@@ -223,15 +221,15 @@ Partial Public Class frmDirectFurnace
             While ErrorStack.Count > 0
                 tempVI = ErrorStack.Pop
                 Select Case tempVI.PropertyID
-                    Case VariableIndex.FluegasO2
+                    Case enumDirectFurnace.FluegasO2
                         txtBaseFluegasO2.ForeColor = Constants.INVALID_FORECOLOR
-                    Case VariableIndex.FluegasCO
+                    Case enumDirectFurnace.FluegasCO
                         txtBaseFluegasCO.ForeColor = Constants.INVALID_FORECOLOR
-                    Case VariableIndex.FluegasH2
+                    Case enumDirectFurnace.FluegasH2
                         txtBaseFluegasH2.ForeColor = Constants.INVALID_FORECOLOR
-                    Case VariableIndex.FluegasTemperature
+                    Case enumDirectFurnace.FluegasTemperature_Form
                         txtBaseFluegasTemperature.ForeColor = Constants.INVALID_FORECOLOR
-                    Case VariableIndex.FluegasNumber
+                    Case enumDirectFurnace.FluegasH2O
                 End Select
             End While
         End If
@@ -248,9 +246,9 @@ Partial Public Class frmDirectFurnace
             While ErrorStack.Count > 0
                 tempVI = ErrorStack.Pop
                 Select Case tempVI.PropertyID
-                    Case VariableIndex.FurnaceTemperature
+                    Case enumDirectFurnace.FurnaceTemperature
                         Me.txtProposedFurnaceTemperature.ForeColor = Constants.INVALID_FORECOLOR
-                    Case VariableIndex.OperatingHours
+                    Case enumDirectFurnace.OperatingHours
                         Me.txtProposedOperatingHours.ForeColor = Constants.INVALID_FORECOLOR
                 End Select
             End While
@@ -260,9 +258,9 @@ Partial Public Class frmDirectFurnace
             While ErrorStack.Count > 0
                 tempVI = ErrorStack.Pop
                 Select Case tempVI.PropertyID
-                    Case VariableIndex.FurnaceTemperature
+                    Case enumDirectFurnace.FurnaceTemperature
                         Me.txtBaseFurnaceTemperature.ForeColor = Constants.INVALID_FORECOLOR
-                    Case VariableIndex.OperatingHours
+                    Case enumDirectFurnace.OperatingHours
                         Me.txtBaseOperatingHours.ForeColor = Constants.INVALID_FORECOLOR
                 End Select
             End While
@@ -296,39 +294,39 @@ Partial Public Class frmDirectFurnace
             While ErrorStack.Count > 0
                 tempVI = ErrorStack.Pop
                 Select Case tempVI.PropertyID
-                    Case VariableIndex.MaterialDescription
+                    Case enumDirectFurnace.MaterialDescription
                         txtProposedMaterialDescription.ForeColor = Constants.INVALID_FORECOLOR
-                    Case VariableIndex.FusingLatentHeat
+                    Case enumDirectFurnace.FusingLatentHeat
                         txtProposedFusingLatentHeat.ForeColor = Constants.INVALID_FORECOLOR
-                    Case VariableIndex.FusingTemperature
+                    Case enumDirectFurnace.FusingTemperature
                         txtProposedFusingTemperature.ForeColor = Constants.INVALID_FORECOLOR
-                    Case VariableIndex.LoadFlowIn
+                    Case enumDirectFurnace.LoadFlowrateIn
                         txtProposedLoadFlowIn.ForeColor = Constants.INVALID_FORECOLOR
-                    Case VariableIndex.LoadFlowOut
+                    Case enumDirectFurnace.LoadFlowrateOut
                         txtProposedLoadFlowOut.ForeColor = Constants.INVALID_FORECOLOR
                     ' The LoadTemperature, LoadHumidity and LoadCp members map to boxes whose
                     ' names omit "Load".
-                    Case VariableIndex.LoadTemperatureIn
+                    Case enumDirectFurnace.TemperatureIn
                         txtProposedTemperatureIn.ForeColor = Constants.INVALID_FORECOLOR
-                    Case VariableIndex.LoadTemperatureOut
+                    Case enumDirectFurnace.TemperatureOut
                         txtProposedTemperatureOut.ForeColor = Constants.INVALID_FORECOLOR
-                    Case VariableIndex.LoadHumidityIn
+                    Case enumDirectFurnace.HumidityIn
                         txtProposedHumidityIn.ForeColor = Constants.INVALID_FORECOLOR
-                    Case VariableIndex.LoadHumidityOut
+                    Case enumDirectFurnace.HumidityOut
                         txtProposedHumidityOut.ForeColor = Constants.INVALID_FORECOLOR
-                    Case VariableIndex.LoadCpIn
+                    Case enumDirectFurnace.CpIn
                         txtProposedCpIn.ForeColor = Constants.INVALID_FORECOLOR
-                    Case VariableIndex.LoadCpOut
+                    Case enumDirectFurnace.CpOut
                         txtProposedCpOut.ForeColor = Constants.INVALID_FORECOLOR
-                    Case VariableIndex.MaterialReactingPercentage
+                    Case enumDirectFurnace.MaterialReactingPercentage
                         txtProposedMaterialReactingPercentage.ForeColor = Constants.INVALID_FORECOLOR
-                    Case VariableIndex.MaterialEnergyReleased
+                    Case enumDirectFurnace.MaterialEnergyReleased
                         txtProposedMaterialEnergyReleased.ForeColor = Constants.INVALID_FORECOLOR
-                    Case VariableIndex.CO2Released
+                    Case enumDirectFurnace.CO2Released
                         txtProposedCO2Released.ForeColor = Constants.INVALID_FORECOLOR
-                    Case VariableIndex.COReleased
+                    Case enumDirectFurnace.COReleased
                         txtProposedCOReleased.ForeColor = Constants.INVALID_FORECOLOR
-                    Case VariableIndex.O2Released
+                    Case enumDirectFurnace.O2Released
                         txtProposedO2Released.ForeColor = Constants.INVALID_FORECOLOR
                 End Select
             End While
@@ -352,37 +350,37 @@ Partial Public Class frmDirectFurnace
             While ErrorStack.Count > 0
                 tempVI = ErrorStack.Pop
                 Select Case tempVI.PropertyID
-                    Case VariableIndex.MaterialDescription
+                    Case enumDirectFurnace.MaterialDescription
                         txtBaseMaterialDescription.ForeColor = Constants.INVALID_FORECOLOR
-                    Case VariableIndex.FusingLatentHeat
+                    Case enumDirectFurnace.FusingLatentHeat
                         txtBaseFusingLatentHeat.ForeColor = Constants.INVALID_FORECOLOR
-                    Case VariableIndex.FusingTemperature
+                    Case enumDirectFurnace.FusingTemperature
                         txtBaseFusingTemperature.ForeColor = Constants.INVALID_FORECOLOR
-                    Case VariableIndex.LoadFlowIn
+                    Case enumDirectFurnace.LoadFlowrateIn
                         txtBaseLoadFlowIn.ForeColor = Constants.INVALID_FORECOLOR
-                    Case VariableIndex.LoadFlowOut
+                    Case enumDirectFurnace.LoadFlowrateOut
                         txtBaseLoadFlowOut.ForeColor = Constants.INVALID_FORECOLOR
-                    Case VariableIndex.LoadTemperatureIn
+                    Case enumDirectFurnace.TemperatureIn
                         txtBaseTemperatureIn.ForeColor = Constants.INVALID_FORECOLOR
-                    Case VariableIndex.LoadTemperatureOut
+                    Case enumDirectFurnace.TemperatureOut
                         txtBaseTemperatureOut.ForeColor = Constants.INVALID_FORECOLOR
-                    Case VariableIndex.LoadHumidityIn
+                    Case enumDirectFurnace.HumidityIn
                         txtBaseHumidityIn.ForeColor = Constants.INVALID_FORECOLOR
-                    Case VariableIndex.LoadHumidityOut
+                    Case enumDirectFurnace.HumidityOut
                         txtBaseHumidityOut.ForeColor = Constants.INVALID_FORECOLOR
-                    Case VariableIndex.LoadCpIn
+                    Case enumDirectFurnace.CpIn
                         txtBaseCpIn.ForeColor = Constants.INVALID_FORECOLOR
-                    Case VariableIndex.LoadCpOut
+                    Case enumDirectFurnace.CpOut
                         txtBaseCpOut.ForeColor = Constants.INVALID_FORECOLOR
-                    Case VariableIndex.MaterialReactingPercentage
+                    Case enumDirectFurnace.MaterialReactingPercentage
                         txtBaseMaterialReactingPercentage.ForeColor = Constants.INVALID_FORECOLOR
-                    Case VariableIndex.MaterialEnergyReleased
+                    Case enumDirectFurnace.MaterialEnergyReleased
                         txtBaseMaterialEnergyReleased.ForeColor = Constants.INVALID_FORECOLOR
-                    Case VariableIndex.CO2Released
+                    Case enumDirectFurnace.CO2Released
                         txtBaseCO2Released.ForeColor = Constants.INVALID_FORECOLOR
-                    Case VariableIndex.COReleased
+                    Case enumDirectFurnace.COReleased
                         txtBaseCOReleased.ForeColor = Constants.INVALID_FORECOLOR
-                    Case VariableIndex.O2Released
+                    Case enumDirectFurnace.O2Released
                         txtBaseO2Released.ForeColor = Constants.INVALID_FORECOLOR
                 End Select
             End While
