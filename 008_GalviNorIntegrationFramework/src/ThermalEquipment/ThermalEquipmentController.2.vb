@@ -91,25 +91,25 @@ Namespace ThermalEquipment
                         Line = New InputLine(ResourcesUtil.GetString(10615), "", Base.Burners(i).Fuel.Name, Proposed.Burners(i).Fuel.Name)
                         ToAdd.Add(Line)
 
-                        Unit = UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, DirectFurnaceParameter.FuelTemperature)
+                        Unit = UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, Direct_Furnace.enumDirectFurnace.FuelTemperature)
                         Line = New InputLine(ResourcesUtil.GetString(10616), Unit.Symbol,
                                              UtilModule.FormatNumber(Base.Burners(i).FuelTemperature.Value(Unit), 0),
                                              UtilModule.FormatNumber(Proposed.Burners(i).FuelTemperature.Value(Unit), 0))
                         ToAdd.Add(Line)
 
-                        Unit = UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, DirectFurnaceParameter.OxygenPercentage)
+                        Unit = UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, Direct_Furnace.enumDirectFurnace.FuelO2Percentage)
                         Line = New InputLine(ResourcesUtil.GetString(10618), "%",
                                              UtilModule.FormatNumber(Base.Burners(i).O2Percentage.Value(Unit), 1),
                                              UtilModule.FormatNumber(Proposed.Burners(i).O2Percentage.Value(Unit), 1))
                         ToAdd.Add(Line)
 
-                        Unit = UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, DirectFurnaceParameter.OxidizerTemperature)
+                        Unit = UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, Direct_Furnace.enumDirectFurnace.FuelOxidizerTemperature)
                         Line = New InputLine(ResourcesUtil.GetString(10619), Unit.Symbol,
                                              UtilModule.FormatNumber(Base.Burners(i).OxidizerTemperature.Value(Unit), 0),
                                              UtilModule.FormatNumber(Proposed.Burners(i).OxidizerTemperature.Value(Unit), 0))
                         ToAdd.Add(Line)
 
-                        HumidityUnit = UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, DirectFurnaceParameter.CombustionAirHumidity)
+                        HumidityUnit = UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, Direct_Furnace.enumDirectFurnace.FuelHumidity)
                         ' Humidity has its own unit type, and its decimal count comes from the
                         ' unit's DecimalPrecisionBonus rather than a fixed number.
                         Line = New InputLine(ResourcesUtil.GetString(11030), HumidityUnit.Symbol,
@@ -124,7 +124,7 @@ Namespace ThermalEquipment
                                         UtilModule.FormatNumber(Proposed.Burners(i).MassRatio, 2))
                         ToAdd.Add(Line)
 
-                        Unit = UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, DirectFurnaceParameter.EquipmentPower)
+                        Unit = UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, Direct_Furnace.enumDirectFurnace.FuelBurnerRatedPower)
                         Line = New InputLine(ResourcesUtil.GetString(10622), Unit.Symbol,
                                              UtilModule.FormatNumber(Base.Burners(i).RatedPower.Value(Unit), 2),
                                              UtilModule.FormatNumber(Proposed.Burners(i).RatedPower.Value(Unit), 2))
@@ -146,25 +146,25 @@ Namespace ThermalEquipment
                         Line = New InputLine(ResourcesUtil.GetString(10615), "", Base.Burners(i).Fuel.Name, equipStr)
                         ToAdd.Add(Line)
 
-                        Unit = UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, DirectFurnaceParameter.FuelTemperature)
+                        Unit = UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, Direct_Furnace.enumDirectFurnace.FuelTemperature)
                         Line = New InputLine(ResourcesUtil.GetString(10616), Unit.Symbol,
                                              UtilModule.FormatNumber(Base.Burners(i).FuelTemperature.Value(Unit), 0),
                                              equipStr)
                         ToAdd.Add(Line)
 
-                        Unit = UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, DirectFurnaceParameter.OxygenPercentage)
+                        Unit = UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, Direct_Furnace.enumDirectFurnace.FuelO2Percentage)
                         Line = New InputLine(ResourcesUtil.GetString(10618), "%",
                                              UtilModule.FormatNumber(Base.Burners(i).O2Percentage.Value(Unit), 1),
                                              equipStr)
                         ToAdd.Add(Line)
 
-                        Unit = UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, DirectFurnaceParameter.OxidizerTemperature)
+                        Unit = UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, Direct_Furnace.enumDirectFurnace.FuelOxidizerTemperature)
                         Line = New InputLine(ResourcesUtil.GetString(10619), Unit.Symbol,
                                              UtilModule.FormatNumber(Base.Burners(i).OxidizerTemperature.Value(Unit), 0),
                                              equipStr)
                         ToAdd.Add(Line)
 
-                        HumidityUnit = UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, DirectFurnaceParameter.CombustionAirHumidity)
+                        HumidityUnit = UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, Direct_Furnace.enumDirectFurnace.FuelHumidity)
                         Line = New InputLine(ResourcesUtil.GetString(11030), HumidityUnit.Symbol,
                                              UtilModule.FormatNumber(Base.Burners(i).Humidity.Value(HumidityUnit), HumidityUnit.DecimalPrecisionBonus),
                                              equipStr)
@@ -175,7 +175,7 @@ Namespace ThermalEquipment
                                         equipStr)
                         ToAdd.Add(Line)
 
-                        Unit = UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, DirectFurnaceParameter.EquipmentPower)
+                        Unit = UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, Direct_Furnace.enumDirectFurnace.FuelBurnerRatedPower)
                         Line = New InputLine(ResourcesUtil.GetString(10622), Unit.Symbol,
                                              UtilModule.FormatNumber(Base.Burners(i).RatedPower.Value(Unit), 2),
                                              equipStr)
@@ -194,25 +194,25 @@ Namespace ThermalEquipment
                         Line = New InputLine(ResourcesUtil.GetString(10615), "", equipStr, Proposed.Burners(i).Fuel.Name)
                         ToAdd.Add(Line)
 
-                        Unit = UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, DirectFurnaceParameter.FuelTemperature)
+                        Unit = UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, Direct_Furnace.enumDirectFurnace.FuelTemperature)
                         Line = New InputLine(ResourcesUtil.GetString(10616), Unit.Symbol,
                                              equipStr,
                                              UtilModule.FormatNumber(Proposed.Burners(i).FuelTemperature.Value(Unit), 0))
                         ToAdd.Add(Line)
 
-                        Unit = UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, DirectFurnaceParameter.OxygenPercentage)
+                        Unit = UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, Direct_Furnace.enumDirectFurnace.FuelO2Percentage)
                         Line = New InputLine(ResourcesUtil.GetString(10618), "%",
                                              equipStr,
                                              UtilModule.FormatNumber(Proposed.Burners(i).O2Percentage.Value(Unit), 1))
                         ToAdd.Add(Line)
 
-                        Unit = UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, DirectFurnaceParameter.OxidizerTemperature)
+                        Unit = UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, Direct_Furnace.enumDirectFurnace.FuelOxidizerTemperature)
                         Line = New InputLine(ResourcesUtil.GetString(10619), Unit.Symbol,
                                              equipStr,
                                              UtilModule.FormatNumber(Proposed.Burners(i).OxidizerTemperature.Value(Unit), 0))
                         ToAdd.Add(Line)
 
-                        HumidityUnit = UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, DirectFurnaceParameter.CombustionAirHumidity)
+                        HumidityUnit = UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, Direct_Furnace.enumDirectFurnace.FuelHumidity)
                         Line = New InputLine(ResourcesUtil.GetString(11030), HumidityUnit.Symbol,
                                              equipStr,
                                              UtilModule.FormatNumber(Proposed.Burners(i).Humidity.Value(HumidityUnit), HumidityUnit.DecimalPrecisionBonus))
@@ -223,7 +223,7 @@ Namespace ThermalEquipment
                                              UtilModule.FormatNumber(Proposed.Burners(i).MassRatio, 2))
                         ToAdd.Add(Line)
 
-                        Unit = UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, DirectFurnaceParameter.EquipmentPower)
+                        Unit = UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, Direct_Furnace.enumDirectFurnace.FuelBurnerRatedPower)
                         Line = New InputLine(ResourcesUtil.GetString(10622), Unit.Symbol,
                                              equipStr,
                                              UtilModule.FormatNumber(Proposed.Burners(i).RatedPower.Value(Unit), 2))

@@ -77,40 +77,40 @@ Partial Public Class ThermalEquipmentController
                 ' The unit is fetched again before every row, because its symbol and the value
                 ' conversion must use the same unit. Reusing the previous unit would label and
                 ' convert a row with the wrong measure.
-                Document_Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, BaseUnitMeasures.fusiontemperaturemeasure)
+                Document_Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, Direct_Furnace.enumDirectFurnace.FusingTemperature)
                 Document_Line = New GalviNor.Integration.Framework.BaseFramework.Reporting.InputLine(GalviNor.Integration.LanguageResources.ResourcesUtil.GetString(10104), Document_Unit.Symbol, "", Util.UtilModule.FormatNumber(Proposed.FusingTemperature.Value(Document_Unit)))
                 Document_ListOfInputs.Add(Document_Line)
-                Document_Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, BaseUnitMeasures.fusionenergymeasure)
+                Document_Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, Direct_Furnace.enumDirectFurnace.FusingLatentHeat)
                 Document_Line = New GalviNor.Integration.Framework.BaseFramework.Reporting.InputLine(GalviNor.Integration.LanguageResources.ResourcesUtil.GetString(10103), Document_Unit.Symbol, "", Util.UtilModule.FormatNumber(Proposed.FusingLatentHeat.Value(Document_Unit)))
                 Document_ListOfInputs.Add(Document_Line)
             End If
             ' Flow precision is 2 decimals plus the unit's DecimalPrecisionBonus. For example,
             ' with a bonus of 2 the flow prints with 4 decimals. Small flow units then keep their
             ' significant digits.
-            Document_Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, BaseUnitMeasures.massflowmeasure)
+            Document_Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, Direct_Furnace.enumDirectFurnace.LoadFlowrateIn)
             Document_Line = New GalviNor.Integration.Framework.BaseFramework.Reporting.InputLine(GalviNor.Integration.LanguageResources.ResourcesUtil.GetString(10105), Document_Unit.Symbol, "", Util.UtilModule.FormatNumber(Proposed.FlowLoadIn.Value(Document_Unit), 2 + Document_Unit.DecimalPrecisionBonus))
             Document_ListOfInputs.Add(Document_Line)
-            Document_Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, BaseUnitMeasures.temperaturemeasureinC)
+            Document_Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, Direct_Furnace.enumDirectFurnace.TemperatureIn)
             Document_Line = New GalviNor.Integration.Framework.BaseFramework.Reporting.InputLine(GalviNor.Integration.LanguageResources.ResourcesUtil.GetString(10107), Document_Unit.Symbol, "", Util.UtilModule.FormatNumber(Proposed.TemperatureIn.Value(Document_Unit)))
             Document_ListOfInputs.Add(Document_Line)
-            Document_Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, BaseUnitMeasures.humiditymeasure)
+            Document_Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, Direct_Furnace.enumDirectFurnace.HumidityIn)
             ' Humidity is always printed with 2 decimals, whatever the unit's precision bonus.
             ' Temperatures and heat capacities use the default precision of FormatNumber.
             Document_Line = New GalviNor.Integration.Framework.BaseFramework.Reporting.InputLine(GalviNor.Integration.LanguageResources.ResourcesUtil.GetString(10109), Document_Unit.Symbol, "", Util.UtilModule.FormatNumber(Proposed.HumidityIn.Value(Document_Unit), 2))
             Document_ListOfInputs.Add(Document_Line)
-            Document_Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, BaseUnitMeasures.massspecificheat)
+            Document_Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, Direct_Furnace.enumDirectFurnace.CpIn)
             Document_Line = New GalviNor.Integration.Framework.BaseFramework.Reporting.InputLine(GalviNor.Integration.LanguageResources.ResourcesUtil.GetString(10111), Document_Unit.Symbol, "", Util.UtilModule.FormatNumber(Proposed.CpIn.Value(Document_Unit)))
             Document_ListOfInputs.Add(Document_Line)
-            Document_Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, BaseUnitMeasures.massflowmeasure)
+            Document_Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, Direct_Furnace.enumDirectFurnace.LoadFlowrateOut)
             Document_Line = New GalviNor.Integration.Framework.BaseFramework.Reporting.InputLine(GalviNor.Integration.LanguageResources.ResourcesUtil.GetString(10106), Document_Unit.Symbol, "", Util.UtilModule.FormatNumber(Proposed.FlowLoadOut.Value(Document_Unit), 2 + Document_Unit.DecimalPrecisionBonus))
             Document_ListOfInputs.Add(Document_Line)
-            Document_Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, BaseUnitMeasures.temperaturemeasureinC)
+            Document_Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, Direct_Furnace.enumDirectFurnace.TemperatureOut)
             Document_Line = New GalviNor.Integration.Framework.BaseFramework.Reporting.InputLine(GalviNor.Integration.LanguageResources.ResourcesUtil.GetString(10108), Document_Unit.Symbol, "", Util.UtilModule.FormatNumber(Proposed.TemperatureOut.Value(Document_Unit)))
             Document_ListOfInputs.Add(Document_Line)
-            Document_Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, BaseUnitMeasures.humiditymeasure)
+            Document_Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, Direct_Furnace.enumDirectFurnace.HumidityOut)
             Document_Line = New GalviNor.Integration.Framework.BaseFramework.Reporting.InputLine(GalviNor.Integration.LanguageResources.ResourcesUtil.GetString(10110), Document_Unit.Symbol, "", Util.UtilModule.FormatNumber(Proposed.HumidityOut.Value(Document_Unit), 2))
             Document_ListOfInputs.Add(Document_Line)
-            Document_Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, BaseUnitMeasures.massspecificheat)
+            Document_Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, Direct_Furnace.enumDirectFurnace.CpOut)
             Document_Line = New GalviNor.Integration.Framework.BaseFramework.Reporting.InputLine(GalviNor.Integration.LanguageResources.ResourcesUtil.GetString(10112), Document_Unit.Symbol, "", Util.UtilModule.FormatNumber(Proposed.CpOut.Value(Document_Unit)))
             Document_ListOfInputs.Add(Document_Line)
             ' The reacting percentage is printed as stored with a fixed "%" symbol. It does not
@@ -121,7 +121,7 @@ Partial Public Class ThermalEquipmentController
             ' DivideByZeroTest. When it does not, the row is left out rather than printed as a
             ' zero.
             If Proposed.MaterialPercentageReacting > DivideByZeroTest Then
-                Document_Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, BaseUnitMeasures.massspecificenergy)
+                Document_Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, Direct_Furnace.enumDirectFurnace.MaterialEnergyReleased)
                 ' Reaction energy is printed with 1 decimal, in the unit chosen for mass-specific
                 ' energy.
                 Document_Line = New GalviNor.Integration.Framework.BaseFramework.Reporting.InputLine(GalviNor.Integration.LanguageResources.ResourcesUtil.GetString(10114), Document_Unit.Symbol, "", Util.UtilModule.FormatNumber(Proposed.MaterialEnergyReleased.Value(Document_Unit), 1))
@@ -151,35 +151,35 @@ Partial Public Class ThermalEquipmentController
             ' The existing load's fusion rows follow the same rule as the proposed side: they
             ' appear only when it fuses.
             If (Base.IsFusing) Then
-                Document_Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, BaseUnitMeasures.fusiontemperaturemeasure)
+                Document_Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, Direct_Furnace.enumDirectFurnace.FusingTemperature)
                 Document_Line = New GalviNor.Integration.Framework.BaseFramework.Reporting.InputLine(GalviNor.Integration.LanguageResources.ResourcesUtil.GetString(10104), Document_Unit.Symbol, Util.UtilModule.FormatNumber(Base.FusingTemperature.Value(Document_Unit)), "")
                 Document_ListOfInputs.Add(Document_Line)
-                Document_Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, BaseUnitMeasures.fusionenergymeasure)
+                Document_Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, Direct_Furnace.enumDirectFurnace.FusingLatentHeat)
                 Document_Line = New GalviNor.Integration.Framework.BaseFramework.Reporting.InputLine(GalviNor.Integration.LanguageResources.ResourcesUtil.GetString(10103), Document_Unit.Symbol, Util.UtilModule.FormatNumber(Base.FusingLatentHeat.Value(Document_Unit)), "")
                 Document_ListOfInputs.Add(Document_Line)
             End If
-            Document_Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, BaseUnitMeasures.massflowmeasure)
+            Document_Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, Direct_Furnace.enumDirectFurnace.LoadFlowrateIn)
             Document_Line = New GalviNor.Integration.Framework.BaseFramework.Reporting.InputLine(GalviNor.Integration.LanguageResources.ResourcesUtil.GetString(10105), Document_Unit.Symbol, Util.UtilModule.FormatNumber(Base.FlowLoadIn.Value(Document_Unit), 2 + Document_Unit.DecimalPrecisionBonus), "")
             Document_ListOfInputs.Add(Document_Line)
-            Document_Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, BaseUnitMeasures.temperaturemeasureinC)
+            Document_Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, Direct_Furnace.enumDirectFurnace.TemperatureIn)
             Document_Line = New GalviNor.Integration.Framework.BaseFramework.Reporting.InputLine(GalviNor.Integration.LanguageResources.ResourcesUtil.GetString(10107), Document_Unit.Symbol, Util.UtilModule.FormatNumber(Base.TemperatureIn.Value(Document_Unit)), "")
             Document_ListOfInputs.Add(Document_Line)
-            Document_Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, BaseUnitMeasures.humiditymeasure)
+            Document_Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, Direct_Furnace.enumDirectFurnace.HumidityIn)
             Document_Line = New GalviNor.Integration.Framework.BaseFramework.Reporting.InputLine(GalviNor.Integration.LanguageResources.ResourcesUtil.GetString(10109), Document_Unit.Symbol, Util.UtilModule.FormatNumber(Base.HumidityIn.Value(Document_Unit), 2), "")
             Document_ListOfInputs.Add(Document_Line)
-            Document_Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, BaseUnitMeasures.massspecificheat)
+            Document_Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, Direct_Furnace.enumDirectFurnace.CpIn)
             Document_Line = New GalviNor.Integration.Framework.BaseFramework.Reporting.InputLine(GalviNor.Integration.LanguageResources.ResourcesUtil.GetString(10111), Document_Unit.Symbol, Util.UtilModule.FormatNumber(Base.CpIn.Value(Document_Unit)), "")
             Document_ListOfInputs.Add(Document_Line)
-            Document_Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, BaseUnitMeasures.massflowmeasure)
+            Document_Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, Direct_Furnace.enumDirectFurnace.LoadFlowrateOut)
             Document_Line = New GalviNor.Integration.Framework.BaseFramework.Reporting.InputLine(GalviNor.Integration.LanguageResources.ResourcesUtil.GetString(10106), Document_Unit.Symbol, Util.UtilModule.FormatNumber(Base.FlowLoadOut.Value(Document_Unit), 2 + Document_Unit.DecimalPrecisionBonus), "")
             Document_ListOfInputs.Add(Document_Line)
-            Document_Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, BaseUnitMeasures.temperaturemeasureinC)
+            Document_Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, Direct_Furnace.enumDirectFurnace.TemperatureOut)
             Document_Line = New GalviNor.Integration.Framework.BaseFramework.Reporting.InputLine(GalviNor.Integration.LanguageResources.ResourcesUtil.GetString(10108), Document_Unit.Symbol, Util.UtilModule.FormatNumber(Base.TemperatureOut.Value(Document_Unit)), "")
             Document_ListOfInputs.Add(Document_Line)
-            Document_Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, BaseUnitMeasures.humiditymeasure)
+            Document_Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, Direct_Furnace.enumDirectFurnace.HumidityOut)
             Document_Line = New GalviNor.Integration.Framework.BaseFramework.Reporting.InputLine(GalviNor.Integration.LanguageResources.ResourcesUtil.GetString(10110), Document_Unit.Symbol, Util.UtilModule.FormatNumber(Base.HumidityOut.Value(Document_Unit), 2), "")
             Document_ListOfInputs.Add(Document_Line)
-            Document_Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, BaseUnitMeasures.massspecificheat)
+            Document_Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, Direct_Furnace.enumDirectFurnace.CpOut)
             Document_Line = New GalviNor.Integration.Framework.BaseFramework.Reporting.InputLine(GalviNor.Integration.LanguageResources.ResourcesUtil.GetString(10112), Document_Unit.Symbol, Util.UtilModule.FormatNumber(Base.CpOut.Value(Document_Unit)), "")
             Document_ListOfInputs.Add(Document_Line)
             Document_Line = New GalviNor.Integration.Framework.BaseFramework.Reporting.InputLine(GalviNor.Integration.LanguageResources.ResourcesUtil.GetString(10113), "%", Util.UtilModule.FormatNumber(Base.MaterialPercentageReacting), "")
@@ -187,7 +187,7 @@ Partial Public Class ThermalEquipmentController
             ' The same DivideByZeroTest threshold applies to the existing side's reaction energy
             ' row.
             If Base.MaterialPercentageReacting > DivideByZeroTest Then
-                Document_Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, BaseUnitMeasures.massspecificenergy)
+                Document_Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, Direct_Furnace.enumDirectFurnace.MaterialEnergyReleased)
                 Document_Line = New GalviNor.Integration.Framework.BaseFramework.Reporting.InputLine(GalviNor.Integration.LanguageResources.ResourcesUtil.GetString(10114), Document_Unit.Symbol, Util.UtilModule.FormatNumber(Base.MaterialEnergyReleased.Value(Document_Unit), 1), "")
                 Document_ListOfInputs.Add(Document_Line)
             End If
@@ -214,40 +214,40 @@ Partial Public Class ThermalEquipmentController
             ' Or are evaluated, which is fine here because neither furnace is Nothing in this
             ' branch.
             If (Base.IsFusing Or Proposed.IsFusing) Then
-                Document_Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, BaseUnitMeasures.fusiontemperaturemeasure)
+                Document_Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, Direct_Furnace.enumDirectFurnace.FusingTemperature)
                 ' Both sides are converted with the same unit, so the two columns can be compared
                 ' directly.
                 Document_Line = New GalviNor.Integration.Framework.BaseFramework.Reporting.InputLine(GalviNor.Integration.LanguageResources.ResourcesUtil.GetString(10104), Document_Unit.Symbol, Util.UtilModule.FormatNumber(Base.FusingTemperature.Value(Document_Unit)), Util.UtilModule.FormatNumber(Proposed.FusingTemperature.Value(Document_Unit)))
                 Document_ListOfInputs.Add(Document_Line)
-                Document_Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, BaseUnitMeasures.fusionenergymeasure)
+                Document_Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, Direct_Furnace.enumDirectFurnace.FusingLatentHeat)
                 Document_Line = New GalviNor.Integration.Framework.BaseFramework.Reporting.InputLine(GalviNor.Integration.LanguageResources.ResourcesUtil.GetString(10103), Document_Unit.Symbol, Util.UtilModule.FormatNumber(Base.FusingLatentHeat.Value(Document_Unit)), Util.UtilModule.FormatNumber(Proposed.FusingLatentHeat.Value(Document_Unit)))
                 Document_ListOfInputs.Add(Document_Line)
             End If
 
-            Document_Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, BaseUnitMeasures.massflowmeasure)
+            Document_Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, Direct_Furnace.enumDirectFurnace.LoadFlowrateIn)
             ' The precision bonus is applied to both columns alike, so existing and proposed flows
             ' print with the same number of decimals.
             Document_Line = New GalviNor.Integration.Framework.BaseFramework.Reporting.InputLine(GalviNor.Integration.LanguageResources.ResourcesUtil.GetString(10105), Document_Unit.Symbol, Util.UtilModule.FormatNumber(Base.FlowLoadIn.Value(Document_Unit), 2 + Document_Unit.DecimalPrecisionBonus), Util.UtilModule.FormatNumber(Proposed.FlowLoadIn.Value(Document_Unit), 2 + Document_Unit.DecimalPrecisionBonus))
             Document_ListOfInputs.Add(Document_Line)
-            Document_Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, BaseUnitMeasures.temperaturemeasureinC)
+            Document_Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, Direct_Furnace.enumDirectFurnace.TemperatureIn)
             Document_Line = New GalviNor.Integration.Framework.BaseFramework.Reporting.InputLine(GalviNor.Integration.LanguageResources.ResourcesUtil.GetString(10107), Document_Unit.Symbol, Util.UtilModule.FormatNumber(Base.TemperatureIn.Value(Document_Unit)), Util.UtilModule.FormatNumber(Proposed.TemperatureIn.Value(Document_Unit)))
             Document_ListOfInputs.Add(Document_Line)
-            Document_Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, BaseUnitMeasures.humiditymeasure)
+            Document_Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, Direct_Furnace.enumDirectFurnace.HumidityIn)
             Document_Line = New GalviNor.Integration.Framework.BaseFramework.Reporting.InputLine(GalviNor.Integration.LanguageResources.ResourcesUtil.GetString(10109), Document_Unit.Symbol, Util.UtilModule.FormatNumber(Base.HumidityIn.Value(Document_Unit), 2), Util.UtilModule.FormatNumber(Proposed.HumidityIn.Value(Document_Unit), 2))
             Document_ListOfInputs.Add(Document_Line)
-            Document_Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, BaseUnitMeasures.massspecificheat)
+            Document_Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, Direct_Furnace.enumDirectFurnace.CpIn)
             Document_Line = New GalviNor.Integration.Framework.BaseFramework.Reporting.InputLine(GalviNor.Integration.LanguageResources.ResourcesUtil.GetString(10111), Document_Unit.Symbol, Util.UtilModule.FormatNumber(Base.CpIn.Value(Document_Unit)), Util.UtilModule.FormatNumber(Proposed.CpIn.Value(Document_Unit)))
             Document_ListOfInputs.Add(Document_Line)
-            Document_Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, BaseUnitMeasures.massflowmeasure)
+            Document_Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, Direct_Furnace.enumDirectFurnace.LoadFlowrateOut)
             Document_Line = New GalviNor.Integration.Framework.BaseFramework.Reporting.InputLine(GalviNor.Integration.LanguageResources.ResourcesUtil.GetString(10106), Document_Unit.Symbol, Util.UtilModule.FormatNumber(Base.FlowLoadOut.Value(Document_Unit), 2 + Document_Unit.DecimalPrecisionBonus), Util.UtilModule.FormatNumber(Proposed.FlowLoadOut.Value(Document_Unit), 2 + Document_Unit.DecimalPrecisionBonus))
             Document_ListOfInputs.Add(Document_Line)
-            Document_Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, BaseUnitMeasures.temperaturemeasureinC)
+            Document_Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, Direct_Furnace.enumDirectFurnace.TemperatureOut)
             Document_Line = New GalviNor.Integration.Framework.BaseFramework.Reporting.InputLine(GalviNor.Integration.LanguageResources.ResourcesUtil.GetString(10108), Document_Unit.Symbol, Util.UtilModule.FormatNumber(Base.TemperatureOut.Value(Document_Unit)), Util.UtilModule.FormatNumber(Proposed.TemperatureOut.Value(Document_Unit)))
             Document_ListOfInputs.Add(Document_Line)
-            Document_Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, BaseUnitMeasures.humiditymeasure)
+            Document_Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, Direct_Furnace.enumDirectFurnace.HumidityOut)
             Document_Line = New GalviNor.Integration.Framework.BaseFramework.Reporting.InputLine(GalviNor.Integration.LanguageResources.ResourcesUtil.GetString(10110), Document_Unit.Symbol, Util.UtilModule.FormatNumber(Base.HumidityOut.Value(Document_Unit), 2), Util.UtilModule.FormatNumber(Proposed.HumidityOut.Value(Document_Unit), 2))
             Document_ListOfInputs.Add(Document_Line)
-            Document_Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, BaseUnitMeasures.massspecificheat)
+            Document_Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, Direct_Furnace.enumDirectFurnace.CpOut)
             Document_Line = New GalviNor.Integration.Framework.BaseFramework.Reporting.InputLine(GalviNor.Integration.LanguageResources.ResourcesUtil.GetString(10112), Document_Unit.Symbol, Util.UtilModule.FormatNumber(Base.CpOut.Value(Document_Unit)), Util.UtilModule.FormatNumber(Proposed.CpOut.Value(Document_Unit)))
             Document_ListOfInputs.Add(Document_Line)
             Document_Line = New GalviNor.Integration.Framework.BaseFramework.Reporting.InputLine(GalviNor.Integration.LanguageResources.ResourcesUtil.GetString(10113), "%", Util.UtilModule.FormatNumber(Base.MaterialPercentageReacting), Util.UtilModule.FormatNumber(Proposed.MaterialPercentageReacting))
@@ -256,7 +256,7 @@ Partial Public Class ThermalEquipmentController
             ' DivideByZeroTest. A side below the threshold still prints its stored energy value in
             ' this row.
             If (Base.MaterialPercentageReacting > DivideByZeroTest Or Proposed.MaterialPercentageReacting > DivideByZeroTest) Then
-                Document_Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, BaseUnitMeasures.massspecificenergy)
+                Document_Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, Direct_Furnace.enumDirectFurnace.MaterialEnergyReleased)
                 ' Both columns use 1 decimal, matching the single-side branches.
                 Document_Line = New GalviNor.Integration.Framework.BaseFramework.Reporting.InputLine(GalviNor.Integration.LanguageResources.ResourcesUtil.GetString(10114), Document_Unit.Symbol, Util.UtilModule.FormatNumber(Base.MaterialEnergyReleased.Value(Document_Unit), 1), Util.UtilModule.FormatNumber(Proposed.MaterialEnergyReleased.Value(Document_Unit), 1))
                 Document_ListOfInputs.Add(Document_Line)

@@ -99,20 +99,20 @@ Namespace ThermalEquipment
 
 
 					'inputs
-					Units = UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, DirectFurnanceUnitTypes.UT_TemperatureDeltaTin)
+					Units = UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, Direct_Furnace.enumDirectFurnace.CoolingCircuitTemperatureIn)
 					' Temperatures are shown with no decimals and the flow with two.
 					dataLine = New InputLine(ResourcesUtil.GetString(10708, LanguageSelection.Current), Units.Symbol,
 											 UtilModule.FormatNumber(Base.CoolingCircuits(i).TemperatureIn.Value(Units), 0, Nothing),
 											 UtilModule.FormatNumber(Proposed.CoolingCircuits(i).TemperatureIn.Value(Units), 0, Nothing))
 					CoolingSystemsLineList.Add(dataLine)
 
-					Units = UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, DirectFurnanceUnitTypes.UT_TemperatureDeltaTout)
+					Units = UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, Direct_Furnace.enumDirectFurnace.CoolingCircuitTemperatureOut)
 					dataLine = New InputLine(ResourcesUtil.GetString(10710, LanguageSelection.Current), Units.Symbol,
 											 UtilModule.FormatNumber(Base.CoolingCircuits(i).TemperatureOut.Value(Units), 0, Nothing),
 											 UtilModule.FormatNumber(Proposed.CoolingCircuits(i).TemperatureOut.Value(Units), 0, Nothing))
 					CoolingSystemsLineList.Add(dataLine)
 
-					Units = UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, DirectFurnanceUnitTypes.UT_VolumeFlow)
+					Units = UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, Direct_Furnace.enumDirectFurnace.CoolingCircuitFlowrate)
 					dataLine = New InputLine(ResourcesUtil.GetString(10709, LanguageSelection.Current), Units.Symbol,
 											 UtilModule.FormatNumber(Base.CoolingCircuits(i).Flowrate.Value(Units), 2, Nothing),
 											 UtilModule.FormatNumber(Proposed.CoolingCircuits(i).Flowrate.Value(Units), 2, Nothing))
@@ -133,17 +133,17 @@ Namespace ThermalEquipment
 					End If
 
 					'inputs
-					Units = UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, DirectFurnanceUnitTypes.UT_TemperatureDeltaTin)
+					Units = UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, Direct_Furnace.enumDirectFurnace.CoolingCircuitTemperatureIn)
 					dataLine = New InputLine(ResourcesUtil.GetString(10708, LanguageSelection.Current), Units.Symbol,
 											 UtilModule.FormatNumber(Base.CoolingCircuits(i).TemperatureIn.Value(Units), 0, Nothing), "")
 					CoolingSystemsLineList.Add(dataLine)
 
-					Units = UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, DirectFurnanceUnitTypes.UT_TemperatureDeltaTout)
+					Units = UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, Direct_Furnace.enumDirectFurnace.CoolingCircuitTemperatureOut)
 					dataLine = New InputLine(ResourcesUtil.GetString(10710, LanguageSelection.Current), Units.Symbol,
 											  UtilModule.FormatNumber(Base.CoolingCircuits(i).TemperatureOut.Value(Units), 0, Nothing), "")
 					CoolingSystemsLineList.Add(dataLine)
 
-					Units = UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, DirectFurnanceUnitTypes.UT_VolumeFlow)
+					Units = UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, Direct_Furnace.enumDirectFurnace.CoolingCircuitFlowrate)
 					dataLine = New InputLine(ResourcesUtil.GetString(10709, LanguageSelection.Current), Units.Symbol,
 											  UtilModule.FormatNumber(Base.CoolingCircuits(i).Flowrate.Value(Units), 2, Nothing), "")
 					CoolingSystemsLineList.Add(dataLine)
@@ -160,19 +160,19 @@ Namespace ThermalEquipment
 					End If
 
 					'inputs
-					Units = UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, DirectFurnanceUnitTypes.UT_TemperatureDeltaTin)
+					Units = UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, Direct_Furnace.enumDirectFurnace.CoolingCircuitTemperatureIn)
 					dataLine = New InputLine(ResourcesUtil.GetString(10708, LanguageSelection.Current), Units.Symbol,
 											  "",
 											 UtilModule.FormatNumber(Proposed.CoolingCircuits(i).TemperatureIn.Value(Units), 0, Nothing))
 					CoolingSystemsLineList.Add(dataLine)
 
-					Units = UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, DirectFurnanceUnitTypes.UT_TemperatureDeltaTout)
+					Units = UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, Direct_Furnace.enumDirectFurnace.CoolingCircuitTemperatureOut)
 					dataLine = New InputLine(ResourcesUtil.GetString(10710, LanguageSelection.Current), Units.Symbol,
 											  "",
 											 UtilModule.FormatNumber(Proposed.CoolingCircuits(i).TemperatureOut.Value(Units), 0, Nothing))
 					CoolingSystemsLineList.Add(dataLine)
 
-					Units = UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, DirectFurnanceUnitTypes.UT_VolumeFlow)
+					Units = UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, Direct_Furnace.enumDirectFurnace.CoolingCircuitFlowrate)
 					dataLine = New InputLine(ResourcesUtil.GetString(10709, LanguageSelection.Current), Units.Symbol,
 											  "",
 											 UtilModule.FormatNumber(Proposed.CoolingCircuits(i).Flowrate.Value(Units), 2, Nothing))
@@ -212,7 +212,7 @@ Namespace ThermalEquipment
 
 
 			' Every loss row and the total share the power unit, so it is looked up once.
-			Units = UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, DirectFurnanceUnitTypes.UT_Power)
+			Units = UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, Direct_Furnace.enumDirectFurnace.LossesCoolingCircuits)
 			For j As Integer = 0 To EquipmentCount - 1
 
 				If j <= BaseCount - 1 And j <= ProposedCount - 1 Then

@@ -49,7 +49,7 @@ Public Class frmByProducts
     Const STR_OK As Integer = 3604
     Const STR_CANCEL As Integer = 3605
     ' By product
-    Const STR_BYPRODUCT_TITLE As Integer = 10192
+    Public Const STR_BYPRODUCT_TITLE As Integer = 10192
     Public Const STR_HAS_BYPRODUCTS As Integer = 10193
     Public Const STR_BYPRODUCT_DESCRIPTION As Integer = 10194
     Public Const STR_BYPRODUCT_CATEGORY As Integer = 10195

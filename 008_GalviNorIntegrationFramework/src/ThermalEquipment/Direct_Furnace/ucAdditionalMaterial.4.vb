@@ -35,7 +35,7 @@ Partial Public Class ucAdditionalMaterial
 
         ' The unit goes to the shared UnitManager under DIRECTFURNANCE, so it is not held by this
         ' panel alone.
-        mobjController.UnitManager.SetUnitFor(BaseEquipmentType.DIRECTFURNANCE, Prop.MaterialLb, objUnit)
+        mobjController.UnitManager.SetUnitFor(BaseEquipmentType.DIRECTFURNANCE, enumDirectFurnace.AdditionalMaterialFlowrate, objUnit)
         mboolIsLoading = False
         ' Each side is redrawn only if its object is loaded, so a panel holding only one case
         ' still updates.
@@ -48,7 +48,7 @@ Partial Public Class ucAdditionalMaterial
         Dim objUnit As Units.Temperature.Unit = DirectCast(UcCoolTemperature.ComboBox1.SelectedItem, Units.Temperature.Unit)
         If IsNothing(objUnit) Then objUnit = Units.Temperature.Unit.BaseUnit
 
-        mobjController.UnitManager.SetUnitFor(BaseEquipmentType.DIRECTFURNANCE, Prop.MaterialTm, objUnit)
+        mobjController.UnitManager.SetUnitFor(BaseEquipmentType.DIRECTFURNANCE, enumDirectFurnace.AdditionalMaterialTemperature, objUnit)
         mboolIsLoading = False
         If Not mobjBaseAdditionalMaterial Is Nothing Then RefreshBase()
         If Not mobjProposedAdditionalMaterial Is Nothing Then RefreshProposed()
@@ -59,7 +59,7 @@ Partial Public Class ucAdditionalMaterial
         Dim objUnit As Units.SpecificHeat.Unit = DirectCast(UcCoolCp.ComboBox1.SelectedItem, Units.SpecificHeat.Unit)
         If IsNothing(objUnit) Then objUnit = Units.SpecificHeat.Unit.BaseUnit
 
-        mobjController.UnitManager.SetUnitFor(BaseEquipmentType.DIRECTFURNANCE, Prop.MaterialCp, objUnit)
+        mobjController.UnitManager.SetUnitFor(BaseEquipmentType.DIRECTFURNANCE, enumDirectFurnace.AdditionalMaterialCp, objUnit)
         mboolIsLoading = False
         If Not mobjBaseAdditionalMaterial Is Nothing Then RefreshBase()
         If Not mobjProposedAdditionalMaterial Is Nothing Then RefreshProposed()
@@ -70,7 +70,7 @@ Partial Public Class ucAdditionalMaterial
         Dim objUnit As Units.LatentHeat.Unit = DirectCast(UcCoolEnergyReactingMaterial.ComboBox1.SelectedItem, Units.LatentHeat.Unit)
         If IsNothing(objUnit) Then objUnit = Units.LatentHeat.Unit.BaseUnit
 
-        mobjController.UnitManager.SetUnitFor(BaseEquipmentType.DIRECTFURNANCE, Prop.ReactingEnergy, objUnit)
+        mobjController.UnitManager.SetUnitFor(BaseEquipmentType.DIRECTFURNANCE, enumDirectFurnace.AdditionalMaterialEnergyReactingMaterial, objUnit)
         mboolIsLoading = False
         If Not mobjBaseAdditionalMaterial Is Nothing Then RefreshBase()
         If Not mobjProposedAdditionalMaterial Is Nothing Then RefreshProposed()
@@ -171,7 +171,7 @@ Partial Public Class ucAdditionalMaterial
         Dim objUnit As Units.DryWet.Unit = DirectCast(UcCoolHumidity.ComboBox1.SelectedItem, Units.DryWet.Unit)
         If IsNothing(objUnit) Then objUnit = Units.DryWet.Unit.BaseUnit
 
-        mobjController.UnitManager.SetUnitFor(BaseEquipmentType.DIRECTFURNANCE, Prop.MoistureFraction, objUnit)
+        mobjController.UnitManager.SetUnitFor(BaseEquipmentType.DIRECTFURNANCE, enumDirectFurnace.AdditionalMaterialHumidity, objUnit)
         ' Cleared before refreshing and raising events; left True, the guards would block later
         ' edits.
         mboolIsLoading = False
@@ -246,32 +246,32 @@ Partial Public Class ucAdditionalMaterial
             ' Property ids with no case here are ignored. A repeated id sets the same colour
             ' again.
             Select Case objValidate.PropertyID
-                Case Prop.CO2Released
+                Case enumDirectFurnace.AdditionalMaterialCO2Released
                     txtBaseCO2Released.ForeColor = Constants.INVALID_FORECOLOR
-                Case Prop.COReleased
+                Case enumDirectFurnace.AdditionalMaterialCOReleased
                     txtBaseCOReleased.ForeColor = Constants.INVALID_FORECOLOR
-                Case Prop.MaterialCp
+                Case enumDirectFurnace.AdditionalMaterialCp
                     txtBaseCp.ForeColor = Constants.INVALID_FORECOLOR
-                ' The description box is the field for Prop.Name.
-                Case Prop.Name
+                ' The description box is the field for enumDirectFurnace.AdditionalMaterialDescription.
+                Case enumDirectFurnace.AdditionalMaterialDescription
                     txtBaseDescription.ForeColor = Constants.INVALID_FORECOLOR
-                Case Prop.ReactingEnergy
+                Case enumDirectFurnace.AdditionalMaterialEnergyReactingMaterial
                     txtBaseEnergyReactingMaterial.ForeColor = Constants.INVALID_FORECOLOR
-                Case Prop.MaterialLb
+                Case enumDirectFurnace.AdditionalMaterialFlowrate
                     txtBaseFlowrate.ForeColor = Constants.INVALID_FORECOLOR
-                Case Prop.FuseLatentHeat
+                Case enumDirectFurnace.AdditionalMaterialFusingLatentHeat
                     txtBaseFusingLatentHeat.ForeColor = Constants.INVALID_FORECOLOR
-                Case Prop.FuseTemperature
+                Case enumDirectFurnace.AdditionalMaterialFusingTemperature
                     txtBaseFusingTemperature.ForeColor = Constants.INVALID_FORECOLOR
-                Case Prop.MoistureFraction
+                Case enumDirectFurnace.AdditionalMaterialHumidity
                     txtBaseHumidity.ForeColor = Constants.INVALID_FORECOLOR
-                Case Prop.Reacting
+                Case enumDirectFurnace.AdditionalMaterialMaterialReactingPercentage
                     txtBaseMaterialReactingPercentage.ForeColor = Constants.INVALID_FORECOLOR
-                Case Prop.O2Released
+                Case enumDirectFurnace.AdditionalMaterialO2Released
                     txtBaseO2Released.ForeColor = Constants.INVALID_FORECOLOR
-                Case Prop.InEndProduct
+                Case enumDirectFurnace.AdditionalMaterialPercentageFoundInEndProduct
                     txtBasePercentageFoundInEndProduct.ForeColor = Constants.INVALID_FORECOLOR
-                Case Prop.MaterialTm
+                Case enumDirectFurnace.AdditionalMaterialTemperature
                     txtBaseTemperature.ForeColor = Constants.INVALID_FORECOLOR
 
             End Select
@@ -309,31 +309,31 @@ Partial Public Class ucAdditionalMaterial
         While objstack.Count > 0
             objValidate = objstack.Pop()
             Select Case objValidate.PropertyID
-                Case Prop.CO2Released
+                Case enumDirectFurnace.AdditionalMaterialCO2Released
                     txtProposedCO2Released.ForeColor = Constants.INVALID_FORECOLOR
-                Case Prop.COReleased
+                Case enumDirectFurnace.AdditionalMaterialCOReleased
                     txtProposedCOReleased.ForeColor = Constants.INVALID_FORECOLOR
-                Case Prop.MaterialCp
+                Case enumDirectFurnace.AdditionalMaterialCp
                     txtProposedCp.ForeColor = Constants.INVALID_FORECOLOR
-                Case Prop.Name
+                Case enumDirectFurnace.AdditionalMaterialDescription
                     txtProposedDescription.ForeColor = Constants.INVALID_FORECOLOR
-                Case Prop.ReactingEnergy
+                Case enumDirectFurnace.AdditionalMaterialEnergyReactingMaterial
                     txtProposedEnergyReactingMaterial.ForeColor = Constants.INVALID_FORECOLOR
-                Case Prop.MaterialLb
+                Case enumDirectFurnace.AdditionalMaterialFlowrate
                     txtProposedFlowrate.ForeColor = Constants.INVALID_FORECOLOR
-                Case Prop.FuseLatentHeat
+                Case enumDirectFurnace.AdditionalMaterialFusingLatentHeat
                     txtProposedFusingLatentHeat.ForeColor = Constants.INVALID_FORECOLOR
-                Case Prop.FuseTemperature
+                Case enumDirectFurnace.AdditionalMaterialFusingTemperature
                     txtProposedFusingTemperature.ForeColor = Constants.INVALID_FORECOLOR
-                Case Prop.MoistureFraction
+                Case enumDirectFurnace.AdditionalMaterialHumidity
                     txtProposedHumidity.ForeColor = Constants.INVALID_FORECOLOR
-                Case Prop.Reacting
+                Case enumDirectFurnace.AdditionalMaterialMaterialReactingPercentage
                     txtProposedMaterialReactingPercentage.ForeColor = Constants.INVALID_FORECOLOR
-                Case Prop.O2Released
+                Case enumDirectFurnace.AdditionalMaterialO2Released
                     txtProposedO2Released.ForeColor = Constants.INVALID_FORECOLOR
-                Case Prop.InEndProduct
+                Case enumDirectFurnace.AdditionalMaterialPercentageFoundInEndProduct
                     txtProposedPercentageFoundInEndProduct.ForeColor = Constants.INVALID_FORECOLOR
-                Case Prop.MaterialTm
+                Case enumDirectFurnace.AdditionalMaterialTemperature
                     txtProposedTemperature.ForeColor = Constants.INVALID_FORECOLOR
             End Select
         End While
