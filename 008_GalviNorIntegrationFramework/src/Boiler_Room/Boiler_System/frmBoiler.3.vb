@@ -84,10 +84,10 @@ Partial Public Class frmBoiler
     ''' </summary>
     Private Sub RefreshBaseGeneralDescription()
 
-        Dim objPressureUnit As Pressure.Unit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, ApplicationUnit.BOILER_OPERATINGPRESSURE)
-        Dim objSteamProductionUnit As SteamProduction.Unit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, ApplicationUnit.BOILER_BOILERCAPACITY)
-        Dim objSuperheatUnit As DeltaTemperature.Unit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, ApplicationUnit.BOILER_SUPERHEAT)
-        Dim objSteamTemperatureUnit As Temperature.Unit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, ApplicationUnit.BOILER_STEAM_TEMPERATURE)
+        Dim objPressureUnit As Pressure.Unit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, enumBoiler.OperatingPressure)
+        Dim objSteamProductionUnit As SteamProduction.Unit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, enumBoiler.BoilerCapacity)
+        Dim objSuperheatUnit As DeltaTemperature.Unit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, enumBoiler.Superheat)
+        Dim objSteamTemperatureUnit As Temperature.Unit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, enumBoiler.SteamTemperature)
 
         ' The unit manager may return Nothing for a setting. Each unit then falls back to its base
         ' unit so the Value calls below always get a unit.
@@ -111,7 +111,7 @@ Partial Public Class frmBoiler
             mboolIsLoading = False
         End If
 
-        Dim objProducedSteamUnit As SteamProduction.Unit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, ApplicationUnit.BOILER_STEAM_PRODUCED)
+        Dim objProducedSteamUnit As SteamProduction.Unit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, enumBoiler.SteamProduction)
         If (objProducedSteamUnit Is Nothing) Then objProducedSteamUnit = SteamProduction.Unit.BaseUnit
         If (Not ucCoolSteamProductionUnit.ComboBox1.SelectedItem.Equals(objProducedSteamUnit)) Then
             mboolIsLoading = True
@@ -252,11 +252,11 @@ Partial Public Class frmBoiler
         ' Without combustion data, the combustion fields are neither cleared nor updated and keep
         ' whatever they showed before.
         If (mobjBaseBoiler Is Nothing OrElse mobjBaseBoiler.IsUsingCombustion = False) Then Exit Sub
-        Dim objInitialTemperatureUnit As Temperature.Unit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, ApplicationUnit.BOILER_AIR_TEMPERATURE)
-        Dim objFlueGasTempBeforeFeedWaterUnit As Temperature.Unit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, ApplicationUnit.BOILER_FLUE_GAS_ECO_INLET)
-        Dim objFlueGasTempBeforeAirHeaterUnit As Temperature.Unit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, ApplicationUnit.BOILER_FLUE_GAS_AIR_HEATER_INLET)
-        Dim objFlueGasFinalTemperatureUnit As Temperature.Unit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, ApplicationUnit.BOILER_FLUE_TEMPERATURE)
-        Dim objCombustionAirHumidityUnit As AirSteam.Units.Humidity.Unit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, ApplicationUnit.BOILER_HUMIDITY)
+        Dim objInitialTemperatureUnit As Temperature.Unit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, enumBoiler.CombustionAirInitialTemperature)
+        Dim objFlueGasTempBeforeFeedWaterUnit As Temperature.Unit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, enumBoiler.FlueGasTempBeforeFeedwaterEcono)
+        Dim objFlueGasTempBeforeAirHeaterUnit As Temperature.Unit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, enumBoiler.FluegasTemperatureBeforeAirHeater)
+        Dim objFlueGasFinalTemperatureUnit As Temperature.Unit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, enumBoiler.FluegasFinalTemperature)
+        Dim objCombustionAirHumidityUnit As AirSteam.Units.Humidity.Unit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, enumBoiler.HumidityAtInitialTemp)
 
         If (objInitialTemperatureUnit Is Nothing) Then objInitialTemperatureUnit = Temperature.Unit.BaseUnit
         If (objFlueGasTempBeforeFeedWaterUnit Is Nothing) Then objFlueGasTempBeforeFeedWaterUnit = Temperature.Unit.BaseUnit
@@ -395,11 +395,11 @@ Partial Public Class frmBoiler
     ''' </summary>
     Private Sub RefreshProposedGeneralDescription()
 
-        Dim objPressureUnit As Pressure.Unit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, ApplicationUnit.BOILER_OPERATINGPRESSURE)
-        Dim objSteamProductionUnit As SteamProduction.Unit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, ApplicationUnit.BOILER_BOILERCAPACITY)
-        Dim objSuperheatUnit As DeltaTemperature.Unit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, ApplicationUnit.BOILER_SUPERHEAT)
-        Dim objSteamTemperatureUnit As Temperature.Unit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, ApplicationUnit.BOILER_STEAM_TEMPERATURE)
-        Dim objProcessSteamReductionUnit As SteamProduction.Unit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, ApplicationUnit.BOILER_PROCESSSTEAMREDUCTION)
+        Dim objPressureUnit As Pressure.Unit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, enumBoiler.OperatingPressure)
+        Dim objSteamProductionUnit As SteamProduction.Unit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, enumBoiler.BoilerCapacity)
+        Dim objSuperheatUnit As DeltaTemperature.Unit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, enumBoiler.Superheat)
+        Dim objSteamTemperatureUnit As Temperature.Unit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, enumBoiler.SteamTemperature)
+        Dim objProcessSteamReductionUnit As SteamProduction.Unit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, enumBoiler.ProcessSteamReduction)
 
         If (objPressureUnit Is Nothing) Then objPressureUnit = Pressure.Unit.Baseunit
         If (objSteamProductionUnit Is Nothing) Then objSteamProductionUnit = SteamProduction.Unit.BaseUnit
@@ -421,7 +421,7 @@ Partial Public Class frmBoiler
             mboolIsLoading = False
         End If
 
-        Dim objProducedSteamUnit As SteamProduction.Unit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, ApplicationUnit.BOILER_STEAM_PRODUCED)
+        Dim objProducedSteamUnit As SteamProduction.Unit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, enumBoiler.SteamProduction)
         If (objProducedSteamUnit Is Nothing) Then objProducedSteamUnit = SteamProduction.Unit.BaseUnit
         If (Not ucCoolSteamProductionUnit.ComboBox1.SelectedItem.Equals(objProducedSteamUnit)) Then
             mboolIsLoading = True

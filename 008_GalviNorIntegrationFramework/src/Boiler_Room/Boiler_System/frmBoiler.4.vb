@@ -35,8 +35,8 @@ Namespace Boiler_Room.Boiler_System
         ''' </summary>
         Private Sub RefreshProposedCombustionEfficiency()
             If mobjProposedBoiler Is Nothing OrElse Not mobjProposedBoiler.IsUsingCombustion Then Exit Sub
-            Dim UnitTemp As Units.Temperature.Unit = CType(mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, BoilerUnitType.CombustionAirInitialTemperature), Units.Temperature.Unit)
-            Dim UnitHumidity As AirSteam.Units.Humidity.Unit = CType(mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, BoilerUnitType.CombustionAirHumidity), AirSteam.Units.Humidity.Unit)
+            Dim UnitTemp As Units.Temperature.Unit = CType(mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, enumBoiler.CombustionAirInitialTemperature), Units.Temperature.Unit)
+            Dim UnitHumidity As AirSteam.Units.Humidity.Unit = CType(mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, enumBoiler.HumidityAtInitialTemp), AirSteam.Units.Humidity.Unit)
             If UnitTemp Is Nothing Then UnitTemp = Units.Temperature.Unit.BaseUnit
             If UnitHumidity Is Nothing Then UnitHumidity = AirSteam.Units.Humidity.Unit.BaseUnit
 
@@ -49,7 +49,7 @@ Namespace Boiler_Room.Boiler_System
                 mboolIsLoading = False
             End If
 
-            Dim UnitTempFG As Units.Temperature.Unit = CType(mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, BoilerUnitType.FlueGasTemperatureBeforeFeedwater), Units.Temperature.Unit)
+            Dim UnitTempFG As Units.Temperature.Unit = CType(mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, enumBoiler.FlueGasTempBeforeFeedwaterEcono), Units.Temperature.Unit)
             If UnitTempFG Is Nothing Then UnitTempFG = Units.Temperature.Unit.BaseUnit
             If Not ucCoolFlueGasTemperatureBeforeFeedwaterUnit.ComboBox1.SelectedItem.Equals(UnitTempFG) Then
                 mboolIsLoading = True
@@ -57,14 +57,14 @@ Namespace Boiler_Room.Boiler_System
                 mboolIsLoading = False
             End If
 
-            Dim UnitTempFGBeforeAirHeater As Units.Temperature.Unit = CType(mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, BoilerUnitType.FlueGasTemperatureBeforeAirPreHeater), Units.Temperature.Unit)
+            Dim UnitTempFGBeforeAirHeater As Units.Temperature.Unit = CType(mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, enumBoiler.FluegasTemperatureBeforeAirHeater), Units.Temperature.Unit)
             If UnitTempFGBeforeAirHeater Is Nothing Then UnitTempFGBeforeAirHeater = Units.Temperature.Unit.BaseUnit
             If Not ucCoolFlueGasTemperatureBeforeAirHeaterUnit.ComboBox1.SelectedItem.Equals(UnitTempFGBeforeAirHeater) Then
                 mboolIsLoading = True
                 ucCoolFlueGasTemperatureBeforeAirHeaterUnit.ComboBox1.SelectedItem = UnitTempFGBeforeAirHeater
                 mboolIsLoading = False
             End If
-            Dim UnitTempFGFinal As Units.Temperature.Unit = CType(mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, BoilerUnitType.FlueGasFinalTemperature), Units.Temperature.Unit)
+            Dim UnitTempFGFinal As Units.Temperature.Unit = CType(mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, enumBoiler.FluegasFinalTemperature), Units.Temperature.Unit)
             If UnitTempFGFinal Is Nothing Then UnitTempFGFinal = Units.Temperature.Unit.BaseUnit
             If Not ucCoolFlueGasFinalTemperatureUnit.ComboBox1.SelectedItem.Equals(UnitTempFGFinal) Then
                 mboolIsLoading = True
@@ -109,7 +109,7 @@ Namespace Boiler_Room.Boiler_System
             If mobjProposedBoiler.HasDeaeratorInPlace Then
                 cboProposedDeaeratorName.SelectedItem = mobjProposedBoiler.DeaeratorName
             Else
-                cboProposedDeaeratorName.SelectedItem = ResourcesUtil.GetString(ValidationMessages.No)
+                cboProposedDeaeratorName.SelectedItem = ResourcesUtil.GetString(903)
             End If
             ReloadProposedDeaeratorInfo()
             ' With a deaerator in place, the feedwater stream comes from the deaerator. Without
@@ -131,14 +131,14 @@ Namespace Boiler_Room.Boiler_System
 
 
         ''' <summary>
-        ''' The list always starts with Yes and No, followed by the base deaerator names (False
-        ''' selects the base case). No is selected when there is no base boiler or it has no
+        ''' The list always starts with New and None, followed by the base deaerator names (False
+        ''' selects the base case). None is selected when there is no base boiler or it has no
         ''' deaerator. The drop-down width is adjusted only after all items are added.
         ''' </summary>
         Public Sub InitializeBaseDeaeratorList()
             cboBaseDeaeratorName.Items.Clear()
-            cboBaseDeaeratorName.Items.Add(ResourcesUtil.GetString(ValidationMessages.Yes))
-            cboBaseDeaeratorName.Items.Add(ResourcesUtil.GetString(ValidationMessages.No))
+            cboBaseDeaeratorName.Items.Add(ResourcesUtil.GetString(902))
+            cboBaseDeaeratorName.Items.Add(ResourcesUtil.GetString(903))
 
             For Each item As String In mobjController.GenerateDeaeratorNameList(False)
                 cboBaseDeaeratorName.Items.Add(item)
@@ -146,7 +146,7 @@ Namespace Boiler_Room.Boiler_System
             If mobjBaseBoiler IsNot Nothing AndAlso mobjBaseBoiler.HasDeaeratorInPlace Then
                 cboBaseDeaeratorName.SelectedItem = mobjBaseBoiler.DeaeratorName
             Else
-                cboBaseDeaeratorName.SelectedItem = ResourcesUtil.GetString(ValidationMessages.No)
+                cboBaseDeaeratorName.SelectedItem = ResourcesUtil.GetString(903)
             End If
             UtilModule.AdjustDropDownWidth(cboBaseDeaeratorName)
         End Sub
@@ -156,8 +156,8 @@ Namespace Boiler_Room.Boiler_System
         ''' </summary>
         Public Sub InitializeProposedDeaeratorList()
             cboProposedDeaeratorName.Items.Clear()
-            cboProposedDeaeratorName.Items.Add(ResourcesUtil.GetString(ValidationMessages.Yes))
-            cboProposedDeaeratorName.Items.Add(ResourcesUtil.GetString(ValidationMessages.No))
+            cboProposedDeaeratorName.Items.Add(ResourcesUtil.GetString(902))
+            cboProposedDeaeratorName.Items.Add(ResourcesUtil.GetString(903))
             For Each item As String In mobjController.GenerateDeaeratorNameList(True)
                 cboProposedDeaeratorName.Items.Add(item)
             Next
@@ -165,20 +165,20 @@ Namespace Boiler_Room.Boiler_System
             If mobjProposedBoiler IsNot Nothing AndAlso mobjProposedBoiler.HasDeaeratorInPlace Then
                 cboProposedDeaeratorName.SelectedItem = mobjProposedBoiler.DeaeratorName
             Else
-                cboProposedDeaeratorName.SelectedItem = ResourcesUtil.GetString(ValidationMessages.No)
+                cboProposedDeaeratorName.SelectedItem = ResourcesUtil.GetString(903)
             End If
             UtilModule.AdjustDropDownWidth(cboProposedDeaeratorName)
         End Sub
 
         ''' <summary>
-        ''' Unlike the deaerator list, this list offers only No and has no Yes entry. The selection
+        ''' Unlike the deaerator list, this list offers only None and has no New entry. The selection
         ''' comes from the boiler when there is no deaerator and from the deaerator when there is
         ''' one. Items.Clear drops the old selection, so without a base boiler nothing is selected.
         ''' </summary>
         Public Sub RefreshBaseFeedWaterList()
 
             cboBaseFeedWaterName.Items.Clear()
-            cboBaseFeedWaterName.Items.Add(ResourcesUtil.GetString(ValidationMessages.No))
+            cboBaseFeedWaterName.Items.Add(ResourcesUtil.GetString(903))
 
             For Each item As String In mobjController.GenerateFeedwaterStreamNames(False)
                 cboBaseFeedWaterName.Items.Add(item)
@@ -200,7 +200,7 @@ Namespace Boiler_Room.Boiler_System
         Public Sub RefreshProposedFeedWaterList()
 
             cboProposedFeedWaterName.Items.Clear()
-            cboProposedFeedWaterName.Items.Add(ResourcesUtil.GetString(ValidationMessages.No))
+            cboProposedFeedWaterName.Items.Add(ResourcesUtil.GetString(903))
             For Each item As String In mobjController.GenerateFeedwaterStreamNames(True)
                 cboProposedFeedWaterName.Items.Add(item)
             Next
@@ -222,7 +222,7 @@ Namespace Boiler_Room.Boiler_System
         ''' fall back to the base temperature unit.
         ''' </summary>
         Public Sub CalculateActualResults()
-            Dim UnitTemp As Units.Temperature.Unit = CType(mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, BoilerUnitType.SteamTemperature), Units.Temperature.Unit)
+            Dim UnitTemp As Units.Temperature.Unit = CType(mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, enumBoiler.SteamTemperature), Units.Temperature.Unit)
             If UnitTemp Is Nothing Then UnitTemp = Units.Temperature.Unit.BaseUnit
 
             Dim actResultsBase As structBoilerActualResults = mobjController.BoilerCalculateActualResult(mobjBaseBoiler, False)
@@ -434,7 +434,7 @@ Namespace Boiler_Room.Boiler_System
                 chkBaseEconomizerInstalled.Checked = False
                 txtBaseCombustionAirInitialTemperature.Text = ""
                 txtBaseCombustionAirHumidity.Text = ""
-                cboBaseDeaeratorName.SelectedItem = ResourcesUtil.GetString(ValidationMessages.No)
+                cboBaseDeaeratorName.SelectedItem = ResourcesUtil.GetString(903)
                 cboBaseFeedWaterName.SelectedIndex = -1
                 lblBaseSteamTemperature.Text = ""
 
@@ -474,7 +474,7 @@ Namespace Boiler_Room.Boiler_System
 
                 txtProposedCombustionAirInitialTemperature.Text = ""
                 txtProposedCombustionAirHumidity.Text = ""
-                cboProposedDeaeratorName.SelectedItem = ResourcesUtil.GetString(ValidationMessages.No)
+                cboProposedDeaeratorName.SelectedItem = ResourcesUtil.GetString(903)
                 cboProposedFeedWaterName.SelectedIndex = -1
 
                 lblProposedSteamTemperature.Text = ""

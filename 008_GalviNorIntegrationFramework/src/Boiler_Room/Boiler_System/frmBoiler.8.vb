@@ -161,7 +161,7 @@ Partial Public Class frmBoiler
         ' The Absent and Unknown entries are matched by their localized text and unlink the
         ' deaerator. A real name reloads the deaerator info only when it differs from the one
         ' already loaded.
-        If Me.cboBaseDeaeratorName.SelectedItem = ResourcesUtil.GetString(LanguageResourceIndex.Boiler_DeaeratorAbsent) Or Me.cboBaseDeaeratorName.SelectedItem = ResourcesUtil.GetString(LanguageResourceIndex.Boiler_DeaeratorUnknown) Then
+        If Me.cboBaseDeaeratorName.SelectedItem = ResourcesUtil.GetString(903) Or Me.cboBaseDeaeratorName.SelectedItem = ResourcesUtil.GetString(902) Then
             Me.mobjBaseBoiler.HasDeaeratorInPlace = False
             Me.mobjBaseBoiler.DeaeratorName = ""
         Else
@@ -336,7 +336,7 @@ Partial Public Class frmBoiler
         If mboolIsLoading Then Exit Sub
         If Me.cboProposedDeaeratorName.SelectedItem Is Nothing Then Exit Sub
 
-        If Me.cboProposedDeaeratorName.SelectedItem = ResourcesUtil.GetString(LanguageResourceIndex.Boiler_DeaeratorAbsent) Or Me.cboProposedDeaeratorName.SelectedItem = ResourcesUtil.GetString(LanguageResourceIndex.Boiler_DeaeratorUnknown) Then
+        If Me.cboProposedDeaeratorName.SelectedItem = ResourcesUtil.GetString(903) Or Me.cboProposedDeaeratorName.SelectedItem = ResourcesUtil.GetString(902) Then
             Me.mobjProposedBoiler.HasDeaeratorInPlace = False
             Me.mobjProposedBoiler.DeaeratorName = ""
         Else

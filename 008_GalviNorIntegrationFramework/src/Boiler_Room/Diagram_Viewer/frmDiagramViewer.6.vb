@@ -103,8 +103,8 @@ Partial Public Class frmDiagramViewer
                 PanelRadioBase.Enabled = False
                 ' A NONE or ALL selection is kept as it is. Any other name is reset to NONE when
                 ' no deaerator is in place.
-                If cboBaseDeaeratorName.SelectedItem <> BaseFramework.ResourcesText.DeaeratorName_NONE And cboBaseDeaeratorName.SelectedItem <> BaseFramework.ResourcesText.DeaeratorName_ALL Then
-                    cboBaseDeaeratorName.SelectedItem = BaseFramework.ResourcesText.DeaeratorName_NONE
+                If cboBaseDeaeratorName.SelectedItem <> ResourcesUtil.GetString(903) And cboBaseDeaeratorName.SelectedItem <> ResourcesUtil.GetString(902) Then
+                    cboBaseDeaeratorName.SelectedItem = ResourcesUtil.GetString(903)
                 End If
 
                 txtBaseDeaeratorOperatingTemperature.Enabled = False
@@ -372,7 +372,7 @@ Partial Public Class frmDiagramViewer
             ' If the lookup fails, the boiler is detached from any deaerator, so its name and flag
             ' stay consistent.
             mobjBaseDeaerator = Nothing
-            cboBaseDeaeratorName.SelectedItem = BaseFramework.ResourcesText.DeaeratorName_NONE
+            cboBaseDeaeratorName.SelectedItem = ResourcesUtil.GetString(903)
             mobjBaseBoiler.HasDeaeratorInPlace = False
             mobjBaseBoiler.DeaeratorName = ""
         End If
@@ -393,7 +393,7 @@ Partial Public Class frmDiagramViewer
         Else
             mobjProposedDeaerator = Nothing
             ' The proposed side also resets the shared cboBaseDeaeratorName.
-            cboBaseDeaeratorName.SelectedItem = BaseFramework.ResourcesText.DeaeratorName_NONE
+            cboBaseDeaeratorName.SelectedItem = ResourcesUtil.GetString(903)
             mobjProposedBoiler.HasDeaeratorInPlace = False
             mobjProposedBoiler.DeaeratorName = ""
         End If
@@ -515,7 +515,7 @@ Partial Public Class frmDiagramViewer
         ' Loading is limited to the deaerator button and skipped for an empty name or NONE. The
         ' refresh below runs for any sender.
         If sender.Equals(cmdBaseShowDeaerator) Then
-            If IsNullOrEmptyString(cboBaseDeaeratorName.Text) Or cboBaseDeaeratorName.Text = BaseFramework.ResourcesText.DeaeratorName_NONE Then
+            If IsNullOrEmptyString(cboBaseDeaeratorName.Text) Or cboBaseDeaeratorName.Text = ResourcesUtil.GetString(903) Then
                 Exit Sub
             End If
             mobjController.LoadDeaerator(cboBaseDeaeratorName.Text)

@@ -498,11 +498,11 @@ Namespace Boiler_Room.WaterHeater_System
                     decMinimumNumber = 0
                     decMaximumNumber = 100
                     If Me.ReturnPercentage < decMinimumNumber Or Me.ReturnPercentage > decMaximumNumber Then
-                        ErrorStack.Push(New ValidationItem(Me.Name & NameSuffix, ResourcesUtil.GetString(STR_INVALID_RETURN_PERCENTAGE_TEMPERATURE_BETWEEN, FormatNumber(decMinimumNumber, 0), FormatNumber(decMaximumNumber, 0)), ValidationFieldIDs.WATERHEATER_RETURNPERCENTAGE, BaseEquipmentType.WATERHEATER))
+                        ErrorStack.Push(New ValidationItem(Me.Name & NameSuffix, ResourcesUtil.GetString(STR_INVALID_RETURN_PERCENTAGE_TEMPERATURE_BETWEEN, FormatNumber(decMinimumNumber, 0), FormatNumber(decMaximumNumber, 0)), enumWaterHeater.ReturnPercentage, BaseEquipmentType.WATERHEATER))
                         MyBase.IsValid = False
                     End If
                 Else
-                    ErrorStack.Push(New ValidationItem(Me.Name & NameSuffix, ResourcesUtil.GetString(STR_INVALID_RETURN_PERCENTAGE), ValidationFieldIDs.WATERHEATER_RETURNPERCENTAGE, BaseEquipmentType.WATERHEATER))
+                    ErrorStack.Push(New ValidationItem(Me.Name & NameSuffix, ResourcesUtil.GetString(STR_INVALID_RETURN_PERCENTAGE), enumWaterHeater.ReturnPercentage, BaseEquipmentType.WATERHEATER))
                     MyBase.IsValid = False
                 End If
             End If
@@ -514,11 +514,11 @@ Namespace Boiler_Room.WaterHeater_System
                 If Me.FlowTemperatureReturn < objMinimumValue Or Me.FlowTemperatureReturn > objMaximumValue Then
                     ' The bounds are fixed in °C but shown in the unit the value is stored in. For
                     ' a value held in °F, the message shows 32 and 752.
-                    ErrorStack.Push(New ValidationItem(Me.Name & NameSuffix, ResourcesUtil.GetString(STR_INVALID_FLOWTEMPERATUREIN_BETWEEN, FormatNumber(objMinimumValue.Value(enumUnit), 0), FormatNumber(objMaximumValue.Value(enumUnit), 0), enumUnit.Symbol), ValidationFieldIDs.WATERHEATER_FLOWTEMPERATUREIN, BaseEquipmentType.WATERHEATER))
+                    ErrorStack.Push(New ValidationItem(Me.Name & NameSuffix, ResourcesUtil.GetString(STR_INVALID_FLOWTEMPERATUREIN_BETWEEN, FormatNumber(objMinimumValue.Value(enumUnit), 0), FormatNumber(objMaximumValue.Value(enumUnit), 0), enumUnit.Symbol), enumWaterHeater.FlowTemperatureIn, BaseEquipmentType.WATERHEATER))
                     MyBase.IsValid = False
                 End If
             Else
-                ErrorStack.Push(New ValidationItem(Me.Name & NameSuffix, ResourcesUtil.GetString(STR_INVALID_FLOWTEMPERATUREIN), ValidationFieldIDs.WATERHEATER_FLOWTEMPERATUREIN, BaseEquipmentType.WATERHEATER))
+                ErrorStack.Push(New ValidationItem(Me.Name & NameSuffix, ResourcesUtil.GetString(STR_INVALID_FLOWTEMPERATUREIN), enumWaterHeater.FlowTemperatureIn, BaseEquipmentType.WATERHEATER))
                 MyBase.IsValid = False
             End If
 
@@ -529,11 +529,11 @@ Namespace Boiler_Room.WaterHeater_System
                 Dim absoluteMax = New Humidity(100, Humidity.Unit.RelativeHumidity, Me.mdecCombustionAirTemperature)
                 Console.Out.WriteLine(absoluteMax.ToString)
                 If Me.mobjCombustionAirHumidity < absoluteMin Or Me.mobjCombustionAirHumidity > absoluteMax Then
-                    ErrorStack.Push(New ValidationItem(Me.Name & NameSuffix, ResourcesUtil.GetString(STR_INVALID_AIRABSOLUTEHUMIDITY_BETWEEN, FormatNumber(decMinimumNumber, 0), FormatNumber(decMaximumNumber, 0)), ValidationFieldIDs.WATERHEATER_AIRABSOLUTEHUMIDITY, BaseEquipmentType.WATERHEATER))
+                    ErrorStack.Push(New ValidationItem(Me.Name & NameSuffix, ResourcesUtil.GetString(STR_INVALID_AIRABSOLUTEHUMIDITY_BETWEEN, FormatNumber(decMinimumNumber, 0), FormatNumber(decMaximumNumber, 0)), enumWaterHeater.AirRelativeHumidity, BaseEquipmentType.WATERHEATER))
                     MyBase.IsValid = False
                 End If
             Else
-                ErrorStack.Push(New ValidationItem(Me.Name & NameSuffix, ResourcesUtil.GetString(STR_INVALID_AIRABSOLUTEHUMIDITY), ValidationFieldIDs.WATERHEATER_AIRABSOLUTEHUMIDITY, BaseEquipmentType.WATERHEATER))
+                ErrorStack.Push(New ValidationItem(Me.Name & NameSuffix, ResourcesUtil.GetString(STR_INVALID_AIRABSOLUTEHUMIDITY), enumWaterHeater.AirRelativeHumidity, BaseEquipmentType.WATERHEATER))
                 MyBase.IsValid = False
             End If
 
@@ -542,11 +542,11 @@ Namespace Boiler_Room.WaterHeater_System
                 objMaximumValue = New Temperature(400, Temperature.Unit.Celsius)
                 enumUnit = UnitUtil.SymbolToUnit(Me.mdecFlowTemperatureOut.CurrentUnitSymbol, Temperature.Unit.BaseUnit)
                 If Me.FlowTemperatureOut < objMinimumValue Or Me.FlowTemperatureOut > objMaximumValue Then
-                    ErrorStack.Push(New ValidationItem(Me.Name & NameSuffix, ResourcesUtil.GetString(STR_INVALID_FLOWTEMPERATUREOUT_BETWEEN, FormatNumber(objMinimumValue.Value(enumUnit), 0), FormatNumber(objMaximumValue.Value(enumUnit), 0), enumUnit.Symbol), ValidationFieldIDs.WATERHEATER_FLOWTEMPERATUREOUT, BaseEquipmentType.WATERHEATER))
+                    ErrorStack.Push(New ValidationItem(Me.Name & NameSuffix, ResourcesUtil.GetString(STR_INVALID_FLOWTEMPERATUREOUT_BETWEEN, FormatNumber(objMinimumValue.Value(enumUnit), 0), FormatNumber(objMaximumValue.Value(enumUnit), 0), enumUnit.Symbol), enumWaterHeater.FlowTemperatureOut, BaseEquipmentType.WATERHEATER))
                     MyBase.IsValid = False
                 End If
             Else
-                ErrorStack.Push(New ValidationItem(Me.Name & NameSuffix, ResourcesUtil.GetString(STR_INVALID_FLOWTEMPERATUREOUT), ValidationFieldIDs.WATERHEATER_FLOWTEMPERATUREOUT, BaseEquipmentType.WATERHEATER))
+                ErrorStack.Push(New ValidationItem(Me.Name & NameSuffix, ResourcesUtil.GetString(STR_INVALID_FLOWTEMPERATUREOUT), enumWaterHeater.FlowTemperatureOut, BaseEquipmentType.WATERHEATER))
                 MyBase.IsValid = False
             End If
 
@@ -554,7 +554,7 @@ Namespace Boiler_Room.WaterHeater_System
                 ' The return temperature may equal the outlet; only a return hotter than the
                 ' outlet is rejected.
                 If Me.mdecFlowTemperatureIn > Me.mdecFlowTemperatureOut Then
-                    ErrorStack.Push(New ValidationItem(Me.Name & NameSuffix, ResourcesUtil.GetString(STR_INVALID_FLOWTEMPERATUREGREATERTHAN), ValidationFieldIDs.WATERHEATER_FLOWTEMPERATUREIN, BaseEquipmentType.WATERHEATER))
+                    ErrorStack.Push(New ValidationItem(Me.Name & NameSuffix, ResourcesUtil.GetString(STR_INVALID_FLOWTEMPERATUREGREATERTHAN), enumWaterHeater.FlowTemperatureIn, BaseEquipmentType.WATERHEATER))
                     MyBase.IsValid = False
                 End If
             End If
@@ -564,11 +564,11 @@ Namespace Boiler_Room.WaterHeater_System
                 objMaximumValue = New SpecificHeat(15, SpecificHeat.Unit.KiloJoulePerKilogramCelsius)
                 enumUnit = UnitUtil.SymbolToUnit(Me.mdecFlowCpIn.CurrentUnitSymbol, SpecificHeat.Unit.BaseUnit)
                 If Me.mdecFlowCpIn < objMinimumValue Or Me.mdecFlowCpIn > objMaximumValue Then
-                    ErrorStack.Push(New ValidationItem(Me.Name & NameSuffix, ResourcesUtil.GetString(STR_INVALID_FLOWCPIN_BETWEEN, FormatNumber(objMinimumValue.Value(enumUnit), 0), FormatNumber(objMaximumValue.Value(enumUnit), 0), enumUnit.Symbol), ValidationFieldIDs.WATERHEATER_FLOWCPIN, BaseEquipmentType.WATERHEATER))
+                    ErrorStack.Push(New ValidationItem(Me.Name & NameSuffix, ResourcesUtil.GetString(STR_INVALID_FLOWCPIN_BETWEEN, FormatNumber(objMinimumValue.Value(enumUnit), 0), FormatNumber(objMaximumValue.Value(enumUnit), 0), enumUnit.Symbol), enumWaterHeater.FlowCpIn, BaseEquipmentType.WATERHEATER))
                     MyBase.IsValid = False
                 End If
             Else
-                ErrorStack.Push(New ValidationItem(Me.Name & NameSuffix, ResourcesUtil.GetString(STR_INVALID_FLOWCPIN), ValidationFieldIDs.WATERHEATER_FLOWCPIN, BaseEquipmentType.WATERHEATER))
+                ErrorStack.Push(New ValidationItem(Me.Name & NameSuffix, ResourcesUtil.GetString(STR_INVALID_FLOWCPIN), enumWaterHeater.FlowCpIn, BaseEquipmentType.WATERHEATER))
                 MyBase.IsValid = False
             End If
 
@@ -578,11 +578,11 @@ Namespace Boiler_Room.WaterHeater_System
                 objMaximumValue = New MassFlow(1000, GalviNor.Units.MassFlow.Unit.KiloPerSecond)
                 enumUnit = UnitUtil.SymbolToUnit(Me.mdecFlow.CurrentUnitSymbol, MassFlow.Unit.BaseUnit)
                 If Me.mdecFlow < objMinimumValue Or Me.mdecFlow > objMaximumValue Then
-                    ErrorStack.Push(New ValidationItem(Me.Name & NameSuffix, ResourcesUtil.GetString(STR_INVALID_FLOW_BETWEEN, FormatNumber(objMinimumValue.Value(enumUnit), 0), FormatNumber(objMaximumValue.Value(enumUnit), 0), enumUnit.Symbol), ValidationFieldIDs.WATERHEATER_FLOW, BaseEquipmentType.WATERHEATER))
+                    ErrorStack.Push(New ValidationItem(Me.Name & NameSuffix, ResourcesUtil.GetString(STR_INVALID_FLOW_BETWEEN, FormatNumber(objMinimumValue.Value(enumUnit), 0), FormatNumber(objMaximumValue.Value(enumUnit), 0), enumUnit.Symbol), enumWaterHeater.Flow, BaseEquipmentType.WATERHEATER))
                     MyBase.IsValid = False
                 End If
             Else
-                ErrorStack.Push(New ValidationItem(Me.Name & NameSuffix, ResourcesUtil.GetString(STR_INVALID_FLOW), ValidationFieldIDs.WATERHEATER_FLOW, BaseEquipmentType.WATERHEATER))
+                ErrorStack.Push(New ValidationItem(Me.Name & NameSuffix, ResourcesUtil.GetString(STR_INVALID_FLOW), enumWaterHeater.Flow, BaseEquipmentType.WATERHEATER))
                 MyBase.IsValid = False
             End If
 
@@ -591,11 +591,11 @@ Namespace Boiler_Room.WaterHeater_System
                 objMaximumValue = New SpecificHeat(15, SpecificHeat.Unit.KiloJoulePerKilogramCelsius)
                 enumUnit = UnitUtil.SymbolToUnit(Me.mdecFlowCpOut.CurrentUnitSymbol, SpecificHeat.Unit.BaseUnit)
                 If Me.mdecFlowCpOut < objMinimumValue Or Me.mdecFlowCpOut > objMaximumValue Then
-                    ErrorStack.Push(New ValidationItem(Me.Name & NameSuffix, ResourcesUtil.GetString(STR_INVALID_FLOWCPOUT_BETWEEN, FormatNumber(objMinimumValue.Value(enumUnit), 0), FormatNumber(objMaximumValue.Value(enumUnit), 0), enumUnit.Symbol), ValidationFieldIDs.WATERHEATER_FLOWCPOUT, BaseEquipmentType.WATERHEATER))
+                    ErrorStack.Push(New ValidationItem(Me.Name & NameSuffix, ResourcesUtil.GetString(STR_INVALID_FLOWCPOUT_BETWEEN, FormatNumber(objMinimumValue.Value(enumUnit), 0), FormatNumber(objMaximumValue.Value(enumUnit), 0), enumUnit.Symbol), enumWaterHeater.FlowCpOut, BaseEquipmentType.WATERHEATER))
                     MyBase.IsValid = False
                 End If
             Else
-                ErrorStack.Push(New ValidationItem(Me.Name & NameSuffix, ResourcesUtil.GetString(STR_INVALID_FLOWCPOUT), ValidationFieldIDs.WATERHEATER_FLOWCPOUT, BaseEquipmentType.WATERHEATER))
+                ErrorStack.Push(New ValidationItem(Me.Name & NameSuffix, ResourcesUtil.GetString(STR_INVALID_FLOWCPOUT), enumWaterHeater.FlowCpOut, BaseEquipmentType.WATERHEATER))
                 MyBase.IsValid = False
             End If
 
@@ -603,7 +603,7 @@ Namespace Boiler_Room.WaterHeater_System
                 ' Cp in may equal Cp out; only a larger inlet Cp is rejected. The error is
                 ' attached to the FlowCpIn field.
                 If Me.mdecFlowCpIn > Me.mdecFlowCpOut Then
-                    ErrorStack.Push(New ValidationItem(Me.Name & NameSuffix, ResourcesUtil.GetString(STR_INVALID_FLOWOUT_GREATERTHAN_IN), ValidationFieldIDs.WATERHEATER_FLOWCPIN, BaseEquipmentType.WATERHEATER))
+                    ErrorStack.Push(New ValidationItem(Me.Name & NameSuffix, ResourcesUtil.GetString(STR_INVALID_FLOWOUT_GREATERTHAN_IN), enumWaterHeater.FlowCpIn, BaseEquipmentType.WATERHEATER))
                     MyBase.IsValid = False
                 End If
             End If
@@ -617,11 +617,11 @@ Namespace Boiler_Room.WaterHeater_System
                     objMaximumValue = New Temperature(400, Temperature.Unit.Celsius)
                     enumUnit = UnitUtil.SymbolToUnit(Me.mdecflueGasFinalTemperature.CurrentUnitSymbol, Temperature.Unit.BaseUnit)
                     If Me.mdecflueGasFinalTemperature < objMinimumValue Or Me.mdecflueGasFinalTemperature > objMaximumValue Then
-                        ErrorStack.Push(New ValidationItem(Me.Name & NameSuffix, ResourcesUtil.GetString(STR_INVALID_FLUEGASFINALTEMPERATURE_BETWEEN, FormatNumber(objMinimumValue.Value(enumUnit), 0), FormatNumber(objMaximumValue.Value(enumUnit), 0), enumUnit.Symbol), ValidationFieldIDs.WATERHEATER_FLUEGASFINALTEMPERATURE, BaseEquipmentType.WATERHEATER))
+                        ErrorStack.Push(New ValidationItem(Me.Name & NameSuffix, ResourcesUtil.GetString(STR_INVALID_FLUEGASFINALTEMPERATURE_BETWEEN, FormatNumber(objMinimumValue.Value(enumUnit), 0), FormatNumber(objMaximumValue.Value(enumUnit), 0), enumUnit.Symbol), enumWaterHeater.FluegasFinalTemperature, BaseEquipmentType.WATERHEATER))
                         MyBase.IsValid = False
                     End If
                 Else
-                    ErrorStack.Push(New ValidationItem(Me.Name & NameSuffix, ResourcesUtil.GetString(STR_INVALID_FLUEGASFINALTEMPERATURE), ValidationFieldIDs.WATERHEATER_FLUEGASFINALTEMPERATURE, BaseEquipmentType.WATERHEATER))
+                    ErrorStack.Push(New ValidationItem(Me.Name & NameSuffix, ResourcesUtil.GetString(STR_INVALID_FLUEGASFINALTEMPERATURE), enumWaterHeater.FluegasFinalTemperature, BaseEquipmentType.WATERHEATER))
                     MyBase.IsValid = False
                 End If
 
@@ -635,7 +635,7 @@ Namespace Boiler_Room.WaterHeater_System
                     ' the makeup temperature.
                     Dim temperatureMin = New Temperature(CDec(Me.mdecMakeupWaterTemperature.Value(Temperature.Unit.Celsius) * (1 - (Me.mdecReturnPercentage / 100)) + Me.mdecFlowTemperatureIn.Value(Temperature.Unit.Celsius) * (Me.mdecReturnPercentage / 100)), Temperature.Unit.Celsius)
                     If Me.mdecflueGasFinalTemperature < temperatureMin Then
-                        ErrorStack.Push(New ValidationItem(Me.Name & NameSuffix, ResourcesUtil.GetString(STR_INVALID_FLUEGAS_GREATERTHAN_TEMPERATUREIN), ValidationFieldIDs.WATERHEATER_FLUEGASFINALTEMPERATURE, BaseEquipmentType.WATERHEATER))
+                        ErrorStack.Push(New ValidationItem(Me.Name & NameSuffix, ResourcesUtil.GetString(STR_INVALID_FLUEGAS_GREATERTHAN_TEMPERATUREIN), enumWaterHeater.FluegasFinalTemperature, BaseEquipmentType.WATERHEATER))
                         MyBase.IsValid = False
                     End If
 
@@ -653,11 +653,11 @@ Namespace Boiler_Room.WaterHeater_System
                     objMaximumValue = New Surface(1000, Surface.Unit.SquareMetre)
                     enumUnit = UnitUtil.SymbolToUnit(Me.mdecRadiationSurface.CurrentUnitSymbol, Surface.Unit.BaseUnit)
                     If Me.mdecRadiationSurface < objMinimumValue Or Me.mdecRadiationSurface > objMaximumValue Then
-                        ErrorStack.Push(New ValidationItem(Me.Name & NameSuffix, ResourcesUtil.GetString(STR_INVALID_RADIATIONSURFACE_BETWEEN, FormatNumber(objMinimumValue.Value(enumUnit), 0), FormatNumber(objMaximumValue.Value(enumUnit), 0), enumUnit.Symbol), ValidationFieldIDs.WATERHEATER_RADIATIONSURFACE, BaseEquipmentType.WATERHEATER))
+                        ErrorStack.Push(New ValidationItem(Me.Name & NameSuffix, ResourcesUtil.GetString(STR_INVALID_RADIATIONSURFACE_BETWEEN, FormatNumber(objMinimumValue.Value(enumUnit), 0), FormatNumber(objMaximumValue.Value(enumUnit), 0), enumUnit.Symbol), enumWaterHeater.RadiationSurface, BaseEquipmentType.WATERHEATER))
                         MyBase.IsValid = False
                     End If
                 Else
-                    ErrorStack.Push(New ValidationItem(Me.Name & NameSuffix, ResourcesUtil.GetString(STR_INVALID_RADIATIONSURFACE), ValidationFieldIDs.WATERHEATER_RADIATIONSURFACE, BaseEquipmentType.WATERHEATER))
+                    ErrorStack.Push(New ValidationItem(Me.Name & NameSuffix, ResourcesUtil.GetString(STR_INVALID_RADIATIONSURFACE), enumWaterHeater.RadiationSurface, BaseEquipmentType.WATERHEATER))
                     MyBase.IsValid = False
                 End If
 
@@ -666,11 +666,11 @@ Namespace Boiler_Room.WaterHeater_System
                     objMaximumValue = New Temperature(400, Temperature.Unit.Celsius)
                     enumUnit = UnitUtil.SymbolToUnit(Me.mdecRadiationTemperature.CurrentUnitSymbol, Temperature.Unit.BaseUnit)
                     If Me.mdecRadiationTemperature < objMinimumValue Or Me.mdecRadiationTemperature > objMaximumValue Then
-                        ErrorStack.Push(New ValidationItem(Me.Name & NameSuffix, ResourcesUtil.GetString(STR_INVALID_RADIATIONTEMPERATURE_BETWEEN, FormatNumber(objMinimumValue.Value(enumUnit), 0), FormatNumber(objMaximumValue.Value(enumUnit), 0), enumUnit.Symbol), ValidationFieldIDs.WATERHEATER_RADIATIONTEMPERATURE, BaseEquipmentType.WATERHEATER))
+                        ErrorStack.Push(New ValidationItem(Me.Name & NameSuffix, ResourcesUtil.GetString(STR_INVALID_RADIATIONTEMPERATURE_BETWEEN, FormatNumber(objMinimumValue.Value(enumUnit), 0), FormatNumber(objMaximumValue.Value(enumUnit), 0), enumUnit.Symbol), enumWaterHeater.RadiationTemperature, BaseEquipmentType.WATERHEATER))
                         MyBase.IsValid = False
                     End If
                 Else
-                    ErrorStack.Push(New ValidationItem(Me.Name & NameSuffix, ResourcesUtil.GetString(STR_INVALID_RADIATIONTEMPERATURE), ValidationFieldIDs.WATERHEATER_RADIATIONTEMPERATURE, BaseEquipmentType.WATERHEATER))
+                    ErrorStack.Push(New ValidationItem(Me.Name & NameSuffix, ResourcesUtil.GetString(STR_INVALID_RADIATIONTEMPERATURE), enumWaterHeater.RadiationTemperature, BaseEquipmentType.WATERHEATER))
                     MyBase.IsValid = False
                 End If
 
@@ -678,11 +678,11 @@ Namespace Boiler_Room.WaterHeater_System
                     decMinimumNumber = 0.0001D
                     decMaximumNumber = 1
                     If Me.mdecEmissivityFactor < decMinimumNumber Or Me.mdecEmissivityFactor > decMaximumNumber Then
-                        ErrorStack.Push(New ValidationItem(Me.Name & NameSuffix, ResourcesUtil.GetString(STR_INVALID_RADIATIONEMISSIVITYFACTOR_BETWEEN, FormatNumber(decMinimumNumber, 0), FormatNumber(decMaximumNumber, 0)), ValidationFieldIDs.WATERHEATER_EMISSIVITYFACTOR, BaseEquipmentType.WATERHEATER))
+                        ErrorStack.Push(New ValidationItem(Me.Name & NameSuffix, ResourcesUtil.GetString(STR_INVALID_RADIATIONEMISSIVITYFACTOR_BETWEEN, FormatNumber(decMinimumNumber, 0), FormatNumber(decMaximumNumber, 0)), enumWaterHeater.EmissiviteFactor, BaseEquipmentType.WATERHEATER))
                         MyBase.IsValid = False
                     End If
                 Else
-                    ErrorStack.Push(New ValidationItem(Me.Name & NameSuffix, ResourcesUtil.GetString(STR_INVALID_RADIATIONEMISSIVITYFACTOR), ValidationFieldIDs.WATERHEATER_EMISSIVITYFACTOR, BaseEquipmentType.WATERHEATER))
+                    ErrorStack.Push(New ValidationItem(Me.Name & NameSuffix, ResourcesUtil.GetString(STR_INVALID_RADIATIONEMISSIVITYFACTOR), enumWaterHeater.EmissiviteFactor, BaseEquipmentType.WATERHEATER))
                     MyBase.IsValid = False
                 End If
 
@@ -694,11 +694,11 @@ Namespace Boiler_Room.WaterHeater_System
                 decMinimumNumber = 1
                 decMaximumNumber = 8760
                 If Me.OperatingHours < decMinimumNumber Or Me.OperatingHours > decMaximumNumber Then
-                    ErrorStack.Push(New ValidationItem(Me.Name & NameSuffix, ResourcesUtil.GetString(STR_INVALIDOPERATINGHOURS_BETWEEN, FormatNumber(decMinimumNumber, 0), FormatNumber(decMaximumNumber, 0)), ValidationFieldIDs.ALL, BaseEquipmentType.WATERHEATER))
+                    ErrorStack.Push(New ValidationItem(Me.Name & NameSuffix, ResourcesUtil.GetString(STR_INVALIDOPERATINGHOURS_BETWEEN, FormatNumber(decMinimumNumber, 0), FormatNumber(decMaximumNumber, 0)), enumWaterHeater.OperatingHours, BaseEquipmentType.WATERHEATER))
                     MyBase.IsValid = False
                 End If
             Else
-                ErrorStack.Push(New ValidationItem(Me.Name & NameSuffix, ResourcesUtil.GetString(STR_INVALIDOPERATINGHOURS), ValidationFieldIDs.ALL, BaseEquipmentType.WATERHEATER))
+                ErrorStack.Push(New ValidationItem(Me.Name & NameSuffix, ResourcesUtil.GetString(STR_INVALIDOPERATINGHOURS), enumWaterHeater.OperatingHours, BaseEquipmentType.WATERHEATER))
                 MyBase.IsValid = False
             End If
 

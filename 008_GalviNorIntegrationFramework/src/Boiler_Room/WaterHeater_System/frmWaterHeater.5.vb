@@ -127,7 +127,7 @@ Partial Public Class frmWaterHeater
         If mobjBaseWaterHeater Is Nothing Then Return
 
         'Update Units
-        Dim objTemperatureUnit As Units.Temperature.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.WATERHEATER, UnitType.MAKEUPTEMPERATURE)
+        Dim objTemperatureUnit As Units.Temperature.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.WATERHEATER, enumWaterHeater.MakeupWaterTemperature)
         ' A missing unit preference falls back to the base unit of the quantity, so no value below
         ' is converted with Nothing.
         If objTemperatureUnit Is Nothing Then objTemperatureUnit = Units.Temperature.Unit.BaseUnit
@@ -141,7 +141,7 @@ Partial Public Class frmWaterHeater
             mboolIsloading = False
         End If
 
-        Dim objTemperatureInUnit As Units.Temperature.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.WATERHEATER, UnitType.TEMPERATUREIN)
+        Dim objTemperatureInUnit As Units.Temperature.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.WATERHEATER, enumWaterHeater.FlowTemperatureIn)
 
         If objTemperatureInUnit Is Nothing Then objTemperatureInUnit = Units.Temperature.Unit.BaseUnit
 
@@ -151,7 +151,7 @@ Partial Public Class frmWaterHeater
             mboolIsloading = False
         End If
 
-        Dim objTemperatureOutIntUnit As Units.Temperature.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.WATERHEATER, UnitType.TEMPERATUREOUT)
+        Dim objTemperatureOutIntUnit As Units.Temperature.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.WATERHEATER, enumWaterHeater.FlowTemperatureOut)
 
         If objTemperatureOutIntUnit Is Nothing Then objTemperatureOutIntUnit = Units.Temperature.Unit.BaseUnit
 
@@ -161,7 +161,7 @@ Partial Public Class frmWaterHeater
             mboolIsloading = False
         End If
 
-        Dim objCpInUnit As Units.SpecificHeat.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.WATERHEATER, UnitType.CPIN)
+        Dim objCpInUnit As Units.SpecificHeat.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.WATERHEATER, enumWaterHeater.FlowCpIn)
 
         If objCpInUnit Is Nothing Then objCpInUnit = Units.SpecificHeat.Unit.BaseUnit
 
@@ -171,7 +171,7 @@ Partial Public Class frmWaterHeater
             mboolIsloading = False
         End If
 
-        Dim objCpOutUnit As Units.SpecificHeat.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.WATERHEATER, UnitType.CPOUT)
+        Dim objCpOutUnit As Units.SpecificHeat.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.WATERHEATER, enumWaterHeater.FlowCpOut)
 
         If objCpOutUnit Is Nothing Then objCpOutUnit = Units.SpecificHeat.Unit.BaseUnit
 
@@ -181,7 +181,7 @@ Partial Public Class frmWaterHeater
             mboolIsloading = False
         End If
 
-        Dim objFlueGasFinalTemperatureUnit As Units.Temperature.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.WATERHEATER, UnitType.FLUEGASFINALTEMPERATURE)
+        Dim objFlueGasFinalTemperatureUnit As Units.Temperature.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.WATERHEATER, enumWaterHeater.FluegasFinalTemperature)
 
         If objFlueGasFinalTemperatureUnit Is Nothing Then objFlueGasFinalTemperatureUnit = Units.Temperature.Unit.BaseUnit
 
@@ -191,7 +191,7 @@ Partial Public Class frmWaterHeater
             mboolIsloading = False
         End If
 
-        Dim objFuelFlow As AUnit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.WATERHEATER, UnitType.FUELFLOW)
+        Dim objFuelFlow As AUnit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.WATERHEATER, enumWaterHeater.Flow)
 
         If objFuelFlow Is Nothing Then objFuelFlow = Units.MassFlow.Unit.BaseUnit
 
@@ -200,7 +200,7 @@ Partial Public Class frmWaterHeater
         ' mass-flow unit. The value written further down must follow the same ContentType test, or
         ' it would be converted with the wrong kind of unit.
         If ContentType = enumWaterHeaterContentType.Water Then
-            objFuelFlow = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.WATERHEATER, UnitType.WATERFLOW)
+            objFuelFlow = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.WATERHEATER, enumWaterHeater.WaterFlow)
             If objFuelFlow Is Nothing Then objFuelFlow = Units.AbstractVolumeFlow.Unit.BaseUnit
         End If
 
@@ -210,7 +210,7 @@ Partial Public Class frmWaterHeater
             mboolIsloading = False
         End If
 
-        Dim objCombustionAirTemperature As Units.Temperature.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.WATERHEATER, UnitType.COMBUSTIONAIRTEMPERATURE)
+        Dim objCombustionAirTemperature As Units.Temperature.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.WATERHEATER, enumWaterHeater.CombustionAirTemperature)
 
         If objCombustionAirTemperature Is Nothing Then objCombustionAirTemperature = Units.Temperature.Unit.BaseUnit
 
@@ -229,7 +229,7 @@ Partial Public Class frmWaterHeater
             txtBaseReturnPercentage.Text = UtilModule.FormatNumber(mobjBaseWaterHeater.ReturnPercentage, 0)
         End If
 
-        Dim relativeHumidityUnit As AirSteam.Units.Humidity.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.WATERHEATER, UnitType.COMBUSTIONAIRHUMIDITY)
+        Dim relativeHumidityUnit As AirSteam.Units.Humidity.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.WATERHEATER, enumWaterHeater.AirRelativeHumidity)
         If relativeHumidityUnit Is Nothing Then relativeHumidityUnit = AirSteam.Units.Humidity.Unit.BaseUnit
 
         If Not UcCoolRelativeHumidityUnit.ComboBox1.SelectedItem.Equals(relativeHumidityUnit) Then
@@ -283,7 +283,7 @@ Partial Public Class frmWaterHeater
         If mobjProposedWaterHeater Is Nothing Then Return
 
         'Update combo boxes Units
-        Dim objTemperatureUnit As Units.Temperature.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.WATERHEATER, UnitType.MAKEUPTEMPERATURE)
+        Dim objTemperatureUnit As Units.Temperature.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.WATERHEATER, enumWaterHeater.MakeupWaterTemperature)
 
         If objTemperatureUnit Is Nothing Then objTemperatureUnit = Units.Temperature.Unit.BaseUnit
 
@@ -293,7 +293,7 @@ Partial Public Class frmWaterHeater
             mboolIsloading = False
         End If
 
-        Dim objTemperatureInUnit As Units.Temperature.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.WATERHEATER, UnitType.TEMPERATUREIN)
+        Dim objTemperatureInUnit As Units.Temperature.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.WATERHEATER, enumWaterHeater.FlowTemperatureIn)
 
         If objTemperatureInUnit Is Nothing Then objTemperatureInUnit = Units.Temperature.Unit.BaseUnit
 
@@ -303,7 +303,7 @@ Partial Public Class frmWaterHeater
             mboolIsloading = False
         End If
 
-        Dim objTemperatureOutIntUnit As Units.Temperature.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.WATERHEATER, UnitType.TEMPERATUREOUT)
+        Dim objTemperatureOutIntUnit As Units.Temperature.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.WATERHEATER, enumWaterHeater.FlowTemperatureOut)
 
         If objTemperatureOutIntUnit Is Nothing Then objTemperatureOutIntUnit = Units.Temperature.Unit.BaseUnit
 
@@ -313,7 +313,7 @@ Partial Public Class frmWaterHeater
             mboolIsloading = False
         End If
 
-        Dim objCpInUnit As Units.SpecificHeat.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.WATERHEATER, UnitType.CPIN)
+        Dim objCpInUnit As Units.SpecificHeat.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.WATERHEATER, enumWaterHeater.FlowCpIn)
 
         If objCpInUnit Is Nothing Then objCpInUnit = Units.SpecificHeat.Unit.BaseUnit
 
@@ -323,7 +323,7 @@ Partial Public Class frmWaterHeater
             mboolIsloading = False
         End If
 
-        Dim objCpOutUnit As Units.SpecificHeat.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.WATERHEATER, UnitType.CPOUT)
+        Dim objCpOutUnit As Units.SpecificHeat.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.WATERHEATER, enumWaterHeater.FlowCpOut)
 
         If objCpOutUnit Is Nothing Then objCpOutUnit = Units.SpecificHeat.Unit.BaseUnit
 
@@ -333,7 +333,7 @@ Partial Public Class frmWaterHeater
             mboolIsloading = False
         End If
 
-        Dim objFlueGasFinalTemperatureUnit As Units.Temperature.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.WATERHEATER, UnitType.FLUEGASFINALTEMPERATURE)
+        Dim objFlueGasFinalTemperatureUnit As Units.Temperature.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.WATERHEATER, enumWaterHeater.FluegasFinalTemperature)
 
         If objFlueGasFinalTemperatureUnit Is Nothing Then objFlueGasFinalTemperatureUnit = Units.Temperature.Unit.BaseUnit
 
@@ -343,12 +343,12 @@ Partial Public Class frmWaterHeater
             mboolIsloading = False
         End If
 
-        Dim objFuelFlow As AUnit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.WATERHEATER, UnitType.FUELFLOW)
+        Dim objFuelFlow As AUnit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.WATERHEATER, enumWaterHeater.Flow)
 
         If objFuelFlow Is Nothing Then objFuelFlow = Units.MassFlow.Unit.BaseUnit
 
         If ContentType = enumWaterHeaterContentType.Water Then
-            objFuelFlow = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.WATERHEATER, UnitType.WATERFLOW)
+            objFuelFlow = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.WATERHEATER, enumWaterHeater.WaterFlow)
             If objFuelFlow Is Nothing Then objFuelFlow = Units.AbstractVolumeFlow.Unit.BaseUnit
         End If
 
@@ -358,7 +358,7 @@ Partial Public Class frmWaterHeater
             mboolIsloading = False
         End If
 
-        Dim objCombustionAirTemperature As Units.Temperature.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.WATERHEATER, UnitType.COMBUSTIONAIRTEMPERATURE)
+        Dim objCombustionAirTemperature As Units.Temperature.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.WATERHEATER, enumWaterHeater.CombustionAirTemperature)
 
         If objCombustionAirTemperature Is Nothing Then objCombustionAirTemperature = Units.Temperature.Unit.BaseUnit
 
@@ -368,7 +368,7 @@ Partial Public Class frmWaterHeater
             mboolIsloading = False
         End If
 
-        Dim relativeHumidityUnit As AirSteam.Units.Humidity.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.WATERHEATER, UnitType.COMBUSTIONAIRHUMIDITY)
+        Dim relativeHumidityUnit As AirSteam.Units.Humidity.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.WATERHEATER, enumWaterHeater.AirRelativeHumidity)
         If relativeHumidityUnit Is Nothing Then relativeHumidityUnit = AirSteam.Units.Humidity.Unit.BaseUnit
 
         If Not UcCoolRelativeHumidityUnit.ComboBox1.SelectedItem.Equals(relativeHumidityUnit) Then
@@ -421,7 +421,7 @@ Partial Public Class frmWaterHeater
         If mobjBaseWaterHeater Is Nothing Then Return
 
         'Update Units cbo
-        Dim objSurfaceUnit As Units.Surface.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.WATERHEATER, UnitType.RADIATIONSURFACE)
+        Dim objSurfaceUnit As Units.Surface.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.WATERHEATER, enumWaterHeater.RadiationSurface)
         If objSurfaceUnit Is Nothing Then objSurfaceUnit = Units.Surface.Unit.Baseunit
 
         If Not UcCoolRadiationsurfaceUnit.ComboBox1.SelectedItem.Equals(objSurfaceUnit) Then
@@ -430,7 +430,7 @@ Partial Public Class frmWaterHeater
             mboolIsloading = False
         End If
 
-        Dim objRadiationTemperatureUnit As Units.Temperature.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.WATERHEATER, UnitType.RADIATIONTEMPERATURE)
+        Dim objRadiationTemperatureUnit As Units.Temperature.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.WATERHEATER, enumWaterHeater.RadiationTemperature)
         If objRadiationTemperatureUnit Is Nothing Then objRadiationTemperatureUnit = Units.Temperature.Unit.BaseUnit
 
         If Not UcCoolRadiationTemperatureUnit.ComboBox1.SelectedItem.Equals(objRadiationTemperatureUnit) Then
@@ -439,7 +439,7 @@ Partial Public Class frmWaterHeater
             mboolIsloading = False
         End If
 
-        Dim objAmbientTemperatureUnit As Units.Temperature.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.WATERHEATER, UnitType.AMBIANTTEMPERATURE)
+        Dim objAmbientTemperatureUnit As Units.Temperature.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.WATERHEATER, enumWaterHeater.AmbiantTemperature)
         If objAmbientTemperatureUnit Is Nothing Then objAmbientTemperatureUnit = Units.Temperature.Unit.BaseUnit
 
         If Not UcCoolAmbientTemperatureUnit.ComboBox1.SelectedItem.Equals(objAmbientTemperatureUnit) Then

@@ -23,7 +23,7 @@ Partial Public Class frmWaterHeater
     ''' </summary>
     Private Sub RefreshProposedOptionalInformation()
         If (mobjProposedWaterHeater Is Nothing) Then Exit Sub
-        Dim RadiationSurface_Unit As Surface.Unit = TryCast(mobjController.UnitManager.GetUnitFor(BaseEquipmentType.WATERHEATER, AbstractEntity.PropertyKeys.SURFACE_TYPE), Surface.Unit)
+        Dim RadiationSurface_Unit As Surface.Unit = TryCast(mobjController.UnitManager.GetUnitFor(BaseEquipmentType.WATERHEATER, enumWaterHeater.RadiationSurface), Surface.Unit)
         ' TryCast yields Nothing both when no unit is stored and when the stored unit is of
         ' another type. Either way the base unit is used.
         If (RadiationSurface_Unit Is Nothing) Then RadiationSurface_Unit = Surface.Unit.Baseunit
@@ -36,7 +36,7 @@ Partial Public Class frmWaterHeater
             mboolIsloading = False
         End If
 
-        Dim RadiationTemperature_Unit As Temperature.Unit = TryCast(mobjController.UnitManager.GetUnitFor(BaseEquipmentType.WATERHEATER, AbstractEntity.PropertyKeys.RADIATIONTEMPERATURE), Temperature.Unit)
+        Dim RadiationTemperature_Unit As Temperature.Unit = TryCast(mobjController.UnitManager.GetUnitFor(BaseEquipmentType.WATERHEATER, enumWaterHeater.RadiationTemperature), Temperature.Unit)
         If (RadiationTemperature_Unit Is Nothing) Then RadiationTemperature_Unit = Temperature.Unit.BaseUnit
         If (Not UcCoolRadiationTemperatureUnit.ComboBox1.SelectedItem.Equals(RadiationTemperature_Unit)) Then
             mboolIsloading = True
@@ -53,10 +53,10 @@ Partial Public Class frmWaterHeater
         End If
         ' Values are converted into the unit chosen above, so the text always matches the unit
         ' shown in its combo.
-        txtProposedOptionalRadiationSurface.Text = UtilFrameWork.FormatNumber(mobjProposedWaterHeater.RadiationSurface.Value(RadiationSurface_Unit), 1)
-        txtProposedOptionalSurfaceTemperature.Text = UtilFrameWork.FormatNumber(mobjProposedWaterHeater.RadiationTemperature.Value(RadiationTemperature_Unit), 0)
-        txtProposedOptionalEmissivityFactor.Text = UtilFrameWork.FormatNumber(mobjProposedWaterHeater.EmissivityFactor, 2)
-        txtProposedAmbientTemperature.Text = UtilFrameWork.FormatNumber(mobjProposedWaterHeater.AmbiantTemperature.Value(AMBIANT_Unit), 0)
+        txtProposedOptionalRadiationSurface.Text = UtilModule.FormatNumber(mobjProposedWaterHeater.RadiationSurface.Value(RadiationSurface_Unit), 1)
+        txtProposedOptionalSurfaceTemperature.Text = UtilModule.FormatNumber(mobjProposedWaterHeater.RadiationTemperature.Value(RadiationTemperature_Unit), 0)
+        txtProposedOptionalEmissivityFactor.Text = UtilModule.FormatNumber(mobjProposedWaterHeater.EmissivityFactor, 2)
+        txtProposedAmbientTemperature.Text = UtilModule.FormatNumber(mobjProposedWaterHeater.AmbiantTemperature.Value(AMBIANT_Unit), 0)
     End Sub
     Private Sub RefreshBaseResults()
         If (mobjBaseWaterHeater Is Nothing) Then Exit Sub

@@ -42,10 +42,10 @@ Namespace Boiler_Room.WaterHeater_System
                 ' When nothing is selected in the combo box, the base unit of the matching
                 ' quantity is used, so the UnitManager never receives Nothing.
                 If CurrentUnit Is Nothing Then CurrentUnit = Units.AbstractVolumeFlow.Unit.BaseUnit
-                mobjController.UnitManager.SetUnitFor(BaseFramework.BaseEquipmentType.WATERHEATER, enumFlowValueTypeIndex.BaseCustomValueType, CurrentUnit)
+                mobjController.UnitManager.SetUnitFor(BaseFramework.BaseEquipmentType.WATERHEATER, enumWaterHeater.WaterFlow, CurrentUnit)
             Else
                 If CurrentUnit Is Nothing Then CurrentUnit = Units.MassFlow.Unit.BaseUnit
-                mobjController.UnitManager.SetUnitFor(BaseFramework.BaseEquipmentType.WATERHEATER, enumMassFlowValueTypeIndex.BaseCustomValueType, CurrentUnit)
+                mobjController.UnitManager.SetUnitFor(BaseFramework.BaseEquipmentType.WATERHEATER, enumWaterHeater.Flow, CurrentUnit)
             End If
             ' The flag is cleared before the refresh so that controls updated by the refresh can
             ' raise their own change events again.
@@ -70,7 +70,7 @@ Namespace Boiler_Room.WaterHeater_System
             mboolIsloading = True
             Dim CurrentUnit = CType(ucCoolTemperatureInUnit.ComboBox1.SelectedItem, Units.Temperature.Unit)
             If CurrentUnit Is Nothing Then CurrentUnit = Units.Temperature.Unit.BaseUnit
-            mobjController.UnitManager.SetUnitFor(BaseFramework.BaseEquipmentType.WATERHEATER, enumTemperatureValueTypeIndex.InletTemperature, CurrentUnit)
+            mobjController.UnitManager.SetUnitFor(BaseFramework.BaseEquipmentType.WATERHEATER, enumWaterHeater.FlowTemperatureIn, CurrentUnit)
             mboolIsloading = False
             If mobjBaseWaterHeater IsNot Nothing Then
                 RefreshBase()
@@ -87,7 +87,7 @@ Namespace Boiler_Room.WaterHeater_System
             mboolIsloading = True
             Dim CurrentUnit = CType(ucCoolTemperatureOutUnit.ComboBox1.SelectedItem, Units.Temperature.Unit)
             If CurrentUnit Is Nothing Then CurrentUnit = Units.Temperature.Unit.BaseUnit
-            mobjController.UnitManager.SetUnitFor(BaseFramework.BaseEquipmentType.WATERHEATER, enumTemperatureValueTypeIndex.OutletTemperature, CurrentUnit)
+            mobjController.UnitManager.SetUnitFor(BaseFramework.BaseEquipmentType.WATERHEATER, enumWaterHeater.FlowTemperatureOut, CurrentUnit)
             mboolIsloading = False
             If mobjBaseWaterHeater IsNot Nothing Then
                 RefreshBase()
@@ -104,7 +104,7 @@ Namespace Boiler_Room.WaterHeater_System
             mboolIsloading = True
             Dim CurrentUnit = CType(ucCoolCpInUnit.ComboBox1.SelectedItem, Units.SpecificHeat.Unit)
             If CurrentUnit Is Nothing Then CurrentUnit = Units.SpecificHeat.Unit.BaseUnit
-            mobjController.UnitManager.SetUnitFor(BaseFramework.BaseEquipmentType.WATERHEATER, enumSpecificHeatValueTypeIndex.InletHeat, CurrentUnit)
+            mobjController.UnitManager.SetUnitFor(BaseFramework.BaseEquipmentType.WATERHEATER, enumWaterHeater.FlowCpIn, CurrentUnit)
             mboolIsloading = False
             If mobjBaseWaterHeater IsNot Nothing Then
                 RefreshBase()
@@ -121,7 +121,7 @@ Namespace Boiler_Room.WaterHeater_System
             mboolIsloading = True
             Dim CurrentUnit = CType(ucCoolCpOutUnit.ComboBox1.SelectedItem, Units.SpecificHeat.Unit)
             If CurrentUnit Is Nothing Then CurrentUnit = Units.SpecificHeat.Unit.BaseUnit
-            mobjController.UnitManager.SetUnitFor(BaseFramework.BaseEquipmentType.WATERHEATER, enumSpecificHeatValueTypeIndex.OutletHeat, CurrentUnit)
+            mobjController.UnitManager.SetUnitFor(BaseFramework.BaseEquipmentType.WATERHEATER, enumWaterHeater.FlowCpOut, CurrentUnit)
             mboolIsloading = False
             If mobjBaseWaterHeater IsNot Nothing Then
                 RefreshBase()
@@ -138,7 +138,7 @@ Namespace Boiler_Room.WaterHeater_System
             mboolIsloading = True
             Dim CurrentUnit = CType(ucCoolFlueGasFinalTemperatureUnit.ComboBox1.SelectedItem, Units.Temperature.Unit)
             If CurrentUnit Is Nothing Then CurrentUnit = Units.Temperature.Unit.BaseUnit
-            mobjController.UnitManager.SetUnitFor(BaseFramework.BaseEquipmentType.WATERHEATER, enumTemperatureValueTypeIndex.FlueGasFinal, CurrentUnit)
+            mobjController.UnitManager.SetUnitFor(BaseFramework.BaseEquipmentType.WATERHEATER, enumWaterHeater.FluegasFinalTemperature, CurrentUnit)
             mboolIsloading = False
             If mobjBaseWaterHeater IsNot Nothing Then
                 RefreshBase()
@@ -155,7 +155,7 @@ Namespace Boiler_Room.WaterHeater_System
             mboolIsloading = True
             Dim CurrentUnit = CType(UcCoolRadiationsurfaceUnit.ComboBox1.SelectedItem, Units.Surface.Unit)
             If CurrentUnit Is Nothing Then CurrentUnit = Units.Surface.Unit.Baseunit
-            mobjController.UnitManager.SetUnitFor(BaseFramework.BaseEquipmentType.WATERHEATER, enumSurfaceValueTypeIndex.Value, CurrentUnit)
+            mobjController.UnitManager.SetUnitFor(BaseFramework.BaseEquipmentType.WATERHEATER, enumWaterHeater.RadiationSurface, CurrentUnit)
             mboolIsloading = False
             If mobjBaseWaterHeater IsNot Nothing Then
                 RefreshBase()
@@ -172,7 +172,7 @@ Namespace Boiler_Room.WaterHeater_System
             mboolIsloading = True
             Dim CurrentUnit = CType(UcCoolRadiationTemperatureUnit.ComboBox1.SelectedItem, Units.Temperature.Unit)
             If CurrentUnit Is Nothing Then CurrentUnit = Units.Temperature.Unit.BaseUnit
-            mobjController.UnitManager.SetUnitFor(BaseFramework.BaseEquipmentType.WATERHEATER, enumTemperatureValueTypeIndex.Radiation, CurrentUnit)
+            mobjController.UnitManager.SetUnitFor(BaseFramework.BaseEquipmentType.WATERHEATER, enumWaterHeater.RadiationTemperature, CurrentUnit)
             mboolIsloading = False
             If mobjBaseWaterHeater IsNot Nothing Then
                 RefreshBase()
@@ -190,7 +190,7 @@ Namespace Boiler_Room.WaterHeater_System
             mboolIsloading = True
             Dim CurrentUnit = CType(UcCoolAmbientTemperatureUnit.ComboBox1.SelectedItem, Units.Temperature.Unit)
             If CurrentUnit Is Nothing Then CurrentUnit = Units.Temperature.Unit.BaseUnit
-            mobjController.UnitManager.SetUnitFor(BaseFramework.BaseEquipmentType.WATERHEATER, enumTemperatureValueTypeIndex.AmbientTemperature, CurrentUnit)
+            mobjController.UnitManager.SetUnitFor(BaseFramework.BaseEquipmentType.WATERHEATER, enumWaterHeater.AmbiantTemperature, CurrentUnit)
             mboolIsloading = False
             If mobjBaseWaterHeater IsNot Nothing Then
                 RefreshBase()
@@ -208,7 +208,7 @@ Namespace Boiler_Room.WaterHeater_System
             mboolIsloading = True
             Dim CurrentUnit = CType(UcCoolCombustionAirTemperatureUnit.ComboBox1.SelectedItem, Units.Temperature.Unit)
             If CurrentUnit Is Nothing Then CurrentUnit = Units.Temperature.Unit.BaseUnit
-            mobjController.UnitManager.SetUnitFor(BaseFramework.BaseEquipmentType.WATERHEATER, enumTemperatureValueTypeIndex.CombustionAirTemperature, CurrentUnit)
+            mobjController.UnitManager.SetUnitFor(BaseFramework.BaseEquipmentType.WATERHEATER, enumWaterHeater.CombustionAirTemperature, CurrentUnit)
             mboolIsloading = False
             If mobjBaseWaterHeater IsNot Nothing Then
                 RefreshBase()

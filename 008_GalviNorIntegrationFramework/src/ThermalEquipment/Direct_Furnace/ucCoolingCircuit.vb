@@ -306,12 +306,12 @@ Public Class ucCoolingCircuit
         Dim objCurrentUnit As AbstractVolumeFlow.Unit
         Dim objCurrentTUnit As Temperature.Unit
 
-        objCurrentUnit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, CoolingCircuit.ePropID.Flowrate)
+        objCurrentUnit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, enumDirectFurnace.CoolingCircuitFlowrate)
         If objCurrentUnit Is Nothing Then objCurrentUnit = AbstractVolumeFlow.Unit.BaseUnit
-        objCurrentTUnit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, CoolingCircuit.ePropID.TemperatureIn)
+        objCurrentTUnit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, enumDirectFurnace.CoolingCircuitTemperatureIn)
         If objCurrentTUnit Is Nothing Then objCurrentTUnit = Temperature.Unit.BaseUnit
         Dim objCurrentTOUnit As Temperature.Unit
-        objCurrentTOUnit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, CoolingCircuit.ePropID.TemperatureOut)
+        objCurrentTOUnit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, enumDirectFurnace.CoolingCircuitTemperatureOut)
         If objCurrentTOUnit Is Nothing Then objCurrentTOUnit = Temperature.Unit.BaseUnit
 
         UnitsHelper.FeedUnitsToComboBox(Me.UcCoolCoolingCircuit1FlowrateUnit.ComboBox1, VolumeFlowLiquid.Unit.BaseUnit, 2, objCurrentUnit)
@@ -331,12 +331,12 @@ Public Class ucCoolingCircuit
         ' unit. A controller must be set before this is called.
         Dim objCurrentUnit As AbstractVolumeFlow.Unit
         Dim objCurrentTUnit As Temperature.Unit
-        objCurrentUnit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, CoolingCircuit.ePropID.Flowrate)
+        objCurrentUnit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, enumDirectFurnace.CoolingCircuitFlowrate)
         If objCurrentUnit Is Nothing Then objCurrentUnit = AbstractVolumeFlow.Unit.BaseUnit
-        objCurrentTUnit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, CoolingCircuit.ePropID.TemperatureIn)
+        objCurrentTUnit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, enumDirectFurnace.CoolingCircuitTemperatureIn)
         If objCurrentTUnit Is Nothing Then objCurrentTUnit = Temperature.Unit.BaseUnit
         Dim objCurrentTOUnit As Temperature.Unit
-        objCurrentTOUnit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, CoolingCircuit.ePropID.TemperatureOut)
+        objCurrentTOUnit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, enumDirectFurnace.CoolingCircuitTemperatureOut)
         If objCurrentTOUnit Is Nothing Then objCurrentTOUnit = Temperature.Unit.BaseUnit
 
         Dim dblValue As Decimal
@@ -379,12 +379,12 @@ Public Class ucCoolingCircuit
     Public Sub ValidateProposed()
         Dim objCurrentUnit As AbstractVolumeFlow.Unit
         Dim objCurrentTUnit As Temperature.Unit
-        objCurrentUnit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, CoolingCircuit.ePropID.Flowrate)
+        objCurrentUnit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, enumDirectFurnace.CoolingCircuitFlowrate)
         If objCurrentUnit Is Nothing Then objCurrentUnit = AbstractVolumeFlow.Unit.BaseUnit
-        objCurrentTUnit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, CoolingCircuit.ePropID.TemperatureIn)
+        objCurrentTUnit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, enumDirectFurnace.CoolingCircuitTemperatureIn)
         If objCurrentTUnit Is Nothing Then objCurrentTUnit = Temperature.Unit.BaseUnit
         Dim objCurrentTOUnit As Temperature.Unit
-        objCurrentTOUnit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, CoolingCircuit.ePropID.TemperatureOut)
+        objCurrentTOUnit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, enumDirectFurnace.CoolingCircuitTemperatureOut)
         If objCurrentTOUnit Is Nothing Then objCurrentTOUnit = Temperature.Unit.BaseUnit
 
         Dim dblValue As Decimal
@@ -518,12 +518,12 @@ Public Class ucCoolingCircuit
             ' This branch reads units through the controller.
             Dim objCurrentUnit As AbstractVolumeFlow.Unit
             Dim objCurrentTUnit As Temperature.Unit
-            objCurrentUnit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, CoolingCircuit.ePropID.Flowrate)
+            objCurrentUnit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, enumDirectFurnace.CoolingCircuitFlowrate)
             If objCurrentUnit Is Nothing Then objCurrentUnit = AbstractVolumeFlow.Unit.BaseUnit
-            objCurrentTUnit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, CoolingCircuit.ePropID.TemperatureIn)
+            objCurrentTUnit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, enumDirectFurnace.CoolingCircuitTemperatureIn)
             If objCurrentTUnit Is Nothing Then objCurrentTUnit = Temperature.Unit.BaseUnit
             Dim objCurrentTOUnit As Temperature.Unit
-            objCurrentTOUnit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, CoolingCircuit.ePropID.TemperatureOut)
+            objCurrentTOUnit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, enumDirectFurnace.CoolingCircuitTemperatureOut)
             If objCurrentTOUnit Is Nothing Then objCurrentTOUnit = Temperature.Unit.BaseUnit
             ' The stored quantity is shown converted into the current display unit. Changing the
             ' unit re-displays the same quantity; it does not alter the stored value.
@@ -557,12 +557,12 @@ Public Class ucCoolingCircuit
             ' This branch reads units through the controller.
             Dim objCurrentUnit As AbstractVolumeFlow.Unit
             Dim objCurrentTUnit As Temperature.Unit
-            objCurrentUnit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, CoolingCircuit.ePropID.Flowrate)
+            objCurrentUnit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, enumDirectFurnace.CoolingCircuitFlowrate)
             If objCurrentUnit Is Nothing Then objCurrentUnit = AbstractVolumeFlow.Unit.BaseUnit
-            objCurrentTUnit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, CoolingCircuit.ePropID.TemperatureIn)
+            objCurrentTUnit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, enumDirectFurnace.CoolingCircuitTemperatureIn)
             If objCurrentTUnit Is Nothing Then objCurrentTUnit = Temperature.Unit.BaseUnit
             Dim objCurrentTOUnit As Temperature.Unit
-            objCurrentTOUnit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, CoolingCircuit.ePropID.TemperatureOut)
+            objCurrentTOUnit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, enumDirectFurnace.CoolingCircuitTemperatureOut)
             If objCurrentTOUnit Is Nothing Then objCurrentTOUnit = Temperature.Unit.BaseUnit
             ' The stored quantities are converted into the display units currently saved in the
             ' unit manager.
@@ -655,7 +655,7 @@ Public Class ucCoolingCircuit
 
         ' The unit is stored under the direct furnace flow rate property. ValidateBase,
         ' ValidateProposed and the refresh methods read it from there.
-        mobjController.UnitManager.SetUnitFor(BaseEquipmentType.DIRECTFURNANCE, CoolingCircuit.ePropID.Flowrate, objCurrentUnit)
+        mobjController.UnitManager.SetUnitFor(BaseEquipmentType.DIRECTFURNANCE, enumDirectFurnace.CoolingCircuitFlowrate, objCurrentUnit)
 
         ' The flag must be cleared before the refresh calls below, because RefreshBase and
         ' RefreshProposed exit at once while it is set.
@@ -685,7 +685,7 @@ Public Class ucCoolingCircuit
 
         ' The unit is stored under the inlet temperature property, where the validate and refresh
         ' methods read it.
-        mobjController.UnitManager.SetUnitFor(BaseEquipmentType.DIRECTFURNANCE, CoolingCircuit.ePropID.TemperatureIn, objCurrentUnit)
+        mobjController.UnitManager.SetUnitFor(BaseEquipmentType.DIRECTFURNANCE, enumDirectFurnace.CoolingCircuitTemperatureIn, objCurrentUnit)
 
         mboolIsLoading = False
 
@@ -711,7 +711,7 @@ Public Class ucCoolingCircuit
 
         ' The unit is stored under the outlet temperature property, where the validate and refresh
         ' methods read it.
-        mobjController.UnitManager.SetUnitFor(BaseEquipmentType.DIRECTFURNANCE, CoolingCircuit.ePropID.TemperatureOut, objCurrentTOUnit)
+        mobjController.UnitManager.SetUnitFor(BaseEquipmentType.DIRECTFURNANCE, enumDirectFurnace.CoolingCircuitTemperatureOut, objCurrentTOUnit)
 
         mboolIsLoading = False
 
@@ -737,11 +737,11 @@ Public Class ucCoolingCircuit
         Do While objList.Count > 0
             item = objList.Pop()
             Select Case item.PropertyID
-                Case CoolingCircuit.ePropID.Flowrate
+                Case enumDirectFurnace.CoolingCircuitFlowrate
                     Me.txtBaseCoolingCircuit1Flowrate.ForeColor = Constants.INVALID_FORECOLOR
-                Case CoolingCircuit.ePropID.TemperatureIn
+                Case enumDirectFurnace.CoolingCircuitTemperatureIn
                     Me.txtBaseCoolingCircuit1TemperatureIn.ForeColor = Constants.INVALID_FORECOLOR
-                Case CoolingCircuit.ePropID.TemperatureOut
+                Case enumDirectFurnace.CoolingCircuitTemperatureOut
                     Me.txtBaseCoolingCircuit1TemperatureOut.ForeColor = Constants.INVALID_FORECOLOR
             End Select
         Loop
@@ -762,11 +762,11 @@ Public Class ucCoolingCircuit
         Do While objList.Count > 0
             item = objList.Pop()
             Select Case item.PropertyID
-                Case CoolingCircuit.ePropID.Flowrate
+                Case enumDirectFurnace.CoolingCircuitFlowrate
                     Me.txtProposedCoolingCircuit1Flowrate.ForeColor = Constants.INVALID_FORECOLOR
-                Case CoolingCircuit.ePropID.TemperatureIn
+                Case enumDirectFurnace.CoolingCircuitTemperatureIn
                     Me.txtProposedCoolingCircuit1TemperatureIn.ForeColor = Constants.INVALID_FORECOLOR
-                Case CoolingCircuit.ePropID.TemperatureOut
+                Case enumDirectFurnace.CoolingCircuitTemperatureOut
                     Me.txtProposedCoolingCircuit1TemperatureOut.ForeColor = Constants.INVALID_FORECOLOR
             End Select
         Loop
