@@ -150,7 +150,7 @@ Namespace Boiler_Room
                 ' water name.
                 Dim strFeedWatername As String = UtilModule.FormatNumber(Decimal.MaxValue, 1)
                 'Proposed temperature
-                Dim unitTemperature As AMeasure.Unit = DirectCast(mobjUnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DEAERATOR, Temperature.ePhysicalProperty), AMeasure.Unit)
+                Dim unitTemperature As AMeasure.Unit = DirectCast(mobjUnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DEAERATOR, Deaerator_System.enumDeaerator.OperatingTemperature), AMeasure.Unit)
                 ' Temperature is converted to the unit set for deaerators and shown with no
                 ' decimals.
                 lNumber = New InputLine(ResourcesUtil.GetString(1502), _
@@ -160,7 +160,7 @@ Namespace Boiler_Room
                 listInputLine.Add(lNumber)
 
                 'Proposed pression
-                Dim unitPression As AMeasure.Unit = DirectCast(mobjUnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DEAERATOR, Pressure.ePhysicalProperty), AMeasure.Unit)
+                Dim unitPression As AMeasure.Unit = DirectCast(mobjUnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DEAERATOR, Deaerator_System.enumDeaerator.OperatingPressure), AMeasure.Unit)
                 ' Pressure is read in the deaerator pressure unit, so the symbol and the value
                 ' agree.
                 Dim propressEquipmentPression As New Pressure(proposedDeaerator.CalculatePression().Value(unitPression), DirectCast(unitPression, Pressure.Unit))
@@ -180,14 +180,14 @@ Namespace Boiler_Room
             ElseIf proposedDeaerator Is Nothing Then ' only base
                 Dim strFeedWatername As String = UtilModule.FormatNumber(Decimal.MaxValue, 1)
                 'Actual temperature
-                Dim unitTemperature As AMeasure.Unit = DirectCast(mobjUnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DEAERATOR, Temperature.ePhysicalProperty), AMeasure.Unit)
+                Dim unitTemperature As AMeasure.Unit = DirectCast(mobjUnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DEAERATOR, Deaerator_System.enumDeaerator.OperatingTemperature), AMeasure.Unit)
                 lNumber = New InputLine(ResourcesUtil.GetString(1502), _
                                               unitTemperature.Symbol, _
                                               UtilModule.FormatNumber(baseDeaerator.Temperature.Value(unitTemperature), 0), _
                                               UtilModule.FormatNumber(Decimal.MaxValue, 1))
                 listInputLine.Add(lNumber)
                 'Actual pression
-                Dim unitPression As AMeasure.Unit = DirectCast(mobjUnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DEAERATOR, Pressure.ePhysicalProperty), AMeasure.Unit)
+                Dim unitPression As AMeasure.Unit = DirectCast(mobjUnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DEAERATOR, Deaerator_System.enumDeaerator.OperatingPressure), AMeasure.Unit)
                 Dim realdeaeratorPression As New Pressure(baseDeaerator.CalculatePression().Value(unitPression), DirectCast(unitPression, Pressure.Unit))
                 lNumber = New InputLine(ResourcesUtil.GetString(1503), _
                                         unitPression.Symbol, _
@@ -206,14 +206,14 @@ Namespace Boiler_Room
                 Dim strFeedWatername As String = UtilModule.FormatNumber(Decimal.MaxValue, 1)
                 Dim strFeedWatername2 As String = UtilModule.FormatNumber(Decimal.MaxValue, 1)
                 ' Actual temperature
-                Dim unitTemperature As AMeasure.Unit = DirectCast(mobjUnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DEAERATOR, Temperature.ePhysicalProperty), AMeasure.Unit)
+                Dim unitTemperature As AMeasure.Unit = DirectCast(mobjUnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DEAERATOR, Deaerator_System.enumDeaerator.OperatingTemperature), AMeasure.Unit)
                 lNumber = New InputLine(ResourcesUtil.GetString(1502), _
                                               unitTemperature.Symbol, _
                                               UtilModule.FormatNumber(baseDeaerator.Temperature.Value(unitTemperature), 0), _
                                               UnitUtil.FormatNumber(proposedDeaerator.Temperature, 0))
                 listInputLine.Add(lNumber)
                 'Proposed pression
-                Dim unitPression As AMeasure.Unit = DirectCast(mobjUnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DEAERATOR, Pressure.ePhysicalProperty), AMeasure.Unit)
+                Dim unitPression As AMeasure.Unit = DirectCast(mobjUnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DEAERATOR, Deaerator_System.enumDeaerator.OperatingPressure), AMeasure.Unit)
                 ' Both pressures are calculated in whatever unit they come in and converted to the
                 ' shared display unit only when formatted.
                 Dim realBasedeaeratorPression As Pressure = baseDeaerator.CalculatePression()

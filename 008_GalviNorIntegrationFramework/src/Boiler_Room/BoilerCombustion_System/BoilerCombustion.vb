@@ -201,16 +201,16 @@ Namespace Boiler_Room.BoilerCombustion_System
                     ' °F shows the 800 °C limit as 1472.
                     BoundMeasure = UnitUtil.SymbolToUnit(InitialTemperature.CurrentUnitSymbol, Temperature.Unit.BaseUnit)
                     If BoundMeasure Is Nothing Then BoundMeasure = Temperature.Unit.BaseUnit
-                    ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), String.Concat(ResourcesUtil.GetString(STR_COMBUSTION_AIR_INIT_TEMP_LOWER_THAN), " ", MaximumTemperature.Value(BoundMeasure), BoundMeasure.Symbol), enumSeverity.Errors, eImport.eCAIT, BaseEquipmentType.NONE))
+                    ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), String.Concat(ResourcesUtil.GetString(STR_COMBUSTION_AIR_INIT_TEMP_LOWER_THAN), " ", MaximumTemperature.Value(BoundMeasure), BoundMeasure.Symbol), enumSeverity.Errors, Boiler_System.enumBoiler.CombustionAirInitialTemperature, BaseEquipmentType.NONE))
                     Me.IsValid = False
                 ElseIf InitialTemperature <= MinimumTemperature Then
                     BoundMeasure = UnitUtil.SymbolToUnit(InitialTemperature.CurrentUnitSymbol, Temperature.Unit.BaseUnit)
                     If BoundMeasure Is Nothing Then BoundMeasure = Temperature.Unit.BaseUnit
-                    ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), String.Concat(ResourcesUtil.GetString(STR_COMBUSTION_AIR_INIT_TEMP_HIGHER_THAN_), " ", MinimumTemperature.Value(BoundMeasure), BoundMeasure.Symbol), enumSeverity.Errors, eImport.eCAIT, BaseEquipmentType.NONE))
+                    ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), String.Concat(ResourcesUtil.GetString(STR_COMBUSTION_AIR_INIT_TEMP_HIGHER_THAN_), " ", MinimumTemperature.Value(BoundMeasure), BoundMeasure.Symbol), enumSeverity.Errors, Boiler_System.enumBoiler.CombustionAirInitialTemperature, BaseEquipmentType.NONE))
                     Me.IsValid = False
                 End If
             Else
-                ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), ResourcesUtil.GetString(STR_COMBUSTION_AIR_INIT_TEMP_INVALID), enumSeverity.Errors, eImport.eCAIT, BaseEquipmentType.NONE))
+                ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), ResourcesUtil.GetString(STR_COMBUSTION_AIR_INIT_TEMP_INVALID), enumSeverity.Errors, Boiler_System.enumBoiler.CombustionAirInitialTemperature, BaseEquipmentType.NONE))
                 Me.IsValid = False
             End If
 
@@ -229,7 +229,7 @@ Namespace Boiler_Room.BoilerCombustion_System
                         ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), String.Concat(ResourcesUtil.GetString(STR_COMBUSTION_AIR_FINAL_TEMP_LOWER_THAN), " ", MaximumTemperature.Value(BoundMeasure), BoundMeasure.Symbol), enumSeverity.Errors, 15, BaseEquipmentType.NONE))
                         Me.IsValid = False
                     ElseIf Me.OtherHeatRecoveryAirPreheatingFinalTemperature < MinimumTemperature Then
-                        BoundMeasure = UnitUtil.SymbolToUnit(OtherHeatRecoveryFinalTemperature.CurrentUnitSymbol, Temperature.Unit.BaseUnit)
+                        BoundMeasure = UnitUtil.SymbolToUnit(OtherHeatRecoveryAirPreheatingFinalTemperature.CurrentUnitSymbol, Temperature.Unit.BaseUnit)
                         If BoundMeasure Is Nothing Then BoundMeasure = Temperature.Unit.BaseUnit
                         ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), String.Concat(ResourcesUtil.GetString(STR_COMBUSTION_AIR_FINAL_TEMP_HIGHER_THAN_), " ", MinimumTemperature.Value(BoundMeasure), BoundMeasure.Symbol), enumSeverity.Errors, 15, BaseEquipmentType.NONE))
                         Me.IsValid = False
@@ -367,11 +367,11 @@ Namespace Boiler_Room.BoilerCombustion_System
                     Dim decMax As Decimal = 1000
 
                     If Me.FlueGasO2Percentage < decMin Or Me.FlueGasO2Percentage > decMax Then
-                        ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), String.Concat(ResourcesUtil.GetString(STR_FLUE_GAS_TEMP_OUTSIDE_EXPECTED_RANGE), UtilModule.FormatNumber(decMin, 0), ResourcesUtil.GetString(994), UtilModule.FormatNumber(decMax, 0), ")."), enumSeverity.Errors, eImport.eFlueGAnalO2, BaseEquipmentType.NONE))
+                        ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), String.Concat(ResourcesUtil.GetString(STR_FLUE_GAS_TEMP_OUTSIDE_EXPECTED_RANGE), UtilModule.FormatNumber(decMin, 0), ResourcesUtil.GetString(994), UtilModule.FormatNumber(decMax, 0), ")."), enumSeverity.Errors, Boiler_System.enumBoiler.ExcessAir, BaseEquipmentType.NONE))
                         Me.IsValid = False
                     End If
                 Else
-                    ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), ResourcesUtil.GetString(STR_FLUE_GAS_TEMP_INVALID), enumSeverity.Errors, eImport.eFlueGAnalO2, BaseEquipmentType.NONE))
+                    ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), ResourcesUtil.GetString(STR_FLUE_GAS_TEMP_INVALID), enumSeverity.Errors, Boiler_System.enumBoiler.ExcessAir, BaseEquipmentType.NONE))
                     Me.IsValid = False
                 End If
             Else
@@ -383,11 +383,11 @@ Namespace Boiler_Room.BoilerCombustion_System
                     Dim decMax As Decimal = 100
                     ' Excess air is accepted from 0 to 100 inclusive.
                     If Me.ExcessAir < decMin Or Me.ExcessAir > decMax Then
-                        ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), ResourcesUtil.GetString(STR_EXCESS_AIR_PERCENT_0_TO_100), enumSeverity.Errors, eImport.eXSairPercent, BaseEquipmentType.NONE))
+                        ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), ResourcesUtil.GetString(STR_EXCESS_AIR_PERCENT_0_TO_100), enumSeverity.Errors, Boiler_System.enumBoiler.ExcessAir, BaseEquipmentType.NONE))
                         Me.IsValid = False
                     End If
                 Else
-                    ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), ResourcesUtil.GetString(STR_EXCESS_AIR_INVALID), enumSeverity.Errors, eImport.eXSairPercent, BaseEquipmentType.NONE))
+                    ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), ResourcesUtil.GetString(STR_EXCESS_AIR_INVALID), enumSeverity.Errors, Boiler_System.enumBoiler.ExcessAir, BaseEquipmentType.NONE))
                     Me.IsValid = False
                 End If
             End If
@@ -403,23 +403,23 @@ Namespace Boiler_Room.BoilerCombustion_System
                 If Me.FlueGasFinalTemperature > FlueGasAfterEco_MaximumTemperature Then
                     BoundMeasure = UnitUtil.SymbolToUnit(Me.FlueGasFinalTemperature.CurrentUnitSymbol, Temperature.Unit.BaseUnit)
                     If BoundMeasure Is Nothing Then BoundMeasure = Temperature.Unit.BaseUnit
-                    ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), String.Concat(ResourcesUtil.GetString(STR_FLUE_GAS_TEMP_AFTER_ECONOMIZER_OUTSIDE_EXPECTED_RANGE), UtilModule.FormatNumber(FlueGasAfterEco_MinimumTemperature.Value(BoundMeasure), 0), ResourcesUtil.GetString(994), UtilModule.FormatNumber(FlueGasAfterEco_MaximumTemperature.Value(BoundMeasure), 0), " ", BoundMeasure.Symbol, ")."), enumSeverity.Errors, eImport.eFlueGFinalT, BaseEquipmentType.NONE))
+                    ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), String.Concat(ResourcesUtil.GetString(STR_FLUE_GAS_TEMP_AFTER_ECONOMIZER_OUTSIDE_EXPECTED_RANGE), UtilModule.FormatNumber(FlueGasAfterEco_MinimumTemperature.Value(BoundMeasure), 0), ResourcesUtil.GetString(994), UtilModule.FormatNumber(FlueGasAfterEco_MaximumTemperature.Value(BoundMeasure), 0), " ", BoundMeasure.Symbol, ")."), enumSeverity.Errors, Boiler_System.enumBoiler.FluegasFinalTemperature, BaseEquipmentType.NONE))
                     Me.IsValid = False
                 ElseIf Me.FlueGasFinalTemperature < FlueGasAfterEco_MinimumTemperature Then
                     BoundMeasure = UnitUtil.SymbolToUnit(Me.FlueGasFinalTemperature.CurrentUnitSymbol, Temperature.Unit.BaseUnit)
                     If BoundMeasure Is Nothing Then BoundMeasure = Temperature.Unit.BaseUnit
-                    ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), ResourcesUtil.GetString(STR_FLUE_GAS_TEMP_AFTER_ECONOMIZER_BELOW_ACID_DEW_POINT), enumSeverity.Errors, eImport.eFlueGFinalT, BaseEquipmentType.NONE))
+                    ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), ResourcesUtil.GetString(STR_FLUE_GAS_TEMP_AFTER_ECONOMIZER_BELOW_ACID_DEW_POINT), enumSeverity.Errors, Boiler_System.enumBoiler.FluegasFinalTemperature, BaseEquipmentType.NONE))
                     Me.IsValid = False
                 End If
             Else
-                ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), ResourcesUtil.GetString(STR_FLUE_GAS_COMBUSTION_TEMP_AFTER_ECONOMIZER_INVALID), enumSeverity.Errors, eImport.eFlueGFinalT, BaseEquipmentType.NONE))
+                ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), ResourcesUtil.GetString(STR_FLUE_GAS_COMBUSTION_TEMP_AFTER_ECONOMIZER_INVALID), enumSeverity.Errors, Boiler_System.enumBoiler.FluegasFinalTemperature, BaseEquipmentType.NONE))
                 Me.IsValid = False
             End If
 
             ' *** Flue Gas Temperature Be From Water Heating ***
             If UnitUtil.AreValidNumbers(Me.FlueGasTemperatureBeforeLoadPreheater, Me.FlueGasTemperatureBeforeAirHeater) Then
                 If Me.FlueGasTemperatureBeforeLoadPreheater < Me.FlueGasTemperatureBeforeAirHeater Then
-                    ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), ResourcesUtil.GetString(STR_TEMP_BEFORE_AIRHEATER), enumSeverity.Errors, eImport.eFGTemperatureBeforeAC, BaseEquipmentType.NONE))
+                    ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), ResourcesUtil.GetString(STR_TEMP_BEFORE_AIRHEATER), enumSeverity.Errors, Boiler_System.enumBoiler.TemperatureBeforeAirHeater, BaseEquipmentType.NONE))
                     Me.IsValid = False
                 End If
             End If
@@ -465,16 +465,16 @@ Namespace Boiler_Room.BoilerCombustion_System
                     If BoundMeasure Is Nothing Then BoundMeasure = Temperature.Unit.BaseUnit
                     ' The message text itself is passed as the resource key here, not a numeric
                     ' identifier.
-                    ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), String.Concat(ResourcesUtil.GetString("La température des cendres est trop élevé. La température maximum est"), " ", MaximumTemperature.Value(BoundMeasure), BoundMeasure.Symbol), enumSeverity.Errors, eImport.eAshTemp, BaseEquipmentType.NONE))
+                    ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), String.Concat(ResourcesUtil.GetString("La température des cendres est trop élevé. La température maximum est"), " ", MaximumTemperature.Value(BoundMeasure), BoundMeasure.Symbol), enumSeverity.Errors, Boiler_System.enumBoiler.Ashestemperature, BaseEquipmentType.NONE))
                     Me.IsValid = False
                 ElseIf AshesTemperature <= MinimumTemperature Then
                     BoundMeasure = UnitUtil.SymbolToUnit(AshesTemperature.CurrentUnitSymbol, Temperature.Unit.BaseUnit)
                     If BoundMeasure Is Nothing Then BoundMeasure = Temperature.Unit.BaseUnit
-                    ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), String.Concat(ResourcesUtil.GetString("La température des cendres est trop basse. La température minimum est"), " ", MinimumTemperature.Value(BoundMeasure), BoundMeasure.Symbol), enumSeverity.Errors, eImport.eAshTemp, BaseEquipmentType.NONE))
+                    ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), String.Concat(ResourcesUtil.GetString("La température des cendres est trop basse. La température minimum est"), " ", MinimumTemperature.Value(BoundMeasure), BoundMeasure.Symbol), enumSeverity.Errors, Boiler_System.enumBoiler.Ashestemperature, BaseEquipmentType.NONE))
                     Me.IsValid = False
                 End If
             Else
-                ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), ResourcesUtil.GetString("La température des cendres est invalide."), enumSeverity.Errors, eImport.eAshTemp, BaseEquipmentType.NONE))
+                ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), ResourcesUtil.GetString("La température des cendres est invalide."), enumSeverity.Errors, Boiler_System.enumBoiler.Ashestemperature, BaseEquipmentType.NONE))
                 Me.IsValid = False
             End If
             Return ErrorStack

@@ -172,28 +172,28 @@ Partial Public Class frmBoiler
                     ' The order of the scan does not matter, because a match only ever sets the
                     ' invalid color.
                     Select Case err.PropertyID
-                        Case Boiler.PropertyType.BoilerCapacity
+                        Case enumBoiler.BoilerCapacity
                             Me.txtBaseBoilerCapacity.ForeColor = Constants.INVALID_FORECOLOR
-                        Case Boiler.PropertyType.SteamProchuced
+                        Case enumBoiler.SteamProduction
                             Me.txtBaseSteamProduced.ForeColor = Constants.INVALID_FORECOLOR
-                        Case Boiler.PropertyType.OperatingPressure
+                        Case enumBoiler.OperatingPressure
                             Me.txtBaseOperatingPressure.ForeColor = Constants.INVALID_FORECOLOR
-                        Case Boiler.PropertyType.ExcessAir
+                        Case enumBoiler.ExcessAir
                             Me.txtBaseExcessAir.ForeColor = Constants.INVALID_FORECOLOR
-                        Case Boiler.PropertyType.CO
-                        Case Boiler.PropertyType.BlowdownPercent
+                        Case enumBoiler.O2InFlueGas
+                        Case enumBoiler.BlowdownRate
                             Me.txtBaseBlowdownPercent.ForeColor = Constants.INVALID_FORECOLOR
-                        Case Boiler.PropertyType.FlueGaseTemperatureFeedwater
+                        Case enumBoiler.FlueGasTempBeforeFeedwaterEcono
                             Me.txtBaseFlueGasTemperatureBeforeFeedwater.ForeColor = Constants.INVALID_FORECOLOR
-                        Case Boiler.PropertyType.FlueGaseTemperatureStack
+                        Case enumBoiler.FluegasFinalTemperature
                             Me.txtBaseFlueGasFinalTemperature.ForeColor = Constants.INVALID_FORECOLOR
-                        Case Boiler.PropertyType.CombustionAirInitialTemperature
+                        Case enumBoiler.CombustionAirInitialTemperature
                             Me.txtBaseCombustionAirInitialTemperature.ForeColor = Constants.INVALID_FORECOLOR
-                        Case Boiler.PropertyType.HumidityTemperature
+                        Case enumBoiler.HumidityAtInitialTemp
                             Me.txtBaseCombustionAirHumidity.ForeColor = Constants.INVALID_FORECOLOR
-                        Case Boiler.PropertyType.OperatingHours
+                        Case enumBoiler.OperatingHours
                             Me.txtBaseOperatingHours.ForeColor = Constants.INVALID_FORECOLOR
-                        Case Boiler.PropertyType.FlueGaseTemperatureAirHeater
+                        Case enumBoiler.TemperatureBeforeAirHeater
                             Me.txtBaseFlueGasTemperatureBeforeAirHeater.ForeColor = Constants.INVALID_FORECOLOR
                     End Select
 
@@ -230,40 +230,40 @@ Partial Public Class frmBoiler
                 If err.Name = Me.Name & ResourcesUtil.GetString(STR_PROPOSED_SMALL) _
                 Or err.Name = ResourcesUtil.GetString(906) & Me.Name & ResourcesUtil.GetString(STR_PROPOSED_SMALL) Then
                     Select Case err.PropertyID
-                        Case Boiler.PropertyType.BoilerCapacity
+                        Case enumBoiler.BoilerCapacity
                             Me.txtProposedBoilerCapacity.ForeColor = Constants.INVALID_FORECOLOR
-                        Case Boiler.PropertyType.SteamProchuced
+                        Case enumBoiler.SteamProduction
                             Me.txtProposedSteamProduced.ForeColor = Constants.INVALID_FORECOLOR
-                        Case Boiler.PropertyType.OperatingPressure
+                        Case enumBoiler.OperatingPressure
                             Me.txtProposedOperatingPressure.ForeColor = Constants.INVALID_FORECOLOR
-                        Case Boiler.PropertyType.ExcessAir
+                        Case enumBoiler.ExcessAir
                             Me.txtProposedExcessAir.ForeColor = Constants.INVALID_FORECOLOR
-                        Case Boiler.PropertyType.CO
+                        Case enumBoiler.O2InFlueGas
                             Me.txtProposedCO.ForeColor = Constants.INVALID_FORECOLOR
-                        Case Boiler.PropertyType.BlowdownPercent
+                        Case enumBoiler.BlowdownRate
                             Me.txtProposedBlowdownPercent.ForeColor = Constants.INVALID_FORECOLOR
-                        Case Boiler.PropertyType.FlueGaseTemperatureFeedwater
+                        Case enumBoiler.FlueGasTempBeforeFeedwaterEcono
                             Me.txtProposedFlueGasTemperatureBeforeFeedwater.ForeColor = Constants.INVALID_FORECOLOR
-                        Case Boiler.PropertyType.FlueGaseTemperatureStack
+                        Case enumBoiler.FluegasFinalTemperature
                             Me.txtProposedFlueGasFinalTemperature.ForeColor = Constants.INVALID_FORECOLOR
-                        Case Boiler.PropertyType.CombustionAirInitialTemperature
+                        Case enumBoiler.CombustionAirInitialTemperature
                             Me.txtProposedCombustionAirInitialTemperature.ForeColor = Constants.INVALID_FORECOLOR
-                        Case Boiler.PropertyType.HumidityTemperature
+                        Case enumBoiler.HumidityAtInitialTemp
                             Me.txtProposedCombustionAirHumidity.ForeColor = Constants.INVALID_FORECOLOR
-                        Case Boiler.PropertyType.OperatingHours
+                        Case enumBoiler.OperatingHours
                             Me.txtProposedOperatingHours.ForeColor = Constants.INVALID_FORECOLOR
-                        Case Boiler.PropertyType.FlueGaseTemperatureAirHeater
+                        Case enumBoiler.TemperatureBeforeAirHeater
                             Me.txtProposedFlueGasTemperatureBeforeAirHeater.ForeColor = Constants.INVALID_FORECOLOR
                         ' Process-steam reduction is marked only in the proposed column.
-                        Case Boiler.PropertyType.ProcessSteamReduction
+                        Case enumBoiler.ProcessSteamReduction
                             Me.txtProposedProcessSteamReduction.ForeColor = Constants.INVALID_FORECOLOR
                         ' These property types have no text box in this column, so matching errors
                         ' leave every color unchanged.
-                        Case Boiler.PropertyType.BlowdownTankPresure
-                        Case Boiler.PropertyType.HeatSourceTemperature
-                        Case Boiler.PropertyType.FeedwaterReturnRate
-                        Case Boiler.PropertyType.BlowdownFlashedSteam
-                        Case Boiler.PropertyType.OxygenLevel
+                        Case enumBoiler.SoothBlowing
+                        Case enumBoiler.WaterHeaterTargetTemperature
+                        Case enumBoiler.Atomization
+                        Case enumBoiler.OtherRelativeSteamUsage
+                        Case enumBoiler.OtherConstantSteamUsage
                     End Select
                 End If
             End While

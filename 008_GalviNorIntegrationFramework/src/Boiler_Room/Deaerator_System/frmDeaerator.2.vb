@@ -186,9 +186,9 @@ Partial Public Class frmDeaerator
         ' on entry.
         mboolIsLoading = True
 
-        UnitsHelper.FeedUnitsToComboBox(ucCoolOperatingTemperature.ComboBox1, CType(Temperature.Unit.BaseUnit, AUnit), 1, mobjController.UnitManager.GetUnitFor(BaseEquipmentType.DEAERATOR, EquipmentUnitType.Temperature))
-        UnitsHelper.FeedUnitsToComboBox(ucCoolOperatingPressure.ComboBox1, CType(Pressure.Unit.Baseunit, AUnit), 1, mobjController.UnitManager.GetUnitFor(BaseEquipmentType.DEAERATOR, EquipmentUnitType.Pressure))
-        UnitsHelper.FeedUnitsToComboBox(ucCoolVentLengthUnit.ComboBox1, CType(Length.Unit.BaseUnit, AUnit), 2, mobjController.UnitManager.GetUnitFor(BaseEquipmentType.DEAERATOR, EquipmentUnitType.Length))
+        UnitsHelper.FeedUnitsToComboBox(ucCoolOperatingTemperature.ComboBox1, CType(Temperature.Unit.BaseUnit, AUnit), 1, mobjController.UnitManager.GetUnitFor(BaseEquipmentType.DEAERATOR, enumDeaerator.OperatingTemperature))
+        UnitsHelper.FeedUnitsToComboBox(ucCoolOperatingPressure.ComboBox1, CType(Pressure.Unit.Baseunit, AUnit), 1, mobjController.UnitManager.GetUnitFor(BaseEquipmentType.DEAERATOR, enumDeaerator.OperatingPressure))
+        UnitsHelper.FeedUnitsToComboBox(ucCoolVentLengthUnit.ComboBox1, CType(Length.Unit.BaseUnit, AUnit), 2, mobjController.UnitManager.GetUnitFor(BaseEquipmentType.DEAERATOR, enumDeaerator.VentLength))
         FeedVentFlowEstimationToComboBox(cboBaseEstimation, VentFlowEstimation.None)
         FeedSteamRatioToComboBox(ucCoolSpecificValueUnit.ComboBox1)
         ' The vent, orifice and specific-value inputs start disabled while the estimation method
@@ -235,8 +235,8 @@ Partial Public Class frmDeaerator
     Private Shared Sub FeedSteamRatioToComboBox(ByVal combo As ComboBox)
         combo.Items.Clear()
 
-        combo.Items.Add(ResourcesUtil.GetString(LString.STR_KILO_PER_TON, LanguageSelection.Primary))
-        combo.Items.Add(ResourcesUtil.GetString(LString.STR_POUND_PER_THOUSAND_POUND, LanguageSelection.Primary))
+        combo.Items.Add(ResourcesUtil.GetString(STR_KILO_PER_TON, LanguageSelection.Primary))
+        combo.Items.Add(ResourcesUtil.GetString(STR_POUND_PER_THOUSAND_POUND, LanguageSelection.Primary))
 
     End Sub
 
@@ -302,14 +302,14 @@ Partial Public Class frmDeaerator
                 ' the proposed name shows.
                 Me.Text = mobjBaseDeaerator.Name
 
-                Dim TemperatureUnit As Temperature.Unit = CType(mobjController.UnitManager.GetUnitFor(BaseEquipmentType.DEAERATOR, EquipmentUnitType.Temperature), Temperature.Unit)
+                Dim TemperatureUnit As Temperature.Unit = CType(mobjController.UnitManager.GetUnitFor(BaseEquipmentType.DEAERATOR, enumDeaerator.OperatingTemperature), Temperature.Unit)
                 If TemperatureUnit Is Nothing Then TemperatureUnit = Temperature.Unit.BaseUnit
 
                 ' Pressure is always shown in the gauge form of the chosen unit, and falls back to
                 ' kPa gauge.
-                Dim PressureUnit As Pressure.Unit = Pressure.MakeGaugeUnit(CType(mobjController.UnitManager.GetUnitFor(BaseEquipmentType.DEAERATOR, EquipmentUnitType.Pressure), Pressure.Unit))
+                Dim PressureUnit As Pressure.Unit = Pressure.MakeGaugeUnit(CType(mobjController.UnitManager.GetUnitFor(BaseEquipmentType.DEAERATOR, enumDeaerator.OperatingPressure), Pressure.Unit))
                 If PressureUnit Is Nothing Then PressureUnit = Pressure.Unit.KiloPascalG
-                Dim LengthUnit As Length.Unit = CType(mobjController.UnitManager.GetUnitFor(BaseEquipmentType.DEAERATOR, EquipmentUnitType.Length), Length.Unit)
+                Dim LengthUnit As Length.Unit = CType(mobjController.UnitManager.GetUnitFor(BaseEquipmentType.DEAERATOR, enumDeaerator.VentLength), Length.Unit)
                 If LengthUnit Is Nothing Then LengthUnit = Length.Unit.Metre
 
                 If Not ucCoolOperatingTemperature.ComboBox1.SelectedItem.Equals(TemperatureUnit) Then
@@ -372,12 +372,12 @@ Partial Public Class frmDeaerator
             If Not mboolIsUpdating Then
                 Me.Text = mobjProposedDeaerator.Name
 
-                Dim TemperatureUnit As Temperature.Unit = CType(mobjController.UnitManager.GetUnitFor(BaseEquipmentType.DEAERATOR, EquipmentUnitType.Temperature), Temperature.Unit)
+                Dim TemperatureUnit As Temperature.Unit = CType(mobjController.UnitManager.GetUnitFor(BaseEquipmentType.DEAERATOR, enumDeaerator.OperatingTemperature), Temperature.Unit)
                 If TemperatureUnit Is Nothing Then TemperatureUnit = Temperature.Unit.BaseUnit
 
-                Dim PressureUnit As Pressure.Unit = Pressure.MakeGaugeUnit(CType(mobjController.UnitManager.GetUnitFor(BaseEquipmentType.DEAERATOR, EquipmentUnitType.Pressure), Pressure.Unit))
+                Dim PressureUnit As Pressure.Unit = Pressure.MakeGaugeUnit(CType(mobjController.UnitManager.GetUnitFor(BaseEquipmentType.DEAERATOR, enumDeaerator.OperatingPressure), Pressure.Unit))
                 If PressureUnit Is Nothing Then PressureUnit = Pressure.Unit.KiloPascalG
-                Dim LengthUnit As Length.Unit = CType(mobjController.UnitManager.GetUnitFor(BaseEquipmentType.DEAERATOR, EquipmentUnitType.Length), Length.Unit)
+                Dim LengthUnit As Length.Unit = CType(mobjController.UnitManager.GetUnitFor(BaseEquipmentType.DEAERATOR, enumDeaerator.VentLength), Length.Unit)
                 If LengthUnit Is Nothing Then LengthUnit = Length.Unit.Metre
 
 
@@ -430,7 +430,7 @@ Partial Public Class frmDeaerator
 
         cboBaseFeedWaterName.Items.Clear()
         ' Index 0 is always the Unassigned entry, and the base stream names follow it.
-        cboBaseFeedWaterName.Items.Add(ResourcesUtil.GetString(LString.STR_UNASSIGNED, LanguageSelection.Primary))
+        cboBaseFeedWaterName.Items.Add(ResourcesUtil.GetString(903, LanguageSelection.Primary))
 
         names = mobjController.GenerateFeedwaterStreamNames(False)
 
@@ -444,7 +444,7 @@ Partial Public Class frmDeaerator
         Dim names As List(Of String)
 
         cboProposedFeedWaterName.Items.Clear()
-        cboProposedFeedWaterName.Items.Add(ResourcesUtil.GetString(LString.STR_UNASSIGNED, LanguageSelection.Primary))
+        cboProposedFeedWaterName.Items.Add(ResourcesUtil.GetString(903, LanguageSelection.Primary))
         ' True requests the stream names of the proposed case.
         names = mobjController.GenerateFeedwaterStreamNames(True)
 

@@ -362,7 +362,7 @@ Partial Public Class frmDeaerator
                 ' must stay in step.
                 If objValidationItem.Name = Me.Name & ResourcesUtil.GetString(STR_BASE_SMALL, LanguageSelection.Default) Then
                     Select Case objValidationItem.PropertyID
-                        Case DeaeratorProperty.OperatingTemperature
+                        Case enumDeaerator.OperatingTemperature
                             txtBaseOperatingTemperature.ForeColor = Constants.INVALID_FORECOLOR
 
                     End Select
@@ -379,7 +379,7 @@ Partial Public Class frmDeaerator
                 objProcessedStack.Push(objValidationItem)
                 If objValidationItem.Name = Me.Name & ResourcesUtil.GetString(STR_PROPOSED_SMALL, LanguageSelection.Default) Then
                     Select Case objValidationItem.PropertyID
-                        Case DeaeratorProperty.OperatingTemperature
+                        Case enumDeaerator.OperatingTemperature
                             txtProposedOperatingTemperature.ForeColor = Constants.INVALID_FORECOLOR
 
                     End Select

@@ -357,9 +357,9 @@ Partial Public Class frmDiagramViewer
 
         ' The deaerator temperature and pressure units are looked up under the DEAERATOR equipment
         ' type; all the others use BOILER.
-        UnitsHelper.FeedUnitsToComboBox(ucCoolDeaeratorOperatingTemperatureUnit.ComboBox1, Temperature.Unit.BaseUnit, 1, mobjController.UnitManager.GetUnitFor(BaseEquipmentType.DEAERATOR, DeaeratorProperty.DEAERATOR_TEMP))
+        UnitsHelper.FeedUnitsToComboBox(ucCoolDeaeratorOperatingTemperatureUnit.ComboBox1, Temperature.Unit.BaseUnit, 1, mobjController.UnitManager.GetUnitFor(BaseEquipmentType.DEAERATOR, Deaerator_System.enumDeaerator.OperatingTemperature))
 
-        UnitsHelper.FeedUnitsToComboBox(ucCoolDeaeratorOperatingPressureUnit.ComboBox1, Pressure.Unit.Baseunit, 1, mobjController.UnitManager.GetUnitFor(BaseEquipmentType.DEAERATOR, DeaeratorProperty.DEAERATOR_PRESSURE))
+        UnitsHelper.FeedUnitsToComboBox(ucCoolDeaeratorOperatingPressureUnit.ComboBox1, Pressure.Unit.Baseunit, 1, mobjController.UnitManager.GetUnitFor(BaseEquipmentType.DEAERATOR, Deaerator_System.enumDeaerator.OperatingPressure))
 
         UnitsHelper.FeedUnitsToComboBox(ucCoolMakeupWaterInitialTemperature.ComboBox1, Temperature.Unit.BaseUnit, 1, mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, BoilerProperty.RADIATION_MAKE_UP_WATER_INITIAL_TEMP))
 

@@ -35,12 +35,12 @@ Partial Public Class frmDiagramViewer
         'Update the unit
         Dim lobjTemperatureUnit As Units.Temperature.Unit
         ' If no unit is configured for the variable, the base unit of the quantity is used.
-        lobjTemperatureUnit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DEAERATOR, CInt(Deaerator.eVariables.OPERATING_TEMPERATURE))
+        lobjTemperatureUnit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DEAERATOR, CInt(Deaerator_System.enumDeaerator.OperatingTemperature))
         If lobjTemperatureUnit Is Nothing Then
             lobjTemperatureUnit = Units.Temperature.Unit.BaseUnit
         End If
         Dim lobjPressureUnit As Units.Pressure.Unit
-        lobjPressureUnit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DEAERATOR, CInt(Deaerator.eVariables.OPERATING_PRESSURE))
+        lobjPressureUnit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DEAERATOR, CInt(Deaerator_System.enumDeaerator.OperatingPressure))
         If lobjPressureUnit Is Nothing Then
             lobjPressureUnit = Units.Pressure.Unit.Baseunit
         End If
@@ -103,8 +103,8 @@ Partial Public Class frmDiagramViewer
                 PanelRadioBase.Enabled = False
                 ' A NONE or ALL selection is kept as it is. Any other name is reset to NONE when
                 ' no deaerator is in place.
-                If cboBaseDeaeratorName.SelectedItem <> ResourcesUtil.GetString(903) And cboBaseDeaeratorName.SelectedItem <> ResourcesUtil.GetString(902) Then
-                    cboBaseDeaeratorName.SelectedItem = ResourcesUtil.GetString(903)
+                If cboBaseDeaeratorName.SelectedItem <> LanguageResources.ResourcesUtil.GetString(903) And cboBaseDeaeratorName.SelectedItem <> LanguageResources.ResourcesUtil.GetString(902) Then
+                    cboBaseDeaeratorName.SelectedItem = LanguageResources.ResourcesUtil.GetString(903)
                 End If
 
                 txtBaseDeaeratorOperatingTemperature.Enabled = False
@@ -179,7 +179,7 @@ Partial Public Class frmDiagramViewer
                 End If
             End If
         End If
-        Dim MakeUpTemperatureUnit As Units.Temperature.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILER, CInt(Boiler.eVariables.MAKEUP_INITIAL_TEMPERATURE))
+        Dim MakeUpTemperatureUnit As Units.Temperature.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILER, CInt(Boiler_System.enumBoiler.FeedwaterMakeupInitialTemperature))
         If MakeUpTemperatureUnit Is Nothing Then
             MakeUpTemperatureUnit = Units.Temperature.Unit.BaseUnit
         End If
@@ -188,7 +188,7 @@ Partial Public Class frmDiagramViewer
             ucCoolMakeupWaterInitialTemperature.ComboBox1.SelectedItem = MakeUpTemperatureUnit
             mboolIsLoading = False
         End If
-        Dim CondensateReturnTemperatureUnit As Units.Temperature.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILER, CInt(Boiler.eVariables.CONDENSATE_RETURN_INITIAL_TEMPERATURE))
+        Dim CondensateReturnTemperatureUnit As Units.Temperature.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILER, CInt(Boiler_System.enumBoiler.CondensateReturnTemperature))
         If CondensateReturnTemperatureUnit Is Nothing Then
             CondensateReturnTemperatureUnit = Units.Temperature.Unit.BaseUnit
         End If
@@ -282,7 +282,7 @@ Partial Public Class frmDiagramViewer
                 End If
             End If
         End If
-        Dim MakeUpTemperatureUnit As Units.Temperature.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILER, CInt(Boiler.eVariables.MAKEUP_INITIAL_TEMPERATURE))
+        Dim MakeUpTemperatureUnit As Units.Temperature.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILER, CInt(Boiler_System.enumBoiler.FeedwaterMakeupInitialTemperature))
         If MakeUpTemperatureUnit Is Nothing Then
             MakeUpTemperatureUnit = Units.Temperature.Unit.BaseUnit
         End If
@@ -291,7 +291,7 @@ Partial Public Class frmDiagramViewer
             ucCoolMakeupWaterInitialTemperature.ComboBox1.SelectedItem = MakeUpTemperatureUnit
             mboolIsLoading = False
         End If
-        Dim CondensateReturnTemperatureUnit As Units.Temperature.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILER, CInt(Boiler.eVariables.CONDENSATE_RETURN_INITIAL_TEMPERATURE))
+        Dim CondensateReturnTemperatureUnit As Units.Temperature.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILER, CInt(Boiler_System.enumBoiler.CondensateReturnTemperature))
         If CondensateReturnTemperatureUnit Is Nothing Then
             CondensateReturnTemperatureUnit = Units.Temperature.Unit.BaseUnit
         End If
@@ -372,7 +372,7 @@ Partial Public Class frmDiagramViewer
             ' If the lookup fails, the boiler is detached from any deaerator, so its name and flag
             ' stay consistent.
             mobjBaseDeaerator = Nothing
-            cboBaseDeaeratorName.SelectedItem = ResourcesUtil.GetString(903)
+            cboBaseDeaeratorName.SelectedItem = LanguageResources.ResourcesUtil.GetString(903)
             mobjBaseBoiler.HasDeaeratorInPlace = False
             mobjBaseBoiler.DeaeratorName = ""
         End If
@@ -393,7 +393,7 @@ Partial Public Class frmDiagramViewer
         Else
             mobjProposedDeaerator = Nothing
             ' The proposed side also resets the shared cboBaseDeaeratorName.
-            cboBaseDeaeratorName.SelectedItem = ResourcesUtil.GetString(903)
+            cboBaseDeaeratorName.SelectedItem = LanguageResources.ResourcesUtil.GetString(903)
             mobjProposedBoiler.HasDeaeratorInPlace = False
             mobjProposedBoiler.DeaeratorName = ""
         End If
@@ -515,7 +515,7 @@ Partial Public Class frmDiagramViewer
         ' Loading is limited to the deaerator button and skipped for an empty name or NONE. The
         ' refresh below runs for any sender.
         If sender.Equals(cmdBaseShowDeaerator) Then
-            If IsNullOrEmptyString(cboBaseDeaeratorName.Text) Or cboBaseDeaeratorName.Text = ResourcesUtil.GetString(903) Then
+            If IsNullOrEmptyString(cboBaseDeaeratorName.Text) Or cboBaseDeaeratorName.Text = LanguageResources.ResourcesUtil.GetString(903) Then
                 Exit Sub
             End If
             mobjController.LoadDeaerator(cboBaseDeaeratorName.Text)

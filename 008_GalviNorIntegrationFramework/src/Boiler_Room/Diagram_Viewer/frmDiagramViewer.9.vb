@@ -210,14 +210,14 @@ Partial Public Class frmDiagramViewer
     ''' </summary>
     Private Sub ValidateDeaeratorInformation(ByVal IsProposed As Boolean)
         Dim number As Decimal = Decimal.MaxValue
-        Dim unit As AUnit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.DEAERATOR, DeaeratorUnitType.TEMPERATURE)
+        Dim unit As AUnit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.DEAERATOR, Deaerator_System.enumDeaerator.OperatingTemperature)
         If unit Is Nothing Then
             unit = Temperature.Unit.BaseUnit
         End If
 
         ' The deaerator pressure unit from the unit manager is turned into its gauge form before
         ' use. If the result is Nothing, the base pressure unit is used instead.
-        Dim u As Pressure.Unit = Pressure.MakeGaugeUnit(CType(mobjController.UnitManager.GetUnitFor(BaseEquipmentType.DEAERATOR, DeaeratorUnitType.PRESSURE), Pressure.Unit))
+        Dim u As Pressure.Unit = Pressure.MakeGaugeUnit(CType(mobjController.UnitManager.GetUnitFor(BaseEquipmentType.DEAERATOR, Deaerator_System.enumDeaerator.OperatingPressure), Pressure.Unit))
         If u Is Nothing Then
             u = Pressure.Unit.Baseunit
         End If
