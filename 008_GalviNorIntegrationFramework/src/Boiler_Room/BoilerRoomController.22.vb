@@ -261,7 +261,7 @@ Namespace Boiler_Room
 
                             ' The base flue gas flow is converted to the unit chosen for boiler
                             ' flue gas flow rate, while the proposed side keeps kg/min.
-                            Dim _PrefUsedFlowUnit As MassFlow.Unit = CType(mobjUnitManager.GetUnitFor(BaseEquipmentType.BOILER, UnitType.FLUE_GAS_FLOW_RATE_KILOPERMIN), MassFlow.Unit)
+                            Dim _PrefUsedFlowUnit As MassFlow.Unit = CType(mobjUnitManager.GetUnitFor(BaseEquipmentType.BOILER, Boiler_System.enumBoiler.FluegasFlowRate), MassFlow.Unit)
 
                             _Result.FlueGasFlowRate = New MassFlow(_FlueGasFlowRate.Value(_PrefUsedFlowUnit), _PrefUsedFlowUnit)
                             _Result.FlueGasTemperature = New Temperature(Boiler.Combustion.FlueGasFinalTemperature)

@@ -213,7 +213,7 @@ Namespace Boiler_Room
             'Steam production
             nodes.Topic = ResourcesUtil.GetString(STR_STEAM_PRODUCTION)
             nodes.Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.BOILERROOMRESULTS, 0)
-            nodes.UnitsList = SteamProduction.Unit.BaseUnit.Grouping(UnitGrouping.Metric)
+            nodes.UnitsList = SteamProduction.Unit.BaseUnit.Grouping(2)
             nodes.Tag = 0
 
             baseSteamProduction = mobjBoilerRoomProject.BaseBoilerroom.SteamProduced(False)
@@ -230,7 +230,7 @@ Namespace Boiler_Room
                 steamProductionNode.TopicLinked = True
                 steamProductionNode.Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.BOILERROOMRESULTS, 0)
                 steamProductionNode.Base = baseBoiler.SteamProduced
-                steamProductionNode.UnitsList = SteamProduction.Unit.BaseUnit.Grouping(UnitGrouping.Metric)
+                steamProductionNode.UnitsList = SteamProduction.Unit.BaseUnit.Grouping(2)
                 steamProductionNode.Tag = 0
                 steamProductionNode.DecimalPrecision = decimalPrecision
 
@@ -255,7 +255,7 @@ Namespace Boiler_Room
                     steamProductionNode.Topic = childBoiler.Name
                     steamProductionNode.TopicLinked = True
                     steamProductionNode.Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.BOILERROOMRESULTS, 0)
-                    steamProductionNode.UnitsList = SteamProduction.Unit.BaseUnit.Grouping(UnitGrouping.Metric)
+                    steamProductionNode.UnitsList = SteamProduction.Unit.BaseUnit.Grouping(2)
                     steamProductionNode.Tag = 0
                     steamProductionNode.Base = New SteamProduction(Decimal.MaxValue)
                     steamProductionNode.Proposed = childBoiler.SteamProduced

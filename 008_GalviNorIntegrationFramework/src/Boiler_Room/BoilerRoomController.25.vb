@@ -38,7 +38,7 @@ Partial Public Class BoilerRoomController
         Dim oBaseFlueGasTemperature As New GalviNor.Units.Temperature(-1)
         Dim oProposedFlueGasTemperature As New GalviNor.Units.Temperature(-1)
 
-        parentLine.Topic = ResourcesUtil.GetString(IFrameworkLanguageID.STR_FLUE_GAS_TEMP)
+        parentLine.Topic = ResourcesUtil.GetString(STR_FLUE_GAS_TEMP)
         parentLine.Unit = ""
         parentLine.UnitVisible = False
         ' The group row has no value of its own. All three columns show the same resource text and
@@ -54,7 +54,7 @@ Partial Public Class BoilerRoomController
             FirstLevelItemMeasure.TopicLinked = True
 
             FirstLevelItemMeasure.Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.BOILERROOMRESULTS, 2)
-            FirstLevelItemMeasure.UnitsList = Temperature.Unit.BaseUnit.Grouping(UnitGroup.UnitSystem.SI)
+            FirstLevelItemMeasure.UnitsList = Temperature.Unit.BaseUnit.Grouping(2)
             ' Tag repeats the slot index passed to GetUnitFor on the line above. Every row in this
             ' file keeps the two equal, so change them together.
             FirstLevelItemMeasure.Tag = 2
@@ -99,7 +99,7 @@ Partial Public Class BoilerRoomController
                 FirstLevelItemMeasure.TopicLinked = True
 
                 FirstLevelItemMeasure.Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.BOILERROOMRESULTS, 2)
-                FirstLevelItemMeasure.UnitsList = Temperature.Unit.BaseUnit.Grouping(UnitGroup.UnitSystem.SI)
+                FirstLevelItemMeasure.UnitsList = Temperature.Unit.BaseUnit.Grouping(2)
                 FirstLevelItemMeasure.Tag = 2
                 FirstLevelItemMeasure.Base = New Temperature(-1)
                 FirstLevelItemMeasure.DecimalPrecision = iDecimalPrecision
@@ -128,9 +128,9 @@ Partial Public Class BoilerRoomController
         Dim parentLine As New MeasureLineNode("Steam production")
         Dim oProposedDeaerators As Deaerator_System.Deaerator = Nothing
 
-        parentLine.Topic = ResourcesUtil.GetString(IFrameworkLanguageID.STR_STEAM_USED_IN_DEAERATORS)
+        parentLine.Topic = ResourcesUtil.GetString(STR_STEAM_USED_IN_DEAERATORS)
         parentLine.Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.BOILERROOMRESULTS, 3)
-        parentLine.UnitsList = SteamProduction.Unit.BaseUnit.Grouping(UnitGroup.UnitSystem.SI)
+        parentLine.UnitsList = SteamProduction.Unit.BaseUnit.Grouping(2)
         parentLine.DecimalPrecision = iDecimalPrecision
         parentLine.Tag = 3
         ' The top row and the first child (the total group) are filled from the same
@@ -140,10 +140,10 @@ Partial Public Class BoilerRoomController
 
         FirstLevelItemMeasure = New MeasureLineNode("Steam production")
         parentLine.Nodes.Add(FirstLevelItemMeasure)
-        FirstLevelItemMeasure.Topic = ResourcesUtil.GetString(IFrameworkLanguageID.STR_TOTAL_STEAM_USED)
+        FirstLevelItemMeasure.Topic = ResourcesUtil.GetString(STR_TOTAL_STEAM_USED)
 
         FirstLevelItemMeasure.Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.BOILERROOMRESULTS, 4)
-        FirstLevelItemMeasure.UnitsList = SteamProduction.Unit.BaseUnit.Grouping(UnitGroup.UnitSystem.SI)
+        FirstLevelItemMeasure.UnitsList = SteamProduction.Unit.BaseUnit.Grouping(2)
         FirstLevelItemMeasure.DecimalPrecision = iDecimalPrecision
         FirstLevelItemMeasure.Tag = 4
         FirstLevelItemMeasure.Base = mobjBoilerRoomProject.BaseBoilerroom.TotalSteamUsedInDeaerators(False)
@@ -157,7 +157,7 @@ Partial Public Class BoilerRoomController
             SecondLevelItemMeasure.DecimalPrecision = iDecimalPrecision
 
             SecondLevelItemMeasure.Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.BOILERROOMRESULTS, 4)
-            SecondLevelItemMeasure.UnitsList = SteamProduction.Unit.BaseUnit.Grouping(UnitGroup.UnitSystem.SI)
+            SecondLevelItemMeasure.UnitsList = SteamProduction.Unit.BaseUnit.Grouping(2)
             SecondLevelItemMeasure.Tag = 4
             SecondLevelItemMeasure.Base = mobjBoilerRoomProject.BaseBoilerroom.DeaeratorTotalSteamUsed(oBaseDeaerator, False)
 
@@ -183,7 +183,7 @@ Partial Public Class BoilerRoomController
                 SecondLevelItemMeasure.TopicLinked = True
 
                 SecondLevelItemMeasure.Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.BOILERROOMRESULTS, 4)
-                SecondLevelItemMeasure.UnitsList = SteamProduction.Unit.BaseUnit.Grouping(UnitGroup.UnitSystem.SI)
+                SecondLevelItemMeasure.UnitsList = SteamProduction.Unit.BaseUnit.Grouping(2)
                 SecondLevelItemMeasure.Tag = 4
                 SecondLevelItemMeasure.Base = New SteamProduction(-1)
                 SecondLevelItemMeasure.Proposed = mobjBoilerRoomProject.ProposedBoilerroom.DeaeratorTotalSteamUsed(oProposedDeaerator, True)
@@ -192,10 +192,10 @@ Partial Public Class BoilerRoomController
 
         FirstLevelItemMeasure = New MeasureLineNode("Steam production")
         parentLine.Nodes.Add(FirstLevelItemMeasure)
-        FirstLevelItemMeasure.Topic = ResourcesUtil.GetString(IFrameworkLanguageID.STR_UTILITY_STEAM)
+        FirstLevelItemMeasure.Topic = ResourcesUtil.GetString(STR_UTILITY_STEAM)
 
         FirstLevelItemMeasure.Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.BOILERROOMRESULTS, 5)
-        FirstLevelItemMeasure.UnitsList = SteamProduction.Unit.BaseUnit.Grouping(UnitGroup.UnitSystem.SI)
+        FirstLevelItemMeasure.UnitsList = SteamProduction.Unit.BaseUnit.Grouping(2)
         FirstLevelItemMeasure.DecimalPrecision = iDecimalPrecision
         FirstLevelItemMeasure.Tag = 5
         FirstLevelItemMeasure.Base = mobjBoilerRoomProject.BaseBoilerroom.DeaeratorUtilitySteamUsed(False)
@@ -209,7 +209,7 @@ Partial Public Class BoilerRoomController
             SecondLevelItemMeasure.DecimalPrecision = iDecimalPrecision
 
             SecondLevelItemMeasure.Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.BOILERROOMRESULTS, 5)
-            SecondLevelItemMeasure.UnitsList = SteamProduction.Unit.BaseUnit.Grouping(UnitGroup.UnitSystem.SI)
+            SecondLevelItemMeasure.UnitsList = SteamProduction.Unit.BaseUnit.Grouping(2)
             SecondLevelItemMeasure.Tag = 5
             SecondLevelItemMeasure.Base = mobjBoilerRoomProject.BaseBoilerroom.DeaeratorUtilitySteamUsed(oBaseDeaerator, False)
 
@@ -231,7 +231,7 @@ Partial Public Class BoilerRoomController
                 SecondLevelItemMeasure.DecimalPrecision = iDecimalPrecision
 
                 SecondLevelItemMeasure.Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.BOILERROOMRESULTS, 5)
-                SecondLevelItemMeasure.UnitsList = SteamProduction.Unit.BaseUnit.Grouping(UnitGroup.UnitSystem.SI)
+                SecondLevelItemMeasure.UnitsList = SteamProduction.Unit.BaseUnit.Grouping(2)
                 SecondLevelItemMeasure.Tag = 5
                 SecondLevelItemMeasure.Base = New SteamProduction(-1)
                 SecondLevelItemMeasure.Proposed = mobjBoilerRoomProject.ProposedBoilerroom.DeaeratorUtilitySteamUsed(oProposedDeaerator, True)
@@ -240,10 +240,10 @@ Partial Public Class BoilerRoomController
 
         FirstLevelItemMeasure = New MeasureLineNode("Steam production")
         parentLine.Nodes.Add(FirstLevelItemMeasure)
-        FirstLevelItemMeasure.Topic = ResourcesUtil.GetString(IFrameworkLanguageID.STR_STEAM_RECOVERED)
+        FirstLevelItemMeasure.Topic = ResourcesUtil.GetString(STR_STEAM_RECOVERED)
 
         FirstLevelItemMeasure.Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.BOILERROOMRESULTS, 6)
-        FirstLevelItemMeasure.UnitsList = SteamProduction.Unit.BaseUnit.Grouping(UnitGroup.UnitSystem.SI)
+        FirstLevelItemMeasure.UnitsList = SteamProduction.Unit.BaseUnit.Grouping(2)
         FirstLevelItemMeasure.DecimalPrecision = iDecimalPrecision
         FirstLevelItemMeasure.Tag = 6
         FirstLevelItemMeasure.Base = mobjBoilerRoomProject.BaseBoilerroom.DeaeratorRecoveredSteam(False)
@@ -257,7 +257,7 @@ Partial Public Class BoilerRoomController
             SecondLevelItemMeasure.DecimalPrecision = iDecimalPrecision
 
             SecondLevelItemMeasure.Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.BOILERROOMRESULTS, 6)
-            SecondLevelItemMeasure.UnitsList = SteamProduction.Unit.BaseUnit.Grouping(UnitGroup.UnitSystem.SI)
+            SecondLevelItemMeasure.UnitsList = SteamProduction.Unit.BaseUnit.Grouping(2)
             SecondLevelItemMeasure.Tag = 6
             ' Unlike the total and utility rows, the per-deaerator recovered-steam calls pass
             ' Nothing instead of the False/True room flag, on both sides.
@@ -281,7 +281,7 @@ Partial Public Class BoilerRoomController
                 SecondLevelItemMeasure.DecimalPrecision = iDecimalPrecision
 
                 SecondLevelItemMeasure.Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.BOILERROOMRESULTS, 6)
-                SecondLevelItemMeasure.UnitsList = SteamProduction.Unit.BaseUnit.Grouping(UnitGroup.UnitSystem.SI)
+                SecondLevelItemMeasure.UnitsList = SteamProduction.Unit.BaseUnit.Grouping(2)
                 SecondLevelItemMeasure.Tag = 6
                 SecondLevelItemMeasure.Base = New SteamProduction(-1)
                 SecondLevelItemMeasure.Proposed = mobjBoilerRoomProject.ProposedBoilerroom.DeaeratorRecoveredSteam(oproposeddeaerator, Nothing)
@@ -309,8 +309,8 @@ Partial Public Class BoilerRoomController
         Dim oBaseFuelUsageTPerYr As Decimal = -1
         Dim oProposedFuelUsageTPerYr As Decimal = -1
 
-        parentLine.Topic = ResourcesUtil.GetString(IFrameworkLanguageID.STR_FUEL_USAGE) + " (" + ResourcesUtil.GetString(IFrameworkLanguageID.STR_T_PER_YR) + ")"
-        parentLine.Unit = ResourcesUtil.GetString(IFrameworkLanguageID.STR_T_PER_YR)
+        parentLine.Topic = ResourcesUtil.GetString(STR_FUEL_USAGE) + " (" + ResourcesUtil.GetString(STR_T_PER_YR) + ")"
+        parentLine.Unit = ResourcesUtil.GetString(STR_T_PER_YR)
         ' The room totals come from FuelUsageTPerYr(False/True) without a boiler argument,
         ' separately from the per-boiler rows below. The top row is therefore not formed by adding
         ' up the child rows.
@@ -323,7 +323,7 @@ Partial Public Class BoilerRoomController
             parentLine.Nodes.Add(FirstLevelItemMeasure)
             FirstLevelItemMeasure.Topic = oBaseBoiler.Name
             FirstLevelItemMeasure.TopicLinked = True
-            FirstLevelItemMeasure.Unit = ResourcesUtil.GetString(IFrameworkLanguageID.STR_T_PER_YR)
+            FirstLevelItemMeasure.Unit = ResourcesUtil.GetString(STR_T_PER_YR)
 
             ' Electric boilers have no fuel mass, so the -1 marker is used instead of a tonnage.
             If Fuel.Fuels.IsFuelElectric(oBaseBoiler.Fuel) Then
@@ -359,7 +359,7 @@ Partial Public Class BoilerRoomController
                 FirstLevelItemMeasure.Topic = oProposedBoiler.Name
                 FirstLevelItemMeasure.TopicLinked = True
 
-                FirstLevelItemMeasure.Unit = ResourcesUtil.GetString(IFrameworkLanguageID.STR_T_PER_YR)
+                FirstLevelItemMeasure.Unit = ResourcesUtil.GetString(STR_T_PER_YR)
                 ' A boiler that exists only in the proposed design has no base value and no
                 ' difference. Only the proposed column can hold a real tonnage.
                 FirstLevelItemMeasure.Base = Util.UtilModule.FormatNumber(-1, 1, Nothing)
@@ -382,7 +382,7 @@ Partial Public Class BoilerRoomController
     Public Function GenerateFuelUsage() As StringLineNode
         Dim parentLine As New StringLineNode
 
-        parentLine.Topic = ResourcesUtil.GetString(IFrameworkLanguageID.STR_FUEL_USAGE)
+        parentLine.Topic = ResourcesUtil.GetString(STR_FUEL_USAGE)
         parentLine.Unit = ""
         parentLine.UnitVisible = False
         ' Like the flue gas group row, this heading shows the same resource text in all three

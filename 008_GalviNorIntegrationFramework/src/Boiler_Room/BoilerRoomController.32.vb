@@ -18,7 +18,7 @@ Partial Public Class BoilerRoomController
     ''' root.
     ''' </summary>
     Public Function GenerateWaterheaterFuelConsumption() As MeasureLineNode Implements IWaterheaterFormController.GenerateWaterheaterFuelConsumption
-        Dim _heatLoadNode As New MeasureLineNode(_BRC.ResourcesMain.getString(STR_HEAT_LOAD))
+        Dim _heatLoadNode As New MeasureLineNode(ResourcesUtil.GetString(STR_HEAT_LOAD))
         ' Heat load and fuel consumption rows show 0 decimals, and mass flow rows show this plus
         ' one.
         Dim DECIMAL_PRECISION As Integer = 0
@@ -34,13 +34,13 @@ Partial Public Class BoilerRoomController
         ' The root is built from the totals before the loops reuse these same locals for
         ' per-heater values. Building it after the loops would give it the last heater's figures
         ' instead of the room totals.
-        _heatLoadNode = New MeasureLineNode(_BRC.ResourcesMain.getString(STR_HEAT_LOAD), bHealoadUnit, baseBoilerroom_WaterheaterFuelEnergy, proposedProposedBoilerroom_WaterheaterFuelEnergy, , "Heat load")
+        _heatLoadNode = New MeasureLineNode(ResourcesUtil.GetString(STR_HEAT_LOAD), bHealoadUnit, baseBoilerroom_WaterheaterFuelEnergy, proposedProposedBoilerroom_WaterheaterFuelEnergy, , "Heat load")
         _heatLoadNode.UnitsList = HeatLoad.Unit.BaseUnit.Grouping(2)
         _heatLoadNode.Tag = 42
         ' The loop variable is typed as the concrete WaterHeater, so every item in the base
         ' collection must be one. Any other IWaterHeater would fail the implicit cast at run time.
         For Each baseWaterheater As WaterHeater_System.WaterHeater In BaseBoilerroom.WaterHeaters
-            Dim _baseHeatLoadNode As New MeasureLineNode(_BRC.ResourcesMain.getString(STR_HEAT_LOAD))
+            Dim _baseHeatLoadNode As New MeasureLineNode(ResourcesUtil.GetString(STR_HEAT_LOAD))
             _baseHeatLoadNode.Topic = baseWaterheater.Name
             _baseHeatLoadNode.TopicLinked = True
             _baseHeatLoadNode.UnitsList = HeatLoad.Unit.BaseUnit.Grouping(2)
@@ -69,7 +69,7 @@ Partial Public Class BoilerRoomController
             ' Proposed-only heaters always come after all base heaters, and their base side is
             ' left Null.
             If BaseBoilerroom.WaterHeaters.Contains(proposedWatereater.Name) Then Continue For
-            Dim _baseHeatLoadNode As New MeasureLineNode(_BRC.ResourcesMain.getString(STR_HEAT_LOAD))
+            Dim _baseHeatLoadNode As New MeasureLineNode(ResourcesUtil.GetString(STR_HEAT_LOAD))
             _baseHeatLoadNode.Topic = proposedWatereater.Name
             _baseHeatLoadNode.TopicLinked = True
             _baseHeatLoadNode.UnitsList = HeatLoad.Unit.BaseUnit.Grouping(2)
@@ -90,7 +90,7 @@ Partial Public Class BoilerRoomController
         Dim proposedBoilerroomFuelFlow As MassFlow = ProposedBoilerroom.CalculateWaterHeaterTotalFuelFlow
 
         Dim bMassUnit = Me.mobjUnitManager.GetUnitFor(BaseEquipmentType.BOILERROOMRESULTS, 43)
-        Dim _massFlowNode = New MeasureLineNode(_BRC.ResourcesMain.getString(STR_FUEL_USAGE), bMassUnit, baseboilerroomFuelFlow, proposedBoilerroomFuelFlow, 1, "Mass flow")
+        Dim _massFlowNode = New MeasureLineNode(ResourcesUtil.GetString(STR_FUEL_USAGE), bMassUnit, baseboilerroomFuelFlow, proposedBoilerroomFuelFlow, 1, "Mass flow")
         _massFlowNode.Unit = bMassUnit
         _massFlowNode.UnitsList = MassFlow.Unit.BaseUnit.Grouping(3)
         _massFlowNode.Tag = 43
@@ -146,7 +146,7 @@ Partial Public Class BoilerRoomController
 
         'Make FuelConsomuption Node
         Dim bfuelConsumptionUnit As AUnit = Me.mobjUnitManager.GetUnitFor(BaseEquipmentType.BOILERROOMRESULTS, 44)
-        Dim _fuelConsumptionNode As New MeasureLineNode(mobjResources.getString(STR_FUEL_CONSOMUPTION), bfuelConsumptionUnit, baseboilerroomFuelConsumption, proposedboilerroomFuelConsumption, , "Fuel consumption")
+        Dim _fuelConsumptionNode As New MeasureLineNode(ResourcesUtil.GetString(STR_FUEL_CONSOMUPTION), bfuelConsumptionUnit, baseboilerroomFuelConsumption, proposedboilerroomFuelConsumption, , "Fuel consumption")
         _fuelConsumptionNode.UnitsList = FuelConsumption.Unit.BaseUnit.Grouping(1)
         _fuelConsumptionNode.Tag = 44
         For Each baseWaterheater As WaterHeater_System.WaterHeater In BaseBoilerroom.WaterHeaters
@@ -216,7 +216,7 @@ Partial Public Class BoilerRoomController
         Dim bMassUnit = mobjUnitManager.GetUnitFor(BaseEquipmentType.BOILERROOMRESULTS, 45)
         ' The precision passed here and the DecimalPrecision set below are both 1. Change them
         ' together.
-        mflownode = New MeasureLineNode(mobjResources.getString(STR_CO2_EMISSIONS), bMassUnit, _baseCO2Emission, _proposedCO2Emision, 1, "Mass flow")
+        mflownode = New MeasureLineNode(ResourcesUtil.GetString(STR_CO2_EMISSIONS), bMassUnit, _baseCO2Emission, _proposedCO2Emision, 1, "Mass flow")
         mflownode.UnitsList = MassFlow.Unit.BaseUnit.Grouping(2)
         mflownode.Tag = 45
         mflownode.Unit = bMassUnit
@@ -277,7 +277,7 @@ Partial Public Class BoilerRoomController
         Dim _proposedAnnualFuelCost As Decimal = ProposedBoilerroom.CalculateWaterheaterTotalAnnualFuelcost
 
         'Make annual fuel cost Node
-        _annualFuelCostNodes = New StringLineNode(mobjResources.getString(STR_ANNUAL_FUEL_COST), mobjResources.getString(STR_COST_PER_YR), UtilModule.FormatNumber(_baseAnnualFuelCost), UtilModule.FormatNumber(_proposedAnnualFuelCost), FormatDifferenceResults(_baseAnnualFuelCost, _proposedAnnualFuelCost), )
+        _annualFuelCostNodes = New StringLineNode(ResourcesUtil.GetString(STR_ANNUAL_FUEL_COST), ResourcesUtil.GetString(STR_COST_PER_YR), UtilModule.FormatNumber(_baseAnnualFuelCost), UtilModule.FormatNumber(_proposedAnnualFuelCost), FormatDifferenceResults(_baseAnnualFuelCost, _proposedAnnualFuelCost), )
 
         For Each baseWaterheater As WaterHeater_System.WaterHeater In BaseBoilerroom.WaterHeaters
             'baseboilerroomAnnualFuelCost
@@ -301,7 +301,7 @@ Partial Public Class BoilerRoomController
             End If
             ' The row is labelled with the base heater's name, which is also the name used to find
             ' the proposed match.
-            Dim _waterheaterAnnualFuelCostNode = New StringLineNode(baseWaterheater.Name, mobjResources.getString(STR_COST_PER_YR), UtilModule.FormatNumber(_baseAnnualFuelCost), UtilModule.FormatNumber(_proposedAnnualFuelCost), FormatDifferenceResults(_baseAnnualFuelCost, _proposedAnnualFuelCost), )
+            Dim _waterheaterAnnualFuelCostNode = New StringLineNode(baseWaterheater.Name, ResourcesUtil.GetString(STR_COST_PER_YR), UtilModule.FormatNumber(_baseAnnualFuelCost), UtilModule.FormatNumber(_proposedAnnualFuelCost), FormatDifferenceResults(_baseAnnualFuelCost, _proposedAnnualFuelCost), )
             _waterheaterAnnualFuelCostNode.TopicLinked = True
             _annualFuelCostNodes.Nodes.Add(_waterheaterAnnualFuelCostNode)
         Next
@@ -317,7 +317,7 @@ Partial Public Class BoilerRoomController
             Else
                 _proposedAnnualFuelCost = -1
             End If
-            Dim _waterheaterAnnualFuelNode = New StringLineNode(proposedWatereater.Name, mobjResources.getString(STR_COST_PER_YR), UtilModule.FormatNumber(_baseAnnualFuelCost), UtilModule.FormatNumber(_proposedAnnualFuelCost), FormatDifferenceResults(_baseAnnualFuelCost, _proposedAnnualFuelCost), )
+            Dim _waterheaterAnnualFuelNode = New StringLineNode(proposedWatereater.Name, ResourcesUtil.GetString(STR_COST_PER_YR), UtilModule.FormatNumber(_baseAnnualFuelCost), UtilModule.FormatNumber(_proposedAnnualFuelCost), FormatDifferenceResults(_baseAnnualFuelCost, _proposedAnnualFuelCost), )
             _waterheaterAnnualFuelNode.TopicLinked = True
             _annualFuelCostNodes.Nodes.Add(_waterheaterAnnualFuelNode)
         Next
@@ -341,7 +341,7 @@ Partial Public Class BoilerRoomController
         'Make waterheater flow node
         Dim decimalPrecision As Integer = 1
         Dim bVolFlowLiquidUnit = Me.mobjUnitManager.GetUnitFor(BaseEquipmentType.BOILERROOMRESULTS, 46)
-        Dim _condensateNode = New MeasureLineNode(_BRC.ResourcesMain.getString(STR_CONDENSATE), bVolFlowLiquidUnit, _baseCondensateNode, _proposedCondensateNode, decimalPrecision, "Volumetric flow (liquid)")
+        Dim _condensateNode = New MeasureLineNode(ResourcesUtil.GetString(STR_CONDENSATE), bVolFlowLiquidUnit, _baseCondensateNode, _proposedCondensateNode, decimalPrecision, "Volumetric flow (liquid)")
         _condensateNode.UnitsList = VolumeFlowLiquid.Unit.BaseUnit.Grouping(1)
         _condensateNode.Tag = 46
         _condensateNode.Unit = bVolFlowLiquidUnit
@@ -365,7 +365,7 @@ Partial Public Class BoilerRoomController
             Else
                 ' The zero flow carries its own zero density, so the missing row still holds a
                 ' complete VolumeFlowLiquid value.
-                childNode.Proposed = New VolumeFlowLiquid(literalZero, New Density(literalZero))
+                childNode.Proposed = New VolumeFlowLiquid(0, New Density(0))
             End If
         Next
         'add waterheaters that are only present at Proposed
@@ -381,7 +381,7 @@ Partial Public Class BoilerRoomController
             childNode.Tag = 46
             'Provide value
             'Base
-            childNode.Base = New VolumeFlowLiquid(literalZero, New Density(literalZero))
+            childNode.Base = New VolumeFlowLiquid(0, New Density(0))
             'Proposed
             childNode.Proposed = ProposedBoilerroom.WaterheaterCondensateResults(proposedWatereater)
         Next
@@ -418,7 +418,7 @@ Partial Public Class BoilerRoomController
     ''' </summary>
     Public Overrides Function BuildEquipmentReport(ByRef Document As Document, ByVal EquipmentName As String) As Document
 
-        If EquipmentName.Equals(mobjResources.getString(_BRC.STR_RESULTS_SUMMARY)) Then
+        If EquipmentName.Equals(ResourcesUtil.GetString(_BRC.STR_RESULTS_SUMMARY)) Then
             DefineResultsSummaryReport(Document, EquipmentName, enumReportType.EquipmentReport)
             Return Document
         End If

@@ -37,7 +37,7 @@ Partial Public Class BoilerRoomController
             Return Document
         End If
 
-        Dim sTitle As String = String.Format("{0} - {1} {2}", LanguageResources.ResourcesUtil.GetString(Enums.Utility.STR_BOILER_SYSTEM), LanguageResources.ResourcesUtil.GetString(Enums.Utility.STR_STEAM_BOILER), BoilerName)
+        Dim sTitle As String = String.Format("{0} - {1} {2}", LanguageResources.ResourcesUtil.GetString(STR_BOILER_SYSTEM), LanguageResources.ResourcesUtil.GetString(STR_STEAM_BOILER), BoilerName)
 
         ' The title joins the system label, the steam boiler label and the boiler name. The two
         ' line breaks add space before the first sub-section.
@@ -89,7 +89,7 @@ Partial Public Class BoilerRoomController
             InputList.Add(CurInputLine)
 
             CurUnit = mobjUnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILER, 2)
-            CurInputLine = New InputLine(LanguageResources.ResourcesUtil.GetString(Enums.Utility.STR_STEAM_PRODUCTION), CurUnit.Symbol, Util.FormatNumber(Decimal.MaxValue), Util.FormatNumber(objProposedBoiler.mdblSteamProduced.Value(CurUnit)))
+            CurInputLine = New InputLine(LanguageResources.ResourcesUtil.GetString(STR_STEAM_PRODUCTION), CurUnit.Symbol, Util.FormatNumber(Decimal.MaxValue), Util.FormatNumber(objProposedBoiler.mdblSteamProduced.Value(CurUnit)))
             InputList.Add(CurInputLine)
 
             CurUnit = mobjUnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILER, 37)
@@ -130,7 +130,7 @@ Partial Public Class BoilerRoomController
             InputList.Add(CurInputLine)
 
             CurUnit = mobjUnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILER, 2)
-            CurInputLine = New InputLine(LanguageResources.ResourcesUtil.GetString(Enums.Utility.STR_STEAM_PRODUCTION), CurUnit.Symbol, Util.FormatNumber(objBaseBoiler.mdblSteamProduced.Value(CurUnit)), Util.FormatNumber(Decimal.MaxValue))
+            CurInputLine = New InputLine(LanguageResources.ResourcesUtil.GetString(STR_STEAM_PRODUCTION), CurUnit.Symbol, Util.FormatNumber(objBaseBoiler.mdblSteamProduced.Value(CurUnit)), Util.FormatNumber(Decimal.MaxValue))
             InputList.Add(CurInputLine)
 
             CurUnit = mobjUnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILER, 3)
@@ -162,7 +162,7 @@ Partial Public Class BoilerRoomController
             InputList.Add(CurInputLine)
 
             CurUnit = mobjUnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILER, 2)
-            CurInputLine = New InputLine(LanguageResources.ResourcesUtil.GetString(Enums.Utility.STR_STEAM_PRODUCTION), CurUnit.Symbol, Util.FormatNumber(objBaseBoiler.mdblSteamProduced.Value(CurUnit)), Util.FormatNumber(objProposedBoiler.mdblSteamProduced.Value(CurUnit)))
+            CurInputLine = New InputLine(LanguageResources.ResourcesUtil.GetString(STR_STEAM_PRODUCTION), CurUnit.Symbol, Util.FormatNumber(objBaseBoiler.mdblSteamProduced.Value(CurUnit)), Util.FormatNumber(objProposedBoiler.mdblSteamProduced.Value(CurUnit)))
             InputList.Add(CurInputLine)
 
             CurUnit = mobjUnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILER, 37)
@@ -239,16 +239,16 @@ Partial Public Class BoilerRoomController
         Document = ReportUtil.BuildTable_Input(Document, InputList)
 
         'Fluegases
-        CurParagraph = Document.LastSection.AddParagraph(LanguageResources.ResourcesUtil.GetString(Enums.Utility.STR_FLUEGAS), "Equipment sub section")
+        CurParagraph = Document.LastSection.AddParagraph(LanguageResources.ResourcesUtil.GetString(STR_FLUEGAS), "Equipment sub section")
         CurParagraph.AddLineBreak()
 
         InputList = New List(Of InputLine)
 
         ' The preheater flags start as No and the inlet temperatures as the placeholder. They
         ' change only for a side that uses combustion and has a feedwater preheater.
-        Dim Base_HasFeedwaterPreeheater As String = LanguageResources.ResourcesUtil.GetString(Enums.Utility.STR_NO)
+        Dim Base_HasFeedwaterPreeheater As String = LanguageResources.ResourcesUtil.GetString(STR_NO)
         Dim Base_InletFeedwaterTemperature As String = Util.FormatNumber(Decimal.MaxValue)
-        Dim Proposed_HasFeedwaterPreeheater As String = LanguageResources.ResourcesUtil.GetString(Enums.Utility.STR_NO)
+        Dim Proposed_HasFeedwaterPreeheater As String = LanguageResources.ResourcesUtil.GetString(STR_NO)
         Dim Proposed_InletFeedwaterTemperature As String = Util.FormatNumber(Decimal.MaxValue)
 
         If ((objBaseBoiler Is Nothing OrElse Not objBaseBoiler.IsUsingCombustion) And (objProposedBoiler IsNot Nothing AndAlso objProposedBoiler.IsUsingCombustion And objProposedBoiler.Combustion IsNot Nothing)) Then
@@ -270,7 +270,7 @@ Partial Public Class BoilerRoomController
             ' from it.
             CurUnit = mobjUnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILER, 11)
             If objProposedBoiler.Combustion.IsUsingLoadPreheater Then
-                Proposed_HasFeedwaterPreeheater = LanguageResources.ResourcesUtil.GetString(Enums.Utility.STR_YES)
+                Proposed_HasFeedwaterPreeheater = LanguageResources.ResourcesUtil.GetString(STR_YES)
                 Proposed_InletFeedwaterTemperature = Util.FormatNumber(objProposedBoiler.Combustion.FlueGasTemperatureBeforeLoadPreheater.Value(CurUnit))
             Else
                 Proposed_InletFeedwaterTemperature = Util.FormatNumber(Decimal.MaxValue)
@@ -307,7 +307,7 @@ Partial Public Class BoilerRoomController
             CurUnit = mobjUnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILER, 11)
 
             If objBaseBoiler.Combustion.IsUsingLoadPreheater Then
-                Base_HasFeedwaterPreeheater = LanguageResources.ResourcesUtil.GetString(Enums.Utility.STR_YES)
+                Base_HasFeedwaterPreeheater = LanguageResources.ResourcesUtil.GetString(STR_YES)
                 Base_InletFeedwaterTemperature = Util.FormatNumber(objBaseBoiler.Combustion.FlueGasTemperatureBeforeLoadPreheater.Value(CurUnit))
             Else
                 Base_InletFeedwaterTemperature = Util.FormatNumber(Decimal.MaxValue)
@@ -344,14 +344,14 @@ Partial Public Class BoilerRoomController
             CurUnit = mobjUnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILER, 11)
 
             If objBaseBoiler.Combustion.IsUsingLoadPreheater Then
-                Base_HasFeedwaterPreeheater = LanguageResources.ResourcesUtil.GetString(Enums.Utility.STR_YES)
+                Base_HasFeedwaterPreeheater = LanguageResources.ResourcesUtil.GetString(STR_YES)
                 Base_InletFeedwaterTemperature = Util.FormatNumber(objBaseBoiler.Combustion.FlueGasTemperatureBeforeLoadPreheater.Value(CurUnit))
             Else
                 Base_InletFeedwaterTemperature = Util.FormatNumber(Decimal.MaxValue)
             End If
 
             If objProposedBoiler.Combustion.IsUsingLoadPreheater Then
-                Proposed_HasFeedwaterPreeheater = LanguageResources.ResourcesUtil.GetString(Enums.Utility.STR_YES)
+                Proposed_HasFeedwaterPreeheater = LanguageResources.ResourcesUtil.GetString(STR_YES)
                 Proposed_InletFeedwaterTemperature = Util.FormatNumber(objProposedBoiler.Combustion.FlueGasTemperatureBeforeLoadPreheater.Value(CurUnit))
             Else
                 Proposed_InletFeedwaterTemperature = Util.FormatNumber(Decimal.MaxValue)
@@ -376,7 +376,7 @@ Partial Public Class BoilerRoomController
         Document = ReportUtil.BuildTable_Input(Document, InputList)
 
         'Links & Connections
-        CurParagraph = Document.LastSection.AddParagraph(LanguageResources.ResourcesUtil.GetString(Enums.Utility.STR_CONNECTION), "Equipment sub section")
+        CurParagraph = Document.LastSection.AddParagraph(LanguageResources.ResourcesUtil.GetString(STR_CONNECTION), "Equipment sub section")
             CurParagraph.AddLineBreak()
 
         InputList = New List(Of InputLine)
@@ -467,7 +467,7 @@ Partial Public Class BoilerRoomController
         Dim ProposedActualResult As structBoilerActualResults = BoilerCalculateActualResult(objProposedBoiler, True)
         Dim StructLineNode As structBoilerLineNodes = New structBoilerLineNodes(BaseActualResult, ProposedActualResult, Me)
 
-        CurParagraph = Document.LastSection.AddParagraph(LanguageResources.ResourcesUtil.GetString(Enums.Utility.STR_RESULTS), "Equipment sub section")
+        CurParagraph = Document.LastSection.AddParagraph(LanguageResources.ResourcesUtil.GetString(STR_RESULTS), "Equipment sub section")
             CurParagraph.AddLineBreak()
 
         CurListAbstractLineNode = New List(Of AbstractLineNode)

@@ -18,7 +18,7 @@ Partial Public Class BoilerRoomController
 
         mobjControllerTree = New TreeView
         mobjControllerTree.BorderStyle = BorderStyle.None
-        mobjControllerTree.ForeColor = TreeView_ForeColor(_MainController.ColorTheme)
+        mobjControllerTree.ForeColor = Util.Form.ColorTheme.TreeView_ForeColor(_MainController.ColorTheme)
         ' Double-click is the only event wired here that opens an entry.
         AddHandler mobjControllerTree.DoubleClick, AddressOf ShowControllerTreeItem
         ' AfterExpand runs two handlers: one updates the folder icon and one refreshes the list of

@@ -18,6 +18,11 @@ Namespace Boiler_Room
         Inherits BaseFramework.Controller.AUtilityController
         Implements IHRToBoilerTunnel, IDeaeratorFormController, IEconomizerFormController, IBoilerFormController, IWaterheaterFormController, IFlashCondenserFormController
 
+        ''' <summary>
+        ''' The copy box built once by CreateControllerCopyBox.
+        ''' </summary>
+        Protected mobjControllerCopyBox As Control
+
         Public Function CreateControllerCopyBox(Optional Reinitialize As Boolean = False) As Control
             ' Reinitialize drops the cached panel, and a new panel with new buttons is built
             ' below.
@@ -33,13 +38,13 @@ Namespace Boiler_Room
                 CType(mobjControllerCopyBox, FlowLayoutPanel).FlowDirection = FlowDirection.TopDown
 
 #Region "Copy From Base To Proposed"
-                Dim lobjButton = BaseFramework.ButtonBuilder.CreateRibbonButton("", ResourcesUtil.GetString(LanguageIDs.frmMain_tsCopyBase2Project_Text), _MainController.ColorTheme)
+                Dim lobjButton = BaseFramework.ButtonBuilder.CreateRibbonButton("", ResourcesUtil.GetString(30009, LanguageSelection.Default), _MainController.ColorTheme)
                 AddHandler lobjButton.Click, AddressOf CopyRoomBaseToProposed
                 mobjControllerCopyBox.Controls.Add(lobjButton)
 #End Region
 
 #Region "Copy From Proposed To Base"
-                lobjButton = BaseFramework.ButtonBuilder.CreateRibbonButton("", ResourcesUtil.GetString(LanguageIDs.frmMain_tsCopyProject2Base_Text), _MainController.ColorTheme)
+                lobjButton = BaseFramework.ButtonBuilder.CreateRibbonButton("", ResourcesUtil.GetString(30010, LanguageSelection.Default), _MainController.ColorTheme)
                 AddHandler lobjButton.Click, AddressOf CopyRoomProposedToBase
                 mobjControllerCopyBox.Controls.Add(lobjButton)
 #End Region

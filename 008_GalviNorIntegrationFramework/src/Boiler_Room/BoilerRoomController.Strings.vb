@@ -13,6 +13,8 @@ Namespace Boiler_Room
         Public Const STR_MENU_BOILER As Integer = 606
         Public Const STR_BASE_SMALL As Integer = 900
         Public Const STR_PROPOSED_SMALL As Integer = 901
+        Public Const STR_YES As Integer = 982
+        Public Const STR_NO As Integer = 983
         Public Const STR_FLASH_RECOVERY As Integer = 984
         Public Const STR_MESS_BOX_ENTER_NEW_NAME As Integer = 1034
         Public Const STR_MESS_BOX_RENAMING As Integer = 1035
@@ -129,6 +131,9 @@ Namespace Boiler_Room
         Public Const STR_BLOWDOWN_LIQUID_BRACKETS As Integer = 1422
         Public Const STR_REMAINING_FLASH_BRACKETS As Integer = 1423
         Public Const STR_REMAINING_LIQUID_BRACKETS As Integer = 1424
+        Public Const STR_TOTAL_STEAM_USED As Integer = 1504
+        Public Const STR_UTILITY_STEAM As Integer = 1505
+        Public Const STR_STEAM_RECOVERED As Integer = 1506
         Public Const STR_BLOWDOWN_FLASH_SUFFIX As Integer = 1960
         Public Const STR_BLOWDOWN_LIQUID_SUFFIX As Integer = 1961
         Public Const STR_FLASH As Integer = 1962
@@ -136,6 +141,7 @@ Namespace Boiler_Room
         Public Const STR_COND_RETURN As Integer = 1964
         Public Const STR_DEAERATOR_BRACKETS As Integer = 1965
         Public Const STR_MIX As Integer = 1966
+        Public Const STR_STEAM_USED_IN_DEAERATORS As Integer = 1967
         Public Const STR_CONDENSATE As Integer = 1973
         Public Const STR_REMAINING_ENERGY_AVAILABLE As Integer = 2042
         Public Const STR_HEAT_RECOVERY_SMALL As Integer = 5011

@@ -57,7 +57,7 @@ Partial Public Class ThermalEquipmentController
         ' Sets the units offered for this row from the Narrow mass flow grouping. The default unit
         ' comes from GetThermalEquipmentResultsUnits.
         measureLineNodeEquipmentCO2Emission.UnitsList = MassFlow.Unit.BaseUnit.Grouping(GalviNor.Units.MassFlow.Unit.GroupEnum.Narrow)
-        measureLineNodeEquipmentCO2Emission.Tag = enumTagTypes.TotalCO2EmissionsResults
+        measureLineNodeEquipmentCO2Emission.Tag = enumThermalEquipmentResults.CO2Emissions
 
         '---------calculate basetotalCO2emission and proposedCO2emission
         baseTotalCO2Emissions = BaseThermalEquipmentRoom.CalculateTotalCO2Emissions(HashtableFluegasesBase)
@@ -112,7 +112,7 @@ Partial Public Class ThermalEquipmentController
                 ' A furnace that exists only in the proposed model has no base emission, so its
                 ' base is fixed at zero t/h.
                 measureLineNode1.Base = New MassFlow(0, MassFlow.Unit.MetricTonPerHour)
-                measureLineNode1.Tag = enumTagTypes.TotalCO2EmissionsResults
+                measureLineNode1.Tag = enumThermalEquipmentResults.CO2Emissions
                 If HashTableFluegasesProposed.ContainsKey(thermalEquipment.Name) Then
                     proposedEquipCO2Emission = ThermalEquipmentRoom.CalculateDirectFurnaceCO2Emission(thermalEquipment, HashTableFluegasesProposed(thermalEquipment.Name))
                 Else

@@ -27,6 +27,11 @@ Imports GalviNor.Integration.Framework.ThermalEquipment.Direct_Furnace
 Namespace ThermalEquipment
 Partial Public Class ThermalEquipmentController
     Inherits AComplexUtilityController
+
+    ''' <summary>
+    ''' A reacting percentage at or below this value counts as zero.
+    ''' </summary>
+    Private Const DivideByZeroTest As Decimal = 0
     Implements IHRToFurnaceTunnel
 
 #Region "Identified&IO"

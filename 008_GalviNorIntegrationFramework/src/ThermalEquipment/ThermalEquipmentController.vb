@@ -363,7 +363,7 @@ Namespace ThermalEquipment
                 AInputLines.Add(Line)
                 ' The temperature uses the unit the unit manager picks for direct furnaces and is
                 ' shown with one decimal. Hours and burner counts are shown with none.
-                U = UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, SItemPurpose.Default)
+                U = UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, Direct_Furnace.enumDirectFurnace.FurnaceTemperature)
                 Line = New InputLine(ResourcesUtil.GetString(10078), U.Symbol, "", UtilModule.FormatNumber(Proposed.FurnaceTemperature.Value(U), 1))
                 AInputLines.Add(Line)
                 Line = New InputLine(ResourcesUtil.GetString(10079), "h", "", UtilModule.FormatNumber(Proposed.OperatingHours, 0))
@@ -373,7 +373,7 @@ Namespace ThermalEquipment
             ElseIf Proposed Is Nothing Then
                 Line = New InputLine(ResourcesUtil.GetString("Description"), "", Base.Description, "")
                 AInputLines.Add(Line)
-                U = UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, SItemPurpose.Default)
+                U = UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, Direct_Furnace.enumDirectFurnace.FurnaceTemperature)
                 Line = New InputLine(ResourcesUtil.GetString(10078), U.Symbol, UtilModule.FormatNumber(Base.FurnaceTemperature.Value(U), 1), "")
                 AInputLines.Add(Line)
                 Line = New InputLine(ResourcesUtil.GetString(10079), "h", UtilModule.FormatNumber(Base.OperatingHours, 0), "")
@@ -385,7 +385,7 @@ Namespace ThermalEquipment
                 AInputLines.Add(Line)
                 ' The same unit U is used for both cases, so their temperatures can be compared
                 ' directly.
-                U = UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, SItemPurpose.Default)
+                U = UnitManager.GetUnitFor(BaseEquipmentType.DIRECTFURNANCE, Direct_Furnace.enumDirectFurnace.FurnaceTemperature)
                 Line = New InputLine(ResourcesUtil.GetString(10078), U.Symbol, UtilModule.FormatNumber(Base.FurnaceTemperature.Value(U), 1), _
                 UtilModule.FormatNumber(Proposed.FurnaceTemperature.Value(U), 1))
                 AInputLines.Add(Line)

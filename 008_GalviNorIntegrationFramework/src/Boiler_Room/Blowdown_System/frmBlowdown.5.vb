@@ -203,8 +203,8 @@ Partial Public Class frmBlowdown
         ' The items are wired by position, so the order of the Add calls fixes which one is rename
         ' and which is delete.
         Dim _ContextMenu As New ContextMenuStrip
-        _ContextMenu.Items.Add(ResourcesUtil.GetString(StringResourceId.STR_RENAME))
-        _ContextMenu.Items.Add(ResourcesUtil.GetString(StringResourceId.STR_DELETE))
+        _ContextMenu.Items.Add(ResourcesUtil.GetString(STR_RENAME))
+        _ContextMenu.Items.Add(ResourcesUtil.GetString(STR_DELETE))
 
         _ContextMenu.Items(0).Name = "cmdRename"
         _ContextMenu.Items(1).Name = "cmdDelete"
@@ -453,7 +453,7 @@ Partial Public Class frmBlowdown
 
     Private Sub ShowHeatRecovery(ByVal Name As String)
         Select Case Name
-            Case ResourcesUtil.GetString(StringResourceId.STR_NEW_SOURCE_OF_FEED_WATER)
+            Case ResourcesUtil.GetString(BoilerRoomController.STR_NEW_HEAT_RECOVERY_DOTS)
                 Dim objFeedWater As BaseFramework.CustomControl.StructInput
                 ' Choosing the new feed-water entry first creates a feed-water source. Its stream
                 ' is opened only if a name comes back, and an empty name means nothing was
@@ -466,9 +466,9 @@ Partial Public Class frmBlowdown
             ' Flash, liquid and any other stream name all lead to the same call. The suffix tests
             ' only separate the cases.
             Case Else
-                If Name.EndsWith(ResourcesUtil.GetString(StringResourceId.STR_FLASH_STREAM)) Then ' Flash Steam
+                If Name.EndsWith(ResourcesUtil.GetString(BoilerRoomController.STR_BLOWDOWN_FLASH_SUFFIX)) Then ' Flash Steam
                     mobjController.ShowHeatRecovery(Name, False)
-                ElseIf Name.EndsWith(ResourcesUtil.GetString(StringResourceId.STR_LIQUID_STREAM)) Then ' Liquid
+                ElseIf Name.EndsWith(ResourcesUtil.GetString(BoilerRoomController.STR_BLOWDOWN_LIQUID_SUFFIX)) Then ' Liquid
                     mobjController.ShowHeatRecovery(Name, False)
                 Else
                     mobjController.ShowHeatRecovery(Name, False)

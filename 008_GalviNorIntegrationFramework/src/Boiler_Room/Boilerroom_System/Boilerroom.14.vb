@@ -47,7 +47,7 @@ Namespace Boiler_Room.Boilerroom_System
             If IsNullOrEmptyString(mobjController.Project.PrimaryBoilerName) And (mobjController.Project.ProposedBoilerroom IsNot Nothing AndAlso mobjController.Project.ProposedBoilerroom.Boilers.Count > 0) Then
                 ' The heat-load check reads the proposed room's boiler count whichever case is
                 ' being validated.
-                Dim objValidationItem As New ValidationItem(GetString(STR_BOILERROOM) & strModelCase, GetString(STR_BOILERROOM_NO_BOILER_RECEIVING_HEATLOAD), enumSeverity.Warning, Utility.EquipmentTypes.Boilerroom, BaseEquipmentType.BOILER)
+                Dim objValidationItem As New ValidationItem(GetString(STR_BOILERROOM) & strModelCase, GetString(STR_BOILERROOM_NO_BOILER_RECEIVING_HEATLOAD), enumSeverity.Warning, BaseEquipmentType.BOILERROOM, BaseEquipmentType.BOILER)
                 ValidationErrors.Push(objValidationItem)
             End If
 
@@ -85,7 +85,7 @@ Namespace Boiler_Room.Boilerroom_System
                         GetString(STR_BOILERROOM) & strModelCase,
                         GetString(STR_DEAERATOR_TEMP_TOO_LOW, objDeaerator.Name),
                         enumSeverity.Warning,
-                        Utility.EquipmentTypes.Deaerator,
+                        BaseEquipmentType.DEAERATOR,
                         BaseEquipmentType.DEAERATOR)
                     ValidationErrors.Push(objValidationItem)
                 End If

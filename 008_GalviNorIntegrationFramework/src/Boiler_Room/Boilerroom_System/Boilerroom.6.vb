@@ -60,7 +60,7 @@ Partial Public Class Boilerroom
             Next
             Return New HeatLoad(dblTotal, HeatLoad.Unit.KiloWatt)
         Catch ex As Exception
-            Call ExceptionAppend(ex)
+            Call GalviNor.Util.UtilModule.ExceptionAppend(ex)
             Return New HeatLoad(Decimal.MaxValue)
         End Try
 
@@ -75,7 +75,7 @@ Partial Public Class Boilerroom
             If Not FlashCondenser.IsValid Then Return New HeatLoad(Decimal.MaxValue)
             ' Undefined only when both the flash stream name and the deaerator name are empty.
             ' Either one alone is enough to continue.
-            If IsNullOrEmptyString(FlashCondenser.StreamName) And IsNullOrEmptyString(FlashCondenser.DeaeratorName) Then Return New HeatLoad(Decimal.MaxValue)
+            If GalviNor.Util.UtilModule.IsNullOrEmptyString(FlashCondenser.StreamName) And GalviNor.Util.UtilModule.IsNullOrEmptyString(FlashCondenser.DeaeratorName) Then Return New HeatLoad(Decimal.MaxValue)
 
             If FlashCondenser.FlashUtilisation = enumFlashUtilisation.SentToDeaerator Then
                 objDeaerator = (marrDeaerators.Find(FlashCondenser.DeaeratorName))
@@ -98,7 +98,7 @@ Partial Public Class Boilerroom
                 Return heatRecoveryStream.GetExchangerEnergy(FlashCondenser.Name)
             End If
         Catch ex As Exception
-            Call ExceptionAppend(ex)
+            Call GalviNor.Util.UtilModule.ExceptionAppend(ex)
             Return New HeatLoad(Decimal.MaxValue)
         End Try
     End Function
@@ -144,7 +144,7 @@ Partial Public Class Boilerroom
 
             Return New HeatLoad(dblTotal, HeatLoad.Unit.KiloWatt)
         Catch ex As Exception
-            Call ExceptionAppend(ex)
+            Call GalviNor.Util.UtilModule.ExceptionAppend(ex)
             Return New HeatLoad(Decimal.MaxValue)
         End Try
     End Function
@@ -155,7 +155,7 @@ Partial Public Class Boilerroom
         Try
             If FlashCondenser Is Nothing Then Return New HeatLoad(Decimal.MaxValue)
             If Not FlashCondenser.IsValid Then Return New HeatLoad(Decimal.MaxValue)
-            If IsNullOrEmptyString(FlashCondenser.StreamName) And IsNullOrEmptyString(FlashCondenser.DeaeratorName) Then Return New HeatLoad(Decimal.MaxValue)
+            If GalviNor.Util.UtilModule.IsNullOrEmptyString(FlashCondenser.StreamName) And GalviNor.Util.UtilModule.IsNullOrEmptyString(FlashCondenser.DeaeratorName) Then Return New HeatLoad(Decimal.MaxValue)
 
             Dim HeatRecovery As New HeatLoad(Decimal.MaxValue)
             Dim RemainEnergy As New HeatLoad(Decimal.MaxValue)
@@ -171,7 +171,7 @@ Partial Public Class Boilerroom
 
             Return New HeatLoad(Decimal.MaxValue)
         Catch ex As Exception
-            Call ExceptionAppend(ex)
+            Call GalviNor.Util.UtilModule.ExceptionAppend(ex)
             Return New HeatLoad(Decimal.MaxValue)
         End Try
     End Function
@@ -206,7 +206,7 @@ Partial Public Class Boilerroom
                 End If
             End If
         Catch ex As Exception
-            Call ExceptionAppend(ex)
+            Call GalviNor.Util.UtilModule.ExceptionAppend(ex)
             Return New HeatLoad(Decimal.MaxValue)
         End Try
     End Function
@@ -254,7 +254,7 @@ Partial Public Class Boilerroom
 
 
         Catch ex As Exception
-            Call ExceptionAppend(ex)
+            Call GalviNor.Util.UtilModule.ExceptionAppend(ex)
             Return New HeatLoad(Decimal.MaxValue)
         End Try
     End Function
@@ -299,7 +299,7 @@ Partial Public Class Boilerroom
             ' energy at 20 °C is taken from those final flue gas properties.
             Return lstFlueGasProps(lstFlueGasProps.Count - 1).CalculateEnergyAt20Celsius()
         Catch ex As Exception
-            Call ExceptionAppend(ex)
+            Call GalviNor.Util.UtilModule.ExceptionAppend(ex)
             Return New HeatLoad(Decimal.MaxValue)
         End Try
     End Function
@@ -337,7 +337,7 @@ Partial Public Class Boilerroom
 
             Return New HeatLoad(dblTotal, HeatLoad.Unit.KiloWatt)
         Catch ex As Exception
-            Call ExceptionAppend(ex)
+            Call GalviNor.Util.UtilModule.ExceptionAppend(ex)
             Return New HeatLoad(Decimal.MaxValue)
         End Try
     End Function
@@ -410,7 +410,7 @@ Partial Public Class Boilerroom
 
             Return New HeatLoad(dblTotal, HeatLoad.Unit.KiloWatt)
         Catch ex As Exception
-            Call ExceptionAppend(ex)
+            Call GalviNor.Util.UtilModule.ExceptionAppend(ex)
             Return New HeatLoad(Decimal.MaxValue)
         End Try
     End Function
@@ -428,7 +428,7 @@ Partial Public Class Boilerroom
             Return BoilerBlowdownEnergyLost(Boiler, IsProposed, New Temperature(20, Temperature.Unit.Celsius))
 
         Catch ex As Exception
-            Call ExceptionAppend(ex)
+            Call GalviNor.Util.UtilModule.ExceptionAppend(ex)
             Return New HeatLoad(Decimal.MaxValue)
         End Try
     End Function
@@ -461,7 +461,7 @@ Partial Public Class Boilerroom
 
             Return New HeatLoad(dblTotal, HeatLoad.Unit.KiloWatt)
         Catch ex As Exception
-            Call ExceptionAppend(ex)
+            Call GalviNor.Util.UtilModule.ExceptionAppend(ex)
             Return New HeatLoad(Decimal.MaxValue)
         End Try
     End Function

@@ -339,21 +339,21 @@ Partial Public Class frmDiagramViewer
         ' only after the last one. Any code that reads it while the selections are being preset
         ' sees a load in progress.
         mboolIsLoading = True
-        UnitsHelper.FeedUnitsToComboBox(ucCoolFlueGasTemperatureBeforeFeedwaterUnit.ComboBox1, Temperature.Unit.BaseUnit, 1, mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, BoilerProperty.FLUE_GAS_TEMP_NO_ECONOMIZER))
+        UnitsHelper.FeedUnitsToComboBox(ucCoolFlueGasTemperatureBeforeFeedwaterUnit.ComboBox1, Temperature.Unit.BaseUnit, 1, mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, Boiler_System.enumBoiler.FlueGasTempBeforeFeedwaterEcono))
 
-        UnitsHelper.FeedUnitsToComboBox(ucCoolSaturationTemperatureUnit.ComboBox1, Temperature.Unit.BaseUnit, 1, mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, BoilerProperty.STEAM_TEMPERATURE))
+        UnitsHelper.FeedUnitsToComboBox(ucCoolSaturationTemperatureUnit.ComboBox1, Temperature.Unit.BaseUnit, 1, mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, Boiler_System.enumBoiler.SaturationTemperature))
 
-        UnitsHelper.FeedUnitsToComboBox(ucCoolFlueGasFinalTemperatureUnit.ComboBox1, Temperature.Unit.BaseUnit, 1, mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, BoilerProperty.FLUE_GAS_TEMPERATURE))
+        UnitsHelper.FeedUnitsToComboBox(ucCoolFlueGasFinalTemperatureUnit.ComboBox1, Temperature.Unit.BaseUnit, 1, mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, Boiler_System.enumBoiler.FluegasFinalTemperature))
 
-        UnitsHelper.FeedUnitsToComboBox(ucCoolCombustionAirInitialTemperatureUnit.ComboBox1, Temperature.Unit.BaseUnit, 1, mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, BoilerProperty.AMBIENT_AIR_TEM))
+        UnitsHelper.FeedUnitsToComboBox(ucCoolCombustionAirInitialTemperatureUnit.ComboBox1, Temperature.Unit.BaseUnit, 1, mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, Boiler_System.enumBoiler.CombustionAirInitialTemperature))
 
-        UnitsHelper.FeedUnitsToComboBox(ucCoolOperatingPressureUnit.ComboBox1, Pressure.Unit.Baseunit, 2, mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, BoilerProperty.STEAM_PRESSURE))
+        UnitsHelper.FeedUnitsToComboBox(ucCoolOperatingPressureUnit.ComboBox1, Pressure.Unit.Baseunit, 2, mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, Boiler_System.enumBoiler.OperatingPressure))
 
-        UnitsHelper.FeedUnitsToComboBox(UcCoolBoilerCapacityUnit.ComboBox1, SteamProduction.Unit.BaseUnit, 1, mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, BoilerProperty.BOILER_CAPACITY))
+        UnitsHelper.FeedUnitsToComboBox(UcCoolBoilerCapacityUnit.ComboBox1, SteamProduction.Unit.BaseUnit, 1, mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, Boiler_System.enumBoiler.BoilerCapacity))
 
-        UnitsHelper.FeedUnitsToComboBox(ucCoolSteamProductionUnit.ComboBox1, SteamProduction.Unit.BaseUnit, 1, mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, BoilerProperty.PRODUCTION))
+        UnitsHelper.FeedUnitsToComboBox(ucCoolSteamProductionUnit.ComboBox1, SteamProduction.Unit.BaseUnit, 1, mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, Boiler_System.enumBoiler.SteamProduction))
 
-        UnitsHelper.FeedUnitsToComboBox(ucCoolSuperheatUnit.ComboBox1, DeltaTemperature.Unit.BaseUnit, 1, mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, BoilerProperty.SUPERHEAT))
+        UnitsHelper.FeedUnitsToComboBox(ucCoolSuperheatUnit.ComboBox1, DeltaTemperature.Unit.BaseUnit, 1, mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, Boiler_System.enumBoiler.Superheat))
 
         ' The deaerator temperature and pressure units are looked up under the DEAERATOR equipment
         ' type; all the others use BOILER.
@@ -361,15 +361,15 @@ Partial Public Class frmDiagramViewer
 
         UnitsHelper.FeedUnitsToComboBox(ucCoolDeaeratorOperatingPressureUnit.ComboBox1, Pressure.Unit.Baseunit, 1, mobjController.UnitManager.GetUnitFor(BaseEquipmentType.DEAERATOR, Deaerator_System.enumDeaerator.OperatingPressure))
 
-        UnitsHelper.FeedUnitsToComboBox(ucCoolMakeupWaterInitialTemperature.ComboBox1, Temperature.Unit.BaseUnit, 1, mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, BoilerProperty.RADIATION_MAKE_UP_WATER_INITIAL_TEMP))
+        UnitsHelper.FeedUnitsToComboBox(ucCoolMakeupWaterInitialTemperature.ComboBox1, Temperature.Unit.BaseUnit, 1, mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, Boiler_System.enumBoiler.FeedwaterMakeupInitialTemperature))
 
-        UnitsHelper.FeedUnitsToComboBox(ucCoolCondensateReturnTemperature.ComboBox1, Temperature.Unit.BaseUnit, 1, mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, BoilerProperty.RETURN_CONDENSATE))
+        UnitsHelper.FeedUnitsToComboBox(ucCoolCondensateReturnTemperature.ComboBox1, Temperature.Unit.BaseUnit, 1, mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, Boiler_System.enumBoiler.CondensateReturnTemperature))
 
-        UnitsHelper.FeedUnitsToComboBox(ucCoolCombustionAirHumidityUnit.ComboBox1, Humidity.Unit.BaseUnit, 0, mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, BoilerProperty.AMBIENT_HUMIDITY))
+        UnitsHelper.FeedUnitsToComboBox(ucCoolCombustionAirHumidityUnit.ComboBox1, Humidity.Unit.BaseUnit, 0, mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, Boiler_System.enumBoiler.HumidityAtInitialTemp))
 
-        UnitsHelper.FeedUnitsToComboBox(ucCoolFlueGasTemperatureBeforeAirHeaterUnit.ComboBox1, Temperature.Unit.BaseUnit, 1, mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, BoilerProperty.FLUE_GAS_TEMP_AFTER_AIR_HEATER))
+        UnitsHelper.FeedUnitsToComboBox(ucCoolFlueGasTemperatureBeforeAirHeaterUnit.ComboBox1, Temperature.Unit.BaseUnit, 1, mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, Boiler_System.enumBoiler.FluegasTemperatureBeforeAirHeater))
 
-        UnitsHelper.FeedUnitsToComboBox(ucCoolProcessSteamReduction.ComboBox1, SteamProduction.Unit.BaseUnit, 3, mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, BoilerProperty.PROCESS_STEAM_REDUCTION))
+        UnitsHelper.FeedUnitsToComboBox(ucCoolProcessSteamReduction.ComboBox1, SteamProduction.Unit.BaseUnit, 3, mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, Boiler_System.enumBoiler.ProcessSteamReduction))
         mboolIsLoading = False
 
     End Sub

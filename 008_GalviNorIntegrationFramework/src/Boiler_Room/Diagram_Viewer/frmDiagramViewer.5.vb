@@ -15,7 +15,7 @@ Namespace Boiler_Room.Diagram_Viewer
         ''' Proposed: general description panel. Refreshes the information displayed.
         ''' </summary>
         Private Sub RefreshProposedGeneralDescription()
-            Dim oPressureUnit As Units.Pressure.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILER, BoilerDiagram.PressureID)
+            Dim oPressureUnit As Units.Pressure.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILER, Boiler_System.enumBoiler.OperatingPressure)
             ' A missing user preference falls back to the base unit, so the value lines below
             ' always have a unit to convert to.
             If oPressureUnit Is Nothing Then oPressureUnit = Units.Pressure.Unit.Baseunit
@@ -30,7 +30,7 @@ Namespace Boiler_Room.Diagram_Viewer
                 mboolIsLoading = False
             End If
 
-            Dim oBoilerCapacityUnit As Units.SteamProduction.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILER, BoilerDiagram.SteamProductionID)
+            Dim oBoilerCapacityUnit As Units.SteamProduction.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILER, Boiler_System.enumBoiler.BoilerCapacity)
             If oBoilerCapacityUnit Is Nothing Then oBoilerCapacityUnit = Units.SteamProduction.Unit.BaseUnit
             If UcCoolBoilerCapacityUnit.ComboBox1.SelectedItem.Equals(oBoilerCapacityUnit) = False Then
                 mboolIsLoading = True
@@ -38,7 +38,7 @@ Namespace Boiler_Room.Diagram_Viewer
                 mboolIsLoading = False
             End If
 
-            Dim oSteamProductionUnit As Units.SteamProduction.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILER, BoilerDiagram.ProcessSteamReductionID)
+            Dim oSteamProductionUnit As Units.SteamProduction.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILER, Boiler_System.enumBoiler.SteamProduction)
             If oSteamProductionUnit Is Nothing Then oSteamProductionUnit = Units.SteamProduction.Unit.BaseUnit
             If ucCoolSteamProductionUnit.ComboBox1.SelectedItem.Equals(oSteamProductionUnit) = False Then
                 mboolIsLoading = True
@@ -46,7 +46,7 @@ Namespace Boiler_Room.Diagram_Viewer
                 mboolIsLoading = False
             End If
 
-            Dim oSuperheatUnit As Units.DeltaTemperature.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILER, BoilerDiagram.SuperheatID)
+            Dim oSuperheatUnit As Units.DeltaTemperature.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILER, Boiler_System.enumBoiler.Superheat)
             If oSuperheatUnit Is Nothing Then oSuperheatUnit = Units.DeltaTemperature.Unit.BaseUnit
             If ucCoolSuperheatUnit.ComboBox1.SelectedItem.Equals(oSuperheatUnit) = False Then
                 mboolIsLoading = True
@@ -111,7 +111,7 @@ Namespace Boiler_Room.Diagram_Viewer
         Private Sub RefreshBaseCombustionEfficiency()
             ' Without a base boiler the panel is left exactly as it was, including units.
             If mobjBaseBoiler IsNot Nothing Then
-                Dim oTemperatureUnit As Units.Temperature.Unit = CType(mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILER, BoilerDiagram.CombustionAirInitialTemperatureID), Units.Temperature.Unit)
+                Dim oTemperatureUnit As Units.Temperature.Unit = CType(mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILER, Boiler_System.enumBoiler.CombustionAirInitialTemperature), Units.Temperature.Unit)
                 If oTemperatureUnit Is Nothing Then oTemperatureUnit = Units.Temperature.Unit.BaseUnit
                 If ucCoolCombustionAirInitialTemperatureUnit.ComboBox1.SelectedItem.Equals(oTemperatureUnit) = False Then
                     mboolIsLoading = True
@@ -119,7 +119,7 @@ Namespace Boiler_Room.Diagram_Viewer
                     mboolIsLoading = False
                 End If
 
-                Dim oPreheaterTemperatureUnit As Units.Temperature.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILER, BoilerDiagram.FlueGasTemperatureBeforeFeedwaterEconomizerID)
+                Dim oPreheaterTemperatureUnit As Units.Temperature.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILER, Boiler_System.enumBoiler.FlueGasTempBeforeFeedwaterEcono)
                 If oPreheaterTemperatureUnit Is Nothing Then oPreheaterTemperatureUnit = Units.Temperature.Unit.BaseUnit
                 If ucCoolFlueGasTemperatureBeforeFeedwaterUnit.ComboBox1.SelectedItem.Equals(oPreheaterTemperatureUnit) = False Then
                     mboolIsLoading = True
@@ -127,7 +127,7 @@ Namespace Boiler_Room.Diagram_Viewer
                     mboolIsLoading = False
                 End If
 
-                Dim oAirHeaterTemperatureUnit As Units.Temperature.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILER, BoilerDiagram.FlueGasTemperatureBeforeAirHeaterID)
+                Dim oAirHeaterTemperatureUnit As Units.Temperature.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILER, Boiler_System.enumBoiler.FluegasTemperatureBeforeAirHeater)
                 If oAirHeaterTemperatureUnit Is Nothing Then oAirHeaterTemperatureUnit = Units.Temperature.Unit.BaseUnit
                 If ucCoolFlueGasTemperatureBeforeAirHeaterUnit.ComboBox1.SelectedItem.Equals(oAirHeaterTemperatureUnit) = False Then
                     mboolIsLoading = True
@@ -135,7 +135,7 @@ Namespace Boiler_Room.Diagram_Viewer
                     mboolIsLoading = False
                 End If
 
-                Dim oFinalTemperatureUnit As Units.Temperature.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILER, BoilerDiagram.FlueGasFinalTemperatureID)
+                Dim oFinalTemperatureUnit As Units.Temperature.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILER, Boiler_System.enumBoiler.FluegasFinalTemperature)
                 If oFinalTemperatureUnit Is Nothing Then oFinalTemperatureUnit = Units.Temperature.Unit.BaseUnit
                 If ucCoolFlueGasFinalTemperatureUnit.ComboBox1.SelectedItem.Equals(oFinalTemperatureUnit) = False Then
                     mboolIsLoading = True
@@ -143,7 +143,7 @@ Namespace Boiler_Room.Diagram_Viewer
                     mboolIsLoading = False
                 End If
 
-                Dim oHumidityUnit As AirSteam.Units.Humidity.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILER, BoilerDiagram.CombustionAirHumidityID)
+                Dim oHumidityUnit As AirSteam.Units.Humidity.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILER, Boiler_System.enumBoiler.HumidityAtInitialTemp)
                 If oHumidityUnit Is Nothing Then oHumidityUnit = AirSteam.Units.Humidity.Unit.BaseUnit
                 If ucCoolCombustionAirHumidityUnit.ComboBox1.SelectedItem.Equals(oHumidityUnit) = False Then
                     mboolIsLoading = True
@@ -182,7 +182,7 @@ Namespace Boiler_Room.Diagram_Viewer
             ' This fills the same unit combos and txtBase boxes as the base refresh, so whichever
             ' of the two runs last decides what the panel shows.
             If mobjProposedBoiler IsNot Nothing Then
-                Dim oTemperatureUnit As Units.Temperature.Unit = CType(mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILER, BoilerDiagram.CombustionAirInitialTemperatureID), Units.Temperature.Unit)
+                Dim oTemperatureUnit As Units.Temperature.Unit = CType(mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILER, Boiler_System.enumBoiler.CombustionAirInitialTemperature), Units.Temperature.Unit)
                 If oTemperatureUnit Is Nothing Then oTemperatureUnit = Units.Temperature.Unit.BaseUnit
                 If ucCoolCombustionAirInitialTemperatureUnit.ComboBox1.SelectedItem.Equals(oTemperatureUnit) = False Then
                     mboolIsLoading = True
@@ -190,7 +190,7 @@ Namespace Boiler_Room.Diagram_Viewer
                     mboolIsLoading = False
                 End If
 
-                Dim oFinalTemperatureUnit As Units.Temperature.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILER, BoilerDiagram.FlueGasFinalTemperatureID)
+                Dim oFinalTemperatureUnit As Units.Temperature.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILER, Boiler_System.enumBoiler.FluegasFinalTemperature)
                 If oFinalTemperatureUnit Is Nothing Then oFinalTemperatureUnit = Units.Temperature.Unit.BaseUnit
                 If ucCoolFlueGasFinalTemperatureUnit.ComboBox1.SelectedItem.Equals(oFinalTemperatureUnit) = False Then
                     mboolIsLoading = True
@@ -198,7 +198,7 @@ Namespace Boiler_Room.Diagram_Viewer
                     mboolIsLoading = False
                 End If
 
-                Dim oEconomizerTemperatureUnit As Units.Temperature.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILER, BoilerDiagram.FlueGasTemperatureBeforeFeedwaterEconomizerID)
+                Dim oEconomizerTemperatureUnit As Units.Temperature.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILER, Boiler_System.enumBoiler.FlueGasTempBeforeFeedwaterEcono)
                 If oEconomizerTemperatureUnit Is Nothing Then oEconomizerTemperatureUnit = Units.Temperature.Unit.BaseUnit
                 If ucCoolFlueGasTemperatureBeforeFeedwaterUnit.ComboBox1.SelectedItem.Equals(oEconomizerTemperatureUnit) = False Then
                     mboolIsLoading = True
@@ -206,7 +206,7 @@ Namespace Boiler_Room.Diagram_Viewer
                     mboolIsLoading = False
                 End If
 
-                Dim oAirHeaterTemperatureUnit As Units.Temperature.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILER, BoilerDiagram.FlueGasTemperatureBeforeAirHeaterID)
+                Dim oAirHeaterTemperatureUnit As Units.Temperature.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILER, Boiler_System.enumBoiler.FluegasTemperatureBeforeAirHeater)
                 If oAirHeaterTemperatureUnit Is Nothing Then oAirHeaterTemperatureUnit = Units.Temperature.Unit.BaseUnit
                 If ucCoolFlueGasTemperatureBeforeAirHeaterUnit.ComboBox1.SelectedItem.Equals(oAirHeaterTemperatureUnit) = False Then
                     mboolIsLoading = True
@@ -214,7 +214,7 @@ Namespace Boiler_Room.Diagram_Viewer
                     mboolIsLoading = False
                 End If
 
-                Dim oHumidityUnit As AirSteam.Units.Humidity.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILER, BoilerDiagram.CombustionAirHumidityID)
+                Dim oHumidityUnit As AirSteam.Units.Humidity.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILER, Boiler_System.enumBoiler.HumidityAtInitialTemp)
                 If oHumidityUnit Is Nothing Then oHumidityUnit = AirSteam.Units.Humidity.Unit.BaseUnit
                 If ucCoolCombustionAirHumidityUnit.ComboBox1.SelectedItem.Equals(oHumidityUnit) = False Then
                     mboolIsLoading = True

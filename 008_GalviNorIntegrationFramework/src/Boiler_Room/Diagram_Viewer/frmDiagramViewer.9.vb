@@ -479,7 +479,7 @@ Partial Public Class frmDiagramViewer
 
             ' Boiler Deaerator
             ' Disable the show deaerator button if no deaerator is available or is selected
-            If mobjBaseBoiler.HasDeaeratorInPlace And cboBaseDeaeratorName.Text <> ResourcesUtil.GetString(LanguageID.IDS_SystemAip_None) Then
+            If mobjBaseBoiler.HasDeaeratorInPlace And cboBaseDeaeratorName.Text <> ResourcesUtil.GetString(903) Then
                 cmdBaseShowDeaerator.Enabled = True
             Else
                 cmdBaseShowDeaerator.Enabled = False
@@ -533,7 +533,7 @@ Partial Public Class frmDiagramViewer
             End If
             ' Boiler Deaerator
             ' Disable the show deaerator button if no deaerator is available or is selected
-            If mobjProposedBoiler.HasDeaeratorInPlace And cboBaseDeaeratorName.Text <> ResourcesUtil.GetString(LanguageID.IDS_SystemAip_None) Then
+            If mobjProposedBoiler.HasDeaeratorInPlace And cboBaseDeaeratorName.Text <> ResourcesUtil.GetString(903) Then
                 cmdBaseShowDeaerator.Enabled = True
             Else
                 cmdBaseShowDeaerator.Enabled = False

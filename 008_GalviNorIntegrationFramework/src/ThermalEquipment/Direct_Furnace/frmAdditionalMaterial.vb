@@ -319,7 +319,7 @@ Public Class frmAdditionalMaterial
 
         Dim lht As Units.LatentHeat.Unit = CType(box.SelectedItem, Units.LatentHeat.Unit)
         If lht Is Nothing Then lht = Units.LatentHeat.Unit.BaseUnit
-        mobjController.UnitManager.SetUnitFor(BaseEquipmentType.DIRECTFURNANCE, UnitManagement.OxidizerInDirectFurnace.FusingLatentHeat, lht)
+        mobjController.UnitManager.SetUnitFor(BaseEquipmentType.DIRECTFURNANCE, enumDirectFurnace.AdditionalMaterialFusingLatentHeat, lht)
 
         mboolIsLoading = False
 
@@ -344,7 +344,7 @@ Public Class frmAdditionalMaterial
 
         Dim lht As Units.Temperature.Unit = CType(box.SelectedItem, Units.Temperature.Unit)
         If lht Is Nothing Then lht = Units.Temperature.Unit.BaseUnit
-        mobjController.UnitManager.SetUnitFor(BaseEquipmentType.DIRECTFURNANCE, UnitManagement.OxidizerInDirectFurnace.FusingTemperature, lht)
+        mobjController.UnitManager.SetUnitFor(BaseEquipmentType.DIRECTFURNANCE, enumDirectFurnace.AdditionalMaterialFusingTemperature, lht)
 
         mboolIsLoading = False
 
@@ -369,7 +369,7 @@ Public Class frmAdditionalMaterial
 
         Dim lht As Units.MassFlow.Unit = CType(box.SelectedItem, Units.MassFlow.Unit)
         If lht Is Nothing Then lht = Units.MassFlow.Unit.BaseUnit
-        mobjController.UnitManager.SetUnitFor(BaseEquipmentType.DIRECTFURNANCE, UnitManagement.OxidizerInDirectFurnace.FlowateOfAdditionalMaterialInFurnace, lht)
+        mobjController.UnitManager.SetUnitFor(BaseEquipmentType.DIRECTFURNANCE, enumDirectFurnace.AdditionalMaterialFlowrate, lht)
 
         mboolIsLoading = False
 
@@ -395,7 +395,7 @@ Public Class frmAdditionalMaterial
 
         Dim lht As Units.Temperature.Unit = CType(box.SelectedItem, Units.Temperature.Unit)
         If lht Is Nothing Then lht = Units.Temperature.Unit.BaseUnit
-        mobjController.UnitManager.SetUnitFor(BaseEquipmentType.DIRECTFURNANCE, UnitManagement.OxidizerInDirectFurnace.AdditionalMaterialTemperature, lht)
+        mobjController.UnitManager.SetUnitFor(BaseEquipmentType.DIRECTFURNANCE, enumDirectFurnace.AdditionalMaterialTemperature, lht)
 
         mboolIsLoading = False
 
@@ -420,7 +420,7 @@ Public Class frmAdditionalMaterial
 
         Dim lht As Units.SpecificHeat.Unit = CType(box.SelectedItem, Units.SpecificHeat.Unit)
         If lht Is Nothing Then lht = Units.SpecificHeat.Unit.BaseUnit
-        mobjController.UnitManager.SetUnitFor(BaseEquipmentType.DIRECTFURNANCE, UnitManagement.OxidizerInDirectFurnace.CpAdditionalMaterial, lht)
+        mobjController.UnitManager.SetUnitFor(BaseEquipmentType.DIRECTFURNANCE, enumDirectFurnace.AdditionalMaterialCp, lht)
 
         mboolIsLoading = False
 
@@ -445,7 +445,7 @@ Public Class frmAdditionalMaterial
 
         Dim lht As Units.LatentHeat.Unit = CType(box.SelectedItem, Units.LatentHeat.Unit)
         If lht Is Nothing Then lht = Units.LatentHeat.Unit.BaseUnit
-        mobjController.UnitManager.SetUnitFor(BaseEquipmentType.DIRECTFURNANCE, UnitManagement.OxidizerInDirectFurnace.EnergyReactingMaterial, lht)
+        mobjController.UnitManager.SetUnitFor(BaseEquipmentType.DIRECTFURNANCE, enumDirectFurnace.AdditionalMaterialEnergyReactingMaterial, lht)
 
         mboolIsLoading = False
 

@@ -28,7 +28,7 @@ Namespace ThermalEquipment.Direct_Furnace
             ' description, input material, losses. Reordering the tabs would put these captions on
             ' the wrong pages without any error.
             TabControl1.TabPages(0).Text = ResourcesUtil.GetString(STR_TAB_GENERAL_DESCRIPTION)
-            TabControl1.TabPages(1).Text = ResourcesUtil.GetString(STR_INPUT_MATERIAL)
+            TabControl1.TabPages(1).Text = ResourcesUtil.GetString(STR_TAB_MATERIAL)
             TabControl1.TabPages(2).Text = ResourcesUtil.GetString(STR_LOSSES)
             'Tab 1
             'General description 
@@ -53,7 +53,7 @@ Namespace ThermalEquipment.Direct_Furnace
             'Results
             UcCollapsiblePanelResults.HeaderTitle = ResourcesUtil.GetString(STR_RESULTS)
             'Other
-            UcCollapsiblePanelOther.HeaderTitle = ResourcesUtil.GetString(STR_ADDITIONAL_ENERGY_SOURCES)
+            UcCollapsiblePanelOther.HeaderTitle = ResourcesUtil.GetString(STR_OTHER_SOURCE_OF_ENERGY)
             UcCollapsiblePanelOther.HeaderCol1 = ResourcesUtil.GetString(STR_UNIT)
             UcCollapsiblePanelOther.HeaderCol2 = ResourcesUtil.GetString(STR_BASE_CASE)
             UcCollapsiblePanelOther.HeaderCol3 = ResourcesUtil.GetString(STR_PROPOSED_CASE)
@@ -68,7 +68,7 @@ Namespace ThermalEquipment.Direct_Furnace
 
             ' This row label reuses the panel title string, so both read the same in every
             ' language.
-            lblXOtherEnergy.Text = ResourcesUtil.GetString(STR_ADDITIONAL_ENERGY_SOURCES)
+            lblXOtherEnergy.Text = ResourcesUtil.GetString(STR_OTHER_SOURCE_OF_ENERGY)
             lblXOtherEnergyConsumed.Text = ResourcesUtil.GetString(STR_OTHER_ENERGY_CONSUMED)
 
             'Gas injection
@@ -80,28 +80,28 @@ Namespace ThermalEquipment.Direct_Furnace
             lblXIsAirInjected.Text = ResourcesUtil.GetString(STR_IS_AIR_INJECTED)
             ' The air and oxygen rows share one caption for temperature and one for flow rate.
             ' Only the injected-checkbox row above each group tells the two apart.
-            lblXAirInjectionTemperature.Text = ResourcesUtil.GetString(STR_INJECTION_TEMPERATURE)
-            lblXAirInjectionPreheating.Text = ResourcesUtil.GetString(STR_INJECTION_AIR_PREHEATING)
-            lblXAirInjectionFlowrate.Text = ResourcesUtil.GetString(STR_INJECTION_FLOWRATE)
+            lblXAirInjectionTemperature.Text = ResourcesUtil.GetString(STR_AIR_INJECTION_TEMPERATURE)
+            lblXAirInjectionPreheating.Text = ResourcesUtil.GetString(STR_AIR_INJECTION_PREHEATING)
+            lblXAirInjectionFlowrate.Text = ResourcesUtil.GetString(STR_AIR_INJECTION_FLOWRATE)
 
             'Oxygen
             lblXIsO2Injected.Text = ResourcesUtil.GetString(STR_IS_O2_INJECTED)
             lblXO2InjectionPurity.Text = ResourcesUtil.GetString(STR_O2_INJECTION_PURITY)
-            lblXO2InjectionTemperature.Text = ResourcesUtil.GetString(STR_INJECTION_TEMPERATURE)
-            lblXO2InjectionFlowrate.Text = ResourcesUtil.GetString(STR_INJECTION_FLOWRATE)
+            lblXO2InjectionTemperature.Text = ResourcesUtil.GetString(STR_AIR_INJECTION_TEMPERATURE)
+            lblXO2InjectionFlowrate.Text = ResourcesUtil.GetString(STR_AIR_INJECTION_FLOWRATE)
             'Humidity
             lblXAirInjectionHumidity.Text = ResourcesUtil.GetString(STR_HUMIDITY)
 
             'Tab input material 
-            cmdBaseFurnaceLoadPreheating.Text = ResourcesUtil.GetString(STR_INJECTION_AIR_PREHEATING)
+            cmdBaseFurnaceLoadPreheating.Text = ResourcesUtil.GetString(STR_AIR_INJECTION_PREHEATING)
             ' All four preheating buttons show the air-preheating caption, including the two for
             ' the furnace load.
-            cmdBaseOtherAirPreheating.Text = ResourcesUtil.GetString(STR_INJECTION_AIR_PREHEATING)
-            cmdProposedFurnaceLoadPreheating.Text = ResourcesUtil.GetString(STR_INJECTION_AIR_PREHEATING)
-            cmdProposedOtherAirPreheating.Text = ResourcesUtil.GetString(STR_INJECTION_AIR_PREHEATING)
+            cmdBaseOtherAirPreheating.Text = ResourcesUtil.GetString(STR_AIR_INJECTION_PREHEATING)
+            cmdProposedFurnaceLoadPreheating.Text = ResourcesUtil.GetString(STR_AIR_INJECTION_PREHEATING)
+            cmdProposedOtherAirPreheating.Text = ResourcesUtil.GetString(STR_AIR_INJECTION_PREHEATING)
 
             'Materials Panel
-            UcCollapsibleMaterial.HeaderTitle = ResourcesUtil.GetString(STR_INPUT_MATERIAL)
+            UcCollapsibleMaterial.HeaderTitle = ResourcesUtil.GetString(STR_TAB_MATERIAL)
             UcCollapsibleMaterial.HeaderCol1 = ResourcesUtil.GetString(STR_UNIT)
             UcCollapsibleMaterial.HeaderCol2 = ResourcesUtil.GetString(STR_BASE_CASE)
             UcCollapsibleMaterial.HeaderCol3 = ResourcesUtil.GetString(STR_PROPOSED_CASE)
@@ -121,7 +121,7 @@ Namespace ThermalEquipment.Direct_Furnace
             lblXLoadFlowrateOut.Text = ResourcesUtil.GetString(STR_MATERIAL_LOAD_FLOW_OUT)
             lblXTemperatureIn.Text = ResourcesUtil.GetString(STR_MATERIAL_TEMPERATURE_IN)
             'Preheating
-            lblXPreheating.Text = ResourcesUtil.GetString(STR_INJECTION_AIR_PREHEATING)
+            lblXPreheating.Text = ResourcesUtil.GetString(STR_AIR_INJECTION_PREHEATING)
             lblXTemperatureOut.Text = ResourcesUtil.GetString(STR_MATERIAL_TEMPERATURE_OUT)
             lblXHumidityIn.Text = ResourcesUtil.GetString(STR_MATERIAL_HUMIDITY_IN)
             lblXHumidityOut.Text = ResourcesUtil.GetString(STR_MATERIAL_HUMIDITY_OUT)
@@ -143,8 +143,8 @@ Namespace ThermalEquipment.Direct_Furnace
             cmdBaseByProducts.Text = ResourcesUtil.GetString(STR_BYPRODUCTS)
             cmdProposedByProducts.Text = ResourcesUtil.GetString(STR_BYPRODUCTS)
 
-            cmdBaseFurnaceLoadPreheating.Text = ResourcesUtil.GetString(STR_INJECTION_AIR_PREHEATING)
-            cmdProposedFurnaceLoadPreheating.Text = ResourcesUtil.GetString(STR_INJECTION_AIR_PREHEATING)
+            cmdBaseFurnaceLoadPreheating.Text = ResourcesUtil.GetString(STR_AIR_INJECTION_PREHEATING)
+            cmdProposedFurnaceLoadPreheating.Text = ResourcesUtil.GetString(STR_AIR_INJECTION_PREHEATING)
 
 
             'Form Tab 3

@@ -549,7 +549,7 @@ Namespace ThermalEquipment.Direct_Furnace
             ' The new unit is recorded with the unit manager under the direct furnace fusion
             ' energies entry, so the choice is kept beyond this control.
             mobjController.UnitManager.SetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE,
-                                                  DirectFurnaceFramework.DirectFurnaceUnitsEnum.FUSION_ENERGIES, FusionUnit)
+                                                  enumDirectFurnace.AdditionalMaterialFusingLatentHeat, FusionUnit)
 
             mboolIsLoading = False
 
@@ -583,7 +583,7 @@ Namespace ThermalEquipment.Direct_Furnace
             ' The unit is recorded under the fusion temperatures entry, separate from the inlet
             ' temperature combo, so the two temperatures can use different units.
             mobjController.UnitManager.SetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE,
-                                                  DirectFurnaceFramework.DirectFurnaceUnitsEnum.FUSION_TEMPERATURES, TemperatureUnit)
+                                                  enumDirectFurnace.AdditionalMaterialFusingTemperature, TemperatureUnit)
 
             mboolIsLoading = False
 
