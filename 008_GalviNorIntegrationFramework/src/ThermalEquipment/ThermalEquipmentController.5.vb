@@ -28,11 +28,12 @@ Namespace ThermalEquipment
 Partial Public Class ThermalEquipmentController
     Inherits AComplexUtilityController
 
+    Implements IHRToFurnaceTunnel
+
     ''' <summary>
     ''' A reacting percentage at or below this value counts as zero.
     ''' </summary>
     Private Const DivideByZeroTest As Decimal = 0
-    Implements IHRToFurnaceTunnel
 
 #Region "Identified&IO"
 
