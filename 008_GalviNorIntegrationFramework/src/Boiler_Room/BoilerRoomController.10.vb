@@ -129,7 +129,7 @@ Namespace Boiler_Room
                 ' lookups, but the economizer lookup uses the raw name. Blowdowns are checked
                 ' first, so a name in both lists resolves as a blowdown.
                 Dim EquipName As String = Boilerroom_System.BoilerRoomStringFunctions.SanitizeBlowdownName(EquipmentName)
-                Dim NewBoilerRoom As Boilerroom_System.Boilerroom = mobjBoilerRoomProject.Item(IsProposed)
+                Dim NewBoilerRoom As Boilerroom_System.Boilerroom = mobjBoilerRoomProject.Room(IsProposed)
                 If (NewBoilerRoom Is Nothing) Then Return -1
                 Dim HRBaseStream As HeatExchange.Stream.HeatRecoveryStream
                 HRBaseStream = _MainController.GetHeatRecoveryStream(StreamName, IsProposed)
@@ -159,7 +159,7 @@ Namespace Boiler_Room
         End Function
         Public Function CalculateBlowdownMaxTemperature(ByVal DivisionName As String, ByVal IsProposed As Boolean) As Decimal
             Try
-                Dim objBlowdown As Blowdown_System.Blowdown = mobjBoilerRoomProject.Item(IsProposed).Blowdowns.Find(Boilerroom_System.BoilerRoomStringFunctions.SanitizeBlowdownName(DivisionName))
+                Dim objBlowdown As Blowdown_System.Blowdown = mobjBoilerRoomProject.Room(IsProposed).Blowdowns.Find(Boilerroom_System.BoilerRoomStringFunctions.SanitizeBlowdownName(DivisionName))
                 If objBlowdown Is Nothing Then Return -1
                 If Not objBlowdown.IsValid Then Return -1
                 ' The division name decides the path. A flash utilisation uses the flash
@@ -178,7 +178,7 @@ Namespace Boiler_Room
         End Function
         Private Function CalculateFlashCondenserMaxTemperature(ByVal DivisionName As String, ByVal IsProposed As Boolean) As Decimal
             Try
-                Dim objFlashCondenser As FlashCondenser_System.IFlashCondenser = mobjBoilerRoomProject.Item(IsProposed).FlashCondensers.Find(Boilerroom_System.BoilerRoomStringFunctions.SanitizeFlashCondenserName(DivisionName))
+                Dim objFlashCondenser As FlashCondenser_System.IFlashCondenser = mobjBoilerRoomProject.Room(IsProposed).FlashCondensers.Find(Boilerroom_System.BoilerRoomStringFunctions.SanitizeFlashCondenserName(DivisionName))
                 If objFlashCondenser Is Nothing Then Return -1
                 If Not objFlashCondenser.IsValid Then Return -1
                 Return FlashCondenserHeatExchangeTargetTemperature(objFlashCondenser, IsProposed, True)
@@ -192,7 +192,7 @@ Namespace Boiler_Room
                 'The economizer can be connected in 5 different way( deaerator,boiler,inlet air,process, or previous economizer).
                 Dim objEconomizer As Economizer_System.IEconomizer = Nothing
 
-                objEconomizer = mobjBoilerRoomProject.Item(IsProposed).Economizers.Find(DivisionName)
+                objEconomizer = mobjBoilerRoomProject.Room(IsProposed).Economizers.Find(DivisionName)
 
                 If objEconomizer Is Nothing Then Return New Units.Temperature(-1)
                 ' Linkage is checked before validity. An economizer not reachable from a boiler or
@@ -211,7 +211,7 @@ Namespace Boiler_Room
             ' An economizer with no name returns False here, so it cannot match a boiler, water
             ' heater or economizer whose EconomizerName is also blank.
             If (Economizer Is Nothing) OrElse (GalviNor.Util.UtilModule.IsNullOrEmptyString(Economizer.Name)) Then Return False
-            Dim BoilerRoom As Boilerroom_System.Boilerroom = mobjBoilerRoomProject.Item(IsProposed)
+            Dim BoilerRoom As Boilerroom_System.Boilerroom = mobjBoilerRoomProject.Room(IsProposed)
 
             'Check if Boiler is linked
             For Each objBoiler As Boiler_System.IBoiler In BoilerRoom.Boilers
@@ -246,7 +246,7 @@ Namespace Boiler_Room
                 ' tell the two cases apart.
                 If objFeedwaterStream Is Nothing OrElse _
                     Not objFeedwaterStream.IsValid Then Return Units.MassFlow.Null
-                Return mobjBoilerRoomProject.Item(IsProposed).CalculateFeedwaterFlow(objFeedwaterStream, IsProposed)
+                Return mobjBoilerRoomProject.Room(IsProposed).CalculateFeedwaterFlow(objFeedwaterStream, IsProposed)
             Catch ex As Exception
                 Call Util.UtilModule.ExceptionAppend(ex)
                 Return New Units.MassFlow(-1)
@@ -260,7 +260,7 @@ Namespace Boiler_Room
                 ' an exception.
                 If objFeedwaterStream Is Nothing OrElse _
                     Not objFeedwaterStream.IsValid Then Return Units.MassFlow.Null
-                Return mobjBoilerRoomProject.Item(IsProposed).FeedWaterMakeupFlow(objFeedwaterStream, IsProposed)
+                Return mobjBoilerRoomProject.Room(IsProposed).FeedWaterMakeupFlow(objFeedwaterStream, IsProposed)
             Catch ex As Exception
                 Call Util.UtilModule.ExceptionAppend(ex)
                 Return New Units.MassFlow(-1)
@@ -270,7 +270,7 @@ Namespace Boiler_Room
         Public Function CalculateCombustionAirFlow(ByVal StreamName As String, ByVal IsProposed As Boolean) As Units.MassFlow
             Try
                 Dim objBoiler As Boiler_System.IBoiler = Nothing
-                Dim NewBoilerRoom As Boilerroom_System.Boilerroom = mobjBoilerRoomProject.Item(IsProposed)
+                Dim NewBoilerRoom As Boilerroom_System.Boilerroom = mobjBoilerRoomProject.Room(IsProposed)
                 ' The boiler name is the stream name with the text of resource 906 removed. A
                 ' boiler that is not found gives -1.
                 objBoiler = NewBoilerRoom.Boilers.Find(StreamName.Replace(LanguageResources.ResourcesUtil.GetString(906), ""))
@@ -288,13 +288,13 @@ Namespace Boiler_Room
             ' These lookups have no exception handling. Only a missing project or room is turned
             ' into Null.
             If mobjBoilerRoomProject Is Nothing Then Return Units.MassFlow.Null
-            Dim objBoilerRoom As Boilerroom_System.Boilerroom = mobjBoilerRoomProject.Item(IsProposed)
+            Dim objBoilerRoom As Boilerroom_System.Boilerroom = mobjBoilerRoomProject.Room(IsProposed)
             If objBoilerRoom Is Nothing Then Return Units.MassFlow.Null
             Return objBoilerRoom.FeedWaterCondensateFlow(Me.HeatRecoveryTunnel.GetFeedwaterStream(FeedwaterName, IsProposed), IsProposed)
         End Function
         Public Function GetMakeUpFlowrate(ByVal FeedwaterName As String, ByVal IsProposed As Boolean) As Units.MassFlow Implements Boiler_Room.IHRToBoilerTunnel.GetMakeUpFlowrate
             If mobjBoilerRoomProject Is Nothing Then Return Units.MassFlow.Null
-            Dim objBoilerRoom As Boilerroom_System.Boilerroom = mobjBoilerRoomProject.Item(IsProposed)
+            Dim objBoilerRoom As Boilerroom_System.Boilerroom = mobjBoilerRoomProject.Room(IsProposed)
             If objBoilerRoom Is Nothing Then Return Units.MassFlow.Null
             Return objBoilerRoom.FeedWaterMakeupFlow(Me.HeatRecoveryTunnel.GetFeedwaterStream(FeedwaterName, IsProposed), IsProposed)
         End Function
@@ -307,7 +307,7 @@ Namespace Boiler_Room
             ResetCache(IsProposed)
             If (Boiler Is Nothing) Then Exit Sub
             Try
-                Dim objBoilerroom As Boilerroom_System.Boilerroom = mobjBoilerRoomProject.Item(IsProposed)
+                Dim objBoilerroom As Boilerroom_System.Boilerroom = mobjBoilerRoomProject.Room(IsProposed)
                 ' A boiler fed through a deaerator takes the deaerator's feedwater stream. If that
                 ' deaerator is not found, the stream stays Nothing and the update still runs.
                 If (Boiler.HasDeaeratorInPlace) Then
@@ -382,11 +382,11 @@ Namespace Boiler_Room
         Private Function GetBoilersLinkedToFeedwaterInfo(ByVal FeedwaterName As String, ByVal IsProposed As Boolean) As Dictionary(Of String, BaseFramework.LinkedEquipmentInfo) Implements IHRToBoilerTunnel.GetBoilersLinkedToFeedwaterInfo
             ' Returns Nothing, not an empty dictionary, when there is no project.
             If (mobjBoilerRoomProject Is Nothing) Then Return Nothing
-            Return mobjBoilerRoomProject.Item(IsProposed).GetBoilersLinkedToFeedwaterInfo(FeedwaterName)
+            Return mobjBoilerRoomProject.Room(IsProposed).GetBoilersLinkedToFeedwaterInfo(FeedwaterName)
         End Function
         Private Function GetDeaeratorsLinkedToFeedwaterInfo(ByVal FeedwaterName As String, ByVal IsProposed As Boolean) As Dictionary(Of String, BaseFramework.LinkedEquipmentInfo) Implements IHRToBoilerTunnel.GetDeaeratorsLinkedToFeedwaterInfo
             If (mobjBoilerRoomProject Is Nothing) Then Return Nothing
-            Return mobjBoilerRoomProject.Item(IsProposed).GetDeaeratorsLinkedToFeedwaterInfo(FeedwaterName)
+            Return mobjBoilerRoomProject.Room(IsProposed).GetDeaeratorsLinkedToFeedwaterInfo(FeedwaterName)
         End Function
 
         Private Sub LinkEquipmentToFeedwater(ByVal EquipmentName As String, ByVal FeedwaterName As String, ByVal IsLinked As Boolean, ByVal IsProposed As Boolean) Implements IHRToBoilerTunnel.LinkEquipmentToFeedwater

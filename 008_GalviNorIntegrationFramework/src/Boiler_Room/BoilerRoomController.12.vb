@@ -70,7 +70,7 @@ Namespace Boiler_Room
 					End If
 					' New Decimal is zero, so the weighted sum starts from zero once IsValidNumber
 					' rejects its current value.
-					If Not SteamCostProdProductPerTon.IsValidNumber Then SteamCostProdProductPerTon = New Decimal
+					If Not Util.UtilModule.IsValidNumber(SteamCostProdProductPerTon) Then SteamCostProdProductPerTon = New Decimal
 					' TotalSteamProd holds only the current boiler's net production, not a running
 					' total.
 					TotalSteamProd = irc.BoilerSteamNetProduction(bl, IsProposed).Value(SteamProduction.Unit.MetricTonPerHour)
@@ -79,13 +79,13 @@ Namespace Boiler_Room
 					' and 30 t/h at $40/t give (200 + 1200) / 40 = $35/t.
 					SteamCostProdProductPerTon += BoilerNetSteamCostPerTon(bl, IsProposed).Value(MassCost.Unit.DollarPerMetricTon) * TotalSteamProd
 
-					If Not CostPerMetricTon.IsValidNumber Then CostPerMetricTon = New Decimal
+					If Not Util.UtilModule.IsValidNumber(CostPerMetricTon) Then CostPerMetricTon = New Decimal
 					' CostPerMetricTon accumulates total production and is the divisor, not a
 					' cost.
 					CostPerMetricTon += TotalSteamProd
 
 				Next
-				If SteamCostProdProductPerTon.IsValidNumber And CostPerMetricTon.IsValidDenominator Then
+				If Util.UtilModule.IsValidNumber(SteamCostProdProductPerTon) And Util.UtilModule.IsValidDenominator(CostPerMetricTon) Then
 					If IsProposed Then
 						marrProposedDecimalCache.SetValue("BoilerSteamCostPerTon", "BoilerRoom", key, SteamCostProdProductPerTon / CostPerMetricTon)
 					Else

@@ -503,7 +503,7 @@ Namespace Boiler_Room
         Public Sub DeleteEquipment(ByVal Name As String, ByVal IsProposed As Boolean)
             ' Item(IsProposed) selects the room. A Nothing room returns before any log, tree or
             ' disabled-state update.
-            Dim BoilerRoomSys As Boilerroom_System.Boilerroom = mobjBoilerRoomProject.Item(IsProposed)
+            Dim BoilerRoomSys As Boilerroom_System.Boilerroom = mobjBoilerRoomProject.Room(IsProposed)
 
             If BoilerRoomSys Is Nothing Then Exit Sub
 

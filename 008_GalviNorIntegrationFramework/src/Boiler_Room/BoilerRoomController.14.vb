@@ -350,7 +350,7 @@ Partial Public Class BoilerRoomController
         Dim lstrEconomizerName As String = ""
         Dim lobjBoiler As IBoiler = Nothing
         ' Item(IsProposed) returns the proposed boilerroom for True and the base one for False.
-        Dim lobjBoilerroom As Boilerroom = mobjBoilerRoomProject.Item(IsProposed)
+        Dim lobjBoilerroom As Boilerroom = mobjBoilerRoomProject.Room(IsProposed)
 
         lintIndex = lobjBoilerroom.Boilers.IndexOf(Name)
         If lintIndex > -1 Then
@@ -383,7 +383,7 @@ Partial Public Class BoilerRoomController
     Public Sub DeaeratorDelete(ByVal Name As String, ByVal IsProposed As Boolean)
         Dim lintIndex As Integer = -1
         Dim lobjDeaerator As Deaerator = Nothing
-        Dim lobjBoilerroom As Boilerroom = mobjBoilerRoomProject.Item(IsProposed)
+        Dim lobjBoilerroom As Boilerroom = mobjBoilerRoomProject.Room(IsProposed)
 
         ' References held by other equipment are cleared only when the deaerator is found. A
         ' missing name still falls through to RemoveName and the refreshes.
@@ -425,7 +425,7 @@ Partial Public Class BoilerRoomController
     ''' </summary>
     Public Sub EconomizerDelete(ByVal Name As String, ByVal IsProposed As Boolean)
         Dim lintIndex As Integer = -1
-        Dim lobjBoilerroom As Boilerroom = mobjBoilerRoomProject.Item(IsProposed)
+        Dim lobjBoilerroom As Boilerroom = mobjBoilerRoomProject.Room(IsProposed)
 
         ' References from boilers and other economizers are cleared even when the name is not in
         ' the list. The other deletes clear references only for a found item.
@@ -461,7 +461,7 @@ Partial Public Class BoilerRoomController
     ''' </summary>
     Public Sub FlashCondenserDelete(ByVal Name As String, ByVal IsProposed As Boolean)
         Dim lintIndex As Integer = -1
-        Dim lobjBoilerroom As Boilerroom = mobjBoilerRoomProject.Item(IsProposed)
+        Dim lobjBoilerroom As Boilerroom = mobjBoilerRoomProject.Room(IsProposed)
 
         lintIndex = lobjBoilerroom.FlashCondensers.IndexOf(Name)
         If lintIndex > -1 Then
@@ -482,7 +482,7 @@ Partial Public Class BoilerRoomController
     ''' </summary>
     Public Sub WaterheaterDelete(ByVal Name As String, ByVal IsProposed As Boolean)
         Dim lintIndex As Integer = -1
-        Dim lobjBoilerroom As Boilerroom = mobjBoilerRoomProject.Item(IsProposed)
+        Dim lobjBoilerroom As Boilerroom = mobjBoilerRoomProject.Room(IsProposed)
 
         lintIndex = lobjBoilerroom.WaterHeaters.IndexOf(Name)
         ' No other equipment is touched. Only the list entry and the reserved name are removed.

@@ -299,7 +299,7 @@ Partial Public Class BoilerRoomController
 
     Public Function BoilerFeedWaterTemperatureFromDeaeratorIfPresent(ByVal Boiler As IBoiler, ByVal IsProposed As Boolean) As Temperature Implements IHRToBoilerTunnel.BoilerFeedWaterTemperatureFromDeaeratorIfPresent, IBoilerFormController.BoilerFeedWaterTemperatureFromDeaeratorIfPresent
 
-        Return mobjBoilerRoomProject.Item(IsProposed).BoilerFeedWaterTemperatureFromDeaeratorIfPresent(Boiler)
+        Return mobjBoilerRoomProject.Room(IsProposed).BoilerFeedWaterTemperatureFromDeaeratorIfPresent(Boiler)
 
     End Function
 

@@ -233,13 +233,13 @@ Namespace Boiler_Room
                 BoilerCO2Rate.Topic = BaseBoiler.Name
                 BoilerCO2Rate.TopicLinked = True
                 BoilerCO2Rate.Unit = LanguageResources.ResourcesUtil.GetString(STR_T_PER_YR)
-                BoilerCO2Rate.Base = mobjBoilerRoomProject.BaseBoilerroom.BoilerAnnualCO2Emissions(BaseBoiler, False).FormatNumber(Format, Nothing)
+                BoilerCO2Rate.Base = UnitUtil.FormatNumber(mobjBoilerRoomProject.BaseBoilerroom.BoilerAnnualCO2Emissions(BaseBoiler, False), Format, Nothing)
                 Boiler = mobjBoilerRoomProject.ProposedBoilerroom.Boilers.Find(BaseBoiler.Name)
                 If (Boiler Is Nothing) Then
                     BoilerCO2Rate.Proposed = UtilModule.FormatNumber(-1, 1, Nothing)
                     BoilerCO2Rate.Difference = UtilModule.FormatNumber(-1, 1, Nothing)
                 Else
-                    BoilerCO2Rate.Proposed = mobjBoilerRoomProject.ProposedBoilerroom.BoilerAnnualCO2Emissions(Boiler, True).FormatNumber(Format, Nothing)
+                    BoilerCO2Rate.Proposed = UnitUtil.FormatNumber(mobjBoilerRoomProject.ProposedBoilerroom.BoilerAnnualCO2Emissions(Boiler, True), Format, Nothing)
                     ' The child difference is proposed minus base, taken on the measures before
                     ' formatting.
                     BoilerCO2Rate.Difference = mobjBoilerRoomProject.ProposedBoilerroom.BoilerAnnualCO2Emissions(Boiler, True).Substract(mobjBoilerRoomProject.BaseBoilerroom.BoilerAnnualCO2Emissions(BaseBoiler, False)).FormatNumber(Format, Nothing)
@@ -253,7 +253,7 @@ Namespace Boiler_Room
                     BoilerCO2Rate.TopicLinked = True
                     BoilerCO2Rate.Unit = LanguageResources.ResourcesUtil.GetString(STR_T_PER_YR)
                     BoilerCO2Rate.Base = UtilModule.FormatNumber(-1, 1, Nothing)
-                    BoilerCO2Rate.Proposed = mobjBoilerRoomProject.ProposedBoilerroom.BoilerAnnualCO2Emissions(Boiler, True).FormatNumber(Format, Nothing)
+                    BoilerCO2Rate.Proposed = UnitUtil.FormatNumber(mobjBoilerRoomProject.ProposedBoilerroom.BoilerAnnualCO2Emissions(Boiler, True), Format, Nothing)
                     BoilerCO2Rate.Difference = UtilModule.FormatNumber(-1, 1, Nothing)
                 End If
             Next
@@ -266,13 +266,13 @@ Namespace Boiler_Room
                 BoilerCO2Rate.Topic = BaseWaterHeater.Name
                 BoilerCO2Rate.TopicLinked = True
                 BoilerCO2Rate.Unit = LanguageResources.ResourcesUtil.GetString(STR_T_PER_YR)
-                BoilerCO2Rate.Base = mobjBoilerRoomProject.BaseBoilerroom.WaterHeaterAnnualCO2Emissions(BaseWaterHeater).FormatNumber(Format, Nothing)
+                BoilerCO2Rate.Base = UnitUtil.FormatNumber(mobjBoilerRoomProject.BaseBoilerroom.WaterHeaterAnnualCO2Emissions(BaseWaterHeater), Format, Nothing)
                 WaterHeater = mobjBoilerRoomProject.ProposedBoilerroom.WaterHeaters.Find(BaseWaterHeater.Name)
                 If (WaterHeater Is Nothing) Then
                     BoilerCO2Rate.Proposed = UtilModule.FormatNumber(-1, 1, Nothing)
                     BoilerCO2Rate.Difference = UtilModule.FormatNumber(-1, 1, Nothing)
                 Else
-                    BoilerCO2Rate.Proposed = mobjBoilerRoomProject.ProposedBoilerroom.WaterHeaterAnnualCO2Emissions(WaterHeater).FormatNumber(Format, Nothing)
+                    BoilerCO2Rate.Proposed = UnitUtil.FormatNumber(mobjBoilerRoomProject.ProposedBoilerroom.WaterHeaterAnnualCO2Emissions(WaterHeater), Format, Nothing)
                     BoilerCO2Rate.Difference = mobjBoilerRoomProject.ProposedBoilerroom.WaterHeaterAnnualCO2Emissions(WaterHeater).Substract(Me.mobjBoilerRoomProject.BaseBoilerroom.WaterHeaterAnnualCO2Emissions(BaseWaterHeater)).FormatNumber(Format, Nothing)
                 End If
             Next
@@ -286,7 +286,7 @@ Namespace Boiler_Room
                     BoilerCO2Rate.TopicLinked = True
                     BoilerCO2Rate.Unit = LanguageResources.ResourcesUtil.GetString(STR_T_PER_YR)
                     BoilerCO2Rate.Base = UtilModule.FormatNumber(-1, 1, Nothing)
-                    BoilerCO2Rate.Proposed = mobjBoilerRoomProject.ProposedBoilerroom.WaterHeaterAnnualCO2Emissions(WaterHeater).FormatNumber(Format, Nothing)
+                    BoilerCO2Rate.Proposed = UnitUtil.FormatNumber(mobjBoilerRoomProject.ProposedBoilerroom.WaterHeaterAnnualCO2Emissions(WaterHeater), Format, Nothing)
                     BoilerCO2Rate.Difference = UtilModule.FormatNumber(-1, 1, Nothing)
                 End If
             Next

@@ -54,7 +54,7 @@ Namespace Boiler_Room
             lControlTree.Topic = ResourcesUtil.GetString(STR_FLASH_STEAM)
             lControlTree.Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.BOILERROOMRESULTS, 30)
             lControlTree.DecimalPrecision = lintPrecision
-            lControlTree.UnitsList = HeatLoad.Unit.BaseUnit.Grouping(GalviNor.Units.HeatLoad.Unit.GroupType.ENERGY)
+            lControlTree.UnitsList = HeatLoad.Unit.BaseUnit.Grouping(2)
             ' Tag repeats the key passed to GetUnitFor (30 here). Keep the two in step when
             ' changing either one.
             lControlTree.Tag = 30
@@ -70,7 +70,7 @@ Namespace Boiler_Room
                 lValue.TopicLinked = True
                 lValue.Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.BOILERROOMRESULTS, 30)
                 lValue.DecimalPrecision = lintPrecision
-                lValue.UnitsList = HeatLoad.Unit.BaseUnit.Grouping(GalviNor.Units.HeatLoad.Unit.GroupType.ENERGY)
+                lValue.UnitsList = HeatLoad.Unit.BaseUnit.Grouping(2)
                 lValue.Tag = 30
                 lValue.Base = mobjBoilerRoomProject.BaseBoilerroom.FlashCondenserEnergyRemaining(flashCond, False)
                 ' Base and proposed units are paired only by Name. A unit renamed in the proposed
@@ -99,7 +99,7 @@ Namespace Boiler_Room
                     lValue.TopicLinked = True
                     lValue.Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.BOILERROOMRESULTS, 30)
                     lValue.DecimalPrecision = lintPrecision
-                    lValue.UnitsList = HeatLoad.Unit.BaseUnit.Grouping(GalviNor.Units.HeatLoad.Unit.GroupType.ENERGY)
+                    lValue.UnitsList = HeatLoad.Unit.BaseUnit.Grouping(2)
                     lValue.Tag = 30
                     lValue.Base = New GalviNor.Units.HeatLoad(Decimal.MaxValue)
                     lValue.Proposed = mobjBoilerRoomProject.ProposedBoilerroom.FlashCondenserEnergyRemaining(flashCond, True)
@@ -123,7 +123,7 @@ Namespace Boiler_Room
             lControlTree.Topic = ResourcesUtil.GetString(STR_AIR_HEATER)
             lControlTree.Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.BOILERROOMRESULTS, 26)
             lControlTree.DecimalPrecision = lintPrecision
-            lControlTree.UnitsList = HeatLoad.Unit.BaseUnit.Grouping(GalviNor.Units.HeatLoad.Unit.GroupType.ENERGY)
+            lControlTree.UnitsList = HeatLoad.Unit.BaseUnit.Grouping(2)
             lControlTree.Tag = 26
             lControlTree.Base = mobjBoilerRoomProject.BaseBoilerroom.CombustionAirHeaterEconomizerEnergyRecovered(False)
             lControlTree.Proposed = mobjBoilerRoomProject.ProposedBoilerroom.CombustionAirHeaterEconomizerEnergyRecovered(True)
@@ -135,7 +135,7 @@ Namespace Boiler_Room
                 lValue.TopicLinked = True
                 lValue.Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.BOILERROOMRESULTS, 26)
                 lValue.DecimalPrecision = lintPrecision
-                lValue.UnitsList = HeatLoad.Unit.BaseUnit.Grouping(GalviNor.Units.HeatLoad.Unit.GroupType.ENERGY)
+                lValue.UnitsList = HeatLoad.Unit.BaseUnit.Grouping(2)
                 lValue.Tag = 26
                 ' Base and proposed fuels are checked separately. A boiler that is electric on
                 ' only one side gets a value on the other side and the marker on the electric
@@ -168,7 +168,7 @@ Namespace Boiler_Room
                     lValue.TopicLinked = True
                     lValue.Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.BOILERROOMRESULTS, 26)
                     lValue.DecimalPrecision = lintPrecision
-                    lValue.UnitsList = HeatLoad.Unit.BaseUnit.Grouping(GalviNor.Units.HeatLoad.Unit.GroupType.ENERGY)
+                    lValue.UnitsList = HeatLoad.Unit.BaseUnit.Grouping(2)
                     lValue.Tag = 26
                     lValue.Base = New GalviNor.Units.HeatLoad(Decimal.MaxValue)
                     If Fuels.IsFuelElectric(lIBoiler.Fuel) Then
@@ -190,7 +190,7 @@ Namespace Boiler_Room
 
             lControlTree.Topic = ResourcesUtil.GetString(STR_STEAM_DELIVERED_TO_PROCESS)
             lControlTree.DecimalPrecision = lintPrecision
-            lControlTree.UnitsList = SteamProduction.Unit.BaseUnit.Grouping(GalviNor.Units.SteamProduction.Unit.GroupType.MASSFLOW)
+            lControlTree.UnitsList = SteamProduction.Unit.BaseUnit.Grouping(2)
             lControlTree.Tag = 1
             lControlTree.Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.BOILERROOMRESULTS, 1)
             lControlTree.Base = mobjBoilerRoomProject.BaseBoilerroom.TotalSteamToProcess(False)
@@ -205,7 +205,7 @@ Namespace Boiler_Room
 
             lControlTree.Topic = ResourcesUtil.GetString(STR_STEAM_TO_PROCESS_COST_PER_TON_ON_ANNUAL_BASE)
             lControlTree.Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.BOILERROOMRESULTS, 32)
-            lControlTree.UnitsList = MassCostTime.Unit.BaseUnit.Grouping(MassCostTime.Unit.GroupType.COST)
+            lControlTree.UnitsList = MassCostTime.Unit.BaseUnit.Grouping(2)
             lControlTree.Base = mobjBoilerRoomProject.BaseBoilerroom.RoomSteamToProcessCost(False)
             lControlTree.Proposed = mobjBoilerRoomProject.ProposedBoilerroom.RoomSteamToProcessCost(True)
             ' Cost is shown with no decimals.
@@ -321,7 +321,7 @@ Namespace Boiler_Room
                                                     lProposedHeatload,
                                                     0, lUnitField.Denotation)
 
-            lHeatLoadHeader.UnitsList = HeatLoad.Unit.BaseUnit.Grouping(GalviNor.Units.HeatLoad.Unit.GroupType.ENERGY)
+            lHeatLoadHeader.UnitsList = HeatLoad.Unit.BaseUnit.Grouping(2)
             lHeatLoadHeader.Tag = 40
 
 
@@ -333,7 +333,7 @@ Namespace Boiler_Room
                 lValue = New MeasureLineNode("Heat load")
                 lValue.Topic = lWaterheater.Name
                 lValue.TopicLinked = True
-                lValue.UnitsList = HeatLoad.Unit.BaseUnit.Grouping(GalviNor.Units.HeatLoad.Unit.GroupType.ENERGY)
+                lValue.UnitsList = HeatLoad.Unit.BaseUnit.Grouping(2)
                 lValue.Unit = lUnitField
                 lValue.DecimalPrecision = lintPrecision
                 lValue.Tag = 40
@@ -360,7 +360,7 @@ Namespace Boiler_Room
                     lValue = New MeasureLineNode("Heat load")
                     lValue.Topic = lProposedWaterheater.Name
                     lValue.TopicLinked = True
-                    lValue.UnitsList = HeatLoad.Unit.BaseUnit.Grouping(GalviNor.Units.HeatLoad.Unit.GroupType.ENERGY)
+                    lValue.UnitsList = HeatLoad.Unit.BaseUnit.Grouping(2)
                     lValue.Unit = lUnitField
                     lValue.DecimalPrecision = lintPrecision
                     lValue.Tag = 40
@@ -386,7 +386,7 @@ Namespace Boiler_Room
                                                    lproposedFlowrate,
                                                    0, lUnitField.Denotation)
 
-            lValue.UnitsList = MassFlow.Unit.BaseUnit.Grouping(GalviNor.Units.MassFlow.Unit.GroupType.MASSFLOW)
+            lValue.UnitsList = MassFlow.Unit.BaseUnit.Grouping(2)
             lValue.Tag = 41
 
             lHeatLoadHeader.Nodes.Add(lValue)
@@ -399,7 +399,7 @@ Namespace Boiler_Room
                 lWaterheaterHeader = New MeasureLineNode("Heat load")
                 lWaterheaterHeader.Topic = lbaseWaterheater.Name
                 lWaterheaterHeader.TopicLinked = True
-                lWaterheaterHeader.UnitsList = MassFlow.Unit.BaseUnit.Grouping(GalviNor.Units.MassFlow.Unit.GroupType.MASSFLOW)
+                lWaterheaterHeader.UnitsList = MassFlow.Unit.BaseUnit.Grouping(2)
                 lWaterheaterHeader.Unit = lUnitField
                 lWaterheaterHeader.DecimalPrecision = lintPrecision
                 lWaterheaterHeader.Tag = 41
@@ -424,7 +424,7 @@ Namespace Boiler_Room
                     lWaterheaterHeader = New MeasureLineNode("Heat load")
                     lWaterheaterHeader.Topic = lProposedWaterheater.Name
                     lWaterheaterHeader.TopicLinked = True
-                    lWaterheaterHeader.UnitsList = MassFlow.Unit.BaseUnit.Grouping(GalviNor.Units.MassFlow.Unit.GroupType.MASSFLOW)
+                    lWaterheaterHeader.UnitsList = MassFlow.Unit.BaseUnit.Grouping(2)
                     lWaterheaterHeader.Unit = lUnitField
                     lWaterheaterHeader.DecimalPrecision = lintPrecision
                     lWaterheaterHeader.Tag = 41

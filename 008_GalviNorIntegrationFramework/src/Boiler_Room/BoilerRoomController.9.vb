@@ -506,7 +506,7 @@ Namespace Boiler_Room
 
                 Dim SA_FG_properties As New SortedList(Of Integer, Combustion.FlueGasProperties)
                 ' Boilerroom(IsProposed) selects the baseline or proposed boilerroom.
-                Dim obj As Boilerroom_System.Boilerroom = mobjBoilerRoomProject.Boilerroom(IsProposed)
+                Dim obj As Boilerroom_System.Boilerroom = mobjBoilerRoomProject.Room(IsProposed)
                 ' The return below reads Economizer.StreamMaxTemperature after this call, so this
                 ' call must come first.
                 SA_FG_properties = obj.CondensingEconomizerCalculateFluegasProperties(Economizer, IsProposed, GetMaxTemperature)

@@ -26,14 +26,14 @@ Namespace Boiler_Room
             Dim oUnit As Units.AMeasure.Unit
             oUnit = CType(mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.FLASHCONDENSER, 2), Units.AMeasure.Unit)
             Dim objNode As New BaseFramework.CustomControl.MeasureLineNode(ResourcesUtil.GetString(STR_ENERGY_AVAILABLE_FLASH_STEAM), oUnit, BaseResults.EnergyInFlash, ProposedResults.EnergyInFlash, 0, "Heat load")
-            objNode.UnitsList = Units.HeatLoad.Unit.BaseUnit.Grouping(Units.AMeasure.Unit.enumCategory.Sensor)
+            objNode.UnitsList = Units.HeatLoad.Unit.BaseUnit.Grouping(2)
             ' Must match the index given to GetUnitFor above (2).
             objNode.Tag = 2
             Me.EnergyAvailableInFlashSteam = objNode
 
             oUnit = CType(mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.FLASHCONDENSER, 3), Units.AMeasure.Unit)
             objNode = New BaseFramework.CustomControl.MeasureLineNode(ResourcesUtil.GetString(STR_STEAM_FLOW_RATE), oUnit, BaseResults.FlashFlow, ProposedResults.FlashFlow, 2, "Steam production")
-            objNode.UnitsList = Units.SteamProduction.Unit.BaseUnit.Grouping(Units.AMeasure.Unit.enumCategory.Sensor)
+            objNode.UnitsList = Units.SteamProduction.Unit.BaseUnit.Grouping(2)
             objNode.Tag = 3
 
             Me.SteamFlowRate = objNode
@@ -52,7 +52,7 @@ Namespace Boiler_Room
 
             oUnit = CType(mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.FLASHCONDENSER, 5), Units.AMeasure.Unit)
             Dim NodeHin = New BaseFramework.CustomControl.MeasureLineNode(ResourcesUtil.GetString(STR_PROCESS_STREAM_INIT_TEMP), oUnit, BaseResults.FlashStreamTemperatureIn, ProposedResults.FlashStreamTemperatureIn, 1, "Temperature")
-            NodeHin.UnitsList = Units.Temperature.Unit.BaseUnit.Grouping(Units.AMeasure.Unit.enumCategory.Sensor)
+            NodeHin.UnitsList = Units.Temperature.Unit.BaseUnit.Grouping(2)
             NodeHin.Tag = 5
 
             ' The temperatures and flow are added as children of the stream-name row, not as
@@ -62,14 +62,14 @@ Namespace Boiler_Room
 
             oUnit = CType(mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.FLASHCONDENSER, 6), Units.AMeasure.Unit)
             Dim NodeHout = New BaseFramework.CustomControl.MeasureLineNode(ResourcesUtil.GetString(STR_PROCESS_STREAM_FINAL_TEMP), oUnit, BaseResults.FlashStreamTemperatureOut, ProposedResults.FlashStreamTemperatureOut, 1, "Temperature")
-            NodeHout.UnitsList = Units.Temperature.Unit.BaseUnit.Grouping(Units.AMeasure.Unit.enumCategory.Sensor)
+            NodeHout.UnitsList = Units.Temperature.Unit.BaseUnit.Grouping(2)
             NodeHout.Tag = 6
 
             StringNode.Nodes.Add(NodeHout)
 
             oUnit = CType(mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.FLASHCONDENSER, 7), Units.AMeasure.Unit)
             Dim NodeFlow = New BaseFramework.CustomControl.MeasureLineNode(ResourcesUtil.GetString(STR_PROCESS_STREAM_FLOW_RATE), oUnit, BaseResults.FlashStreamFlow, ProposedResults.FlashStreamFlow, 1, "Mass flow")
-            NodeFlow.UnitsList = Units.MassFlow.Unit.BaseUnit.Grouping(Units.AMeasure.Unit.enumCategory.Sensor)
+            NodeFlow.UnitsList = Units.MassFlow.Unit.BaseUnit.Grouping(2)
             NodeFlow.Tag = 7
 
             StringNode.Nodes.Add(NodeFlow)
@@ -79,13 +79,13 @@ Namespace Boiler_Room
 
             oUnit = CType(mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.FLASHCONDENSER, 4), Units.AMeasure.Unit)
             objNode = New BaseFramework.CustomControl.MeasureLineNode(ResourcesUtil.GetString(STR_HEAT_RECOVERED), oUnit, BaseResults.FlashHeatRecovery, ProposedResults.FlashHeatRecovery, 0, "Heat load")
-            objNode.UnitsList = Units.HeatLoad.Unit.BaseUnit.Grouping(Units.AMeasure.Unit.enumCategory.Sensor)
+            objNode.UnitsList = Units.HeatLoad.Unit.BaseUnit.Grouping(2)
             objNode.Tag = 4
             Me.HeatRecovery = objNode
 
             oUnit = CType(mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.FLASHCONDENSER, 8), Units.AMeasure.Unit)
             objNode = New BaseFramework.CustomControl.MeasureLineNode(ResourcesUtil.GetString(STR_REMAINING_ENERGY_AVAILABLE_FLASH_STEAM), oUnit, BaseResults.FlashRemainingEnergy, ProposedResults.FlashRemainingEnergy, 0, "Heat load")
-            objNode.UnitsList = Units.HeatLoad.Unit.BaseUnit.Grouping(Units.AMeasure.Unit.enumCategory.Sensor)
+            objNode.UnitsList = Units.HeatLoad.Unit.BaseUnit.Grouping(2)
             objNode.Tag = 8
             Me.RemainingEnergy = objNode
         End Sub

@@ -201,7 +201,7 @@ Namespace ThermalEquipment
 
             oRootLine.Topic = ResourcesUtil.GetString(STR_PRODUCTION_RESULTS, LanguageSelection.Current)
             oRootLine.Unit = GetThermalEquipmentResultsUnits(enumThermalEquipmentResults.Production)
-            oRootLine.UnitsList = MassFlow.Unit.BaseUnit.Grouping(MassFlow.enum2)
+            oRootLine.UnitsList = MassFlow.Unit.BaseUnit.Grouping(2)
             oRootLine.Tag = 0
             ' Each room computes its own total from its charge table. The root line shows these
             ' totals rather than summing the child lines.
@@ -218,7 +218,7 @@ Namespace ThermalEquipment
                 oLine.Topic = oBaseFurnace.Name
                 oLine.TopicLinked = True
                 oLine.Unit = GetThermalEquipmentResultsUnits(enumThermalEquipmentResults.Production)
-                oLine.UnitsList = MassFlow.Unit.BaseUnit.Grouping(MassFlow.enum2)
+                oLine.UnitsList = MassFlow.Unit.BaseUnit.Grouping(2)
                 oLine.Tag = 0
                 ' A base furnace with no charge entry shows 0 t/h rather than being left out.
                 If HashTableChargeBase.ContainsKey(oBaseFurnace.Name) Then
@@ -254,7 +254,7 @@ Namespace ThermalEquipment
                     oLine.Topic = oNewProposedFurnace.Name
                     oLine.TopicLinked = True
                     oLine.Unit = GetThermalEquipmentResultsUnits(enumThermalEquipmentResults.Production)
-                    oLine.UnitsList = MassFlow.Unit.BaseUnit.Grouping(MassFlow.enum2)
+                    oLine.UnitsList = MassFlow.Unit.BaseUnit.Grouping(2)
                     oLine.Tag = 0
                     oLine.Base = New MassFlow(0, GalviNor.Units.MassFlow.Unit.MetricTonPerHour)
                     If HashTableChargeProposed.ContainsKey(oNewProposedFurnace.Name) Then

@@ -152,7 +152,7 @@ Namespace ThermalEquipment
             ' Child rows repeat the Unit, UnitsList and Tag set here on the header row, so all
             ' these places must stay in step. UnitsList limits the selectable units to the power
             ' group.
-            lobjLineItem.UnitsList = HeatLoad.Unit.BaseUnit.Grouping(HeatLoad.Unit.Groups.Power)
+            lobjLineItem.UnitsList = HeatLoad.Unit.BaseUnit.Grouping(2)
             lobjLineItem.Tag = 1
 
             lHeatLoadBase = lobjModelBaseRoom.CalculateTotalWallsLosses(HashTableLossesEvaluationBase)
@@ -168,7 +168,7 @@ Namespace ThermalEquipment
                 lobjTempNode.Topic = lequipmentBase.Name
                 lobjTempNode.TopicLinked = True
                 lobjTempNode.Unit = GetThermalEquipmentResultsUnits(enumThermalEquipmentResults.EnergyConsumption)
-                lobjTempNode.UnitsList = HeatLoad.Unit.BaseUnit.Grouping(HeatLoad.Unit.Groups.Power)
+                lobjTempNode.UnitsList = HeatLoad.Unit.BaseUnit.Grouping(2)
                 lobjTempNode.Tag = 1
 
                 'LoadData for Base Equipment
@@ -209,7 +209,7 @@ Namespace ThermalEquipment
                     lobjTempNode.Topic = lequipmentProposed.Name
                     lobjTempNode.TopicLinked = True
                     lobjTempNode.Unit = GetThermalEquipmentResultsUnits(enumThermalEquipmentResults.EnergyConsumption)
-                    lobjTempNode.UnitsList = HeatLoad.Unit.BaseUnit.Grouping(HeatLoad.Unit.Groups.Power)
+                    lobjTempNode.UnitsList = HeatLoad.Unit.BaseUnit.Grouping(2)
                     lobjTempNode.Tag = 1
 
                     lobjTempNode.Base = New HeatLoad(Decimal.MaxValue)
@@ -251,7 +251,7 @@ Namespace ThermalEquipment
 
             lobjLineItem.Topic = ResourcesUtil.GetString(STR_OPENING_LOSSES)
             lobjLineItem.Unit = GetThermalEquipmentResultsUnits(enumThermalEquipmentResults.EnergyConsumption)
-            lobjLineItem.UnitsList = HeatLoad.Unit.BaseUnit.Grouping(HeatLoad.Unit.Groups.Power)
+            lobjLineItem.UnitsList = HeatLoad.Unit.BaseUnit.Grouping(2)
             lobjLineItem.Tag = 1
 
             lHeatLoadBase = lobjModelBaseRoom.CalculateTotalOpeningsLosses(HashTableLossesEvaluationBase)
@@ -267,7 +267,7 @@ Namespace ThermalEquipment
                 lobjTempNode.Topic = lequipmentBase.Name
                 lobjTempNode.TopicLinked = True
                 lobjTempNode.Unit = GetThermalEquipmentResultsUnits(enumThermalEquipmentResults.EnergyConsumption)
-                lobjTempNode.UnitsList = HeatLoad.Unit.BaseUnit.Grouping(HeatLoad.Unit.Groups.Power)
+                lobjTempNode.UnitsList = HeatLoad.Unit.BaseUnit.Grouping(2)
                 lobjTempNode.Tag = 1
 
                 'LoadData for Base Equipment
@@ -306,7 +306,7 @@ Namespace ThermalEquipment
                     lobjTempNode.Topic = lequipmentProposed.Name
                     lobjTempNode.TopicLinked = True
                     lobjTempNode.Unit = GetThermalEquipmentResultsUnits(enumThermalEquipmentResults.EnergyConsumption)
-                    lobjTempNode.UnitsList = HeatLoad.Unit.BaseUnit.Grouping(HeatLoad.Unit.Groups.Power)
+                    lobjTempNode.UnitsList = HeatLoad.Unit.BaseUnit.Grouping(2)
                     lobjTempNode.Tag = 1
 
                     lobjTempNode.Base = New HeatLoad(Decimal.MaxValue)

@@ -56,7 +56,7 @@ Partial Public Class ThermalEquipmentController
         measureLineNodeEquipmentCO2Emission.Unit = GetThermalEquipmentResultsUnits(enumThermalEquipmentResults.CO2Emissions)
         ' Sets the units offered for this row from the Narrow mass flow grouping. The default unit
         ' comes from GetThermalEquipmentResultsUnits.
-        measureLineNodeEquipmentCO2Emission.UnitsList = MassFlow.Unit.BaseUnit.Grouping(GalviNor.Units.MassFlow.Unit.GroupEnum.Narrow)
+        measureLineNodeEquipmentCO2Emission.UnitsList = MassFlow.Unit.BaseUnit.Grouping(1)
         measureLineNodeEquipmentCO2Emission.Tag = enumThermalEquipmentResults.CO2Emissions
 
         '---------calculate basetotalCO2emission and proposedCO2emission
@@ -74,7 +74,7 @@ Partial Public Class ThermalEquipmentController
             measureLineNode1.Topic = thermalEquipmentBase.Name
             measureLineNode1.TopicLinked = True
             measureLineNode1.Unit = GetThermalEquipmentResultsUnits(enumThermalEquipmentResults.CO2Emissions)
-            measureLineNode1.UnitsList = MassFlow.Unit.BaseUnit.Grouping(GalviNor.Units.MassFlow.Unit.GroupEnum.Narrow)
+            measureLineNode1.UnitsList = MassFlow.Unit.BaseUnit.Grouping(1)
             If HashtableFluegasesBase.ContainsKey(thermalEquipmentBase.Name) = True Then
                 baseEquipCO2Emission = ThermalEquipmentRoom.CalculateDirectFurnaceCO2Emission(thermalEquipmentBase, HashtableFluegasesBase(thermalEquipmentBase.Name))
             Else
@@ -108,7 +108,7 @@ Partial Public Class ThermalEquipmentController
                 measureLineNode1.Topic = thermalEquipment.Name
                 measureLineNode1.TopicLinked = True
                 measureLineNode1.Unit = GetThermalEquipmentResultsUnits(enumThermalEquipmentResults.CO2Emissions)
-                measureLineNode1.UnitsList = MassFlow.Unit.BaseUnit.Grouping(GalviNor.Units.MassFlow.Unit.GroupEnum.Narrow)
+                measureLineNode1.UnitsList = MassFlow.Unit.BaseUnit.Grouping(1)
                 ' A furnace that exists only in the proposed model has no base emission, so its
                 ' base is fixed at zero t/h.
                 measureLineNode1.Base = New MassFlow(0, MassFlow.Unit.MetricTonPerHour)

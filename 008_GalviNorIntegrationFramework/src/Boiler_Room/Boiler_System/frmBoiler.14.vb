@@ -61,10 +61,10 @@ Partial Public Class frmBoiler
     Private Sub RefreshBaseDeaeratorInformation()
 
         'Set unit 
-        Dim objTemperatureUnit As Temperature.Unit = Me.mobjController.UnitManager.GetUnitFor(Framework.BaseFramework.BaseEquipmentType.DEAERATOR, Framework.boiler_System.EnumBoilerDeaeratorStringSelection.DEAERATOR_TEMPERATURE)
+        Dim objTemperatureUnit As Temperature.Unit = Me.mobjController.UnitManager.GetUnitFor(Framework.BaseFramework.BaseEquipmentType.DEAERATOR, Deaerator_System.enumDeaerator.OperatingTemperature)
         If objTemperatureUnit Is Nothing Then objTemperatureUnit = Temperature.Unit.BaseUnit
 
-        Dim objPressureUnit As Pressure.Unit = Me.mobjController.UnitManager.GetUnitFor(Framework.BaseFramework.BaseEquipmentType.DEAERATOR, Framework.boiler_System.EnumBoilerDeaeratorStringSelection.DEAERATOR_PRESSURE)
+        Dim objPressureUnit As Pressure.Unit = Me.mobjController.UnitManager.GetUnitFor(Framework.BaseFramework.BaseEquipmentType.DEAERATOR, Deaerator_System.enumDeaerator.OperatingPressure)
         If objPressureUnit Is Nothing Then objPressureUnit = Pressure.Unit.Baseunit
         ' Plain kilopascal and psi are swapped for their gauge forms, so deaerator pressure is
         ' always shown in gauge units. An absolute choice stored in UnitManager never reaches the
@@ -151,9 +151,9 @@ Partial Public Class frmBoiler
     Private Sub RefreshProposedDeaeratorInformation()
 
         'Set unit 
-        Dim objTemperatureUnit As GalviNor.Units.AUnit = Me.mobjController.UnitManager.GetUnitFor(Framework.BaseFramework.BaseEquipmentType.DEAERATOR, Framework.boiler_System.EnumBoilerDeaeratorStringSelection.DEAERATOR_TEMPERATURE)
+        Dim objTemperatureUnit As GalviNor.Units.AUnit = Me.mobjController.UnitManager.GetUnitFor(Framework.BaseFramework.BaseEquipmentType.DEAERATOR, Deaerator_System.enumDeaerator.OperatingTemperature)
         If objTemperatureUnit Is Nothing Then objTemperatureUnit = Temperature.Unit.BaseUnit
-        Dim objPressureUnit As Pressure.Unit = Me.mobjController.UnitManager.GetUnitFor(Framework.BaseFramework.BaseEquipmentType.DEAERATOR, Framework.boiler_System.EnumBoilerDeaeratorStringSelection.DEAERATOR_PRESSURE)
+        Dim objPressureUnit As Pressure.Unit = Me.mobjController.UnitManager.GetUnitFor(Framework.BaseFramework.BaseEquipmentType.DEAERATOR, Deaerator_System.enumDeaerator.OperatingPressure)
         If objPressureUnit Is Nothing Then objPressureUnit = Pressure.Unit.Baseunit
         If objPressureUnit Is Pressure.Unit.KiloPascal Then objPressureUnit = Pressure.Unit.KiloPascalG
         If objPressureUnit Is Pressure.Unit.psi Then objPressureUnit = Pressure.Unit.psiG
@@ -289,12 +289,12 @@ Partial Public Class frmBoiler
         Dim objPressureUnit As Pressure.Unit
         Dim decValue As Decimal = -1
 
-        objTemperatureUnit = Me.mobjController.UnitManager.GetUnitFor(Framework.BaseFramework.BaseEquipmentType.DEAERATOR, Framework.boiler_System.EnumBoilerDeaeratorStringSelection.DEAERATOR_TEMPERATURE)
+        objTemperatureUnit = Me.mobjController.UnitManager.GetUnitFor(Framework.BaseFramework.BaseEquipmentType.DEAERATOR, Deaerator_System.enumDeaerator.OperatingTemperature)
         If objTemperatureUnit Is Nothing Then objTemperatureUnit = Temperature.Unit.BaseUnit
         ' Here the gauge unit comes from Pressure.MakeGaugeUnit, not the two explicit swaps used
         ' when displaying. Both must give the same unit, or a typed pressure is stored in a
         ' different unit than the one shown beside it.
-        objPressureUnit = Pressure.MakeGaugeUnit(Me.mobjController.UnitManager.GetUnitFor(Framework.BaseFramework.BaseEquipmentType.DEAERATOR, Framework.boiler_System.EnumBoilerDeaeratorStringSelection.DEAERATOR_PRESSURE))
+        objPressureUnit = Pressure.MakeGaugeUnit(Me.mobjController.UnitManager.GetUnitFor(Framework.BaseFramework.BaseEquipmentType.DEAERATOR, Deaerator_System.enumDeaerator.OperatingPressure))
         If objPressureUnit Is Nothing Then objPressureUnit = Pressure.Unit.Baseunit
         ' Base
         If Not IsProposed Then
@@ -354,7 +354,7 @@ Partial Public Class frmBoiler
         If objUnit Is Pressure.Unit.KiloPascal Then objUnit = Pressure.Unit.KiloPascalG
         If objUnit Is Pressure.Unit.psi Then objUnit = Pressure.Unit.psiG
 
-        Me.mobjController.UnitManager.SetUnitFor(Framework.BaseFramework.BaseEquipmentType.DEAERATOR, Framework.boiler_System.EnumBoilerDeaeratorStringSelection.DEAERATOR_PRESSURE, objUnit)
+        Me.mobjController.UnitManager.SetUnitFor(Framework.BaseFramework.BaseEquipmentType.DEAERATOR, Deaerator_System.enumDeaerator.OperatingPressure, objUnit)
         Me.mboolIsLoading = False
         'Refresh display 
         If Not mobjBaseBoiler Is Nothing Then Me.RefreshBase()
@@ -371,7 +371,7 @@ Partial Public Class frmBoiler
 
         If objUnit Is Nothing Then objUnit = Temperature.Unit.BaseUnit
 
-        Me.mobjController.UnitManager.SetUnitFor(Framework.BaseFramework.BaseEquipmentType.DEAERATOR, Framework.boiler_System.EnumBoilerDeaeratorStringSelection.DEAERATOR_TEMPERATURE, objUnit)
+        Me.mobjController.UnitManager.SetUnitFor(Framework.BaseFramework.BaseEquipmentType.DEAERATOR, Deaerator_System.enumDeaerator.OperatingTemperature, objUnit)
         Me.mboolIsLoading = False
 
         'Refresh display 
@@ -408,7 +408,7 @@ Partial Public Class frmBoiler
         End If
 
         ' Update temperature 
-        Dim objMakeupWaterTemperatureUnit As GalviNor.Units.Temperature.Unit = Me.mobjController.UnitManager.GetUnitFor(Framework.BaseFramework.BaseEquipmentType.BOILER, Framework.boiler_System.EnumBoilerStringSelection.BOILER_MAKEUP_WATER_TEMPERATURE)
+        Dim objMakeupWaterTemperatureUnit As GalviNor.Units.Temperature.Unit = Me.mobjController.UnitManager.GetUnitFor(Framework.BaseFramework.BaseEquipmentType.BOILER, enumBoiler.FeedwaterMakeupInitialTemperature)
         ' Check Temperature Unit 
         If objMakeupWaterTemperatureUnit Is Nothing Then objMakeupWaterTemperatureUnit = Temperature.Unit.BaseUnit
         ' Make-up and condensate units are stored under BOILER, not DEAERATOR, and these combos
@@ -420,7 +420,7 @@ Partial Public Class frmBoiler
         End If
 
         ' Update temperature 
-        Dim objCondensateReturnTemperatureUnit As GalviNor.Units.Temperature.Unit = Me.mobjController.UnitManager.GetUnitFor(Framework.BaseFramework.BaseEquipmentType.BOILER, Framework.boiler_System.EnumBoilerStringSelection.BOILER_CONDENSATE_RETURN_TEMPERATURE)
+        Dim objCondensateReturnTemperatureUnit As GalviNor.Units.Temperature.Unit = Me.mobjController.UnitManager.GetUnitFor(Framework.BaseFramework.BaseEquipmentType.BOILER, enumBoiler.CondensateReturnTemperature)
         ' Check Temperature Unit 
         If objCondensateReturnTemperatureUnit Is Nothing Then objCondensateReturnTemperatureUnit = Temperature.Unit.BaseUnit
         If Not objCondensateReturnTemperatureUnit.Equals(Me.ucCoolCondensateReturnTemperature.ComboBox1.SelectedItem) Then
@@ -516,7 +516,7 @@ Partial Public Class frmBoiler
         End If
 
         ' Update temperature 
-        Dim objMakeupWaterTemperatureUnit As GalviNor.Units.Temperature.Unit = Me.mobjController.UnitManager.GetUnitFor(Framework.BaseFramework.BaseEquipmentType.BOILER, Framework.boiler_System.EnumBoilerStringSelection.BOILER_MAKEUP_WATER_TEMPERATURE)
+        Dim objMakeupWaterTemperatureUnit As GalviNor.Units.Temperature.Unit = Me.mobjController.UnitManager.GetUnitFor(Framework.BaseFramework.BaseEquipmentType.BOILER, enumBoiler.FeedwaterMakeupInitialTemperature)
         ' Check Temperature Unit 
         If objMakeupWaterTemperatureUnit Is Nothing Then objMakeupWaterTemperatureUnit = Temperature.Unit.BaseUnit
         If Not objMakeupWaterTemperatureUnit.Equals(Me.ucCoolMakeupWaterInitialTemperature.ComboBox1.SelectedItem) Then
@@ -526,7 +526,7 @@ Partial Public Class frmBoiler
         End If
 
         ' Update temperature 
-        Dim objCondensateReturnTemperatureUnit As GalviNor.Units.Temperature.Unit = Me.mobjController.UnitManager.GetUnitFor(Framework.BaseFramework.BaseEquipmentType.BOILER, Framework.boiler_System.EnumBoilerStringSelection.BOILER_CONDENSATE_RETURN_TEMPERATURE)
+        Dim objCondensateReturnTemperatureUnit As GalviNor.Units.Temperature.Unit = Me.mobjController.UnitManager.GetUnitFor(Framework.BaseFramework.BaseEquipmentType.BOILER, enumBoiler.CondensateReturnTemperature)
         ' Check Temperature Unit 
         If objCondensateReturnTemperatureUnit Is Nothing Then objCondensateReturnTemperatureUnit = Temperature.Unit.BaseUnit
         If Not objCondensateReturnTemperatureUnit.Equals(Me.ucCoolCondensateReturnTemperature.ComboBox1.SelectedItem) Then

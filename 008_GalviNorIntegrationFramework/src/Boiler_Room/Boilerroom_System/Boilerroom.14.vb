@@ -473,6 +473,31 @@ Namespace Boiler_Room.Boilerroom_System
             End Select
         End Function
 
+        ''' <summary>
+        ''' The room's list of one kind of equipment (its Count, IndexOf / Contains by name, items);
+        ''' Nothing for a kind the room does not hold.
+        ''' </summary>
+        Default Public ReadOnly Property Item(ByVal EquipmentType As BaseEquipmentType) As Object
+            Get
+                Select Case EquipmentType
+                    Case BaseEquipmentType.BOILER
+                        Return marrBoilers
+                    Case BaseEquipmentType.BLOWDOWN
+                        Return marrBlowdowns
+                    Case BaseEquipmentType.DEAERATOR
+                        Return marrDeaerators
+                    Case BaseEquipmentType.ECONOMIZER
+                        Return marrEconomizers
+                    Case BaseEquipmentType.FLASHCONDENSER
+                        Return marrFlashCondensers
+                    Case BaseEquipmentType.WATERHEATER
+                        Return marrWaterHeaters
+                    Case Else
+                        Return Nothing
+                End Select
+            End Get
+        End Property
+
     End Class
 
 End Namespace

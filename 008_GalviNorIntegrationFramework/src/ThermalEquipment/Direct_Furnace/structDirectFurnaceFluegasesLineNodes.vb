@@ -34,13 +34,13 @@ Namespace ThermalEquipment.Direct_Furnace
             ThUnit = Controller.GetDirectFurnaceUnits(enumDirectFurnace.TotalLossesFromFlueGases)
             mlncTotalLossesFromFluegases = New MeasureLineNode(ResourcesUtil.GetString(STR_TOTAL_LOSSES_FROM_FLUEGASES), ThUnit, BaseResults.TotalLossesFromFlueGases, ProposedResults.TotalLossesFromFlueGases, , "Heat load")
             ' This limits the unit choices for the row to the Stream grouping of heat-load units.
-            mlncTotalLossesFromFluegases.UnitsList = Units.HeatLoad.Unit.BaseUnit.Grouping(Units.HeatLoad.Unit.Grouping.Stream)
+            mlncTotalLossesFromFluegases.UnitsList = Units.HeatLoad.Unit.BaseUnit.Grouping(2)
             mlncTotalLossesFromFluegases.Tag = 119
 
             'LOSSES FROM CO
             ThUnit = Controller.GetDirectFurnaceUnits(enumDirectFurnace.LossesFromCO)
             mlncLossesFromCO = New MeasureLineNode(ResourcesUtil.GetString(STR_LOSSES_FROM_CO), ThUnit, BaseResults.LossesFromCO, ProposedResults.LossesFromCO, , "Heat load")
-            mlncLossesFromCO.UnitsList = Units.HeatLoad.Unit.BaseUnit.Grouping(Units.HeatLoad.Unit.Grouping.Stream)
+            mlncLossesFromCO.UnitsList = Units.HeatLoad.Unit.BaseUnit.Grouping(2)
             mlncLossesFromCO.Tag = 120
             mlncTotalLossesFromFluegases.AddChild(mlncLossesFromCO)
 
@@ -49,14 +49,14 @@ Namespace ThermalEquipment.Direct_Furnace
             ' The variable is reused for each flue-gas child. Each node has to be added to its
             ' parent before the variable is given the next one.
             mlncLossesFromCO = New MeasureLineNode(ResourcesUtil.GetString(STR_LOSSES_FROM_H2), ThUnit, BaseResults.LossesFromH2, ProposedResults.LossesFromH2, , "Heat load")
-            mlncLossesFromCO.UnitsList = Units.HeatLoad.Unit.BaseUnit.Grouping(Units.HeatLoad.Unit.Grouping.Stream)
+            mlncLossesFromCO.UnitsList = Units.HeatLoad.Unit.BaseUnit.Grouping(2)
             mlncLossesFromCO.Tag = 121
             mlncTotalLossesFromFluegases.AddChild(mlncLossesFromCO)
 
             'HEAT LOSSES FROM FLUE GASES
             ThUnit = Controller.GetDirectFurnaceUnits(enumDirectFurnace.HeatLossesFromFlueGases)
             mlncLossesFromCO = New MeasureLineNode(ResourcesUtil.GetString(STR_HEAT_LOSSES_FROM_FLUEGASES), ThUnit, BaseResults.HeatLossesFromFlueGases, ProposedResults.HeatLossesFromFlueGases, , "Heat load")
-            mlncLossesFromCO.UnitsList = Units.HeatLoad.Unit.BaseUnit.Grouping(Units.HeatLoad.Unit.Grouping.Stream)
+            mlncLossesFromCO.UnitsList = Units.HeatLoad.Unit.BaseUnit.Grouping(2)
             mlncLossesFromCO.Tag = 122
             mlncTotalLossesFromFluegases.AddChild(mlncLossesFromCO)
 
@@ -68,13 +68,13 @@ Namespace ThermalEquipment.Direct_Furnace
             ' Total losses groups openings, radiation and cooling circuits in that order. The
             ' flue-gas total is a separate root node and is not a child of this one.
             mlncTotalLosses = New MeasureLineNode(ResourcesUtil.GetString(STR_TOTAL_LOSSES), ThUnit, BaseResults.TotalLosses, ProposedResults.TotalLosses, , "Heat load")
-            mlncTotalLosses.UnitsList = Units.HeatLoad.Unit.BaseUnit.Grouping(Units.HeatLoad.Unit.Grouping.Stream)
+            mlncTotalLosses.UnitsList = Units.HeatLoad.Unit.BaseUnit.Grouping(2)
             mlncTotalLosses.Tag = 129
 
             'LOSSES FROM OPENING
             ThUnit = Controller.GetDirectFurnaceUnits(enumDirectFurnace.TotalLossesOpenings)
             mlncLosses = New MeasureLineNode(ResourcesUtil.GetString(STR_TOTAL_LOSSES_OPENINGS), ThUnit, BaseResults.TotalLossesOpenings, ProposedResults.TotalLossesOpenings, , "Heat load")
-            mlncLosses.UnitsList = Units.HeatLoad.Unit.BaseUnit.Grouping(Units.HeatLoad.Unit.Grouping.Stream)
+            mlncLosses.UnitsList = Units.HeatLoad.Unit.BaseUnit.Grouping(2)
             mlncLosses.Tag = 125
 
             ' The per-opening unit is read once and used for every row in the loop.
@@ -108,14 +108,14 @@ Namespace ThermalEquipment.Direct_Furnace
 
             ThUnit = Controller.GetDirectFurnaceUnits(enumDirectFurnace.TotalRadiationLosses)
             mlncLossesRadiation = New MeasureLineNode(ResourcesUtil.GetString(STR_RADIATION_LOSSES), ThUnit, BaseResults.TotalRadiationLosses, ProposedResults.TotalRadiationLosses, , "Heat load")
-            mlncLossesRadiation.UnitsList = Units.HeatLoad.Unit.BaseUnit.Grouping(Units.HeatLoad.Unit.Grouping.Stream)
+            mlncLossesRadiation.UnitsList = Units.HeatLoad.Unit.BaseUnit.Grouping(2)
             mlncLossesRadiation.Tag = 125
             mlncTotalLosses.AddChild(mlncLossesRadiation)
 
             'LOSSES COLD CIRCUITS
             ThUnit = Controller.GetDirectFurnaceUnits(enumDirectFurnace.TotalCoolingCircuitLosses)
             mlncTotalColdCircuitLosses = New MeasureLineNode(ResourcesUtil.GetString(STR_TOTAL_COOLING_CIRCUIT_LOSSES), ThUnit, BaseResults.TotalCoolingCircuitLosses, ProposedResults.TotalCoolingCircuitLosses, , "Heat load")
-            mlncTotalColdCircuitLosses.UnitsList = Units.HeatLoad.Unit.BaseUnit.Grouping(Units.HeatLoad.Unit.Grouping.Stream)
+            mlncTotalColdCircuitLosses.UnitsList = Units.HeatLoad.Unit.BaseUnit.Grouping(2)
             mlncTotalColdCircuitLosses.Tag = 126
 
 

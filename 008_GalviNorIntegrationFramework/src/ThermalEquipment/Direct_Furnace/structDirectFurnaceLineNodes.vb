@@ -130,7 +130,7 @@ Namespace ThermalEquipment.Direct_Furnace
             ' Measure rows offer units from the TimeSerie grouping of their own quantity's base
             ' unit: heat load, mass flow or temperature. The last constructor argument names the
             ' same quantity.
-            DirectCast(tmp, MeasureLineNode).UnitsList = GalviNor.Units.HeatLoad.Unit.BaseUnit.Grouping(GalviNor.Units.AUnit.GroupingType.TimeSerie)
+            DirectCast(tmp, MeasureLineNode).UnitsList = GalviNor.Units.HeatLoad.Unit.BaseUnit.Grouping(2)
             ' Each measure row's Tag matches the id given to GetUnitFor for that row, here 94.
             ' Keep the two numbers in step when adding or moving a row.
             tmp.Tag = 94
@@ -138,25 +138,25 @@ Namespace ThermalEquipment.Direct_Furnace
             Dim subtmp As AbstractLineNode
             subtmp = New MeasureLineNode(ResourcesUtil.GetString(STR_FOSSILFUEL_CONSUMPTION), UnitManager.GetUnitFor( _
                                 Framework.BaseFramework.BaseEquipmentType.DIRECTFURNANCE, 90), Baseresults.FossilFuelConsumption, ProposedResults.FossilFuelConsumption, 1, "Heat load")
-            DirectCast(subtmp, MeasureLineNode).UnitsList = GalviNor.Units.HeatLoad.Unit.BaseUnit.Grouping(GalviNor.Units.AUnit.GroupingType.TimeSerie)
+            DirectCast(subtmp, MeasureLineNode).UnitsList = GalviNor.Units.HeatLoad.Unit.BaseUnit.Grouping(2)
             subtmp.Tag = 90
             tmp.Nodes.Add(subtmp)
 
             subtmp = New MeasureLineNode(ResourcesUtil.GetString(STR_ELECTRICITY_CONSUMPTION), UnitManager.GetUnitFor( _
                                 Framework.BaseFramework.BaseEquipmentType.DIRECTFURNANCE, 91), Baseresults.ElectricityConsumption, ProposedResults.ElectricityConsumption, 1, "Heat load")
-            DirectCast(subtmp, MeasureLineNode).UnitsList = GalviNor.Units.HeatLoad.Unit.BaseUnit.Grouping(GalviNor.Units.AUnit.GroupingType.TimeSerie)
+            DirectCast(subtmp, MeasureLineNode).UnitsList = GalviNor.Units.HeatLoad.Unit.BaseUnit.Grouping(2)
             subtmp.Tag = 91
             tmp.Nodes.Add(subtmp)
 
             subtmp = New MeasureLineNode(ResourcesUtil.GetString(STR_STEAM_CONSUMPTION), UnitManager.GetUnitFor( _
                     Framework.BaseFramework.BaseEquipmentType.DIRECTFURNANCE, 92), Baseresults.SteamConsumption, ProposedResults.SteamConsumption, 1, "Heat load")
-            DirectCast(subtmp, MeasureLineNode).UnitsList = GalviNor.Units.HeatLoad.Unit.BaseUnit.Grouping(GalviNor.Units.AUnit.GroupingType.TimeSerie)
+            DirectCast(subtmp, MeasureLineNode).UnitsList = GalviNor.Units.HeatLoad.Unit.BaseUnit.Grouping(2)
             subtmp.Tag = 92
             tmp.Nodes.Add(subtmp)
 
             subtmp = New MeasureLineNode(ResourcesUtil.GetString(STR_OTHERFUEL_CONSUMPTION), UnitManager.GetUnitFor( _
                                  Framework.BaseFramework.BaseEquipmentType.DIRECTFURNANCE, 93), Baseresults.OtherFuelConsumption, ProposedResults.OtherFuelConsumption, 1, "Heat load")
-            DirectCast(subtmp, MeasureLineNode).UnitsList = GalviNor.Units.HeatLoad.Unit.BaseUnit.Grouping(GalviNor.Units.AUnit.GroupingType.TimeSerie)
+            DirectCast(subtmp, MeasureLineNode).UnitsList = GalviNor.Units.HeatLoad.Unit.BaseUnit.Grouping(2)
             subtmp.Tag = 93
             tmp.Nodes.Add(subtmp)
             ' Stored only now, after all four consumption children are attached.
@@ -164,18 +164,18 @@ Namespace ThermalEquipment.Direct_Furnace
 
             tmp = New MeasureLineNode(ResourcesUtil.GetString(STR_ENERGY_AVAILABLE_IN_FLUEGAS), UnitManager.GetUnitFor( _
                              Framework.BaseFramework.BaseEquipmentType.DIRECTFURNANCE, 99), Baseresults.EnergyAvailableInFluegas, ProposedResults.EnergyAvailableInFluegas, 1, "Heat load")
-            DirectCast(tmp, MeasureLineNode).UnitsList = GalviNor.Units.HeatLoad.Unit.BaseUnit.Grouping(GalviNor.Units.AUnit.GroupingType.TimeSerie)
+            DirectCast(tmp, MeasureLineNode).UnitsList = GalviNor.Units.HeatLoad.Unit.BaseUnit.Grouping(2)
             tmp.Tag = 99
 
             subtmp = New MeasureLineNode(ResourcesUtil.GetString(STR_FLUEGAS_FLOWRATE), UnitManager.GetUnitFor( _
                                            Framework.BaseFramework.BaseEquipmentType.DIRECTFURNANCE, 100), Baseresults.FluegasFlow, ProposedResults.FluegasFlow, 1, "Mass flow")
-            DirectCast(subtmp, MeasureLineNode).UnitsList = GalviNor.Units.MassFlow.Unit.BaseUnit.Grouping(GalviNor.Units.AUnit.GroupingType.TimeSerie)
+            DirectCast(subtmp, MeasureLineNode).UnitsList = GalviNor.Units.MassFlow.Unit.BaseUnit.Grouping(2)
             subtmp.Tag = 100
             tmp.Nodes.Add(subtmp)
 
             subtmp = New MeasureLineNode(ResourcesUtil.GetString(STR_FLUEGAS_TEMPERATURE), UnitManager.GetUnitFor( _
                                                  Framework.BaseFramework.BaseEquipmentType.DIRECTFURNANCE, 102), Baseresults.FluegasTemperature, ProposedResults.FluegasTemperature, 1, "Temperature")
-            DirectCast(subtmp, MeasureLineNode).UnitsList = GalviNor.Units.Temperature.Unit.BaseUnit.Grouping(GalviNor.Units.AUnit.GroupingType.TimeSerie)
+            DirectCast(subtmp, MeasureLineNode).UnitsList = GalviNor.Units.Temperature.Unit.BaseUnit.Grouping(2)
             subtmp.Tag = 102
             tmp.Nodes.Add(subtmp)
 
@@ -189,7 +189,7 @@ Namespace ThermalEquipment.Direct_Furnace
 
             subtmp = New MeasureLineNode(ResourcesUtil.GetString(STR_FLEUGAS_DEWPOINT), UnitManager.GetUnitFor( _
                                                                   Framework.BaseFramework.BaseEquipmentType.DIRECTFURNANCE, 103), Baseresults.FluegasDewpoint, ProposedResults.FluegasDewpoint, 1, "Temperature")
-            DirectCast(subtmp, MeasureLineNode).UnitsList = GalviNor.Units.Temperature.Unit.BaseUnit.Grouping(GalviNor.Units.AUnit.GroupingType.TimeSerie)
+            DirectCast(subtmp, MeasureLineNode).UnitsList = GalviNor.Units.Temperature.Unit.BaseUnit.Grouping(2)
             subtmp.Tag = 103
             tmp.Nodes.Add(subtmp)
 
@@ -202,18 +202,18 @@ Namespace ThermalEquipment.Direct_Furnace
             ' changes this row's unit id and the cost label together.
             tmp = New MeasureLineNode(ResourcesUtil.GetString(STR_ENERGY_AVAILABLE_IN_PRODUCT), UnitManager.GetUnitFor( _
                  Framework.BaseFramework.BaseEquipmentType.DIRECTFURNANCE, STR_DOLLAR_PER_YEAR), Baseresults.ProductEnergy, ProposedResults.ProductEnergy, 1, "Heat load")
-            DirectCast(tmp, MeasureLineNode).UnitsList = GalviNor.Units.HeatLoad.Unit.BaseUnit.Grouping(GalviNor.Units.AUnit.GroupingType.TimeSerie)
+            DirectCast(tmp, MeasureLineNode).UnitsList = GalviNor.Units.HeatLoad.Unit.BaseUnit.Grouping(2)
             tmp.Tag = STR_DOLLAR_PER_YEAR
 
             subtmp = New MeasureLineNode(ResourcesUtil.GetString(STR_PRODUCT_FLOWRATE), UnitManager.GetUnitFor( _
                                            Framework.BaseFramework.BaseEquipmentType.DIRECTFURNANCE, 110), Baseresults.ProductFlowrate, ProposedResults.ProductFlowrate, 1, "Mass flow")
-            DirectCast(subtmp, MeasureLineNode).UnitsList = GalviNor.Units.MassFlow.Unit.BaseUnit.Grouping(GalviNor.Units.AUnit.GroupingType.TimeSerie)
+            DirectCast(subtmp, MeasureLineNode).UnitsList = GalviNor.Units.MassFlow.Unit.BaseUnit.Grouping(2)
             subtmp.Tag = 110
             tmp.Nodes.Add(subtmp)
 
             subtmp = New MeasureLineNode(ResourcesUtil.GetString(STR_PRODUCT_TEMPERATURE), UnitManager.GetUnitFor( _
                                                          Framework.BaseFramework.BaseEquipmentType.DIRECTFURNANCE, 111), Baseresults.ProductTemperature, ProposedResults.ProductTemperature, 1, "Temperature")
-            DirectCast(subtmp, MeasureLineNode).UnitsList = GalviNor.Units.Temperature.Unit.BaseUnit.Grouping(GalviNor.Units.AUnit.GroupingType.TimeSerie)
+            DirectCast(subtmp, MeasureLineNode).UnitsList = GalviNor.Units.Temperature.Unit.BaseUnit.Grouping(2)
             subtmp.Tag = 111
             tmp.Nodes.Add(subtmp)
 
@@ -222,18 +222,18 @@ Namespace ThermalEquipment.Direct_Furnace
 
             tmp = New MeasureLineNode(ResourcesUtil.GetString(STR_ENERGY_AVAILABLE_IN_BYPRODUCT), UnitManager.GetUnitFor( _
                  Framework.BaseFramework.BaseEquipmentType.DIRECTFURNANCE, 112), Baseresults.ByProductEnergy, ProposedResults.ByProductEnergy, 1, "Heat load")
-            DirectCast(tmp, MeasureLineNode).UnitsList = GalviNor.Units.HeatLoad.Unit.BaseUnit.Grouping(GalviNor.Units.AUnit.GroupingType.TimeSerie)
+            DirectCast(tmp, MeasureLineNode).UnitsList = GalviNor.Units.HeatLoad.Unit.BaseUnit.Grouping(2)
             tmp.Tag = 112
 
             subtmp = New MeasureLineNode(ResourcesUtil.GetString(STR_BYPRODUCT_FLOWRATE), UnitManager.GetUnitFor( _
                                            Framework.BaseFramework.BaseEquipmentType.DIRECTFURNANCE, 113), Baseresults.ByProductFlowrate, ProposedResults.ByProductFlowrate, 1, "Mass flow")
-            DirectCast(subtmp, MeasureLineNode).UnitsList = GalviNor.Units.MassFlow.Unit.BaseUnit.Grouping(GalviNor.Units.AUnit.GroupingType.TimeSerie)
+            DirectCast(subtmp, MeasureLineNode).UnitsList = GalviNor.Units.MassFlow.Unit.BaseUnit.Grouping(2)
             subtmp.Tag = 113
             tmp.Nodes.Add(subtmp)
 
             subtmp = New MeasureLineNode(ResourcesUtil.GetString(STR_BYPRODUCT_TEMPERATURE), UnitManager.GetUnitFor( _
                                                          Framework.BaseFramework.BaseEquipmentType.DIRECTFURNANCE, 114), Baseresults.ByProductTemperature, ProposedResults.ByProductTemperature, 1, "Temperature")
-            DirectCast(subtmp, MeasureLineNode).UnitsList = GalviNor.Units.Temperature.Unit.BaseUnit.Grouping(GalviNor.Units.AUnit.GroupingType.TimeSerie)
+            DirectCast(subtmp, MeasureLineNode).UnitsList = GalviNor.Units.Temperature.Unit.BaseUnit.Grouping(2)
             subtmp.Tag = 114
             tmp.Nodes.Add(subtmp)
 
@@ -264,7 +264,7 @@ Namespace ThermalEquipment.Direct_Furnace
                                     Framework.BaseFramework.BaseEquipmentType.DIRECTFURNANCE, 115), Baseresults.CostPerTonOfProduct, ProposedResults.CostPerTonOfProduct, GalviNor.Units.MassCost.Unit.BaseUnit.DecimalPrecisionBonus, "Mass Cost")
             DirectCast(subsubtmp, MeasureLineNode).DecimalPrecision = 2
             DirectCast(subsubtmp, MeasureLineNode).VariablePrecision = True
-            DirectCast(subsubtmp, MeasureLineNode).UnitsList = GalviNor.Units.MassCost.Unit.BaseUnit.Grouping(GalviNor.Units.AUnit.GroupingType.TimeSerie)
+            DirectCast(subsubtmp, MeasureLineNode).UnitsList = GalviNor.Units.MassCost.Unit.BaseUnit.Grouping(2)
             ' Sets the same unit the constructor already received from GetUnitFor with id 115.
             DirectCast(subsubtmp, MeasureLineNode).Unit = UnitManager.GetUnitFor(Framework.BaseFramework.BaseEquipmentType.DIRECTFURNANCE, 115)
             subsubtmp.Tag = 115
@@ -283,7 +283,7 @@ Namespace ThermalEquipment.Direct_Furnace
             DirectCast(tmp, MeasureLineNode).Proposed = ProposedResults.EmissionCO2
             DirectCast(tmp, MeasureLineNode).DecimalPrecision = 1
             DirectCast(tmp, MeasureLineNode).Unit = UnitManager.GetUnitFor(Framework.BaseFramework.BaseEquipmentType.DIRECTFURNANCE, 116)
-            DirectCast(tmp, MeasureLineNode).UnitsList = GalviNor.Units.MassFlow.Unit.BaseUnit.Grouping(GalviNor.Units.AUnit.GroupingType.Derived)
+            DirectCast(tmp, MeasureLineNode).UnitsList = GalviNor.Units.MassFlow.Unit.BaseUnit.Grouping(2)
             ' CO2 per ton stays a string row in ton per ton with 2 digits, so it does not follow
             ' the unit chosen for the parent row.
             subtmp = New StringLineNode(ResourcesUtil.GetString(STR_CO2EMISSION_PER_TON), ResourcesUtil.GetString(STR_TON_PER_TON), _

@@ -239,7 +239,7 @@ Public Class ucBurnerInfo
         Dim aUnit As Units.HeatLoad.Unit = DirectCast(UcCoolFuel1BurnersRatedPower.ComboBox1.SelectedItem, Units.HeatLoad.Unit)
         ' An empty selection is stored as the base unit.
         If aUnit Is Nothing Then aUnit = Units.HeatLoad.Unit.BaseUnit
-        mobjController.UnitManager.SetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, BaseFramework.HeatLoad_UnitType.BurnersRatedpower, aUnit)
+        mobjController.UnitManager.SetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, enumDirectFurnace.FuelBurnerRatedPower, aUnit)
         mboolIsLoading = False
         If mobjBaseFuelInfo IsNot Nothing Then
             RefreshBase()
@@ -253,7 +253,7 @@ Public Class ucBurnerInfo
         mboolIsLoading = True
         Dim aUnit As Units.Temperature.Unit = DirectCast(UcCoolFuel1OxidizerTemperature.ComboBox1.SelectedItem, Units.Temperature.Unit)
         If aUnit Is Nothing Then aUnit = Units.Temperature.Unit.BaseUnit
-        mobjController.UnitManager.SetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, BaseFramework.Temperature_UnitType.OxidizerTemperature, aUnit)
+        mobjController.UnitManager.SetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, enumDirectFurnace.FuelOxidizerTemperature, aUnit)
         mboolIsLoading = False
         If mobjBaseFuelInfo IsNot Nothing Then
             RefreshBase()
@@ -267,7 +267,7 @@ Public Class ucBurnerInfo
         mboolIsLoading = True
         Dim aUnit As Units.Temperature.Unit = DirectCast(UcCoolFuel1Temperature.ComboBox1.SelectedItem, Units.Temperature.Unit)
         If aUnit Is Nothing Then aUnit = Units.Temperature.Unit.BaseUnit
-        mobjController.UnitManager.SetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, BaseFramework.Temperature_UnitType.KeyTemperature, aUnit)
+        mobjController.UnitManager.SetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, enumDirectFurnace.FuelTemperature, aUnit)
         mboolIsLoading = False
         If mobjBaseFuelInfo IsNot Nothing Then
             RefreshBase()
@@ -284,15 +284,15 @@ Public Class ucBurnerInfo
         If mobjController Is Nothing Then Exit Sub
 
         'adding possible units and set selected values
-        Dim objTempUnit As Units.Temperature.Unit = DirectCast(mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, BaseFramework.Temperature_UnitType.KeyTemperature), Units.Temperature.Unit)
+        Dim objTempUnit As Units.Temperature.Unit = DirectCast(mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, enumDirectFurnace.FuelTemperature), Units.Temperature.Unit)
         If objTempUnit Is Nothing Then objTempUnit = Units.Temperature.Unit.BaseUnit
-        Dim objOxidizerTempUnit As Units.Temperature.Unit = DirectCast(mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, BaseFramework.Temperature_UnitType.OxidizerTemperature), Units.Temperature.Unit)
+        Dim objOxidizerTempUnit As Units.Temperature.Unit = DirectCast(mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, enumDirectFurnace.FuelOxidizerTemperature), Units.Temperature.Unit)
         If objOxidizerTempUnit Is Nothing Then objOxidizerTempUnit = Units.Temperature.Unit.BaseUnit
-        Dim objPressureUnit As Units.Pressure.Unit = DirectCast(mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, BaseFramework.Pressure_UnitType.OxidizerPressure), Units.Pressure.Unit)
+        Dim objPressureUnit As Units.Pressure.Unit = DirectCast(mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, enumDirectFurnace.FuelOxidizerPressure), Units.Pressure.Unit)
         If objPressureUnit Is Nothing Then objPressureUnit = Units.Pressure.Unit.Baseunit
-        Dim objBurnerRatedPowerPerUnit As Units.HeatLoad.Unit = DirectCast(mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, BaseFramework.HeatLoad_UnitType.BurnersRatedpower), Units.HeatLoad.Unit)
+        Dim objBurnerRatedPowerPerUnit As Units.HeatLoad.Unit = DirectCast(mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, enumDirectFurnace.FuelBurnerRatedPower), Units.HeatLoad.Unit)
         If objBurnerRatedPowerPerUnit Is Nothing Then objBurnerRatedPowerPerUnit = Units.HeatLoad.Unit.BaseUnit
-        Dim objO2PercentageUnit As Units.DryWet.Unit = CType(mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, BaseFramework.DryWet_UnitType.O2_DryWet), Units.DryWet.Unit)
+        Dim objO2PercentageUnit As Units.DryWet.Unit = CType(mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, enumDirectFurnace.FuelO2Percentage), Units.DryWet.Unit)
         If objO2PercentageUnit Is Nothing Then objO2PercentageUnit = CType(Units.DryWet.Unit.BaseUnit, Units.DryWet.Unit)
         BaseFramework.UnitsHelper.FeedUnitsToComboBox(UcCoolFuel1Temperature.ComboBox1, Units.Temperature.Unit.BaseUnit, 0, objTempUnit)
         BaseFramework.UnitsHelper.FeedUnitsToComboBox(UcCoolFuel1OxidizerTemperature.ComboBox1, Units.Temperature.Unit.BaseUnit, 0, objOxidizerTempUnit)
@@ -301,7 +301,7 @@ Public Class ucBurnerInfo
         ' UnitManager and is only read when a value is validated.
         BaseFramework.UnitsHelper.FeedUnitsToComboBox(UcCoolFuel1O2Percentage.ComboBox1, Units.DryWet.Unit.BaseUnit, 0, objO2PercentageUnit)
 
-        Dim objAbsoluteHumidityUnit As AirSteam.Units.Humidity.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, BaseFramework.HumidityType.AbsoluteHumidity)
+        Dim objAbsoluteHumidityUnit As AirSteam.Units.Humidity.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, enumDirectFurnace.FuelHumidity)
         If objAbsoluteHumidityUnit Is Nothing Then objAbsoluteHumidityUnit = AirSteam.Units.Humidity.Unit.BaseUnit
         AirSteam.Units.HumidityLibrary.FeedHumidityToCombobox(UcCoolFuel1AbsoluteHumidityUnit.ComboBox1, 0, objAbsoluteHumidityUnit)
 
@@ -438,7 +438,7 @@ Public Class ucBurnerInfo
         Dim aUnit As AirSteam.Units.Humidity.Unit = DirectCast(UcCoolFuel1AbsoluteHumidityUnit.ComboBox1.SelectedItem, AirSteam.Units.Humidity.Unit)
         If aUnit Is Nothing Then aUnit = AirSteam.Units.Humidity.Unit.BaseUnit
         ' Controller must be set: UnitManager is read here without a check.
-        mobjController.UnitManager.SetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, BaseFramework.HumidityType.AbsoluteHumidity, aUnit)
+        mobjController.UnitManager.SetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, enumDirectFurnace.FuelHumidity, aUnit)
         mboolIsLoading = False
         ' UpdateHumidityUnit already raises ObjectUpdated for each side present. The block below
         ' raises it again after the refresh, so listeners get two updates per unit change.
@@ -546,28 +546,28 @@ Public Class ucBurnerInfo
             End If
         Else
             'UPDATE UNITS
-            Dim objUnit As Units.Temperature.Unit = DirectCast(mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, BaseFramework.Temperature_UnitType.KeyTemperature), Units.Temperature.Unit)
+            Dim objUnit As Units.Temperature.Unit = DirectCast(mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, enumDirectFurnace.FuelTemperature), Units.Temperature.Unit)
             If objUnit Is Nothing Then objUnit = Units.Temperature.Unit.BaseUnit
             If Not Me.UcCoolFuel1Temperature.ComboBox1.SelectedItem.Equals(objUnit) Then
                 mboolIsLoading = True
                 Me.UcCoolFuel1Temperature.ComboBox1.SelectedItem = objUnit
                 mboolIsLoading = False
             End If
-            Dim objOxidizerTempUnit As Units.Temperature.Unit = DirectCast(mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, BaseFramework.Temperature_UnitType.OxidizerTemperature), Units.Temperature.Unit)
+            Dim objOxidizerTempUnit As Units.Temperature.Unit = DirectCast(mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, enumDirectFurnace.FuelOxidizerTemperature), Units.Temperature.Unit)
             If objOxidizerTempUnit Is Nothing Then objOxidizerTempUnit = Units.Temperature.Unit.BaseUnit
             If Not Me.UcCoolFuel1OxidizerTemperature.ComboBox1.SelectedItem.Equals(objOxidizerTempUnit) Then
                 mboolIsLoading = True
                 Me.UcCoolFuel1OxidizerTemperature.ComboBox1.SelectedItem = objOxidizerTempUnit
                 mboolIsLoading = False
             End If
-            Dim objRatedPowerUnit As Units.HeatLoad.Unit = DirectCast(mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, BaseFramework.HeatLoad_UnitType.BurnersRatedpower), Units.HeatLoad.Unit)
+            Dim objRatedPowerUnit As Units.HeatLoad.Unit = DirectCast(mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, enumDirectFurnace.FuelBurnerRatedPower), Units.HeatLoad.Unit)
             If objRatedPowerUnit Is Nothing Then objRatedPowerUnit = Units.HeatLoad.Unit.BaseUnit
             If Not Me.UcCoolFuel1BurnersRatedPower.ComboBox1.SelectedItem.Equals(objRatedPowerUnit) Then
                 mboolIsLoading = True
                 Me.UcCoolFuel1BurnersRatedPower.ComboBox1.SelectedItem = objRatedPowerUnit
                 mboolIsLoading = False
             End If
-            Dim objAbsoluteHumidity As AirSteam.Units.Humidity.Unit = DirectCast(mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, BaseFramework.HumidityType.AbsoluteHumidity), AirSteam.Units.Humidity.Unit)
+            Dim objAbsoluteHumidity As AirSteam.Units.Humidity.Unit = DirectCast(mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, enumDirectFurnace.FuelHumidity), AirSteam.Units.Humidity.Unit)
             If objAbsoluteHumidity Is Nothing Then objAbsoluteHumidity = AirSteam.Units.Humidity.Unit.BaseUnit
             If Not Me.UcCoolFuel1AbsoluteHumidityUnit.ComboBox1.SelectedItem.Equals(objAbsoluteHumidity) Then
                 mboolIsLoading = True
@@ -623,28 +623,28 @@ Public Class ucBurnerInfo
         Else
 
             'UPDATE UNITS
-            Dim objUnit As Units.Temperature.Unit = DirectCast(mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, BaseFramework.Temperature_UnitType.KeyTemperature), Units.Temperature.Unit)
+            Dim objUnit As Units.Temperature.Unit = DirectCast(mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, enumDirectFurnace.FuelTemperature), Units.Temperature.Unit)
             If objUnit Is Nothing Then objUnit = Units.Temperature.Unit.BaseUnit
             If Not Me.UcCoolFuel1Temperature.ComboBox1.SelectedItem.Equals(objUnit) Then
                 mboolIsLoading = True
                 Me.UcCoolFuel1Temperature.ComboBox1.SelectedItem = objUnit
                 mboolIsLoading = False
             End If
-            Dim objOxidizerTempUnit As Units.Temperature.Unit = DirectCast(mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, BaseFramework.Temperature_UnitType.OxidizerTemperature), Units.Temperature.Unit)
+            Dim objOxidizerTempUnit As Units.Temperature.Unit = DirectCast(mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, enumDirectFurnace.FuelOxidizerTemperature), Units.Temperature.Unit)
             If objOxidizerTempUnit Is Nothing Then objOxidizerTempUnit = Units.Temperature.Unit.BaseUnit
             If Not Me.UcCoolFuel1OxidizerTemperature.ComboBox1.SelectedItem.Equals(objOxidizerTempUnit) Then
                 mboolIsLoading = True
                 Me.UcCoolFuel1OxidizerTemperature.ComboBox1.SelectedItem = objOxidizerTempUnit
                 mboolIsLoading = False
             End If
-            Dim objRatedPowerUnit As Units.HeatLoad.Unit = DirectCast(mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, BaseFramework.HeatLoad_UnitType.BurnersRatedpower), Units.HeatLoad.Unit)
+            Dim objRatedPowerUnit As Units.HeatLoad.Unit = DirectCast(mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, enumDirectFurnace.FuelBurnerRatedPower), Units.HeatLoad.Unit)
             If objRatedPowerUnit Is Nothing Then objRatedPowerUnit = Units.HeatLoad.Unit.BaseUnit
             If Not Me.UcCoolFuel1BurnersRatedPower.ComboBox1.SelectedItem.Equals(objRatedPowerUnit) Then
                 mboolIsLoading = True
                 Me.UcCoolFuel1BurnersRatedPower.ComboBox1.SelectedItem = objRatedPowerUnit
                 mboolIsLoading = False
             End If
-            Dim objAbsoluteHumidity As AirSteam.Units.Humidity.Unit = DirectCast(mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, BaseFramework.HumidityType.AbsoluteHumidity), AirSteam.Units.Humidity.Unit)
+            Dim objAbsoluteHumidity As AirSteam.Units.Humidity.Unit = DirectCast(mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, enumDirectFurnace.FuelHumidity), AirSteam.Units.Humidity.Unit)
             If objAbsoluteHumidity Is Nothing Then objAbsoluteHumidity = AirSteam.Units.Humidity.Unit.BaseUnit
             If Not Me.UcCoolFuel1AbsoluteHumidityUnit.ComboBox1.SelectedItem.Equals(objAbsoluteHumidity) Then
                 mboolIsLoading = True
@@ -893,26 +893,25 @@ Public Class ucBurnerInfo
 
 
         ' All fields are reset to valid first; only properties in the returned stack are then
-        ' marked invalid. The cases compare IDs from several enums, so if two share a value the
-        ' first matching case wins.
+        ' marked invalid.
         Dim validationeStack As Stack(Of BaseFramework.ValidationItem) = CType(mobjBaseFuelInfo, BaseFramework.IValidateEquipment).ValidateEquipment("", Nothing)
         Dim validationItem As New BaseFramework.ValidationItem
         While validationeStack.Count > 0
             validationItem = validationeStack.Pop
             Select Case validationItem.PropertyID
-                Case BaseFramework.HumidityType.AbsoluteHumidity
+                Case enumDirectFurnace.FuelHumidity
                     Me.txtBaseFuel1AbsoluteHumidity.ForeColor = INVALID_FORECOLOR
-                Case BaseFramework.HeatLoad_UnitType.BurnersRatedpower
+                Case enumDirectFurnace.FuelBurnerRatedPower
                     Me.txtBaseFuel1BurnersRatedPower.ForeColor = INVALID_FORECOLOR
-                Case BaseFramework.DryWet_UnitType.O2_DryWet
+                Case enumDirectFurnace.FuelO2Percentage
                     Me.txtBaseFuel1O2Percentage.ForeColor = INVALID_FORECOLOR
-                Case BaseFramework.Temperature_UnitType.OxidizerTemperature
+                Case enumDirectFurnace.FuelOxidizerTemperature
                     Me.txtBaseFuel1OxidizerTemperature.ForeColor = INVALID_FORECOLOR
-                Case BaseFramework.MassRatio_Type.DefaultMassRatio
+                Case enumDirectFurnace.FuelMassRatio
                     Me.txtBaseFuel1MassRatio.ForeColor = INVALID_FORECOLOR
-                Case BaseFramework.Percentage_Type.RatedPowerPercentage
+                Case enumDirectFurnace.FuelBurnerRatedPowerPercentage
                     Me.txtBaseFuel1RatedPowerPercentage.ForeColor = INVALID_FORECOLOR
-                Case BaseFramework.Temperature_UnitType.KeyTemperature
+                Case enumDirectFurnace.FuelTemperature
                     Me.txtBaseFuel1Temperature.ForeColor = INVALID_FORECOLOR
                 Case Else
             End Select
@@ -936,19 +935,19 @@ Public Class ucBurnerInfo
         While validationeStack.Count > 0
             validationItem = validationeStack.Pop
             Select Case validationItem.PropertyID
-                Case BaseFramework.HumidityType.AbsoluteHumidity
+                Case enumDirectFurnace.FuelHumidity
                     Me.txtProposedFuel1AbsoluteHumidity.ForeColor = INVALID_FORECOLOR
-                Case BaseFramework.HeatLoad_UnitType.BurnersRatedpower
+                Case enumDirectFurnace.FuelBurnerRatedPower
                     Me.txtProposedFuel1BurnersRatedPower.ForeColor = INVALID_FORECOLOR
-                Case BaseFramework.DryWet_UnitType.O2_DryWet
+                Case enumDirectFurnace.FuelO2Percentage
                     Me.txtProposedFuel1O2Percentage.ForeColor = INVALID_FORECOLOR
-                Case BaseFramework.Temperature_UnitType.OxidizerTemperature
+                Case enumDirectFurnace.FuelOxidizerTemperature
                     Me.txtProposedFuel1OxidizerTemperature.ForeColor = INVALID_FORECOLOR
-                Case BaseFramework.MassRatio_Type.DefaultMassRatio
+                Case enumDirectFurnace.FuelMassRatio
                     Me.txtProposedFuel1MassRatio.ForeColor = INVALID_FORECOLOR
-                Case BaseFramework.Percentage_Type.RatedPowerPercentage
+                Case enumDirectFurnace.FuelBurnerRatedPowerPercentage
                     Me.txtProposedFuel1RatedPowerPercentage.ForeColor = INVALID_FORECOLOR
-                Case BaseFramework.Temperature_UnitType.KeyTemperature
+                Case enumDirectFurnace.FuelTemperature
                     Me.txtProposedFuel1Temperature.ForeColor = INVALID_FORECOLOR
                 Case Else
             End Select
