@@ -381,10 +381,10 @@ Partial Public Class BoilerRoomController
         ' The level is converted only when the type actually changes, so choosing the same type
         ' twice does not convert the value twice.
         If Not NewValue.Equals(Boiler.Combustion.COLevelType) Then
-            If Boiler.Combustion.COLevelType = CombustionAirCO.Moisture Then
-                Boiler.Combustion.COLevel = CombustionUtil.COConversion(Boiler.Combustion.AbsoluteHumidityFluegas(), Boiler.Combustion.COLevel, COinFlueGas.Dry)
+            If Boiler.Combustion.COLevelType = CombustionAirCO.COInFlueGasWet Then
+                Boiler.Combustion.COLevel = CombustionUtil.COConversion(Boiler.Combustion.AbsoluteHumidityFluegas(), Boiler.Combustion.COLevel, COinFlueGas.PPMWettoPPMDry)
             Else
-                Boiler.Combustion.COLevel = CombustionUtil.COConversion(Boiler.Combustion.AbsoluteHumidityFluegas(), Boiler.Combustion.COLevel, COinFlueGas.Moisture)
+                Boiler.Combustion.COLevel = CombustionUtil.COConversion(Boiler.Combustion.AbsoluteHumidityFluegas(), Boiler.Combustion.COLevel, COinFlueGas.PPMDrytoPPMWet)
             End If
             ' The new type is set after the conversion, so COLevel is read as the old type while
             ' it is being converted.

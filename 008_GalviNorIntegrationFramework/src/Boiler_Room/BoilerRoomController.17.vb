@@ -56,7 +56,7 @@ Namespace Boiler_Room
                 infoFlash = BlowdownFlashHeatExchange(Blowdown, IsProposed, False)
 
                 'Flash
-                If (Blowdown.FlashUtilisation <> enumFlashUtilisation.NotSelected) And (infoFlash.EnergyExchanged > New GalviNor.Units.HeatLoad(0, GalviNor.Units.HeatLoad.Unit.KiloWatt)) And (infoFlash.EnergyExchanged < New GalviNor.Units.HeatLoad(Decimal.MaxValue)) Then
+                If (Blowdown.FlashUtilisation <> enumFlashUtilisation.FlashNotRecovered) And (infoFlash.EnergyExchanged > New GalviNor.Units.HeatLoad(0, GalviNor.Units.HeatLoad.Unit.KiloWatt)) And (infoFlash.EnergyExchanged < New GalviNor.Units.HeatLoad(Decimal.MaxValue)) Then
                     exchanger = New HeatExchanger.structExchanger()
                     exchanger.ExchangerName = ""
 
@@ -71,7 +71,7 @@ Namespace Boiler_Room
                             CorrespondingStream = GetHeatRecoveryStream(Blowdown.BlowdownFlash.StreamName, IsProposed)
                             ' Duties under MINIMUM_DUTY_ENERGY are dropped so that negligible
                             ' exchangers do not reach the analysis.
-                            If AreValidNumbers(modelizedInitialTemperature, modelizedFinalTemperature, modelizedEnergy) And (modelizedEnergy >= HeatExchange.PinchI.AnalyseGlobaleController.MINIMUM_DUTY_ENERGY) Then
+                            If UnitUtil.AreValidNumbers(modelizedInitialTemperature, modelizedFinalTemperature, modelizedEnergy) And (modelizedEnergy >= HeatExchange.PinchI.AnalyseGlobaleController.MINIMUM_DUTY_ENERGY) Then
                                 'Modelise Flash exchange
                                 exchanger = New HeatExchanger.structExchanger(ResourcesUtil.GetString(STR_BLOWDOWN_SMALL) + ResourcesUtil.GetString(STR_BLOWDOWN_FLASH_SUFFIX),
                                                                               modelizedEnergy,
@@ -104,7 +104,7 @@ Namespace Boiler_Room
                                 CorrespondingStream = GetHeatRecoveryStream(Deaerator.FeedWaterName, IsProposed)
                                 ' The deaerator's feed water stream must exist and be valid,
                                 ' because its final temperature becomes the cold inlet below.
-                                If (CorrespondingStream IsNot Nothing AndAlso CorrespondingStream.IsValid()) And AreValidNumbers(modelizedInitialTemperature, modelizedFinalTemperature, modelizedEnergy) And (modelizedEnergy >= HeatExchange.PinchI.AnalyseGlobaleController.MINIMUM_DUTY_ENERGY) Then
+                                If (CorrespondingStream IsNot Nothing AndAlso CorrespondingStream.IsValid()) And UnitUtil.AreValidNumbers(modelizedInitialTemperature, modelizedFinalTemperature, modelizedEnergy) And (modelizedEnergy >= HeatExchange.PinchI.AnalyseGlobaleController.MINIMUM_DUTY_ENERGY) Then
                                     'Modelise Flash exchange
                                     exchanger = New HeatExchanger.structExchanger(ResourcesUtil.GetString(STR_BLOWDOWN_SMALL) + ResourcesUtil.GetString(STR_BLOWDOWN_FLASH_SUFFIX),
                                                                                   modelizedEnergy,
@@ -131,7 +131,7 @@ Namespace Boiler_Room
 
 
                             CorrespondingStream = GetHeatRecoveryStream(Blowdown.BlowdownFlash.StreamName, IsProposed)
-                            If AreValidNumbers(modelizedInitialTemperature, modelizedFinalTemperature, modelizedEnergy) And (modelizedEnergy >= HeatExchange.PinchI.AnalyseGlobaleController.MINIMUM_DUTY_ENERGY) Then
+                            If UnitUtil.AreValidNumbers(modelizedInitialTemperature, modelizedFinalTemperature, modelizedEnergy) And (modelizedEnergy >= HeatExchange.PinchI.AnalyseGlobaleController.MINIMUM_DUTY_ENERGY) Then
                                 'Modelise Flash exchange
                                 exchanger = New HeatExchanger.structExchanger(ResourcesUtil.GetString(STR_BLOWDOWN_SMALL) + ResourcesUtil.GetString(STR_BLOWDOWN_FLASH_SUFFIX),
                                                                               modelizedEnergy,
@@ -153,7 +153,7 @@ Namespace Boiler_Room
                 'LiquideExchanger
 
                 infoFlash = BlowdownLiquidHeatExchange(Blowdown, IsProposed, False)
-                If (infoFlash.EnergyExchanged >= HeatExchange.PinchI.AnalyseGlobaleController.MINIMUM_DUTY_ENERGY) And IsValidNumber(infoFlash.EnergyExchanged) Then
+                If (infoFlash.EnergyExchanged >= HeatExchange.PinchI.AnalyseGlobaleController.MINIMUM_DUTY_ENERGY) And UnitUtil.IsValidNumber(infoFlash.EnergyExchanged) Then
 
                     modelizedEnergy = New HeatLoad(infoFlash.EnergyExchanged)
                     ' The liquid exchanger runs between the supply temperature of the hot stream
@@ -168,7 +168,7 @@ Namespace Boiler_Room
                             CorrespondingStream.Name = CorrespondingStream.Name.Replace(ResourcesUtil.GetString(907), "")
                         End If
                     End If
-                    If AreValidNumbers(modelizedInitialTemperature, modelizedFinalTemperature, modelizedEnergy) And (modelizedEnergy >= HeatExchange.PinchI.AnalyseGlobaleController.MINIMUM_DUTY_ENERGY) Then
+                    If UnitUtil.AreValidNumbers(modelizedInitialTemperature, modelizedFinalTemperature, modelizedEnergy) And (modelizedEnergy >= HeatExchange.PinchI.AnalyseGlobaleController.MINIMUM_DUTY_ENERGY) Then
                         ' The exchanger name set at 151, the blowdown name plus the liquid suffix,
                         ' is the key used at 250 to find the recovered liquid energy.
                         exchanger = New HeatExchanger.structExchanger(ResourcesUtil.GetString(STR_BLOWDOWN_SMALL) + ResourcesUtil.GetString(STR_BLOWDOWN_LIQUID_SUFFIX),
@@ -195,7 +195,7 @@ Namespace Boiler_Room
                     ' An invalid potential counts as zero, so the comparison below fails for any
                     ' positive exchanged energy and no remaining-flash exchanger is added.
                     Dim blowdownPotentialFlash As HeatLoad = Room.BlowdownEnergyFlash(Blowdown)
-                    If Not IsValidNumber(blowdownPotentialFlash) Then
+                    If Not UnitUtil.IsValidNumber(blowdownPotentialFlash) Then
                         blowdownPotentialFlash = New HeatLoad(0, HeatLoad.Unit.KiloWatt)
                     End If
                     If infoFlash.EnergyExchanged < blowdownPotentialFlash Then
@@ -206,7 +206,7 @@ Namespace Boiler_Room
                         modelizedInitialTemperature = New Temperature(101, Temperature.Unit.Celsius)
                         modelizedFinalTemperature = New Temperature(100, Temperature.Unit.Celsius)
 
-                        If AreValidNumbers(modelizedInitialTemperature, modelizedFinalTemperature, modelizedEnergy) And (modelizedEnergy >= HeatExchange.PinchI.AnalyseGlobaleController.MINIMUM_DUTY_ENERGY) Then
+                        If UnitUtil.AreValidNumbers(modelizedInitialTemperature, modelizedFinalTemperature, modelizedEnergy) And (modelizedEnergy >= HeatExchange.PinchI.AnalyseGlobaleController.MINIMUM_DUTY_ENERGY) Then
                             exchanger = New HeatExchanger.structExchanger(ResourcesUtil.GetString(STR_BLOWDOWN_REMAINING_FLASH),
                                                                           modelizedEnergy,
                                                                           modelizedInitialTemperature,
@@ -238,7 +238,7 @@ Namespace Boiler_Room
                     ' With the flash not recovered, the whole flash potential is released at 101
                     ' to 100 °C.
                     modelizedEnergy = Room.BlowdownEnergyFlash(Blowdown)
-                    If AreValidNumbers(modelizedInitialTemperature, modelizedFinalTemperature, modelizedEnergy) And (modelizedEnergy >= HeatExchange.PinchI.AnalyseGlobaleController.MINIMUM_DUTY_ENERGY) Then
+                    If UnitUtil.AreValidNumbers(modelizedInitialTemperature, modelizedFinalTemperature, modelizedEnergy) And (modelizedEnergy >= HeatExchange.PinchI.AnalyseGlobaleController.MINIMUM_DUTY_ENERGY) Then
                         exchanger = New HeatExchanger.structExchanger(ResourcesUtil.GetString(STR_BLOWDOWN_FLASH),
                                                                       modelizedEnergy,
                                                                       modelizedInitialTemperature,
@@ -265,7 +265,7 @@ Namespace Boiler_Room
                     modelizedFinalTemperature = New Temperature(20, Temperature.Unit.Celsius)
                     modelizedEnergy = Room.BlowdownPotentialEnergyLiquid(Blowdown)
 
-                    If AreValidNumbers(modelizedInitialTemperature, modelizedFinalTemperature, modelizedEnergy) And (modelizedEnergy >= HeatExchange.PinchI.AnalyseGlobaleController.MINIMUM_DUTY_ENERGY) Then
+                    If UnitUtil.AreValidNumbers(modelizedInitialTemperature, modelizedFinalTemperature, modelizedEnergy) And (modelizedEnergy >= HeatExchange.PinchI.AnalyseGlobaleController.MINIMUM_DUTY_ENERGY) Then
                         exchanger = New HeatExchanger.structExchanger(ResourcesUtil.GetString(STR_BLOWDOWN_REMAINING_LIQUID),
                                                                       modelizedEnergy,
                                                                       modelizedInitialTemperature,
@@ -303,13 +303,13 @@ Namespace Boiler_Room
                             Dim recoveredBlowdownLiquidHR As HeatLoad = CorrespondingStream.GetExchangerEnergy(Blowdown.Name + ResourcesUtil.GetString(STR_BLOWDOWN_LIQUID_SUFFIX))
                             ' Both values must be valid before subtracting, so an invalid lookup
                             ' never turns into a remaining duty.
-                            If AreValidNumbers(potentialEnergy, recoveredBlowdownLiquidHR) Then
+                            If UnitUtil.AreValidNumbers(potentialEnergy, recoveredBlowdownLiquidHR) Then
                                 ' The remaining liquid is the potential minus what this blowdown's
                                 ' liquid exchanger already gives to the stream. For example, an 80
                                 ' kW potential with 60 kW recovered leaves 20 kW, which starts at
                                 ' the recovered outlet temperature and goes down to 20 °C.
                                 modelizedEnergy = potentialEnergy.Substract(recoveredBlowdownLiquidHR)
-                                If AreValidNumbers(modelizedInitialTemperature, modelizedFinalTemperature, modelizedEnergy) And (modelizedEnergy >= HeatExchange.PinchI.AnalyseGlobaleController.MINIMUM_DUTY_ENERGY) Then
+                                If UnitUtil.AreValidNumbers(modelizedInitialTemperature, modelizedFinalTemperature, modelizedEnergy) And (modelizedEnergy >= HeatExchange.PinchI.AnalyseGlobaleController.MINIMUM_DUTY_ENERGY) Then
 
                                     exchanger = New HeatExchanger.structExchanger(ResourcesUtil.GetString(STR_BLOWDOWN_REMAINING_LIQUID),
                                                                                   modelizedEnergy,

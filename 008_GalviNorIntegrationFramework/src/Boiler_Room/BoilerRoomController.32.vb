@@ -5,6 +5,7 @@ Imports GalviNor.Integration.Framework.BaseFramework.CustomControl
 Imports GalviNor.Integration.Framework.BaseFramework.ISubBoilerroomCtrl
 Imports GalviNor.Units
 Imports GalviNor.Util
+Imports GalviNor.Integration.LanguageResources
 Imports MigraDocCore.DocumentObjectModel
 
 Namespace Boiler_Room
@@ -418,7 +419,7 @@ Partial Public Class BoilerRoomController
     ''' </summary>
     Public Overrides Function BuildEquipmentReport(ByRef Document As Document, ByVal EquipmentName As String) As Document
 
-        If EquipmentName.Equals(ResourcesUtil.GetString(_BRC.STR_RESULTS_SUMMARY)) Then
+        If EquipmentName.Equals(ResourcesUtil.GetString(STR_RESULTS_SUMMARY)) Then
             DefineResultsSummaryReport(Document, EquipmentName, enumReportType.EquipmentReport)
             Return Document
         End If

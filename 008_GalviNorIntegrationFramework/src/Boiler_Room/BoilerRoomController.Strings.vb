@@ -13,12 +13,14 @@ Namespace Boiler_Room
         Public Const STR_MENU_BOILER As Integer = 606
         Public Const STR_BASE_SMALL As Integer = 900
         Public Const STR_PROPOSED_SMALL As Integer = 901
+        Public Const STR_OTHER_HEAT_RECOVERY As Integer = 937
         Public Const STR_YES As Integer = 982
         Public Const STR_NO As Integer = 983
         Public Const STR_FLASH_RECOVERY As Integer = 984
         Public Const STR_MESS_BOX_ENTER_NEW_NAME As Integer = 1034
         Public Const STR_MESS_BOX_RENAMING As Integer = 1035
         Public Const STR_MESS_BOX_NEW_NAME_ALREADY_IN_USE As Integer = 1036
+        Public Const STR_BOILER As Integer = 1037
         Public Const STR_MENU_HEAT_RECOVERY As Integer = 1038
         Public Const STR_MESS_BOX_DELETE_BOILER_ROOM As Integer = 1039
         Public Const STR_INVALID_NAME_OR_ALREADY_USED As Integer = 1048
@@ -71,6 +73,8 @@ Namespace Boiler_Room
         Public Const STR_FLASH_RECOVERY_SMALL As Integer = 1098
         Public Const STR_HEAT_RECOVERY_SMALL2 As Integer = 1099
         Public Const STR_NEW_HEAT_RECOVERY_DOTS As Integer = 1100
+        Public Const STR_HOT_UTILITY As Integer = 1101
+        Public Const STR_STEAM As Integer = 1141
         Public Const STR_STEAM_PRODUCTION As Integer = 1207
         Public Const STR_CONNECTION As Integer = 1225
         Public Const STR_RESULTS As Integer = 1229

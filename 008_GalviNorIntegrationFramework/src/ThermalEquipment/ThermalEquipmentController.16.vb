@@ -149,13 +149,13 @@ Namespace ThermalEquipment
                         ' These are the not-available markers: the name is Decimal.MaxValue
                         ' formatted with one decimal, and flow and temperatures hold
                         ' Decimal.MaxValue.
-                        EconomizerActualResults.StreamName = FormatNumber(Decimal.MaxValue, 1)
+                        EconomizerActualResults.StreamName = GalviNor.Util.UtilModule.FormatNumber(Decimal.MaxValue, 1)
                         EconomizerActualResults.StreamFlow = New MassFlow(Decimal.MaxValue)
                         EconomizerActualResults.StreamTemperatureIn = New Temperature(Decimal.MaxValue)
                         EconomizerActualResults.StreamTemperatureOut = New Temperature(Decimal.MaxValue)
                     End If
                 Else
-                    EconomizerActualResults.StreamName = FormatNumber(Decimal.MaxValue, 1)
+                    EconomizerActualResults.StreamName = GalviNor.Util.UtilModule.FormatNumber(Decimal.MaxValue, 1)
                     EconomizerActualResults.StreamFlow = New MassFlow(Decimal.MaxValue)
                     EconomizerActualResults.StreamTemperatureIn = New Temperature(Decimal.MaxValue)
                     EconomizerActualResults.StreamTemperatureOut = New Temperature(Decimal.MaxValue)
@@ -208,13 +208,13 @@ Namespace ThermalEquipment
                         EconomizerActualResults.StreamTemperatureIn = Stream.GetExchangerTin(Economizer.Name)
                         EconomizerActualResults.StreamTemperatureOut = CType(Exchanger.ColdSide.FinalTemperature.Clone, Temperature)
                     Else
-                        EconomizerActualResults.StreamName = FormatNumber(Decimal.MaxValue, 1)
+                        EconomizerActualResults.StreamName = GalviNor.Util.UtilModule.FormatNumber(Decimal.MaxValue, 1)
                         EconomizerActualResults.StreamFlow = New MassFlow(Decimal.MaxValue)
                         EconomizerActualResults.StreamTemperatureIn = New Temperature(Decimal.MaxValue)
                         EconomizerActualResults.StreamTemperatureOut = New Temperature(Decimal.MaxValue)
                     End If
                 Else
-                    EconomizerActualResults.StreamName = FormatNumber(Decimal.MaxValue, 1)
+                    EconomizerActualResults.StreamName = GalviNor.Util.UtilModule.FormatNumber(Decimal.MaxValue, 1)
                     EconomizerActualResults.StreamFlow = New MassFlow(Decimal.MaxValue)
                     EconomizerActualResults.StreamTemperatureIn = New Temperature(Decimal.MaxValue)
                     EconomizerActualResults.StreamTemperatureOut = New Temperature(Decimal.MaxValue)
@@ -444,11 +444,11 @@ Namespace ThermalEquipment
             calculator.UpdatePowerRatingPercentage(actualFurnace, proposedFurnace)
 
             If Furnace.Burners.Count > 0 Then
-                WriteTrace("Proposed furnace burner rated power : " & FormatNumber(Furnace.Burners.Item(0).RatedPowerPercentage, 2) & "%")
+                WriteTrace("Proposed furnace burner rated power : " & GalviNor.Util.UtilModule.FormatNumber(Furnace.Burners.Item(0).RatedPowerPercentage, 2) & "%")
             ElseIf Furnace.IsUsingElectricity Then
-                WriteTrace("Proposed furnace electrical rated power : " & FormatNumber(Furnace.ElectricRatedPowerPercentage, 2) & "%")
+                WriteTrace("Proposed furnace electrical rated power : " & GalviNor.Util.UtilModule.FormatNumber(Furnace.ElectricRatedPowerPercentage, 2) & "%")
             ElseIf Furnace.IsUsingOtherEnergySources Then
-                WriteTrace("Proposed furnace other energy source power : " & UnitUtil.FormatNumber(Furnace.OtherEnergySources, 2) & "%")
+                WriteTrace("Proposed furnace other energy source power : " & GalviNor.Util.UtilModule.FormatNumber(Furnace.OtherEnergySources, 2) & "%")
             End If
             If Furnace.AutoCalculatePowerRating And IsProposed Then
                 ' The furnace is stored back at the index of the equipment it was read from in the
@@ -477,7 +477,7 @@ Namespace ThermalEquipment
                     Dim CombAChr As FurnaceStreams.CombustionAirStream = Me.HeatRecoveryTunnel.GetCombustionAirStream(EquipmentName, IsProposed)
                     If CombAChr IsNot Nothing Then
                         If UnitUtil.IsValidNumber(CombAChr.HeatRecovered) Then
-                            WriteTrace("Combustion air stream HeatRecovered : " & FormatNumber(CombAChr.HeatRecovered.Value(HeatLoad.Unit.KiloWatt), 2) & " kW")
+                            WriteTrace("Combustion air stream HeatRecovered : " & GalviNor.Util.UtilModule.FormatNumber(CombAChr.HeatRecovered.Value(HeatLoad.Unit.KiloWatt), 2) & " kW")
                         Else
                             WriteTrace("Combustion air stream HeatRecovered : " & "Null")
                         End If

@@ -57,7 +57,7 @@ Partial Public Class frmBlowdown
 
                 ' The flow rate comes from the base boiler room's calculation for this blowdown,
                 ' not from a stored field, and is shown with one decimal.
-                txtbaseFlowRate.Text = UnitUtil.FormatNumber(mobjController.Project.BaseBoilerroom.BlowdownFlow(mobjBaseBlowdown).Value(wobjUnit), 1, Nothing)
+                txtbaseFlowRate.Text = UtilModule.FormatNumber(mobjController.Project.BaseBoilerroom.BlowdownFlow(mobjBaseBlowdown).Value(wobjUnit), 1, Nothing)
 
                 chkBaseInsulated.Checked = mobjBaseBlowdown.IsInsulated
                 chkBaseEnergyRecoveredInLiquid.Checked = mobjBaseBlowdown.IsLiquidEnergyRecovered
@@ -223,7 +223,7 @@ Partial Public Class frmBlowdown
                     UcCoolFlowrate.ComboBox1.SelectedItem = wobjUnit
                     mboolIsLoading = False
                 End If
-                txtProposedFlowRate.Text = UnitUtil.FormatNumber(mobjController.Project.ProposedBoilerroom.BlowdownFlow(mobjProposedBlowdown).Value(wobjUnit), 1, Nothing)
+                txtProposedFlowRate.Text = UtilModule.FormatNumber(mobjController.Project.ProposedBoilerroom.BlowdownFlow(mobjProposedBlowdown).Value(wobjUnit), 1, Nothing)
 
                 chkProposedInsulated.Checked = mobjProposedBlowdown.IsInsulated
                 chkProposedEnergyRecoveredInLiquid.Checked = mobjProposedBlowdown.IsLiquidEnergyRecovered

@@ -120,7 +120,7 @@ Namespace Boiler_Room.BoilerCombustion_System
             'If 1st point is home by default location 5473 is not serialized on the location tree
 
             'Combustion Analysis: Analysis type isn't Loss...
-            COLevelType = CombustionAirCO.COPPM
+            COLevelType = CombustionAirCO.COInFlueGasDry
             COLevel = 100
 
             'Combustion Analysis: Type is O2...

@@ -314,7 +314,7 @@ Partial Public Class frmBoiler
         ' Decimals here are the bonus alone, so a bonus of 0 shows a whole number.
         txtBaseCombustionAirHumidity.Text = UtilModule.FormatNumber(mobjBaseBoiler.Combustion.Humidity.Value(objCombustionAirHumidityUnit), objCombustionAirHumidityUnit.DecimalPrecisionBonus)
         txtBaseFlueGasTemperatureBeforeAirHeater.Text = UtilModule.FormatNumber(mobjBaseBoiler.Combustion.FlueGasTemperatureBeforeAirHeater.Value(objFlueGasTempBeforeAirHeaterUnit), 1)
-        txtBaseFlueGasTemperatureBeforeFeedwater.Text = UnitUtil.FormatNumber(mobjBaseBoiler.Combustion.FlueGasTemperatureBeforeLoadPreheater.Value(objFlueGasTempBeforeFeedWaterUnit), 1)
+        txtBaseFlueGasTemperatureBeforeFeedwater.Text = UtilModule.FormatNumber(mobjBaseBoiler.Combustion.FlueGasTemperatureBeforeLoadPreheater.Value(objFlueGasTempBeforeFeedWaterUnit), 1)
         chkBaseEconomizerInstalled.Checked = mobjBaseBoiler.Combustion.IsUsingLoadPreheater
 
         cboCOType.ComboBox1.SelectedItem = CombustionairCOToShortString(mobjBaseBoiler.Combustion.COLevelType)

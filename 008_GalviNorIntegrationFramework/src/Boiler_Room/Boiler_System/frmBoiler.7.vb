@@ -241,8 +241,8 @@ Namespace Boiler_Room.Boiler_System
         Private Sub InitializeCboCO()
             With Me.cboCOType.ComboBox1
                 .Items.Clear()
-                .Items.Add(CombustionUtil.CombustionairCOToShortString(CombustionAirCO.CO2))
-                .Items.Add(CombustionUtil.CombustionairCOToShortString(CombustionAirCO.O2))
+                .Items.Add(CombustionUtil.CombustionairCOToShortString(CombustionAirCO.COInFlueGasDry))
+                .Items.Add(CombustionUtil.CombustionairCOToShortString(CombustionAirCO.COInFlueGasWet))
             End With
             AdjustDropDownWidth(Me.cboCOType.ComboBox1)
         End Sub

@@ -53,7 +53,7 @@ Partial Public Class Boilerroom
 
                 Dim dblFlashheatRecovery As Decimal = FlashCondenserHeatRecovery(flashCondenser, IsProposed).Value(HeatLoad.Unit.KiloWatt)
 
-                If Not AreValidNumbers(dblTotal, dblFlashheatRecovery) Then
+                If Not GalviNor.Util.UtilModule.AreValidNumbers(dblTotal, dblFlashheatRecovery) Then
                     Return New HeatLoad(Decimal.MaxValue)
                 End If
                 dblTotal += dblFlashheatRecovery
@@ -133,7 +133,7 @@ Partial Public Class Boilerroom
                 dblValue = FlashCondenserEnergyRemaining(FlashCondenser, IsProposed).Value(HeatLoad.Unit.KiloWatt)
 
 
-                If Not AreValidNumbers(dblTotal, dblValue) Then
+                If Not GalviNor.Util.UtilModule.AreValidNumbers(dblTotal, dblValue) Then
                     Return New HeatLoad(Decimal.MaxValue)
                 End If
 
@@ -230,7 +230,7 @@ Partial Public Class Boilerroom
             BlowdownTo20 = RemainingEnergy_BlowdownCooledTo20(IsProposed).Value(HeatLoad.Unit.KiloWatt)
             FlashCondenserHR = FlashCondenserEnergyRemaining(IsProposed).Value(HeatLoad.Unit.KiloWatt)
 
-            If AreValidNumbers(FlueGasTo20, BlowdownTo20, FlashCondenserHR) Then
+            If GalviNor.Util.UtilModule.AreValidNumbers(FlueGasTo20, BlowdownTo20, FlashCondenserHR) Then
                 dblValue = FlueGasTo20 + BlowdownTo20 + FlashCondenserHR
                 ' Only a total with all three parts defined is cached. The partial sums below are
                 ' recomputed on every call.
@@ -241,9 +241,9 @@ Partial Public Class Boilerroom
             ' Undefined parts are left out. For example, flue gas 300 kW, undefined blowdown and
             ' flash 50 kW returns 350 kW. If the defined parts sum to 0, the result is undefined.
             Dim dblTotal As Decimal = 0
-            If IsValidNumber(FlueGasTo20) Then dblTotal += FlueGasTo20
-            If IsValidNumber(BlowdownTo20) Then dblTotal += BlowdownTo20
-            If IsValidNumber(FlashCondenserHR) Then dblTotal += FlashCondenserHR
+            If GalviNor.Util.UtilModule.IsValidNumber(FlueGasTo20) Then dblTotal += FlueGasTo20
+            If GalviNor.Util.UtilModule.IsValidNumber(BlowdownTo20) Then dblTotal += BlowdownTo20
+            If GalviNor.Util.UtilModule.IsValidNumber(FlashCondenserHR) Then dblTotal += FlashCondenserHR
 
 
             If dblTotal <> 0 Then
@@ -325,7 +325,7 @@ Partial Public Class Boilerroom
                 ' checked with IsValid here.
                 dblEnergyExchange = CombustionAirHeaterEconomizerEnergyRecovered(udtBoiler, IsProposed).Value(HeatLoad.Unit.KiloWatt)
 
-                If Not IsValidNumber(dblEnergyExchange) Then
+                If Not GalviNor.Util.UtilModule.IsValidNumber(dblEnergyExchange) Then
                     Return New HeatLoad(Decimal.MaxValue)
                 End If
 
@@ -398,7 +398,7 @@ Partial Public Class Boilerroom
                 If Not Fuels.IsFuelElectric(udtBoiler.Fuel) Then
                     dblValue = RemainingEnergy_FlueGasCooledTo20(udtBoiler, IsProposed).Value(HeatLoad.Unit.KiloWatt)
 
-                    If Not AreValidNumbers(dblTotal, dblValue) Then
+                    If Not GalviNor.Util.UtilModule.AreValidNumbers(dblTotal, dblValue) Then
                         Return New HeatLoad(Decimal.MaxValue)
                     End If
 
@@ -452,7 +452,7 @@ Partial Public Class Boilerroom
 
                 dblValue = RemainingEnergy_BlowdownCooledTo20(boiler, IsProposed).Value(HeatLoad.Unit.KiloWatt)
 
-                If Not AreValidNumbers(dblTotal, dblValue) Then
+                If Not GalviNor.Util.UtilModule.AreValidNumbers(dblTotal, dblValue) Then
                     Return New HeatLoad(Decimal.MaxValue)
                 End If
 

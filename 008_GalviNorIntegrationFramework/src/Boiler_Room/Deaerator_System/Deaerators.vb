@@ -45,11 +45,11 @@ Namespace Boiler_Room.Deaerator_System
             Return code
         End Function
 
-        Public Function NameList(ByVal NameFilter As BaseFramework.enumNameFilterType) As IList(Of String)
+        Public Overloads Function NameList(ByVal NameFilter As BaseFramework.enumNameFilterType) As IList(Of String)
             Return Me.NameList(NameFilter, String.Empty)
         End Function
 
-        Public Function NameList(ByVal NameFilter As BaseFramework.enumNameFilterType, ByVal Name As String) As List(Of String)
+        Public Overloads Function NameList(ByVal NameFilter As BaseFramework.enumNameFilterType, ByVal Name As String) As List(Of String)
             Select Case NameFilter
                 Case BaseFramework.enumNameFilterType.FeedWaterName
                     Return FeedWaterEnumerate(Name)

@@ -98,7 +98,7 @@ Partial Public Class frmDiagramViewer
                 If Not UnitUtil.IsValidNumber(steamBaseResult.SteamTemperature) Then
                     lblBaseSteamTemperature.Text = UtilModule.FormatNumber(mobjBaseBoiler.SaturationSteamTemperature.value(resultUnit), 0)
                 Else
-                    lblBaseSteamTemperature.Text = UnitUtil.FormatNumber(steamBaseResult.SteamTemperature.value(resultUnit), 0)
+                    lblBaseSteamTemperature.Text = UtilModule.FormatNumber(steamBaseResult.SteamTemperature.value(resultUnit), 0)
                 End If
             End If
         End If
@@ -107,7 +107,7 @@ Partial Public Class frmDiagramViewer
                 If Not UnitUtil.IsValidNumber(steamProposedResult.SteamTemperature) Then
                     lblBaseSteamTemperature.Text = UtilModule.FormatNumber(mobjProposedBoiler.SaturationSteamTemperature.value(resultUnit), 0)
                 Else
-                    lblBaseSteamTemperature.Text = UnitUtil.FormatNumber(steamProposedResult.SteamTemperature.value(resultUnit), 0)
+                    lblBaseSteamTemperature.Text = UtilModule.FormatNumber(steamProposedResult.SteamTemperature.value(resultUnit), 0)
                 End If
             End If
         End If

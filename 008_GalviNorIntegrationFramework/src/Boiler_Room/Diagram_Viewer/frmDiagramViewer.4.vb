@@ -30,13 +30,13 @@ Partial Public Class frmDiagramViewer
         UtilModule.AdjustDropDownWidth(Me.ucCoolExcessAirUnit.ComboBox1)
     End Sub
     ''' <summary>
-    ''' The same clear-then-fill order as the excess air list, with the corrected CO value listed
-    ''' before the raw one.
+    ''' The same clear-then-fill order as the excess air list, with the dry CO value listed
+    ''' before the wet one.
     ''' </summary>
     Private Sub InitializeCboCO()
         Me.cboCOType.ComboBox1.Items.Clear()
-        Me.cboCOType.ComboBox1.Items.Add(CombustionUtil.CombustionairCOToShortString(CombustionAirCO.COCorrected))
-        Me.cboCOType.ComboBox1.Items.Add(CombustionUtil.CombustionairCOToShortString(CombustionAirCO.CORaw))
+        Me.cboCOType.ComboBox1.Items.Add(CombustionUtil.CombustionairCOToShortString(CombustionAirCO.COInFlueGasDry))
+        Me.cboCOType.ComboBox1.Items.Add(CombustionUtil.CombustionairCOToShortString(CombustionAirCO.COInFlueGasWet))
         UtilModule.AdjustDropDownWidth(Me.cboCOType.ComboBox1)
     End Sub
     Private Sub InitializeContextMenu()

@@ -169,7 +169,7 @@ Namespace Boiler_Room.Diagram_Viewer
                 txtBaseCombustionAirHumidity.Text = UtilModule.FormatNumber(mobjBaseBoiler.Combustion.Humidity.Value(oHumidityUnit), oHumidityUnit.DecimalPrecisionBonus)
                 txtBaseFlueGasTemperatureBeforeAirHeater.Text = UtilModule.FormatNumber(mobjBaseBoiler.Combustion.FlueGasTemperatureBeforeAirHeater.Value(oAirHeaterTemperatureUnit), 1)
                 Me.chkBaseEconomizerInstalled.Checked = mobjBaseBoiler.Combustion.IsUsingLoadPreheater
-                txtBaseFlueGasTemperatureBeforeFeedwater.Text = UnitUtil.FormatNumber(mobjBaseBoiler.Combustion.FlueGasTemperatureBeforeLoadPreheater.Value(oPreheaterTemperatureUnit), 1)
+                txtBaseFlueGasTemperatureBeforeFeedwater.Text = UtilModule.FormatNumber(mobjBaseBoiler.Combustion.FlueGasTemperatureBeforeLoadPreheater.Value(oPreheaterTemperatureUnit), 1)
                 cboCOType.ComboBox1.SelectedItem = Combustion.CombustionUtil.CombustionairCOToShortString(mobjBaseBoiler.Combustion.COLevelType)
                 txtBaseCO.Text = UtilModule.FormatNumber(mobjBaseBoiler.Combustion.COLevel, 1)
             End If
@@ -236,7 +236,7 @@ Namespace Boiler_Room.Diagram_Viewer
                 txtBaseCO.Text = UtilModule.FormatNumber(mobjProposedBoiler.Combustion.COLevel, 1)
                 txtBaseFlueGasTemperatureBeforeAirHeater.Text = UtilModule.FormatNumber(mobjProposedBoiler.Combustion.FlueGasTemperatureBeforeAirHeater.Value(oAirHeaterTemperatureUnit), 1)
                 Me.chkBaseEconomizerInstalled.Checked = mobjProposedBoiler.Combustion.IsUsingLoadPreheater
-                txtBaseFlueGasTemperatureBeforeFeedwater.Text = UnitUtil.FormatNumber(mobjProposedBoiler.Combustion.FlueGasTemperatureBeforeLoadPreheater.Value(oEconomizerTemperatureUnit), 1)
+                txtBaseFlueGasTemperatureBeforeFeedwater.Text = UtilModule.FormatNumber(mobjProposedBoiler.Combustion.FlueGasTemperatureBeforeLoadPreheater.Value(oEconomizerTemperatureUnit), 1)
             End If
         End Sub
 
