@@ -170,7 +170,7 @@ Partial Public Class BoilerRoomController
             Dim _Cost As EnergyCost = Boiler.Fuel.Cost
             ' A fuel of the same name in the general fuel list overrides the cost stored on the
             ' boiler, so edits to the general list reach every boiler using that fuel.
-            Dim _objFuel As IFuel = GalviNor.Integration.Framework.GeneralInformations.FuelList.FirstOrDefault(Function(itm) itm.Name = Boiler.Fuel.Name)
+            Dim _objFuel As IFuel = _MainController.GeneralInformations.FuelList.FirstOrDefault(Function(itm) itm.Name = Boiler.Fuel.Name)
             If _objFuel IsNot Nothing Then _Cost = _objFuel.Cost
 
             ' -1 is the failure value for a null or invalid boiler, an invalid cost, or any

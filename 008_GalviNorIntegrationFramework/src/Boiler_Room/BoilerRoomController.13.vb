@@ -224,7 +224,7 @@ Namespace Boiler_Room
         ''' Copy a single equipment from Proposed to Base.
         ''' </summary>
         ''' <remarks></remarks>
-        Public Overrides Sub CopyEquipmentProposedToBase(ByVal EquipmentName As String, ByVal isBulkCopying As Boolean) Implements IBoilerFormController.CopyEquipmentProposedtoBase
+        Public Overrides Sub CopyEquipmentProposedToBase(ByVal EquipmentName As String, ByVal isBulkCopying As Boolean) Implements IGenericFormController.CopyEquipmentProposedToBase
             Dim typ As BaseEquipmentType = mobjBoilerRoomProject.ProposedBoilerroom.FindEquipmentType(EquipmentName)
             Dim IndexInList As Integer = -1
 

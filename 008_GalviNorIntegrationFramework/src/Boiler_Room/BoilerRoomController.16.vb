@@ -289,7 +289,7 @@ Namespace Boiler_Room
         ''' feedwater, deaerator. A design without a boiler room yields an empty list.
         ''' </summary>
         Public Overrides Function GenerateHeatExchangers(ByVal IsProposed As Boolean) As ExchangerList
-            Dim mcolHeatExchangerList As New HeatExchanger.ExchangerList()
+            Dim mcolHeatExchangerList As New HeatExchange.HeatExchanger.ExchangerList()
             Dim mobjBoilerRoom As Boilerroom = mobjBoilerRoomProject(IsProposed)
             If mobjBoilerRoom Is Nothing = False Then
                 Me.GenerateBlowdownExchangers(mobjBoilerRoom, mcolHeatExchangerList, IsProposed)

@@ -242,7 +242,7 @@ Namespace Boiler_Room
                     BoilerCO2Rate.Proposed = UnitUtil.FormatNumber(mobjBoilerRoomProject.ProposedBoilerroom.BoilerAnnualCO2Emissions(Boiler, True), Format, Nothing)
                     ' The child difference is proposed minus base, taken on the measures before
                     ' formatting.
-                    BoilerCO2Rate.Difference = mobjBoilerRoomProject.ProposedBoilerroom.BoilerAnnualCO2Emissions(Boiler, True).Substract(mobjBoilerRoomProject.BaseBoilerroom.BoilerAnnualCO2Emissions(BaseBoiler, False)).FormatNumber(Format, Nothing)
+                    BoilerCO2Rate.Difference = UnitUtil.FormatNumber(mobjBoilerRoomProject.ProposedBoilerroom.BoilerAnnualCO2Emissions(Boiler, True).Substract(mobjBoilerRoomProject.BaseBoilerroom.BoilerAnnualCO2Emissions(BaseBoiler, False)), Format, Nothing)
                 End If
             Next
             For Each Boiler In mobjBoilerRoomProject.ProposedBoilerroom.Boilers
@@ -273,7 +273,7 @@ Namespace Boiler_Room
                     BoilerCO2Rate.Difference = UtilModule.FormatNumber(-1, 1, Nothing)
                 Else
                     BoilerCO2Rate.Proposed = UnitUtil.FormatNumber(mobjBoilerRoomProject.ProposedBoilerroom.WaterHeaterAnnualCO2Emissions(WaterHeater), Format, Nothing)
-                    BoilerCO2Rate.Difference = mobjBoilerRoomProject.ProposedBoilerroom.WaterHeaterAnnualCO2Emissions(WaterHeater).Substract(Me.mobjBoilerRoomProject.BaseBoilerroom.WaterHeaterAnnualCO2Emissions(BaseWaterHeater)).FormatNumber(Format, Nothing)
+                    BoilerCO2Rate.Difference = UnitUtil.FormatNumber(mobjBoilerRoomProject.ProposedBoilerroom.WaterHeaterAnnualCO2Emissions(WaterHeater).Substract(Me.mobjBoilerRoomProject.BaseBoilerroom.WaterHeaterAnnualCO2Emissions(BaseWaterHeater)), Format, Nothing)
                 End If
             Next
             ' Adds proposed water heaters whose name is absent from the base room. The base value

@@ -183,7 +183,7 @@ Namespace Boiler_Room
             Return larrAvailableHeatRecoveryEquipment
         End Function
 
-        Protected ReadOnly Property Deaerators(ByVal IsProposed As Boolean) As Deaerators
+        Protected ReadOnly Property Deaerators(ByVal IsProposed As Boolean) As Deaerators Implements IDeaeratorFormController.Deaerators
             Get
                 If mobjBoilerRoomProject Is Nothing Then
                     ' A missing project or case gives a new empty collection that is not stored,

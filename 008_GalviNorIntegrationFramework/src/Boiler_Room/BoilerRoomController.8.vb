@@ -25,7 +25,7 @@ Partial Public Class BoilerRoomController
 
 
     Public Overrides Sub OnHeatRecoveryStreamUpdated(Name As String, Stream As HeatExchange.Stream.HeatRecoveryStream, IsProposed As Boolean)
-        Dim boilerroom As Boilerroom_System.Boilerroom = Me.BoilerRoomProject.Item(IsProposed)
+        Dim boilerroom As Boilerroom_System.Boilerroom = Me.Project.Room(IsProposed)
         If boilerroom Is Nothing Then
             Return
         End If

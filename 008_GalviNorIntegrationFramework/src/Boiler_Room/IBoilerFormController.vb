@@ -20,7 +20,6 @@ Namespace Boiler_Room
         Function BoilerFeedWaterTemperatureFromDeaeratorIfPresent(ByVal Boiler As IBoiler, ByVal IsProposed As Boolean) As Temperature
         Function CalculateBoilerFeedwaterFinalTemperature(ByVal Boiler As IBoiler, ByVal IsProposed As Boolean) As Temperature
         Function CalculateBoilerFuelFlow(ByVal Boiler As IBoiler, ByVal IsProposed As Boolean) As MassFlow
-        Sub CopyEquipmentProposedToBase(ByVal EquipmentName As String, ByVal isBulkCopying As Boolean)
         Sub CopyFeedwaterBaseToProposed(ByVal Name As String)
         Sub CopyFeedwaterProposedToBase(ByVal Name As String)
         Function GenerateDeaeratorNameList(ByVal IsProposed As Boolean) As IEnumerable(Of String)

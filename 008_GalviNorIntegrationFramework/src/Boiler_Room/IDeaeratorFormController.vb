@@ -29,5 +29,9 @@ Public Interface IDeaeratorFormController
     Function GenerateDeaeratorNameList(ByVal IsProposed As Boolean) As IEnumerable(Of String)
     Function CalculateBoilerFeedwaterFinalTemperature(ByVal Boiler As IBoiler, ByVal IsProposed As Boolean) As Temperature
     Function GetFeedWaterIndex(ByVal Name As String, ByVal IsProposed As Boolean) As Integer
+    ''' <summary>
+    ''' Default property: controller(True) gives the proposed deaerators, controller(False) the base ones.
+    ''' </summary>
+    Default ReadOnly Property Deaerators(ByVal IsProposed As Boolean) As Deaerators
 End Interface
 End Namespace

@@ -19,6 +19,7 @@ Public Interface IGenericFormController
     Function IsTabbedDocumentVisible(ByVal Name As String) As Boolean
     Sub CopyAsNewEquipment(ByVal EquipmentName As String)
     Sub CopyEquipmentBaseToProposed(ByVal EquipmentName As String, isBulkCopying As Boolean)
+    Sub CopyEquipmentProposedToBase(ByVal EquipmentName As String, isBulkCopying As Boolean)
     Sub FormClosed(ByVal Name As String)
     Sub ShowEquipment(ByVal EquipmentName As String)
     Sub AddNewHeatRecoveryStream()

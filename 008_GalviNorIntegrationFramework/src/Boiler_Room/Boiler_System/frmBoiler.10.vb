@@ -236,10 +236,10 @@ Partial Public Class frmBoiler
                     ' The new deaerator is seeded with the feedwater currently in use. That comes
                     ' from the existing deaerator when one is in place, else from the boiler.
                     If mobjBaseBoiler.HasDeaeratorInPlace Then
-                        DeaeratorVal.Clear()
+                        DeaeratorVal = New StructInput
                         DeaeratorVal = NewDeaerator(mobjBaseDeaerator.FeedWaterName)
                     Else
-                        DeaeratorVal.Clear()
+                        DeaeratorVal = New StructInput
                         DeaeratorVal = NewDeaerator(mobjBaseBoiler.FeedWaterName)
                     End If
                     ' DeaeratorName was already emptied above, so an empty Name leaves the boiler
@@ -361,10 +361,10 @@ Partial Public Class frmBoiler
                     cboProposedDeaeratorName.SelectedItem = Nothing
                     mboolIsLoading = False
                     If mobjProposedBoiler.HasDeaeratorInPlace Then
-                        DeaeratorVal.Clear()
+                        DeaeratorVal = New StructInput
                         DeaeratorVal = NewDeaerator(mobjProposedDeaerator.FeedWaterName)
                     Else
-                        DeaeratorVal.Clear()
+                        DeaeratorVal = New StructInput
                         DeaeratorVal = NewDeaerator(mobjProposedBoiler.FeedWaterName)
                     End If
                     If DeaeratorVal.Name <> "" Then

@@ -302,7 +302,7 @@ Namespace Boiler_Room.Boiler_System
             If mobjController IsNot Nothing Then
                 ChangeRender(mobjController.ColorTheme)
             Else
-                ChangeRender()
+                ChangeRender(GalviNor.Util.Form.ColorThemeType.Default_Theme)
             End If
 
 

@@ -232,14 +232,14 @@ Namespace Boiler_Room.Boiler_System
             If mobjBaseBoiler IsNot Nothing AndAlso actResultsBase.SteamTemperature IsNot Nothing Then
                 ' When the calculated steam temperature is not a valid number, the label shows the
                 ' boiler's saturation steam temperature instead, rounded to whole degrees.
-                If Not actResultsBase.SteamTemperature.IsValidNumber Then
+                If Not UnitUtil.IsValidNumber(actResultsBase.SteamTemperature) Then
                     lblBaseSteamTemperature.Text = UtilModule.FormatNumber(mobjBaseBoiler.SaturationSteamTemperature.Value(UnitTemp), 0)
                 Else
                     lblBaseSteamTemperature.Text = UtilModule.FormatNumber(actResultsBase.SteamTemperature.Value(UnitTemp), 0)
                 End If
             End If
             If mobjProposedBoiler IsNot Nothing AndAlso actResultsProposed.SteamTemperature IsNot Nothing Then
-                If Not actResultsProposed.SteamTemperature.IsValidNumber Then
+                If Not UnitUtil.IsValidNumber(actResultsProposed.SteamTemperature) Then
                     lblProposedSteamTemperature.Text = UtilModule.FormatNumber(mobjProposedBoiler.SaturationSteamTemperature.Value(UnitTemp), 0)
                 Else
                     lblProposedSteamTemperature.Text = UtilModule.FormatNumber(actResultsProposed.SteamTemperature.Value(UnitTemp), 0)

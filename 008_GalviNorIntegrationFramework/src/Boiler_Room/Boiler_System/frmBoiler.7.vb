@@ -45,14 +45,14 @@ Namespace Boiler_Room.Boiler_System
         ''' the whole chain and not just the boiler.
         ''' </summary>
         Private Sub CopyBaseToProposed()
-            mobjController.CopyEquipmentBaseToProposed(Me.Name)
+            mobjController.CopyEquipmentBaseToProposed(Me.Name, False)
 
             ' With no base boiler there are no link names to follow, so only the boiler copy above
             ' happens.
             If mobjBaseBoiler IsNot Nothing Then
                 'copy deaerator base to proposed
                 If Not IsNullOrEmptyString(mobjBaseBoiler.DeaeratorName) Then
-                    mobjController.CopyEquipmentBaseToProposed(mobjBaseBoiler.DeaeratorName)
+                    mobjController.CopyEquipmentBaseToProposed(mobjBaseBoiler.DeaeratorName, False)
 
                     ' The proposed boiler is pointed at the same deaerator name, so its link
                     ' resolves to the copy just made.
@@ -85,12 +85,12 @@ Namespace Boiler_Room.Boiler_System
         ''' feedwater fallback through the deaerator.
         ''' </summary>
         Private Sub CopyProposedToBase()
-            mobjController.CopyEquipmentProposedtoBase(Me.Name)
+            mobjController.CopyEquipmentProposedtoBase(Me.Name, False)
 
             If mobjProposedBoiler IsNot Nothing Then
                 'copy deaerator proposed to base
                 If Not IsNullOrEmptyString(mobjProposedBoiler.DeaeratorName) Then
-                    mobjController.CopyEquipmentProposedtoBase(mobjProposedBoiler.DeaeratorName)
+                    mobjController.CopyEquipmentProposedtoBase(mobjProposedBoiler.DeaeratorName, False)
 
                     If mobjBaseBoiler IsNot Nothing Then mobjBaseBoiler.DeaeratorName = mobjProposedBoiler.DeaeratorName
                 End If

@@ -227,7 +227,7 @@ Partial Public Class frmDeaerator
         If Not mobjBaseDeaerator Is Nothing Then
             ' The index is looked up by the base name in the proposed list, then the proposed
             ' object is reloaded before it is used.
-            mintProposedBoilerRoomIndex = mobjController.BoilerRoomEquipment(True).IndexOf(mobjBaseDeaerator.Name)
+            mintProposedBoilerRoomIndex = mobjController(True).IndexOf(mobjBaseDeaerator.Name)
             ReloadObject(True)
             If Not mobjBaseDeaerator.FeedWaterName Is Nothing Then
                 ' The feedwater is copied as well, and the proposed deaerator is pointed at the
@@ -255,7 +255,7 @@ Partial Public Class frmDeaerator
         ' Mirror of CopyBaseToProposed with the roles of base and proposed swapped.
         mobjController.CopyEquipmentProposedtoBase(Me.Name, False)
         If Not mobjProposedDeaerator Is Nothing Then
-            mintBaseBoilerRoomIndex = mobjController.BoilerRoomEquipment(False).IndexOf(mobjProposedDeaerator.Name)
+            mintBaseBoilerRoomIndex = mobjController(False).IndexOf(mobjProposedDeaerator.Name)
             ReloadObject(False)
             If Not mobjProposedDeaerator.FeedWaterName Is Nothing Then
                 mobjController.CopyFeedwaterProposedToBase(mobjProposedDeaerator.FeedWaterName)

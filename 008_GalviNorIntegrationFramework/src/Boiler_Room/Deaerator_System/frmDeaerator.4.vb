@@ -322,7 +322,7 @@ Partial Public Class frmDeaerator
             ' An index of -1 means no boiler room is selected for that case. The deaerator is then
             ' Nothing, and the controls are reset before the refresh.
             If mintBaseBoilerRoomIndex > -1 Then
-                mobjBaseDeaerator = mobjController.BaseDeaerators(mintBaseBoilerRoomIndex)
+                mobjBaseDeaerator = mobjController(False)(mintBaseBoilerRoomIndex)
             Else
                 mobjBaseDeaerator = Nothing
             End If
@@ -333,7 +333,7 @@ Partial Public Class frmDeaerator
             RefreshBase()
         Else
             If mintProposedBoilerRoomIndex > -1 Then
-                mobjProposedDeaerator = mobjController.ProposedDeaerators(mintProposedBoilerRoomIndex)
+                mobjProposedDeaerator = mobjController(True)(mintProposedBoilerRoomIndex)
             Else
                 mobjProposedDeaerator = Nothing
             End If

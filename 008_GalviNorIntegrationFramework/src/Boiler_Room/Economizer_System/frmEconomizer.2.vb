@@ -518,11 +518,11 @@ Partial Public Class frmEconomizer
 
             ' Unlike the Base setter, stores the controller's object without Clone() and leaves
             ' the enabled state unchanged.
-            mobjBaseEconomizer = DirectCast(mobjController(mintBaseBoilerRoomIndex), IEconomizer)
+            mobjBaseEconomizer = DirectCast(mobjController.Economizers(False)(mintBaseBoilerRoomIndex), IEconomizer)
             Call RefreshBase()
 
         Else
-            mobjProposedEconomizer = DirectCast(mobjController(mintProposedBoilerRoomIndex), IEconomizer)
+            mobjProposedEconomizer = DirectCast(mobjController.Economizers(True)(mintProposedBoilerRoomIndex), IEconomizer)
             Call RefreshProposed()
 
         End If

@@ -274,12 +274,11 @@ Partial Public Class frmFlashCondenser
 
     Public Sub ReloadObject(ByVal IsProposed As Boolean) Implements Boiler_Room.Boilerroom_System.IBoilerForm.ReloadObject
         If Not IsProposed Then
-            ' The controller is indexed by a Boolean that is False only for room index 0.
-            mobjBaseFlashCondenser = mobjController(Me.mintBaseBoilerRoomIndex <> 0)
+            mobjBaseFlashCondenser = mobjController(False)(Me.mintBaseBoilerRoomIndex)
             RefreshBase()
             ValidateBase()
         Else
-            mobjProposedFlashCondenser = mobjController(Me.mintProposedBoilerRoomIndex <> 0)
+            mobjProposedFlashCondenser = mobjController(True)(Me.mintProposedBoilerRoomIndex)
             RefreshProposed()
             ValidateProposed()
         End If
