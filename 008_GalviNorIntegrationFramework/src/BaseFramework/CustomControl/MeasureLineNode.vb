@@ -141,7 +141,7 @@ Public Class MeasureLineNode
             marrUnitsList = New List(Of AUnit)
             mstrUnitType = UnitType
         End Sub
-        Public Sub New(Topic As String, Unit As AUnit, Base As AMeasure, Proposed As AMeasure, DecimalPrecision As Integer, UnitType As String)
+        Public Sub New(Topic As String, Unit As AUnit, Base As AMeasure, Proposed As AMeasure, Optional DecimalPrecision As Integer = 1, Optional UnitType As String = "")
             ' Chained first so the units list exists and UnitType is set before the other fields
             ' are assigned.
             Me.New(UnitType)
@@ -390,7 +390,7 @@ Public Class StringLineNode
             mstrDifference = ""
             mstrUnit = ""
         End Sub
-        Public Sub New(Topic As String, Unit As String, Base As String, Proposed As String, Difference As String, DecimalPrecision As Integer)
+        Public Sub New(Topic As String, Unit As String, Base As String, Proposed As String, Optional Difference As String = "", Optional DecimalPrecision As Integer = 1)
             Me.New()
             Me.mstrBase = Base
             Me.mstrProposed = Proposed

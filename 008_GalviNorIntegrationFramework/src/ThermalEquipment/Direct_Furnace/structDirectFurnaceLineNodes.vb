@@ -133,31 +133,31 @@ Namespace ThermalEquipment.Direct_Furnace
             DirectCast(tmp, MeasureLineNode).UnitsList = GalviNor.Units.HeatLoad.Unit.BaseUnit.Grouping(2)
             ' Each measure row's Tag matches the id given to GetUnitFor for that row, here 94.
             ' Keep the two numbers in step when adding or moving a row.
-            tmp.Tag = 94
+            DirectCast(tmp, MeasureLineNode).Tag = 94
 
             Dim subtmp As AbstractLineNode
             subtmp = New MeasureLineNode(ResourcesUtil.GetString(STR_FOSSILFUEL_CONSUMPTION), UnitManager.GetUnitFor( _
                                 Framework.BaseFramework.BaseEquipmentType.DIRECTFURNANCE, 90), Baseresults.FossilFuelConsumption, ProposedResults.FossilFuelConsumption, 1, "Heat load")
             DirectCast(subtmp, MeasureLineNode).UnitsList = GalviNor.Units.HeatLoad.Unit.BaseUnit.Grouping(2)
-            subtmp.Tag = 90
+            DirectCast(subtmp, MeasureLineNode).Tag = 90
             tmp.Nodes.Add(subtmp)
 
             subtmp = New MeasureLineNode(ResourcesUtil.GetString(STR_ELECTRICITY_CONSUMPTION), UnitManager.GetUnitFor( _
                                 Framework.BaseFramework.BaseEquipmentType.DIRECTFURNANCE, 91), Baseresults.ElectricityConsumption, ProposedResults.ElectricityConsumption, 1, "Heat load")
             DirectCast(subtmp, MeasureLineNode).UnitsList = GalviNor.Units.HeatLoad.Unit.BaseUnit.Grouping(2)
-            subtmp.Tag = 91
+            DirectCast(subtmp, MeasureLineNode).Tag = 91
             tmp.Nodes.Add(subtmp)
 
             subtmp = New MeasureLineNode(ResourcesUtil.GetString(STR_STEAM_CONSUMPTION), UnitManager.GetUnitFor( _
                     Framework.BaseFramework.BaseEquipmentType.DIRECTFURNANCE, 92), Baseresults.SteamConsumption, ProposedResults.SteamConsumption, 1, "Heat load")
             DirectCast(subtmp, MeasureLineNode).UnitsList = GalviNor.Units.HeatLoad.Unit.BaseUnit.Grouping(2)
-            subtmp.Tag = 92
+            DirectCast(subtmp, MeasureLineNode).Tag = 92
             tmp.Nodes.Add(subtmp)
 
             subtmp = New MeasureLineNode(ResourcesUtil.GetString(STR_OTHERFUEL_CONSUMPTION), UnitManager.GetUnitFor( _
                                  Framework.BaseFramework.BaseEquipmentType.DIRECTFURNANCE, 93), Baseresults.OtherFuelConsumption, ProposedResults.OtherFuelConsumption, 1, "Heat load")
             DirectCast(subtmp, MeasureLineNode).UnitsList = GalviNor.Units.HeatLoad.Unit.BaseUnit.Grouping(2)
-            subtmp.Tag = 93
+            DirectCast(subtmp, MeasureLineNode).Tag = 93
             tmp.Nodes.Add(subtmp)
             ' Stored only now, after all four consumption children are attached.
             EnergyConsumption = tmp
@@ -165,18 +165,18 @@ Namespace ThermalEquipment.Direct_Furnace
             tmp = New MeasureLineNode(ResourcesUtil.GetString(STR_ENERGY_AVAILABLE_IN_FLUEGAS), UnitManager.GetUnitFor( _
                              Framework.BaseFramework.BaseEquipmentType.DIRECTFURNANCE, 99), Baseresults.EnergyAvailableInFluegas, ProposedResults.EnergyAvailableInFluegas, 1, "Heat load")
             DirectCast(tmp, MeasureLineNode).UnitsList = GalviNor.Units.HeatLoad.Unit.BaseUnit.Grouping(2)
-            tmp.Tag = 99
+            DirectCast(tmp, MeasureLineNode).Tag = 99
 
             subtmp = New MeasureLineNode(ResourcesUtil.GetString(STR_FLUEGAS_FLOWRATE), UnitManager.GetUnitFor( _
                                            Framework.BaseFramework.BaseEquipmentType.DIRECTFURNANCE, 100), Baseresults.FluegasFlow, ProposedResults.FluegasFlow, 1, "Mass flow")
             DirectCast(subtmp, MeasureLineNode).UnitsList = GalviNor.Units.MassFlow.Unit.BaseUnit.Grouping(2)
-            subtmp.Tag = 100
+            DirectCast(subtmp, MeasureLineNode).Tag = 100
             tmp.Nodes.Add(subtmp)
 
             subtmp = New MeasureLineNode(ResourcesUtil.GetString(STR_FLUEGAS_TEMPERATURE), UnitManager.GetUnitFor( _
                                                  Framework.BaseFramework.BaseEquipmentType.DIRECTFURNANCE, 102), Baseresults.FluegasTemperature, ProposedResults.FluegasTemperature, 1, "Temperature")
             DirectCast(subtmp, MeasureLineNode).UnitsList = GalviNor.Units.Temperature.Unit.BaseUnit.Grouping(2)
-            subtmp.Tag = 102
+            DirectCast(subtmp, MeasureLineNode).Tag = 102
             tmp.Nodes.Add(subtmp)
 
             Dim subsubtmp As AbstractLineNode
@@ -190,7 +190,7 @@ Namespace ThermalEquipment.Direct_Furnace
             subtmp = New MeasureLineNode(ResourcesUtil.GetString(STR_FLEUGAS_DEWPOINT), UnitManager.GetUnitFor( _
                                                                   Framework.BaseFramework.BaseEquipmentType.DIRECTFURNANCE, 103), Baseresults.FluegasDewpoint, ProposedResults.FluegasDewpoint, 1, "Temperature")
             DirectCast(subtmp, MeasureLineNode).UnitsList = GalviNor.Units.Temperature.Unit.BaseUnit.Grouping(2)
-            subtmp.Tag = 103
+            DirectCast(subtmp, MeasureLineNode).Tag = 103
             tmp.Nodes.Add(subtmp)
 
             ' The flue gas group is stored only after its flowrate, temperature, humidity and dew
@@ -203,18 +203,18 @@ Namespace ThermalEquipment.Direct_Furnace
             tmp = New MeasureLineNode(ResourcesUtil.GetString(STR_ENERGY_AVAILABLE_IN_PRODUCT), UnitManager.GetUnitFor( _
                  Framework.BaseFramework.BaseEquipmentType.DIRECTFURNANCE, STR_DOLLAR_PER_YEAR), Baseresults.ProductEnergy, ProposedResults.ProductEnergy, 1, "Heat load")
             DirectCast(tmp, MeasureLineNode).UnitsList = GalviNor.Units.HeatLoad.Unit.BaseUnit.Grouping(2)
-            tmp.Tag = STR_DOLLAR_PER_YEAR
+            DirectCast(tmp, MeasureLineNode).Tag = STR_DOLLAR_PER_YEAR
 
             subtmp = New MeasureLineNode(ResourcesUtil.GetString(STR_PRODUCT_FLOWRATE), UnitManager.GetUnitFor( _
                                            Framework.BaseFramework.BaseEquipmentType.DIRECTFURNANCE, 110), Baseresults.ProductFlowrate, ProposedResults.ProductFlowrate, 1, "Mass flow")
             DirectCast(subtmp, MeasureLineNode).UnitsList = GalviNor.Units.MassFlow.Unit.BaseUnit.Grouping(2)
-            subtmp.Tag = 110
+            DirectCast(subtmp, MeasureLineNode).Tag = 110
             tmp.Nodes.Add(subtmp)
 
             subtmp = New MeasureLineNode(ResourcesUtil.GetString(STR_PRODUCT_TEMPERATURE), UnitManager.GetUnitFor( _
                                                          Framework.BaseFramework.BaseEquipmentType.DIRECTFURNANCE, 111), Baseresults.ProductTemperature, ProposedResults.ProductTemperature, 1, "Temperature")
             DirectCast(subtmp, MeasureLineNode).UnitsList = GalviNor.Units.Temperature.Unit.BaseUnit.Grouping(2)
-            subtmp.Tag = 111
+            DirectCast(subtmp, MeasureLineNode).Tag = 111
             tmp.Nodes.Add(subtmp)
 
             ' The product group holds flowrate and temperature under the product energy row.
@@ -223,18 +223,18 @@ Namespace ThermalEquipment.Direct_Furnace
             tmp = New MeasureLineNode(ResourcesUtil.GetString(STR_ENERGY_AVAILABLE_IN_BYPRODUCT), UnitManager.GetUnitFor( _
                  Framework.BaseFramework.BaseEquipmentType.DIRECTFURNANCE, 112), Baseresults.ByProductEnergy, ProposedResults.ByProductEnergy, 1, "Heat load")
             DirectCast(tmp, MeasureLineNode).UnitsList = GalviNor.Units.HeatLoad.Unit.BaseUnit.Grouping(2)
-            tmp.Tag = 112
+            DirectCast(tmp, MeasureLineNode).Tag = 112
 
             subtmp = New MeasureLineNode(ResourcesUtil.GetString(STR_BYPRODUCT_FLOWRATE), UnitManager.GetUnitFor( _
                                            Framework.BaseFramework.BaseEquipmentType.DIRECTFURNANCE, 113), Baseresults.ByProductFlowrate, ProposedResults.ByProductFlowrate, 1, "Mass flow")
             DirectCast(subtmp, MeasureLineNode).UnitsList = GalviNor.Units.MassFlow.Unit.BaseUnit.Grouping(2)
-            subtmp.Tag = 113
+            DirectCast(subtmp, MeasureLineNode).Tag = 113
             tmp.Nodes.Add(subtmp)
 
             subtmp = New MeasureLineNode(ResourcesUtil.GetString(STR_BYPRODUCT_TEMPERATURE), UnitManager.GetUnitFor( _
                                                          Framework.BaseFramework.BaseEquipmentType.DIRECTFURNANCE, 114), Baseresults.ByProductTemperature, ProposedResults.ByProductTemperature, 1, "Temperature")
             DirectCast(subtmp, MeasureLineNode).UnitsList = GalviNor.Units.Temperature.Unit.BaseUnit.Grouping(2)
-            subtmp.Tag = 114
+            DirectCast(subtmp, MeasureLineNode).Tag = 114
             tmp.Nodes.Add(subtmp)
 
             ' The by-product group mirrors the product group, with unit ids 112 to 114.
@@ -267,7 +267,7 @@ Namespace ThermalEquipment.Direct_Furnace
             DirectCast(subsubtmp, MeasureLineNode).UnitsList = GalviNor.Units.MassCost.Unit.BaseUnit.Grouping(2)
             ' Sets the same unit the constructor already received from GetUnitFor with id 115.
             DirectCast(subsubtmp, MeasureLineNode).Unit = UnitManager.GetUnitFor(Framework.BaseFramework.BaseEquipmentType.DIRECTFURNANCE, 115)
-            subsubtmp.Tag = 115
+            DirectCast(subsubtmp, MeasureLineNode).Tag = 115
             tmp.Nodes.Add(subsubtmp)
 
             OperatingCost = tmp
