@@ -86,7 +86,7 @@ Public Structure structDeaeratorLineNode
         ' node is declared as the abstract base type, so it has to be cast to reach UnitsList, Tag
         ' and Nodes.
         Dim node As AbstractLineNode
-        Dim un As AUnit.Unit
+        Dim un As AMeasure.Unit
 
         ' Each row's Tag equals the id passed to GetUnitFor, so keep the two in step when adding
         ' or renumbering a row.

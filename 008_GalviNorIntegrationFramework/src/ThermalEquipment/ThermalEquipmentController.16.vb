@@ -448,7 +448,7 @@ Namespace ThermalEquipment
             ElseIf Furnace.IsUsingElectricity Then
                 WriteTrace("Proposed furnace electrical rated power : " & GalviNor.Util.UtilModule.FormatNumber(Furnace.ElectricRatedPowerPercentage, 2) & "%")
             ElseIf Furnace.IsUsingOtherEnergySources Then
-                WriteTrace("Proposed furnace other energy source power : " & GalviNor.Util.UtilModule.FormatNumber(Furnace.OtherEnergySources, 2) & "%")
+                WriteTrace("Proposed furnace other energy source power : " & UnitUtil.FormatNumber(Furnace.OtherEnergySources, 2) & "%")
             End If
             If Furnace.AutoCalculatePowerRating And IsProposed Then
                 ' The furnace is stored back at the index of the equipment it was read from in the

@@ -38,7 +38,7 @@ Namespace ThermalEquipment
 
             mlnThermalEquipmentResults.Topic = ResourcesUtil.GetString(STR_ENERGY_CONSUMPTION_RESULTS)
             mlnThermalEquipmentResults.Unit = GetThermalEquipmentResultsUnits(enumThermalEquipmentResults.EnergyConsumption)
-            mlnThermalEquipmentResults.UnitsList = HeatLoad.Unit.BaseUnit.Grouping
+            mlnThermalEquipmentResults.UnitsList = HeatLoad.Unit.BaseUnit.Grouping(0)
             mlnThermalEquipmentResults.Tag = CInt(1)
             ' The room-level total comes from the room's own calculation over the whole hashtable,
             ' not from summing the child rows. The parent and the children can therefore differ if
@@ -59,7 +59,7 @@ Namespace ThermalEquipment
                 mlnDirectFurnaceResults.Topic = objDirectFurnaceEquipment.Name
                 mlnDirectFurnaceResults.TopicLinked = True
                 mlnDirectFurnaceResults.Unit = GetThermalEquipmentResultsUnits(enumThermalEquipmentResults.EnergyConsumption)
-                mlnDirectFurnaceResults.UnitsList = HeatLoad.Unit.BaseUnit.Grouping
+                mlnDirectFurnaceResults.UnitsList = HeatLoad.Unit.BaseUnit.Grouping(0)
                 mlnDirectFurnaceResults.Tag = CInt(1)
 
 
@@ -105,7 +105,7 @@ Namespace ThermalEquipment
                     mlnDirectFurnaceResults.Topic = objDirectFurnaceEquipment.Name
                     mlnDirectFurnaceResults.TopicLinked = True
                     mlnDirectFurnaceResults.Unit = GetThermalEquipmentResultsUnits(enumThermalEquipmentResults.EnergyConsumption)
-                    mlnDirectFurnaceResults.UnitsList = HeatLoad.Unit.BaseUnit.Grouping
+                    mlnDirectFurnaceResults.UnitsList = HeatLoad.Unit.BaseUnit.Grouping(0)
                     mlnDirectFurnaceResults.Tag = CInt(1)
                     ' A furnace with no base counterpart shows Decimal.MaxValue on the base side,
                     ' the same value used wherever inputs are missing.
@@ -156,7 +156,7 @@ Namespace ThermalEquipment
                 mslSpecificEnergyConsumptionNode.Nodes.Add(CType(mlnDirectFurnaceResults, BaseFramework.CustomControl.AbstractLineNode))
                 mlnDirectFurnaceResults.Topic = objDirectFurnaceEquipment.Name
                 mlnDirectFurnaceResults.TopicLinked = True
-                mlnDirectFurnaceResults.UnitsList = HeatLoadPerMass.Unit.BaseUnit.Grouping
+                mlnDirectFurnaceResults.UnitsList = HeatLoadPerMass.Unit.BaseUnit.Grouping(0)
                 mlnDirectFurnaceResults.Unit = GetThermalEquipmentResultsUnits(enumThermalEquipmentResults.EnergyUsageEfficiency)
                 ' Specific consumption needs both the charge-material inputs and the energy inputs
                 ' for the furnace. If either hashtable lacks the name, the row shows
@@ -186,7 +186,7 @@ Namespace ThermalEquipment
                     mslSpecificEnergyConsumptionNode.Nodes.Add(CType(mlnDirectFurnaceResults, BaseFramework.CustomControl.AbstractLineNode))
                     mlnDirectFurnaceResults.Topic = objDirectFurnaceEquipment.Name
                     mlnDirectFurnaceResults.TopicLinked = True
-                    mlnDirectFurnaceResults.UnitsList = HeatLoadPerMass.Unit.BaseUnit.Grouping
+                    mlnDirectFurnaceResults.UnitsList = HeatLoadPerMass.Unit.BaseUnit.Grouping(0)
                     mlnDirectFurnaceResults.Unit = GetThermalEquipmentResultsUnits(enumThermalEquipmentResults.EnergyUsageEfficiency)
                     mlnDirectFurnaceResults.Base = New HeatLoadPerMass(Decimal.MaxValue)
                     If HashTableEnergyProposed.ContainsKey(objDirectFurnaceEquipment.Name) Then
@@ -226,7 +226,7 @@ Namespace ThermalEquipment
             mlnThermalEquipmentResults.Topic = ResourcesUtil.GetString(STR_ENERGY_CONSUMPTION_PER_SOURCE_RESULTS)
             mlnThermalEquipmentResults.Unit = GetThermalEquipmentResultsUnits(enumThermalEquipmentResults.EnergyConsumptionPerSource)
             mlnThermalEquipmentResults.DecimalPrecision = intDecimalPrecision
-            mlnThermalEquipmentResults.UnitsList = HeatLoad.Unit.BaseUnit.Grouping
+            mlnThermalEquipmentResults.UnitsList = HeatLoad.Unit.BaseUnit.Grouping(0)
             ' The parent's unit label is hidden, but Unit and UnitsList are still set on it.
             mlnThermalEquipmentResults.UnitVisible = False
 
@@ -234,7 +234,7 @@ Namespace ThermalEquipment
             mlnDirectFurnaceResults = New BaseFramework.CustomControl.MeasureLineNode("Heat load")
             mlnDirectFurnaceResults.Topic = ResourcesUtil.GetString(STR_FOSSIL_FUEL)
             mlnDirectFurnaceResults.Unit = GetThermalEquipmentResultsUnits(enumThermalEquipmentResults.EnergyConsumptionPerSource)
-            mlnDirectFurnaceResults.UnitsList = HeatLoad.Unit.BaseUnit.Grouping
+            mlnDirectFurnaceResults.UnitsList = HeatLoad.Unit.BaseUnit.Grouping(0)
             mlnDirectFurnaceResults.Tag = CInt(1)
 
             mobjHeatLoadBase = objDirectFurnaceRoom.CalculateTotalFossilFuelConsumption(HashTableEnergyBase)
@@ -256,7 +256,7 @@ Namespace ThermalEquipment
             mlnDirectFurnaceResults = New BaseFramework.CustomControl.MeasureLineNode("Heat load")
             mlnDirectFurnaceResults.Topic = ResourcesUtil.GetString(STR_ELECTRICITY)
             mlnDirectFurnaceResults.Unit = GetThermalEquipmentResultsUnits(enumThermalEquipmentResults.EnergyConsumptionPerSource)
-            mlnDirectFurnaceResults.UnitsList = HeatLoad.Unit.BaseUnit.Grouping
+            mlnDirectFurnaceResults.UnitsList = HeatLoad.Unit.BaseUnit.Grouping(0)
             mlnDirectFurnaceResults.Tag = CInt(1)
 
             mobjHeatLoadBase = objDirectFurnaceRoom.CalculateTotalElectricityConsumption(HashTableEnergyBase)
@@ -277,7 +277,7 @@ Namespace ThermalEquipment
             mlnDirectFurnaceResults = New BaseFramework.CustomControl.MeasureLineNode("Heat load")
             mlnDirectFurnaceResults.Topic = ResourcesUtil.GetString(STR_STEAM)
             mlnDirectFurnaceResults.Unit = GetThermalEquipmentResultsUnits(enumThermalEquipmentResults.EnergyConsumptionPerSource)
-            mlnDirectFurnaceResults.UnitsList = HeatLoad.Unit.BaseUnit.Grouping
+            mlnDirectFurnaceResults.UnitsList = HeatLoad.Unit.BaseUnit.Grouping(0)
             mlnDirectFurnaceResults.Tag = CInt(1)
 
             mobjHeatLoadBase = objDirectFurnaceRoom.CalculateTotalSteamConsumption(HashTableEnergyBase)
@@ -297,7 +297,7 @@ Namespace ThermalEquipment
             mlnDirectFurnaceResults = New BaseFramework.CustomControl.MeasureLineNode("Heat load")
             mlnDirectFurnaceResults.Topic = ResourcesUtil.GetString(STR_OTHER_FUELS)
             mlnDirectFurnaceResults.Unit = GetThermalEquipmentResultsUnits(enumThermalEquipmentResults.EnergyConsumptionPerSource)
-            mlnDirectFurnaceResults.UnitsList = HeatLoad.Unit.BaseUnit.Grouping
+            mlnDirectFurnaceResults.UnitsList = HeatLoad.Unit.BaseUnit.Grouping(0)
             mlnDirectFurnaceResults.Tag = CInt(1)
 
             mobjHeatLoadBase = objDirectFurnaceRoom.CalculateTotalOtherFuelConsumption(HashTableEnergyBase)

@@ -81,14 +81,13 @@ Partial Public Class frmBoiler
         AdjustDropDownWidth(Me.cboBaseFuelType)
         AdjustDropDownWidth(Me.cboProposedFuelType)
 
-        ' A boiler whose fuel name is not in the generated list is shown with the Other entry
-        ' instead of an empty selection.
+        ' A boiler whose fuel name is not in the generated list is shown with no selection.
         If mobjBaseBoiler IsNot Nothing Then
-            If Not liste.Contains(mobjBaseBoiler.Fuel.Name) Then Me.cboBaseFuelType.SelectedItem = Fuels.FuelTypes.Other
+            If Not liste.Contains(mobjBaseBoiler.Fuel.Name) Then Me.cboBaseFuelType.SelectedItem = Nothing
         End If
 
         If mobjProposedBoiler IsNot Nothing Then
-            If Not liste.Contains(mobjProposedBoiler.Fuel.Name) Then Me.cboProposedFuelType.SelectedItem = Fuels.FuelTypes.Other
+            If Not liste.Contains(mobjProposedBoiler.Fuel.Name) Then Me.cboProposedFuelType.SelectedItem = Nothing
         End If
     End Sub
 

@@ -326,7 +326,7 @@ Namespace Boiler_Room.Boilerroom_System
             End If
 
             ' Fuel flow depends on the scenario and feeds only the atomization figure here.
-            Dim BoilerFuelflow As MassFlow = BoilerFuelFlow(Boiler, IsProposed)
+            Dim BoilerFuelflow As MassFlow = Me.BoilerFuelFlow(Boiler, IsProposed)
             'Steam Users
             SteamUsers = BoilerAtomizationConsumption(Boiler, BoilerFuelflow)
             If (UnitUtil.IsValidNumber(SteamUsers)) Then
@@ -350,7 +350,7 @@ Namespace Boiler_Room.Boilerroom_System
             Dim TotalSteamProduction As New SteamProduction(0, 2257, SteamProduction.Unit.MetricTonPerHour)
 
             'NOTES: The fuel flow has been included to take into the following effect, The fuel typically has lower Cp value than the water being heated.
-            Dim BoilerFuelflow As MassFlow = BoilerFuelFlow(Boiler, IsProposed)
+            Dim BoilerFuelflow As MassFlow = Me.BoilerFuelFlow(Boiler, IsProposed)
 
             'Get the Air preheater steam consumption.
             Dim NumAirPreheaterSteamConsumption As Decimal = BoilerRoomController.CalculateSteamFlowrateForAirPreheater(Boiler.Combustion, BoilerFuelflow).Value(SteamProduction.Unit.MetricTonPerHour)

@@ -400,7 +400,7 @@ Namespace Boiler_Room.Boilerroom_System
                     End If
 
                     ' Electric boilers are skipped and add nothing to the economizer total.
-                    If Not bInstance.Fuel.IsFuelElectric() Then
+                    If Not GalviNor.Combustion.Fuel.Fuels.IsFuelElectric(bInstance.Fuel) Then
                         Dim boilerEnergy = BoilerEnergyExchangeInStandardEconomizer(bInstance, IsProposed).Value(HeatLoad.Unit.KiloWatt)
                         ' An invalid boiler result returns zero kW, not the -1 sentinel, so
                         ' callers can tell a failed exchange from invalid input.

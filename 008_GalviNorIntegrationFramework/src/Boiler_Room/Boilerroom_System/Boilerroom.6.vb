@@ -270,7 +270,7 @@ Partial Public Class Boilerroom
             If Not Boiler.IsValid Then Return New HeatLoad(Decimal.MaxValue)
 
 
-            If IsNullOrEmptyString(Boiler.EconomizerName) Then
+            If GalviNor.Util.UtilModule.IsNullOrEmptyString(Boiler.EconomizerName) Then
                 ' With no economizer attached, the whole flue gas potential of the boiler counts
                 ' as remaining.
                 Return BoilerFlueGasPotential(Boiler, IsProposed) ' empty string is a valid value.
@@ -421,7 +421,7 @@ Partial Public Class Boilerroom
 
             ' With neither a feedwater nor a deaerator link, the full blowdown potential counts as
             ' remaining. Otherwise the loss is measured down to 20 °C.
-            If IsNullOrEmptyString(Boiler.FeedWaterName) And IsNullOrEmptyString(Boiler.DeaeratorName) Then
+            If GalviNor.Util.UtilModule.IsNullOrEmptyString(Boiler.FeedWaterName) And GalviNor.Util.UtilModule.IsNullOrEmptyString(Boiler.DeaeratorName) Then
                 Return BoilerBlowdownPotential(Boiler, Nothing)
             End If
 

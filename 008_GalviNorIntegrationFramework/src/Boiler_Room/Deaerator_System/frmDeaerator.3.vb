@@ -475,11 +475,11 @@ Partial Public Class frmDeaerator
             If radioBaseTemperature.Checked Then
                 If Not Decimal.TryParse(txtBaseOperatingTemperature.Text, dblVal) Then dblVal = -1
                 mobjBaseDeaerator.Temperature = New Units.Temperature(dblVal, OperatingTemperature)
-                txtBasePressure.Text = (mobjBaseDeaerator.Pressure.Value(OperatingPressure)).FormatNumber(0)
+                txtBasePressure.Text = UtilModule.FormatNumber(mobjBaseDeaerator.Pressure.Value(OperatingPressure), 0)
             ElseIf radioBasePressure.Checked Then
                 If Not Decimal.TryParse(txtBasePressure.Text, dblVal) Then dblVal = -1
                 mobjBaseDeaerator.Pressure = New Units.Pressure(dblVal, OperatingPressure)
-                txtBaseOperatingTemperature.Text = (mobjBaseDeaerator.Temperature.Value(OperatingTemperature)).FormatNumber(0)
+                txtBaseOperatingTemperature.Text = UtilModule.FormatNumber(mobjBaseDeaerator.Temperature.Value(OperatingTemperature), 0)
             End If
 
 
@@ -505,12 +505,12 @@ Partial Public Class frmDeaerator
             If radioProposedTemperature.Checked Then
                 If Not Decimal.TryParse(txtProposedOperatingTemperature.Text, dblVal) Then dblVal = -1
                 mobjProposedDeaerator.Temperature = New Units.Temperature(dblVal, OperatingTemperature)
-                txtProposedPressure.Text = (mobjProposedDeaerator.Pressure.Value(OperatingPressure)).FormatNumber(0)
+                txtProposedPressure.Text = UtilModule.FormatNumber(mobjProposedDeaerator.Pressure.Value(OperatingPressure), 0)
 
             ElseIf radioProposedPressure.Checked Then
                 If Not Decimal.TryParse(txtProposedPressure.Text, dblVal) Then dblVal = -1
                 mobjProposedDeaerator.Pressure = New Units.Pressure(dblVal, OperatingPressure)
-                txtProposedOperatingTemperature.Text = (mobjProposedDeaerator.Temperature.Value(OperatingTemperature)).FormatNumber(0)
+                txtProposedOperatingTemperature.Text = UtilModule.FormatNumber(mobjProposedDeaerator.Temperature.Value(OperatingTemperature), 0)
             End If
 
 

@@ -85,7 +85,7 @@ Partial Public Class frmDiagramViewer
 
         ' Both scenarios are calculated on every call, whichever one is shown, because the
         ' line-node struct below is built from both results.
-        Dim steamBaseResult = mobjController.BoilerCalculateActualResult(mobjBaseBoiler)
+        Dim steamBaseResult = mobjController.BoilerCalculateActualResult(mobjBaseBoiler, False)
         Dim steamProposedResult = mobjController.BoilerCalculateActualResult(mobjProposedBoiler, True)
         Dim urStruct = New structBoilerLineNodes(steamBaseResult, steamProposedResult, mobjController)
 
@@ -125,7 +125,7 @@ Partial Public Class frmDiagramViewer
         cboBaseDeaeratorName.Items.Clear()
         cboBaseDeaeratorName.Items.Add(ResourcesUtil.GetString(902))
         cboBaseDeaeratorName.Items.Add(ResourcesUtil.GetString(903))
-        For Each curDeaeratorName As String In mobjController.GenerateDeaeratorNameList()
+        For Each curDeaeratorName As String In mobjController.GenerateDeaeratorNameList(False)
             cboBaseDeaeratorName.Items.Add(curDeaeratorName)
         Next
         'deaerator name should be the same name for all deaerator associated
@@ -163,7 +163,7 @@ Partial Public Class frmDiagramViewer
         cboBaseFeedWaterName.Items.Clear()
 
         cboBaseFeedWaterName.Items.Add(ResourcesUtil.GetString(902))
-        For Each curFeedWater In mobjController.GenerateFeedwaterStreamNames()
+        For Each curFeedWater In mobjController.GenerateFeedwaterStreamNames(False)
             cboBaseFeedWaterName.Items.Add(curFeedWater)
         Next
         ' Without a deaerator, the boiler's own feedwater stream is selected. With a deaerator,

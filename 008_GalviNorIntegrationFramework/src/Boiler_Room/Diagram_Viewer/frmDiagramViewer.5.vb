@@ -295,11 +295,11 @@ Namespace Boiler_Room.Diagram_Viewer
         ''' </summary>
         Private Sub RefreshBaseDeaeratorInformation()
             'Refresh deaerator Information unit of measure 
-            Dim oTemperatureUnit As Units.Temperature.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DEAERATOR, Diagram_Viewer.DeaeratorDiagram.TemperatureID)
+            Dim oTemperatureUnit As Units.Temperature.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DEAERATOR, Deaerator_System.enumDeaerator.OperatingTemperature)
             ' The temperature and pressure units are settled before the base boiler is checked, so
             ' the unit combos update even when there is no base boiler.
             If oTemperatureUnit Is Nothing Then oTemperatureUnit = Units.Temperature.Unit.BaseUnit
-            Dim oPressureUnit As Units.Pressure.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DEAERATOR, Diagram_Viewer.DeaeratorDiagram.PressureID)
+            Dim oPressureUnit As Units.Pressure.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DEAERATOR, Deaerator_System.enumDeaerator.OperatingPressure)
             If oPressureUnit Is Nothing Then oPressureUnit = Units.Pressure.Unit.Baseunit
             ' Deaerator pressure is shown in gauge form for kPa and psi, so those absolute units
             ' are swapped for kPaG and psiG. Only these two are mapped, and the match is by

@@ -418,7 +418,7 @@ Public Class DirectEconomizer : Inherits Economizer : Implements IDirectEconomiz
                 End If
                 ' The limit is shown in the user's unit with no decimals. For an approach entered
                 ' in Fahrenheit, 0 Celsius appears as 32.
-                ErrorStack.Push(New ValidationItem(Name & NameSuffix, ResourcesUtil.GetString(STR_APPROACH_BETWEEN, objMinimumTemp.Value(objSymbol).FormatNumber(0), objSymbol.Symbol), enumSeverity.Errors, 13, BaseEquipmentType.NONE))
+                ErrorStack.Push(New ValidationItem(Name & NameSuffix, ResourcesUtil.GetString(STR_APPROACH_BETWEEN, UtilModule.FormatNumber(objMinimumTemp.Value(objSymbol), 0), objSymbol.Symbol), enumSeverity.Errors, 13, BaseEquipmentType.NONE))
                 ' This method only ever sets IsValid to False, so an earlier False is never
                 ' cleared here.
                 Me.IsValid = False
@@ -436,7 +436,7 @@ Public Class DirectEconomizer : Inherits Economizer : Implements IDirectEconomiz
                 If (objSymbol Is Nothing) Then
                     objSymbol = DeltaTemperature.Unit.BaseUnit
                 End If
-                ErrorStack.Push(New ValidationItem(Name & NameSuffix, ResourcesUtil.GetString(STR_EXCHANGER_DELTAT_BETWEEN, objMinimumTemp.Value(objSymbol).FormatNumber(0), objSymbol.Symbol), enumSeverity.Errors, 14, BaseEquipmentType.NONE))
+                ErrorStack.Push(New ValidationItem(Name & NameSuffix, ResourcesUtil.GetString(STR_EXCHANGER_DELTAT_BETWEEN, UtilModule.FormatNumber(objMinimumTemp.Value(objSymbol), 0), objSymbol.Symbol), enumSeverity.Errors, 14, BaseEquipmentType.NONE))
                 Me.IsValid = False
             End If
         Else

@@ -311,7 +311,7 @@ Namespace Boiler_Room.Economizer_System
         ''' base
         ''' </remarks>
         Private Sub CopyProposedToBase()
-            mobjController.CopyEquipmentProposedtoBase(Name)
+            mobjController.CopyEquipmentProposedtoBase(Name, False)
             UcEquipmentBar1.UpdateCopyCombobox(mobjBaseEconomizer IsNot Nothing, mobjProposedEconomizer IsNot Nothing)
         End Sub
         ''' <summary>

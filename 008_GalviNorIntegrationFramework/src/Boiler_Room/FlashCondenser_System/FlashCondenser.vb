@@ -217,7 +217,7 @@ Public Class FlashCondenser
         ' flow is generated from it.
         mdblTemperatureBeforeFlash = New Temperature( 110 )
         mdecSteamFlow = New SteamProduction( 5, SteamEnthalpie(), SteamProduction.Unit.MetricTonPerHour )
-        mdecLiquidflow = New VolumeFlowLiquid( 5, Density.GenerateWaterDensity(mdblTemperatureBeforeFlash), AbstractVolumeFlow.Unit.MetricTonPerHour )
+        mdecLiquidflow = New VolumeFlowLiquid( 5, Density.GenerateWaterDensity(mdblTemperatureBeforeFlash), DirectCast(AbstractVolumeFlow.Unit.MetricTonPerHour, AbstractVolumeFlow.Unit) )
         mboolTwoPhaseFlow = False
     End Sub
 
@@ -285,7 +285,7 @@ Public Class FlashCondenser
         If EstimationMethod.Equals( enumEstimationMethod.TemperatureDifference ) Then
             ' Flashes the liquid flow, in t/h, from saturation pressure at the pipe temperature
             ' down to 1.01325, standard atmospheric pressure in bar.
-            Return New SteamProduction( SteamProp.Flash( mdecLiquidflow.Value( AbstractVolumeFlow.Unit.MetricTonPerHour ),
+            Return New SteamProduction( SteamProp.Flash( mdecLiquidflow.Value( DirectCast(AbstractVolumeFlow.Unit.MetricTonPerHour, AbstractVolumeFlow.Unit) ),
                                        SteamProp.SaturationPressure( mdblTemperatureBeforeFlash.Value( Temperature.Unit.Celsius ) ),
                                        1.01325D ).FlashSteam, SteamEnthalpie(), SteamProduction.Unit.MetricTonPerHour )
         ElseIf EstimationMethod.Equals( enumEstimationMethod.SteamFlowRate ) Then
@@ -428,9 +428,9 @@ Public Class FlashCondenser
                         Units = CType( SteamProduction.Unit.BaseUnit, AMeasure.Unit )
                     End If
                     ErrorStack.Push( New ValidationItem( Name & NameSuffix,
-                                                         ResourcesUtil.GetString( STR_FLOW_OUT_OF_RANGE, Nothing ) &
+                                                         ResourcesUtil.GetString( STR_FLOW_OUT_OF_RANGE ) &
                                                          UtilModule.FormatNumber( LowerFlow.Value( CType( Units, SteamProduction.Unit ) ), 0, Nothing ) &
-                                                         ResourcesUtil.GetString( 994, Nothing ) &
+                                                         ResourcesUtil.GetString( 994 ) &
                                                          UtilModule.FormatNumber( UpperFlow.Value( CType( Units, SteamProduction.Unit ) ), 0, Nothing ) &
                                                          " " &
                                                          DirectCast( Units, AUnit ).Symbol &
@@ -440,7 +440,7 @@ Public Class FlashCondenser
                 End If
             Else
                 ErrorStack.Push( New ValidationItem( Name & NameSuffix,
-                                                     ResourcesUtil.GetString( STR_FLOW_INVALID, Nothing ),
+                                                     ResourcesUtil.GetString( STR_FLOW_INVALID ),
                                                      enumSeverity.Errors, 0, BaseEquipmentType.NONE ) )
                 IsValid = False
             End If
@@ -448,8 +448,8 @@ Public Class FlashCondenser
             If UnitUtil.IsValidNumber( LiquidFlow ) Then
                 ' The bounds use the liquid's own density so that they compare in the same terms
                 ' as LiquidFlow.
-                Dim LowerFlow As New VolumeFlowLiquid( 0, LiquidFlow.Density, AbstractVolumeFlow.Unit.KiloPerSecond )
-                Dim UpperFlow As New VolumeFlowLiquid( 1000, LiquidFlow.Density, AbstractVolumeFlow.Unit.KiloPerSecond )
+                Dim LowerFlow As New VolumeFlowLiquid( 0, LiquidFlow.Density, DirectCast(AbstractVolumeFlow.Unit.KiloPerSecond, AbstractVolumeFlow.Unit) )
+                Dim UpperFlow As New VolumeFlowLiquid( 1000, LiquidFlow.Density, DirectCast(AbstractVolumeFlow.Unit.KiloPerSecond, AbstractVolumeFlow.Unit) )
                 If LiquidFlow < LowerFlow Or
                    LiquidFlow > UpperFlow Then
                     Units = CType( UnitUtil.SymbolToUnit( LiquidFlow.CurrentUnitSymbol, VolumeFlowLiquid.Unit.BaseUnit ), AMeasure.Unit )
@@ -457,9 +457,9 @@ Public Class FlashCondenser
                         Units = CType( VolumeFlowLiquid.Unit.BaseUnit, AMeasure.Unit )
                     End If
                     ErrorStack.Push( New ValidationItem( Name & NameSuffix,
-                                                         ResourcesUtil.GetString( STR_FLOW_OUT_OF_RANGE, Nothing ) &
+                                                         ResourcesUtil.GetString( STR_FLOW_OUT_OF_RANGE ) &
                                                          UtilModule.FormatNumber( DirectCast( LowerFlow, AbstractVolumeFlow ).Value( CType( Units, AbstractVolumeFlow.Unit ) ), 0, Nothing ) &
-                                                         ResourcesUtil.GetString( 994, Nothing ) &
+                                                         ResourcesUtil.GetString( 994 ) &
                                                          UtilModule.FormatNumber( DirectCast( UpperFlow, AbstractVolumeFlow ).Value( CType( Units, AbstractVolumeFlow.Unit ) ), 0, Nothing ) &
                                                          " " &
                                                          DirectCast( Units, AUnit ).Symbol &
@@ -469,7 +469,7 @@ Public Class FlashCondenser
                 End If
             Else
                 ErrorStack.Push( New ValidationItem( Name & NameSuffix,
-                                                     ResourcesUtil.GetString( STR_FLOW_INVALID, Nothing ),
+                                                     ResourcesUtil.GetString( STR_FLOW_INVALID ),
                                                      enumSeverity.Errors, 0, BaseEquipmentType.NONE ) )
                 IsValid = False
             End If
@@ -487,9 +487,9 @@ Public Class FlashCondenser
                         Units = CType( Temperature.Unit.BaseUnit, AMeasure.Unit )
                     End If
                     ErrorStack.Push( New ValidationItem( Name & NameSuffix,
-                                                         ResourcesUtil.GetString( STR_LIQUID_TEMP_BEFORE_FLASH_OUT_OF_RANGE, Nothing ) &
+                                                         ResourcesUtil.GetString( STR_LIQUID_TEMP_BEFORE_FLASH_OUT_OF_RANGE ) &
                                                          UtilModule.FormatNumber( LowerBoundary.Value( Units ), 0, Nothing ) &
-                                                         ResourcesUtil.GetString( 994, Nothing ) &
+                                                         ResourcesUtil.GetString( 994 ) &
                                                          UtilModule.FormatNumber( UpperBoundary.Value( Units ), 0, Nothing ) &
                                                          " " &
                                                          DirectCast( Units, AUnit ).Symbol &
@@ -499,7 +499,7 @@ Public Class FlashCondenser
                 End If
             Else
                 ErrorStack.Push( New ValidationItem( Name & NameSuffix,
-                                                     ResourcesUtil.GetString( STR_LIQUID_TEMP_BEFORE_FLASH_INVALID, Nothing ),
+                                                     ResourcesUtil.GetString( STR_LIQUID_TEMP_BEFORE_FLASH_INVALID ),
                                                      enumSeverity.Errors, 1, BaseEquipmentType.NONE ) )
                 IsValid = False
             End If

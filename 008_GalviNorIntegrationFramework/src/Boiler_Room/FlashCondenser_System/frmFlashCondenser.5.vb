@@ -159,7 +159,7 @@ Namespace Boiler_Room.FlashCondenser_System
             If mobjProposedFlashCondenser Is Nothing Then Return
             ' Store a new NTUCalculator built from the dialog's instance rather than the dialog's
             ' reference itself.
-            mobjProposedFlashCondenser.NTUCalculator = New NTU.NTUCalculator(NTUCalculator)
+            mobjProposedFlashCondenser.NTUCalculator = New HeatExchange.HeatExchanger.NTU.NTUCalculator(NTUCalculator)
             ' Both flags stay set while listeners react to the update. Refreshes they trigger then
             ' leave the unit handlers inert, because those handlers return while loading.
             mboolIsUpdating = True

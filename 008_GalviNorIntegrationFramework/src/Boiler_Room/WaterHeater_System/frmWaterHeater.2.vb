@@ -40,7 +40,7 @@ Namespace Boiler_Room.WaterHeater_System
 #Region "Properties"
         Public Property Base() As WaterHeater Implements IBoilerForm(Of WaterHeater).Base
             Get
-                Return mobjBaseWaterHeater
+                Return DirectCast(mobjBaseWaterHeater, WaterHeater)
 
             End Get
             Set(ByVal value As WaterHeater)
@@ -71,7 +71,7 @@ Namespace Boiler_Room.WaterHeater_System
 
         Public Property Proposed() As WaterHeater Implements IBoilerForm(Of WaterHeater).Proposed
             Get
-                Return mobjProposedWaterHeater
+                Return DirectCast(mobjProposedWaterHeater, WaterHeater)
 
             End Get
             Set(ByVal value As WaterHeater)
@@ -298,8 +298,8 @@ Namespace Boiler_Room.WaterHeater_System
             Me.ContextMenuStrip = menu
 
             AddHandler menu.Items(0).Click, AddressOf Rename
-            ' Delete takes no parameters. VB's relaxed delegate conversion lets it handle Click.
-            AddHandler menu.Items(1).Click, AddressOf Delete
+            ' Delete takes no parameters, so Click reaches it through a lambda.
+            AddHandler menu.Items(1).Click, Sub(sender, e) Delete()
 
         End Sub
 
@@ -413,7 +413,7 @@ Namespace Boiler_Room.WaterHeater_System
             Me.cboProposedFuelType.Items.Clear()
 
             ' Both fuel boxes receive the same names in the same order.
-            Dim menulist As List(Of String) = Fuel.Fuels.GenerateFuelNameList()
+            Dim menulist As New List(Of String)(Fuel.Fuels.GenerateFuelNameList())
 
 
             For Each fuelstring As String In menulist
@@ -438,8 +438,8 @@ Namespace Boiler_Room.WaterHeater_System
             If mboolIsloading Then Exit Sub
             mboolIsloading = True
 
-            Me.ConvertExcessAir(mobjBaseWaterHeater)
-            Me.ConvertExcessAir(mobjProposedWaterHeater)
+            Me.ConvertExcessAir(DirectCast(mobjBaseWaterHeater, WaterHeater))
+            Me.ConvertExcessAir(DirectCast(mobjProposedWaterHeater, WaterHeater))
 
             mboolIsloading = False
             RefreshForm()
@@ -621,7 +621,7 @@ Namespace Boiler_Room.WaterHeater_System
 
                 ' The last argument marks the side: False here for Base, True in the Proposed
                 ' path. The room index is -1 until BaseRoomIndex is assigned.
-                Dim e1 As New UpdateEquipmentArg(Of WaterHeater)(mintBaseBoilerRoomIndex, mobjBaseWaterHeater, False)
+                Dim e1 As New UpdateEquipmentArg(Of WaterHeater)(mintBaseBoilerRoomIndex, DirectCast(mobjBaseWaterHeater, WaterHeater), False)
                 Dim e2 As New UpdateEquipmentArg(Of BoilerCombustion)(mintBaseBoilerRoomIndex, mobjBaseWaterHeater.Combustion, False)
 
                 ' WaterHeaterUpdated always goes first, then CombustionUpdated. Both are raised
@@ -668,7 +668,7 @@ Namespace Boiler_Room.WaterHeater_System
 
                 CalculateActualResults()
 
-                Dim e1 As New UpdateEquipmentArg(Of WaterHeater)(mintProposedBoilerRoomIndex, mobjProposedWaterHeater, True)
+                Dim e1 As New UpdateEquipmentArg(Of WaterHeater)(mintProposedBoilerRoomIndex, DirectCast(mobjProposedWaterHeater, WaterHeater), True)
                 Dim e2 As New UpdateEquipmentArg(Of BoilerCombustion)(mintProposedBoilerRoomIndex, mobjProposedWaterHeater.Combustion, True)
 
                 RaiseEvent WaterHeaterUpdated(sender, e1)

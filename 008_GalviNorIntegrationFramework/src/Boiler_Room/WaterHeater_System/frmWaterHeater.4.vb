@@ -350,8 +350,7 @@ Partial Class frmWaterHeater
         RefreshBaseOptionalInformation()
         RefreshBaseResults()
 
-        ' The base refresh calls this with no argument, while the proposed refresh passes True.
-        UpdateControlsStatus()
+        UpdateControlsStatus(False)
         CalculateActualResults()
         mboolIsloading = False
 

@@ -45,7 +45,7 @@ Namespace ThermalEquipment.Direct_Furnace
 
                     ' FormatNumber with 0 decimals rounds the converted limits to whole numbers in
                     ' the message.
-                    ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_FLUEGAS_TEMPERATURE_BETWEEN, FormatNumber(objBegin.Value(currentSymbol), 0), FormatNumber(objEnd.Value(currentSymbol), 0), currentSymbol.Symbol), enumSeverity.Errors, CInt(enumDirectFurnace.FluegasTemperature_Form), BaseEquipmentType.NONE))
+                    ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_FLUEGAS_TEMPERATURE_BETWEEN, FormatNumber(objBegin.Value(DirectCast(currentSymbol, AMeasure.Unit)), 0), FormatNumber(objEnd.Value(DirectCast(currentSymbol, AMeasure.Unit)), 0), currentSymbol.Symbol), enumSeverity.Errors, CInt(enumDirectFurnace.FluegasTemperature_Form), BaseEquipmentType.NONE))
                     IsValid = False
                 End If
             Else
@@ -65,7 +65,7 @@ Namespace ThermalEquipment.Direct_Furnace
                     currentSymbol = UnitUtil.SymbolToUnit(CType(mobjFluegasPercentageCO, AMeasure).CurrentUnitSymbol, DryWet.Unit.BaseUnit)
                     If currentSymbol Is Nothing Then currentSymbol = DryWet.Unit.Dry
 
-                    ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_FLUEGAS_FLUEGAS_PERCENTAGE_O2_BETWEEN, FormatNumber(objBegin.Value(currentSymbol), 0), FormatNumber(objEnd.Value(currentSymbol), 0), currentSymbol.Symbol), enumSeverity.Errors, CInt(enumDirectFurnace.FluegasO2), BaseEquipmentType.NONE))
+                    ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_FLUEGAS_FLUEGAS_PERCENTAGE_O2_BETWEEN, FormatNumber(objBegin.Value(DirectCast(currentSymbol, AMeasure.Unit)), 0), FormatNumber(objEnd.Value(DirectCast(currentSymbol, AMeasure.Unit)), 0), currentSymbol.Symbol), enumSeverity.Errors, CInt(enumDirectFurnace.FluegasO2), BaseEquipmentType.NONE))
                     IsValid = False
                 End If
             Else
@@ -82,7 +82,7 @@ Namespace ThermalEquipment.Direct_Furnace
                     currentSymbol = UnitUtil.SymbolToUnit(CType(mobjFluegasPercentageCO, AMeasure).CurrentUnitSymbol, DryWet.Unit.BaseUnit)
                     If currentSymbol Is Nothing Then currentSymbol = DryWet.Unit.Dry
 
-                    ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_FLUEGAS_FLUEGAS_PERCENTAGE_CO_BETWEEN, FormatNumber(objBegin.Value(currentSymbol), 0), FormatNumber(objEnd.Value(currentSymbol), 0), currentSymbol.Symbol), enumSeverity.Errors, CInt(enumDirectFurnace.FluegasCO), BaseEquipmentType.NONE))
+                    ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_FLUEGAS_FLUEGAS_PERCENTAGE_CO_BETWEEN, FormatNumber(objBegin.Value(DirectCast(currentSymbol, AMeasure.Unit)), 0), FormatNumber(objEnd.Value(DirectCast(currentSymbol, AMeasure.Unit)), 0), currentSymbol.Symbol), enumSeverity.Errors, CInt(enumDirectFurnace.FluegasCO), BaseEquipmentType.NONE))
                     IsValid = False
                 End If
             Else
@@ -98,7 +98,7 @@ Namespace ThermalEquipment.Direct_Furnace
                     currentSymbol = UnitUtil.SymbolToUnit(CType(mobjFluegasPercentageCO, AMeasure).CurrentUnitSymbol, DryWet.Unit.BaseUnit)
                     If currentSymbol Is Nothing Then currentSymbol = DryWet.Unit.Dry
 
-                    ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_FLUEGAS_FLUEGAS_PERCENTAGE_H2_BETWEEN, FormatNumber(objBegin.Value(currentSymbol), 0), FormatNumber(objEnd.Value(currentSymbol), 0), currentSymbol.Symbol), enumSeverity.Errors, CInt(enumDirectFurnace.FluegasH2), BaseEquipmentType.NONE))
+                    ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_FLUEGAS_FLUEGAS_PERCENTAGE_H2_BETWEEN, FormatNumber(objBegin.Value(DirectCast(currentSymbol, AMeasure.Unit)), 0), FormatNumber(objEnd.Value(DirectCast(currentSymbol, AMeasure.Unit)), 0), currentSymbol.Symbol), enumSeverity.Errors, CInt(enumDirectFurnace.FluegasH2), BaseEquipmentType.NONE))
                     IsValid = False
                 End If
             Else
@@ -114,7 +114,7 @@ Namespace ThermalEquipment.Direct_Furnace
                     currentSymbol = UnitUtil.SymbolToUnit(CType(mobjFluegasPercentageCO, AMeasure).CurrentUnitSymbol, DryWet.Unit.BaseUnit)
                     If currentSymbol Is Nothing Then currentSymbol = DryWet.Unit.Dry
 
-                    ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_FLUEGAS_FLUEGAS_PERCENTAGE_CO2_BETWEEN, FormatNumber(objBegin.Value(currentSymbol), 0), FormatNumber(objEnd.Value(currentSymbol), 0), currentSymbol.Symbol), enumSeverity.Errors, CInt(enumDirectFurnace.FluegasCO2), BaseEquipmentType.NONE))
+                    ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_FLUEGAS_FLUEGAS_PERCENTAGE_CO2_BETWEEN, FormatNumber(objBegin.Value(DirectCast(currentSymbol, AMeasure.Unit)), 0), FormatNumber(objEnd.Value(DirectCast(currentSymbol, AMeasure.Unit)), 0), currentSymbol.Symbol), enumSeverity.Errors, CInt(enumDirectFurnace.FluegasCO2), BaseEquipmentType.NONE))
                     IsValid = False
                 End If
             Else
@@ -130,7 +130,7 @@ Namespace ThermalEquipment.Direct_Furnace
                     currentSymbol = UnitUtil.SymbolToUnit(CType(mobjFluegasPercentageCO, AMeasure).CurrentUnitSymbol, DryWet.Unit.BaseUnit)
                     If currentSymbol Is Nothing Then currentSymbol = DryWet.Unit.Dry
 
-                    ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_FLUEGAS_FLUEGAS_PERCENTAGE_H2O_BETWEEN, FormatNumber(objBegin.Value(currentSymbol), 0), FormatNumber(objEnd.Value(currentSymbol), 0), currentSymbol.Symbol), enumSeverity.Errors, CInt(enumDirectFurnace.FluegasH2O), BaseEquipmentType.NONE))
+                    ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_FLUEGAS_FLUEGAS_PERCENTAGE_H2O_BETWEEN, FormatNumber(objBegin.Value(DirectCast(currentSymbol, AMeasure.Unit)), 0), FormatNumber(objEnd.Value(DirectCast(currentSymbol, AMeasure.Unit)), 0), currentSymbol.Symbol), enumSeverity.Errors, CInt(enumDirectFurnace.FluegasH2O), BaseEquipmentType.NONE))
                     IsValid = False
                 End If
             Else

@@ -231,19 +231,19 @@ Namespace ThermalEquipment.Direct_Furnace
                 IsValid = False
             End If
 
-            If GalviNor.Util.UtilModule.IsValidNumber(mdecCOReleased, True) Then
+            If GalviNor.Util.UtilModule.IsValidNumber(mdecCOReleased) Then
 
             Else
                 ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_CO_INVALID), enumSeverity.Errors, 45, BaseEquipmentType.NONE))
                 IsValid = False
             End If
-            If GalviNor.Util.UtilModule.IsValidNumber(mdecCO2Released, True) Then
+            If GalviNor.Util.UtilModule.IsValidNumber(mdecCO2Released) Then
 
             Else
                 ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_CO2_INVALID), enumSeverity.Errors, 46, BaseEquipmentType.NONE))
                 IsValid = False
             End If
-            If GalviNor.Util.UtilModule.IsValidNumber(mdecO2Released, True) Then
+            If GalviNor.Util.UtilModule.IsValidNumber(mdecO2Released) Then
 
             Else
                 ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_O2_INVALID), enumSeverity.Errors, 47, BaseEquipmentType.NONE))

@@ -169,7 +169,7 @@ Partial Public Class ucAdditionalMaterial
         ' by the guarded handlers.
         mboolIsLoading = True
         Dim objUnit As Units.DryWet.Unit = DirectCast(UcCoolHumidity.ComboBox1.SelectedItem, Units.DryWet.Unit)
-        If IsNothing(objUnit) Then objUnit = Units.DryWet.Unit.BaseUnit
+        If IsNothing(objUnit) Then objUnit = DirectCast(Units.DryWet.Unit.BaseUnit, Units.DryWet.Unit)
 
         mobjController.UnitManager.SetUnitFor(BaseEquipmentType.DIRECTFURNANCE, enumDirectFurnace.AdditionalMaterialHumidity, objUnit)
         ' Cleared before refreshing and raising events; left True, the guards would block later

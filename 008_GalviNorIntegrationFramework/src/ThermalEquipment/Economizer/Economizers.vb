@@ -20,7 +20,7 @@ Public Class Economizers
     Public Sub New(ByVal Economizers As Economizers, Optional ByVal CopyReferences As Boolean = True)
         MyClass.New()
         If Economizers Is Nothing Then Return
-        For Each Economizer In Economizers
+        For Each Economizer As IFurnaceEconomizer In Economizers
             If Economizer IsNot Nothing Then
                 ' CopyReferences is handed to each element's copy constructor.
                 Add(New FurnaceEconomizer(DirectCast(Economizer, IFurnaceEconomizer), CopyReferences))

@@ -204,18 +204,18 @@ Namespace ThermalEquipment.ThermalEquipment_Room
                     ' Efficiency plus loss shares above 100 % means more energy is accounted as
                     ' leaving than entering. For example, 62 + 41 = 103 pushes an error, while
                     ' exactly 100 passes.
-                    If Energybalance > 100 Then ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_ENERGY_INVALID), enumSeverity.Errors, ValidationItem.PanelType.ThermalFurnace, BaseEquipmentType.DIRECTFURNANCE))
+                    If Energybalance > 100 Then ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_ENERGY_INVALID), enumSeverity.Errors, -1, BaseEquipmentType.DIRECTFURNANCE))
                 End If
 
                 If Result.IsFluegasConcentrationInconsistent Then
                     'error, a value of CO2 in a fluegas concentration is not good and cannot be corrected do, needs to resolve manually in order to have proper combustion computations.
-                    ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_FLUEGAS_CONCENTRATION_INCONSISTENT), enumSeverity.Errors, ValidationItem.PanelType.ThermalFurnace, BaseEquipmentType.DIRECTFURNANCE))
+                    ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_FLUEGAS_CONCENTRATION_INCONSISTENT), enumSeverity.Errors, -1, BaseEquipmentType.DIRECTFURNANCE))
                 End If
 
                 For Index As Integer = 0 To Result.IsRichFuelMixture.Count - 1
                     ' Burners are numbered from 1 in the message, so Index + 1 is the format
                     ' argument. Only burners flagged as rich push an error.
-                    If Result.IsRichFuelMixture(Index) Then ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_BURNER_RICH_MIXTURE, UtilModule.FormatNumber(Index + 1)), enumSeverity.Errors, ValidationItem.PanelType.ThermalBurnersList, BaseEquipmentType.DIRECTFURNANCE))
+                    If Result.IsRichFuelMixture(Index) Then ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_BURNER_RICH_MIXTURE, UtilModule.FormatNumber(Index + 1)), enumSeverity.Errors, -1, BaseEquipmentType.DIRECTFURNANCE))
                 Next
 
             End If
