@@ -17,7 +17,7 @@ Partial Public Class Analysis
     Private _DisposedValue As Boolean  ' To detect redundant calls  IDisposable
 
     Private _DiagnosisTable As DiagnosisTable
-    Private _TargetingResults As TargetingResults
+    Private _TargetingResults As NetworkForm.TargetingResults
     Private _UnitManager As PinchIIUnitManager
 
     ''' <summary>

@@ -11,8 +11,8 @@ Namespace HeatExchange.PinchII.GoXam
     ''' effluent groups ahead of process groups.
     ''' </summary>
     Public Class GroupIComparer
-        Implements IComparer(Of StreamGroupNode(Of StreamGroup))
-        Public Function Compare(x As StreamGroupNode(Of StreamGroup), y As StreamGroupNode(Of StreamGroup)) As Integer Implements IComparer(Of StreamGroupNode(Of StreamGroup)).Compare
+        Implements IComparer(Of StreamGroupNode(Of Model.StreamGroup))
+        Public Function Compare(x As StreamGroupNode(Of Model.StreamGroup), y As StreamGroupNode(Of Model.StreamGroup)) As Integer Implements IComparer(Of StreamGroupNode(Of Model.StreamGroup)).Compare
             Dim groupi As ProcessStreamGroup = Nothing
             Dim eGroupi As EffluentStreamGroup = Nothing
 

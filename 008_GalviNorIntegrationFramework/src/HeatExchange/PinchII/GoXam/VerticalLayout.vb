@@ -17,14 +17,14 @@ Namespace HeatExchange.PinchII.GoXam
 
         End Sub
 
-        Public Overrides Sub DoLayout(nodes As System.Collections.Generic.IEnumerable(Of Node), links As System.Collections.Generic.IEnumerable(Of Link))
+        Public Overrides Sub DoLayout(nodes As System.Collections.Generic.IEnumerable(Of Northwoods.GoXam.Node), links As System.Collections.Generic.IEnumerable(Of Northwoods.GoXam.Link))
             Dim maxWidth As Double = [Double].MinValue
 
             Dim numVerts As Integer = nodes.Count()
             Dim numEdges As Integer = links.Count()
 
-            For Each currentNode As Node In nodes
-                Dim group As StreamGroupNode(Of StreamGroup) = TryCast(currentNode.Data, StreamGroupNode(Of StreamGroup))
+            For Each currentNode As Northwoods.GoXam.Node In nodes
+                Dim group As StreamGroupNode(Of Model.StreamGroup) = TryCast(currentNode.Data, StreamGroupNode(Of Model.StreamGroup))
 
                 If Not (group Is Nothing) Then
 
@@ -53,9 +53,9 @@ Namespace HeatExchange.PinchII.GoXam
             ' Sorting by the current Y keeps the order the user sees. Each node's top goes at the
             ' running y. For example, heights 40 and 60 give tops 0 and 60, and the next node
             ' starts at 140.
-            For Each currentNode As Node In nodes.OrderBy(Function(ByVal item As Node) item.Location.Y)
+            For Each currentNode As Northwoods.GoXam.Node In nodes.OrderBy(Function(ByVal item As Northwoods.GoXam.Node) item.Location.Y)
 
-                Dim group As StreamGroupNode(Of StreamGroup) = TryCast(currentNode.Data, StreamGroupNode(Of StreamGroup))
+                Dim group As StreamGroupNode(Of Model.StreamGroup) = TryCast(currentNode.Data, StreamGroupNode(Of Model.StreamGroup))
 
                 If Not (group Is Nothing) Then
 
@@ -84,14 +84,14 @@ Namespace HeatExchange.PinchII.GoXam
         ''' Shifts every node that is not a stream group one unit right. Stream groups stay put.
         ''' Each call adds another unit.
         ''' </summary>
-        Public Sub ReLayout(nodes As System.Collections.Generic.IEnumerable(Of Node), links As System.Collections.Generic.IEnumerable(Of Link))
+        Public Sub ReLayout(nodes As System.Collections.Generic.IEnumerable(Of Northwoods.GoXam.Node), links As System.Collections.Generic.IEnumerable(Of Northwoods.GoXam.Link))
             If (nodes Is Nothing) Or links Is Nothing Then
                 Return
             End If
 
-            For Each currentNode As Node In nodes
+            For Each currentNode As Northwoods.GoXam.Node In nodes
 
-                Dim group As StreamGroupNode(Of StreamGroup) = TryCast(currentNode.Data, StreamGroupNode(Of StreamGroup))
+                Dim group As StreamGroupNode(Of Model.StreamGroup) = TryCast(currentNode.Data, StreamGroupNode(Of Model.StreamGroup))
 
                 If group Is Nothing Then
                     currentNode.Move(New System.Windows.Point(currentNode.Position.X + 1, currentNode.Position.Y), False)

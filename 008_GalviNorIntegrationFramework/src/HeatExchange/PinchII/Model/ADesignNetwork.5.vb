@@ -15,7 +15,6 @@ Namespace HeatExchange.PinchII.Model
 
 #Region "Properties"
 
-        Public Property NetworkBalancingTool As NetworkBalancingTool
 
 #End Region
 

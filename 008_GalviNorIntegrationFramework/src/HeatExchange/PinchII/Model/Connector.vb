@@ -9,7 +9,8 @@ Namespace HeatExchange.PinchII.Model
     ''' </summary>
     Public MustInherit Class Connector
         Inherits BaseEquipment
-        Implements IConnector
+        Implements IConnector, IXmlSerializable
+
 
         Protected Sub New()
 

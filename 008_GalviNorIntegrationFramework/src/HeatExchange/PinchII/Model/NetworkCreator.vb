@@ -42,7 +42,7 @@ Public Class NetworkCreator
     Private _MaximumPaybackPeriod As Decimal
     Private _MinimumHotUtilitySaving As HeatLoad
     Private _MinimumColdUtilitySaving As HeatLoad
-    Private _AnalysisType As GalviNor.Integration.Framework.AnalysisTypeUtil.AnalysisType
+    Private _AnalysisType As AnalysisTypeUtil.AnalysisType
     Private _Name As String
     Private _NewHeaterAndCoolerIds As List(Of Guid)
     Private _OptionsNumber As Integer
@@ -73,11 +73,11 @@ Public Class NetworkCreator
         End Set
     End Property
 
-    Public Property AnalysisType As GalviNor.Integration.Framework.AnalysisTypeUtil.AnalysisType
+    Public Property AnalysisType As AnalysisTypeUtil.AnalysisType
         Get
             Return _AnalysisType
         End Get
-        Set(value As GalviNor.Integration.Framework.AnalysisTypeUtil.AnalysisType)
+        Set(value As AnalysisTypeUtil.AnalysisType)
             _AnalysisType = value
             NotifyPropertyChanged(PROPERTY_ANALYSIS_TYPE)
         End Set

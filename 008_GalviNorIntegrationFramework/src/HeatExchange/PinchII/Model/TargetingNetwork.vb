@@ -220,6 +220,10 @@ Partial Public Class TargetingNetwork
         ReadXml(reader)
     End Sub
 
+    Private Sub IXmlSerializable_WriteXml(writer As XmlWriter) Implements IXmlSerializable.WriteXml
+        WriteXml(writer)
+    End Sub
+
     Protected Overrides Sub WriteXml(writer As XmlWriter)
         MyBase.WriteXml(writer)
 

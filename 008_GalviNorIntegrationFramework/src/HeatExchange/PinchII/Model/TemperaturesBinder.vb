@@ -48,7 +48,7 @@ Namespace HeatExchange.PinchII.Model
         Private _Unit1Id As Guid
         Private _Unit2Id As Guid
         Private _Unit2 As IUnit
-        Private _UnitsSide As Stream.HotColdOrUndefined
+        Private _UnitsSide As HeatExchange.Stream.HotColdOrUndefined
         Private _UnknownCalculator1 As UnitUnknownCalculator
         Private _UnknownCalculator2 As UnitUnknownCalculator
 #End Region
@@ -145,11 +145,11 @@ Namespace HeatExchange.PinchII.Model
                 NotifyPropertyChanged("Unit2Id")
             End Set
         End Property
-        Public Property UnitsSide As Stream.HotColdOrUndefined
+        Public Property UnitsSide As HeatExchange.Stream.HotColdOrUndefined
             Get
                 Return _UnitsSide
             End Get
-            Set(value As Stream.HotColdOrUndefined)
+            Set(value As HeatExchange.Stream.HotColdOrUndefined)
                 If value = _UnitsSide Then Return
                 _UnitsSide = value
                 NotifyPropertyChanged("UnitsSide")
@@ -171,13 +171,13 @@ Namespace HeatExchange.PinchII.Model
         ''' after the fields above are already assigned. InitializeProperties runs before handlers
         ''' are attached, so the temperature it sets is not reacted to by this binder.
         ''' </summary>
-        Public Sub New(network As ADesignNetwork, unit1Id As Guid, unit2Id As Guid, unitsSide As Stream.HotColdOrUndefined, bindDirection As BindDirection)
+        Public Sub New(network As ADesignNetwork, unit1Id As Guid, unit2Id As Guid, unitsSide As HeatExchange.Stream.HotColdOrUndefined, bindDirection As BindDirection)
             Me.New()
             _Network = network
             _Unit1Id = unit1Id
             _Unit2Id = unit2Id
             _UnitsSide = unitsSide
-            If unitsSide = Stream.HotColdOrUndefined.Undefined Then Throw New ArgumentException("unitsSide must be Hot or Cold")
+            If unitsSide = HeatExchange.Stream.HotColdOrUndefined.Undefined Then Throw New ArgumentException("unitsSide must be Hot or Cold")
             _BindDirection = bindDirection
             InitializeProperties()
             AddEventHandlers()
@@ -444,14 +444,14 @@ Namespace HeatExchange.PinchII.Model
             ' Hot or Cold selects which stream of each calculator lies on the bound group.
             ' Undefined leaves both streams Nothing.
             Select Case _UnitsSide
-                Case Stream.HotColdOrUndefined.Hot
+                Case HeatExchange.Stream.HotColdOrUndefined.Hot
                     If _UnknownCalculator1 IsNot Nothing Then
                         _Stream1 = _UnknownCalculator1.GetHotStream()
                     End If
                     If _UnknownCalculator2 IsNot Nothing Then
                         _Stream2 = _UnknownCalculator2.GetHotStream()
                     End If
-                Case Stream.HotColdOrUndefined.Cold
+                Case HeatExchange.Stream.HotColdOrUndefined.Cold
                     If _UnknownCalculator1 IsNot Nothing Then
                         _Stream1 = _UnknownCalculator1.GetColdStream()
                     End If

@@ -10,7 +10,7 @@ Namespace HeatExchange.PinchII.Model
 ''' <remarks></remarks>
 Public Class UtilityStream
     Inherits PinchStream
-    Implements INetworkItem
+    Implements INetworkItem, IXmlSerializable
 
     ''' <summary>
     ''' Define the serialization of the object
@@ -191,7 +191,7 @@ Public Class UtilityStream
     ''' </summary>
     ''' <param name="reader">Xml Reader</param>
     ''' <remarks></remarks>
-    Public Overrides Sub ReadXml(reader As XmlReader)
+    Public Overrides Sub ReadXml(reader As XmlReader) Implements IXmlSerializable.ReadXml
 
         ' Expects the reader on the stream's root element. Unknown children are passed over, and
         ' reading stops after the root end tag.
@@ -250,7 +250,8 @@ Public Class UtilityStream
     ''' </summary>
     ''' <param name="writer">Xml writer</param>
     ''' <remarks></remarks>
-    Public Overrides Sub WriteXml(writer As XmlWriter)
+    Public Overrides Sub WriteXml(writer As XmlWriter) Implements IXmlSerializable.WriteXml
+
 
         Dim serialiser As XmlSerializer = Nothing
 

@@ -1,6 +1,6 @@
 Imports GalviNor.Integration.Framework.BaseFramework
 
-Namespace HeatExchange.PinchII.Tools
+Namespace HeatExchange.PinchII.Model
     ''' <summary>
     ''' Checks the network's economic inputs and each utility stream's cost index, then sets
     ''' Network.IsValid from the balance of the streams, grid and economic tools together.

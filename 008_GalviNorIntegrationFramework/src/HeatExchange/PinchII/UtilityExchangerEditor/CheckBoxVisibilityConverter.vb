@@ -1,7 +1,9 @@
 Imports System.Globalization
 Imports System.Windows
 Imports System.Windows.Data
+Imports GalviNor.Integration.Framework.HeatExchange.PinchII.Model
 Imports GalviNor.Integration.Framework.HeatExchange.PinchII.Model.UtilityExchangerEditorUnknowns
+
 
 Namespace HeatExchange.PinchII.UtilityExchangerEditor
 

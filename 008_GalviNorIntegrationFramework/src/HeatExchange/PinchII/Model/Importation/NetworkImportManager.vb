@@ -6,6 +6,7 @@ Imports Microsoft.Office.Interop
 Imports Microsoft.Office.Interop.Excel
 Imports GalviNor.Units
 Imports GalviNor.Integration.Framework.HeatExchange
+Imports GalviNor.Integration.Framework.HeatExchange.Stream
 Imports GalviNor.Integration.Framework.HeatExchange.PinchII.Model.PinchNetwork
 Imports GalviNor.Integration.Framework.HeatExchange.PinchII.Model.Targeting
 Imports GalviNor.Integration.Framework.HeatExchange.PinchII.Model.Diagram
