@@ -96,4 +96,43 @@ Public Class CollectionsTests
             Assert.Equal({"x", "y"}, copy.Cast(Of String).ToArray())
         End Using
     End Sub
+    Public Class Cell
+        Implements ICloneable
+        Public Property Value As Integer
+        Public Function Clone() As Object Implements ICloneable.Clone
+            Return New Cell With {.Value = Value}
+        End Function
+        Public Overrides Function Equals(obj As Object) As Boolean
+            Return TypeOf obj Is Cell AndAlso DirectCast(obj, Cell).Value = Value
+        End Function
+        Public Overrides Function GetHashCode() As Integer
+            Return Value
+        End Function
+    End Class
+
+    <Fact>
+    Public Sub ObservableCollection_ClonesItsItems_ComparesByContent_AndRoundTripsXml()
+        Dim list As New CustomObservableCollection(Of Cell)
+        Dim actions As New List(Of NotifyCollectionChangedAction)
+        AddHandler list.CollectionChanged, Sub(s, e) actions.Add(e.Action)
+        list.AddRange({New Cell With {.Value = 1}, New Cell With {.Value = 2}})
+        Assert.Equal({NotifyCollectionChangedAction.Add, NotifyCollectionChangedAction.Add}, actions.ToArray())
+
+        Dim copy = CType(list.Clone(), CustomObservableCollection(Of Cell))
+        Assert.NotSame(list(0), copy(0))
+        Assert.True(list.Equals(copy))
+        Assert.Equal(list.GetHashCode(), copy.GetHashCode())
+        copy(1).Value = 3
+        Assert.False(list.Equals(copy))
+        Assert.True(list.Equals(RoundTrip(list)))
+    End Sub
+
+    <Fact>
+    Public Sub CustomList_ClonesAndComparesByContentInOrder()
+        Dim list As New CustomList(Of Guid) From {Guid.NewGuid(), Guid.NewGuid()}
+        Dim copy = CType(list.Clone(), CustomList(Of Guid))
+        Assert.True(list.Equals(copy))
+        copy.Reverse()
+        Assert.False(list.Equals(copy))
+    End Sub
 End Class
