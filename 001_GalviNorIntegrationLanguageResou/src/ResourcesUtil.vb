@@ -26,6 +26,7 @@ Public Enum LanguageSelection
     Base = 0
     CurrentUICultureName = 0
     Userselection = 0
+    currLanguage = 0
 End Enum
 Public Module ResourcesUtil
 
@@ -41,6 +42,15 @@ Public Module ResourcesUtil
     End Function
     Public Function GetString(StringID As Integer, Optional LangueID As LanguageSelection = 0) _
     As String
+        ' For example, 99601 reads key "STR_99601"; a missing key yields Nothing.
+        Return GetStringByKey("STR_" & StringID.ToString, LangueID)
+
+    End Function
+
+    ''' <summary>
+    ''' Reads the string kept under Key in the table of the language; a missing key yields Nothing.
+    ''' </summary>
+    Friend Function GetStringByKey(Key As String, Optional LangueID As LanguageSelection = 0) As String
         Dim rm As ResourceManager = Nothing
         Dim Lang As Integer = _CurrentLanguage
         ' Zero, the default, or a negative value keeps the current language.
@@ -59,9 +69,19 @@ Public Module ResourcesUtil
                 SetLanguage(LanguageSelection.English)
         End Select
 
-        ' For example, 99601 reads key "STR_99601"; a missing key yields Nothing.
-        Return rm.GetString("STR_" & StringID.ToString)
+        Return rm.GetString(Key)
 
+    End Function
+
+    ''' <summary>
+    ''' A named string with a number reads "STR_" and its number; one without (a negative value)
+    ''' reads the key of its own name, for example "NEW_DOTS".
+    ''' </summary>
+    Public Function GetString(StringID As ResourcesString, Optional LangueID As LanguageSelection = 0) As String
+        If StringID > 0 Then
+            Return GetString(CInt(StringID), LangueID)
+        End If
+        Return GetStringByKey(StringID.ToString(), LangueID)
     End Function
 
     Public Function GetString(StringID As Integer, ParamArray Replacements() As String) As String

@@ -14,4 +14,15 @@ Public Class LanguageResourcesTests
         Assert.Equal("STR_13353 (Stream 1)", ResourcesUtil.GetString(13353, "Stream 1"))
     End Sub
 
+    <Fact>
+    Public Sub NamedStringsReadTheirNumberOrTheKeyOfTheirName()
+        Assert.Equal("STR_4100", ResourcesUtil.GetString(ResourcesString.TOUT, LanguageSelection.English))
+        Assert.Equal("NEW_DOTS", ResourcesUtil.GetString(ResourcesString.NEW_DOTS, LanguageSelection.Francais))
+        Assert.Equal("STR_13333", ResourcesUtil.HotUtility)
+        Assert.Equal("TableHeaderDuty", ResourcesUtil.Inst("TableHeaderDuty"))
+        Assert.Equal("ShowLoad", ResourcesUtil.AllTranslations.ShowLoad)
+        Assert.Null(ResourcesUtil.Inst("NoSuchKey"))
+        Assert.Equal("MassFlow", New LocalizedDescriptionAttribute("MassFlow", GetType(CILResources_Parameter)).Description)
+    End Sub
+
 End Class
