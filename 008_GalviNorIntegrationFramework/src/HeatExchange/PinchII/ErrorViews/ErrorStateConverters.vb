@@ -4,7 +4,7 @@ Imports System.Windows.Media.Imaging
 Imports GalviNor.Integration.Framework.BaseFramework
 Imports GalviNor.Integration.Framework.BaseFramework.WpfBinding.Converter
 
-Namespace HeatExchange.PinchII.Util.Converter
+Namespace HeatExchange.PinchII.ErrorViews
 
     ''' <summary>
     ''' The error bar's background: light red while the validation tool has an error, light green

@@ -3,9 +3,8 @@ Imports System.Windows
 Imports System.Windows.Data
 Imports GalviNor.Units
 Imports GalviNor.Integration.Framework.BaseFramework.WpfBinding.Converter
-Imports GalviNor.Integration.Framework.HeatExchange.PinchII.Util.Selector
 
-Namespace HeatExchange.PinchII.Util.Converter
+Namespace HeatExchange.PinchII.EnvironmentEditor
 
     ''' <summary>
     ''' The shared instance of BooleanInverterConverter the editors bind through x:Static.

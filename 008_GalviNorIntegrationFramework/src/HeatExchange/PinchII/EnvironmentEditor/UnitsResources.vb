@@ -1,7 +1,7 @@
 Imports System.Windows.Markup
 Imports GalviNor.Units
 
-Namespace HeatExchange.PinchII.Util.Selector
+Namespace HeatExchange.PinchII.EnvironmentEditor
 
     ''' <summary>
     ''' A unit as the unit combo boxes list it. One item per unit, so a unit and its item always
