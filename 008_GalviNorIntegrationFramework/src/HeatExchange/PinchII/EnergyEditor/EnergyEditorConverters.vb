@@ -1,6 +1,7 @@
 Imports System.Windows
 Imports System.Windows.Data
 Imports GalviNor.Integration.Framework.HeatExchange.PinchII.Model
+Imports EnergyUnknownsFlag = GalviNor.Integration.Framework.HeatExchange.PinchII.Model.EnergyUnknowns.UnknownFlags
 
 Namespace HeatExchange.PinchII.EnergyEditor
 

@@ -182,7 +182,7 @@ Namespace HeatExchange.PinchII.Model
             ' Swaps only when From is not Hot and To is not Cold. For example, a Cold group on
             ' From with a Hot group on To is swapped. An Undefined group on From with a Cold group
             ' on To is left as it is.
-            If Not fromSg.IsHotColdOrUndefined = Stream.HotColdOrUndefined.Hot And Not toSg.IsHotColdOrUndefined = Stream.HotColdOrUndefined.Cold Then
+            If Not fromSg.IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Hot And Not toSg.IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Cold Then
                 Dim tempGuid As Guid = exchanger.From
                 exchanger.From = exchanger.To
                 exchanger.To = tempGuid
@@ -202,7 +202,7 @@ Namespace HeatExchange.PinchII.Model
                     ' The cast assumes every StreamGroup and UtilityStream is a PinchStream, and
                     ' it throws if one is not.
                     Dim coldStream As PinchStream = DirectCast(pinchNetworkItem, PinchStream)
-                    If Not coldStream.IsHotColdOrUndefined = Stream.HotColdOrUndefined.Cold Then Continue For
+                    If Not coldStream.IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Cold Then Continue For
 
                     ' Rows are keyed by cold streams and columns by hot streams. Undefined streams
                     ' appear in neither.
@@ -210,7 +210,7 @@ Namespace HeatExchange.PinchII.Model
                     For Each otherPinchNetworkItem As INetworkItem In Me.NetworkItems.Values
                         If Not (TypeOf (otherPinchNetworkItem) Is StreamGroup) And Not (TypeOf (otherPinchNetworkItem) Is UtilityStream) Then Continue For
                         Dim otherStream As PinchStream = DirectCast(otherPinchNetworkItem, PinchStream)
-                        If Not otherStream.IsHotColdOrUndefined = Stream.HotColdOrUndefined.Hot Then Continue For
+                        If Not otherStream.IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Hot Then Continue For
 
                         ' Stays at Decimal.MaxValue when either individual DTMin is not a valid
                         ' number, or for any DTMinType not handled below.

@@ -9,6 +9,7 @@ Imports GalviNor.Util.Collections
 Imports System.Windows.Markup
 Imports GalviNor.Integration.Framework.HeatExchange.PinchII.GoXam
 Imports Northwoods.GoXam.Model
+Imports GalviNor.Util.UtilModule
 
 Namespace HeatExchange.PinchII.Model
 Partial Public MustInherit Class ADesignNetwork

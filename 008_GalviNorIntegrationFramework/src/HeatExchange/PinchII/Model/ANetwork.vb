@@ -13,6 +13,7 @@ Imports System.Reflection
 Imports System.Xml
 Imports System.Xml.Serialization
 Imports System.Windows
+Imports GalviNor.Util.UtilModule
 
 Namespace HeatExchange.PinchII.Model
     Public MustInherit Class ANetwork
@@ -21,7 +22,7 @@ Namespace HeatExchange.PinchII.Model
 
 
 #Region " Constants "
-        Private Const PROPERTY_NAME As String = "Name"
+        Protected Const PROPERTY_NAME As String = "Name"
         Protected Const PROPERTY_NETWORKCOMMENTS As String = "NetworkComments"
         Protected Const PROPERTY_GENERALINFORMATION_COMMENTS As String = "GeneralInformationComments"
         Protected Const PROPERTY_GENERALINFORMATION_ATTACHMENTFILES As String = "AttachmentFiles"
@@ -493,7 +494,7 @@ Namespace HeatExchange.PinchII.Model
                 Dim con As EnergyConnector = CType(unit, EnergyConnector)
                 _NetworkItems.TryGetValue(con.StreamId, retStream)
                 If retStream Is Nothing Then Return Nothing
-                If Not retStream.IsHotColdOrUndefined = Stream.HotColdOrUndefined.Cold Then retStream = Nothing
+                If Not retStream.IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Cold Then retStream = Nothing
 
             ElseIf TypeOf (unit) Is Heater Then
                 Dim heaterUnit As Heater = CType(unit, Heater)
@@ -525,7 +526,7 @@ Namespace HeatExchange.PinchII.Model
                 Dim con As EnergyConnector = CType(unit, EnergyConnector)
                 _NetworkItems.TryGetValue(con.StreamId, retStream)
                 If retStream Is Nothing Then Return Nothing
-                If Not retStream.IsHotColdOrUndefined = Stream.HotColdOrUndefined.Hot Then retStream = Nothing
+                If Not retStream.IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Hot Then retStream = Nothing
 
             ElseIf TypeOf (unit) Is Heater Then
                 Dim heaterUnit As Heater = CType(unit, Heater)
@@ -541,7 +542,7 @@ Namespace HeatExchange.PinchII.Model
                 Dim enviro As EnvironmentConnector = CType(unit, EnvironmentConnector)
                 _NetworkItems.TryGetValue(enviro.StreamId, retStream)
                 If retStream Is Nothing Then Return Nothing
-                If Not retStream.IsHotColdOrUndefined = Stream.HotColdOrUndefined.Hot Then retStream = Nothing
+                If Not retStream.IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Hot Then retStream = Nothing
             End If
             Return retStream
         End Function
@@ -613,7 +614,7 @@ Namespace HeatExchange.PinchII.Model
             For Each key In _NetworkItems.Keys
                 Dim utilStream As UtilityStream = TryCast(_NetworkItems.Item(key), UtilityStream)
                 If utilStream Is Nothing Then Continue For
-                If utilStream.IsHotColdOrUndefined = Stream.HotColdOrUndefined.Cold Then result.Add(utilStream)
+                If utilStream.IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Cold Then result.Add(utilStream)
             Next
 
             Return result
@@ -704,7 +705,7 @@ Namespace HeatExchange.PinchII.Model
             For Each key In _NetworkItems.Keys
                 Dim utilStream As UtilityStream = TryCast(_NetworkItems.Item(key), UtilityStream)
                 If utilStream Is Nothing Then Continue For
-                If utilStream.IsHotColdOrUndefined = Stream.HotColdOrUndefined.Hot Then result.Add(utilStream)
+                If utilStream.IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Hot Then result.Add(utilStream)
             Next
 
             Return result

@@ -1,6 +1,7 @@
 Option Explicit On
 Imports GalviNor.Units
 Imports GalviNor.Util
+Imports GalviNor.Util.UtilModule
 
 Namespace HeatExchange.PinchII.Model
 

@@ -3,6 +3,7 @@ Imports System.Xml.Serialization
 Imports System.Xml.Schema
 Imports GalviNor.Units
 Imports GalviNor.Util
+Imports GalviNor.Util.UtilModule
 
 Namespace HeatExchange.PinchII.Model
 

@@ -944,7 +944,7 @@ Namespace HeatExchange.PinchII.Model
                     ' not a stream
                     Continue For
                 End If
-                If (otherStream.IsHotColdOrUndefined <> Stream.HotColdOrUndefined.Hot) Then
+                If (otherStream.IsHotColdOrUndefined <> HeatExchange.Stream.HotColdOrUndefined.Hot) Then
                     ' not a hot stream
                     Continue For
                 End If
@@ -966,21 +966,21 @@ Namespace HeatExchange.PinchII.Model
         End Function
 
         Private Shared Function IsHotStream(ByVal candidate As PinchStream) As Boolean
-            Return candidate.IsHotColdOrUndefined = Stream.HotColdOrUndefined.Hot
+            Return candidate.IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Hot
         End Function
 
         Private Shared Function IsColdStream(candidate As PinchStream) As Boolean
-            Return candidate.IsHotColdOrUndefined = Stream.HotColdOrUndefined.Cold
+            Return candidate.IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Cold
         End Function
 
         Private Sub HandleStreamRemoved(removedStream As PinchStream)
             ' Uses the stream's role at the time of removal. A cold stream drops its whole row, a
             ' hot stream drops its column from every row, and a stream that is neither leaves the
             ' table unchanged.
-            If removedStream.IsHotColdOrUndefined = Stream.HotColdOrUndefined.Cold Then
+            If removedStream.IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Cold Then
                 _ExchangerCosts.Remove(removedStream.GUID)
             End If
-            If removedStream.IsHotColdOrUndefined = Stream.HotColdOrUndefined.Hot Then
+            If removedStream.IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Hot Then
                 For Each sdl In _ExchangerCosts
                     sdl.Value.Remove(removedStream.GUID)
                 Next

@@ -25,7 +25,7 @@ Public Class EffluentStreamGroup
     Public Sub New()
         MyBase.New()
         ' A new effluent group starts as hot.
-        IsHotColdOrUndefined = Stream.HotColdOrUndefined.Hot
+        IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Hot
         AddEventHandlers()
     End Sub
 

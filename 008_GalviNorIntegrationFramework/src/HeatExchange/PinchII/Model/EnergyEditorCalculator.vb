@@ -2,6 +2,7 @@ Imports GalviNor.Integration.Framework.HeatExchange
 Imports GalviNor.Units
 Imports GalviNor.Util
 Imports GalviNor.Integration.Framework.HeatExchange.PinchII.Model.ValidationRules
+Imports GalviNor.Util.UtilModule
 
 
 Namespace HeatExchange.PinchII.Model
@@ -258,7 +259,7 @@ Namespace HeatExchange.PinchII.Model
             End If
             ' A stream that is neither hot nor cold is returned by neither GetColdStream nor
             ' GetHotStream.
-            If CType(ProcessStream, PinchStream).IsHotColdOrUndefined = Stream.HotColdOrUndefined.Cold Then
+            If CType(ProcessStream, PinchStream).IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Cold Then
                 Return ProcessStream
             End If
             Return Nothing
@@ -279,7 +280,7 @@ Namespace HeatExchange.PinchII.Model
             If ProcessStream Is Nothing Then
                 Return Nothing
             End If
-            If CType(ProcessStream, PinchStream).IsHotColdOrUndefined = Stream.HotColdOrUndefined.Hot Then
+            If CType(ProcessStream, PinchStream).IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Hot Then
                 Return ProcessStream
             End If
             Return Nothing
@@ -450,7 +451,7 @@ Namespace HeatExchange.PinchII.Model
                 End If
                 ' For a hot stream temperatures fall along the segments, so the clamps run the
                 ' opposite way from a cold stream.
-                If CType(_ProcessStream, PinchStream).IsHotColdOrUndefined = Stream.HotColdOrUndefined.Hot Then
+                If CType(_ProcessStream, PinchStream).IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Hot Then
                     If (Tinitial > initialTemperature) Then
                         Tinitial = initialTemperature
                     End If
@@ -503,7 +504,7 @@ Namespace HeatExchange.PinchII.Model
             ' A hot stream cools, so Tout = Tin - Q / (split * MCp); a cold stream heats, so the
             ' quotient is added. Example: hot, Tin 150 °C, Q 60 kW, MCp 2, split 0.5: 150 - 60 / 1
             ' = 90 °C.
-            If CType(_StreamGroup, PinchStream).IsHotColdOrUndefined = Stream.HotColdOrUndefined.Hot Then
+            If CType(_StreamGroup, PinchStream).IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Hot Then
                 calculatedTemperature = initialTemperature - duty / (SplitRatio * MCp)
             Else
                 calculatedTemperature = duty / (SplitRatio * MCp) + initialTemperature
@@ -553,7 +554,7 @@ Namespace HeatExchange.PinchII.Model
                 If (i = number) Then
                     Tinitial = initialTemperature
                 End If
-                If CType(_StreamGroup, PinchStream).IsHotColdOrUndefined = Stream.HotColdOrUndefined.Hot Then
+                If CType(_StreamGroup, PinchStream).IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Hot Then
                     calculatedTemperature = Tinitial - (duty - tmpDuty) / (SplitRatio * MCp)
                     If calculatedTemperature >= Tfinal Then
                         Return New Temperature(calculatedTemperature, Temperature.Unit.Celsius)

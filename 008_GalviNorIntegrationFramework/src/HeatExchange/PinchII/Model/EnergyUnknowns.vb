@@ -48,6 +48,18 @@ Namespace HeatExchange.PinchII.Model
 
         End Enum
 
+        ''' <summary>
+        ''' The unknowns under the names the energy calculator tests: the flags of UnknownFlags.
+        ''' </summary>
+        Public Enum Unknown As Short
+            ' The inlet of an energy unit is never one of its unknowns: its bit is never set.
+            Tin = 2 ^ 0
+            TOut = UnknownFlags.Tout
+
+            Duty = UnknownFlags.Duty
+        End Enum
+
+
 
 #Region "properties"
 

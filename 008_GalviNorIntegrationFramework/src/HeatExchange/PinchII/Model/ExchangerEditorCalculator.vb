@@ -38,7 +38,33 @@ Namespace HeatExchange.PinchII.Model
         Private _HotToutBound As Units.Temperature
         Private _IsCalculating As Boolean = False
         Private _LastCalculationHashCode As Integer = 0
+
+        ' Property names, and the names the Item lookup gives warnings and messages under.
+        Private Const PROPERTY_AREA As String = "Area"
+        Private Const PROPERTY_AREA_MESSAGE As String = "AreaMessage"
+        Private Const PROPERTY_AREA_WARNING As String = "AreaWarning"
+        Private Const PROPERTY_COLD_TIN As String = "ColdTin"
+        Private Const PROPERTY_COLD_TIN_MESSAGE As String = "ColdTinMessage"
+        Private Const PROPERTY_COLD_TIN_WARNING As String = "ColdTinWarning"
+        Private Const PROPERTY_COLD_TOUT As String = "ColdTout"
+        Private Const PROPERTY_COLD_TOUT_MESSAGE As String = "ColdToutMessage"
+        Private Const PROPERTY_COLD_TOUT_WARNING As String = "ColdToutWarning"
+        Private Const PROPERTY_DT As String = "DT"
+        Private Const PROPERTY_DT_MESSAGE As String = "DTMessage"
+        Private Const PROPERTY_DT_WARNING As String = "DTWarning"
+        Private Const PROPERTY_DUTY_MESSAGE As String = "DutyMessage"
+        Private Const PROPERTY_DUTY_WARNING As String = "DutyWarning"
+        Private Const PROPERTY_EXISTING_DT1 As String = "ExistingDT1"
+        Private Const PROPERTY_EXISTING_DT2 As String = "ExistingDT2"
+        Private Const PROPERTY_HOT_TIN As String = "HotTin"
+        Private Const PROPERTY_HOT_TIN_MESSAGE As String = "HotTinMessage"
+        Private Const PROPERTY_HOT_TIN_WARNING As String = "HotTinWarning"
+        Private Const PROPERTY_HOT_TOUT As String = "HotTout"
+        Private Const PROPERTY_HOT_TOUT_MESSAGE As String = "HotToutMessage"
+        Private Const PROPERTY_HOT_TOUT_WARNING As String = "HotToutWarning"
+        Private Const PROPERTY_LMTD As String = "Lmtd"
 #End Region 'Fields
+
 
 #Region " Properties "
 

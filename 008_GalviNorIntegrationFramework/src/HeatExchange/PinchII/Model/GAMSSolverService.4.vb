@@ -5,6 +5,7 @@ Imports GalviNor.Integration.Framework.HeatExchange.PinchII.ViewModel
 Imports GalviNor.Units
 Imports GAMS
 Imports GalviNor.Util
+Imports GalviNor.Util.UtilModule
 
 Namespace HeatExchange.PinchII.Model
 	Partial Public Class GAMSSolverService
@@ -468,11 +469,11 @@ Namespace HeatExchange.PinchII.Model
 					End If
 
 					' Streams that are neither hot nor cold add nothing to the maxima.
-					If CType(sg, PinchStream).IsHotColdOrUndefined = Stream.HotColdOrUndefined.Hot Then
+					If CType(sg, PinchStream).IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Hot Then
 						IndexHotTrunk = Math.Max(NodeIndex, IndexHotTrunk)
 						'10/20/2017: Added the number of hot segment
 						MaxHotSeg = Math.Max(MaxHotSeg, CType(sg, StreamGroup).Segments.Count)
-					ElseIf CType(sg, PinchStream).IsHotColdOrUndefined = Stream.HotColdOrUndefined.Cold Then
+					ElseIf CType(sg, PinchStream).IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Cold Then
 						IndexColdTrunk = Math.Max(NodeIndex, IndexColdTrunk)
 						'11/26/2017: Added the number of cold segment
 						MaxColdSeg = Math.Max(MaxColdSeg, CType(sg, StreamGroup).Segments.Count)
@@ -495,7 +496,7 @@ Namespace HeatExchange.PinchII.Model
 
 					'07222024: Add a scenario where a splitter is connected to more than one branches
 
-					If CType(strmGrp, PinchStream).IsHotColdOrUndefined = Stream.HotColdOrUndefined.Hot Then
+					If CType(strmGrp, PinchStream).IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Hot Then
 
 						For Each elmt As Stream In lstBranchesFromSplit
 
@@ -507,7 +508,7 @@ Namespace HeatExchange.PinchII.Model
 
 						Next
 
-					ElseIf CType(strmGrp, PinchStream).IsHotColdOrUndefined = Stream.HotColdOrUndefined.Cold Then
+					ElseIf CType(strmGrp, PinchStream).IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Cold Then
 
 						For Each elmt As Stream In lstBranchesFromSplit
 
@@ -542,14 +543,14 @@ Namespace HeatExchange.PinchII.Model
 					Dim itemStream = lstBranchesFromMerge(0)
 
 					'Make sure that the connector connects a branch and a trunk
-					If CType(strmGrp, PinchStream).IsHotColdOrUndefined = Stream.HotColdOrUndefined.Hot Then
+					If CType(strmGrp, PinchStream).IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Hot Then
 
 
 						NodeOnBranchcount = BranchNodesCount(itemStream)
 
 						NbreHotBranchNodes = Math.Max(NbreHotBranchNodes, NodeOnBranchcount)
 
-					ElseIf CType(strmGrp, PinchStream).IsHotColdOrUndefined = Stream.HotColdOrUndefined.Cold Then
+					ElseIf CType(strmGrp, PinchStream).IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Cold Then
 
 
 						NodeOnBranchcount = BranchNodesCount(itemStream)
@@ -686,7 +687,7 @@ Namespace HeatExchange.PinchII.Model
 
 					' Every stream that is not hot falls into this Else and gets cold-side bounds,
 					' although only hot and cold streams are added to the i and j sets below.
-					If CType(sg, PinchStream).IsHotColdOrUndefined = Stream.HotColdOrUndefined.Hot Then
+					If CType(sg, PinchStream).IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Hot Then
 
 						FTBioParam.AddRecord({sg.GUID.ToString}).Value = sg.TemperatureFlexibility.Value(Units.DeltaTemperature.Unit.Kelvin)
 
@@ -842,12 +843,12 @@ Namespace HeatExchange.PinchII.Model
 									Dim hecc As EnergyEditorCalculator = CType(_CurrentNetwork.FindUnknownsCalculatorByIUnitId(EnerCon.GUID), EnergyEditorCalculator)
 									hecc.CalculateUnknowns()
 
-									If CType(sg, PinchStream).IsHotColdOrUndefined = Stream.HotColdOrUndefined.Hot Then
+									If CType(sg, PinchStream).IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Hot Then
 
 										PUiSet.AddRecord({sg.GUID.ToString(), NodeIndex.ToString()})
 										QPUiExParam.AddRecord({sg.GUID.ToString(), NodeIndex.ToString()}).Value = Convert.ToDouble(hecc.Duty.Value(Units.HeatLoad.Unit.KiloWatt))
 
-									ElseIf CType(sg, PinchStream).IsHotColdOrUndefined = Stream.HotColdOrUndefined.Cold Then
+									ElseIf CType(sg, PinchStream).IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Cold Then
 
 										PUjSet.AddRecord({sg.GUID.ToString(), NodeIndex.ToString()})
 										QPUjExParam.AddRecord({sg.GUID.ToString(), NodeIndex.ToString()}).Value = Convert.ToDouble(hecc.Duty.Value(Units.HeatLoad.Unit.KiloWatt))
@@ -864,10 +865,10 @@ Namespace HeatExchange.PinchII.Model
 								NodeIndex = NodeIndex + 1
 								lstStrms = _CurrentNetwork.FindNextStreams(lstStrms(0))
 								'Find the split stream in which a branch is being spit from it
-								If CType(sg, PinchStream).IsHotColdOrUndefined = Stream.HotColdOrUndefined.Hot Then
+								If CType(sg, PinchStream).IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Hot Then
 
 									HSplitSet.AddRecord({sg.GUID.ToString(), NodeIndex.ToString()})
-								ElseIf CType(sg, PinchStream).IsHotColdOrUndefined = Stream.HotColdOrUndefined.Cold Then
+								ElseIf CType(sg, PinchStream).IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Cold Then
 
 									CSplitSet.AddRecord({sg.GUID.ToString(), NodeIndex.ToString()})
 								End If
@@ -886,7 +887,7 @@ Namespace HeatExchange.PinchII.Model
 						NodeIndex = 2
 					End If
 
-					If CType(sg, PinchStream).IsHotColdOrUndefined = Stream.HotColdOrUndefined.Hot Then
+					If CType(sg, PinchStream).IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Hot Then
 
 						' i and ii always receive identical records, as do r and Rr, s and Ss, and
 						' HBR and HBR2 below. Adding a record to one without its twin makes the
@@ -949,7 +950,7 @@ Namespace HeatExchange.PinchII.Model
 						' lasth holds N, the outlet node of the stream.
 						lasthSet.AddRecord({sg.GUID.ToString(), NodeIndex.ToString()})
 
-					ElseIf CType(sg, PinchStream).IsHotColdOrUndefined = Stream.HotColdOrUndefined.Cold Then
+					ElseIf CType(sg, PinchStream).IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Cold Then
 
 						'11/08/2016 ADD THE COLD STREAM AND TEMPERATURE DATA
 
@@ -1022,7 +1023,7 @@ Namespace HeatExchange.PinchII.Model
 					Dim lstBranchesFromSplit As List(Of Stream) = _CurrentNetwork.FindStreamsByFromConnector(strmConnector.GUID)
 
 					'07222024: Add a scenario where a splitter is connected to more than one branches
-					If CType(strmGrp, PinchStream).IsHotColdOrUndefined = Stream.HotColdOrUndefined.Hot Then
+					If CType(strmGrp, PinchStream).IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Hot Then
 
 						For Each elmt As Stream In lstBranchesFromSplit
 
@@ -1130,7 +1131,7 @@ Namespace HeatExchange.PinchII.Model
 
 						Next
 
-					ElseIf CType(strmGrp, PinchStream).IsHotColdOrUndefined = Stream.HotColdOrUndefined.Cold Then
+					ElseIf CType(strmGrp, PinchStream).IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Cold Then
 
 						For Each elmt As Stream In lstBranchesFromSplit
 
@@ -1685,7 +1686,7 @@ Namespace HeatExchange.PinchII.Model
 					Dim hecc As EnergyEditorCalculator = CType(_CurrentNetwork.FindUnknownsCalculatorByIUnitId(item.GUID), EnergyEditorCalculator)
 					hecc.CalculateUnknowns()
 
-					If CType(__strmGRp, PinchStream).IsHotColdOrUndefined = Stream.HotColdOrUndefined.Hot Then
+					If CType(__strmGRp, PinchStream).IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Hot Then
 
 						' Only branch process units get a PUr or PUs record here. Trunk process
 						' units got PUi or PUj during the stream walk above, so on the trunk this
@@ -1739,7 +1740,7 @@ Namespace HeatExchange.PinchII.Model
 
 						End If
 
-					ElseIf CType(__strmGRp, PinchStream).IsHotColdOrUndefined = Stream.HotColdOrUndefined.Cold Then
+					ElseIf CType(__strmGRp, PinchStream).IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Cold Then
 
 						If __strm.TrunkBranchOrBypass <> TrunkBranchOrBypass.Trunk Then
 
@@ -1814,7 +1815,7 @@ Namespace HeatExchange.PinchII.Model
 				For Each ustrm As PinchStream In uStrms
 
 					'Populate the DtMin Table
-					If ustrm.IsHotColdOrUndefined = Stream.HotColdOrUndefined.Hot Then
+					If ustrm.IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Hot Then
 
 					Else
 
@@ -1831,7 +1832,7 @@ Namespace HeatExchange.PinchII.Model
 
 				For Each ustrm As PinchStream In uStrms
 
-					If ustrm.IsHotColdOrUndefined = Stream.HotColdOrUndefined.Cold Then
+					If ustrm.IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Cold Then
 
 					Else
 
@@ -1861,22 +1862,22 @@ Namespace HeatExchange.PinchII.Model
 
 				'1- 'I *i (Ancillary Streams that connect two internal streams) ... I2 = The set of hot streams i that transfer heat between hot streams
 				'To being establishing the hot process stream and secondary stream for hot streams
-				If CType(FromStrmGrp, PinchStream).IsHotColdOrUndefined = Stream.HotColdOrUndefined.Hot And CType(ToStrmGrp, PinchStream).IsHotColdOrUndefined = Stream.HotColdOrUndefined.Hot Then
+				If CType(FromStrmGrp, PinchStream).IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Hot And CType(ToStrmGrp, PinchStream).IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Hot Then
 
 					LinkedStriiSet.AddRecord({FromStrmGrp.GUID.ToString, ToStrmGrp.GUID.ToString})
 
 					'3- 'J *j (Ancillary Streams that connect two internal streams) ... J2 = The set of cold streams j that transfer heat between cold streams
-				ElseIf CType(FromStrmGrp, PinchStream).IsHotColdOrUndefined = Stream.HotColdOrUndefined.Cold And CType(ToStrmGrp, PinchStream).IsHotColdOrUndefined = Stream.HotColdOrUndefined.Cold Then
+				ElseIf CType(FromStrmGrp, PinchStream).IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Cold And CType(ToStrmGrp, PinchStream).IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Cold Then
 
 					LinkedStrjjSet.AddRecord({FromStrmGrp.GUID.ToString, ToStrmGrp.GUID.ToString})
 
-				ElseIf CType(FromStrmGrp, PinchStream).IsHotColdOrUndefined = Stream.HotColdOrUndefined.Hot And CType(ToStrmGrp, PinchStream).IsHotColdOrUndefined = Stream.HotColdOrUndefined.Cold Then
+				ElseIf CType(FromStrmGrp, PinchStream).IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Hot And CType(ToStrmGrp, PinchStream).IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Cold Then
 
 					'2- 'I2 *i (Ancillary Streams that connect two internal streams) ... IJ2 = The set of hot streams i that transfer heat to cold streams j
 					'(Note: In our case the strepam is ending in a cooler)
 					LinkedStrijSet.AddRecord({FromStrmGrp.GUID.ToString, ToStrmGrp.GUID.ToString})
 
-				ElseIf CType(FromStrmGrp, PinchStream).IsHotColdOrUndefined = Stream.HotColdOrUndefined.Cold And CType(ToStrmGrp, PinchStream).IsHotColdOrUndefined = Stream.HotColdOrUndefined.Hot Then
+				ElseIf CType(FromStrmGrp, PinchStream).IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Cold And CType(ToStrmGrp, PinchStream).IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Hot Then
 
 					'4- 'J2 *j (Ancillary Streams that connect two internal streams) ... JI2 = The set of cold streams j that transfer heat to hot streams i
 					'(Note: In our case the strepam is ending in a cooler)

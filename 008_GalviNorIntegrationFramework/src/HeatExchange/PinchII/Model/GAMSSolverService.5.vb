@@ -7,6 +7,7 @@ Imports gams.net.domestic
 Imports Microsoft.Win32
 Imports GalviNor.Integration.Framework.HeatExchange.PinchII.Model.Services
 Imports GalviNor.Util
+Imports GalviNor.Util.UtilModule
 
 Namespace HeatExchange.PinchII.Model
     Partial Public Class GAMSSolverService
@@ -119,7 +120,7 @@ Namespace HeatExchange.PinchII.Model
 
                         ElseIf previousStreams.Count = 1 Then
 
-                            If previousStreams(0).TrunkBranchOrBypass <> StreamGroupsEnum.Trunk Then
+                            If previousStreams(0).TrunkBranchOrBypass <> TrunkBranchOrBypass.Trunk Then
 
                                 ' The denominator comes from the first branch stream of the
                                 ' preceding stream's group, not from the preceding stream itself.

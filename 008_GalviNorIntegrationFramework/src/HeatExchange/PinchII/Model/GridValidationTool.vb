@@ -3,6 +3,7 @@ Imports GalviNor.Integration.Framework.BaseFramework
 Imports GalviNor.Util
 Imports GalviNor.Integration.LanguageResources
 Imports GalviNor.Units
+Imports GalviNor.Util.UtilModule
 
 Namespace HeatExchange.PinchII.Model
 ''' <summary>

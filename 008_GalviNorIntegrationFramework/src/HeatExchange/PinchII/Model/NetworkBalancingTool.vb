@@ -313,9 +313,9 @@ Namespace HeatExchange.PinchII.Model
                         Exit Sub
                     End If
 
-                    If (currentStream.IsHotColdOrUndefined = Stream.HotColdOrUndefined.Hot And
+                    If (currentStream.IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Hot And
                             previousStream.FinalTemperature > currentStream.FinalTemperature) OrElse
-                        (currentStream.IsHotColdOrUndefined = Stream.HotColdOrUndefined.Cold And
+                        (currentStream.IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Cold And
                             previousStream.FinalTemperature < currentStream.FinalTemperature) Then
                         ' The previous stream ends inside this segment, so only the part from the
                         ' segment inlet to that end temperature counts, and the walk stops. This

@@ -587,7 +587,7 @@ DO_AGAIN:
             ' either id isn't found in NetworkItems.
             If Not initialDesignNetwork.NetworkItems.TryGetValue(initialDesignNetwork.CoolerHeaterInstallationConstraints(strmGrpId), utlStream) Then Continue For
             If Not initialDesignNetwork.NetworkItems.TryGetValue(strmGrpId, strmGrp) Then Continue For
-            If strmGrp.IsHotColdOrUndefined = Stream.HotColdOrUndefined.Hot Then
+            If strmGrp.IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Hot Then
                 utlCnctr = New Cooler() With {.WasAdded = True}
             Else
                 utlCnctr = New Heater() With {.WasAdded = True}
@@ -600,7 +600,7 @@ DO_AGAIN:
             utlCnctr.StreamId = lastStream.GUID
             utlCnctr.UtilityStreamId = utlStream.GUID
 
-            If strmGrp.IsHotColdOrUndefined = Stream.HotColdOrUndefined.Hot Then
+            If strmGrp.IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Hot Then
                 utlCnctr.Name = initialDesignNetwork.GetNetworkItemDefaultName("New Cooler")
             Else
                 utlCnctr.Name = initialDesignNetwork.GetNetworkItemDefaultName("New Heater")
@@ -617,7 +617,7 @@ DO_AGAIN:
             ' is then the unknown that gets solved.
             uttlCalc.ProcessTin = strmGrp.FinalTemperature.Clone()
             uttlCalc.ProcessTout = strmGrp.FinalTemperature.Clone()
-            uttlCalc.Unknowns.SetOn(HXBasicCalculatorUnknownsEnum.UtilityTemperatureOut)
+            uttlCalc.Unknowns.SetOn(UtilityExchangerEditorUnknowns.UnknownFlags.Tout)
             uttlCalc.CalculateUnknowns()
             ' The added unit gets no original area, unlike the exchangers recorded in
             ' IExchangerAreas.
@@ -647,7 +647,7 @@ DO_AGAIN:
             Dim unit = initialDesignNetwork.FindLastUnit(strmGrpId)
             If TypeOf unit Is UtilityExchangerConnector Then Continue For
             If Not initialDesignNetwork.NetworkItems.TryGetValue(strmGrpId, strmGrp) Then Continue For
-            If strmGrp.IsHotColdOrUndefined = Stream.HotColdOrUndefined.Hot Then
+            If strmGrp.IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Hot Then
                 If hotestStrmGrp Is Nothing Then
                     hotestStrmGrp = strmGrp
                 Else
@@ -717,7 +717,7 @@ DO_AGAIN:
             Dim unit = initialDesignNetwork.FindLastUnit(strmGrpId)
             If TypeOf unit Is UtilityExchangerConnector Then Continue For
             If Not initialDesignNetwork.NetworkItems.TryGetValue(strmGrpId, strmGrp) Then Continue For
-            If strmGrp.IsHotColdOrUndefined = Stream.HotColdOrUndefined.Hot Then
+            If strmGrp.IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Hot Then
                 utlCnctr = New Cooler() With {.WasAdded = True}
             Else
                 utlCnctr = New Heater() With {.WasAdded = True}
@@ -728,7 +728,7 @@ DO_AGAIN:
 
             utlCnctr.StreamGroupId = strmGrpId
             utlCnctr.StreamId = lastStream.GUID
-            If strmGrp.IsHotColdOrUndefined = Stream.HotColdOrUndefined.Hot Then
+            If strmGrp.IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Hot Then
                 ' Groups pass the same filters here as in the first pass, so a hot group reaching
                 ' this line had already set hotestStrmGrp and created utlStream1. The same holds
                 ' for cold groups and utlStream2.
@@ -744,7 +744,7 @@ DO_AGAIN:
             If uttlCalc Is Nothing Then Continue For
             uttlCalc.ProcessTin = strmGrp.FinalTemperature.Clone()
             uttlCalc.ProcessTout = strmGrp.FinalTemperature.Clone()
-            uttlCalc.Unknowns.SetOn(HXBasicCalculatorUnknownsEnum.UtilityTemperatureOut)
+            uttlCalc.Unknowns.SetOn(UtilityExchangerEditorUnknowns.UnknownFlags.Tout)
             uttlCalc.CalculateUnknowns()
             utlCnctr.OriginalArea = Surface.Null
         Next

@@ -54,7 +54,7 @@ Public Class NetworkItemsDictionnary
         MyBase.Add(value.GUID, value)
     End Sub
 
-    Public Overloads Sub Add(ByVal values As INetworkItem())
+    Public Overloads Sub Add(ByVal ParamArray values As INetworkItem())
         If values Is Nothing Then Return
         For Each value As INetworkItem In values
             Add(value)

@@ -30,8 +30,10 @@ Namespace HeatExchange.PinchII.Model
         Private _CreationTime As Date
         <DebuggerBrowsable(DebuggerBrowsableState.Never)> _
         Private _IsUnknownCalculatorActive As Boolean
+        Private _UnknownCalculator As StreamPropertyCalculator
 
 #End Region
+
 
 #Region "Const"
         Protected Const PROPERTY_COMMENT As String = "Comment"

@@ -286,7 +286,7 @@ Namespace HeatExchange.PinchII.Model
                     If currentStreamGroup Is Nothing Then Continue For
                     ' Only hot streams are considered. IsPossibleMatch takes the hot group first
                     ' and the cold group second.
-                    If Not (CType(currentStreamGroup, PinchStream).IsHotColdOrUndefined = Stream.HotColdOrUndefined.Hot) Then Continue For
+                    If Not (CType(currentStreamGroup, PinchStream).IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Hot) Then Continue For
                     If Not IsPossibleMatch(currentStreamGroup, hotInStreamGroup, network) Then Continue For
                     ' Streams already attached to a unit are skipped, so only free streams become
                     ' candidates.
@@ -358,7 +358,7 @@ Namespace HeatExchange.PinchII.Model
                     If currentStreamGroup Is Nothing Then Continue For
                     ' Only cold streams are considered. The exchanger's From group is passed as
                     ' the hot side of the match.
-                    If Not CType(currentStreamGroup, PinchStream).IsHotColdOrUndefined = Stream.HotColdOrUndefined.Cold Then Continue For
+                    If Not CType(currentStreamGroup, PinchStream).IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Cold Then Continue For
                     If Not IsPossibleMatch(otColdOutGroup, currentStreamGroup, network) Then Continue For
                     If network.IsStreamConnectedToIUnit(currentStream) Then Continue For
 

@@ -257,8 +257,8 @@ Namespace HeatExchange.PinchII.Model
                     info.exchangerGUID = nextExchanger.GUID
                     ' A stream that is neither hot nor cold leaves both flags False, yet the Else
                     ' branch still stores the hot temperatures.
-                    info.isOnColdStream = CType(nextStreams.Item(0), PinchStream).IsHotColdOrUndefined = Stream.HotColdOrUndefined.Cold
-                    info.isOnHotStream = CType(nextStreams.Item(0), PinchStream).IsHotColdOrUndefined = Stream.HotColdOrUndefined.Hot
+                    info.isOnColdStream = CType(nextStreams.Item(0), PinchStream).IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Cold
+                    info.isOnHotStream = CType(nextStreams.Item(0), PinchStream).IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Hot
                     info.splittableStreamGUID = nextStreams.Item(0).GUID
                     If info.isOnColdStream Then
                         info.coldTIn = calculator.ColdTin

@@ -241,7 +241,7 @@ Namespace HeatExchange.PinchII.Model
             Dim min_temp As Decimal
             Dim max_temp As Decimal
 
-            If Me.IsHotColdOrUndefined = Stream.HotColdOrUndefined.Hot Then
+            If Me.IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Hot Then
                 max_temp = Math.Max(temperature1.Value(Temperature.Unit.Celsius), temperature2.Value(Temperature.Unit.Celsius))
                 min_temp = Math.Min(temperature1.Value(Temperature.Unit.Celsius), temperature2.Value(Temperature.Unit.Celsius))
 
@@ -262,7 +262,7 @@ Namespace HeatExchange.PinchII.Model
 
                 Next 'seg
 
-            ElseIf Me.IsHotColdOrUndefined = Stream.HotColdOrUndefined.Cold Then
+            ElseIf Me.IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Cold Then
 
                 min_temp = Math.Min(temperature1.Value(Temperature.Unit.Celsius), temperature2.Value(Temperature.Unit.Celsius))
                 max_temp = Math.Max(temperature1.Value(Temperature.Unit.Celsius), temperature2.Value(Temperature.Unit.Celsius))

@@ -62,6 +62,26 @@ Namespace HeatExchange.PinchII.Model
             MCp = 1 << 4
         End Enum
 
+        ''' <summary>
+        ''' The unknowns a stream's calculator can solve alone (an environment's duty).
+        ''' </summary>
+        Enum AllUnknowns As Short
+            Duty = UnknownFlags.Duty
+        End Enum
+
+        ''' <summary>
+        ''' The sets of unknowns the stream calculator tells apart, as masks of UnknownFlags: duty and
+        ''' MCp both unknown, or duty and outlet both unknown, leave the stream as it is; MCp alone
+        ''' is solved from the duty and the temperatures; duty alone from MCp and the temperatures.
+        ''' </summary>
+        Enum UnknownFlag As Short
+            DutyAndCp = UnknownFlags.Duty Or UnknownFlags.MCp
+            DutyAndT = UnknownFlags.Duty Or UnknownFlags.Tout
+            DeltaTAndDutyAndNotCp = UnknownFlags.MCp
+            Duty = UnknownFlags.Duty
+        End Enum
+
+
 #End Region
 
 #Region " CONSTRUCTOR "

@@ -17,6 +17,18 @@ Partial Public Class TargetingNetwork
 
 
     Private _InputDataFormat As InputDataFormatUtil.InputDataFormat
+    Private _ValidationTool As TargetingNetworkValidationTool
+
+    Private Const PROPERTY_INPUT_DATA_FORMAT As String = "InputDataFormat"
+
+    ' Default names of the items added to the network (the same texts as the design networks').
+    Private Const STR_EFFLUENT_NAME As Integer = 14027
+    Private Const STR_ENERGYGAIN_NAME As Integer = 14029
+    Private Const STR_ENERGYLOSS_NAME As Integer = 14031
+    Private Const STR_ENVIRONMENT_NAME As Integer = 14033
+    Private Const STR_EXCHANGER_NAME As Integer = 14087
+    Private Const STR_PROCESS_NAME As Integer = 14126
+
 
     ''' <summary>
     ''' The format decides what HandleNetworksItemCollectionChanged does with added items. Units get

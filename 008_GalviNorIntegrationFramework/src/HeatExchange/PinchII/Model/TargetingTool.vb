@@ -16,6 +16,7 @@ Imports GalviNor.Integration.LanguageResources
 Imports GalviNor.Integration.LanguageResources.ResourcesUtil
 Imports GalviNor.Units
 Imports ThermalLoad = GalviNor.Units
+Imports GalviNor.Util.UtilModule
 
 #End Region
 
@@ -1013,7 +1014,7 @@ Namespace HeatExchange.PinchII.Model
                     If TypeOf nitem Is PinchStream Then
                         l_Stream = DirectCast(nitem, PinchStream)
                         If TypeOf l_Stream Is ProcessStreamGroup Then
-                            Dim streamGroupInfo As New PinchStreamInfo(l_Stream, Nothing, l_Stream.DTMin, (l_Stream.IsHotColdOrUndefined = Stream.HotColdOrUndefined.Hot))
+                            Dim streamGroupInfo As New PinchStreamInfo(l_Stream, Nothing, l_Stream.DTMin, (l_Stream.IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Hot))
                             PinchStreams.Add(streamGroupInfo)
                         End If
                     End If
@@ -1415,7 +1416,7 @@ Namespace HeatExchange.PinchII.Model
             ' Only a split of exactly 100 % counts as a full stream. Any other value, such as 40 %
             ' → 0.4, takes the partial path.
             Dim isPartialStream As Boolean = If(Convert.ToDouble(targetStreamSplitRatio) = 1, False, True)
-            If targetStream.IsHotColdOrUndefined = Stream.HotColdOrUndefined.Hot Then
+            If targetStream.IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Hot Then
                 targetStreamGroupInletTemp = CType(targetStream.FinalTemperature, Units.Temperature).Value(Units.Temperature.Unit.Celsius)
                 targetStreamGroupOutletTemp = CType(targetStream.InitialTemperature, Units.Temperature).Value(Units.Temperature.Unit.Celsius)
 
@@ -1464,7 +1465,7 @@ Namespace HeatExchange.PinchII.Model
                 'Updating streams duties for streams belonging to vitual group
                 For Each segment As Stream In group.Segments
                     If targetStreamSeg Is Nothing Then Return
-                    If CType(segment, PinchStream).IsHotColdOrUndefined = Stream.HotColdOrUndefined.Hot Then
+                    If CType(segment, PinchStream).IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Hot Then
                         'Updating segment duty for options where the affected stream is on the hot side exchanger
                         If targetStreamSeg.FinalTemperature > CType(segment, Stream).InitialTemperature Then
                             Continue For
@@ -1473,7 +1474,7 @@ Namespace HeatExchange.PinchII.Model
                         End If
                         streamCollisionInletTemprature = Math.Min(CType(segment, Stream).InitialTemperature.Value(Units.Temperature.Unit.Celsius), targetStreamSeg.InitialTemperature.Value(Units.Temperature.Unit.Celsius))
                         streamCollisionOutletTemperatuer = Math.Max(CType(segment, Stream).FinalTemperature.Value(Units.Temperature.Unit.Celsius), targetStreamSeg.FinalTemperature.Value(Units.Temperature.Unit.Celsius))
-                    ElseIf CType(segment, PinchStream).IsHotColdOrUndefined = Stream.HotColdOrUndefined.Cold Then
+                    ElseIf CType(segment, PinchStream).IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Cold Then
                         If targetStreamSeg.FinalTemperature < CType(segment, Stream).InitialTemperature Then
                             Continue For
                         ElseIf targetStreamSeg.InitialTemperature > CType(segment, Stream).FinalTemperature Then
@@ -1510,7 +1511,7 @@ Namespace HeatExchange.PinchII.Model
                     Dim newStreamSeg As Stream = CType(HotStreamSeg.Clone, Stream)
                     Dim segDuty As Decimal
                     Dim streamGroupMCp As Decimal
-                    If targetStream.IsHotColdOrUndefined = Stream.HotColdOrUndefined.Hot Then
+                    If targetStream.IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Hot Then
                         streamGroupMCp = CType(newStreamSeg.MCp, Units.HeatCapacityFlowRate).Value(Units.HeatCapacityFlowRate.Unit.KiloWattPerCelsius)
                         newStreamSeg.InitialTemperature = New Units.Temperature(targetStreamGroupInletTemp, Units.Temperature.Unit.Celsius)
                         segDuty = streamGroupMCp * targetStreamSplitRatio * (CType(newStreamSeg.InitialTemperature, Units.Temperature).Value(Units.Temperature.Unit.Celsius) - CType(newStreamSeg.FinalTemperature, Units.Temperature).Value(Units.Temperature.Unit.Celsius))
@@ -1522,7 +1523,7 @@ Namespace HeatExchange.PinchII.Model
                     End If
                     If segDuty > 0 Then
                         newStreamSeg.Duty = New Units.HeatLoad(segDuty, Units.HeatLoad.Unit.KiloWatt)
-                        Dim streamInfo As New PinchStreamInfo(CType(newStreamSeg, PinchStream), newStreamSeg.Duty, targetStream.DTMin, (CType(newStreamSeg, PinchStream).IsHotColdOrUndefined = Stream.HotColdOrUndefined.Hot))
+                        Dim streamInfo As New PinchStreamInfo(CType(newStreamSeg, PinchStream), newStreamSeg.Duty, targetStream.DTMin, (CType(newStreamSeg, PinchStream).IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Hot))
                         streams.Add(streamInfo)
                     End If
                 End If
@@ -1531,7 +1532,7 @@ Namespace HeatExchange.PinchII.Model
                     Dim streamGroupMCp As Decimal
                     Dim segDuty As Decimal
                     Dim newStreamSeg As Stream = CType(ColdStreamSeg.Clone, Stream)
-                    If targetStream.IsHotColdOrUndefined = Stream.HotColdOrUndefined.Hot Then
+                    If targetStream.IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Hot Then
                         streamGroupMCp = CType(newStreamSeg.MCp, Units.HeatCapacityFlowRate).Value(Units.HeatCapacityFlowRate.Unit.KiloWattPerCelsius)
                         newStreamSeg.FinalTemperature = New Units.Temperature(targetStreamGroupOutletTemp, Units.Temperature.Unit.Celsius)
                         segDuty = streamGroupMCp * targetStreamSplitRatio * (CType(newStreamSeg.InitialTemperature, Units.Temperature).Value(Units.Temperature.Unit.Celsius) - CType(newStreamSeg.FinalTemperature, Units.Temperature).Value(Units.Temperature.Unit.Celsius))
@@ -1543,7 +1544,7 @@ Namespace HeatExchange.PinchII.Model
                     End If
                     If segDuty > 0 Then
                         newStreamSeg.Duty = New Units.HeatLoad(segDuty, Units.HeatLoad.Unit.KiloWatt)
-                        Dim streamInfo As New PinchStreamInfo(CType(newStreamSeg, PinchStream), newStreamSeg.Duty, targetStream.DTMin, (CType(newStreamSeg, PinchStream).IsHotColdOrUndefined = Stream.HotColdOrUndefined.Hot))
+                        Dim streamInfo As New PinchStreamInfo(CType(newStreamSeg, PinchStream), newStreamSeg.Duty, targetStream.DTMin, (CType(newStreamSeg, PinchStream).IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Hot))
                         streams.Add(streamInfo)
                     End If
                 End If
@@ -1669,7 +1670,7 @@ Namespace HeatExchange.PinchII.Model
                                 'Compute targeting duty if the effluent streamgroup have more than one segment
                                 If processgroup.Segments.Count > 1 Then
                                     For Each s As Stream In processgroup.Segments
-                                        If s.IsHotColdOrUndefined = Stream.HotColdOrUndefined.Undefined Then
+                                        If s.IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Undefined Then
                                             Continue For
                                         End If
                                         'targeting stream is always the unit stream pass from envCollector to the rest of the network when connected to effluent stream
@@ -1715,7 +1716,7 @@ Namespace HeatExchange.PinchII.Model
                 End If
                 If processgroup.Segments.Count > 1 Then
                     For Each s As Stream In processgroup.Segments
-                        If s.IsHotColdOrUndefined = Stream.HotColdOrUndefined.Undefined Then
+                        If s.IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Undefined Then
                             Continue For
                         End If
                         ' Bypass streams with zero or negative duty 
@@ -1730,7 +1731,7 @@ Namespace HeatExchange.PinchII.Model
                             End If
                             'added as a new targeting option for including effluent streamgroup as whole or splited in pinchStreams
                             'same functionnalities can be use when including process streamgroups
-                            l_pinchstream = New PinchStreamInfo(CType(s, PinchStream), s.Duty, processgroup.DTMin, (CType(s, PinchStream).IsHotColdOrUndefined = Stream.HotColdOrUndefined.Hot))
+                            l_pinchstream = New PinchStreamInfo(CType(s, PinchStream), s.Duty, processgroup.DTMin, (CType(s, PinchStream).IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Hot))
                             validstreams.Add(l_pinchstream)
                         End If
                     Next
@@ -1739,7 +1740,7 @@ Namespace HeatExchange.PinchII.Model
                     If CType(processgroup.Duty, Units.HeatLoad).Value(Units.HeatLoad.Unit.KiloWatt) <= 0.0D Then
                         Continue For
                     End If
-                    l_pinchstream = New PinchStreamInfo(CType(processgroup, PinchStream), processgroup.Duty, processgroup.DTMin, (CType(processgroup, PinchStream).IsHotColdOrUndefined = Stream.HotColdOrUndefined.Hot))
+                    l_pinchstream = New PinchStreamInfo(CType(processgroup, PinchStream), processgroup.Duty, processgroup.DTMin, (CType(processgroup, PinchStream).IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Hot))
                     validstreams.Add(l_pinchstream)
                 End If
 
@@ -1759,7 +1760,7 @@ Namespace HeatExchange.PinchII.Model
 
             For Each l_stream In Streams
                 If ValidateStream(l_stream) Then
-                    l_pinchstream = New PinchStreamInfo(l_stream, l_stream.Duty, l_stream.DTMin, l_stream.IsHotColdOrUndefined = Stream.HotColdOrUndefined.Hot)
+                    l_pinchstream = New PinchStreamInfo(l_stream, l_stream.Duty, l_stream.DTMin, l_stream.IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Hot)
                     validstreams.Add(l_pinchstream)
                 End If
 
@@ -2590,7 +2591,7 @@ Namespace HeatExchange.PinchII.Model
                         If Not includeUnmatchedEffluent AndAlso TypeOf l_stream Is EffluentStreamGroup Then
                             Continue For
                         End If
-                        l_hotStreamInfo = New PinchStreamInfo(l_stream, l_stream.Duty, l_stream.DTMin, (l_stream.IsHotColdOrUndefined = Stream.HotColdOrUndefined.Hot))
+                        l_hotStreamInfo = New PinchStreamInfo(l_stream, l_stream.Duty, l_stream.DTMin, (l_stream.IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Hot))
                         l_Streams.Add(l_hotStreamInfo)
                     End If
                 Next
@@ -2672,7 +2673,7 @@ Namespace HeatExchange.PinchII.Model
                         If Not includeUnmatchedEffluent AndAlso TypeOf l_hotSegStream Is EffluentStreamGroup Then
                             Continue For
                         End If
-                        l_streamInfo = New PinchStreamInfo(CType(l_hotSegStream, PinchStream), l_hotSegStream.Duty, l_hotSegStream.DTMin, (CType(l_hotSegStream, PinchStream).IsHotColdOrUndefined = Stream.HotColdOrUndefined.Hot))
+                        l_streamInfo = New PinchStreamInfo(CType(l_hotSegStream, PinchStream), l_hotSegStream.Duty, l_hotSegStream.DTMin, (CType(l_hotSegStream, PinchStream).IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Hot))
                         l_Streams.Add(l_streamInfo)
                     End If
                 Next

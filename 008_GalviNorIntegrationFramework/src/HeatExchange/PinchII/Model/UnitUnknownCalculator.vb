@@ -18,7 +18,7 @@ Namespace HeatExchange.PinchII.Model
         Private _UnitId As Guid
 
         'Property names
-        Private Const PROPERTY_DUTY As String = "Duty"
+        Protected Const PROPERTY_DUTY As String = "Duty"
         Private Const PROPERTY_UNIT_ID As String = "UnitId"
         Private Const PROPERTY_UNIT_NAME As String = "UnitName"
 

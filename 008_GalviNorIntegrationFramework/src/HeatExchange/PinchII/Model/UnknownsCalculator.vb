@@ -18,7 +18,7 @@ Public MustInherit Class UnknownsCalculator
 
 #Region " Constants "
 
-    Private Const PROPERTY_UNKNOWNS As String = "Unknowns"
+    Protected Const PROPERTY_UNKNOWNS As String = "Unknowns"
 
 #End Region
 

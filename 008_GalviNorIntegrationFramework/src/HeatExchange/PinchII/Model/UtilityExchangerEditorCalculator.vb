@@ -5,6 +5,7 @@ Imports System.ComponentModel
 Imports System.Runtime.CompilerServices
 Imports System.Xml.Serialization
 Imports System.Math
+Imports GalviNor.Util.UtilModule
 
 Namespace HeatExchange.PinchII.Model
 Partial Public Class UtilityExchangerEditorCalculator
@@ -13,6 +14,35 @@ Partial Public Class UtilityExchangerEditorCalculator
     Private _IsCalculating As Boolean = False
     Private _Lmtd As DeltaTemperature = DeltaTemperature.Null()
     Private _U As HeatTransferCoefficient = HeatTransferCoefficient.Null
+    Private _ExistingDT1 As DeltaTemperature
+    Private _ExistingDT2 As DeltaTemperature
+    Private _LastCalculationHashCode As Integer = 0
+    Private _ProcessStream As Stream
+    Private _StreamGroup As StreamGroup
+    Private _TinBound As Temperature
+    Private _ToutBound As Temperature
+    Private _UtilityExchanger As UtilityExchangerConnector
+    Private _UtilityExchangerId As Guid
+    Private _UtilityStream As UtilityStream
+
+    ' Property names, and the names the Item lookup gives warnings and messages under.
+    Private Const PROPERTY_AREA As String = "Area"
+    Private Const PROPERTY_DT As String = "DT"
+    Private Const PROPERTY_DT_MESSAGE As String = "DTMessage"
+    Private Const PROPERTY_DT_WARNING As String = "DTWarning"
+    Private Const PROPERTY_DUTY_MESSAGE As String = "DutyMessage"
+    Private Const PROPERTY_DUTY_WARNING As String = "DutyWarning"
+    Private Const PROPERTY_EXISTING_DT1 As String = "ExistingDT1"
+    Private Const PROPERTY_EXISTING_DT2 As String = "ExistingDT2"
+    Private Const PROPERTY_LMTD As String = "Lmtd"
+    Private Const PROPERTY_PROCESS_TIN As String = "ProcessTin"
+    Private Const PROPERTY_PROCESS_TIN_MESSAGE As String = "ProcessTinMessage"
+    Private Const PROPERTY_PROCESS_TIN_WARNING As String = "ProcessTinWarning"
+    Private Const PROPERTY_PROCESS_TOUT As String = "ProcessTout"
+    Private Const PROPERTY_PROCESS_TOUT_MESSAGE As String = "ProcessToutMessage"
+    Private Const PROPERTY_PROCESS_TOUT_WARNING As String = "ProcessToutWarning"
+    Private Const PROPERTY_UTILITY_STREAM As String = "UtilityStream"
+
 
     <XmlIgnore>
     Public Property Area As Surface

@@ -2,6 +2,7 @@ Imports GalviNor.Integration.Framework.HeatExchange.PinchII.Model
 Imports GalviNor.Integration.Framework.HeatExchange.PinchII.NetworkForm.ClientModel
 Imports GalviNor.Units
 Imports GalviNor.Util
+Imports GalviNor.Util.UtilModule
 
 Namespace HeatExchange.PinchII.NetworkForm
     Public Class CompositePointsCalculatorService

@@ -3,6 +3,7 @@ Imports GalviNor.Units
 Imports GalviNor.Util
 Imports System.Globalization
 Imports System.Windows.Data
+Imports GalviNor.Util.UtilModule
 
 Namespace HeatExchange.PinchII.NetworkForm
     ''' <summary>

@@ -10,6 +10,7 @@ Imports GalviNor.Integration.LanguageResources
 Imports GalviNor.Util
 Imports GalviNor.Util.Collections
 Imports GalviNor.Units
+Imports GalviNor.Util.UtilModule
 
 Namespace HeatExchange.PinchII.NetworkForm
 Partial Public Class ExchangerCurves

@@ -5,6 +5,7 @@ Imports GalviNor.Integration.Framework.HeatExchange.PinchII.Model
 Imports GalviNor.Integration.LanguageResources
 Imports GalviNor.Units
 Imports GalviNor.Util
+Imports GalviNor.Util.UtilModule
 
 Namespace HeatExchange.PinchII.NetworkForm
 Partial Public Class ExchangerCurves

@@ -1843,7 +1843,7 @@ Namespace HeatExchange.PinchII.NetworkForm
                 ' temperatures set above.
                 Dim unknownCalculator As UnknownsCalculator = Network.FindUnknownsCalculatorByIUnitId(heater.GUID)
                 unknownCalculator.Unknowns.Clear()
-                unknownCalculator.Unknowns.SetOn(UnknownsEnum.Duty)
+                unknownCalculator.Unknowns.SetOn(UtilityExchangerEditorUnknowns.UnknownFlags.Duty)
                 unknownCalculator.CalculateUnknowns()
 
             Next
@@ -1911,7 +1911,7 @@ Namespace HeatExchange.PinchII.NetworkForm
                 ' temperatures.
                 Dim unknownCalculator As UnknownsCalculator = Network.FindUnknownsCalculatorByIUnitId(cooler.GUID)
                 unknownCalculator.Unknowns.Clear()
-                unknownCalculator.Unknowns.SetOn(UnknownsEnum.Duty)
+                unknownCalculator.Unknowns.SetOn(UtilityExchangerEditorUnknowns.UnknownFlags.Duty)
                 unknownCalculator.CalculateUnknowns()
 
             End If

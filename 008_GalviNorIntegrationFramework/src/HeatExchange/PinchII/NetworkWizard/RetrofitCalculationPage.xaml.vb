@@ -10,6 +10,7 @@ Imports System.Threading
 Imports System.Windows
 Imports System.Windows.Navigation
 Imports System.Threading.Tasks
+Imports GalviNor.Util.UtilModule
 
 Namespace HeatExchange.PinchII.NetworkWizard
     ''' <summary>

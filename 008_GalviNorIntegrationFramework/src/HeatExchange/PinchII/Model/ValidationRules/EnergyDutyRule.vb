@@ -50,7 +50,7 @@ Namespace HeatExchange.PinchII.Model.ValidationRules
             If tmpValue Is Nothing Then Return "" ' by default we do not send an error.
             ' When Duty is among the unknowns it will be calculated, so an empty value is expected
             ' and is not reported.
-            If tmpValue.Unknowns.IsOn(EnergyUnknown.Unknown.Duty) Then
+            If tmpValue.Unknowns.IsOn(EnergyUnknowns.Unknown.Duty) Then
                 Return ""
             End If
             ' Only a duty the user has to enter must be a valid number; no range is checked.

@@ -67,7 +67,7 @@ Namespace HeatExchange.PinchII.Model.ValidationRules
                 If tmpStreamGroup Is Nothing Then Return ""
                 ' Any group that is not Hot, including Undefined, is checked with the cold-side
                 ' rules below.
-                If tmpStreamGroup.IsHotColdOrUndefined = Stream.HotColdOrUndefined.Hot Then
+                If tmpStreamGroup.IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Hot Then
                     If UnitUtil.AreValidNumbers(New AMeasure() {tmpStreamGroup.InitialTemperature, tmpValue.Tin}) Then
                         ' Both sides are rounded to 5 decimals in Celsius before comparing, so
                         ' tiny conversion differences do not trigger the message; e.g. 150.000004

@@ -75,7 +75,7 @@ Namespace HeatExchange.PinchII.Model.ValidationRules
             tmpValue.Network.NetworkItems.TryGetValue(tmpValue.ProcessStream.StreamGroupId, tmpStreamGroup)
             If tmpStreamGroup Is Nothing Then Return ""
             ' Any group that is not Hot, including Undefined, goes to the cold-side branch.
-            If tmpStreamGroup.IsHotColdOrUndefined = Stream.HotColdOrUndefined.Hot Then
+            If tmpStreamGroup.IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Hot Then
                 ' Hot side: Tout may not drop below the group's final temperature. Values are
                 ' rounded to 5 decimals in Celsius, so e.g. 40.000003 against 40.0 counts as equal
                 ' and passes.
@@ -84,7 +84,7 @@ Namespace HeatExchange.PinchII.Model.ValidationRules
                         Temperature.Unit.Celsius), 5) Then
                         ' The comparison does not depend on the unknowns; they only select which
                         ' message text is returned.
-                        If tmpValue.Unknowns.IsOn(EnergyUnknown.Unknown.Tin) Then
+                        If tmpValue.Unknowns.IsOn(EnergyUnknowns.Unknown.Tin) Then
                             Return ResourcesUtil.GetString(STR_HOTSIDE_HIGHER_THAN_FINAL_TEMPERATURE_CALCULATED)
                         Else
                             Return ResourcesUtil.GetString(STR_HOTSIDE_HIGHER_THAN_FINAL_TEMPERATURE)
@@ -96,7 +96,7 @@ Namespace HeatExchange.PinchII.Model.ValidationRules
                 If UnitUtil.AreValidNumbers(New AMeasure() {tmpValue.Tin, tmpValue.Tout}) Then
                     If Math.Round(tmpValue.Tin.Value(Temperature.Unit.Celsius), 5) < Math.Round(tmpValue.Tout.Value(
                         Temperature.Unit.Celsius), 5) Then
-                        If tmpValue.Unknowns.IsOn(EnergyUnknown.Unknown.Tin) Then
+                        If tmpValue.Unknowns.IsOn(EnergyUnknowns.Unknown.Tin) Then
                             Return ResourcesUtil.GetString(STR_HOTSIDE_LOWER_THAN_INLET_CALCULATED)
                         Else
                             Return ResourcesUtil.GetString(STR_HOTSIDE_LOWER_THAN_INLET)
@@ -110,7 +110,7 @@ Namespace HeatExchange.PinchII.Model.ValidationRules
                     If UnitUtil.AreValidNumbers(New AMeasure() {tmpValue.Tout, sourceTemp}) Then
                         If Math.Round(tmpValue.Tout.Value(Temperature.Unit.Celsius), 5) < Math.Round(sourceTemp.Value(
                             Temperature.Unit.Celsius), 5) Then
-                            If tmpValue.Unknowns.IsOn(EnergyUnknown.Unknown.Tin) Then
+                            If tmpValue.Unknowns.IsOn(EnergyUnknowns.Unknown.Tin) Then
                                 Return ResourcesUtil.GetString(STR_HOTSIDE_HIGHER_THAN_LIMIT_CALCULATED)
                             Else
                                 Return ResourcesUtil.GetString(STR_HOTSIDE_HIGHER_THAN_LIMIT)
@@ -124,7 +124,7 @@ Namespace HeatExchange.PinchII.Model.ValidationRules
                 If UnitUtil.AreValidNumbers(New AMeasure() {tmpStreamGroup.FinalTemperature, tmpValue.Tout}) Then
                     If Math.Round(tmpValue.Tout.Value(Temperature.Unit.Celsius), 5) > Math.Round(tmpStreamGroup.FinalTemperature.Value(
                         Temperature.Unit.Celsius), 5) Then
-                        If tmpValue.Unknowns.IsOn(EnergyUnknown.Unknown.Tin) Then
+                        If tmpValue.Unknowns.IsOn(EnergyUnknowns.Unknown.Tin) Then
                             Return ResourcesUtil.GetString(STR_COLDSIDE_LOWER_THAN_FINAL_TEMPERATURE_CALCULATED)
                         Else
                             Return ResourcesUtil.GetString(STR_COLDSIDE_LOWER_THAN_FINAL_TEMPERATURE)
@@ -135,7 +135,7 @@ Namespace HeatExchange.PinchII.Model.ValidationRules
                 If UnitUtil.AreValidNumbers(New AMeasure() {tmpValue.Tin, tmpValue.Tout}) Then
                     If Math.Round(tmpValue.Tin.Value(Temperature.Unit.Celsius), 5) > Math.Round(tmpValue.Tout.Value(
                         Temperature.Unit.Celsius), 5) Then
-                        If tmpValue.Unknowns.IsOn(EnergyUnknown.Unknown.Tin) Then
+                        If tmpValue.Unknowns.IsOn(EnergyUnknowns.Unknown.Tin) Then
                             Return ResourcesUtil.GetString(STR_COLDSIDE_HIGHER_THAN_INLET_CALCULATED)
                         Else
                             Return ResourcesUtil.GetString(STR_COLDSIDE_HIGHER_THAN_INLET)
@@ -150,7 +150,7 @@ Namespace HeatExchange.PinchII.Model.ValidationRules
                     If UnitUtil.AreValidNumbers(New AMeasure() {tmpValue.Tout, sinkTemp}) Then
                         If Math.Round(sinkTemp.Value(Temperature.Unit.Celsius), 5) < Math.Round(tmpValue.Tout.Value(
                             Temperature.Unit.Celsius), 5) Then
-                            If tmpValue.Unknowns.IsOn(EnergyUnknown.Unknown.Tin) Then
+                            If tmpValue.Unknowns.IsOn(EnergyUnknowns.Unknown.Tin) Then
                                 Return ResourcesUtil.GetString(STR_COLDSIDE_LOWER_THAN_LIMIT_CALCULATED)
                             Else
                                 Return ResourcesUtil.GetString(STR_COLDSIDE_LOWER_THAN_LIMIT)

@@ -62,7 +62,7 @@ Public Class ExchangerColdTinRule
             ' values equal up to that point, such as 20.000001 and 20.0, pass.
             If Math.Round(x.ColdTin.Value(Temperature.Unit.Celsius), 5) < Math.Round(coldStream.InitialTemperature.Value(Temperature.Unit.Celsius), 5) Then
                 ' When ColdTin is flagged in Unknowns, the _CALCULATED message variant is used.
-                If x.Unknowns.IsOn(ExchangerEditorCalculator.UnknownType.ColdTin) Then
+                If x.Unknowns.IsOn(ExchangerEditorUknowns.UnknownFlags.ColdTin) Then
                     Return ResourcesUtil.GetString(STR_INLET_COLDSIDE_HIGHER_THAN_FINAL_TEMPERATURE_CALCULATED)
                 Else
                     Return ResourcesUtil.GetString(STR_INLET_COLDSIDE_HIGHER_THAN_FINAL_TEMPERATURE)
@@ -73,7 +73,7 @@ Public Class ExchangerColdTinRule
         If UnitUtil.AreValidNumbers(x.ColdTin, x.ColdTout) Then
             ' An inlet above the outlet fails, while an equal inlet and outlet pass.
             If Math.Round(x.ColdTin.Value(Temperature.Unit.Celsius), 5) > Math.Round(x.ColdTout.Value(Temperature.Unit.Celsius), 5) Then
-                If x.Unknowns.IsOn(ExchangerEditorCalculator.UnknownType.ColdTin) Then
+                If x.Unknowns.IsOn(ExchangerEditorUknowns.UnknownFlags.ColdTin) Then
                     Return ResourcesUtil.GetString(STR_INLET_COLDSIDE_LOWER_THAN_OUTLET_CALCULATED)
                 Else
                     Return ResourcesUtil.GetString(STR_INLET_COLDSIDE_LOWER_THAN_OUTLET)
@@ -90,7 +90,7 @@ Public Class ExchangerColdTinRule
                 ' The inlet must not sit below the bound from GetStreamTinBound, and being equal
                 ' to it passes.
                 If Math.Round(x.ColdTin.Value(Temperature.Unit.Celsius), 5) < Math.Round(maximalTempLimit.Value(Temperature.Unit.Celsius), 5) Then
-                    If x.Unknowns.IsOn(ExchangerEditorCalculator.UnknownType.ColdTin) Then
+                    If x.Unknowns.IsOn(ExchangerEditorUknowns.UnknownFlags.ColdTin) Then
                         Return ResourcesUtil.GetString(STR_INLET_COLDSIDE_HIGHER_THAN_LIMIT_CALCULATED)
                     Else
                         Return ResourcesUtil.GetString(STR_INLET_COLDSIDE_HIGHER_THAN_LIMIT)

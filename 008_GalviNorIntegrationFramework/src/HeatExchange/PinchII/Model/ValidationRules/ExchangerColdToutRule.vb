@@ -72,7 +72,7 @@ Public Class ExchangerColdToutRule
             If Math.Round(x.ColdTout.Value(Temperature.Unit.Celsius), 5) > Math.Round(coldStream.FinalTemperature.Value(Temperature.Unit.Celsius), 5) Then
                 ' When ColdTout is flagged in Unknowns, the _CALCULATED variant of the message is
                 ' returned instead.
-                If x.Unknowns.IsOn(ExchangerEditorCalculator.UnknownType.ColdTout) Then
+                If x.Unknowns.IsOn(ExchangerEditorUknowns.UnknownFlags.ColdTout) Then
                     Return ResourcesUtil.GetString(STR_OUTLET_COLDSIDE_LOWER_THAN_FINAL_CALCULATED)
                 Else
                     Return ResourcesUtil.GetString(STR_OUTLET_COLDSIDE_LOWER_THAN_FINAL)
@@ -84,7 +84,7 @@ Public Class ExchangerColdToutRule
         If UnitUtil.AreValidNumbers(x.ColdTin, x.ColdTout) Then
             ' Outlet below inlet is rejected, while an equal inlet and outlet pass.
             If Math.Round(x.ColdTin.Value(Temperature.Unit.Celsius), 5) > Math.Round(x.ColdTout.Value(Temperature.Unit.Celsius), 5) Then
-                If x.Unknowns.IsOn(ExchangerEditorCalculator.UnknownType.ColdTout) Then
+                If x.Unknowns.IsOn(ExchangerEditorUknowns.UnknownFlags.ColdTout) Then
                     Return ResourcesUtil.GetString(STR_OUTLET_COLDSIDE_HIGHER_THAN_INLET_CALCULATED)
                 Else
                     Return ResourcesUtil.GetString(STR_OUTLET_COLDSIDE_HIGHER_THAN_INLET)
@@ -101,7 +101,7 @@ Public Class ExchangerColdToutRule
             If UnitUtil.AreValidNumbers(x.ColdTout, minimalTempLimit) Then
                 ' Fails only when the outlet is strictly above the bound from GetStreamToutBound.
                 If Math.Round(minimalTempLimit.Value(Temperature.Unit.Celsius), 5) < Math.Round(x.ColdTout.Value(Temperature.Unit.Celsius), 5) Then
-                    If x.Unknowns.IsOn(ExchangerEditorCalculator.UnknownType.ColdTout) Then
+                    If x.Unknowns.IsOn(ExchangerEditorUknowns.UnknownFlags.ColdTout) Then
                         Return ResourcesUtil.GetString(STR_OUTLET_COLDSIDE_LOWER_THAN_LIMIT_CALCULATED)
                     Else
                         Return ResourcesUtil.GetString(STR_OUTLET_COLDSIDE_LOWER_THAN_LIMIT)

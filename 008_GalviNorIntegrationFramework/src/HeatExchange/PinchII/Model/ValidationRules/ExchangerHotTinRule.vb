@@ -62,7 +62,7 @@ Public Class ExchangerHotTinRule
             ' 150.000001 and 150.0 count as equal.
             If Math.Round(x.HotTin.Value(Temperature.Unit.Celsius), 5) > Math.Round(hotStream.InitialTemperature.Value(Temperature.Unit.Celsius), 5) Then
                 ' When HotTin is flagged in Unknowns, the _CALCULATED message variant is used.
-                If x.Unknowns.IsOn(ExchangerEditorCalculator.UnknownType.HotTin) Then
+                If x.Unknowns.IsOn(ExchangerEditorUknowns.UnknownFlags.HotTin) Then
                     Return ResourcesUtil.GetString(STR_INLET_HOTSIDE_LOWER_THAN_HOT_STREAM_CALCULATED)
                 Else
                     Return ResourcesUtil.GetString(STR_INLET_HOTSIDE_LOWER_THAN_HOT_STREAM)
@@ -74,7 +74,7 @@ Public Class ExchangerHotTinRule
         If UnitUtil.AreValidNumbers(x.HotTin, x.HotTout) Then
             ' An inlet below the outlet fails, while an equal inlet and outlet pass.
             If Math.Round(x.HotTin.Value(Temperature.Unit.Celsius), 5) < Math.Round(x.HotTout.Value(Temperature.Unit.Celsius), 5) Then
-                If x.Unknowns.IsOn(ExchangerEditorCalculator.UnknownType.HotTin) Then
+                If x.Unknowns.IsOn(ExchangerEditorUknowns.UnknownFlags.HotTin) Then
                     Return ResourcesUtil.GetString(STR_INLET_HOTSIDE_HIGHER_THAN_OUTLET_CALCULATED)
                 Else
                     Return ResourcesUtil.GetString(STR_INLET_HOTSIDE_HIGHER_THAN_OUTLET)
@@ -89,7 +89,7 @@ Public Class ExchangerHotTinRule
             If UnitUtil.AreValidNumbers(x.HotTin, minimalTempLimit) Then
                 ' The inlet fails only when it is strictly above the bound from GetStreamTinBound.
                 If Math.Round(minimalTempLimit.Value(Temperature.Unit.Celsius), 5) < Math.Round(x.HotTin.Value(Temperature.Unit.Celsius), 5) Then
-                    If x.Unknowns.IsOn(ExchangerEditorCalculator.UnknownType.HotTin) Then
+                    If x.Unknowns.IsOn(ExchangerEditorUknowns.UnknownFlags.HotTin) Then
                         Return ResourcesUtil.GetString(STR_INLET_HOTSIDE_LOWER_THAN_LIMIT_CALCULATED)
                     Else
                         Return ResourcesUtil.GetString(STR_INLET_HOTSIDE_LOWER_THAN_LIMIT)

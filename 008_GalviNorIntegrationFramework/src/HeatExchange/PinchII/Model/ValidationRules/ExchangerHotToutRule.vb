@@ -65,7 +65,7 @@ Public Class ExchangerHotToutRule
                 If Math.Round(x.HotTout.Value(Temperature.Unit.Celsius), 5) < Math.Round(hotStream.FinalTemperature.Value(Temperature.Unit.Celsius), 5) Then
                     ' When HotTout is flagged in Unknowns, the _CALCULATED message variant is
                     ' returned.
-                    If x.Unknowns.IsOn(ExchangerEditorCalculator.UnknownType.HotTout) Then
+                    If x.Unknowns.IsOn(ExchangerEditorUknowns.UnknownFlags.HotTout) Then
                         Return ResourcesUtil.GetString(STR_OUTLET_HOTSIDE_HIGHER_FINAL_TEMPERATURE_CALCULATED)
                     Else
                         Return ResourcesUtil.GetString(STR_OUTLET_HOTSIDE_HIGHER_FINAL_TEMPERATURE)
@@ -76,7 +76,7 @@ Public Class ExchangerHotToutRule
         If UnitUtil.AreValidNumbers(x.HotTin, x.HotTout) Then
             ' An outlet above the inlet fails, while an equal inlet and outlet pass.
             If Math.Round(x.HotTin.Value(Temperature.Unit.Celsius), 5) < Math.Round(x.HotTout.Value(Temperature.Unit.Celsius), 5) Then
-                If x.Unknowns.IsOn(ExchangerEditorCalculator.UnknownType.HotTout) Then
+                If x.Unknowns.IsOn(ExchangerEditorUknowns.UnknownFlags.HotTout) Then
                     Return ResourcesUtil.GetString(STR_OUTLET_HOTSIDE_LOWER_THAN_INLET_CALCULATED)
                 Else
                     Return ResourcesUtil.GetString(STR_OUTLET_HOTSIDE_LOWER_THAN_INLET)
@@ -94,7 +94,7 @@ Public Class ExchangerHotToutRule
                 ' The outlet fails only when it is strictly below the bound from
                 ' GetStreamToutBound.
                 If Math.Round(x.HotTout.Value(Temperature.Unit.Celsius), 5) < Math.Round(minimalTempLimit.Value(Temperature.Unit.Celsius), 5) Then
-                    If x.Unknowns.IsOn(ExchangerEditorCalculator.UnknownType.HotTout) Then
+                    If x.Unknowns.IsOn(ExchangerEditorUknowns.UnknownFlags.HotTout) Then
                         Return ResourcesUtil.GetString(STR_OUTLET_HOTSIDE_HIGHER_THAN_LIMIT_CALCULATED)
                     Else
                         Return ResourcesUtil.GetString(STR_OUTLET_HOTSIDE_HIGHER_THAN_LIMIT)

@@ -70,7 +70,7 @@ Namespace HeatExchange.PinchII.Model.ValidationRules
             If processStreamGroup Is Nothing Then Return ""
 
             'Basic checks:
-            If DirectCast(processStreamGroup, PinchStream).IsHotColdOrUndefined = Stream.HotColdOrUndefined.Hot Then
+            If DirectCast(processStreamGroup, PinchStream).IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Hot Then
                 If processStreamGroup IsNot Nothing Then
                     If UnitUtil.AreValidNumbers(processStreamGroup.InitialTemperature, calculator.ProcessTin) Then
                         ' Both sides are rounded to 5 decimals in Celsius before comparing, so
@@ -82,7 +82,7 @@ Namespace HeatExchange.PinchII.Model.ValidationRules
                             ' The _CALCULATED wording is used when ProcessTin is flagged unknown,
                             ' meaning the value came from the calculation rather than from the
                             ' user.
-                            If calculator.Unknowns.IsOn(PinchStreamEditorCalculator.Unknown.ProcessTin) Then
+                            If calculator.Unknowns.IsOn(UtilityExchangerEditorUnknowns.UnknownFlags.Tin) Then
                                 Return ResourcesUtil.GetString(STR_INLET_HOTSIDE_LOWER_THAN_INITIAL_TEMPERATURE_CALCULATED)
                             Else
                                 Return ResourcesUtil.GetString(STR_INLET_HOTSIDE_LOWER_THAN_INITIAL_TEMPERATURE)
@@ -95,7 +95,7 @@ Namespace HeatExchange.PinchII.Model.ValidationRules
                 If UnitUtil.AreValidNumbers(calculator.ProcessTin, calculator.ProcessTout) Then
                     If Math.Round(calculator.ProcessTin.Value(Temperature.Unit.Celsius), 5) <
                        Math.Round(calculator.ProcessTout.Value(Temperature.Unit.Celsius), 5) Then
-                        If calculator.Unknowns.IsOn(PinchStreamEditorCalculator.Unknown.ProcessTin) Then
+                        If calculator.Unknowns.IsOn(UtilityExchangerEditorUnknowns.UnknownFlags.Tin) Then
                             Return ResourcesUtil.GetString(STR_INLET_HOTSIDE_HIGHER_THAN_OUTLET_CALCULATED)
                         Else
                             Return ResourcesUtil.GetString(STR_INLET_HOTSIDE_HIGHER_THAN_OUTLET)
@@ -109,7 +109,7 @@ Namespace HeatExchange.PinchII.Model.ValidationRules
                     If UnitUtil.AreValidNumbers(calculator.ProcessTin, limit) Then
                         If Math.Round(limit.Value(Temperature.Unit.Celsius), 5) <
                            Math.Round(calculator.ProcessTin.Value(Temperature.Unit.Celsius), 5) Then
-                            If calculator.Unknowns.IsOn(PinchStreamEditorCalculator.Unknown.ProcessTin) Then
+                            If calculator.Unknowns.IsOn(UtilityExchangerEditorUnknowns.UnknownFlags.Tin) Then
                                 Return ResourcesUtil.GetString(STR_INLET_HOTSIDE_LOWER_THAN_LIMIT_CALCULATED)
                             Else
                                 Return ResourcesUtil.GetString(STR_INLET_HOTSIDE_LOWER_THAN_LIMIT)
@@ -124,7 +124,7 @@ Namespace HeatExchange.PinchII.Model.ValidationRules
                     If UnitUtil.AreValidNumbers(processStreamGroup.InitialTemperature, calculator.ProcessTin) Then
                         If Math.Round(calculator.ProcessTin.Value(Temperature.Unit.Celsius), 5) <
                            Math.Round(processStreamGroup.InitialTemperature.Value(Temperature.Unit.Celsius), 5) Then
-                            If calculator.Unknowns.IsOn(PinchStreamEditorCalculator.Unknown.ProcessTin) Then
+                            If calculator.Unknowns.IsOn(UtilityExchangerEditorUnknowns.UnknownFlags.Tin) Then
                                 Return ResourcesUtil.GetString(STR_INLET_COLDSIDE_HIGHER_THAN_INITIAL_TEMPERATURE_CALCULATED)
                             Else
                                 Return ResourcesUtil.GetString(STR_INLET_COLDSIDE_HIGHER_THAN_INITIAL_TEMPERATURE)
@@ -136,7 +136,7 @@ Namespace HeatExchange.PinchII.Model.ValidationRules
                 If UnitUtil.AreValidNumbers(calculator.ProcessTin, calculator.ProcessTout) Then
                     If Math.Round(calculator.ProcessTin.Value(Temperature.Unit.Celsius), 5) >
                        Math.Round(calculator.ProcessTout.Value(Temperature.Unit.Celsius), 5) Then
-                        If calculator.Unknowns.IsOn(PinchStreamEditorCalculator.Unknown.ProcessTin) Then
+                        If calculator.Unknowns.IsOn(UtilityExchangerEditorUnknowns.UnknownFlags.Tin) Then
                             Return ResourcesUtil.GetString(STR_INLET_COLDSIDE_LOWER_THAN_OUTLET_CALCULATED)
                         Else
                             Return ResourcesUtil.GetString(STR_INLET_COLDSIDE_LOWER_THAN_OUTLET)
@@ -149,7 +149,7 @@ Namespace HeatExchange.PinchII.Model.ValidationRules
                         ' For a cold stream the inlet must not be below the network bound.
                         If Math.Round(calculator.ProcessTin.Value(Temperature.Unit.Celsius), 5) <
                            Math.Round(limit.Value(Temperature.Unit.Celsius), 5) Then
-                            If calculator.Unknowns.IsOn(PinchStreamEditorCalculator.Unknown.ProcessTin) Then
+                            If calculator.Unknowns.IsOn(UtilityExchangerEditorUnknowns.UnknownFlags.Tin) Then
                                 Return ResourcesUtil.GetString(STR_INLET_COLDSIDE_HIGHER_THAN_LIMIT_CALCULATED)
                             Else
                                 Return ResourcesUtil.GetString(STR_INLET_COLDSIDE_HIGHER_THAN_LIMIT)
@@ -234,7 +234,7 @@ Namespace HeatExchange.PinchII.Model.ValidationRules
             If processStreamGroup Is Nothing Then Return ""
 
             'Basic checks:
-            If DirectCast(processStreamGroup, PinchStream).IsHotColdOrUndefined = Stream.HotColdOrUndefined.Hot Then
+            If DirectCast(processStreamGroup, PinchStream).IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Hot Then
                 ' Hot stream: the outlet must not fall below the group's final temperature.
                 If processStreamGroup IsNot Nothing Then
                     ' Each comparison runs only when both values are valid numbers; otherwise it
@@ -242,7 +242,7 @@ Namespace HeatExchange.PinchII.Model.ValidationRules
                     If UnitUtil.AreValidNumbers(processStreamGroup.FinalTemperature, calculator.ProcessTout) Then
                         If Math.Round(calculator.ProcessTout.Value(Temperature.Unit.Celsius), 5) <
                            Math.Round(processStreamGroup.FinalTemperature.Value(Temperature.Unit.Celsius), 5) Then
-                            If calculator.Unknowns.IsOn(PinchStreamEditorCalculator.Unknown.ProcessTin) Then
+                            If calculator.Unknowns.IsOn(UtilityExchangerEditorUnknowns.UnknownFlags.Tin) Then
                                 Return ResourcesUtil.GetString(STR_OUTLET_HOTSIDE_HIGHER_THAN_FINAL_TEMPERATURE_CALCULATED)
                             Else
                                 Return ResourcesUtil.GetString(STR_OUTLET_HOTSIDE_HIGHER_THAN_FINAL_TEMPERATURE)
@@ -253,7 +253,7 @@ Namespace HeatExchange.PinchII.Model.ValidationRules
                 If UnitUtil.AreValidNumbers(calculator.ProcessTin, calculator.ProcessTout) Then
                     If Math.Round(calculator.ProcessTin.Value(Temperature.Unit.Celsius), 5) <
                        Math.Round(calculator.ProcessTout.Value(Temperature.Unit.Celsius), 5) Then
-                        If calculator.Unknowns.IsOn(PinchStreamEditorCalculator.Unknown.ProcessTin) Then
+                        If calculator.Unknowns.IsOn(UtilityExchangerEditorUnknowns.UnknownFlags.Tin) Then
                             Return ResourcesUtil.GetString(STR_OUTLET_HOTSIDE_LOWER_THAN_INLET_CALCULATED)
                         Else
                             Return ResourcesUtil.GetString(STR_OUTLET_HOTSIDE_LOWER_THAN_INLET)
@@ -267,7 +267,7 @@ Namespace HeatExchange.PinchII.Model.ValidationRules
                     If UnitUtil.AreValidNumbers(calculator.ProcessTout, limit) Then
                         If Math.Round(calculator.ProcessTout.Value(Temperature.Unit.Celsius), 5) <
                            Math.Round(limit.Value(Temperature.Unit.Celsius), 5) Then
-                            If calculator.Unknowns.IsOn(PinchStreamEditorCalculator.Unknown.ProcessTin) Then
+                            If calculator.Unknowns.IsOn(UtilityExchangerEditorUnknowns.UnknownFlags.Tin) Then
                                 Return ResourcesUtil.GetString(STR_OUTLET_HOTSIDE_HIGHER_THAN_LIMIT_CALCULATED)
                             Else
                                 Return ResourcesUtil.GetString(STR_OUTLET_HOTSIDE_HIGHER_THAN_LIMIT)
@@ -281,7 +281,7 @@ Namespace HeatExchange.PinchII.Model.ValidationRules
                     If UnitUtil.AreValidNumbers(processStreamGroup.FinalTemperature, calculator.ProcessTout) Then
                         If Math.Round(calculator.ProcessTout.Value(Temperature.Unit.Celsius), 5) >
                            Math.Round(processStreamGroup.FinalTemperature.Value(Temperature.Unit.Celsius), 5) Then
-                            If calculator.Unknowns.IsOn(PinchStreamEditorCalculator.Unknown.ProcessTin) Then
+                            If calculator.Unknowns.IsOn(UtilityExchangerEditorUnknowns.UnknownFlags.Tin) Then
                                 Return ResourcesUtil.GetString(STR_OUTLET_COLDSIDE_LOWER_THAN_FINAL_TEMPERATURE_CALCULATED)
                             Else
                                 Return ResourcesUtil.GetString(STR_OUTLET_COLDSIDE_LOWER_THAN_FINAL_TEMPERATURE)
@@ -292,7 +292,7 @@ Namespace HeatExchange.PinchII.Model.ValidationRules
                 If UnitUtil.AreValidNumbers(calculator.ProcessTin, calculator.ProcessTout) Then
                     If Math.Round(calculator.ProcessTin.Value(Temperature.Unit.Celsius), 5) >
                        Math.Round(calculator.ProcessTout.Value(Temperature.Unit.Celsius), 5) Then
-                        If calculator.Unknowns.IsOn(PinchStreamEditorCalculator.Unknown.ProcessTin) Then
+                        If calculator.Unknowns.IsOn(UtilityExchangerEditorUnknowns.UnknownFlags.Tin) Then
                             Return ResourcesUtil.GetString(STR_OUTLET_COLDSIDE_HIGHER_THAN_INLET_CALCULATED)
                         Else
                             Return ResourcesUtil.GetString(STR_OUTLET_COLDSIDE_HIGHER_THAN_INLET)
@@ -305,7 +305,7 @@ Namespace HeatExchange.PinchII.Model.ValidationRules
                         ' For a cold stream the outlet must not exceed the network bound.
                         If Math.Round(limit.Value(Temperature.Unit.Celsius), 5) <
                            Math.Round(calculator.ProcessTout.Value(Temperature.Unit.Celsius), 5) Then
-                            If calculator.Unknowns.IsOn(PinchStreamEditorCalculator.Unknown.ProcessTin) Then
+                            If calculator.Unknowns.IsOn(UtilityExchangerEditorUnknowns.UnknownFlags.Tin) Then
                                 Return ResourcesUtil.GetString(STR_OUTLET_COLDSIDE_LOWER_THAN_LIMIT_CALCULATED)
                             Else
                                 Return ResourcesUtil.GetString(STR_OUTLET_COLDSIDE_LOWER_THAN_LIMIT)
@@ -403,7 +403,7 @@ Namespace HeatExchange.PinchII.Model.ValidationRules
 
             Dim DTMin As DeltaTemperature = DeltaTemperature.Null()
 
-            If DirectCast(calculator.UtilityStream, PinchStream).IsHotColdOrUndefined = Stream.HotColdOrUndefined.Hot Then
+            If DirectCast(calculator.UtilityStream, PinchStream).IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Hot Then
                 ' Key order depends on the utility side. With a hot utility the outer key is the
                 ' process group and the inner key is the utility. A missing entry at either level
                 ' means no notice.
@@ -483,7 +483,7 @@ Namespace HeatExchange.PinchII.Model.ValidationRules
             If calculator Is Nothing Then Return ""
 
             ' An unknown duty is expected to be empty until the calculation fills it.
-            If calculator.Unknowns.IsOn(PinchStreamEditorCalculator.Unknown.Duty) Then Return ""
+            If calculator.Unknowns.IsOn(UtilityExchangerEditorUnknowns.UnknownFlags.Duty) Then Return ""
 
             ''Duty must be specified or calculated:
             If Not UnitUtil.IsValidNumber(calculator.Duty) Then Return ResourcesUtil.GetString(STR_SPECIFY_DUTY)
@@ -543,7 +543,7 @@ Namespace HeatExchange.PinchII.Model.ValidationRules
             ' Zero area passes and only a negative value is an error.
             If UnitUtil.IsValidNumber(Calculator.Area) Then
                 If Calculator.Area.Value(Surface.Unit.SquareMetre) < 0 Then
-                    If Calculator.Unknowns.IsOn(ExchangerEditorCalculator.Unknown.Area) Then
+                    If Calculator.Unknowns.IsOn(ExchangerEditorUknowns.UnknownFlags.Area) Then
                         Return ResourcesUtil.GetString(STR_AREA_MUST_BE_POSITIVE_CALCULATED)
                     Else
                         Return ResourcesUtil.GetString(STR_AREA_MUST_BE_POSITIVE)
@@ -606,7 +606,7 @@ Namespace HeatExchange.PinchII.Model.ValidationRules
             Dim calculator = TryCast(Value, ExchangerEditorCalculator)
             If calculator Is Nothing Then Return ""
 
-            If calculator.Unknowns.IsOn(ExchangerEditorCalculator.Unknown.Duty) Then Return ""
+            If calculator.Unknowns.IsOn(ExchangerEditorUknowns.UnknownFlags.Duty) Then Return ""
 
             ''Duty must be specified or calculated:
             If Not UnitUtil.IsValidNumber(calculator.Duty) Then Return ResourcesUtil.GetString(STR_SPECIFY_DUTY)
