@@ -213,10 +213,10 @@ Namespace HeatExchange.PinchII.Editor
                 If editedStream Is Nothing Then Return
                 If e.Column.SortMemberPath = ResourcesUtil.GetString(HEADER_MCP) Then
                     editedStream.UnknownCalculator.Unknowns.Clear()
-                    editedStream.UnknownCalculator.Unknowns.SetOn(StreamUnknown.UnknownFlags.MCp)
+                    editedStream.UnknownCalculator.Unknowns.SetOn(UnknownCalculatorID.MCp)
                 ElseIf e.Column.SortMemberPath = ResourcesUtil.GetString(HEADER_DUTY) Then
                     editedStream.UnknownCalculator.Unknowns.Clear()
-                    editedStream.UnknownCalculator.Unknowns.SetOn(StreamUnknown.UnknownFlags.Duty)
+                    editedStream.UnknownCalculator.Unknowns.SetOn(UnknownCalculatorID.Duty)
                 End If
 
                 ' The row is committed first so the edited value reaches the stream before

@@ -217,7 +217,7 @@ Namespace HeatExchange.PinchII.Editor
         Private Sub HandleSegmentationsClick(ByVal sender As Object, ByVal e As System.Windows.RoutedEventArgs)
             ' The segmentations editor works on the live stream and inherits this editor's
             ' read-only state.
-            Framework.HeatExchange.PinchII.SegmentationsEditor.ShowDialog(Stream, _Network, UnitManager, Me.IsReadOnly)
+            SegmentsEditor.ShowDialog(Stream, _Network, UnitManager, Me.IsReadOnly)
         End Sub
 
         Private Sub HandleStreamPropertyChanged(ByVal sender As Object, ByVal e As System.ComponentModel.PropertyChangedEventArgs)

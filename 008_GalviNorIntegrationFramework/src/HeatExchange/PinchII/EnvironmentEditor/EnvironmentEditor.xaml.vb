@@ -74,7 +74,7 @@ Namespace HeatExchange.PinchII.EnvironmentEditor
 
 #Region "Properties"
 
-        Private Shared ReadOnly EffluentStreamProperty As DependencyProperty = DependencyProperty.Register("EffluentStream", GetType(Stream), GetType(EnvironmentEditor))
+        Private Shared ReadOnly EffluentStreamProperty As DependencyProperty = DependencyProperty.Register("EffluentStream", GetType(Model.Stream), GetType(EnvironmentEditor))
 
         Private Shared ReadOnly EnvironmentConnectorProperty As DependencyProperty = DependencyProperty.Register("EnvironmentConnector", GetType(EnvironmentConnector), GetType(EnvironmentEditor))
 

@@ -19,7 +19,7 @@ Namespace HeatExchange.PinchII.ExchangerEditor
          Dim v_curExp As UnitUnknownCalculator = Nothing
          Dim v_lastExp As UnitUnknownCalculator = Nothing
          Dim v_containerId As Guid = Guid.Empty 'The stream group id we are considering.
-         Dim v_stream As Stream = Nothing
+         Dim v_stream As Model.Stream = Nothing
          Dim v_oneDirection As Boolean = False
 
          ' With fewer than three values the arrow is hidden rather than indexing past the array.
@@ -29,7 +29,7 @@ Namespace HeatExchange.PinchII.ExchangerEditor
 
          v_curExp = TryCast(values(0), UnitUnknownCalculator)
          v_lastExp = TryCast(values(1), UnitUnknownCalculator)
-         v_stream = TryCast(values(2), Stream)
+         v_stream = TryCast(values(2), Model.Stream)
          If values.Count >= 4 AndAlso TypeOf (values(3)) Is Boolean Then
             v_oneDirection = CBool(values(3))
          End If
@@ -44,7 +44,7 @@ Namespace HeatExchange.PinchII.ExchangerEditor
          If v_expType.ToLower() = "tout" Then
             ' A tout arrow is hidden when exactly one next stream exists and it ends at a split or
             ' merge point. With zero or several next streams this check is skipped.
-            Dim v_nextStreams As List(Of Stream) = v_curExp.Network.FindNextStreams(v_stream)
+            Dim v_nextStreams As List(Of Model.Stream) = v_curExp.Network.FindNextStreams(v_stream)
             If v_nextStreams.Count = 1 Then
                If (v_curExp.Network.IsSplittingPoint(v_nextStreams(0).To) OrElse v_curExp.Network.IsMergingPoint(v_nextStreams(0).To)) Then
                   Return Visibility.Hidden
@@ -112,7 +112,7 @@ Namespace HeatExchange.PinchII.ExchangerEditor
          Dim v_isEtalon As Boolean = False
          Dim v_oneDirection As Boolean = False
          Dim v_lastCalculator As UnitUnknownCalculator = Nothing
-         Dim v_hotStream As Stream = Nothing
+         Dim v_hotStream As Model.Stream = Nothing
          Dim v_externalUnit As IUnit = Nothing
          ' A Boolean target returns Visible before any value is read.
          If targetType.Equals(GetType(Boolean)) Then
@@ -148,7 +148,7 @@ Namespace HeatExchange.PinchII.ExchangerEditor
             v_lastCalculator = TryCast(values(6), UnitUnknownCalculator)
          End If
          If values.Count >= 8 Then
-            v_hotStream = TryCast(values(7), Stream)
+            v_hotStream = TryCast(values(7), Model.Stream)
          End If
          If values.Count >= 9 Then
             v_externalUnit = TryCast(values(8), IUnit)
@@ -162,7 +162,7 @@ Namespace HeatExchange.PinchII.ExchangerEditor
          If v_oneDirection AndAlso (CurrentProperty = UnknownFlags.HotTin Or CurrentProperty = UnknownFlags.ColdTin) Then
             If Not v_hotStream Is Nothing Then
                If Not v_lastCalculator Is Nothing Then 'Can be nothing on first loading
-                  Dim v_previousStreams As List(Of Stream) = v_lastCalculator.Network.FindPreviousStreams(v_hotStream)
+                  Dim v_previousStreams As List(Of Model.Stream) = v_lastCalculator.Network.FindPreviousStreams(v_hotStream)
                   If v_previousStreams.Count = 1 Then
                      If (v_lastCalculator.Network.IsSplittingPoint(v_previousStreams(0).From)) Then
                         Return Visibility.Hidden

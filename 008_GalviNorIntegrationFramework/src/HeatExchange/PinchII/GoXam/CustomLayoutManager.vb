@@ -182,7 +182,7 @@ Namespace HeatExchange.PinchII.GoXam
                 End If
 
 
-                Dim s As Stream = TryCast(streamLink.Data, Stream)
+                Dim s As Model.Stream = TryCast(streamLink.Data, Model.Stream)
 
                 If s Is Nothing Then
                     Continue For

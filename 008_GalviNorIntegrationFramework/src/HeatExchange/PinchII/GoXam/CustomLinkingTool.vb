@@ -93,7 +93,7 @@ Namespace HeatExchange.PinchII.GoXam
                 If links.Count = 0 Then Return False
                 first_branch_link = Nothing
                 For Each link In links
-                    Dim stream As Stream = TryCast(link.Data, Stream)
+                    Dim stream As Model.Stream = TryCast(link.Data, Model.Stream)
                     If stream.TrunkBranchOrBypass = TrunkBranchOrBypass.Bypass Then
                         Continue For
                     Else                'Move first_branch_link to the first neighbor found

@@ -307,7 +307,7 @@ Namespace HeatExchange.PinchII.GoXam
 
         Private Function InsertStream(fromConnector As StreamConnector, toConnector As StreamConnector) As Link
             'create link data
-            Dim linkdata As Link = New StreamLink(New Stream())
+            Dim linkdata As Link = New StreamLink(New Model.Stream())
             If fromConnector IsNot Nothing Then
                 linkdata.Data.From = fromConnector.GUID
             End If
@@ -328,9 +328,9 @@ Namespace HeatExchange.PinchII.GoXam
             If node Is Nothing Then Return Nothing
             ' Succeeds because FindStreamLinksByToNode builds a List.
             Dim ls As List(Of StreamLink) = TryCast(FindStreamLinksByToNode(node.Key), List(Of StreamLink))
-            Dim st As Stream = Nothing
+            Dim st As Model.Stream = Nothing
             For Each l As StreamLink In ls
-                st = TryCast(l.Data, Stream)
+                st = TryCast(l.Data, Model.Stream)
                 ' Links without Stream data are skipped here but still counted in ls.Count.
                 If st Is Nothing Then Continue For
                 If Not st.TrunkBranchOrBypass = TrunkBranchOrBypass.Branch Then
@@ -350,9 +350,9 @@ Namespace HeatExchange.PinchII.GoXam
         Public Function IsBranchSplittingPoint(node As StreamNode) As Boolean
             If node Is Nothing Then Return Nothing
             Dim ls As List(Of StreamLink) = TryCast(FindStreamLinksByFromNode(node.Key), List(Of StreamLink))
-            Dim st As Stream = Nothing
+            Dim st As Model.Stream = Nothing
             For Each l As StreamLink In ls
-                st = TryCast(l.Data, Stream)
+                st = TryCast(l.Data, Model.Stream)
                 ' Links without Stream data are skipped here but still counted in ls.Count.
                 If st Is Nothing Then Continue For
                 If Not st.TrunkBranchOrBypass = TrunkBranchOrBypass.Branch Then
@@ -371,8 +371,8 @@ Namespace HeatExchange.PinchII.GoXam
         Public Function IsBypassStream(streamLink As StreamLink) As Boolean
             ' A null link gives False.
             If streamLink Is Nothing Then Return Nothing
-            Dim streamMdl As Stream = Nothing
-            streamMdl = TryCast(streamLink.Data, Stream)
+            Dim streamMdl As Model.Stream = Nothing
+            streamMdl = TryCast(streamLink.Data, Model.Stream)
             If streamMdl Is Nothing Then Return False
             Return streamMdl.TrunkBranchOrBypass = TrunkBranchOrBypass.Bypass
         End Function

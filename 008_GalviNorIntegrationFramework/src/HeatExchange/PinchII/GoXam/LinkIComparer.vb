@@ -16,8 +16,8 @@ Public Class LinkIComparer
         If linkModelX Is Nothing OrElse linkModelY Is Nothing Then
             Throw New ArgumentException("Impossible de comparer avec ceux deux Links")
         End If
-        Dim modelX As Stream = TryCast(linkModelX.Data, Stream)
-        Dim modelY As Stream = TryCast(linkModelY.Data, Stream)
+        Dim modelX As Model.Stream = TryCast(linkModelX.Data, Model.Stream)
+        Dim modelY As Model.Stream = TryCast(linkModelY.Data, Model.Stream)
 
         If modelX Is Nothing OrElse modelY Is Nothing Then
             Throw New ArgumentException("Impossible de comparer avec ceux deux Links")

@@ -22,7 +22,7 @@ Namespace HeatExchange.PinchII.GoXam
 
             ' Starts with a new Stream. CustomLayoutManager.GetGroupLinks needs a Stream as the
             ' link data.
-            MyBase.New(New Stream)
+            MyBase.New(New Model.Stream)
             MyBase.Category = "StreamLink"
         End Sub
 

@@ -89,8 +89,19 @@ Namespace HeatExchange.PinchII.Model
 
         Private _ProcessStream As Stream
 
+        ' Property names, and the names the Item lookup gives warnings and messages under.
+        Private Const PROPERTY_DUTY_MESSAGE As String = "DutyMessage"
+        Private Const PROPERTY_DUTY_WARNING As String = "DutyWarning"
+        Private Const PROPERTY_TIN As String = "Tin"
+        Private Const PROPERTY_TIN_MESSAGE As String = "TinMessage"
+        Private Const PROPERTY_TIN_WARNING As String = "TinWarning"
+        Private Const PROPERTY_TOUT As String = "Tout"
+        Private Const PROPERTY_TOUT_MESSAGE As String = "ToutMessage"
+        Private Const PROPERTY_TOUT_WARNING As String = "ToutWarning"
+
         ''' <summary>
         ''' Energy, for each Energy Editor the (equivalent) Unit
+
         ''' </summary>
         <Xml.Serialization.XmlIgnore()> _
         Private _Energy As EnergyConnector

@@ -47,7 +47,7 @@ Public Class GridValidationTool
 
 #Region "Ressources"
    ''' <summary>
-   ''' Resource ids read through ResourcesUtil.GetString in the current Utility.Language.
+   ''' Resource ids read through ResourcesUtil.GetString in the current language.
    ''' </summary>
    Private Const STR_STREAM_NOT_FULLY_SATISFIED As Integer = 14137
    Private Const STR_IS_MISSING As Integer = 22222
@@ -294,7 +294,7 @@ Public Class GridValidationTool
       ' The temperatures are compared in Celsius at four decimals, so rounding noise does not flag
       ' a stream whose inlet and outlet match.
       If Not Math.Round(stream.InitialTemperature.Value(Temperature.Unit.Celsius), 4).Equals(Math.Round(stream.FinalTemperature.Value(Temperature.Unit.Celsius), 4)) Then
-         errorMessage = ResourcesUtil.GetString(STR_STREAM_NOT_FULLY_SATISFIED, Utility.Language)
+         errorMessage = ResourcesUtil.GetString(STR_STREAM_NOT_FULLY_SATISFIED, LanguageSelection.Current)
 
          Dim isStreamGroupLogged As Boolean = False
          ' An entry is skipped when ErrorLog already holds one with this stream group id and
@@ -327,7 +327,7 @@ Public Class GridValidationTool
 
                If UtilModule.IsValidNumber(duty) Then
                   ' Appends the duty with one decimal. For example, 200 gives " (200.0 kW ...)".
-                  errorMessage += " (" & FormatNumber(duty, 1) & " kW " & ResourcesUtil.GetString(STR_IS_MISSING, Utility.Language) & ")"
+                  errorMessage += " (" & FormatNumber(duty, 1) & " kW " & ResourcesUtil.GetString(STR_IS_MISSING, LanguageSelection.Current) & ")"
                End If
 
             Catch ex As Exception

@@ -1,3 +1,4 @@
+Imports GalviNor.Units
 #Region "Imports"
 
 #End Region

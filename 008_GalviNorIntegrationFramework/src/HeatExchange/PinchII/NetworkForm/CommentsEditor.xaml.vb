@@ -114,7 +114,20 @@ Partial Public Class CommentsEditor : Inherits UserControl
         End If
     End Sub
 
+    Private Sub AddEventHandlers()
+        ' Removing first keeps repeated calls from subscribing twice.
+        RemoveEventHandlers()
+        AddHandler DirectCast(_Model, IEquipmentsModel).EquipmentUpdated, AddressOf HandleModelChanged
+        If Network IsNot Nothing Then AddHandler Network.PropertyChanged, AddressOf HandleNetworkPropertyChanged
+    End Sub
+
+    Private Sub RemoveEventHandlers()
+        If _Model IsNot Nothing Then RemoveHandler DirectCast(_Model, IEquipmentsModel).EquipmentUpdated, AddressOf HandleModelChanged
+        If Network IsNot Nothing Then RemoveHandler Network.PropertyChanged, AddressOf HandleNetworkPropertyChanged
+    End Sub
+
     Private Sub HandleModelChanged(sender As Object, e As EquipmentChangedEventArgs)
+
         If Network Is Nothing Then Return
         ' Any model change reloads the network by name and clones it again, discarding the local
         ' copy.

@@ -135,7 +135,16 @@ Namespace HeatExchange.PinchII.NetworkForm
         ''' <summary>
         ''' Any equipment change rebuilds the whole tree rather than updating single rows.
         ''' </summary>
+        Private Sub AddEventHandlers()
+            AddHandler DirectCast(_Model, IEquipmentsModel).EquipmentUpdated, AddressOf HandleModelChanged
+        End Sub
+
+        Private Sub RemoveEventHandlers()
+            RemoveHandler DirectCast(_Model, IEquipmentsModel).EquipmentUpdated, AddressOf HandleModelChanged
+        End Sub
+
         Private Sub HandleModelChanged(sender As Object, e As EquipmentChangedEventArgs)
+
             UpdateNetworks()
         End Sub
         Private Sub HandleSettingsClick(sender As Object, e As RoutedEventArgs)

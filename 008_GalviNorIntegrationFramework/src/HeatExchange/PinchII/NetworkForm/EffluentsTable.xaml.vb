@@ -4,7 +4,7 @@ Imports System.Windows
 Imports System.Windows.Controls
 Imports System.Windows.Input
 Imports GalviNor.CustomControls
-Imports GalviNor.Integration.Framework.HeatExchange.PinchII.Editor.ae
+Imports GalviNor.Integration.Framework.HeatExchange.PinchII.Editor.SegmentsEditor
 
 Namespace HeatExchange.PinchII.NetworkForm
 

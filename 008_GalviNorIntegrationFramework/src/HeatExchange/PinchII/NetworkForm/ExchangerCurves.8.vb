@@ -398,7 +398,26 @@ UtilModule.FormatNumber(coldStream.FinalTemperature.Value(CType(temperatureUnit,
 #End Region
 
 #Region " Handlers "
-    Private Sub HandleNetworkPropertyChanged(ByVal sender As Object, ByVal e As PropertyChangedEventArgs)
+    Private Sub AddEventHandlers()
+        If _Network IsNot Nothing Then
+            AddHandler _Network.PropertyChanged, AddressOf HandleNetworkPropertyChanged
+            If _Network.NetworkItems IsNot Nothing Then AddHandler _Network.NetworkItems.CollectionChanged, AddressOf HandleNetworkItemsChanged
+            If _Network.TargetingTool IsNot Nothing Then AddHandler _Network.TargetingTool.PropertyChanged, AddressOf HandleIncludeEffluentChanged
+        End If
+        If _UnitManager IsNot Nothing Then AddHandler _UnitManager.PropertyChanged, AddressOf HandleUnitManagerPropertyChanged
+    End Sub
+
+    Private Sub RemoveEventHandlers()
+        If _Network IsNot Nothing Then
+            RemoveHandler _Network.PropertyChanged, AddressOf HandleNetworkPropertyChanged
+            If _Network.NetworkItems IsNot Nothing Then RemoveHandler _Network.NetworkItems.CollectionChanged, AddressOf HandleNetworkItemsChanged
+            If _Network.TargetingTool IsNot Nothing Then RemoveHandler _Network.TargetingTool.PropertyChanged, AddressOf HandleIncludeEffluentChanged
+        End If
+        If _UnitManager IsNot Nothing Then RemoveHandler _UnitManager.PropertyChanged, AddressOf HandleUnitManagerPropertyChanged
+    End Sub
+
+    Private Sub HandleNetworkPropertyChanged(
+ByVal sender As Object, ByVal e As PropertyChangedEventArgs)
         'we need to test both network and stream validity before 
 
         Dim testStreamGridValidityNet As Boolean = False

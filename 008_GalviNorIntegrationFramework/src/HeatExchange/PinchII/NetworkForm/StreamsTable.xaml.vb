@@ -173,10 +173,10 @@ Partial Public Class StreamsTable
 
         If modifiedCellHeader = "MCp" Then
             currentStream.UnknownCalculator.Unknowns.Clear()
-            currentStream.UnknownCalculator.Unknowns.SetOn(StreamValue.Unknowns.MCp)
+            currentStream.UnknownCalculator.Unknowns.SetOn(UnknownCalculatorID.MCp)
         ElseIf modifiedCellHeader = "Duty" Then
             currentStream.UnknownCalculator.Unknowns.Clear()
-            currentStream.UnknownCalculator.Unknowns.SetOn(StreamValue.Unknowns.Duty)
+            currentStream.UnknownCalculator.Unknowns.SetOn(UnknownCalculatorID.Duty)
         End If
 
         If modifiedCellHeader = "MCp" OrElse modifiedCellHeader = "Duty" Then
@@ -359,7 +359,7 @@ Partial Public Class StreamsTable
         Dim PinchStreamGroup As ProcessStreamGroup = TryCast(currentButton.Tag, ProcessStreamGroup)
         If PinchStreamGroup Is Nothing Then Return
         ' The editor receives the read-only state, so a locked network stays uneditable there too.
-        Editor.SegmentEditor.ShowDialog(PinchStreamGroup, Me.Network, Me.UnitManager, Me.IsReadOnly)
+        Editor.SegmentsEditor.ShowDialog(PinchStreamGroup, Me.Network, Me.UnitManager, Me.IsReadOnly)
     End Sub
     Private Sub HandlePropertyChanged(ByVal sender As Object, ByVal e As PropertyChangedEventArgs)
         If e.PropertyName = NameOf(Me.DTMinColumnVisibility) Then

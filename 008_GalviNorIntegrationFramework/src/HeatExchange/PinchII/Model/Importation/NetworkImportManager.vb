@@ -356,7 +356,7 @@ StreamType.enumStreamType.ProcessSolid
             Dim env As Stream = Nothing
 
             ' create environment connector
-            Dim compagnyHotStreamAdapter As New Diagram.EnvironmentConnector
+            Dim compagnyHotStreamAdapter As New EnvironmentConnector
 
             compagnyHotStreamAdapter.Duty = DirectCast(duty.Clone(), HeatLoad)
             compagnyHotStreamAdapter.Name = name
@@ -401,10 +401,10 @@ StreamType.enumStreamType.ProcessSolid
 
             'create a process exchanger connector
             Const bIsEffluents As Boolean = False
-            Dim processExchanger As Diagram.Exchanger = Nothing
+            Dim processExchanger As Exchanger = Nothing
 
             ' create a process exchanger connector
-            processExchanger = New Diagram.Exchanger(bIsEffluents)
+            processExchanger = New Exchanger(bIsEffluents)
             processExchanger.Name = name
             processExchanger.Duty = DirectCast(duty.Clone(), HeatLoad)
             importNetwork.AddOrUpdateNetworkItem(processExchanger)
@@ -574,7 +574,7 @@ StreamType.enumStreamType.ProcessSolid
             Dim newName As String = ""
 
             ' keep a copy to verify that it's not null
-            Dim dummyExchanger As Diagram.Exchanger = New Diagram.Exchanger()
+            Dim dummyExchanger As Exchanger = New Exchanger()
             dummyExchanger.GUID = Guid.Empty
 
             Do While bNameAvailable = False
@@ -601,11 +601,11 @@ StreamType.enumStreamType.ProcessSolid
             Dim processStream As PinchStream = Nothing
 
             If StreamType.IsStreamTypeEffluent(fluidType) Then
-                processStream = New Stream.EffluentStreamGroup()
+                processStream = New EffluentStreamGroup()
             ElseIf StreamType.IsUtilityType(fluidType) Then
-                processStream = New Stream.UtilityStream()
+                processStream = New UtilityStream()
             Else
-                processStream = New Stream.ProcessStreamGroup()
+                processStream = New ProcessStreamGroup()
             End If
             processStream.Name = name_
             processStream.InitialTemperature = New Temperature(supplyTemperature_, _DefaultUnitTemperature)
@@ -620,7 +620,7 @@ StreamType.enumStreamType.ProcessSolid
             End If
             processStream.StreamType = fluidType
             processStream.Duty = New HeatLoad(heatLoadValue, _DefaultUnitHeatLoad)
-            processStream.UnknownCalculator.Unknowns.SetOn(BasicUnknownsCalculator.BasicUnknownFlag.MassFlow)
+            processStream.UnknownCalculator.Unknowns.SetOn(StreamUnknown.UnknownFlags.MCp)
             ' Temperatures, type and duty are all set before CalculateUnknowns runs with MassFlow
             ' flagged.
             processStream.UnknownCalculator.CalculateUnknowns()

@@ -61,7 +61,7 @@ Namespace HeatExchange.PinchII.Model.ValidationRules
             If calculator Is Nothing Then Return ""
             If calculator.Network Is Nothing Then Return ""
 
-            Dim processStreamGroup As Stream.StreamGroup = Nothing
+            Dim processStreamGroup As StreamGroup = Nothing
             calculator.Network.NetworkItems.TryGetValue(calculator.ProcessStream.StreamGroupId, processStreamGroup)
             ' A group that isn't found gives nothing to compare against, so this reports no error.
             ' The cast below needs the group to be a PinchStream, since DirectCast throws
@@ -229,7 +229,7 @@ Namespace HeatExchange.PinchII.Model.ValidationRules
             If calculator Is Nothing Then Return ""
             If calculator.Network Is Nothing Then Return ""
 
-            Dim processStreamGroup As Stream.StreamGroup = Nothing
+            Dim processStreamGroup As StreamGroup = Nothing
             calculator.Network.NetworkItems.TryGetValue(calculator.ProcessStream.StreamGroupId, processStreamGroup)
             If processStreamGroup Is Nothing Then Return ""
 
@@ -396,7 +396,7 @@ Namespace HeatExchange.PinchII.Model.ValidationRules
             If calculator Is Nothing Then Return ""
             If calculator.Network Is Nothing Then Return ""
 
-            Dim processStreamGroup As Stream.StreamGroup = Nothing
+            Dim processStreamGroup As StreamGroup = Nothing
             calculator.Network.NetworkItems.TryGetValue(calculator.ProcessStream.StreamGroupId, processStreamGroup)
             If processStreamGroup Is Nothing Then Return ""
             If calculator.UtilityStream Is Nothing Then Return ""
