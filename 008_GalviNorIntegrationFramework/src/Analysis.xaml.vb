@@ -80,7 +80,7 @@ Partial Public Class Analysis
 
         _DiagnosisTable = New DiagnosisTable(network, _UnitManager)
 
-        _TargetingResults = New TargetingResults(network, _UnitManager)
+        _TargetingResults = New NetworkForm.TargetingResults(network, _UnitManager)
 
         ' And evaluates both sides, so GetAnalysisType runs even when the network is not a
         ' TargetingNetwork.

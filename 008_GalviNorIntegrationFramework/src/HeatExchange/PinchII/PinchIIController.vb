@@ -242,7 +242,7 @@ Namespace HeatExchange.PinchII
 			Next
 
 			For Each network As IEquipment In _Model.Equipments
-				network.Dispose()
+				DirectCast(network, IDisposable).Dispose()
 			Next
 			_Model.Equipments.Clear()
 			Call RaiseControllerTreeChanged()
@@ -327,7 +327,7 @@ Namespace HeatExchange.PinchII
 				hostForm.Name = LanguageResources.ResourcesUtil.GetString(1081)
 				tabbedDocEquipment = New TD.SandDock.TabbedDocument(mobjDockingManager, hostForm, hostForm.Name) With {.Tag = ""}
 
-				tabbedDocEquipment.TabImage = BaseMainController.EquipmentTypetoImage(BaseEquipmentType.RESULTS_SUMMARY)
+				tabbedDocEquipment.TabImage = BaseMainController.EquipmentTypetoImage(BaseEquipmentType.RESULTS_SUMMARY, enumImageSize._16x16pixel)
 			End If
 			tabbedDocEquipment.Open()
 		End Sub
@@ -396,7 +396,7 @@ Namespace HeatExchange.PinchII
 			' the cached controls.
 			Dim tabbedDocEquipment As New TD.SandDock.TabbedDocument(mobjDockingManager, hostForm, NetworkName) With {.Tag = "equipmentNode"}
 
-			tabbedDocEquipment.TabImage = BaseMainController.EquipmentTypetoImage(network.EquipmentType)
+			tabbedDocEquipment.TabImage = BaseMainController.EquipmentTypetoImage(network.EquipmentType, enumImageSize._16x16pixel)
 			tabbedDocEquipment.Open()
 			' Closing the tab disposes and forgets the cached controls, so reopening builds fresh
 			' ones.
@@ -767,11 +767,11 @@ Namespace HeatExchange.PinchII
 			If _panel IsNot Nothing Then _panel.Dispose()
 			_panel = New Panel
 			Dim host = New System.Windows.Forms.Integration.ElementHost
-			Dim networksTree = New ucNetworksTree(Me, Me.Model)
-			_panel.BackColor = Color.White
+			Dim networksTree = New ag(Me, Me.Model)
+			_panel.BackColor = System.Drawing.Color.White
 			host.Dock = DockStyle.Top
 			host.Child = networksTree
-			host.BackColor = Color.White
+			host.BackColor = System.Drawing.Color.White
 			host.AutoSize = True
 			_panel.Dock = DockStyle.Fill
 			_panel.AutoScroll = True
@@ -793,16 +793,16 @@ Namespace HeatExchange.PinchII
 			If _projectsBox IsNot Nothing Then Return _projectsBox
 
 			_projectsBox = New FlowLayoutPanel
-			_projectsBox.BackColor = Color.Transparent
+			_projectsBox.BackColor = System.Drawing.Color.Transparent
 			DirectCast(_projectsBox, FlowLayoutPanel).FlowDirection = FlowDirection.TopDown
 
 			Dim btn As RibbonStyle.RibbonMenuButton
 
-			btn = ButtonBuilder.CreateRibbonButton("", LanguageResources.ResourcesUtil.GetString(576))
+			btn = ButtonBuilder.CreateRibbonButton("", LanguageResources.ResourcesUtil.GetString(576), _MainController.ColorTheme)
 			AddHandler btn.Click, AddressOf HandleCreateProjectClick
 			_projectsBox.Controls.Add(btn)
 
-			btn = ButtonBuilder.CreateRibbonButton("", LanguageResources.ResourcesUtil.GetString(1081))
+			btn = ButtonBuilder.CreateRibbonButton("", LanguageResources.ResourcesUtil.GetString(1081), _MainController.ColorTheme)
 			AddHandler btn.Click, AddressOf HandleShowDesignComparisonsClick
 			_projectsBox.Controls.Add(btn)
 
@@ -823,11 +823,11 @@ Namespace HeatExchange.PinchII
 			If _otherBox IsNot Nothing Then Return _otherBox
 
 			_otherBox = New FlowLayoutPanel
-			_otherBox.BackColor = Color.Transparent
+			_otherBox.BackColor = System.Drawing.Color.Transparent
 			DirectCast(_otherBox, FlowLayoutPanel).FlowDirection = FlowDirection.TopDown
 
 			Dim btn As RibbonStyle.RibbonMenuButton
-			btn = ButtonBuilder.CreateRibbonButton("", LanguageResources.ResourcesUtil.GetString(STR_IMPORTATION))
+			btn = ButtonBuilder.CreateRibbonButton("", LanguageResources.ResourcesUtil.GetString(STR_IMPORTATION), _MainController.ColorTheme)
 			AddHandler btn.Click, AddressOf HandleImportClick
 			_otherBox.Controls.Add(btn)
 

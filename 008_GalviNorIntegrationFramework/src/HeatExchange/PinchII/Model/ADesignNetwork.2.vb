@@ -256,7 +256,7 @@ Namespace HeatExchange.PinchII.Model
         Public Function FindSameBranchNextStreams(ByVal streamBranch As Stream) As IEnumerable(Of Stream)
             Dim result As New List(Of Stream)
             If streamBranch Is Nothing Then Return result
-            If streamBranch.TrunkBranchOrBypass <> PinchII.Utility.TrunkBranchOrBypass.Branch Then Return result
+            If streamBranch.TrunkBranchOrBypass <> TrunkBranchOrBypass.Branch Then Return result
             'Takes the stream next to the branch.
             Dim streamNextToBranch As List(Of Stream) = FindNextStreams(streamBranch)
             'Takes all the streams that go to the join of it.
@@ -298,7 +298,7 @@ Namespace HeatExchange.PinchII.Model
                 Else
                     If streamNextToBranch.Count = 0 Then Exit While
                     ' A non-branch stream after the branch means the branch is finished.
-                    If Not streamNextToBranch.Item(0).TrunkBranchOrBypass = PinchII.Utility.TrunkBranchOrBypass.Branch Then Exit While 'sauve le steam si c'eest encore une branch
+                    If Not streamNextToBranch.Item(0).TrunkBranchOrBypass = TrunkBranchOrBypass.Branch Then Exit While 'sauve le steam si c'eest encore une branch
                     result.Add(streamNextToBranch.Item(0)) 'Un seul stream suivant la sortie du branch
 
                     ' A merge ends the walk unless the stream before it ended at a split. In that
@@ -323,7 +323,7 @@ Namespace HeatExchange.PinchII.Model
         Public Function FindSameBranchPreviousStreams(ByVal streamBranch As Stream) As IEnumerable(Of Stream)
             Dim result As New List(Of Stream)
             If streamBranch Is Nothing Then Return result
-            If streamBranch.TrunkBranchOrBypass <> PinchII.Utility.TrunkBranchOrBypass.Branch Then Return result
+            If streamBranch.TrunkBranchOrBypass <> TrunkBranchOrBypass.Branch Then Return result
             'Takes the previous streams of the branch.
             Dim streamPreviousToBranch As List(Of Stream) = FindPreviousStreams(streamBranch)
             'Takes all the streams that leave the split of it.
@@ -362,7 +362,7 @@ Namespace HeatExchange.PinchII.Model
 
                 Else
                     If streamPreviousToBranch.Count = 0 Then Exit While
-                    If Not streamPreviousToBranch.Item(0).TrunkBranchOrBypass = PinchII.Utility.TrunkBranchOrBypass.Branch Then Exit While
+                    If Not streamPreviousToBranch.Item(0).TrunkBranchOrBypass = TrunkBranchOrBypass.Branch Then Exit While
                     result.Add(streamPreviousToBranch.Item(0))
 
                     ' A split ends the walk unless the stream after it started at a merge. In that
@@ -385,7 +385,7 @@ Namespace HeatExchange.PinchII.Model
         Public Function FindSameBranchStreams(ByVal streamBranch As Stream) As IEnumerable(Of Stream)
             Dim result As New List(Of Stream)
             If streamBranch Is Nothing Then Return result
-            If streamBranch.TrunkBranchOrBypass <> PinchII.Utility.TrunkBranchOrBypass.Branch Then Return result
+            If streamBranch.TrunkBranchOrBypass <> TrunkBranchOrBypass.Branch Then Return result
 
             ' The branch stream comes first, then its predecessors, then its successors. The three
             ' methods recurse into each other for nested splits.

@@ -134,9 +134,9 @@ Namespace HeatExchange.PinchII.Model
                 If Group Is Nothing Then
                     ' Duty is formatted through its ToString, and a Nothing Duty prints as an
                     ' empty string.
-                    Return String.Format("{0} - {1}°C to {2}°C duty : {3}", Me.Stream.Name, Me.Stream.InitialTemperature.Celsius, Me.Stream.FinalTemperature.Celsius, Me.Duty)
+                    Return String.Format("{0} - {1}°C to {2}°C duty : {3}", Me.Stream.Name, Me.Stream.InitialTemperature.Value(Temperature.Unit.Celsius), Me.Stream.FinalTemperature.Value(Temperature.Unit.Celsius), Me.Duty)
                 Else
-                    Return String.Format("{0} - {1}°C to {2}°C duty : {3} group : {4}", Me.Stream.Name, Me.Stream.InitialTemperature.Celsius, Me.Stream.FinalTemperature.Celsius, Me.Duty, Group.Name)
+                    Return String.Format("{0} - {1}°C to {2}°C duty : {3} group : {4}", Me.Stream.Name, Me.Stream.InitialTemperature.Value(Temperature.Unit.Celsius), Me.Stream.FinalTemperature.Value(Temperature.Unit.Celsius), Me.Duty, Group.Name)
                 End If
             Else
                 Return "{PinchStreamInfo}"

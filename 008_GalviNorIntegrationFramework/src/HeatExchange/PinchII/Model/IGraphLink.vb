@@ -7,7 +7,7 @@ Namespace HeatExchange.PinchII.Model
     ''' keyword.
     ''' </summary>
     Public Interface IGraphLink
-        Inherits BaseFramework.Model.IPropertyChanged, IEquipment
+        Inherits BaseFramework.Model.IPropertyChanged, IEquipment, IDisposable
 
         Property From As Guid
         Property [To] As Guid

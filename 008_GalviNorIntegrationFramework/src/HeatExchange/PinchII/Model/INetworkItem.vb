@@ -4,7 +4,7 @@ Namespace HeatExchange.PinchII.Model
     ''' An item of a network (stream, exchanger, connector), known by its GUID.
     ''' </summary>
     Public Interface INetworkItem
-        Inherits BaseFramework.IEquipment
+        Inherits BaseFramework.IEquipment, IDisposable
     End Interface
 
     ''' <summary>

@@ -300,7 +300,7 @@ Namespace HeatExchange.PinchII.Model
                 ' Any incoming branch with no end temperature or no absolute ratio makes the merge
                 ' undefined. Leaving early keeps the Null set by the caller, so
                 ' UpdateStreamsTemperatures can retry after other merges resolve.
-                If Not previousStream.FinalTemperature.IsValidNumber Or
+                If Not UnitUtil.IsValidNumber(previousStream.FinalTemperature) Or
                     Not Util.IsValidNumber(previousStream.AbsoluteSplitRatio) Then Exit Sub
 
 
@@ -308,9 +308,9 @@ Namespace HeatExchange.PinchII.Model
 
                 streamDeltaTemperatureMcp = 0
                 For Each currentStream As Stream In streamGroup.Segments
-                    If Not currentStream.InitialTemperature.IsValidNumber OrElse
-                        Not currentStream.FinalTemperature.IsValidNumber OrElse
-                        Not currentStream.MCp.IsValidNumber Then
+                    If Not UnitUtil.IsValidNumber(currentStream.InitialTemperature) OrElse
+                        Not UnitUtil.IsValidNumber(currentStream.FinalTemperature) OrElse
+                        Not UnitUtil.IsValidNumber(currentStream.MCp) Then
                         Exit Sub
                     End If
 
@@ -1015,7 +1015,7 @@ Namespace HeatExchange.PinchII.Model
                 For Each mergeStream As Stream In mergeStreams
                     CalculateMergingPointTemperature(mergeStream)
 
-                    If mergeStream.InitialTemperature.IsValidNumber Then
+                    If UnitUtil.IsValidNumber(mergeStream.InitialTemperature) Then
                         mergeStreams.Remove(mergeStream)
                         UpdateStreamTemperature(mergeStream)
                         Exit For
@@ -1217,7 +1217,7 @@ Namespace HeatExchange.PinchII.Model
 
             ' A missing or zero flexibility means the group's temperatures cannot move, so links
             ' to or from the group are removed.
-            If Not streamGroup.TemperatureFlexibility.IsValidNumber OrElse streamGroup.TemperatureFlexibility.Value(DeltaTemperature.Unit.Celsius) = 0 Then
+            If Not UnitUtil.IsValidNumber(streamGroup.TemperatureFlexibility) OrElse streamGroup.TemperatureFlexibility.Value(DeltaTemperature.Unit.Celsius) = 0 Then
                 ' Iterates backwards so RemoveAt does not skip entries.
                 For i As Integer = network.StreamsTemperatureLinks.Count - 1 To 0 Step -1
                     If network.StreamsTemperatureLinks.Item(i).FromId = streamGroup.GUID OrElse network.StreamsTemperatureLinks.Item(i).ToId = streamGroup.GUID Then

@@ -144,7 +144,7 @@ Namespace HeatExchange.PinchII.Model
             ' the old name is not found.
             If _Networks Is Nothing Then Exit Sub
             If _Networks.Contains(NewName) Then Exit Sub
-            If NewName.IsNullOrEmptyString Then Exit Sub
+            If IsNullOrEmptyString(NewName) Then Exit Sub
             Dim network As ANetwork = _Networks.Find(OldName)
             If network Is Nothing Then Exit Sub
             network.Name = NewName

@@ -47,7 +47,7 @@ Namespace HeatExchange.PinchII.NetworkForm
         Public Function Convert(values() As Object, targetType As Type, parameter As Object, culture As CultureInfo) As Object Implements IMultiValueConverter.Convert
             Dim network As ANetwork = Nothing
             Dim unitMgr As PinchIIUnitManager = Nothing
-            Dim settings As ResultsSummarySettings = Nothing
+            Dim settings As Model.ResultsSummarySettings = Nothing
             ' Inputs are matched by type, not position, so binding order does not matter. Values
             ' of other types are ignored, and a later value of the same type replaces an earlier
             ' one.
@@ -57,7 +57,7 @@ Namespace HeatExchange.PinchII.NetworkForm
                 ElseIf TypeOf o Is PinchIIUnitManager Then
                     unitMgr = DirectCast(o, PinchIIUnitManager)
                 ElseIf TypeOf o Is ResultsSummarySettings Then
-                    settings = DirectCast(o, ResultsSummarySettings)
+                    settings = DirectCast(o, Model.ResultsSummarySettings)
                 End If
             Next
             ' Without a network there is nothing to show, so the cell stays empty instead of

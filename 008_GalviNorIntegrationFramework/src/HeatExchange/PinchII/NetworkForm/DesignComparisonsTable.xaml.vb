@@ -32,7 +32,7 @@ Namespace HeatExchange.PinchII.NetworkForm
             UpdateNetworks()
             DataContext = Me
 
-            ResultsSummarySettings = New ResultsSummarySettings()
+            ResultsSummarySettings = New Model.ResultsSummarySettings()
 
             AddEventHandlers()
 
@@ -78,7 +78,7 @@ Namespace HeatExchange.PinchII.NetworkForm
         ''' values are replaced.
         ''' </summary>
         Private Shared ReadOnly ResultsSummarySettingsProperty As DependencyProperty = _
-            DependencyProperty.Register("ResultsSummarySettings", GetType(ResultsSummarySettings), GetType(DesignComparisonsTable))
+            DependencyProperty.Register("ResultsSummarySettings", GetType(Model.ResultsSummarySettings), GetType(DesignComparisonsTable))
         Private Shared ReadOnly UnitManagerProperty As DependencyProperty = _
             DependencyProperty.Register("UnitManager", GetType(PinchIIUnitManager), GetType(DesignComparisonsTable))
 
@@ -365,11 +365,11 @@ Namespace HeatExchange.PinchII.NetworkForm
 #End Region
 
 #Region "Properties Associations"
-        Private Property ResultsSummarySettings As ResultsSummarySettings
+        Private Property ResultsSummarySettings As Model.ResultsSummarySettings
             Get
-                Return CType(GetValue(ResultsSummarySettingsProperty), ResultsSummarySettings)
+                Return CType(GetValue(ResultsSummarySettingsProperty), Model.ResultsSummarySettings)
             End Get
-            Set(value As ResultsSummarySettings)
+            Set(value As Model.ResultsSummarySettings)
                 SetValue(ResultsSummarySettingsProperty, value)
             End Set
         End Property

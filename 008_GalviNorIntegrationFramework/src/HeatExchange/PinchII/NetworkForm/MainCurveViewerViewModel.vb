@@ -508,7 +508,20 @@ Namespace HeatExchange.PinchII.NetworkForm
 #End Region
 
 #Region "Constructor"
-        Public Sub New(ByVal network As Framework.HeatExchange.PinchII.Model.ANetwork, ByVal unitManager As PinchIIUnitManager, ByVal defaultType As CurvesEnum.PlotterType, ByVal compositeCalculatorService As ClientModel.IPointsCalculatorService, ByVal grandCompositeCalculatorService As ClientModel.IPointsCalculatorService, ByVal targetCalculatorService As ClientModel.IPointsCalculatorService, ByVal isMaximized As Boolean, ByRef intervaleTemperature As IntervalTemperture)
+        ''' <summary>
+        ''' A viewer of the network's own curves: its composite, grand composite and target
+        ''' calculators are made here, counting the effluents as the network's targeting tool does.
+        ''' </summary>
+        Public Sub New(ByVal network As Framework.HeatExchange.PinchII.Model.ANetwork, ByVal unitManager As PinchIIUnitManager, ByVal defaultType As CurvesEnum.PlotterType, ByVal isMaximized As Boolean)
+            Me.New(network, unitManager, defaultType,
+                   New CompositePointsCalculatorService(network, unitManager, network.TargetingTool.IncludeEffluent),
+                   New GrandCompositePointsCalculatorService(network, unitManager, network.TargetingTool.IncludeEffluent),
+                   New TargetPointsCalculatorService(network, unitManager, network.TargetingTool.IncludeEffluent),
+                   isMaximized, Nothing)
+        End Sub
+
+        Public Sub New(ByVal network As Framework.HeatExchange.PinchII.Model.ANetwork, ByVal unitManager As PinchIIUnitManager, ByVal defaultType As CurvesEnum.PlotterType, ByVal compositeCalculatorService
+ As ClientModel.IPointsCalculatorService, ByVal grandCompositeCalculatorService As ClientModel.IPointsCalculatorService, ByVal targetCalculatorService As ClientModel.IPointsCalculatorService, ByVal isMaximized As Boolean, ByRef intervaleTemperature As IntervalTemperture)
 
             Me._UnitManager = unitManager
             If intervaleTemperature Is Nothing Then

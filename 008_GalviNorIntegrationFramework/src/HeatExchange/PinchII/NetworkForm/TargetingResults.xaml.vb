@@ -180,33 +180,33 @@ Namespace HeatExchange.PinchII.NetworkForm
 
             ' The value is a temperature difference, so it converts with the delta unit and no
             ' offset. For example, a 10 K approach is 18 in °F, not the absolute 10 K conversion.
-            clipboardValue += translatedResultMinimumTemperatureApproach + vbTab + UnitManager.DefaultTemperatureUnit.Symbol + vbTab + BaseResults.MinimumTemperatureApproach.Value(UnitManager.DefaultDeltaTemperatureUnit).FormatNumber(13, Nothing)
+            clipboardValue += translatedResultMinimumTemperatureApproach + vbTab + UnitManager.DefaultTemperatureUnit.Symbol + vbTab + UtilModule.FormatNumber(BaseResults.MinimumTemperatureApproach.Value(UnitManager.DefaultDeltaTemperatureUnit), 13, Nothing)
             clipboardValue += Environment.NewLine
-            clipboardValue += translatedResultPinchTemperature + vbTab + UnitManager.DefaultTemperatureUnit.Symbol + vbTab + BaseResults.PinchTemperature.Value(UnitManager.DefaultTemperatureUnit).FormatNumber(13, Nothing)
+            clipboardValue += translatedResultPinchTemperature + vbTab + UnitManager.DefaultTemperatureUnit.Symbol + vbTab + UtilModule.FormatNumber(BaseResults.PinchTemperature.Value(UnitManager.DefaultTemperatureUnit), 13, Nothing)
             clipboardValue += Environment.NewLine
-            clipboardValue += translatedResultHotPinchTemperature + vbTab + UnitManager.DefaultTemperatureUnit.Symbol + vbTab + BaseResults.HotPinchTemperature.Value(UnitManager.DefaultTemperatureUnit).FormatNumber(13, Nothing)
+            clipboardValue += translatedResultHotPinchTemperature + vbTab + UnitManager.DefaultTemperatureUnit.Symbol + vbTab + UtilModule.FormatNumber(BaseResults.HotPinchTemperature.Value(UnitManager.DefaultTemperatureUnit), 13, Nothing)
             clipboardValue += Environment.NewLine
-            clipboardValue += translatedResultColdPinchTemperature + vbTab + UnitManager.DefaultTemperatureUnit.Symbol + vbTab + BaseResults.ColdPinchTemperature.Value(UnitManager.DefaultTemperatureUnit).FormatNumber(13, Nothing)
+            clipboardValue += translatedResultColdPinchTemperature + vbTab + UnitManager.DefaultTemperatureUnit.Symbol + vbTab + UtilModule.FormatNumber(BaseResults.ColdPinchTemperature.Value(UnitManager.DefaultTemperatureUnit), 13, Nothing)
             clipboardValue += Environment.NewLine
-            clipboardValue += translatedResultMinimumHotUtilityConsumption + vbTab + UnitManager.DefaultHeatLoadUnit.Symbol + vbTab + BaseResults.MinimumHotUtility.Value(UnitManager.DefaultHeatLoadUnit).FormatNumber(13, Nothing)
+            clipboardValue += translatedResultMinimumHotUtilityConsumption + vbTab + UnitManager.DefaultHeatLoadUnit.Symbol + vbTab + UtilModule.FormatNumber(BaseResults.MinimumHotUtility.Value(UnitManager.DefaultHeatLoadUnit), 13, Nothing)
             clipboardValue += Environment.NewLine
-            clipboardValue += translatedResultMinimumColdUtilityConsumption + vbTab + UnitManager.DefaultHeatLoadUnit.Symbol + vbTab + BaseResults.MinimumColdUtility.Value(UnitManager.DefaultHeatLoadUnit).FormatNumber(13, Nothing)
+            clipboardValue += translatedResultMinimumColdUtilityConsumption + vbTab + UnitManager.DefaultHeatLoadUnit.Symbol + vbTab + UtilModule.FormatNumber(BaseResults.MinimumColdUtility.Value(UnitManager.DefaultHeatLoadUnit), 13, Nothing)
             clipboardValue += Environment.NewLine
-            clipboardValue += translatedResultHeatRecoveryPotentialFromEffluents + vbTab + UnitManager.DefaultHeatLoadUnit.Symbol + vbTab + BaseResults.HeatRecoveryPotentialFromEffluent.Value(UnitManager.DefaultHeatLoadUnit).FormatNumber(13, Nothing)
+            clipboardValue += translatedResultHeatRecoveryPotentialFromEffluents + vbTab + UnitManager.DefaultHeatLoadUnit.Symbol + vbTab + UtilModule.FormatNumber(BaseResults.HeatRecoveryPotentialFromEffluent.Value(UnitManager.DefaultHeatLoadUnit), 13, Nothing)
             clipboardValue += Environment.NewLine
-            clipboardValue += translatedResultScopeIncludingEffluent + vbTab + UnitManager.DefaultHeatLoadUnit.Symbol + vbTab + BaseResults.ScopeIncludingEffluent.Value(UnitManager.DefaultHeatLoadUnit).FormatNumber(13, Nothing)
+            clipboardValue += translatedResultScopeIncludingEffluent + vbTab + UnitManager.DefaultHeatLoadUnit.Symbol + vbTab + UtilModule.FormatNumber(BaseResults.ScopeIncludingEffluent.Value(UnitManager.DefaultHeatLoadUnit), 13, Nothing)
             clipboardValue += Environment.NewLine
-            clipboardValue += translatedResultScopeExcludingEffluent + vbTab + UnitManager.DefaultHeatLoadUnit.Symbol + vbTab + BaseResults.ScopeExcludingEffluent.Value(UnitManager.DefaultHeatLoadUnit).FormatNumber(13, Nothing)
+            clipboardValue += translatedResultScopeExcludingEffluent + vbTab + UnitManager.DefaultHeatLoadUnit.Symbol + vbTab + UtilModule.FormatNumber(BaseResults.ScopeExcludingEffluent.Value(UnitManager.DefaultHeatLoadUnit), 13, Nothing)
             clipboardValue += Environment.NewLine
-            clipboardValue += translatedCurrentHeatRecovered + vbTab + UnitManager.DefaultHeatLoadUnit.Symbol + vbTab + BaseResults.CurrentHeatRecovered.Value(UnitManager.DefaultHeatLoadUnit).FormatNumber(13, Nothing)
+            clipboardValue += translatedCurrentHeatRecovered + vbTab + UnitManager.DefaultHeatLoadUnit.Symbol + vbTab + UtilModule.FormatNumber(BaseResults.CurrentHeatRecovered.Value(UnitManager.DefaultHeatLoadUnit), 13, Nothing)
             clipboardValue += Environment.NewLine
-            clipboardValue += translatedHotUtilityConsumption + vbTab + UnitManager.DefaultHeatLoadUnit.Symbol + vbTab + BaseResults.HotUtilityLoad.Value(UnitManager.DefaultHeatLoadUnit).FormatNumber(13, Nothing)
+            clipboardValue += translatedHotUtilityConsumption + vbTab + UnitManager.DefaultHeatLoadUnit.Symbol + vbTab + UtilModule.FormatNumber(BaseResults.HotUtilityLoad.Value(UnitManager.DefaultHeatLoadUnit), 13, Nothing)
             clipboardValue += Environment.NewLine
-            clipboardValue += translatedColdUtilityConsumption + vbTab + UnitManager.DefaultHeatLoadUnit.Symbol + vbTab + BaseResults.ColdUtilityLoad.Value(UnitManager.DefaultHeatLoadUnit).FormatNumber(13, Nothing)
+            clipboardValue += translatedColdUtilityConsumption + vbTab + UnitManager.DefaultHeatLoadUnit.Symbol + vbTab + UtilModule.FormatNumber(BaseResults.ColdUtilityLoad.Value(UnitManager.DefaultHeatLoadUnit), 13, Nothing)
             clipboardValue += Environment.NewLine
-            clipboardValue += translatedHotStreamLoad + vbTab + UnitManager.DefaultHeatLoadUnit.Symbol + vbTab + BaseResults.TotalHotStreamLoad.Value(UnitManager.DefaultHeatLoadUnit).FormatNumber(13, Nothing)
+            clipboardValue += translatedHotStreamLoad + vbTab + UnitManager.DefaultHeatLoadUnit.Symbol + vbTab + UtilModule.FormatNumber(BaseResults.TotalHotStreamLoad.Value(UnitManager.DefaultHeatLoadUnit), 13, Nothing)
             clipboardValue += Environment.NewLine
-            clipboardValue += translatedColdStreamLoad + vbTab + UnitManager.DefaultHeatLoadUnit.Symbol + vbTab + BaseResults.TotalColdStreamLoad.Value(UnitManager.DefaultHeatLoadUnit).FormatNumber(13, Nothing)
+            clipboardValue += translatedColdStreamLoad + vbTab + UnitManager.DefaultHeatLoadUnit.Symbol + vbTab + UtilModule.FormatNumber(BaseResults.TotalColdStreamLoad.Value(UnitManager.DefaultHeatLoadUnit), 13, Nothing)
             clipboardValue += Environment.NewLine
             ' Replaces the whole clipboard content with the plain-text table.
             Windows.Clipboard.SetText(clipboardValue)

@@ -139,12 +139,12 @@ Namespace HeatExchange.PinchII.NetworkWizard
 #End Region
 
 #Region "Dependancy properties and event args"
-        Private Shared ReadOnly RetrofitOptionsSettingsProperty As DependencyProperty = DependencyProperty.Register("RetrofitOptionsSettings", GetType(RetrofitOptionsSettings), GetType(OptionsTable))
-        Private Property RetrofitOptionsSettings() As RetrofitOptionsSettings
+        Private Shared ReadOnly RetrofitOptionsSettingsProperty As DependencyProperty = DependencyProperty.Register("RetrofitOptionsSettings", GetType(Model.RetrofitOptionsSettings), GetType(OptionsTable))
+        Private Property RetrofitOptionsSettings() As Model.RetrofitOptionsSettings
             Get
-                Return CType(GetValue(RetrofitOptionsSettingsProperty), RetrofitOptionsSettings)
+                Return CType(GetValue(RetrofitOptionsSettingsProperty), Model.RetrofitOptionsSettings)
             End Get
-            Set(value As RetrofitOptionsSettings)
+            Set(value As Model.RetrofitOptionsSettings)
                 SetValue(RetrofitOptionsSettingsProperty, value)
             End Set
         End Property
@@ -214,7 +214,7 @@ Namespace HeatExchange.PinchII.NetworkWizard
             Me.DataContext = Me
 
             'Get the visibility settings from user settings 
-            Me.RetrofitOptionsSettings = New RetrofitOptionsSettings
+            Me.RetrofitOptionsSettings = New Model.RetrofitOptionsSettings
 
             're-apply event handler to handle changes while window is alive
             AddEventHandlers()
