@@ -11,7 +11,6 @@ Namespace HeatExchange.PinchII.Model
         Inherits BaseEquipment
         Implements IConnector, IXmlSerializable
 
-
         Protected Sub New()
 
         End Sub

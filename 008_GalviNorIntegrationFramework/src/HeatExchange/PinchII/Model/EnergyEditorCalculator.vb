@@ -101,7 +101,6 @@ Namespace HeatExchange.PinchII.Model
 
         ''' <summary>
         ''' Energy, for each Energy Editor the (equivalent) Unit
-
         ''' </summary>
         <Xml.Serialization.XmlIgnore()> _
         Private _Energy As EnergyConnector

@@ -60,7 +60,6 @@ Namespace HeatExchange.PinchII.Model
         End Enum
 
 
-
 #Region "properties"
 
         ''' <summary> Gets or sets the value. </summary>

@@ -65,7 +65,6 @@ Namespace HeatExchange.PinchII.Model
         Private Const PROPERTY_LMTD As String = "Lmtd"
 #End Region 'Fields
 
-
 #Region " Properties "
 
         ''' <summary>

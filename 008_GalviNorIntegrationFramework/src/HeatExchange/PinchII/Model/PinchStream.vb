@@ -34,7 +34,6 @@ Namespace HeatExchange.PinchII.Model
 
 #End Region
 
-
 #Region "Const"
         Protected Const PROPERTY_COMMENT As String = "Comment"
         Protected Const PROPERTY_PINCH_STREAM = "PinchStream"

@@ -51,7 +51,6 @@ Namespace HeatExchange.PinchII.Model
         Private _IsModifyingRatio As Boolean = False
         Private Const PROPERTY_CALCULATED_BRANCH_ID As String = "CalculatedBranchId"
         Private Const PROPERTY_SPLIT_CONNECTOR_ID As String = "SplitConnectorId"
-
         Public Shadows Unknowns As Unknowns = Nothing
         Private _Branches As List(Of Stream)
         Private _CalculatedBranchId As Guid

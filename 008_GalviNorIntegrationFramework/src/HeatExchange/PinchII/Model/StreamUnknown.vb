@@ -81,7 +81,6 @@ Namespace HeatExchange.PinchII.Model
             Duty = UnknownFlags.Duty
         End Enum
 
-
 #End Region
 
 #Region " CONSTRUCTOR "

@@ -252,7 +252,6 @@ Public Class UtilityStream
     ''' <remarks></remarks>
     Public Overrides Sub WriteXml(writer As XmlWriter) Implements IXmlSerializable.WriteXml
 
-
         Dim serialiser As XmlSerializer = Nothing
 
         writer.WriteStartElement(PROPERTY_PINCH_STREAM)

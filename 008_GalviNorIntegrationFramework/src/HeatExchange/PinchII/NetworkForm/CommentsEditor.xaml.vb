@@ -127,7 +127,6 @@ Partial Public Class CommentsEditor : Inherits UserControl
     End Sub
 
     Private Sub HandleModelChanged(sender As Object, e As EquipmentChangedEventArgs)
-
         If Network Is Nothing Then Return
         ' Any model change reloads the network by name and clones it again, discarding the local
         ' copy.

@@ -144,7 +144,6 @@ Namespace HeatExchange.PinchII.NetworkForm
         End Sub
 
         Private Sub HandleModelChanged(sender As Object, e As EquipmentChangedEventArgs)
-
             UpdateNetworks()
         End Sub
         Private Sub HandleSettingsClick(sender As Object, e As RoutedEventArgs)

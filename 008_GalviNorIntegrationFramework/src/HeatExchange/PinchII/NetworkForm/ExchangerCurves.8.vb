@@ -416,8 +416,7 @@ UtilModule.FormatNumber(coldStream.FinalTemperature.Value(CType(temperatureUnit,
         If _UnitManager IsNot Nothing Then RemoveHandler _UnitManager.PropertyChanged, AddressOf HandleUnitManagerPropertyChanged
     End Sub
 
-    Private Sub HandleNetworkPropertyChanged(
-ByVal sender As Object, ByVal e As PropertyChangedEventArgs)
+    Private Sub HandleNetworkPropertyChanged(ByVal sender As Object, ByVal e As PropertyChangedEventArgs)
         'we need to test both network and stream validity before 
 
         Dim testStreamGridValidityNet As Boolean = False

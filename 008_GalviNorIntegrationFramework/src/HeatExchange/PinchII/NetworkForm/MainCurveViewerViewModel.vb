@@ -520,8 +520,7 @@ Namespace HeatExchange.PinchII.NetworkForm
                    isMaximized, Nothing)
         End Sub
 
-        Public Sub New(ByVal network As Framework.HeatExchange.PinchII.Model.ANetwork, ByVal unitManager As PinchIIUnitManager, ByVal defaultType As CurvesEnum.PlotterType, ByVal compositeCalculatorService
- As ClientModel.IPointsCalculatorService, ByVal grandCompositeCalculatorService As ClientModel.IPointsCalculatorService, ByVal targetCalculatorService As ClientModel.IPointsCalculatorService, ByVal isMaximized As Boolean, ByRef intervaleTemperature As IntervalTemperture)
+        Public Sub New(ByVal network As Framework.HeatExchange.PinchII.Model.ANetwork, ByVal unitManager As PinchIIUnitManager, ByVal defaultType As CurvesEnum.PlotterType, ByVal compositeCalculatorService As ClientModel.IPointsCalculatorService, ByVal grandCompositeCalculatorService As ClientModel.IPointsCalculatorService, ByVal targetCalculatorService As ClientModel.IPointsCalculatorService, ByVal isMaximized As Boolean, ByRef intervaleTemperature As IntervalTemperture)
 
             Me._UnitManager = unitManager
             If intervaleTemperature Is Nothing Then

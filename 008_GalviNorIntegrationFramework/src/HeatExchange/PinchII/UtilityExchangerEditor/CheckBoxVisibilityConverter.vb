@@ -4,7 +4,6 @@ Imports System.Windows.Data
 Imports GalviNor.Integration.Framework.HeatExchange.PinchII.Model
 Imports GalviNor.Integration.Framework.HeatExchange.PinchII.Model.UtilityExchangerEditorUnknowns
 
-
 Namespace HeatExchange.PinchII.UtilityExchangerEditor
 
     ''' <summary>
