@@ -25,7 +25,7 @@ Public Class CustomLinkReshapingTool
     ''' case the adornment for this category is set to Nothing.
     ''' </summary>
     Public Overrides Sub UpdateAdornments(targetPart As Part)
-        Dim targetLink As Link = TryCast(targetPart, Link)
+        Dim targetLink As Northwoods.GoXam.Link = TryCast(targetPart, Northwoods.GoXam.Link)
         If targetLink Is Nothing Then
             Return
         End If
@@ -102,7 +102,7 @@ Public Class CustomLinkReshapingTool
     End Sub
 
     Protected Overrides Sub DoReshape(newPoint As Point)
-        Dim reshapedLink As Link = Me.AdornedLink
+        Dim reshapedLink As Northwoods.GoXam.Link = Me.AdornedLink
         Dim linkRoute As Northwoods.GoXam.Route = reshapedLink.Route
         ' Fraction 0 means the handle sits on an existing point, which is moved. Any other
         ' fraction inserts a new point.

@@ -13,8 +13,8 @@ Namespace HeatExchange.PinchII.GoXam
     Public Class NodeInfo
         Public Property LevelX As Double = 0
         Public Property LevelY As Double = 0
-        Public Property Node As Node = Nothing
-        Public Property FakeNode As Node = Nothing
+        Public Property Node As Northwoods.GoXam.Node = Nothing
+        Public Property FakeNode As Northwoods.GoXam.Node = Nothing
         Public Property IsFakeNode As Boolean = False
         Public Property NoFalseNode As Integer = 0
         Public Property StreamId As Guid

@@ -579,7 +579,7 @@ Namespace HeatExchange.PinchII.Model
 
         Public Function ContainsSegmentation() As Boolean
             Dim group As StreamGroup = Nothing
-            For Each item In NetworkItems.Values
+            For Each item As INetworkItem In NetworkItems.Values
                 group = TryCast(item, StreamGroup)
                 If group Is Nothing Then Continue For
                 If group.ContainsSegments() Then Return True
@@ -604,7 +604,7 @@ Namespace HeatExchange.PinchII.Model
             End If
             Dim groupItem As IStreamGroupItem = Nothing
             Dim stream As Stream = Nothing
-            For Each item In NetworkItems.Values
+            For Each item As INetworkItem In NetworkItems.Values
                 groupItem = TryCast(item, IStreamGroupItem)
                 If groupItem Is Nothing Then Continue For
                 If Not groupItem.StreamGroupId = streamGroupId Then Continue For
@@ -647,7 +647,7 @@ Namespace HeatExchange.PinchII.Model
             effluent.GUID = Guid.NewGuid
             Dim groupItem As IStreamGroupItem = Nothing
             Dim stream As Stream = Nothing
-            For Each item In NetworkItems.Values
+            For Each item As INetworkItem In NetworkItems.Values
                 groupItem = TryCast(item, IStreamGroupItem)
                 If groupItem Is Nothing Then Continue For
                 If Not groupItem.StreamGroupId = streamGroupId Then Continue For

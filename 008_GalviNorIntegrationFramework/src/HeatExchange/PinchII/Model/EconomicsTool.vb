@@ -442,7 +442,7 @@ Namespace HeatExchange.PinchII.Model
                 Return Nothing
             End If
             Dim stream As PinchStream = Nothing
-            For Each item In Me.Network.NetworkItems.Values
+            For Each item As INetworkItem In Me.Network.NetworkItems.Values
                 ' Scans every item. If the matching item is not a PinchStream, the result is
                 ' Nothing.
                 If item.GUID = streamId Then
@@ -938,7 +938,7 @@ Namespace HeatExchange.PinchII.Model
             ' no parent, stop there
             If (Me.Network Is Nothing) Then Return sdl
             Dim otherStream As PinchStream = Nothing
-            For Each item In Me.Network.NetworkItems.Values
+            For Each item As INetworkItem In Me.Network.NetworkItems.Values
                 otherStream = TryCast(item, PinchStream)
                 If (otherStream Is Nothing) Then
                     ' not a stream

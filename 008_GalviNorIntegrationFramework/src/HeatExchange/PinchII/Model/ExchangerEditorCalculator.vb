@@ -539,7 +539,7 @@ Namespace HeatExchange.PinchII.Model
                 Me.ExistingDT2 = DeltaTemperature.Null
                 Return
             End If
-            If AreValidNumbers(New AMeasure() {_HotStream.InitialTemperature, _
+            If UnitUtil.AreValidNumbers(New AMeasure() {_HotStream.InitialTemperature, _
                                                _ColdStream.FinalTemperature}) Then
                 ' DT1 is hot inlet - cold outlet, and DT2 further down is hot outlet - cold inlet,
                 ' both in C. Example: hot 150->90 and cold 60->120 give 30 and 30. A negative
@@ -549,7 +549,7 @@ Namespace HeatExchange.PinchII.Model
             Else
                 Me.ExistingDT1 = DeltaTemperature.Null
             End If
-            If AreValidNumbers(New AMeasure() {_HotStream.FinalTemperature, _
+            If UnitUtil.AreValidNumbers(New AMeasure() {_HotStream.FinalTemperature, _
                                                _ColdStream.InitialTemperature}) Then
                 Me.ExistingDT2 = New DeltaTemperature(_HotStream.FinalTemperature.Value(Temperature.Unit.Celsius) _
                 - _ColdStream.InitialTemperature.Value(Temperature.Unit.Celsius), DeltaTemperature.Unit.Celsius)
@@ -631,7 +631,7 @@ Namespace HeatExchange.PinchII.Model
                                 ' last segment of each range and on the correct side of their
                                 ' inlets. The first pair accepted wins, and duty and both outlets
                                 ' are written together.
-                                If AreValidNumbers(New AMeasure() {Me.HotTout, Me.ColdTout}) Then
+                                If UnitUtil.AreValidNumbers(New AMeasure() {Me.HotTout, Me.ColdTout}) Then
                                     If Me.HotTout >= _HotStreamGroup.Segments(i).FinalTemperature _
                                     And Me.HotTout < _HotStreamGroup.Segments(i).InitialTemperature _
                                     And Me.HotTout < Me.HotTin _
@@ -674,7 +674,7 @@ Namespace HeatExchange.PinchII.Model
                                 Dim qResult As HeatLoad = CalculateQWithSegments_Case2(hotRange, coldRange)
                                 Dim hotToutResult As Temperature = CalculateHotToutWithSegments(hotRange)
                                 Dim coldTinResult As Temperature = CalculateColdTinWithSegments(coldRange)
-                                If AreValidNumbers(New AMeasure() {Me.HotTout, Me.ColdTin}) Then
+                                If UnitUtil.AreValidNumbers(New AMeasure() {Me.HotTout, Me.ColdTin}) Then
                                     If Me.HotTout >= _HotStreamGroup.Segments(i).FinalTemperature _
                                     And Me.HotTout < _HotStreamGroup.Segments(i).InitialTemperature _
                                     And Me.HotTout < Me.HotTin _
@@ -710,7 +710,7 @@ Namespace HeatExchange.PinchII.Model
                                 Dim qResult As HeatLoad = CalculateQWithSegments_Case3(hotRange, coldRange)
                                 Dim hotTinResult As Temperature = CalculateHotTinWithSegments(hotRange)
                                 Dim coldTinResult As Temperature = CalculateColdTinWithSegments(coldRange)
-                                If AreValidNumbers(New AMeasure() {Me.HotTin, Me.ColdTin}) Then
+                                If UnitUtil.AreValidNumbers(New AMeasure() {Me.HotTin, Me.ColdTin}) Then
                                     If Me.HotTin <= _HotStreamGroup.Segments(i).InitialTemperature _
                                     And Me.HotTin > _HotStreamGroup.Segments(i).FinalTemperature _
                                     And Me.HotTin > Me.HotTout _
@@ -747,7 +747,7 @@ Namespace HeatExchange.PinchII.Model
                                 Dim qResult As HeatLoad = CalculateQWithSegments_Case4(hotRange, coldRange)
                                 Dim hotTinResult As Temperature = CalculateHotTinWithSegments(hotRange)
                                 Dim coldToutResult As Temperature = CalculateColdToutWithSegments(coldRange)
-                                If AreValidNumbers(New AMeasure() {Me.HotTin, Me.ColdTout}) Then
+                                If UnitUtil.AreValidNumbers(New AMeasure() {Me.HotTin, Me.ColdTout}) Then
                                     If Me.HotTin <= _HotStreamGroup.Segments(i).InitialTemperature _
                                     And Me.HotTin > _HotStreamGroup.Segments(i).FinalTemperature _
                                     And Me.HotTin > Me.HotTout _
@@ -1213,7 +1213,7 @@ Namespace HeatExchange.PinchII.Model
                                     Units.Temperature) As Units.Surface
             Try
                 ' An area that cannot be computed is marked with the sentinel -1 rather than Null.
-                If Not AreValidNumbers(New AMeasure() {q, coldTin, coldTout, hotTin, hotTout}) Then _
+                If Not UnitUtil.AreValidNumbers(New AMeasure() {q, coldTin, coldTout, hotTin, hotTout}) Then _
                     Return New Surface(-1)
 
                 Dim thin As Decimal = hotTin.Value(Temperature.Unit.Celsius)
@@ -1261,10 +1261,10 @@ Namespace HeatExchange.PinchII.Model
         ''' <returns>The value of coldTin.</returns>
         ''' <remarks>Use when no Cp are fragmented into segments</remarks>
         Private Function CalculateColdTin(ByVal mCp As HeatCapacityFlowRate, ByVal q As HeatLoad, ByVal tout As Units.Temperature) As Units.Temperature
-            If Not AreValidNumbers(New AMeasure() {mCp, q, tout}) Then _
+            If Not UnitUtil.AreValidNumbers(New AMeasure() {mCp, q, tout}) Then _
                 Return Temperature.Null
 
-            If Not IsValidDenominator(mCp, HeatCapacityFlowRate.Unit.KiloWattPerCelsius) Then _
+            If Not UnitUtil.IsValidDenominator(mCp, HeatCapacityFlowRate.Unit.KiloWattPerCelsius) Then _
                 Return Temperature.Null
             ' A zero split ratio means no flow through this branch. The outlet is returned
             ' unchanged instead of dividing by zero.
@@ -1291,7 +1291,7 @@ Namespace HeatExchange.PinchII.Model
                                                       ByVal toutcold As Units.Temperature) As Units.Temperature
             ' Walks downward from the segment holding toutcold and spends the duty segment by
             ' segment, each with its own mCp, until the remaining duty fits inside one segment.
-            If Not AreValidNumbers(New AMeasure() {q, toutcold}) Then Return Temperature.Null
+            If Not UnitUtil.AreValidNumbers(New AMeasure() {q, toutcold}) Then Return Temperature.Null
             Dim coldLoop As IList(Of Stream) = _ColdStreamGroup.Segments
             'Initialize the result
             Dim coldTin As Decimal = -1
@@ -1355,9 +1355,9 @@ Namespace HeatExchange.PinchII.Model
         ''' </remarks>
         Private Function CalculateColdTout(ByVal mCp As HeatCapacityFlowRate, ByVal q As HeatLoad, ByVal tin As _
                                            Units.Temperature) As Units.Temperature
-            If Not AreValidNumbers(New AMeasure() {mCp, q, tin}) Then _
+            If Not UnitUtil.AreValidNumbers(New AMeasure() {mCp, q, tin}) Then _
                 Return Temperature.Null
-            If Not IsValidDenominator(mCp, HeatCapacityFlowRate.Unit.KiloWattPerCelsius) _
+            If Not UnitUtil.IsValidDenominator(mCp, HeatCapacityFlowRate.Unit.KiloWattPerCelsius) _
                 Then Return Temperature.Null
             If Me.ColdSplitRatio = 0 Then Return tin.Clone
             Return New Temperature(q.Value(HeatLoad.Unit.KiloWatt) / (Me.ColdSplitRatio * mCp.Value( _
@@ -1379,7 +1379,7 @@ Namespace HeatExchange.PinchII.Model
 
             ' Mirror of CalculateColdTinWithSegments, walking upward from the segment holding
             ' tincold.
-            If Not AreValidNumbers(New AMeasure() {q, tincold}) Then Return Temperature.Null
+            If Not UnitUtil.AreValidNumbers(New AMeasure() {q, tincold}) Then Return Temperature.Null
             Dim coldLoop As IList(Of Stream) = _ColdStreamGroup.Segments
             'Initialize the result
             Dim coldTout As Decimal = -1
@@ -1438,9 +1438,9 @@ Namespace HeatExchange.PinchII.Model
         ''' </remarks>
         Private Function CalculateHotTin(ByVal mCp As HeatCapacityFlowRate, ByVal q As HeatLoad, ByVal tout As _
                                          Units.Temperature) As Units.Temperature
-            If Not AreValidNumbers(New AMeasure() {mCp, q, tout}) Then _
+            If Not UnitUtil.AreValidNumbers(New AMeasure() {mCp, q, tout}) Then _
                 Return Temperature.Null
-            If Not IsValidDenominator(mCp, HeatCapacityFlowRate.Unit.KiloWattPerCelsius) _
+            If Not UnitUtil.IsValidDenominator(mCp, HeatCapacityFlowRate.Unit.KiloWattPerCelsius) _
                 Then Return Temperature.Null
             ' A zero split ratio returns the outlet unchanged, avoiding the division.
             If Me.HotSplitRatio = 0 Then Return tout.Clone
@@ -1463,7 +1463,7 @@ Namespace HeatExchange.PinchII.Model
             ' Walks downward from the segment holding touthot. Example: segments 200->150 (mCp 2)
             ' and 150->100 (mCp 3), touthot 120, q 150. Segment 1 gives 120 + 50 = 170, past 150,
             ' so 3 x 30 = 90 is counted. Segment 0 gives 150 + 60/2 = 180.
-            If Not AreValidNumbers(New AMeasure() {q, touthot}) Then Return Temperature.Null
+            If Not UnitUtil.AreValidNumbers(New AMeasure() {q, touthot}) Then Return Temperature.Null
             Dim hotLoop As IList(Of Stream) = _HotStreamGroup.Segments
 
             'Initialize the result
@@ -1522,7 +1522,7 @@ Namespace HeatExchange.PinchII.Model
             ' Walks upward from the segment holding hottin. Example: same segments, hottin 180, q
             ' 150. Segment 0 gives 180 - 75 = 105, below 150, so 2 x 30 = 60 is counted. Segment 1
             ' gives 150 - 90/3 = 120.
-            If Not AreValidNumbers(New AMeasure() {q, hottin}) Then Return Temperature.Null
+            If Not UnitUtil.AreValidNumbers(New AMeasure() {q, hottin}) Then Return Temperature.Null
             Dim hotLoop As IList(Of Stream) = _HotStreamGroup.Segments
             'Initialize the result
             Dim hotTout As Decimal = -1
@@ -1576,9 +1576,9 @@ Namespace HeatExchange.PinchII.Model
         ''' </remarks>
         Private Function CalculateHotTout(ByVal mCp As HeatCapacityFlowRate, ByVal q As HeatLoad, ByVal tin As _
                                           Units.Temperature) As Units.Temperature
-            If Not AreValidNumbers(New AMeasure() {mCp, q, tin}) Then _
+            If Not UnitUtil.AreValidNumbers(New AMeasure() {mCp, q, tin}) Then _
                 Return Temperature.Null
-            If Not IsValidDenominator(mCp, HeatCapacityFlowRate.Unit.KiloWattPerCelsius) _
+            If Not UnitUtil.IsValidDenominator(mCp, HeatCapacityFlowRate.Unit.KiloWattPerCelsius) _
                 Then Return Temperature.Null
             ' A zero split ratio returns the inlet unchanged, avoiding the division.
             If Me.HotSplitRatio = 0 Then Return tin.Clone
@@ -1727,7 +1727,7 @@ Namespace HeatExchange.PinchII.Model
             ' The side is inferred from the temperatures: falling takes the hot ratio, rising or
             ' equal takes the cold ratio. Example: mCp 5, 150->100, hot ratio 0.4 give 0.4 x 5 x
             ' 50 = 100 kW.
-            If Not AreValidNumbers(New AMeasure() {mCp, tin, tout}) Then Return HeatLoad.Null
+            If Not UnitUtil.AreValidNumbers(New AMeasure() {mCp, tin, tout}) Then Return HeatLoad.Null
             Dim splitRatio As Decimal = Decimal.One
             If tin > tout Then 'it's a hot stream
                 splitRatio = Me.HotSplitRatio
@@ -1746,13 +1746,13 @@ Namespace HeatExchange.PinchII.Model
         ''' </summary>
         Private Function CalculateQWithSegments(ByVal segments As IEnumerable(Of Stream), ByVal tin As Units.Temperature, ByVal tout As Units.Temperature) As HeatLoad
             If segments Is Nothing Then Return HeatLoad.Null
-            If Not AreValidNumbers(New AMeasure() {tin, tout}) Then Return HeatLoad.Null
+            If Not UnitUtil.AreValidNumbers(New AMeasure() {tin, tout}) Then Return HeatLoad.Null
             Dim sumQ As Decimal = 0D
             Dim dt As Decimal = -1
             Dim coefficient As Decimal
             For i As Integer = 0 To segments.Count - 1
                 Dim effectiveSegment As Stream = segments(i)
-                If Not AreValidNumbers(New AMeasure() {effectiveSegment.MCp, effectiveSegment.InitialTemperature, effectiveSegment.FinalTemperature}) Then Return HeatLoad.Null
+                If Not UnitUtil.AreValidNumbers(New AMeasure() {effectiveSegment.MCp, effectiveSegment.InitialTemperature, effectiveSegment.FinalTemperature}) Then Return HeatLoad.Null
                 ' A single segment holds both ends, so only tin - tout counts.
                 If i = 0 And i = segments.Count - 1 Then
                     dt = Math.Abs(tin.Value(Temperature.Unit.Celsius) - tout.Value(Temperature.Unit.Celsius))
@@ -1960,9 +1960,9 @@ Namespace HeatExchange.PinchII.Model
             'Define Thin depending on its location in the range, start or final range
             If hotSegmentsRange.From = hotSegmentsRange.To Then
                 'Thin is the end of the range of segment.
-                If IsValidNumber(Me.HotTin) Then tHin = Me.HotTin.Value(Temperature.Unit.Celsius)
+                If UnitUtil.IsValidNumber(Me.HotTin) Then tHin = Me.HotTin.Value(Temperature.Unit.Celsius)
             Else
-                If IsValidNumber(Me._HotStreamGroup.Segments.Item(hotSegmentsRange.To).InitialTemperature) Then
+                If UnitUtil.IsValidNumber(Me._HotStreamGroup.Segments.Item(hotSegmentsRange.To).InitialTemperature) Then
                     tHin = Me._HotStreamGroup.Segments.Item(hotSegmentsRange.To).InitialTemperature.Value(Temperature.Unit.Celsius)
                 End If
             End If
@@ -1974,10 +1974,10 @@ Namespace HeatExchange.PinchII.Model
             'Define it depending on its location in the range, start or final range
             If coldSegmentsRange.From = coldSegmentsRange.To Then
                 'It is the end of the range of segment.
-                If IsValidNumber(Me.ColdTin) Then tCout = Me.ColdTin.Value(Temperature.Unit.Celsius)
+                If UnitUtil.IsValidNumber(Me.ColdTin) Then tCout = Me.ColdTin.Value(Temperature.Unit.Celsius)
             Else
                 'It is the begining of the range of segment
-                If IsValidNumber(Me._ColdStreamGroup.Segments.Item(coldSegmentsRange.To).InitialTemperature) Then
+                If UnitUtil.IsValidNumber(Me._ColdStreamGroup.Segments.Item(coldSegmentsRange.To).InitialTemperature) Then
                     tCout = Me._ColdStreamGroup.Segments.Item(coldSegmentsRange.To).InitialTemperature.Value(Temperature.Unit.Celsius)
                 End If
             End If
@@ -2052,9 +2052,9 @@ Namespace HeatExchange.PinchII.Model
             'Define TCout depending on its location in the range, start or final range
             If coldSegmentsRange.From = coldSegmentsRange.To Then
                 'Tcout is the end of the range of segment.
-                If IsValidNumber(Me.ColdTout) Then tCout = Me.ColdTout.Value(Temperature.Unit.Celsius)
+                If UnitUtil.IsValidNumber(Me.ColdTout) Then tCout = Me.ColdTout.Value(Temperature.Unit.Celsius)
             Else
-                If IsValidNumber(Me._ColdStreamGroup.Segments.Item(coldSegmentsRange.To).FinalTemperature) Then
+                If UnitUtil.IsValidNumber(Me._ColdStreamGroup.Segments.Item(coldSegmentsRange.To).FinalTemperature) Then
                     tCout = Me._ColdStreamGroup.Segments.Item(coldSegmentsRange.To).FinalTemperature.Value(Temperature.Unit.Celsius)
                 End If
             End If
@@ -2112,9 +2112,9 @@ Namespace HeatExchange.PinchII.Model
             'Define Thin depending on its location in the range, start or final range
             If hotSegmentsRange.From = hotSegmentsRange.To Then
                 'Thin is the end of the range of segment.
-                If IsValidNumber(Me.HotTout) Then tHin = Me.HotTout.Value(Temperature.Unit.Celsius)
+                If UnitUtil.IsValidNumber(Me.HotTout) Then tHin = Me.HotTout.Value(Temperature.Unit.Celsius)
             Else
-                If IsValidNumber(Me._HotStreamGroup.Segments.Item(hotSegmentsRange.To).FinalTemperature) Then
+                If UnitUtil.IsValidNumber(Me._HotStreamGroup.Segments.Item(hotSegmentsRange.To).FinalTemperature) Then
                     tHin = Me._HotStreamGroup.Segments.Item(hotSegmentsRange.To).FinalTemperature.Value(Temperature.Unit.Celsius)
                 End If
             End If
@@ -2126,9 +2126,9 @@ Namespace HeatExchange.PinchII.Model
             'Define TCout depending on its location in the range, start or final range
             If coldSegmentsRange.From = coldSegmentsRange.To Then
                 'Tcout is the end of the range of segment.
-                If IsValidNumber(Me.ColdTout) Then tCout = Me.ColdTout.Value(Temperature.Unit.Celsius)
+                If UnitUtil.IsValidNumber(Me.ColdTout) Then tCout = Me.ColdTout.Value(Temperature.Unit.Celsius)
             Else
-                If IsValidNumber(Me._ColdStreamGroup.Segments.Item(coldSegmentsRange.To).FinalTemperature) Then
+                If UnitUtil.IsValidNumber(Me._ColdStreamGroup.Segments.Item(coldSegmentsRange.To).FinalTemperature) Then
                     tCout = Me._ColdStreamGroup.Segments.Item(coldSegmentsRange.To).FinalTemperature.Value(Temperature.Unit.Celsius)
                 End If
             End If
@@ -2185,9 +2185,9 @@ Namespace HeatExchange.PinchII.Model
             'Define Thin depending on its location in the range, start or final range
             If hotSegmentsRange.From = hotSegmentsRange.To Then
                 'Thin is the end of the range of segment.
-                If IsValidNumber(Me.HotTout) Then tHin = Me.HotTout.Value(Temperature.Unit.Celsius)
+                If UnitUtil.IsValidNumber(Me.HotTout) Then tHin = Me.HotTout.Value(Temperature.Unit.Celsius)
             Else
-                If IsValidNumber(Me._HotStreamGroup.Segments.Item(hotSegmentsRange.To).FinalTemperature) Then
+                If UnitUtil.IsValidNumber(Me._HotStreamGroup.Segments.Item(hotSegmentsRange.To).FinalTemperature) Then
                     tHin = Me._HotStreamGroup.Segments.Item(hotSegmentsRange.To).FinalTemperature.Value(Temperature.Unit.Celsius)
                 End If
             End If
@@ -2198,9 +2198,9 @@ Namespace HeatExchange.PinchII.Model
             'Define TCout depending on its location in the range, start or final range
             If coldSegmentsRange.From = coldSegmentsRange.To Then
                 'Tcout is the end of the range of segment.
-                If IsValidNumber(Me.ColdTin) Then tCout = Me.ColdTin.Value(Temperature.Unit.Celsius)
+                If UnitUtil.IsValidNumber(Me.ColdTin) Then tCout = Me.ColdTin.Value(Temperature.Unit.Celsius)
             Else
-                If IsValidNumber(Me._ColdStreamGroup.Segments.Item(coldSegmentsRange.To).InitialTemperature) Then
+                If UnitUtil.IsValidNumber(Me._ColdStreamGroup.Segments.Item(coldSegmentsRange.To).InitialTemperature) Then
                     tCout = Me._ColdStreamGroup.Segments.Item(coldSegmentsRange.To).InitialTemperature.Value(Temperature.Unit.Celsius)
                 End If
             End If

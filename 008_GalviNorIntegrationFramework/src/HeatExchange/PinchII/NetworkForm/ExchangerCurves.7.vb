@@ -69,7 +69,7 @@ Partial Public Class ExchangerCurves
             ' VB gives And a higher precedence than Or, so this reads as (IsHot And hot X valid)
             ' Or (Not IsHot And cold X valid). Points without a valid X on the chosen side are
             ' skipped.
-            If IsHot And IsValidNumber(pinchp.Courbe2XHot) Or Not IsHot And IsValidNumber(pinchp.Courbe2XCold) Then
+            If IsHot And UnitUtil.IsValidNumber(pinchp.Courbe2XHot) Or Not IsHot And UnitUtil.IsValidNumber(pinchp.Courbe2XCold) Then
                 If (pinchp.Courbe2XHot < Load And IsHot) Or (pinchp.Courbe2XCold < Load And Not IsHot) Then
                     pp1 = pinchp
                 Else
@@ -149,7 +149,7 @@ Partial Public Class ExchangerCurves
         Dim strHotStreams As String
         ' A load outside the hot curve gives an invalid temperature, and only the no-stream
         ' message is shown.
-        If IsValidNumber(hotTemp) Then
+        If UnitUtil.IsValidNumber(hotTemp) Then
             strHotStreams = String.Format("{0}  {1} {2}:{3}",
                                           GetString(STR_HOT_STREAMS),
                                           FormatNumber(hotTemp.Value(unitT), 0), unitT.Symbol, NEW_LINE)
@@ -162,7 +162,7 @@ Partial Public Class ExchangerCurves
             strHotStreams = GetString(STR_NO_HOT_STREAM)
         End If
         Dim strColdStreams As String
-        If IsValidNumber(ColdTemp) Then
+        If UnitUtil.IsValidNumber(ColdTemp) Then
             strColdStreams = String.Format("{0}  {1} {2}:{3}",
                                            GetString(STR_COLD_STREAMS),
                                            FormatNumber(ColdTemp.Value(unitT), 0), unitT.Symbol, NEW_LINE)
