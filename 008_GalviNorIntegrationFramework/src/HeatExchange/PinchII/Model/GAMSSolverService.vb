@@ -84,13 +84,13 @@ Namespace HeatExchange.PinchII.Model
         ''' </summary>
         Private Function BranchNodesCount(ByVal branch As Stream) As Integer
             Dim count As Integer = 0
-            Dim nextStreams As List(Of Stream) = Me._CurrentNetwork.FindNextStreams(Of Stream)(branch)
+            Dim nextStreams As List(Of Stream) = Me._CurrentNetwork.FindNextStreams(branch)
             While nextStreams.Count = 1
                 If nextStreams(0).TrunkBranchOrBypass <> TrunkBranchOrBypass.Branch Then Exit While
                 If _CurrentNetwork.IsMergingPoint(nextStreams(0).To) Then Exit While
 
                 If _CurrentNetwork.IsStreamConnectedToIUnit(nextStreams(0)) Then count += 1
-                nextStreams = Me._CurrentNetwork.FindNextStreams(Of Stream)(nextStreams(0))
+                nextStreams = Me._CurrentNetwork.FindNextStreams(nextStreams(0))
             End While
             'add 1 for Thermal Node when there is UEC on branch
             If count = 0 Then 'UEC is not directly connect to the splitter
@@ -621,7 +621,7 @@ Namespace HeatExchange.PinchII.Model
 
             Dim currentNodePosition As Integer = 1
 
-            Dim nextStreams As List(Of Stream) = Me._CurrentNetwork.FindNextStreams(Of Stream)(branch)
+            Dim nextStreams As List(Of Stream) = Me._CurrentNetwork.FindNextStreams(branch)
             While nextStreams.Count = 1
                 If nextStreams(0).TrunkBranchOrBypass = TrunkBranchOrBypass.Trunk Then Return Nothing
                 If Me._CurrentNetwork.IsStreamConnectedToIUnit(nextStreams(0)) Then
@@ -631,7 +631,7 @@ Namespace HeatExchange.PinchII.Model
                         currentNodePosition += 1
                     End If
                 End If
-                nextStreams = Me._CurrentNetwork.FindNextStreams(Of Stream)(nextStreams(0))
+                nextStreams = Me._CurrentNetwork.FindNextStreams(nextStreams(0))
             End While
             Return Nothing
         End Function

@@ -381,7 +381,7 @@ Public Class NetworkCreator
     ''' </summary>
     Public Sub CreatesNetworks()
         Select Case Me.AnalysisType
-            Case Framework.AnalysisTypeUtil.AnalysisType.TargetingOnly
+            Case AnalysisTypeUtil.AnalysisType.TargetingOnly
                 If _InitialNetwork Is Nothing Then
                     Dim NewNetwork As New TargetingNetwork()
                     NewNetwork.Name = Name

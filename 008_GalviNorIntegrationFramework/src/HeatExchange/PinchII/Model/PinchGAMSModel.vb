@@ -17,6 +17,11 @@ Namespace HeatExchange.PinchII.Model
         ThermodynamicWithSplitAndFlexibleTarget = 6  'run thermodynamic model with split with flexible target
         EconomicWithSplit = 7        'run economic model with split
         EconomicWithSplitAndFlexibleTarget = 8  'run economic model with split with flexible target
+        ' The same models under the names of the optimization modes that run them.
+        OperationOptimizationWithoutFlexibleTemperature = Thermodynamic
+        OperationOptimizationWithFlexibleTemperature = ThermodynamicWithFlexibleTarget
+        EconomicOptimizationWithoutFlexibleTemperature = Economic
+        EconomicOptimizationWithFlexibleTemperature = EconomicWithFlexibleTarget
 
     End Enum
 End Namespace

@@ -134,9 +134,9 @@ Namespace HeatExchange.PinchII.Model
                 Select Case columnName
                     Case PROPERTY_TEMPERATURE_FLEXIBILITY
                         Return ValidationRules.TemperatureFlexibilityRule.GetValidator.ValidateError(Me)
-                    Case NameOf(ProcessStreamGroup.TemperatureFlexibilityWarning)
+                    Case "TemperatureFlexibilityWarning"
                         Return ValidationRules.TemperatureFlexibilityRule.GetValidator.ValidateWarning(Me)
-                    Case NameOf(ProcessStreamGroup.TemperatureFlexibilityMessage)
+                    Case "TemperatureFlexibilityMessage"
                         Return ValidationRules.TemperatureFlexibilityRule.GetValidator.ValidateMessage(Me)
                     Case Else
                         Return MyBase.Item(columnName)

@@ -159,7 +159,7 @@ Namespace HeatExchange.PinchII.Model
 
             If Not UnitUtil.IsValidNumber(temperature) Then Return Nothing
 
-            Const TEMP_UNIT As Temperature.Unit = Temperature.Unit.Celsius
+            Dim TEMP_UNIT As Temperature.Unit = Temperature.Unit.Celsius
             For Each seg In _Segments
 
                 ' Segments without valid boundaries are skipped and never returned.

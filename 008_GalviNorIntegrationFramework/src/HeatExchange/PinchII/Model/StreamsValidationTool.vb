@@ -63,7 +63,7 @@ Namespace HeatExchange.PinchII.Model
                 stringError = ""
                 ' A non-empty result from the network's own indexer is logged under the network's
                 ' GUID and Name rather than under a stream.
-                stringError = Network(PROPERTY_GLOBALDT)
+                stringError = Network.Item(PROPERTY_GLOBALDT)
                 ' Verify Network error
                 If stringError <> "" Then
                     ErrorLog.Add(New ValidationItem() With {.Id = Network.GUID, .Name = Network.Name, .Comment = stringError})

@@ -188,7 +188,7 @@ Namespace HeatExchange.PinchII.Model
                 Dim targetingModel As TargetingNetwork = Network
                 ' A non-empty string from the network's indexer for GlobalDT is logged against the
                 ' network itself. That alone marks the network invalid.
-                validationError = Network(PROPERTY_GLOBAL_DT)
+                validationError = Network.Item(PROPERTY_GLOBAL_DT)
                 If validationError <> "" Then
                     ErrorLog.Add(New ValidationItem() With {.Id = Network.GUID, .Name = Network.Name, .Comment = validationError})
                 End If

@@ -1591,7 +1591,7 @@ Namespace HeatExchange.PinchII.Model
                     l_pinchstream = New PinchStreamInfo(l_stream, l_unit.Duty, network.GetIUnitDTMin(l_unit, True), True)
                     If TypeOf l_stream Is UtilityStream Then
                         l_pinchstream.Stream = New UtilityStream(CType(l_stream, UtilityStream))
-                        l_pinchstream.Stream.StreamType = Stream.StreamType.enumStreamType.HotUtility
+                        l_pinchstream.Stream.StreamType = HeatExchange.Stream.StreamType.enumStreamType.HotUtility
                     End If
                     validstreams.Add(l_pinchstream)
 
@@ -1601,7 +1601,7 @@ Namespace HeatExchange.PinchII.Model
                     l_pinchstream = New PinchStreamInfo(l_stream, l_unit.Duty, network.GetIUnitDTMin(l_unit, False), False)
                     If TypeOf l_stream Is UtilityStream Then
                         l_pinchstream.Stream = New UtilityStream(CType(l_stream, UtilityStream))
-                        l_pinchstream.Stream.StreamType = Stream.StreamType.enumStreamType.HotUtility
+                        l_pinchstream.Stream.StreamType = HeatExchange.Stream.StreamType.enumStreamType.HotUtility
                     End If
 
                     validstreams.Add(l_pinchstream)
@@ -1680,7 +1680,7 @@ Namespace HeatExchange.PinchII.Model
                                         Else
                                             s.UnknownCalculator.Unknowns.SetOff(8)
                                             'force segment outlet temperature to targeting stream inlet temperature and apply split factor
-                                            Dim cpi As Decimal = CType(s.MCp, Units.HeatCapacityFlowRate).Value(Units.HeatCapacityFlowRate.Unit.KiloWattPerCelsius)
+                                            Dim cpi As Decimal = CType(s.MCp, Units.HeatCapacityFlowRate).Value(ThermalLoad.HeatCapacityFlowRate.Unit.KiloWattPerCelsius)
                                             ' Segments ending above the targeting inlet are left
                                             ' as they are. A segment that starts at or below that
                                             ' inlet gets 0 kW. Otherwise its outlet is moved to
@@ -1688,11 +1688,11 @@ Namespace HeatExchange.PinchII.Model
                                             ' 80→30 °C, inlet 50 °C, MCp 3 kW/°C, split 40 %: 3 ×
                                             ' 0.4 × (80 − 50) = 36 kW.
                                             If (s.InitialTemperature <= targetingStream.InitialTemperature) Then
-                                                s.Duty = New Units.HeatLoad(0, Units.HeatLoad.Unit.KiloWatt)
+                                                s.Duty = New Units.HeatLoad(0, ThermalLoad.HeatLoad.Unit.KiloWatt)
                                             Else
                                                 s.FinalTemperature = targetingStream.InitialTemperature
-                                                Dim dutyi As Decimal = CDec(cpi * segmentSplitRatio * (CType(s.InitialTemperature, Units.Temperature).Value(Units.Temperature.Unit.Celsius) - CType(s.FinalTemperature, Units.Temperature).Value(Units.Temperature.Unit.Celsius)))
-                                                s.Duty = New Units.HeatLoad(dutyi, Units.HeatLoad.Unit.KiloWatt)
+                                                Dim dutyi As Decimal = CDec(cpi * segmentSplitRatio * (CType(s.InitialTemperature, Units.Temperature).Value(ThermalLoad.Temperature.Unit.Celsius) - CType(s.FinalTemperature, Units.Temperature).Value(ThermalLoad.Temperature.Unit.Celsius)))
+                                                s.Duty = New Units.HeatLoad(dutyi, ThermalLoad.HeatLoad.Unit.KiloWatt)
                                             End If
 
                                         End If
@@ -1700,13 +1700,13 @@ Namespace HeatExchange.PinchII.Model
                                     Next
                                 Else
                                     'one segment only
-                                    Dim cpi As Decimal = CType(processgroup.MCp, Units.HeatCapacityFlowRate).Value(Units.HeatCapacityFlowRate.Unit.KiloWattPerCelsius)
+                                    Dim cpi As Decimal = CType(processgroup.MCp, Units.HeatCapacityFlowRate).Value(ThermalLoad.HeatCapacityFlowRate.Unit.KiloWattPerCelsius)
                                     ' A single segment gets the same cut applied to the group
                                     ' itself. A group starting below the inlet ends up with a
                                     ' negative duty, which the duty check below drops.
                                     processgroup.FinalTemperature = CType(targetingStream.InitialTemperature.Clone, Units.Temperature)
-                                    Dim dutyi As Decimal = CDec(cpi * segmentSplitRatio * (CType(processgroup.InitialTemperature, Units.Temperature).Value(Units.Temperature.Unit.Celsius) - CType(processgroup.FinalTemperature, Units.Temperature).Value(Units.Temperature.Unit.Celsius)))
-                                    processgroup.Duty = New Units.HeatLoad(dutyi, Units.HeatLoad.Unit.KiloWatt)
+                                    Dim dutyi As Decimal = CDec(cpi * segmentSplitRatio * (CType(processgroup.InitialTemperature, Units.Temperature).Value(ThermalLoad.Temperature.Unit.Celsius) - CType(processgroup.FinalTemperature, Units.Temperature).Value(ThermalLoad.Temperature.Unit.Celsius)))
+                                    processgroup.Duty = New Units.HeatLoad(dutyi, ThermalLoad.HeatLoad.Unit.KiloWatt)
                                 End If
                             End If
                         End If
@@ -1720,7 +1720,7 @@ Namespace HeatExchange.PinchII.Model
                             Continue For
                         End If
                         ' Bypass streams with zero or negative duty 
-                        If CType(s.Duty, Units.HeatLoad).Value(Units.HeatLoad.Unit.KiloWatt) <= 0.0D Then
+                        If CType(s.Duty, Units.HeatLoad).Value(ThermalLoad.HeatLoad.Unit.KiloWatt) <= 0.0D Then
                             Continue For
                         Else
                             If s.Name.Equals("") Then
@@ -1737,7 +1737,7 @@ Namespace HeatExchange.PinchII.Model
                     Next
                 Else
                     ' Bypass streams with zero or negative duty 
-                    If CType(processgroup.Duty, Units.HeatLoad).Value(Units.HeatLoad.Unit.KiloWatt) <= 0.0D Then
+                    If CType(processgroup.Duty, Units.HeatLoad).Value(ThermalLoad.HeatLoad.Unit.KiloWatt) <= 0.0D Then
                         Continue For
                     End If
                     l_pinchstream = New PinchStreamInfo(CType(processgroup, PinchStream), processgroup.Duty, processgroup.DTMin, (CType(processgroup, PinchStream).IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Hot))
@@ -2347,7 +2347,7 @@ Namespace HeatExchange.PinchII.Model
 
             ' GlobalMinimumTemperatureApproach
             Select Case Network.DTMinType
-                Case DTMinType.GlobaDTmin
+                Case DTMinType.GlobalContribution
                     ' A minimum approach is reported only with a global DT.
                     rslts.MinimumTemperatureApproach = CType(Network.GlobalDt.Clone, Units.DeltaTemperature)
                 Case Else
@@ -3129,8 +3129,8 @@ Namespace HeatExchange.PinchII.Model
 
             l_DllCanPinch.Calculus(defaultDT, l_pinchstreams, network.DTMinType = DTMinType.IndividualContribution)
 
-            ScopeData.HotPinchTemperature = New Units.Temperature(l_DllCanPinch.HotPinchTemperature, Units.Temperature.Unit.Celsius)
-            ScopeData.ColdPinchTemperature = New Units.Temperature(l_DllCanPinch.ColdPinchTemperature, Units.Temperature.Unit.Celsius)
+            ScopeData.HotPinchTemperature = New Units.Temperature(l_DllCanPinch.HotPinchTemperature, ThermalLoad.Temperature.Unit.Celsius)
+            ScopeData.ColdPinchTemperature = New Units.Temperature(l_DllCanPinch.ColdPinchTemperature, ThermalLoad.Temperature.Unit.Celsius)
 
 
             Dim l_hotUtilityTheoreticalLoad As New ThermalLoad.HeatLoad(l_DllCanPinch.MinimumHotUtility, HeatLoad.Unit.KiloWatt)
@@ -3220,8 +3220,8 @@ Namespace HeatExchange.PinchII.Model
 
             l_DllCanPinch.Calculus(defaultDT, l_pinchstreams, network.DTMinType = DTMinType.IndividualContribution)
 
-            ScopeData.HotPinchTemperature = New Units.Temperature(l_DllCanPinch.HotPinchTemperature, Units.Temperature.Unit.Celsius)
-            ScopeData.ColdPinchTemperature = New Units.Temperature(l_DllCanPinch.ColdPinchTemperature, Units.Temperature.Unit.Celsius)
+            ScopeData.HotPinchTemperature = New Units.Temperature(l_DllCanPinch.HotPinchTemperature, ThermalLoad.Temperature.Unit.Celsius)
+            ScopeData.ColdPinchTemperature = New Units.Temperature(l_DllCanPinch.ColdPinchTemperature, ThermalLoad.Temperature.Unit.Celsius)
 
 
             Dim l_hotUtilityTheoreticalLoad As New ThermalLoad.HeatLoad(l_DllCanPinch.MinimumHotUtility, HeatLoad.Unit.KiloWatt)

@@ -179,7 +179,7 @@ Namespace HeatExchange.PinchII.Model
         Public Function GraphToImageFile(ByVal width As Integer, ByVal height As Integer, ByVal curveType As Parser.CurveType) As String
             ' GetTempFileName creates an empty file with a unique name. SaveImage then overwrites
             ' it with PNG data, even though the extension is .tmp.
-            Dim filename As String = IO.Path.GetTempFileName()
+            Dim filename As String = System.IO.Path.GetTempFileName()
 
             'Hide Annotations
             HideCCStreamsAnnotation()

@@ -11,7 +11,7 @@ Public Class GlobalDTVisibilityConverter : Implements System.Windows.Data.IValue
         Dim selectedType As DTMinType = CType(value, DTMinType)
         Select Case selectedType
             ' Every type other than Global collapses the input.
-            Case DTMinType.Global
+            Case DTMinType.GlobalContribution
                 Return Windows.Visibility.Visible
             Case Else
         End Select

@@ -26,7 +26,7 @@ Namespace HeatExchange.PinchII.NetworkForm
             Dim networkItem As INetworkItem = Nothing
             Dim heatExchanger As IUnit = Nothing
 
-            For Each value In values
+            For Each value As Object In values
                 If TypeOf (value) Is ANetwork Then
                     network = CType(value, ANetwork)
                 ElseIf TypeOf (value) Is Guid Then

@@ -61,7 +61,7 @@ Namespace HeatExchange.PinchII.NetworkForm
       Dim addingTool As AddingTool = Nothing
       Dim connector As StreamConnector = Nothing
       Dim Network As ADesignNetwork = Nothing
-      Dim streamGroup As StreamGroup = Nothing
+      Dim streamGroup As Model.StreamGroup = Nothing
       For Each value As Object In values
         If (TypeOf value Is StreamConnector) Then
           connector = CType(value, StreamConnector)

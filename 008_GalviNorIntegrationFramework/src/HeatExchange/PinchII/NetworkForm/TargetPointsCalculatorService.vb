@@ -109,7 +109,7 @@ Namespace HeatExchange.PinchII.NetworkForm
                     If (_HotPointList.Count > 0) Then
                         ' Sanitizing reads the current points, so it has to run before they are
                         ' disposed.
-                        Dim newPinchPointList As IList(Of Model.PinchPoint) = SanitizePinchPoints(_HotPointList, defaultHeatLoadUnit, defaultTemperatureUnit, isGrandComposite:=False)
+                        Dim newPinchPointList As IList(Of Model.PinchPoint) = SanitizePinchPoints(_HotPointList, defaultHeatLoadUnit, defaultTemperatureUnit, ColdThreshold:=False)
 
                         DisposeAndClearPinchPointList(_HotPointList)
                         _HotPointList = newPinchPointList.ToList
@@ -118,7 +118,7 @@ Namespace HeatExchange.PinchII.NetworkForm
 
                 If _ColdPointList IsNot Nothing Then
                     If (_ColdPointList.Count > 0) Then
-                        Dim newPinchPointList As IList(Of Model.PinchPoint) = SanitizePinchPoints(_ColdPointList, defaultHeatLoadUnit, defaultTemperatureUnit, isGrandComposite:=False)
+                        Dim newPinchPointList As IList(Of Model.PinchPoint) = SanitizePinchPoints(_ColdPointList, defaultHeatLoadUnit, defaultTemperatureUnit, ColdThreshold:=False)
 
                         DisposeAndClearPinchPointList(_ColdPointList)
                         _ColdPointList = newPinchPointList.ToList

@@ -512,7 +512,7 @@ Namespace HeatExchange.PinchII.NetworkWizard
                 If networkCreator.AllowCoolerHeaterInstallation = False Then
                     If (networkCreator.RetrofitChanges And RetrofitChanges.AddExchanger) <> CType(0, RetrofitChanges) AndAlso addExchangerFound = False Then
                         'Reset status in case there was an add exchanger.
-                        Threading.Thread.Sleep(500)
+                        System.Threading.Thread.Sleep(500)
                         ' The bar and the status rows are reset so the second pass shows its own
                         ' progress.
                         _BackgroundWorker.ReportProgress(0, ResourcesUtil.GetString(STR_OPTIMIZINGv2))
@@ -607,7 +607,7 @@ Namespace HeatExchange.PinchII.NetworkWizard
 
             Finally
                 'Cleaning temp directories is done asynchronious on a worker thread
-                Dim cleaner As Threading.Thread = New Threading.Thread(AddressOf EmptyWorkingDirectory)
+                Dim cleaner As System.Threading.Thread = New System.Threading.Thread(AddressOf EmptyWorkingDirectory)
                 cleaner.Start()
             End Try
         End Sub

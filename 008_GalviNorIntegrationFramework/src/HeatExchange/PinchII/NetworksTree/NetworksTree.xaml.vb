@@ -281,6 +281,14 @@ Partial Public Class ag : Inherits UserControl : Implements IDisposable
         _Controller.ShowDesignComparisons()
     End Sub
 
+    Private Sub AddEventHandlers()
+        If _Model IsNot Nothing Then AddHandler DirectCast(_Model, IEquipmentsModel).EquipmentUpdated, AddressOf HandleModelChanged
+    End Sub
+
+    Private Sub RemoveEventHandlers()
+        If _Model IsNot Nothing Then RemoveHandler DirectCast(_Model, IEquipmentsModel).EquipmentUpdated, AddressOf HandleModelChanged
+    End Sub
+
     Private Sub HandleModelChanged(ByVal sender As Object, ByVal e As EquipmentChangedEventArgs)
         UpdateNetworks()
     End Sub

@@ -404,7 +404,7 @@ StreamType.enumStreamType.ProcessSolid
             Dim processExchanger As Exchanger = Nothing
 
             ' create a process exchanger connector
-            processExchanger = New Exchanger(bIsEffluents)
+            processExchanger = New Exchanger()
             processExchanger.Name = name
             processExchanger.Duty = DirectCast(duty.Clone(), HeatLoad)
             importNetwork.AddOrUpdateNetworkItem(processExchanger)

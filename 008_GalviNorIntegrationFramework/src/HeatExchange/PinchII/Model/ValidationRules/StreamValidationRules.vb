@@ -607,7 +607,7 @@ Namespace HeatExchange.PinchII.Model.ValidationRules
 
             ' GlobalDt is checked only in GlobalContribution mode. In IndividualContribution mode
             ' the per-stream DTMin values are checked by the streams tool instead.
-            If item.DTMinType = Units.DTMinType.GlobalContribution Then
+            If item.DTMinType = DTMinType.GlobalContribution Then
                 If Not Units.UnitUtil.AreValidNumbers(item.GlobalDt) Then
                     Return ResourcesUtil.GetString(STR_GLOBAL_DT) & _
                         ResourcesUtil.GetString(STR_MUST_BE_VALID)
