@@ -512,27 +512,27 @@ Namespace HeatExchange.PinchII.Model
                 _GraphInfo.Add(Parser.CurveType.Composite, New GraphInfo(Nothing, "", Parser.CurveType.Composite))
             End If
             ' ####################### Create Hot Curve Serie ########################
-            Dim serie_hot_curve As Series = _GraphInfo(Parser.CurveType.Composite).Chart.Series.Add(SERIE_HOT_CURVE)
+            Dim serie_hot_curve As Series = _GraphInfo(Parser.CurveType.Composite).Chart.Series.Add(XYGraphsWrapper.SERIE_HOT_CURVE)
             serie_hot_curve.ChartType = SeriesChartType.Line
             serie_hot_curve.BorderWidth = CURVE_WIDTH
             serie_hot_curve.Color = DefaultBehavior.HOT_CURVE_COLOR
             ' ####################### Create Cold Curve Serie ########################
-            Dim serie_cold_curve As Series = _GraphInfo(Parser.CurveType.Composite).Chart.Series.Add(SERIE_COLD_CURVE)
+            Dim serie_cold_curve As Series = _GraphInfo(Parser.CurveType.Composite).Chart.Series.Add(XYGraphsWrapper.SERIE_COLD_CURVE)
             serie_cold_curve.ChartType = SeriesChartType.Line
             serie_cold_curve.BorderWidth = CURVE_WIDTH
             serie_cold_curve.Color = DefaultBehavior.COLD_CURVE_COLOR
             ' ####################### Create Pinch Point Serie #######################
-            Dim serie_pinch As Series = _GraphInfo(Parser.CurveType.Composite).Chart.Series.Add(SERIE_PINCH)
+            Dim serie_pinch As Series = _GraphInfo(Parser.CurveType.Composite).Chart.Series.Add(XYGraphsWrapper.SERIE_PINCH)
             serie_pinch.ChartType = SeriesChartType.Line
             serie_pinch.BorderWidth = CURVE_WIDTH
             serie_pinch.Color = Drawing.Color.Purple
             ' ####################### Create Hot Curve High Light Serie ########################
-            Dim serie_hot_highlight As Series = _GraphInfo(Parser.CurveType.Composite).Chart.Series.Add(SERIE_HOT_HIGHLIGHT)
+            Dim serie_hot_highlight As Series = _GraphInfo(Parser.CurveType.Composite).Chart.Series.Add(XYGraphsWrapper.SERIE_HOT_HIGHLIGHT)
             serie_hot_highlight.ChartType = SeriesChartType.Line
             serie_hot_highlight.BorderWidth = 4
             serie_hot_highlight.Color = HIGHLIGHT_COLOR
             ' ####################### Create Cold Curve High Light Serie ########################
-            Dim serie_cold_highlight As Series = _GraphInfo(Parser.CurveType.Composite).Chart.Series.Add(SERIE_COLD_HIGHLIGHT)
+            Dim serie_cold_highlight As Series = _GraphInfo(Parser.CurveType.Composite).Chart.Series.Add(XYGraphsWrapper.SERIE_COLD_HIGHLIGHT)
             serie_cold_highlight.ChartType = SeriesChartType.Line
             serie_cold_highlight.BorderWidth = 4
             serie_cold_highlight.Color = HIGHLIGHT_COLOR

@@ -1016,7 +1016,7 @@ Namespace HeatExchange.PinchII.NetworkForm
             ' empty popup is never shown.
             Try
 
-                Dim hxTable As New HeatExchangerTable(Network, UnitManager)
+                Dim hxTable As New ExchangersTable(Network, UnitManager)
 
                 ' The table and the comment box share HxTableHoster and HxTablePopup. Whatever is
                 ' in the hoster is cleared when the popup closes.
@@ -1065,9 +1065,9 @@ Namespace HeatExchange.PinchII.NetworkForm
         ''' </summary>
         Private Sub HandleHxTablePopupClosed(sender As Object, e As System.EventArgs)
             For Each child As Object In HxTableHoster.Children
-                ' Only HeatExchangerTable children are disposed. Other children, such as the
+                ' Only ExchangersTable children are disposed. Other children, such as the
                 ' comment box, are simply removed.
-                Dim hxTable As HeatExchangerTable = TryCast(child, HeatExchangerTable)
+                Dim hxTable As ExchangersTable = TryCast(child, ExchangersTable)
                 If hxTable IsNot Nothing Then
                     hxTable.Dispose()
                     hxTable = Nothing
