@@ -22,6 +22,7 @@ Partial Public Class ucFeedwaterInfo
     Private Const STR_MAKEUP_PERCENTAGE As Integer = 1704
 
     Private mobjModel As HeatRecoveryModel
+    Private mobjController As HeatRecoveryController
     Private mboolIsLoading As Boolean = False
     Private mstrStreamName As String = ""
     Public Shared ReadOnly StreamProperty As DependencyProperty =
@@ -86,6 +87,18 @@ Partial Public Class ucFeedwaterInfo
     End Property
     Public Sub ChangeRender(ByVal Theme As ColorThemeType)
 
+    End Sub
+
+    Public Sub AddEventHandlers() Implements BaseFramework.View.IForm.AddEventHandlers
+        AddHandler CType(mobjModel, Model.IEquipmentsModel).EquipmentUpdated, AddressOf OnModelChanged
+        AddHandler mobjController.UnitManager.UnitManagerChanged, AddressOf OnUnitManagerChanged
+        AddHandler mobjController.UtilityModelChanged, AddressOf OnUtilityModelChanged
+    End Sub
+
+    Public Sub RemoveEventHandlers() Implements BaseFramework.View.IForm.RemoveEventHandlers
+        RemoveHandler CType(mobjModel, Model.IEquipmentsModel).EquipmentUpdated, AddressOf OnModelChanged
+        RemoveHandler mobjController.UnitManager.UnitManagerChanged, AddressOf OnUnitManagerChanged
+        RemoveHandler mobjController.UtilityModelChanged, AddressOf OnUtilityModelChanged
     End Sub
 
     Public Sub RefreshForm() Implements BaseFramework.View.IMultiLangualForm.RefreshForm

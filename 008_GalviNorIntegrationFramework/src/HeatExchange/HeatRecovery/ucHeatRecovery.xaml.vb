@@ -90,6 +90,16 @@ Partial Public Class ucHeatRecovery
         Return ""
     End Function
 
+    Public Sub AddEventHandlers() Implements GalviNor.Integration.Framework.BaseFramework.View.IForm.AddEventHandlers
+        AddHandler CType(mobjBaseModel, IEquipmentsModel).EquipmentUpdated, AddressOf OnModelChanged
+        AddHandler CType(mobjProposedModel, IEquipmentsModel).EquipmentUpdated, AddressOf OnModelChanged
+    End Sub
+
+    Public Sub RemoveEventHandlers() Implements GalviNor.Integration.Framework.BaseFramework.View.IForm.RemoveEventHandlers
+        RemoveHandler CType(mobjBaseModel, IEquipmentsModel).EquipmentUpdated, AddressOf OnModelChanged
+        RemoveHandler CType(mobjProposedModel, IEquipmentsModel).EquipmentUpdated, AddressOf OnModelChanged
+    End Sub
+
     Public Sub RefreshForm() Implements GalviNor.Integration.Framework.BaseFramework.View.IForm.RefreshForm
         Me.RefreshResults()
     End Sub

@@ -67,6 +67,7 @@ Namespace HeatExchange.HeatRecovery
 
 #Region "Member"
         Private mobjModel As HeatRecoveryModel
+        Private mobjController As HeatRecoveryController
         Private mboolIsLoading As Boolean = False
         Private mboolUnitChanging As Boolean = False
         Private mstrStreamName As String = ""
@@ -262,6 +263,20 @@ Namespace HeatExchange.HeatRecovery
 #End Region
 
 #Region "Action"
+        Public Sub AddEventHandlers() Implements BaseFramework.View.IForm.AddEventHandlers
+            AddHandler CType(mobjModel, IEquipmentsModel).EquipmentUpdated, AddressOf OnModelChanged
+            AddHandler mobjController.GeneralInformationChanged, AddressOf OnGeneralInformationChanged
+            AddHandler mobjController.UnitManager.UnitManagerChanged, AddressOf OnUnitManagerChanged
+            AddHandler mobjController.UtilityModelChanged, AddressOf OnAllExchangersChanged
+        End Sub
+
+        Public Sub RemoveEventHandlers() Implements BaseFramework.View.IForm.RemoveEventHandlers
+            RemoveHandler CType(mobjModel, IEquipmentsModel).EquipmentUpdated, AddressOf OnModelChanged
+            RemoveHandler mobjController.GeneralInformationChanged, AddressOf OnGeneralInformationChanged
+            RemoveHandler mobjController.UnitManager.UnitManagerChanged, AddressOf OnUnitManagerChanged
+            RemoveHandler mobjController.UtilityModelChanged, AddressOf OnAllExchangersChanged
+        End Sub
+
         Public Sub RefreshForm() Implements BaseFramework.View.IForm.RefreshForm
 
         End Sub

@@ -199,8 +199,16 @@ Namespace HeatExchange.HeatRecovery
             mboolIsLoading = boolCurrentValue
         End Sub
 
-        Public Sub RemoveEventHandlers() Implements BaseFramework.View.IForm.RemoveEventHandlers
+        Public Sub AddEventHandlers() Implements BaseFramework.View.IForm.AddEventHandlers
+            AddHandler CType(mobjModel, IEquipmentsModel).EquipmentUpdated, AddressOf OnModelChanged
+            AddHandler mobjController.GeneralInformationChanged, AddressOf OnGeneralInformationChanged
+            AddHandler mobjController.UnitManager.UnitManagerChanged, AddressOf OnUnitManagerChanged
+        End Sub
 
+        Public Sub RemoveEventHandlers() Implements BaseFramework.View.IForm.RemoveEventHandlers
+            RemoveHandler CType(mobjModel, IEquipmentsModel).EquipmentUpdated, AddressOf OnModelChanged
+            RemoveHandler mobjController.GeneralInformationChanged, AddressOf OnGeneralInformationChanged
+            RemoveHandler mobjController.UnitManager.UnitManagerChanged, AddressOf OnUnitManagerChanged
         End Sub
         Public Sub RefreshForm() Implements IMultiLangualForm.RefreshForm
 

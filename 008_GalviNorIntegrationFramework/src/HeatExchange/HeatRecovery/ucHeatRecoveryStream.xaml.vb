@@ -14,6 +14,7 @@ Partial Public Class ucHeatRecoveryStream
     ''' name go through it.
     ''' </summary>
     Private mobjModel As HeatRecoveryModel
+    Private mobjController As HeatRecoveryController
     Private Const STR_INFORMATIONS As Integer = 5112
     Private Const STR_HEATING_SEQUENCE As Integer = 5101
     Private Const STR_MAKE_UP As Integer = 5110
@@ -171,6 +172,14 @@ Partial Public Class ucHeatRecoveryStream
                             New ucHeatRecoveryExchangers(mobjController, mobjModel, Stream),
                             ResourcesUtil.GetString(STR_INFORMATIONS), Nothing))
         End If
+    End Sub
+
+    Public Sub AddEventHandlers() Implements BaseFramework.View.IForm.AddEventHandlers
+        AddHandler CType(mobjModel, IEquipmentsModel).EquipmentUpdated, AddressOf OnModelChanged
+    End Sub
+
+    Public Sub RemoveEventHandlers() Implements BaseFramework.View.IForm.RemoveEventHandlers
+        RemoveHandler CType(mobjModel, IEquipmentsModel).EquipmentUpdated, AddressOf OnModelChanged
     End Sub
 
     Public Sub RefreshForm() Implements BaseFramework.View.IMultiLangualForm.RefreshForm

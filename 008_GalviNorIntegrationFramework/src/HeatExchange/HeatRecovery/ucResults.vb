@@ -20,6 +20,8 @@ Namespace HeatExchange.HeatRecovery
         Protected Const STR_PROPOSED As Integer = 1231
         Protected Const STR_DIFFERENCE As Integer = 1232
 
+        Protected _Controller As HeatRecoveryController
+
         ''' <summary>
         ''' Called on load and on every model or unit change, so it must be safe to repeat.
         ''' </summary>
@@ -69,6 +71,22 @@ Namespace HeatExchange.HeatRecovery
 #End Region
 
 #Region " Methods "
+
+        Protected Sub AddEventHandlers() Implements BaseFramework.View.IForm.AddEventHandlers
+            If _Controller Is Nothing Then Return
+            AddHandler _Controller.GeneralInformationChanged, AddressOf HandleGeneralInformationChanged
+            AddHandler CType(_Controller.ModelBase, Model.IEquipmentsModel).EquipmentUpdated, AddressOf HandleModelChanged
+            AddHandler CType(_Controller.ModelProposed, Model.IEquipmentsModel).EquipmentUpdated, AddressOf HandleModelChanged
+            AddHandler _Controller.UnitManager.UnitManagerChanged, AddressOf HandleUnitManagerChanged
+        End Sub
+
+        Protected Sub RemoveEventHandlers() Implements BaseFramework.View.IForm.RemoveEventHandlers
+            If _Controller Is Nothing Then Return
+            RemoveHandler _Controller.GeneralInformationChanged, AddressOf HandleGeneralInformationChanged
+            RemoveHandler CType(_Controller.ModelBase, Model.IEquipmentsModel).EquipmentUpdated, AddressOf HandleModelChanged
+            RemoveHandler CType(_Controller.ModelProposed, Model.IEquipmentsModel).EquipmentUpdated, AddressOf HandleModelChanged
+            RemoveHandler _Controller.UnitManager.UnitManagerChanged, AddressOf HandleUnitManagerChanged
+        End Sub
 
         ''' <summary>
         ''' HandleGeneralInformationChanged

@@ -16,7 +16,7 @@ Namespace HeatExchange.PinchI
 ''' the controller.
 ''' </summary>
 Public Class frmModuleGlobal
-    Implements IReportBuilderForm
+    Implements IForm, IReportBuilderForm
 
 #Region "Fields"
     Private Const FONT_NAME As String = "Tahoma"
@@ -266,7 +266,7 @@ Public Class frmModuleGlobal
     ''' Holds mboolIsLoading for the whole refresh, so setting combo items and txtDT here does not
     ''' fire the handlers that write back to the controller.
     ''' </summary>
-    Public Sub RefreshForm()
+    Public Sub RefreshForm() Implements IForm.RefreshForm
         If Me.mboolIsLoading Then Exit Sub
 
         Me.mboolIsLoading = True
