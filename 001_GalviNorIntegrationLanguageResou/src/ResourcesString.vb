@@ -66,5 +66,14 @@ Public Enum ResourcesString
     DESCRIPTION_COOLING_INLETWATERTEMP_IN_OILCOOLER_WITHHR = -28
     DESCRIPTION_COMPRESSORSTAGE_INTERCOOLERTOUT = -29
     DESCRIPTION_COOLING_OUTLETWATERTEMP_WITHHR = -30
+    PMEWPReports_Title_Equipment = -31
+    ResultsSummary_Topic_Compression_HeatRecovery = -32
+    ResultsSummary_Topic_RemainingEnergyAvailable = -33
+    ResultsSummary_Topic_Compression_ElectricityCost = -34
+    ResultsSummary_Unit_Dollar = -35
+    ResultsSummary_Topic_Compression_ElectricityCO2Emissions = -36
+    COMP_AirFlowRate = -37
+    COMP_Temperature = -38
+    COMP_OilReturnTemperature = -39
 
 End Enum
