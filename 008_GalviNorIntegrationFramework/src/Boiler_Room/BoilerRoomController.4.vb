@@ -27,6 +27,9 @@ Namespace Boiler_Room
         Implements IWaterheaterFormController
         Implements IFlashCondenserFormController
 
+        Private Const STR_BASE_SMALL As Integer = 900
+        Private Const STR_PROPOSED_SMALL As Integer = 901
+
 #Region "Event Handlers"
 
 #Region "Economizer"
@@ -294,35 +297,35 @@ Namespace Boiler_Room
                         Dim eqAccess As IValidateEquipment = CType(eqpTemp, IValidateEquipment)
                         ' Case labels always come from the English resources, whatever the
                         ' interface language.
-                        ErrorStack = eqAccess.ValidateEquipment(ResourcesUtil.GetString(LanguageResources.ResourceID.STR_BASE_SMALL, LanguageSelection.English), ErrorStack)
+                        ErrorStack = eqAccess.ValidateEquipment(ResourcesUtil.GetString(STR_BASE_SMALL, LanguageSelection.English), ErrorStack)
                     End If
                 Next
                 'Validate Blowdowns
                 For Each eqpTemp As BaseEquipment In Me.mobjBoilerRoomProject.BaseBoilerroom.Blowdowns
                     If TypeOf eqpTemp Is IValidateEquipment Then
                         Dim eqAccess As IValidateEquipment = CType(eqpTemp, IValidateEquipment)
-                        ErrorStack = eqAccess.ValidateEquipment(ResourcesUtil.GetString(LanguageResources.ResourceID.STR_BASE_SMALL, LanguageSelection.English), ErrorStack)
+                        ErrorStack = eqAccess.ValidateEquipment(ResourcesUtil.GetString(STR_BASE_SMALL, LanguageSelection.English), ErrorStack)
                     End If
                 Next
                 'Validate Economizer
                 For Each eqpTemp As BaseEquipment In Me.mobjBoilerRoomProject.BaseBoilerroom.Economizers
                     If TypeOf eqpTemp Is IValidateEquipment Then
                         Dim eqAccess As IValidateEquipment = CType(eqpTemp, IValidateEquipment)
-                        ErrorStack = eqAccess.ValidateEquipment(ResourcesUtil.GetString(LanguageResources.ResourceID.STR_BASE_SMALL, LanguageSelection.English), ErrorStack)
+                        ErrorStack = eqAccess.ValidateEquipment(ResourcesUtil.GetString(STR_BASE_SMALL, LanguageSelection.English), ErrorStack)
                     End If
                 Next
                 'Validate Flash Condenser
                 For Each eqpTemp As BaseEquipment In Me.mobjBoilerRoomProject.BaseBoilerroom.FlashCondensers
                     If TypeOf eqpTemp Is IValidateEquipment Then
                         Dim eqAccess As IValidateEquipment = CType(eqpTemp, IValidateEquipment)
-                        ErrorStack = eqAccess.ValidateEquipment(ResourcesUtil.GetString(LanguageResources.ResourceID.STR_BASE_SMALL, LanguageSelection.English), ErrorStack)
+                        ErrorStack = eqAccess.ValidateEquipment(ResourcesUtil.GetString(STR_BASE_SMALL, LanguageSelection.English), ErrorStack)
                     End If
                 Next
                 'Validate Water Heater
                 For Each eqpTemp As BaseEquipment In Me.mobjBoilerRoomProject.BaseBoilerroom.WaterHeaters
                     If TypeOf eqpTemp Is IValidateEquipment Then
                         Dim eqAccess As IValidateEquipment = CType(eqpTemp, IValidateEquipment)
-                        ErrorStack = eqAccess.ValidateEquipment(ResourcesUtil.GetString(LanguageResources.ResourceID.STR_BASE_SMALL, LanguageSelection.English), ErrorStack)
+                        ErrorStack = eqAccess.ValidateEquipment(ResourcesUtil.GetString(STR_BASE_SMALL, LanguageSelection.English), ErrorStack)
                     End If
                 Next
             End If
@@ -333,35 +336,35 @@ Namespace Boiler_Room
                 For Each eqpTemp As BaseEquipment In Me.mobjBoilerRoomProject.ProposedBoilerroom.Boilers
                     If TypeOf eqpTemp Is IValidateEquipment Then
                         Dim eqAccess As IValidateEquipment = CType(eqpTemp, IValidateEquipment)
-                        ErrorStack = eqAccess.ValidateEquipment(ResourcesUtil.GetString(LanguageResources.ResourceID.STR_PROPOSED_SMALL, LanguageSelection.English), ErrorStack)
+                        ErrorStack = eqAccess.ValidateEquipment(ResourcesUtil.GetString(STR_PROPOSED_SMALL, LanguageSelection.English), ErrorStack)
                     End If
                 Next
                 'Validate Blowdowns
                 For Each eqpTemp As BaseEquipment In Me.mobjBoilerRoomProject.ProposedBoilerroom.Blowdowns
                     If TypeOf eqpTemp Is IValidateEquipment Then
                         Dim eqAccess As IValidateEquipment = CType(eqpTemp, IValidateEquipment)
-                        ErrorStack = eqAccess.ValidateEquipment(ResourcesUtil.GetString(LanguageResources.ResourceID.STR_PROPOSED_SMALL, LanguageSelection.English), ErrorStack)
+                        ErrorStack = eqAccess.ValidateEquipment(ResourcesUtil.GetString(STR_PROPOSED_SMALL, LanguageSelection.English), ErrorStack)
                     End If
                 Next
                 'Validate Economizer
                 For Each eqpTemp As BaseEquipment In Me.mobjBoilerRoomProject.ProposedBoilerroom.Economizers
                     If TypeOf eqpTemp Is IValidateEquipment Then
                         Dim eqAccess As IValidateEquipment = CType(eqpTemp, IValidateEquipment)
-                        ErrorStack = eqAccess.ValidateEquipment(ResourcesUtil.GetString(LanguageResources.ResourceID.STR_PROPOSED_SMALL, LanguageSelection.English), ErrorStack)
+                        ErrorStack = eqAccess.ValidateEquipment(ResourcesUtil.GetString(STR_PROPOSED_SMALL, LanguageSelection.English), ErrorStack)
                     End If
                 Next
                 'Validate Flash Condenser
                 For Each eqpTemp As BaseEquipment In Me.mobjBoilerRoomProject.ProposedBoilerroom.FlashCondensers
                     If TypeOf eqpTemp Is IValidateEquipment Then
                         Dim eqAccess As IValidateEquipment = CType(eqpTemp, IValidateEquipment)
-                        ErrorStack = eqAccess.ValidateEquipment(ResourcesUtil.GetString(LanguageResources.ResourceID.STR_PROPOSED_SMALL, LanguageSelection.English), ErrorStack)
+                        ErrorStack = eqAccess.ValidateEquipment(ResourcesUtil.GetString(STR_PROPOSED_SMALL, LanguageSelection.English), ErrorStack)
                     End If
                 Next
                 'Validate Water Heater
                 For Each eqpTemp As BaseEquipment In Me.mobjBoilerRoomProject.ProposedBoilerroom.WaterHeaters
                     If TypeOf eqpTemp Is IValidateEquipment Then
                         Dim eqAccess As IValidateEquipment = CType(eqpTemp, IValidateEquipment)
-                        ErrorStack = eqAccess.ValidateEquipment(ResourcesUtil.GetString(LanguageResources.ResourceID.STR_PROPOSED_SMALL, LanguageSelection.English), ErrorStack)
+                        ErrorStack = eqAccess.ValidateEquipment(ResourcesUtil.GetString(STR_PROPOSED_SMALL, LanguageSelection.English), ErrorStack)
                     End If
                 Next
             End If

@@ -5,6 +5,7 @@ Imports GalviNor.Integration.Framework.BaseFramework.Controller
 Imports GalviNor.Integration.Framework.BaseFramework.CustomControl
 Imports GalviNor.Integration.Framework.BaseFramework.CustomExcel
 Imports GalviNor.Integration.Framework.Utilities.Color
+Imports GalviNor.Integration.LanguageResources
 Imports GalviNor.Integration.LanguageResources.ResourcesUtil
 Imports GalviNor.Units
 Imports GalviNor.Integration.Framework.BaseFramework.Equipment
@@ -42,7 +43,7 @@ Namespace Compression
             If Not ProposedEquip Is Nothing Then
                 strCoolingSystemName = ProposedEquip.Name
             End If
-            tdnLineNode.Topic = GetString(ResourceStrings.DESCRIPTION_COOLING_INLETWATERTEMP_WITHHR, LanguageSelection.Selected)
+            tdnLineNode.Topic = GetString(ResourcesString.DESCRIPTION_COOLING_INLETWATERTEMP_WITHHR, LanguageSelection.Selected)
             tdnLineNode.Unit = TemperatureUnit
             tdnLineNode.UnitsList = TemperatureUnitList
             tdnLineNode.DecimalPrecision = 1
@@ -61,7 +62,7 @@ Namespace Compression
             ' further down does not remove it from tdnLineNode.Nodes.
             Dim tdnChildLineNode As MeasureLineNode = New MeasureLineNode("Temperature")
             tdnLineNode.Nodes.Add(tdnChildLineNode)
-            tdnChildLineNode.Topic = GetString(ResourceStrings.DESCRIPTION_COOLING_INLETWATERTEMP_IN_INTERCOOLER_WITHHR, LanguageSelection.Selected)
+            tdnChildLineNode.Topic = GetString(ResourcesString.DESCRIPTION_COOLING_INLETWATERTEMP_IN_INTERCOOLER_WITHHR, LanguageSelection.Selected)
             tdnChildLineNode.Unit = TemperatureUnit
             tdnChildLineNode.UnitsList = TemperatureUnitList
             tdnChildLineNode.DecimalPrecision = 1
@@ -101,7 +102,7 @@ Namespace Compression
                                         ' The topic is built as name & resource text & key & ")".
                                         ' For example, compressor "C1" with stage key 2 gives "C1"
                                         ' & text & "2)".
-                                        tdnCompStageLineNode.Topic = objCompressor.Name & GetString(ResourceStrings.DESCRIPTION_COMPRESSORSTAGE_INTERCOOLERTOUT, LanguageSelection.Selected) & CType(intCompStageKey, String) & ")"
+                                        tdnCompStageLineNode.Topic = objCompressor.Name & GetString(ResourcesString.DESCRIPTION_COMPRESSORSTAGE_INTERCOOLERTOUT, LanguageSelection.Selected) & CType(intCompStageKey, String) & ")"
                                         tdnCompStageLineNode.TopicLinked = True
                                         tdnCompStageLineNode.Unit = TemperatureUnit
                                         tdnCompStageLineNode.UnitsList = TemperatureUnitList
@@ -169,7 +170,7 @@ Namespace Compression
                                         If boolFoundFound = False Then
                                             Dim tdnCompStageLineNode As MeasureLineNode = New MeasureLineNode("Temperature")
                                             tdnChildLineNode.Nodes.Add(tdnCompStageLineNode)
-                                            tdnCompStageLineNode.Topic = objProposedCompressor.Name & GetString(ResourceStrings.DESCRIPTION_COMPRESSORSTAGE_INTERCOOLERTOUT, LanguageSelection.Selected) & CType(intCompStageKey, String) & ")"
+                                            tdnCompStageLineNode.Topic = objProposedCompressor.Name & GetString(ResourcesString.DESCRIPTION_COMPRESSORSTAGE_INTERCOOLERTOUT, LanguageSelection.Selected) & CType(intCompStageKey, String) & ")"
                                             tdnCompStageLineNode.TopicLinked = True
                                             tdnCompStageLineNode.Unit = TemperatureUnit
                                             tdnCompStageLineNode.UnitsList = TemperatureUnitList
@@ -190,7 +191,7 @@ Namespace Compression
             ' aftercooler node.
             tdnChildLineNode = New MeasureLineNode("Temperature")
             tdnLineNode.Nodes.Add(tdnChildLineNode)
-            tdnChildLineNode.Topic = GetString(ResourceStrings.DESCRIPTION_COOLING_INLETWATERTEMP_IN_AFTERCOOLER_WITHHR, LanguageSelection.Selected)
+            tdnChildLineNode.Topic = GetString(ResourcesString.DESCRIPTION_COOLING_INLETWATERTEMP_IN_AFTERCOOLER_WITHHR, LanguageSelection.Selected)
             tdnChildLineNode.Unit = TemperatureUnit
             tdnChildLineNode.UnitsList = TemperatureUnitList
             tdnChildLineNode.DecimalPrecision = 1
@@ -304,7 +305,7 @@ Namespace Compression
             ' The aftercooler node stays attached. The variable now holds the oil cooler node.
             tdnChildLineNode = New MeasureLineNode("Temperature")
             tdnLineNode.Nodes.Add(tdnChildLineNode)
-            tdnChildLineNode.Topic = GetString(ResourceStrings.DESCRIPTION_COOLING_INLETWATERTEMP_IN_OILCOOLER_WITHHR, LanguageSelection.Selected)
+            tdnChildLineNode.Topic = GetString(ResourcesString.DESCRIPTION_COOLING_INLETWATERTEMP_IN_OILCOOLER_WITHHR, LanguageSelection.Selected)
             tdnChildLineNode.Unit = TemperatureUnit
             tdnChildLineNode.UnitsList = TemperatureUnitList
             tdnChildLineNode.DecimalPrecision = 1
@@ -425,7 +426,7 @@ Namespace Compression
             If Not ProposedEquip Is Nothing Then
                 strCoolingSystemName = ProposedEquip.Name
             End If
-            tdnLineNode.Topic = GetString(ResourceStrings.DESCRIPTION_COOLING_OUTLETWATERTEMP_WITHHR, LanguageSelection.Selected)
+            tdnLineNode.Topic = GetString(ResourcesString.DESCRIPTION_COOLING_OUTLETWATERTEMP_WITHHR, LanguageSelection.Selected)
             tdnLineNode.Unit = TemperatureUnit
             tdnLineNode.UnitsList = TemperatureUnitList
             tdnLineNode.DecimalPrecision = 1

@@ -46,7 +46,7 @@ Namespace Compression
                 tempName = ProposedEquip.Name
             End If
             'Create one real Summary Node per base sample
-            rootNode.Topic = ResourcesUtil.GetString(ResourceIDs.COMP_AirFlowRate)
+            rootNode.Topic = ResourcesUtil.GetString(ResourcesString.COMP_AirFlowRate)
             rootNode.Unit = Unite
             rootNode.UnitsList = UniteList
             rootNode.DecimalPrecision = 2
@@ -250,7 +250,7 @@ Namespace Compression
             End If
 
             'Create one real Summary Node per base sample
-            rootNode.Topic = ResourcesUtil.GetString(ResourceIDs.COMP_Temperature)
+            rootNode.Topic = ResourcesUtil.GetString(ResourcesString.COMP_Temperature)
             rootNode.Unit = Unite
             rootNode.UnitsList = UniteList
             ' Temperatures use one decimal. Leaves below repeat this value to stay consistent with
@@ -426,7 +426,7 @@ Namespace Compression
             End If
 
             'Create one real Summary Node per base sample
-            rootNode.Topic = ResourcesUtil.GetString(ResourceIDs.COMP_OilReturnTemperature)
+            rootNode.Topic = ResourcesUtil.GetString(ResourcesString.COMP_OilReturnTemperature)
             rootNode.Unit = Unite
             rootNode.UnitsList = UniteList
             rootNode.DecimalPrecision = 1

@@ -70,7 +70,7 @@ Partial Public Class frmGeneralInformation
         'Validate Water Cost
         If Not Decimal.TryParse(txtWaterCost.Text, mobjGeneralInformations.WaterCost) Then
             mboolIsValid = False
-            oValidationStack.Push(New BaseFramework.ValidationItem(res.GetString(res.STR_GENERAL_INFORMATION, lang.currLanguage), res.GetString(res.STR_WATER_COST_IS_INVALID, lang.currLanguage), intCursorID, BaseFramework.BaseEquipmentType.NONE))
+            oValidationStack.Push(New BaseFramework.ValidationItem(res.GetString(STR_GENERAL_INFORMATION, lang.currLanguage), res.GetString(STR_WATER_COST_IS_INVALID, lang.currLanguage), intCursorID, BaseFramework.BaseEquipmentType.NONE))
         End If
 
         'Validate Electricity Costs
@@ -83,7 +83,7 @@ Partial Public Class frmGeneralInformation
             Fuels.Electricity.Cost = New EnergyCost(dblCost, LatentHeat.OneGigaJoulePerKilo, elecUnit)
         Else
             mboolIsValid = False
-            oValidationStack.Push(New BaseFramework.ValidationItem(res.GetString(res.STR_GENERAL_INFORMATION, lang.currLanguage), res.GetString(res.STR_ELECTRICITY_COST_IS_INVALID, lang.currLanguage), intCursorID, BaseFramework.BaseEquipmentType.NONE))
+            oValidationStack.Push(New BaseFramework.ValidationItem(res.GetString(STR_GENERAL_INFORMATION, lang.currLanguage), res.GetString(STR_ELECTRICITY_COST_IS_INVALID, lang.currLanguage), intCursorID, BaseFramework.BaseEquipmentType.NONE))
         End If
 
         'Validate Electricity Co2
@@ -91,7 +91,7 @@ Partial Public Class frmGeneralInformation
             Fuels.Electricity.CO2 = New Units.Co2Ratio(dblCost, LatentHeat.OneGigaJoulePerKilo, co2Unit)
         Else
             mboolIsValid = False
-            oValidationStack.Push(New BaseFramework.ValidationItem(res.GetString(res.STR_GENERAL_INFORMATION, lang.currLanguage), res.GetString(res.STR_ELECTRICITY_CO2_IS_INVALID), intCursorID, BaseFramework.BaseEquipmentType.NONE))
+            oValidationStack.Push(New BaseFramework.ValidationItem(res.GetString(STR_GENERAL_INFORMATION, lang.currLanguage), res.GetString(STR_ELECTRICITY_CO2_IS_INVALID), intCursorID, BaseFramework.BaseEquipmentType.NONE))
         End If
 
         'Validate Natural Gas Costs
@@ -105,7 +105,7 @@ Partial Public Class frmGeneralInformation
                 Fuels.NaturalGas.Cost = New EnergyCost(dblCost, Fuels.NaturalGas.HHV, naturalGasUnit, Fuels.NaturalGas.Density)
             Else
                 mboolIsValid = False
-                oValidationStack.Push(New BaseFramework.ValidationItem(res.GetString(res.STR_GENERAL_INFORMATION, lang.currLanguage), res.GetString(res.STR_NATURAL_GAS_COST_IS_INVALID, lang.currLanguage), intCursorID, BaseFramework.BaseEquipmentType.NONE))
+                oValidationStack.Push(New BaseFramework.ValidationItem(res.GetString(STR_GENERAL_INFORMATION, lang.currLanguage), res.GetString(STR_NATURAL_GAS_COST_IS_INVALID, lang.currLanguage), intCursorID, BaseFramework.BaseEquipmentType.NONE))
             End If
 
         End If
@@ -119,7 +119,7 @@ Partial Public Class frmGeneralInformation
                 Fuels.Oil2.Cost = New EnergyCost(dblCost, Fuels.Oil2.HHV, oil2Unit, Fuels.Oil2.Density)
             Else
                 mboolIsValid = False
-                oValidationStack.Push(New BaseFramework.ValidationItem(res.GetString(res.STR_GENERAL_INFORMATION, lang.currLanguage), res.GetString(res.STR_OIL_NO_2_COST_IS_INVALID, lang.currLanguage), intCursorID, BaseFramework.BaseEquipmentType.NONE))
+                oValidationStack.Push(New BaseFramework.ValidationItem(res.GetString(STR_GENERAL_INFORMATION, lang.currLanguage), res.GetString(STR_OIL_NO_2_COST_IS_INVALID, lang.currLanguage), intCursorID, BaseFramework.BaseEquipmentType.NONE))
             End If
 
         End If
@@ -132,7 +132,7 @@ Partial Public Class frmGeneralInformation
                 Fuels.Oil2LowSulphur.Cost = New EnergyCost(dblCost, Fuels.Oil2LowSulphur.HHV, oil2LowSulphurUnit, Fuels.Oil2LowSulphur.Density)
             Else
                 mboolIsValid = False
-                oValidationStack.Push(New BaseFramework.ValidationItem(res.GetString(res.STR_GENERAL_INFORMATION, lang.currLanguage), res.GetString(res.STR_OIL_NO_2_COST_LOW_SULPHUR_IS_INVALID, lang.currLanguage), intCursorID, BaseFramework.BaseEquipmentType.NONE))
+                oValidationStack.Push(New BaseFramework.ValidationItem(res.GetString(STR_GENERAL_INFORMATION, lang.currLanguage), res.GetString(STR_OIL_NO_2_COST_LOW_SULPHUR_IS_INVALID, lang.currLanguage), intCursorID, BaseFramework.BaseEquipmentType.NONE))
             End If
 
         End If
@@ -144,7 +144,7 @@ Partial Public Class frmGeneralInformation
                 Fuels.Oil6.Cost = New EnergyCost(dblCost, Fuels.Oil6.HHV, oil6Unit, Fuels.Oil6.Density)
             Else
                 mboolIsValid = False
-                oValidationStack.Push(New BaseFramework.ValidationItem(res.GetString(res.STR_GENERAL_INFORMATION, lang.currLanguage), res.GetString(res.STR_OIL_NO_6_COST_IS_INVALID, lang.currLanguage), intCursorID, BaseFramework.BaseEquipmentType.NONE))
+                oValidationStack.Push(New BaseFramework.ValidationItem(res.GetString(STR_GENERAL_INFORMATION, lang.currLanguage), res.GetString(STR_OIL_NO_6_COST_IS_INVALID, lang.currLanguage), intCursorID, BaseFramework.BaseEquipmentType.NONE))
             End If
 
         End If
@@ -156,7 +156,7 @@ Partial Public Class frmGeneralInformation
                 Fuels.Oil6LowSulphur.Cost = New EnergyCost(dblCost, Fuels.Oil6LowSulphur.HHV, oil6LowSulphurUnit, Fuels.Oil6LowSulphur.Density)
             Else
                 mboolIsValid = False
-                oValidationStack.Push(New BaseFramework.ValidationItem(res.GetString(res.STR_GENERAL_INFORMATION, lang.currLanguage), res.GetString(res.STR_OIL_NO_6_COST_LOW_SULPHUR_IS_INVALID, lang.currLanguage), intCursorID, BaseFramework.BaseEquipmentType.NONE))
+                oValidationStack.Push(New BaseFramework.ValidationItem(res.GetString(STR_GENERAL_INFORMATION, lang.currLanguage), res.GetString(STR_OIL_NO_6_COST_LOW_SULPHUR_IS_INVALID, lang.currLanguage), intCursorID, BaseFramework.BaseEquipmentType.NONE))
             End If
 
         End If
@@ -241,7 +241,7 @@ Partial Public Class frmGeneralInformation
 
         ' Pushed last, even with no errors, so this section header is on top of the LIFO stack and
         ' comes out first.
-        oValidationStack.Push(New BaseFramework.ValidationItem(res.GetString(res.STR_GENERAL_INFORMATION, lang.currLanguage), BaseFramework.BaseEquipmentType.NONE))
+        oValidationStack.Push(New BaseFramework.ValidationItem(res.GetString(STR_GENERAL_INFORMATION, lang.currLanguage), BaseFramework.BaseEquipmentType.NONE))
         mobjController.AddErrorLog(oValidationStack)
     End Sub
 
@@ -274,7 +274,7 @@ Partial Public Class frmGeneralInformation
 
                     ' The row's Name is used as the section of this error instead of the
                     ' general-information header.
-                    ValidationStack.Push(New BaseFramework.ValidationItem(custFuelsIndexes.Name, res.GetString(res.STR_CUSTOM_FUEL_COST_IS_INVALID, lang.currLanguage), -1, BaseFramework.BaseEquipmentType.NONE))
+                    ValidationStack.Push(New BaseFramework.ValidationItem(custFuelsIndexes.Name, res.GetString(STR_CUSTOM_FUEL_COST_IS_INVALID, lang.currLanguage), -1, BaseFramework.BaseEquipmentType.NONE))
 
                     mboolIsValid = False
                 End If

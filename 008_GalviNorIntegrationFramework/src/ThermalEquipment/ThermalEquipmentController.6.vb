@@ -49,25 +49,25 @@ Namespace ThermalEquipment
 
                     ' The heading is appended to the document's current last section, so this
                     ' section lands wherever the caller is in the report.
-                    paragraph = Document.LastSection.AddParagraph(ResourcesUtil.GetString(ResourcesID.PMEWPReports_Title_Equipment), "Equipment sub section")
+                    paragraph = Document.LastSection.AddParagraph(ResourcesUtil.GetString(ResourcesString.PMEWPReports_Title_Equipment), "Equipment sub section")
                     paragraph.AddLineBreak()
 
                     ' Description and category have no unit, so an empty symbol is passed.
-                    InputLine = New Reporting.InputLine(ResourcesUtil.GetString(ResourcesID.DirectFurnace_label_Description), "", Valuenotprovided, Proposed.ByProductDescription)
+                    InputLine = New Reporting.InputLine(ResourcesUtil.GetString(frmByProducts.STR_BYPRODUCT_DESCRIPTION), "", Valuenotprovided, Proposed.ByProductDescription)
                     InputRows.Add(InputLine)
 
-                    InputLine = New Reporting.InputLine(ResourcesUtil.GetString(ResourcesID.DirectFurnace_label_ByProductCategory), "", Valuenotprovided, Direct_Furnace.DirectFurnaceEnumFunctions.FurnaceMaterialFusionTypeToString(Proposed.ByProductCategory))
+                    InputLine = New Reporting.InputLine(ResourcesUtil.GetString(frmByProducts.STR_BYPRODUCT_CATEGORY), "", Valuenotprovided, Direct_Furnace.DirectFurnaceEnumFunctions.FurnaceMaterialFusionTypeToString(Proposed.ByProductCategory))
                     InputRows.Add(InputLine)
 
                     unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, DirectFurnaceUnitType.ByProductFlowrate)
                     ' Flow rate and temperatures are shown with 0 decimals and heat values with 2.
                     ' Keep these digits the same across branches so the columns line up when both
                     ' designs are shown.
-                    InputLine = New Reporting.InputLine(ResourcesUtil.GetString(ResourcesID.DirectFurnace_label_ByProductFlowrate), unit.Symbol, Valuenotprovided, GalviNor.Util.UtilModule.FormatNumber(Proposed.ByProductFlowrate.Value(unit), 0, Nothing))
+                    InputLine = New Reporting.InputLine(ResourcesUtil.GetString(frmByProducts.STR_BYPRODUCT_FLOWRATE), unit.Symbol, Valuenotprovided, GalviNor.Util.UtilModule.FormatNumber(Proposed.ByProductFlowrate.Value(unit), 0, Nothing))
                     InputRows.Add(InputLine)
 
                     unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, DirectFurnaceUnitType.ByProductTemperature)
-                    InputLine = New Reporting.InputLine(ResourcesUtil.GetString(ResourcesID.DirectFurnace_label_ByProductStreamTemperature), unit.Symbol, Valuenotprovided, GalviNor.Util.UtilModule.FormatNumber(Proposed.ByProductTemperature.Value(unit), 0, Nothing))
+                    InputLine = New Reporting.InputLine(ResourcesUtil.GetString(frmByProducts.STR_BYPRODUCT_TEMPERATURE), unit.Symbol, Valuenotprovided, GalviNor.Util.UtilModule.FormatNumber(Proposed.ByProductTemperature.Value(unit), 0, Nothing))
                     InputRows.Add(InputLine)
 
                     ' Fusion temperature, latent heat and solid heat capacity are shown only for a
@@ -75,15 +75,15 @@ Namespace ThermalEquipment
                     If Proposed.ByProductCategory = enumFurnaceMaterialFusionType.Fusion Then
 
                         unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, DirectFurnaceUnitType.ByProductFusionTemperature)
-                        InputLine = New Reporting.InputLine(ResourcesUtil.GetString(ResourcesID.DirectFurnace_label_ByProductFusionTemperature), unit.Symbol, Valuenotprovided, GalviNor.Util.UtilModule.FormatNumber(Proposed.ByProductFusionTemperature.Value(unit), 0, Nothing))
+                        InputLine = New Reporting.InputLine(ResourcesUtil.GetString(frmByProducts.STR_BYPRODUCT_TEMPERATURE_FUSION), unit.Symbol, Valuenotprovided, GalviNor.Util.UtilModule.FormatNumber(Proposed.ByProductFusionTemperature.Value(unit), 0, Nothing))
                         InputRows.Add(InputLine)
 
                         unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, DirectFurnaceUnitType.ByProductFusingLatentHeat)
-                        InputLine = New Reporting.InputLine(ResourcesUtil.GetString(ResourcesID.DirectFurnace_label_ByProductFusingLatentHeat), unit.Symbol, Valuenotprovided, GalviNor.Util.UtilModule.FormatNumber(Proposed.ByProductFusingLatentHeat.Value(unit), 2, Nothing))
+                        InputLine = New Reporting.InputLine(ResourcesUtil.GetString(frmByProducts.STR_BYPRODUCT_LATENTHEAT_FUSION), unit.Symbol, Valuenotprovided, GalviNor.Util.UtilModule.FormatNumber(Proposed.ByProductFusingLatentHeat.Value(unit), 2, Nothing))
                         InputRows.Add(InputLine)
 
                         unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, DirectFurnaceUnitType.ByProductHeatCapacitySolid)
-                        InputLine = New Reporting.InputLine(ResourcesUtil.GetString(ResourcesID.DirectFurnace_label_ByProductHeatCapacitySolid), unit.Symbol, Valuenotprovided, GalviNor.Util.UtilModule.FormatNumber(Proposed.ByProductHeatCapacitySolid.Value(unit), 2, Nothing))
+                        InputLine = New Reporting.InputLine(ResourcesUtil.GetString(frmByProducts.STR_BYPRODUCT_CP_SOLID), unit.Symbol, Valuenotprovided, GalviNor.Util.UtilModule.FormatNumber(Proposed.ByProductHeatCapacitySolid.Value(unit), 2, Nothing))
                         InputRows.Add(InputLine)
 
                     End If
@@ -91,7 +91,7 @@ Namespace ThermalEquipment
                     ' Outlet heat capacity applies to every category, so it follows the optional
                     ' melting rows and ends the table.
                     unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, DirectFurnaceUnitType.ByProductHeatCapacityOutlet)
-                    InputLine = New Reporting.InputLine(ResourcesUtil.GetString(ResourcesID.DirectFurnace_label_ByProductHeatCapacityOutlet), unit.Symbol, Valuenotprovided, GalviNor.Util.UtilModule.FormatNumber(Proposed.ByProductHeatCapacityOutlet.Value(unit), 2, Nothing))
+                    InputLine = New Reporting.InputLine(ResourcesUtil.GetString(frmByProducts.STR_BYPRODUCT_CP_OUTLET), unit.Symbol, Valuenotprovided, GalviNor.Util.UtilModule.FormatNumber(Proposed.ByProductHeatCapacityOutlet.Value(unit), 2, Nothing))
                     InputRows.Add(InputLine)
                 End If
             ElseIf Proposed Is Nothing Then
@@ -100,44 +100,44 @@ Namespace ThermalEquipment
                 Valuenotprovided = ""
                 If Base.HasByProduct Then
 
-                    paragraph = Document.LastSection.AddParagraph(ResourcesUtil.GetString(ResourcesID.PMEWPReports_Title_Equipment), "Equipment sub section")
+                    paragraph = Document.LastSection.AddParagraph(ResourcesUtil.GetString(ResourcesString.PMEWPReports_Title_Equipment), "Equipment sub section")
                     paragraph.AddLineBreak()
 
                     ' The base value goes first and the blank proposed cell second, the reverse of
                     ' the proposed-only branch.
-                    InputLine = New Reporting.InputLine(ResourcesUtil.GetString(ResourcesID.DirectFurnace_label_Description), "", Base.ByProductDescription, Valuenotprovided)
+                    InputLine = New Reporting.InputLine(ResourcesUtil.GetString(frmByProducts.STR_BYPRODUCT_DESCRIPTION), "", Base.ByProductDescription, Valuenotprovided)
                     InputRows.Add(InputLine)
 
-                    InputLine = New Reporting.InputLine(ResourcesUtil.GetString(ResourcesID.DirectFurnace_label_ByProductCategory), "", Direct_Furnace.DirectFurnaceEnumFunctions.FurnaceMaterialFusionTypeToString(Base.ByProductCategory), Valuenotprovided)
+                    InputLine = New Reporting.InputLine(ResourcesUtil.GetString(frmByProducts.STR_BYPRODUCT_CATEGORY), "", Direct_Furnace.DirectFurnaceEnumFunctions.FurnaceMaterialFusionTypeToString(Base.ByProductCategory), Valuenotprovided)
                     InputRows.Add(InputLine)
 
                     unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, DirectFurnaceUnitType.ByProductFlowrate)
-                    InputLine = New Reporting.InputLine(ResourcesUtil.GetString(ResourcesID.DirectFurnace_label_ByProductFlowrate), unit.Symbol, GalviNor.Util.UtilModule.FormatNumber(Base.ByProductFlowrate.Value(unit), 0, Nothing), Valuenotprovided)
+                    InputLine = New Reporting.InputLine(ResourcesUtil.GetString(frmByProducts.STR_BYPRODUCT_FLOWRATE), unit.Symbol, GalviNor.Util.UtilModule.FormatNumber(Base.ByProductFlowrate.Value(unit), 0, Nothing), Valuenotprovided)
                     InputRows.Add(InputLine)
 
                     unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, DirectFurnaceUnitType.ByProductTemperature)
-                    InputLine = New Reporting.InputLine(ResourcesUtil.GetString(ResourcesID.DirectFurnace_label_ByProductStreamTemperature), unit.Symbol, GalviNor.Util.UtilModule.FormatNumber(Base.ByProductTemperature.Value(unit), 0, Nothing), Valuenotprovided)
+                    InputLine = New Reporting.InputLine(ResourcesUtil.GetString(frmByProducts.STR_BYPRODUCT_TEMPERATURE), unit.Symbol, GalviNor.Util.UtilModule.FormatNumber(Base.ByProductTemperature.Value(unit), 0, Nothing), Valuenotprovided)
                     InputRows.Add(InputLine)
 
                     ' This uses the base category, because the proposed design is absent here.
                     If Base.ByProductCategory = enumFurnaceMaterialFusionType.Fusion Then
 
                         unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, DirectFurnaceUnitType.ByProductFusionTemperature)
-                        InputLine = New Reporting.InputLine(ResourcesUtil.GetString(ResourcesID.DirectFurnace_label_ByProductFusionTemperature), unit.Symbol, GalviNor.Util.UtilModule.FormatNumber(Base.ByProductFusionTemperature.Value(unit), 0, Nothing), Valuenotprovided)
+                        InputLine = New Reporting.InputLine(ResourcesUtil.GetString(frmByProducts.STR_BYPRODUCT_TEMPERATURE_FUSION), unit.Symbol, GalviNor.Util.UtilModule.FormatNumber(Base.ByProductFusionTemperature.Value(unit), 0, Nothing), Valuenotprovided)
                         InputRows.Add(InputLine)
 
                         unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, DirectFurnaceUnitType.ByProductFusingLatentHeat)
-                        InputLine = New Reporting.InputLine(ResourcesUtil.GetString(ResourcesID.DirectFurnace_label_ByProductFusingLatentHeat), unit.Symbol, GalviNor.Util.UtilModule.FormatNumber(Base.ByProductFusingLatentHeat.Value(unit), 2, Nothing), Valuenotprovided)
+                        InputLine = New Reporting.InputLine(ResourcesUtil.GetString(frmByProducts.STR_BYPRODUCT_LATENTHEAT_FUSION), unit.Symbol, GalviNor.Util.UtilModule.FormatNumber(Base.ByProductFusingLatentHeat.Value(unit), 2, Nothing), Valuenotprovided)
                         InputRows.Add(InputLine)
 
                         unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, DirectFurnaceUnitType.ByProductHeatCapacitySolid)
-                        InputLine = New Reporting.InputLine(ResourcesUtil.GetString(ResourcesID.DirectFurnace_label_ByProductHeatCapacitySolid), unit.Symbol, GalviNor.Util.UtilModule.FormatNumber(Base.ByProductHeatCapacitySolid.Value(unit), 2, Nothing), Valuenotprovided)
+                        InputLine = New Reporting.InputLine(ResourcesUtil.GetString(frmByProducts.STR_BYPRODUCT_CP_SOLID), unit.Symbol, GalviNor.Util.UtilModule.FormatNumber(Base.ByProductHeatCapacitySolid.Value(unit), 2, Nothing), Valuenotprovided)
                         InputRows.Add(InputLine)
 
                     End If
 
                     unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, DirectFurnaceUnitType.ByProductHeatCapacityOutlet)
-                    InputLine = New Reporting.InputLine(ResourcesUtil.GetString(ResourcesID.DirectFurnace_label_ByProductHeatCapacityOutlet), unit.Symbol, GalviNor.Util.UtilModule.FormatNumber(Base.ByProductHeatCapacityOutlet.Value(unit), 2, Nothing), Valuenotprovided)
+                    InputLine = New Reporting.InputLine(ResourcesUtil.GetString(frmByProducts.STR_BYPRODUCT_CP_OUTLET), unit.Symbol, GalviNor.Util.UtilModule.FormatNumber(Base.ByProductHeatCapacityOutlet.Value(unit), 2, Nothing), Valuenotprovided)
                     InputRows.Add(InputLine)
                 End If
             Else
@@ -150,107 +150,107 @@ Namespace ThermalEquipment
                 ' no branch matches, no rows are added and the section is skipped.
                 If Not Base.HasByProduct And Proposed.HasByProduct Then
 
-                    paragraph = Document.LastSection.AddParagraph(ResourcesUtil.GetString(ResourcesID.PMEWPReports_Title_Equipment), "Equipment sub section")
+                    paragraph = Document.LastSection.AddParagraph(ResourcesUtil.GetString(ResourcesString.PMEWPReports_Title_Equipment), "Equipment sub section")
                     paragraph.AddLineBreak()
 
                     ' The base design has no by-product, so every base cell gets the marker text,
                     ' including description and category.
-                    InputLine = New Reporting.InputLine(ResourcesUtil.GetString(ResourcesID.DirectFurnace_label_Description), "", Valuenotprovided, Proposed.ByProductDescription)
+                    InputLine = New Reporting.InputLine(ResourcesUtil.GetString(frmByProducts.STR_BYPRODUCT_DESCRIPTION), "", Valuenotprovided, Proposed.ByProductDescription)
                     InputRows.Add(InputLine)
 
-                    InputLine = New Reporting.InputLine(ResourcesUtil.GetString(ResourcesID.DirectFurnace_label_ByProductCategory), "", Valuenotprovided, Direct_Furnace.DirectFurnaceEnumFunctions.FurnaceMaterialFusionTypeToString(Proposed.ByProductCategory))
+                    InputLine = New Reporting.InputLine(ResourcesUtil.GetString(frmByProducts.STR_BYPRODUCT_CATEGORY), "", Valuenotprovided, Direct_Furnace.DirectFurnaceEnumFunctions.FurnaceMaterialFusionTypeToString(Proposed.ByProductCategory))
                     InputRows.Add(InputLine)
 
                     unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, DirectFurnaceUnitType.ByProductFlowrate)
-                    InputLine = New Reporting.InputLine(ResourcesUtil.GetString(ResourcesID.DirectFurnace_label_ByProductFlowrate), unit.Symbol, Valuenotprovided, GalviNor.Util.UtilModule.FormatNumber(Proposed.ByProductFlowrate.Value(unit), 0, Nothing))
+                    InputLine = New Reporting.InputLine(ResourcesUtil.GetString(frmByProducts.STR_BYPRODUCT_FLOWRATE), unit.Symbol, Valuenotprovided, GalviNor.Util.UtilModule.FormatNumber(Proposed.ByProductFlowrate.Value(unit), 0, Nothing))
                     InputRows.Add(InputLine)
 
                     unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, DirectFurnaceUnitType.ByProductTemperature)
-                    InputLine = New Reporting.InputLine(ResourcesUtil.GetString(ResourcesID.DirectFurnace_label_ByProductStreamTemperature), unit.Symbol, Valuenotprovided, GalviNor.Util.UtilModule.FormatNumber(Proposed.ByProductTemperature.Value(unit), 0, Nothing))
+                    InputLine = New Reporting.InputLine(ResourcesUtil.GetString(frmByProducts.STR_BYPRODUCT_TEMPERATURE), unit.Symbol, Valuenotprovided, GalviNor.Util.UtilModule.FormatNumber(Proposed.ByProductTemperature.Value(unit), 0, Nothing))
                     InputRows.Add(InputLine)
 
                     If Proposed.ByProductCategory = enumFurnaceMaterialFusionType.Fusion Then
 
                         unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, DirectFurnaceUnitType.ByProductFusionTemperature)
-                        InputLine = New Reporting.InputLine(ResourcesUtil.GetString(ResourcesID.DirectFurnace_label_ByProductFusionTemperature), unit.Symbol, Valuenotprovided, GalviNor.Util.UtilModule.FormatNumber(Proposed.ByProductFusionTemperature.Value(unit), 0, Nothing))
+                        InputLine = New Reporting.InputLine(ResourcesUtil.GetString(frmByProducts.STR_BYPRODUCT_TEMPERATURE_FUSION), unit.Symbol, Valuenotprovided, GalviNor.Util.UtilModule.FormatNumber(Proposed.ByProductFusionTemperature.Value(unit), 0, Nothing))
                         InputRows.Add(InputLine)
 
                         unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, DirectFurnaceUnitType.ByProductFusingLatentHeat)
-                        InputLine = New Reporting.InputLine(ResourcesUtil.GetString(ResourcesID.DirectFurnace_label_ByProductFusingLatentHeat), unit.Symbol, Valuenotprovided, GalviNor.Util.UtilModule.FormatNumber(Proposed.ByProductFusingLatentHeat.Value(unit), 2, Nothing))
+                        InputLine = New Reporting.InputLine(ResourcesUtil.GetString(frmByProducts.STR_BYPRODUCT_LATENTHEAT_FUSION), unit.Symbol, Valuenotprovided, GalviNor.Util.UtilModule.FormatNumber(Proposed.ByProductFusingLatentHeat.Value(unit), 2, Nothing))
                         InputRows.Add(InputLine)
 
                         unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, DirectFurnaceUnitType.ByProductHeatCapacitySolid)
-                        InputLine = New Reporting.InputLine(ResourcesUtil.GetString(ResourcesID.DirectFurnace_label_ByProductHeatCapacitySolid), unit.Symbol, Valuenotprovided, GalviNor.Util.UtilModule.FormatNumber(Proposed.ByProductHeatCapacitySolid.Value(unit), 2, Nothing))
+                        InputLine = New Reporting.InputLine(ResourcesUtil.GetString(frmByProducts.STR_BYPRODUCT_CP_SOLID), unit.Symbol, Valuenotprovided, GalviNor.Util.UtilModule.FormatNumber(Proposed.ByProductHeatCapacitySolid.Value(unit), 2, Nothing))
                         InputRows.Add(InputLine)
 
                     End If
 
                     unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, DirectFurnaceUnitType.ByProductHeatCapacityOutlet)
-                    InputLine = New Reporting.InputLine(ResourcesUtil.GetString(ResourcesID.DirectFurnace_label_ByProductHeatCapacityOutlet), unit.Symbol, Valuenotprovided, GalviNor.Util.UtilModule.FormatNumber(Proposed.ByProductHeatCapacityOutlet.Value(unit), 2, Nothing))
+                    InputLine = New Reporting.InputLine(ResourcesUtil.GetString(frmByProducts.STR_BYPRODUCT_CP_OUTLET), unit.Symbol, Valuenotprovided, GalviNor.Util.UtilModule.FormatNumber(Proposed.ByProductHeatCapacityOutlet.Value(unit), 2, Nothing))
                     InputRows.Add(InputLine)
 
                 ElseIf Not Proposed.HasByProduct And Base.HasByProduct Then
 
                     ' The proposed design drops the by-product, so every proposed cell gets the
                     ' marker text.
-                    paragraph = Document.LastSection.AddParagraph(ResourcesUtil.GetString(ResourcesID.PMEWPReports_Title_Equipment), "Equipment sub section")
+                    paragraph = Document.LastSection.AddParagraph(ResourcesUtil.GetString(ResourcesString.PMEWPReports_Title_Equipment), "Equipment sub section")
                     paragraph.AddLineBreak()
 
-                    InputLine = New Reporting.InputLine(ResourcesUtil.GetString(ResourcesID.DirectFurnace_label_Description), "", Base.ByProductDescription, Valuenotprovided)
+                    InputLine = New Reporting.InputLine(ResourcesUtil.GetString(frmByProducts.STR_BYPRODUCT_DESCRIPTION), "", Base.ByProductDescription, Valuenotprovided)
                     InputRows.Add(InputLine)
 
-                    InputLine = New Reporting.InputLine(ResourcesUtil.GetString(ResourcesID.DirectFurnace_label_ByProductCategory), "", Direct_Furnace.DirectFurnaceEnumFunctions.FurnaceMaterialFusionTypeToString(Base.ByProductCategory), Valuenotprovided)
+                    InputLine = New Reporting.InputLine(ResourcesUtil.GetString(frmByProducts.STR_BYPRODUCT_CATEGORY), "", Direct_Furnace.DirectFurnaceEnumFunctions.FurnaceMaterialFusionTypeToString(Base.ByProductCategory), Valuenotprovided)
                     InputRows.Add(InputLine)
 
                     unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, DirectFurnaceUnitType.ByProductFlowrate)
-                    InputLine = New Reporting.InputLine(ResourcesUtil.GetString(ResourcesID.DirectFurnace_label_ByProductFlowrate), unit.Symbol, GalviNor.Util.UtilModule.FormatNumber(Base.ByProductFlowrate.Value(unit), 0, Nothing), Valuenotprovided)
+                    InputLine = New Reporting.InputLine(ResourcesUtil.GetString(frmByProducts.STR_BYPRODUCT_FLOWRATE), unit.Symbol, GalviNor.Util.UtilModule.FormatNumber(Base.ByProductFlowrate.Value(unit), 0, Nothing), Valuenotprovided)
                     InputRows.Add(InputLine)
 
                     unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, DirectFurnaceUnitType.ByProductTemperature)
-                    InputLine = New Reporting.InputLine(ResourcesUtil.GetString(ResourcesID.DirectFurnace_label_ByProductStreamTemperature), unit.Symbol, GalviNor.Util.UtilModule.FormatNumber(Base.ByProductTemperature.Value(unit), 0, Nothing), Valuenotprovided)
+                    InputLine = New Reporting.InputLine(ResourcesUtil.GetString(frmByProducts.STR_BYPRODUCT_TEMPERATURE), unit.Symbol, GalviNor.Util.UtilModule.FormatNumber(Base.ByProductTemperature.Value(unit), 0, Nothing), Valuenotprovided)
                     InputRows.Add(InputLine)
 
                     If Base.ByProductCategory = enumFurnaceMaterialFusionType.Fusion Then
 
                         unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, DirectFurnaceUnitType.ByProductFusionTemperature)
-                        InputLine = New Reporting.InputLine(ResourcesUtil.GetString(ResourcesID.DirectFurnace_label_ByProductFusionTemperature), unit.Symbol, GalviNor.Util.UtilModule.FormatNumber(Base.ByProductFusionTemperature.Value(unit), 0, Nothing), Valuenotprovided)
+                        InputLine = New Reporting.InputLine(ResourcesUtil.GetString(frmByProducts.STR_BYPRODUCT_TEMPERATURE_FUSION), unit.Symbol, GalviNor.Util.UtilModule.FormatNumber(Base.ByProductFusionTemperature.Value(unit), 0, Nothing), Valuenotprovided)
                         InputRows.Add(InputLine)
 
                         unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, DirectFurnaceUnitType.ByProductFusingLatentHeat)
-                        InputLine = New Reporting.InputLine(ResourcesUtil.GetString(ResourcesID.DirectFurnace_label_ByProductFusingLatentHeat), unit.Symbol, GalviNor.Util.UtilModule.FormatNumber(Base.ByProductFusingLatentHeat.Value(unit), 2, Nothing), Valuenotprovided)
+                        InputLine = New Reporting.InputLine(ResourcesUtil.GetString(frmByProducts.STR_BYPRODUCT_LATENTHEAT_FUSION), unit.Symbol, GalviNor.Util.UtilModule.FormatNumber(Base.ByProductFusingLatentHeat.Value(unit), 2, Nothing), Valuenotprovided)
                         InputRows.Add(InputLine)
 
                         unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, DirectFurnaceUnitType.ByProductHeatCapacitySolid)
-                        InputLine = New Reporting.InputLine(ResourcesUtil.GetString(ResourcesID.DirectFurnace_label_ByProductHeatCapacitySolid), unit.Symbol, GalviNor.Util.UtilModule.FormatNumber(Base.ByProductHeatCapacitySolid.Value(unit), 2, Nothing), Valuenotprovided)
+                        InputLine = New Reporting.InputLine(ResourcesUtil.GetString(frmByProducts.STR_BYPRODUCT_CP_SOLID), unit.Symbol, GalviNor.Util.UtilModule.FormatNumber(Base.ByProductHeatCapacitySolid.Value(unit), 2, Nothing), Valuenotprovided)
                         InputRows.Add(InputLine)
 
                     End If
 
                     unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, DirectFurnaceUnitType.ByProductHeatCapacityOutlet)
-                    InputLine = New Reporting.InputLine(ResourcesUtil.GetString(ResourcesID.DirectFurnace_label_ByProductHeatCapacityOutlet), unit.Symbol, GalviNor.Util.UtilModule.FormatNumber(Base.ByProductHeatCapacityOutlet.Value(unit), 2, Nothing), Valuenotprovided)
+                    InputLine = New Reporting.InputLine(ResourcesUtil.GetString(frmByProducts.STR_BYPRODUCT_CP_OUTLET), unit.Symbol, GalviNor.Util.UtilModule.FormatNumber(Base.ByProductHeatCapacityOutlet.Value(unit), 2, Nothing), Valuenotprovided)
                     InputRows.Add(InputLine)
 
                 ElseIf Base.HasByProduct And Proposed.HasByProduct Then
 
                     ' Both designs have a by-product, so each row shows both values.
-                    paragraph = Document.LastSection.AddParagraph(ResourcesUtil.GetString(ResourcesID.PMEWPReports_Title_Equipment), "Equipment sub section")
+                    paragraph = Document.LastSection.AddParagraph(ResourcesUtil.GetString(ResourcesString.PMEWPReports_Title_Equipment), "Equipment sub section")
                     paragraph.AddLineBreak()
 
-                    InputLine = New Reporting.InputLine(ResourcesUtil.GetString(ResourcesID.DirectFurnace_label_Description), "", Base.ByProductDescription, Proposed.ByProductDescription)
+                    InputLine = New Reporting.InputLine(ResourcesUtil.GetString(frmByProducts.STR_BYPRODUCT_DESCRIPTION), "", Base.ByProductDescription, Proposed.ByProductDescription)
                     InputRows.Add(InputLine)
 
-                    InputLine = New Reporting.InputLine(ResourcesUtil.GetString(ResourcesID.DirectFurnace_label_ByProductCategory), "", Direct_Furnace.DirectFurnaceEnumFunctions.FurnaceMaterialFusionTypeToString(Base.ByProductCategory), Direct_Furnace.DirectFurnaceEnumFunctions.FurnaceMaterialFusionTypeToString(Proposed.ByProductCategory))
+                    InputLine = New Reporting.InputLine(ResourcesUtil.GetString(frmByProducts.STR_BYPRODUCT_CATEGORY), "", Direct_Furnace.DirectFurnaceEnumFunctions.FurnaceMaterialFusionTypeToString(Base.ByProductCategory), Direct_Furnace.DirectFurnaceEnumFunctions.FurnaceMaterialFusionTypeToString(Proposed.ByProductCategory))
                     InputRows.Add(InputLine)
 
 
                     ' One unit is looked up per row and applied to both designs, so the two
                     ' numbers are directly comparable.
                     unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, DirectFurnaceUnitType.ByProductFlowrate)
-                    InputLine = New Reporting.InputLine(ResourcesUtil.GetString(ResourcesID.DirectFurnace_label_ByProductFlowrate), unit.Symbol, GalviNor.Util.UtilModule.FormatNumber(Base.ByProductFlowrate.Value(unit), 0, Nothing), GalviNor.Util.UtilModule.FormatNumber(Proposed.ByProductFlowrate.Value(unit), 0, Nothing))
+                    InputLine = New Reporting.InputLine(ResourcesUtil.GetString(frmByProducts.STR_BYPRODUCT_FLOWRATE), unit.Symbol, GalviNor.Util.UtilModule.FormatNumber(Base.ByProductFlowrate.Value(unit), 0, Nothing), GalviNor.Util.UtilModule.FormatNumber(Proposed.ByProductFlowrate.Value(unit), 0, Nothing))
                     InputRows.Add(InputLine)
 
                     unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, DirectFurnaceUnitType.ByProductTemperature)
-                    InputLine = New Reporting.InputLine(ResourcesUtil.GetString(ResourcesID.DirectFurnace_label_ByProductStreamTemperature), unit.Symbol, GalviNor.Util.UtilModule.FormatNumber(Base.ByProductTemperature.Value(unit), 0, Nothing), GalviNor.Util.UtilModule.FormatNumber(Proposed.ByProductTemperature.Value(unit), 0, Nothing))
+                    InputLine = New Reporting.InputLine(ResourcesUtil.GetString(frmByProducts.STR_BYPRODUCT_TEMPERATURE), unit.Symbol, GalviNor.Util.UtilModule.FormatNumber(Base.ByProductTemperature.Value(unit), 0, Nothing), GalviNor.Util.UtilModule.FormatNumber(Proposed.ByProductTemperature.Value(unit), 0, Nothing))
                     InputRows.Add(InputLine)
 
                     ' Melting rows depend on each side's category. If both melt, both columns are
@@ -259,15 +259,15 @@ Namespace ThermalEquipment
                     If Base.ByProductCategory = enumFurnaceMaterialFusionType.Fusion And Proposed.ByProductCategory = enumFurnaceMaterialFusionType.Fusion Then
 
                         unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, DirectFurnaceUnitType.ByProductFusionTemperature)
-                        InputLine = New Reporting.InputLine(ResourcesUtil.GetString(ResourcesID.DirectFurnace_label_ByProductFusionTemperature), unit.Symbol, GalviNor.Util.UtilModule.FormatNumber(Base.ByProductFusionTemperature.Value(unit), 0, Nothing), GalviNor.Util.UtilModule.FormatNumber(Proposed.ByProductFusionTemperature.Value(unit), 0, Nothing))
+                        InputLine = New Reporting.InputLine(ResourcesUtil.GetString(frmByProducts.STR_BYPRODUCT_TEMPERATURE_FUSION), unit.Symbol, GalviNor.Util.UtilModule.FormatNumber(Base.ByProductFusionTemperature.Value(unit), 0, Nothing), GalviNor.Util.UtilModule.FormatNumber(Proposed.ByProductFusionTemperature.Value(unit), 0, Nothing))
                         InputRows.Add(InputLine)
 
                         unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, DirectFurnaceUnitType.ByProductFusingLatentHeat)
-                        InputLine = New Reporting.InputLine(ResourcesUtil.GetString(ResourcesID.DirectFurnace_label_ByProductFusingLatentHeat), unit.Symbol, GalviNor.Util.UtilModule.FormatNumber(Base.ByProductFusingLatentHeat.Value(unit), 2, Nothing), GalviNor.Util.UtilModule.FormatNumber(Proposed.ByProductFusingLatentHeat.Value(unit), 2, Nothing))
+                        InputLine = New Reporting.InputLine(ResourcesUtil.GetString(frmByProducts.STR_BYPRODUCT_LATENTHEAT_FUSION), unit.Symbol, GalviNor.Util.UtilModule.FormatNumber(Base.ByProductFusingLatentHeat.Value(unit), 2, Nothing), GalviNor.Util.UtilModule.FormatNumber(Proposed.ByProductFusingLatentHeat.Value(unit), 2, Nothing))
                         InputRows.Add(InputLine)
 
                         unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, DirectFurnaceUnitType.ByProductHeatCapacitySolid)
-                        InputLine = New Reporting.InputLine(ResourcesUtil.GetString(ResourcesID.DirectFurnace_label_ByProductHeatCapacitySolid), unit.Symbol, GalviNor.Util.UtilModule.FormatNumber(Base.ByProductHeatCapacitySolid.Value(unit), 2, Nothing), GalviNor.Util.UtilModule.FormatNumber(Proposed.ByProductHeatCapacitySolid.Value(unit), 2, Nothing))
+                        InputLine = New Reporting.InputLine(ResourcesUtil.GetString(frmByProducts.STR_BYPRODUCT_CP_SOLID), unit.Symbol, GalviNor.Util.UtilModule.FormatNumber(Base.ByProductHeatCapacitySolid.Value(unit), 2, Nothing), GalviNor.Util.UtilModule.FormatNumber(Proposed.ByProductHeatCapacitySolid.Value(unit), 2, Nothing))
                         InputRows.Add(InputLine)
 
                     ElseIf Base.ByProductCategory = enumFurnaceMaterialFusionType.Fusion Then
@@ -275,15 +275,15 @@ Namespace ThermalEquipment
                         ' Only the base by-product melts, so the proposed melting cells get the
                         ' marker text.
                         unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, DirectFurnaceUnitType.ByProductFusionTemperature)
-                        InputLine = New Reporting.InputLine(ResourcesUtil.GetString(ResourcesID.DirectFurnace_label_ByProductFusionTemperature), unit.Symbol, GalviNor.Util.UtilModule.FormatNumber(Base.ByProductFusionTemperature.Value(unit), 0, Nothing), Valuenotprovided)
+                        InputLine = New Reporting.InputLine(ResourcesUtil.GetString(frmByProducts.STR_BYPRODUCT_TEMPERATURE_FUSION), unit.Symbol, GalviNor.Util.UtilModule.FormatNumber(Base.ByProductFusionTemperature.Value(unit), 0, Nothing), Valuenotprovided)
                         InputRows.Add(InputLine)
 
                         unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, DirectFurnaceUnitType.ByProductFusingLatentHeat)
-                        InputLine = New Reporting.InputLine(ResourcesUtil.GetString(ResourcesID.DirectFurnace_label_ByProductFusingLatentHeat), unit.Symbol, GalviNor.Util.UtilModule.FormatNumber(Base.ByProductFusingLatentHeat.Value(unit), 2, Nothing), Valuenotprovided)
+                        InputLine = New Reporting.InputLine(ResourcesUtil.GetString(frmByProducts.STR_BYPRODUCT_LATENTHEAT_FUSION), unit.Symbol, GalviNor.Util.UtilModule.FormatNumber(Base.ByProductFusingLatentHeat.Value(unit), 2, Nothing), Valuenotprovided)
                         InputRows.Add(InputLine)
 
                         unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, DirectFurnaceUnitType.ByProductHeatCapacitySolid)
-                        InputLine = New Reporting.InputLine(ResourcesUtil.GetString(ResourcesID.DirectFurnace_label_ByProductHeatCapacitySolid), unit.Symbol, GalviNor.Util.UtilModule.FormatNumber(Base.ByProductHeatCapacitySolid.Value(unit), 2, Nothing), Valuenotprovided)
+                        InputLine = New Reporting.InputLine(ResourcesUtil.GetString(frmByProducts.STR_BYPRODUCT_CP_SOLID), unit.Symbol, GalviNor.Util.UtilModule.FormatNumber(Base.ByProductHeatCapacitySolid.Value(unit), 2, Nothing), Valuenotprovided)
                         InputRows.Add(InputLine)
 
                     ElseIf Proposed.ByProductCategory = enumFurnaceMaterialFusionType.Fusion Then
@@ -291,22 +291,22 @@ Namespace ThermalEquipment
                         ' Only the proposed by-product melts, so the base melting cells get the
                         ' marker text.
                         unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, DirectFurnaceUnitType.ByProductFusionTemperature)
-                        InputLine = New Reporting.InputLine(ResourcesUtil.GetString(ResourcesID.DirectFurnace_label_ByProductFusionTemperature), unit.Symbol, Valuenotprovided, GalviNor.Util.UtilModule.FormatNumber(Proposed.ByProductFusionTemperature.Value(unit), 0, Nothing))
+                        InputLine = New Reporting.InputLine(ResourcesUtil.GetString(frmByProducts.STR_BYPRODUCT_TEMPERATURE_FUSION), unit.Symbol, Valuenotprovided, GalviNor.Util.UtilModule.FormatNumber(Proposed.ByProductFusionTemperature.Value(unit), 0, Nothing))
                         InputRows.Add(InputLine)
 
                         unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, DirectFurnaceUnitType.ByProductFusingLatentHeat)
-                        InputLine = New Reporting.InputLine(ResourcesUtil.GetString(ResourcesID.DirectFurnace_label_ByProductFusingLatentHeat), unit.Symbol, Valuenotprovided, GalviNor.Util.UtilModule.FormatNumber(Proposed.ByProductFusingLatentHeat.Value(unit), 2, Nothing))
+                        InputLine = New Reporting.InputLine(ResourcesUtil.GetString(frmByProducts.STR_BYPRODUCT_LATENTHEAT_FUSION), unit.Symbol, Valuenotprovided, GalviNor.Util.UtilModule.FormatNumber(Proposed.ByProductFusingLatentHeat.Value(unit), 2, Nothing))
                         InputRows.Add(InputLine)
 
                         unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, DirectFurnaceUnitType.ByProductHeatCapacitySolid)
-                        InputLine = New Reporting.InputLine(ResourcesUtil.GetString(ResourcesID.DirectFurnace_label_ByProductHeatCapacitySolid), unit.Symbol, Valuenotprovided, GalviNor.Util.UtilModule.FormatNumber(Proposed.ByProductHeatCapacitySolid.Value(unit), 2, Nothing))
+                        InputLine = New Reporting.InputLine(ResourcesUtil.GetString(frmByProducts.STR_BYPRODUCT_CP_SOLID), unit.Symbol, Valuenotprovided, GalviNor.Util.UtilModule.FormatNumber(Proposed.ByProductHeatCapacitySolid.Value(unit), 2, Nothing))
                         InputRows.Add(InputLine)
 
                     End If
 
                     ' Outlet heat capacity is shown for both sides whatever their categories.
                     unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, DirectFurnaceUnitType.ByProductHeatCapacityOutlet)
-                    InputLine = New Reporting.InputLine(ResourcesUtil.GetString(ResourcesID.DirectFurnace_label_ByProductHeatCapacityOutlet), unit.Symbol, GalviNor.Util.UtilModule.FormatNumber(Base.ByProductHeatCapacityOutlet.Value(unit), 2, Nothing), GalviNor.Util.UtilModule.FormatNumber(Proposed.ByProductHeatCapacityOutlet.Value(unit), 2, Nothing))
+                    InputLine = New Reporting.InputLine(ResourcesUtil.GetString(frmByProducts.STR_BYPRODUCT_CP_OUTLET), unit.Symbol, GalviNor.Util.UtilModule.FormatNumber(Base.ByProductHeatCapacityOutlet.Value(unit), 2, Nothing), GalviNor.Util.UtilModule.FormatNumber(Proposed.ByProductHeatCapacityOutlet.Value(unit), 2, Nothing))
                     InputRows.Add(InputLine)
                 End If
             End If

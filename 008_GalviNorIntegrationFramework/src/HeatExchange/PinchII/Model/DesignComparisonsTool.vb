@@ -586,7 +586,7 @@ Namespace HeatExchange.PinchII.Model
         ''' Results are recalculated only when CalculateResults is called, so collection changes
         ''' need no handling here.
         ''' </summary>
-        Public Overrides Sub OnNetworkItemsCollectionChanged(sender As Object, e As Util.Collections.CustomNotifyCollectionChangedEventArgs)
+        Public Overrides Sub OnNetworkItemsCollectionChanged(sender As Object, e As CustomNotifyCollectionChangedEventArgs)
             'Do nothing
         End Sub
 #End Region

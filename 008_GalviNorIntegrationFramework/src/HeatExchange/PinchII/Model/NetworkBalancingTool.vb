@@ -1419,7 +1419,7 @@ Namespace HeatExchange.PinchII.Model
 
         End Sub
 
-        Public Overrides Sub OnNetworkItemsCollectionChanged(ByVal sender As Object, ByVal e As Util.Collections.CustomNotifyCollectionChangedEventArgs)
+        Public Overrides Sub OnNetworkItemsCollectionChanged(ByVal sender As Object, ByVal e As CustomNotifyCollectionChangedEventArgs)
 
             If (Not Active) Then Exit Sub
 
