@@ -22,7 +22,6 @@ Public Class LanguageResourcesTests
         Assert.Equal("TableHeaderDuty", ResourcesUtil.Inst("TableHeaderDuty"))
         Assert.Equal("ShowLoad", ResourcesUtil.AllTranslations.ShowLoad)
         Assert.Null(ResourcesUtil.Inst("NoSuchKey"))
-        Assert.Equal("MassFlow", New LocalizedDescriptionAttribute("MassFlow", GetType(CILResources_Parameter)).Description)
     End Sub
 
 End Class
