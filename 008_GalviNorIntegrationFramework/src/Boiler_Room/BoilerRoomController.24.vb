@@ -144,8 +144,8 @@ Namespace Boiler_Room
 
                 ' Every utilisation other than OtherHeatRecovery takes the deaerator branch.
                 If FlashCondenser.FlashUtilisation = enumFlashUtilisation.OtherHeatRecovery Then
-                    result.FlashStream = GetHeatRecoveryStream(FlashCondenser.FlashStreamName, IsProposed)
-                    result.FlashStreamName = FlashCondenser.FlashStreamName
+                    result.FlashStream = GetHeatRecoveryStream(FlashCondenser.StreamName, IsProposed)
+                    result.FlashStreamName = FlashCondenser.StreamName
 
                     ' A missing or invalid stream leaves flow, temperatures, recovery and
                     ' remaining energy at their reset values. The stream name is still reported.
@@ -213,7 +213,7 @@ Namespace Boiler_Room
             'Steam production
             nodes.Topic = ResourcesUtil.GetString(STR_STEAM_PRODUCTION)
             nodes.Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.BOILERROOMRESULTS, 0)
-            nodes.UnitsList = SteamProduction.Unit.BaseUnit.Grouping(UnitGrouping.Metric)
+            nodes.UnitsList = SteamProduction.Unit.BaseUnit.Grouping(2)
             nodes.Tag = 0
 
             baseSteamProduction = mobjBoilerRoomProject.BaseBoilerroom.SteamProduced(False)
@@ -230,7 +230,7 @@ Namespace Boiler_Room
                 steamProductionNode.TopicLinked = True
                 steamProductionNode.Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.BOILERROOMRESULTS, 0)
                 steamProductionNode.Base = baseBoiler.SteamProduced
-                steamProductionNode.UnitsList = SteamProduction.Unit.BaseUnit.Grouping(UnitGrouping.Metric)
+                steamProductionNode.UnitsList = SteamProduction.Unit.BaseUnit.Grouping(2)
                 steamProductionNode.Tag = 0
                 steamProductionNode.DecimalPrecision = decimalPrecision
 
@@ -255,7 +255,7 @@ Namespace Boiler_Room
                     steamProductionNode.Topic = childBoiler.Name
                     steamProductionNode.TopicLinked = True
                     steamProductionNode.Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.BOILERROOMRESULTS, 0)
-                    steamProductionNode.UnitsList = SteamProduction.Unit.BaseUnit.Grouping(UnitGrouping.Metric)
+                    steamProductionNode.UnitsList = SteamProduction.Unit.BaseUnit.Grouping(2)
                     steamProductionNode.Tag = 0
                     steamProductionNode.Base = New SteamProduction(Decimal.MaxValue)
                     steamProductionNode.Proposed = childBoiler.SteamProduced

@@ -130,7 +130,7 @@ Namespace Boiler_Room.BoilerCombustion_System
             ExcessAir = 17.4
             ' With O2 as the driver, ValidateEquipment checks FlueGasO2Percentage and ignores
             ' ExcessAir.
-            ExcessAirCalculation = ExcessAirCalculation.O2
+            ExcessAirCalculation = ExcessAirCalculation.O2InFlueGasDry
 
         End Sub
 
@@ -201,35 +201,35 @@ Namespace Boiler_Room.BoilerCombustion_System
                     ' °F shows the 800 °C limit as 1472.
                     BoundMeasure = UnitUtil.SymbolToUnit(InitialTemperature.CurrentUnitSymbol, Temperature.Unit.BaseUnit)
                     If BoundMeasure Is Nothing Then BoundMeasure = Temperature.Unit.BaseUnit
-                    ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), String.Concat(ResourcesUtil.GetString(STR_COMBUSTION_AIR_INIT_TEMP_LOWER_THAN), " ", MaximumTemperature.Value(BoundMeasure), BoundMeasure.Symbol), enumSeverity.Errors, eImport.eCAIT, BaseEquipmentType.NONE))
+                    ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), String.Concat(ResourcesUtil.GetString(STR_COMBUSTION_AIR_INIT_TEMP_LOWER_THAN), " ", MaximumTemperature.Value(BoundMeasure), BoundMeasure.Symbol), enumSeverity.Errors, Boiler_System.enumBoiler.CombustionAirInitialTemperature, BaseEquipmentType.NONE))
                     Me.IsValid = False
                 ElseIf InitialTemperature <= MinimumTemperature Then
                     BoundMeasure = UnitUtil.SymbolToUnit(InitialTemperature.CurrentUnitSymbol, Temperature.Unit.BaseUnit)
                     If BoundMeasure Is Nothing Then BoundMeasure = Temperature.Unit.BaseUnit
-                    ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), String.Concat(ResourcesUtil.GetString(STR_COMBUSTION_AIR_INIT_TEMP_HIGHER_THAN_), " ", MinimumTemperature.Value(BoundMeasure), BoundMeasure.Symbol), enumSeverity.Errors, eImport.eCAIT, BaseEquipmentType.NONE))
+                    ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), String.Concat(ResourcesUtil.GetString(STR_COMBUSTION_AIR_INIT_TEMP_HIGHER_THAN_), " ", MinimumTemperature.Value(BoundMeasure), BoundMeasure.Symbol), enumSeverity.Errors, Boiler_System.enumBoiler.CombustionAirInitialTemperature, BaseEquipmentType.NONE))
                     Me.IsValid = False
                 End If
             Else
-                ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), ResourcesUtil.GetString(STR_COMBUSTION_AIR_INIT_TEMP_INVALID), enumSeverity.Errors, eImport.eCAIT, BaseEquipmentType.NONE))
+                ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), ResourcesUtil.GetString(STR_COMBUSTION_AIR_INIT_TEMP_INVALID), enumSeverity.Errors, Boiler_System.enumBoiler.CombustionAirInitialTemperature, BaseEquipmentType.NONE))
                 Me.IsValid = False
             End If
 
             ' *** Flue Gas Temperature After Economizer ***
-            If Me.IsUsingOtherHeatRecovery = True Then
+            If Me.IsUsingOtherHeatRecoveryAirPreheating = True Then
 
-                If UnitUtil.IsValidNumber(Me.OtherHeatRecoveryFinalTemperature) Then
+                If UnitUtil.IsValidNumber(Me.OtherHeatRecoveryAirPreheatingFinalTemperature) Then
 
                     MinimumTemperature = New Temperature(-50, Temperature.Unit.Celsius)
                     MaximumTemperature = New Temperature(800, Temperature.Unit.Celsius)
-                    If Me.OtherHeatRecoveryFinalTemperature > MaximumTemperature Then
-                        BoundMeasure = UnitUtil.SymbolToUnit(Me.OtherHeatRecoveryFinalTemperature.CurrentUnitSymbol, Temperature.Unit.BaseUnit)
+                    If Me.OtherHeatRecoveryAirPreheatingFinalTemperature > MaximumTemperature Then
+                        BoundMeasure = UnitUtil.SymbolToUnit(Me.OtherHeatRecoveryAirPreheatingFinalTemperature.CurrentUnitSymbol, Temperature.Unit.BaseUnit)
                         If BoundMeasure Is Nothing Then BoundMeasure = Temperature.Unit.BaseUnit
                         ' The codes 15 and 13 are shared by all three preheater kinds, so their
                         ' items carry the same code.
                         ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), String.Concat(ResourcesUtil.GetString(STR_COMBUSTION_AIR_FINAL_TEMP_LOWER_THAN), " ", MaximumTemperature.Value(BoundMeasure), BoundMeasure.Symbol), enumSeverity.Errors, 15, BaseEquipmentType.NONE))
                         Me.IsValid = False
-                    ElseIf Me.OtherHeatRecoveryFinalTemperature < MinimumTemperature Then
-                        BoundMeasure = UnitUtil.SymbolToUnit(OtherHeatRecoveryFinalTemperature.CurrentUnitSymbol, Temperature.Unit.BaseUnit)
+                    ElseIf Me.OtherHeatRecoveryAirPreheatingFinalTemperature < MinimumTemperature Then
+                        BoundMeasure = UnitUtil.SymbolToUnit(OtherHeatRecoveryAirPreheatingFinalTemperature.CurrentUnitSymbol, Temperature.Unit.BaseUnit)
                         If BoundMeasure Is Nothing Then BoundMeasure = Temperature.Unit.BaseUnit
                         ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), String.Concat(ResourcesUtil.GetString(STR_COMBUSTION_AIR_FINAL_TEMP_HIGHER_THAN_), " ", MinimumTemperature.Value(BoundMeasure), BoundMeasure.Symbol), enumSeverity.Errors, 15, BaseEquipmentType.NONE))
                         Me.IsValid = False
@@ -237,7 +237,7 @@ Namespace Boiler_Room.BoilerCombustion_System
 
                     ' The preheater outlet must not be colder than its inlet. This runs even when
                     ' the range check above already failed, so one field can push two items.
-                    If Me.OtherHeatRecoveryFinalTemperature < Me.OtherHeatRecoveryAirPreheaterInitialTemperature Then
+                    If Me.OtherHeatRecoveryAirPreheatingFinalTemperature < Me.OtherHeatRecoveryAirPreheatingInitialTemperature Then
                         ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), ResourcesUtil.GetString(STR_COMBUSTION_AIR_INIT_TEMP_HIGHER_THAN_FINAL_TEMP), enumSeverity.Errors, 13, BaseEquipmentType.NONE))
                         Me.IsValid = False
                     End If
@@ -249,24 +249,24 @@ Namespace Boiler_Room.BoilerCombustion_System
             End If
 
 
-            If Me.IsUsingSteamPreheating = True Then
-                If UnitUtil.IsValidNumber(Me.SteamPreheatingFinalTemperature) Then
+            If Me.IsUsingSteamAirPreheating = True Then
+                If UnitUtil.IsValidNumber(Me.SteamAirPreheatingFinalTemperature) Then
 
                     MinimumTemperature = New Temperature(-50, Temperature.Unit.Celsius)
                     MaximumTemperature = New Temperature(800, Temperature.Unit.Celsius)
-                    If Me.SteamPreheatingFinalTemperature > MaximumTemperature Then
-                        BoundMeasure = UnitUtil.SymbolToUnit(Me.SteamPreheatingFinalTemperature.CurrentUnitSymbol, Temperature.Unit.BaseUnit)
+                    If Me.SteamAirPreheatingFinalTemperature > MaximumTemperature Then
+                        BoundMeasure = UnitUtil.SymbolToUnit(Me.SteamAirPreheatingFinalTemperature.CurrentUnitSymbol, Temperature.Unit.BaseUnit)
                         If BoundMeasure Is Nothing Then BoundMeasure = Temperature.Unit.BaseUnit
                         ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), String.Concat(ResourcesUtil.GetString(STR_COMBUSTION_AIR_FINAL_TEMP_LOWER_THAN), " ", MaximumTemperature.Value(BoundMeasure), BoundMeasure.Symbol), enumSeverity.Errors, 15, BaseEquipmentType.NONE))
                         Me.IsValid = False
-                    ElseIf Me.SteamPreheatingFinalTemperature < MinimumTemperature Then
-                        BoundMeasure = UnitUtil.SymbolToUnit(Me.SteamPreheatingFinalTemperature.CurrentUnitSymbol, Temperature.Unit.BaseUnit)
+                    ElseIf Me.SteamAirPreheatingFinalTemperature < MinimumTemperature Then
+                        BoundMeasure = UnitUtil.SymbolToUnit(Me.SteamAirPreheatingFinalTemperature.CurrentUnitSymbol, Temperature.Unit.BaseUnit)
                         If BoundMeasure Is Nothing Then BoundMeasure = Temperature.Unit.BaseUnit
                         ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), String.Concat(ResourcesUtil.GetString(STR_COMBUSTION_AIR_FINAL_TEMP_HIGHER_THAN_), " ", MinimumTemperature.Value(BoundMeasure), BoundMeasure.Symbol), enumSeverity.Errors, 15, BaseEquipmentType.NONE))
                         Me.IsValid = False
                     End If
 
-                    If Me.SteamPreheatingFinalTemperature < Me.SteamAirPreheaterInitialTemperature Then
+                    If Me.SteamAirPreheatingFinalTemperature < Me.SteamAirPreheatingInitialTemperature Then
                         ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), ResourcesUtil.GetString(STR_COMBUSTION_AIR_INIT_TEMP_HIGHER_THAN_FINAL_TEMP), enumSeverity.Errors, 13, BaseEquipmentType.NONE))
                         Me.IsValid = False
                     End If
@@ -297,7 +297,7 @@ Namespace Boiler_Room.BoilerCombustion_System
                             Me.IsValid = False
                         End If
 
-                        If Me.EconomizerAirPreheatingFluegasTemperature < Me.EconomizerAirPreheaterInitialTemperature Then
+                        If Me.EconomizerAirPreheatingFluegasTemperature < Me.EconomizerAirPreheatingInitialTemperature Then
                             ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), ResourcesUtil.GetString(STR_COMBUSTION_AIR_INIT_TEMP_HIGHER_THAN_FINAL_TEMP), enumSeverity.Errors, 13, BaseEquipmentType.NONE))
                             Me.IsValid = False
                         End If
@@ -323,7 +323,7 @@ Namespace Boiler_Room.BoilerCombustion_System
                             Me.IsValid = False
                         End If
 
-                        If Me.EconomizerAirPreheatingAirTemperature < Me.EconomizerAirPreheaterInitialTemperature Then
+                        If Me.EconomizerAirPreheatingAirTemperature < Me.EconomizerAirPreheatingInitialTemperature Then
                             ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), ResourcesUtil.GetString(STR_COMBUSTION_AIR_INIT_TEMP_HIGHER_THAN_FINAL_TEMP), enumSeverity.Errors, 13, BaseEquipmentType.NONE))
                             Me.IsValid = False
                         End If
@@ -367,11 +367,11 @@ Namespace Boiler_Room.BoilerCombustion_System
                     Dim decMax As Decimal = 1000
 
                     If Me.FlueGasO2Percentage < decMin Or Me.FlueGasO2Percentage > decMax Then
-                        ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), String.Concat(ResourcesUtil.GetString(STR_FLUE_GAS_TEMP_OUTSIDE_EXPECTED_RANGE), UtilModule.FormatNumber(decMin, 0), ResourcesUtil.GetString(994), UtilModule.FormatNumber(decMax, 0), ")."), enumSeverity.Errors, eImport.eFlueGAnalO2, BaseEquipmentType.NONE))
+                        ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), String.Concat(ResourcesUtil.GetString(STR_FLUE_GAS_TEMP_OUTSIDE_EXPECTED_RANGE), UtilModule.FormatNumber(decMin, 0), ResourcesUtil.GetString(994), UtilModule.FormatNumber(decMax, 0), ")."), enumSeverity.Errors, Boiler_System.enumBoiler.ExcessAir, BaseEquipmentType.NONE))
                         Me.IsValid = False
                     End If
                 Else
-                    ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), ResourcesUtil.GetString(STR_FLUE_GAS_TEMP_INVALID), enumSeverity.Errors, eImport.eFlueGAnalO2, BaseEquipmentType.NONE))
+                    ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), ResourcesUtil.GetString(STR_FLUE_GAS_TEMP_INVALID), enumSeverity.Errors, Boiler_System.enumBoiler.ExcessAir, BaseEquipmentType.NONE))
                     Me.IsValid = False
                 End If
             Else
@@ -383,11 +383,11 @@ Namespace Boiler_Room.BoilerCombustion_System
                     Dim decMax As Decimal = 100
                     ' Excess air is accepted from 0 to 100 inclusive.
                     If Me.ExcessAir < decMin Or Me.ExcessAir > decMax Then
-                        ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), ResourcesUtil.GetString(STR_EXCESS_AIR_PERCENT_0_TO_100), enumSeverity.Errors, eImport.eXSairPercent, BaseEquipmentType.NONE))
+                        ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), ResourcesUtil.GetString(STR_EXCESS_AIR_PERCENT_0_TO_100), enumSeverity.Errors, Boiler_System.enumBoiler.ExcessAir, BaseEquipmentType.NONE))
                         Me.IsValid = False
                     End If
                 Else
-                    ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), ResourcesUtil.GetString(STR_EXCESS_AIR_INVALID), enumSeverity.Errors, eImport.eXSairPercent, BaseEquipmentType.NONE))
+                    ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), ResourcesUtil.GetString(STR_EXCESS_AIR_INVALID), enumSeverity.Errors, Boiler_System.enumBoiler.ExcessAir, BaseEquipmentType.NONE))
                     Me.IsValid = False
                 End If
             End If
@@ -403,23 +403,23 @@ Namespace Boiler_Room.BoilerCombustion_System
                 If Me.FlueGasFinalTemperature > FlueGasAfterEco_MaximumTemperature Then
                     BoundMeasure = UnitUtil.SymbolToUnit(Me.FlueGasFinalTemperature.CurrentUnitSymbol, Temperature.Unit.BaseUnit)
                     If BoundMeasure Is Nothing Then BoundMeasure = Temperature.Unit.BaseUnit
-                    ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), String.Concat(ResourcesUtil.GetString(STR_FLUE_GAS_TEMP_AFTER_ECONOMIZER_OUTSIDE_EXPECTED_RANGE), UtilModule.FormatNumber(FlueGasAfterEco_MinimumTemperature.Value(BoundMeasure), 0), ResourcesUtil.GetString(994), UtilModule.FormatNumber(FlueGasAfterEco_MaximumTemperature.Value(BoundMeasure), 0), " ", BoundMeasure.Symbol, ")."), enumSeverity.Errors, eImport.eFlueGFinalT, BaseEquipmentType.NONE))
+                    ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), String.Concat(ResourcesUtil.GetString(STR_FLUE_GAS_TEMP_AFTER_ECONOMIZER_OUTSIDE_EXPECTED_RANGE), UtilModule.FormatNumber(FlueGasAfterEco_MinimumTemperature.Value(BoundMeasure), 0), ResourcesUtil.GetString(994), UtilModule.FormatNumber(FlueGasAfterEco_MaximumTemperature.Value(BoundMeasure), 0), " ", BoundMeasure.Symbol, ")."), enumSeverity.Errors, Boiler_System.enumBoiler.FluegasFinalTemperature, BaseEquipmentType.NONE))
                     Me.IsValid = False
                 ElseIf Me.FlueGasFinalTemperature < FlueGasAfterEco_MinimumTemperature Then
                     BoundMeasure = UnitUtil.SymbolToUnit(Me.FlueGasFinalTemperature.CurrentUnitSymbol, Temperature.Unit.BaseUnit)
                     If BoundMeasure Is Nothing Then BoundMeasure = Temperature.Unit.BaseUnit
-                    ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), ResourcesUtil.GetString(STR_FLUE_GAS_TEMP_AFTER_ECONOMIZER_BELOW_ACID_DEW_POINT), enumSeverity.Errors, eImport.eFlueGFinalT, BaseEquipmentType.NONE))
+                    ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), ResourcesUtil.GetString(STR_FLUE_GAS_TEMP_AFTER_ECONOMIZER_BELOW_ACID_DEW_POINT), enumSeverity.Errors, Boiler_System.enumBoiler.FluegasFinalTemperature, BaseEquipmentType.NONE))
                     Me.IsValid = False
                 End If
             Else
-                ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), ResourcesUtil.GetString(STR_FLUE_GAS_COMBUSTION_TEMP_AFTER_ECONOMIZER_INVALID), enumSeverity.Errors, eImport.eFlueGFinalT, BaseEquipmentType.NONE))
+                ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), ResourcesUtil.GetString(STR_FLUE_GAS_COMBUSTION_TEMP_AFTER_ECONOMIZER_INVALID), enumSeverity.Errors, Boiler_System.enumBoiler.FluegasFinalTemperature, BaseEquipmentType.NONE))
                 Me.IsValid = False
             End If
 
             ' *** Flue Gas Temperature Be From Water Heating ***
-            If UnitUtil.AreValidNumbers(Me.FlueGasTemperatureBeforeFeedwaterEconomizer, Me.FlueGasTemperatureBeforeAirHeater) Then
-                If Me.FlueGasTemperatureBeforeFeedwaterEconomizer < Me.FlueGasTemperatureBeforeAirHeater Then
-                    ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), ResourcesUtil.GetString(STR_TEMP_BEFORE_AIRHEATER), enumSeverity.Errors, eImport.eFGTemperatureBeforeAC, BaseEquipmentType.NONE))
+            If UnitUtil.AreValidNumbers(Me.FlueGasTemperatureBeforeLoadPreheater, Me.FlueGasTemperatureBeforeAirHeater) Then
+                If Me.FlueGasTemperatureBeforeLoadPreheater < Me.FlueGasTemperatureBeforeAirHeater Then
+                    ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), ResourcesUtil.GetString(STR_TEMP_BEFORE_AIRHEATER), enumSeverity.Errors, Boiler_System.enumBoiler.TemperatureBeforeAirHeater, BaseEquipmentType.NONE))
                     Me.IsValid = False
                 End If
             End If
@@ -465,16 +465,16 @@ Namespace Boiler_Room.BoilerCombustion_System
                     If BoundMeasure Is Nothing Then BoundMeasure = Temperature.Unit.BaseUnit
                     ' The message text itself is passed as the resource key here, not a numeric
                     ' identifier.
-                    ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), String.Concat(ResourcesUtil.GetString("La température des cendres est trop élevé. La température maximum est"), " ", MaximumTemperature.Value(BoundMeasure), BoundMeasure.Symbol), enumSeverity.Errors, eImport.eAshTemp, BaseEquipmentType.NONE))
+                    ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), String.Concat(ResourcesUtil.GetString("La température des cendres est trop élevé. La température maximum est"), " ", MaximumTemperature.Value(BoundMeasure), BoundMeasure.Symbol), enumSeverity.Errors, Boiler_System.enumBoiler.Ashestemperature, BaseEquipmentType.NONE))
                     Me.IsValid = False
                 ElseIf AshesTemperature <= MinimumTemperature Then
                     BoundMeasure = UnitUtil.SymbolToUnit(AshesTemperature.CurrentUnitSymbol, Temperature.Unit.BaseUnit)
                     If BoundMeasure Is Nothing Then BoundMeasure = Temperature.Unit.BaseUnit
-                    ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), String.Concat(ResourcesUtil.GetString("La température des cendres est trop basse. La température minimum est"), " ", MinimumTemperature.Value(BoundMeasure), BoundMeasure.Symbol), enumSeverity.Errors, eImport.eAshTemp, BaseEquipmentType.NONE))
+                    ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), String.Concat(ResourcesUtil.GetString("La température des cendres est trop basse. La température minimum est"), " ", MinimumTemperature.Value(BoundMeasure), BoundMeasure.Symbol), enumSeverity.Errors, Boiler_System.enumBoiler.Ashestemperature, BaseEquipmentType.NONE))
                     Me.IsValid = False
                 End If
             Else
-                ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), ResourcesUtil.GetString("La température des cendres est invalide."), enumSeverity.Errors, eImport.eAshTemp, BaseEquipmentType.NONE))
+                ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), ResourcesUtil.GetString("La température des cendres est invalide."), enumSeverity.Errors, Boiler_System.enumBoiler.Ashestemperature, BaseEquipmentType.NONE))
                 Me.IsValid = False
             End If
             Return ErrorStack

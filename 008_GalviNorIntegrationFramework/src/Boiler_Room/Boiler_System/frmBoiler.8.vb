@@ -161,7 +161,7 @@ Partial Public Class frmBoiler
         ' The Absent and Unknown entries are matched by their localized text and unlink the
         ' deaerator. A real name reloads the deaerator info only when it differs from the one
         ' already loaded.
-        If Me.cboBaseDeaeratorName.SelectedItem = ResourcesUtil.GetString(LanguageResourceIndex.Boiler_DeaeratorAbsent) Or Me.cboBaseDeaeratorName.SelectedItem = ResourcesUtil.GetString(LanguageResourceIndex.Boiler_DeaeratorUnknown) Then
+        If Me.cboBaseDeaeratorName.SelectedItem = ResourcesUtil.GetString(903) Or Me.cboBaseDeaeratorName.SelectedItem = ResourcesUtil.GetString(902) Then
             Me.mobjBaseBoiler.HasDeaeratorInPlace = False
             Me.mobjBaseBoiler.DeaeratorName = ""
         Else
@@ -200,7 +200,7 @@ Partial Public Class frmBoiler
             Dim boolIsFluegasTempChanged As Boolean = False
             ' The guard is set before this assignment and before the text box writes, so the text
             ' change events do not feed the displayed value back into the boiler.
-            mobjBaseBoiler.Combustion.IsUsingFeedwaterPreheater = Me.chkBaseEconomizerInstalled.Checked
+            mobjBaseBoiler.Combustion.IsUsingLoadPreheater = Me.chkBaseEconomizerInstalled.Checked
 
             Dim objFluegasTempUnit As Units.Temperature.Unit = CType(Me.ucCoolFlueGasFinalTemperatureUnit.ComboBox1.SelectedItem, Units.Temperature.Unit)
             If objFluegasTempUnit Is Nothing Then objFluegasTempUnit = Units.Temperature.Unit.BaseUnit
@@ -212,7 +212,7 @@ Partial Public Class frmBoiler
                     Me.txtBaseFlueGasFinalTemperature.Text = UtilModule.FormatNumber(mobjBaseBoiler.Combustion.EconomizerAirPreheatingFluegasTemperature.Value(objFluegasTempUnit))
                     boolIsFluegasTempChanged = True
                 End If
-            ElseIf mobjBaseBoiler.Combustion.IsUsingFeedwaterPreheater Then
+            ElseIf mobjBaseBoiler.Combustion.IsUsingLoadPreheater Then
                 If UnitUtil.IsValidNumber(mobjBaseBoiler.BoilerFeedWaterFinalTemperature) Then
                     Me.txtBaseFlueGasFinalTemperature.Text = UtilModule.FormatNumber(mobjBaseBoiler.BoilerFeedWaterFinalTemperature.Value(objFluegasTempUnit))
                     boolIsFluegasTempChanged = True
@@ -336,7 +336,7 @@ Partial Public Class frmBoiler
         If mboolIsLoading Then Exit Sub
         If Me.cboProposedDeaeratorName.SelectedItem Is Nothing Then Exit Sub
 
-        If Me.cboProposedDeaeratorName.SelectedItem = ResourcesUtil.GetString(LanguageResourceIndex.Boiler_DeaeratorAbsent) Or Me.cboProposedDeaeratorName.SelectedItem = ResourcesUtil.GetString(LanguageResourceIndex.Boiler_DeaeratorUnknown) Then
+        If Me.cboProposedDeaeratorName.SelectedItem = ResourcesUtil.GetString(903) Or Me.cboProposedDeaeratorName.SelectedItem = ResourcesUtil.GetString(902) Then
             Me.mobjProposedBoiler.HasDeaeratorInPlace = False
             Me.mobjProposedBoiler.DeaeratorName = ""
         Else
@@ -369,7 +369,7 @@ Partial Public Class frmBoiler
         If mobjProposedBoiler IsNot Nothing AndAlso mobjProposedBoiler.IsUsingCombustion Then
             mboolIsLoading = True
             Dim boolIsFluegasTempChanged As Boolean = False
-            mobjProposedBoiler.Combustion.IsUsingFeedwaterPreheater = Me.chkProposedEconomizerInstalled.Checked
+            mobjProposedBoiler.Combustion.IsUsingLoadPreheater = Me.chkProposedEconomizerInstalled.Checked
 
             Dim objFluegasTempUnit As Units.Temperature.Unit = CType(Me.ucCoolFlueGasFinalTemperatureUnit.ComboBox1.SelectedItem, Units.Temperature.Unit)
             If objFluegasTempUnit Is Nothing Then objFluegasTempUnit = Units.Temperature.Unit.BaseUnit
@@ -378,7 +378,7 @@ Partial Public Class frmBoiler
                     Me.txtProposedFlueGasFinalTemperature.Text = UtilModule.FormatNumber(mobjProposedBoiler.Combustion.EconomizerAirPreheatingFluegasTemperature.Value(objFluegasTempUnit))
                     boolIsFluegasTempChanged = True
                 End If
-            ElseIf mobjProposedBoiler.Combustion.IsUsingFeedwaterPreheater Then
+            ElseIf mobjProposedBoiler.Combustion.IsUsingLoadPreheater Then
                 If UnitUtil.IsValidNumber(mobjProposedBoiler.BoilerFeedWaterFinalTemperature) Then
                     Me.txtProposedFlueGasFinalTemperature.Text = UtilModule.FormatNumber(mobjProposedBoiler.BoilerFeedWaterFinalTemperature.Value(objFluegasTempUnit))
                     boolIsFluegasTempChanged = True
