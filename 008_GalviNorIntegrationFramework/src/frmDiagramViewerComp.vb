@@ -87,23 +87,23 @@ Partial Public Class frmDiagramViewerComp
     Private Const STR_PRESSURE_DROP_FILTER As Integer = 99652 'Pressure drop across inlet filter
     Private Const STR_INLET_TEMP As Integer = 99653 'Compresisor inlet temperature
     Private Const STR_INLET_PRESSURE As Integer = 99654 'Compresisor inlet pressure
-    Private Const STR_GAS_TYPE As Integer = 99655 'Compressor gas type
-    Private Const STR_AIR As Integer = 99656 'Air
-    Private Const STR_OTHER_GAS As Integer = 99657 'Other gas
-    Private Const STR_MOLECULAR_WEIGHT As Integer = 99658 'Molecular weight
-    Private Const STR_SPECIFIC_HEAT_RATIO As Integer = 99659 'Specific heat ration
-    Private Const STR_COMPRESSIBILITY_FACTOR As Integer = 99660 'Compressibility factor
-    Private Const STR_COMPRESSOR_TYPE As Integer = 99661 'Compressor type
-    Private Const STR_NUMBER_OF_STAGES As Integer = 99662 'Number of stages
+    Friend Const STR_GAS_TYPE As Integer = 99655 'Compressor gas type
+    Friend Const STR_AIR As Integer = 99656 'Air
+    Friend Const STR_OTHER_GAS As Integer = 99657 'Other gas
+    Friend Const STR_MOLECULAR_WEIGHT As Integer = 99658 'Molecular weight
+    Friend Const STR_SPECIFIC_HEAT_RATIO As Integer = 99659 'Specific heat ration
+    Friend Const STR_COMPRESSIBILITY_FACTOR As Integer = 99660 'Compressibility factor
+    Friend Const STR_COMPRESSOR_TYPE As Integer = 99661 'Compressor type
+    Friend Const STR_NUMBER_OF_STAGES As Integer = 99662 'Number of stages
     Private Const STR_CALCULATION_METHOD As Integer = 99663 'Calculation method based on
-    Private Const STR_COMPRESSOR_CAPACITY As Integer = 99664 'Compressor capacity
+    Friend Const STR_COMPRESSOR_CAPACITY As Integer = 99664 'Compressor capacity
     Private Const STR_MOTOR_SIZE As Integer = 99665 'Motor size
-    Private Const STR_MOTOR_EFFICIENCY As Integer = 99666 'Motor efficiency
-    Private Const STR_MECHANICAL_LOSSES As Integer = 99667 'Mechanical Losses
-    Private Const STR_MODULATION_STRATEGY As Integer = 99668 'Modulation strategy
+    Friend Const STR_MOTOR_EFFICIENCY As Integer = 99666 'Motor efficiency
+    Friend Const STR_MECHANICAL_LOSSES As Integer = 99667 'Mechanical Losses
+    Friend Const STR_MODULATION_STRATEGY As Integer = 99668 'Modulation strategy
     Private Const STR_POLYTROPHIC_EFFICIENCY As Integer = 99669 'Polytrophic efficiency at full load
-    Private Const STR_OPERATING_HOURS As Integer = 99670 'Operating hours
-    Private Const STR_AVERAGE_LOAD As Integer = 99671 'Average load during operation
+    Friend Const STR_OPERATING_HOURS As Integer = 99670 'Operating hours
+    Friend Const STR_AVERAGE_LOAD As Integer = 99671 'Average load during operation
     Private Const STR_POURCENT_TIME_STOP As Integer = 99672 '% time sp
     Private Const STR_AVERAGE_LEAK As Integer = 99673 'Average Leak
     Private Const STR_PRESSURE_DROP_INTERCOOLERS As Integer = 99674 'Pressure drop across intecoolers
@@ -119,121 +119,121 @@ Partial Public Class frmDiagramViewerComp
     '==========================================================================================================
     'Framework ressource (resource file for the user interface) - Translator String Constant Mapping
     '=========================================================================================================
-    Private Const STR_COST_PER_YR As Integer = 109 'Cost ($/year)
+    Friend Const STR_COST_PER_YR As Integer = 109 'Cost ($/year)
     ''' <summary>
     ''' These framework ids come from a lower number range than the 99xxx block above. A constant
     ''' keeps its text only through its number, so moving it between blocks without changing the
     ''' number makes no difference.
     ''' </summary>
-    Private Const STR_DELETE As Integer = 557 ' Delete
-    Private Const STR_RENAME As Integer = 563 'Rename
-    Private Const STR_GENERAL_DESCRIPTION As Integer = 1200 'STR_GENERAL_DESCRIPTION  Base comparison tab name
-    Private Const STR_UNIT As Integer = 1201   '    Base tab label
-    Private Const STR_BASE_CASE As Integer = 1202 '    Base tab label
-    Private Const STR_PROPOSED_CASE As Integer = 1203 '    Proposed tab label
-    Private Const STR_RESULTS As Integer = 1229 '    Result tab label
-    Private Const STR_BASE As Integer = 1230 '    Base
-    Private Const STR_PROPOSED As Integer = 1231 '    Proposed
-    Private Const STR_DIFFERENCE As Integer = 1232 '    Difference
+    Friend Const STR_DELETE As Integer = 557 ' Delete
+    Friend Const STR_RENAME As Integer = 563 'Rename
+    Friend Const STR_GENERAL_DESCRIPTION As Integer = 1200 'STR_GENERAL_DESCRIPTION  Base comparison tab name
+    Friend Const STR_UNIT As Integer = 1201   '    Base tab label
+    Friend Const STR_BASE_CASE As Integer = 1202 '    Base tab label
+    Friend Const STR_PROPOSED_CASE As Integer = 1203 '    Proposed tab label
+    Friend Const STR_RESULTS As Integer = 1229 '    Result tab label
+    Friend Const STR_BASE As Integer = 1230 '    Base
+    Friend Const STR_PROPOSED As Integer = 1231 '    Proposed
+    Friend Const STR_DIFFERENCE As Integer = 1232 '    Difference
     Private Const STR_ELECTRICITY_COST As Integer = 2041 'Electricity costs
-    Private Const STR_COMPRESSOR As Integer = 2200 'Compressor general description header
+    Friend Const STR_COMPRESSOR As Integer = 2200 'Compressor general description header
     ''' <summary>
     ''' STR_CALCULATION_METHOD_BASED_ON carries the same English note as STR_CALCULATION_METHOD but
     ''' has a different number. The two are separate entries that can be translated differently, so
     ''' they cannot be swapped without changing what some languages show.
     ''' </summary>
-    Private Const STR_CALCULATION_METHOD_BASED_ON As Integer = 2204 'Calculation method based on
+    Friend Const STR_CALCULATION_METHOD_BASED_ON As Integer = 2204 'Calculation method based on
     ''' <summary>
     ''' STR_COMPRESSOR_DISCHARGE_PRESSURE and STR_COMPRESSOR_DISCHARGE_TEMP have English notes like
     ''' STR_DISCHARGE_PRESSURE and STR_DISCHARGE_TEMP but different numbers, and the same caution
     ''' applies.
     ''' </summary>
-    Private Const STR_COMPRESSOR_DISCHARGE_PRESSURE As Integer = 2224 'Compressor discharge pressure
-    Private Const STR_COMPRESSOR_DISCHARGE_TEMP As Integer = 2225 'Compressor discharge temp
+    Friend Const STR_COMPRESSOR_DISCHARGE_PRESSURE As Integer = 2224 'Compressor discharge pressure
+    Friend Const STR_COMPRESSOR_DISCHARGE_TEMP As Integer = 2225 'Compressor discharge temp
     ''' <summary>
     ''' STR_OIL_RETURN_TEMP has the same meaning in English as STR_OIL_RETURN_TEMPERATURE but a
     ''' different id, and its note carries a unit that the other one does not.
     ''' </summary>
-    Private Const STR_OIL_RETURN_TEMP As Integer = 2227 'Oil return temperature (C)
+    Friend Const STR_OIL_RETURN_TEMP As Integer = 2227 'Oil return temperature (C)
     Private Const STR_OIL_FLOW_RATE As Integer = 2405 'Oil flow rate (USgpm)
     Private Const STR_ENERGY_AVAILABLE_IN_OIL As Integer = 3079 'Energy available in oil (kW)
     ''' <summary>
     ''' STR_BASE_SMALL and STR_PROPOSED_SMALL have no English note. Their text is known only from
     ''' the resource entry for each number.
     ''' </summary>
-    Private Const STR_BASE_SMALL As Integer = 3101
-    Private Const STR_PROPOSED_SMALL As Integer = 3102
+    Friend Const STR_BASE_SMALL As Integer = 3101
+    Friend Const STR_PROPOSED_SMALL As Integer = 3102
 
     '------------------------------------------------------------------------------------
     'Framework Ressource CL
     '------------------------------------------------------------------------------------
-    Private Const STR_PROPOSED_CASE_FOR_SAME_COMPRESSED_AIR_SYSTEM_WITH_DIFFERENT_OPERATING_CONDITIONS As Integer = 3400 'Title of the Compressor
-    Private Const STR_UNREGULATED_AIR_GAS_USAGE As Integer = 3401 'Unregulated air/gas usage
-    Private Const STR_BLOWOFF_LOAD_PERCENTAGE As Integer = 3409 'Blowoff load percentage
-    Private Const STR_FULL_LOAD_POLYTROPIC_EFFICIENCY As Integer = 3410 'Full load polotropic efficency
-    Private Const STR_ADIABATIC_EFFICIENCY As Integer = 3411 ' Adiabatic full-time loading efficiency
-    Private Const STR_OPERATING_CONDITIONS As Integer = 3412 'Operating conditions
-    Private Const STR_PERCENTAGE_TIME_STOP As Integer = 3413 ' % time compressor not stopped
-    Private Const STR_AIR_GAS_INLET_PRESSURE As Integer = 3414 'Air gas inlet pressure
-    Private Const STR_AIR_GAS_INLET_TEMP As Integer = 3415 'Air gas inlet temp
-    Private Const STR_AVERAGE_GAS_LEAK_FLOW As Integer = 3416 'Average gas leak flow (ACFM)
+    Friend Const STR_PROPOSED_CASE_FOR_SAME_COMPRESSED_AIR_SYSTEM_WITH_DIFFERENT_OPERATING_CONDITIONS As Integer = 3400 'Title of the Compressor
+    Friend Const STR_UNREGULATED_AIR_GAS_USAGE As Integer = 3401 'Unregulated air/gas usage
+    Friend Const STR_BLOWOFF_LOAD_PERCENTAGE As Integer = 3409 'Blowoff load percentage
+    Friend Const STR_FULL_LOAD_POLYTROPIC_EFFICIENCY As Integer = 3410 'Full load polotropic efficency
+    Friend Const STR_ADIABATIC_EFFICIENCY As Integer = 3411 ' Adiabatic full-time loading efficiency
+    Friend Const STR_OPERATING_CONDITIONS As Integer = 3412 'Operating conditions
+    Friend Const STR_PERCENTAGE_TIME_STOP As Integer = 3413 ' % time compressor not stopped
+    Friend Const STR_AIR_GAS_INLET_PRESSURE As Integer = 3414 'Air gas inlet pressure
+    Friend Const STR_AIR_GAS_INLET_TEMP As Integer = 3415 'Air gas inlet temp
+    Friend Const STR_AVERAGE_GAS_LEAK_FLOW As Integer = 3416 'Average gas leak flow (ACFM)
     ''' <summary>
     ''' 3428 is listed between 3416 and 3417. Position in this list has no effect, because only the
     ''' number matters.
     ''' </summary>
-    Private Const STR_AVERAGE_GAS_LEAK_PERC As Integer = 3428 'Average air gas leak (%)
-    Private Const STR_AVERAGE_AIR_GAS_INTAKE As Integer = 3417 'Average air/gas intake flow (ACFM)
-    Private Const STR_REGULATED_AIR_GAS_USAGE_REDUCTION As Integer = 3418 'Regulated air/gas usage reduction
-    Private Const STR_AIR_GAS_LEAK_REDUCTION As Integer = 3419 'Air/gas leak reduction
-    Private Const STR_OPTIONS As Integer = 3420 'Options
-    Private Const STR_PRESSURE_DROP_IN_INTERCOOLERS As Integer = 3421 'Pressure drop in intercoolers
-    Private Const STR_PRESSORE_DROP_IN_INLET_FILTER As Integer = 3422 'Pressure drop in inlet filter
-    Private Const STR_COMPRESSED_AIR_TEMP_AFTER_INTERCOOLERS_UPPER As Integer = 3424 'Compressed air temp after intercoolers
-    Private Const STR_COMPRESSED_AIR_TEMP_AFTER_AFTERCOOLERS_UPPER As Integer = 3425 'Compressed air temp after aftercooler
-    Private Const STR_COMPRESSOR_COOLING As Integer = 3426 'Compressor Cooling
-    Private Const STR_UNREGULATED_GAS_USAGE_REDUCTION As Integer = 3429 'Unregulated Gas Usage Reduction
+    Friend Const STR_AVERAGE_GAS_LEAK_PERC As Integer = 3428 'Average air gas leak (%)
+    Friend Const STR_AVERAGE_AIR_GAS_INTAKE As Integer = 3417 'Average air/gas intake flow (ACFM)
+    Friend Const STR_REGULATED_AIR_GAS_USAGE_REDUCTION As Integer = 3418 'Regulated air/gas usage reduction
+    Friend Const STR_AIR_GAS_LEAK_REDUCTION As Integer = 3419 'Air/gas leak reduction
+    Friend Const STR_OPTIONS As Integer = 3420 'Options
+    Friend Const STR_PRESSURE_DROP_IN_INTERCOOLERS As Integer = 3421 'Pressure drop in intercoolers
+    Friend Const STR_PRESSORE_DROP_IN_INLET_FILTER As Integer = 3422 'Pressure drop in inlet filter
+    Friend Const STR_COMPRESSED_AIR_TEMP_AFTER_INTERCOOLERS_UPPER As Integer = 3424 'Compressed air temp after intercoolers
+    Friend Const STR_COMPRESSED_AIR_TEMP_AFTER_AFTERCOOLERS_UPPER As Integer = 3425 'Compressed air temp after aftercooler
+    Friend Const STR_COMPRESSOR_COOLING As Integer = 3426 'Compressor Cooling
+    Friend Const STR_UNREGULATED_GAS_USAGE_REDUCTION As Integer = 3429 'Unregulated Gas Usage Reduction
 
 
     '------------------------------------------------------------------------------------
     'Framework Ressource Help
     '------------------------------------------------------------------------------------
-    Private Const STR_HELP_PROPOSED_CASE_FOR_SAME_COMPRESSED_AIR_SYSTEM_WITH_DIFFERENT_OPERATING_CONDITIONS As Integer = 20213
+    Friend Const STR_HELP_PROPOSED_CASE_FOR_SAME_COMPRESSED_AIR_SYSTEM_WITH_DIFFERENT_OPERATING_CONDITIONS As Integer = 20213
     ''' <summary>
     ''' Help ids form their own range, apart from the label ids. Going by name, each one pairs with
     ''' one of the cmdHelp PictureBox icons, so adding a help icon means adding or reusing one of
     ''' these numbers.
     ''' </summary>
-    Private Const STR_HELP_COMPRESSOR_TYPE As Integer = 20164
-    Private Const STR_HELP_NUMBER_OF_STAGES As Integer = 20177
-    Private Const STR_HELP_GAS_TYPE As Integer = 20165
-    Private Const STR_HELP_MOLECULAR_WEIGHT As Integer = 20167
-    Private Const STR_HELP_SPECIFIC_HEAT_RATIO As Integer = 20180
-    Private Const STR_HELP_COMPRESSIBILITY_FACTOR As Integer = 20162
-    Private Const STR_HELP_CALCULATION_METHOD_BASED_ON As Integer = 20161
-    Private Const STR_HELP_COMPRESSOR_CAPACITY As Integer = 20163
-    Private Const STR_HELP_MOTOR_SIZE As Integer = 20169
-    Private Const STR_HELP_MOTOR_EFFICIENCY As Integer = 20168
-    Private Const STR_HELP_MODULATION_STRATEGY As Integer = 20166
-    Private Const STR_HELP_BLOWOFF_LOAD_PERCENTAGE As Integer = 20160
-    Private Const STR_HELP_POLYTROPIC_EFFICIENCY_AT_FULL_LOAD As Integer = 20179
-    Private Const STR_HELP_ADIABATIC_EFFICIENCY As Integer = 20159
-    Private Const STR_HELP_OPERATING_HOURS As Integer = 20178
-    Private Const STR_HELP_AVERAGE_LOAD_DURING_OPERATION As Integer = 20188
-    Private Const STR_HELP_PERCENTAGE_TIME_STOP As Integer = 20194
-    Private Const STR_HELP_COMPRESSOR_INLET_PRESSURE As Integer = 20191
-    Private Const STR_HELP_COMPRESSOR_DISCHARGE_PRESSURE As Integer = 20189
-    Private Const STR_HELP_COMPRESSOR_INLET_TEMPERATURE As Integer = 20192
-    Private Const STR_HELP_AVERAGE_LEAK_POURC As Integer = 20187
-    Private Const STR_HELP_AVERAGE_LEAK_ACFM As Integer = 20186
-    Private Const STR_HELP_AVERAGE_COMPRESSOR_INTAKE As Integer = 20185
-    Private Const STR_HELP_UNREGULATED_GAS_USAGE As Integer = 20208
-    Private Const STR_HELP_REGULATED_GAS_USAGE_REDUCTION As Integer = 20195
-    Private Const STR_HELP_UNREGULATED_GAS_USAGE_REDUCTION As Integer = 20209
-    Private Const STR_HELP_LEAK_REDUCTION_RELATIVE_TO_BASE_CASE As Integer = 20193
-    Private Const STR_HELP_PRESSURE_DROP_IN_INTERCOOLER As Integer = 20184
-    Private Const STR_HELP_PRESSURE_DROP_IN_INLET_FILTER As Integer = 20183
-    Private Const STR_HELP_MECHANICAL_LOSSES As Integer = 20181
-    Private Const STR_HELP_OIL_RETURN_TEMPERATURE As Integer = 20182
+    Friend Const STR_HELP_COMPRESSOR_TYPE As Integer = 20164
+    Friend Const STR_HELP_NUMBER_OF_STAGES As Integer = 20177
+    Friend Const STR_HELP_GAS_TYPE As Integer = 20165
+    Friend Const STR_HELP_MOLECULAR_WEIGHT As Integer = 20167
+    Friend Const STR_HELP_SPECIFIC_HEAT_RATIO As Integer = 20180
+    Friend Const STR_HELP_COMPRESSIBILITY_FACTOR As Integer = 20162
+    Friend Const STR_HELP_CALCULATION_METHOD_BASED_ON As Integer = 20161
+    Friend Const STR_HELP_COMPRESSOR_CAPACITY As Integer = 20163
+    Friend Const STR_HELP_MOTOR_SIZE As Integer = 20169
+    Friend Const STR_HELP_MOTOR_EFFICIENCY As Integer = 20168
+    Friend Const STR_HELP_MODULATION_STRATEGY As Integer = 20166
+    Friend Const STR_HELP_BLOWOFF_LOAD_PERCENTAGE As Integer = 20160
+    Friend Const STR_HELP_POLYTROPIC_EFFICIENCY_AT_FULL_LOAD As Integer = 20179
+    Friend Const STR_HELP_ADIABATIC_EFFICIENCY As Integer = 20159
+    Friend Const STR_HELP_OPERATING_HOURS As Integer = 20178
+    Friend Const STR_HELP_AVERAGE_LOAD_DURING_OPERATION As Integer = 20188
+    Friend Const STR_HELP_PERCENTAGE_TIME_STOP As Integer = 20194
+    Friend Const STR_HELP_COMPRESSOR_INLET_PRESSURE As Integer = 20191
+    Friend Const STR_HELP_COMPRESSOR_DISCHARGE_PRESSURE As Integer = 20189
+    Friend Const STR_HELP_COMPRESSOR_INLET_TEMPERATURE As Integer = 20192
+    Friend Const STR_HELP_AVERAGE_LEAK_POURC As Integer = 20187
+    Friend Const STR_HELP_AVERAGE_LEAK_ACFM As Integer = 20186
+    Friend Const STR_HELP_AVERAGE_COMPRESSOR_INTAKE As Integer = 20185
+    Friend Const STR_HELP_UNREGULATED_GAS_USAGE As Integer = 20208
+    Friend Const STR_HELP_REGULATED_GAS_USAGE_REDUCTION As Integer = 20195
+    Friend Const STR_HELP_UNREGULATED_GAS_USAGE_REDUCTION As Integer = 20209
+    Friend Const STR_HELP_LEAK_REDUCTION_RELATIVE_TO_BASE_CASE As Integer = 20193
+    Friend Const STR_HELP_PRESSURE_DROP_IN_INTERCOOLER As Integer = 20184
+    Friend Const STR_HELP_PRESSURE_DROP_IN_INLET_FILTER As Integer = 20183
+    Friend Const STR_HELP_MECHANICAL_LOSSES As Integer = 20181
+    Friend Const STR_HELP_OIL_RETURN_TEMPERATURE As Integer = 20182
 
     ''' <summary>
     ''' These two help ids are out of order relative to the block above, which is harmless because
@@ -242,7 +242,7 @@ Partial Public Class frmDiagramViewerComp
     Private Const STR_HELP_COMPRESSOR_AIR_GAS_TEMPERATURE_AFTER_INTERCOOLER As Integer = 20154
     Private Const STR_HELP_COMPRESSOR_AIR_GAS_TEMPERATURE_AFTER_AFTERCOOLER As Integer = 20153
 
-    Private Const STR_HELP_COMPRESSOR_RESULT As Integer = 20217
+    Friend Const STR_HELP_COMPRESSOR_RESULT As Integer = 20217
 
 
 

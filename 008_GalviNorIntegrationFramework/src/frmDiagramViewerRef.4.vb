@@ -14,8 +14,8 @@ Partial Public Class frmDiagramViewerRef
     ''' Resource string IDs. Their text is passed to ValidateEquipment for the base and proposed
     ''' case respectively.
     ''' </summary>
-    Private Const STR_BASE_SMALL As Integer = 3101
-    Private Const STR_PROPOSED_SMALL As Integer = 3102
+    Friend Const STR_BASE_SMALL As Integer = 3101
+    Friend Const STR_PROPOSED_SMALL As Integer = 3102
 
 #End Region
 

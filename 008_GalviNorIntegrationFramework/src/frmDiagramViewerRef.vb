@@ -51,8 +51,8 @@ Partial Public Class frmDiagramViewerRef
     ''' </summary>
     Private Const STR_COST_PER_YR = 109
 
-    Private Const STR_DELETE As Integer = 557
-    Private Const STR_RENAME As Integer = 563
+    Friend Const STR_DELETE As Integer = 557
+    Friend Const STR_RENAME As Integer = 563
 
     Private Const STR_HEADER_GENERAL_DESCRIPTION As Integer = 99690
     Private Const STR_HEADER_CONDITIONS As Integer = 99691
@@ -60,111 +60,111 @@ Partial Public Class frmDiagramViewerRef
     Private Const STR_HEADER_DISCHARGE As Integer = 99693
 
     'RESULTS PANEL
-    Private Const STR_GENERAL_DESCRIPTION As Integer = 1200
-    Private Const STR_UNIT As Integer = 1201
-    Private Const STR_BASE_CASE As Integer = 1202
-    Private Const STR_PROPOSED_CASE As Integer = 1203
-    Private Const STR_OPERATING_HOURS As Integer = 1212
-    Private Const STR_RESULTS As Integer = 1229
-    Private Const STR_BASE As Integer = 1230
-    Private Const STR_PROPOSED As Integer = 1231
-    Private Const STR_DIFFERENCE As Integer = 1232
+    Friend Const STR_GENERAL_DESCRIPTION As Integer = 1200
+    Friend Const STR_UNIT As Integer = 1201
+    Friend Const STR_BASE_CASE As Integer = 1202
+    Friend Const STR_PROPOSED_CASE As Integer = 1203
+    Friend Const STR_OPERATING_HOURS As Integer = 1212
+    Friend Const STR_RESULTS As Integer = 1229
+    Friend Const STR_BASE As Integer = 1230
+    Friend Const STR_PROPOSED As Integer = 1231
+    Friend Const STR_DIFFERENCE As Integer = 1232
     Private Const STR_ELECTRICITY_COST As Integer = 2041
 
 
     'COMPRESSOR PANEL
-    Private Const STR_COMPRESSOR As Integer = 2200
-    Private Const STR_COMPRESSOR_TYPE As Integer = 2201
-    Private Const STR_REFRIGERANT_TYPE As Integer = 2202
-    Private Const STR_OIL_COOLING_TYPE As Integer = 2203
-    Private Const STR_CALCULATION_METHOD_BASED_ON As Integer = 2204
-    Private Const STR_MOTOR_SIZE As Integer = 2205
-    Private Const STR_MOTOR_EFFICIENCY As Integer = 2206
+    Friend Const STR_COMPRESSOR As Integer = 2200
+    Friend Const STR_COMPRESSOR_TYPE As Integer = 2201
+    Friend Const STR_REFRIGERANT_TYPE As Integer = 2202
+    Friend Const STR_OIL_COOLING_TYPE As Integer = 2203
+    Friend Const STR_CALCULATION_METHOD_BASED_ON As Integer = 2204
+    Friend Const STR_MOTOR_SIZE As Integer = 2205
+    Friend Const STR_MOTOR_EFFICIENCY As Integer = 2206
     ''' <summary>
     ''' The values in this group are not contiguous. 2207 is skipped and this one is 2241, so none
     ''' of them can be derived from STR_COMPRESSOR plus an offset.
     ''' </summary>
-    Private Const STR_COMPRESSOR_CAPACITY As Integer = 2241
-    Private Const STR_AVERAGE_LOAD As Integer = 2208
-    Private Const STR_ISENTROPIC_EFFICENCY_AT_AVERAGE_LOAD As Integer = 2209
-    Private Const STR_SPECIFIC_CONSUMPTIUM_AT_AVERAGE_LOAD As Integer = 2210
+    Friend Const STR_COMPRESSOR_CAPACITY As Integer = 2241
+    Friend Const STR_AVERAGE_LOAD As Integer = 2208
+    Friend Const STR_ISENTROPIC_EFFICENCY_AT_AVERAGE_LOAD As Integer = 2209
+    Friend Const STR_SPECIFIC_CONSUMPTIUM_AT_AVERAGE_LOAD As Integer = 2210
     Private Const STR_CALCULATE As Integer = 2211
 
 
     'SUCTION PANEL
-    Private Const STR_SUCTION_CONDITION As Integer = 2212
-    Private Const STR_COMPRESSOR_SUCTION_PRESSURE As Integer = 2213
-    Private Const STR_EVAPORATOR_SUPERHEAT As Integer = 2214
-    Private Const STR_PRESSURE_DROP_IN_SUCTION_LINE As Integer = 2215
-    Private Const STR_HEAT_INGRESS As Integer = 2216
-    Private Const STR_EVAPORATOR_PRESSURE As Integer = 2217
-    Private Const STR_SATURED_EVAPORATOR_TEMP As Integer = 2218
-    Private Const STR_TEMP_AT_COMPRESSOR_INLET As Integer = 2219
+    Friend Const STR_SUCTION_CONDITION As Integer = 2212
+    Friend Const STR_COMPRESSOR_SUCTION_PRESSURE As Integer = 2213
+    Friend Const STR_EVAPORATOR_SUPERHEAT As Integer = 2214
+    Friend Const STR_PRESSURE_DROP_IN_SUCTION_LINE As Integer = 2215
+    Friend Const STR_HEAT_INGRESS As Integer = 2216
+    Friend Const STR_EVAPORATOR_PRESSURE As Integer = 2217
+    Friend Const STR_SATURED_EVAPORATOR_TEMP As Integer = 2218
+    Friend Const STR_TEMP_AT_COMPRESSOR_INLET As Integer = 2219
 
 
     'DISCHARGE PANEL
-    Private Const STR_DISCHARGE_CONDITION As Integer = 2220
-    Private Const STR_CONDENSER_PRESSURE As Integer = 2221
-    Private Const STR_CONDENSING_TEMP As Integer = 2222
-    Private Const STR_PRESSURE_DROP_IN_DISCHARGE_LINE As Integer = 2223
-    Private Const STR_COMPRESSOR_DISCHARGE_PRESSURE As Integer = 2224
-    Private Const STR_COMPRESSOR_DISCHARGE_TEMP As Integer = 2225
-    Private Const STR_CONDENSER_SUBCOOLING As Integer = 2226
-    Private Const STR_OIL_RETURN_TEMP As Integer = 2227
+    Friend Const STR_DISCHARGE_CONDITION As Integer = 2220
+    Friend Const STR_CONDENSER_PRESSURE As Integer = 2221
+    Friend Const STR_CONDENSING_TEMP As Integer = 2222
+    Friend Const STR_PRESSURE_DROP_IN_DISCHARGE_LINE As Integer = 2223
+    Friend Const STR_COMPRESSOR_DISCHARGE_PRESSURE As Integer = 2224
+    Friend Const STR_COMPRESSOR_DISCHARGE_TEMP As Integer = 2225
+    Friend Const STR_CONDENSER_SUBCOOLING As Integer = 2226
+    Friend Const STR_OIL_RETURN_TEMP As Integer = 2227
 
     Private Const STR_COP As Integer = 2228
     Private Const STR_COMPRESSOR_POWER_USAGE As Integer = 2229
     Private Const STR_CONDENSING_TEMP_AT_COMPRESSOR_DISCHARGE = 2230
     Private Const STR_ENERGY_AVAILABLE_SUPERHEAT_AND_CONDENSATION = 2231
     Private Const STR_OIL_TEMP As Integer = 2232
-    Private Const STR_AUTOMATIC As Integer = 2233
-    Private Const STR_MANUAL As Integer = 2234
-    Private Const STR_REFRIGERATION_LOAD_REDUCTION As Integer = 2235
+    Friend Const STR_AUTOMATIC As Integer = 2233
+    Friend Const STR_MANUAL As Integer = 2234
+    Friend Const STR_REFRIGERATION_LOAD_REDUCTION As Integer = 2235
 
-    Private Const STR_PROPOSED_CASE_FOR_THE_SAME_REFRIGERATION_SYSTEM As Integer = 2236
+    Friend Const STR_PROPOSED_CASE_FOR_THE_SAME_REFRIGERATION_SYSTEM As Integer = 2236
     Private Const STR_ENERGY_AVAILABLE_SUPERHEAT As Integer = 2307
     Private Const STR_REFRIGERANT_FLOW_RATE As Integer = 2309
     Private Const STR_ENERGY_AVAILABLE_COOLING_OIL As Integer = 2404
     Private Const STR_MOTOR_POWER_USAGE As Integer = 2611
 
     'HELP MESSAGE
-    Private Const STR_HELP_COMPRESSOR_TYPE As Integer = 20072
+    Friend Const STR_HELP_COMPRESSOR_TYPE As Integer = 20072
     ''' <summary>
     ''' The help identifiers run consecutively from 20072 to 20096 across this group and the next
     ''' two. The results help identifier, 20141, stands apart from that run.
     ''' </summary>
-    Private Const STR_HELP_REFRIGERANT_TYPE As Integer = 20073
-    Private Const STR_HELP_OIL_COOLING_TYPE As Integer = 20074
-    Private Const STR_HELP_CALCULATION_METHOD_BASED_ON As Integer = 20075
-    Private Const STR_HELP_MOTOR_SIZE As Integer = 20076
-    Private Const STR_HELP_MOTOR_EFFICIENCY As Integer = 20077
-    Private Const STR_HELP_COMPRESSOR_CAPACITY As Integer = 20078
-    Private Const STR_HELP_AVERAGE_LOAD As Integer = 20079
-    Private Const STR_HELP_ISENTROPIC_EFFICENCY_AT_AVERAGE_LOAD As Integer = 20080
-    Private Const STR_HELP_SPECIFIC_CONSUMPTIUM_AT_AVERAGE_LOAD As Integer = 20081
-    Private Const STR_HELP_OPERATING_HOURS As Integer = 20082
+    Friend Const STR_HELP_REFRIGERANT_TYPE As Integer = 20073
+    Friend Const STR_HELP_OIL_COOLING_TYPE As Integer = 20074
+    Friend Const STR_HELP_CALCULATION_METHOD_BASED_ON As Integer = 20075
+    Friend Const STR_HELP_MOTOR_SIZE As Integer = 20076
+    Friend Const STR_HELP_MOTOR_EFFICIENCY As Integer = 20077
+    Friend Const STR_HELP_COMPRESSOR_CAPACITY As Integer = 20078
+    Friend Const STR_HELP_AVERAGE_LOAD As Integer = 20079
+    Friend Const STR_HELP_ISENTROPIC_EFFICENCY_AT_AVERAGE_LOAD As Integer = 20080
+    Friend Const STR_HELP_SPECIFIC_CONSUMPTIUM_AT_AVERAGE_LOAD As Integer = 20081
+    Friend Const STR_HELP_OPERATING_HOURS As Integer = 20082
 
 
     'HELP MESSAGE
-    Private Const STR_HELP_COMPRESSOR_SUCTION_PRESSURE As Integer = 20083
-    Private Const STR_HELP_EVAPORATOR_SUPERHEAT As Integer = 20084
-    Private Const STR_HELP_PRESSURE_DROP_IN_SUCTION_LINE As Integer = 20085
-    Private Const STR_HELP_HEAT_INGRESS As Integer = 20086
-    Private Const STR_HELP_EVAPORATOR_PRESSURE As Integer = 20087
-    Private Const STR_HELP_SATURED_EVAPORATOR_TEMP As Integer = 20088
-    Private Const STR_HELP_TEMP_AT_COMPRESSOR_INLET As Integer = 20089
+    Friend Const STR_HELP_COMPRESSOR_SUCTION_PRESSURE As Integer = 20083
+    Friend Const STR_HELP_EVAPORATOR_SUPERHEAT As Integer = 20084
+    Friend Const STR_HELP_PRESSURE_DROP_IN_SUCTION_LINE As Integer = 20085
+    Friend Const STR_HELP_HEAT_INGRESS As Integer = 20086
+    Friend Const STR_HELP_EVAPORATOR_PRESSURE As Integer = 20087
+    Friend Const STR_HELP_SATURED_EVAPORATOR_TEMP As Integer = 20088
+    Friend Const STR_HELP_TEMP_AT_COMPRESSOR_INLET As Integer = 20089
 
     'HELP MESSAGE DISCHARGE
-    Private Const STR_HELP_CONDENSER_PRESSURE As Integer = 20090
-    Private Const STR_HELP_CONDENSING_TEMP As Integer = 20091
-    Private Const STR_HELP_PRESSURE_DROP_IN_DISCHARGE_LINE As Integer = 20092
-    Private Const STR_HELP_COMPRESSOR_DISCHARGE_PRESSURE As Integer = 20093
-    Private Const STR_HELP_COMPRESSOR_DISCHARGE_TEMP As Integer = 20094
-    Private Const STR_HELP_CONDENSER_SUBCOOLING As Integer = 20095
-    Private Const STR_HELP_OIL_RETURN_TEMP As Integer = 20096
+    Friend Const STR_HELP_CONDENSER_PRESSURE As Integer = 20090
+    Friend Const STR_HELP_CONDENSING_TEMP As Integer = 20091
+    Friend Const STR_HELP_PRESSURE_DROP_IN_DISCHARGE_LINE As Integer = 20092
+    Friend Const STR_HELP_COMPRESSOR_DISCHARGE_PRESSURE As Integer = 20093
+    Friend Const STR_HELP_COMPRESSOR_DISCHARGE_TEMP As Integer = 20094
+    Friend Const STR_HELP_CONDENSER_SUBCOOLING As Integer = 20095
+    Friend Const STR_HELP_OIL_RETURN_TEMP As Integer = 20096
 
     'REFRIGERATION RESUTLS
-    Private Const STR_HELP_REFRIGERATION_RESULTS As Integer = 20141
+    Friend Const STR_HELP_REFRIGERATION_RESULTS As Integer = 20141
 
     ''' <summary>
     ''' The controller, model and compressor fields start as Nothing. Any member access before they

@@ -182,7 +182,7 @@ Public Class frmCompressionResults
     End Sub
 
     Private Sub EquipmentLinkClicked(ByVal Name As String)
-        dg.ShowEquipment(Name)
+        mobjCompressionController.ShowEquipment(Name)
     End Sub
 
     Private Sub OnEquipmentChanged(ByVal sender As System.Object, ByVal e As Integration.Framework.BaseFramework.Model.EquipmentChangedEventArgs)

@@ -1,3 +1,4 @@
+Imports GalviNor.Integration.Framework.frmDiagramViewerComp
 Imports GalviNor.Integration.Framework.Resources
 Imports GalviNor.Integration.Framework.BaseFramework
 Imports GalviNor.Integration.Framework.BaseFramework.View

@@ -1,3 +1,4 @@
+Imports GalviNor.Integration.Framework.frmDiagramViewerComp
 Imports GalviNor.Integration.Framework.BaseFramework.View
 Imports GalviNor.Integration.Framework.BaseFramework.Model
 Imports GalviNor.Integration.LanguageResources
@@ -15,7 +16,7 @@ Namespace Compression
 
         'Controller object
         Private mobjCompressionController As CompressionController
-        Private dg As DataGridTableStyle
+        Private dg As CompressionController
         Dim mobjHighlightManager As Util.Form.HighlightManager
         'Model objects
         Dim mobjModelBase, mobjModelProposed As AUtilityModel

@@ -1,3 +1,4 @@
+Imports GalviNor.Integration.Framework.frmDiagramViewerComp
 Imports GalviNor.Integration.Framework.BaseFramework.Parser
 Imports GalviNor.Integration.LanguageResources
 Imports GalviNor.Util

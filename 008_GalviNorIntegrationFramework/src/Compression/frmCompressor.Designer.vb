@@ -1,3 +1,4 @@
+Imports GalviNor.Integration.Framework.frmDiagramViewerComp
 Namespace Compression
 Partial Class frmCompressor
     Inherits BaseFramework.View.AEquipmentForm

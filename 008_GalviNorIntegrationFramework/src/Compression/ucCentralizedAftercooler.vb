@@ -32,7 +32,7 @@ Partial Public Class ucCentralizedAftercooler
         mobjControl = Control
         mobjModel = Model
         mboolIsProposed = IsProposed
-        InitializeEventHandler()
+        InitializeEventHandlers()
         mobjCentralizedAftercooler = New CentralizedAftercooler(Name)
         ' The new aftercooler is registered in the model before RefreshControl, because
         ' RefreshControl looks it up there by name and would otherwise find nothing.
@@ -52,7 +52,7 @@ Partial Public Class ucCentralizedAftercooler
         mobjControl = Control
         mobjModel = Model
         mboolIsProposed = IsProposed
-        InitializeEventHandler()
+        InitializeEventHandlers()
         Init()
         RefreshControl()
     End Sub

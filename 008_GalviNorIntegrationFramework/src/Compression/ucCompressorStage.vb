@@ -817,6 +817,40 @@ Partial Public Class ucCompressorStage
     Private Sub OnProposedEquipmentChanged(ByVal sender As Object, ByVal e As EquipmentChangedEventArgs)
         RefreshProposedObject()
     End Sub
+
+    Public Sub AddEventHandlers() Implements BaseFramework.View.IForm.AddEventHandlers
+        RemoveEventHandlers()
+        AddHandler cboBaseCoolingType.SelectedIndexChanged, AddressOf SomethingChanged
+        AddHandler cboBaseCoolingSystem.SelectedIndexChanged, AddressOf SomethingChanged
+        AddHandler cboProposedCoolingType.SelectedIndexChanged, AddressOf SomethingChanged
+        AddHandler cboProposedCoolingSystem.SelectedIndexChanged, AddressOf SomethingChanged
+        AddHandler cmdBaseEdit.Click, AddressOf EditTemperature
+        AddHandler cmdProposedEdit.Click, AddressOf EditTemperature
+        AddHandler cmdBaseShowCoolingSystem.Click, AddressOf HyperLinkClick
+        AddHandler cmdProposedShowCoolingSystem.Click, AddressOf HyperLinkClick
+        AddHandler Me.Enter, AddressOf Control_Enter
+        AddHandler Me.Leave, AddressOf Control_Leave
+        AddHandler Me.Click, AddressOf Control_Click
+        AddHandler CType(mobjController.ModelBase, IEquipmentsModel).EquipmentUpdated, AddressOf OnBaseEquipmentChanged
+        AddHandler CType(mobjController.ModelProposed, IEquipmentsModel).EquipmentUpdated, AddressOf OnProposedEquipmentChanged
+    End Sub
+
+    Public Sub RemoveEventHandlers() Implements BaseFramework.View.IForm.RemoveEventHandlers
+        RemoveHandler cboBaseCoolingType.SelectedIndexChanged, AddressOf SomethingChanged
+        RemoveHandler cboBaseCoolingSystem.SelectedIndexChanged, AddressOf SomethingChanged
+        RemoveHandler cboProposedCoolingType.SelectedIndexChanged, AddressOf SomethingChanged
+        RemoveHandler cboProposedCoolingSystem.SelectedIndexChanged, AddressOf SomethingChanged
+        RemoveHandler cmdBaseEdit.Click, AddressOf EditTemperature
+        RemoveHandler cmdProposedEdit.Click, AddressOf EditTemperature
+        RemoveHandler cmdBaseShowCoolingSystem.Click, AddressOf HyperLinkClick
+        RemoveHandler cmdProposedShowCoolingSystem.Click, AddressOf HyperLinkClick
+        RemoveHandler Me.Enter, AddressOf Control_Enter
+        RemoveHandler Me.Leave, AddressOf Control_Leave
+        RemoveHandler Me.Click, AddressOf Control_Click
+        If mobjController Is Nothing Then Exit Sub
+        RemoveHandler CType(mobjController.ModelBase, IEquipmentsModel).EquipmentUpdated, AddressOf OnBaseEquipmentChanged
+        RemoveHandler CType(mobjController.ModelProposed, IEquipmentsModel).EquipmentUpdated, AddressOf OnProposedEquipmentChanged
+    End Sub
 #End Region
 
 End Class

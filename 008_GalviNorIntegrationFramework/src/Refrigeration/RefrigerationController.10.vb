@@ -432,7 +432,7 @@ Partial Public Class RefrigerationController
                                                      ByVal Precision As Integer,
                                                      Optional ByVal Minimum As AMeasure = Nothing,
                                                      Optional ByVal Maximum As AMeasure = Nothing,
-                                                     Optional ByVal ReportType As enumReportType = enumReportType.ProjectReport) As Reporting.Table
+                                                     Optional ByVal ReportType As enumReportType = enumReportType.ProjectReport) As Table
 
         ' Builds a one-row, three-column table of measure name, base value and proposed value. The
         ' unit comes from the base value's group and is applied to both values. ProposedValue must

@@ -1,3 +1,4 @@
+Imports GalviNor.Integration.Framework.frmDiagramViewerRef
 Imports GalviNor.Util
 Imports GalviNor.Integration.LanguageResources
 

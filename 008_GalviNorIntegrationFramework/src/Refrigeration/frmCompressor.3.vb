@@ -1,3 +1,4 @@
+Imports GalviNor.Integration.Framework.frmDiagramViewerRef
 Imports GalviNor.Integration.Framework.BaseFramework
 Imports GalviNor.Integration.LanguageResources
 Imports GalviNor.Units

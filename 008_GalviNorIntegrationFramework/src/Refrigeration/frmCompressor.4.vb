@@ -1,4 +1,5 @@
 Option Explicit On
+Imports GalviNor.Integration.Framework.frmDiagramViewerRef
 Imports GalviNor.Integration.Framework.BaseFramework
 Imports GalviNor.Integration.Framework.BaseFramework.Annotation
 Imports GalviNor.Units

@@ -1,3 +1,4 @@
+Imports GalviNor.Integration.Framework.frmDiagramViewerRef
 Imports GalviNor.Integration.LanguageResources.ResourcesUtil
 Imports GalviNor.Util
 

@@ -149,7 +149,7 @@ Partial Public Class frmOilcooler
                 'Setting the title to have the right name.
                 Me.Text = ResourcesUtil.GetString(STR_OIL_COOLER) + " (" + mobjBaseEquip.Name + ")"
                 'I also update the name of the title bar and the name of the listbox
-                UcEquipmentBar1.Title = GalviNor.Integration.LanguageResources.ResourcesUtil.GetString(GalviNor.Util.Constants.STR_OIL_COOLER) + " - " + mobjBaseEquip.Name
+                UcEquipmentBar1.Title = GalviNor.Integration.LanguageResources.ResourcesUtil.GetString(STR_OIL_COOLER) + " - " + mobjBaseEquip.Name
 
                 ' Skipped when the refresh comes from the user's own edit of the base case, so the
                 ' box being typed into is not reformatted mid-entry.
@@ -172,7 +172,7 @@ Partial Public Class frmOilcooler
                 'Setting the title to have the right name.
                 Me.Text = ResourcesUtil.GetString(STR_OIL_COOLER) + " (" + mobjProposedEquip.Name + ")"
                 'I also update the name of the title bar and the name of the listbox
-                UcEquipmentBar1.Title = GalviNor.Integration.LanguageResources.ResourcesUtil.GetString(GalviNor.Util.Constants.STR_OIL_COOLER) + " - " + mobjProposedEquip.Name
+                UcEquipmentBar1.Title = GalviNor.Integration.LanguageResources.ResourcesUtil.GetString(STR_OIL_COOLER) + " - " + mobjProposedEquip.Name
                 tbProposedDeltaTHX.Text = UtilModule.FormatNumber(mobjProposedEquip.DeltaTHX.Value(U), Oilcooler.GetDecimalPrecision(enumOilcooler.MinimumTemperatureApproach), Nothing)
 
                 ' Written under the proposed display flag, so loading UseNTUMethod into the
@@ -237,7 +237,7 @@ Partial Public Class frmOilcooler
             mobjBaseEquip.OilcoolerResults = mobjController.ModelBase.Room.CalculateEquipment(strName, BaseEquipmentType.OILCOOLERREFRIGERATION)
             'Validate on refresh equipment
             'Send numbers to model, and carry out validation tests
-            Dim objValidation As Stack(Of ValidationItem) = mobjController.ModelBase.Room.ValidateEquipment(strName, ResourcesUtil.GetString(GalviNor.Util.Constants.STR_BASE_SMALL), Nothing)
+            Dim objValidation As Stack(Of ValidationItem) = mobjController.ModelBase.Room.ValidateEquipment(strName, ResourcesUtil.GetString(STR_BASE_SMALL), Nothing)
             ' UpdateInvalidTextbox sets the forecolor of any invalid textboxes
             UpdateInvalidTextbox(objValidation, False)
             ' UpdateInvalidTextbox has restored the stack to its original order before it is
@@ -290,7 +290,7 @@ Partial Public Class frmOilcooler
             mobjProposedEquip.OilcoolerResults = mobjController.ModelProposed.Room.CalculateEquipment(strName, BaseEquipmentType.OILCOOLERREFRIGERATION)
             'Validate on refresh equipment
             'Send numbers to model, and carry out validation tests
-            Dim objValidation As Stack(Of ValidationItem) = mobjController.ModelProposed.Room.ValidateEquipment(strName, ResourcesUtil.GetString(GalviNor.Util.Constants.STR_PROPOSED_SMALL), Nothing)
+            Dim objValidation As Stack(Of ValidationItem) = mobjController.ModelProposed.Room.ValidateEquipment(strName, ResourcesUtil.GetString(STR_PROPOSED_SMALL), Nothing)
             'UpdateInvalidTextbox sets the forecolor of textboxes with invalid values 
             UpdateInvalidTextbox(objValidation, True)
             Me.mobjController.AddErrorLog(objValidation)

@@ -19,7 +19,7 @@ Public Class frmRefrigerationResults
 
         ' When the tab is hidden, only labels and help are updated, and the form is marked so the
         ' results are rebuilt later.
-        If IsEquipmentTabVisibile(Me.Name) Then
+        If mobjController.IsEquipmentTabVisibile(Me.Name) Then
             ' Labels and help have already been set at this point. The results and project fields
             ' are not touched on a disposed form.
             If Me.IsDisposed Then Exit Sub

@@ -122,6 +122,52 @@ Namespace BaseFramework.View
         End Sub
 
         ''' <summary>
+        ''' Joins (Join True) or leaves the inputs the designer tags "base" / "proposed" under Parent to
+        ''' SomethingChanged (text boxes when the user leaves them, combo boxes, numeric boxes, check and
+        ''' radio buttons; radio buttons to CheckedHandler when given), and the help icons (cmdHelp*)
+        ''' and panels to ShowHelp. Controls that join their own handlers (IForm) are not entered.
+        ''' </summary>
+        Protected Sub JoinInputHandlers(ByVal Parent As Control, ByVal Join As Boolean, Optional ByVal CheckedHandler As EventHandler = Nothing)
+            For Each ctl As Control In Parent.Controls
+                Dim strTag As String = If(ctl.Tag Is Nothing, "", ctl.Tag.ToString.ToLower)
+                If strTag = "base" Or strTag = "proposed" Then
+                    Dim handler As EventHandler = AddressOf SomethingChanged
+                    If TypeOf ctl Is RadioButton AndAlso CheckedHandler IsNot Nothing Then handler = CheckedHandler
+                    If TypeOf ctl Is TextBox Then
+                        If Join Then
+                            AddHandler ctl.Validated, handler
+                            AddHandler ctl.KeyPress, AddressOf OnKeyPressed
+                        Else
+                            RemoveHandler ctl.Validated, handler
+                            RemoveHandler ctl.KeyPress, AddressOf OnKeyPressed
+                        End If
+                    ElseIf TypeOf ctl Is ComboBox Then
+                        If Join Then AddHandler CType(ctl, ComboBox).SelectedIndexChanged, handler Else RemoveHandler CType(ctl, ComboBox).SelectedIndexChanged, handler
+                    ElseIf TypeOf ctl Is NumericUpDown Then
+                        If Join Then AddHandler CType(ctl, NumericUpDown).ValueChanged, handler Else RemoveHandler CType(ctl, NumericUpDown).ValueChanged, handler
+                    ElseIf TypeOf ctl Is RadioButton Then
+                        If Join Then AddHandler CType(ctl, RadioButton).CheckedChanged, handler Else RemoveHandler CType(ctl, RadioButton).CheckedChanged, handler
+                    ElseIf TypeOf ctl Is CheckBox Then
+                        If Join Then AddHandler CType(ctl, CheckBox).CheckedChanged, handler Else RemoveHandler CType(ctl, CheckBox).CheckedChanged, handler
+                    End If
+                ElseIf TypeOf ctl Is PictureBox AndAlso ctl.Name.StartsWith("cmdHelp") Then
+                    If Join Then
+                        AddHandler ctl.Click, AddressOf ShowHelp
+                        AddHandler ctl.MouseEnter, AddressOf ShowHandCursor
+                        AddHandler ctl.MouseLeave, AddressOf ShowDefaultCursor
+                    Else
+                        RemoveHandler ctl.Click, AddressOf ShowHelp
+                        RemoveHandler ctl.MouseEnter, AddressOf ShowHandCursor
+                        RemoveHandler ctl.MouseLeave, AddressOf ShowDefaultCursor
+                    End If
+                ElseIf TypeOf ctl Is CustomControl.ucCollapsiblePanel Then
+                    If Join Then AddHandler CType(ctl, CustomControl.ucCollapsiblePanel).Show_Help, AddressOf ShowHelp Else RemoveHandler CType(ctl, CustomControl.ucCollapsiblePanel).Show_Help, AddressOf ShowHelp
+                End If
+                If Not TypeOf ctl Is IForm Then JoinInputHandlers(ctl, Join, CheckedHandler)
+            Next
+        End Sub
+
+        ''' <summary>
         ''' Each case refreshes on its own, so a base-case change does not redraw the proposed side.
         ''' </summary>
         Private Sub OnBaseEquipmentChanged(sender As Object, e As EquipmentChangedEventArgs)

@@ -1,0 +1,77 @@
+Namespace Compression
+Partial Class frmCompressor
+
+    Friend WithEvents cboBaseCompressorType As System.Windows.Forms.ComboBox
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents cboProposedCompressorType As System.Windows.Forms.ComboBox
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents tbBaseCompressorCapacity As System.Windows.Forms.TextBox
+    Friend WithEvents tbProposedCompressorCapacity As System.Windows.Forms.TextBox
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents cboBaseNbStages As System.Windows.Forms.NumericUpDown
+    Friend WithEvents cboProposedNbStages As System.Windows.Forms.NumericUpDown
+    Friend WithEvents tbProposedBlowoffLoadPercentage As System.Windows.Forms.TextBox
+    Friend WithEvents tbBaseBlowoffLoadPercentage As System.Windows.Forms.TextBox
+    Friend WithEvents Label64 As System.Windows.Forms.Label
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents tbBaseMotorSize As System.Windows.Forms.TextBox
+    Friend WithEvents tbProposedMotorSize As System.Windows.Forms.TextBox
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents tbProposedMolecularWeight As System.Windows.Forms.TextBox
+    Friend WithEvents tbBaseMolecularWeight As System.Windows.Forms.TextBox
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents cboBaseModulationStrategy As System.Windows.Forms.ComboBox
+    Friend WithEvents cboProposedModulationStrategy As System.Windows.Forms.ComboBox
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents tbBaseMotorEfficiency As System.Windows.Forms.TextBox
+    Friend WithEvents tbProposedMotorEfficiency As System.Windows.Forms.TextBox
+    Friend WithEvents tbProposedPolytropicEfficiency As System.Windows.Forms.TextBox
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents cboBaseCalculationMethod As System.Windows.Forms.ComboBox
+    Friend WithEvents cboProposedCalculationMethod As System.Windows.Forms.ComboBox
+    Friend WithEvents rbBaseAir As System.Windows.Forms.RadioButton
+    Friend WithEvents rbBaseOtherGas As System.Windows.Forms.RadioButton
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents rbProposedAir As System.Windows.Forms.RadioButton
+    Friend WithEvents rbProposedOtherGas As System.Windows.Forms.RadioButton
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents tbProposedAverageLoad As System.Windows.Forms.TextBox
+    Friend WithEvents tbProposedAverageLoad2 As System.Windows.Forms.TextBox
+    Friend WithEvents tbBaseAverageLoad As System.Windows.Forms.TextBox
+    Friend WithEvents tbBasePercentageTimeStop As System.Windows.Forms.TextBox
+    Friend WithEvents tbProposedPercentageTimeStop As System.Windows.Forms.TextBox
+    Friend WithEvents Label71 As System.Windows.Forms.Label
+    Friend WithEvents tbProposedInitialPressure As System.Windows.Forms.TextBox
+    Friend WithEvents tbBaseInitialPressure As System.Windows.Forms.TextBox
+    Friend WithEvents Label23 As System.Windows.Forms.Label
+    Friend WithEvents tbBaseDischargePressure As System.Windows.Forms.TextBox
+    Friend WithEvents lbBaseCompressorDischargePressure As System.Windows.Forms.Label
+    Friend WithEvents tbProposedDischargePressure As System.Windows.Forms.TextBox
+    Friend WithEvents lbBaseAmbiantAirTemperature As System.Windows.Forms.Label
+    Friend WithEvents tbBaseAmbiantAirTemperature As System.Windows.Forms.TextBox
+    Friend WithEvents tbProposedAmbiantAirTemperature As System.Windows.Forms.TextBox
+    Friend WithEvents tbProposedCompressorDischargeTemperature As System.Windows.Forms.TextBox
+    Friend WithEvents tbBaseCompressorDischargeTemperature As System.Windows.Forms.TextBox
+    Friend WithEvents Label52 As System.Windows.Forms.Label
+    Friend WithEvents tbBaseAverageAirLeakPerc As System.Windows.Forms.TextBox
+    Friend WithEvents tbBaseAverageAirIntake As System.Windows.Forms.TextBox
+    Friend WithEvents lbProposedUnregulatedGasUsage As System.Windows.Forms.Label
+    Friend WithEvents tbProposedRegulatedGasUsageReduction As System.Windows.Forms.TextBox
+    Friend WithEvents tbProposedAirLeakReduction As System.Windows.Forms.TextBox
+    Friend WithEvents Label50 As System.Windows.Forms.Label
+    Friend WithEvents tbBaseMechanicalLosses As System.Windows.Forms.TextBox
+    Friend WithEvents tbProposedMechanicalLosses As System.Windows.Forms.TextBox
+    Friend WithEvents Label26 As System.Windows.Forms.Label
+    Friend WithEvents tbBasePressureDropInIntercooler As System.Windows.Forms.TextBox
+    Friend WithEvents tbProposedPressureDropInIntercooler As System.Windows.Forms.TextBox
+    Friend WithEvents tbProposedOilReturnTemperature As System.Windows.Forms.TextBox
+    Friend WithEvents Label54 As System.Windows.Forms.Label
+    Friend WithEvents tbBaseOilReturnTemperature As System.Windows.Forms.TextBox
+    Friend WithEvents Label44 As System.Windows.Forms.Label
+    Friend WithEvents tbBaseTemperatureAfterIntercoolers As System.Windows.Forms.TextBox
+    Friend WithEvents tbProposedTemperatureAfterIntercoolers As System.Windows.Forms.TextBox
+    Friend WithEvents flpIntercoolers As System.Windows.Forms.FlowLayoutPanel
+    Friend WithEvents FlowLayoutPanel1 As System.Windows.Forms.FlowLayoutPanel
+
+End Class
+End Namespace
