@@ -7,6 +7,7 @@ Imports GalviNor.Integration.Framework.BaseFramework
 Imports GalviNor.Integration.Framework.BaseFramework.View
 Imports GalviNor.Integration.Framework.Boiler_Room.Boilerroom_System
 Imports GalviNor.Integration.Framework.Boiler_Room.BoilerCombustion_System
+Imports Constants = GalviNor.Util.Constants
 
 Namespace Boiler_Room.Boiler_System
 Partial Public Class frmBoiler
@@ -74,7 +75,7 @@ Partial Public Class frmBoiler
                     Me.txtBaseFlueGasTemperatureBeforeFeedwater.Enabled = True
                     ' The before-air-heater temperature is only editable when a feedwater
                     ' preheater is in use, and only on the read-only-final path.
-                    Me.txtBaseFlueGasTemperatureBeforeAirHeater.Enabled = Me.mobjBaseBoiler.Combustion.IsUsingFeedwaterPreheater
+                    Me.txtBaseFlueGasTemperatureBeforeAirHeater.Enabled = Me.mobjBaseBoiler.Combustion.IsUsingLoadPreheater
                 Else
                     Me.txtBaseFlueGasFinalTemperature.Enabled = True
                     Me.txtBaseFlueGasTemperatureBeforeFeedwater.Enabled = False
@@ -123,7 +124,7 @@ Partial Public Class frmBoiler
                 If Me.mobjProposedBoiler.Combustion.IsFluegasFinalTemperatureReadOnly Then
                     Me.txtProposedFlueGasFinalTemperature.Enabled = False
                     Me.txtProposedFlueGasTemperatureBeforeFeedwater.Enabled = True
-                    Me.txtProposedFlueGasTemperatureBeforeAirHeater.Enabled = Me.mobjProposedBoiler.Combustion.IsUsingFeedwaterPreheater
+                    Me.txtProposedFlueGasTemperatureBeforeAirHeater.Enabled = Me.mobjProposedBoiler.Combustion.IsUsingLoadPreheater
                 Else
                     Me.txtProposedFlueGasFinalTemperature.Enabled = True
                     Me.txtProposedFlueGasTemperatureBeforeFeedwater.Enabled = False

@@ -71,12 +71,12 @@ Namespace Boiler_Room.Boiler_System
                     If Not objFeedwaterFuel Is Nothing Then
                         mobjBaseBoiler.Fuel = objFeedwaterFuel
                         mobjBaseBoiler.Combustion.Fuel = objFeedwaterFuel
-                        mobjBaseBoiler.Combustion.IsUsingFeedwaterPreheater = False
+                        mobjBaseBoiler.Combustion.IsUsingLoadPreheater = False
                         mobjBaseBoiler.Combustion.ExcessAir = 17.4D
                         ' 248 °C is converted into the unit shown in the flue gas combo box, so
                         ' the stored value matches what the user sees. For example, with °F
                         ' selected it is stored as 478.4 °F.
-                        mobjBaseBoiler.Combustion.FlueGasTemperatureBeforeFeedwaterEconomizer = New Temperature(New Temperature(248, Temperature.Unit.Celsius).Value(enuFlueGasTemperatureUnit), enuFlueGasTemperatureUnit)
+                        mobjBaseBoiler.Combustion.FlueGasTemperatureBeforeLoadPreheater = New Temperature(New Temperature(248, Temperature.Unit.Celsius).Value(enuFlueGasTemperatureUnit), enuFlueGasTemperatureUnit)
                         RefreshBaseCombustionEfficiency()
                     End If
                 Else
@@ -165,10 +165,10 @@ Namespace Boiler_Room.Boiler_System
                     Dim enuFlueGasTemperatureUnit As Temperature.Unit = ucCoolFlueGasTemperatureBeforeFeedwaterUnit.ComboBox1.SelectedItem
                     If Not objFeedwaterFuel Is Nothing Then
                         mobjProposedBoiler.Fuel = objFeedwaterFuel
-                        mobjProposedBoiler.Combustion.IsUsingFeedwaterPreheater = False
+                        mobjProposedBoiler.Combustion.IsUsingLoadPreheater = False
                         mobjProposedBoiler.Combustion.Fuel = objFeedwaterFuel
                         mobjProposedBoiler.Combustion.ExcessAir = 17.4D
-                        mobjProposedBoiler.Combustion.FlueGasTemperatureBeforeFeedwaterEconomizer = New Temperature(New Temperature(248, Temperature.Unit.Celsius).Value(enuFlueGasTemperatureUnit), enuFlueGasTemperatureUnit)
+                        mobjProposedBoiler.Combustion.FlueGasTemperatureBeforeLoadPreheater = New Temperature(New Temperature(248, Temperature.Unit.Celsius).Value(enuFlueGasTemperatureUnit), enuFlueGasTemperatureUnit)
                         RefreshProposedCombustionEfficiency()
                     End If
                 Else
@@ -295,7 +295,7 @@ Namespace Boiler_Room.Boiler_System
                             ' The field shows the value rounded to 1 decimal, and the parse below
                             ' reads that text back. For example, a computed 105.47 is stored as
                             ' 105.5.
-                            txtProposedWaterHeaterTargetTemperature.Text = FormatNumber(mobjProposedBoiler.WaterHeaterTargetTemperature.Value(enuWaterHeaterTargetTemperatureUnit), 1)
+                            txtProposedWaterHeaterTargetTemperature.Text = UtilModule.FormatNumber(mobjProposedBoiler.WaterHeaterTargetTemperature.Value(enuWaterHeaterTargetTemperatureUnit), 1)
                         End If
                     End If
                 End If
@@ -354,7 +354,7 @@ Namespace Boiler_Room.Boiler_System
                     If IsNullOrEmptyString(txtBaseWaterHeaterTargetTemperature.Text) Or txtBaseWaterHeaterTargetTemperature.Text = "---" Then
                         If Not IsNullOrEmptyString(mobjBaseBoiler.FeedWaterName) Or Not IsNullOrEmptyString(mobjBaseBoiler.DeaeratorName) Then
                             mobjBaseBoiler.WaterHeaterTargetTemperature = New Temperature(mobjController.CalculateBoilerFeedwaterFinalTemperature(mobjBaseBoiler, False).Value(enuWaterHeaterTargetTemperatureUnit), enuWaterHeaterTargetTemperatureUnit)
-                            txtBaseWaterHeaterTargetTemperature.Text = FormatNumber(mobjBaseBoiler.WaterHeaterTargetTemperature.Value(enuWaterHeaterTargetTemperatureUnit), 1)
+                            txtBaseWaterHeaterTargetTemperature.Text = UtilModule.FormatNumber(mobjBaseBoiler.WaterHeaterTargetTemperature.Value(enuWaterHeaterTargetTemperatureUnit), 1)
                         End If
                     End If
                 End If

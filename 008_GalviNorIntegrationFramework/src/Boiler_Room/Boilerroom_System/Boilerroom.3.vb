@@ -81,7 +81,7 @@ Namespace Boiler_Room.Boilerroom_System
                 End If
                 ' The two sums are added only when both pass AreValidNumbers. Otherwise the result
                 ' is the -1 sentinel.
-                If AreValidNumbers(HeatTotal, BlowdownFlashHeat) Then
+                If UtilModule.AreValidNumbers(HeatTotal, BlowdownFlashHeat) Then
                     DeaeratorFlashTotal = HeatTotal + BlowdownFlashHeat
                 Else
                     DeaeratorFlashTotal = -1
@@ -247,7 +247,7 @@ Namespace Boiler_Room.Boilerroom_System
                 End If
             Next
             For Each lFlashCondenser As IFlashCondenser In marrFlashCondensers
-                If IsNullOrEmptyString(lFlashCondenser.FlashStreamName) Then
+                If IsNullOrEmptyString(lFlashCondenser.StreamName) Then
                     larrRetVal.Add(lFlashCondenser.Name & ResourcesUtil.GetString(908, LanguageSelection.Default))
                 End If
             Next
