@@ -1,3 +1,4 @@
+Imports Constants = GalviNor.Util.Constants
 Imports GalviNor.Integration.Framework.BaseFramework
 Imports GalviNor.Integration.LanguageResources
 Imports GalviNor.Util

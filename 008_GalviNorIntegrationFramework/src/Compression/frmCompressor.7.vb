@@ -1,3 +1,4 @@
+Imports Constants = GalviNor.Util.Constants
 Imports GalviNor.Integration.Framework.BaseFramework.Parser
 Imports GalviNor.Integration.Framework.BaseFramework.View
 Imports GalviNor.Integration.Framework.BaseFramework

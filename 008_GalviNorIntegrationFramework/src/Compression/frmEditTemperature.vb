@@ -1,3 +1,4 @@
+Imports Constants = GalviNor.Util.Constants
 Imports GalviNor.Integration.Framework.BaseFramework
 Imports GalviNor.Util
 Imports GalviNor.Util.Form.DefaultBehavior

@@ -1,4 +1,5 @@
 Option Strict On
+Imports Constants = GalviNor.Integration.Framework.BaseFramework.Constants
 Imports GalviNor.Integration.Framework.BaseFramework
 Imports GalviNor.Integration.Framework.HeatExchange.Stream
 Imports System.Xml.Serialization

@@ -1,3 +1,4 @@
+Imports Constants = GalviNor.Util.Constants
 Imports GalviNor.Integration.LanguageResources.ResourcesUtil
 Imports GalviNor.Integration.Framework.BaseFramework
 Imports GalviNor.Integration.Framework.BaseFramework.UnitsHelper

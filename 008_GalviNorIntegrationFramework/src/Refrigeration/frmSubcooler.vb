@@ -1,3 +1,4 @@
+Imports Constants = GalviNor.Util.Constants
 Imports GalviNor.Integration.Framework.BaseFramework
 Imports GalviNor.Integration.Framework.BaseFramework.Model
 Imports GalviNor.Integration.Framework.HeatExchange.HeatExchanger.NTU

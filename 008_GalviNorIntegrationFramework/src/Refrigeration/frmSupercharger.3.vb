@@ -1,3 +1,4 @@
+Imports Constants = GalviNor.Util.Constants
 Imports System.Collections.Generic
 Imports GalviNor.Integration.Framework.BaseFramework
 Imports GalviNor.Integration.Framework.BaseFramework.CustomControl
