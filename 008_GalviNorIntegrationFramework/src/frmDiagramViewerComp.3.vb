@@ -50,7 +50,7 @@ Partial Public Class frmDiagramViewerComp
 
         If mobjProposedEquip IsNot Nothing Then
             Dim eqValidator As Stack(Of BaseFramework.ValidationItem)
-            eqValidator = mobjModelProposed.Room.ValidateEquipment(mobjProposedEquip.Name, ResourcesUtil.GetString(LocalizedString.STR_PROPOSED_SMALL))
+            eqValidator = mobjModelProposed.Room.ValidateEquipment(mobjProposedEquip.Name, ResourcesUtil.GetString(STR_PROPOSED_SMALL))
             ' Validation messages are marked on the textboxes only while the proposed side is
             ' shown. They always go to the error log.
             If Not showBase Then UpdateInvalidTextbox(eqValidator, True)
@@ -82,8 +82,6 @@ Partial Public Class frmDiagramViewerComp
         Dim outupUnit As Units.AUnit = mobjCompressionController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.COMPRESSORCOMPRESSEDAIR, enumCompressor.CompressorDischargePressure)
         Dim tempUnit As Units.AUnit = mobjCompressionController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.COMPRESSORCOMPRESSEDAIR, enumCompressor.AmbiantAirGasTemperature)
         Dim tempoutUnit As Units.AUnit = mobjCompressionController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.COMPRESSORCOMPRESSEDAIR, enumCompressor.CompressorDischargeTemperature)
-        Dim aftercoolerPressDropUnit As Units.AUnit = mobjCompressionController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.COMPRESSORCOMPRESSEDAIR, enumCompressor.PressureDropInAftercooler)
-        Dim dryerPressDropUnit As Units.AUnit = mobjCompressionController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.COMPRESSORCOMPRESSEDAIR, enumCompressor.PressureDropInDryer)
         Dim pressDropUnit As Units.AUnit = mobjCompressionController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.COMPRESSORCOMPRESSEDAIR, enumCompressor.PressureDropInIntercooler)
         Dim pressUnit As Units.AUnit = mobjCompressionController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.COMPRESSORCOMPRESSEDAIR, enumCompressor.PressureDropInletFilter)
         Dim oilReturnTempUnit As Units.AUnit = mobjCompressionController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.COMPRESSORCOMPRESSEDAIR, enumCompressor.OilReturnTemperature)
@@ -108,7 +106,7 @@ Partial Public Class frmDiagramViewerComp
         Label1.Text = Me.Name
         Label2.Text = "Aftercooler"
         Label3.Text = "Intercooler(s)"
-        Label4.Text = ResourcesUtil.GetString(LocalizedString.STR_COOLING_TOWER)
+        Label4.Text = ResourcesUtil.GetString(STR_COOLING_TOWER)
         '' UPDATE FORM LOOK
         If showBase Then
             ' Oil-injected screw compressors get the diagram in MenuStrip1.Items(1), and every
@@ -152,8 +150,8 @@ Partial Public Class frmDiagramViewerComp
         '' Textbox
         If showBase And Not mobjBaseEquip Is Nothing Then
 
-            Me.Text = ResourcesUtil.GetString(LocalizedString.STR_COMPRESSOR) & " - " + mobjBaseEquip.Name
-            UcEquipmentBar1.Title = ResourcesUtil.GetString(LocalizedString.STR_COMPRESSOR) & " - " + mobjBaseEquip.Name
+            Me.Text = ResourcesUtil.GetString(STR_COMPRESSOR) & " - " + mobjBaseEquip.Name
+            UcEquipmentBar1.Title = ResourcesUtil.GetString(STR_COMPRESSOR) & " - " + mobjBaseEquip.Name
             ' The reduction panel holds only proposed-case inputs, so it is hidden for the base
             ' case and shown for the proposed one.
             UcCollapsiblePanelReduction.Visible = False
@@ -199,8 +197,8 @@ Partial Public Class frmDiagramViewerComp
         ' reduction fields and the base-case checkbox are specific to the proposed case.
         If Not showBase And Not mobjProposedEquip Is Nothing Then
 
-            Me.Text = ResourcesUtil.GetString(LocalizedString.STR_COMPRESSOR) & " - " + mobjProposedEquip.Name
-            UcEquipmentBar1.Title = ResourcesUtil.GetString(LocalizedString.STR_COMPRESSOR) & " - " + mobjProposedEquip.Name
+            Me.Text = ResourcesUtil.GetString(STR_COMPRESSOR) & " - " + mobjProposedEquip.Name
+            UcEquipmentBar1.Title = ResourcesUtil.GetString(STR_COMPRESSOR) & " - " + mobjProposedEquip.Name
             UcCollapsiblePanelReduction.Visible = True
 
             tbProposedUnregulatedGasUsage.Text = FormatNumber(mobjProposedEquip.UnregulatedAirUsage, Compression.Compressor.GetDecimalPrecision(enumCompressor.UnregulatedGasUsage))

@@ -93,7 +93,7 @@ Partial Public Class frmDiagramViewerRef
             ' Eff_Load unchanged.
             Select Case ParseCompressorEfficiencyCalculation(cboBaseCalculationMethod.Text)
 
-                Case CompressorEfficiencyCalculation.ManualInput, CompressorEfficiencyCalculation.BasedOnMotorSize
+                Case CompressorEfficiencyCalculation.IsentropicEfficiency, CompressorEfficiencyCalculation.BasedOnMotorSize
                     ' Isentropic efficiency is a plain number, so it is stored in the base unit.
                     ' The specific consumption unit combo does not apply to it.
                     If Decimal.TryParse(tbBaseIsentropicEfficiency.Text, ldecOut) = False Then mobjBaseEquip.Eff_Load = New SpecificConsumptionRefrigeration(Decimal.MinValue) Else mobjBaseEquip.Eff_Load = New SpecificConsumptionRefrigeration(ldecOut, SpecificConsumptionRefrigeration.Unit.BaseUnit)
@@ -138,7 +138,7 @@ Partial Public Class frmDiagramViewerRef
 
             If Decimal.TryParse(tbBaseMotorSize.Text, ldecOut) = False Then mobjProposedEquip.MotorSize = New ElectricPower(Decimal.MinValue) Else mobjProposedEquip.MotorSize = New ElectricPower(ldecOut, lunitMotorSize)
             Select Case ParseCompressorEfficiencyCalculation(cboBaseCalculationMethod.Text)
-                Case CompressorEfficiencyCalculation.ManualInput, CompressorEfficiencyCalculation.BasedOnMotorSize
+                Case CompressorEfficiencyCalculation.IsentropicEfficiency, CompressorEfficiencyCalculation.BasedOnMotorSize
                     If Decimal.TryParse(tbBaseIsentropicEfficiency.Text, ldecOut) = False Then mobjProposedEquip.Eff_Load = New SpecificConsumptionRefrigeration(Decimal.MinValue) Else mobjProposedEquip.Eff_Load = New SpecificConsumptionRefrigeration(ldecOut, SpecificConsumptionRefrigeration.Unit.BaseUnit)
                 Case CompressorEfficiencyCalculation.SpecificConsumption
                     If Decimal.TryParse(tbBaseSpecificConsumption.Text, ldecOut) = False Then mobjProposedEquip.Eff_Load = New SpecificConsumptionRefrigeration(Decimal.MinValue) Else mobjProposedEquip.Eff_Load = New SpecificConsumptionRefrigeration(ldecOut, lunitSpecificConsumption)
@@ -162,7 +162,7 @@ Partial Public Class frmDiagramViewerRef
         If lunit Is Nothing Then lunit = CoolingLoad.Unit.BaseUnit
 
         ' Records the unit against this equipment type and control id in the shared unit manager.
-        mobjRefrigerationController.UnitManager.SetUnitFor(BaseFramework.BaseEquipmentType.COMPRESSORREFRIGERATION, CompressorControlId.Refrigeration_Load, lunit)
+        mobjRefrigerationController.UnitManager.SetUnitFor(BaseFramework.BaseEquipmentType.COMPRESSORREFRIGERATION, Refrigeration.enumCompressor.CompressorCapacity, lunit)
 
         If mobjBaseEquip IsNot Nothing Then
             ' Value(lunit) reads the stored amount in the new unit, and the quantity is rebuilt in
@@ -194,7 +194,7 @@ Partial Public Class frmDiagramViewerRef
         Dim lunit As AUnit = CType(UcCoolRefrigerationLoadReduction.ComboBox1.SelectedItem, AUnit)
         If lunit Is Nothing Then lunit = CoolingLoad.Unit.BaseUnit
 
-        mobjRefrigerationController.UnitManager.SetUnitFor(BaseFramework.BaseEquipmentType.COMPRESSORREFRIGERATION, CompressorControlId.Refrigeration_LoadReduction, lunit)
+        mobjRefrigerationController.UnitManager.SetUnitFor(BaseFramework.BaseEquipmentType.COMPRESSORREFRIGERATION, Refrigeration.enumCompressor.RefrigerationLoadReduction, lunit)
 
         If mobjBaseEquip IsNot Nothing Then
             ' Converts the stored reduction into the chosen unit without changing its amount.
@@ -220,7 +220,7 @@ Partial Public Class frmDiagramViewerRef
         ' psiG.
         If lunit Is Nothing Then lunit = Pressure.Unit.Baseunit
 
-        mobjRefrigerationController.UnitManager.SetUnitFor(BaseFramework.BaseEquipmentType.COMPRESSORREFRIGERATION, CompressorControlId.Refrigeration_CondenserPressure, lunit)
+        mobjRefrigerationController.UnitManager.SetUnitFor(BaseFramework.BaseEquipmentType.COMPRESSORREFRIGERATION, Refrigeration.enumCompressor.CondenserPressure, lunit)
         If mobjBaseEquip IsNot Nothing Then
             ' Converts the stored condenser pressure into the chosen unit, keeping the same
             ' physical pressure.

@@ -1,5 +1,8 @@
 Partial Public Class frmDiagramViewerRef
 
+    'The unit manager keys of the compressor are its enumCompressor values
+    Private Const COMPRESSOR_ENUM_INDEX As Integer = 0
+
     Public Sub AddEventHandlers() Implements BaseFramework.View.IForm.AddEventHandlers
         RemoveEventHandlers()
         JoinInputs(Me, True)

@@ -450,6 +450,15 @@ Namespace BaseFramework
         ''' <summary>
         ''' Types of Modulations
         ''' </summary>
+        ''' <summary>
+        ''' The answer of the cooling-type warnings shown when a stage is linked to a cooling system
+        ''' (ShowIndirectAndAirWarning): NO cancels the link.
+        ''' </summary>
+        Public Enum enumUserActionAftercoolerLinkAnswer
+            NO
+            YES
+        End Enum
+
         Public Enum ModulationStrategy
             ''' <summary>
             ''' None is -1, so the first real member OnOff takes 0 and the rest count up to

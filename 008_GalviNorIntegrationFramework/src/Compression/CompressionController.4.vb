@@ -370,7 +370,7 @@ Partial Public Class CompressionController
             If TypeOf eqpt Is Compressor Then
                 Dim cmpr As Compressor = DirectCast(eqpt, Compressor)
                 Select Case cmpr.Type_Compressor
-                    Case Parser.CompressorType.ScrewOilFree, Parser.CompressorType.Reciprocating, Parser.CompressorType.SingleScrewOilFree, Parser.CompressorType.Centrifugal
+                    Case Parser.CompressorType.ScrewOilFree, Parser.CompressorType.Reciprocating, Parser.CompressorType.Centrifugal
                         Return False
                 End Select
             End If

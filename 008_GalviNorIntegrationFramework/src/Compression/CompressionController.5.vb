@@ -257,7 +257,7 @@ Namespace Compression
         ''' Heat recovery results are shown only for cooling systems that are NTU equipment with a
         ''' stream assigned. Every other equipment type, or a name not found, gives False.
         ''' </summary>
-        Private Function CanShowHeatRecoveryResults(ByVal EquipmentName As String, ByVal EquipmentType As BaseEquipmentType, ByVal IsProposed As Boolean) As Boolean Implements Compression.ICompressionResultsBuilderToControllerTunnel.CanShowHeatRecoveryResults
+        Private Function CanShowHeatRecoveryResults(ByVal EquipmentName As String, ByVal EquipmentType As BaseEquipmentType, Optional ByVal IsProposed As Boolean = False) As Boolean Implements Compression.ICompressionResultsBuilderToControllerTunnel.CanShowHeatRecoveryResults
             Dim objModel As CompressionModel
             'Objs is nothing / is nothing, return False
             If Not IsProposed Then : objModel = CType(mobjModelBase, CompressionModel) : Else : objModel = CType(mobjModelProposed, CompressionModel) : End If

@@ -208,7 +208,7 @@ Namespace Compression
             End If
 
             'Temperature
-            myUnit = Me.mobjUnitManager.GetUnitFor(BaseEquipmentType.COOLINGSYSTEM, BaseVariableType.TEMPERATURE_IN)
+            myUnit = Me.mobjUnitManager.GetUnitFor(BaseEquipmentType.COOLINGSYSTEM, enumCoolingSystem.HR_ProcessStreamInletTemperature)
             myMeasureLine = New BaseFramework.CustomControl.MeasureLineNode("Temperature")
             myStringLine.Nodes.Add(myMeasureLine)
             myMeasureLine.Topic = ResourcesUtil.GetString(STR_PROCESS_STREAM_INIT_TEMP)
@@ -230,7 +230,7 @@ Namespace Compression
             End If
 
             'Temperature
-            myUnit = Me.mobjUnitManager.GetUnitFor(BaseEquipmentType.COOLINGSYSTEM, BaseVariableType.TEMPERATURE_OUT)
+            myUnit = Me.mobjUnitManager.GetUnitFor(BaseEquipmentType.COOLINGSYSTEM, enumCoolingSystem.HR_ProcessStreamOutletTemperature)
             myMeasureLine = New BaseFramework.CustomControl.MeasureLineNode("Temperature")
             myStringLine.Nodes.Add(myMeasureLine)
             myMeasureLine.Topic = ResourcesUtil.GetString(STR_PROCESS_STREAM_FINAL_TEMP)
@@ -249,7 +249,7 @@ Namespace Compression
             End If
 
             'Temperature
-            myUnit = Me.mobjUnitManager.GetUnitFor(BaseEquipmentType.COOLINGSYSTEM, BaseVariableType.TEMPERATURE_MAX)
+            myUnit = Me.mobjUnitManager.GetUnitFor(BaseEquipmentType.COOLINGSYSTEM, enumCoolingSystem.HR_TmaxProcessStream)
             myMeasureLine = New BaseFramework.CustomControl.MeasureLineNode("Temperature")
             myStringLine.Nodes.Add(myMeasureLine)
             myMeasureLine.Topic = ResourcesUtil.GetString(STR_TMAX_PROCESS_STREAM)
@@ -269,7 +269,7 @@ Namespace Compression
             End If
 
             'Mass flow
-            myUnit = Me.mobjUnitManager.GetUnitFor(BaseEquipmentType.COOLINGSYSTEM, BaseVariableType.MASS_FLOW)
+            myUnit = Me.mobjUnitManager.GetUnitFor(BaseEquipmentType.COOLINGSYSTEM, enumCoolingSystem.HR_ProcessStreamFlowRate)
             myMeasureLine = New BaseFramework.CustomControl.MeasureLineNode("Mass flow")
             myStringLine.Nodes.Add(myMeasureLine)
             myMeasureLine.Topic = ResourcesUtil.GetString(STR_PROCESS_STREAM_FLOW_RATE)

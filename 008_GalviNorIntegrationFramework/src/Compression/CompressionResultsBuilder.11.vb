@@ -31,7 +31,7 @@ Namespace Compression
         ''' only in the proposed model.
         ''' </summary>
         Private Function BuildCoolingSystem_CoolingWaterAirFlowRateLine(ByRef BaseEquip As CoolingSystem, ByRef ProposedEquip As CoolingSystem) As AbstractLineNode
-            Dim lenuUnit As MassFlow.Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.COOLINGSYSTEM, CoolingSystem.Attributes.COOLING_WATER_AIR_FLOW_RATE)
+            Dim lenuUnit As MassFlow.Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.COOLINGSYSTEM, enumCoolingSystem.HR_CoolingWaterAirFlowRate)
             Dim llstUnit As List(Of AUnit) = UnitUtil.GetUnitsList(MassFlow.Unit.BaseUnit, 5)
             Dim lobjRet As MeasureLineNode = New MeasureLineNode("Mass flow")
             Dim lstrValue As String = ""

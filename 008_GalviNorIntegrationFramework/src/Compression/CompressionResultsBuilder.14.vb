@@ -45,7 +45,7 @@ Namespace Compression
 
             'Base values
             ML1 = New MeasureLineNode("Heat load")
-            ML1.Topic = ResourcesUtil.GetString(ResourcesID.IDs.ResultsSummary_Topic_Compression_HeatRecovery)
+            ML1.Topic = ResourcesUtil.GetString(ResourcesString.ResultsSummary_Topic_Compression_HeatRecovery)
             ML1.Unit = msHeatRecovery
             ML1.UnitsList = msHeatRecovery_Units
             ML1.DecimalPrecision = 1
@@ -140,7 +140,7 @@ Namespace Compression
 
             'Base values
             ML1 = New MeasureLineNode("Heat load")
-            ML1.Topic = ResourcesUtil.GetString(ResourcesID.IDs.ResultsSummary_Topic_RemainingEnergyAvailable)
+            ML1.Topic = ResourcesUtil.GetString(ResourcesString.ResultsSummary_Topic_RemainingEnergyAvailable)
             ML1.Unit = msEnergyAvailable
             ML1.UnitsList = msEnergyAvailable_Units
             ML1.DecimalPrecision = 1
@@ -341,9 +341,9 @@ Namespace Compression
 
             'Base values
             ML1 = New StringLineNode
-            ML1.Topic = ResourcesUtil.GetString(ResourcesID.IDs.ResultsSummary_Topic_Compression_ElectricityCost)
+            ML1.Topic = ResourcesUtil.GetString(ResourcesString.ResultsSummary_Topic_Compression_ElectricityCost)
             ' The dollar unit string matches the Dollar_Per_kWh target of the conversions below.
-            ML1.Unit = ResourcesUtil.GetString(ResourcesID.IDs.ResultsSummary_Unit_Dollar)
+            ML1.Unit = ResourcesUtil.GetString(ResourcesString.ResultsSummary_Unit_Dollar)
             ' The room cost is converted from Euro_Per_MWh to Dollar_Per_kWh and then shown with 0
             ' decimals.
             ML1.Base = UtilModule.FormatNumber(UnitUtil.ConvertUnit(ElectricityCost.Unit.Euro_Per_MWh, CType(mobjControllerTunnel.ModelBase.Room, CompressionRoom).ElectricityCost(), ElectricityCost.Unit.Dollar_Per_kWh), 0, Nothing)
@@ -366,7 +366,7 @@ Namespace Compression
                     ML1.Nodes.Add(ML1_Sub)
                     ML1_Sub.Topic = oCompressor.Name
                     ML1_Sub.TopicLinked = True
-                    ML1_Sub.Unit = ResourcesUtil.GetString(ResourcesID.IDs.ResultsSummary_Unit_Dollar)
+                    ML1_Sub.Unit = ResourcesUtil.GetString(ResourcesString.ResultsSummary_Unit_Dollar)
                     ML1_Sub.Base = UtilModule.FormatNumber(UnitUtil.ConvertUnit(ElectricityCost.Unit.Euro_Per_MWh, oCompressor.CompressorResults.ElectricityCost, ElectricityCost.Unit.Dollar_Per_kWh), 0, Nothing)
                     If mobjControllerTunnel.ModelProposed.Equipments.Contains(oCompressor.Name) Then
                         Dim oProposedEquipment As BaseEquipment = mobjControllerTunnel.ModelProposed.Equipments.Find(oCompressor.Name)
@@ -404,7 +404,7 @@ Namespace Compression
                         ML1.Nodes.Add(ML1_Sub)
                         ML1_Sub.Topic = oProposedEquipment.Name
                         ML1_Sub.TopicLinked = True
-                        ML1_Sub.Unit = ResourcesUtil.GetString(ResourcesID.IDs.ResultsSummary_Unit_Dollar)
+                        ML1_Sub.Unit = ResourcesUtil.GetString(ResourcesString.ResultsSummary_Unit_Dollar)
                         ' Base and Difference use the 1-decimal Decimal.MaxValue string for a
                         ' compressor present only in the proposed model.
                         ML1_Sub.Base = UtilModule.FormatNumber(Decimal.MaxValue, 1, Nothing)
@@ -435,7 +435,7 @@ Namespace Compression
 
             'Base values
             ML1 = New MeasureLineNode("Mass flow")
-            ML1.Topic = ResourcesUtil.GetString(ResourcesID.IDs.ResultsSummary_Topic_Compression_ElectricityCO2Emissions)
+            ML1.Topic = ResourcesUtil.GetString(ResourcesString.ResultsSummary_Topic_Compression_ElectricityCO2Emissions)
             ML1.Unit = msElectricityCo2Emissions
             ML1.UnitsList = msElectricityCo2Emissions_Units
             ML1.DecimalPrecision = 1

@@ -28,7 +28,7 @@ Namespace Compression
 
             ' All lines in this subtree share the unit chosen for the final air temperature, so
             ' base and proposed values on every level are shown in the same unit.
-            MeasuredTemperaute_Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.COOLINGSYSTEM, CoolingSystem.TemperatureType.FinalAirTmperature)
+            MeasuredTemperaute_Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.COOLINGSYSTEM, enumCoolingSystem.HRP_FinalCompressedAirTemperature)
             TemperaureUnitsList = UnitUtil.GetUnitsList(Temperature.Unit.BaseUnit, 1)
 
             FinalCompressedAirTemperature_PL = New MeasureLineNode("Temperature")

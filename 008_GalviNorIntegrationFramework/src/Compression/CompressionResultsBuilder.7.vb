@@ -29,7 +29,7 @@ Namespace Compression
             ' The unit is looked up through the property name given as a string, so renaming
             ' InitialCoolingWaterAirTemperatureWithoutHR on CoolingSystem is not caught at compile
             ' time; GetProperty returns Nothing for an unknown name.
-            Dim objTempUnit As Temperature.Unit = CType(Me.mobjUnitManager.GetUnitFor(BaseEquipmentType.COOLINGSYSTEM, GetType(CoolingSystem).GetProperty("InitialCoolingWaterAirTemperatureWithoutHR")), Temperature.Unit)
+            Dim objTempUnit As Temperature.Unit = CType(Me.mobjUnitManager.GetUnitFor(BaseEquipmentType.COOLINGSYSTEM, enumCoolingSystem.HRP_InitialCoolingWaterAirTemperature), Temperature.Unit)
             Dim objTempUnits As List(Of AUnit) = UnitUtil.GetUnitsList(Temperature.Unit.BaseUnit, 1)
             Dim objLine, objPartOfLine, Subpart As MeasureLineNode
 

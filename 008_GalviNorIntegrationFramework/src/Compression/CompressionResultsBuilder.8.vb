@@ -23,7 +23,7 @@ Namespace Compression
 
 
             'Units
-            Dim Unite As MassFlow.Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.COOLINGSYSTEM, MassFlow.MassFlowUnit.CoolingSystemAirFlowRate)
+            Dim Unite As MassFlow.Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.COOLINGSYSTEM, enumCoolingSystem.HRP_AirFlowRate)
             Dim UniteList As List(Of Units.AUnit) = UnitUtil.GetUnitsList(MassFlow.Unit.BaseUnit, 5)
 
             'Create Air Flow Rate Summary Node per Cooling System and linked to Compressor
@@ -46,7 +46,7 @@ Namespace Compression
                 tempName = ProposedEquip.Name
             End If
             'Create one real Summary Node per base sample
-            rootNode.Topic = ResourcesUtil.GetString(ResourceIDs.COMP_AirFlowRate)
+            rootNode.Topic = ResourcesUtil.GetString(ResourcesString.COMP_AirFlowRate)
             rootNode.Unit = Unite
             rootNode.UnitsList = UniteList
             rootNode.DecimalPrecision = 2
@@ -229,7 +229,7 @@ Namespace Compression
             Dim rootNode As MeasureLineNode
 
             'Units
-            Dim Unite As Temperature.Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.COOLINGSYSTEM, Temperature.TemperatureUnit.CoolingSystemDesignOilOutputTemperatureWeil)
+            Dim Unite As Temperature.Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.COOLINGSYSTEM, enumCoolingSystem.HRP_InitialOilTemperature)
             ' The list is built from the Temperature base unit, not from the preferred unit chosen
             ' above. This is the same approach as the air-flow line.
             Dim UniteList As List(Of Units.AUnit) = UnitUtil.GetUnitsList(Temperature.Unit.BaseUnit, 1)
@@ -250,7 +250,7 @@ Namespace Compression
             End If
 
             'Create one real Summary Node per base sample
-            rootNode.Topic = ResourcesUtil.GetString(ResourceIDs.COMP_Temperature)
+            rootNode.Topic = ResourcesUtil.GetString(ResourcesString.COMP_Temperature)
             rootNode.Unit = Unite
             rootNode.UnitsList = UniteList
             ' Temperatures use one decimal. Leaves below repeat this value to stay consistent with
@@ -405,7 +405,7 @@ Namespace Compression
 
 
             'Units
-            Dim Unite As Temperature.Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.COOLINGSYSTEM, Temperature.TemperatureUnit.CoolingSystemReturnOilTemperatureWeil)
+            Dim Unite As Temperature.Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.COOLINGSYSTEM, enumCoolingSystem.HRP_OilReturnTemperature)
             ' Same unit-list source as the initial oil temperature line, but with the return-oil
             ' preferred unit.
             Dim UniteList As List(Of Units.AUnit) = UnitUtil.GetUnitsList(Temperature.Unit.BaseUnit, 1)
@@ -426,7 +426,7 @@ Namespace Compression
             End If
 
             'Create one real Summary Node per base sample
-            rootNode.Topic = ResourcesUtil.GetString(ResourceIDs.COMP_OilReturnTemperature)
+            rootNode.Topic = ResourcesUtil.GetString(ResourcesString.COMP_OilReturnTemperature)
             rootNode.Unit = Unite
             rootNode.UnitsList = UniteList
             rootNode.DecimalPrecision = 1

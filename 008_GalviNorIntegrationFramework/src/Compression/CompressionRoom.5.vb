@@ -155,7 +155,7 @@ Namespace Compression
                                     Return New GalviNor.Units.CoolingLoad(-1)
                                 End If
                                 Select Case Compressor.ModulationStrategy
-                                    Case GalviNor.Integration.Framework.BaseFramework.Parser.ModulationStrategy.VariableSpeed, GalviNor.Integration.Framework.BaseFramework.Parser.ModulationStrategy.VariableDisplacement
+                                    Case GalviNor.Integration.Framework.BaseFramework.Parser.ModulationStrategy.VariableSpeed, GalviNor.Integration.Framework.BaseFramework.Parser.ModulationStrategy.TurnValveVariableDisplacement
                                         ' Oil heat is the power minus the share that heats the gas
                                         ' from Tin to the discharge temperature. For example, 100
                                         ' kW with Tin 293 K, discharge 353 K and part-load outlet

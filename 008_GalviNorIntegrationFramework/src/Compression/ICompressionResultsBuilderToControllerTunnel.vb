@@ -5,7 +5,7 @@ Namespace Compression
 Public Interface ICompressionResultsBuilderToControllerTunnel
     Inherits BaseFramework.Controller.IUtilityResultsBuilderToControllerTunnel
 
-    Function CanShowHeatRecoveryResults(ByVal EquipmentName As String, ByVal EquipmentType As BaseFramework.BaseEquipmentType, ByVal IsProposed As Boolean) As Boolean
+    Function CanShowHeatRecoveryResults(ByVal EquipmentName As String, ByVal EquipmentType As BaseFramework.BaseEquipmentType, Optional ByVal IsProposed As Boolean = False) As Boolean
 
 End Interface
 End Namespace

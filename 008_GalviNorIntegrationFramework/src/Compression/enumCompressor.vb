@@ -82,6 +82,30 @@ Namespace Compression
         Result_ElectricityCost = 86
         Result_ElectricityCO2Emissions = 87
 
+        'The same fields under the names the compressor form, the diagram and the results builder give them
+        MassFlowRate = CompressorCapacity
+        AverageAirGasLeak = AverageAirGasLeakACFM
+        CompressorDischargeTemp = CompressorDischargeTemperature
+        AirDelivery = Result_AirDeliveryCFM
+        FullLoadAirFlow = Result_FullLoadAirDeliveryCFM
+        DischargeTemperature = Result_DischargeTemperature
+        PowerUsage = Result_PowerUsage
+        PowerWaste = Result_AverageShaft
+        MotorIdlePower = Result_AverageMotor
+        EquivalentFullLoadPowerUsage = Result_FullLoadShaft
+        VariableSpeedDrivePower = Result_FullLoadMotor
+        Result_AverageShaftPowerUsage = Result_AverageShaft
+        Result_AverageMotorPowerUsage = Result_AverageMotor
+        Result_FullLoadShaftPowerUsage = Result_FullLoadShaft
+        Result_FullLoadMotorPowerUsage = Result_FullLoadMotor
+        Result_IdealFullLoadShaftPowerUsage = Result_IdealFullLoadShaft
+        SpecificPowerUsage = Result_SpecificPowerUsage
+        EnergyAvailableInOil = Result_EnergyAvailableInOil
+        OilFlowrate = Result_OilFlowRate
+        EnergyAvailableInFlueGas = Result_EnergyAvailableInAir
+        CoolingWaterAirflowrate = Result_CoolingWaterAirFlowRate
+        CostOfElectricity = Result_ElectricityCost
+
     End Enum
 
     ''' <summary>
@@ -140,6 +164,32 @@ Namespace Compression
         HR_LMTDInHeatExchanger
         HR_ByPassFlowRate
         HR_EquipmentNotRequired
+
+        'The same fields under the names the cooling-system form and the controller give them
+        CoolingWaterInletAirTemp = CoolingWaterAirTemperature
+        IntercoolerAssociated = IntercoolerAssociatedWithCoolingSystem
+        AftercoolerAssociated = AftercoolerAssociatedWithCoolingSystem
+        OilcoolerAssociated = OilcoolerAssociatedWithCoolingSystem
+        EnergyAvailable = HRP_EnergyAvailable
+        InitialCompressedAirTemperature = HRP_InitialCompressedAirTemperature
+        FinalCompressedAirTemperature = HRP_FinalCompressedAirTemperature
+        InitialCoolingWaterAirTemperature = HRP_InitialCoolingWaterAirTemperature
+        AirFlowRate = HRP_AirFlowRate
+        InitialOilTemperature = HRP_InitialOilTemperature
+        OilReturnTemperature = HRP_OilReturnTemperature
+        OilFlowRate = HRP_OilFlowRate
+        HeatRecovered = HR_HeatRecovered
+        RemainingEnergyAvailable = HR_RemainingEnergyAvailable
+        InletCoolingWaterAirTemperature = HR_InletCoolingWaterAirTemperature
+        OutletCoolingWaterAirTemperature = HR_OutletCoolingWaterAirTemperature
+        CoolingWaterAirFlowRate = HR_CoolingWaterAirFlowRate
+        ProcessStreamInletTemperature = HR_ProcessStreamInletTemperature
+        ProcessStreamOutletTemperature = HR_ProcessStreamOutletTemperature
+        MaxProcessStreamTemp = HR_TmaxProcessStream
+        ProcessStreamFlowRate = HR_ProcessStreamFlowRate
+        LMTDInHeatExchanger = HR_LMTDInHeatExchanger
+        ByPassFlowRate = HR_ByPassFlowRate
+        EquipmentNotRequired = HR_EquipmentNotRequired
 
     End Enum
 

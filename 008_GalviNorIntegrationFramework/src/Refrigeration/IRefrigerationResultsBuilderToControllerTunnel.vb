@@ -5,12 +5,12 @@ Namespace Refrigeration
     Public Interface IRefrigerationResultsBuilderToControllerTunnel
         Inherits BaseFramework.Controller.IUtilityResultsBuilderToControllerTunnel
 
-        Function CanShowHeatRecoveryResults(ByVal EquipmentName As String, ByVal EquipmentType As BaseFramework.BaseEquipmentType, ByVal IsProposed As Boolean) As Boolean
+        Function CanShowHeatRecoveryResults(ByVal EquipmentName As String, ByVal EquipmentType As BaseFramework.BaseEquipmentType, Optional ByVal IsProposed As Boolean = False) As Boolean
         ''' <summary>
         ''' The potential and heat recovery results are checked separately, so either may be shown
         ''' alone.
         ''' </summary>
-        Function CanShowPotentialResults(ByVal EquipmentName As String, ByVal EquipmentType As BaseFramework.BaseEquipmentType, ByVal IsProposed As Boolean) As Boolean
+        Function CanShowPotentialResults(ByVal EquipmentName As String, ByVal EquipmentType As BaseFramework.BaseEquipmentType, Optional ByVal IsProposed As Boolean = False) As Boolean
 
     End Interface
 End Namespace

@@ -552,7 +552,7 @@ Namespace Refrigeration
 
         Private Function CanShowPotentialResults(ByVal EquipmentName As String,
                                              ByVal EquipmentType As BaseFramework.BaseEquipmentType,
-                                             ByVal IsProposed As Boolean) As Boolean Implements IRefrigerationResultsBuilderToControllerTunnel.CanShowPotentialResults
+                                             Optional ByVal IsProposed As Boolean = False) As Boolean Implements IRefrigerationResultsBuilderToControllerTunnel.CanShowPotentialResults
             'Obtains the select Model
             Dim Model As RefrigerationModel
             If (Not IsProposed) Then
@@ -578,7 +578,7 @@ Namespace Refrigeration
 
         Private Function CanShowHeatRecoveryResults(ByVal EquipmentName As String,
                                                     ByVal EquipmentType As BaseFramework.BaseEquipmentType,
-                                                    ByVal IsProposed As Boolean) As Boolean Implements IRefrigerationResultsBuilderToControllerTunnel.CanShowHeatRecoveryResults
+                                                    Optional ByVal IsProposed As Boolean = False) As Boolean Implements IRefrigerationResultsBuilderToControllerTunnel.CanShowHeatRecoveryResults
 
             'Obtains the select Model
             Dim Model As RefrigerationModel

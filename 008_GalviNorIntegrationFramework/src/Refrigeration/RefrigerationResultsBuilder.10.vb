@@ -53,7 +53,7 @@ Namespace Refrigeration
 
             'Heat load
             LineNodeMainParent = New MeasureLineNode("Heat load")
-            LineNodeMainParent.Topic = LR.GetString(LanguageResources.resourcename.Heat_load, LanguageResources.LanguageSelection.Default)
+            LineNodeMainParent.Topic = LR.GetString(LanguageResources.ResourcesString.Heat_load, LanguageResources.LanguageSelection.Default)
             ' The totals are rebuilt in the summary display unit. The per-equipment rows below
             ' pass the equipment value without a unit.
             LineNodeMainParent.Base = New RU.HeatLoad(RemalEnergyAvailableBase.Value(Unit), Unit)
@@ -68,7 +68,7 @@ Namespace Refrigeration
             '--------------------------Superheat
             LineNodeSecondaryParent = New MeasureLineNode("Heat load")
             LineNodeMainParent.Nodes.Add(LineNodeSecondaryParent)
-            LineNodeSecondaryParent.Topic = LR.GetString(LanguageResources.resourcename.Superheat, LanguageResources.LanguageSelection.Default)
+            LineNodeSecondaryParent.Topic = LR.GetString(LanguageResources.ResourcesString.Superheat, LanguageResources.LanguageSelection.Default)
             ' The Superheat row shows the room's superheat total on its own, even when the top row
             ' shows the marker because the oil total was invalid.
             LineNodeSecondaryParent.Base = New RU.HeatLoad(TotalSuperheatBase.Value(Unit), Unit)
@@ -219,7 +219,7 @@ Namespace Refrigeration
             ' This reuses LineNodeSecondaryParent, so every superheat row must already be attached
             ' before this point. Rows added from here on go under Oil.
             LineNodeMainParent.Nodes.Add(LineNodeSecondaryParent)
-            LineNodeSecondaryParent.Topic = LR.GetString(LanguageResources.resourcename.Oil, LanguageResources.LanguageSelection.Default)
+            LineNodeSecondaryParent.Topic = LR.GetString(LanguageResources.ResourcesString.Oil, LanguageResources.LanguageSelection.Default)
             ' The Oil row shows the room's oil total on its own, even when the top row shows the
             ' marker because the superheat total was invalid.
             LineNodeSecondaryParent.Base = New RU.HeatLoad(TotalOilBase.Value(Unit), Unit)
@@ -369,7 +369,7 @@ Namespace Refrigeration
             Dim Found As Boolean = False
 
             LineNodeParent = New MeasureLineNode("Mass flow")
-            LineNodeParent.Topic = LR.GetString(LanguageResources.resourcename.Total, LanguageResources.LanguageSelection.Default)
+            LineNodeParent.Topic = LR.GetString(LanguageResources.ResourcesString.Total, LanguageResources.LanguageSelection.Default)
             LineNodeParent.Unit = Unit
             LineNodeParent.UnitsList = UnitList
             LineNodeParent.DecimalPrecision = 1

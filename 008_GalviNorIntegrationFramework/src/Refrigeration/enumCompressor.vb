@@ -75,5 +75,25 @@ Namespace Refrigeration
         Result_ElectricityCost
         Result_ElectricityCO2Emissions
 
+        'The same fields under the names the compressor form and the diagram give them
+        ConsumptionAvgLoad = SpecificConsumption
+        EvaporatorSuperHeat = EvaporatedSuperheat
+        DischargeTemperature = CompressorDischargeTemperature
+        PaDiscLosses = PressureDropInDischargeLine
+        PaSuctionLosses = PressureDropInSuctionLine
+        T1_gas = TemperatureAtCompressorInlet
+        COP = Result_COP
+        compPwr = Result_CompressorPowerUsage
+        motorPwr = Result_MotorPowerUsage
+        _Th = Result_CompressorDischargeTemperature
+        Q_Sh_evap = Result_EnergyAvailableSuperheat
+        Tsat_discharge = Result_CondensingTemperatureAtCompressorDischarge
+        Q_Sh_cond = Result_EnergyAvailableSuperheatCondensation
+        Th_oil = Result_OilTemperature
+        Q_oil = Result_EnergyAvailableCoolingOil
+        FlowRefrigerant = Result_RefrigerantFlowRate
+        ElectricityCost = Result_ElectricityCost
+        ElectricityCO2Emission = Result_ElectricityCO2Emissions
+
     End Enum
 End Namespace

@@ -29,7 +29,7 @@ Partial Public Class frmCompressor
         ' for this field.
         If SelectedUnit Is Nothing Then SelectedUnit = Units.Temperature.Unit.BaseUnit
         'update unit manager
-        mobjRefrigerationController.UnitManager.SetUnitFor(mobjRefrigerationController.BaseEquipmentType, enumCompressor.CompressorDischargePressure, SelectedUnit)
+        mobjRefrigerationController.UnitManager.SetUnitFor(BaseEquipmentType.COMPRESSORREFRIGERATION, enumCompressor.CompressorDischargePressure, SelectedUnit)
 
         'Update text Edit
         Dim decPrecision As Integer = Compressor.GetDecimalPrecision(enumCompressor.CompressorDischargePressure)
@@ -56,7 +56,7 @@ Partial Public Class frmCompressor
         Dim SelectedUnit As Units.AUnit = CType(Me.UcCoolDischargeTemperature.ComboBox1.SelectedItem, Units.AUnit)
         If SelectedUnit Is Nothing Then SelectedUnit = Units.Temperature.Unit.BaseUnit
         'update unit manager
-        mobjRefrigerationController.UnitManager.SetUnitFor(mobjRefrigerationController.BaseEquipmentType, enumCompressor.DischargeTemperature, SelectedUnit)
+        mobjRefrigerationController.UnitManager.SetUnitFor(BaseEquipmentType.COMPRESSORREFRIGERATION, enumCompressor.DischargeTemperature, SelectedUnit)
 
         'Update text Edit
         If mobjBaseEquip IsNot Nothing Then
@@ -89,7 +89,7 @@ Partial Public Class frmCompressor
         If SelectedUnit Is Nothing Then SelectedUnit = Units.Temperature.Unit.BaseUnit
 
         'update unit manager
-        mobjRefrigerationController.UnitManager.SetUnitFor(mobjRefrigerationController.BaseEquipmentType, enumCompressor.EvaporatorPressure, SelectedUnit)
+        mobjRefrigerationController.UnitManager.SetUnitFor(BaseEquipmentType.COMPRESSORREFRIGERATION, enumCompressor.EvaporatorPressure, SelectedUnit)
 
         'Update text Edit
         Dim decPrecision As Integer = Compressor.GetDecimalPrecision(enumCompressor.EvaporatorPressure)
@@ -112,7 +112,7 @@ Partial Public Class frmCompressor
         If SelectedUnit Is Nothing Then SelectedUnit = Units.DeltaTemperature.Unit.BaseUnit
 
         'update unit manager
-        mobjRefrigerationController.UnitManager.SetUnitFor(mobjRefrigerationController.BaseEquipmentType, enumCompressor.EvaporatorSuperHeat, SelectedUnit)
+        mobjRefrigerationController.UnitManager.SetUnitFor(BaseEquipmentType.COMPRESSORREFRIGERATION, enumCompressor.EvaporatorSuperHeat, SelectedUnit)
 
         'Update value in compressor
         If mobjBaseEquip IsNot Nothing Then
@@ -137,7 +137,7 @@ Partial Public Class frmCompressor
         If SelectedUnit Is Nothing Then SelectedUnit = Units.DeltaTemperature.Unit.BaseUnit
 
         'update unit manager
-        mobjRefrigerationController.UnitManager.SetUnitFor(mobjRefrigerationController.BaseEquipmentType, enumCompressor.HeatIngress, SelectedUnit)
+        mobjRefrigerationController.UnitManager.SetUnitFor(BaseEquipmentType.COMPRESSORREFRIGERATION, enumCompressor.HeatIngress, SelectedUnit)
 
         'Update value in compressor
         If mobjBaseEquip IsNot Nothing Then
@@ -158,7 +158,7 @@ Partial Public Class frmCompressor
         If SelectedUnit Is Nothing Then SelectedUnit = Units.CoolingLoad.Unit.BaseUnit
 
         'update unit manager
-        mobjRefrigerationController.UnitManager.SetUnitFor(mobjRefrigerationController.BaseEquipmentType, enumCompressor.MotorSize, SelectedUnit)
+        mobjRefrigerationController.UnitManager.SetUnitFor(BaseEquipmentType.COMPRESSORREFRIGERATION, enumCompressor.MotorSize, SelectedUnit)
 
         'Update value in compressor
         If mobjBaseEquip IsNot Nothing Then
@@ -180,7 +180,7 @@ Partial Public Class frmCompressor
         If SelectedUnit Is Nothing Then SelectedUnit = Units.Temperature.Unit.BaseUnit
 
         'update unit manager
-        mobjRefrigerationController.UnitManager.SetUnitFor(mobjRefrigerationController.BaseEquipmentType, enumCompressor.OilReturnTemperature, SelectedUnit)
+        mobjRefrigerationController.UnitManager.SetUnitFor(BaseEquipmentType.COMPRESSORREFRIGERATION, enumCompressor.OilReturnTemperature, SelectedUnit)
 
         'Update value in compressor
         If mobjBaseEquip IsNot Nothing Then
@@ -204,7 +204,7 @@ Partial Public Class frmCompressor
         If SelectedUnit Is Nothing Then SelectedUnit = Units.PressureDrop.Unit.Baseunit
 
         'update unit manager
-        mobjRefrigerationController.UnitManager.SetUnitFor(mobjRefrigerationController.BaseEquipmentType, enumCompressor.PaDiscLosses, SelectedUnit)
+        mobjRefrigerationController.UnitManager.SetUnitFor(BaseEquipmentType.COMPRESSORREFRIGERATION, enumCompressor.PaDiscLosses, SelectedUnit)
 
         'Update value in compressor
         If mobjBaseEquip IsNot Nothing Then
@@ -227,7 +227,7 @@ Partial Public Class frmCompressor
         If SelectedUnit Is Nothing Then SelectedUnit = Units.PressureDrop.Unit.Baseunit
 
         'update unit manager
-        mobjRefrigerationController.UnitManager.SetUnitFor(mobjRefrigerationController.BaseEquipmentType, enumCompressor.PaSuctionLosses, SelectedUnit)
+        mobjRefrigerationController.UnitManager.SetUnitFor(BaseEquipmentType.COMPRESSORREFRIGERATION, enumCompressor.PaSuctionLosses, SelectedUnit)
 
         'Update value in compressor
         If mobjBaseEquip IsNot Nothing Then
@@ -253,7 +253,7 @@ Partial Public Class frmCompressor
         If SelectedUnit Is Nothing Then SelectedUnit = Units.Temperature.Unit.BaseUnit
 
         'update unit manager
-        mobjRefrigerationController.UnitManager.SetUnitFor(mobjRefrigerationController.BaseEquipmentType, enumCompressor.SaturatedEvaporatorTemperature, SelectedUnit)
+        mobjRefrigerationController.UnitManager.SetUnitFor(BaseEquipmentType.COMPRESSORREFRIGERATION, enumCompressor.SaturatedEvaporatorTemperature, SelectedUnit)
 
         'Update text Edit
         Dim decPrecision As Integer = Compressor.GetDecimalPrecision(enumCompressor.SaturatedEvaporatorTemperature)
@@ -280,7 +280,7 @@ Partial Public Class frmCompressor
         If SelectedUnit Is Nothing Then SelectedUnit = Units.Pressure.Unit.Baseunit
 
         'update unit manager
-        mobjRefrigerationController.UnitManager.SetUnitFor(mobjRefrigerationController.BaseEquipmentType, enumCompressor.SuctionPressure, SelectedUnit)
+        mobjRefrigerationController.UnitManager.SetUnitFor(BaseEquipmentType.COMPRESSORREFRIGERATION, enumCompressor.SuctionPressure, SelectedUnit)
 
         'Update value in compressor
         If mobjBaseEquip IsNot Nothing Then
@@ -305,7 +305,7 @@ Partial Public Class frmCompressor
         If SelectedUnit Is Nothing Then SelectedUnit = Units.Temperature.Unit.BaseUnit
 
         'update unit manager
-        mobjRefrigerationController.UnitManager.SetUnitFor(mobjRefrigerationController.BaseEquipmentType, enumCompressor.T1_gas, SelectedUnit)
+        mobjRefrigerationController.UnitManager.SetUnitFor(BaseEquipmentType.COMPRESSORREFRIGERATION, enumCompressor.T1_gas, SelectedUnit)
 
         'Update text Edit
         Dim decPrecision As Integer = Compressor.GetDecimalPrecision(enumCompressor.TemperatureAtCompressorInlet)
@@ -325,7 +325,7 @@ Partial Public Class frmCompressor
         If SelectedUnit Is Nothing Then SelectedUnit = Units.SpecificConsumptionRefrigeration.Unit.BaseUnit
 
         'update unit manager
-        mobjRefrigerationController.UnitManager.SetUnitFor(mobjRefrigerationController.BaseEquipmentType, enumCompressor.SpecificConsumption, SelectedUnit)
+        mobjRefrigerationController.UnitManager.SetUnitFor(BaseEquipmentType.COMPRESSORREFRIGERATION, enumCompressor.SpecificConsumption, SelectedUnit)
 
         'Update value in compressor
         If mobjBaseEquip IsNot Nothing Then
@@ -355,49 +355,49 @@ Partial Public Class frmCompressor
     ''' </summary>
     Private Sub COPUnitChanged(ByVal Unit As Units.AUnit, ByVal Tag As Integer)
         'update unit manager
-        mobjRefrigerationController.UnitManager.SetUnitFor(mobjRefrigerationController.BaseEquipmentType, enumCompressor.COP, Unit)
+        mobjRefrigerationController.UnitManager.SetUnitFor(BaseEquipmentType.COMPRESSORREFRIGERATION, enumCompressor.COP, Unit)
     End Sub
     Private Sub CompressorPowerUsageUnitChanged(ByVal Unit As Units.AUnit, ByVal Tag As Integer)
         'update unit manager
-        mobjRefrigerationController.UnitManager.SetUnitFor(mobjRefrigerationController.BaseEquipmentType, enumCompressor.compPwr, Unit)
+        mobjRefrigerationController.UnitManager.SetUnitFor(BaseEquipmentType.COMPRESSORREFRIGERATION, enumCompressor.compPwr, Unit)
     End Sub
 
     Private Sub MotorPowerUsageUnitChanged(ByVal Unit As Units.AUnit, ByVal Tag As Integer)
         'update unit manager
-        mobjRefrigerationController.UnitManager.SetUnitFor(mobjRefrigerationController.BaseEquipmentType, enumCompressor.motorPwr, Unit)
+        mobjRefrigerationController.UnitManager.SetUnitFor(BaseEquipmentType.COMPRESSORREFRIGERATION, enumCompressor.motorPwr, Unit)
     End Sub
     Private Sub CompressorDischargeTemperatureUnitChanged(ByVal Unit As Units.AUnit, ByVal Tag As Integer)
         'update unit manager
-        mobjRefrigerationController.UnitManager.SetUnitFor(mobjRefrigerationController.BaseEquipmentType, enumCompressor._Th, Unit)
+        mobjRefrigerationController.UnitManager.SetUnitFor(BaseEquipmentType.COMPRESSORREFRIGERATION, enumCompressor._Th, Unit)
     End Sub
 
     Private Sub EnergyAvailableSuperheatUnitChanged(ByVal Unit As Units.AUnit, ByVal Tag As Integer)
         'update unit manager
-        mobjRefrigerationController.UnitManager.SetUnitFor(mobjRefrigerationController.BaseEquipmentType, enumCompressor.Q_Sh_evap, Unit)
+        mobjRefrigerationController.UnitManager.SetUnitFor(BaseEquipmentType.COMPRESSORREFRIGERATION, enumCompressor.Q_Sh_evap, Unit)
     End Sub
     Private Sub CondensingTemperatureAtCompressorDischargeUnitChanged(ByVal Unit As Units.AUnit, ByVal Tag As Integer)
         'update unit manager
-        mobjRefrigerationController.UnitManager.SetUnitFor(mobjRefrigerationController.BaseEquipmentType, enumCompressor.Tsat_discharge, Unit)
+        mobjRefrigerationController.UnitManager.SetUnitFor(BaseEquipmentType.COMPRESSORREFRIGERATION, enumCompressor.Tsat_discharge, Unit)
     End Sub
     Private Sub EnergyAvailableSuperheatCondensationUnitChanged(ByVal Unit As Units.AUnit, ByVal Tag As Integer)
         'update unit manager
-        mobjRefrigerationController.UnitManager.SetUnitFor(mobjRefrigerationController.BaseEquipmentType, enumCompressor.Q_Sh_cond, Unit)
+        mobjRefrigerationController.UnitManager.SetUnitFor(BaseEquipmentType.COMPRESSORREFRIGERATION, enumCompressor.Q_Sh_cond, Unit)
     End Sub
     Private Sub OilTemperatureUnitChanged(ByVal Unit As Units.AUnit, ByVal Tag As Integer)
         'update unit manager
-        mobjRefrigerationController.UnitManager.SetUnitFor(mobjRefrigerationController.BaseEquipmentType, enumCompressor.Th_oil, Unit)
+        mobjRefrigerationController.UnitManager.SetUnitFor(BaseEquipmentType.COMPRESSORREFRIGERATION, enumCompressor.Th_oil, Unit)
     End Sub
     Private Sub EnergyAvailableCoolingOilUnitChanged(ByVal Unit As Units.AUnit, ByVal Tag As Integer)
         'update unit manager
-        mobjRefrigerationController.UnitManager.SetUnitFor(mobjRefrigerationController.BaseEquipmentType, enumCompressor.Q_oil, Unit)
+        mobjRefrigerationController.UnitManager.SetUnitFor(BaseEquipmentType.COMPRESSORREFRIGERATION, enumCompressor.Q_oil, Unit)
     End Sub
     Private Sub RefrigerantFlowRateUnitChanged(ByVal Unit As Units.AUnit, ByVal Tag As Integer)
         'update unit manager
-        mobjRefrigerationController.UnitManager.SetUnitFor(mobjRefrigerationController.BaseEquipmentType, enumCompressor.FlowRefrigerant, Unit)
+        mobjRefrigerationController.UnitManager.SetUnitFor(BaseEquipmentType.COMPRESSORREFRIGERATION, enumCompressor.FlowRefrigerant, Unit)
     End Sub
     Private Sub ElectricityCostUnitChanged(ByVal Unit As Units.AUnit, ByVal Tag As Integer)
         'update unit manager
-        mobjRefrigerationController.UnitManager.SetUnitFor(mobjRefrigerationController.BaseEquipmentType, enumCompressor.ElectricityCost, Unit)
+        mobjRefrigerationController.UnitManager.SetUnitFor(BaseEquipmentType.COMPRESSORREFRIGERATION, enumCompressor.ElectricityCost, Unit)
     End Sub
 
     ''' <summary>
@@ -405,7 +405,7 @@ Partial Public Class frmCompressor
     ''' </summary>
     Private Sub ElectricityCO2EmissionsUnitChanged(ByVal Unit As Units.AUnit, ByVal Tag As Integer)
         'update unit manager
-        mobjRefrigerationController.UnitManager.SetUnitFor(mobjRefrigerationController.BaseEquipmentType, enumCompressor.ElectricityCO2Emission, Unit)
+        mobjRefrigerationController.UnitManager.SetUnitFor(BaseEquipmentType.COMPRESSORREFRIGERATION, enumCompressor.ElectricityCO2Emission, Unit)
     End Sub
 
 

@@ -88,7 +88,7 @@ Public MustInherit Class AComplexUtilityController
     ''' <value></value>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Overridable Property ModelBase() As AUtilityModel
+    Public Overridable Property ModelBase() As AUtilityModel Implements IUtilityResultsBuilderToControllerTunnel.ModelBase
         Get
             Return mobjModelBase
         End Get
@@ -103,7 +103,7 @@ Public MustInherit Class AComplexUtilityController
     ''' <value></value>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Overridable Property ModelProposed() As AUtilityModel
+    Public Overridable Property ModelProposed() As AUtilityModel Implements IUtilityResultsBuilderToControllerTunnel.ModelProposed
         Get
             Return mobjModelProposed
         End Get

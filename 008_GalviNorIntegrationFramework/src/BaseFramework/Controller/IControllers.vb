@@ -23,6 +23,8 @@ Namespace BaseFramework.Controller
     ''' </summary>
     Public Interface IUtilityResultsBuilderToControllerTunnel
         Inherits IResultsBuilderToControllerTunnel
+        Property ModelBase() As Model.AUtilityModel
+        Property ModelProposed() As Model.AUtilityModel
     End Interface
 
     ''' <summary>
