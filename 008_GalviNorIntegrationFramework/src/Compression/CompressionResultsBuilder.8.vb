@@ -23,7 +23,7 @@ Namespace Compression
 
 
             'Units
-            Dim Unite As MassFlow.Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.COOLINGSYSTEM, MassFlow.MassFlowUnit.CoolingSystemAirFlowRate)
+            Dim Unite As MassFlow.Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.COOLINGSYSTEM, enumCoolingSystem.HRP_AirFlowRate)
             Dim UniteList As List(Of Units.AUnit) = UnitUtil.GetUnitsList(MassFlow.Unit.BaseUnit, 5)
 
             'Create Air Flow Rate Summary Node per Cooling System and linked to Compressor
@@ -229,7 +229,7 @@ Namespace Compression
             Dim rootNode As MeasureLineNode
 
             'Units
-            Dim Unite As Temperature.Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.COOLINGSYSTEM, Temperature.TemperatureUnit.CoolingSystemDesignOilOutputTemperatureWeil)
+            Dim Unite As Temperature.Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.COOLINGSYSTEM, enumCoolingSystem.HRP_InitialOilTemperature)
             ' The list is built from the Temperature base unit, not from the preferred unit chosen
             ' above. This is the same approach as the air-flow line.
             Dim UniteList As List(Of Units.AUnit) = UnitUtil.GetUnitsList(Temperature.Unit.BaseUnit, 1)
@@ -405,7 +405,7 @@ Namespace Compression
 
 
             'Units
-            Dim Unite As Temperature.Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.COOLINGSYSTEM, Temperature.TemperatureUnit.CoolingSystemReturnOilTemperatureWeil)
+            Dim Unite As Temperature.Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.COOLINGSYSTEM, enumCoolingSystem.HRP_OilReturnTemperature)
             ' Same unit-list source as the initial oil temperature line, but with the return-oil
             ' preferred unit.
             Dim UniteList As List(Of Units.AUnit) = UnitUtil.GetUnitsList(Temperature.Unit.BaseUnit, 1)
