@@ -256,7 +256,7 @@ Partial Public Class frmDiagramViewerRef
         End If
         UpdateFormLabels()
         UpdateHelpInfo()
-        CType(Me, Control).RefreshControlBackColor(mobjRefrigerationController.MainController.ColorTheme)
+        GalviNor.Util.Form.ColorTheme.RefreshControlBackColor(Me, mobjRefrigerationController.MainController.ColorTheme)
     End Sub
 #End Region
 

@@ -105,6 +105,7 @@ Namespace BaseFramework
         RegulatedAirUsageReduction
         UnregulatedAirUsage
         UnregulatedAirGasUsageReduction
+        RegulatedAirUsageAndAirLeakReduction
     End Enum
 
 End Namespace

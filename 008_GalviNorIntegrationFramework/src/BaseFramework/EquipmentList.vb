@@ -19,10 +19,10 @@ Namespace BaseFramework
 
     Default Public Overloads Property Item(ByVal index As Integer) As T Implements IList(Of T).Item
         Get
-            Return CType(MyBase.Item(index), T)
+            Return CType(CObj(MyBase.Item(index)), T)
         End Get
         Set(ByVal Value As T)
-            MyBase.Item(index) = Value
+            MyBase.Item(index) = CType(CObj(Value), BaseEquipment)
         End Set
     End Property
 

@@ -162,11 +162,11 @@ Namespace BaseFramework
             ' together. Unmapped units return an empty string, which ParseUnit turns into NONE.
             Select Case myType
                 Case enumUnit.CFM : Return ResourcesUtil.GetString(STR_CFM)
-                Case enumUnit.KgPerSec : Return "kg/s"
+                Case enumUnit.kg_per_s : Return "kg/s"
                 Case enumUnit.Percentage : Return "%"
                 Case enumUnit.psig : Return "psi(g)"
                 Case enumUnit.psi : Return "psi"
-                Case enumUnit.Centigrade : Return "°C"
+                Case enumUnit.Celcius : Return "°C"
                 Case enumUnit.Kelvin : Return "K"
             End Select
             Return ""
@@ -183,11 +183,11 @@ Namespace BaseFramework
             ' and do not overlap.
             Select Case myType
                 Case ResourcesUtil.GetString(STR_CFM) : Return enumUnit.CFM
-                Case "kg/s" : Return enumUnit.KgPerSec
+                Case "kg/s" : Return enumUnit.kg_per_s
                 Case "%" : Return enumUnit.Percentage
                 Case "psi(g)" : Return enumUnit.psig
                 Case "psi" : Return enumUnit.psi
-                Case "°C" : Return enumUnit.Centigrade
+                Case "°C" : Return enumUnit.Celcius
                 Case "K" : Return enumUnit.Kelvin
                 Case Else
                     Return enumUnit.NONE

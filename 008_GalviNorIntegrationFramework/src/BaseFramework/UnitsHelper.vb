@@ -62,7 +62,7 @@ Public Module UnitsHelper
     ''' Feed a combo box with the unit given
     ''' </summary>
     ''' <param name="Index">if the combo contain multi unit grouping</param>
-    Public Sub FeedUnitsToComboBox(ByVal Combo As System.Windows.Forms.ComboBox, ByVal Unit As AUnit, ByVal Index As Integer, Optional ByVal DefaultUnit As AUnit = Nothing)
+    Public Sub FeedUnitsToComboBox(ByVal Combo As System.Windows.Forms.ComboBox, ByVal Unit As AUnit, Optional ByVal Index As Integer = 0, Optional ByVal DefaultUnit As AUnit = Nothing)
 
         Combo.Items.Clear()
         Dim ListOfUnit As List(Of AUnit) = Unit.Grouping(index)

@@ -61,7 +61,7 @@ Partial Public Class CompressionController
         End If
         mobjControllerTree = New TreeView
         mobjControllerTree.BorderStyle = BorderStyle.None
-        mobjControllerTree.ForeColor = ColorTheme.TreeView_ForeColor(_MainController.ColorTheme)
+        mobjControllerTree.ForeColor = GalviNor.Util.Form.ColorTheme.TreeView_ForeColor(_MainController.ColorTheme)
         AddHandler mobjControllerTree.DoubleClick, AddressOf ShowControllerTreeItem
         AddHandler mobjControllerTree.AfterExpand, AddressOf UpdateExpandedNodesIcon
         AddHandler mobjControllerTree.AfterExpand, AddressOf RefreshExpandedTreeNodesList

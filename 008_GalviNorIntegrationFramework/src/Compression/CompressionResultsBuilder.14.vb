@@ -342,15 +342,13 @@ Namespace Compression
             'Base values
             ML1 = New StringLineNode
             ML1.Topic = ResourcesUtil.GetString(ResourcesString.ResultsSummary_Topic_Compression_ElectricityCost)
-            ' The dollar unit string matches the Dollar_Per_kWh target of the conversions below.
             ML1.Unit = ResourcesUtil.GetString(ResourcesString.ResultsSummary_Unit_Dollar)
-            ' The room cost is converted from Euro_Per_MWh to Dollar_Per_kWh and then shown with 0
-            ' decimals.
-            ML1.Base = UtilModule.FormatNumber(UnitUtil.ConvertUnit(ElectricityCost.Unit.Euro_Per_MWh, CType(mobjControllerTunnel.ModelBase.Room, CompressionRoom).ElectricityCost(), ElectricityCost.Unit.Dollar_Per_kWh), 0, Nothing)
-            ML1.Proposed = UtilModule.FormatNumber(UnitUtil.ConvertUnit(ElectricityCost.Unit.Euro_Per_MWh, CType(mobjControllerTunnel.ModelProposed.Room, CompressionRoom).ElectricityCost(), ElectricityCost.Unit.Dollar_Per_kWh), 0, Nothing)
+            ' The room cost, in dollars a year, is shown with 0 decimals.
+            ML1.Base = UtilModule.FormatNumber(CType(mobjControllerTunnel.ModelBase.Room, CompressionRoom).ElectricityCost(), 0, Nothing)
+            ML1.Proposed = UtilModule.FormatNumber(CType(mobjControllerTunnel.ModelProposed.Room, CompressionRoom).ElectricityCost(), 0, Nothing)
             ' The difference is taken from the converted numbers, not from the rounded strings, so
             ' rounding to 0 decimals does not feed into it.
-            ML1.Difference = UtilModule.FormatDifferenceResults(UnitUtil.ConvertUnit(ElectricityCost.Unit.Euro_Per_MWh, CType(mobjControllerTunnel.ModelBase.Room, CompressionRoom).ElectricityCost(), ElectricityCost.Unit.Dollar_Per_kWh), UnitUtil.ConvertUnit(ElectricityCost.Unit.Euro_Per_MWh, CType(mobjControllerTunnel.ModelProposed.Room, CompressionRoom).ElectricityCost(), ElectricityCost.Unit.Dollar_Per_kWh), 0)
+            ML1.Difference = UtilModule.FormatDifferenceResults(CType(mobjControllerTunnel.ModelBase.Room, CompressionRoom).ElectricityCost(), CType(mobjControllerTunnel.ModelProposed.Room, CompressionRoom).ElectricityCost(), 0)
 
             ML1.DifferenceVisible = True
 
@@ -367,16 +365,16 @@ Namespace Compression
                     ML1_Sub.Topic = oCompressor.Name
                     ML1_Sub.TopicLinked = True
                     ML1_Sub.Unit = ResourcesUtil.GetString(ResourcesString.ResultsSummary_Unit_Dollar)
-                    ML1_Sub.Base = UtilModule.FormatNumber(UnitUtil.ConvertUnit(ElectricityCost.Unit.Euro_Per_MWh, oCompressor.CompressorResults.ElectricityCost, ElectricityCost.Unit.Dollar_Per_kWh), 0, Nothing)
+                    ML1_Sub.Base = UtilModule.FormatNumber(oCompressor.CompressorResults.ElectricityCost, 0, Nothing)
                     If mobjControllerTunnel.ModelProposed.Equipments.Contains(oCompressor.Name) Then
                         Dim oProposedEquipment As BaseEquipment = mobjControllerTunnel.ModelProposed.Equipments.Find(oCompressor.Name)
 
                         If TypeOf oProposedEquipment Is Compressor Then
                             Dim oProposedcompressor As Compressor = CType(oProposedEquipment, Compressor)
-                            ML1_Sub.Proposed = UtilModule.FormatNumber(UnitUtil.ConvertUnit(ElectricityCost.Unit.Euro_Per_MWh, oProposedcompressor.CompressorResults.ElectricityCost, ElectricityCost.Unit.Dollar_Per_kWh), 0, Nothing)
+                            ML1_Sub.Proposed = UtilModule.FormatNumber(oProposedcompressor.CompressorResults.ElectricityCost, 0, Nothing)
                             ' The per-compressor difference is likewise built from the converted
                             ' values, not from the formatted Base and Proposed strings.
-                            ML1_Sub.Difference = UtilModule.FormatDifferenceResults(UnitUtil.ConvertUnit(ElectricityCost.Unit.Euro_Per_MWh, oCompressor.CompressorResults.ElectricityCost, ElectricityCost.Unit.Dollar_Per_kWh), UnitUtil.ConvertUnit(ElectricityCost.Unit.Euro_Per_MWh, oProposedcompressor.CompressorResults.ElectricityCost, ElectricityCost.Unit.Dollar_Per_kWh), 0)
+                            ML1_Sub.Difference = UtilModule.FormatDifferenceResults(oCompressor.CompressorResults.ElectricityCost, oProposedcompressor.CompressorResults.ElectricityCost, 0)
                             bExists_ProposedEquipment = True
 
                         End If
@@ -408,7 +406,7 @@ Namespace Compression
                         ' Base and Difference use the 1-decimal Decimal.MaxValue string for a
                         ' compressor present only in the proposed model.
                         ML1_Sub.Base = UtilModule.FormatNumber(Decimal.MaxValue, 1, Nothing)
-                        ML1_Sub.Proposed = UtilModule.FormatNumber(UnitUtil.ConvertUnit(ElectricityCost.Unit.Euro_Per_MWh, oProposedCompressor.CompressorResults.ElectricityCost, ElectricityCost.Unit.Dollar_Per_kWh), 0, Nothing)
+                        ML1_Sub.Proposed = UtilModule.FormatNumber(oProposedCompressor.CompressorResults.ElectricityCost, 0, Nothing)
                         ML1_Sub.Difference = UtilModule.FormatNumber(Decimal.MaxValue, 1, Nothing)
                         ML1_Sub.DifferenceVisible = True
                     End If

@@ -364,11 +364,8 @@ Namespace Compression
             mesupperline.Topic = Integration.LanguageResources.ResourcesUtil.GetString(2041)
             mesupperline.Unit = Integration.LanguageResources.ResourcesUtil.GetString(109)
             If Not BaseEquip Is Nothing Then
-                ' ElectricityCost is converted between DollarPerHour and DollarPerYear before it
-                ' is formatted with no decimals.
-                mesupperline.Base = Util.UtilModule.FormatNumber(Units.UnitUtil.ConvertUnit(Units.enumUnit.DollarPerYear,
-                                                                                           BaseEquip.CompressorResults.ElectricityCost,
-                                                                                           Units.enumUnit.DollarPerHour),
+                ' ElectricityCost, in dollars a year, is formatted with no decimals.
+                mesupperline.Base = Util.UtilModule.FormatNumber(BaseEquip.CompressorResults.ElectricityCost,
                                                                  0)
             Else
                 ' The missing side is formatted with 1 decimal, while real values use 0.
@@ -376,9 +373,7 @@ Namespace Compression
             End If
             mesupperline.BaseLinked = False
             If Not ProposedEquip Is Nothing Then
-                mesupperline.Proposed = Util.UtilModule.FormatNumber(Units.UnitUtil.ConvertUnit(Units.enumUnit.DollarPerYear,
-                                                                                               ProposedEquip.CompressorResults.ElectricityCost,
-                                                                                           Units.enumUnit.DollarPerHour),
+                mesupperline.Proposed = Util.UtilModule.FormatNumber(ProposedEquip.CompressorResults.ElectricityCost,
                                                                      0)
             Else
                 mesupperline.Proposed = Util.UtilModule.FormatNumber(Decimal.MaxValue, 1)
@@ -390,12 +385,8 @@ Namespace Compression
             If Not BaseEquip Is Nothing And Not ProposedEquip Is Nothing Then
                 ' The difference is computed from the converted figures, so it is in the same unit
                 ' as the base and proposed columns.
-                mesupperline.Difference = Util.UtilModule.FormatDifferenceResults(Units.UnitUtil.ConvertUnit(Units.enumUnit.DollarPerYear,
-                                                                                                            BaseEquip.CompressorResults.ElectricityCost,
-                                                                                           Units.enumUnit.DollarPerHour),
-                                                                                  Units.UnitUtil.ConvertUnit(Units.enumUnit.DollarPerYear,
-                                                                                           ProposedEquip.CompressorResults.ElectricityCost,
-                                                                                           Units.enumUnit.DollarPerHour),
+                mesupperline.Difference = Util.UtilModule.FormatDifferenceResults(BaseEquip.CompressorResults.ElectricityCost,
+                                                                                  ProposedEquip.CompressorResults.ElectricityCost,
                                                                                   0)
             Else
                 mesupperline.Difference = Util.UtilModule.FormatNumber(Decimal.MaxValue, 1)

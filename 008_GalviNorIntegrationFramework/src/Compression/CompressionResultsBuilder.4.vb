@@ -30,7 +30,7 @@ Namespace Compression
             ' Every row in this line shares this unit, unit list and one decimal place. A row
             ' added later should set the same three values to match its siblings.
             Dim lobjUnit As HeatLoad.Unit = DirectCast(Me.mobjUnitManager.GetUnitFor(BaseEquipmentType.COOLINGSYSTEM, 30), HeatLoad.Unit)
-            Dim lstrUnitList As List(Of Units.AUnit) = UnitUtil.GetUnitsList(HeatLoad.Unit.BaseUnit, ApplicationUnitType.OTHER_CANADA)
+            Dim lstrUnitList As List(Of Units.AUnit) = UnitUtil.GetUnitsList(HeatLoad.Unit.BaseUnit, 2)
             Dim lobjLineNode As MeasureLineNode
             Dim objYearNode As MeasureLineNode
             ' The root row holds the cooling system's overall EnergyAvailable. The intercooler,

@@ -117,7 +117,7 @@ Namespace Compression
             objTempLineNode.Topic = ResourcesUtil.GetString(3088)
             ' The list offers both Imperial and SI units. The unit actually shown is the one the
             ' unit manager holds for this result field.
-            objTempLineNode.UnitsList = UnitUtil.GetUnitsList(VolumeFlowGas.Unit.BaseUnit, UnitUtil.eUnitFamily.Imperial Or UnitUtil.eUnitFamily.Si)
+            objTempLineNode.UnitsList = UnitUtil.GetUnitsList(VolumeFlowGas.Unit.BaseUnit, VolumeFlowGas.Unit.DEFAULT_UNITS_LIST_INDEX)
             objTempLineNode.Unit = Me.mobjUnitManager.GetUnitFor(BaseEquipmentType.COMPRESSORCOMPRESSEDAIR, enumCompressor.Result_AirDeliveryCFM)
 
             If BaseEquip IsNot Nothing Then
@@ -145,7 +145,7 @@ Namespace Compression
 
             objTempLineNode = New MeasureLineNode("Volumetric flow (gas)")
             objTempLineNode.Topic = ResourcesUtil.GetString(3089)
-            objTempLineNode.UnitsList = UnitUtil.GetUnitsList(VolumeFlowGas.Unit.BaseUnit, UnitUtil.eUnitFamily.Imperial Or UnitUtil.eUnitFamily.Si)
+            objTempLineNode.UnitsList = UnitUtil.GetUnitsList(VolumeFlowGas.Unit.BaseUnit, VolumeFlowGas.Unit.DEFAULT_UNITS_LIST_INDEX)
             objTempLineNode.Unit = Me.mobjUnitManager.GetUnitFor(BaseEquipmentType.COMPRESSORCOMPRESSEDAIR, enumCompressor.Result_FullLoadAirDeliveryCFM)
 
             If BaseEquip IsNot Nothing Then
@@ -170,7 +170,7 @@ Namespace Compression
             ' temperatures display alike. The temperature list offers every unit family, while the
             ' other lines here offer only Imperial and SI.
             Dim unitTemp As Temperature.Unit = Me.mobjUnitManager.GetUnitFor(BaseEquipmentType.COMPRESSORCOMPRESSEDAIR, enumCompressor.Result_DischargeTemperature)
-            Dim unitsTemp As List(Of AUnit) = UnitUtil.GetUnitsList(Temperature.Unit.BaseUnit, UnitUtil.eUnitFamily.All)
+            Dim unitsTemp As List(Of AUnit) = UnitUtil.GetUnitsList(Temperature.Unit.BaseUnit, 0)
             Dim objTempLineNode As MeasureLineNode
             ' The parent carries the overall discharge temperature; its child nodes carry one line
             ' per stage.
@@ -206,7 +206,7 @@ Namespace Compression
                     ' can be added after the loop. That keeps it last among the base stages and
                     ' labels it with NbOfStage instead of its key.
                     If cs = -2 Or _
-                    cs = Compressor.enumCompression.Aftercooler Then
+                    cs = AFTERCOOLER_INDEX Then
                         Continue For
                     End If
 
@@ -248,7 +248,7 @@ Namespace Compression
                 Next
 
                 'Aftercooler
-                If BaseEquip.CompressorStage.ContainsKey(Compressor.enumCompression.Aftercooler) Then
+                If BaseEquip.CompressorStage.ContainsKey(AFTERCOOLER_INDEX) Then
                     objTempLineNode = New MeasureLineNode("Temperature")
                     objParentLine.Nodes.Add(objTempLineNode)
                     ' Topic is the stage text followed by NbOfStage, so with 3 stages the
@@ -258,15 +258,15 @@ Namespace Compression
                     If BaseEquip.Type_Compressor = Parser.CompressorType.ScrewOilInjected Then
                         objTempLineNode.Base = New Temperature(BaseEquip.CompressorResults.DischargeTemperature)
                     Else
-                        objTempLineNode.Base = New Temperature(BaseEquip.CompressorResults.CompressorStage(Compressor.enumCompression.Aftercooler).ToutPartLoad)
+                        objTempLineNode.Base = New Temperature(BaseEquip.CompressorResults.CompressorStage(AFTERCOOLER_INDEX).ToutPartLoad)
                     End If
                     objTempLineNode.Proposed = New Temperature(Decimal.MaxValue)
                     If ProposedEquip IsNot Nothing Then
-                        If ProposedEquip.CompressorStage.ContainsKey(Compressor.enumCompression.Aftercooler) Then
+                        If ProposedEquip.CompressorStage.ContainsKey(AFTERCOOLER_INDEX) Then
                             If ProposedEquip.Type_Compressor = Parser.CompressorType.ScrewOilInjected Then
                                 objTempLineNode.Proposed = New Temperature(ProposedEquip.CompressorResults.DischargeTemperature)
                             Else
-                                objTempLineNode.Proposed = New Temperature(ProposedEquip.CompressorResults.CompressorStage(Compressor.enumCompression.Aftercooler).ToutPartLoad)
+                                objTempLineNode.Proposed = New Temperature(ProposedEquip.CompressorResults.CompressorStage(AFTERCOOLER_INDEX).ToutPartLoad)
                             End If
                         End If
                     End If
@@ -279,7 +279,7 @@ Namespace Compression
             If ProposedEquip IsNot Nothing Then
                 For Each cs In ProposedEquip.CompressorStage.Keys
                     If cs = -2 Or _
-                    cs = Compressor.enumCompression.Aftercooler Then
+                    cs = AFTERCOOLER_INDEX Then
                         Continue For
                     End If
 
@@ -311,7 +311,7 @@ Namespace Compression
 
                 'Aftercooler
                 If BaseEquip Is Nothing Then
-                    If ProposedEquip.CompressorStage.ContainsKey(Compressor.enumCompression.Aftercooler) Then
+                    If ProposedEquip.CompressorStage.ContainsKey(AFTERCOOLER_INDEX) Then
                         objTempLineNode = New MeasureLineNode("Temperature")
                         objParentLine.Nodes.Add(objTempLineNode)
                         objTempLineNode.Topic = ResourcesUtil.GetString(3081) & ProposedEquip.NbOfStage
@@ -319,7 +319,7 @@ Namespace Compression
                         If ProposedEquip.Type_Compressor = Parser.CompressorType.ScrewOilInjected Then
                             objTempLineNode.Proposed = New Temperature(ProposedEquip.CompressorResults.DischargeTemperature)
                         Else
-                            objTempLineNode.Proposed = New Temperature(ProposedEquip.CompressorResults.CompressorStage(Compressor.enumCompression.Aftercooler).ToutPartLoad)
+                            objTempLineNode.Proposed = New Temperature(ProposedEquip.CompressorResults.CompressorStage(AFTERCOOLER_INDEX).ToutPartLoad)
                         End If
                         objTempLineNode.Base = New Temperature(Decimal.MaxValue)
                         objTempLineNode.DifferenceVisible = True
@@ -359,7 +359,7 @@ Namespace Compression
                 objParentLine.Proposed = New ElectricPower(Decimal.MaxValue)
             End If
             objParentLine.DifferenceVisible = True
-            objParentLine.UnitsList = UnitUtil.GetUnitsList(ElectricPower.Unit.BaseUnit, UnitUtil.eUnitFamily.Imperial Or UnitUtil.eUnitFamily.Si)
+            objParentLine.UnitsList = UnitUtil.GetUnitsList(ElectricPower.Unit.BaseUnit, ElectricPower.Unit.DEFAULT_UNITS_LIST_INDEX)
             objParentLine.DecimalPrecision = 1
 
             'Average shaft power
@@ -380,7 +380,7 @@ Namespace Compression
                 objTempLineNode.Proposed = New ElectricPower(Decimal.MaxValue)
             End If
             objTempLineNode.DifferenceVisible = True
-            objTempLineNode.UnitsList = UnitUtil.GetUnitsList(ElectricPower.Unit.BaseUnit, UnitUtil.eUnitFamily.Imperial Or UnitUtil.eUnitFamily.Si)
+            objTempLineNode.UnitsList = UnitUtil.GetUnitsList(ElectricPower.Unit.BaseUnit, ElectricPower.Unit.DEFAULT_UNITS_LIST_INDEX)
             objTempLineNode.DecimalPrecision = 1
 
             'Average motor power
@@ -399,7 +399,7 @@ Namespace Compression
                 objTempLineNode.Proposed = New ElectricPower(Decimal.MaxValue)
             End If
             objTempLineNode.DifferenceVisible = True
-            objTempLineNode.UnitsList = UnitUtil.GetUnitsList(ElectricPower.Unit.BaseUnit, UnitUtil.eUnitFamily.Imperial Or UnitUtil.eUnitFamily.Si)
+            objTempLineNode.UnitsList = UnitUtil.GetUnitsList(ElectricPower.Unit.BaseUnit, ElectricPower.Unit.DEFAULT_UNITS_LIST_INDEX)
             objTempLineNode.DecimalPrecision = 1
 
             'Full load shaft power
@@ -418,7 +418,7 @@ Namespace Compression
                 objTempLineNode.Proposed = New ElectricPower(Decimal.MaxValue)
             End If
             objTempLineNode.DifferenceVisible = True
-            objTempLineNode.UnitsList = UnitUtil.GetUnitsList(ElectricPower.Unit.BaseUnit, UnitUtil.eUnitFamily.Imperial Or UnitUtil.eUnitFamily.Si)
+            objTempLineNode.UnitsList = UnitUtil.GetUnitsList(ElectricPower.Unit.BaseUnit, ElectricPower.Unit.DEFAULT_UNITS_LIST_INDEX)
             objTempLineNode.DecimalPrecision = 1
 
             'Full load motor power
@@ -437,7 +437,7 @@ Namespace Compression
                 objTempLineNode.Proposed = New ElectricPower(Decimal.MaxValue)
             End If
             objTempLineNode.DifferenceVisible = True
-            objTempLineNode.UnitsList = UnitUtil.GetUnitsList(ElectricPower.Unit.BaseUnit, UnitUtil.eUnitFamily.Imperial Or UnitUtil.eUnitFamily.Si)
+            objTempLineNode.UnitsList = UnitUtil.GetUnitsList(ElectricPower.Unit.BaseUnit, ElectricPower.Unit.DEFAULT_UNITS_LIST_INDEX)
             objTempLineNode.DecimalPrecision = 1
 
             'Ideal full load power 
@@ -456,7 +456,7 @@ Namespace Compression
                 objTempLineNode.Proposed = New ElectricPower(Decimal.MaxValue)
             End If
             objTempLineNode.DifferenceVisible = True
-            objTempLineNode.UnitsList = UnitUtil.GetUnitsList(ElectricPower.Unit.BaseUnit, UnitUtil.eUnitFamily.Imperial Or UnitUtil.eUnitFamily.Si)
+            objTempLineNode.UnitsList = UnitUtil.GetUnitsList(ElectricPower.Unit.BaseUnit, ElectricPower.Unit.DEFAULT_UNITS_LIST_INDEX)
             objTempLineNode.DecimalPrecision = 1
 
             Return objParentLine

@@ -8,11 +8,12 @@ Public Module ConstantsAirCompressor
 End Module
 
 ''' <summary>
-''' The two stage keys of CompressorStage the results builder tests before the other keys (every
-''' key is tested once either way): the aftercooler and the oil cooler.
+''' Stage keys of CompressorStage the results builder names: StageOil the oil cooler; Main and
+''' Booster the two keys it tests before the others (every key is tested once either way).
 ''' </summary>
 Public Enum CompressorStageType
     Main = AFTERCOOLER_INDEX
     Booster = OILCOOLER_INDEX
+    StageOil = OILCOOLER_INDEX
 End Enum
 End Namespace

@@ -34,7 +34,7 @@ Partial Public Class frmCompressor
                             If Not Me.panelOilCooler.Controls.ContainsKey(oCounter) Then
                                 ' Each stage control receives both cases. A case that is Nothing
                                 ' is passed on as Nothing.
-                                lUcStage = New ucCompressorStage(mobjCompressionController, CType(mobjBaseEquip, CompressorIn), CType(mobjProposedEquip, CompressorIn), oCounter)
+                                lUcStage = New ucCompressorStage(mobjCompressionController, CType(mobjBaseEquip, Compressor), CType(mobjProposedEquip, Compressor), oCounter)
                                 lUcStage.Name = oCounter
                                 Me.panelOilCooler.Controls.Add(lUcStage)
                                 ' Fixed panels need an explicit position. The intercooler branch
@@ -47,7 +47,7 @@ Partial Public Class frmCompressor
                             End If
                         ElseIf oCounter = -1 Then
                             If Not Me.panelAftercooler.Controls.ContainsKey(oCounter) Then
-                                lUcStage = New ucCompressorStage(mobjCompressionController, CType(mobjBaseEquip, CompressorIn), CType(mobjProposedEquip, CompressorIn), oCounter)
+                                lUcStage = New ucCompressorStage(mobjCompressionController, CType(mobjBaseEquip, Compressor), CType(mobjProposedEquip, Compressor), oCounter)
                                 lUcStage.Name = oCounter
                                 Me.panelAftercooler.Controls.Add(lUcStage)
                                 lUcStage.Location = New Point(0, 0)
@@ -55,7 +55,7 @@ Partial Public Class frmCompressor
                             End If
                         Else
                             If Not Me.flpIntercoolers.Controls.ContainsKey(oCounter) Then
-                                lUcStage = New ucCompressorStage(mobjCompressionController, CType(mobjBaseEquip, CompressorIn), CType(mobjProposedEquip, CompressorIn), oCounter)
+                                lUcStage = New ucCompressorStage(mobjCompressionController, CType(mobjBaseEquip, Compressor), CType(mobjProposedEquip, Compressor), oCounter)
                                 lUcStage.Name = oCounter
                                 Me.flpIntercoolers.Controls.Add(lUcStage)
                                 mobjHighlightManager.AddControlsToHighlight(Me.flpIntercoolers.Controls)
@@ -72,7 +72,7 @@ Partial Public Class frmCompressor
                     If mobjProposedEquip.CompressorResults.CompressorStage.ContainsKey(oCounter) Then
                         If oCounter = -2 Then
                             If Not Me.panelOilCooler.Controls.ContainsKey(oCounter) Then
-                                lUcStage = New ucCompressorStage(mobjCompressionController, CType(mobjBaseEquip, CompressorIn), CType(mobjProposedEquip, CompressorIn), oCounter)
+                                lUcStage = New ucCompressorStage(mobjCompressionController, CType(mobjBaseEquip, Compressor), CType(mobjProposedEquip, Compressor), oCounter)
                                 lUcStage.Name = oCounter
                                 Me.panelOilCooler.Controls.Add(lUcStage)
                                 lUcStage.Location = New Point(0, 0)
@@ -80,7 +80,7 @@ Partial Public Class frmCompressor
                             End If
                         ElseIf oCounter = -1 Then
                             If Not Me.panelAftercooler.Controls.ContainsKey(oCounter) Then
-                                lUcStage = New ucCompressorStage(mobjCompressionController, CType(mobjBaseEquip, CompressorIn), CType(mobjProposedEquip, CompressorIn), oCounter)
+                                lUcStage = New ucCompressorStage(mobjCompressionController, CType(mobjBaseEquip, Compressor), CType(mobjProposedEquip, Compressor), oCounter)
                                 lUcStage.Name = oCounter
                                 Me.panelAftercooler.Controls.Add(lUcStage)
                                 lUcStage.Location = New Point(0, 0)
@@ -88,7 +88,7 @@ Partial Public Class frmCompressor
                             End If
                         Else
                             If Not Me.flpIntercoolers.Controls.ContainsKey(oCounter) Then
-                                lUcStage = New ucCompressorStage(mobjCompressionController, CType(mobjBaseEquip, CompressorIn), CType(mobjProposedEquip, CompressorIn), oCounter)
+                                lUcStage = New ucCompressorStage(mobjCompressionController, CType(mobjBaseEquip, Compressor), CType(mobjProposedEquip, Compressor), oCounter)
                                 lUcStage.Name = oCounter
                                 Me.flpIntercoolers.Controls.Add(lUcStage)
                                 mobjHighlightManager.AddControlsToHighlight(Me.flpIntercoolers.Controls)
@@ -460,17 +460,17 @@ Partial Public Class frmCompressor
 
         ' Each line is built by identifier for this form's name, so the identifiers must match the
         ' entries the results builder knows.
-        Me.LineAirDelivery.Node = mobjCompressionController.ResultsBuilder.BuildLine(LineID.AirFlowRate, Me.Name)
-        Me.LineFullLoadAirDelivery.Node = mobjCompressionController.ResultsBuilder.BuildLine(LineID.FullLoadAirDel, Me.Name)
-        Me.LineDischargeTemperature.Node = mobjCompressionController.ResultsBuilder.BuildLine(LineID.DischageAtmosTemp, Me.Name)
-        Me.LinePowerUsage.Node = mobjCompressionController.ResultsBuilder.BuildLine(LineID.PowerInput, Me.Name)
-        Me.LineEnergyAvailableInOil.Node = mobjCompressionController.ResultsBuilder.BuildLine(LineID.EnergyAvailable, Me.Name)
-        Me.LineEnergyAvailableInAir.Node = mobjCompressionController.ResultsBuilder.BuildLine(LineID.EnergyAvailInAir, Me.Name)
-        Me.LineCoolingWaterAirFlowRate.Node = mobjCompressionController.ResultsBuilder.BuildLine(LineID.CoolingWaterRate, Me.Name)
-        Me.LineElectricityCost.Node = mobjCompressionController.ResultsBuilder.BuildLine(LineID.expElectricity, Me.Name)
-        Me.LineElectricityCO2Emissions.Node = mobjCompressionController.ResultsBuilder.BuildLine(LineID.elecco2emissions, Me.Name)
-        Me.LineOilFlowRate.Node = mobjCompressionController.ResultsBuilder.BuildLine(LineID.OilFlowRate, Me.Name)
-        Me.LineSpecificPowerUsage.Node = mobjCompressionController.ResultsBuilder.BuildLine(LineID.SpecEnergyInput, Me.Name)
+        Me.LineAirDelivery.Node = mobjCompressionController.ResultsBuilder.BuildLine(enumCompressor.Result_AirDeliveryCFM, Me.Name)
+        Me.LineFullLoadAirDelivery.Node = mobjCompressionController.ResultsBuilder.BuildLine(enumCompressor.Result_FullLoadAirDeliveryCFM, Me.Name)
+        Me.LineDischargeTemperature.Node = mobjCompressionController.ResultsBuilder.BuildLine(enumCompressor.Result_DischargeTemperature, Me.Name)
+        Me.LinePowerUsage.Node = mobjCompressionController.ResultsBuilder.BuildLine(enumCompressor.Result_PowerUsage, Me.Name)
+        Me.LineEnergyAvailableInOil.Node = mobjCompressionController.ResultsBuilder.BuildLine(enumCompressor.Result_EnergyAvailableInOil, Me.Name)
+        Me.LineEnergyAvailableInAir.Node = mobjCompressionController.ResultsBuilder.BuildLine(enumCompressor.Result_EnergyAvailableInAir, Me.Name)
+        Me.LineCoolingWaterAirFlowRate.Node = mobjCompressionController.ResultsBuilder.BuildLine(enumCompressor.Result_CoolingWaterAirFlowRate, Me.Name)
+        Me.LineElectricityCost.Node = mobjCompressionController.ResultsBuilder.BuildLine(enumCompressor.Result_ElectricityCost, Me.Name)
+        Me.LineElectricityCO2Emissions.Node = mobjCompressionController.ResultsBuilder.BuildLine(enumCompressor.Result_ElectricityCO2Emissions, Me.Name)
+        Me.LineOilFlowRate.Node = mobjCompressionController.ResultsBuilder.BuildLine(enumCompressor.Result_OilFlowRate, Me.Name)
+        Me.LineSpecificPowerUsage.Node = mobjCompressionController.ResultsBuilder.BuildLine(enumCompressor.Result_SpecificPowerUsage, Me.Name)
         ' Cleared only after every line is built, so an exception above leaves the refresh still
         ' pending.
         mboolMustBeRefresh = False

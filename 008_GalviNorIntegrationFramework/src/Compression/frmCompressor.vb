@@ -2,6 +2,7 @@ Namespace Compression
 Partial Public Class frmCompressor
     Implements ICompressionForm
 
+    Private components As System.ComponentModel.IContainer
     'Display flags: set while the form writes its own controls, so their change events are not taken as user edits
     Private mboolIsDisplayingInBase As Boolean = False
     Private mboolIsDisplayingInProposed As Boolean = False

@@ -723,7 +723,7 @@ Namespace GeneralInfo
                 ' Natural gas is read through a GasFuel and the oils through a SolidFuel for their
                 ' HHV and LHV. Natural gas values are shown with 0 decimals here and the oils with
                 ' 2.
-                ObjSolidFuel = New GasFuel(Fuels.NaturalGas)
+                ObjSolidFuel = New GasFuel(Fuels.NaturalGas, Fuels.NaturalGas.Name)
                 costUnit = EnergyCost.SymbolToUnit(mobjNaturalGasCost.CurrentUnitSymbol)
                 If costUnit Is Nothing Then costUnit = EnergyCost.EnergyUnit.DollarPerCubicMetre
 
@@ -1067,7 +1067,7 @@ Namespace GeneralInfo
 
             'NG
             If Fuels.NaturalGas.Selected = True Then
-                ObjGazFuel = New GasFuel(Fuels.NaturalGas)
+                ObjGazFuel = New GasFuel(Fuels.NaturalGas, Fuels.NaturalGas.Name)
 
                 Row = table.AddRow()
                 Row.Cells(0).AddParagraph(Fuels.NaturalGas.Name)
@@ -1300,7 +1300,7 @@ Namespace GeneralInfo
 
             mobjControllerTree = New TreeView
             mobjControllerTree.BorderStyle = System.Windows.Forms.BorderStyle.None
-            mobjControllerTree.ForeColor = ColorTheme.TreeView_ForeColor(objTheme)
+            mobjControllerTree.ForeColor = GalviNor.Util.Form.ColorTheme.TreeView_ForeColor(objTheme)
             AddHandler mobjControllerTree.DoubleClick, AddressOf ShowControllerTreeItem
             AddHandler mobjControllerTree.AfterExpand, AddressOf TreeViewHelper.UpdateExpandedNodesIcon
             AddHandler mobjControllerTree.AfterExpand, AddressOf RefreshExpandedTreeNodesList

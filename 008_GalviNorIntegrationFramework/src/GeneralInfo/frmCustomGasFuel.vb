@@ -88,12 +88,12 @@ Public Class frmCustomGasFuel
         If CarbonUnitSelected Is Nothing Then CarbonUnitSelected = Units.Co2Ratio.Co2RatioUnit.KilogramPerKilogram
         If CostUnitSelected Is Nothing Then CostUnitSelected = Units.EnergyCost.EnergyUnit.DollarPerGigaJoule
 
-        BaseFramework.UnitsHelper.FeedUnitsToComboBox(cboDensityUnit.ComboBox1, Units.Density.Unit.BaseUnit, DecimalPlaces:=1, UnitSelected:=DensityUnitSelected)
+        BaseFramework.UnitsHelper.FeedUnitsToComboBox(cboDensityUnit.ComboBox1, Units.Density.Unit.BaseUnit, 1, DensityUnitSelected)
         ' HHV and LHV share the LatentHeat unit list but have separate combos, so they can be
         ' shown in different units.
-        BaseFramework.UnitsHelper.FeedUnitsToComboBox(cboHHVUnit.ComboBox1, Units.LatentHeat.Unit.BaseUnit, DecimalPlaces:=1, UnitSelected:=HHVUnitSelected)
-        BaseFramework.UnitsHelper.FeedUnitsToComboBox(cboLHVUnit.ComboBox1, Units.LatentHeat.Unit.BaseUnit, DecimalPlaces:=1, UnitSelected:=LHVUnitSelected)
-        Units.Co2Ratio.FeedUnitsToComboBox(cboCO2Unit.ComboBox1, DecimalPlaces:=1, UnitSelected:=CarbonUnitSelected)
+        BaseFramework.UnitsHelper.FeedUnitsToComboBox(cboHHVUnit.ComboBox1, Units.LatentHeat.Unit.BaseUnit, 1, HHVUnitSelected)
+        BaseFramework.UnitsHelper.FeedUnitsToComboBox(cboLHVUnit.ComboBox1, Units.LatentHeat.Unit.BaseUnit, 1, LHVUnitSelected)
+        Units.Co2Ratio.FeedUnitsToComboBox(cboCO2Unit.ComboBox1, 1, CarbonUnitSelected)
         Units.EnergyCost.FeedUnitsToComboBox(cboCost.ComboBox1, 1, CostUnitSelected, True)
     End Sub
     Private Sub AddEventHandlers()

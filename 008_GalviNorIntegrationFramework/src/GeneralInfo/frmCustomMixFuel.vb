@@ -174,7 +174,7 @@ Public Class frmCustomMixFuel
             unitCO2Symbol = Co2Ratio.SymbolToUnit(Me.mobjCustomMixFuel.CO2.CurrentUnitSymbol)
         End If
 
-        EnergyCost.FeedUnitsToComboBox(Me.UcCoolCost.ComboBox1, ,
+        EnergyCost.FeedUnitsToComboBox(Me.UcCoolCost.ComboBox1, 0,
                                        unitCostSymbol, True)
         UnitsHelper.FeedUnitsToComboBox(Me.UcCoolDensity.ComboBox1, Density.Unit.BaseUnit,,
                                         unitDensistySymbol)
@@ -793,9 +793,9 @@ Public Class frmCustomMixFuel
         Dim availableFuels As IEnumerable(Of String)
         If Me.cboCategory.ComboBox1.SelectedItem Is Nothing _
             OrElse Me.cboCategory.ComboBox1.SelectedItem = ResourcesUtil.GetString(6149) Then
-            availableFuels = Fuels.GenerateAllFuelsNameList()
+            availableFuels = Fuels.GenerateAllFuelsNameList(False)
         Else
-            availableFuels = Fuels.GenerateAllFuelsNameList(CStr(Me.cboCategory.ComboBox1.SelectedItem))
+            availableFuels = Fuels.GenerateAllFuelsNameList(CStr(Me.cboCategory.ComboBox1.SelectedItem), False)
         End If
 
         For Each strfuel As String In availableFuels
@@ -944,7 +944,7 @@ Public Class frmCustomMixFuel
                 ' The mix entry is found by fuel name. If none matches, AllFuelIndex stays -1 and
                 ' edits typed into this row never reach the model.
                 If oMix.Fuel.Name.Equals(FuelProperty.Fuel.Name) Then
-                    FuelCtrl.AllFuelIndex = mixcoll.MixList.IndexOf(oMix)
+                    FuelCtrl.AllFuelIndex = mixcoll.MixList.IndexOf(oMix.Fuel.Name)
                     ' Set before the Tag is assigned, so the TextChanged raised here has no row
                     ' index and does not write the value back into the mix.
                     FuelCtrl.txtPercentage.Text = FormatNumber(oMix.Percentage, 1)
@@ -1024,7 +1024,7 @@ Public Class frmCustomMixFuel
             Dim mixcoll As IMixedFuelFlow = DirectCast(mobjCustomMixFuel, IMixedFuelFlow)
             For Each oMix In mixcoll.MixList
                 If oMix.Fuel.Name.Equals(FuelProperty.Fuel.Name) Then
-                    FuelCtrl.AllFuelIndex = mixcoll.MixList.IndexOf(oMix)
+                    FuelCtrl.AllFuelIndex = mixcoll.MixList.IndexOf(oMix.Fuel.Name)
                     Exit For
                 End If
             Next
@@ -1157,11 +1157,11 @@ Public Class frmCustomMixFuel
                 ' value, and focus moves to that value.
                 Dim fuelProperty As New FuelMixPercentProperties(fuel, 0D)
                 mixcoll.MixList.Add(fuelProperty)
-                indexFuel = mixcoll.MixList.IndexOf(fuelProperty)
+                indexFuel = mixcoll.MixList.IndexOf(fuelProperty.Fuel.Name)
 
                 If Not indexFuel > -1 Then
                     mixcoll.MixList.Add(fuelProperty)
-                    indexFuel = mixcoll.MixList.IndexOf(fuelProperty)
+                    indexFuel = mixcoll.MixList.IndexOf(fuelProperty.Fuel.Name)
                 End If
 
                 If indexFuel > -1 Then
@@ -1177,11 +1177,11 @@ Public Class frmCustomMixFuel
                 ' not already find it.
                 Dim fuelProperty As New FuelMixFlowProperties(fuel, New VolumeFlowLiquid(0D, fuel.Density, AbstractVolumeFlow.Unit.KiloPerSecond))
 
-                indexFuel = mixcoll.MixList.IndexOf(fuelProperty)
+                indexFuel = mixcoll.MixList.IndexOf(fuelProperty.Fuel.Name)
 
                 If Not indexFuel > -1 Then
                     mixcoll.MixList.Add(fuelProperty)
-                    indexFuel = mixcoll.MixList.IndexOf(fuelProperty)
+                    indexFuel = mixcoll.MixList.IndexOf(fuelProperty.Fuel.Name)
                 End If
 
                 If indexFuel > -1 Then

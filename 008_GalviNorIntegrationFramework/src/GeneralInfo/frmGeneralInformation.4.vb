@@ -46,20 +46,20 @@ Partial Public Class frmGeneralInformation
         ' An empty or unknown unit symbol falls back to a default unit, so no cost below is built
         ' with a Nothing unit.
         mobjGeneralInformations.WaterUnit = ParseWaterUnit(CType(cboWaterUnit.SelectedItem, String))
-        Dim elecUnit = EnergyCost.EnergyUnit.SymbolToUnit(CType(ucElectricityCostUnit.ComboBox1.SelectedItem, String))
+        Dim elecUnit = EnergyCost.SymbolToUnit(CType(ucElectricityCostUnit.ComboBox1.SelectedItem, String))
         If elecUnit Is Nothing Then elecUnit = EnergyCost.EnergyUnit.DollarPerKiloWattHour
-        Dim co2Unit = Units.Co2Ratio.Co2RatioUnit.SymbolToUnit(CType(cboElectricityCO2Unit.ComboBox1.SelectedItem, String))
+        Dim co2Unit = Units.Co2Ratio.SymbolToUnit(CType(cboElectricityCO2Unit.ComboBox1.SelectedItem, String))
         If co2Unit Is Nothing Then co2Unit = Units.Co2Ratio.Co2RatioUnit.GramPerKiloWattHour
-        Dim naturalGasUnit = EnergyCost.EnergyUnit.SymbolToUnit(CType(ucNaturalGasUnit.ComboBox1.SelectedItem, String))
-        If naturalGasUnit Is Nothing Then naturalGasUnit = EnergyCost.EnergyUnit.GetBaseUnit
-        Dim oil2Unit = EnergyCost.EnergyUnit.SymbolToUnit(CType(ucOil2Unit.ComboBox1.SelectedItem, String))
-        If oil2Unit Is Nothing Then oil2Unit = EnergyCost.EnergyUnit.GetBaseUnit
-        Dim oil2LowSulphurUnit = EnergyCost.EnergyUnit.SymbolToUnit(CType(ucOil2LowSulphurUnit.ComboBox1.SelectedItem, String))
-        If oil2LowSulphurUnit Is Nothing Then oil2LowSulphurUnit = EnergyCost.EnergyUnit.GetBaseUnit
-        Dim oil6Unit = EnergyCost.EnergyUnit.SymbolToUnit(CType(ucOil6Unit.ComboBox1.SelectedItem, String))
-        If oil6Unit Is Nothing Then oil6Unit = EnergyCost.EnergyUnit.GetBaseUnit
-        Dim oil6LowSulphurUnit = EnergyCost.EnergyUnit.SymbolToUnit(CType(ucOil6LowSulphurUnit.ComboBox1.SelectedItem, String))
-        If oil6LowSulphurUnit Is Nothing Then oil6LowSulphurUnit = EnergyCost.EnergyUnit.GetBaseUnit
+        Dim naturalGasUnit = EnergyCost.SymbolToUnit(CType(ucNaturalGasUnit.ComboBox1.SelectedItem, String))
+        If naturalGasUnit Is Nothing Then naturalGasUnit = EnergyCost.GetBaseUnit
+        Dim oil2Unit = EnergyCost.SymbolToUnit(CType(ucOil2Unit.ComboBox1.SelectedItem, String))
+        If oil2Unit Is Nothing Then oil2Unit = EnergyCost.GetBaseUnit
+        Dim oil2LowSulphurUnit = EnergyCost.SymbolToUnit(CType(ucOil2LowSulphurUnit.ComboBox1.SelectedItem, String))
+        If oil2LowSulphurUnit Is Nothing Then oil2LowSulphurUnit = EnergyCost.GetBaseUnit
+        Dim oil6Unit = EnergyCost.SymbolToUnit(CType(ucOil6Unit.ComboBox1.SelectedItem, String))
+        If oil6Unit Is Nothing Then oil6Unit = EnergyCost.GetBaseUnit
+        Dim oil6LowSulphurUnit = EnergyCost.SymbolToUnit(CType(ucOil6LowSulphurUnit.ComboBox1.SelectedItem, String))
+        If oil6LowSulphurUnit Is Nothing Then oil6LowSulphurUnit = EnergyCost.GetBaseUnit
 
         Dim naturalGasProperties As FuelProperties = CType(Fuels.NaturalGas.Properties.Clone(), FuelProperties)
         Dim oil2Properties As FuelProperties = CType(Fuels.Oil2.Properties.Clone(), FuelProperties)
@@ -70,7 +70,7 @@ Partial Public Class frmGeneralInformation
         'Validate Water Cost
         If Not Decimal.TryParse(txtWaterCost.Text, mobjGeneralInformations.WaterCost) Then
             mboolIsValid = False
-            oValidationStack.Push(New BaseFramework.ValidationItem(res.GetString(res.STR_GENERAL_INFORMATION, lang.currLanguage), res.GetString(res.STR_WATER_COST_IS_INVALID, lang.currLanguage), intCursorID, BaseFramework.BaseEquipmentType.NONE))
+            oValidationStack.Push(New BaseFramework.ValidationItem(res.GetString(STR_GENERAL_INFORMATION, lang.currLanguage), res.GetString(STR_WATER_COST_IS_INVALID, lang.currLanguage), intCursorID, BaseFramework.BaseEquipmentType.NONE))
         End If
 
         'Validate Electricity Costs
@@ -83,7 +83,7 @@ Partial Public Class frmGeneralInformation
             Fuels.Electricity.Cost = New EnergyCost(dblCost, LatentHeat.OneGigaJoulePerKilo, elecUnit)
         Else
             mboolIsValid = False
-            oValidationStack.Push(New BaseFramework.ValidationItem(res.GetString(res.STR_GENERAL_INFORMATION, lang.currLanguage), res.GetString(res.STR_ELECTRICITY_COST_IS_INVALID, lang.currLanguage), intCursorID, BaseFramework.BaseEquipmentType.NONE))
+            oValidationStack.Push(New BaseFramework.ValidationItem(res.GetString(STR_GENERAL_INFORMATION, lang.currLanguage), res.GetString(STR_ELECTRICITY_COST_IS_INVALID, lang.currLanguage), intCursorID, BaseFramework.BaseEquipmentType.NONE))
         End If
 
         'Validate Electricity Co2
@@ -91,7 +91,7 @@ Partial Public Class frmGeneralInformation
             Fuels.Electricity.CO2 = New Units.Co2Ratio(dblCost, LatentHeat.OneGigaJoulePerKilo, co2Unit)
         Else
             mboolIsValid = False
-            oValidationStack.Push(New BaseFramework.ValidationItem(res.GetString(res.STR_GENERAL_INFORMATION, lang.currLanguage), res.GetString(res.STR_ELECTRICITY_CO2_IS_INVALID), intCursorID, BaseFramework.BaseEquipmentType.NONE))
+            oValidationStack.Push(New BaseFramework.ValidationItem(res.GetString(STR_GENERAL_INFORMATION, lang.currLanguage), res.GetString(STR_ELECTRICITY_CO2_IS_INVALID), intCursorID, BaseFramework.BaseEquipmentType.NONE))
         End If
 
         'Validate Natural Gas Costs
@@ -105,7 +105,7 @@ Partial Public Class frmGeneralInformation
                 Fuels.NaturalGas.Cost = New EnergyCost(dblCost, Fuels.NaturalGas.HHV, naturalGasUnit, Fuels.NaturalGas.Density)
             Else
                 mboolIsValid = False
-                oValidationStack.Push(New BaseFramework.ValidationItem(res.GetString(res.STR_GENERAL_INFORMATION, lang.currLanguage), res.GetString(res.STR_NATURAL_GAS_COST_IS_INVALID, lang.currLanguage), intCursorID, BaseFramework.BaseEquipmentType.NONE))
+                oValidationStack.Push(New BaseFramework.ValidationItem(res.GetString(STR_GENERAL_INFORMATION, lang.currLanguage), res.GetString(STR_NATURAL_GAS_COST_IS_INVALID, lang.currLanguage), intCursorID, BaseFramework.BaseEquipmentType.NONE))
             End If
 
         End If
@@ -119,7 +119,7 @@ Partial Public Class frmGeneralInformation
                 Fuels.Oil2.Cost = New EnergyCost(dblCost, Fuels.Oil2.HHV, oil2Unit, Fuels.Oil2.Density)
             Else
                 mboolIsValid = False
-                oValidationStack.Push(New BaseFramework.ValidationItem(res.GetString(res.STR_GENERAL_INFORMATION, lang.currLanguage), res.GetString(res.STR_OIL_NO_2_COST_IS_INVALID, lang.currLanguage), intCursorID, BaseFramework.BaseEquipmentType.NONE))
+                oValidationStack.Push(New BaseFramework.ValidationItem(res.GetString(STR_GENERAL_INFORMATION, lang.currLanguage), res.GetString(STR_OIL_NO_2_COST_IS_INVALID, lang.currLanguage), intCursorID, BaseFramework.BaseEquipmentType.NONE))
             End If
 
         End If
@@ -132,7 +132,7 @@ Partial Public Class frmGeneralInformation
                 Fuels.Oil2LowSulphur.Cost = New EnergyCost(dblCost, Fuels.Oil2LowSulphur.HHV, oil2LowSulphurUnit, Fuels.Oil2LowSulphur.Density)
             Else
                 mboolIsValid = False
-                oValidationStack.Push(New BaseFramework.ValidationItem(res.GetString(res.STR_GENERAL_INFORMATION, lang.currLanguage), res.GetString(res.STR_OIL_NO_2_COST_LOW_SULPHUR_IS_INVALID, lang.currLanguage), intCursorID, BaseFramework.BaseEquipmentType.NONE))
+                oValidationStack.Push(New BaseFramework.ValidationItem(res.GetString(STR_GENERAL_INFORMATION, lang.currLanguage), res.GetString(STR_OIL_NO_2_COST_LOW_SULPHUR_IS_INVALID, lang.currLanguage), intCursorID, BaseFramework.BaseEquipmentType.NONE))
             End If
 
         End If
@@ -144,7 +144,7 @@ Partial Public Class frmGeneralInformation
                 Fuels.Oil6.Cost = New EnergyCost(dblCost, Fuels.Oil6.HHV, oil6Unit, Fuels.Oil6.Density)
             Else
                 mboolIsValid = False
-                oValidationStack.Push(New BaseFramework.ValidationItem(res.GetString(res.STR_GENERAL_INFORMATION, lang.currLanguage), res.GetString(res.STR_OIL_NO_6_COST_IS_INVALID, lang.currLanguage), intCursorID, BaseFramework.BaseEquipmentType.NONE))
+                oValidationStack.Push(New BaseFramework.ValidationItem(res.GetString(STR_GENERAL_INFORMATION, lang.currLanguage), res.GetString(STR_OIL_NO_6_COST_IS_INVALID, lang.currLanguage), intCursorID, BaseFramework.BaseEquipmentType.NONE))
             End If
 
         End If
@@ -156,7 +156,7 @@ Partial Public Class frmGeneralInformation
                 Fuels.Oil6LowSulphur.Cost = New EnergyCost(dblCost, Fuels.Oil6LowSulphur.HHV, oil6LowSulphurUnit, Fuels.Oil6LowSulphur.Density)
             Else
                 mboolIsValid = False
-                oValidationStack.Push(New BaseFramework.ValidationItem(res.GetString(res.STR_GENERAL_INFORMATION, lang.currLanguage), res.GetString(res.STR_OIL_NO_6_COST_LOW_SULPHUR_IS_INVALID, lang.currLanguage), intCursorID, BaseFramework.BaseEquipmentType.NONE))
+                oValidationStack.Push(New BaseFramework.ValidationItem(res.GetString(STR_GENERAL_INFORMATION, lang.currLanguage), res.GetString(STR_OIL_NO_6_COST_LOW_SULPHUR_IS_INVALID, lang.currLanguage), intCursorID, BaseFramework.BaseEquipmentType.NONE))
             End If
 
         End If
@@ -241,7 +241,7 @@ Partial Public Class frmGeneralInformation
 
         ' Pushed last, even with no errors, so this section header is on top of the LIFO stack and
         ' comes out first.
-        oValidationStack.Push(New BaseFramework.ValidationItem(res.GetString(res.STR_GENERAL_INFORMATION, lang.currLanguage), BaseFramework.BaseEquipmentType.NONE))
+        oValidationStack.Push(New BaseFramework.ValidationItem(res.GetString(STR_GENERAL_INFORMATION, lang.currLanguage), BaseFramework.BaseEquipmentType.NONE))
         mobjController.AddErrorLog(oValidationStack)
     End Sub
 
@@ -264,8 +264,8 @@ Partial Public Class frmGeneralInformation
             If customFuel IsNot Nothing Then
                 If Not Decimal.TryParse(custFuelsIndexes.lblCost.Text, dblCost) Then
 
-                    unit = EnergyCost.EnergyUnit.SymbolToUnit(CType(custFuelsIndexes.cboUnits.ComboBox1.SelectedItem, String))
-                    If unit Is Nothing Then unit = EnergyCost.EnergyUnit.GetBaseUnit
+                    unit = EnergyCost.SymbolToUnit(CType(custFuelsIndexes.cboUnits.ComboBox1.SelectedItem, String))
+                    If unit Is Nothing Then unit = EnergyCost.GetBaseUnit
                     hhv = customFuel.HHV
                     ' The cost gets a clone of the fuel's density rather than the fuel's own
                     ' instance.
@@ -274,7 +274,7 @@ Partial Public Class frmGeneralInformation
 
                     ' The row's Name is used as the section of this error instead of the
                     ' general-information header.
-                    ValidationStack.Push(New BaseFramework.ValidationItem(custFuelsIndexes.Name, res.GetString(res.STR_CUSTOM_FUEL_COST_IS_INVALID, lang.currLanguage), -1, BaseFramework.BaseEquipmentType.NONE))
+                    ValidationStack.Push(New BaseFramework.ValidationItem(custFuelsIndexes.Name, res.GetString(STR_CUSTOM_FUEL_COST_IS_INVALID, lang.currLanguage), -1, BaseFramework.BaseEquipmentType.NONE))
 
                     mboolIsValid = False
                 End If

@@ -441,7 +441,7 @@ Partial Public Class RefrigerationController
         Dim strCombine As String
         Dim strBase As String
         Dim strProposed As String
-        Dim oUnit As AUnit = mobjUnitManager.GetUnitFor(BaseValue.GetGroup, False)
+        Dim oUnit As AUnit = BaseValue.GetBaseUnit
 
         Dim table As New Table
         ' A border width of 0 leaves the table without visible border lines.
@@ -450,9 +450,9 @@ Partial Public Class RefrigerationController
         With table
             ' Widths of 4.5 + 1.5 + 4 give a table 10 cm wide. The narrow middle column holds the
             ' base value together with its unit symbol.
-            .AddColumn(Unit.FromCM(4.5))
-            .AddColumn(Unit.FromCM(1.5))
-            .AddColumn(Unit.FromCM(4))
+            .AddColumn(Unit.FromCentimeter(4.5))
+            .AddColumn(Unit.FromCentimeter(1.5))
+            .AddColumn(Unit.FromCentimeter(4))
         End With
 
         Dim row As Row
@@ -463,10 +463,10 @@ Partial Public Class RefrigerationController
 
         ' The unit symbol is joined into each value cell because the table has no separate unit
         ' column.
-        strCombine = UtilModule.JoinString(oUnit.Symbol, UtilModule.FormatNumber(BaseValue.GetValue(oUnit, SIFactor.ZERO), Precision))
+        strCombine = UtilModule.JoinString(oUnit.Symbol, UtilModule.FormatNumber(BaseValue.Value(oUnit), Precision))
         row.Cells(1).AddParagraph(strCombine)
 
-        strCombine = UtilModule.JoinString(oUnit.Symbol, UtilModule.FormatNumber(ProposedValue.GetValue(oUnit, SIFactor.ZERO), Precision))
+        strCombine = UtilModule.JoinString(oUnit.Symbol, UtilModule.FormatNumber(ProposedValue.Value(oUnit), Precision))
         row.Cells(2).AddParagraph(strCombine)
 
         Return table
@@ -487,15 +487,15 @@ Partial Public Class RefrigerationController
         Dim strCombine As String
         Dim strBase As String
         Dim strProposed As String
-        Dim oUnit As AUnit = mobjUnitManager.GetUnitFor(BaseValue.GetGroup, False)
+        Dim oUnit As AUnit = BaseValue.GetBaseUnit
 
         Dim table As New Table
         table.Borders.Width = 0
 
         With table
-            .AddColumn(Unit.FromCM(4.5))
-            .AddColumn(Unit.FromCM(1.5))
-            .AddColumn(Unit.FromCM(4))
+            .AddColumn(Unit.FromCentimeter(4.5))
+            .AddColumn(Unit.FromCentimeter(1.5))
+            .AddColumn(Unit.FromCentimeter(4))
         End With
 
         Dim row As Row
@@ -504,10 +504,10 @@ Partial Public Class RefrigerationController
         row = table.AddRow
         row.Cells(0).AddParagraph(MeasureName)
 
-        strCombine = UtilModule.JoinString(oUnit.Symbol, UtilModule.FormatNumber(BaseValue.GetValue(oUnit, SIFactor.ZERO), Precision))
+        strCombine = UtilModule.JoinString(oUnit.Symbol, UtilModule.FormatNumber(BaseValue.Value(oUnit), Precision))
         row.Cells(1).AddParagraph(strCombine)
 
-        strCombine = UtilModule.JoinString(oUnit.Symbol, UtilModule.FormatNumber(ProposedValue.GetValue(oUnit, SIFactor.ZERO), Precision))
+        strCombine = UtilModule.JoinString(oUnit.Symbol, UtilModule.FormatNumber(ProposedValue.Value(oUnit), Precision))
         row.Cells(2).AddParagraph(strCombine)
 
 
@@ -537,18 +537,18 @@ Partial Public Class RefrigerationController
         Dim strCombine As String
         Dim strBase As String
         Dim strProposed As String
-        Dim oUnit_PowerConsumption As AUnit = mobjUnitManager.GetUnitFor(BaseValue_PowerConsumption.GetGroup, False)
-        Dim oUnit_WaterTemp As AUnit = mobjUnitManager.GetUnitFor(BaseValue_WaterTemp.GetGroup, False)
-        Dim oUnit_WaterHeatFlow As AUnit = mobjUnitManager.GetUnitFor(BaseValue_WaterHeatFlow.GetGroup, False)
+        Dim oUnit_PowerConsumption As AUnit = BaseValue_PowerConsumption.GetBaseUnit
+        Dim oUnit_WaterTemp As AUnit = BaseValue_WaterTemp.GetBaseUnit
+        Dim oUnit_WaterHeatFlow As AUnit = BaseValue_WaterHeatFlow.GetBaseUnit
 
         Dim table As New Table
         table.Borders.Width = 0
 
         ' Column widths match the one-row tables: 4.5, 1.5 and 4 cm.
         With table
-            .AddColumn(Unit.FromCM(4.5))
-            .AddColumn(Unit.FromCM(1.5))
-            .AddColumn(Unit.FromCM(4))
+            .AddColumn(Unit.FromCentimeter(4.5))
+            .AddColumn(Unit.FromCentimeter(1.5))
+            .AddColumn(Unit.FromCentimeter(4))
         End With
 
         Dim row As Row
@@ -557,30 +557,30 @@ Partial Public Class RefrigerationController
         row = table.AddRow
         row.Cells(0).AddParagraph(MeasureName_PowerConsumption)
 
-        strCombine = UtilModule.JoinString(oUnit_PowerConsumption.Symbol, UtilModule.FormatNumber(BaseValue_PowerConsumption.GetValue(oUnit_PowerConsumption, SIFactor.ZERO), Precision_PowerConsumption))
+        strCombine = UtilModule.JoinString(oUnit_PowerConsumption.Symbol, UtilModule.FormatNumber(BaseValue_PowerConsumption.Value(oUnit_PowerConsumption), Precision_PowerConsumption))
         row.Cells(1).AddParagraph(strCombine)
 
-        strCombine = UtilModule.JoinString(oUnit_PowerConsumption.Symbol, UtilModule.FormatNumber(ProposedValue_PowerConsumption.GetValue(oUnit_PowerConsumption, SIFactor.ZERO), Precision_PowerConsumption))
+        strCombine = UtilModule.JoinString(oUnit_PowerConsumption.Symbol, UtilModule.FormatNumber(ProposedValue_PowerConsumption.Value(oUnit_PowerConsumption), Precision_PowerConsumption))
         row.Cells(2).AddParagraph(strCombine)
 
         'Second Line
         row = table.AddRow
         row.Cells(0).AddParagraph(MeasureName_WaterTemp)
 
-        strCombine = UtilModule.JoinString(oUnit_WaterTemp.Symbol, UtilModule.FormatNumber(BaseValue_WaterTemp.GetValue(oUnit_WaterTemp, SIFactor.ZERO), Precision_WaterTemp))
+        strCombine = UtilModule.JoinString(oUnit_WaterTemp.Symbol, UtilModule.FormatNumber(BaseValue_WaterTemp.Value(oUnit_WaterTemp), Precision_WaterTemp))
         row.Cells(1).AddParagraph(strCombine)
 
-        strCombine = UtilModule.JoinString(oUnit_WaterTemp.Symbol, UtilModule.FormatNumber(ProposedValue_WaterTemp.GetValue(oUnit_WaterTemp, SIFactor.ZERO), Precision_WaterTemp))
+        strCombine = UtilModule.JoinString(oUnit_WaterTemp.Symbol, UtilModule.FormatNumber(ProposedValue_WaterTemp.Value(oUnit_WaterTemp), Precision_WaterTemp))
         row.Cells(2).AddParagraph(strCombine)
 
         'Third line
         row = table.AddRow
         row.Cells(0).AddParagraph(MeasureName_WaterHeatFlow)
 
-        strCombine = UtilModule.JoinString(oUnit_WaterHeatFlow.Symbol, UtilModule.FormatNumber(BaseValue_WaterHeatFlow.GetValue(oUnit_WaterHeatFlow, SIFactor.ZERO), Precision_WaterHeatFlow))
+        strCombine = UtilModule.JoinString(oUnit_WaterHeatFlow.Symbol, UtilModule.FormatNumber(BaseValue_WaterHeatFlow.Value(oUnit_WaterHeatFlow), Precision_WaterHeatFlow))
         row.Cells(1).AddParagraph(strCombine)
 
-        strCombine = UtilModule.JoinString(oUnit_WaterHeatFlow.Symbol, UtilModule.FormatNumber(ProposedValue_WaterHeatFlow.GetValue(oUnit_WaterHeatFlow, SIFactor.ZERO), Precision_WaterHeatFlow))
+        strCombine = UtilModule.JoinString(oUnit_WaterHeatFlow.Symbol, UtilModule.FormatNumber(ProposedValue_WaterHeatFlow.Value(oUnit_WaterHeatFlow), Precision_WaterHeatFlow))
         row.Cells(2).AddParagraph(strCombine)
 
         Return table

@@ -89,7 +89,7 @@ Namespace Refrigeration
             End If
             mobjControllerTree = New System.Windows.Forms.TreeView
             mobjControllerTree.BorderStyle = Windows.Forms.BorderStyle.None
-            mobjControllerTree.ForeColor = ColorTheme.TreeView_ForeColor(_MainController.ColorTheme)
+            mobjControllerTree.ForeColor = GalviNor.Util.Form.ColorTheme.TreeView_ForeColor(_MainController.ColorTheme)
             AddHandler mobjControllerTree.DoubleClick, AddressOf ShowControllerTreeItem
             ' AfterExpand carries two handlers, the icon update and the expanded-node list
             ' refresh. AfterCollapse only updates the icon.

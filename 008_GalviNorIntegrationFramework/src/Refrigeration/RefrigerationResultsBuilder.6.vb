@@ -13,7 +13,7 @@ Partial Public Class RefrigerationResultsBuilder
     Inherits AResultsBuilder
 
 #Region " Members "
-
+    Private Const DecimalPrecision As Integer = 1
 #End Region 'Members
 
 #Region " Methods "
@@ -27,7 +27,7 @@ Partial Public Class RefrigerationResultsBuilder
         Dim lstr As New StringLineNode
 
 
-        lstr.Topic = ResourcesUtil.GetString(ci.IdForString.MSG1232, Me.CurrentLanguage)
+        lstr.Topic = ResourcesUtil.GetString(1232, LanguageSelection.CurrentLanguage)
 
 
         lstr.Unit = ""
@@ -75,9 +75,9 @@ Partial Public Class RefrigerationResultsBuilder
     Private Function BuildSupercharger_DischargePressureLine(ByVal BaseEquip As Supercharger, ByVal ProposedEquip As Supercharger) As AbstractLineNode
         ' DirectCast throws if the unit manager returns a unit that is not a pressure unit for
         ' this id.
-        Dim DefaultOutputUnit = DirectCast(mobjUnitManager.GetUnitFor(BaseEquipmentType.SUPERCHARGER, ci.IdForUnit.PRESSUREAUXDECOMP), Pressure.Unit)
+        Dim DefaultOutputUnit = DirectCast(mobjUnitManager.GetUnitFor(BaseEquipmentType.SUPERCHARGER, enumSupercharger.HR_SuperchargerDischargePressure), Pressure.Unit)
         Dim UnitsToShow = Units.UnitUtil.GetUnitsList(Pressure.Unit.Baseunit, 4).ToList()
-        Dim Line = New MeasureLineNode(PressureType:=ci.MeasureType.Pressure) With {.Topic = ResourcesUtil.GetString(ci.IdForString.MSG2604, Me.CurrentLanguage)}
+        Dim Line = New MeasureLineNode("Pressure") With {.Topic = ResourcesUtil.GetString(2604, LanguageSelection.CurrentLanguage)}
 
         If BaseEquip IsNot Nothing AndAlso mobjControllerTunnel.CanShowHeatRecoveryResults(BaseEquip.Name, BaseEquipmentType.SUPERCHARGER, False) Then
             ' P2_HP is a plain number read as psiG. It is wrapped in that unit first so the next
@@ -112,9 +112,9 @@ Partial Public Class RefrigerationResultsBuilder
     ''' default unit.
     ''' </summary>
     Private Function BuildSupercharger_PowerUsageLine(ByVal BaseEquip As Supercharger, ByVal ProposedEquip As Supercharger) As AbstractLineNode
-        Dim DefaultOutputUnit = DirectCast(mobjUnitManager.GetUnitFor(BaseEquipmentType.SUPERCHARGER, ci.IdForUnit.NET_POWER), ElectricPower.Unit)
+        Dim DefaultOutputUnit = DirectCast(mobjUnitManager.GetUnitFor(BaseEquipmentType.SUPERCHARGER, enumSupercharger.HR_SuperchargerPowerUsage), ElectricPower.Unit)
         Dim UnitsToShow = Units.UnitUtil.GetUnitsList(ElectricPower.Unit.BaseUnit, 2).ToList()
-        Dim Line = New MeasureLineNode(PressureType:=ci.MeasureType.ElectricPower) With {.Topic = ResourcesUtil.GetString(ci.IdForString.MSG2610, Me.CurrentLanguage)}
+        Dim Line = New MeasureLineNode("Electric power") With {.Topic = ResourcesUtil.GetString(2610, LanguageSelection.CurrentLanguage)}
 
         If BaseEquip IsNot Nothing AndAlso mobjControllerTunnel.CanShowHeatRecoveryResults(BaseEquip.Name, BaseEquipmentType.SUPERCHARGER, False) Then
             ' PowerUsageWithoutMotorEfficiency is already a measure object, so it only needs
@@ -139,9 +139,9 @@ Partial Public Class RefrigerationResultsBuilder
         Return Line
     End Function
     Private Function BuildSupercharger_MotorPowerUsageLine(ByVal BaseEquip As Supercharger, ByVal ProposedEquip As Supercharger) As AbstractLineNode
-        Dim DefaultOutputUnit = DirectCast(mobjUnitManager.GetUnitFor(BaseEquipmentType.SUPERCHARGER, ci.IdForUnit.NET_POWERMOTOR), ElectricPower.Unit)
+        Dim DefaultOutputUnit = DirectCast(mobjUnitManager.GetUnitFor(BaseEquipmentType.SUPERCHARGER, enumSupercharger.HR_MotorPowerUsage), ElectricPower.Unit)
         Dim UnitsToShow = Units.UnitUtil.GetUnitsList(ElectricPower.Unit.BaseUnit, 2).ToList()
-        Dim Line = New MeasureLineNode(PressureType:=ci.MeasureType.ElectricPower) With {.Topic = ResourcesUtil.GetString(ci.IdForString.MSG2611, Me.CurrentLanguage)}
+        Dim Line = New MeasureLineNode("Electric power") With {.Topic = ResourcesUtil.GetString(2611, LanguageSelection.CurrentLanguage)}
 
         If BaseEquip IsNot Nothing AndAlso mobjControllerTunnel.CanShowHeatRecoveryResults(BaseEquip.Name, BaseEquipmentType.SUPERCHARGER, False) Then
             Line.Base = New ElectricPower(BaseEquip.PowerUsageWithMotorEfficiency.Value(DefaultOutputUnit), DefaultOutputUnit)
@@ -168,9 +168,9 @@ Partial Public Class RefrigerationResultsBuilder
     ''' default unit.
     ''' </summary>
     Private Function BuildSupercharger_DischargeTemperatureLine(ByVal BaseEquip As Supercharger, ByVal ProposedEquip As Supercharger) As AbstractLineNode
-        Dim DefaultOutputUnit = DirectCast(mobjUnitManager.GetUnitFor(BaseEquipmentType.SUPERCHARGER, ci.IdForUnit.TEMPERATUREAUXDECOMP), Temperature.Unit)
+        Dim DefaultOutputUnit = DirectCast(mobjUnitManager.GetUnitFor(BaseEquipmentType.SUPERCHARGER, enumSupercharger.HR_SuperchargerDischargeTemperature), Temperature.Unit)
         Dim UnitsToShow = Units.UnitUtil.GetUnitsList(Temperature.Unit.BaseUnit, 1).ToList()
-        Dim Line = New MeasureLineNode(PressureType:=ci.MeasureType.Temperature) With {.Topic = ResourcesUtil.GetString(ci.IdForString.MSG2612, Me.CurrentLanguage)}
+        Dim Line = New MeasureLineNode("Temperature") With {.Topic = ResourcesUtil.GetString(2612, LanguageSelection.CurrentLanguage)}
 
         If BaseEquip IsNot Nothing AndAlso mobjControllerTunnel.CanShowHeatRecoveryResults(BaseEquip.Name, BaseEquipmentType.SUPERCHARGER, False) Then
             Line.Base = New Temperature(BaseEquip.T2_HP.Value(DefaultOutputUnit), DefaultOutputUnit)
@@ -196,9 +196,9 @@ Partial Public Class RefrigerationResultsBuilder
     ''' Condensing temperature at compressor discharge, taken from T_Condminimale.
     ''' </summary>
     Private Function BuildSupercharger_CondensingTemperatureAtCompDischLine(ByVal BaseEquip As Supercharger, ByVal ProposedEquip As Supercharger) As AbstractLineNode
-        Dim DefaultOutputUnit = DirectCast(mobjUnitManager.GetUnitFor(BaseEquipmentType.SUPERCHARGER, ci.IdForUnit.TEMPERATURE1NDEXVENTS), Temperature.Unit)
+        Dim DefaultOutputUnit = DirectCast(mobjUnitManager.GetUnitFor(BaseEquipmentType.SUPERCHARGER, enumSupercharger.HR_CondensingTemperatureAtSuperchargerDischarge), Temperature.Unit)
         Dim UnitsToShow = Units.UnitUtil.GetUnitsList(Temperature.Unit.BaseUnit, 1).ToList()
-        Dim Line = New MeasureLineNode(PressureType:=ci.MeasureType.Temperature) With {.Topic = ResourcesUtil.GetString(ci.IdForString.MSG2613, Me.CurrentLanguage)}
+        Dim Line = New MeasureLineNode("Temperature") With {.Topic = ResourcesUtil.GetString(2613, LanguageSelection.CurrentLanguage)}
 
         If BaseEquip IsNot Nothing AndAlso mobjControllerTunnel.CanShowHeatRecoveryResults(BaseEquip.Name, BaseEquipmentType.SUPERCHARGER, False) Then
             Line.Base = New Temperature(BaseEquip.T_Condminimale.Value(DefaultOutputUnit), DefaultOutputUnit)
@@ -225,9 +225,9 @@ Partial Public Class RefrigerationResultsBuilder
     ''' default mass-flow unit.
     ''' </summary>
     Private Function BuildSupercharger_RefrigerantFlowRateLine(ByVal BaseEquip As Supercharger, ByVal ProposedEquip As Supercharger) As AbstractLineNode
-        Dim DefaultOutputUnit = DirectCast(mobjUnitManager.GetUnitFor(BaseEquipmentType.SUPERCHARGER, ci.IdForUnit.FLOWGPHDC), MassFlow.Unit)
+        Dim DefaultOutputUnit = DirectCast(mobjUnitManager.GetUnitFor(BaseEquipmentType.SUPERCHARGER, enumSupercharger.HR_RefrigerantFlowRate), MassFlow.Unit)
         Dim UnitsToShow = Units.UnitUtil.GetUnitsList(MassFlow.Unit.BaseUnit, 5).ToList()
-        Dim Line = New MeasureLineNode(PressureType:=ci.MeasureType.MassFlow) With {.Topic = ResourcesUtil.GetString(ci.IdForString.MSG2309, Me.CurrentLanguage)}
+        Dim Line = New MeasureLineNode("Mass flow") With {.Topic = ResourcesUtil.GetString(2309, LanguageSelection.CurrentLanguage)}
 
         If BaseEquip IsNot Nothing AndAlso mobjControllerTunnel.CanShowHeatRecoveryResults(BaseEquip.Name, BaseEquipmentType.SUPERCHARGER, False) Then
             Line.Base = New MassFlow(BaseEquip.Flowrate, MassFlow.Unit.KiloPerSecond)
@@ -261,10 +261,10 @@ Partial Public Class RefrigerationResultsBuilder
         Dim lstr As New StringLineNode
 
 
-        lstr.Topic = ResourcesUtil.GetString(ci.IdForString.MSG2041, Me.CurrentLanguage)
+        lstr.Topic = ResourcesUtil.GetString(2041, LanguageSelection.CurrentLanguage)
 
 
-        lstr.Unit = ResourcesUtil.GetString(ci.IdForString.MSG109, Me.CurrentLanguage)
+        lstr.Unit = ResourcesUtil.GetString(109, LanguageSelection.CurrentLanguage)
         If BaseEquip IsNot Nothing AndAlso mobjControllerTunnel.CanShowHeatRecoveryResults(BaseEquip.Name, BaseEquipmentType.SUPERCHARGER, False) Then
             lstr.Base = FormatNumber(BaseEquip.ElectricityCost, DecimalPrecision)
         Else
@@ -297,9 +297,9 @@ Partial Public Class RefrigerationResultsBuilder
     ''' per year and then converted. For example, 8760 kg/year shown per hour would read 1.
     ''' </summary>
     Private Function BuildSupercharger_ElectricityCO2EmissionsLine(ByVal BaseEquip As Supercharger, ByVal ProposedEquip As Supercharger) As AbstractLineNode
-        Dim DefaultOutputUnit = DirectCast(mobjUnitManager.GetUnitFor(BaseEquipmentType.SUPERCHARGER, ci.IdForUnit.FLOWCO2), MassFlow.Unit)
+        Dim DefaultOutputUnit = DirectCast(mobjUnitManager.GetUnitFor(BaseEquipmentType.SUPERCHARGER, enumSupercharger.HR_ElectricityCO2Emissions), MassFlow.Unit)
         Dim UnitsToShow = Units.UnitUtil.GetUnitsList(MassFlow.Unit.BaseUnit, 7).ToList()
-        Dim Line = New MeasureLineNode(PressureType:=ci.MeasureType.MassFlow) With {.Topic = ResourcesUtil.GetString(ci.IdForString.MSG14184, Me.CurrentLanguage)}
+        Dim Line = New MeasureLineNode("Mass flow") With {.Topic = ResourcesUtil.GetString(14184, LanguageSelection.CurrentLanguage)}
 
         If BaseEquip IsNot Nothing AndAlso mobjControllerTunnel.CanShowHeatRecoveryResults(BaseEquip.Name, BaseEquipmentType.SUPERCHARGER, False) Then
             Line.Base = New MassFlow(BaseEquip.ElectricityCO2Emissions, MassFlow.Unit.KiloPerYear)

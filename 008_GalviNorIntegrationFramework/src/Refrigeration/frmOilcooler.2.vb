@@ -32,6 +32,8 @@ Partial Class frmOilcooler
     Private Const STR_OIL_COOLER_INFORMATION As Integer = 0
 #End Region
 
+    Private components As System.ComponentModel.IContainer
+    Private mobjModelBase, mobjModelProposed As BaseFramework.Model.AUtilityModel
     Private mobjBaseEquip As Oilcooler
     Private mobjProposedEquip As Oilcooler
     'Display flags: set while the form writes its own controls, so their change events are not taken as user edits
@@ -47,6 +49,8 @@ Partial Class frmOilcooler
     Public Sub New(ByRef Controller As RefrigerationController, ByRef ModelBase As BaseFramework.Model.AUtilityModel, ByRef ModelProposed As BaseFramework.Model.AUtilityModel, ByVal EquipBase As BaseFramework.BaseEquipment, ByVal EquipProposed As BaseFramework.BaseEquipment)
         MyBase.New(Controller, ModelBase, ModelProposed)
         InitializeComponent()
+        mobjModelBase = ModelBase
+        mobjModelProposed = ModelProposed
 
         If EquipBase IsNot Nothing Then mobjBaseEquip = New Oilcooler(EquipBase, True)
         If EquipProposed IsNot Nothing Then mobjProposedEquip = New Oilcooler(EquipProposed, True)

@@ -161,6 +161,15 @@ Partial Public MustInherit Class AUIController
         DestroyControllerTree()
     End Sub
 
+    ''' <summary>
+    ''' Empties the controller tree and lets InitializeControllerTree build the next one.
+    ''' </summary>
+    Protected Sub DestroyControllerTree()
+        If mobjControllerTree Is Nothing Then Return
+        mobjControllerTree.Nodes.Clear()
+        mobjControllerTree = Nothing
+    End Sub
+
 #Region " IDisposable Support "
 
 

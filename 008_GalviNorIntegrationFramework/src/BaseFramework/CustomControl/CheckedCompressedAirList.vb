@@ -429,7 +429,7 @@ Public Class CheckedCompressedAirList
 
                 ' The stored Tout is converted to the display unit on every redraw, shown with one
                 ' decimal.
-                txbTemperature.Text = mcolAllItems(strName).Tout.Value(mobjTemperatureUnit).FormatNumber(1)
+                txbTemperature.Text = FormatNumber(mcolAllItems(strName).Tout.Value(mobjTemperatureUnit), 1)
                 txbTemperature.BackColor = System.Drawing.Color.White
                 txbTemperature.Location = New Point(3, ckName.Top + 1)
                 txbTemperature.Anchor = AnchorStyles.Right Or AnchorStyles.Left Or AnchorStyles.Top

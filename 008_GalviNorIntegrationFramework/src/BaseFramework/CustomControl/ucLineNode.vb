@@ -660,7 +660,7 @@ Public Class ucLineNode : Implements GalviNor.Util.Form.IRenderControl
                 If .Base IsNot Nothing And unit IsNot Nothing Then
                     If TypeOf .Base Is GalviNor.Units.VolumeFlowGas Then
                         Dim flowgas As GalviNor.Units.VolumeFlowGas = CType(.Base, GalviNor.Units.VolumeFlowGas)
-                        lbBase.Text = Util.UtilModule.FormatNumber(flowgas.Value(unit), mobjNode.DecimalPrecision)
+                        lbBase.Text = Util.UtilModule.FormatNumber(flowgas.Value(CType(unit, GalviNor.Units.AMeasure.Unit)), mobjNode.DecimalPrecision)
                     ElseIf TypeOf .Base Is GalviNor.Units.VolumeFlowLiquid Then
                         Dim flowliquid As GalviNor.Units.VolumeFlowLiquid = CType(.Base, GalviNor.Units.VolumeFlowLiquid)
                         lbBase.Text = Util.UtilModule.FormatNumber(flowliquid.Value(unit), mobjNode.DecimalPrecision)
@@ -681,7 +681,7 @@ Public Class ucLineNode : Implements GalviNor.Util.Form.IRenderControl
                 If .Proposed IsNot Nothing And unit IsNot Nothing Then
                     If TypeOf .Proposed Is GalviNor.Units.VolumeFlowGas Then
                         Dim flowgas As GalviNor.Units.VolumeFlowGas = CType(.Proposed, GalviNor.Units.VolumeFlowGas)
-                        lbProposed.Text = Util.UtilModule.FormatNumber(flowgas.Value(unit), mobjNode.DecimalPrecision)
+                        lbProposed.Text = Util.UtilModule.FormatNumber(flowgas.Value(CType(unit, GalviNor.Units.AMeasure.Unit)), mobjNode.DecimalPrecision)
 
                     ElseIf TypeOf .Proposed Is GalviNor.Units.VolumeFlowLiquid Then
                         Dim flowliquid As GalviNor.Units.VolumeFlowLiquid = CType(.Proposed, GalviNor.Units.VolumeFlowLiquid)

@@ -257,7 +257,7 @@ Public Class ucVariableLineNode
         ElseIf TypeOf Value Is AMeasure Then
             Select Case True
                 Case TypeOf Value Is GalviNor.Units.VolumeFlowGas
-                    Return FormatNumber(DirectCast(Value, GalviNor.Units.VolumeFlowGas).Value(UnitType), _CurrentNode.DecimalPrecision, Nothing)
+                    Return FormatNumber(DirectCast(Value, GalviNor.Units.VolumeFlowGas).Value(CType(UnitType, GalviNor.Units.AMeasure.Unit)), _CurrentNode.DecimalPrecision, Nothing)
                 Case TypeOf Value Is GalviNor.Units.VolumeFlowLiquid
                     Return FormatNumber(DirectCast(Value, GalviNor.Units.VolumeFlowLiquid).Value(UnitType), _CurrentNode.DecimalPrecision, Nothing)
                 Case Else
@@ -752,7 +752,7 @@ Public Class ucVariableLineNode
                 txt = ResultFlowPanel.Controls(Index)
                 Select Case True
                     Case TypeOf CurMeasureValue Is GalviNor.Units.VolumeFlowGas
-                        txt.Text = FormatNumber(DirectCast(CurMeasureValue, GalviNor.Units.VolumeFlowGas).Value(CurrentUnit), _CurrentNode.DecimalPrecision, Nothing)
+                        txt.Text = FormatNumber(DirectCast(CurMeasureValue, GalviNor.Units.VolumeFlowGas).Value(CType(CurrentUnit, GalviNor.Units.AMeasure.Unit)), _CurrentNode.DecimalPrecision, Nothing)
                     Case TypeOf CurMeasureValue Is GalviNor.Units.VolumeFlowLiquid
                         txt.Text = FormatNumber(DirectCast(CurMeasureValue, GalviNor.Units.VolumeFlowLiquid).Value(CurrentUnit), _CurrentNode.DecimalPrecision, Nothing)
                     Case Else
@@ -776,7 +776,7 @@ Public Class ucVariableLineNode
                 lbl = ResultFlowPanel.Controls(Index)
                 Select Case True
                     Case TypeOf CurMeasureValue Is GalviNor.Units.VolumeFlowGas
-                        lbl.Text = FormatNumber(DirectCast(CurMeasureValue, GalviNor.Units.VolumeFlowGas).Value(CurrentUnit), _CurrentNode.DecimalPrecision, Nothing)
+                        lbl.Text = FormatNumber(DirectCast(CurMeasureValue, GalviNor.Units.VolumeFlowGas).Value(CType(CurrentUnit, GalviNor.Units.AMeasure.Unit)), _CurrentNode.DecimalPrecision, Nothing)
                     Case TypeOf CurMeasureValue Is GalviNor.Units.VolumeFlowLiquid
                         lbl.Text = FormatNumber(DirectCast(CurMeasureValue, GalviNor.Units.VolumeFlowLiquid).Value(CurrentUnit), _CurrentNode.DecimalPrecision, Nothing)
                     Case Else

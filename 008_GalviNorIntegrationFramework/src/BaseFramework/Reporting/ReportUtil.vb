@@ -230,7 +230,7 @@ Namespace BaseFramework.Reporting
                 ' decides which Value member is bound. The final branch handles every other
                 ' measure type, so the two volume-flow checks must come before it.
                 If TypeOf (LineNode.Base) Is VolumeFlowGas Then
-                    cell.AddParagraph(FormatNumber(CType(LineNode.Base, VolumeFlowGas).Value(LineNode.Unit), LineNode.DecimalPrecision))
+                    cell.AddParagraph(FormatNumber(CType(LineNode.Base, VolumeFlowGas).Value(CType(LineNode.Unit, AMeasure.Unit)), LineNode.DecimalPrecision))
                 ElseIf TypeOf (LineNode.Base) Is VolumeFlowLiquid Then
                     cell.AddParagraph(FormatNumber(CType(CType(LineNode.Base, VolumeFlowLiquid), AbstractVolumeFlow).Value(LineNode.Unit), LineNode.DecimalPrecision))
                 Else
@@ -242,7 +242,7 @@ Namespace BaseFramework.Reporting
             cell = row.Cells(3)
             If LineNode.ProposedVisible And LineNode.Proposed IsNot Nothing Then
                 If TypeOf (LineNode.Proposed) Is VolumeFlowGas Then
-                    cell.AddParagraph(FormatNumber(CType(LineNode.Proposed, VolumeFlowGas).Value(LineNode.Unit), LineNode.DecimalPrecision))
+                    cell.AddParagraph(FormatNumber(CType(LineNode.Proposed, VolumeFlowGas).Value(CType(LineNode.Unit, AMeasure.Unit)), LineNode.DecimalPrecision))
                 ElseIf TypeOf (LineNode.Proposed) Is VolumeFlowLiquid Then
                     cell.AddParagraph(FormatNumber(CType(CType(LineNode.Proposed, VolumeFlowLiquid), AbstractVolumeFlow).Value(LineNode.Unit), LineNode.DecimalPrecision))
                 Else
@@ -574,7 +574,7 @@ Namespace BaseFramework.Reporting
             cell.AddParagraph(ResourcesUtil.GetString(956))
             ' DefaultUnits must hold DUTY and TEMPERATURE entries, because these header lookups
             ' run before any content row is added.
-            cell.AddParagraph("(" & DefaultUnits(GalviNor.Units.enumUnitType.DUTY).Symbol & ")")
+            cell.AddParagraph("(" & DefaultUnits(GalviNor.Units.enumUnitType.HeatLoad).Symbol & ")")
             cell.MergeDown = 1
             cell = row.Cells(2)
             cell.AddParagraph(ResourcesUtil.GetString(7180))
@@ -681,7 +681,7 @@ Namespace BaseFramework.Reporting
                 row.Shading.Color = New Color(200, 218, 249)
             End If
             cell = row.Cells(0) : cell.AddParagraph(title)
-            cell = row.Cells(1) : cell.AddParagraph(ResourcesUtil.GetString(956) & " (" & DefaultUnits(GalviNor.Units.enumUnitType.DUTY).Symbol & ")")
+            cell = row.Cells(1) : cell.AddParagraph(ResourcesUtil.GetString(956) & " (" & DefaultUnits(GalviNor.Units.enumUnitType.HeatLoad).Symbol & ")")
             cell = row.Cells(2) : cell.AddParagraph(ResourcesUtil.GetString(7218) & " (" & DefaultUnits(GalviNor.Units.enumUnitType.TEMPERATURE).Symbol & ")") : cell.Format.Alignment = ParagraphAlignment.Center
             cell = row.Cells(3) : cell.AddParagraph(ResourcesUtil.GetString(4100) & " (" & DefaultUnits(GalviNor.Units.enumUnitType.TEMPERATURE).Symbol & ")") : cell.Format.Alignment = ParagraphAlignment.Center
 
@@ -739,8 +739,8 @@ Namespace BaseFramework.Reporting
             cell = row.Cells(0) : cell.AddParagraph(ResourcesUtil.GetString(8107))
             cell = row.Cells(1) : cell.AddParagraph(ResourcesUtil.GetString(7218)) : cell.AddParagraph("(" & DefaultUnits(GalviNor.Units.enumUnitType.TEMPERATURE).Symbol & ")") : cell.Format.Alignment = ParagraphAlignment.Center
             cell = row.Cells(2) : cell.AddParagraph(ResourcesUtil.GetString(4100)) : cell.AddParagraph("(" & DefaultUnits(GalviNor.Units.enumUnitType.TEMPERATURE).Symbol & ")") : cell.Format.Alignment = ParagraphAlignment.Center
-            cell = row.Cells(3) : cell.AddParagraph(ResourcesUtil.GetString(956)) : cell.AddParagraph("(" & DefaultUnits(GalviNor.Units.enumUnitType.DUTY).Symbol & ")") : cell.Format.Alignment = ParagraphAlignment.Center
-            cell = row.Cells(4) : cell.AddParagraph(ResourcesUtil.GetString(8108)) : cell.AddParagraph("(" & DefaultUnits(GalviNor.Units.enumUnitType.DUTY).Symbol & "/" & DefaultUnits(GalviNor.Units.enumUnitType.TEMPERATURE).Symbol & ")") : cell.Format.Alignment = ParagraphAlignment.Center
+            cell = row.Cells(3) : cell.AddParagraph(ResourcesUtil.GetString(956)) : cell.AddParagraph("(" & DefaultUnits(GalviNor.Units.enumUnitType.HeatLoad).Symbol & ")") : cell.Format.Alignment = ParagraphAlignment.Center
+            cell = row.Cells(4) : cell.AddParagraph(ResourcesUtil.GetString(8108)) : cell.AddParagraph("(" & DefaultUnits(GalviNor.Units.enumUnitType.HeatLoad).Symbol & "/" & DefaultUnits(GalviNor.Units.enumUnitType.TEMPERATURE).Symbol & ")") : cell.Format.Alignment = ParagraphAlignment.Center
             cell = row.Cells(5) : cell.AddParagraph(ResourcesUtil.GetString(4200)) : cell.Format.Alignment = ParagraphAlignment.Center
             cell = row.Cells(6) : cell.AddParagraph(ResourcesUtil.GetString(7217)) : cell.Format.Alignment = ParagraphAlignment.Center
 
@@ -790,10 +790,10 @@ Namespace BaseFramework.Reporting
             row.VerticalAlignment = VerticalAlignment.Center
             row.Shading.Color = TABLE_HEADER_BACK_COLOR
             cell = row.Cells(0) : cell.AddParagraph(ResourcesUtil.GetString(7217))
-            cell = row.Cells(1) : cell.AddParagraph(ResourcesUtil.GetString(940)) : cell.AddParagraph("(" & DefaultUnits(GalviNor.Units.enumUnitType.DUTY).Symbol & ")") : cell.Format.Alignment = ParagraphAlignment.Center
+            cell = row.Cells(1) : cell.AddParagraph(ResourcesUtil.GetString(940)) : cell.AddParagraph("(" & DefaultUnits(GalviNor.Units.enumUnitType.HeatLoad).Symbol & ")") : cell.Format.Alignment = ParagraphAlignment.Center
             cell = row.Cells(2) : cell.AddParagraph(ResourcesUtil.GetString(966)) : cell.Format.Alignment = ParagraphAlignment.Center
             cell = row.Cells(3) : cell.AddParagraph(ResourcesUtil.GetString(967)) : cell.Format.Alignment = ParagraphAlignment.Center
-            cell = row.Cells(4) : cell.AddParagraph(ResourcesUtil.GetString(941)) : cell.AddParagraph("(" & DefaultUnits(GalviNor.Units.enumUnitType.DUTY).Symbol & ")") : cell.Format.Alignment = ParagraphAlignment.Center
+            cell = row.Cells(4) : cell.AddParagraph(ResourcesUtil.GetString(941)) : cell.AddParagraph("(" & DefaultUnits(GalviNor.Units.enumUnitType.HeatLoad).Symbol & ")") : cell.Format.Alignment = ParagraphAlignment.Center
 
             ' Add content
             For Each input As DiagnosisExchangerLine In Inputs
