@@ -140,10 +140,10 @@ Partial Public Class frmDiagramViewerComp
         mobjCompressionController.UnitManager.SetUnitFor(BaseEquipmentType.COMPRESSORCOMPRESSEDAIR, enumCompressor.CompressorCapacity, selUnit)
 
         If Not mobjBaseEquip Is Nothing Then
-            tbBaseCompressorCapacity.Text = FormatNumber(mobjBaseEquip.CompressorCapacity.Value(selUnit), Compressor.GetDecimalPrecision(enumCompressor.CompressorCapacity))
+            tbBaseCompressorCapacity.Text = FormatNumber(mobjBaseEquip.CompressorCapacity.Value(CType(selUnit, GalviNor.Units.AMeasure.Unit)), Compressor.GetDecimalPrecision(enumCompressor.CompressorCapacity))
         End If
         If Not mobjProposedEquip Is Nothing Then
-            tbBaseCompressorCapacity.Text = FormatNumber(mobjProposedEquip.CompressorCapacity.Value(selUnit), Compressor.GetDecimalPrecision(enumCompressor.CompressorCapacity))
+            tbBaseCompressorCapacity.Text = FormatNumber(mobjProposedEquip.CompressorCapacity.Value(CType(selUnit, GalviNor.Units.AMeasure.Unit)), Compressor.GetDecimalPrecision(enumCompressor.CompressorCapacity))
         End If
         RefreshForm()
     End Sub

@@ -282,7 +282,7 @@ Namespace Compression
                     BC_calculation_Method = CalculationMethodToString(BC_Compressor.CalculationMethod)
                 End If
                 If BC_Compressor.IsFieldVisible(enumCompressor.CompressorCapacity) Then
-                    BC_CompressorCapacity = FormatNumber(BC_Compressor.CompressorCapacity.Value(unitVolumeFlowRate_ACFM), BC_Compressor.GetDecimalPrecision(enumCompressor.CompressorCapacity))
+                    BC_CompressorCapacity = FormatNumber(BC_Compressor.CompressorCapacity.Value(CType(unitVolumeFlowRate_ACFM, GalviNor.Units.AMeasure.Unit)), BC_Compressor.GetDecimalPrecision(enumCompressor.CompressorCapacity))
                 End If
                 If BC_Compressor.IsFieldVisible(enumCompressor.MotorSize) Then
                     BC_MotorSize = FormatNumber(BC_Compressor.MotorSize.Value(unitMotorSize), BC_Compressor.GetDecimalPrecision(enumCompressor.MotorSize))
@@ -330,10 +330,10 @@ Namespace Compression
                     ' Each column reads the leak flow for its own case: _Base here and _Proposed
                     ' in the proposed block. Average intake reads the same AverageAirIntake
                     ' property in both cases.
-                    BC_Average_Air_Gas_Leak_ACFM = FormatNumber(BC_Compressor.CompressorResults.AverageAirLeakACFM_Base.Value(unitAirLeak_ACFM), BC_Compressor.GetDecimalPrecision(enumCompressor.AverageAirGasLeakACFM))
+                    BC_Average_Air_Gas_Leak_ACFM = FormatNumber(BC_Compressor.CompressorResults.AverageAirLeakACFM_Base.Value(CType(unitAirLeak_ACFM, GalviNor.Units.AMeasure.Unit)), BC_Compressor.GetDecimalPrecision(enumCompressor.AverageAirGasLeakACFM))
                 End If
                 If BC_Compressor.IsFieldVisible(enumCompressor.AverageAirGasIntake) Then
-                    BC_Average_Air_Gas_Intake = FormatNumber(BC_Compressor.CompressorResults.AverageAirIntake.Value(unitAirIntake_ACFM), BC_Compressor.GetDecimalPrecision(enumCompressor.AverageAirGasIntake))
+                    BC_Average_Air_Gas_Intake = FormatNumber(BC_Compressor.CompressorResults.AverageAirIntake.Value(CType(unitAirIntake_ACFM, GalviNor.Units.AMeasure.Unit)), BC_Compressor.GetDecimalPrecision(enumCompressor.AverageAirGasIntake))
                 End If
                 If BC_Compressor.IsFieldVisible(enumCompressor.PressureDropInIntercooler) Then
                     BC_Pressure_Drop_In_Intercooler = FormatNumber(BC_Compressor.PressureDropInIntercooler.Value(unitPressureDrop), BC_Compressor.GetDecimalPrecision(enumCompressor.PressureDropInletFilter))
@@ -412,7 +412,7 @@ Namespace Compression
                     PR_calculation_Method = CalculationMethodToString(PR_Compressor.CalculationMethod)
                 End If
                 If PR_Compressor.IsFieldVisible(enumCompressor.CompressorCapacity) Then
-                    PR_CompressorCapacity = FormatNumber(PR_Compressor.CompressorCapacity.Value(unitVolumeFlowRate_ACFM), PR_Compressor.GetDecimalPrecision(enumCompressor.CompressorCapacity))
+                    PR_CompressorCapacity = FormatNumber(PR_Compressor.CompressorCapacity.Value(CType(unitVolumeFlowRate_ACFM, GalviNor.Units.AMeasure.Unit)), PR_Compressor.GetDecimalPrecision(enumCompressor.CompressorCapacity))
                 End If
                 If PR_Compressor.IsFieldVisible(enumCompressor.MotorSize) Then
                     PR_MotorSize = FormatNumber(PR_Compressor.MotorSize.Value(unitMotorSize), PR_Compressor.GetDecimalPrecision(enumCompressor.MotorSize))
@@ -472,10 +472,10 @@ Namespace Compression
                     PR_Average_Air_Gas_Leak = FormatNumber(PR_Compressor.AverageAirLeak, PR_Compressor.GetDecimalPrecision(enumCompressor.AverageAirGasLeakPerc))
                 End If
                 If PR_Compressor.IsFieldVisible(enumCompressor.AverageAirGasLeakACFM) Then
-                    PR_Average_Air_Gas_Leak_ACFM = FormatNumber(PR_Compressor.CompressorResults.AverageAirLeakACFM_Proposed.Value(unitAirLeak_ACFM), PR_Compressor.GetDecimalPrecision(enumCompressor.AverageAirGasLeakACFM))
+                    PR_Average_Air_Gas_Leak_ACFM = FormatNumber(PR_Compressor.CompressorResults.AverageAirLeakACFM_Proposed.Value(CType(unitAirLeak_ACFM, GalviNor.Units.AMeasure.Unit)), PR_Compressor.GetDecimalPrecision(enumCompressor.AverageAirGasLeakACFM))
                 End If
                 If PR_Compressor.IsFieldVisible(enumCompressor.AverageAirGasIntake) Then
-                    PR_Average_Air_Gas_Intake = FormatNumber(PR_Compressor.CompressorResults.AverageAirIntake.Value(unitAirIntake_ACFM), PR_Compressor.GetDecimalPrecision(enumCompressor.AverageAirGasIntake))
+                    PR_Average_Air_Gas_Intake = FormatNumber(PR_Compressor.CompressorResults.AverageAirIntake.Value(CType(unitAirIntake_ACFM, GalviNor.Units.AMeasure.Unit)), PR_Compressor.GetDecimalPrecision(enumCompressor.AverageAirGasIntake))
                 End If
                 If PR_Compressor.IsFieldVisible(enumCompressor.RegulatedGasUsageReduction) Then
                     ' Only the proposed case fills the two reduction rows. The base column of

@@ -183,7 +183,7 @@ Namespace Compression
                             ' Values are converted to fixed units: Celsius for temperature, cfm
                             ' for intake, and psiG for pressures. Callers must not convert them
                             ' again.
-                            Return currentCompressorBase.CompressorResults.AverageAirIntake.Value(AbstractVolumeFlow.Unit.cfm)
+                            Return currentCompressorBase.CompressorResults.AverageAirIntake.Value(CType(AbstractVolumeFlow.Unit.cfm, GalviNor.Units.AMeasure.Unit))
                         End If
                     Case enumCompressor.CompressorDischargePressure
                         If currentCompressorBase Is Nothing Then

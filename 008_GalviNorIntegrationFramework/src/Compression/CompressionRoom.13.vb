@@ -206,7 +206,7 @@ Namespace Compression
                     If Not UtilModule.IsValidNumber(TotalFlow) Then TotalFlow = 0
                     If Not UtilModule.IsValidNumber(TotalMoles) Then TotalMoles = 0
 
-                    TotalFlow += Compressor.CompressorResults.AverageAirDeliveryCFM.Value(AbstractVolumeFlow.Unit.cfm)
+                    TotalFlow += Compressor.CompressorResults.AverageAirDeliveryCFM.Value(CType(AbstractVolumeFlow.Unit.cfm, GalviNor.Units.AMeasure.Unit))
                     TotalMoles += Compressor.CompressorResults.AverageAirDeliveryCFM.NumberOfMoles
                 Next
                 ' Density comes from the room's compressors. Molecular weight is not computed here

@@ -190,7 +190,7 @@ Partial Public Class CompressionRoom
             MaxValue = 5000000
             ' Capacity is always compared and reported in cfm, whatever unit the user entered. The
             ' message therefore shows cfm, not the user's unit.
-            If Compressor.CompressorCapacity.Value(AbstractVolumeFlow.Unit.cfm) < MinValue Or Compressor.CompressorCapacity.Value(AbstractVolumeFlow.Unit.cfm) > MaxValue Then
+            If Compressor.CompressorCapacity.Value(CType(AbstractVolumeFlow.Unit.cfm, GalviNor.Units.AMeasure.Unit)) < MinValue Or Compressor.CompressorCapacity.Value(CType(AbstractVolumeFlow.Unit.cfm, GalviNor.Units.AMeasure.Unit)) > MaxValue Then
                 ErrorStack.Push(New ValidationItem(String.Concat(Compressor.Name, " (", NameSuffix, ")"), ResourcesUtil.GetString(STR_COMPRESSOR_CAPACITY_OUTSIDE_EXPECTED_RANGE_OPERATION) + FormatNumber(MinValue) + ResourcesUtil.GetString(994) + FormatNumber(MaxValue) + " " + AbstractVolumeFlow.Unit.cfm.Symbol + ").",
                                                    enumSeverity.Errors, enumInputField.CompressorCapacity, BaseEquipmentType.NONE))
                 Compressor.IsValid = False

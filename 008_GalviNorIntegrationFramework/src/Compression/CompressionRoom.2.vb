@@ -223,7 +223,7 @@ Namespace Compression
 
           Result.QOilAverageLoad = Me.QOilAverageLoad(Compressor, New CoolingLoad(Result.PowerAverageLoad, CoolingLoad.Unit.KiloWatt), New CoolingLoad(Result.PowerFullLoad, CoolingLoad.Unit.KiloWatt), New Temperature(Result.Tin, Temperature.Unit.Kelvin), New Temperature(Result.ToutFullLoad, Temperature.Unit.Kelvin), New Pressure(Result.Pin, Pressure.Unit.psi), New Pressure(Result.Pout, Pressure.Unit.psi), CInt(StageIndex)).Value(CoolingLoad.Unit.KiloWatt)
           Result.Oil_Masse = Me.Oil_Mass(Compressor, New CoolingLoad(Result.QOilAverageLoad, CoolingLoad.Unit.KiloWatt)).Value(MassFlow.Unit.KiloPerSecond)
-          Result.Oil_Volume = Me.Oil_Volume(Compressor, New MassFlow(Result.Oil_Masse, MassFlow.Unit.KiloPerSecond)).Value(VolumeFlow.Unit.USGallonPerMinute)
+          Result.Oil_Volume = Me.Oil_Volume(Compressor, New MassFlow(Result.Oil_Masse, MassFlow.Unit.KiloPerSecond)).Value(AbstractVolumeFlow.Unit.USGallonPerMinute)
           Result.QAirFullLoad = Me.QAirFullLoad(Compressor, Result.Tin, Result.ToutFullLoad, Result.QOilFullLoad, Result.PowerFullLoad)
 
           Dim ratio As Decimal = 0
@@ -252,7 +252,7 @@ Namespace Compression
           End If
 
           'CALCUL DE LA PUISSANCE AU COMPRESSEUR IDEAL (KW)
-          Result.PowerUsageIdealCompressor = 0.000278 * Q.Value(VolumeFlow.Unit.cfm) / 35.287552 * 60 * (((((ps + 14.7D) - DPinletfilter) / 14.7D) * 101.325)) * Math.Log(Result.P_ratio_per_stage)
+          Result.PowerUsageIdealCompressor = 0.000278 * Q.Value(AbstractVolumeFlow.Unit.cfm) / 35.287552 * 60 * (((((ps + 14.7D) - DPinletfilter) / 14.7D) * 101.325)) * Math.Log(Result.P_ratio_per_stage)
 
           Return Result
         Else
@@ -413,12 +413,12 @@ Namespace Compression
             End If
 
             ' kg/s over g/mol gives kmol/s, so with R = 8.314 the result is in kW.
-            PowerFullLoad_Result2 = Compressor.CompressibilityFactor * Q.Value(VolumeFlowGas.Unit.KiloPerSecond) / (Compressor.MolarMass.Value(MolecularWeight.Unit.GramPerMol)) * 8.314 * Tin * (Beta_per_stage2 / (Beta_per_stage2 - 1)) * (P_Ratio_Per_Stage ^ ((Beta_per_stage2 - 1) / Beta_per_stage2) - 1) / EfficiencyPoly
+            PowerFullLoad_Result2 = Compressor.CompressibilityFactor * Q.Value(CType(VolumeFlowGas.Unit.KiloPerSecond, GalviNor.Units.AMeasure.Unit)) / (Compressor.MolarMass.Value(MolecularWeight.Unit.GramPerMol)) * 8.314 * Tin * (Beta_per_stage2 / (Beta_per_stage2 - 1)) * (P_Ratio_Per_Stage ^ ((Beta_per_stage2 - 1) / Beta_per_stage2) - 1) / EfficiencyPoly
 
           Case EnumGasType.Air
             Dim HsortieAtm_par_kg_sec_sec As Decimal = Air.EnthalpyAbsoluteHumidity(Tout - 273.15D, 0)
             Dim HEntreeAtm_par_kg_sec_sec As Decimal = Air.EnthalpyAbsoluteHumidity(Tin - 273.15D, 0)
-            PowerFullLoad_Result2 = Q.Value(VolumeFlowGas.Unit.KiloPerSecond) * (HsortieAtm_par_kg_sec_sec - HEntreeAtm_par_kg_sec_sec)
+            PowerFullLoad_Result2 = Q.Value(CType(VolumeFlowGas.Unit.KiloPerSecond, GalviNor.Units.AMeasure.Unit)) * (HsortieAtm_par_kg_sec_sec - HEntreeAtm_par_kg_sec_sec)
         End Select
         ' Gas types other than OtherGas and Air return -1.
         Return PowerFullLoad_Result2

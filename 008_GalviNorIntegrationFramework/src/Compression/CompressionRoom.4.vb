@@ -203,7 +203,7 @@ Namespace Compression
                         hin = Air_prop.EnthalpyAbsoluteHumidity(Tin - 273.15D, 0)
                         ' Mass flow in kg/s times the enthalpy rise, minus the oil heat, gives the
                         ' heat left in the air.
-                        Return Capacity.Value(AbstractVolumeFlow.Unit.KiloPerSecond) * (hout - hin) - QOilFullLoad
+                        Return Capacity.Value(CType(AbstractVolumeFlow.Unit.KiloPerSecond, GalviNor.Units.AMeasure.Unit)) * (hout - hin) - QOilFullLoad
                     ' Any other gas type falls through with no Return, so the function yields 0.
                     Case Else
                         '----Do nothing

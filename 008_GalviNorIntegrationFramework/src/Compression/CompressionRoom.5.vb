@@ -273,9 +273,9 @@ Namespace Compression
 
                 Select Case UnitDesired
                     Case GalviNor.Units.enumUnit.SI
-                        Return Capacity.Value(GalviNor.Units.AbstractVolumeFlow.Unit.KiloPerSecond) * AverageLoad / 100 * (1 - (timeStop / 100))
+                        Return Capacity.Value(CType(GalviNor.Units.AbstractVolumeFlow.Unit.KiloPerSecond, GalviNor.Units.AMeasure.Unit)) * AverageLoad / 100 * (1 - (timeStop / 100))
                     Case GalviNor.Units.enumUnit.US
-                        Return Capacity.Value(GalviNor.Units.AbstractVolumeFlow.Unit.cfm) * AverageLoad / 100 * (1 - (timeStop / 100))
+                        Return Capacity.Value(CType(GalviNor.Units.AbstractVolumeFlow.Unit.cfm, GalviNor.Units.AMeasure.Unit)) * AverageLoad / 100 * (1 - (timeStop / 100))
                 End Select
             Catch e As Exception
                 ExceptionAppend(e)

@@ -181,7 +181,7 @@ Namespace Compression
                         If (Not Me.IsValid) Then Return -1.0
 
                         If ([Compressor].Type_Compressor = CompressorType.ScrewOilInjected) Then
-                            QOilFullLoad = GetCompressorCapacity([Compressor]).Value(Units.VolumeFlow.Unit.KiloPerSecond) * (hTSupplyAir - hIn)
+                            QOilFullLoad = GetCompressorCapacity([Compressor]).Value(Units.AbstractVolumeFlow.Unit.KiloPerSecond) * (hTSupplyAir - hIn)
                         Else
                             QOilFullLoad = 0.0
                         End If
@@ -275,9 +275,9 @@ Namespace Compression
 
                 ' Delivery is read in kg/s. It is 0 when no first stage is keyed 1 or -1.
                 If ([Compressor].CompressorStage.ContainsKey(1)) Then
-                    Return compressorCapacity.Value(Units.VolumeFlow.Unit.KiloPerSecond)
+                    Return compressorCapacity.Value(Units.AbstractVolumeFlow.Unit.KiloPerSecond)
                 ElseIf ([Compressor].CompressorStage.ContainsKey(-1)) Then
-                    Return compressorCapacity.Value(Units.VolumeFlow.Unit.KiloPerSecond)
+                    Return compressorCapacity.Value(Units.AbstractVolumeFlow.Unit.KiloPerSecond)
                 Else
                     Return 0
                 End If
@@ -346,10 +346,10 @@ Namespace Compression
                         ' discharge pressure into an absolute one. For example, 1000 cfm, Pin
                         ' 14.7, 100 psig, Tafter 308 K and Tin 298 K give 1000 × 14.7 / 114.7 ×
                         ' 308 / 298 ≈ 132.46 cfm. The base case also multiplies by Tin / Tambient.
-                        CompressorCapacityDischargePressure = (CompressorCapacity.Value(Units.VolumeFlow.Unit.cfm) * CompressorPinRef) / (([Compressor].DischargePressure.Value(Units.Pressure.Unit.psiG) + 14.7)) * ([Compressor].TemperatureAfterAftercooler.Value(Units.Temperature.Unit.Kelvin) / CompressorTinRef) * (CompressorTinRef / TAmbiantKelvin)
+                        CompressorCapacityDischargePressure = (CompressorCapacity.Value(Units.AbstractVolumeFlow.Unit.cfm) * CompressorPinRef) / (([Compressor].DischargePressure.Value(Units.Pressure.Unit.psiG) + 14.7)) * ([Compressor].TemperatureAfterAftercooler.Value(Units.Temperature.Unit.Kelvin) / CompressorTinRef) * (CompressorTinRef / TAmbiantKelvin)
                         Return CompressorCapacityDischargePressure
                     Else
-                        CompressorCapacityDischargePressure = (CompressorCapacity.Value(Units.VolumeFlow.Unit.cfm) * CompressorPinRef) / (([Compressor].DischargePressure.Value(Units.Pressure.Unit.psiG) + 14.7)) * ([Compressor].TemperatureAfterAftercooler.Value(Units.Temperature.Unit.Kelvin) / CompressorTinRef)
+                        CompressorCapacityDischargePressure = (CompressorCapacity.Value(Units.AbstractVolumeFlow.Unit.cfm) * CompressorPinRef) / (([Compressor].DischargePressure.Value(Units.Pressure.Unit.psiG) + 14.7)) * ([Compressor].TemperatureAfterAftercooler.Value(Units.Temperature.Unit.Kelvin) / CompressorTinRef)
                         Return CompressorCapacityDischargePressure
                     End If
 

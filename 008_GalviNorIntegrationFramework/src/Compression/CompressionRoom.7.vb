@@ -101,11 +101,11 @@ Namespace Compression
 
                 ' Intake is the running capacity times the average load in percent. For example,
                 ' 500 cfm with 20 % stop time at 60 % load gives 500 × 0.8 × 60 / 100 = 240 cfm.
-                myAirIntake = ((myCompressorCapacity.Value(VolumeFlowGas.Unit.cfm) * (1 - (myPercTime / 100)) * myAverageLoad) / 100) 'by cfm
+                myAirIntake = ((myCompressorCapacity.Value(CType(VolumeFlowGas.Unit.cfm, GalviNor.Units.AMeasure.Unit)) * (1 - (myPercTime / 100)) * myAverageLoad) / 100) 'by cfm
                 ' Only centrifugal compressors using inlet-vane/blowoff modulation are checked
                 ' against the blowoff floor of their running capacity.
-                If (myAirIntake < (Compressor.BlowoffLoadPercentage / 100) * (1 - (myPercTime / 100)) * myCompressorCapacity.Value(VolumeFlowGas.Unit.cfm) And Compressor.Type_Compressor = CompressorType.Centrifugal And Compressor.ModulationStrategy = ModulationStrategy.InletVane_Blowoff) Then
-                    myAirIntake = (Compressor.BlowoffLoadPercentage * myCompressorCapacity.Value(VolumeFlowGas.Unit.KiloPerSecond)) '*Convert By Kg/s
+                If (myAirIntake < (Compressor.BlowoffLoadPercentage / 100) * (1 - (myPercTime / 100)) * myCompressorCapacity.Value(CType(VolumeFlowGas.Unit.cfm, GalviNor.Units.AMeasure.Unit)) And Compressor.Type_Compressor = CompressorType.Centrifugal And Compressor.ModulationStrategy = ModulationStrategy.InletVane_Blowoff) Then
+                    myAirIntake = (Compressor.BlowoffLoadPercentage * myCompressorCapacity.Value(CType(VolumeFlowGas.Unit.KiloPerSecond, GalviNor.Units.AMeasure.Unit))) '*Convert By Kg/s
                 End If
                 ' A negative intake, such as one from a failed load of -1, is reported as the
                 ' failure value.
@@ -206,7 +206,7 @@ Namespace Compression
                 Dim myTambient As Decimal = TryParse(Compressor.AmbientAirTemperature.Value(Temperature.Unit.Celsius)) + 273.15D
                 ' The running capacity is the rated capacity reduced by the share of time stopped.
                 ' A zero result means the load cannot be formed, so 0 is returned.
-                Dim myMuiltemp As Decimal = (Compressor.CompressorCapacity.Value(VolumeFlowGas.Unit.cfm)) * (1 - (myPercTime / 100D)) 'cfm volume flow rate of compressed air
+                Dim myMuiltemp As Decimal = (Compressor.CompressorCapacity.Value(CType(VolumeFlowGas.Unit.cfm, GalviNor.Units.AMeasure.Unit))) * (1 - (myPercTime / 100D)) 'cfm volume flow rate of compressed air
                 If IsValidDenominator(myMuiltemp) Then
                     Dim myConsommationValue As Decimal = Consommation2(Compressor)
                     If Not IsValidNumber(myConsommationValue) Then Return -1

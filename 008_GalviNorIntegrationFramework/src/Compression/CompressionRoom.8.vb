@@ -37,7 +37,7 @@ Namespace Compression
 #Region "Private function"
 
 		Private Function EnergyRecoveryStage(ByRef Compressor As Compressor, ByRef Stage As CompressorStage, ByRef StageIndex As Integer) As HeatLoad
-			If Stage Is Nothing Then Return New HeatLoad(Unit.EmptyNumber)
+			If Stage Is Nothing Then Return New HeatLoad(Decimal.MaxValue)
 
 			Dim QStage As Decimal = Stage.QAirAverageLoad.Value(HeatLoad.Unit.KiloWatt)
 			Dim ToutStage As Decimal = Stage.ToutCoolingStage.Value(Temperature.Unit.Celsius)
@@ -60,9 +60,9 @@ Namespace Compression
 			End Select
 
 			If Not AreValidNumbers(Stage.ToutPartLoad.Value(Temperature.Unit.Celsius), CoolingTemperature, Tin) Then
-				Return New HeatLoad(Unit.EmptyNumber)
+				Return New HeatLoad(Decimal.MaxValue)
 			ElseIf Not IsValidDenominator(Stage.ToutPartLoad.Value(Temperature.Unit.Celsius) - Tin) Then
-				Return New HeatLoad(Unit.EmptyNumber)
+				Return New HeatLoad(Decimal.MaxValue)
 			Else
 				If CoolingTemperature > Tin Then
 					' This is the share of the stage heat that lies above the cooling temperature.
@@ -134,8 +134,8 @@ Namespace Compression
 		End Function
 
 		Private Function MinTemperatureAfterIntercoolers(ByRef Compressor As Compressor) As Decimal
-			Dim Tin As Decimal = Unit.EmptyNumber
-			Dim TinToReturn As Decimal = Unit.EmptyNumber
+			Dim Tin As Decimal = Decimal.MaxValue
+			Dim TinToReturn As Decimal = Decimal.MaxValue
 
 			' This ends with the highest valid inlet temperature among the linked intercooler
 			' cooling systems. If none is valid, the compressor's own setting is used.
@@ -193,7 +193,7 @@ Namespace Compression
 			End Try
 
 			' Calculation methods other than the two above fall through to this empty flow.
-			Return New VolumeFlowGas(Unit.EmptyNumber, New Density(Unit.EmptyNumber), New MolecularWeight(Unit.EmptyNumber), Unit.EmptyNumber)
+			Return New VolumeFlowGas(Decimal.MaxValue, New Density(Decimal.MaxValue), New MolecularWeight(Decimal.MaxValue), Decimal.MaxValue)
 
 		End Function
 
@@ -218,7 +218,7 @@ Namespace Compression
 				ExceptionAppend(ex)
 			End Try
 
-			Return New Pressure(Unit.EmptyNumber)
+			Return New Pressure(Decimal.MaxValue)
 
 		End Function
 
@@ -232,7 +232,7 @@ Namespace Compression
 				ExceptionAppend(ex)
 			End Try
 
-			Return Unit.EmptyNumber
+			Return Decimal.MaxValue
 
 		End Function
 
@@ -242,7 +242,7 @@ Namespace Compression
 		''' is returned, whether or not it has converged.
 		''' </summary>
 		Private Function zBrent_CalculatePout(ByRef Compressor As Compressor, ByVal borneMin As Decimal, ByVal borneMax As Decimal) As Decimal
-			If Not IsValid Then Return Unit.EmptyNumber
+			If Not IsValid Then Return Decimal.MaxValue
 			Dim MAXIT As Integer = 100
 			Dim EPS As Single = 3.0E-11
 			Dim fa As Single, fb As Single, fc As Single, p As Single, q As Single, r As Single
@@ -345,8 +345,8 @@ Namespace Compression
 
 			Dim Temp As Decimal
 			Try
-				If Not AreValidNumbers(Density, VolumeFlow, MolarMass) Then Return Unit.EmptyNumber
-				If Not IsValidDenominator(MolarMass) Then Return Unit.EmptyNumber
+				If Not AreValidNumbers(Density, VolumeFlow, MolarMass) Then Return Decimal.MaxValue
+				If Not IsValidDenominator(MolarMass) Then Return Decimal.MaxValue
 
 				'Convert Kg / m3  to g / m3
 				Density *= 1000D
@@ -363,14 +363,14 @@ Namespace Compression
 				ExceptionAppend(ex)
 			End Try
 
-			Return Unit.EmptyNumber
+			Return Decimal.MaxValue
 
 		End Function
 
 		Public Shared Function CalculateNumberOfMol(ByVal MassFlow As MassFlow, ByVal MolarMass As MolecularWeight) As Decimal
 			Try
-				If Not AreValidNumbers(MassFlow, MolarMass) Then Return Unit.EmptyNumber
-				If Not IsValidDenominator(MolarMass.Value(MolecularWeight.Unit.GramPerMol)) Then Return Unit.EmptyNumber
+				If Not AreValidNumbers(MassFlow, MolarMass) Then Return Decimal.MaxValue
+				If Not IsValidDenominator(MolarMass.Value(MolecularWeight.Unit.GramPerMol)) Then Return Decimal.MaxValue
 
 				' kg/s × 1000 gives g/s, and dividing by g/mol yields mol/s.
 				Return (MassFlow.Value(MassFlow.Unit.KiloPerSecond) * 1000D) / MolarMass.Value(MolecularWeight.Unit.GramPerMol)
@@ -379,14 +379,14 @@ Namespace Compression
 				ExceptionAppend(ex)
 			End Try
 
-			Return Unit.EmptyNumber
+			Return Decimal.MaxValue
 
 		End Function
 
 		Private Function AftercoolerStageTout(ByRef Compressor As Compressor) As Temperature
-			If Compressor Is Nothing Then Return New Temperature(Unit.EmptyNumber)
+			If Compressor Is Nothing Then Return New Temperature(Decimal.MaxValue)
 
-			If Not Compressor.CompressorStage.ContainsKey(-1) Then Return New Temperature(Unit.EmptyNumber)
+			If Not Compressor.CompressorStage.ContainsKey(-1) Then Return New Temperature(Decimal.MaxValue)
 
 			Return Compressor.CompressorStage(-1).ToutPartLoad
 

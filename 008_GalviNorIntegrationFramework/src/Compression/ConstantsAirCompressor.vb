@@ -8,6 +8,17 @@ Public Module ConstantsAirCompressor
 End Module
 
 ''' <summary>
+''' Temperature scales of the compressed-air calculations: 0 °C in kelvins.
+''' </summary>
+Public Module Constante
+    Public Const Zero_Celcius As Decimal = 273.15D
+
+    Public Function CelToKel(ByVal Celsius As Decimal) As Decimal
+        Return Celsius + Zero_Celcius
+    End Function
+End Module
+
+''' <summary>
 ''' Stage keys of CompressorStage the results builder names: StageOil the oil cooler; Main and
 ''' Booster the two keys it tests before the others (every key is tested once either way).
 ''' </summary>

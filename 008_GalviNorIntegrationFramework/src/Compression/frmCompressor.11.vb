@@ -298,8 +298,8 @@ Partial Public Class frmCompressor : Inherits AEquipmentForm : Implements ICompr
         If newUnit Is Nothing Then newUnit = VolumeFlowGas.Unit.BaseUnit
 
         mobjCompressionController.UnitManager.SetUnitFor(BaseEquipmentType.COMPRESSORCOMPRESSEDAIR, enumCompressor.CompressorCapacity, newUnit)
-        If Not mobjBaseEquip Is Nothing Then Me.tbBaseCompressorCapacity.Text = FormatNumber(mobjBaseEquip.CompressorCapacity.Value(newUnit), Compressor.GetDecimalPrecision(enumCompressor.CompressorCapacity))
-        If Not mobjProposedEquip Is Nothing Then Me.tbProposedCompressorCapacity.Text = FormatNumber(mobjProposedEquip.CompressorCapacity.Value(newUnit), Compressor.GetDecimalPrecision(enumCompressor.CompressorCapacity))
+        If Not mobjBaseEquip Is Nothing Then Me.tbBaseCompressorCapacity.Text = FormatNumber(mobjBaseEquip.CompressorCapacity.Value(CType(newUnit, GalviNor.Units.AMeasure.Unit)), Compressor.GetDecimalPrecision(enumCompressor.CompressorCapacity))
+        If Not mobjProposedEquip Is Nothing Then Me.tbProposedCompressorCapacity.Text = FormatNumber(mobjProposedEquip.CompressorCapacity.Value(CType(newUnit, GalviNor.Units.AMeasure.Unit)), Compressor.GetDecimalPrecision(enumCompressor.CompressorCapacity))
         UpdateCompressorCapacity(False)
     End Sub
 

@@ -133,10 +133,10 @@ Partial Public Class frmCompressor
             End If
 
             'Results
-            tbBaseAverageAirIntake.Text = FormatNumber(mobjBaseEquip.CompressorResults.AverageAirIntake.Value(objAverageAirIntakeUnit), Compressor.GetDecimalPrecision(enumCompressor.AverageAirGasIntake), Nothing)
+            tbBaseAverageAirIntake.Text = FormatNumber(mobjBaseEquip.CompressorResults.AverageAirIntake.Value(CType(objAverageAirIntakeUnit, GalviNor.Units.AMeasure.Unit)), Compressor.GetDecimalPrecision(enumCompressor.AverageAirGasIntake), Nothing)
             ' The results are written even while a base control is changing. The calculated values
             ' follow each edit, while the input text boxes are left as typed.
-            tbBaseAverageAirLeakACFM.Text = FormatNumber(mobjBaseEquip.CompressorResults.AverageAirLeakACFM_Base.Value(objAverageAirLeakACFMUnit), Compressor.GetDecimalPrecision(enumCompressor.AverageAirGasLeakACFM), Nothing)
+            tbBaseAverageAirLeakACFM.Text = FormatNumber(mobjBaseEquip.CompressorResults.AverageAirLeakACFM_Base.Value(CType(objAverageAirLeakACFMUnit, GalviNor.Units.AMeasure.Unit)), Compressor.GetDecimalPrecision(enumCompressor.AverageAirGasLeakACFM), Nothing)
             tbBaseAdiabaticEfficiency.Text = FormatNumber(mobjBaseEquip.CompressorResults.AdiabaticEfficiency, Compressor.GetDecimalPrecision(enumCompressor.AdiabaticEfficiency), Nothing)
         End If
         ' The flag is cleared only after the whole base block. Every control change made above
@@ -237,13 +237,13 @@ Partial Public Class frmCompressor
             End If
 
             'Results
-            tbProposedAverageAirIntake.Text = FormatNumber(mobjProposedEquip.CompressorResults.AverageAirIntake.Value(objAverageAirIntakeUnit), Compressor.GetDecimalPrecision(enumCompressor.AverageAirGasIntake), Nothing)
+            tbProposedAverageAirIntake.Text = FormatNumber(mobjProposedEquip.CompressorResults.AverageAirIntake.Value(CType(objAverageAirIntakeUnit, GalviNor.Units.AMeasure.Unit)), Compressor.GetDecimalPrecision(enumCompressor.AverageAirGasIntake), Nothing)
             ' Perc_Load3 is formatted with the AverageLoad precision, so this result uses the same
             ' number of decimals as the proposed average load input.
             tbProposedAverageLoad2.Text = FormatNumber(mobjProposedEquip.CompressorResults.Perc_Load3, Compressor.GetDecimalPrecision(enumCompressor.AverageLoad), Nothing)
             ' Each column reads its own case's leak property: AverageAirLeakACFM_Proposed here and
             ' AverageAirLeakACFM_Base in the base column.
-            tbProposedAverageAirLeakACFM.Text = FormatNumber(mobjProposedEquip.CompressorResults.AverageAirLeakACFM_Proposed.Value(objAverageAirLeakACFMUnit), Compressor.GetDecimalPrecision(enumCompressor.AverageAirGasLeakACFM), Nothing)
+            tbProposedAverageAirLeakACFM.Text = FormatNumber(mobjProposedEquip.CompressorResults.AverageAirLeakACFM_Proposed.Value(CType(objAverageAirLeakACFMUnit, GalviNor.Units.AMeasure.Unit)), Compressor.GetDecimalPrecision(enumCompressor.AverageAirGasLeakACFM), Nothing)
             tbProposedAdiabaticEfficiency.Text = FormatNumber(mobjProposedEquip.CompressorResults.AdiabaticEfficiency, Compressor.GetDecimalPrecision(enumCompressor.AdiabaticEfficiency), Nothing)
         End If
         ' This is cleared only after the proposed results, so every assignment in the proposed

@@ -10,7 +10,6 @@ Partial Class frmCoolingSystem
     Private Const STR_TOUT As Integer = 4100
 
     Private components As System.ComponentModel.IContainer
-    Private mobjModelBase, mobjModelProposed As BaseFramework.Model.AUtilityModel
     Private mobjCompressionController As CompressionController
     Private mobjBaseEquip As CoolingSystem
     Private mobjProposedEquip As CoolingSystem
@@ -28,8 +27,6 @@ Partial Class frmCoolingSystem
     Public Sub New(ByRef Controller As CompressionController, ByRef ModelBase As BaseFramework.Model.AUtilityModel, ByRef ModelProposed As BaseFramework.Model.AUtilityModel, ByVal EquipBase As BaseFramework.BaseEquipment, ByVal EquipProposed As BaseFramework.BaseEquipment)
         MyBase.New(Controller, ModelBase, ModelProposed)
         InitializeComponent()
-        mobjModelBase = ModelBase
-        mobjModelProposed = ModelProposed
         mobjCompressionController = Controller
 
         If EquipBase IsNot Nothing Then mobjBaseEquip = New CoolingSystem(EquipBase, True)

@@ -884,7 +884,7 @@ Namespace Refrigeration
         Public ReadOnly Property TSat_CompressorDischarge As Units.Temperature
             Get
                 If mobjCompressorResults IsNot Nothing Then
-                    If Units.UnitUtil.IsValidNumber(mdblPaDischLosses) And Units.UnitUtil.IsValidNumber(mdblCondenserPressure) Then Return New Units.Temperature(Physics.Refrigerants.RefrigerantProperties.Calculate(menumRefrigerant, Physics.Refrigerants.Gas.KnownProperties.Pressure, mdblPaDischLosses.Value(Units.Pressure.Unit.psi) + mdblCondenserPressure.Value(Units.Pressure.Unit.psiG) + 14.7D, 0, Physics.Refrigerants.Gas.ThermoDynamicProperty.Temperature), Units.Temperature.Unit.Celsius)
+                    If Units.UnitUtil.IsValidNumber(mdblPaDischLosses) And Units.UnitUtil.IsValidNumber(mdblCondenserPressure) Then Return New Units.Temperature(RefrigerantProperties.Calculate(menumRefrigerant, Physics.Refrigerants.Gas.KnownProperties.Pressure, mdblPaDischLosses.Value(Units.Pressure.Unit.psi) + mdblCondenserPressure.Value(Units.Pressure.Unit.psiG) + 14.7D, 0, Physics.Refrigerants.Gas.ThermoDynamicProperty.Temperature), Units.Temperature.Unit.Celsius)
                 End If
                 Return New Units.Temperature(Decimal.MaxValue)
 
@@ -1097,7 +1097,7 @@ Namespace Refrigeration
         ''' drop and does not need results.
         ''' </summary>
         Public Function CondensingTemperatureAtCondenser() As Units.Temperature
-            If Units.UnitUtil.IsValidNumber(mdblCondenserPressure) Then Return New Units.Temperature(Physics.Refrigerants.RefrigerantProperties.Calculate(menumRefrigerant, Physics.Refrigerants.Gas.KnownProperties.Pressure, mdblCondenserPressure.Value(Units.Pressure.Unit.psiG) + 14.7D, 0, Physics.Refrigerants.Gas.ThermoDynamicProperty.Temperature), Units.Temperature.Unit.Celsius)
+            If Units.UnitUtil.IsValidNumber(mdblCondenserPressure) Then Return New Units.Temperature(RefrigerantProperties.Calculate(menumRefrigerant, Physics.Refrigerants.Gas.KnownProperties.Pressure, mdblCondenserPressure.Value(Units.Pressure.Unit.psiG) + 14.7D, 0, Physics.Refrigerants.Gas.ThermoDynamicProperty.Temperature), Units.Temperature.Unit.Celsius)
             Return New Units.Temperature(Decimal.MaxValue)
         End Function
 

@@ -356,7 +356,7 @@ Namespace Refrigeration
       Set(ByVal Value As SpecificHeat)
         If mobjDesuperheaterResults Is Nothing Then mobjDesuperheaterResults = New DesuperheaterResults
         ' Stored as a plain number in kJ/(kg·°C), whatever unit the caller used.
-        mobjDesuperheaterResults.Cp1 = Value.Value(SpecificHeat.Unit.KiloJoulePerKilogramCelsius)
+        mobjDesuperheaterResults.Cp1 = New SpecificHeat(Value.Value(SpecificHeat.Unit.KiloJoulePerKilogramCelsius), SpecificHeat.Unit.KiloJoulePerKilogramCelsius)
       End Set
     End Property
 

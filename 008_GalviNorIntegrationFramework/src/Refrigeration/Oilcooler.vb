@@ -418,28 +418,28 @@ Namespace Refrigeration
 
                         ' All four temperatures must be valid. Any invalid one returns -1 before
                         ' the arithmetic starts.
-                        If (Not IsValidNumber(mobjOilcoolerResults.T_final_oil())) Then Return (New Units.DeltaTemperature(-1))
+                        If (Not IsValidNumber(mobjOilcoolerResults.T_final_oil)) Then Return (New Units.DeltaTemperature(-1))
                         If (Not IsValidNumber(mobjOilcoolerResults.TinProcessStream)) Then Return (New Units.DeltaTemperature(-1))
-                        If (Not IsValidNumber(mobjOilcoolerResults.Tdisch_rc())) Then Return (New Units.DeltaTemperature(-1))
+                        If (Not IsValidNumber(mobjOilcoolerResults.Tdisch_rc)) Then Return (New Units.DeltaTemperature(-1))
                         If (Not IsValidNumber(mobjOilcoolerResults.ToutProcessStream)) Then Return (New Units.DeltaTemperature(-1))
 
                         ' The hot inlet has to be above the cold outlet, or the hot-end difference
                         ' would be zero or negative.
                         If (Tin.Value(Units.Temperature.Unit.Celsius) > ToutProcessStream) Then
-                            If (IsValidDenominator(mobjOilcoolerResults.T_final_oil() - mobjOilcoolerResults.TinProcessStream()) And
-                            IsValidDenominator(Math.Log((mobjOilcoolerResults.Tdisch_rc() - mobjOilcoolerResults.ToutProcessStream)))) Then
+                            If (IsValidDenominator(mobjOilcoolerResults.T_final_oil - mobjOilcoolerResults.TinProcessStream) And
+                            IsValidDenominator(Math.Log((mobjOilcoolerResults.Tdisch_rc - mobjOilcoolerResults.ToutProcessStream)))) Then
                                 ' The ratio of the end differences must be positive for the
                                 ' logarithm to exist. Its logarithm must be non-zero, because
                                 ' equal end differences would make the division zero over zero.
-                                If ((mobjOilcoolerResults.T_final_oil() - mobjOilcoolerResults.ToutProcessStream) <> 0 And
-                                    Math.Log((mobjOilcoolerResults.Tdisch_rc() - mobjOilcoolerResults.ToutProcessStream) / (mobjOilcoolerResults.T_final_oil() - mobjOilcoolerResults.TinProcessStream())) <> 0 And
-                                     (mobjOilcoolerResults.Tdisch_rc() - mobjOilcoolerResults.ToutProcessStream) / (mobjOilcoolerResults.T_final_oil() - mobjOilcoolerResults.TinProcessStream()) > 0) Then
+                                If ((mobjOilcoolerResults.T_final_oil - mobjOilcoolerResults.ToutProcessStream) <> 0 And
+                                    Math.Log((mobjOilcoolerResults.Tdisch_rc - mobjOilcoolerResults.ToutProcessStream) / (mobjOilcoolerResults.T_final_oil - mobjOilcoolerResults.TinProcessStream)) <> 0 And
+                                     (mobjOilcoolerResults.Tdisch_rc - mobjOilcoolerResults.ToutProcessStream) / (mobjOilcoolerResults.T_final_oil - mobjOilcoolerResults.TinProcessStream) > 0) Then
                                     ' (dT1 - dT2) / ln(dT1 / dT2). Example: discharge 80, process
                                     ' out 50, oil out 40, process in 20. This gives dT1 = 30 and
                                     ' dT2 = 20, so (30 - 20) / ln(1.5) = 24.66 deg C.
-                                    Return (New Units.DeltaTemperature((mobjOilcoolerResults.Tdisch_rc() - mobjOilcoolerResults.ToutProcessStream() _
-                                          - (mobjOilcoolerResults.T_final_oil() - mobjOilcoolerResults.TinProcessStream())) _
-                                          / Math.Log((mobjOilcoolerResults.Tdisch_rc() - mobjOilcoolerResults.ToutProcessStream()) / (mobjOilcoolerResults.T_final_oil() - mobjOilcoolerResults.TinProcessStream())), Units.DeltaTemperature.Unit.Celsius))
+                                    Return (New Units.DeltaTemperature((mobjOilcoolerResults.Tdisch_rc - mobjOilcoolerResults.ToutProcessStream _
+                                          - (mobjOilcoolerResults.T_final_oil - mobjOilcoolerResults.TinProcessStream)) _
+                                          / Math.Log((mobjOilcoolerResults.Tdisch_rc - mobjOilcoolerResults.ToutProcessStream) / (mobjOilcoolerResults.T_final_oil - mobjOilcoolerResults.TinProcessStream)), Units.DeltaTemperature.Unit.Celsius))
                                 End If
                             End If
                         End If

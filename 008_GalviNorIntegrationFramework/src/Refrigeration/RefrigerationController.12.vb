@@ -187,28 +187,28 @@ Namespace Refrigeration
             mlstResultLines = New List(Of AbstractLineNode)
             ' Result lines are resolved by the results builder from the report ID plus the
             ' equipment name. Rows appear in the order they are added.
-            mlstResultLines.Add(mobjResultsBuilder.BuildLine(enumResultsReportID.SUPERCHARGER_OUTPUT_POWER_BF_HF, EquipmentName))
-            mlstResultLines.Add(mobjResultsBuilder.BuildLine(enumResultsReportID.SUPERCHARGER_OUTPUT_HOT_FLUID_FLOW_RATE, EquipmentName))
+            mlstResultLines.Add(mobjResultsBuilder.BuildLine(enumSupercharger.HRP_MaximumEnergyAvailable, EquipmentName))
+            mlstResultLines.Add(mobjResultsBuilder.BuildLine(enumSupercharger.HRP_MaximumRefrigerantFlowRate, EquipmentName))
             Document = ReportUtil.BuildTable_Results(Document, mlstResultLines)
 
             mobjParagraph = Document.LastSection.AddParagraph(ResourcesUtil.GetString(1093, LanguageSelection.Primary), "Equipment sub section")
             mobjParagraph.AddLineBreak()
 
             mlstResultLines = New List(Of AbstractLineNode)
-            mlstResultLines.Add(mobjResultsBuilder.BuildLine(enumResultsReportID.REF_STR_REFRIGERANT_NAME_LINE, EquipmentName))
-            mlstResultLines.Add(mobjResultsBuilder.BuildLine(enumResultsReportID.REF_STR_STREAM_NUMBER_LINE, EquipmentName))
-            mlstResultLines.Add(mobjResultsBuilder.BuildLine(enumResultsReportID.REF_STR_MASS_FLOW_RATE_LINE, EquipmentName))
-            mlstResultLines.Add(mobjResultsBuilder.BuildLine(enumResultsReportID.REF_STR_PRESSURE_LINE, EquipmentName))
-            mlstResultLines.Add(mobjResultsBuilder.BuildLine(enumResultsReportID.REF_STR_TEMPERATURE_LINE, EquipmentName))
-            mlstResultLines.Add(mobjResultsBuilder.BuildLine(enumResultsReportID.REF_STR_QUALITY_LINE, EquipmentName))
-            mlstResultLines.Add(mobjResultsBuilder.BuildLine(enumResultsReportID.REF_STR_ENTHALPY_LINE, EquipmentName))
-            mlstResultLines.Add(mobjResultsBuilder.BuildLine(enumResultsReportID.REF_STR_ENTROPY_LINE, EquipmentName))
+            mlstResultLines.Add(mobjResultsBuilder.BuildLine(enumSupercharger.HR_HeatRecovered, EquipmentName))
+            mlstResultLines.Add(mobjResultsBuilder.BuildLine(enumSupercharger.HR_COP, EquipmentName))
+            mlstResultLines.Add(mobjResultsBuilder.BuildLine(enumSupercharger.HR_SuperchargerDischargePressure, EquipmentName))
+            mlstResultLines.Add(mobjResultsBuilder.BuildLine(enumSupercharger.HR_SuperchargerPowerUsage, EquipmentName))
+            mlstResultLines.Add(mobjResultsBuilder.BuildLine(enumSupercharger.HR_MotorPowerUsage, EquipmentName))
+            mlstResultLines.Add(mobjResultsBuilder.BuildLine(enumSupercharger.HR_SuperchargerDischargeTemperature, EquipmentName))
+            mlstResultLines.Add(mobjResultsBuilder.BuildLine(enumSupercharger.HR_CondensingTemperatureAtSuperchargerDischarge, EquipmentName))
+            mlstResultLines.Add(mobjResultsBuilder.BuildLine(enumSupercharger.HR_RefrigerantFlowRate, EquipmentName))
 
             ' The stream row is built by this controller, not by mobjResultsBuilder. It sits
             ' between the state-point rows and the total-energy row.
             mlstResultLines.Add(GenerateStreamLine(EquipmentName, BaseEquipmentType.SUPERCHARGER))
 
-            mlstResultLines.Add(mobjResultsBuilder.BuildLine(enumResultsReportID.SUPERCHARGER_TOT_ENERGY_AVAILABLE, EquipmentName))
+            mlstResultLines.Add(mobjResultsBuilder.BuildLine(enumSupercharger.HR_ElectricityCost, EquipmentName))
 
             Document = ReportUtil.BuildTable_Results(Document, mlstResultLines)
             Return Document
@@ -231,14 +231,10 @@ Namespace Refrigeration
             Dim mlstResultLines As List(Of AbstractLineNode) = New List(Of AbstractLineNode)
             ' Rows print in this order: with-recovery gas equivalent, COP, without-recovery gas
             ' equivalent, then the supercharger totals.
-            mlstResultLines.Add(mobjResultsBuilder.BuildLine(enumResultsReportID.REF_RESULTS_WITHHEATRECOVERY_NATURAL_GAS_EQUIVALENT, ""))
-            mlstResultLines.Add(mobjResultsBuilder.BuildLine(enumResultsReportID.REF_COEFICIENT_OF_PERFORMANCE, ""))
-            mlstResultLines.Add(mobjResultsBuilder.BuildLine(enumResultsReportID.REF_RESULTS_WITHOUTHEATRECOVERY_NATURAL_GAS_EQUIVALENT, ""))
-            mlstResultLines.Add(mobjResultsBuilder.BuildLine(enumResultsReportID.SCHR_SUPERCHARGER_OUTPUT_POWER_BF_HF, ""))
-            mlstResultLines.Add(mobjResultsBuilder.BuildLine(enumResultsReportID.SCHR_SUPERCHARGER_OUTPUT_HOT_FLUID_FLOW_RATE, ""))
-            mlstResultLines.Add(mobjResultsBuilder.BuildLine(enumResultsReportID.SCHR_ISENTROPIC_EFFICIENCY, ""))
-            mlstResultLines.Add(mobjResultsBuilder.BuildLine(enumResultsReportID.REF_SATURATION_DISCHARGE, ""))
-            mlstResultLines.Add(mobjResultsBuilder.BuildLine(enumResultsReportID.SCHR_TOT_ENERGY_AVAILABLE, ""))
+            ' The summary lines of the results form (frmRefrigerationResults.RefreshResults)
+            For Each intField As Integer In {enumResultsSummary.CoolingLoad, enumResultsSummary.COP, enumResultsSummary.MainCondenserLoad, enumResultsSummary.PowerUsageIncludingMotorEfficiency, enumResultsSummary.PowerUsageAtCompressorShaft, enumResultsSummary.ElectricityCost, enumResultsSummary.ElectricityCO2Emissions, enumResultsSummary.HeatRecovered, enumResultsSummary.RemainingEnergyAvailable}
+                mlstResultLines.Add(mobjResultsBuilder.BuildLine(intField, ""))
+            Next
             Document = ReportUtil.BuildTable_Results(Document, mlstResultLines)
             Return Document
 

@@ -105,7 +105,7 @@ Namespace Refrigeration
                 equip = mobjModelBase.Equipments.Find(EquipmentName)
                 ' TypeOf is False for Nothing and for equipment that is not heat recovery. In that
                 ' case stream and exch stay Nothing and every base value falls back to
-                ' DECIMAL_NON_VALID.
+                ' DECIMAL_NULL_VALUE.
                 If (TypeOf equip Is HeatExchange.HeatRecovery.IHeatRecoveryEquipment) Then
                     stream = _MainController.GetAllHeatRecoveryStreams(False).Find(DirectCast(equip, HeatExchange.HeatRecovery.IHeatRecoveryEquipment).StreamName)
                     ' The ?. operator leaves exch as Nothing when the stream has no exchanger
@@ -139,7 +139,7 @@ Namespace Refrigeration
             Else
                 ' With no stream, the name cell shows the formatted invalid marker and stays
                 ' unlinked.
-                NameLine.Base = FormatNumber(DECIMAL_NON_VALID)
+                NameLine.Base = FormatNumber(DECIMAL_NULL_VALUE)
                 NameLine.BaseLinked = False
             End If
 
@@ -147,7 +147,7 @@ Namespace Refrigeration
                 NameLine.Proposed = streamB.Name
                 NameLine.ProposedLinked = True
             Else
-                NameLine.Proposed = FormatNumber(DECIMAL_NON_VALID)
+                NameLine.Proposed = FormatNumber(DECIMAL_NULL_VALUE)
                 NameLine.ProposedLinked = False
             End If
 
@@ -186,13 +186,13 @@ Namespace Refrigeration
             If (stream IsNot Nothing) Then
                 line.Base = New Temperature(stream.GetExchangerTin(EquipmentName).Value(unit), unit)
             Else
-                line.Base = New Temperature(DECIMAL_NON_VALID)
+                line.Base = New Temperature(DECIMAL_NULL_VALUE)
             End If
 
             If (streamB IsNot Nothing) Then
                 line.Proposed = New Temperature(streamB.GetExchangerTin(EquipmentName).Value(unit), unit)
             Else
-                line.Proposed = New Temperature(DECIMAL_NON_VALID)
+                line.Proposed = New Temperature(DECIMAL_NULL_VALUE)
             End If
 
             'Final temp
@@ -220,14 +220,14 @@ Namespace Refrigeration
             If (exch IsNot Nothing) Then
                 line.Base = New Temperature(exch.GetValidatedTemperatureOut.Value(unit), unit)
             Else
-                line.Base = New Temperature(DECIMAL_NON_VALID)
+                line.Base = New Temperature(DECIMAL_NULL_VALUE)
             End If
 
 
             If (exchB IsNot Nothing) Then
                 line.Proposed = New Temperature(exchB.GetValidatedTemperatureOut.Value(unit), unit)
             Else
-                line.Proposed = New Temperature(DECIMAL_NON_VALID)
+                line.Proposed = New Temperature(DECIMAL_NULL_VALUE)
             End If
 
             'Tmax
@@ -256,13 +256,13 @@ Namespace Refrigeration
             If (exch IsNot Nothing) Then
                 line.Base = New Temperature(exch.ColdSide.MaxTemperature.Value(unit), unit)
             Else
-                line.Base = New Temperature(DECIMAL_NON_VALID)
+                line.Base = New Temperature(DECIMAL_NULL_VALUE)
             End If
 
             If (exchB IsNot Nothing) Then
                 line.Proposed = New Temperature(exchB.ColdSide.MaxTemperature.Value(unit), unit)
             Else
-                line.Proposed = New Temperature(DECIMAL_NON_VALID)
+                line.Proposed = New Temperature(DECIMAL_NULL_VALUE)
             End If
 
             'Flow rate
@@ -290,13 +290,13 @@ Namespace Refrigeration
             If (stream IsNot Nothing) Then
                 line.Base = New MassFlow(stream.FlowRate.Value(unit), unit)
             Else
-                line.Base = New MassFlow(DECIMAL_NON_VALID)
+                line.Base = New MassFlow(DECIMAL_NULL_VALUE)
             End If
 
             If (streamB IsNot Nothing) Then
                 line.Proposed = New MassFlow(streamB.FlowRate.Value(unit), unit)
             Else
-                line.Proposed = New MassFlow(DECIMAL_NON_VALID)
+                line.Proposed = New MassFlow(DECIMAL_NULL_VALUE)
             End If
 
 

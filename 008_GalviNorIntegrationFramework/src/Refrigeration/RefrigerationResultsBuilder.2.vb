@@ -17,7 +17,7 @@ Partial Public Class RefrigerationResultsBuilder
         'Get the selected unit for the measure
         Dim enuUnit As Units.MassFlow.Unit = mobjUnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.COMPRESSORREFRIGERATION, 61)
         'Build the list of units to be associated to the line 
-        Dim lstUnits As List(Of Units.AUnit) = Units.UnitUtil.GetUnitsList(Units.MassFlow.Unit.BaseUnit, CType(7, Units.UnitUtil.UnitSystem))
+        Dim lstUnits As List(Of Units.AUnit) = Units.UnitUtil.GetUnitsList(Units.MassFlow.Unit.BaseUnit, 7)
         'Create a new line control and fill him with correspondent values
         Dim objResultLine As New GalviNor.Integration.Framework.BaseFramework.CustomControl.MeasureLineNode("Mass flow")
         objResultLine.Topic = LanguageResources.ResourcesUtil.GetString(14184, CType(0, LanguageResources.LanguageSelection))
@@ -108,7 +108,7 @@ Partial Public Class RefrigerationResultsBuilder
         'Get the selected unit for the measure
         Dim enuUnit As Units.Temperature.Unit = mobjUnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DESUPERHEATER, 20)
         'Build the list of units to be associated to the line 
-        Dim lstUnits As List(Of Units.AUnit) = Units.UnitUtil.GetUnitsList(Units.Temperature.Unit.BaseUnit, CType(1, Units.UnitUtil.UnitSystem))
+        Dim lstUnits As List(Of Units.AUnit) = Units.UnitUtil.GetUnitsList(Units.Temperature.Unit.BaseUnit, 1)
         'Create a new line control and fill him with correspondent values
         Dim objResultLine As New GalviNor.Integration.Framework.BaseFramework.CustomControl.MeasureLineNode("Temperature")
         objResultLine.Topic = LanguageResources.ResourcesUtil.GetString(2306, CType(0, LanguageResources.LanguageSelection))
@@ -143,7 +143,7 @@ Partial Public Class RefrigerationResultsBuilder
         'Get the selected unit for the measure
         Dim enuUnit As Units.Temperature.Unit = mobjUnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DESUPERHEATER, 21)
         'Build the list of units to be associated to the line 
-        Dim lstUnits As List(Of Units.AUnit) = Units.UnitUtil.GetUnitsList(Units.Temperature.Unit.BaseUnit, CType(1, Units.UnitUtil.UnitSystem))
+        Dim lstUnits As List(Of Units.AUnit) = Units.UnitUtil.GetUnitsList(Units.Temperature.Unit.BaseUnit, 1)
         'Create a new line control and fill him with correspondent values
         Dim objResultLine As New GalviNor.Integration.Framework.BaseFramework.CustomControl.MeasureLineNode("Temperature")
         objResultLine.Topic = LanguageResources.ResourcesUtil.GetString(2222, CType(0, LanguageResources.LanguageSelection))
@@ -175,7 +175,7 @@ Partial Public Class RefrigerationResultsBuilder
         'Get the selected unit for the measure
         Dim enuUnit As Units.HeatLoad.Unit = mobjUnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DESUPERHEATER, 22)
         'Build the list of units to be associated to the line 
-        Dim lstUnits As List(Of Units.AUnit) = Units.UnitUtil.GetUnitsList(Units.HeatLoad.Unit.BaseUnit, CType(2, Units.UnitUtil.UnitSystem))
+        Dim lstUnits As List(Of Units.AUnit) = Units.UnitUtil.GetUnitsList(Units.HeatLoad.Unit.BaseUnit, 2)
         'Create a new line control and fill him with correspondent values
         Dim objResultLine As New GalviNor.Integration.Framework.BaseFramework.CustomControl.MeasureLineNode("Heat load")
         objResultLine.Topic = LanguageResources.ResourcesUtil.GetString(2307, CType(0, LanguageResources.LanguageSelection))
@@ -208,7 +208,7 @@ Partial Public Class RefrigerationResultsBuilder
         'Get the selected unit for the measure
         Dim enuUnit As Units.HeatLoad.Unit = mobjUnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DESUPERHEATER, 23)
         'Build the list of units to be associated to the line 
-        Dim lstUnits As List(Of Units.AUnit) = Units.UnitUtil.GetUnitsList(Units.HeatLoad.Unit.BaseUnit, CType(2, Units.UnitUtil.UnitSystem))
+        Dim lstUnits As List(Of Units.AUnit) = Units.UnitUtil.GetUnitsList(Units.HeatLoad.Unit.BaseUnit, 2)
         'Create a new line control and fill him with correspondent values
         Dim objResultLine As New GalviNor.Integration.Framework.BaseFramework.CustomControl.MeasureLineNode("Heat load")
         objResultLine.Topic = LanguageResources.ResourcesUtil.GetString(2308, CType(0, LanguageResources.LanguageSelection))
@@ -243,7 +243,7 @@ Partial Public Class RefrigerationResultsBuilder
         'Get the selected unit for the measure
         Dim enuUnit As Units.MassFlow.Unit = mobjUnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DESUPERHEATER, 24)
         'Build the list of units to be associated to the line 
-        Dim lstUnits As List(Of Units.AUnit) = Units.UnitUtil.GetUnitsList(Units.MassFlow.Unit.BaseUnit, CType(5, Units.UnitUtil.UnitSystem))
+        Dim lstUnits As List(Of Units.AUnit) = Units.UnitUtil.GetUnitsList(Units.MassFlow.Unit.BaseUnit, 5)
         'Create a new line control and fill him with correspondent values
         Dim objResultLine As New GalviNor.Integration.Framework.BaseFramework.CustomControl.MeasureLineNode("Mass flow")
         objResultLine.Topic = LanguageResources.ResourcesUtil.GetString(2309, CType(0, LanguageResources.LanguageSelection))
@@ -289,7 +289,7 @@ Partial Public Class RefrigerationResultsBuilder
         'Get the selected unit for the measure
         Dim enuUnit As Units.HeatLoad.Unit = mobjUnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DESUPERHEATER, 40)
         'Build the list of units to be associated to the line 
-        Dim lstUnits As List(Of Units.AUnit) = Units.UnitUtil.GetUnitsList(Units.HeatLoad.Unit.BaseUnit, CType(2, Units.UnitUtil.UnitSystem))
+        Dim lstUnits As List(Of Units.AUnit) = Units.UnitUtil.GetUnitsList(Units.HeatLoad.Unit.BaseUnit, 2)
         'Create a new line control and fill him with correspondent values
         Dim objResultLine As New GalviNor.Integration.Framework.BaseFramework.CustomControl.MeasureLineNode("Heat load")
         objResultLine.Topic = LanguageResources.ResourcesUtil.GetString(1803, CType(0, LanguageResources.LanguageSelection))
@@ -321,7 +321,7 @@ Partial Public Class RefrigerationResultsBuilder
         'Get the selected unit for the measure
         Dim enuUnit As Units.Temperature.Unit = mobjUnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DESUPERHEATER, 41)
         'Build the list of units to be associated to the line 
-        Dim lstUnits As List(Of Units.AUnit) = Units.UnitUtil.GetUnitsList(Units.Temperature.Unit.BaseUnit, CType(1, Units.UnitUtil.UnitSystem))
+        Dim lstUnits As List(Of Units.AUnit) = Units.UnitUtil.GetUnitsList(Units.Temperature.Unit.BaseUnit, 1)
         'Create a new line control and fill him with correspondent values
         Dim objResultLine As New GalviNor.Integration.Framework.BaseFramework.CustomControl.MeasureLineNode("Temperature")
         objResultLine.Topic = LanguageResources.ResourcesUtil.GetString(2310, CType(0, LanguageResources.LanguageSelection))
@@ -355,7 +355,7 @@ Partial Public Class RefrigerationResultsBuilder
         'Get the selected unit for the measure
         Dim enuUnit As Units.Temperature.Unit = mobjUnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DESUPERHEATER, 42)
         'Build the list of units to be associated to the line 
-        Dim lstUnits As List(Of Units.AUnit) = Units.UnitUtil.GetUnitsList(Units.Temperature.Unit.BaseUnit, CType(1, Units.UnitUtil.UnitSystem))
+        Dim lstUnits As List(Of Units.AUnit) = Units.UnitUtil.GetUnitsList(Units.Temperature.Unit.BaseUnit, 1)
         'Create a new line control and fill him with correspondent values
         Dim objResultLine As New GalviNor.Integration.Framework.BaseFramework.CustomControl.MeasureLineNode("Temperature")
         objResultLine.Topic = LanguageResources.ResourcesUtil.GetString(2311, CType(0, LanguageResources.LanguageSelection))
@@ -389,7 +389,7 @@ Partial Public Class RefrigerationResultsBuilder
         'Get the selected unit for the measure
         Dim enuUnit As Units.MassFlow.Unit = mobjUnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DESUPERHEATER, 43)
         'Build the list of units to be associated to the line 
-        Dim lstUnits As List(Of Units.AUnit) = Units.UnitUtil.GetUnitsList(Units.MassFlow.Unit.BaseUnit, CType(5, Units.UnitUtil.UnitSystem))
+        Dim lstUnits As List(Of Units.AUnit) = Units.UnitUtil.GetUnitsList(Units.MassFlow.Unit.BaseUnit, 5)
         'Create a new line control and fill him with correspondent values
         Dim objResultLine As New GalviNor.Integration.Framework.BaseFramework.CustomControl.MeasureLineNode("Mass flow")
         objResultLine.Topic = LanguageResources.ResourcesUtil.GetString(2312, CType(0, LanguageResources.LanguageSelection))

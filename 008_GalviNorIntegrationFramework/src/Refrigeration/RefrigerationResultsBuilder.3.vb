@@ -21,7 +21,7 @@ Namespace Refrigeration
             ' Each row reads its unit under its own index for the equipment type, so changing a
             ' row's index changes which stored unit it follows.
             Dim CurrentUnit As HeatLoad.Unit =
-                mobjUnitManager.GetUnitFor(Of HeatLoad.Unit)(BaseEquipmentType.DESUPERHEATER, 44)
+                CType(mobjUnitManager.GetUnitFor(BaseEquipmentType.DESUPERHEATER, 44), HeatLoad.Unit)
 
             ' The second argument is 2 for the desuperheater heat load rows and 1 for every other
             ' row in this builder.
@@ -81,7 +81,7 @@ Namespace Refrigeration
             ' Same pattern as the superheat row, but with its own unit index and topic, and with
             ' EnergyRemainingCondensingDesup as the value.
             Dim CurrentUnit As HeatLoad.Unit =
-                mobjUnitManager.GetUnitFor(Of HeatLoad.Unit)(BaseEquipmentType.DESUPERHEATER, 45)
+                CType(mobjUnitManager.GetUnitFor(BaseEquipmentType.DESUPERHEATER, 45), HeatLoad.Unit)
 
             Dim UnitsList As List(Of AUnit) =
                 UnitUtil.GetUnitsList(HeatLoad.Unit.BaseUnit, 2)
@@ -127,7 +127,7 @@ Namespace Refrigeration
             ' LMTD is a temperature difference, so it uses DeltaTemperature rather than
             ' Temperature, and its unit list is built from DeltaTemperature's base unit.
             Dim CurrentUnit As DeltaTemperature.Unit =
-                mobjUnitManager.GetUnitFor(Of DeltaTemperature.Unit)(BaseEquipmentType.DESUPERHEATER, 50)
+                CType(mobjUnitManager.GetUnitFor(BaseEquipmentType.DESUPERHEATER, 50), DeltaTemperature.Unit)
 
             Dim UnitsList As List(Of AUnit) =
                 UnitUtil.GetUnitsList(DeltaTemperature.Unit.BaseUnit, 1)
@@ -215,7 +215,7 @@ Namespace Refrigeration
         ''' <returns>Oil Initial Temperature.</returns>
         Private Function BuildOilcooler_OilInitialTemperatureLine(ByVal BaseEquip As Oilcooler, ByVal ProposedEquip As Oilcooler) As AbstractLineNode
             Dim CurrentUnit As Temperature.Unit =
-                mobjUnitManager.GetUnitFor(Of Temperature.Unit)(BaseEquipmentType.OILCOOLERREFRIGERATION, 20)
+                CType(mobjUnitManager.GetUnitFor(BaseEquipmentType.OILCOOLERREFRIGERATION, 20), Temperature.Unit)
 
             Dim UnitsList As List(Of AUnit) =
                 UnitUtil.GetUnitsList(Temperature.Unit.BaseUnit, 1)
@@ -268,7 +268,7 @@ Namespace Refrigeration
         ''' <returns>Oil Return Temperature.</returns>
         Private Function BuildOilcooler_OilReturnTemperatureLine(ByVal BaseEquip As Oilcooler, ByVal ProposedEquip As Oilcooler) As AbstractLineNode
             Dim CurrentUnit As Temperature.Unit =
-                mobjUnitManager.GetUnitFor(Of Temperature.Unit)(BaseEquipmentType.OILCOOLERREFRIGERATION, 21)
+                CType(mobjUnitManager.GetUnitFor(BaseEquipmentType.OILCOOLERREFRIGERATION, 21), Temperature.Unit)
 
             Dim UnitsList As List(Of AUnit) =
                 UnitUtil.GetUnitsList(Temperature.Unit.BaseUnit, 1)
@@ -314,7 +314,7 @@ Namespace Refrigeration
         ''' <returns>Energy Available For Cooling Oil.</returns>
         Private Function BuildOilcooler_EnergyAvailableCoolingOilLine(ByVal BaseEquip As Oilcooler, ByVal ProposedEquip As Oilcooler) As AbstractLineNode
             Dim CurrentUnit As HeatLoad.Unit =
-                mobjUnitManager.GetUnitFor(Of HeatLoad.Unit)(BaseEquipmentType.OILCOOLERREFRIGERATION, 22)
+                CType(mobjUnitManager.GetUnitFor(BaseEquipmentType.OILCOOLERREFRIGERATION, 22), HeatLoad.Unit)
 
             Dim UnitsList As List(Of AUnit) =
                 UnitUtil.GetUnitsList(HeatLoad.Unit.BaseUnit, 1)
@@ -366,7 +366,7 @@ Namespace Refrigeration
             ' The unit is looked up as AbstractVolumeFlow.Unit, while the unit list is built from
             ' VolumeFlowLiquid's base unit.
             Dim CurrentUnit As AbstractVolumeFlow.Unit =
-                mobjUnitManager.GetUnitFor(Of AbstractVolumeFlow.Unit)(BaseEquipmentType.OILCOOLERREFRIGERATION, 23)
+                CType(mobjUnitManager.GetUnitFor(BaseEquipmentType.OILCOOLERREFRIGERATION, 23), AbstractVolumeFlow.Unit)
 
             Dim UnitsList As List(Of AUnit) =
                 UnitUtil.GetUnitsList(VolumeFlowLiquid.Unit.BaseUnit, 1)
@@ -418,7 +418,7 @@ Namespace Refrigeration
         ''' <returns>Heat Recovered.</returns>
         Private Function BuildOilcooler_HeatRecoveredLine(ByVal BaseEquip As Oilcooler, ByVal ProposedEquip As Oilcooler) As AbstractLineNode
             Dim CurrentUnit As HeatLoad.Unit =
-                mobjUnitManager.GetUnitFor(Of HeatLoad.Unit)(BaseEquipmentType.OILCOOLERREFRIGERATION, 40)
+                CType(mobjUnitManager.GetUnitFor(BaseEquipmentType.OILCOOLERREFRIGERATION, 40), HeatLoad.Unit)
 
             Dim UnitsList As List(Of AUnit) =
                 UnitUtil.GetUnitsList(HeatLoad.Unit.BaseUnit, 1)
@@ -465,7 +465,7 @@ Namespace Refrigeration
         ''' <returns>Oil Inlet Temperature.</returns>
         Private Function BuildOilcooler_OilInletTemperatureLine(ByVal BaseEquip As Oilcooler, ByVal ProposedEquip As Oilcooler) As AbstractLineNode
             Dim CurrentUnit As Temperature.Unit =
-                mobjUnitManager.GetUnitFor(Of Temperature.Unit)(BaseEquipmentType.OILCOOLERREFRIGERATION, 41)
+                CType(mobjUnitManager.GetUnitFor(BaseEquipmentType.OILCOOLERREFRIGERATION, 41), Temperature.Unit)
 
             Dim UnitsList As List(Of AUnit) =
                 UnitUtil.GetUnitsList(Temperature.Unit.BaseUnit, 1)
@@ -513,7 +513,7 @@ Namespace Refrigeration
         ''' <returns>Oil Outlet Temperature.</returns>
         Private Function BuildOilcooler_OilOutletTemperatureLine(ByVal BaseEquip As Oilcooler, ByVal ProposedEquip As Oilcooler) As AbstractLineNode
             Dim CurrentUnit As Temperature.Unit =
-                mobjUnitManager.GetUnitFor(Of Temperature.Unit)(BaseEquipmentType.OILCOOLERREFRIGERATION, 42)
+                CType(mobjUnitManager.GetUnitFor(BaseEquipmentType.OILCOOLERREFRIGERATION, 42), Temperature.Unit)
 
             Dim UnitsList As List(Of AUnit) =
                 UnitUtil.GetUnitsList(Temperature.Unit.BaseUnit, 1)
@@ -563,7 +563,7 @@ Namespace Refrigeration
             ' same Toil_return value. It uses its own unit index and the heat recovery check, so
             ' the two rows can be hidden independently.
             Dim CurrentUnit As Temperature.Unit =
-                mobjUnitManager.GetUnitFor(Of Temperature.Unit)(BaseEquipmentType.OILCOOLERREFRIGERATION, 43)
+                CType(mobjUnitManager.GetUnitFor(BaseEquipmentType.OILCOOLERREFRIGERATION, 43), Temperature.Unit)
 
             Dim UnitsList As List(Of AUnit) =
                 UnitUtil.GetUnitsList(Temperature.Unit.BaseUnit, 1)

@@ -29,7 +29,7 @@ Namespace Refrigeration
         ''' </summary>
         Private Function BuildOilcooler_RemainingEnergyAvailableCoolingOilLine(BaseEquip As Oilcooler, ProposedEquip As Oilcooler) As AbstractLineNode
 
-            Dim objUnit As HeatLoad.Unit = CType(mobjUnitManager.GetUnitFor(BaseEquipmentType.OILCOOLERREFRIGERATION, Oilcooler.EnumOilcooler.HR_REMAININGENERGYAVAILABLECOOLINGOIL), HeatLoad.Unit)
+            Dim objUnit As HeatLoad.Unit = CType(mobjUnitManager.GetUnitFor(BaseEquipmentType.OILCOOLERREFRIGERATION, enumOilcooler.HR_RemainingEnergyAvailableCoolingOil), HeatLoad.Unit)
             Dim objListOfUnits = GalviNor.Units.UnitUtil.GetUnitsList(HeatLoad.Unit.BaseUnit, 2)
 
             Dim objStringFormat As New MeasureLineNode("Heat load")
@@ -70,7 +70,7 @@ Namespace Refrigeration
         ''' </summary>
         Private Function BuildOilcooler_LMTDInOilcoolerLine(BaseEquip As Oilcooler, ProposedEquip As Oilcooler) As AbstractLineNode
 
-            Dim objUnit As DeltaTemperature.Unit = CType(mobjUnitManager.GetUnitFor(BaseEquipmentType.OILCOOLERREFRIGERATION, Oilcooler.EnumOilcooler.HR_LMTDINOILCOOLER), DeltaTemperature.Unit)
+            Dim objUnit As DeltaTemperature.Unit = CType(mobjUnitManager.GetUnitFor(BaseEquipmentType.OILCOOLERREFRIGERATION, enumOilcooler.HR_LMTDInOilcooler), DeltaTemperature.Unit)
             Dim objListOfUnits = GalviNor.Units.UnitUtil.GetUnitsList(DeltaTemperature.Unit.BaseUnit, 1)
 
             Dim objStringFormat As New MeasureLineNode("Delta temperature")
@@ -103,7 +103,7 @@ Namespace Refrigeration
         ''' </summary>
         Private Function BuildOilcooler_OilFlowRateLineHR(BaseEquip As Oilcooler, ProposedEquip As Oilcooler) As AbstractLineNode
 
-            Dim objUnit As AbstractVolumeFlow.Unit = CType(mobjUnitManager.GetUnitFor(BaseEquipmentType.OILCOOLERREFRIGERATION, Oilcooler.EnumOilcooler.HR_OILFLOWRATE), AbstractVolumeFlow.Unit)
+            Dim objUnit As AbstractVolumeFlow.Unit = CType(mobjUnitManager.GetUnitFor(BaseEquipmentType.OILCOOLERREFRIGERATION, enumOilcooler.HR_OilFlowRate), AbstractVolumeFlow.Unit)
             Dim objListOfUnits = GalviNor.Units.UnitUtil.GetUnitsList(VolumeFlowLiquid.Unit.BaseUnit, 1)
 
             Dim objStringFormat As New MeasureLineNode("Volumetric flow (liquid)")

@@ -2,7 +2,6 @@ Namespace Refrigeration
 Partial Class frmCompressor
 
     Private components As System.ComponentModel.IContainer
-    Private mobjModelBase, mobjModelProposed As BaseFramework.Model.AUtilityModel
     Private mobjRefrigerationController As RefrigerationController
     Private dg As RefrigerationController
     Private mobjBaseEquip As Compressor
@@ -21,8 +20,6 @@ Partial Class frmCompressor
     Public Sub New(ByRef Controller As RefrigerationController, ByRef ModelBase As BaseFramework.Model.AUtilityModel, ByRef ModelProposed As BaseFramework.Model.AUtilityModel, ByVal EquipBase As BaseFramework.BaseEquipment, ByVal EquipProposed As BaseFramework.BaseEquipment)
         MyBase.New(Controller, ModelBase, ModelProposed)
         InitializeComponent()
-        mobjModelBase = ModelBase
-        mobjModelProposed = ModelProposed
         mobjRefrigerationController = Controller
         dg = Controller
 

@@ -38,7 +38,6 @@ Partial Class frmDesuperheater
 #End Region
 
     Private components As System.ComponentModel.IContainer
-    Private mobjModelBase, mobjModelProposed As BaseFramework.Model.AUtilityModel
     Private mobjBaseEquip As Desuperheater
     Private mobjProposedEquip As Desuperheater
     'Display flags: set while the form writes its own controls, so their change events are not taken as user edits
@@ -54,8 +53,6 @@ Partial Class frmDesuperheater
     Public Sub New(ByRef Controller As RefrigerationController, ByRef ModelBase As BaseFramework.Model.AUtilityModel, ByRef ModelProposed As BaseFramework.Model.AUtilityModel, ByVal EquipBase As BaseFramework.BaseEquipment, ByVal EquipProposed As BaseFramework.BaseEquipment)
         MyBase.New(Controller, ModelBase, ModelProposed)
         InitializeComponent()
-        mobjModelBase = ModelBase
-        mobjModelProposed = ModelProposed
 
         If EquipBase IsNot Nothing Then mobjBaseEquip = New Desuperheater(EquipBase, True)
         If EquipProposed IsNot Nothing Then mobjProposedEquip = New Desuperheater(EquipProposed, True)

@@ -33,7 +33,6 @@ Partial Class frmOilcooler
 #End Region
 
     Private components As System.ComponentModel.IContainer
-    Private mobjModelBase, mobjModelProposed As BaseFramework.Model.AUtilityModel
     Private mobjBaseEquip As Oilcooler
     Private mobjProposedEquip As Oilcooler
     'Display flags: set while the form writes its own controls, so their change events are not taken as user edits
@@ -49,8 +48,6 @@ Partial Class frmOilcooler
     Public Sub New(ByRef Controller As RefrigerationController, ByRef ModelBase As BaseFramework.Model.AUtilityModel, ByRef ModelProposed As BaseFramework.Model.AUtilityModel, ByVal EquipBase As BaseFramework.BaseEquipment, ByVal EquipProposed As BaseFramework.BaseEquipment)
         MyBase.New(Controller, ModelBase, ModelProposed)
         InitializeComponent()
-        mobjModelBase = ModelBase
-        mobjModelProposed = ModelProposed
 
         If EquipBase IsNot Nothing Then mobjBaseEquip = New Oilcooler(EquipBase, True)
         If EquipProposed IsNot Nothing Then mobjProposedEquip = New Oilcooler(EquipProposed, True)

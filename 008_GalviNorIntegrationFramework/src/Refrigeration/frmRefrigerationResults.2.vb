@@ -21,7 +21,6 @@ Partial Class frmRefrigerationResults
     Private Const STR_HELP_RESULTS As Integer = 20141
 #End Region
 
-    Private mobjModelBase, mobjModelProposed As BaseFramework.Model.AUtilityModel
     Private mobjRefrigerationController As RefrigerationController
     Private marrDecimalCache As New BaseFramework.CachedValue(Of Decimal)
     Private mboolIsDisplaying As Boolean = False
@@ -31,8 +30,6 @@ Partial Class frmRefrigerationResults
     Public Sub New(ByRef Controller As RefrigerationController, ByRef ModelBase As BaseFramework.Model.AUtilityModel, ByRef ModelProposed As BaseFramework.Model.AUtilityModel)
         MyBase.New(Controller, ModelBase, ModelProposed)
         InitializeComponent()
-        mobjModelBase = ModelBase
-        mobjModelProposed = ModelProposed
         mobjRefrigerationController = Controller
         ChangeRender(mobjRefrigerationController.ColorTheme())
         RefreshForm()

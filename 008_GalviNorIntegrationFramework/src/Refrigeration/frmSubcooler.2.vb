@@ -37,7 +37,6 @@ Partial Class frmSubcooler
 #End Region
 
     Private components As System.ComponentModel.IContainer
-    Private mobjModelBase, mobjModelProposed As BaseFramework.Model.AUtilityModel
     Private mobjBaseEquip As Subcooler
     Private mobjProposedEquip As Subcooler
     'Display flags: set while the form writes its own controls, so their change events are not taken as user edits
@@ -53,8 +52,6 @@ Partial Class frmSubcooler
     Public Sub New(ByRef Controller As RefrigerationController, ByRef ModelBase As BaseFramework.Model.AUtilityModel, ByRef ModelProposed As BaseFramework.Model.AUtilityModel, ByVal EquipBase As BaseFramework.BaseEquipment, ByVal EquipProposed As BaseFramework.BaseEquipment)
         MyBase.New(Controller, ModelBase, ModelProposed)
         InitializeComponent()
-        mobjModelBase = ModelBase
-        mobjModelProposed = ModelProposed
 
         If EquipBase IsNot Nothing Then mobjBaseEquip = New Subcooler(EquipBase, True)
         If EquipProposed IsNot Nothing Then mobjProposedEquip = New Subcooler(EquipProposed, True)

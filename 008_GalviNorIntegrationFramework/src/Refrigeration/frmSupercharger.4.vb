@@ -53,7 +53,6 @@ Partial Class frmSupercharger
 #End Region
 
     Private components As System.ComponentModel.IContainer
-    Private mobjModelBase, mobjModelProposed As BaseFramework.Model.AUtilityModel
     Private mobjBaseEquip As Supercharger
     Private mobjProposedEquip As Supercharger
     'Display flags: set while the form writes its own controls, so their change events are not taken as user edits
@@ -69,8 +68,6 @@ Partial Class frmSupercharger
     Public Sub New(ByRef Controller As RefrigerationController, ByRef ModelBase As BaseFramework.Model.AUtilityModel, ByRef ModelProposed As BaseFramework.Model.AUtilityModel, ByVal EquipBase As BaseFramework.BaseEquipment, ByVal EquipProposed As BaseFramework.BaseEquipment)
         MyBase.New(Controller, ModelBase, ModelProposed)
         InitializeComponent()
-        mobjModelBase = ModelBase
-        mobjModelProposed = ModelProposed
 
         If EquipBase IsNot Nothing Then mobjBaseEquip = New Supercharger(EquipBase, True)
         If EquipProposed IsNot Nothing Then mobjProposedEquip = New Supercharger(EquipProposed, True)

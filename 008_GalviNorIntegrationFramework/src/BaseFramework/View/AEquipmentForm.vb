@@ -75,15 +75,21 @@ Namespace BaseFramework.View
 
 #Region " Properties "
 
-        Public Overrides ReadOnly Property ModelBase As AUtilityModel
+        Public Overrides Property ModelBase As AUtilityModel
             Get
                 Return mobjModelBase
             End Get
+            Set(value As AUtilityModel)
+                mobjModelBase = value
+            End Set
         End Property
-        Public Overrides ReadOnly Property ModelProposed As AUtilityModel
+        Public Overrides Property ModelProposed As AUtilityModel
             Get
                 Return mobjModelProposed
             End Get
+            Set(value As AUtilityModel)
+                mobjModelProposed = value
+            End Set
         End Property
 
         Public MustOverride Property EquipmentBase() As BaseEquipment Implements IEquipmentForm.EquipmentBase

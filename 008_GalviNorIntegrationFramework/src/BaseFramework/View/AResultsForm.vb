@@ -70,16 +70,22 @@ Namespace BaseFramework.View
 #End Region
 
 #Region " Properties "
-        Public Overridable ReadOnly Property ModelBase As AUtilityModel
+        Public Overridable Property ModelBase As AUtilityModel
             Get
                 Return mobjModelBase
             End Get
+            Set(value As AUtilityModel)
+                mobjModelBase = value
+            End Set
         End Property
 
-        Public Overridable ReadOnly Property ModelProposed As AUtilityModel
+        Public Overridable Property ModelProposed As AUtilityModel
             Get
                 Return mobjModelProposed
             End Get
+            Set(value As AUtilityModel)
+                mobjModelProposed = value
+            End Set
         End Property
 
 #End Region

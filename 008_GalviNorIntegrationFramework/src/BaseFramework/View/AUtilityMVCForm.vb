@@ -14,11 +14,19 @@ Namespace BaseFramework.View
     Public MustInherit Class AUtilityMVCForm
         Inherits AMVCForm
 
+        ''' <summary>
+        ''' The models of a utility module, as the utility forms read them (Room ...).
+        ''' </summary>
+        Protected Shadows mobjModelBase As AUtilityModel
+        Protected Shadows mobjModelProposed As AUtilityModel
+
         Protected Sub New(ByRef Controller As AComplexUtilityController,
                           ByRef ModelBase As AUtilityModel,
                           ByRef ModelProposed As AUtilityModel)
 
             MyBase.New(Controller, ModelBase, ModelProposed)
+            mobjModelBase = ModelBase
+            mobjModelProposed = ModelProposed
         End Sub
 
     End Class
