@@ -17,7 +17,7 @@ Partial Public Class Analysis
     Private _DisposedValue As Boolean  ' To detect redundant calls  IDisposable
 
     Private _DiagnosisTable As DiagnosisTable
-    Private _TargetingResults As TargetingResults
+    Private _TargetingResults As NetworkForm.TargetingResults
     Private _UnitManager As PinchIIUnitManager
 
     ''' <summary>
@@ -80,7 +80,7 @@ Partial Public Class Analysis
 
         _DiagnosisTable = New DiagnosisTable(network, _UnitManager)
 
-        _TargetingResults = New TargetingResults(network, _UnitManager)
+        _TargetingResults = New NetworkForm.TargetingResults(network, _UnitManager)
 
         ' And evaluates both sides, so GetAnalysisType runs even when the network is not a
         ' TargetingNetwork.

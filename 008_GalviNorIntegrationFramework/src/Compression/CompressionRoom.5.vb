@@ -155,7 +155,7 @@ Namespace Compression
                                     Return New GalviNor.Units.CoolingLoad(-1)
                                 End If
                                 Select Case Compressor.ModulationStrategy
-                                    Case GalviNor.Integration.Framework.BaseFramework.Parser.ModulationStrategy.VariableSpeed, GalviNor.Integration.Framework.BaseFramework.Parser.ModulationStrategy.VariableDisplacement
+                                    Case GalviNor.Integration.Framework.BaseFramework.Parser.ModulationStrategy.VariableSpeed, GalviNor.Integration.Framework.BaseFramework.Parser.ModulationStrategy.TurnValveVariableDisplacement
                                         ' Oil heat is the power minus the share that heats the gas
                                         ' from Tin to the discharge temperature. For example, 100
                                         ' kW with Tin 293 K, discharge 353 K and part-load outlet
@@ -273,9 +273,9 @@ Namespace Compression
 
                 Select Case UnitDesired
                     Case GalviNor.Units.enumUnit.SI
-                        Return Capacity.Value(GalviNor.Units.AbstractVolumeFlow.Unit.KiloPerSecond) * AverageLoad / 100 * (1 - (timeStop / 100))
+                        Return Capacity.Value(CType(GalviNor.Units.AbstractVolumeFlow.Unit.KiloPerSecond, GalviNor.Units.AMeasure.Unit)) * AverageLoad / 100 * (1 - (timeStop / 100))
                     Case GalviNor.Units.enumUnit.US
-                        Return Capacity.Value(GalviNor.Units.AbstractVolumeFlow.Unit.cfm) * AverageLoad / 100 * (1 - (timeStop / 100))
+                        Return Capacity.Value(CType(GalviNor.Units.AbstractVolumeFlow.Unit.cfm, GalviNor.Units.AMeasure.Unit)) * AverageLoad / 100 * (1 - (timeStop / 100))
                 End Select
             Catch e As Exception
                 ExceptionAppend(e)

@@ -442,7 +442,7 @@ Namespace HeatExchange.PinchII.Model
                 Return Nothing
             End If
             Dim stream As PinchStream = Nothing
-            For Each item In Me.Network.NetworkItems.Values
+            For Each item As INetworkItem In Me.Network.NetworkItems.Values
                 ' Scans every item. If the matching item is not a PinchStream, the result is
                 ' Nothing.
                 If item.GUID = streamId Then
@@ -938,13 +938,13 @@ Namespace HeatExchange.PinchII.Model
             ' no parent, stop there
             If (Me.Network Is Nothing) Then Return sdl
             Dim otherStream As PinchStream = Nothing
-            For Each item In Me.Network.NetworkItems.Values
+            For Each item As INetworkItem In Me.Network.NetworkItems.Values
                 otherStream = TryCast(item, PinchStream)
                 If (otherStream Is Nothing) Then
                     ' not a stream
                     Continue For
                 End If
-                If (otherStream.IsHotColdOrUndefined <> Stream.HotColdOrUndefined.Hot) Then
+                If (otherStream.IsHotColdOrUndefined <> HeatExchange.Stream.HotColdOrUndefined.Hot) Then
                     ' not a hot stream
                     Continue For
                 End If
@@ -966,21 +966,21 @@ Namespace HeatExchange.PinchII.Model
         End Function
 
         Private Shared Function IsHotStream(ByVal candidate As PinchStream) As Boolean
-            Return candidate.IsHotColdOrUndefined = Stream.HotColdOrUndefined.Hot
+            Return candidate.IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Hot
         End Function
 
         Private Shared Function IsColdStream(candidate As PinchStream) As Boolean
-            Return candidate.IsHotColdOrUndefined = Stream.HotColdOrUndefined.Cold
+            Return candidate.IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Cold
         End Function
 
         Private Sub HandleStreamRemoved(removedStream As PinchStream)
             ' Uses the stream's role at the time of removal. A cold stream drops its whole row, a
             ' hot stream drops its column from every row, and a stream that is neither leaves the
             ' table unchanged.
-            If removedStream.IsHotColdOrUndefined = Stream.HotColdOrUndefined.Cold Then
+            If removedStream.IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Cold Then
                 _ExchangerCosts.Remove(removedStream.GUID)
             End If
-            If removedStream.IsHotColdOrUndefined = Stream.HotColdOrUndefined.Hot Then
+            If removedStream.IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Hot Then
                 For Each sdl In _ExchangerCosts
                     sdl.Value.Remove(removedStream.GUID)
                 Next

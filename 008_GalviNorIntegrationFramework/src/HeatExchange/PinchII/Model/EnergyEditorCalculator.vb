@@ -2,6 +2,7 @@ Imports GalviNor.Integration.Framework.HeatExchange
 Imports GalviNor.Units
 Imports GalviNor.Util
 Imports GalviNor.Integration.Framework.HeatExchange.PinchII.Model.ValidationRules
+Imports GalviNor.Util.UtilModule
 
 
 Namespace HeatExchange.PinchII.Model
@@ -87,6 +88,16 @@ Namespace HeatExchange.PinchII.Model
         End Property
 
         Private _ProcessStream As Stream
+
+        ' Property names, and the names the Item lookup gives warnings and messages under.
+        Private Const PROPERTY_DUTY_MESSAGE As String = "DutyMessage"
+        Private Const PROPERTY_DUTY_WARNING As String = "DutyWarning"
+        Private Const PROPERTY_TIN As String = "Tin"
+        Private Const PROPERTY_TIN_MESSAGE As String = "TinMessage"
+        Private Const PROPERTY_TIN_WARNING As String = "TinWarning"
+        Private Const PROPERTY_TOUT As String = "Tout"
+        Private Const PROPERTY_TOUT_MESSAGE As String = "ToutMessage"
+        Private Const PROPERTY_TOUT_WARNING As String = "ToutWarning"
 
         ''' <summary>
         ''' Energy, for each Energy Editor the (equivalent) Unit
@@ -258,7 +269,7 @@ Namespace HeatExchange.PinchII.Model
             End If
             ' A stream that is neither hot nor cold is returned by neither GetColdStream nor
             ' GetHotStream.
-            If CType(ProcessStream, PinchStream).IsHotColdOrUndefined = Stream.HotColdOrUndefined.Cold Then
+            If CType(ProcessStream, PinchStream).IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Cold Then
                 Return ProcessStream
             End If
             Return Nothing
@@ -279,7 +290,7 @@ Namespace HeatExchange.PinchII.Model
             If ProcessStream Is Nothing Then
                 Return Nothing
             End If
-            If CType(ProcessStream, PinchStream).IsHotColdOrUndefined = Stream.HotColdOrUndefined.Hot Then
+            If CType(ProcessStream, PinchStream).IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Hot Then
                 Return ProcessStream
             End If
             Return Nothing
@@ -450,7 +461,7 @@ Namespace HeatExchange.PinchII.Model
                 End If
                 ' For a hot stream temperatures fall along the segments, so the clamps run the
                 ' opposite way from a cold stream.
-                If CType(_ProcessStream, PinchStream).IsHotColdOrUndefined = Stream.HotColdOrUndefined.Hot Then
+                If CType(_ProcessStream, PinchStream).IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Hot Then
                     If (Tinitial > initialTemperature) Then
                         Tinitial = initialTemperature
                     End If
@@ -503,7 +514,7 @@ Namespace HeatExchange.PinchII.Model
             ' A hot stream cools, so Tout = Tin - Q / (split * MCp); a cold stream heats, so the
             ' quotient is added. Example: hot, Tin 150 °C, Q 60 kW, MCp 2, split 0.5: 150 - 60 / 1
             ' = 90 °C.
-            If CType(_StreamGroup, PinchStream).IsHotColdOrUndefined = Stream.HotColdOrUndefined.Hot Then
+            If CType(_StreamGroup, PinchStream).IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Hot Then
                 calculatedTemperature = initialTemperature - duty / (SplitRatio * MCp)
             Else
                 calculatedTemperature = duty / (SplitRatio * MCp) + initialTemperature
@@ -553,7 +564,7 @@ Namespace HeatExchange.PinchII.Model
                 If (i = number) Then
                     Tinitial = initialTemperature
                 End If
-                If CType(_StreamGroup, PinchStream).IsHotColdOrUndefined = Stream.HotColdOrUndefined.Hot Then
+                If CType(_StreamGroup, PinchStream).IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Hot Then
                     calculatedTemperature = Tinitial - (duty - tmpDuty) / (SplitRatio * MCp)
                     If calculatedTemperature >= Tfinal Then
                         Return New Temperature(calculatedTemperature, Temperature.Unit.Celsius)

@@ -30,6 +30,7 @@ Namespace HeatExchange.PinchII.Model
         Private _CreationTime As Date
         <DebuggerBrowsable(DebuggerBrowsableState.Never)> _
         Private _IsUnknownCalculatorActive As Boolean
+        Private _UnknownCalculator As StreamPropertyCalculator
 
 #End Region
 
