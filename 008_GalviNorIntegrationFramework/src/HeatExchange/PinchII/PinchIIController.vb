@@ -57,6 +57,15 @@ Namespace HeatExchange.PinchII
 
 #Region "Constructors"
 
+		''' <summary>
+		''' For the XML serializer (the project file and its cache): an empty model and no main
+		''' controller; the main controller takes the networks over through the copy constructor.
+		''' </summary>
+		Public Sub New()
+			MyBase.New(Nothing)
+			_Model = New PinchIIModel
+		End Sub
+
 		Public Sub New(ByRef MainController As BaseMainController)
 			MyBase.New(MainController)
 

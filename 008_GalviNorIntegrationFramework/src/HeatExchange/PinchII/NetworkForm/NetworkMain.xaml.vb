@@ -151,8 +151,8 @@ Partial Public Class NetworkMain : Inherits UserControl : Implements INetworkVie
         ' their host empty.
         errorBarStreamsHoster.Content = _ErrorBarStreams
         errorBarGridHoster.Content = _ErrorBarGrid
-        _errorBarTargetingExchangersHoster.Content = _ErrorBarTargetingExchangers
-        _errorBarTargetingStreamsHoster.Content = 
+        errorBarTargetingExchangersHoster.Content = _ErrorBarTargetingExchangers
+        errorBarTargetingStreamsHoster.Content = 
          _ErrorBarTargetingStreams
         economicHoster.Content = _Economics
         tabEffluentStreams.Content = _EffluentsTable
