@@ -61,3 +61,48 @@ Namespace HeatExchange.PinchII.NetworkForm
     End Class
 
 End Namespace
+
+Namespace HeatExchange.PinchII.NetworkForm
+
+    ''' <summary>
+    ''' Shows a measure (or, in a multi-binding, the first measure of the values) as its value and
+    ''' unit.
+    ''' </summary>
+    Public Class UnitValueConverter
+        Implements IValueConverter, IMultiValueConverter
+
+        Public Function Convert(ByVal value As Object, ByVal targetType As Type, ByVal parameter As Object, ByVal culture As CultureInfo) As Object Implements IValueConverter.Convert
+            If value Is Nothing Then Return ""
+            Return value.ToString()
+        End Function
+
+        Public Function ConvertBack(ByVal value As Object, ByVal targetType As Type, ByVal parameter As Object, ByVal culture As CultureInfo) As Object Implements IValueConverter.ConvertBack
+            Return DependencyProperty.UnsetValue
+        End Function
+
+        Public Function ConvertValues(ByVal values() As Object, ByVal targetType As Type, ByVal parameter As Object, ByVal culture As CultureInfo) As Object Implements IMultiValueConverter.Convert
+            If values Is Nothing OrElse values.Length = 0 Then Return ""
+            Return Convert(values(0), targetType, parameter, culture)
+        End Function
+
+        Public Function ConvertValuesBack(ByVal value As Object, ByVal targetTypes() As Type, ByVal parameter As Object, ByVal culture As CultureInfo) As Object() Implements IMultiValueConverter.ConvertBack
+            Return Nothing
+        End Function
+    End Class
+
+    ''' <summary>
+    ''' Whether a fixed temperature of a unit can be entered: when the unit names its type.
+    ''' </summary>
+    Public Class FixTemperatureIsEnableConverter
+        Implements IValueConverter
+
+        Public Function Convert(ByVal value As Object, ByVal targetType As Type, ByVal parameter As Object, ByVal culture As CultureInfo) As Object Implements IValueConverter.Convert
+            Return value IsNot Nothing
+        End Function
+
+        Public Function ConvertBack(ByVal value As Object, ByVal targetType As Type, ByVal parameter As Object, ByVal culture As CultureInfo) As Object Implements IValueConverter.ConvertBack
+            Return DependencyProperty.UnsetValue
+        End Function
+    End Class
+
+End Namespace
