@@ -42,7 +42,7 @@ Partial Public Class frmDiagramViewerComp
     Public Sub New(ByRef Controller As Compression.CompressionController, ByRef formCompressor As Compression.frmCompressor, ByVal ModelBase As Compression.CompressionModel, ByVal ModelProposed As Compression.CompressionModel, ByVal EquipBase As Compression.Compressor, ByVal EquipProposed As Compression.Compressor)
         'Construction du formulaire
         '--------------------------
-        Dim currentForm As Form = Me
+        Dim currentForm As System.Windows.Forms.Form = Me
         ' Called with the bare form before InitializeComponent creates any control, in line
         ' with the language remark above.
         InitializeForm(currentForm)
@@ -118,13 +118,13 @@ Partial Public Class frmDiagramViewerComp
         UcEquipmentBar1.ShowPrintIcon = False
         UcEquipmentBar1.ShowSeparator = False
 
-        rbShowBase.Text = ResourcesUtil.GetString(STR_BASE_CASE, Nothing)
+        rbShowBase.Text = ResourcesUtil.GetString(STR_BASE_CASE)
         ' A case with no equipment cannot be selected.
         If mobjBaseEquip Is Nothing Then
             rbShowBase.Enabled = False
         End If
 
-        rbShowProposed.Text = ResourcesUtil.GetString(STR_PROPOSED_CASE, Nothing)
+        rbShowProposed.Text = ResourcesUtil.GetString(STR_PROPOSED_CASE)
         If mobjProposedEquip Is Nothing Then
             rbShowProposed.Enabled = False
         End If
@@ -277,7 +277,7 @@ Partial Public Class frmDiagramViewerComp
 
         ' The Click handler is attached by index 0, so Copy must stay the first menu item.
         Dim myCm As New ContextMenuStrip
-        myCm.Items.Add(ResourcesUtil.GetString(STR_COPY, Nothing))
+        myCm.Items.Add(ResourcesUtil.GetString(STR_COPY))
         myCm.Items(0).Name = "cmdCopy"
 
         Me.ContextMenuStrip = myCm
@@ -317,7 +317,7 @@ Partial Public Class frmDiagramViewerComp
         If Not mobjBaseEquip Is Nothing Then
             ' The items are tagged with the short base-case label so log entries show which
             ' case they came from.
-            Dim validationItemSmall As Stack(Of ValidationItem) = mobjModelBase.Room.ValidateEquipment(mobjBaseEquip.Name, ResourcesUtil.GetString(STR_BASE_SMALL, Nothing), Nothing)
+            Dim validationItemSmall As Stack(Of ValidationItem) = mobjModelBase.Room.ValidateEquipment(mobjBaseEquip.Name, ResourcesUtil.GetString(STR_BASE_SMALL), Nothing)
             ' Text boxes are marked only while the base case is shown, but the error log
             ' always receives the items.
             If showBase Then

@@ -66,8 +66,8 @@ Namespace Compression
                 Dim dControls() As TD.SandDock.DockControl = mobjDockingManager.GetDockControls()
                 For Each dc As TD.SandDock.DockControl In dControls
                     If TypeOf dc Is TD.SandDock.TabbedDocument Then
-                        If TypeOf CType(dc, TD.SandDock.TabbedDocument).Controls.Item(0) Is Form Then
-                            Dim frm As Form = CType(CType(dc, TD.SandDock.TabbedDocument).Controls.Item(0), Form)
+                        If TypeOf CType(dc, TD.SandDock.TabbedDocument).Controls.Item(0) Is System.Windows.Forms.Form Then
+                            Dim frm As System.Windows.Forms.Form = CType(CType(dc, TD.SandDock.TabbedDocument).Controls.Item(0), System.Windows.Forms.Form)
                             If frm.Text = Empty.Name Then bInList = True
                         End If
                     End If
@@ -334,7 +334,7 @@ Namespace Compression
                 oTypeOfEquipment = oEquipmentProposed.EquipmentType
             End If
 
-            Dim frm As Form = Nothing
+            Dim frm As System.Windows.Forms.Form = Nothing
             ' Only compressors and cooling systems have a form; any other type, such as a
             ' centralized aftercooler, opens no tab.
             Select Case oTypeOfEquipment
@@ -388,7 +388,7 @@ Namespace Compression
             Dim bReturn As Boolean = Me._MainController.ChangeSelectedTab(LanguageResources.ResourcesUtil.GetString(STR_COMPRESSED_AIR_RESULTS, LanguageResources.LanguageSelection.Current))
             If bReturn Then Exit Sub
 
-            Dim frm As Form
+            Dim frm As System.Windows.Forms.Form
             frm = New frmCompressionResults(Me, mobjModelBase, mobjModelProposed)
             frm.Name = LanguageResources.ResourcesUtil.GetString(STR_COMPRESSED_AIR_RESULTS, LanguageResources.LanguageSelection.Current)
             frm.Dock = DockStyle.Fill

@@ -223,6 +223,14 @@ Namespace Compression
         Private FormDiagramViewer As frmDiagramViewerComp = Nothing
 
 #Region " NEW "
+        ''' <summary>
+        ''' For the XML serializer, which reads the controller of a project file into a bare one;
+        ''' New(CompressionData, MainController) then builds the working controller from it.
+        ''' </summary>
+        Public Sub New()
+            MyBase.New(Nothing)
+        End Sub
+
         Public Sub New(ByVal MainController As GalviNor.Integration.Framework.BaseFramework.BaseMainController)
             MyBase.New(MainController)
 

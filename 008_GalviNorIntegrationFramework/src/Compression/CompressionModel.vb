@@ -180,10 +180,10 @@ Namespace Compression
             ' with "".
             If lstStreamsName.Count > 0 Then
                 For Each strStream In lstStreamsName
-                    RaiseUpdateStream(strStream)
+                    RaiseUpdateStream(strStream, mobjController.IsModelBaseOrProposed(Me))
                 Next
             Else
-                RaiseUpdateStream(strStreamName)
+                RaiseUpdateStream(strStreamName, mobjController.IsModelBaseOrProposed(Me))
             End If
         End Sub
 
@@ -362,7 +362,7 @@ Namespace Compression
                     Next
             End Select
             MyBase.OnEquipmentChanged(New EquipmentChangedEventArgs(EquipmentName, EquipmentChanged.Removed))
-            RaiseUpdateStream(strOldStreamName)
+            RaiseUpdateStream(strOldStreamName, mobjController.IsModelBaseOrProposed(Me))
         End Sub
 
         Public Function ParseCompressorName(ByVal CompressorName As String) As String
@@ -568,7 +568,7 @@ Namespace Compression
                     Dim objParent = TryCast(objEquipment, IValidateEquipment)
                     ' Validation runs before calculation, and TemperatureMax is read only after
                     ' the new results are assigned. The value is returned in Celsius.
-                    objParent.ValidateEquipment()
+                    objParent.ValidateEquipment("")
                 End If
                 DirectCast(objEquipment, CoolingSystem).CoolingSystemResults = CType(mobjRoom.CalculateEquipment(objEquipment.Name, BaseEquipmentType.COOLINGSYSTEM), CoolingSystemResults)
                 Return New Temperature(CType(objEquipment, IHeatRecoveryEquipmentResults).TemperatureMax, Temperature.Unit.Celsius)

@@ -42,7 +42,7 @@ Namespace Compression
             If Not ProposedEquip Is Nothing Then
                 strCoolingSystemName = ProposedEquip.Name
             End If
-            tdnLineNode.Topic = GetString(LanguageResources.ResourcesString.DESCRIPTION_COOLING_INLETWATERTEMP_WITHHR, LanguageSelection.Selected)
+            tdnLineNode.Topic = GetString(LanguageResources.ResourcesString.DESCRIPTION_COOLING_INLETWATERTEMP_WITHHR, LanguageResources.LanguageSelection.Selected)
             tdnLineNode.Unit = TemperatureUnit
             tdnLineNode.UnitsList = TemperatureUnitList
             tdnLineNode.DecimalPrecision = 1
@@ -61,7 +61,7 @@ Namespace Compression
             ' further down does not remove it from tdnLineNode.Nodes.
             Dim tdnChildLineNode As MeasureLineNode = New MeasureLineNode("Temperature")
             tdnLineNode.Nodes.Add(tdnChildLineNode)
-            tdnChildLineNode.Topic = GetString(LanguageResources.ResourcesString.DESCRIPTION_COOLING_INLETWATERTEMP_IN_INTERCOOLER_WITHHR, LanguageSelection.Selected)
+            tdnChildLineNode.Topic = GetString(LanguageResources.ResourcesString.DESCRIPTION_COOLING_INLETWATERTEMP_IN_INTERCOOLER_WITHHR, LanguageResources.LanguageSelection.Selected)
             tdnChildLineNode.Unit = TemperatureUnit
             tdnChildLineNode.UnitsList = TemperatureUnitList
             tdnChildLineNode.DecimalPrecision = 1
@@ -101,7 +101,7 @@ Namespace Compression
                                         ' The topic is built as name & resource text & key & ")".
                                         ' For example, compressor "C1" with stage key 2 gives "C1"
                                         ' & text & "2)".
-                                        tdnCompStageLineNode.Topic = objCompressor.Name & GetString(LanguageResources.ResourcesString.DESCRIPTION_COMPRESSORSTAGE_INTERCOOLERTOUT, LanguageSelection.Selected) & CType(intCompStageKey, String) & ")"
+                                        tdnCompStageLineNode.Topic = objCompressor.Name & GetString(LanguageResources.ResourcesString.DESCRIPTION_COMPRESSORSTAGE_INTERCOOLERTOUT, LanguageResources.LanguageSelection.Selected) & CType(intCompStageKey, String) & ")"
                                         tdnCompStageLineNode.TopicLinked = True
                                         tdnCompStageLineNode.Unit = TemperatureUnit
                                         tdnCompStageLineNode.UnitsList = TemperatureUnitList
@@ -169,7 +169,7 @@ Namespace Compression
                                         If boolFoundFound = False Then
                                             Dim tdnCompStageLineNode As MeasureLineNode = New MeasureLineNode("Temperature")
                                             tdnChildLineNode.Nodes.Add(tdnCompStageLineNode)
-                                            tdnCompStageLineNode.Topic = objProposedCompressor.Name & GetString(LanguageResources.ResourcesString.DESCRIPTION_COMPRESSORSTAGE_INTERCOOLERTOUT, LanguageSelection.Selected) & CType(intCompStageKey, String) & ")"
+                                            tdnCompStageLineNode.Topic = objProposedCompressor.Name & GetString(LanguageResources.ResourcesString.DESCRIPTION_COMPRESSORSTAGE_INTERCOOLERTOUT, LanguageResources.LanguageSelection.Selected) & CType(intCompStageKey, String) & ")"
                                             tdnCompStageLineNode.TopicLinked = True
                                             tdnCompStageLineNode.Unit = TemperatureUnit
                                             tdnCompStageLineNode.UnitsList = TemperatureUnitList
@@ -190,7 +190,7 @@ Namespace Compression
             ' aftercooler node.
             tdnChildLineNode = New MeasureLineNode("Temperature")
             tdnLineNode.Nodes.Add(tdnChildLineNode)
-            tdnChildLineNode.Topic = GetString(LanguageResources.ResourcesString.DESCRIPTION_COOLING_INLETWATERTEMP_IN_AFTERCOOLER_WITHHR, LanguageSelection.Selected)
+            tdnChildLineNode.Topic = GetString(LanguageResources.ResourcesString.DESCRIPTION_COOLING_INLETWATERTEMP_IN_AFTERCOOLER_WITHHR, LanguageResources.LanguageSelection.Selected)
             tdnChildLineNode.Unit = TemperatureUnit
             tdnChildLineNode.UnitsList = TemperatureUnitList
             tdnChildLineNode.DecimalPrecision = 1
@@ -304,7 +304,7 @@ Namespace Compression
             ' The aftercooler node stays attached. The variable now holds the oil cooler node.
             tdnChildLineNode = New MeasureLineNode("Temperature")
             tdnLineNode.Nodes.Add(tdnChildLineNode)
-            tdnChildLineNode.Topic = GetString(LanguageResources.ResourcesString.DESCRIPTION_COOLING_INLETWATERTEMP_IN_OILCOOLER_WITHHR, LanguageSelection.Selected)
+            tdnChildLineNode.Topic = GetString(LanguageResources.ResourcesString.DESCRIPTION_COOLING_INLETWATERTEMP_IN_OILCOOLER_WITHHR, LanguageResources.LanguageSelection.Selected)
             tdnChildLineNode.Unit = TemperatureUnit
             tdnChildLineNode.UnitsList = TemperatureUnitList
             tdnChildLineNode.DecimalPrecision = 1
@@ -425,7 +425,7 @@ Namespace Compression
             If Not ProposedEquip Is Nothing Then
                 strCoolingSystemName = ProposedEquip.Name
             End If
-            tdnLineNode.Topic = GetString(LanguageResources.ResourcesString.DESCRIPTION_COOLING_OUTLETWATERTEMP_WITHHR, LanguageSelection.Selected)
+            tdnLineNode.Topic = GetString(LanguageResources.ResourcesString.DESCRIPTION_COOLING_OUTLETWATERTEMP_WITHHR, LanguageResources.LanguageSelection.Selected)
             tdnLineNode.Unit = TemperatureUnit
             tdnLineNode.UnitsList = TemperatureUnitList
             tdnLineNode.DecimalPrecision = 1

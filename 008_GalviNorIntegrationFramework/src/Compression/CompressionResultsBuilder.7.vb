@@ -30,7 +30,7 @@ Namespace Compression
             ' InitialCoolingWaterAirTemperatureWithoutHR on CoolingSystem is not caught at compile
             ' time; GetProperty returns Nothing for an unknown name.
             Dim objTempUnit As Temperature.Unit = CType(Me.mobjUnitManager.GetUnitFor(BaseEquipmentType.COOLINGSYSTEM, enumCoolingSystem.HRP_InitialCoolingWaterAirTemperature), Temperature.Unit)
-            Dim objTempUnits As List(Of AUnit) = UnitUtil.GetUnitsList(Temperature.Unit.BaseUnit, 1)
+            Dim objTempUnits As List(Of AUnit) = UnitUtil.GetUnitsList(Temperature.Unit.BaseUnit, 1).ToList()
             Dim objLine, objPartOfLine, Subpart As MeasureLineNode
 
             'Create the main line 

@@ -232,7 +232,7 @@ Namespace Compression
             Try
                 Dim Tmin As Decimal = GetInitialCoolingTemperatureMin(CoolingSystem.Name, CoolingSystem.IsDirectHeatRecovery)
 
-                If Not Tmin.IsValidNumber Then Tmin = CoolingSystem.CoolingWaterAirTemp.Value(Temperature.Unit.Celsius)
+                If Not IsValidNumber(Tmin) Then Tmin = CoolingSystem.CoolingWaterAirTemp.Value(Temperature.Unit.Celsius)
 
                 Return Tmin
             Catch ex As Exception
@@ -247,7 +247,7 @@ Namespace Compression
         Public Function CoolingTemperature(CentralizedAftercooler As CentralizedAftercooler) As Decimal
             If CentralizedAftercooler Is Nothing Then Return 0D
 
-            If CentralizedAftercooler.CoolingSystemName.IsNullOrEmptyString Then Return CentralizedAftercooler.InitialCoolingWaterAirTemp
+            If IsNullOrEmptyString(CentralizedAftercooler.CoolingSystemName) Then Return CentralizedAftercooler.InitialCoolingWaterAirTemp
 
             Dim eq As BaseFramework.BaseEquipment = Me.marrEquipments.Find(CentralizedAftercooler.CoolingSystemName)
 

@@ -252,7 +252,7 @@ Namespace Compression
           End If
 
           'CALCUL DE LA PUISSANCE AU COMPRESSEUR IDEAL (KW)
-          Result.PowerUsageIdealCompressor = 0.000278 * Q.Value(AbstractVolumeFlow.Unit.cfm) / 35.287552 * 60 * (((((ps + 14.7D) - DPinletfilter) / 14.7D) * 101.325)) * Math.Log(Result.P_ratio_per_stage)
+          Result.PowerUsageIdealCompressor = 0.000278 * Q.Value(CType(AbstractVolumeFlow.Unit.cfm, GalviNor.Units.AMeasure.Unit)) / 35.287552 * 60 * (((((ps + 14.7D) - DPinletfilter) / 14.7D) * 101.325)) * Math.Log(Result.P_ratio_per_stage)
 
           Return Result
         Else

@@ -181,7 +181,7 @@ Namespace Compression
                         If (Not Me.IsValid) Then Return -1.0
 
                         If ([Compressor].Type_Compressor = CompressorType.ScrewOilInjected) Then
-                            QOilFullLoad = GetCompressorCapacity([Compressor]).Value(Units.AbstractVolumeFlow.Unit.KiloPerSecond) * (hTSupplyAir - hIn)
+                            QOilFullLoad = GetCompressorCapacity([Compressor]).Value(CType(Units.AbstractVolumeFlow.Unit.KiloPerSecond, GalviNor.Units.AMeasure.Unit)) * (hTSupplyAir - hIn)
                         Else
                             QOilFullLoad = 0.0
                         End If
@@ -256,9 +256,9 @@ Namespace Compression
                 If ([Compressor].CompressorStage.ContainsKey(1)) Then
                     ' Ambient Celsius + 273.15 gives Kelvin. Results are in metric units, and 0 is
                     ' returned when neither first-stage key 1 nor -1 exists.
-                    Return AirFlowAverageLoad([Compressor], TryParse([Compressor].AmbientAirTemperature.Value(Temperature.Unit.Celsius)) + 273.15D, Units.enumUnit.Metric)
+                    Return AirFlowAverageLoad([Compressor], TryParse([Compressor].AmbientAirTemperature.Value(Temperature.Unit.Celsius)) + 273.15D, Units.enumUnit.SI)
                 ElseIf ([Compressor].CompressorStage.ContainsKey(-1)) Then
-                    Return AirFlowAverageLoad([Compressor], TryParse([Compressor].AmbientAirTemperature.Value(Temperature.Unit.Celsius)) + 273.15D, Units.enumUnit.Metric)
+                    Return AirFlowAverageLoad([Compressor], TryParse([Compressor].AmbientAirTemperature.Value(Temperature.Unit.Celsius)) + 273.15D, Units.enumUnit.SI)
                 Else
                     Return 0
                 End If
@@ -275,9 +275,9 @@ Namespace Compression
 
                 ' Delivery is read in kg/s. It is 0 when no first stage is keyed 1 or -1.
                 If ([Compressor].CompressorStage.ContainsKey(1)) Then
-                    Return compressorCapacity.Value(Units.AbstractVolumeFlow.Unit.KiloPerSecond)
+                    Return compressorCapacity.Value(CType(Units.AbstractVolumeFlow.Unit.KiloPerSecond, GalviNor.Units.AMeasure.Unit))
                 ElseIf ([Compressor].CompressorStage.ContainsKey(-1)) Then
-                    Return compressorCapacity.Value(Units.AbstractVolumeFlow.Unit.KiloPerSecond)
+                    Return compressorCapacity.Value(CType(Units.AbstractVolumeFlow.Unit.KiloPerSecond, GalviNor.Units.AMeasure.Unit))
                 Else
                     Return 0
                 End If
@@ -346,10 +346,10 @@ Namespace Compression
                         ' discharge pressure into an absolute one. For example, 1000 cfm, Pin
                         ' 14.7, 100 psig, Tafter 308 K and Tin 298 K give 1000 × 14.7 / 114.7 ×
                         ' 308 / 298 ≈ 132.46 cfm. The base case also multiplies by Tin / Tambient.
-                        CompressorCapacityDischargePressure = (CompressorCapacity.Value(Units.AbstractVolumeFlow.Unit.cfm) * CompressorPinRef) / (([Compressor].DischargePressure.Value(Units.Pressure.Unit.psiG) + 14.7)) * ([Compressor].TemperatureAfterAftercooler.Value(Units.Temperature.Unit.Kelvin) / CompressorTinRef) * (CompressorTinRef / TAmbiantKelvin)
+                        CompressorCapacityDischargePressure = (CompressorCapacity.Value(CType(Units.AbstractVolumeFlow.Unit.cfm, GalviNor.Units.AMeasure.Unit)) * CompressorPinRef) / (([Compressor].DischargePressure.Value(Units.Pressure.Unit.psiG) + 14.7)) * ([Compressor].TemperatureAfterAftercooler.Value(Units.Temperature.Unit.Kelvin) / CompressorTinRef) * (CompressorTinRef / TAmbiantKelvin)
                         Return CompressorCapacityDischargePressure
                     Else
-                        CompressorCapacityDischargePressure = (CompressorCapacity.Value(Units.AbstractVolumeFlow.Unit.cfm) * CompressorPinRef) / (([Compressor].DischargePressure.Value(Units.Pressure.Unit.psiG) + 14.7)) * ([Compressor].TemperatureAfterAftercooler.Value(Units.Temperature.Unit.Kelvin) / CompressorTinRef)
+                        CompressorCapacityDischargePressure = (CompressorCapacity.Value(CType(Units.AbstractVolumeFlow.Unit.cfm, GalviNor.Units.AMeasure.Unit)) * CompressorPinRef) / (([Compressor].DischargePressure.Value(Units.Pressure.Unit.psiG) + 14.7)) * ([Compressor].TemperatureAfterAftercooler.Value(Units.Temperature.Unit.Kelvin) / CompressorTinRef)
                         Return CompressorCapacityDischargePressure
                     End If
 
@@ -400,7 +400,7 @@ Namespace Compression
         'Active power store droit total kW (PowerTotal / EnergyEfficiencyConstant)
         Private Function SpecificPowerUsage(ByRef [Compressor] As Compressor) As Decimal
             Try
-                Dim _AirFlowAverageLoad As Decimal = AirFlowAverageLoad([Compressor], [Compressor].AmbientAirTemperature.Value(Temperature.Unit.Celsius) + 273.15D, Units.enumUnit.Imperial)
+                Dim _AirFlowAverageLoad As Decimal = AirFlowAverageLoad([Compressor], [Compressor].AmbientAirTemperature.Value(Temperature.Unit.Celsius) + 273.15D, Units.enumUnit.US)
                 If (IsValidDenominator(_AirFlowAverageLoad)) Then
                     ' Power including motor losses per imperial average-load air flow, scaled by
                     ' 100. For example, 97.83 kW over 450 gives ≈ 21.74. A zero or invalid flow

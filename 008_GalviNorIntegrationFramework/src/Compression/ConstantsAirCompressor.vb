@@ -19,6 +19,16 @@ Public Module Constante
 End Module
 
 ''' <summary>
+''' The two stages a new compressor starts with (Compressor.InitializeCompressor): the aftercooler
+''' of the single unit and the first intercooler; UpdateCompressorStages then fits the intercoolers
+''' to NbOfStage.
+''' </summary>
+Public Enum enumCompressorStageName
+    SingleUnit = AFTERCOOLER_INDEX
+    FirstStage = 1
+End Enum
+
+''' <summary>
 ''' Stage keys of CompressorStage the results builder names: StageOil the oil cooler; Main and
 ''' Booster the two keys it tests before the others (every key is tested once either way).
 ''' </summary>

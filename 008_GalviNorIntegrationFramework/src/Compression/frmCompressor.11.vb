@@ -22,7 +22,7 @@ Partial Public Class frmCompressor : Inherits AEquipmentForm : Implements ICompr
         Dim newUnit As AUnit = CType(Me.UcCoolTemperatureAfterIntercoolers.ComboBox1.SelectedItem, AUnit)
         ' With no selection the temperature base unit is used, so SetUnitFor and the Value
         ' conversions below never receive Nothing.
-        If newUnit Is Nothing Then newUnit = Temperature.Unit.BaseUnit()
+        If newUnit Is Nothing Then newUnit = Temperature.Unit.BaseUnit
 
         ' The unit is recorded before any equipment is touched, so the choice is kept even when
         ' neither base nor proposed equipment exists yet.
@@ -59,7 +59,7 @@ Partial Public Class frmCompressor : Inherits AEquipmentForm : Implements ICompr
         If mboolIsDisplayingInBase Then Exit Sub
         If mboolIsDisplayingInProposed Then Exit Sub
         Dim newUnit As AUnit = CType(Me.UcCoolTemperatureAfterAftercooler.ComboBox1.SelectedItem, AUnit)
-        If newUnit Is Nothing Then newUnit = Temperature.Unit.BaseUnit()
+        If newUnit Is Nothing Then newUnit = Temperature.Unit.BaseUnit
 
         mobjCompressionController.UnitManager.SetUnitFor(BaseEquipmentType.COMPRESSORCOMPRESSEDAIR, enumCompressor.TemperatureAfterAftercooler, newUnit)
 
@@ -245,7 +245,7 @@ Partial Public Class frmCompressor : Inherits AEquipmentForm : Implements ICompr
         If mboolIsDisplayingInBase Then Exit Sub
         If mboolIsDisplayingInProposed Then Exit Sub
         Dim newUnit As AUnit = CType(Me.UcCoolAverageAirIntake.ComboBox1.SelectedItem, AUnit)
-        If newUnit Is Nothing Then newUnit = Temperature.Unit.BaseUnit()
+        If newUnit Is Nothing Then newUnit = Temperature.Unit.BaseUnit
 
         mobjCompressionController.UnitManager.SetUnitFor(BaseEquipmentType.COMPRESSORCOMPRESSEDAIR, enumCompressor.AverageAirGasIntake, newUnit)
 
@@ -262,7 +262,7 @@ Partial Public Class frmCompressor : Inherits AEquipmentForm : Implements ICompr
         If mboolIsDisplayingInBase Then Exit Sub
         If mboolIsDisplayingInProposed Then Exit Sub
         Dim newUnit As AUnit = CType(Me.UcCoolAverageAirGasLeakACFM.ComboBox1.SelectedItem, AUnit)
-        If newUnit Is Nothing Then newUnit = Temperature.Unit.BaseUnit()
+        If newUnit Is Nothing Then newUnit = Temperature.Unit.BaseUnit
 
         mobjCompressionController.UnitManager.SetUnitFor(BaseEquipmentType.COMPRESSORCOMPRESSEDAIR, enumCompressor.AverageAirGasLeak, newUnit)
 

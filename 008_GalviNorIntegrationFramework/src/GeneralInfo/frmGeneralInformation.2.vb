@@ -54,10 +54,6 @@ Partial Public Class frmGeneralInformation
         Util.Form.DefaultBehavior.DefaultBehavior.InitializeForm(Me)
         ' This call is required by the Windows Form Designer.
         InitializeComponent()
-        ' Wired after InitializeComponent because cmdOK is created there. Adding the handler
-        ' before that would hit a Nothing field.
-        AddHandler cmdOK.Click, AddressOf cmdOK_Click
-
         ' CustomFuelUpdated is this form's own event, so raising it runs CustomFuel_Updated here
         ' as well as in any outside subscriber.
         AddHandler CustomFuelUpdated, AddressOf CustomFuel_Updated
@@ -71,7 +67,7 @@ Partial Public Class frmGeneralInformation
         marrCustomControls = New List(Of CustomControls)
 
         ' These run after mobjGeneralInformations is assigned, so they can read the copy.
-        InitializeLabels()
+        UpdateFormLabels()
         UpdateHelpInfo()
         InitializeComboUnits()
         InitializeWaterUnits()

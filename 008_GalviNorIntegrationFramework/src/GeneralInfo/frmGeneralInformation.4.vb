@@ -300,7 +300,7 @@ Partial Public Class frmGeneralInformation
         ' The flag is raised while handlers are wired, so handlers that fire during wiring can
         ' tell the form is still loading.
         mboolIsLoading = True
-        AddEventHandlers()
+        IForm_AddEventHandlers()
         mboolIsLoading = False
         ' Controls are filled before validation so the first check and the initial error log read
         ' loaded values, not designer defaults.

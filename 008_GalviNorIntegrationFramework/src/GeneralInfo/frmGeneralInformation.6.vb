@@ -20,6 +20,13 @@ Partial Public Class frmGeneralInformation
     Inherits System.Windows.Forms.Form
     Implements BaseFramework.View.IHelpForm
 
+    ''' <summary>
+    ''' The tab the main program opens the dialog on (the TabIndex of the constructor).
+    ''' </summary>
+    Public Enum NewProjectTab
+        OPTION_NONE = 0
+    End Enum
+
 #Region "Classes and Structures"
     Public Delegate Sub CustomFuelUpdatedEventHandler(ByVal Fuel As IFuel)
     Public Delegate Sub FuelListUpdatedEventHandler()

@@ -156,6 +156,14 @@ Namespace Refrigeration
 #Region "Contructor and destructor"
 
         ''' <summary>
+        ''' For the XML serializer, which reads the controller of a project file into a bare one;
+        ''' New(RefrigerationData, MainController) then builds the working controller from it.
+        ''' </summary>
+        Public Sub New()
+            MyBase.New(Nothing)
+        End Sub
+
+        ''' <summary>
         ''' Empty constructor. This constructor initializes needful datas to display Refrigeration view. 
         ''' It also creates Refrigeration base case and proposed case by default.
         ''' </summary>

@@ -30,7 +30,7 @@ Namespace Refrigeration
         Private Function BuildOilcooler_RemainingEnergyAvailableCoolingOilLine(BaseEquip As Oilcooler, ProposedEquip As Oilcooler) As AbstractLineNode
 
             Dim objUnit As HeatLoad.Unit = CType(mobjUnitManager.GetUnitFor(BaseEquipmentType.OILCOOLERREFRIGERATION, enumOilcooler.HR_RemainingEnergyAvailableCoolingOil), HeatLoad.Unit)
-            Dim objListOfUnits = GalviNor.Units.UnitUtil.GetUnitsList(HeatLoad.Unit.BaseUnit, 2)
+            Dim objListOfUnits = GalviNor.Units.UnitUtil.GetUnitsList(HeatLoad.Unit.BaseUnit, 2).ToList()
 
             Dim objStringFormat As New MeasureLineNode("Heat load")
             objStringFormat.Topic = ResourcesUtil.GetString(2408, LanguageSelection.IDIOM)
@@ -71,7 +71,7 @@ Namespace Refrigeration
         Private Function BuildOilcooler_LMTDInOilcoolerLine(BaseEquip As Oilcooler, ProposedEquip As Oilcooler) As AbstractLineNode
 
             Dim objUnit As DeltaTemperature.Unit = CType(mobjUnitManager.GetUnitFor(BaseEquipmentType.OILCOOLERREFRIGERATION, enumOilcooler.HR_LMTDInOilcooler), DeltaTemperature.Unit)
-            Dim objListOfUnits = GalviNor.Units.UnitUtil.GetUnitsList(DeltaTemperature.Unit.BaseUnit, 1)
+            Dim objListOfUnits = GalviNor.Units.UnitUtil.GetUnitsList(DeltaTemperature.Unit.BaseUnit, 1).ToList()
 
             Dim objStringFormat As New MeasureLineNode("Delta temperature")
             objStringFormat.Topic = ResourcesUtil.GetString(2409, LanguageSelection.IDIOM)
@@ -104,7 +104,7 @@ Namespace Refrigeration
         Private Function BuildOilcooler_OilFlowRateLineHR(BaseEquip As Oilcooler, ProposedEquip As Oilcooler) As AbstractLineNode
 
             Dim objUnit As AbstractVolumeFlow.Unit = CType(mobjUnitManager.GetUnitFor(BaseEquipmentType.OILCOOLERREFRIGERATION, enumOilcooler.HR_OilFlowRate), AbstractVolumeFlow.Unit)
-            Dim objListOfUnits = GalviNor.Units.UnitUtil.GetUnitsList(VolumeFlowLiquid.Unit.BaseUnit, 1)
+            Dim objListOfUnits = GalviNor.Units.UnitUtil.GetUnitsList(VolumeFlowLiquid.Unit.BaseUnit, 1).ToList()
 
             Dim objStringFormat As New MeasureLineNode("Volumetric flow (liquid)")
             objStringFormat.Topic = ResourcesUtil.GetString(2405, LanguageSelection.IDIOM)
@@ -218,7 +218,7 @@ Namespace Refrigeration
         Private Function BuildSubcooler_RefrigerantInitialTemperatureLine(BaseEquip As Subcooler, ProposedEquip As Subcooler) As AbstractLineNode
 
             Dim objUnit As Temperature.Unit = CType(mobjUnitManager.GetUnitFor(BaseEquipmentType.SUBCOOLER, enumSubcooler.HRP_RefrigerantInitialTemperature), Temperature.Unit)
-            Dim objListOfUnits = GalviNor.Units.UnitUtil.GetUnitsList(Temperature.Unit.BaseUnit, 1)
+            Dim objListOfUnits = GalviNor.Units.UnitUtil.GetUnitsList(Temperature.Unit.BaseUnit, 1).ToList()
 
             Dim objStringFormat As New MeasureLineNode("Temperature")
             objStringFormat.Topic = ResourcesUtil.GetString(2306, LanguageSelection.IDIOM)
@@ -227,14 +227,14 @@ Namespace Refrigeration
             ' CanShowHeatRecoveryResults. The potential lines and heat-recovery lines of one
             ' subcooler can therefore be available independently.
             If BaseEquip IsNot Nothing AndAlso mobjControllerTunnel.CanShowPotentialResults(BaseEquip.Name, BaseEquipmentType.SUBCOOLER, False) Then
-                objStringFormat.Base = New Temperature(BaseEquip.Tin.Value(objUnit), objUnit)
+                objStringFormat.Base = New Temperature(New Temperature(BaseEquip.Tin, Temperature.Unit.Celsius).Value(objUnit), objUnit)
             Else
                 objStringFormat.Base = New Temperature(Decimal.MaxValue)
             End If
             objStringFormat.BaseLinked = False
 
             If ProposedEquip IsNot Nothing AndAlso mobjControllerTunnel.CanShowPotentialResults(ProposedEquip.Name, BaseEquipmentType.SUBCOOLER, True) Then
-                objStringFormat.Proposed = New Temperature(ProposedEquip.Tin.Value(objUnit), objUnit)
+                objStringFormat.Proposed = New Temperature(New Temperature(ProposedEquip.Tin, Temperature.Unit.Celsius).Value(objUnit), objUnit)
             Else
                 objStringFormat.Proposed = New Temperature(Decimal.MaxValue)
             End If
@@ -255,7 +255,7 @@ Namespace Refrigeration
         Private Function BuildSubcooler_EnergyAvailableSubcoolingLine(BaseEquip As Subcooler, ProposedEquip As Subcooler) As AbstractLineNode
 
             Dim objUnit As HeatLoad.Unit = CType(mobjUnitManager.GetUnitFor(BaseEquipmentType.SUBCOOLER, enumSubcooler.HRP_EnergyAvailableSubcooling), HeatLoad.Unit)
-            Dim objListOfUnits = GalviNor.Units.UnitUtil.GetUnitsList(HeatLoad.Unit.BaseUnit, 2)
+            Dim objListOfUnits = GalviNor.Units.UnitUtil.GetUnitsList(HeatLoad.Unit.BaseUnit, 2).ToList()
 
             Dim objStringFormat As New MeasureLineNode("Heat load")
             objStringFormat.Topic = ResourcesUtil.GetString(2504, LanguageSelection.IDIOM)
@@ -289,7 +289,7 @@ Namespace Refrigeration
         Private Function BuildSubcooler_RefrigerantFlowRateWithMaxSubcoolingLine(BaseEquip As Subcooler, ProposedEquip As Subcooler) As AbstractLineNode
 
             Dim objUnit As MassFlow.Unit = CType(mobjUnitManager.GetUnitFor(BaseEquipmentType.SUBCOOLER, enumSubcooler.HRP_RefrigerantFlowRateWithMaximumSubcooling), MassFlow.Unit)
-            Dim objListOfUnits = GalviNor.Units.UnitUtil.GetUnitsList(MassFlow.Unit.BaseUnit, 5)
+            Dim objListOfUnits = GalviNor.Units.UnitUtil.GetUnitsList(MassFlow.Unit.BaseUnit, 5).ToList()
 
             Dim objStringFormat As New MeasureLineNode("Mass flow")
             objStringFormat.Topic = ResourcesUtil.GetString(2505, LanguageSelection.IDIOM)
@@ -368,7 +368,7 @@ Namespace Refrigeration
         Private Function BuildSubcooler_TmaxProcessStreamLine(BaseEquip As Subcooler, ProposedEquip As Subcooler) As AbstractLineNode
 
             Dim objUnit As Temperature.Unit = CType(mobjUnitManager.GetUnitFor(BaseEquipmentType.SUBCOOLER, enumSubcooler.HRP_TmaxProcessStream), Temperature.Unit)
-            Dim objListOfUnits = GalviNor.Units.UnitUtil.GetUnitsList(Temperature.Unit.BaseUnit, 1)
+            Dim objListOfUnits = GalviNor.Units.UnitUtil.GetUnitsList(Temperature.Unit.BaseUnit, 1).ToList()
 
             Dim objStringFormat As New MeasureLineNode("Temperature")
             objStringFormat.Topic = ResourcesUtil.GetString(2035, LanguageSelection.IDIOM)
@@ -402,7 +402,7 @@ Namespace Refrigeration
         Private Function BuildSubcooler_HeatRecoveredLine(BaseEquip As Subcooler, ProposedEquip As Subcooler) As AbstractLineNode
 
             Dim objUnit As HeatLoad.Unit = CType(mobjUnitManager.GetUnitFor(BaseEquipmentType.SUBCOOLER, enumSubcooler.HR_HeatRecovered), HeatLoad.Unit)
-            Dim objListOfUnits = GalviNor.Units.UnitUtil.GetUnitsList(HeatLoad.Unit.BaseUnit, 2)
+            Dim objListOfUnits = GalviNor.Units.UnitUtil.GetUnitsList(HeatLoad.Unit.BaseUnit, 2).ToList()
 
             Dim objStringFormat As New MeasureLineNode("Heat load")
             objStringFormat.Topic = ResourcesUtil.GetString(1803, LanguageSelection.IDIOM)
@@ -432,7 +432,7 @@ Namespace Refrigeration
         Private Function BuildSubcooler_CompressorPowerUsageReductionKWLine(BaseEquip As Subcooler, ProposedEquip As Subcooler) As AbstractLineNode
 
             Dim objUnit As ElectricPower.Unit = CType(mobjUnitManager.GetUnitFor(BaseEquipmentType.SUBCOOLER, enumSubcooler.HR_CompressorPowerUsageReductionKW), ElectricPower.Unit)
-            Dim objListOfUnits = GalviNor.Units.UnitUtil.GetUnitsList(ElectricPower.Unit.BaseUnit, 2)
+            Dim objListOfUnits = GalviNor.Units.UnitUtil.GetUnitsList(ElectricPower.Unit.BaseUnit, 2).ToList()
 
             Dim objStringFormat As New MeasureLineNode("Electric power")
             ' This line shares its topic text with the percentage line; the two are told apart by

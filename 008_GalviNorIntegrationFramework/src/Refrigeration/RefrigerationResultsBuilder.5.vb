@@ -88,7 +88,7 @@ Namespace Refrigeration
 
             ' The unit is looked up once, for the Tin measure of the subcooler type, so base and
             ' proposed always share one display unit.
-            Dim RASTempUnit As Temperature.Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.SUBCOOLER, CInt(Subcooler.enumMeasure.Tin))
+            Dim RASTempUnit As Temperature.Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.SUBCOOLER, CInt(enumSubcooler.HR_RefrigerantInletTemperature))
             'Create unit list
             Dim RASTempUnitsList As List(Of AUnit) = UnitUtil.GetUnitsList(Temperature.Unit.BaseUnit, 1)
             Dim RefrigerantInletTemperatureLine As New GalviNor.Integration.Framework.BaseFramework.CustomControl.MeasureLineNode("Temperature")
@@ -100,7 +100,7 @@ Namespace Refrigeration
                 ' Tin is converted into the chosen unit first, and the new Temperature carries
                 ' that same unit. The shown number therefore matches the Unit set at the end of
                 ' the method.
-                RefrigerantInletTemperatureLine.Base = New Temperature(BaseEquip.Tin.Value(RASTempUnit), RASTempUnit)
+                RefrigerantInletTemperatureLine.Base = New Temperature(New Temperature(BaseEquip.Tin, Temperature.Unit.Celsius).Value(RASTempUnit), RASTempUnit)
             Else
                 RefrigerantInletTemperatureLine.Base = New Temperature(Decimal.MaxValue)
             End If
@@ -108,7 +108,7 @@ Namespace Refrigeration
 
             'Get value
             If ProposedEquip IsNot Nothing AndAlso mobjControllerTunnel.CanShowHeatRecoveryResults(ProposedEquip.Name, BaseEquipmentType.SUBCOOLER, True) Then
-                RefrigerantInletTemperatureLine.Proposed = New Temperature(ProposedEquip.Tin.Value(RASTempUnit), RASTempUnit)
+                RefrigerantInletTemperatureLine.Proposed = New Temperature(New Temperature(ProposedEquip.Tin, Temperature.Unit.Celsius).Value(RASTempUnit), RASTempUnit)
             Else
                 RefrigerantInletTemperatureLine.Proposed = New Temperature(Decimal.MaxValue)
             End If
@@ -129,7 +129,7 @@ Namespace Refrigeration
         ''' <remarks></remarks>
         Private Function BuildSubcooler_RefrigerantOutletTemperatureLine(ByVal BaseEquip As Subcooler, ByVal ProposedEquip As Subcooler) As AbstractLineNode
 
-            Dim DSTempUnit As Temperature.Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.SUBCOOLER, CInt(Subcooler.enumMeasure.Tout))
+            Dim DSTempUnit As Temperature.Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.SUBCOOLER, CInt(enumSubcooler.HR_RefrigerantOutletTemperature))
             'Create unit list
             Dim DSTempUnitsList As List(Of AUnit) = UnitUtil.GetUnitsList(Temperature.Unit.BaseUnit, 1)
             Dim RefrigerantOutletTemperatureLine As New GalviNor.Integration.Framework.BaseFramework.CustomControl.MeasureLineNode("Temperature")
@@ -168,7 +168,7 @@ Namespace Refrigeration
         ''' <returns>Returns a Refrigerant Flow Rate Line in the current unit</returns>
         ''' <remarks></remarks>
         Private Function BuildSubcooler_RefrigerantFlowRateLine(ByVal BaseEquip As Subcooler, ByVal ProposedEquip As Subcooler) As AbstractLineNode
-            Dim RefrigerantFlowRateUnit As MassFlow.Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.SUBCOOLER, CInt(Subcooler.enumMeasure.RefrigerantFlowRate))
+            Dim RefrigerantFlowRateUnit As MassFlow.Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.SUBCOOLER, CInt(enumSubcooler.HR_RefrigerantFlowRate))
             'Create unit list
             Dim RefrigerantFlowRateUnitsList As List(Of AUnit) = UnitUtil.GetUnitsList(MassFlow.Unit.BaseUnit, 5)
 
@@ -302,7 +302,7 @@ Namespace Refrigeration
         Private Function BuildSubcooler_LMTDInSubcoolerLine(ByVal BaseEquip As Subcooler, ByVal ProposedEquip As Subcooler) As AbstractLineNode
 
             'Create unit manager and unit list
-            Dim LMTDDeltaTemperatureUnit As DeltaTemperature.Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.SUBCOOLER, CInt(Subcooler.enumMeasure.LMTD))
+            Dim LMTDDeltaTemperatureUnit As DeltaTemperature.Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.SUBCOOLER, CInt(enumSubcooler.HR_LMTDInSubcooler))
             Dim LMTDDeltaTemperatureUnitsList As List(Of AUnit) = UnitUtil.GetUnitsList(DeltaTemperature.Unit.BaseUnit, 1)
             Dim MeasureLine As New GalviNor.Integration.Framework.BaseFramework.CustomControl.MeasureLineNode("Delta temperature")
             'Define fix line fields
@@ -397,7 +397,7 @@ Namespace Refrigeration
         ''' <remarks></remarks>
         Private Function BuildSupercharger_MaximumEnergyAvailableLine(ByVal BaseEquip As Supercharger, ByVal ProposedEquip As Supercharger) As AbstractLineNode
             'Create unit manager and unit list
-            Dim HeatLoadUnit As HeatLoad.Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.SUPERCHARGER, CInt(Supercharger.enumMeasure.EnergyPotential))
+            Dim HeatLoadUnit As HeatLoad.Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.SUPERCHARGER, CInt(enumSupercharger.HRP_MaximumEnergyAvailable))
             Dim HeatLoadUnitList As List(Of AUnit) = UnitUtil.GetUnitsList(HeatLoad.Unit.BaseUnit, 2)
             Dim MeasureLine As New GalviNor.Integration.Framework.BaseFramework.CustomControl.MeasureLineNode("Heat load")
             'Define fix line fields
@@ -432,7 +432,7 @@ Namespace Refrigeration
         ''' </summary>
         Private Function BuildSupercharger_MaximumRefrigerantFlowRateLine(ByVal BaseEquip As Supercharger, ByVal ProposedEquip As Supercharger) As AbstractLineNode
             'Create unit manager and unit list
-            Dim MassFlowUnit As MassFlow.Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.SUPERCHARGER, CInt(Supercharger.enumMeasure.M_Refri_SuperchargerPotential))
+            Dim MassFlowUnit As MassFlow.Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.SUPERCHARGER, CInt(enumSupercharger.HRP_MaximumRefrigerantFlowRate))
             Dim MassFlowUnitList As List(Of AUnit) = UnitUtil.GetUnitsList(MassFlow.Unit.BaseUnit, 5)
             Dim MeasureLine As New GalviNor.Integration.Framework.BaseFramework.CustomControl.MeasureLineNode("Mass flow")
             'Define fix line fields
@@ -468,7 +468,7 @@ Namespace Refrigeration
         ''' </summary>
         Private Function BuildSupercharger_HeatRecoveredLine(ByVal BaseEquip As Supercharger, ByVal ProposedEquip As Supercharger) As AbstractLineNode
             'Create unit manager and unit list
-            Dim HeatRecoveredUnit As HeatLoad.Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.SUPERCHARGER, CInt(Supercharger.enumMeasure.HeatRecovery))
+            Dim HeatRecoveredUnit As HeatLoad.Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.SUPERCHARGER, CInt(enumSupercharger.HR_HeatRecovered))
             Dim HeatRecoveredUnitList As List(Of AUnit) = UnitUtil.GetUnitsList(HeatLoad.Unit.BaseUnit, 2)
             Dim MeasureLine As New GalviNor.Integration.Framework.BaseFramework.CustomControl.MeasureLineNode("Heat load")
             'Define fix line fields

@@ -285,10 +285,9 @@ Namespace Refrigeration
 
                     pCompressorLineNode.Unit = LanguageResources.ResourcesUtil.GetString(109)
 
-                    ' A compressor's ElectricityCost is treated as an hourly amount and converted
-                    ' to a yearly one. The same conversion is applied to the proposed side, so the
-                    ' difference compares like with like.
-                    dblElectricityCostBase = UnitUtil.ConvertUnit(enumUnit.DollarPerHour, pCompressorBase.ElectricityCost, enumUnit.DollarPerYear)
+                    ' A compressor's ElectricityCost is a yearly amount, like the proposed side's,
+                    ' so the difference compares like with like.
+                    dblElectricityCostBase = pCompressorBase.ElectricityCost
 
                     pCompressorLineNode.Base = UtilModule.FormatNumber(dblElectricityCostBase)
                     pCompressorLineNode.BaseLinked = False
@@ -300,7 +299,7 @@ Namespace Refrigeration
 
                         Dim pCompressorProposed As Compressor = CType(ModelProposed.Equipments.Find(pCompressorBase.Name), Compressor)
 
-                        dblElectricityCostProposed = UnitUtil.ConvertUnit(enumUnit.DollarPerHour, pCompressorProposed.ElectricityCost, enumUnit.DollarPerYear)
+                        dblElectricityCostProposed = pCompressorProposed.ElectricityCost
 
                         pCompressorLineNode.Proposed = UtilModule.FormatNumber(dblElectricityCostProposed)
                         pCompressorLineNode.ProposedLinked = False
@@ -352,7 +351,7 @@ Namespace Refrigeration
                         pCompressorLineNode.BaseLinked = False
 
                         ' Uses the same hourly-to-yearly conversion as the base compressor rows.
-                        pCompressorLineNode.Proposed = UtilModule.FormatNumber(UnitUtil.ConvertUnit(enumUnit.DollarPerHour, pCompressorProposed.ElectricityCost, enumUnit.DollarPerYear))
+                        pCompressorLineNode.Proposed = UtilModule.FormatNumber(pCompressorProposed.ElectricityCost)
                         pCompressorLineNode.ProposedLinked = False
 
                         pCompressorLineNode.Difference = UtilModule.FormatNumber(-1)

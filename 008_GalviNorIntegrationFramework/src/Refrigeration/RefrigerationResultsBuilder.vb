@@ -419,16 +419,16 @@ Partial Public Class RefrigerationResultsBuilder
         l.Unit = ResourcesUtil.GetString(109)
         'Values
         If BaseEquip IsNot Nothing Then
-            ' Cost is converted from SystemCostEnergy to SystemCostPower before display and shown
-            ' with no decimals, e.g. 1234.6 becomes "1,235" in a culture that groups with commas.
-            l.Base = FormatNumber(Units.UnitUtil.ConvertUnit(Units.enumUnit.SystemCostEnergy, BaseEquip.ElectricityCost, Units.enumUnit.SystemCostPower), 0)
+            ' Cost, in dollars a year, is shown with no decimals, e.g. 1234.6 becomes "1,235" in a
+            ' culture that groups with commas.
+            l.Base = FormatNumber(BaseEquip.ElectricityCost, 0)
         Else
             ' The missing side is formatted with one decimal, while present values use none.
             l.Base = FormatNumber(Decimal.MaxValue, 1)
         End If
         l.BaseLinked = False
         If ProposedEquip IsNot Nothing Then
-            l.Proposed = FormatNumber(Units.UnitUtil.ConvertUnit(Units.enumUnit.SystemCostEnergy, ProposedEquip.ElectricityCost, Units.enumUnit.SystemCostPower), 0)
+            l.Proposed = FormatNumber(ProposedEquip.ElectricityCost, 0)
         Else
             l.Proposed = FormatNumber(Decimal.MaxValue, 1)
         End If
@@ -436,7 +436,7 @@ Partial Public Class RefrigerationResultsBuilder
         If BaseEquip IsNot Nothing And ProposedEquip IsNot Nothing Then
             ' Both costs are converted before the difference is taken, so the difference is in the
             ' same unit and precision as the displayed values.
-            l.Difference = FormatDifferenceResults(Units.UnitUtil.ConvertUnit(Units.enumUnit.SystemCostEnergy, BaseEquip.ElectricityCost, Units.enumUnit.SystemCostPower), Units.UnitUtil.ConvertUnit(Units.enumUnit.SystemCostEnergy, ProposedEquip.ElectricityCost, Units.enumUnit.SystemCostPower), 0)
+            l.Difference = FormatDifferenceResults(BaseEquip.ElectricityCost, ProposedEquip.ElectricityCost, 0)
         Else
             l.Difference = FormatNumber(Decimal.MaxValue, 1)
         End If

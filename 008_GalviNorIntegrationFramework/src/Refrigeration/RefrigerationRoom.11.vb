@@ -206,7 +206,7 @@ Partial Public Class RefrigerationRoom
 
                 ' At least one linked compressor or desuperheater and a known refrigerant are
                 ' required. Otherwise energy is zero and M_Refri_Supercharger is set to MaxValue.
-                If (isSuperchargerConnectedToCompressor Or isSuperchargerConnectedToDesuperheater) And chargerResults.RefrigerantType <> RefrigerantList.enumRefrigerantType.Unknown Then
+                If (isSuperchargerConnectedToCompressor Or isSuperchargerConnectedToDesuperheater) And chargerResults.RefrigerantType <> Refrigerant.NoneRefrigerant Then
 
                     ' Stays zero when the total flow is zero.
                     If (UtilModule.IsValidDenominator(Q_Cond_unit_Totale)) Then P_Ev_unit_H_L_Ratio = (M_Refri_Underconditions / Q_Cond_unit_Totale)

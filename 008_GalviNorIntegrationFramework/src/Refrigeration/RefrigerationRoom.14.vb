@@ -110,13 +110,13 @@ Partial Public Class RefrigerationRoom
         If UnitUtil.IsValidNumber(Subcooler.AssumeFinalRefrigerantTemperature) Then
             ' Without a saturation temperature and an inlet temperature there is no range to
             ' check, so a valid final temperature passes with no error.
-            If IsValidNumber(Subcooler.T1_RC_Sat) And UnitUtil.IsValidNumber(Subcooler.Tin) Then
+            If IsValidNumber(Subcooler.T1_RC_Sat) And IsValidNumber(Subcooler.Tin) Then
                 Unit = UnitUtil.SymbolToUnit(Subcooler.AssumeFinalRefrigerantTemperature.CurrentUnitSymbol, Temperature.Unit.BaseUnit)
                 ' T1_RC_Sat is a plain number read as Celsius. The allowed range runs from it up
                 ' to Tin. For example, a saturation temperature of 35 °C and a Tin of 40 °C allow
                 ' 35 to 40.
                 TSMin = (New Temperature(Subcooler.T1_RC_Sat, Temperature.Unit.Celsius)).Value(Unit)
-                TSMax = Subcooler.Tin.Value(Unit)
+                TSMax = (New Temperature(Subcooler.Tin, Temperature.Unit.Celsius)).Value(Unit)
                 ' The range error applies only when IsLinkedWithCompressor is true for this
                 ' subcooler. If either bound is not a valid number, no error is raised.
                 If AreValidNumbers(TSMin, TSMax) AndAlso IsLinkedWithCompressor(Subcooler.Name) And (Subcooler.AssumeFinalRefrigerantTemperature.Value(Unit) < TSMin Or Subcooler.AssumeFinalRefrigerantTemperature.Value(Unit) > TSMax) Then

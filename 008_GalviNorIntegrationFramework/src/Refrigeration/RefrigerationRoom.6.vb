@@ -141,11 +141,11 @@ Partial Public Class RefrigerationRoom
         If Not CanGenerateDroplets(Compressor.Refrigerant) Then Return False
 
         ' Converts gauge to absolute pressure. For example, 20 psig becomes 34.7 psia.
-        Dim CondenserPressureIN_psia = Compressor.CondenserPressure.Value(Unit:=Pressure.Unit.psiG) + 14.7
-        Dim SuctionPressureIN_psia = Compressor.SuctionPressure.Value(Unit:=Pressure.Unit.psiG) + 14.7
+        Dim CondenserPressureIN_psia = Compressor.CondenserPressure.Value(Unit:=Pressure.Unit.psiG) + 14.7D
+        Dim SuctionPressureIN_psia = Compressor.SuctionPressure.Value(Unit:=Pressure.Unit.psiG) + 14.7D
         ' Evaporator outlet pressure is suction pressure plus suction line losses.
         Dim InletEvaporatorPressure = New Pressure(SuctionPressureIN_psia + Compressor.PaSuctionLosses.Value(Pressure.Unit.psi), Pressure.Unit.psi)
-        Dim InletEvaporatorTemperature = New Temperature(RefrigerantProperties.Calculate(Compressor.Refrigerant, Gas.KnownProperties.Pressure, InletEvaporatorPressure.Value(Pressure.Unit.psi), 0.0, Gas.ThermoDynamicProperty.SaturationTemperature), Temperature.Unit.Celsius)
+        Dim InletEvaporatorTemperature = New Temperature(RefrigerantProperties.Calculate(Compressor.Refrigerant, Gas.KnownProperties.Pressure, InletEvaporatorPressure.Value(Pressure.Unit.psi), 0D, Gas.ThermoDynamicProperty.SaturationTemperature), Temperature.Unit.Celsius)
         Dim Temp_inlet_evap = InletEvaporatorTemperature.Value(Temperature.Unit.Celsius) + Compressor.EvaporatorSuperheat.Value(Temperature.Unit.Celsius)
         Dim InletEvaporatorEnthalpy = RefrigerantProperties.Calculate(Compressor.Refrigerant, Gas.KnownProperties.Temperature, InletEvaporatorPressure.Value(Pressure.Unit.psi), Temp_inlet_evap, Gas.ThermoDynamicProperty.Enthalpy)
         ' Throttling to suction pressure keeps the enthalpy of the superheated evaporator outlet.
@@ -154,7 +154,7 @@ Partial Public Class RefrigerationRoom
         Dim TsatSurchauffeInletEvap = New Temperature(InletCompressorTemperature + Compressor.HeatIngress.Value(DeltaTemperature.Unit.Celsius), Temperature.Unit.Celsius)
         Dim EntropyGasInletCompressor = RefrigerantProperties.Calculate(Compressor.Refrigerant, Gas.KnownProperties.Temperature, SuctionPressureIN_psia, TsatSurchauffeInletEvap.Value(Temperature.Unit.Celsius), Gas.ThermoDynamicProperty.Entropy)
         Dim SgasInletCompressor As Decimal = EntropyGasInletCompressor
-        Dim TsatCondenserInlet = RefrigerantProperties.Calculate(Compressor.Refrigerant, Gas.KnownProperties.Pressure, CondenserPressureIN_psia, 0.0, Gas.ThermoDynamicProperty.SaturationTemperature)
+        Dim TsatCondenserInlet = RefrigerantProperties.Calculate(Compressor.Refrigerant, Gas.KnownProperties.Pressure, CondenserPressureIN_psia, 0D, Gas.ThermoDynamicProperty.SaturationTemperature)
         ' Taken 0.01 °C above saturation so the vapour side is evaluated.
         Dim SgasSatCondenserInlet = RefrigerantProperties.Calculate(Compressor.Refrigerant, Gas.KnownProperties.Temperature, CondenserPressureIN_psia, TsatCondenserInlet + 0.01D, Gas.ThermoDynamicProperty.Entropy)
 
@@ -194,7 +194,7 @@ Partial Public Class RefrigerationRoom
                                                       Gas.ThermoDynamicProperty.Enthalpy)
 
         If CanGenerateDroplets(Compressor.Refrigerant) Then
-            Dim DewPointTemp = RefrigerantProperties.Calculate(Compressor.Refrigerant, Gas.KnownProperties.Pressure, AverDischPress, 0.0, Gas.ThermoDynamicProperty.SaturationTemperature)
+            Dim DewPointTemp = RefrigerantProperties.Calculate(Compressor.Refrigerant, Gas.KnownProperties.Pressure, AverDischPress, 0D, Gas.ThermoDynamicProperty.SaturationTemperature)
             Dim Hgas_DewPoint = RefrigerantProperties.Calculate(Compressor.Refrigerant, Gas.KnownProperties.Temperature, AverDischPress, DewPointTemp, Gas.ThermoDynamicProperty.Enthalpy)
             Dim SgasDewPoint = RefrigerantProperties.Calculate(Compressor.Refrigerant, Gas.KnownProperties.Temperature, AverDischPress, DewPointTemp + 0.01D, Gas.ThermoDynamicProperty.Entropy)
             If S2 < SgasDewPoint Then
@@ -216,7 +216,7 @@ Partial Public Class RefrigerationRoom
         H3E = RefrigerantProperties.Calculate(Compressor.Refrigerant,
                                              Gas.KnownProperties.Pressure,
                                              AverDischPress - Compressor.PaDischLosses.Value(Pressure.Unit.psi),
-                                             0.0, Gas.ThermoDynamicProperty.SaturationTemperature) -
+                                             0D, Gas.ThermoDynamicProperty.SaturationTemperature) -
                                              Compressor.CondenserSubcooling.Value(DeltaTemperature.Unit.Celsius)
 
 

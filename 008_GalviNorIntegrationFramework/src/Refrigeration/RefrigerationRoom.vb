@@ -418,9 +418,8 @@ Partial Public Class RefrigerationRoom
                         ' Results are recomputed on every read of this property, and the cost is
                         ' read only after this assignment.
                         objCompressor.CompressorResults = CompressorCalculus(objCompressor.Name)
-                        ' Compressor cost is converted from cents to dollars (150000 cents becomes
-                        ' 1500), while supercharger cost below is added without conversion.
-                        decCost += UnitUtil.ConvertUnit(enumUnit.Canadian_cents, objCompressor.ElectricityCost, enumUnit.Canadian_dollars)
+                        ' Compressor and supercharger costs are both yearly dollar amounts.
+                        decCost += objCompressor.ElectricityCost
                         hasCompressor = True
                     ElseIf TypeOf objEquipment Is Supercharger And objEquipment.IsValid = True Then
                         Dim objSupercharger As Supercharger = CType(objEquipment, Supercharger)

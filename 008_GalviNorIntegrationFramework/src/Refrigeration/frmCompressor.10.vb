@@ -2,6 +2,15 @@ Namespace Refrigeration
 Partial Class frmCompressor
 
     Private components As System.ComponentModel.IContainer
+    ''' <summary>
+    ''' The answers of the controller's warning boxes (Show...WarningBoxForCompressor): 0 keeps the
+    ''' value the user changed back, 1 takes the change the box proposes.
+    ''' </summary>
+    Private Enum noptions
+        Cancel = 0
+        Confirm = 1
+    End Enum
+
     Private mobjRefrigerationController As RefrigerationController
     Private dg As RefrigerationController
     Private mobjBaseEquip As Compressor

@@ -43,7 +43,7 @@ Partial Public Class frmCompressor
             ' The wrapper is rebuilt from the model after the calculation. RefreshResults below
             ' recalculates results on this rebuilt object.
             mobjBaseEquip = New Compressor(mobjModelBase.GetEquipment(Name))
-            Dim myColStack = mobjModelBase.Room.ValidateEquipment(lstrName, ResourcesUtil.GetString(STR_BASE_SMALL, Nothing), Nothing)
+            Dim myColStack = mobjModelBase.Room.ValidateEquipment(lstrName, ResourcesUtil.GetString(STR_BASE_SMALL), Nothing)
             UpdateInvalidTextbox(myColStack, False)
             dg.AddErrorLog(myColStack)
         Else
@@ -85,7 +85,7 @@ Partial Public Class frmCompressor
         If mobjProposedEquip IsNot Nothing Then
             mobjProposedEquip.CompressorResults = mobjModelProposed.Room.CalculateEquipment(lstrName, BaseEquipmentType.COMPRESSORREFRIGERATION)
             mobjProposedEquip = New Compressor(mobjModelProposed.GetEquipment(Name))
-            Dim myColStack = mobjModelProposed.Room.ValidateEquipment(lstrName, ResourcesUtil.GetString(STR_PROPOSED_SMALL, Nothing), Nothing)
+            Dim myColStack = mobjModelProposed.Room.ValidateEquipment(lstrName, ResourcesUtil.GetString(STR_PROPOSED_SMALL), Nothing)
 
             UpdateInvalidTextbox(myColStack, True)
             dg.AddErrorLog(myColStack)

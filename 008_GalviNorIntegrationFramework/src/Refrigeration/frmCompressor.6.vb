@@ -273,9 +273,9 @@ Namespace Refrigeration
         ''' </summary>
         Private Function DeltaTSubcoolingBorneMax(ByVal IsProposed As Boolean) As Decimal
             ' The base result uses only the base refrigerant and base pressures.
-            If Not IsProposed Then Return RefrigerantProperties.Calculate(mobjBaseEquip.Refrigerant, 3, mobjBaseEquip.CondenserPressure.Value(Pressure.Unit.psiG), 0, 8) - RefrigerantProperties.Calculate(mobjBaseEquip.Refrigerant, 3, mobjBaseEquip.SuctionPressure.Value(Pressure.Unit.psiG), 0, 8)
+            If Not IsProposed Then Return RefrigerantProperties.Calculate(mobjBaseEquip.Refrigerant, CType(3, Physics.Refrigerants.Liquid.KnownProperties), mobjBaseEquip.CondenserPressure.Value(Pressure.Unit.psiG), 0, CType(8, Physics.Refrigerants.Liquid.ThermoDynamicProperty)) - RefrigerantProperties.Calculate(mobjBaseEquip.Refrigerant, CType(3, Physics.Refrigerants.Liquid.KnownProperties), mobjBaseEquip.SuctionPressure.Value(Pressure.Unit.psiG), 0, CType(8, Physics.Refrigerants.Liquid.ThermoDynamicProperty))
 
-            Return RefrigerantProperties.Calculate(mobjBaseEquip.Refrigerant, 3, mobjBaseEquip.CondenserPressure.Value(Pressure.Unit.psiG), 0, 8) - RefrigerantProperties.Calculate(mobjProposedEquip.Refrigerant, 3, mobjProposedEquip.SuctionPressure.Value(Pressure.Unit.psiG), 0, 8)
+            Return RefrigerantProperties.Calculate(mobjBaseEquip.Refrigerant, CType(3, Physics.Refrigerants.Liquid.KnownProperties), mobjBaseEquip.CondenserPressure.Value(Pressure.Unit.psiG), 0, CType(8, Physics.Refrigerants.Liquid.ThermoDynamicProperty)) - RefrigerantProperties.Calculate(mobjProposedEquip.Refrigerant, CType(3, Physics.Refrigerants.Liquid.KnownProperties), mobjProposedEquip.SuctionPressure.Value(Pressure.Unit.psiG), 0, CType(8, Physics.Refrigerants.Liquid.ThermoDynamicProperty))
 
         End Function
 

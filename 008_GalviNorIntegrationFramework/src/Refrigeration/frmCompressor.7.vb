@@ -65,13 +65,13 @@ Partial Public Class frmCompressor
             mobjBaseEquip.DischargeTemperature = New Units.Temperature(mobjBaseEquip.DischargeTemperature.Value(SelectedUnit), SelectedUnit)
             ' A new Compressor is built from the edited one and passed with the model that matches
             ' its case.
-            mobjRefrigerationController.UpdateEquipment(New Model.Compressor(mobjBaseEquip, True), mobjModelBase, True)
+            mobjRefrigerationController.UpdateEquipment(New Compressor(mobjBaseEquip, True), mobjModelBase, True)
         End If
 
         ' Proposed is updated against mobjModelProposed and never against the base model.
         If mobjProposedEquip IsNot Nothing Then
             mobjProposedEquip.DischargeTemperature = New Units.Temperature(mobjProposedEquip.DischargeTemperature.Value(SelectedUnit), SelectedUnit)
-            mobjRefrigerationController.UpdateEquipment(New Model.Compressor(mobjProposedEquip, True), mobjModelProposed, True)
+            mobjRefrigerationController.UpdateEquipment(New Compressor(mobjProposedEquip, True), mobjModelProposed, True)
         End If
         ' RefreshForm runs after both cases are updated, so the display reflects both conversions
         ' together.
@@ -119,11 +119,11 @@ Partial Public Class frmCompressor
             ' A difference converts by scale only. For example, 5 in kelvin becomes 9 in
             ' Fahrenheit, not 41 as an absolute temperature would.
             mobjBaseEquip.EvaporatorSuperheat = New Units.DeltaTemperature(mobjBaseEquip.EvaporatorSuperheat.Value(SelectedUnit), SelectedUnit)
-            mobjRefrigerationController.UpdateEquipment(New Model.Compressor(mobjBaseEquip, True), mobjModelBase, True)
+            mobjRefrigerationController.UpdateEquipment(New Compressor(mobjBaseEquip, True), mobjModelBase, True)
         End If
         If mobjProposedEquip IsNot Nothing Then
             mobjProposedEquip.EvaporatorSuperheat = New Units.DeltaTemperature(mobjProposedEquip.EvaporatorSuperheat.Value(SelectedUnit), SelectedUnit)
-            mobjRefrigerationController.UpdateEquipment(New Model.Compressor(mobjProposedEquip, True), mobjModelProposed, True)
+            mobjRefrigerationController.UpdateEquipment(New Compressor(mobjProposedEquip, True), mobjModelProposed, True)
         End If
         RefreshForm()
     End Sub
@@ -142,11 +142,11 @@ Partial Public Class frmCompressor
         'Update value in compressor
         If mobjBaseEquip IsNot Nothing Then
             mobjBaseEquip.HeatIngress = New Units.DeltaTemperature(mobjBaseEquip.HeatIngress.Value(SelectedUnit), SelectedUnit)
-            mobjRefrigerationController.UpdateEquipment(New Model.Compressor(mobjBaseEquip, True), mobjModelBase, True)
+            mobjRefrigerationController.UpdateEquipment(New Compressor(mobjBaseEquip, True), mobjModelBase, True)
         End If
         If mobjProposedEquip IsNot Nothing Then
             mobjProposedEquip.HeatIngress = New Units.DeltaTemperature(mobjProposedEquip.HeatIngress.Value(SelectedUnit), SelectedUnit)
-            mobjRefrigerationController.UpdateEquipment(New Model.Compressor(mobjProposedEquip, True), mobjModelProposed, True)
+            mobjRefrigerationController.UpdateEquipment(New Compressor(mobjProposedEquip, True), mobjModelProposed, True)
         End If
         RefreshForm()
     End Sub
@@ -164,11 +164,11 @@ Partial Public Class frmCompressor
         If mobjBaseEquip IsNot Nothing Then
             ' MotorSize is rebuilt as an ElectricPower in the chosen unit.
             mobjBaseEquip.MotorSize = New Units.ElectricPower(mobjBaseEquip.MotorSize.Value(SelectedUnit), SelectedUnit)
-            mobjRefrigerationController.UpdateEquipment(New Model.Compressor(mobjBaseEquip, True), mobjModelBase, True)
+            mobjRefrigerationController.UpdateEquipment(New Compressor(mobjBaseEquip, True), mobjModelBase, True)
         End If
         If mobjProposedEquip IsNot Nothing Then
             mobjProposedEquip.MotorSize = New Units.ElectricPower(mobjProposedEquip.MotorSize.Value(SelectedUnit), SelectedUnit)
-            mobjRefrigerationController.UpdateEquipment(New Model.Compressor(mobjProposedEquip, True), mobjModelProposed, True)
+            mobjRefrigerationController.UpdateEquipment(New Compressor(mobjProposedEquip, True), mobjModelProposed, True)
         End If
         RefreshForm()
     End Sub
@@ -186,11 +186,11 @@ Partial Public Class frmCompressor
         If mobjBaseEquip IsNot Nothing Then
             mobjBaseEquip.OilReturnTemperature = New Units.Temperature(mobjBaseEquip.OilReturnTemperature.Value(SelectedUnit), SelectedUnit)
 
-            mobjRefrigerationController.UpdateEquipment(New Model.Compressor(mobjBaseEquip, True), mobjModelBase, True)
+            mobjRefrigerationController.UpdateEquipment(New Compressor(mobjBaseEquip, True), mobjModelBase, True)
         End If
         If mobjProposedEquip IsNot Nothing Then
             mobjProposedEquip.OilReturnTemperature = New Units.Temperature(mobjProposedEquip.OilReturnTemperature.Value(SelectedUnit), SelectedUnit)
-            mobjRefrigerationController.UpdateEquipment(New Model.Compressor(mobjProposedEquip, True), mobjModelProposed, True)
+            mobjRefrigerationController.UpdateEquipment(New Compressor(mobjProposedEquip, True), mobjModelProposed, True)
         End If
         'Refresh form
         RefreshForm()
@@ -211,11 +211,11 @@ Partial Public Class frmCompressor
             ' The unit is saved under PaDiscLosses, while the value lives in PaDischLosses. The
             ' two names differ and must stay paired as written.
             mobjBaseEquip.PaDischLosses = New Units.PressureDrop(mobjBaseEquip.PaDischLosses.Value(SelectedUnit), SelectedUnit)
-            mobjRefrigerationController.UpdateEquipment(New Model.Compressor(mobjBaseEquip, True), mobjModelBase, True)
+            mobjRefrigerationController.UpdateEquipment(New Compressor(mobjBaseEquip, True), mobjModelBase, True)
         End If
         If mobjProposedEquip IsNot Nothing Then
             mobjProposedEquip.PaDischLosses = New Units.PressureDrop(mobjProposedEquip.PaDischLosses.Value(SelectedUnit), SelectedUnit)
-            mobjRefrigerationController.UpdateEquipment(New Model.Compressor(mobjProposedEquip, True), mobjModelProposed, True)
+            mobjRefrigerationController.UpdateEquipment(New Compressor(mobjProposedEquip, True), mobjModelProposed, True)
         End If
         RefreshForm()
     End Sub
@@ -232,11 +232,11 @@ Partial Public Class frmCompressor
         'Update value in compressor
         If mobjBaseEquip IsNot Nothing Then
             mobjBaseEquip.PaSuctionLosses = New Units.PressureDrop(mobjBaseEquip.PaSuctionLosses.Value(SelectedUnit), SelectedUnit)
-            mobjRefrigerationController.UpdateEquipment(New Model.Compressor(mobjBaseEquip, True), mobjModelBase, True)
+            mobjRefrigerationController.UpdateEquipment(New Compressor(mobjBaseEquip, True), mobjModelBase, True)
         End If
         If mobjProposedEquip IsNot Nothing Then
             mobjProposedEquip.PaSuctionLosses = New Units.PressureDrop(mobjProposedEquip.PaSuctionLosses.Value(SelectedUnit), SelectedUnit)
-            mobjRefrigerationController.UpdateEquipment(New Model.Compressor(mobjProposedEquip, True), mobjModelProposed, True)
+            mobjRefrigerationController.UpdateEquipment(New Compressor(mobjProposedEquip, True), mobjModelProposed, True)
         End If
         RefreshForm()
 
@@ -285,11 +285,11 @@ Partial Public Class frmCompressor
         'Update value in compressor
         If mobjBaseEquip IsNot Nothing Then
             mobjBaseEquip.SuctionPressure = New Units.Pressure(mobjBaseEquip.SuctionPressure.Value(SelectedUnit), SelectedUnit)
-            mobjRefrigerationController.UpdateEquipment(New Model.Compressor(mobjBaseEquip, True), mobjModelBase, True)
+            mobjRefrigerationController.UpdateEquipment(New Compressor(mobjBaseEquip, True), mobjModelBase, True)
         End If
         If mobjProposedEquip IsNot Nothing Then
             mobjProposedEquip.SuctionPressure = New Units.Pressure(mobjProposedEquip.SuctionPressure.Value(SelectedUnit), SelectedUnit)
-            mobjRefrigerationController.UpdateEquipment(New Model.Compressor(mobjProposedEquip, True), mobjModelProposed, True)
+            mobjRefrigerationController.UpdateEquipment(New Compressor(mobjProposedEquip, True), mobjModelProposed, True)
         End If
         RefreshForm()
     End Sub
@@ -336,13 +336,13 @@ Partial Public Class frmCompressor
             End If
             ' The equipment is sent to the controller even when Eff_Load was left untouched, and
             ' the unit choice has already been saved.
-            mobjRefrigerationController.UpdateEquipment(New Model.Compressor(mobjBaseEquip, True), mobjModelBase, True)
+            mobjRefrigerationController.UpdateEquipment(New Compressor(mobjBaseEquip, True), mobjModelBase, True)
         End If
         If mobjProposedEquip IsNot Nothing Then
             If mobjProposedEquip.CalculationMethod = CompressorEfficiencyCalculation.SpecificConsumption Then
                 mobjProposedEquip.Eff_Load = New Units.SpecificConsumptionRefrigeration(mobjProposedEquip.Eff_Load.Value(SelectedUnit), SelectedUnit)
             End If
-            mobjRefrigerationController.UpdateEquipment(New Model.Compressor(mobjProposedEquip, True), mobjModelProposed, True)
+            mobjRefrigerationController.UpdateEquipment(New Compressor(mobjProposedEquip, True), mobjModelProposed, True)
         End If
 
         RefreshForm()

@@ -24,7 +24,7 @@ Namespace Refrigeration
                 Dim aCheckedItems As New List(Of String)
                 Dim aDisabledItems As New List(Of String)
                 Dim aAvailableEquipments As New List(Of String)
-                aAvailableEquipments = CType(mobjController, RefrigerationController).GenerateAvailableCompressorsFor(mobjProposedEquip.Name, mobjProposedEquip.EquipmentType)
+                aAvailableEquipments = CType(mobjController, RefrigerationController).GenerateAvailableCompressorsFor(mobjProposedEquip.Name, mobjProposedEquip.EquipmentType, True)
                 aAllItems = mobjModelProposed.Room.GetEquipmentNames(BaseEquipmentType.COMPRESSORREFRIGERATION)
                 For Each sItemName As String In aAllItems
                     ' Any compressor not in the available list is disabled, whether or not it is
@@ -393,8 +393,8 @@ Namespace Refrigeration
         ''' </summary>
         Public Overloads Sub ChangeRender(ColorTheme As Util.Form.ColorThemeType)
             MyBase.ChangeRender(ColorTheme)
-            ApplyThemeTo(FlowLayoutPanel2, ColorTheme)
-            ApplyThemeTo(UcEquipmentBar1, ColorTheme)
+            GalviNor.Util.Form.ColorTheme.ApplyThemeTo(FlowLayoutPanel2, ColorTheme)
+            GalviNor.Util.Form.ColorTheme.ApplyThemeTo(UcEquipmentBar1, ColorTheme)
         End Sub
         ''' <summary>
         ''' Both results refreshes run even though only the base equipment is checked, so a base

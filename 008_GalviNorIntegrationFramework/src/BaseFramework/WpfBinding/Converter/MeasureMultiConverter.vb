@@ -152,7 +152,7 @@ Public Class MeasureMultiConverter
             If _UseDefaultUnit = True Then
                 _Unit = UnitUtil.SymbolToUnit(_DefaultMeasure.CurrentUnitSymbol, _DefaultMeasure.GetBaseUnit())
             Else
-                If strUnitFromSymbol.IsNullOrEmptyString = True Then Return strValue 'Return Empty String
+                If IsNullOrEmptyString(strUnitFromSymbol) = True Then Return strValue 'Return Empty String
                 _Unit = UnitUtil.SymbolToUnit(strUnitFromSymbol, measurableObjectFrom.GetBaseUnit())
                 If (measurableObjectFrom Is Nothing) Then Return strValue
             End If
@@ -162,7 +162,7 @@ Public Class MeasureMultiConverter
         Dim strUnit As String = ""
         If (mboolDisplayUnitSymbol) Then strUnit = " " & _Unit.Symbol
 
-        If mstrStringFormat.IsNullOrEmptyString Then
+        If IsNullOrEmptyString(mstrStringFormat) Then
             ' The unit's DecimalPrecisionBonus adds to the base precision. For example, precision
             ' 2 with a bonus of 1 shows three decimals.
             strValue = FormatNumber(measurableObjectFrom.Value(_Unit), mintDecimalPrecision + _Unit.DecimalPrecisionBonus)
