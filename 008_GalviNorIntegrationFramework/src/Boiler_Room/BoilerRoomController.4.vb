@@ -27,9 +27,6 @@ Namespace Boiler_Room
         Implements IWaterheaterFormController
         Implements IFlashCondenserFormController
 
-        Private Const STR_BASE_SMALL As Integer = 900
-        Private Const STR_PROPOSED_SMALL As Integer = 901
-
 #Region "Event Handlers"
 
 #Region "Economizer"
