@@ -170,7 +170,7 @@ Partial Public Class BoilerRoomController
             Dim _Cost As EnergyCost = Boiler.Fuel.Cost
             ' A fuel of the same name in the general fuel list overrides the cost stored on the
             ' boiler, so edits to the general list reach every boiler using that fuel.
-            Dim _objFuel As IFuel = GalviNor.Integration.Framework.GeneralInformations.FuelList.FirstOrDefault(Function(itm) itm.Name = Boiler.Fuel.Name)
+            Dim _objFuel As IFuel = _MainController.GeneralInformations.FuelList.FirstOrDefault(Function(itm) itm.Name = Boiler.Fuel.Name)
             If _objFuel IsNot Nothing Then _Cost = _objFuel.Cost
 
             ' -1 is the failure value for a null or invalid boiler, an invalid cost, or any
@@ -381,10 +381,10 @@ Partial Public Class BoilerRoomController
         ' The level is converted only when the type actually changes, so choosing the same type
         ' twice does not convert the value twice.
         If Not NewValue.Equals(Boiler.Combustion.COLevelType) Then
-            If Boiler.Combustion.COLevelType = CombustionAirCO.Moisture Then
-                Boiler.Combustion.COLevel = CombustionUtil.COConversion(Boiler.Combustion.AbsoluteHumidityFluegas(), Boiler.Combustion.COLevel, COinFlueGas.Dry)
+            If Boiler.Combustion.COLevelType = CombustionAirCO.COInFlueGasWet Then
+                Boiler.Combustion.COLevel = CombustionUtil.COConversion(Boiler.Combustion.AbsoluteHumidityFluegas(), Boiler.Combustion.COLevel, COinFlueGas.PPMWettoPPMDry)
             Else
-                Boiler.Combustion.COLevel = CombustionUtil.COConversion(Boiler.Combustion.AbsoluteHumidityFluegas(), Boiler.Combustion.COLevel, COinFlueGas.Moisture)
+                Boiler.Combustion.COLevel = CombustionUtil.COConversion(Boiler.Combustion.AbsoluteHumidityFluegas(), Boiler.Combustion.COLevel, COinFlueGas.PPMDrytoPPMWet)
             End If
             ' The new type is set after the conversion, so COLevel is read as the old type while
             ' it is being converted.

@@ -81,14 +81,13 @@ Partial Public Class frmBoiler
         AdjustDropDownWidth(Me.cboBaseFuelType)
         AdjustDropDownWidth(Me.cboProposedFuelType)
 
-        ' A boiler whose fuel name is not in the generated list is shown with the Other entry
-        ' instead of an empty selection.
+        ' A boiler whose fuel name is not in the generated list is shown with no selection.
         If mobjBaseBoiler IsNot Nothing Then
-            If Not liste.Contains(mobjBaseBoiler.Fuel.Name) Then Me.cboBaseFuelType.SelectedItem = Fuels.FuelTypes.Other
+            If Not liste.Contains(mobjBaseBoiler.Fuel.Name) Then Me.cboBaseFuelType.SelectedItem = Nothing
         End If
 
         If mobjProposedBoiler IsNot Nothing Then
-            If Not liste.Contains(mobjProposedBoiler.Fuel.Name) Then Me.cboProposedFuelType.SelectedItem = Fuels.FuelTypes.Other
+            If Not liste.Contains(mobjProposedBoiler.Fuel.Name) Then Me.cboProposedFuelType.SelectedItem = Nothing
         End If
     End Sub
 
@@ -161,7 +160,7 @@ Partial Public Class frmBoiler
         ' The Absent and Unknown entries are matched by their localized text and unlink the
         ' deaerator. A real name reloads the deaerator info only when it differs from the one
         ' already loaded.
-        If Me.cboBaseDeaeratorName.SelectedItem = ResourcesUtil.GetString(LanguageResourceIndex.Boiler_DeaeratorAbsent) Or Me.cboBaseDeaeratorName.SelectedItem = ResourcesUtil.GetString(LanguageResourceIndex.Boiler_DeaeratorUnknown) Then
+        If Me.cboBaseDeaeratorName.SelectedItem = ResourcesUtil.GetString(903) Or Me.cboBaseDeaeratorName.SelectedItem = ResourcesUtil.GetString(902) Then
             Me.mobjBaseBoiler.HasDeaeratorInPlace = False
             Me.mobjBaseBoiler.DeaeratorName = ""
         Else
@@ -336,7 +335,7 @@ Partial Public Class frmBoiler
         If mboolIsLoading Then Exit Sub
         If Me.cboProposedDeaeratorName.SelectedItem Is Nothing Then Exit Sub
 
-        If Me.cboProposedDeaeratorName.SelectedItem = ResourcesUtil.GetString(LanguageResourceIndex.Boiler_DeaeratorAbsent) Or Me.cboProposedDeaeratorName.SelectedItem = ResourcesUtil.GetString(LanguageResourceIndex.Boiler_DeaeratorUnknown) Then
+        If Me.cboProposedDeaeratorName.SelectedItem = ResourcesUtil.GetString(903) Or Me.cboProposedDeaeratorName.SelectedItem = ResourcesUtil.GetString(902) Then
             Me.mobjProposedBoiler.HasDeaeratorInPlace = False
             Me.mobjProposedBoiler.DeaeratorName = ""
         Else

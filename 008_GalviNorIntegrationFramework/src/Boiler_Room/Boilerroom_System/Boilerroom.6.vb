@@ -53,14 +53,14 @@ Partial Public Class Boilerroom
 
                 Dim dblFlashheatRecovery As Decimal = FlashCondenserHeatRecovery(flashCondenser, IsProposed).Value(HeatLoad.Unit.KiloWatt)
 
-                If Not AreValidNumbers(dblTotal, dblFlashheatRecovery) Then
+                If Not GalviNor.Util.UtilModule.AreValidNumbers(dblTotal, dblFlashheatRecovery) Then
                     Return New HeatLoad(Decimal.MaxValue)
                 End If
                 dblTotal += dblFlashheatRecovery
             Next
             Return New HeatLoad(dblTotal, HeatLoad.Unit.KiloWatt)
         Catch ex As Exception
-            Call ExceptionAppend(ex)
+            Call GalviNor.Util.UtilModule.ExceptionAppend(ex)
             Return New HeatLoad(Decimal.MaxValue)
         End Try
 
@@ -75,7 +75,7 @@ Partial Public Class Boilerroom
             If Not FlashCondenser.IsValid Then Return New HeatLoad(Decimal.MaxValue)
             ' Undefined only when both the flash stream name and the deaerator name are empty.
             ' Either one alone is enough to continue.
-            If IsNullOrEmptyString(FlashCondenser.StreamName) And IsNullOrEmptyString(FlashCondenser.DeaeratorName) Then Return New HeatLoad(Decimal.MaxValue)
+            If GalviNor.Util.UtilModule.IsNullOrEmptyString(FlashCondenser.StreamName) And GalviNor.Util.UtilModule.IsNullOrEmptyString(FlashCondenser.DeaeratorName) Then Return New HeatLoad(Decimal.MaxValue)
 
             If FlashCondenser.FlashUtilisation = enumFlashUtilisation.SentToDeaerator Then
                 objDeaerator = (marrDeaerators.Find(FlashCondenser.DeaeratorName))
@@ -98,7 +98,7 @@ Partial Public Class Boilerroom
                 Return heatRecoveryStream.GetExchangerEnergy(FlashCondenser.Name)
             End If
         Catch ex As Exception
-            Call ExceptionAppend(ex)
+            Call GalviNor.Util.UtilModule.ExceptionAppend(ex)
             Return New HeatLoad(Decimal.MaxValue)
         End Try
     End Function
@@ -133,7 +133,7 @@ Partial Public Class Boilerroom
                 dblValue = FlashCondenserEnergyRemaining(FlashCondenser, IsProposed).Value(HeatLoad.Unit.KiloWatt)
 
 
-                If Not AreValidNumbers(dblTotal, dblValue) Then
+                If Not GalviNor.Util.UtilModule.AreValidNumbers(dblTotal, dblValue) Then
                     Return New HeatLoad(Decimal.MaxValue)
                 End If
 
@@ -144,7 +144,7 @@ Partial Public Class Boilerroom
 
             Return New HeatLoad(dblTotal, HeatLoad.Unit.KiloWatt)
         Catch ex As Exception
-            Call ExceptionAppend(ex)
+            Call GalviNor.Util.UtilModule.ExceptionAppend(ex)
             Return New HeatLoad(Decimal.MaxValue)
         End Try
     End Function
@@ -155,7 +155,7 @@ Partial Public Class Boilerroom
         Try
             If FlashCondenser Is Nothing Then Return New HeatLoad(Decimal.MaxValue)
             If Not FlashCondenser.IsValid Then Return New HeatLoad(Decimal.MaxValue)
-            If IsNullOrEmptyString(FlashCondenser.StreamName) And IsNullOrEmptyString(FlashCondenser.DeaeratorName) Then Return New HeatLoad(Decimal.MaxValue)
+            If GalviNor.Util.UtilModule.IsNullOrEmptyString(FlashCondenser.StreamName) And GalviNor.Util.UtilModule.IsNullOrEmptyString(FlashCondenser.DeaeratorName) Then Return New HeatLoad(Decimal.MaxValue)
 
             Dim HeatRecovery As New HeatLoad(Decimal.MaxValue)
             Dim RemainEnergy As New HeatLoad(Decimal.MaxValue)
@@ -171,7 +171,7 @@ Partial Public Class Boilerroom
 
             Return New HeatLoad(Decimal.MaxValue)
         Catch ex As Exception
-            Call ExceptionAppend(ex)
+            Call GalviNor.Util.UtilModule.ExceptionAppend(ex)
             Return New HeatLoad(Decimal.MaxValue)
         End Try
     End Function
@@ -206,7 +206,7 @@ Partial Public Class Boilerroom
                 End If
             End If
         Catch ex As Exception
-            Call ExceptionAppend(ex)
+            Call GalviNor.Util.UtilModule.ExceptionAppend(ex)
             Return New HeatLoad(Decimal.MaxValue)
         End Try
     End Function
@@ -230,7 +230,7 @@ Partial Public Class Boilerroom
             BlowdownTo20 = RemainingEnergy_BlowdownCooledTo20(IsProposed).Value(HeatLoad.Unit.KiloWatt)
             FlashCondenserHR = FlashCondenserEnergyRemaining(IsProposed).Value(HeatLoad.Unit.KiloWatt)
 
-            If AreValidNumbers(FlueGasTo20, BlowdownTo20, FlashCondenserHR) Then
+            If GalviNor.Util.UtilModule.AreValidNumbers(FlueGasTo20, BlowdownTo20, FlashCondenserHR) Then
                 dblValue = FlueGasTo20 + BlowdownTo20 + FlashCondenserHR
                 ' Only a total with all three parts defined is cached. The partial sums below are
                 ' recomputed on every call.
@@ -241,9 +241,9 @@ Partial Public Class Boilerroom
             ' Undefined parts are left out. For example, flue gas 300 kW, undefined blowdown and
             ' flash 50 kW returns 350 kW. If the defined parts sum to 0, the result is undefined.
             Dim dblTotal As Decimal = 0
-            If IsValidNumber(FlueGasTo20) Then dblTotal += FlueGasTo20
-            If IsValidNumber(BlowdownTo20) Then dblTotal += BlowdownTo20
-            If IsValidNumber(FlashCondenserHR) Then dblTotal += FlashCondenserHR
+            If GalviNor.Util.UtilModule.IsValidNumber(FlueGasTo20) Then dblTotal += FlueGasTo20
+            If GalviNor.Util.UtilModule.IsValidNumber(BlowdownTo20) Then dblTotal += BlowdownTo20
+            If GalviNor.Util.UtilModule.IsValidNumber(FlashCondenserHR) Then dblTotal += FlashCondenserHR
 
 
             If dblTotal <> 0 Then
@@ -254,7 +254,7 @@ Partial Public Class Boilerroom
 
 
         Catch ex As Exception
-            Call ExceptionAppend(ex)
+            Call GalviNor.Util.UtilModule.ExceptionAppend(ex)
             Return New HeatLoad(Decimal.MaxValue)
         End Try
     End Function
@@ -270,7 +270,7 @@ Partial Public Class Boilerroom
             If Not Boiler.IsValid Then Return New HeatLoad(Decimal.MaxValue)
 
 
-            If IsNullOrEmptyString(Boiler.EconomizerName) Then
+            If GalviNor.Util.UtilModule.IsNullOrEmptyString(Boiler.EconomizerName) Then
                 ' With no economizer attached, the whole flue gas potential of the boiler counts
                 ' as remaining.
                 Return BoilerFlueGasPotential(Boiler, IsProposed) ' empty string is a valid value.
@@ -299,7 +299,7 @@ Partial Public Class Boilerroom
             ' energy at 20 °C is taken from those final flue gas properties.
             Return lstFlueGasProps(lstFlueGasProps.Count - 1).CalculateEnergyAt20Celsius()
         Catch ex As Exception
-            Call ExceptionAppend(ex)
+            Call GalviNor.Util.UtilModule.ExceptionAppend(ex)
             Return New HeatLoad(Decimal.MaxValue)
         End Try
     End Function
@@ -325,7 +325,7 @@ Partial Public Class Boilerroom
                 ' checked with IsValid here.
                 dblEnergyExchange = CombustionAirHeaterEconomizerEnergyRecovered(udtBoiler, IsProposed).Value(HeatLoad.Unit.KiloWatt)
 
-                If Not IsValidNumber(dblEnergyExchange) Then
+                If Not GalviNor.Util.UtilModule.IsValidNumber(dblEnergyExchange) Then
                     Return New HeatLoad(Decimal.MaxValue)
                 End If
 
@@ -337,7 +337,7 @@ Partial Public Class Boilerroom
 
             Return New HeatLoad(dblTotal, HeatLoad.Unit.KiloWatt)
         Catch ex As Exception
-            Call ExceptionAppend(ex)
+            Call GalviNor.Util.UtilModule.ExceptionAppend(ex)
             Return New HeatLoad(Decimal.MaxValue)
         End Try
     End Function
@@ -398,7 +398,7 @@ Partial Public Class Boilerroom
                 If Not Fuels.IsFuelElectric(udtBoiler.Fuel) Then
                     dblValue = RemainingEnergy_FlueGasCooledTo20(udtBoiler, IsProposed).Value(HeatLoad.Unit.KiloWatt)
 
-                    If Not AreValidNumbers(dblTotal, dblValue) Then
+                    If Not GalviNor.Util.UtilModule.AreValidNumbers(dblTotal, dblValue) Then
                         Return New HeatLoad(Decimal.MaxValue)
                     End If
 
@@ -410,7 +410,7 @@ Partial Public Class Boilerroom
 
             Return New HeatLoad(dblTotal, HeatLoad.Unit.KiloWatt)
         Catch ex As Exception
-            Call ExceptionAppend(ex)
+            Call GalviNor.Util.UtilModule.ExceptionAppend(ex)
             Return New HeatLoad(Decimal.MaxValue)
         End Try
     End Function
@@ -421,14 +421,14 @@ Partial Public Class Boilerroom
 
             ' With neither a feedwater nor a deaerator link, the full blowdown potential counts as
             ' remaining. Otherwise the loss is measured down to 20 °C.
-            If IsNullOrEmptyString(Boiler.FeedWaterName) And IsNullOrEmptyString(Boiler.DeaeratorName) Then
+            If GalviNor.Util.UtilModule.IsNullOrEmptyString(Boiler.FeedWaterName) And GalviNor.Util.UtilModule.IsNullOrEmptyString(Boiler.DeaeratorName) Then
                 Return BoilerBlowdownPotential(Boiler, Nothing)
             End If
 
             Return BoilerBlowdownEnergyLost(Boiler, IsProposed, New Temperature(20, Temperature.Unit.Celsius))
 
         Catch ex As Exception
-            Call ExceptionAppend(ex)
+            Call GalviNor.Util.UtilModule.ExceptionAppend(ex)
             Return New HeatLoad(Decimal.MaxValue)
         End Try
     End Function
@@ -452,7 +452,7 @@ Partial Public Class Boilerroom
 
                 dblValue = RemainingEnergy_BlowdownCooledTo20(boiler, IsProposed).Value(HeatLoad.Unit.KiloWatt)
 
-                If Not AreValidNumbers(dblTotal, dblValue) Then
+                If Not GalviNor.Util.UtilModule.AreValidNumbers(dblTotal, dblValue) Then
                     Return New HeatLoad(Decimal.MaxValue)
                 End If
 
@@ -461,7 +461,7 @@ Partial Public Class Boilerroom
 
             Return New HeatLoad(dblTotal, HeatLoad.Unit.KiloWatt)
         Catch ex As Exception
-            Call ExceptionAppend(ex)
+            Call GalviNor.Util.UtilModule.ExceptionAppend(ex)
             Return New HeatLoad(Decimal.MaxValue)
         End Try
     End Function

@@ -210,14 +210,14 @@ Partial Public Class frmDiagramViewer
     ''' </summary>
     Private Sub ValidateDeaeratorInformation(ByVal IsProposed As Boolean)
         Dim number As Decimal = Decimal.MaxValue
-        Dim unit As AUnit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.DEAERATOR, DeaeratorUnitType.TEMPERATURE)
+        Dim unit As AUnit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.DEAERATOR, Deaerator_System.enumDeaerator.OperatingTemperature)
         If unit Is Nothing Then
             unit = Temperature.Unit.BaseUnit
         End If
 
         ' The deaerator pressure unit from the unit manager is turned into its gauge form before
         ' use. If the result is Nothing, the base pressure unit is used instead.
-        Dim u As Pressure.Unit = Pressure.MakeGaugeUnit(CType(mobjController.UnitManager.GetUnitFor(BaseEquipmentType.DEAERATOR, DeaeratorUnitType.PRESSURE), Pressure.Unit))
+        Dim u As Pressure.Unit = Pressure.MakeGaugeUnit(CType(mobjController.UnitManager.GetUnitFor(BaseEquipmentType.DEAERATOR, Deaerator_System.enumDeaerator.OperatingPressure), Pressure.Unit))
         If u Is Nothing Then
             u = Pressure.Unit.Baseunit
         End If
@@ -479,7 +479,7 @@ Partial Public Class frmDiagramViewer
 
             ' Boiler Deaerator
             ' Disable the show deaerator button if no deaerator is available or is selected
-            If mobjBaseBoiler.HasDeaeratorInPlace And cboBaseDeaeratorName.Text <> ResourcesUtil.GetString(LanguageID.IDS_SystemAip_None) Then
+            If mobjBaseBoiler.HasDeaeratorInPlace And cboBaseDeaeratorName.Text <> ResourcesUtil.GetString(903) Then
                 cmdBaseShowDeaerator.Enabled = True
             Else
                 cmdBaseShowDeaerator.Enabled = False
@@ -533,7 +533,7 @@ Partial Public Class frmDiagramViewer
             End If
             ' Boiler Deaerator
             ' Disable the show deaerator button if no deaerator is available or is selected
-            If mobjProposedBoiler.HasDeaeratorInPlace And cboBaseDeaeratorName.Text <> ResourcesUtil.GetString(LanguageID.IDS_SystemAip_None) Then
+            If mobjProposedBoiler.HasDeaeratorInPlace And cboBaseDeaeratorName.Text <> ResourcesUtil.GetString(903) Then
                 cmdBaseShowDeaerator.Enabled = True
             Else
                 cmdBaseShowDeaerator.Enabled = False

@@ -159,7 +159,7 @@ Namespace HeatExchange.PinchII.Model
 
             If Not UnitUtil.IsValidNumber(temperature) Then Return Nothing
 
-            Const TEMP_UNIT As Temperature.Unit = Temperature.Unit.Celsius
+            Dim TEMP_UNIT As Temperature.Unit = Temperature.Unit.Celsius
             For Each seg In _Segments
 
                 ' Segments without valid boundaries are skipped and never returned.
@@ -241,7 +241,7 @@ Namespace HeatExchange.PinchII.Model
             Dim min_temp As Decimal
             Dim max_temp As Decimal
 
-            If Me.IsHotColdOrUndefined = Stream.HotColdOrUndefined.Hot Then
+            If Me.IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Hot Then
                 max_temp = Math.Max(temperature1.Value(Temperature.Unit.Celsius), temperature2.Value(Temperature.Unit.Celsius))
                 min_temp = Math.Min(temperature1.Value(Temperature.Unit.Celsius), temperature2.Value(Temperature.Unit.Celsius))
 
@@ -262,7 +262,7 @@ Namespace HeatExchange.PinchII.Model
 
                 Next 'seg
 
-            ElseIf Me.IsHotColdOrUndefined = Stream.HotColdOrUndefined.Cold Then
+            ElseIf Me.IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Cold Then
 
                 min_temp = Math.Min(temperature1.Value(Temperature.Unit.Celsius), temperature2.Value(Temperature.Unit.Celsius))
                 max_temp = Math.Max(temperature1.Value(Temperature.Unit.Celsius), temperature2.Value(Temperature.Unit.Celsius))
