@@ -42,7 +42,7 @@ Partial Public Class frmDiagramViewerComp
     Public Sub New(ByRef Controller As Compression.CompressionController, ByRef formCompressor As Compression.frmCompressor, ByVal ModelBase As Compression.CompressionModel, ByVal ModelProposed As Compression.CompressionModel, ByVal EquipBase As Compression.Compressor, ByVal EquipProposed As Compression.Compressor)
         'Construction du formulaire
         '--------------------------
-        Dim currentForm As Form = Me
+        Dim currentForm As System.Windows.Forms.Form = Me
         ' Called with the bare form before InitializeComponent creates any control, in line
         ' with the language remark above.
         InitializeForm(currentForm)
