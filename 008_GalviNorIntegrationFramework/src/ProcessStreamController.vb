@@ -266,11 +266,11 @@ Public Class ProcessStreamController
     End Sub
 
     Public Function GenerateExistOnlyInBaseList() As Generic.List(Of System.Windows.Forms.Form) Implements Controller.IControllerStream.GenerateExistOnlyInBaseList
-        Return New List(Of Form)
+        Return New List(Of System.Windows.Forms.Form)
     End Function
 
     Public Function GenerateExistOnlyInProposedList() As Generic.List(Of System.Windows.Forms.Form) Implements Controller.IControllerStream.GenerateExistOnlyInProposedList
-        Return New List(Of Form)
+        Return New List(Of System.Windows.Forms.Form)
     End Function
 
     ''' <summary>

@@ -172,12 +172,12 @@ Namespace HeatExchange.HeatExchanger
                 Me.HotStreamName = HotStream.Name
                 Me.HotInitialTemperature = HotStream.InitialTemperature.Value(DefaultUnits(enumUnitType.Temperature))
                 Me.HotFinalTemperature = HotStream.FinalTemperature.Value(DefaultUnits(enumUnitType.Temperature))
-                Me.HotDTMin = HotStream.TemperatureContribution.Value(DefaultUnits(enumUnitType.TemperatureChange))
+                Me.HotDTMin = HotStream.TemperatureContribution.Value(DefaultUnits(enumUnitType.DeltaTemperature))
                 Me.HotFluidType = HotStream.FluidType
                 Me.HotFluid = HotStream.Fluid
                 Me.HotCp = HotStream.SpecificHeat.Value(DefaultUnits(enumUnitType.SpecificHeat))
                 Me.HotSteamPressure = HotStream.SteamPressure
-                Me.HotFlowrate = HotStream.FlowRate.Value(DefaultUnits(enumUnitType.FlowRate))
+                Me.HotFlowrate = HotStream.FlowRate.Value(DefaultUnits(enumUnitType.MassFlow))
 
 
             End If
@@ -188,11 +188,11 @@ Namespace HeatExchange.HeatExchanger
                 Me.ColdStreamName = ColdStream.Name
                 Me.ColdInitialTemperature = ColdStream.InitialTemperature.Value(DefaultUnits(enumUnitType.Temperature))
                 Me.ColdFinalTemperature = ColdStream.FinalTemperature.Value(DefaultUnits(enumUnitType.Temperature))
-                Me.ColdDTMin = ColdStream.TemperatureContribution.Value(DefaultUnits(enumUnitType.TemperatureChange))
+                Me.ColdDTMin = ColdStream.TemperatureContribution.Value(DefaultUnits(enumUnitType.DeltaTemperature))
                 Me.ColdFluidType = ColdStream.FluidType
                 Me.ColdFluid = ColdStream.Fluid
                 Me.ColdCp = ColdStream.SpecificHeat.Value(DefaultUnits(enumUnitType.SpecificHeat))
-                Me.ColdFlowrate = ColdStream.FlowRate.Value(DefaultUnits(enumUnitType.FlowRate))
+                Me.ColdFlowrate = ColdStream.FlowRate.Value(DefaultUnits(enumUnitType.MassFlow))
             End If
 
 

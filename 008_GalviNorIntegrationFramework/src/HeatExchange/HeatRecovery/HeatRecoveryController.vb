@@ -48,10 +48,16 @@ Namespace HeatExchange.HeatRecovery
         Private Disposed As Boolean = False
         Private WithEvents mobjModelBase As HeatRecoveryModel
         Private WithEvents mobjModelProposed As HeatRecoveryModel
-        Private marrExpandedTreeNodes As ArrayList
         Private mobjHeatRecoveryTreeNode As TreeNode
         Private mobjRoom As Object
         Private mblnIsReloadingMakeUp As Boolean
+        Private Const STR_MESS_BOX_NEW_NAME_ALREADY_IN_USE As Integer = 1036
+        Private Const STR_WARNING As Integer = 3120
+        ''' <summary>
+        ''' The tree's node type for heat-recovery streams: a click on such a node is handed back
+        ''' as this item type, which opens the stream.
+        ''' </summary>
+        Private Const TREENODE_TAG_ID As String = "streamNode"
 #Region "Properties"
         Public Property ModelBase As AEquipmentsModel Implements IHRResultsBuilderToControllerTunnel.ModelBase
             Get
@@ -218,7 +224,7 @@ Namespace HeatExchange.HeatRecovery
         ''' <summary>
         ''' Check if the given equipment name exist in the model
         ''' </summary>
-        Public Overrides Function ContainEquipment(ByVal Name As String, ByVal IsProposed As Boolean) As Boolean
+        Public Overrides Function ContainEquipment(ByVal Name As String, ByVal IsProposed As Boolean) As Boolean Implements IFurnaceToHRTunnel.ContainHeatRecoveryStream
             Dim objModel As HeatRecoveryModel
             If IsProposed Then : objModel = mobjModelProposed
             Else : objModel = mobjModelBase
@@ -479,7 +485,7 @@ Namespace HeatExchange.HeatRecovery
             Delete(Name, objResponse.IsBase, objResponse.IsProposed)
         End Sub
 
-        Public Overrides Sub Delete(ByVal Name As String, ByVal DeleteInBase As Boolean, ByVal DeleteInProposed As Boolean)
+        Public Overrides Sub Delete(ByVal Name As String, ByVal DeleteInBase As Boolean, ByVal DeleteInProposed As Boolean) Implements IFurnaceToHRTunnel.DeleteStream
             'If DeleteInBase = True, the equipment is deleted in the base room
             'If DeleteInProposed = True, the equipment is deleted in the proposed room
             If DeleteInBase Then
@@ -540,7 +546,7 @@ Namespace HeatExchange.HeatRecovery
             Return objModel.GenerateHeatExchangers(IsProposed)
         End Function
 
-        Public Overrides Function GetEquipment(ByVal Name As String, ByVal IsProposed As Boolean) As BaseEquipment
+        Public Overrides Function GetEquipment(ByVal Name As String, ByVal IsProposed As Boolean) As BaseEquipment Implements IHRModelToControllerTunnel.GetHeatRecoveryStream
             Dim objModel As AEquipmentsModel
             If IsProposed Then : objModel = mobjModelProposed
             Else : objModel = mobjModelBase
@@ -677,7 +683,7 @@ Namespace HeatExchange.HeatRecovery
         ''' Display a specific equipment.
         ''' </summary>
         ''' <param name="EquipmentName">Name of the specific equipment to display.</param>
-        Public Overrides Sub ShowEquipment(ByVal EquipmentName As String)
+        Public Overrides Sub ShowEquipment(ByVal EquipmentName As String) Implements IUtilityControllerToHRTunnel.ShowHeatRecoveryStream
             ' Names found in neither scenario are ignored.
             If Not ContainEquipment(EquipmentName) Then
                 Exit Sub
@@ -749,7 +755,7 @@ Namespace HeatExchange.HeatRecovery
         ''' Modify the equipment with the new one in the specified model.
         ''' </summary>
         ''' <param name="Equipment"></param>
-        Public Overrides Sub UpdateEquipment(ByVal Equipment As BaseEquipment, ByVal IsProposed As Boolean, Optional CheckIfEqual As Boolean = True)
+        Public Overrides Sub UpdateEquipment(ByVal Equipment As BaseEquipment, ByVal IsProposed As Boolean, Optional CheckIfEqual As Boolean = True) Implements IUtilityControllerToHRTunnel.UpdateHeatRecoveryStream
             If Not IsProposed Then
                 Me.UpdateEquipment(Equipment, mobjModelBase, CheckIfEqual)
             Else
@@ -791,7 +797,7 @@ Namespace HeatExchange.HeatRecovery
         ''' Validate all Heat Recovery items.
         ''' </summary>
         ''' <param name="ErrorStack"></param>
-        Public Overrides Function ValidateAll(Optional ByVal ErrorStack As Stack(Of ValidationItem) = Nothing) As Stack(Of ValidationItem)
+        Public Overrides Function ValidateAll(Optional ByVal ErrorStack As Stack(Of ValidationItem) = Nothing) As Stack(Of ValidationItem) Implements IUtilityControllerToHRTunnel.ValidateAllHeatRecoveryStream
             Dim blnIsMainStack As Boolean = False
 
             ' Only the outermost call creates the stack and posts it to the error log. Nested
@@ -1242,7 +1248,7 @@ Namespace HeatExchange.HeatRecovery
                 Return mobjControllerToolBox
 
             Else
-                mobjControllerToolBox = New ucToolBox(ColorThemeSelected)
+                mobjControllerToolBox = New ucToolBox(_MainController.ColorTheme)
 
                 Return mobjControllerToolBox
             End If
@@ -1348,7 +1354,7 @@ Namespace HeatExchange.HeatRecovery
         ''' Calculates the annual hot utility cost saved for the specified stream.
         ''' </summary>
         ''' <param name="Stream"></param>
-        Private Function CalculateHotUtilityAnnualCost(ByRef Stream As HeatRecoveryStream) As Decimal
+        Private Function CalculateHotUtilityAnnualCost(ByRef Stream As HeatRecoveryStream) As Decimal Implements IHRResultsBuilderToControllerTunnel.CalculateHotUtilityAnnualCost
             ' Every invalid input, missing controller or thrown exception yields Decimal.MaxValue
             ' rather than zero. Callers must treat that value as "no result", not as a real
             ' saving.
@@ -1704,7 +1710,7 @@ Namespace HeatExchange.HeatRecovery
         ''' </summary>
         ''' <param name="Name"></param>
         ''' <param name="IsProposed"></param>
-        Private Function GetHeatingEquipment(ByVal Name As String, ByVal IsProposed As Boolean) As BaseEquipment
+        Private Function GetHeatingEquipment(ByVal Name As String, ByVal IsProposed As Boolean) As BaseEquipment Implements IHRModelToControllerTunnel.GetHeatingEquipment
             ' The lookup goes through the main controller across all equipment, not just streams.
             Return _MainController.GetEquipment(Name, IsProposed)
         End Function
@@ -1848,7 +1854,7 @@ Namespace HeatExchange.HeatRecovery
 
         Private Function GetCondensateReturnStream(ByVal IsProposed As Boolean, _
                                                     Optional ByVal CondensateReturnName As String = "", _
-                                                    Optional ByVal FeedwaterName As String = "") As CondensateReturnStream
+                                                    Optional ByVal FeedwaterName As String = "") As CondensateReturnStream Implements IBoilerToHRTunnel.GetCondensateReturnStream, IHRViewToControllerTunnel.GetCondensateReturnStream
             Dim objHeatRecoveryModel As HeatRecoveryModel
             If Not IsProposed Then : objHeatRecoveryModel = Me.mobjModelBase
             Else : objHeatRecoveryModel = Me.mobjModelProposed
@@ -1859,7 +1865,7 @@ Namespace HeatExchange.HeatRecovery
             End If
         End Function
 
-        Private Function GetFeedwaterStream(ByVal Name As String, ByVal IsProposed As Boolean) As FeedwaterStream
+        Private Function GetFeedwaterStream(ByVal Name As String, ByVal IsProposed As Boolean) As FeedwaterStream Implements IBoilerToHRTunnel.GetFeedwaterStream
             Dim objHeatRecoveryModel As HeatRecoveryModel
             If Not IsProposed Then : objHeatRecoveryModel = Me.mobjModelBase
             Else : objHeatRecoveryModel = Me.mobjModelProposed
@@ -1872,7 +1878,7 @@ Namespace HeatExchange.HeatRecovery
 
         Private Function GetMakeUpStream(ByVal IsProposed As Boolean, _
                                      Optional ByVal MakeUpName As String = "", _
-                                     Optional ByVal FeedwaterName As String = "") As MakeUpStream
+                                     Optional ByVal FeedwaterName As String = "") As MakeUpStream Implements IBoilerToHRTunnel.GetMakeUpStream, IHRViewToControllerTunnel.GetMakeUpStream
             Dim objHeatRecoveryModel As HeatRecoveryModel
             If Not IsProposed Then : objHeatRecoveryModel = Me.mobjModelBase
             Else : objHeatRecoveryModel = Me.mobjModelProposed

@@ -14,6 +14,7 @@ Imports GalviNor.Integration.Framework.Boiler_Room.Economizer_System
 Imports GalviNor.Units
 Imports GalviNor.Util
 Imports GalviNor.Integration.LanguageResources
+Imports Constants = GalviNor.Integration.Framework.BaseFramework.Constants
 
 Namespace HeatExchange.HeatRecovery
     ''' <summary>
@@ -75,7 +76,7 @@ Namespace HeatExchange.HeatRecovery
                 ' Merges by name instead of replacing. A stream whose name is already in the list
                 ' is skipped, so the first occurrence of a name wins.
                 If ManualSerialization = False Then Throw New InvalidOperationException("Operation valid only during Serialization")
-                For Each stream In value
+                For Each stream As HeatRecoveryStream In value
                     If Not marrStreams.Contains(stream.Name) Then
                         marrStreams.Add(stream)
                     End If
@@ -373,12 +374,12 @@ Namespace HeatExchange.HeatRecovery
         Public Function GetCondensateReturnStream(Optional condensateReturnName As String = "", Optional feedwaterName As String = "") As CondensateReturnStream
             Dim stream As HeatRecoveryStream = Nothing
             If Not UtilModule.IsNullOrEmptyString(condensateReturnName) Then
-                stream = Me.Equipments.Of(Of HeatRecoveryStream).GetEquipment(condensateReturnName)
+                stream = Me.GetEquipment(condensateReturnName)
                 If Not TypeOf stream Is CondensateReturnStream Then
                     Return Nothing
                 End If
             ElseIf Not UtilModule.IsNullOrEmptyString(feedwaterName) Then
-                stream = Me.Equipments.Of(Of HeatRecoveryStream).GetEquipment(BoilerStreams.CondensateReturnStream.GenerateCondensateReturnName(feedwaterName))
+                stream = Me.GetEquipment(BoilerStreams.CondensateReturnStream.GenerateCondensateReturnName(feedwaterName))
                 If Not TypeOf stream Is CondensateReturnStream Then
                     Return Nothing
                 End If
@@ -389,7 +390,7 @@ Namespace HeatExchange.HeatRecovery
         End Function
 
         Public Function GetFeedwaterStream(name As String) As FeedwaterStream
-            Dim stream = DirectCast(Me.Equipments.Of(Of HeatRecoveryStream).GetEquipment(name), HeatRecoveryStream)
+            Dim stream = DirectCast(Me.GetEquipment(name), HeatRecoveryStream)
             If Not TypeOf stream Is FeedwaterStream Then
                 Return Nothing
             End If
@@ -425,12 +426,12 @@ Namespace HeatExchange.HeatRecovery
         Public Function GetMakeUpStream(Optional makeUpName As String = "", Optional feedwaterName As String = "") As MakeUpStream
             Dim stream As HeatRecoveryStream = Nothing
             If Not UtilModule.IsNullOrEmptyString(makeUpName) Then
-                stream = Me.Equipments.Of(Of HeatRecoveryStream).GetEquipment(makeUpName)
+                stream = Me.GetEquipment(makeUpName)
                 If Not TypeOf stream Is MakeUpStream Then
                     Return Nothing
                 End If
             ElseIf Not UtilModule.IsNullOrEmptyString(feedwaterName) Then
-                stream = Me.Equipments.Of(Of HeatRecoveryStream).GetEquipment(BoilerStreams.MakeUpStream.GenerateMakeUpName(feedwaterName))
+                stream = Me.GetEquipment(BoilerStreams.MakeUpStream.GenerateMakeUpName(feedwaterName))
                 If Not TypeOf stream Is MakeUpStream Then
                     Return Nothing
                 End If
@@ -500,7 +501,7 @@ Namespace HeatExchange.HeatRecovery
                 Exit Sub
             End If
 
-            For Each stream In marrStreams
+            For Each stream As HeatRecoveryStream In marrStreams
                 If stream.Exchangers.Contains(oldName) Then
                     stream.Exchangers.Rename(oldName, newName)
                     RaiseEvent StreamUpdated(stream, Me)
@@ -525,7 +526,7 @@ Namespace HeatExchange.HeatRecovery
         End Sub
 
         Public Sub RemoveExchangerFromAllStreams(exchangerName As String)
-            For Each stream In marrStreams
+            For Each stream As HeatRecoveryStream In marrStreams
                 If stream.Exchangers.Contains(exchangerName) Then
                     stream.Exchangers.Remove(exchangerName)
                     RaiseEvent StreamUpdated(stream, Me)
@@ -659,7 +660,7 @@ Namespace HeatExchange.HeatRecovery
             If errorStack Is Nothing Then
                 errorStack = New Stack(Of BaseFramework.ValidationItem)()
             End If
-            For Each stream In Me.marrStreams
+            For Each stream As HeatRecoveryStream In Me.marrStreams
                 UpdateEquipment(stream)
                 errorStack = stream.ValidateEquipment(Constants.BaseProposedToString(mboolIsProposed, False), errorStack)
             Next

@@ -17,6 +17,45 @@ Partial Public Class frmHeatRecovery
     Private mobjHeatRecovery As ucHeatRecovery
 #End Region
 
+#Region " Constructor "
+
+    ''' <summary>
+    ''' The stream form of the controller: the WPF ucHeatRecovery, built for both streams, is
+    ''' hosted in WpfHoster.
+    ''' </summary>
+    Public Sub New(ByVal controller As HeatRecoveryController, ByVal modelBase As HeatRecoveryModel, ByVal modelProposed As HeatRecoveryModel, _
+                   ByVal baseStream As HeatRecoveryStream, ByVal proposedStream As HeatRecoveryStream)
+        MyBase.New(controller, modelBase, modelProposed)
+        InitializeComponent()
+
+        mobjHeatRecovery = New ucHeatRecovery(controller, modelBase, modelProposed, baseStream, proposedStream)
+        Dim objHost As New System.Windows.Forms.Integration.ElementHost()
+        objHost.Dock = DockStyle.Fill
+        objHost.Child = mobjHeatRecovery
+        WpfHoster.Controls.Add(objHost)
+
+        InitializeForm(baseStream, proposedStream)
+        AddEventHandlers()
+    End Sub
+
+    ''' <summary>
+    ''' The copyable lists are the streams of each model: a stream can be copied from the case
+    ''' that holds it.
+    ''' </summary>
+    Private ReadOnly Property mcolCopyableBaseEquipment As BaseFramework.BaseEquipmentList
+        Get
+            Return mobjModelBase.Equipments
+        End Get
+    End Property
+
+    Private ReadOnly Property mcolCopyableProposedEquipment As BaseFramework.BaseEquipmentList
+        Get
+            Return mobjModelProposed.Equipments
+        End Get
+    End Property
+
+#End Region
+
 #Region "Rendering"
 
     Public Overloads Sub ChangeRender(ByVal colorTheme As ColorThemeType)
@@ -68,7 +107,25 @@ Partial Public Class frmHeatRecovery
     End Sub
 
 
+    Protected Overrides Sub AddEventHandlers()
+        MyBase.AddEventHandlers()
+        AddHandler UcEquipmentBar1.CopyBaseToProposed, AddressOf OnCopyBaseToProposedClick
+        AddHandler UcEquipmentBar1.CopyProposedToBase, AddressOf OnCopyProposedToBaseClick
+        AddHandler UcEquipmentBar1.Delete, AddressOf OnDeleteClick
+        AddHandler UcEquipmentBar1.Print, AddressOf PrintReport
+        AddHandler UcEquipmentBar1.ShowPdfReport, AddressOf ShowPdfReport
+        AddHandler CType(mobjController, HeatRecoveryController).UtilityModelChanged, AddressOf OnUtilityModelChanged
+    End Sub
+
     Protected Overloads Overrides Sub RemoveEventHandlers()
+        RemoveHandler UcEquipmentBar1.CopyBaseToProposed, AddressOf OnCopyBaseToProposedClick
+        RemoveHandler UcEquipmentBar1.CopyProposedToBase, AddressOf OnCopyProposedToBaseClick
+        RemoveHandler UcEquipmentBar1.Delete, AddressOf OnDeleteClick
+        RemoveHandler UcEquipmentBar1.Print, AddressOf PrintReport
+        RemoveHandler UcEquipmentBar1.ShowPdfReport, AddressOf ShowPdfReport
+        If mobjController IsNot Nothing Then
+            RemoveHandler CType(mobjController, HeatRecoveryController).UtilityModelChanged, AddressOf OnUtilityModelChanged
+        End If
     End Sub
 
     Protected Sub OnCopyBaseToProposedClick()

@@ -77,7 +77,7 @@ Partial Public Class ucHeatRecoveryStream
         PopulateTabsControl()
     End Sub
 
-    Private Sub IRenderControl_ChangeRender(ByVal theme As ColorThemeType)
+    Public Sub ChangeRender(ByVal theme As ColorThemeType)
 
     End Sub
 

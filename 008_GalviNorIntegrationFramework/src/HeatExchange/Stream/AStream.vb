@@ -326,11 +326,11 @@ Namespace HeatExchange.Stream
         ''' </summary>
         Public Shared Function IsEffluent(fluidType As StreamType.enumStreamType) As Boolean
             Select Case fluidType
-                Case StreamType.enumStreamType.LiquidEffluent,
-                     StreamType.enumStreamType.GasEffluent,
-                     StreamType.enumStreamType.WasteFlashSteam,
-                     StreamType.enumStreamType.UtilityWasteHeat,
-                     StreamType.enumStreamType.SolidEffluent
+                Case Stream.StreamType.enumStreamType.LiquidEffluent,
+                     Stream.StreamType.enumStreamType.GasEffluent,
+                     Stream.StreamType.enumStreamType.WasteFlashSteam,
+                     Stream.StreamType.enumStreamType.UtilityWasteHeat,
+                     Stream.StreamType.enumStreamType.SolidEffluent
                     Return True
             End Select
 
@@ -350,9 +350,9 @@ Namespace HeatExchange.Stream
         End Function
         Public Shared Function IsProcess(fluidType As StreamType.enumStreamType) As Boolean
             Select Case fluidType
-                Case StreamType.enumStreamType.ProcessLiquid, StreamType.enumStreamType.ProcessSteam,
-                     StreamType.enumStreamType.BoilerFeedWater,
-                     StreamType.enumStreamType.ProcessSolid
+                Case Stream.StreamType.enumStreamType.ProcessLiquid, Stream.StreamType.enumStreamType.ProcessGas,
+                     Stream.StreamType.enumStreamType.BoilerFeedWater,
+                     Stream.StreamType.enumStreamType.ProcessSolid
                     Return True
             End Select
 
@@ -364,8 +364,8 @@ Namespace HeatExchange.Stream
         End Function
         Public Shared Function IsUtility(fluidType As StreamType.enumStreamType) As Boolean
             Select Case fluidType
-                Case StreamType.enumStreamType.HotUtility, StreamType.enumStreamType.ColdUtility,
-                     StreamType.enumStreamType.UtilityWasteHeat
+                Case Stream.StreamType.enumStreamType.HotUtility, Stream.StreamType.enumStreamType.ColdUtility,
+                     Stream.StreamType.enumStreamType.UtilityWasteHeat
                     Return True
             End Select
 

@@ -109,7 +109,7 @@ Namespace HeatExchange.Stream
     ''' <summary>
     ''' Holds a makeup percentage read from XML for FeedwaterStream.
     ''' </summary>
-    Protected _SuperClassMakeUpPercentage = Nothing
+    Protected Friend _SuperClassMakeUpPercentage = Nothing
     Public ReadOnly Property XsiType As String
       Get
         Return _XsiType
@@ -456,7 +456,7 @@ Namespace HeatExchange.Stream
     ''' <remarks></remarks>
     Public Function IsResultingFromAMixOf(streamName As String) As Boolean
       ' Any mixed exchanger in the chain counts, not only the first.
-      For Each exchanger In Exchangers
+      For Each exchanger As AHRExchanger In Exchangers
         Dim test As MixedExchanger = TryCast(exchanger, MixedExchanger)
         If test IsNot Nothing Then
           If test.StreamNames.Contains(streamName) Then Return True
@@ -637,11 +637,11 @@ Namespace HeatExchange.Stream
         errorStack.Pop()
       End If
       errorMessage = Item(UtilityEfficiencyPropertyName)
-      If Not errorMessage.IsNullOrEmptyString() Then
+      If Not UtilModule.IsNullOrEmptyString(errorMessage) Then
         errorStack.Push(New ValidationItem(Name & nameSuffix, errorMessage, enumSeverity.Errors, 101))
       End If
       errorMessage = Item(UtilityOperatingHoursName)
-      If Not errorMessage.IsNullOrEmptyString() Then
+      If Not UtilModule.IsNullOrEmptyString(errorMessage) Then
         errorStack.Push(New ValidationItem(Name & nameSuffix, errorMessage, enumSeverity.Errors, -1))
       End If
       ' Exchangers are validated only when the stream-level checks added no errors.
@@ -687,7 +687,7 @@ Namespace HeatExchange.Stream
             ' item is only Infos severity, yet the stream is still marked invalid.
             If Not DirectCast(pickedEquipExchanger.Equipment, Boiler_Room.Economizer_System.IDirectEconomizer).HasLoop Then
               If Not Substance.Equals(Water) Then
-                errorStack.Push(New ValidationItem(Name & nameSuffix, ResourcesUtil.GetString(STR_DIRECT_ECONOMIZER_NO_LOOP_NEED_WATER), enumSeverity.Infos, BaseFramework.BaseEquipmentType.HEAT_RECOVERY_STREAM))
+                errorStack.Push(New ValidationItem(Name & nameSuffix, ResourcesUtil.GetString(STR_DIRECT_ECONOMIZER_NO_LOOP_NEED_WATER), enumSeverity.Infos, objectType:=BaseFramework.BaseEquipmentType.HEAT_RECOVERY_STREAM))
                 IsValid = False
               End If
             End If
@@ -811,6 +811,15 @@ Namespace HeatExchange.Stream
       UpdateTemperaturesOfEachExchangers()
     End Sub
 #End Region
+
+    ''' <summary>
+    ''' The stream fields whose units the information panel edits, numbered as the unit manager's
+    ''' stream fields.
+    ''' </summary>
+    Public Enum enumStreamField
+      Flowrate = enumAStream.FlowRate
+      Substance_Cp = enumAStream.Cp
+    End Enum
 
   End Class
 End Namespace

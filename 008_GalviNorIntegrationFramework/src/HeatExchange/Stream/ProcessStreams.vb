@@ -160,7 +160,7 @@ Namespace HeatExchange.Stream
         ''' recurs across exchangers. A leading "*", as written by exchanger-built grid rows, is
         ''' dropped before matching. A Nothing exchanger name returns Nothing.
         ''' </summary>
-        Public Shadows Function Find(ByVal ExchangerName As String, ByVal Name As String) As ProcessStream
+        Public Overloads Function Find(ByVal ExchangerName As String, ByVal Name As String) As ProcessStream
 
             If ExchangerName Is Nothing Then Return Nothing
 
@@ -174,7 +174,7 @@ Namespace HeatExchange.Stream
 
         End Function
 
-        Public Shadows Function Contains(ByVal ExchangerName As String, ByVal Name As String) As Boolean
+        Public Overloads Function Contains(ByVal ExchangerName As String, ByVal Name As String) As Boolean
 
             Dim stream As ProcessStream = Find(ExchangerName, Name)
 

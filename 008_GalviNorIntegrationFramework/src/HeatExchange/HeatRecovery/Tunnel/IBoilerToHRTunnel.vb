@@ -17,6 +17,9 @@ Namespace HeatExchange.HeatRecovery.Tunnel
         ''' Generation takes the case flag, while CreateNewFeedwaterStream does not.
         ''' </summary>
         Function GenerateHeatExchangers(ByVal IsProposed As Boolean) As ExchangerList
+        Function GetFeedwaterStream(ByVal Name As String, ByVal IsProposed As Boolean) As Stream.BoilerStreams.FeedwaterStream
+        Function GetMakeUpStream(ByVal IsProposed As Boolean, Optional ByVal MakeUpName As String = "", Optional ByVal FeedwaterName As String = "") As Stream.BoilerStreams.MakeUpStream
+        Function GetCondensateReturnStream(ByVal IsProposed As Boolean, Optional ByVal CondensateReturnName As String = "", Optional ByVal FeedwaterName As String = "") As Stream.BoilerStreams.CondensateReturnStream
 
     End Interface
 

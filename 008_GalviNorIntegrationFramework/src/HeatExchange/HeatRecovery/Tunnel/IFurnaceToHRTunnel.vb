@@ -19,6 +19,8 @@ Namespace HeatExchange.HeatRecovery.Tunnel
         Function GetCombustionAirStream(ByVal FurnaceName As String, ByVal IsProposed As Boolean) As CombustionAirStream
         Function GetFurnaceLoadStream(ByVal FurnaceName As String, ByVal IsProposed As Boolean) As FurnaceLoadStream
         Function GetOtherAirStream(ByVal FurnaceName As String, ByVal IsProposed As Boolean) As OtherAirStream
+        Function ContainHeatRecoveryStream(ByVal Name As String, ByVal IsProposed As Boolean) As Boolean
+        Sub DeleteStream(ByVal Name As String, ByVal DeleteInBase As Boolean, ByVal DeleteInProposed As Boolean)
 
     End Interface
 End Namespace

@@ -30,6 +30,8 @@ Namespace HeatExchange.HeatRecovery.Tunnel
         ''' Keyed by equipment name only, with no case flag.
         ''' </summary>
         Sub UpdateNTUCalculator(ByVal EquipmentName As String)
+        Function GetHeatingEquipment(ByVal Name As String, ByVal IsProposed As Boolean) As BaseEquipment
+        Function GetHeatRecoveryStream(ByVal Name As String, ByVal IsProposed As Boolean) As BaseEquipment
 
     End Interface
 End Namespace

@@ -10,6 +10,7 @@ Namespace HeatExchange.HeatRecovery.Tunnel
 
         Property ModelBase As AEquipmentsModel
         Property ModelProposed As AEquipmentsModel
+        Function CalculateHotUtilityAnnualCost(ByRef Stream As Stream.HeatRecoveryStream) As Decimal
 
     End Interface
 End Namespace

@@ -22,6 +22,8 @@ Namespace HeatExchange.HeatRecovery.Tunnel
         ''' One call both links and unlinks; IsLinked gives the wanted state.
         ''' </summary>
         Sub LinkEquipmentToFeedwater(ByVal EquipmentName As String, ByVal FeedwaterName As String, ByVal IsLinked As Boolean, ByVal Model As HeatRecoveryModel)
+        Function GetMakeUpStream(ByVal IsProposed As Boolean, Optional ByVal MakeUpName As String = "", Optional ByVal FeedwaterName As String = "") As Stream.BoilerStreams.MakeUpStream
+        Function GetCondensateReturnStream(ByVal IsProposed As Boolean, Optional ByVal CondensateReturnName As String = "", Optional ByVal FeedwaterName As String = "") As Stream.BoilerStreams.CondensateReturnStream
 
     End Interface
 End Namespace

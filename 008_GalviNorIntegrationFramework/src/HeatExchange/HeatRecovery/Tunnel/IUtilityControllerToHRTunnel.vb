@@ -7,6 +7,9 @@ Namespace HeatExchange.HeatRecovery.Tunnel
 
         'Used in tunnel to generate new feedwater streams lists. When the Hashcode changes, the list is cleared and regenerated
         Function GetHeatRecoveryModelHashCode(ByVal IsProposed As Boolean) As Integer
+        Sub ShowHeatRecoveryStream(ByVal Name As String)
+        Sub UpdateHeatRecoveryStream(ByVal Stream As BaseFramework.BaseEquipment, ByVal IsProposed As Boolean, Optional ByVal CheckIfEqual As Boolean = True)
+        Function ValidateAllHeatRecoveryStream(Optional ByVal ErrorStack As Stack(Of BaseFramework.ValidationItem) = Nothing) As Stack(Of BaseFramework.ValidationItem)
 
     End Interface
 End Namespace

@@ -262,7 +262,7 @@ Namespace HeatExchange.PinchI.ExcelParser
                 ' Assigned after both temperatures so that IsHotStream is read with them already
                 ' set.
                 .FluidType = ExchangerFileReducer.ParseFluidType(Type, .IsHotStream)
-                .Fluid = ProcessStreamBase.enumFluidPhase.Gas
+                .Fluid = HeatExchange.Stream.Substance.enumSubstanceState.Gas
             End With
             Return Stream
         End Function

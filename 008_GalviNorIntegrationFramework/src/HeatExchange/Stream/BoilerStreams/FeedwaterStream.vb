@@ -299,7 +299,7 @@ Namespace HeatExchange.Stream.BoilerStreams
             ' The percentage error is reported under the condensate-return property, since that
             ' value is derived from the makeup percentage.
             If Not IsNullOrEmptyString(ErrorString) Then
-                ErrorStack.Push(New ValidationItem(Name & NameSuffix, ErrorString, enumSeverity.Errors, ValidationItem.enumMessage.RC_INVALID_INCORRECT_VALUE, BaseEquipmentType.NONE))
+                ErrorStack.Push(New ValidationItem(Name & NameSuffix, ErrorString, enumSeverity.Errors, enumFeedwaterStream.CondensateReturnPercentage, BaseEquipmentType.NONE))
             End If
 
             'Set stream validity

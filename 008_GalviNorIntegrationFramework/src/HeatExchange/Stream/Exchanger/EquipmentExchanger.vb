@@ -102,6 +102,20 @@ Namespace HeatExchange.Stream.Exchanger
             Me.ColdSide.Name = Me.Name
             Me.mboolJustBeenCreated = True
         End Sub
+
+        ''' <summary>
+        ''' Copy used by Clone: the flags are copied and the heating equipment is the same object.
+        ''' </summary>
+        Public Sub New(ByVal exchanger As EquipmentExchanger)
+            MyBase.New(CType(exchanger, AHRExchanger))
+            If exchanger Is Nothing Then
+                Return
+            End If
+            mobjEquipment = exchanger.Equipment
+            mboolFlowLocked = exchanger.mboolFlowLocked
+            mboolUseNTUMethod = exchanger.UseNTUMethod
+            mboolJustBeenCreated = exchanger.JustBeenCreated
+        End Sub
 #End Region
 
 #Region "ICloneable"

@@ -123,7 +123,7 @@ Namespace HeatExchange.Stream.Exchanger
             Return False
         End Function
 
-        Public Function Find(ByVal exchangerName As String) As LinkedListNode(Of AHRExchanger)
+        Public Overloads Function Find(ByVal exchangerName As String) As LinkedListNode(Of AHRExchanger)
             Dim node = First
             While Not node Is Nothing
                 If node.Value.Name.Equals(exchangerName) Then
@@ -134,7 +134,7 @@ Namespace HeatExchange.Stream.Exchanger
             Return Nothing
         End Function
 
-        Public Function Find(ByVal guid As Guid) As LinkedListNode(Of AHRExchanger)
+        Public Overloads Function Find(ByVal guid As Guid) As LinkedListNode(Of AHRExchanger)
             Dim node = First
             While Not node Is Nothing
                 If node.Value.GUID.Equals(guid) Then
