@@ -27,6 +27,7 @@ Public Module NumberModule
         Return GalviNor.Units.UnitUtil.FormatNumber(Value, Precision, FormatProvider)
     End Function
 
+    <System.Runtime.CompilerServices.Extension()>
     Public Function IsValidNumber(ByVal Value As Decimal) As Boolean
         Return GalviNor.Util.UtilModule.IsValidNumber(Value)
     End Function
@@ -39,8 +40,19 @@ Public Module NumberModule
         Return GalviNor.Util.UtilModule.IsValidNumber(Value)
     End Function
 
+    <System.Runtime.CompilerServices.Extension()>
     Public Function IsValidNumber(ByVal Value As AMeasure) As Boolean
         Return GalviNor.Units.UnitUtil.IsValidNumber(Value)
+    End Function
+
+    <System.Runtime.CompilerServices.Extension()>
+    Public Function IsTreshold(ByVal Value As Decimal) As Boolean
+        Return GalviNor.Util.UtilModule.IsTreshold(Value)
+    End Function
+
+    <System.Runtime.CompilerServices.Extension()>
+    Public Function IsTreshold(ByVal Value As AMeasure) As Boolean
+        Return GalviNor.Units.UnitUtil.IsTreshold(Value)
     End Function
 
     Public Function IsValidDenominator(ByVal Value As Decimal) As Boolean

@@ -818,6 +818,7 @@ Namespace BaseFramework
         ''' CurveType left at 0 matches no case in CurveTypeToString and shows an empty string.
         ''' </summary>
         Public Enum CurveType
+            None = 0
             Composite = 1
             GrandComposite = 2
             TargetHot = 3

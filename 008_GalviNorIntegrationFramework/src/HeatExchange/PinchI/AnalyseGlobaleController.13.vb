@@ -30,7 +30,7 @@ Namespace HeatExchange.PinchI
             ' The display unit comes from the results summary field; the selectable list below is
             ' built from the heat load base unit, so both stay within one category.
             Dim BaseUnit As Units.HeatLoad.Unit = GetEquipmentFieldUnit(BaseEquipmentType.RESULTS_SUMMARY, 14)
-            Dim lstUnits As List(Of AUnit) = UnitUtil.GetUnitsList(HeatLoad.Unit.BaseUnit, enumUnitCategory.Both)
+            Dim lstUnits As List(Of AUnit) = UnitUtil.GetUnitsList(HeatLoad.Unit.BaseUnit, HeatLoad.Unit.DEFAULT_UNITS_LIST_INDEX)
             Dim pLine As MeasureLineNode = New MeasureLineNode("Heat load")
             pLine.Topic = ResourcesUtil.GetString(1803, LanguageSelection.Current)
             pLine.Unit = BaseUnit
@@ -50,7 +50,7 @@ Namespace HeatExchange.PinchI
         ''' </summary>
         Public Function GenerateHotUtilityLoadLine(ByRef BaseResults As DiagnosisResults, ByRef RemainingResults As DiagnosisResults) As AbstractLineNode
             Dim BaseUnit As Units.HeatLoad.Unit = GetEquipmentFieldUnit(BaseEquipmentType.RESULTS_SUMMARY, 15)
-            Dim lstUnits As List(Of AUnit) = UnitUtil.GetUnitsList(HeatLoad.Unit.BaseUnit, enumUnitCategory.Both)
+            Dim lstUnits As List(Of AUnit) = UnitUtil.GetUnitsList(HeatLoad.Unit.BaseUnit, HeatLoad.Unit.DEFAULT_UNITS_LIST_INDEX)
             Dim pLine As MeasureLineNode = New MeasureLineNode("Heat load")
             pLine.Topic = ResourcesUtil.GetString(8015, LanguageSelection.Current)
             pLine.Unit = BaseUnit
@@ -67,7 +67,7 @@ Namespace HeatExchange.PinchI
         ''' </summary>
         Public Function GenerateColdUtilityLoadLine(ByRef BaseResults As DiagnosisResults, ByRef RemainingResults As DiagnosisResults) As AbstractLineNode
             Dim BaseUnit As Units.HeatLoad.Unit = GetEquipmentFieldUnit(BaseEquipmentType.RESULTS_SUMMARY, 16)
-            Dim lstUnits As List(Of AUnit) = UnitUtil.GetUnitsList(HeatLoad.Unit.BaseUnit, enumUnitCategory.Both)
+            Dim lstUnits As List(Of AUnit) = UnitUtil.GetUnitsList(HeatLoad.Unit.BaseUnit, HeatLoad.Unit.DEFAULT_UNITS_LIST_INDEX)
             Dim pLine As MeasureLineNode = New MeasureLineNode("Heat load")
             pLine.Topic = ResourcesUtil.GetString(8016, LanguageSelection.Current)
             pLine.Unit = BaseUnit
@@ -84,7 +84,7 @@ Namespace HeatExchange.PinchI
         ''' </summary>
         Public Function GenerateTotalHotStreamLoadLine(ByRef BaseResults As DiagnosisResults, ByRef RemainingResults As DiagnosisResults) As AbstractLineNode
             Dim BaseUnit As Units.HeatLoad.Unit = GetEquipmentFieldUnit(BaseEquipmentType.RESULTS_SUMMARY, 17)
-            Dim lstUnits As List(Of AUnit) = UnitUtil.GetUnitsList(HeatLoad.Unit.BaseUnit, enumUnitCategory.Both)
+            Dim lstUnits As List(Of AUnit) = UnitUtil.GetUnitsList(HeatLoad.Unit.BaseUnit, HeatLoad.Unit.DEFAULT_UNITS_LIST_INDEX)
             Dim pLine As MeasureLineNode = New MeasureLineNode("Heat load")
             pLine.Topic = ResourcesUtil.GetString(8017, LanguageSelection.Current)
             pLine.Unit = BaseUnit
@@ -101,7 +101,7 @@ Namespace HeatExchange.PinchI
         ''' </summary>
         Public Function GenerateTotalColdStreamLoadLine(ByRef BaseResults As DiagnosisResults, ByRef RemainingResults As DiagnosisResults) As AbstractLineNode
             Dim BaseUnit As Units.HeatLoad.Unit = GetEquipmentFieldUnit(BaseEquipmentType.RESULTS_SUMMARY, 18)
-            Dim lstUnits As List(Of AUnit) = UnitUtil.GetUnitsList(HeatLoad.Unit.BaseUnit, enumUnitCategory.Both)
+            Dim lstUnits As List(Of AUnit) = UnitUtil.GetUnitsList(HeatLoad.Unit.BaseUnit, HeatLoad.Unit.DEFAULT_UNITS_LIST_INDEX)
             Dim pLine As MeasureLineNode = New MeasureLineNode("Heat load")
             pLine.Topic = ResourcesUtil.GetString(8018, LanguageSelection.Current)
             pLine.Unit = BaseUnit

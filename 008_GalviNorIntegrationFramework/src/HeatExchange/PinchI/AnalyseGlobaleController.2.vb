@@ -332,6 +332,14 @@ Partial Public Class AnalyseGlobaleController
 
 #Region "Constructors"
 
+    ''' <summary>
+    ''' Without a main controller: the one the project file reads (the main controller then builds
+    ''' its own from it), and the one the workbook readers calculate with in the default units.
+    ''' </summary>
+    Public Sub New()
+        MyBase.New(Nothing)
+    End Sub
+
     Public Sub New(ByVal MainController As BaseMainController)
         MyBase.New(MainController)
         mobjDockingManager = _MainController.DockingManager

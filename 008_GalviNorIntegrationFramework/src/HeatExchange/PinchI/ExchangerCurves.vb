@@ -169,6 +169,9 @@ Namespace HeatExchange.PinchI
         Private Const STR_COLD_STREAMS As Integer = 7030
         Private Const STR_NO_HOT_STREAM As Integer = 7031
         Private Const STR_NO_COLD_STREAM As Integer = 7035
+        ' The axis titles: the ids the network tool's charts give the temperature and heat-load axes.
+        Private Const STR_TEMPERATURE2 As Integer = 7171
+        Private Const STR_HEAT_LOAD_STREAMS As Integer = 7001
         ''' <summary>
         ''' This value differs from the class name ExchangerCurves. Because it is a public Const,
         ''' other assemblies that reference it compile the literal into their own code, so they must

@@ -99,7 +99,7 @@ Namespace HeatExchange.PinchI.ExcelParser
         ''' </summary>
         Public Function Reduce() As Boolean
             Dim result As Integer = -1
-            If Not IO.File.Exists(mstrFilename) Then Return False
+            If Not System.IO.File.Exists(mstrFilename) Then Return False
 
             Dim StreamFileSucceeded As Boolean = True
             Dim currentRow As Integer = 1
