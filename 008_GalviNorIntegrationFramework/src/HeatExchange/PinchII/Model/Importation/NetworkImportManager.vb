@@ -523,6 +523,15 @@ StreamType.enumStreamType.ProcessSolid
 #Region "Functions"
 #Region "Private Methods"
         ''' <summary>
+        ''' Releases an Excel COM object; an object of a workbook reader that is not COM has nothing
+        ''' to release.
+        ''' </summary>
+        Private Shared Function ReleaseComObject(ByVal o As Object) As Integer
+            If o Is Nothing OrElse Not Marshal.IsComObject(o) Then Return 0
+            Return Marshal.ReleaseComObject(o)
+        End Function
+
+        ''' <summary>
         '''   Find the Excel sheet object in the workbook based on it's name
         ''' </summary>
         ''' <param name="name">Name of the Excel sheet for which the index is to be found</param>
@@ -545,12 +554,12 @@ StreamType.enumStreamType.ProcessSolid
                 sheet = DirectCast(book.Sheets(sWorkSheet), Microsoft.Office.Interop.Excel.Worksheet)
                 ' Both names are upper-cased, so sheet lookup ignores case.
                 If (sheet.Name.ToUpper().Equals(name.ToUpper())) Then
-                    releasedCount = Marshal.ReleaseComObject(sheet)
+                    releasedCount = ReleaseComObject(sheet)
                     sheet = Nothing
                     index_ = sWorkSheet
                     Exit For
                 End If
-                releasedCount = Marshal.ReleaseComObject(sheet)
+                releasedCount = ReleaseComObject(sheet)
             Next sWorkSheet
             sheet = Nothing
             COMCollect()
@@ -815,10 +824,10 @@ StreamType.enumStreamType.ProcessSolid
             ' The workbook is closed and released before Quit. The application is released after
             ' Quit, then COMCollect runs.
             book.Close()
-            releasedCount = Marshal.ReleaseComObject(book)
+            releasedCount = ReleaseComObject(book)
             book = Nothing
             app.Quit()
-            releasedCount = Marshal.ReleaseComObject(app)
+            releasedCount = ReleaseComObject(app)
             app = Nothing
             COMCollect()
 
@@ -889,7 +898,7 @@ StreamType.enumStreamType.ProcessSolid
             Dim sTemp As String = ""
             '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
             Dim app As _Application =
-                    DirectCast(Activator.CreateInstance(Type.GetTypeFromCLSID(New Guid("00024500-0000-0000-C000-000000000046"))), _Application)
+                    CType(CreateObject("Excel.Application"), _Application)
             Dim book As Workbook = Nothing
             book = app.Workbooks.Open(fileName,
         False,
@@ -910,10 +919,10 @@ StreamType.enumStreamType.ProcessSolid
             sheetIndex = FindExcelSheetIndex(PROPERTY_HEAT_EXCHANGER, book)
             If sheetIndex <= indexNotOf Then
                 book.Close()
-                releasedCount = Marshal.ReleaseComObject(book)
+                releasedCount = ReleaseComObject(book)
                 book = Nothing
                 app.Quit()
-                releasedCount = Marshal.ReleaseComObject(app)
+                releasedCount = ReleaseComObject(app)
                 app = Nothing
                 COMCollect()
                 Return results
@@ -958,7 +967,7 @@ StreamType.enumStreamType.ProcessSolid
                     ' Find the exchanger properties: name, id and duty
                     exchangerName = CType(y.Text, String)
 
-                    releasedCount = Marshal.ReleaseComObject(range_)
+                    releasedCount = ReleaseComObject(range_)
                     range_ =
                         CType(sheetObject_.Cells.Item(rowNb, COL_DUTY), Microsoft.Office.Interop.Excel.Range)
 
@@ -974,12 +983,12 @@ StreamType.enumStreamType.ProcessSolid
                     ' The sign is dropped, so a duty entered as -500 imports as 500.
                     duty = Math.Abs(duty)
 
-                    releasedCount = Marshal.ReleaseComObject(range_)
+                    releasedCount = ReleaseComObject(range_)
                     range_ =
                         CType(sheetObject_.Cells.Item(rowNb, COL_HOT_STREAM_NAME), Microsoft.Office.Interop.Excel.Range)
                     ' Find the hot stream properties: name, type and temperature (in, out)
                     hotStreamName_ = CType(range_.Text, String)
-                    releasedCount = Marshal.ReleaseComObject(range_)
+                    releasedCount = ReleaseComObject(range_)
                     range_ =
                         CType(sheetObject_.Cells.Item(rowNb, COL_HOT_STREAM_TYPE), Microsoft.Office.Interop.Excel.Range)
                     hotStreamTypeValue_ = CType(range_.Text.ToString(), String)
@@ -992,7 +1001,7 @@ StreamType.enumStreamType.ProcessSolid
                         hotStreamInitialTemperature_ = 1000
                         hotStreamFinalTemperature_ = 999
                     Else
-                        releasedCount = Marshal.ReleaseComObject(range_)
+                        releasedCount = ReleaseComObject(range_)
                         range_ =
                             CType(sheetObject_.Cells.Item(rowNb, COL_HOT_TEMPERATURE_INITIALE), Microsoft.Office.Interop.Excel.Range)
 
@@ -1002,7 +1011,7 @@ StreamType.enumStreamType.ProcessSolid
 
 
 
-                        releasedCount = Marshal.ReleaseComObject(range_)
+                        releasedCount = ReleaseComObject(range_)
                         range_ =
                             CType(sheetObject_.Cells.Item(rowNb, COL_HOT_TEMPERATURE_FINALE), Microsoft.Office.Interop.Excel.Range)
                         sTemp = range_.Text.ToString
@@ -1010,12 +1019,12 @@ StreamType.enumStreamType.ProcessSolid
                     End If
 
 
-                    releasedCount = Marshal.ReleaseComObject(range_)
+                    releasedCount = ReleaseComObject(range_)
                     range_ =
                         CType(sheetObject_.Cells.Item(rowNb, COL_COLD_STREAM_NAME), Microsoft.Office.Interop.Excel.Range)
 
                     coldStreamName_ = CType(range_.Text, String)
-                    releasedCount = Marshal.ReleaseComObject(range_)
+                    releasedCount = ReleaseComObject(range_)
 
                     range_ =
                         CType(sheetObject_.Cells.Item(rowNb, COL_COLD_STREAM_TYPE), Microsoft.Office.Interop.Excel.Range)
@@ -1029,14 +1038,14 @@ StreamType.enumStreamType.ProcessSolid
                         coldStreamFinalTemperature_ = 1.0
                     Else
 
-                        releasedCount = Marshal.ReleaseComObject(range_)
+                        releasedCount = ReleaseComObject(range_)
                         range_ =
                             CType(sheetObject_.Cells.Item(rowNb, COL_COLD_TEMPERATURE_INITIALE), Microsoft.Office.Interop.Excel.Range)
                         Dim sTemp1 As String = range_.Text.ToString
                         If (Not Decimal.TryParse(sTemp1, coldStreamInitialTemperature_)) Then Return Nothing
 
 
-                        releasedCount = Marshal.ReleaseComObject(range_)
+                        releasedCount = ReleaseComObject(range_)
                         range_ =
                             CType(sheetObject_.Cells.Item(rowNb, COL_COLD_TEMPERATURE_FINALE), Microsoft.Office.Interop.Excel.Range)
                         sTemp = range_.Text.ToString
@@ -1047,7 +1056,7 @@ StreamType.enumStreamType.ProcessSolid
 
 
                     ' comments
-                    releasedCount = Marshal.ReleaseComObject(range_)
+                    releasedCount = ReleaseComObject(range_)
                     range_ =
                         CType(sheetObject_.Cells.Item(rowNb, COL_COMMENTS),
                               Microsoft.Office.Interop.Excel.Range)
@@ -1063,37 +1072,37 @@ StreamType.enumStreamType.ProcessSolid
                     rowNb += 1
 
                     ' Column 1 here is COL_ID.
-                    releasedCount = Marshal.ReleaseComObject(x)
+                    releasedCount = ReleaseComObject(x)
                     x =
                         CType(sheetObject_.Cells.Item(rowNb, 1),
                             Microsoft.Office.Interop.Excel.Range)
 
-                    releasedCount = Marshal.ReleaseComObject(y)
+                    releasedCount = ReleaseComObject(y)
                     y = CType(sheetObject_.Cells(rowNb, COL_NAME), Microsoft.Office.Interop.Excel.Range)
                 Loop
 
                 book.Close()
 
-                releasedCount = Marshal.ReleaseComObject(range_)
+                releasedCount = ReleaseComObject(range_)
                 range_ = Nothing
-                releasedCount = Marshal.ReleaseComObject(x)
+                releasedCount = ReleaseComObject(x)
                 x = Nothing
-                releasedCount = Marshal.ReleaseComObject(sheetObject_)
+                releasedCount = ReleaseComObject(sheetObject_)
                 sheetObject_ = Nothing
-                releasedCount = Marshal.ReleaseComObject(book)
+                releasedCount = ReleaseComObject(book)
                 book = Nothing
                 app.Quit()
-                releasedCount = Marshal.ReleaseComObject(app)
+                releasedCount = ReleaseComObject(app)
 
                 app = Nothing
                 COMCollect()
                 Return results
             Else
                 book.Close()
-                releasedCount = Marshal.ReleaseComObject(book)
+                releasedCount = ReleaseComObject(book)
                 book = Nothing
                 app.Quit()
-                releasedCount = Marshal.ReleaseComObject(app)
+                releasedCount = ReleaseComObject(app)
                 app = Nothing
                 COMCollect()
                 Throw New InvalidOperationException(LanguageResources.ResourcesUtil.GetString(STR_HEAT_EXCHANGER_SHEET_NOT_FOUND))
@@ -1215,7 +1224,7 @@ StreamType.enumStreamType.ProcessSolid
             Dim releasedCount As Integer
 
             Dim app As _Application =
-                    DirectCast(Activator.CreateInstance(Type.GetTypeFromCLSID(New Guid("00024500-0000-0000-C000-000000000046"))), _Application)
+                    CType(CreateObject("Excel.Application"), _Application)
             Dim book As Workbook =
                     app.Workbooks.Open(fileName,
         False,
@@ -1238,10 +1247,10 @@ StreamType.enumStreamType.ProcessSolid
 
             If sheetIndex <= indexNotOf Then
                 book.Close()
-                releasedCount = Marshal.ReleaseComObject(book)
+                releasedCount = ReleaseComObject(book)
                 book = Nothing
                 app.Quit()
-                releasedCount = Marshal.ReleaseComObject(app)
+                releasedCount = ReleaseComObject(app)
                 app = Nothing
                 COMCollect()
                 Return results
@@ -1266,7 +1275,7 @@ StreamType.enumStreamType.ProcessSolid
 
 
             rowNb = 3
-            releasedCount = Marshal.ReleaseComObject(range_)
+            releasedCount = ReleaseComObject(range_)
 
             ' Loop through the streams in the Excel sheet until the activity cell
             ' is empty
@@ -1274,14 +1283,14 @@ StreamType.enumStreamType.ProcessSolid
             ' The loop is keyed on the Activity column alone and stops at the first empty Activity
             ' cell, even if later rows hold data. Any text there counts as a row, including "off".
             While Not range_.Text.Equals("")
-                releasedCount = Marshal.ReleaseComObject(range_)
+                releasedCount = ReleaseComObject(range_)
                 range_ = CType(sheetObject_.Cells.Item(rowNb, COL_NAME), Microsoft.Office.Interop.Excel.Range)
 
 
                 ' Finds the stream properties: name, type, temperature (in, out),
                 ' heat load and activity
                 streamName_ = CType(range_.Text().ToString(), String)
-                releasedCount = Marshal.ReleaseComObject(range_)
+                releasedCount = ReleaseComObject(range_)
 
 
                 range_ =
@@ -1296,7 +1305,7 @@ StreamType.enumStreamType.ProcessSolid
                     streamFinalTemperature_ = 999
                 Else
 
-                    releasedCount = Marshal.ReleaseComObject(range_)
+                    releasedCount = ReleaseComObject(range_)
                     range_ = CType(sheetObject_.Cells.Item(rowNb, COL_SUPPLYTEMPERATURE), Microsoft.Office.Interop.Excel.Range)
 
                     ' The stream sheet reads Value rather than Text, so temperatures keep full
@@ -1309,13 +1318,13 @@ StreamType.enumStreamType.ProcessSolid
                     If (Not Decimal.TryParse(scenario, streamInitialTemperature_)) Then
                         results.Add(False)
                         rowNb += 1
-                        releasedCount = Marshal.ReleaseComObject(range_)
+                        releasedCount = ReleaseComObject(range_)
                         range_ = CType(sheetObject_.Cells.Item(rowNb, COL_ACTIVITY), Microsoft.Office.Interop.Excel.Range)
                         Continue While
 
                     End If
 
-                    releasedCount = Marshal.ReleaseComObject(range_)
+                    releasedCount = ReleaseComObject(range_)
                     range_ = CType(sheetObject_.Cells.Item(rowNb, COL_TARGETTEMPERATURE), Microsoft.Office.Interop.Excel.Range)
 
                     scenario = range_.Value.ToString()
@@ -1323,20 +1332,20 @@ StreamType.enumStreamType.ProcessSolid
                     If (Not Decimal.TryParse(scenario, streamFinalTemperature_)) Then
                         results.Add(False)
                         rowNb += 1
-                        releasedCount = Marshal.ReleaseComObject(range_)
+                        releasedCount = ReleaseComObject(range_)
                         range_ = CType(sheetObject_.Cells.Item(rowNb, COL_ACTIVITY), Microsoft.Office.Interop.Excel.Range)
                         Continue While
 
                     End If
                 End If
 
-                releasedCount = Marshal.ReleaseComObject(range_)
+                releasedCount = ReleaseComObject(range_)
 
 
                 range_ = CType(sheetObject_.Cells.Item(rowNb, COL_HEATLOAD), Microsoft.Office.Interop.Excel.Range)
                 scenario = range_.Value.ToString()
                 If (Not Decimal.TryParse(scenario, streamHeatLoad)) Then
-                    releasedCount = Marshal.ReleaseComObject(range_)
+                    releasedCount = ReleaseComObject(range_)
                     results.Add(False)
                     rowNb += 1
                     range_ = CType(sheetObject_.Cells.Item(rowNb, COL_ACTIVITY), Microsoft.Office.Interop.Excel.Range)
@@ -1345,7 +1354,7 @@ StreamType.enumStreamType.ProcessSolid
                 ' The sign is dropped, so -500 and 500 import the same heat load.
                 streamHeatLoad = Math.Abs(streamHeatLoad)
 
-                releasedCount = Marshal.ReleaseComObject(range_)
+                releasedCount = ReleaseComObject(range_)
                 range_ =
                     CType(sheetObject_.Cells.Item(rowNb, COL_ACTIVITY), Microsoft.Office.Interop.Excel.Range)
                 scenario = CType(range_.Text.ToString(), String)
@@ -1388,25 +1397,25 @@ StreamType.enumStreamType.ProcessSolid
                 End If
 
                 rowNb += 1
-                releasedCount = Marshal.ReleaseComObject(range_)
+                releasedCount = ReleaseComObject(range_)
                 range_ =
                     CType(sheetObject_.Cells.Item(rowNb, COL_ACTIVITY),
                         Microsoft.Office.Interop.Excel.Range)
             End While
 
-            releasedCount = Marshal.ReleaseComObject(range_)
+            releasedCount = ReleaseComObject(range_)
             range_ = Nothing
-            releasedCount = Marshal.ReleaseComObject(sheetObject_)
+            releasedCount = ReleaseComObject(sheetObject_)
             sheetObject_ = Nothing
             book.Close()
-            releasedCount = Marshal.ReleaseComObject(book)
+            releasedCount = ReleaseComObject(book)
             book = Nothing
             ' Workbooks.Close also closes any other workbook open in this Excel instance before
             ' Quit.
             app.Workbooks.Close()
             app.Quit()
 
-            releasedCount = Marshal.ReleaseComObject(app)
+            releasedCount = ReleaseComObject(app)
             app = Nothing
             '
             COMCollect()
