@@ -12,7 +12,7 @@ Namespace HeatExchange.PinchII.Model
     ''' is released with the node.
     ''' </summary>
     Public Interface IConnector
-        Inherits BaseFramework.IEquipment, BaseFramework.Model.IPropertyChanged, IDisposable
+        Inherits INetworkItem, BaseFramework.Model.IPropertyChanged
     End Interface
 
 End Namespace

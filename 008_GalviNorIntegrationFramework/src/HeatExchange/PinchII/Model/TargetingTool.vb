@@ -2666,7 +2666,7 @@ Namespace HeatExchange.PinchII.Model
             If GetAnalysisType(network) = InputDataFormatUtil.InputDataFormat.StreamsOnly Then
                 For Each l_ExchangerDiagnosis In diagnosisList
                     If network.NetworkItems.ContainsKey(l_ExchangerDiagnosis.GUID) AndAlso PinchStream.IsStreamModeStream(network.NetworkItems(l_ExchangerDiagnosis.GUID)) Then
-                        l_hotSegStream = TryCast(network.NetworkItems(l_ExchangerDiagnosis.HotStream.GUID), StreamGroup)
+                        l_hotSegStream = TryCast(network.NetworkItems(l_ExchangerDiagnosis.GUID), StreamGroup)
                         If l_hotSegStream Is Nothing Then Continue For
                         If l_hotSegStream.Duty.Value(Units.HeatLoad.Unit.KiloWatt) = 0D Then Continue For
 
@@ -3194,6 +3194,9 @@ Namespace HeatExchange.PinchII.Model
 
             For Each l_exchanger As ExchangerDiagnosis In units
                 Dim l_unit As IUnit = GetIUnit(l_exchanger.GUID, network)
+                ' A streams-only entry names a stream, not a unit: it enters the pinch through
+                ' the streams list above only.
+                If l_unit Is Nothing Then Continue For
 
                 l_stream = network.FindIUnitHotStream(l_unit)
                 l_pinchstream = New PinchStreamInfo(l_stream, l_unit.Duty, network.GetIUnitDTMin(l_unit, True), True)
