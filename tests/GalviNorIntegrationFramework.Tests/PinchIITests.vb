@@ -1,20 +1,11 @@
 Imports GalviNor.Units
+Imports GalviNor.Integration.Framework.BaseFramework
 Imports GalviNor.Integration.Framework.HeatExchange.PinchII
 Imports GalviNor.Integration.Framework.HeatExchange.PinchII.Model
 Imports GalviNor.Integration.Framework.HeatExchange.Stream
+Imports Model = GalviNor.Integration.Framework.HeatExchange.PinchII.Model
 
 Public Class PinchIITests
-
-    ''' <summary>
-    ''' The four streams of the textbook example: hot 170 to 60 °C (3 kW/°C) and 150 to 30 °C
-    ''' (1.5 kW/°C), cold 20 to 135 °C (2 kW/°C) and 80 to 140 °C (4 kW/°C).
-    ''' </summary>
-    Private Shared Sub AddFourStreams(network As ANetwork)
-        network.AddOrUpdateNetworkItem(NewStream("H1", 170, 60, 3))
-        network.AddOrUpdateNetworkItem(NewStream("H2", 150, 30, 1.5D))
-        network.AddOrUpdateNetworkItem(NewStream("C1", 20, 135, 2))
-        network.AddOrUpdateNetworkItem(NewStream("C2", 80, 140, 4))
-    End Sub
 
     Private Shared Function NewStream(name As String, tin As Decimal, tout As Decimal, mcp As Decimal) As ProcessStreamGroup
         Return New ProcessStreamGroup() With {
@@ -26,19 +17,174 @@ Public Class PinchIITests
             .Duty = New HeatLoad(mcp * Math.Abs(tin - tout), HeatLoad.Unit.KiloWatt)}
     End Function
 
+    ''' <summary>
+    ''' The four streams of the textbook example: hot 170 to 60 °C (3 kW/°C) and 150 to 30 °C
+    ''' (1.5 kW/°C), cold 20 to 135 °C (2 kW/°C) and 80 to 140 °C (4 kW/°C).
+    ''' </summary>
+    Private Shared Function AddFourStreams(network As ANetwork) As ProcessStreamGroup()
+        Dim streams = {NewStream("H1", 170, 60, 3), NewStream("H2", 150, 30, 1.5D), NewStream("C1", 20, 135, 2), NewStream("C2", 80, 140, 4)}
+        For Each stream In streams
+            network.AddOrUpdateNetworkItem(stream)
+        Next
+        Return streams
+    End Function
+
+    ''' <summary>
+    ''' An original network made by the wizard's NetworkCreator, with a global ΔTmin of 10 °C.
+    ''' </summary>
+    Private Shared Function CreateOriginalNetwork(name As String) As OriginalNetwork
+        Dim created As ANetwork = Nothing
+        Dim creator As New NetworkCreator(Function(n) False, Nothing, Sub(n) created = n, New Networks()) With {
+            .Name = name, .AnalysisType = AnalysisTypeUtil.AnalysisType.Design}
+        creator.CreatesNetworks()
+        created.GlobalDt = New DeltaTemperature(10, DeltaTemperature.Unit.Celsius)
+        Return DirectCast(created, OriginalNetwork)
+    End Function
+
+    Private Shared Function Segment(network As ANetwork, group As Model.StreamGroup) As Model.Stream
+        Return network.GetNetworkItems(Of Model.Stream)().First(Function(s) s.StreamGroupId = group.GUID)
+    End Function
+
+    ''' <summary>
+    ''' Puts a heater or cooler over the whole stream, on the given utility, as the unit editor does:
+    ''' the process temperatures are given and the duty is the unknown.
+    ''' </summary>
+    Private Shared Function AddUtilityExchanger(network As ADesignNetwork, unit As UtilityExchangerConnector, group As Model.StreamGroup, utility As UtilityStream) As UtilityExchangerConnector
+        If Not network.NetworkItems.ContainsKey(utility.GUID) Then network.AddOrUpdateNetworkItem(utility)
+        unit.StreamId = Segment(network, group).GUID
+        network.AddOrUpdateNetworkItem(unit)
+        Dim calculator = DirectCast(network.FindUnknownsCalculatorByIUnitId(unit.GUID), UtilityExchangerEditorCalculator)
+        calculator.Unknowns.Clear()
+        calculator.Unknowns.SetOn(UtilityExchangerEditorUnknowns.UnknownFlags.Duty)
+        calculator.UtilityStream = utility
+        calculator.ProcessTin = group.InitialTemperature.Clone()
+        calculator.ProcessTout = group.FinalTemperature.Clone()
+        network.NetworkBalancingTool.BalanceNetwork()
+        Return unit
+    End Function
+
+    Private Shared Function NewUtility(name As String, type As StreamType.enumStreamType, tin As Decimal, tout As Decimal) As UtilityStream
+        Return New UtilityStream() With {.Name = name, .StreamType = type,
+            .InitialTemperature = New Temperature(tin, Temperature.Unit.Celsius),
+            .FinalTemperature = New Temperature(tout, Temperature.Unit.Celsius)}
+    End Function
+
+    <Fact>
+    Public Sub CreatesOriginalNetworkFromStreams()
+        Dim network = CreateOriginalNetwork("Design")
+        Dim streams = AddFourStreams(network)
+
+        Assert.Equal("Design", network.Name)
+        Assert.Equal(4, network.GetNetworkItems(Of ProcessStreamGroup)().Count())
+        ' Each stream gets its trunk segment over the stream's whole range.
+        Dim c2 = Segment(network, streams(3))
+        Assert.Equal(80D, c2.InitialTemperature.Value(Temperature.Unit.Celsius))
+        Assert.Equal(140D, c2.FinalTemperature.Value(Temperature.Unit.Celsius))
+        Assert.Equal(4D, c2.MCp.Value(HeatCapacityFlowRate.Unit.KiloWattPerCelsius))
+    End Sub
+
+    <Fact>
+    Public Sub BalancesStreamChangesIntoItsSegments()
+        Dim network = CreateOriginalNetwork("Design")
+        Dim h1 = AddFourStreams(network)(0)
+
+        h1.MCp = New HeatCapacityFlowRate(5, HeatCapacityFlowRate.Unit.KiloWattPerCelsius)
+        h1.InitialTemperature = New Temperature(180, Temperature.Unit.Celsius)
+        network.NetworkBalancingTool.BalanceNetwork()
+
+        Dim segment1 = Segment(network, h1)
+        Assert.Equal(5D, segment1.MCp.Value(HeatCapacityFlowRate.Unit.KiloWattPerCelsius))
+        Assert.Equal(180D, segment1.InitialTemperature.Value(Temperature.Unit.Celsius))
+    End Sub
+
+    ''' <summary>
+    ''' Problem table by hand (ΔTmin 10 °C, shifted 5 °C each way): the cascade bottoms out at -20 kW
+    ''' at the shifted 85 °C, so 20 kW of hot utility, 60 kW of cold utility, pinch at 90 / 80 °C.
+    ''' </summary>
     <Fact>
     Public Sub TargetsFourStreams()
         Dim network As New TargetingNetwork() With {.Name = "Four streams", .InputDataFormat = InputDataFormatUtil.InputDataFormat.StreamsOnly}
         network.DTMinType = DTMinType.GlobalContribution
         network.GlobalDt = New DeltaTemperature(10, DeltaTemperature.Unit.Celsius)
-        AddFourStreams(network)
+        Dim streams = AddFourStreams(network)
 
         Dim results As TargetingResults = TargetingTool.CalculateTargetingResults(network)
+        TargetingTool.RebuildFilteredExchangers(network)
+        Dim diagnosis = network.TargetingTool.CalculateDiagnosticList(Parser.enumStreamDiagnosisFilter.All)
 
         Assert.Equal(20D, results.MinimumHotUtility.Value(HeatLoad.Unit.KiloWatt))
         Assert.Equal(60D, results.MinimumColdUtility.Value(HeatLoad.Unit.KiloWatt))
         Assert.Equal(90D, results.HotPinchTemperature.Value(Temperature.Unit.Celsius))
         Assert.Equal(80D, results.ColdPinchTemperature.Value(Temperature.Unit.Celsius))
+        Assert.Equal(streams.Select(Function(s) s.GUID).OrderBy(Function(g) g), diagnosis.OrderBy(Function(g) g))
+    End Sub
+
+    <Fact>
+    Public Sub GivesTheEconomicsMatrixOfAMatch()
+        Dim network = CreateOriginalNetwork("Design")
+        Dim h1 = NewStream("H1", 170, 60, 3), c1 = NewStream("C1", 20, 135, 2)
+        network.AddOrUpdateNetworkItem(h1)
+        network.AddOrUpdateNetworkItem(c1)
+
+        Dim match = Assert.Single(network.EconomicsTool.GetEconomicsMatrixItems())
+
+        Assert.Same(c1, match.ColdStream)
+        Assert.Same(h1, match.HotStream)
+        ' A new match takes the default law of process exchangers.
+        Assert.Same(network.EconomicsTool.CapitalCosts(0), match.CapitalCost)
+        Assert.True(match.CapitalCost.IsDefault)
+    End Sub
+
+    ''' <summary>
+    ''' Two designs of the same streams on utilities only; the second heats C1 to 100 °C only.
+    ''' </summary>
+    <Fact>
+    Public Sub ComparesTwoDesigns()
+        Dim steam = NewUtility("Steam", StreamType.enumStreamType.HotUtility, 200, 199.9D)
+        Dim water = NewUtility("Water", StreamType.enumStreamType.ColdUtility, 15, 15.1D)
+        Dim results As New List(Of DesignComparisonsResults)
+        For Each target As Decimal In {135D, 100D}
+            Dim network = CreateOriginalNetwork("Design " & target)
+            Dim h1 = NewStream("H1", 170, 60, 3), c1 = NewStream("C1", 20, target, 2)
+            network.AddOrUpdateNetworkItem(h1)
+            network.AddOrUpdateNetworkItem(c1)
+            AddUtilityExchanger(network, New Heater() With {.Name = "Heater"}, c1, DirectCast(steam.Clone(), UtilityStream))
+            AddUtilityExchanger(network, New Cooler() With {.Name = "Cooler"}, h1, DirectCast(water.Clone(), UtilityStream))
+            results.Add(network.DesignComparisonsTool.CalculateResults())
+        Next
+
+        Assert.Equal(230D, results(0).HotUtility.Value(HeatLoad.Unit.KiloWatt))
+        Assert.Equal(160D, results(1).HotUtility.Value(HeatLoad.Unit.KiloWatt))
+        Assert.Equal(330D, results(1).ColdUtility.Value(HeatLoad.Unit.KiloWatt))
+        Assert.Equal(2, results(1).Units)
+    End Sub
+
+    ''' <summary>
+    ''' What the networks tree's Duplicate and Lock do (PinchIIController, a WPF host, runs them
+    ''' through the model): the copy is a clone under a new id and name with its diagram rebuilt,
+    ''' and a locked network keeps its targets while its streams change.
+    ''' </summary>
+    <Fact>
+    Public Sub DuplicatesAndLocksANetwork()
+        Dim model As New PinchIIModel()
+        Dim network = CreateOriginalNetwork("Design")
+        AddFourStreams(network)
+        model.UpdateEquipment(network)
+
+        Dim copy = DirectCast(network.Clone(), OriginalNetwork)
+        copy.GUID = Guid.NewGuid()
+        copy.Name = "Design - copy"
+        copy.RebuiltGridDiagramModel()
+        model.UpdateEquipment(copy)
+        Dim copyH1 = copy.GetNetworkItems(Of ProcessStreamGroup)().First(Function(g) g.Name = "H1")
+        copyH1.MCp = New HeatCapacityFlowRate(5, HeatCapacityFlowRate.Unit.KiloWattPerCelsius)
+        Dim lockedTargets = TargetingTool.CalculateTargetingResults(network)
+        network.IsLocked = True
+        network.GetNetworkItems(Of ProcessStreamGroup)().First(Function(g) g.Name = "C2").MCp = New HeatCapacityFlowRate(8, HeatCapacityFlowRate.Unit.KiloWattPerCelsius)
+
+        Assert.Equal(2, model.Networks.Count)
+        Assert.Equal(3D, network.GetNetworkItems(Of ProcessStreamGroup)().First(Function(g) g.Name = "H1").MCp.Value(HeatCapacityFlowRate.Unit.KiloWattPerCelsius))
+        Assert.Same(lockedTargets, TargetingTool.CalculateTargetingResults(network))
     End Sub
 
 End Class
