@@ -187,4 +187,88 @@ Public Class PinchIITests
         Assert.Same(lockedTargets, TargetingTool.CalculateTargetingResults(network))
     End Sub
 
+    ''' <summary>
+    ''' A workbook with a Heat Exchanger sheet (a process match, a steam heater whose ID is left
+    ''' blank, a cooling-water cooler) and a Stream sheet (one active cold stream and one hot stream
+    ''' marked off), read through the Excel stand-in into a targeting network.
+    ''' </summary>
+    <Fact>
+    Public Sub ImportsExchangersAndStreamsFromAWorkbook()
+        Dim book As New TestWorkbook()
+        Dim exchangers = book.AddSheet("Heat Exchanger")
+        TestWorkbook.SetRow(exchangers, 1, "Global DTmin", Nothing, 10)
+        TestWorkbook.SetRow(exchangers, 3, "ID", "Name", "Duty", "Hot stream", "Type", "Tin", "Tout", "Cold stream", "Type", "Tin", "Tout", "Comments")
+        TestWorkbook.SetRow(exchangers, 4, "E1", "H1-C1", 500, "H1", "P-L", 150, 100, "C1", "P-L", 40, 90, "process match")
+        TestWorkbook.SetRow(exchangers, 5, Nothing, "Steam heater", 300, "Steam", "U-S", Nothing, Nothing, "C2", "P-L", 80, 140)
+        TestWorkbook.SetRow(exchangers, 6, "E3", "Cooling water", 200, "H2", "P-L", 120, 40, "CW", "U-W")
+        Dim streams = book.AddSheet("Stream")
+        TestWorkbook.SetRow(streams, 1, "Global DTmin", Nothing, 10)
+        TestWorkbook.SetRow(streams, 2, "ID", "Name", "Supply", "Target", "Heat rate", "Heat load", "Type", "Activity", "Comment")
+        TestWorkbook.SetRow(streams, 3, "1", "S1", 30, 90, 2, 120, "P-L", "on")
+        TestWorkbook.SetRow(streams, 4, "2", "S2", 200, 100, 0.8, 80, "P-G", "off")
+        Dim path = IO.Path.Combine(IO.Path.GetTempPath(), "pinch2-import-" & Guid.NewGuid().ToString("N") & ".xlsx")
+        book.Save(path)
+        Try
+            Dim manager As New Model.Importation.NetworkImportManager(path, "Imported", Nothing) With {
+                .Mode = AnalysisTypeUtil.AnalysisType.TargetingOnly}
+
+            Assert.True(manager.IsValid())
+            Assert.Equal(InputDataFormatUtil.InputDataFormat.HeatExchangers, manager.ValidateExcelFileType())
+            Assert.True(manager.ImportFromExcel())
+
+            Dim network = DirectCast(manager.Network, TargetingNetwork)
+            Assert.Equal("Imported", network.Name)
+            Assert.Equal({True, True, True, True, True}, manager.ImportResults)
+            Assert.Equal(10D, network.GlobalDt.Value(DeltaTemperature.Unit.Celsius))
+            Dim match = network.GetNetworkItems(Of Exchanger)().Single()
+            Assert.Equal("H1-C1", match.Name)
+            Assert.Equal(500D, match.Duty.Value(HeatLoad.Unit.KiloWatt))
+            Dim h1 = network.FindExchangerHotStream(match)
+            Assert.Equal("H1", h1.Name)
+            Assert.Equal(150D, h1.InitialTemperature.Value(Temperature.Unit.Celsius))
+            Assert.Equal(100D, h1.FinalTemperature.Value(Temperature.Unit.Celsius))
+            Assert.Equal("C1", network.FindExchangerColdStream(match).Name)
+            ' The Stream sheet's rows become utility exchangers named after their streams.
+            Assert.Equal({"S1", "Steam heater"}, network.GetNetworkItems(Of Heater)().Select(Function(h) h.Name).OrderBy(Function(n) n))
+            Assert.Equal({"Cooling water", "S2"}, network.GetNetworkItems(Of Cooler)().Select(Function(c) c.Name).OrderBy(Function(n) n))
+            Dim s2 = network.GetNetworkItems(Of Cooler)().Single(Function(c) c.Name = "S2")
+            Assert.Contains(s2.GUID, network.TargetingTool.IgnoreList)
+            Assert.Equal(InputDataFormatUtil.InputDataFormat.HeatExchangers, network.InputDataFormat)
+        Finally
+            IO.File.Delete(path)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' A workbook with only a Stream sheet gives a streams-only targeting network with the sheet's
+    ''' ΔTmin; a utility row is refused there.
+    ''' </summary>
+    <Fact>
+    Public Sub ImportsAStreamsWorkbook()
+        Dim book As New TestWorkbook()
+        Dim streams = book.AddSheet("Stream")
+        TestWorkbook.SetRow(streams, 1, "Global DTmin", Nothing, 15)
+        TestWorkbook.SetRow(streams, 3, "1", "H1", 170, 60, 3, 330, "P-L", "on")
+        TestWorkbook.SetRow(streams, 4, "2", "C1", 20, 135, 2, 230, "P-L", "on")
+        TestWorkbook.SetRow(streams, 5, "3", "Steam", 250, 249, 0, 100, "U-S", "on")
+        Dim path = IO.Path.Combine(IO.Path.GetTempPath(), "pinch2-streams-" & Guid.NewGuid().ToString("N") & ".xlsx")
+        book.Save(path)
+        Try
+            Dim manager As New Model.Importation.NetworkImportManager(path, "Streams", Nothing)
+
+            Assert.True(manager.ImportFromExcel())
+
+            Dim network = DirectCast(manager.Network, TargetingNetwork)
+            Assert.Equal({True, True, False}, manager.ImportResults)
+            Assert.Equal(1, Model.Importation.NetworkImportManager.HowManyFailed(manager.ImportResults))
+            Assert.Equal(InputDataFormatUtil.InputDataFormat.StreamsOnly, network.InputDataFormat)
+            Assert.Equal(15D, network.GlobalDt.Value(DeltaTemperature.Unit.Celsius))
+            Dim h1 = network.GetNetworkItems(Of Model.Stream)().Single(Function(s) s.Name = "H1")
+            Assert.Equal(330D, h1.Duty.Value(HeatLoad.Unit.KiloWatt))
+            Assert.Equal(60D, h1.FinalTemperature.Value(Temperature.Unit.Celsius))
+        Finally
+            IO.File.Delete(path)
+        End Try
+    End Sub
+
 End Class

@@ -789,8 +789,10 @@ StreamType.enumStreamType.ProcessSolid
             ' import opens the file up to three times.
             Dim hasHeatExchangerSheet As Boolean = False
 
-            ' Look for the Heat Exchanger sheet in the *.xlsx file
-            Dim app As New Application()
+            ' Look for the Heat Exchanger sheet in the *.xlsx file. Excel is started by its ProgId,
+            ' as the import functions do.
+            Dim app As _Application =
+                    CType(CreateObject("Excel.Application"), _Application)
             'Opening a read only file will keep possibility of several read only instances open.
             Dim book As Workbook = app.Workbooks.Open(filename,
         False,
