@@ -271,4 +271,45 @@ Public Class PinchIITests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' The retrofit page's first step as its background work runs it: the pinching exchangers
+    ''' search stops at the missing GAMS model file and, with a model file in place, at the GAMS
+    ''' stand-in's "no solver" answer. Both reach the caller, where the page shows them through its
+    ''' own error path.
+    ''' </summary>
+    <Fact>
+    Public Sub RetrofitStopsWhereGamsCannotRun()
+        Dim network = CreateOriginalNetwork("Design")
+        Dim h1 = NewStream("H1", 170, 60, 3), c1 = NewStream("C1", 20, 135, 2)
+        network.AddOrUpdateNetworkItem(h1)
+        network.AddOrUpdateNetworkItem(c1)
+        AddUtilityExchanger(network, New Heater() With {.Name = "Heater"}, c1, NewUtility("Steam", StreamType.enumStreamType.HotUtility, 200, 199.9D))
+        AddUtilityExchanger(network, New Cooler() With {.Name = "Cooler"}, h1, NewUtility("Water", StreamType.enumStreamType.ColdUtility, 15, 15.1D))
+        Dim networks As New Networks()
+        networks.Add(network)
+        ' The root of an original network is itself, as the controller's GetRootNetwork gives.
+        Dim creator As New NetworkCreator(Function(n) False, Function(n) TryCast(n, OriginalNetwork), Sub(n) Return, networks) With {
+            .Name = "Retrofit", .AnalysisType = AnalysisTypeUtil.AnalysisType.Design,
+            .RetrofitChanges = RetrofitChanges.AddExchanger, .InitialNetwork = network}
+        creator.PreparesBeforeRetrofitting()
+        Dim work = IO.Path.Combine(IO.Path.GetTempPath(), "pinch2-retrofit-" & Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(work)
+        Dim modelPath As String = Nothing
+        Try
+            Dim missing = Assert.Throws(Of IO.FileNotFoundException)(
+                Sub() Call New GAMSSolverService(creator.InitialNetworkForRetrofitOptions, creator).GetPinchingExchangers(work))
+            Assert.EndsWith("ModelWithoutSegmentation.g00", missing.FileName)
+
+            modelPath = missing.FileName.Replace("\"c, IO.Path.DirectorySeparatorChar)
+            IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(modelPath))
+            IO.File.WriteAllText(modelPath, "")
+            Dim noSolver = Assert.Throws(Of GAMS.GAMSException)(
+                Sub() Call New GAMSSolverService(creator.InitialNetworkForRetrofitOptions, creator).GetPinchingExchangers(work))
+            Assert.Contains("No GAMS system", noSolver.Message)
+        Finally
+            If modelPath IsNot Nothing Then IO.File.Delete(modelPath)
+            IO.Directory.Delete(work, True)
+        End Try
+    End Sub
+
 End Class

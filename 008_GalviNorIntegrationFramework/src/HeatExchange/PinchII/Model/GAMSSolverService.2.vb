@@ -679,10 +679,10 @@ Namespace HeatExchange.PinchII.Model
                 Else
                     gamsModelPath = path & PATH_WITHOUTSEGMENTATION
                 End If
-                ' The missing-file exception is caught below, so the caller only sees an empty
-                ' result.
+                ' A missing model file means no solve can run: it reaches the caller, and the
+                ' retrofit page shows it through its own error path.
                 If Not IO.File.Exists(gamsModelPath) Then
-                    Throw New IO.FileNotFoundException
+                    Throw New IO.FileNotFoundException("The GAMS model file " & gamsModelPath & " is missing.", gamsModelPath)
                 End If
                 'check that the path to GAMS has been set
                 VerifyGAMSPath()
@@ -839,6 +839,12 @@ Namespace HeatExchange.PinchII.Model
                     End If
                 End While
 
+            Catch ex As IO.FileNotFoundException
+                Throw
+            Catch ex As GAMSException
+                ' GAMS could not run the job (no GAMS system, licence, model): the retrofit page
+                ' shows the message through its own error path.
+                Throw
             Catch ex As Exception
                 Dim result As String = ex.ToString
             Finally
