@@ -218,7 +218,7 @@ Namespace HeatExchange.HeatRecovery
         ''' <summary>
         ''' Check if the given equipment name exist in the model
         ''' </summary>
-        Public Overrides Function ContainEquipment(ByVal Name As String, ByVal IsProposed As Boolean) As Boolean
+        Public Overrides Function ContainEquipment(ByVal Name As String, ByVal IsProposed As Boolean) As Boolean Implements IUtilityControllerToHRTunnel.ContainHeatRecoveryStream
             Dim objModel As HeatRecoveryModel
             If IsProposed Then : objModel = mobjModelProposed
             Else : objModel = mobjModelBase
@@ -479,7 +479,7 @@ Namespace HeatExchange.HeatRecovery
             Delete(Name, objResponse.IsBase, objResponse.IsProposed)
         End Sub
 
-        Public Overrides Sub Delete(ByVal Name As String, ByVal DeleteInBase As Boolean, ByVal DeleteInProposed As Boolean)
+        Public Overrides Sub Delete(ByVal Name As String, ByVal DeleteInBase As Boolean, ByVal DeleteInProposed As Boolean) Implements IUtilityControllerToHRTunnel.DeleteStream
             'If DeleteInBase = True, the equipment is deleted in the base room
             'If DeleteInProposed = True, the equipment is deleted in the proposed room
             If DeleteInBase Then
@@ -677,7 +677,7 @@ Namespace HeatExchange.HeatRecovery
         ''' Display a specific equipment.
         ''' </summary>
         ''' <param name="EquipmentName">Name of the specific equipment to display.</param>
-        Public Overrides Sub ShowEquipment(ByVal EquipmentName As String)
+        Public Overrides Sub ShowEquipment(ByVal EquipmentName As String) Implements IUtilityControllerToHRTunnel.ShowHeatRecoveryStream
             ' Names found in neither scenario are ignored.
             If Not ContainEquipment(EquipmentName) Then
                 Exit Sub
@@ -749,7 +749,7 @@ Namespace HeatExchange.HeatRecovery
         ''' Modify the equipment with the new one in the specified model.
         ''' </summary>
         ''' <param name="Equipment"></param>
-        Public Overrides Sub UpdateEquipment(ByVal Equipment As BaseEquipment, ByVal IsProposed As Boolean, Optional CheckIfEqual As Boolean = True)
+        Public Overrides Sub UpdateEquipment(ByVal Equipment As BaseEquipment, ByVal IsProposed As Boolean, Optional CheckIfEqual As Boolean = True) Implements IUtilityControllerToHRTunnel.UpdateHeatRecoveryStream
             If Not IsProposed Then
                 Me.UpdateEquipment(Equipment, mobjModelBase, CheckIfEqual)
             Else
@@ -791,7 +791,7 @@ Namespace HeatExchange.HeatRecovery
         ''' Validate all Heat Recovery items.
         ''' </summary>
         ''' <param name="ErrorStack"></param>
-        Public Overrides Function ValidateAll(Optional ByVal ErrorStack As Stack(Of ValidationItem) = Nothing) As Stack(Of ValidationItem)
+        Public Overrides Function ValidateAll(Optional ByVal ErrorStack As Stack(Of ValidationItem) = Nothing) As Stack(Of ValidationItem) Implements IUtilityControllerToHRTunnel.ValidateAllHeatRecoveryStream
             Dim blnIsMainStack As Boolean = False
 
             ' Only the outermost call creates the stack and posts it to the error log. Nested
@@ -1848,7 +1848,7 @@ Namespace HeatExchange.HeatRecovery
 
         Private Function GetCondensateReturnStream(ByVal IsProposed As Boolean, _
                                                     Optional ByVal CondensateReturnName As String = "", _
-                                                    Optional ByVal FeedwaterName As String = "") As CondensateReturnStream
+                                                    Optional ByVal FeedwaterName As String = "") As CondensateReturnStream Implements IBoilerToHRTunnel.GetCondensateReturnStream
             Dim objHeatRecoveryModel As HeatRecoveryModel
             If Not IsProposed Then : objHeatRecoveryModel = Me.mobjModelBase
             Else : objHeatRecoveryModel = Me.mobjModelProposed
@@ -1859,7 +1859,7 @@ Namespace HeatExchange.HeatRecovery
             End If
         End Function
 
-        Private Function GetFeedwaterStream(ByVal Name As String, ByVal IsProposed As Boolean) As FeedwaterStream
+        Private Function GetFeedwaterStream(ByVal Name As String, ByVal IsProposed As Boolean) As FeedwaterStream Implements IBoilerToHRTunnel.GetFeedwaterStream
             Dim objHeatRecoveryModel As HeatRecoveryModel
             If Not IsProposed Then : objHeatRecoveryModel = Me.mobjModelBase
             Else : objHeatRecoveryModel = Me.mobjModelProposed
@@ -1872,7 +1872,7 @@ Namespace HeatExchange.HeatRecovery
 
         Private Function GetMakeUpStream(ByVal IsProposed As Boolean, _
                                      Optional ByVal MakeUpName As String = "", _
-                                     Optional ByVal FeedwaterName As String = "") As MakeUpStream
+                                     Optional ByVal FeedwaterName As String = "") As MakeUpStream Implements IBoilerToHRTunnel.GetMakeUpStream
             Dim objHeatRecoveryModel As HeatRecoveryModel
             If Not IsProposed Then : objHeatRecoveryModel = Me.mobjModelBase
             Else : objHeatRecoveryModel = Me.mobjModelProposed

@@ -18,6 +18,14 @@ Namespace HeatExchange.HeatRecovery.Tunnel
         ''' </summary>
         Function GenerateHeatExchangers(ByVal IsProposed As Boolean) As ExchangerList
 
+        ''' <summary>
+        ''' The feedwater stream of a name and its make-up and condensate-return streams (by their
+        ''' own name or their feedwater's); Nothing when the case has none.
+        ''' </summary>
+        Function GetFeedwaterStream(ByVal Name As String, ByVal IsProposed As Boolean) As BoilerStreams.FeedwaterStream
+        Function GetMakeUpStream(ByVal IsProposed As Boolean, Optional ByVal MakeUpName As String = "", Optional ByVal FeedwaterName As String = "") As BoilerStreams.MakeUpStream
+        Function GetCondensateReturnStream(ByVal IsProposed As Boolean, Optional ByVal CondensateReturnName As String = "", Optional ByVal FeedwaterName As String = "") As BoilerStreams.CondensateReturnStream
+
     End Interface
 
 End Namespace
