@@ -336,6 +336,10 @@ Namespace Boiler_Room
                     LoadEquipment(key, False, False)
                 Next
 
+                For Each key In mobjBoilerRoomProject.BaseRoom.GetEquipmentNames(BaseEquipmentType.FLASHCONDENSER)
+                    LoadEquipment(key, False, False)
+                Next
+
                 For Each key In mobjBoilerRoomProject.ProposedRoom.GetEquipmentNames(BaseEquipmentType.BOILER)
                     LoadEquipment(key, False, False)
                 Next
@@ -353,6 +357,10 @@ Namespace Boiler_Room
                 Next
 
                 For Each key In mobjBoilerRoomProject.ProposedRoom.GetEquipmentNames(BaseEquipmentType.WATERHEATER)
+                    LoadEquipment(key, False, False)
+                Next
+
+                For Each key In mobjBoilerRoomProject.ProposedRoom.GetEquipmentNames(BaseEquipmentType.FLASHCONDENSER)
                     LoadEquipment(key, False, False)
                 Next
             End If

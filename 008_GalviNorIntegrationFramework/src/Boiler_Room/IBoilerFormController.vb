@@ -29,6 +29,7 @@ Namespace Boiler_Room
         Function GetDeaerator(ByVal Name As String, ByVal IsProposed As Boolean) As Deaerator
         Function GetDeaeratorIndex(ByVal Name As String, ByVal IsProposed As Boolean) As Integer
         ReadOnly Property HeatRecoveryTunnel As HeatExchange.HeatRecovery.Tunnel.IBoilerToHRTunnel
+        Sub LoadDeaerator(ByVal Name As String, Optional ByVal open As Boolean = True)
         Sub LoadDiagram(ByRef diagramViewer As frmDiagramViewer, ByVal Name As String, ByRef boilerFrm As frmBoiler, ByRef baseBoiler As IBoiler, ByRef baseDeaerator As IDeaerator, ByRef BaseFeedwater As FeedwaterStream, ByRef ProposedBoiler As IBoiler, ByRef ProposedDeaerator As IDeaerator, ByRef ProposedFeedwater As FeedwaterStream)
         Sub ResetBoilerResultCache()
         Sub ShowGeneralInformation(ByVal TabIndex As Integer)

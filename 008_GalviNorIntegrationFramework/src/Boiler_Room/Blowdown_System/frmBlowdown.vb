@@ -205,7 +205,7 @@ Namespace Boiler_Room.Blowdown_System
         ''' <summary>
         '''   Generate when Link is Updated 
         ''' </summary>
-        Private Event BoilerLinkUpdated As EventHandler(Of LinkUpdatedArg)
+        Public Event BoilerLinkUpdated As EventHandler(Of LinkUpdatedArg)
 #End Region
 
     End Class
