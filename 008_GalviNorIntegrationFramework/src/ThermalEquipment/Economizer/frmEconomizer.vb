@@ -203,7 +203,7 @@ Public Class frmEconomizer
     ''' Same count for the proposed side, read by ValidateProposed.
     ''' </summary>
     Private mintProposedFurnacesChecked As Integer = -1
-    Private Event FurnaceLinkUpdated As EventHandler(Of LinkUpdatedArg)
+    Public Event FurnaceLinkUpdated As EventHandler(Of LinkUpdatedArg)
     Public Event EconomizerLinkUpdated As EventHandler(Of LinkUpdatedArg)
 
 #End Region
