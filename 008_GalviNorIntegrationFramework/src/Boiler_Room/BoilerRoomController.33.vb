@@ -90,6 +90,18 @@ Namespace Boiler_Room
             lobjParagraph.AddLineBreak()
 
             '"Table" 
+            Dim loListOfLines As List(Of AbstractLineNode) = ResultsSummaryLines()
+
+            Document = ReportUtil.BuildTable_Results(Document, loListOfLines)
+
+            Return Document
+        End Function
+
+        ''' <summary>
+        ''' The lines of the base versus proposed results summary, as the summary form shows them
+        ''' and the report prints them.
+        ''' </summary>
+        Public Function ResultsSummaryLines() As List(Of AbstractLineNode)
             Dim loListOfLines As New List(Of AbstractLineNode)
 
             ' Rows are built in the order they are added, so reordering these calls reorders the
@@ -111,9 +123,7 @@ Namespace Boiler_Room
             loListOfLines.Add(GenerateSteamToProcessCostPerTonOnAnnualBase)
             loListOfLines.Add(GenerateAnnualFuelCost)
 
-            Document = ReportUtil.BuildTable_Results(Document, loListOfLines)
-
-            Return Document
+            Return loListOfLines
         End Function
         ''' <summary>
         ''' Returns False when there is no project. A type found in either room is enough, and the

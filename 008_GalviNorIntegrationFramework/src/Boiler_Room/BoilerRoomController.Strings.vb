@@ -17,6 +17,7 @@ Namespace Boiler_Room
         Public Const STR_YES As Integer = 982
         Public Const STR_NO As Integer = 983
         Public Const STR_FLASH_RECOVERY As Integer = 984
+        Public Const STR_RESULTS_SUMMARY As Integer = 1033
         Public Const STR_MESS_BOX_ENTER_NEW_NAME As Integer = 1034
         Public Const STR_MESS_BOX_RENAMING As Integer = 1035
         Public Const STR_MESS_BOX_NEW_NAME_ALREADY_IN_USE As Integer = 1036
@@ -55,7 +56,6 @@ Namespace Boiler_Room
         Public Const STR_CONDENSING_ECONOMIZER As Integer = 1078
         Public Const STR_MENU_CONDENSING_ECONOMIZER As Integer = 1079
         Public Const STR_MENU_DEAERATOR As Integer = 1080
-        Public Const STR_RESULTS_SUMMARY As Integer = 1081
         Public Const STR_MENU_FLASH_RECOVERY As Integer = 1082
         Public Const STR_NEW_BOILER_DOTS As Integer = 1083
         Public Const STR_NEW_BLOWDOWN_DOTS As Integer = 1084
