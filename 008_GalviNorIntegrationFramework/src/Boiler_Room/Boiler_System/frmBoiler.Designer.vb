@@ -120,7 +120,7 @@ Namespace Boiler_Room.Boiler_System
             Me.cmdHelpBaseExcessAir = New System.Windows.Forms.PictureBox()
             Me.cmdHelpFlueGasFinalTemp = New System.Windows.Forms.PictureBox()
             Me.cmdHelpBaseCO = New System.Windows.Forms.PictureBox()
-            Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
+            Me.ToolTip1 = New System.Windows.Forms.ToolTip()
             Me.UcEquipmentBar1 = New GalviNor.Integration.Framework.BaseFramework.CustomControl.ucEquipmentBar()
             Me.PanelProcessSteamReduction = New System.Windows.Forms.Panel()
             Me.PictureBox3 = New System.Windows.Forms.PictureBox()
@@ -217,6 +217,28 @@ Namespace Boiler_Room.Boiler_System
             Me.UcCollapsiblePanel6 = New GalviNor.Integration.Framework.BaseFramework.CustomControl.ucCollapsiblePanel()
             Me.FlowLayoutPanel2 = New System.Windows.Forms.FlowLayoutPanel()
             Me.LineBoilerFuelToSteamEfficiency = New GalviNor.Integration.Framework.BaseFramework.CustomControl.ucLineNode()
+            Me.LineSteamProduction = New GalviNor.Integration.Framework.BaseFramework.CustomControl.ucLineNode()
+            Me.LineFuelConsumption = New GalviNor.Integration.Framework.BaseFramework.CustomControl.ucLineNode()
+            Me.LineCombustionAirFlowRate = New GalviNor.Integration.Framework.BaseFramework.CustomControl.ucLineNode()
+            Me.LineEnergyFlueGas = New GalviNor.Integration.Framework.BaseFramework.CustomControl.ucLineNode()
+            Me.LineEnergyBlowdown = New GalviNor.Integration.Framework.BaseFramework.CustomControl.ucLineNode()
+            Me.LineSteamCost = New GalviNor.Integration.Framework.BaseFramework.CustomControl.ucLineNode()
+            Me.LineCO2Emissions = New GalviNor.Integration.Framework.BaseFramework.CustomControl.ucLineNode()
+            Me.LineAnnualFuelCost = New GalviNor.Integration.Framework.BaseFramework.CustomControl.ucLineNode()
+            Me.LineSteamUsers = New GalviNor.Integration.Framework.BaseFramework.CustomControl.ucLineNode()
+            Me.lblXExcessair = New System.Windows.Forms.Label()
+            Me.lblXAirPreheatingSequence = New System.Windows.Forms.Label()
+            Me.lblXFeedwaterPreheatingSequence = New System.Windows.Forms.Label()
+            Me.cmdHelpAirPreheatingSequence = New System.Windows.Forms.PictureBox()
+            Me.lblXCombustionCO = New System.Windows.Forms.Label()
+            Me.PanelRadioProposed = New System.Windows.Forms.Panel()
+            Me.radioProposedTemperature = New System.Windows.Forms.RadioButton()
+            Me.radioProposedPressure = New System.Windows.Forms.RadioButton()
+            Me.PanelRadioBase = New System.Windows.Forms.Panel()
+            Me.radioBaseTemperature = New System.Windows.Forms.RadioButton()
+            Me.radioBasePressure = New System.Windows.Forms.RadioButton()
+            Me.txtBaseDeaeratorPressure = New System.Windows.Forms.TextBox()
+            Me.txtProposedDeaeratorPressure = New System.Windows.Forms.TextBox()
             Me.SuspendLayout()
             Me.txtBaseFlueGasTemperatureBeforeFeedwater.Name = "txtBaseFlueGasTemperatureBeforeFeedwater"
             Me.lblXFluegasTemperatureBefore.Name = "lblXFluegasTemperatureBefore"
@@ -419,11 +441,32 @@ Namespace Boiler_Room.Boiler_System
             Me.UcCollapsiblePanel6.Name = "UcCollapsiblePanel6"
             Me.FlowLayoutPanel2.Name = "FlowLayoutPanel2"
             Me.LineBoilerFuelToSteamEfficiency.Name = "LineBoilerFuelToSteamEfficiency"
+            Me.LineSteamProduction.Name = "LineSteamProduction"
+            Me.LineFuelConsumption.Name = "LineFuelConsumption"
+            Me.LineCombustionAirFlowRate.Name = "LineCombustionAirFlowRate"
+            Me.LineEnergyFlueGas.Name = "LineEnergyFlueGas"
+            Me.LineEnergyBlowdown.Name = "LineEnergyBlowdown"
+            Me.LineSteamCost.Name = "LineSteamCost"
+            Me.LineCO2Emissions.Name = "LineCO2Emissions"
+            Me.LineAnnualFuelCost.Name = "LineAnnualFuelCost"
+            Me.LineSteamUsers.Name = "LineSteamUsers"
+            Me.lblXExcessair.Name = "lblXExcessair"
+            Me.lblXAirPreheatingSequence.Name = "lblXAirPreheatingSequence"
+            Me.lblXFeedwaterPreheatingSequence.Name = "lblXFeedwaterPreheatingSequence"
+            Me.cmdHelpAirPreheatingSequence.Name = "cmdHelpAirPreheatingSequence"
+            Me.lblXCombustionCO.Name = "lblXCombustionCO"
+            Me.PanelRadioProposed.Name = "PanelRadioProposed"
+            Me.radioProposedTemperature.Name = "radioProposedTemperature"
+            Me.radioProposedPressure.Name = "radioProposedPressure"
+            Me.PanelRadioBase.Name = "PanelRadioBase"
+            Me.radioBaseTemperature.Name = "radioBaseTemperature"
+            Me.radioBasePressure.Name = "radioBasePressure"
+            Me.txtBaseDeaeratorPressure.Name = "txtBaseDeaeratorPressure"
+            Me.txtProposedDeaeratorPressure.Name = "txtProposedDeaeratorPressure"
             '
             'UcEquipmentBar1
             '
             Me.UcEquipmentBar1.Dock = System.Windows.Forms.DockStyle.Top
-            Me.UcEquipmentBar1.ShowDiagramIcon = True
             '
             'FlowLayoutPanel1: the rows of the form, one below the other
             '
@@ -462,7 +505,7 @@ Namespace Boiler_Room.Boiler_System
             Me.FlowLayoutPanel1.Controls.Add(LayoutRow(New System.Windows.Forms.Panel(), Me.ucCoolCombustionAirHumidityUnit, Me.txtBaseCombustionAirHumidity, Me.txtProposedCombustionAirHumidity))
             Me.FlowLayoutPanel1.Controls.Add(LayoutRow(New System.Windows.Forms.Panel(), Me.lblXRelativeHumidity))
             Me.FlowLayoutPanel1.Controls.Add(LayoutRow(Me.PanelFlueGasO2))
-            Me.FlowLayoutPanel1.Controls.Add(LayoutRow(New System.Windows.Forms.Panel(), Me.ucCoolExcessAirUnit, Me.txtProposedExcessAir, Me.lblProposedExcessAir, Me.txtBaseExcessAir, Me.lblBaseExcessAir, Me.cmdHelpBaseExcessAir))
+            Me.FlowLayoutPanel1.Controls.Add(LayoutRow(New System.Windows.Forms.Panel(), Me.ucCoolExcessAirUnit, Me.txtProposedExcessAir, Me.lblProposedExcessAir, Me.txtBaseExcessAir, Me.lblBaseExcessAir, Me.cmdHelpBaseExcessAir, Me.lblXExcessair))
             Me.FlowLayoutPanel1.Controls.Add(LayoutRow(Me.PanelFlueGasCO))
             Me.FlowLayoutPanel1.Controls.Add(LayoutRow(New System.Windows.Forms.Panel(), Me.cboCOType))
             Me.FlowLayoutPanel1.Controls.Add(LayoutRow(New System.Windows.Forms.Panel(), Me.txtProposedCO, Me.txtBaseCO, Me.cmdHelpBaseCO))
@@ -512,6 +555,23 @@ Namespace Boiler_Room.Boiler_System
             Me.FlowLayoutPanel1.Controls.Add(LayoutRow(New System.Windows.Forms.Panel(), Me.ucCoolPulverizationUnit, Me.lblXPulverization, Me.txtBasePulverization, Me.txtProposedPulverization))
             Me.FlowLayoutPanel1.Controls.Add(Me.UcCollapsiblePanel6)
             Me.FlowLayoutPanel1.Controls.Add(Me.LineBoilerFuelToSteamEfficiency)
+            Me.FlowLayoutPanel1.Controls.Add(Me.LineSteamProduction)
+            Me.FlowLayoutPanel1.Controls.Add(Me.LineFuelConsumption)
+            Me.FlowLayoutPanel1.Controls.Add(Me.LineCombustionAirFlowRate)
+            Me.FlowLayoutPanel1.Controls.Add(Me.LineEnergyFlueGas)
+            Me.FlowLayoutPanel1.Controls.Add(Me.LineEnergyBlowdown)
+            Me.FlowLayoutPanel1.Controls.Add(Me.LineSteamCost)
+            Me.FlowLayoutPanel1.Controls.Add(Me.LineCO2Emissions)
+            Me.FlowLayoutPanel1.Controls.Add(Me.LineAnnualFuelCost)
+            Me.FlowLayoutPanel1.Controls.Add(Me.LineSteamUsers)
+            Me.FlowLayoutPanel1.Controls.Add(LayoutRow(New System.Windows.Forms.Panel(), Me.lblXAirPreheatingSequence, Me.cmdHelpAirPreheatingSequence))
+            Me.FlowLayoutPanel1.Controls.Add(LayoutRow(New System.Windows.Forms.Panel(), Me.lblXFeedwaterPreheatingSequence))
+            Me.FlowLayoutPanel1.Controls.Add(LayoutRow(New System.Windows.Forms.Panel(), Me.lblXCombustionCO))
+            Me.FlowLayoutPanel1.Controls.Add(LayoutRow(Me.PanelRadioProposed))
+            Me.FlowLayoutPanel1.Controls.Add(LayoutRow(New System.Windows.Forms.Panel(), Me.radioProposedTemperature, Me.radioBaseTemperature))
+            Me.FlowLayoutPanel1.Controls.Add(LayoutRow(New System.Windows.Forms.Panel(), Me.radioProposedPressure, Me.radioBasePressure))
+            Me.FlowLayoutPanel1.Controls.Add(LayoutRow(Me.PanelRadioBase))
+            Me.FlowLayoutPanel1.Controls.Add(LayoutRow(New System.Windows.Forms.Panel(), Me.txtBaseDeaeratorPressure, Me.txtProposedDeaeratorPressure))
             Me.FlowLayoutPanel2.Controls.AddRange(New System.Windows.Forms.Control() {Me.PictureBox3, Me.PictureBox1, Me.PictureBox2, Me.PictureBox4, Me.PictureBox10, Me.PictureBox5, Me.PictureBox6, Me.PictureBox8, Me.PictureBox12})
             Me.FlowLayoutPanel1.Controls.Add(Me.FlowLayoutPanel2)
             '
@@ -529,7 +589,7 @@ Namespace Boiler_Room.Boiler_System
 
         ''' <summary>
         ''' Places the controls of one row of the form in its columns (help, label, base, proposed,
-        ''' unit), each control's column read from its name, and names each control as declared.
+        ''' unit), each control's column read from its name.
         ''' </summary>
         Private Function LayoutRow(ByVal Row As System.Windows.Forms.Panel, ByVal ParamArray Cells() As System.Windows.Forms.Control) As System.Windows.Forms.Panel
             Row.Size = New System.Drawing.Size(560, 24)
