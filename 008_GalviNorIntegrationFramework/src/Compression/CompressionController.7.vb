@@ -335,13 +335,15 @@ Namespace Compression
             End If
 
             Dim frm As System.Windows.Forms.Form = Nothing
-            ' Only compressors and cooling systems have a form; any other type, such as a
-            ' centralized aftercooler, opens no tab.
+            ' Compressors, cooling systems and centralized aftercoolers have a form; any other type
+            ' opens no tab.
             Select Case oTypeOfEquipment
                 Case BaseEquipmentType.COMPRESSORCOMPRESSEDAIR
                     frm = New frmCompressor(Me, mobjModelBase, mobjModelProposed, oEquipmentBase, oEquipmentProposed)
                 Case BaseEquipmentType.COOLINGSYSTEM
                     frm = New frmCoolingSystem(Me, mobjModelBase, mobjModelProposed, oEquipmentBase, oEquipmentProposed)
+                Case BaseEquipmentType.CENTRALIZEDAFTERCOOLER
+                    frm = New frmCentralizedAftercooler(Me, mobjModelBase, mobjModelProposed, oEquipmentBase, oEquipmentProposed)
                 Case Else
                     frm = Nothing
             End Select
