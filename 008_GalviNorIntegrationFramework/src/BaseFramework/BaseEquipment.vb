@@ -566,6 +566,46 @@ Public Class BaseEquipmentList
 
     End Function
 
+    ''' <summary>
+    ''' The equipments of one type in this list, as the models read them:
+    ''' Equipments.Of(Of HeatRecoveryStream).GetEquipment(Name).
+    ''' </summary>
+    Public Function [Of](Of TEquipment As BaseEquipment)() As EquipmentsOfType(Of TEquipment)
+        Return New EquipmentsOfType(Of TEquipment)(Me)
+    End Function
+
+    ''' <summary>
+    ''' A view on the equipments of one type of a BaseEquipmentList (the list is read when asked, never copied).
+    ''' </summary>
+    Public Class EquipmentsOfType(Of TEquipment As BaseEquipment)
+        Implements IEnumerable(Of TEquipment)
+
+        Private ReadOnly mobjList As BaseEquipmentList
+
+        Friend Sub New(ByVal List As BaseEquipmentList)
+            mobjList = List
+        End Sub
+
+        ''' <summary>
+        ''' The equipment of this type with this name (the case is ignored, as in Find), or Nothing.
+        ''' </summary>
+        Public Function GetEquipment(ByVal Name As String) As TEquipment
+            If Name Is Nothing Then Return Nothing
+            For Each objEquipment As TEquipment In Me
+                If objEquipment.Name IsNot Nothing AndAlso String.Equals(objEquipment.Name, Name, StringComparison.OrdinalIgnoreCase) Then Return objEquipment
+            Next
+            Return Nothing
+        End Function
+
+        Public Function GetEnumerator() As IEnumerator(Of TEquipment) Implements IEnumerable(Of TEquipment).GetEnumerator
+            Return mobjList.OfType(Of TEquipment)().GetEnumerator()
+        End Function
+
+        Private Function GetEnumeratorUntyped() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
+            Return GetEnumerator()
+        End Function
+    End Class
+
     Public Function NameList() As List(Of String)
         Return CType(CollectionSearching.NameList(Of BaseEquipment)(Me), List(Of String))
     End Function

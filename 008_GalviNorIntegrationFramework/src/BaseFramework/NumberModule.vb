@@ -1,9 +1,12 @@
+Imports System.Runtime.CompilerServices
 Imports GalviNor.Units
 
 ''' <summary>
 ''' The number helpers of GalviNor.Util.UtilModule (plain numbers) and GalviNor.Units.UnitUtil
 ''' (measures) under their shared names, for the code of this assembly that imports both modules:
 ''' each name is found here first, and each overload hands the call to the module that holds it.
+''' The tests on one value (IsValidNumber, IsTreshold, IsNullOrEmptyString) are extensions too, for the code that
+''' writes them after the value (Value.IsValidNumber).
 ''' </summary>
 Public Module NumberModule
 
@@ -27,6 +30,7 @@ Public Module NumberModule
         Return GalviNor.Units.UnitUtil.FormatNumber(Value, Precision, FormatProvider)
     End Function
 
+    <Extension()>
     Public Function IsValidNumber(ByVal Value As Decimal) As Boolean
         Return GalviNor.Util.UtilModule.IsValidNumber(Value)
     End Function
@@ -39,8 +43,24 @@ Public Module NumberModule
         Return GalviNor.Util.UtilModule.IsValidNumber(Value)
     End Function
 
+    <Extension()>
     Public Function IsValidNumber(ByVal Value As AMeasure) As Boolean
         Return GalviNor.Units.UnitUtil.IsValidNumber(Value)
+    End Function
+
+    <Extension()>
+    Public Function IsTreshold(ByVal Value As Decimal) As Boolean
+        Return GalviNor.Util.UtilModule.IsTreshold(Value)
+    End Function
+
+    <Extension()>
+    Public Function IsTreshold(ByVal Value As AMeasure) As Boolean
+        Return GalviNor.Units.UnitUtil.IsTreshold(Value)
+    End Function
+
+    <Extension()>
+    Public Function IsNullOrEmptyString(ByVal Value As String) As Boolean
+        Return GalviNor.Util.UtilModule.IsNullOrEmptyString(Value)
     End Function
 
     Public Function IsValidDenominator(ByVal Value As Decimal) As Boolean

@@ -814,10 +814,11 @@ Namespace BaseFramework
 
 #Region "Grand Composite"
         ''' <summary>
-        ''' Numbering starts at 1 and there is no None member, so 0 is not a named value. A
-        ''' CurveType left at 0 matches no case in CurveTypeToString and shows an empty string.
+        ''' Curves are numbered from 1; None (0) is no curve, which CurveTypeToString shows as an empty string.
         ''' </summary>
         Public Enum CurveType
+            ''' <summary>No curve (nothing selected).</summary>
+            None = 0
             Composite = 1
             GrandComposite = 2
             TargetHot = 3

@@ -82,6 +82,14 @@ Public Structure ValidationItem
     End Property
 
 
+    ''' <summary>
+    ''' Codes a validation item carries in PropertyID when its message names no input field (field ids are 0 or more).
+    ''' </summary>
+    Public Enum enumMessage
+        ''' <summary>The value is invalid or incorrect.</summary>
+        RC_INVALID_INCORRECT_VALUE = -2
+    End Enum
+
     Public Sub New(name As String, Optional objectType As BaseEquipmentType = BaseEquipmentType.NONE)
         ' With no comment given, the comment is empty and PropertyID is -1.
         Me.New(name, "", -1, objectType)
@@ -89,6 +97,12 @@ Public Structure ValidationItem
     Public Sub New(name As String, comment As String, Optional intPropertyID As Integer = -1, Optional objectType As BaseEquipmentType = BaseEquipmentType.NONE)
         ' When no severity is given, it defaults to Warning.
         Me.New(name, comment, enumSeverity.Warning, intPropertyID, objectType)
+    End Sub
+    ''' <summary>
+    ''' A severity and an object type without a property ID (PropertyID is -1).
+    ''' </summary>
+    Public Sub New(name As String, comment As String, severity As enumSeverity, objectType As BaseEquipmentType)
+        Me.New(name, comment, severity, -1, objectType)
     End Sub
     Public Sub New(name As String, comment As String, severity As enumSeverity, Optional propertyID As Integer = -1, Optional objectType As BaseEquipmentType = BaseEquipmentType.NONE)
         Me.Name = name
