@@ -25,6 +25,8 @@ Namespace Compression
                     Return New Compressor()
                 Case BaseEquipmentType.COOLINGSYSTEM
                     Return New CoolingSystem()
+                Case BaseEquipmentType.CENTRALIZEDAFTERCOOLER
+                    Return New CentralizedAftercooler()
                 Case BaseEquipmentType.COMPRESSOR_STAGE
                     Return New CompressorStage()
             End Select
@@ -44,6 +46,9 @@ Namespace Compression
                 Case BaseEquipmentType.COOLINGSYSTEM
                     If Not TypeOf (Equipment) Is CoolingSystem Then Return Nothing
                     Return New CoolingSystem(CType(Equipment, CoolingSystem), CopyReferences)
+                Case BaseEquipmentType.CENTRALIZEDAFTERCOOLER
+                    If Not TypeOf (Equipment) Is CentralizedAftercooler Then Return Nothing
+                    Return New CentralizedAftercooler(CType(Equipment, CentralizedAftercooler), CopyReferences)
                 Case BaseEquipmentType.COMPRESSOR_STAGE
                     If Not TypeOf (Equipment) Is CompressorStage Then Return Nothing
                     Return New CompressorStage(CType(Equipment, CompressorStage), True)
