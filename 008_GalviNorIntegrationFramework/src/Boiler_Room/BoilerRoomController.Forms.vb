@@ -180,6 +180,32 @@ Namespace Boiler_Room
 
 #End Region
 
+#Region "Main controller events"
+
+        ''' <summary>
+        ''' Joins the main controller's general information, options and copy-done events to this
+        ''' controller's handlers.
+        ''' </summary>
+        Protected Overrides Sub AddEventHandlers()
+            MyBase.AddEventHandlers()
+            If _MainController Is Nothing Then Return
+            AddHandler _MainController.GeneralInformationChanged, AddressOf MainController_GeneralInformationChanged
+            AddHandler _MainController.SettingOptionsChanged, AddressOf MainController_SettingOptions_Changed
+            AddHandler _MainController.CopyBaseToProposedDone, AddressOf MainController_CopyBaseToProposedDone
+            AddHandler _MainController.CopyProposedToBaseDone, AddressOf MainController_CopyProposedToBaseDone
+        End Sub
+
+        Protected Overrides Sub RemoveEventHandlers()
+            MyBase.RemoveEventHandlers()
+            If _MainController Is Nothing Then Return
+            RemoveHandler _MainController.GeneralInformationChanged, AddressOf MainController_GeneralInformationChanged
+            RemoveHandler _MainController.SettingOptionsChanged, AddressOf MainController_SettingOptions_Changed
+            RemoveHandler _MainController.CopyBaseToProposedDone, AddressOf MainController_CopyBaseToProposedDone
+            RemoveHandler _MainController.CopyProposedToBaseDone, AddressOf MainController_CopyProposedToBaseDone
+        End Sub
+
+#End Region
+
     End Class
 
 End Namespace

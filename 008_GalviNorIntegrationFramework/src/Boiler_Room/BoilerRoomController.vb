@@ -287,6 +287,7 @@ Namespace Boiler_Room
             End If
             diagramViewer = New frmDiagramViewer(Me, boilerFrm, baseBoiler, baseDeaerator, BaseFeedwater, ProposedBoiler, ProposedDeaerator, ProposedFeedwater)
             DiagramViewerForm = diagramViewer
+            AddHandler DiagramViewerForm.DeaeratorUpdated, AddressOf DeaeratorChildForm_ObjectUpdated
 
             SetFormDefaultValues(DiagramViewerForm, Name)
             ' Must follow SetFormDefaultValues, which sets a sizable border that this line
