@@ -159,6 +159,9 @@ Public Partial Class frmFurnaceResults
         ' LoadTreeData calls mobjController without a check, so this constructor needs a non-null
         ' Controller even though the theme branch above accepts Nothing.
         LoadTreeData()
+
+        ' Joined once the lines hold their nodes, so loading raises nothing.
+        AddEventHandlers()
     End Sub
 #End Region
 
