@@ -29,6 +29,12 @@ Namespace BaseFramework.View
 #Region " Constructor "
 
         ''' <summary>
+        ''' For the designer and the forms that set their controller and models later.
+        ''' </summary>
+        Protected Sub New()
+        End Sub
+
+        ''' <summary>
         ''' The ByRef arguments are only read. The fields refer to the same controller and model
         ''' instances.
         ''' </summary>
