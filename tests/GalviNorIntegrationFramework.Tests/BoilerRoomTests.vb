@@ -1,0 +1,206 @@
+Imports System.Windows.Forms
+Imports GalviNor.Integration
+Imports GalviNor.Integration.Framework.BaseFramework.CustomControl
+Imports GalviNor.Integration.Framework.Boiler_Room
+Imports GalviNor.Integration.Framework.Boiler_Room.Blowdown_System
+Imports GalviNor.Integration.Framework.Boiler_Room.Boiler_System
+Imports GalviNor.Integration.Framework.Boiler_Room.Boilerroom_System
+Imports GalviNor.Integration.Framework.Boiler_Room.Deaerator_System
+Imports GalviNor.Integration.Framework.Boiler_Room.Economizer_System
+Imports GalviNor.Integration.Framework.Boiler_Room.FlashCondenser_System
+Imports GalviNor.Units
+
+''' <summary>
+''' Issue 11: the boiler room through the main controller's boiler-room controller and the rooms, as the
+''' program joins them (the Add* methods fill both rooms this way once a name is chosen, the forms ask the
+''' controller for their results).
+''' </summary>
+Public Class BoilerRoomTests
+
+    ''' <summary>
+    ''' A base room holding one new steam boiler, B1 (natural gas, 25 t/h at 200 psig, 4 % blowdown, flue gas at
+    ''' 248 degC), and an empty proposed room, as AddNewBoilerOrWaterHeater leaves them for the base case.
+    ''' </summary>
+    Private Shared Function NewBoilerRoom(ByRef Controller As BoilerRoomController) As MainController
+        Dim objMain As New MainController()
+        Controller = objMain.BoilerController
+        Controller.Project.BaseBoilerroom = New Boilerroom(Controller)
+        Controller.Project.ProposedBoilerroom = New Boilerroom(Controller)
+        Controller.Project.BaseBoilerroom.Boilers.Add(New Boiler("B1"))
+        Controller.Project.BaseBoilerroom.UpdateNames()
+        Return objMain
+    End Function
+
+    Private Shared Function BaseBoiler(Controller As BoilerRoomController) As Boiler
+        Return Controller.Project.BaseBoilerroom.Boilers.Find("B1")
+    End Function
+
+    ''' <summary>
+    ''' Answers the next name box (InputBox) with Name for both cases.
+    ''' </summary>
+    Private Shared Function AnswerName(Name As String) As Timer
+        Return AnswerNextDialog(
+            Sub(objForm As Form)
+                CType(objForm.Controls.Find("TextBox1", True)(0), TextBox).Text = Name
+                CType(objForm.Controls.Find("rbBoth", True)(0), RadioButton).Checked = True
+                objForm.DialogResult = DialogResult.OK
+            End Sub)
+    End Function
+
+    <Fact>
+    Public Sub SteamBoiler_EfficiencyLossesFuelCostAndCo2()
+        Dim objController As BoilerRoomController = Nothing
+        NewBoilerRoom(objController)
+
+        Dim objResults As structBoilerActualResults = objController.BoilerCalculateActualResult(BaseBoiler(objController), False)
+
+        Assert.True(objResults.Recalculated)
+        ' A natural-gas boiler with its flue gas at 248 degC: about 80 % from fuel to steam, the rest lost.
+        Assert.InRange(objResults.BoilerFuelToSteamEfficiency, 70D, 90D)
+        Assert.Equal(100D - objResults.BoilerFuelToSteamEfficiency, objResults.HeatLoss)
+        Assert.True(objResults.DryFlueGasLoss > 0D)
+        Assert.True(objResults.FlueGasLossDueToMoisture > 0D)
+        Assert.Equal(25D, objResults.SteamProduction.Value(SteamProduction.Unit.MetricTonPerHour), 3)
+
+        ' The fuel brings the steam's heat divided by the efficiency: 25 t/h from 106 degC feedwater to
+        ' saturated steam at 200 psig is some 16 MW.
+        Dim decFuel As Decimal = objResults.FuelConsumptionKW.Value(HeatLoad.Unit.KiloWatt)
+        Assert.InRange(decFuel * objResults.BoilerFuelToSteamEfficiency / 100D, 14000D, 19000D)
+        Assert.True(objResults.FuelMassFlowCalcul.Value(MassFlow.Unit.KiloPerHour) > 0D)
+        Assert.True(objResults.AnnualFuelCost > 0D)
+        Assert.True(objResults.CO2Emissions.Value(MassFlow.Unit.KiloPerHour) > 0D)
+        Assert.Equal(248D, objResults.FlueGasTemperature.Value(Temperature.Unit.Celsius), 1)
+    End Sub
+
+    <Fact>
+    Public Sub Blowdown_TakesTheLinkedBoilersBlowdown()
+        Dim objController As BoilerRoomController = Nothing
+        NewBoilerRoom(objController)
+        ' As AddNewBlowdown does: the new blowdown serves the boilers that have none.
+        Dim objBlowdown As New Blowdown("BL1", 0, 0, True, "", "", Nothing, "", enumFlashUtilisation.OtherHeatRecovery, True)
+        objController.Project.BaseBoilerroom.Blowdowns.Add(objBlowdown)
+        objController.Project.BaseBoilerroom.UpdateNames()
+        BaseBoiler(objController).BlowdownName = "BL1"
+
+        Dim objResults As structBlowdownActualResults = objController.BlowdownCalculateActualResults(objBlowdown, True, False)
+
+        ' 4 % of the feedwater: 25 t/h of steam / 0.96 - 25 t/h = 1.04 t/h.
+        Assert.Equal(1.04D, Math.Round(objResults.Flow.Value(MassFlow.Unit.MetricTonPerHour), 2))
+        Assert.True(objResults.EnergyInFlash.Value(HeatLoad.Unit.KiloWatt) > 0D)
+        Assert.True(objResults.EnergyInLiquid.Value(HeatLoad.Unit.KiloWatt) > 0D)
+    End Sub
+
+    <Fact>
+    Public Sub Deaerator_OnItsFeedwater_HeatsTheBoilersFeedwater()
+        Dim objController As BoilerRoomController = Nothing
+        NewBoilerRoom(objController)
+        ' As AddNewDeaerator does, then the deaerator form's boiler list links B1 to it.
+        Dim objDeaerator As New Deaerator("D1")
+        objController.Project.BaseBoilerroom.Deaerators.Add(objDeaerator)
+        objController.Project.BaseBoilerroom.UpdateNames()
+        BaseBoiler(objController).DeaeratorName = "D1"
+        BaseBoiler(objController).HasDeaeratorInPlace = True
+        ' The deaerator form's new feedwater: the heat-recovery module creates the stream (name box answered).
+        Dim objTimer As Timer = AnswerName("FW1")
+        Dim objInput As StructInput = objController.AddNewFeedWater("D1", "")
+        objTimer.Dispose()
+        Assert.Equal("FW1", objInput.Name)
+        objDeaerator = objController.Project.BaseBoilerroom.Deaerators.Find("D1")
+        Assert.Equal("FW1", objDeaerator.FeedWaterName)
+
+        Dim objResults As structDeaeratorActualResults = objController.DeaeratorCalculateActualResults(objDeaerator, True, False)
+
+        ' All the boiler's feedwater goes through the deaerator, which heats it with steam.
+        Assert.Equal(BaseBoiler(objController).BoilerFeedWaterFlow.Value(AbstractVolumeFlow.Unit.KiloPerSecond),
+                     objResults.Flow.Value(MassFlow.Unit.KiloPerSecond), 3)
+        Assert.True(objResults.TotalSteamUsed.Value(SteamProduction.Unit.MetricTonPerHour) > 0D)
+        Assert.True(objResults.InletTemperature.Value(Temperature.Unit.Celsius) < objDeaerator.Temperature.Value(Temperature.Unit.Celsius))
+    End Sub
+
+    <Fact>
+    Public Sub CondensingEconomizer_OnTheBoilersFlueGas()
+        Dim objController As BoilerRoomController = Nothing
+        NewBoilerRoom(objController)
+        Dim objEconomizer As New Economizer("E1")
+        objController.Project.BaseBoilerroom.Economizers.Add(objEconomizer)
+        objController.Project.BaseBoilerroom.UpdateNames()
+        BaseBoiler(objController).EconomizerName = "E1"
+
+        Dim objResults As structEconomizerActualResults = objController.EconomizerCalculateActualResults(objEconomizer, Nothing, True, False)
+
+        ' The flue gas of B1 enters at 248 degC; natural-gas flue gas condenses below some 60 degC.
+        Assert.Equal(248D, objResults.InletFlueGasTemperature.Value(Temperature.Unit.Celsius), 1)
+        Assert.InRange(objResults.DewPoint.Value(Temperature.Unit.Celsius), 40D, 70D)
+        Assert.True(objResults.TotalFlueGasFlow.Value(MassFlow.Unit.KiloPerHour) > 0D)
+        Assert.True(objResults.EnergyAboveDewpoint.Value(HeatLoad.Unit.KiloWatt) > 0D)
+        Assert.True(objResults.TotalEnergy.Value(HeatLoad.Unit.KiloWatt) > objResults.EnergyAboveDewpoint.Value(HeatLoad.Unit.KiloWatt))
+        ' No stream heated by it yet.
+        Assert.Equal("---", objResults.StreamName)
+    End Sub
+
+    <Fact>
+    Public Sub FlashCondenser_EnergyInItsFlash()
+        Dim objController As BoilerRoomController = Nothing
+        NewBoilerRoom(objController)
+        Dim objFlashCondenser As New FlashCondenser("FC1")
+        objController.Project.BaseBoilerroom.FlashCondensers.Add(objFlashCondenser)
+        objController.Project.BaseBoilerroom.UpdateNames()
+
+        Dim objResults As structFlashCondenserActualResults = objController.FlashCondenserCalculateActualResults(objFlashCondenser, False)
+
+        ' 5 t/h of flash steam from 110 degC condensed to 110 degC water: 5 t/h x some 2230 kJ/kg.
+        Assert.Equal(5D, objResults.FlashFlow.Value(SteamProduction.Unit.MetricTonPerHour), 3)
+        Assert.InRange(objResults.EnergyInFlash.Value(HeatLoad.Unit.KiloWatt), 3000D, 3200D)
+    End Sub
+
+    <Fact>
+    Public Sub CopyBaseToProposed_ProposedRoomGetsItsOwnCopies()
+        Dim objController As BoilerRoomController = Nothing
+        NewBoilerRoom(objController)
+        objController.Project.BaseBoilerroom.Blowdowns.Add(New Blowdown("BL1"))
+        objController.Project.BaseBoilerroom.UpdateNames()
+        BaseBoiler(objController).BlowdownName = "BL1"
+        BaseBoiler(objController).OperatingHours = 6000D
+
+        ' The main controller's project copy calls each module's copy this way.
+        objController.CopyBaseToProposed(True)
+
+        Dim objProposed As Boilerroom = objController.Project.ProposedBoilerroom
+        Dim objBoiler As Boiler = objProposed.Boilers.Find("B1")
+        Assert.NotNull(objBoiler)
+        Assert.NotSame(BaseBoiler(objController), objBoiler)
+        Assert.Equal(6000D, objBoiler.OperatingHours)
+        Assert.Equal("BL1", objBoiler.BlowdownName)
+        Assert.NotNull(objProposed.Blowdowns.Find("BL1"))
+        Assert.Equal(objController.BoilerCalculateActualResult(BaseBoiler(objController), False).BoilerFuelToSteamEfficiency,
+                     objController.BoilerCalculateActualResult(objBoiler, True).BoilerFuelToSteamEfficiency, 3)
+
+        ' One equipment back: the proposed boiler's edit goes to the base.
+        objBoiler.OperatingHours = 5000D
+        objController.CopyEquipmentProposedToBase("B1", False)
+        Assert.Equal(5000D, BaseBoiler(objController).OperatingHours)
+    End Sub
+
+    <Fact>
+    Public Sub ResultsSummary_LinesCompareTheRooms()
+        Dim objController As BoilerRoomController = Nothing
+        NewBoilerRoom(objController)
+        objController.CopyBaseToProposed(True)
+        Dim objProposedBoiler As Boiler = objController.Project.ProposedBoilerroom.Boilers.Find("B1")
+        objProposedBoiler.SteamProduced = New SteamProduction(20D, objProposedBoiler.SteamProduced.Enthalpie, SteamProduction.Unit.MetricTonPerHour)
+
+        Dim lstLines As List(Of AbstractLineNode) = objController.ResultsSummaryLines()
+
+        Assert.Equal(16, lstLines.Count)
+        ' The first line is the steam production, with one line per boiler under it.
+        Dim objSteam As MeasureLineNode = CType(lstLines(0), MeasureLineNode)
+        Assert.Equal(25D, objSteam.Base.Value(SteamProduction.Unit.MetricTonPerHour), 3)
+        Assert.Equal("B1", objSteam.Nodes.Single().Topic)
+        Assert.True(objSteam.Proposed.Value(SteamProduction.Unit.MetricTonPerHour) < 25D)
+        For Each objLine As AbstractLineNode In lstLines
+            Assert.False(String.IsNullOrEmpty(objLine.Topic))
+            Assert.False(String.IsNullOrEmpty(objLine.BaseToString))
+        Next
+    End Sub
+
+End Class

@@ -1,0 +1,110 @@
+Imports GalviNor.Integration
+Imports GalviNor.Integration.Framework.BaseFramework.CustomControl
+Imports GalviNor.Integration.Framework.ThermalEquipment
+Imports GalviNor.Integration.Framework.ThermalEquipment.Direct_Furnace
+Imports GalviNor.Integration.Framework.ThermalEquipment.Economizer
+Imports GalviNor.Integration.Framework.ThermalEquipment.ThermalEquipment_Model
+Imports GalviNor.Integration.Framework.ThermalEquipment.ThermalEquipment_Room
+Imports GalviNor.Units
+
+''' <summary>
+''' Issue 12: the direct furnace and its economizer through the main controller's thermal-equipment controller
+''' and the rooms, as the program joins them (AddNewThermalEquipment puts a furnace with one burner in the
+''' model, the furnace form asks the room for its results).
+''' </summary>
+Public Class ThermalEquipmentTests
+
+    ''' <summary>
+    ''' The base case's furnace F1: a new direct furnace (140 t/h of carbon steel from 25 to 1100 degC, flue gas
+    ''' at 800 degC with 3 % O2) with the one natural-gas burner (136 MMBTU/h) it is created with, and its walls
+    ''' (8000 sq ft at 55 degC).
+    ''' </summary>
+    Private Shared Function NewFurnace(ByRef Controller As ThermalEquipmentController) As DirectFurnace
+        Dim objMain As New MainController()
+        Controller = objMain.ThermalEquipmentController
+        Dim objFurnace As New DirectFurnace("F1")
+        objFurnace.Burners.Add(New BurnerInformation)
+        objFurnace.HasWalls = True
+        objFurnace.ValidateEquipment("")
+        BaseModel(Controller).UpdateEquipment(objFurnace)
+        Return objFurnace
+    End Function
+
+    Private Shared Function BaseModel(Controller As ThermalEquipmentController) As ThermalEquipmentModel
+        Return CType(Controller.ModelBase, ThermalEquipmentModel)
+    End Function
+
+    <Fact>
+    Public Sub DirectFurnace_ActualAndLossesResults()
+        Dim objController As ThermalEquipmentController = Nothing
+        Dim objFurnace As DirectFurnace = NewFurnace(objController)
+        Assert.True(objFurnace.IsValid)
+
+        ' As the furnace form computes them.
+        Dim objResults As structDirectFurnaceActualResults = ThermalEquipmentRoom.DirectFurnaceCalculateActualResults(objFurnace)
+        Dim objLosses As structDirectFurnaceLossesResults = CType(BaseModel(objController).Room, ThermalEquipmentRoom).DirectFurnaceCalculateLossesResults(objFurnace)
+
+        ' The burner's 136 MMBTU/h (39.9 MW) is the furnace's whole consumption.
+        Assert.InRange(objResults.OverallEnergyConsumption.Value(HeatLoad.Unit.KiloWatt), 39800D, 39900D)
+        Assert.Equal(objResults.OverallEnergyConsumption.Value(HeatLoad.Unit.KiloWatt), objResults.FossilFuelConsumption.Value(HeatLoad.Unit.KiloWatt), 3)
+        ' The steel takes 140 t/h x 0.49 kJ/kg.K x 1075 K = 20.5 MW.
+        Assert.Equal(140D, objResults.ProductFlowrate.Value(MassFlow.Unit.MetricTonPerHour), 3)
+        Assert.InRange(objResults.ProductEnergy.Value(HeatLoad.Unit.KiloWatt), 20000D, 21000D)
+        Assert.InRange(objResults.OverallEfficiency, 1D, 99D)
+        Assert.Equal(800D, objResults.FluegasTemperature.Value(Temperature.Unit.Celsius), 1)
+        Assert.True(objResults.EnergyAvailableInFluegas.Value(HeatLoad.Unit.KiloWatt) > 0D)
+        Assert.True(objResults.CostAnnualOperating > 0D)
+
+        ' Losses: the flue gas carries most; walls warmer than the air lose some.
+        Assert.True(objLosses.TotalLossesFromFlueGases.Value(HeatLoad.Unit.KiloWatt) > 0D)
+        Assert.True(objLosses.TotalRadiationLosses.Value(HeatLoad.Unit.KiloWatt) > 0D)
+        Assert.True(objLosses.TotalLosses.Value(HeatLoad.Unit.KiloWatt) >= objLosses.TotalRadiationLosses.Value(HeatLoad.Unit.KiloWatt))
+    End Sub
+
+    <Fact>
+    Public Sub FurnaceEconomizer_OnTheFurnacesFlueGas()
+        Dim objController As ThermalEquipmentController = Nothing
+        Dim objFurnace As DirectFurnace = NewFurnace(objController)
+        ' As AddNewEconomizer does, then the economizer form links the furnace to it.
+        Dim objEconomizer As New FurnaceEconomizer("E1")
+        BaseModel(objController).UpdateEquipment(objEconomizer)
+        objFurnace.EconomizerName = "E1"
+        BaseModel(objController).UpdateEquipment(objFurnace)
+
+        Dim objResults As structEconomizerActualResults = objController.EconomizerCalculateActualResults(objEconomizer, Nothing, True, False)
+
+        ' The furnace's flue gas enters at 800 degC.
+        Assert.Equal(800D, objResults.InletFlueGasTemperature.Value(Temperature.Unit.Celsius), 1)
+        Assert.InRange(objResults.DewPoint.Value(Temperature.Unit.Celsius), 30D, 80D)
+        Assert.True(objResults.TotalFlueGasFlow.Value(MassFlow.Unit.KiloPerHour) > 0D)
+        Assert.True(objResults.TotalEnergy.Value(HeatLoad.Unit.KiloWatt) > objResults.EnergyAboveDewpoint.Value(HeatLoad.Unit.KiloWatt))
+        Assert.True(objResults.EnergyAboveDewpoint.Value(HeatLoad.Unit.KiloWatt) > 0D)
+    End Sub
+
+    <Fact>
+    Public Sub SummaryReport_BaseAgainstProposed()
+        Dim objController As ThermalEquipmentController = Nothing
+        Dim objFurnace As DirectFurnace = NewFurnace(objController)
+        ' The proposed furnace makes 10 % more steel.
+        Dim objProposed As New DirectFurnace(objFurnace)
+        objProposed.FlowLoadIn = New MassFlow(154D, MassFlow.Unit.MetricTonPerHour)
+        objProposed.FlowLoadOut = New MassFlow(154D, MassFlow.Unit.MetricTonPerHour)
+        objProposed.ValidateEquipment("")
+        CType(objController.ModelProposed, ThermalEquipmentModel).UpdateEquipment(objProposed)
+
+        Dim objReport As frmFurnaceResults.ThermalEquipmentSummaryReport = objController.CalculateActualSummaryReport()
+
+        Dim objProduction As MeasureLineNode = CType(objReport.LineProduction, MeasureLineNode)
+        Assert.Equal(140D, objProduction.Base.Value(MassFlow.Unit.MetricTonPerHour), 3)
+        Assert.Equal(154D, objProduction.Proposed.Value(MassFlow.Unit.MetricTonPerHour), 3)
+        Assert.Equal("F1", objProduction.Nodes.Single().Topic)
+        For Each objLine As AbstractLineNode In {objReport.LineEnergyConsumption, objReport.LineEnergyUsageEfficiency,
+                                                  objReport.LineWallsLosses, objReport.LineCO2Emissions, objReport.LineEnergyAnnualCost}
+            Assert.NotNull(objLine)
+            Assert.False(String.IsNullOrEmpty(objLine.Topic))
+            Assert.False(String.IsNullOrEmpty(objLine.BaseToString))
+            Assert.False(String.IsNullOrEmpty(objLine.ProposedToString))
+        Next
+    End Sub
+
+End Class
