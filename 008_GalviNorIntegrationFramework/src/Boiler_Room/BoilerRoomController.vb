@@ -287,6 +287,7 @@ Namespace Boiler_Room
             End If
             diagramViewer = New frmDiagramViewer(Me, boilerFrm, baseBoiler, baseDeaerator, BaseFeedwater, ProposedBoiler, ProposedDeaerator, ProposedFeedwater)
             DiagramViewerForm = diagramViewer
+            AddHandler DiagramViewerForm.DeaeratorUpdated, AddressOf DeaeratorChildForm_ObjectUpdated
 
             SetFormDefaultValues(DiagramViewerForm, Name)
             ' Must follow SetFormDefaultValues, which sets a sizable border that this line
@@ -336,6 +337,10 @@ Namespace Boiler_Room
                     LoadEquipment(key, False, False)
                 Next
 
+                For Each key In mobjBoilerRoomProject.BaseRoom.GetEquipmentNames(BaseEquipmentType.FLASHCONDENSER)
+                    LoadEquipment(key, False, False)
+                Next
+
                 For Each key In mobjBoilerRoomProject.ProposedRoom.GetEquipmentNames(BaseEquipmentType.BOILER)
                     LoadEquipment(key, False, False)
                 Next
@@ -353,6 +358,10 @@ Namespace Boiler_Room
                 Next
 
                 For Each key In mobjBoilerRoomProject.ProposedRoom.GetEquipmentNames(BaseEquipmentType.WATERHEATER)
+                    LoadEquipment(key, False, False)
+                Next
+
+                For Each key In mobjBoilerRoomProject.ProposedRoom.GetEquipmentNames(BaseEquipmentType.FLASHCONDENSER)
                     LoadEquipment(key, False, False)
                 Next
             End If
