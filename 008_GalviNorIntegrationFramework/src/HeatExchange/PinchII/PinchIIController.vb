@@ -90,7 +90,12 @@ Namespace HeatExchange.PinchII
 			If _MainController.DockingManager IsNot Nothing Then mobjDockingManager = _MainController.DockingManager
 
 			If Copy IsNot Nothing Then
-				If TypeOf Copy.Model Is PinchIIModel Then Me._Model = DirectCast(Copy.Model.Clone(), PinchIIModel)
+				If TypeOf Copy.Model Is PinchIIModel Then
+					' The handlers move from the new controller's empty model to the copied one.
+					Call RemoveEventHandlers()
+					Me._Model = DirectCast(Copy.Model.Clone(), PinchIIModel)
+					Call AddEventHandlers()
+				End If
 
 				Me.mobjUnitManager = Copy.UnitManager
 				If mobjUnitManager Is Nothing Then Call InitializeUnitManager()
@@ -1181,6 +1186,22 @@ Namespace HeatExchange.PinchII
 			If _Model.Equipments.Count > 0 Then Return True
 			Return False
 		End Function
+
+		''' <summary>
+		''' On top of the base's, the main controller's general information and the model's
+		''' equipment updates reach their handlers.
+		''' </summary>
+		Protected Overrides Sub AddEventHandlers()
+			MyBase.AddEventHandlers()
+			If _MainController IsNot Nothing Then AddHandler _MainController.GeneralInformationChanged, AddressOf OnGeneralInformationChanged
+			If _Model IsNot Nothing Then AddHandler DirectCast(_Model, BaseFramework.Model.IEquipmentsModel).EquipmentUpdated, AddressOf OnModelUpdated
+		End Sub
+
+		Protected Overrides Sub RemoveEventHandlers()
+			MyBase.RemoveEventHandlers()
+			If _MainController IsNot Nothing Then RemoveHandler _MainController.GeneralInformationChanged, AddressOf OnGeneralInformationChanged
+			If _Model IsNot Nothing Then RemoveHandler DirectCast(_Model, BaseFramework.Model.IEquipmentsModel).EquipmentUpdated, AddressOf OnModelUpdated
+		End Sub
 
 		Private Sub OnGeneralInformationChanged()
 		End Sub
