@@ -224,7 +224,7 @@ Namespace HeatExchange.HeatRecovery
         ''' <summary>
         ''' Check if the given equipment name exist in the model
         ''' </summary>
-        Public Overrides Function ContainEquipment(ByVal Name As String, ByVal IsProposed As Boolean) As Boolean Implements IFurnaceToHRTunnel.ContainHeatRecoveryStream
+        Public Overrides Function ContainEquipment(ByVal Name As String, ByVal IsProposed As Boolean) As Boolean Implements IUtilityControllerToHRTunnel.ContainHeatRecoveryStream
             Dim objModel As HeatRecoveryModel
             If IsProposed Then : objModel = mobjModelProposed
             Else : objModel = mobjModelBase
@@ -485,7 +485,7 @@ Namespace HeatExchange.HeatRecovery
             Delete(Name, objResponse.IsBase, objResponse.IsProposed)
         End Sub
 
-        Public Overrides Sub Delete(ByVal Name As String, ByVal DeleteInBase As Boolean, ByVal DeleteInProposed As Boolean) Implements IFurnaceToHRTunnel.DeleteStream
+        Public Overrides Sub Delete(ByVal Name As String, ByVal DeleteInBase As Boolean, ByVal DeleteInProposed As Boolean) Implements IUtilityControllerToHRTunnel.DeleteStream
             'If DeleteInBase = True, the equipment is deleted in the base room
             'If DeleteInProposed = True, the equipment is deleted in the proposed room
             If DeleteInBase Then

@@ -374,12 +374,12 @@ Namespace HeatExchange.HeatRecovery
         Public Function GetCondensateReturnStream(Optional condensateReturnName As String = "", Optional feedwaterName As String = "") As CondensateReturnStream
             Dim stream As HeatRecoveryStream = Nothing
             If Not UtilModule.IsNullOrEmptyString(condensateReturnName) Then
-                stream = Me.GetEquipment(condensateReturnName)
+                stream = Me.Equipments.Of(Of HeatRecoveryStream).GetEquipment(condensateReturnName)
                 If Not TypeOf stream Is CondensateReturnStream Then
                     Return Nothing
                 End If
             ElseIf Not UtilModule.IsNullOrEmptyString(feedwaterName) Then
-                stream = Me.GetEquipment(BoilerStreams.CondensateReturnStream.GenerateCondensateReturnName(feedwaterName))
+                stream = Me.Equipments.Of(Of HeatRecoveryStream).GetEquipment(BoilerStreams.CondensateReturnStream.GenerateCondensateReturnName(feedwaterName))
                 If Not TypeOf stream Is CondensateReturnStream Then
                     Return Nothing
                 End If
@@ -390,7 +390,7 @@ Namespace HeatExchange.HeatRecovery
         End Function
 
         Public Function GetFeedwaterStream(name As String) As FeedwaterStream
-            Dim stream = DirectCast(Me.GetEquipment(name), HeatRecoveryStream)
+            Dim stream = DirectCast(Me.Equipments.Of(Of HeatRecoveryStream).GetEquipment(name), HeatRecoveryStream)
             If Not TypeOf stream Is FeedwaterStream Then
                 Return Nothing
             End If
@@ -426,12 +426,12 @@ Namespace HeatExchange.HeatRecovery
         Public Function GetMakeUpStream(Optional makeUpName As String = "", Optional feedwaterName As String = "") As MakeUpStream
             Dim stream As HeatRecoveryStream = Nothing
             If Not UtilModule.IsNullOrEmptyString(makeUpName) Then
-                stream = Me.GetEquipment(makeUpName)
+                stream = Me.Equipments.Of(Of HeatRecoveryStream).GetEquipment(makeUpName)
                 If Not TypeOf stream Is MakeUpStream Then
                     Return Nothing
                 End If
             ElseIf Not UtilModule.IsNullOrEmptyString(feedwaterName) Then
-                stream = Me.GetEquipment(BoilerStreams.MakeUpStream.GenerateMakeUpName(feedwaterName))
+                stream = Me.Equipments.Of(Of HeatRecoveryStream).GetEquipment(BoilerStreams.MakeUpStream.GenerateMakeUpName(feedwaterName))
                 If Not TypeOf stream Is MakeUpStream Then
                     Return Nothing
                 End If

@@ -637,11 +637,11 @@ Namespace HeatExchange.Stream
         errorStack.Pop()
       End If
       errorMessage = Item(UtilityEfficiencyPropertyName)
-      If Not UtilModule.IsNullOrEmptyString(errorMessage) Then
+      If Not errorMessage.IsNullOrEmptyString() Then
         errorStack.Push(New ValidationItem(Name & nameSuffix, errorMessage, enumSeverity.Errors, 101))
       End If
       errorMessage = Item(UtilityOperatingHoursName)
-      If Not UtilModule.IsNullOrEmptyString(errorMessage) Then
+      If Not errorMessage.IsNullOrEmptyString() Then
         errorStack.Push(New ValidationItem(Name & nameSuffix, errorMessage, enumSeverity.Errors, -1))
       End If
       ' Exchangers are validated only when the stream-level checks added no errors.
@@ -687,7 +687,7 @@ Namespace HeatExchange.Stream
             ' item is only Infos severity, yet the stream is still marked invalid.
             If Not DirectCast(pickedEquipExchanger.Equipment, Boiler_Room.Economizer_System.IDirectEconomizer).HasLoop Then
               If Not Substance.Equals(Water) Then
-                errorStack.Push(New ValidationItem(Name & nameSuffix, ResourcesUtil.GetString(STR_DIRECT_ECONOMIZER_NO_LOOP_NEED_WATER), enumSeverity.Infos, objectType:=BaseFramework.BaseEquipmentType.HEAT_RECOVERY_STREAM))
+                errorStack.Push(New ValidationItem(Name & nameSuffix, ResourcesUtil.GetString(STR_DIRECT_ECONOMIZER_NO_LOOP_NEED_WATER), enumSeverity.Infos, BaseFramework.BaseEquipmentType.HEAT_RECOVERY_STREAM))
                 IsValid = False
               End If
             End If
