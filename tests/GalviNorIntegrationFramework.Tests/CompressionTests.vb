@@ -113,4 +113,28 @@ Public Class CompressionTests
         Assert.False(String.IsNullOrEmpty(objLine.Topic))
     End Sub
 
+    <Fact>
+    Public Sub SavedProjectReopens_WithItsCompressorAndCoolingSystemLink()
+        Dim objController As CompressionController = Nothing
+        Dim objMain As MainController = NewCompressedAir(objController)
+        Dim objCompressor As New Compressor(CType(objController.GetEquipment("C1", False), Compressor))
+        objCompressor.OperatingHours = 5000D
+        objController.UpdateEquipment(objCompressor, False)
+        objController.UpdateEquipment(New CoolingSystem("CS1"), False)
+        objController.CompressorLinkChanged("C1", "CS1", True, False, BaseEquipmentType.AFTERCOOLER)
+        Dim decPower As Decimal = objController.GetCompressorResults("C1", False).AverageMotorPowerUsage.Value(ElectricPower.Unit.KiloWatt)
+        objMain.DefaultFilename = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString() & ".hra")
+        objMain.Serialize()
+
+        Dim objOpened As New MainController()
+        objOpened.DefaultFilename = objMain.DefaultFilename
+        objOpened.Deserialize()
+
+        Dim objReopened As CompressionController = objOpened.CompressionController
+        Dim objSaved As Compressor = CType(objReopened.GetEquipment("C1", False), Compressor)
+        Assert.Equal(5000D, objSaved.OperatingHours)
+        Assert.Equal("CS1", objSaved.CompressorStage(-1).CoolingSystemName)
+        Assert.Equal(decPower, objReopened.GetCompressorResults("C1", False).AverageMotorPowerUsage.Value(ElectricPower.Unit.KiloWatt), 3)
+    End Sub
+
 End Class

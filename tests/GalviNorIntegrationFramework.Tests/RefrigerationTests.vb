@@ -84,4 +84,24 @@ Public Class RefrigerationTests
         Next
     End Sub
 
+    <Fact>
+    Public Sub SavedProjectReopens_WithItsCompressorAndDesuperheaterLink()
+        Dim objController As RefrigerationController = NewRefrigeration()
+        Dim objMain As MainController = CType(objController.MainController, MainController)
+        objController.UpdateEquipment(New Desuperheater("D1"), False)
+        objController.CompressorLinkChanged("R1", "D1", True, False)
+        Dim decPower As Decimal = CompressorResultsOf(objController, "R1").CompressorPower
+        objMain.DefaultFilename = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString() & ".hra")
+        objMain.Serialize()
+
+        Dim objOpened As New MainController()
+        objOpened.DefaultFilename = objMain.DefaultFilename
+        objOpened.Deserialize()
+
+        Dim objReopened As RefrigerationController = objOpened.RefrigerationController
+        Dim objSaved As Compressor = CType(objReopened.GetEquipment("R1", False), Compressor)
+        Assert.Equal("D1", objSaved.DesuperheaterName)
+        Assert.Equal(decPower, CompressorResultsOf(objReopened, "R1").CompressorPower, 3)
+    End Sub
+
 End Class
