@@ -8,6 +8,7 @@ Imports GalviNor.Integration.Framework.Boiler_Room.Boilerroom_System
 Imports GalviNor.Integration.Framework.Boiler_Room.Deaerator_System
 Imports GalviNor.Integration.Framework.Boiler_Room.Economizer_System
 Imports GalviNor.Integration.Framework.Boiler_Room.FlashCondenser_System
+Imports GalviNor.Integration.Framework.Boiler_Room.WaterHeater_System
 Imports GalviNor.Units
 
 ''' <summary>
@@ -200,6 +201,26 @@ Public Class BoilerRoomTests
         For Each objLine As AbstractLineNode In lstLines
             Assert.False(String.IsNullOrEmpty(objLine.Topic))
             Assert.False(String.IsNullOrEmpty(objLine.BaseToString))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub LoadAllEquipment_BuildsEveryEquipmentsForm()
+        Dim objController As BoilerRoomController = Nothing
+        NewBoilerRoom(objController)
+        Dim objRoom As Boilerroom = objController.Project.BaseBoilerroom
+        objRoom.Blowdowns.Add(New Blowdown("BL1"))
+        objRoom.Deaerators.Add(New Deaerator("D1"))
+        objRoom.Economizers.Add(New Economizer("E1"))
+        objRoom.FlashCondensers.Add(New FlashCondenser("FC1"))
+        objRoom.WaterHeaters.Add(New WaterHeater("WH1"))
+        objRoom.UpdateNames()
+
+        ' As on opening a project: each form is built, given its equipment and joined to the controller.
+        objController.LoadAllEquipment()
+
+        For Each strName As String In {"B1", "BL1", "D1", "E1", "FC1", "WH1"}
+            Assert.True(objController.ContainForm(strName), strName)
         Next
     End Sub
 

@@ -107,4 +107,16 @@ Public Class ThermalEquipmentTests
         Next
     End Sub
 
+    <Fact>
+    Public Sub ShowEquipment_BuildsTheFurnaceAndEconomizerForms()
+        Dim objController As ThermalEquipmentController = Nothing
+        NewFurnace(objController)
+        BaseModel(objController).UpdateEquipment(New FurnaceEconomizer("E1"))
+
+        ' As the heat-recovery links and the results lines open them: each form is built, given its
+        ' equipment and joined to the controller.
+        objController.ShowEquipment("F1")
+        objController.ShowEquipment("E1")
+    End Sub
+
 End Class
