@@ -52,6 +52,8 @@ Public Class ToolsOptionsController
         mobjOptions.DefaultUnitSpecificConsumptionRefrigeration = New GalviNor.Units.SpecificConsumptionRefrigeration(mobjMainController.DefaultUnitSpecificConsumptionRefrigeration)
         mobjOptions.DefaultUnitVolumeFlowLiquid = New GalviNor.Units.VolumeFlowLiquid(mobjMainController.DefaultUnitVolumeFlowLiquid)
         mobjOptions.DefaultUnitVolumeFlowGas = New GalviNor.Units.VolumeFlowGas(mobjMainController.DefaultUnitVolumeFlowGas)
+        mobjOptions.DefaultUnitMassCost = New GalviNor.Units.MassCost(mobjMainController.DefaultUnitMassCost)
+        mobjOptions.DefaultUnitMassCostTime = New GalviNor.Units.MassCostTime(mobjMainController.DefaultUnitMassCostTime)
     End Sub
 
     Public Sub RemoveControllerEventHandlers() Implements IToolsOptionsController.RemoveControllerEventHandlers
@@ -98,7 +100,9 @@ Public Class ToolsOptionsController
         ' The language is assigned only when it differs from the snapshot, so the controller
         ' is not given an unchanged language.
         If mobjOptions.Language <> Options.Language Then
-            mobjMainController.Language = Options.Language
+            ' The options hold the units' language enum; the main controller keeps the
+            ' resources' one, with the same values.
+            mobjMainController.Language = CType(Options.Language, GalviNor.Integration.LanguageResources.LanguageSelection)
         End If
         ' This writes into the caller's object before it is copied, so the stored snapshot
         ' also holds False.
@@ -126,6 +130,8 @@ Public Class ToolsOptionsController
         mobjMainController.DefaultUnitSpecificConsumptionRefrigeration = New GalviNor.Units.SpecificConsumptionRefrigeration(Options.DefaultUnitSpecificConsumptionRefrigeration)
         mobjMainController.DefaultUnitVolumeFlowLiquid = New GalviNor.Units.VolumeFlowLiquid(Options.DefaultUnitVolumeFlowLiquid)
         mobjMainController.DefaultUnitVolumeFlowGas = New GalviNor.Units.VolumeFlowGas(Options.DefaultUnitVolumeFlowGas)
+        mobjMainController.DefaultUnitMassCost = New GalviNor.Units.MassCost(Options.DefaultUnitMassCost)
+        mobjMainController.DefaultUnitMassCostTime = New GalviNor.Units.MassCostTime(Options.DefaultUnitMassCostTime)
     End Sub
 
     ''' <summary>

@@ -65,7 +65,7 @@ Public Class ucMainOption
         ' FlatStyle.System is required because only the system-drawn button paints the
         ' BCM_SETSHIELD icon, and the width is increased to 230 to make room for the icon beside
         ' the text.
-        If Not IsUserAnAdmin() And Me.IsAtLeastVista() AndAlso TypeOf Me.cmdAttributeHraExtension Is ButtonBase Then
+        If Me.IsAtLeastVista() AndAlso Not IsUserAnAdmin() AndAlso TypeOf Me.cmdAttributeHraExtension Is ButtonBase Then
             With Me.cmdAttributeHraExtension
                 .FlatStyle = FlatStyle.System
                 .Width = 230
@@ -89,7 +89,7 @@ Public Class ucMainOption
 
     End Sub
 
-    Public Sub RefreshForm()
+    Public Sub RefreshForm() Implements IMultiLangualForm.RefreshForm
         Me.RefreshSettings()
         Me.UpdateFormLabels()
     End Sub

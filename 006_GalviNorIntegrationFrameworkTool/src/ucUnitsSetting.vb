@@ -153,7 +153,7 @@ Public Class ucUnitsSetting
     ''' <summary>
     ''' Refresh the form by updating the settings with the right values.
     ''' </summary>
-    Public Sub RefreshForm()
+    Public Sub RefreshForm() Implements IMultiLangualForm.RefreshForm
         ' RefreshSettings relabels only when options are set, so this second call makes sure the
         ' texts are updated even while _mobjOptions is Nothing.
         RefreshSettings()
@@ -210,7 +210,7 @@ Public Class ucUnitsSetting
     ''' <summary>
     ''' Update the language in the form.
     ''' </summary>
-    Public Sub UpdateFormLabels()
+    Public Sub UpdateFormLabels() Implements IMultiLangualForm.UpdateFormLabels
         ' This rewrites every text on the tab from the resources. Selected units and _mobjOptions
         ' are not touched, so it is safe to call before SetOptionSettings.
         lbTemperature.Text = ResourcesUtil.GetString(STR_TEMPERATURE)

@@ -3,7 +3,7 @@ Imports GalviNor.Util
 Imports GalviNor.Util.Collections
 Imports GalviNor.Units
 
-Imports MigraDoc.DocumentObjectModel
+Imports MigraDocCore.DocumentObjectModel
 Imports GalviNor.Integration.Framework.BaseFramework.Reporting
 Imports GalviNor.Integration.Framework.BaseFramework
 Partial Public Class MainController
@@ -49,15 +49,15 @@ Partial Public Class MainController
         ldocBorder.Width = Unit.FromMillimeter(1)
 
         'Define Header
-        Dim ltblHeader As New MigraDoc.DocumentObjectModel.Tables.Table()
+        Dim ltblHeader As New MigraDocCore.DocumentObjectModel.Tables.Table()
         ltblHeader.Style = "Header and footer"
         ' The two header columns total 16 cm (10 + 6), the same width as the footer's 6 + 4 +
         ' 6, so both edges line up.
         ltblHeader.AddColumn(Unit.FromCentimeter(10))
         ltblHeader.AddColumn(Unit.FromCentimeter(6))
 
-        Dim lrowHeader1 As MigraDoc.DocumentObjectModel.Tables.Row = ltblHeader.AddRow()
-        Dim lcellHeader As MigraDoc.DocumentObjectModel.Tables.Cell = lrowHeader1.Cells(0)
+        Dim lrowHeader1 As MigraDocCore.DocumentObjectModel.Tables.Row = ltblHeader.AddRow()
+        Dim lcellHeader As MigraDocCore.DocumentObjectModel.Tables.Cell = lrowHeader1.Cells(0)
         ' The version is the full assembly version, so {0} becomes four parts, for example
         ' 2.1.0.0.
         lcellHeader.AddParagraph(GalviNor.Integration.LanguageResources.ResourcesUtil.GetString(STR_IHRTOOL) & " - " + String.Format(GalviNor.Integration.LanguageResources.ResourcesUtil.GetString(129) & " {0}", My.Application.Info.Version.ToString()))
@@ -73,7 +73,7 @@ Partial Public Class MainController
         ' Applies to the cell whether or not a file name paragraph was added above.
         lcellHeader.Format.Alignment = ParagraphAlignment.Right
 
-        Dim lrowHeader2 As MigraDoc.DocumentObjectModel.Tables.Row = ltblHeader.AddRow()
+        Dim lrowHeader2 As MigraDocCore.DocumentObjectModel.Tables.Row = ltblHeader.AddRow()
         lcellHeader = lrowHeader2.Cells(0)
         lcellHeader.AddParagraph(GalviNor.Integration.LanguageResources.ResourcesUtil.GetString(577))
 
@@ -86,18 +86,18 @@ Partial Public Class MainController
         lsection.Headers.Primary.Add(ltblHeader.Clone())
         lsection.Headers.EvenPage.Add(ltblHeader.Clone())
 
-        Dim ltblFooter As New MigraDoc.DocumentObjectModel.Tables.Table()
+        Dim ltblFooter As New MigraDocCore.DocumentObjectModel.Tables.Table()
 
         ' The top border and the 5 mm padding keep the footer text apart from the page body.
         ltblFooter.Borders.Top = ldocBorder.Clone()
         ltblFooter.Style = "Header and footer"
-        ltblFooter.TopPadding = MigraDoc.DocumentObjectModel.Unit.FromMillimeter(5)
+        ltblFooter.TopPadding = MigraDocCore.DocumentObjectModel.Unit.FromMillimeter(5)
 
         ltblFooter.AddColumn(Unit.FromCentimeter(6))
         ltblFooter.AddColumn(Unit.FromCentimeter(4))
         ltblFooter.AddColumn(Unit.FromCentimeter(6))
-        Dim lrowFooter As MigraDoc.DocumentObjectModel.Tables.Row = ltblFooter.AddRow()
-        Dim lcellFooter As MigraDoc.DocumentObjectModel.Tables.Cell = lrowFooter.Cells(0)
+        Dim lrowFooter As MigraDocCore.DocumentObjectModel.Tables.Row = ltblFooter.AddRow()
+        Dim lcellFooter As MigraDocCore.DocumentObjectModel.Tables.Cell = lrowFooter.Cells(0)
         lcellFooter.AddParagraph(GalviNor.Integration.LanguageResources.ResourcesUtil.GetString(124))
         ' The date goes only into Complete reports. Otherwise the middle cell is left empty,
         ' but its 4 cm column still keeps the page number at the right edge.

@@ -21,8 +21,6 @@ Partial Public Class MainController
 
     Private Const DEFAULT_ERRORLIST_NAME As String = "Error List (0)"
     Private Const STR_IHRTOOL As Integer = 501
-    Private Const STR_BASE_SMALL As Integer = 900
-    Private Const STR_PROPOSED_SMALL As Integer = 901
     ''' <summary>
     ''' This text must equal the Tag stored for the thermal equipment toolbar in the saved
     ''' toolbar layout.
@@ -233,11 +231,11 @@ Partial Public Class MainController
 
     ''' <summary>
     ''' Form must not be Nothing. The first controller whose forms include this form's Name is
-    ''' returned, and Nothing if none does. Each element is cast to ABaseProposedController, so
-    ''' any other element type throws.
+    ''' returned, and Nothing if none does. Each element is cast to AEquipmentsController, the
+    ''' class that holds ContainForm.
     ''' </summary>
     Public Overrides Function FindFocusOwner(ByVal Form As System.Windows.Forms.Form) As BaseFramework.Controller.IController
-        For Each objController As ABaseProposedController In GetAllControllers()
+        For Each objController As AEquipmentsController In GetAllControllers()
             If objController.ContainForm(Form.Name) Then
                 Return objController
             End If

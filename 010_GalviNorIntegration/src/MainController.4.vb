@@ -26,45 +26,7 @@ Partial Public Class MainController : Inherits BaseMainController : Implements I
     ''' These ids are passed to ResourcesUtil.GetString to fetch the localized text; each id
     ''' must exist in the resources for every supported language.
     ''' </summary>
-    Private Const STR_ERROR_LIST As Int32 = 133
-    Private Const STR_MENU_FILE As Int32 = 504
-    Private Const STR_MENU_NEW As Int32 = 505
-    Private Const STR_MENU_OPEN As Int32 = 506
-    Private Const STR_MENU_RECENT_FILES As Int32 = 30051
-    Private Const STR_MENU_SAVE As Int32 = 507
-    Private Const STR_SAVE_AS As Int32 = 508
-    Private Const STR_IMPORT As Int32 = 509
-    Private Const STR_HEAT_EXCHANGERS_DOTS As Int32 = 510
-    Private Const STR_UNMATCHED_STREAMS_DOTS As Int32 = 511
-    Private Const STR_MENU_PRINT As Int32 = 512
-    Private Const STR_PRINT_PREVIEW_SHORTCUT As Int32 = 513
-    Private Const STR_EXIT As Int32 = 515
-
-    Private Const STR_MENU_VIEW As Int32 = 516
-    Private Const STR_MENU_ERROR_LIST As Int32 = 518
-
-    Private Const STR_TOOLBARS As Int32 = 519
-    Private Const STR_STANDARD As Int32 = 520
-
-    Private Const STR_MENU_TOOLS As Int32 = 526
-    Private Const STR_MENU_PLANT_INFORMATION_DOTS As Int32 = 527
-    Private Const STR_OPTIONS_DOTS As Int32 = 536
-    Private Const STR_MENU_WINDOW As Int32 = 537
-    Private Const STR_MENU_CLOSE_ALL As Int32 = 541
-    Private Const STR_MENU_HELP As Int32 = 542
-    Private Const STR_MENU_ABOUT As Int32 = 547
-    Private Const STR_NAVIGATION_PANE As Int32 = 30008
-    Private Const STR_MENU_COMPRESSED_AIR As Int32 = 570
-    Private Const STR_MENU_REFRIGERATION As Int32 = 571
-    Private Const STR_GENERATE_REPORT As Int32 = 574
-
-    Private Const STR_INTEGRATION_HELP As Int32 = 593
-    Private Const STR_OPEN As Int32 = 594
-    Private Const STR_SAVE As Int32 = 595
     Private Const STR_PRINT_PREVIEW As Int32 = 596
-    Private Const STR_NEW As Int32 = 3304
-
-    Private Const STR_START_PAGE As Int32 = 30050
 
 #End Region
 

@@ -52,8 +52,6 @@ Partial Public Class MainController
 
 #Region "Constants"
 
-    Private Const STR_MENU_OPEN As Integer = 506
-    Private Const STR_MENU_SAVE As Integer = 507
 
     Private Const STR_DIALOGBOX_HEAT_RECOVERY_FILE_ANALYSIS As Integer = 548
     Private Const STR_DEFAULT_PROJECT_NAME As Integer = 1401

@@ -276,11 +276,13 @@ Partial Public Class MainController
             Case enumModuleType.GeneralInformations
                 mfrmMain.NaviBar1.ActiveBand = mfrmMain.NaviBar1.Bands(0)
             Case enumModuleType.Refrigeration
-                mfrmMain.NaviBar1.ActiveBand = mfrmMain.NaviBar1.Bands(1)
-            Case enumModuleType.Boilers
                 mfrmMain.NaviBar1.ActiveBand = mfrmMain.NaviBar1.Bands(2)
+            Case enumModuleType.Boilers
+                mfrmMain.NaviBar1.ActiveBand = mfrmMain.NaviBar1.Bands(1)
             Case enumModuleType.CompressedAirSystem
                 mfrmMain.NaviBar1.ActiveBand = mfrmMain.NaviBar1.Bands(3)
+            Case enumModuleType.PinchAnalysis
+                mfrmMain.NaviBar1.ActiveBand = mfrmMain.NaviBar1.Bands(4)
             Case enumModuleType.ThermalEquipmentConfig
                 mfrmMain.NaviBar1.ActiveBand = mfrmMain.NaviBar1.Bands(5)
         End Select
@@ -317,7 +319,7 @@ Partial Public Class MainController
                     Exit While
                 End If
                 ' The severity is used as the image index. RefreshErrorListIcon reads ImageIndex
-                ' back as a CLog.Severity value, so the two must stay in step.
+                ' back as an enumSeverity value, so the two must stay in step.
                 Dim lviNewErrorLogItem = New ListViewItem("", ValidatorItem.Severity)
                 ' The Tag holds the ObjectType. CleanUpErrorLog and IsErrorLogContainErrorFrom
                 ' match rows by this Tag.
@@ -430,11 +432,11 @@ Partial Public Class MainController
                 ' Only the three known severities count. Rows with any other image index do not
                 ' affect the icon.
                 Select Case itemList.ImageIndex
-                    Case CLog.Severity.SEVERITY_ERROR
+                    Case enumSeverity.Errors
                         errorFlag = True
-                    Case CLog.Severity.SEVERITY_INFO
+                    Case enumSeverity.Infos
                         infoFlag = True
-                    Case CLog.Severity.SEVERITY_WARNING
+                    Case enumSeverity.Warning
                         warningFlag = True
                 End Select
             Next

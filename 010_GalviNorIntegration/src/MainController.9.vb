@@ -19,8 +19,8 @@ Imports GalviNor.Integration.Framework.HeatExchange.PinchII
 Imports GalviNor.Integration.Framework.ThermalEquipment
 Imports GalviNor.Integration.LanguageResources
 Imports GalviNor.Util
-Imports MigraDoc.DocumentObjectModel
-Imports MigraDoc.Rendering
+Imports MigraDocCore.DocumentObjectModel
+Imports MigraDocCore.Rendering
 
 Partial Public Class MainController
 Inherits BaseMainController
@@ -188,11 +188,11 @@ Inherits BaseMainController
 
       If Not Document Is Nothing Then
          Document.UseCmykColor = True
-         Dim docRenderer As New MigraDoc.Rendering.DocumentRenderer(Document)
+         Dim docRenderer As New MigraDocCore.Rendering.DocumentRenderer(Document)
          ' Pages are laid out once here, before the printer is chosen.
          docRenderer.PrepareDocument()
 
-         Dim ppd As New MigraDoc.Rendering.Printing.MigraDocPrintDocument(docRenderer)
+         Dim ppd As New MigraDocCore.Rendering.Printing.MigraDocPrintDocument(docRenderer)
          Dim dia As New PrintDialog
          Dim result As DialogResult
 
@@ -239,7 +239,7 @@ Inherits BaseMainController
 
       ' Setting CMYK before rendering matters, because colours are converted when the renderer
       ' runs.
-      Dim PDFRenderer As New MigraDoc.Rendering.PdfDocumentRenderer(False, PdfSharp.Pdf.PdfFontEmbedding.Default)
+      Dim PDFRenderer As New MigraDocCore.Rendering.PdfDocumentRenderer(False)
       PDFRenderer.Document = Document
       PDFRenderer.RenderDocument()
       ' GetTempFileName creates the file on disk, which gives a unique name for the PDF.
@@ -352,10 +352,10 @@ Inherits BaseMainController
    ''' <remarks></remarks>
    Private Function DefineStyle(ByRef Document As Document) As Document
       ' === Normal
-      Document.Styles(MigraDoc.DocumentObjectModel.StyleNames.Normal).Font.Name = "Time New Roman"
+      Document.Styles(MigraDocCore.DocumentObjectModel.StyleNames.Normal).Font.Name = "Time New Roman"
 
       ' Heading 1
-      Dim MainTitleStyle As Style = Document.Styles.AddStyle("Section", MigraDoc.DocumentObjectModel.StyleNames.Normal)
+      Dim MainTitleStyle As Style = Document.Styles.AddStyle("Section", MigraDocCore.DocumentObjectModel.StyleNames.Normal)
       MainTitleStyle.Font.Name = "Tahoma"
       MainTitleStyle.Font.Size = 16
       MainTitleStyle.Font.Bold = True
@@ -393,13 +393,13 @@ Inherits BaseMainController
       EquipmentSubSectionStyle.ParagraphFormat.SpaceAfter = 3
 
       'Specifies unit of a given values
-      Dim ResultsUnitStyle As Style = Document.Styles.AddStyle("ResultsUnit", MigraDoc.DocumentObjectModel.StyleNames.Normal)
+      Dim ResultsUnitStyle As Style = Document.Styles.AddStyle("ResultsUnit", MigraDocCore.DocumentObjectModel.StyleNames.Normal)
       ResultsUnitStyle.Font.Name = "Tahoma"
       ResultsUnitStyle.Font.Size = 8
       ResultsUnitStyle.ParagraphFormat.Alignment = ParagraphAlignment.Center
 
       'italic comment paragraph
-      Dim CommentThinStyle As Style = Document.Styles.AddStyle("ItalicComment", MigraDoc.DocumentObjectModel.StyleNames.Normal)
+      Dim CommentThinStyle As Style = Document.Styles.AddStyle("ItalicComment", MigraDocCore.DocumentObjectModel.StyleNames.Normal)
       CommentThinStyle.Font.Name = "Tahoma"
       CommentThinStyle.Font.Size = 7
       CommentThinStyle.Font.Italic = True
@@ -407,13 +407,13 @@ Inherits BaseMainController
       CommentThinStyle.ParagraphFormat.Alignment = ParagraphAlignment.Left
 
       'Header and footer
-      Dim HeaderAndFooterStyle As Style = Document.Styles.AddStyle("Header and footer", MigraDoc.DocumentObjectModel.StyleNames.Normal)
+      Dim HeaderAndFooterStyle As Style = Document.Styles.AddStyle("Header and footer", MigraDocCore.DocumentObjectModel.StyleNames.Normal)
       HeaderAndFooterStyle.Font.Name = "Tahoma"
       HeaderAndFooterStyle.Font.Size = 8
       HeaderAndFooterStyle.Font.Italic = False
       HeaderAndFooterStyle.Font.Bold = False
       ' The header and footer text colour is derived from black.
-      HeaderAndFooterStyle.Font.Color = MigraDoc.DocumentObjectModel.Color.FromCmykColor(80, Colors.Black)
+      HeaderAndFooterStyle.Font.Color = MigraDocCore.DocumentObjectModel.Color.FromCmykColor(80, Colors.Black)
       HeaderAndFooterStyle.ParagraphFormat.Alignment = ParagraphAlignment.Left
 
       Dim LegendTextStyle As Style = Document.Styles.AddStyle("LegendText", StyleNames.Normal)
@@ -455,8 +455,8 @@ Inherits BaseMainController
       Dim HeaderFooterDistance As Unit = Unit.FromCentimeter(16)
       ' 8 cm is half of 16 cm, so the centred footer tab falls mid-line.
       Dim HeaderTabDistance As Unit = Unit.FromCentimeter(8)
-      Document.Styles(StyleNames.Header).ParagraphFormat.AddTabStop(HeaderFooterDistance, MigraDoc.DocumentObjectModel.TabAlignment.Right)
-      Document.Styles(StyleNames.Footer).ParagraphFormat.AddTabStop(HeaderTabDistance, MigraDoc.DocumentObjectModel.TabAlignment.Center)
+      Document.Styles(StyleNames.Header).ParagraphFormat.AddTabStop(HeaderFooterDistance, MigraDocCore.DocumentObjectModel.TabAlignment.Right)
+      Document.Styles(StyleNames.Footer).ParagraphFormat.AddTabStop(HeaderTabDistance, MigraDocCore.DocumentObjectModel.TabAlignment.Center)
 
 
       Dim styleTextBox As Style = Document.Styles.AddStyle("TextBox", StyleNames.Normal)
@@ -468,7 +468,7 @@ Inherits BaseMainController
       ' Create a new style called TOC based on style Normal
       Dim TOCStyle As Style = Document.Styles.AddStyle("TOC", StyleNames.Normal)
       ' The TOC uses the same 16 cm right edge, with a dot leader for page numbers.
-      TOCStyle.ParagraphFormat.AddTabStop(HeaderFooterDistance, MigraDoc.DocumentObjectModel.TabAlignment.Right, TabLeader.Dots)
+      TOCStyle.ParagraphFormat.AddTabStop(HeaderFooterDistance, MigraDocCore.DocumentObjectModel.TabAlignment.Right, TabLeader.Dots)
       TOCStyle.ParagraphFormat.Font.Color = Colors.Blue
       Return Document
    End Function
@@ -482,8 +482,8 @@ Inherits BaseMainController
    ''' <remarks></remarks>
    Private Function DefineCover(ByRef Document As Document) As Document
       ' Put a logo on the cover
-      Dim LastSection As MigraDoc.DocumentObjectModel.Section = Document.LastSection
-      Dim TitleStyleParagraph As MigraDoc.DocumentObjectModel.Paragraph = LastSection.AddParagraph("", "Section")
+      Dim LastSection As MigraDocCore.DocumentObjectModel.Section = Document.LastSection
+      Dim TitleStyleParagraph As MigraDocCore.DocumentObjectModel.Paragraph = LastSection.AddParagraph("", "Section")
       TitleStyleParagraph.Format.SpaceBefore = "5cm"
 
       ' MigraDoc takes images by file path and reads them when rendering. The splash file must
@@ -491,7 +491,7 @@ Inherits BaseMainController
       Dim splashPath As String = System.IO.Path.GetTempFileName
       GetSplashScreen.Save(splashPath)
 
-      Dim image1 As MigraDoc.DocumentObjectModel.Shapes.Image = TitleStyleParagraph.AddImage(splashPath)
+      Dim image1 As MigraDocCore.DocumentObjectModel.Shapes.Image = TitleStyleParagraph.AddImage(splashPath)
       ' Only the width is set, so the height follows the image's aspect ratio.
       image1.Width = "12cm"
       ' These line breaks space the logo from the information table.
@@ -507,7 +507,7 @@ Inherits BaseMainController
       ' added.
       If Not mobjGeneralInformations Is Nothing Then
          'Create project information table
-         Dim InformationsTable As New MigraDoc.DocumentObjectModel.Tables.Table
+         Dim InformationsTable As New MigraDocCore.DocumentObjectModel.Tables.Table
          InformationsTable.Borders.Width = 0
 
          ' Two 8 cm columns fill the same 16 cm width as the header tab. Labels are right-aligned
@@ -515,17 +515,17 @@ Inherits BaseMainController
          InformationsTable.AddColumn(Unit.FromCentimeter(8)).Format.Alignment = ParagraphAlignment.Right
          InformationsTable.AddColumn(Unit.FromCentimeter(8)).Format.Alignment = ParagraphAlignment.Left
 
-         Dim Row1 As MigraDoc.DocumentObjectModel.Tables.Row = InformationsTable.AddRow()
+         Dim Row1 As MigraDocCore.DocumentObjectModel.Tables.Row = InformationsTable.AddRow()
          Row1.Height = Unit.FromCentimeter(0.6)
 
-         Dim Cell As MigraDoc.DocumentObjectModel.Tables.Cell
+         Dim Cell As MigraDocCore.DocumentObjectModel.Tables.Cell
          Cell = Row1.Cells(0)
          Cell.AddParagraph(ResourcesUtil.GetString(STR_DEFAULT_PROJECT_NAME) & ":")
          Cell = Row1.Cells(1)
          Cell.AddParagraph(mobjGeneralInformations.ProjectName)
 
 
-         Dim Row2 As MigraDoc.DocumentObjectModel.Tables.Row = InformationsTable.AddRow()
+         Dim Row2 As MigraDocCore.DocumentObjectModel.Tables.Row = InformationsTable.AddRow()
          Row2.Height = Unit.FromCentimeter(0.6)
 
          Cell = Row2.Cells(0)
@@ -533,7 +533,7 @@ Inherits BaseMainController
          Cell = Row2.Cells(1)
          Cell.AddParagraph(mobjGeneralInformations.PreparedBy)
 
-         Dim Row3 As MigraDoc.DocumentObjectModel.Tables.Row = InformationsTable.AddRow()
+         Dim Row3 As MigraDocCore.DocumentObjectModel.Tables.Row = InformationsTable.AddRow()
          Row3.Height = Unit.FromCentimeter(0.6)
 
          Cell = Row3.Cells(0)
@@ -541,7 +541,7 @@ Inherits BaseMainController
          Cell = Row3.Cells(1)
          Cell.AddParagraph(mobjGeneralInformations.PreparedFor)
 
-         Dim Row4 As MigraDoc.DocumentObjectModel.Tables.Row = InformationsTable.AddRow()
+         Dim Row4 As MigraDocCore.DocumentObjectModel.Tables.Row = InformationsTable.AddRow()
          Row4.Height = Unit.FromCentimeter(0.6)
 
          Cell = Row4.Cells(0)
@@ -549,7 +549,7 @@ Inherits BaseMainController
          Cell = Row4.Cells(1)
          Cell.AddParagraph(mobjGeneralInformations.Location)
 
-         Dim Row5 As MigraDoc.DocumentObjectModel.Tables.Row = InformationsTable.AddRow()
+         Dim Row5 As MigraDocCore.DocumentObjectModel.Tables.Row = InformationsTable.AddRow()
          Row5.Height = Unit.FromCentimeter(0.6)
 
          Cell = Row5.Cells(0)
@@ -557,7 +557,7 @@ Inherits BaseMainController
          Cell = Row5.Cells(1)
          Cell.AddParagraph(mobjGeneralInformations.IndustrialSector)
 
-         Dim Row6 As MigraDoc.DocumentObjectModel.Tables.Row = InformationsTable.AddRow()
+         Dim Row6 As MigraDocCore.DocumentObjectModel.Tables.Row = InformationsTable.AddRow()
          Row6.Height = Unit.FromCentimeter(0.6)
 
          Cell = Row6.Cells(0)
@@ -577,7 +577,7 @@ Inherits BaseMainController
 
       ' The date is placed 3 cm below the table, or below the logo when there is no table, and is
       ' right-aligned.
-      Dim dateTitleStylePar As MigraDoc.DocumentObjectModel.Paragraph = LastSection.AddParagraph("Date: " & DateToString(DateTime.Now, "/"c))
+      Dim dateTitleStylePar As MigraDocCore.DocumentObjectModel.Paragraph = LastSection.AddParagraph("Date: " & DateToString(DateTime.Now, "/"c))
       dateTitleStylePar.Format.Font.Size = 10
       dateTitleStylePar.Format.SpaceBefore = "3cm"
       dateTitleStylePar.Format.Alignment = ParagraphAlignment.Right

@@ -508,6 +508,7 @@ Partial Public Class MainController
         Set(value As LanguageSelection)
             ' Persist selected language into My.Settings
             My.Settings.DefaultLanguage = CType(value, Integer)
+            My.Settings.Save()
         End Set
     End Property
 
@@ -623,6 +624,8 @@ Partial Public Class MainController
         End If
         RestoreDefaultUnitsSetting()
         SetLanguage(CType(My.Settings.DefaultLanguage, LanguageSelection))
+        ' The language the session started with: changing to another one asks for a restart.
+        InitialLanguageSelected = CType(My.Settings.DefaultLanguage, LanguageSelection)
     End Sub
 
 #End Region

@@ -11,9 +11,9 @@ Public NotInheritable Class SplashScreen
 		Select Case My.Settings.DefaultLanguage
 			' Only English and French set an image. Any other language leaves it Nothing, and the
 			' Size line below throws.
-			Case CE_Global.Languages.English
+			Case LanguageResources.LanguageSelection.English
 				_mimgSplash = My.Resources.EN_SplashScreen
-			Case CE_Global.Languages.French
+			Case LanguageResources.LanguageSelection.French
 				_mimgSplash = My.Resources.FR_SplashScreen
 		End Select
 

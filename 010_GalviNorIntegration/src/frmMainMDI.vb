@@ -299,12 +299,24 @@ Public Partial Class frmMainMDI
             Me.ChangeRender()
 
             'text box to validate if a char is valid
-            Dim TestHost As New ElementHost
-            ' 1x1 keeps the host practically invisible; panelBottom grows and shrinks to fit it.
-            TestHost.Size = New Size(1, 1)
-            Me.panelBottom.Controls.Add(TestHost)
+            Try
+                AddTestHost()
+            Catch ex As Exception
+                ' Without WPF (Mono) there is no host to add; the window goes on without it.
+            End Try
         End If
 
+    End Sub
+
+    ''' <summary>
+    ''' Kept apart from Form_Load so that the WPF interop types load only when this runs.
+    ''' </summary>
+    <System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.NoInlining)>
+    Private Sub AddTestHost()
+        Dim TestHost As New ElementHost
+        ' 1x1 keeps the host practically invisible; panelBottom grows and shrinks to fit it.
+        TestHost.Size = New Size(1, 1)
+        Me.panelBottom.Controls.Add(TestHost)
     End Sub
 
 
