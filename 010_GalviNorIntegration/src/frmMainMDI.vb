@@ -258,11 +258,11 @@ Public Partial Class frmMainMDI
     End Sub
 
     Public Sub CopyRoomBaseToProposed_OnClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        mobjController.CopyRoomBaseToProposed(sender, e)
+        mobjController.BoilerController.CopyRoomBaseToProposed()
     End Sub
 
     Public Sub CopyRoomProposedToBase_OnClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        mobjController.CopyRoomProposedToBase(sender, e)
+        mobjController.BoilerController.CopyRoomProposedToBase()
     End Sub
 
     Public Sub CopyEquipmentTypeBaseToProposed_OnClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
