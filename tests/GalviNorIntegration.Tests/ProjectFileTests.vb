@@ -1,0 +1,122 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports GalviNor.Integration
+Imports GalviNor.Integration.Framework.Boiler_Room
+Imports GalviNor.Integration.Framework.Boiler_Room.Boiler_System
+Imports GalviNor.Integration.Framework.Boiler_Room.Boilerroom_System
+Imports Ionic.Zip
+
+Public Class ProjectFileTests
+
+    ''' <summary>
+    ''' A project with its plant information and one boiler in the base case.
+    ''' </summary>
+    Private Shared Function NewProject(ProjectName As String) As MainController
+        Dim objController As New MainController()
+        objController.GeneralInformations.ProjectName = ProjectName
+        Dim objProject As BoilerroomProject = objController.BoilerController.Project
+        objProject.BaseBoilerroom = New Boilerroom(objController.BoilerController)
+        objProject.ProposedBoilerroom = New Boilerroom(objController.BoilerController)
+        objProject.BaseBoilerroom.Boilers.Add(New Boiler("Boiler 1"))
+        Return objController
+    End Function
+
+    Private Shared Function SaveProject(objController As MainController) As String
+        objController.DefaultFilename = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString() & ".hra")
+        objController.Serialize()
+        Return objController.DefaultFilename
+    End Function
+
+    Private Shared Function OpenProject(FileName As String) As MainController
+        Dim objController As New MainController()
+        objController.DefaultFilename = FileName
+        objController.Deserialize()
+        Return objController
+    End Function
+
+    ''' <summary>
+    ''' Answers the next dialog box (message box or form) that shows on this thread.
+    ''' </summary>
+    Friend Shared Function AnswerNextDialog(Answer As Action(Of Form)) As Timer
+        Dim objTimer As New Timer With {.Interval = 100}
+        AddHandler objTimer.Tick, Sub()
+                                      For Each objForm As Form In Application.OpenForms
+                                          If objForm.Modal Then
+                                              objTimer.Stop()
+                                              Answer(objForm)
+                                              Return
+                                          End If
+                                      Next
+                                  End Sub
+        objTimer.Start()
+        Return objTimer
+    End Function
+
+    <Fact>
+    Public Sub SavedProjectOpensWithItsPlantInformationAndBoiler()
+        Dim strFileName As String = SaveProject(NewProject("Plant A"))
+
+        Dim objOpened As MainController = OpenProject(strFileName)
+
+        Assert.Equal("Plant A", objOpened.GeneralInformations.ProjectName)
+        Assert.NotNull(objOpened.BoilerController.Project.BaseBoilerroom.Boilers.Find("Boiler 1"))
+    End Sub
+
+    <Fact>
+    Public Sub ProjectWrittenAsGzipOrAsZipWorkspaceOpens()
+        Dim strZipFile As String = SaveProject(NewProject("Plant B"))
+        ' The workspace zip holds the project as a gzip file; that file alone is the plain form.
+        Dim strGzipFile As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString() & ".hra")
+        Using objZip As ZipFile = ZipFile.Read(strZipFile)
+            Using objStream As New FileStream(strGzipFile, FileMode.Create)
+                objZip("LocalFile.hra").Extract(objStream)
+            End Using
+        End Using
+
+        Assert.Equal("Plant B", OpenProject(strZipFile).GeneralInformations.ProjectName)
+        Assert.Equal("Plant B", OpenProject(strGzipFile).GeneralInformations.ProjectName)
+    End Sub
+
+    <Fact>
+    Public Sub ChangedProjectAsksToBeSavedAndUnchangedOneDoesNot()
+        Dim strFileName As String = SaveProject(NewProject("Plant C"))
+        Dim objController As New MainController()
+        ' A new controller may ask whether to save its empty project first.
+        Dim objTimer As Timer = AnswerNextDialog(Sub(objForm) objForm.DialogResult = DialogResult.No)
+        objController.OpenPreviousFile_Click(New Control() With {.Tag = strFileName}, EventArgs.Empty)
+        objTimer.Stop()
+        Assert.Equal(DialogResult.No, objController.NeedSaving())
+
+        objController.GeneralInformations.ProjectName = "Plant D"
+        Dim boolAsked As Boolean = False
+        AnswerNextDialog(Sub(objForm)
+                             boolAsked = True
+                             objForm.DialogResult = DialogResult.Cancel
+                         End Sub)
+        Assert.Equal(DialogResult.Cancel, objController.NeedSaving())
+        Assert.True(boolAsked)
+    End Sub
+
+    <Fact>
+    Public Sub OpenedProjectIsInTheRecentList()
+        Dim strFileName As String = SaveProject(NewProject("Plant E"))
+        Dim objController As New MainController()
+        objController.DefaultFilename = strFileName
+        ' The open dialog starts on the default file name: its Open button takes it.
+        AnswerNextDialog(Sub(objForm) FindButton(objForm, "Open").PerformClick())
+        objController.OpenProject()
+
+        Assert.Contains(strFileName, objController.GetRecentProjectsList())
+        Assert.Equal("Plant E", objController.GeneralInformations.ProjectName)
+    End Sub
+
+    Private Shared Function FindButton(objParent As Control, Text As String) As Button
+        For Each objControl As Control In objParent.Controls
+            If TypeOf objControl Is Button AndAlso objControl.Text.Replace("&", "") = Text Then Return CType(objControl, Button)
+            Dim objFound As Button = FindButton(objControl, Text)
+            If objFound IsNot Nothing Then Return objFound
+        Next
+        Return Nothing
+    End Function
+
+End Class
