@@ -360,7 +360,7 @@ Public Class ExchangerFileReducer
         ' from.
         newStream.FluidType = ParseFluidType(Type, newStream.IsHotStream())
         ' Every stream is given water as its fluid.
-        newStream.Fluid = Stream.ProcessStream.UtilityEnum.Water
+        newStream.Fluid = 30 'Water in ModuleStream.LiquidFluidList
         Return newStream
     End Function
 

@@ -147,7 +147,7 @@ Namespace HeatExchange.PinchI
 
         Public Function ValidateAllExchangers(Optional ByVal ErrorStack As Stack(Of ValidationItem) = Nothing) As Stack(Of ValidationItem)
             If ErrorStack Is Nothing Then ErrorStack = New Stack(Of ValidationItem)
-            For Each exchanger In Me.mobjHeatExchangers
+            For Each exchanger As HeatExchanger.HeatExchanger In Me.mobjHeatExchangers
                 ' Each call appends to the same stack and returns it. Reassigning keeps the one
                 ' shared instance.
                 ErrorStack = Me.ValidateExchanger(exchanger.Name, ErrorStack)
@@ -157,7 +157,7 @@ Namespace HeatExchange.PinchI
 
         Public Function ValidateAllUnmatchedStreams(Optional ByVal ErrorStack As Stack(Of ValidationItem) = Nothing) As Stack(Of ValidationItem)
             If ErrorStack Is Nothing Then ErrorStack = New Stack(Of ValidationItem)
-            For Each stream In Me.mobjAllStreams
+            For Each stream As ProcessStream In Me.mobjAllStreams
                 ' Streams that belong to an exchanger are skipped here.
                 If Not stream.IsInExchanger Then
                     ErrorStack = Me.ValidateUnmatchedStream(stream.Name, ErrorStack)
@@ -343,7 +343,7 @@ Namespace HeatExchange.PinchI
             Dim lngHeatExchangerIndex As Integer = -1
             Dim SomeStream As ProcessStream = Nothing
 
-            For Each exchanger In Exchangers
+            For Each exchanger As String In Exchangers
                 lngHeatExchangerIndex = Me.mobjHeatExchangers.IndexOf(exchanger)
                 If lngHeatExchangerIndex <> -1 Then
                     Me.mobjHeatExchangers.Item(lngHeatExchangerIndex).ModuleGlobalChecked = IsChecked
@@ -382,7 +382,7 @@ Namespace HeatExchange.PinchI
 
             Dim lngStreamIndex As Integer = -1
 
-            For Each stream In Streams
+            For Each stream As String In Streams
                 lngStreamIndex = Me.mobjAllStreams.IndexOf(stream)
                 If lngStreamIndex <> -1 Then
                     Me.mobjAllStreams.Item(lngStreamIndex).ModuleGlobalChecked = IsChecked

@@ -219,13 +219,13 @@ Namespace HeatExchange.PinchI
                 mrbHeatExchanger.Text = ResourcesUtil.GetString(30003)
                 mrbHeatExchanger.AutoSize = True
                 mrbHeatExchanger.Checked = True
-                mrbHeatExchanger.ForeColor = ColorTheme.TreeView_ForeColor(_MainController.ColorTheme)
+                mrbHeatExchanger.ForeColor = GalviNor.Util.Form.ColorTheme.TreeView_ForeColor(_MainController.ColorTheme)
                 mobjAnalysisBasedOnBox.Controls.Add(mrbHeatExchanger)
 
                 mrbStreamOnly = New RadioButton()
                 mrbStreamOnly.Text = ResourcesUtil.GetString(30004)
                 mrbStreamOnly.AutoSize = True
-                mrbStreamOnly.ForeColor = ColorTheme.TreeView_ForeColor(_MainController.ColorTheme)
+                mrbStreamOnly.ForeColor = GalviNor.Util.Form.ColorTheme.TreeView_ForeColor(_MainController.ColorTheme)
                 mobjAnalysisBasedOnBox.Controls.Add(mrbStreamOnly)
 
                 ' The handlers are bound to Click, not CheckedChanged, so the Checked changes made

@@ -332,6 +332,14 @@ Partial Public Class AnalyseGlobaleController
 
 #Region "Constructors"
 
+    ''' <summary>
+    ''' For the XML serializer and for the Excel readers, which use a bare controller to work out
+    ''' scopes; New(AnalyseGlobaleData, MainController) builds the working controller from it.
+    ''' </summary>
+    Public Sub New()
+        MyBase.New(Nothing)
+    End Sub
+
     Public Sub New(ByVal MainController As BaseMainController)
         MyBase.New(MainController)
         mobjDockingManager = _MainController.DockingManager

@@ -130,7 +130,7 @@ Namespace HeatExchange.PinchI
             'RESET THE CACHE WHEN STARTING A NEW ANALYSIS
             ResetCache()
 
-            Dim frmAnalysisDetail As New StreamDiagnosis.frmStreamDiagnosis(Me)
+            Dim frmAnalysisDetail As New frmStreamDiagnosis(Me)
             frmAnalysisDetail.ShowDialog()
             frmAnalysisDetail.Dispose()
 

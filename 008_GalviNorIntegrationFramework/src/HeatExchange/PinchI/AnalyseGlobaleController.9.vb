@@ -51,7 +51,7 @@ Namespace HeatExchange.PinchI
             ' in one place.
             If ErrorStack Is Nothing Then ErrorStack = New Stack(Of ValidationItem)
 
-            Dim objHx As HeatExchanger = Nothing
+            Dim objHx As HeatExchanger.HeatExchanger = Nothing
             Dim objHotStrm As ProcessStream = Nothing
             Dim objColdStrm As ProcessStream = Nothing
 

@@ -7,6 +7,7 @@ Imports GalviNor.Util
 Imports TD.SandBar
 Imports GalviNor.Integration.LanguageResources
 Imports GalviNor
+Imports Constants = GalviNor.Integration.Framework.BaseFramework.Constants
 
 Namespace HeatExchange.PinchI
 Partial Public Class ExchangerCurves

@@ -169,6 +169,10 @@ Namespace HeatExchange.PinchI
         Private Const STR_COLD_STREAMS As Integer = 7030
         Private Const STR_NO_HOT_STREAM As Integer = 7031
         Private Const STR_NO_COLD_STREAM As Integer = 7035
+        ' Axis titles of the selected streams' composite curve and the temperature axis: the ids
+        ' Pinch II's curves give the same axes (enthalpy 7170, temperature 7171).
+        Private Const STR_HEAT_LOAD_STREAMS As Integer = 7170
+        Private Const STR_TEMPERATURE2 As Integer = 7171
         ''' <summary>
         ''' This value differs from the class name ExchangerCurves. Because it is a public Const,
         ''' other assemblies that reference it compile the literal into their own code, so they must

@@ -281,11 +281,11 @@ Namespace HeatExchange.PinchI
                     Exit Sub
                 End If
 
-                ' The formulas work on these local flows, and each computed flow is converted back
-                ' before it is stored in its field. Where a flow is unknown, the value read from
+                ' The formulas work on these local flows (kg/s, as read), and each computed flow is
+                ' stored back in its field. Where a flow is unknown, the value read from
                 ' the stream only fills this local until the branch overwrites it.
-                decHotFlowRate = UnitUtil.ConvertUnit(enumUnit.KiloPerSecond, mdecHotFlowRate, enumUnit.Kilogram)
-                decColdFlowRate = UnitUtil.ConvertUnit(enumUnit.KiloPerSecond, mdecColdFlowRate, enumUnit.Kilogram)
+                decHotFlowRate = mdecHotFlowRate
+                decColdFlowRate = mdecColdFlowRate
 
                 ' EfficiencyKnown takes Efficiency as an input and computes the duty and both
                 ' outlets. Any other method leaves every figure as read, so only LMTD and the
@@ -298,7 +298,7 @@ Namespace HeatExchange.PinchI
                     ' chain in every case. If the unknowns match no branch, no input figure
                     ' changes, but efficiency, LMTD and the result checks still run on the figures
                     ' as read.
-                    Case enumExchangerCalculationMethod.UnknownsEffect, enumExchangerCalculationMethod.HeatTransfer
+                    Case enumExchangerCalculationMethod.DutyUnknown, enumExchangerCalculationMethod.DutyKnown
 
                         ' With the cold side fully known, the duty comes from the cold balance,
                         ' and the hot inlet is HotTout + duty / (hot flow × specific heat). A duty
@@ -324,7 +324,7 @@ Namespace HeatExchange.PinchI
                             ' drop is not zero. For example, a duty of 100, a specific heat of 2.5
                             ' and a drop of 20 give a flow of 2.
                             decHotFlowRate = mdecDuty / (mobjHotStream.SpecificHeat.Value(SpecificHeat.Unit.KiloJoulePerKilogramCelsius) * (mdecHotTin - mdecHotTout))
-                            mdecHotFlowRate = UnitUtil.ConvertUnit(enumUnit.Kilogram, decHotFlowRate, enumUnit.KiloPerSecond)
+                            mdecHotFlowRate = decHotFlowRate
 
                         ElseIf IsHotFlowRateUnknown() And IsDutyUnknown() And IsEfficiencyUnknown() And IsSteamFluid() Then
                             'If this is true only Hot Flow rate and Duty are unknown and the hot fluid is steam. 
@@ -345,7 +345,7 @@ Namespace HeatExchange.PinchI
                             ' The flow is the duty divided by that enthalpy gap: a duty of 4000
                             ' with a gap of 2000 gives a flow of 2.
                             decHotFlowRate = mdecDuty / decHigherSpecificEnthalpy
-                            mdecHotFlowRate = UnitUtil.ConvertUnit(enumUnit.Kilogram, decHotFlowRate, enumUnit.KiloPerSecond)
+                            mdecHotFlowRate = decHotFlowRate
                             mdecHotTin = decSteamTemperature
                             ' Steam gets one temperature, so the outlet is set 0.1 below the
                             ' saturation temperature. This keeps HotTin strictly above HotTout,
@@ -398,7 +398,7 @@ Namespace HeatExchange.PinchI
                             ' When both cold temperatures are known, Validate has already required
                             ' ColdTin to be below ColdTout, so this rise is not zero.
                             decColdFlowRate = mdecDuty / (mobjColdStream.SpecificHeat.Value(SpecificHeat.Unit.KiloJoulePerKilogramCelsius) * (mdecColdTout - mdecColdTin))
-                            mdecColdFlowRate = UnitUtil.ConvertUnit(enumUnit.Kilogram, decColdFlowRate, enumUnit.KiloPerSecond)
+                            mdecColdFlowRate = decColdFlowRate
                         ElseIf IsColdFlowRateUnknown() And IsDutyUnknown() And IsEfficiencyUnknown() And IsSteamFluid() Then
                             'If this is true only cold flow rate and Duty are unknown.
                             decSteamTemperature = objSteamProp.SaturationTemperature((mobjHotStream.SteamPressure + 14.50377) / 14.50377)
@@ -410,7 +410,7 @@ Namespace HeatExchange.PinchI
                             mdecHotTout = decSteamTemperature - 0.1
                             mdecDuty = decHotFlowRate * decHigherSpecificEnthalpy
                             decColdFlowRate = mdecDuty / (mobjColdStream.SpecificHeat.Value(SpecificHeat.Unit.KiloJoulePerKilogramCelsius) * (mdecColdTout - mdecColdTin))
-                            mdecColdFlowRate = UnitUtil.ConvertUnit(enumUnit.Kilogram, decColdFlowRate, enumUnit.KiloPerSecond)
+                            mdecColdFlowRate = decColdFlowRate
 
 
                         ElseIf IsHotTinUnknown() And IsColdTinUnknown() And IsEfficiencyUnknown() Then
@@ -439,7 +439,7 @@ Namespace HeatExchange.PinchI
                             mdecHotTin = ((decHotFlowRate * mobjHotStream.SpecificHeat.Value(SpecificHeat.Unit.KiloJoulePerKilogramCelsius) * mdecHotTout) + mdecDuty) _
                                           / (decHotFlowRate * mobjHotStream.SpecificHeat.Value(SpecificHeat.Unit.KiloJoulePerKilogramCelsius))
                             decColdFlowRate = mdecDuty / (mobjColdStream.SpecificHeat.Value(SpecificHeat.Unit.KiloJoulePerKilogramCelsius) * (mdecColdTout - mdecColdTin))
-                            mdecColdFlowRate = UnitUtil.ConvertUnit(enumUnit.Kilogram, decColdFlowRate, enumUnit.KiloPerSecond)
+                            mdecColdFlowRate = decColdFlowRate
 
                         ElseIf IsHotToutUnknown() And IsColdTinUnknown() And IsEfficiencyUnknown() Then
                             'If this is true only Hot Tout and cold Tin are unknown.
@@ -465,13 +465,13 @@ Namespace HeatExchange.PinchI
                             mdecHotTout = ((decHotFlowRate * mobjHotStream.SpecificHeat.Value(SpecificHeat.Unit.KiloJoulePerKilogramCelsius) * _
                                               mdecHotTin) - mdecDuty) / (decHotFlowRate * mobjHotStream.SpecificHeat.Value(SpecificHeat.Unit.KiloJoulePerKilogramCelsius))
                             decColdFlowRate = mdecDuty / (mobjColdStream.SpecificHeat.Value(SpecificHeat.Unit.KiloJoulePerKilogramCelsius) * (mdecColdTout - mdecColdTin))
-                            mdecColdFlowRate = UnitUtil.ConvertUnit(enumUnit.Kilogram, decColdFlowRate, enumUnit.KiloPerSecond)
+                            mdecColdFlowRate = decColdFlowRate
 
 
                         ElseIf IsHotFlowRateUnknown() And IsColdTinUnknown() And IsEfficiencyUnknown() And Not IsSteamFluid() Then
                             'If this is true Hot FLOW RATE and cold Tin are unknown.
                             decHotFlowRate = mdecDuty / (mobjHotStream.SpecificHeat.Value(SpecificHeat.Unit.KiloJoulePerKilogramCelsius) * (mdecHotTin - mdecHotTout))
-                            mdecHotFlowRate = UnitUtil.ConvertUnit(enumUnit.Kilogram, decHotFlowRate, enumUnit.KiloPerSecond)
+                            mdecHotFlowRate = decHotFlowRate
 
                             mdecColdTin = ((decColdFlowRate * mobjColdStream.SpecificHeat.Value(SpecificHeat.Unit.KiloJoulePerKilogramCelsius) * _
                                             mdecColdTout) - mdecDuty) / (decColdFlowRate * mobjColdStream.SpecificHeat.Value(SpecificHeat.Unit.KiloJoulePerKilogramCelsius))
@@ -488,7 +488,7 @@ Namespace HeatExchange.PinchI
                                   objSteamProp.EnthalpyLiquidSaturated(decSteamTemperature)
 
                             decHotFlowRate = (mdecDuty / decHigherSpecificEnthalpy)
-                            mdecHotFlowRate = UnitUtil.ConvertUnit(enumUnit.Kilogram, decHotFlowRate, enumUnit.KiloPerSecond)
+                            mdecHotFlowRate = decHotFlowRate
                             mdecHotTin = decSteamTemperature
                             mdecHotTout = decSteamTemperature - 0.1
 
@@ -497,7 +497,7 @@ Namespace HeatExchange.PinchI
 
                             'If this is true Hot FLOW RATE and cold Tout are unknown.
                             decHotFlowRate = mdecDuty / (mobjHotStream.SpecificHeat.Value(SpecificHeat.Unit.KiloJoulePerKilogramCelsius) * (mdecHotTin - mdecHotTout))
-                            mdecHotFlowRate = UnitUtil.ConvertUnit(enumUnit.Kilogram, decHotFlowRate, enumUnit.KiloPerSecond)
+                            mdecHotFlowRate = decHotFlowRate
 
                             mdecColdTout = (mdecDuty + (decColdFlowRate * mobjColdStream.SpecificHeat.Value(SpecificHeat.Unit.KiloJoulePerKilogramCelsius) * mdecColdTin)) _
                                 / (decColdFlowRate * mobjColdStream.SpecificHeat.Value(SpecificHeat.Unit.KiloJoulePerKilogramCelsius))
@@ -514,30 +514,30 @@ Namespace HeatExchange.PinchI
                                   objSteamProp.EnthalpyLiquidSaturated(decSteamTemperature)
 
                             decHotFlowRate = (mdecDuty / decHigherSpecificEnthalpy)
-                            mdecHotFlowRate = UnitUtil.ConvertUnit(enumUnit.Kilogram, decHotFlowRate, enumUnit.KiloPerSecond)
+                            mdecHotFlowRate = decHotFlowRate
                             mdecHotTin = decSteamTemperature
                             mdecHotTout = decSteamTemperature - 0.1
 
                         ElseIf IsHotFlowRateUnknown() And IsColdFlowRateUnknown() And IsEfficiencyUnknown() And Not IsSteamFluid() Then
 
                             decHotFlowRate = mdecDuty / (mobjHotStream.SpecificHeat.Value(SpecificHeat.Unit.KiloJoulePerKilogramCelsius) * (mdecHotTin - mdecHotTout))
-                            mdecHotFlowRate = UnitUtil.ConvertUnit(enumUnit.Kilogram, decHotFlowRate, enumUnit.KiloPerSecond)
+                            mdecHotFlowRate = decHotFlowRate
                             ' Both flows come from the known duty over each side's own temperature
                             ' change, and the non-zero change on each side is guarded by Validate.
                             decColdFlowRate = mdecDuty / (mobjColdStream.SpecificHeat.Value(SpecificHeat.Unit.KiloJoulePerKilogramCelsius) * (mdecColdTout - mdecColdTin))
-                            mdecColdFlowRate = UnitUtil.ConvertUnit(enumUnit.Kilogram, decColdFlowRate, enumUnit.KiloPerSecond)
+                            mdecColdFlowRate = decColdFlowRate
 
                         ElseIf IsHotFlowRateUnknown() And IsColdFlowRateUnknown() And IsEfficiencyUnknown() And IsSteamFluid() Then
 
                             decColdFlowRate = mdecDuty / (mobjColdStream.SpecificHeat.Value(SpecificHeat.Unit.KiloJoulePerKilogramCelsius) * (mdecColdTout - mdecColdTin))
-                            mdecColdFlowRate = UnitUtil.ConvertUnit(enumUnit.Kilogram, decColdFlowRate, enumUnit.KiloPerSecond)
+                            mdecColdFlowRate = decColdFlowRate
                             decSteamTemperature = objSteamProp.SaturationTemperature((mobjHotStream.SteamPressure + 14.50377) / 14.50377)
                             decHigherSpecificEnthalpy = objSteamProp _
                                 .EnthalpyGasSaturated(decSteamTemperature) - _
                                   objSteamProp.EnthalpyLiquidSaturated(decSteamTemperature)
 
                             decHotFlowRate = mdecDuty / decHigherSpecificEnthalpy
-                            mdecHotFlowRate = UnitUtil.ConvertUnit(enumUnit.Kilogram, decHotFlowRate, enumUnit.KiloPerSecond)
+                            mdecHotFlowRate = decHotFlowRate
                             mdecHotTin = decSteamTemperature
                             mdecHotTout = decSteamTemperature - 0.1
 

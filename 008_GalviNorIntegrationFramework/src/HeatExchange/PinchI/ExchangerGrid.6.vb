@@ -567,12 +567,12 @@ Namespace HeatExchange.PinchI
 			' The unit selector is unlocked only while the default temperature-change unit is set,
 			' then locked again.
 			UcCoolDTMin.ReadOnly = False
-			UcCoolDTMin.Button.Text = marrDefaultUnits.Item(Units.enumUnitType.TEMPERATURE_CHANGE).Symbol
-			UcCoolDTMin.ComboBox1.SelectedItem = marrDefaultUnits.Item(Units.enumUnitType.TEMPERATURE_CHANGE)
+			UcCoolDTMin.Button.Text = marrDefaultUnits.Item(Units.enumUnitType.DeltaTemperature).Symbol
+			UcCoolDTMin.ComboBox1.SelectedItem = marrDefaultUnits.Item(Units.enumUnitType.DeltaTemperature)
 			UcCoolDTMin.ReadOnly = True
 			' DTMin is shown in the default temperature-change unit, formatted to one decimal
 			' place.
-			tbDTMin.Text = UtilModule.FormatNumber(DTMin.Value(marrDefaultUnits.Item(Units.enumUnitType.TEMPERATURE_CHANGE)), 1)
+			tbDTMin.Text = UtilModule.FormatNumber(DTMin.Value(marrDefaultUnits.Item(Units.enumUnitType.DeltaTemperature)), 1)
 		End Sub
 
 #End Region

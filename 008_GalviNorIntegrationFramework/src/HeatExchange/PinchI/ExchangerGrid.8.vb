@@ -157,7 +157,7 @@ Partial Public Class ExchangerGrid
 
 
     ''' <summary>
-    ''' Design and UtilitySystem modes tick the selected rows in the grid, then report them.
+    ''' Data (design) and Extraction (utility system) modes tick the selected rows in the grid, then report them.
     ''' Analysis mode leaves the grid unchanged and only reports through IgnoreListUpdated. Any
     ''' other mode does nothing.
     ''' </summary>
@@ -168,7 +168,7 @@ Partial Public Class ExchangerGrid
         mboolIsModifyingCheckedStatus = True
 
         Select Case menumExchangerGridMode
-            Case enumExchangerGridMode.Design, enumExchangerGridMode.UtilitySystem
+            Case enumExchangerGridMode.Data_WithoutDTMin, enumExchangerGridMode.Data_WithDTMin, enumExchangerGridMode.Extraction
                 GridHelper.CheckSelectedRows(HxGrid)
                 ' The names passed are those GridHelper.SelectedRows returns for column 1 of the
                 ' selected rows.
@@ -182,14 +182,14 @@ Partial Public Class ExchangerGrid
     End Sub
 
     ''' <summary>
-    ''' Mirror of OnCheckRows: rows are unticked in Design and UtilitySystem modes, and Analysis
+    ''' Mirror of OnCheckRows: rows are unticked in Data and Extraction modes, and Analysis
     ''' mode reports IsSelected False.
     ''' </summary>
     Protected Sub OnUncheckRows()
         mboolIsModifyingCheckedStatus = True
 
         Select Case menumExchangerGridMode
-            Case enumExchangerGridMode.Design, enumExchangerGridMode.UtilitySystem
+            Case enumExchangerGridMode.Data_WithoutDTMin, enumExchangerGridMode.Data_WithDTMin, enumExchangerGridMode.Extraction
                 GridHelper.UncheckSelectedRows(HxGrid)
                 RaiseEvent UncheckRowsEvent(GridHelper.SelectedRows(HxGrid, 1))
 

@@ -14,6 +14,7 @@ Imports GalviNor.Integration.LanguageResources
 Imports GalviNor.Integration.Framework.HeatExchange.Stream
 Imports GalviNor.Integration.Framework.HeatExchange.HeatExchanger
 Imports GalviNor.Integration.Framework.BaseFramework
+Imports Constants = GalviNor.Util.Constants
 
 Namespace HeatExchange.PinchI
 Partial Public Class StreamGrid : Inherits UserControl : Implements IRenderControl

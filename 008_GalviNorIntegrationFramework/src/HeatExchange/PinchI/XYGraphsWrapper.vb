@@ -350,13 +350,13 @@ Public Class XYGraphsWrapper
         marrGraphInfo(CurveType).Chart.Series(SERIE_CURVE).Points.Clear()
         For i As Integer = 0 To PinchPoints.Count - 1
             ' The two target charts swap the roles of the two columns. X is taken from Courbe1Y in
-            ' the enthalpy unit and Y from Courbe1X in the temperature unit. Every other chart
-            ' puts Courbe1X on X in the temperature unit and Courbe1Y on Y in the
-            ' SpecificHeatCapacityFlowRate unit.
+            ' the temperature unit and Y from Courbe1X in the heat load unit. Every other chart
+            ' puts Courbe1X on X in the heat load unit and Courbe1Y on Y in the temperature
+            ' unit.
             If CurveType = CurveType.TargetCold Or CurveType = CurveType.TargetHot Then
-                marrGraphInfo(CurveType).Chart.Series(SERIE_CURVE).Points.Add(GenerateGraphPoint(New PointF(CSng(PinchPoints.Item(i).Courbe1Y.Value(marrDefaultUnits(enumUnitType.Enthalpy))), CSng(PinchPoints.Item(i).Courbe1X.Value(marrDefaultUnits(enumUnitType.Temperature))))))
+                marrGraphInfo(CurveType).Chart.Series(SERIE_CURVE).Points.Add(GenerateGraphPoint(New PointF(CSng(PinchPoints.Item(i).Courbe1Y.Value(marrDefaultUnits(enumUnitType.Temperature))), CSng(PinchPoints.Item(i).Courbe1X.Value(marrDefaultUnits(enumUnitType.HeatLoad))))))
             Else
-                marrGraphInfo(CurveType).Chart.Series(SERIE_CURVE).Points.Add(GenerateGraphPoint(New PointF(CSng(PinchPoints.Item(i).Courbe1X.Value(marrDefaultUnits(enumUnitType.Temperature))), CSng(PinchPoints.Item(i).Courbe1Y.Value(marrDefaultUnits(enumUnitType.SpecificHeatCapacityFlowRate))))))
+                marrGraphInfo(CurveType).Chart.Series(SERIE_CURVE).Points.Add(GenerateGraphPoint(New PointF(CSng(PinchPoints.Item(i).Courbe1X.Value(marrDefaultUnits(enumUnitType.HeatLoad))), CSng(PinchPoints.Item(i).Courbe1Y.Value(marrDefaultUnits(enumUnitType.Temperature))))))
             End If
         Next
 
@@ -386,19 +386,19 @@ Public Class XYGraphsWrapper
                 ' both.
                 If Not PinchPoints(i).Courbe2XCold.Equals(Decimal.MinValue) Then
                     marrGraphInfo(CurveType.Composite).Chart.Series(SERIE_COLD_CURVE).Points.Add(GenerateGraphPoint( _
-                        New PointF(CSng(PinchPoints(i).Courbe2XCold.Value(marrDefaultUnits(enumUnitType.Temperature))), _
-                                    CSng(PinchPoints(i).Courbe2Y.Value(marrDefaultUnits(enumUnitType.SpecificHeatCapacityFlowRate))))))
-                    If PinchPoints(i).Courbe2Y.Value(marrDefaultUnits(enumUnitType.SpecificHeatCapacityFlowRate)) < Maximum Then Maximum = PinchPoints(i).Courbe2Y.Value(marrDefaultUnits(enumUnitType.SpecificHeatCapacityFlowRate))
+                        New PointF(CSng(PinchPoints(i).Courbe2XCold.Value(marrDefaultUnits(enumUnitType.HeatLoad))), _
+                                    CSng(PinchPoints(i).Courbe2Y.Value(marrDefaultUnits(enumUnitType.Temperature))))))
+                    If PinchPoints(i).Courbe2Y.Value(marrDefaultUnits(enumUnitType.Temperature)) < Maximum Then Maximum = PinchPoints(i).Courbe2Y.Value(marrDefaultUnits(enumUnitType.Temperature))
                 End If
                 If Not PinchPoints(i).Courbe2XHot.Equals(Decimal.MinValue) Then
                     ' A hot point whose temperature-unit value is exactly zero is dropped, unless
                     ' its Courbe2Y equals StartingPosition. This keeps the zero point only at the
                     ' starting position.
-                    If Not PinchPoints(i).Courbe2XHot.Value(marrDefaultUnits(enumUnitType.Temperature)).Equals(Decimal.Zero) Or PinchPoints(i).Courbe2Y.Value(marrDefaultUnits(enumUnitType.SpecificHeatCapacityFlowRate)).Equals(StartingPosition) Then
+                    If Not PinchPoints(i).Courbe2XHot.Value(marrDefaultUnits(enumUnitType.HeatLoad)).Equals(Decimal.Zero) Or PinchPoints(i).Courbe2Y.Value(marrDefaultUnits(enumUnitType.Temperature)).Equals(StartingPosition) Then
                         marrGraphInfo(CurveType.Composite).Chart.Series(SERIE_HOT_CURVE).Points.Add(GenerateGraphPoint( _
-                            New PointF(CSng(PinchPoints(i).Courbe2XHot.Value(marrDefaultUnits(enumUnitType.Temperature))), _
-                                        CSng(PinchPoints(i).Courbe2Y.Value(marrDefaultUnits(enumUnitType.SpecificHeatCapacityFlowRate))))))
-                        If PinchPoints(i).Courbe2Y.Value(marrDefaultUnits(enumUnitType.SpecificHeatCapacityFlowRate)) < Maximum Then Maximum = PinchPoints(i).Courbe2Y.Value(marrDefaultUnits(enumUnitType.SpecificHeatCapacityFlowRate))
+                            New PointF(CSng(PinchPoints(i).Courbe2XHot.Value(marrDefaultUnits(enumUnitType.HeatLoad))), _
+                                        CSng(PinchPoints(i).Courbe2Y.Value(marrDefaultUnits(enumUnitType.Temperature))))))
+                        If PinchPoints(i).Courbe2Y.Value(marrDefaultUnits(enumUnitType.Temperature)) < Maximum Then Maximum = PinchPoints(i).Courbe2Y.Value(marrDefaultUnits(enumUnitType.Temperature))
 
                     End If
                 End If
@@ -440,9 +440,9 @@ Public Class XYGraphsWrapper
         marrGraphInfo(CurveType.Composite).Chart.Series(SERIE_HOT_HIGHLIGHT).Points.Clear()
         marrGraphInfo(CurveType.Composite).Chart.Series(SERIE_COLD_HIGHLIGHT).Points.Clear()
         For i As Integer = 0 To PinchPoints.Count - 1
-            If Not PinchPoints(i).Courbe2XCold.Equals(Decimal.MinValue) Then marrGraphInfo(CurveType.Composite).Chart.Series(SERIE_COLD_CURVE).Points.Add(GenerateGraphPoint(New PointF(CSng(PinchPoints(i).Courbe2XCold.Value(marrDefaultUnits(enumUnitType.Temperature))), CSng(PinchPoints(i).Courbe2Y.Value(marrDefaultUnits(enumUnitType.SpecificHeatCapacityFlowRate))))))
+            If Not PinchPoints(i).Courbe2XCold.Equals(Decimal.MinValue) Then marrGraphInfo(CurveType.Composite).Chart.Series(SERIE_COLD_CURVE).Points.Add(GenerateGraphPoint(New PointF(CSng(PinchPoints(i).Courbe2XCold.Value(marrDefaultUnits(enumUnitType.HeatLoad))), CSng(PinchPoints(i).Courbe2Y.Value(marrDefaultUnits(enumUnitType.Temperature))))))
             If Not PinchPoints(i).Courbe2XHot.Equals(Decimal.MinValue) Then
-                marrGraphInfo(CurveType.Composite).Chart.Series(SERIE_HOT_CURVE).Points.Add(GenerateGraphPoint(New PointF(CSng(PinchPoints(i).Courbe2XHot.Value(marrDefaultUnits(enumUnitType.Temperature))), CSng(PinchPoints(i).Courbe2Y.Value(marrDefaultUnits(enumUnitType.SpecificHeatCapacityFlowRate))))))
+                marrGraphInfo(CurveType.Composite).Chart.Series(SERIE_HOT_CURVE).Points.Add(GenerateGraphPoint(New PointF(CSng(PinchPoints(i).Courbe2XHot.Value(marrDefaultUnits(enumUnitType.HeatLoad))), CSng(PinchPoints(i).Courbe2Y.Value(marrDefaultUnits(enumUnitType.Temperature))))))
             End If
         Next
 
@@ -463,13 +463,13 @@ Public Class XYGraphsWrapper
             ' cold match takes the X value from Courbe2XCold and a hot match takes it from
             ' Courbe2XHot. The loop stops at that row, so the pinch line is always vertical at one
             ' X position.
-            If Not coldLimit And PinchPoints(i).Courbe2Y.Value(marrDefaultUnits(enumUnitType.SpecificHeatCapacityFlowRate)) = ColdPinchTemperature Then
-                PinchHeatLoad = PinchPoints(i).Courbe2XCold.Value(marrDefaultUnits(enumUnitType.Temperature))
+            If Not coldLimit And PinchPoints(i).Courbe2Y.Value(marrDefaultUnits(enumUnitType.Temperature)) = ColdPinchTemperature Then
+                PinchHeatLoad = PinchPoints(i).Courbe2XCold.Value(marrDefaultUnits(enumUnitType.HeatLoad))
                 coldLimit = True
                 IndexLigneIntersection = i
                 Exit For
-            ElseIf Not hotLimit And PinchPoints(i).Courbe2Y.Value(marrDefaultUnits(enumUnitType.SpecificHeatCapacityFlowRate)) = HotPinchTemperature Then
-                PinchHeatLoad = PinchPoints(i).Courbe2XHot.Value(marrDefaultUnits(enumUnitType.Temperature))
+            ElseIf Not hotLimit And PinchPoints(i).Courbe2Y.Value(marrDefaultUnits(enumUnitType.Temperature)) = HotPinchTemperature Then
+                PinchHeatLoad = PinchPoints(i).Courbe2XHot.Value(marrDefaultUnits(enumUnitType.HeatLoad))
                 hotLimit = True
                 IndexLigneIntersection = i
                 Exit For
@@ -518,7 +518,7 @@ Public Class XYGraphsWrapper
         For i As Integer = 0 To PinchPoints.Count - 1
             If Not PinchPoints(i).Courbe2XCold.Equals(Decimal.MinValue) Then
                 If Not IsHot Then
-                    marrGraphInfo(CurveType.Composite).Chart.Series(SERIE_COLD_HIGHLIGHT).Points.Add(GenerateGraphPoint(New PointF(CSng(PinchPoints(i).Courbe2XCold.Value(marrDefaultUnits(enumUnitType.Temperature))), CSng(PinchPoints(i).Courbe2Y.Value(marrDefaultUnits(enumUnitType.SpecificHeatCapacityFlowRate))))))
+                    marrGraphInfo(CurveType.Composite).Chart.Series(SERIE_COLD_HIGHLIGHT).Points.Add(GenerateGraphPoint(New PointF(CSng(PinchPoints(i).Courbe2XCold.Value(marrDefaultUnits(enumUnitType.HeatLoad))), CSng(PinchPoints(i).Courbe2Y.Value(marrDefaultUnits(enumUnitType.Temperature))))))
                 End If
             End If
 
@@ -530,7 +530,7 @@ Public Class XYGraphsWrapper
             End If
             If Not PinchPoints(i).Courbe2XHot.Equals(Decimal.MinValue) And compositeCurveProduced Then
                 If IsHot Then
-                    marrGraphInfo(CurveType.Composite).Chart.Series(SERIE_HOT_HIGHLIGHT).Points.Add(GenerateGraphPoint(New PointF(CSng(PinchPoints(i).Courbe2XHot.Value(marrDefaultUnits(enumUnitType.Temperature))), CSng(PinchPoints(i).Courbe2Y.Value(marrDefaultUnits(enumUnitType.SpecificHeatCapacityFlowRate))))))
+                    marrGraphInfo(CurveType.Composite).Chart.Series(SERIE_HOT_HIGHLIGHT).Points.Add(GenerateGraphPoint(New PointF(CSng(PinchPoints(i).Courbe2XHot.Value(marrDefaultUnits(enumUnitType.HeatLoad))), CSng(PinchPoints(i).Courbe2Y.Value(marrDefaultUnits(enumUnitType.Temperature))))))
                 End If
             End If
         Next
@@ -551,7 +551,7 @@ Public Class XYGraphsWrapper
     Public Function GraphToImage(ByVal Width As Integer, ByVal Height As Integer, ByVal CurveType As CurveType) As String
         ' GetTempFileName creates a file of its own, and the image is written to a separate path
         ' made by adding .png to that name. The caller owns the returned file.
-        Dim newFilePath As String = IO.Path.GetTempFileName() & ".png"
+        Dim newFilePath As String = System.IO.Path.GetTempFileName() & ".png"
         ' The annotations and cursor line are hidden so they do not appear in the saved image.
         HideCCStreamsAnnotation()
         ' Hide the cursor line, if displayed

@@ -76,7 +76,7 @@ Public Class frmDetails
 
         If Not objExchanger Is Nothing Then
 
-            lblDuty.Text = Util.UtilModule.FormatNumber(objExchanger.Duty.Value(mobjController.DefaultUnits.Item(Units.enumUnitType.Power)), 1, Nothing)
+            lblDuty.Text = Util.UtilModule.FormatNumber(objExchanger.Duty.Value(mobjController.DefaultUnits.Item(Units.enumUnitType.HeatLoad)), 1, Nothing)
             ' The panel header joins the translated caption and the stream name with " - ".
             lbHotStream.Text = ResourcesUtil.GetString(STR_HOT_STREAM, LanguageSelection.Default) & " - " & objExchanger.HotStreamName
             lbColdStream.Text = ResourcesUtil.GetString(STR_COLD_STREAM, LanguageSelection.Default) & " - " & objExchanger.ColdStreamName
@@ -127,7 +127,7 @@ Public Class frmDetails
             lbFlowRateColdUnit.Text = mobjController.DefaultUnits.Item(Units.enumUnitType.massFlow).Symbol
 
             'Retrieving exchanger units
-            lblXDutyUnit.Text = mobjController.DefaultUnits.Item(Units.enumUnitType.Power).Symbol
+            lblXDutyUnit.Text = mobjController.DefaultUnits.Item(Units.enumUnitType.HeatLoad).Symbol
 
         End If
     End Sub

@@ -60,7 +60,7 @@ Namespace HeatExchange.PinchI.ExcelParser
             ' Holds the remaining reference counts returned by ReleaseComObject. It is only
             ' assigned, never tested.
             Dim result As Integer = -1
-            If Not IO.File.Exists(_Filename) Then Return False
+            If Not System.IO.File.Exists(_Filename) Then Return False
 
             ' Row 1 is the header row, so data starts at row 2.
             Dim currentRow As Integer = 2

@@ -99,7 +99,7 @@ Namespace HeatExchange.PinchI.ExcelParser
         ''' </summary>
         Public Function Reduce() As Boolean
             Dim result As Integer = -1
-            If Not IO.File.Exists(mstrFilename) Then Return False
+            If Not System.IO.File.Exists(mstrFilename) Then Return False
 
             Dim StreamFileSucceeded As Boolean = True
             Dim currentRow As Integer = 1
@@ -262,7 +262,7 @@ Namespace HeatExchange.PinchI.ExcelParser
                 ' Assigned after both temperatures so that IsHotStream is read with them already
                 ' set.
                 .FluidType = ExchangerFileReducer.ParseFluidType(Type, .IsHotStream)
-                .Fluid = ProcessStreamBase.enumFluidPhase.Gas
+                .Fluid = HeatExchange.Stream.Substance.enumSubstanceState.Gas
             End With
             Return Stream
         End Function
