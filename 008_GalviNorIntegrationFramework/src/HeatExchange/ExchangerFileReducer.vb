@@ -146,10 +146,10 @@ Public Class ExchangerFileReducer
         Dim intSheetIndex As Integer = ExcelParsing.FindExcelSheetIndex("Heat Exchanger", objWkBook)
         If intSheetIndex <= -1 Then
             objWkBook.Close()
-            res = Marshal.ReleaseComObject(objWkBook)
+            res = ReleaseComObject(objWkBook)
             objWkBook = Nothing
             objExcelApp.Quit()
-            res = Marshal.ReleaseComObject(objExcelApp)
+            res = ReleaseComObject(objExcelApp)
             objExcelApp = Nothing
             ExcelParsing.COMCollect()
             Return False
@@ -158,10 +158,10 @@ Public Class ExchangerFileReducer
         Dim objWkSheet As Excel.Worksheet = CType(objWkBook.Sheets.Item(intSheetIndex), Excel.Worksheet)
         If IsNothing(objWkSheet) Then
             objWkBook.Close()
-            res = Marshal.ReleaseComObject(objWkBook)
+            res = ReleaseComObject(objWkBook)
             objWkBook = Nothing
             objExcelApp.Quit()
-            res = Marshal.ReleaseComObject(objExcelApp)
+            res = ReleaseComObject(objExcelApp)
             objExcelApp = Nothing
             ExcelParsing.COMCollect()
             Throw New InvalidOperationException(
@@ -189,7 +189,7 @@ Public Class ExchangerFileReducer
             End If
             strSExName = nameRange.Text.ToString()
 
-            res = Marshal.ReleaseComObject(objRange)
+            res = ReleaseComObject(objRange)
             objRange = CType(objWkSheet.Cells(intCtr, COL_DUTY), Excel.Range)
             strReadValue = objRange.Text.ToString()
             ' The sign of the duty is dropped, so -250 and 250 give the same exchanger.
@@ -199,10 +199,10 @@ Public Class ExchangerFileReducer
                 decSDty = Math.Abs(decSDty)
             End If
 
-            res = Marshal.ReleaseComObject(objRange)
+            res = ReleaseComObject(objRange)
             objRange = CType(objWkSheet.Cells(intCtr, COL_HOT_STREAM_NAME), Excel.Range)
             strSStName = objRange.Text.ToString()
-            res = Marshal.ReleaseComObject(objRange)
+            res = ReleaseComObject(objRange)
             objRange = CType(objWkSheet.Cells(intCtr, COL_HOT_STREAM_TYPE), Excel.Range)
             strSStType = objRange.Text.ToString()
             objFluidType = ParseFluidType(strSStType, True)
@@ -212,13 +212,13 @@ Public Class ExchangerFileReducer
                 decSStParT1 = 1000
                 decSStParT2 = 999
             Else
-                res = Marshal.ReleaseComObject(objRange)
+                res = ReleaseComObject(objRange)
                 objRange = CType(objWkSheet.Cells(intCtr, COL_HOT_TEMPERATURE_INITIALE), Excel.Range)
                 strReadValue = objRange.Text.ToString()
                 If Not Decimal.TryParse(strReadValue, decSStParT1) Then
                     Return False
                 End If
-                res = Marshal.ReleaseComObject(objRange)
+                res = ReleaseComObject(objRange)
                 objRange = CType(objWkSheet.Cells(intCtr, COL_HOT_TEMPERATURE_FINALE), Excel.Range)
                 strReadValue = objRange.Text.ToString()
                 If Not Decimal.TryParse(strReadValue, decSStParT2) Then
@@ -226,11 +226,11 @@ Public Class ExchangerFileReducer
                 End If
             End If
 
-            res = Marshal.ReleaseComObject(objRange)
+            res = ReleaseComObject(objRange)
             objRange = CType(objWkSheet.Cells(intCtr, COL_COLD_STREAM_NAME), Excel.Range)
             strCStName = objRange.Text.ToString()
 
-            res = Marshal.ReleaseComObject(objRange)
+            res = ReleaseComObject(objRange)
             objRange = CType(objWkSheet.Cells(intCtr, COL_COLD_STREAM_TYPE), Excel.Range)
             strCStType = objRange.Text.ToString()
             objFluidType = ParseFluidType(strCStType, False)
@@ -240,13 +240,13 @@ Public Class ExchangerFileReducer
                 decCStParT1 = 0
                 decCStParT2 = 1
             Else
-                res = Marshal.ReleaseComObject(objRange)
+                res = ReleaseComObject(objRange)
                 objRange = CType(objWkSheet.Cells(intCtr, COL_COLD_TEMPERATURE_INITIALE), Excel.Range)
                 strReadValue = objRange.Text.ToString()
                 If Not Decimal.TryParse(strReadValue, decCStParT1) Then
                     Return False
                 End If
-                res = Marshal.ReleaseComObject(objRange)
+                res = ReleaseComObject(objRange)
                 objRange = CType(objWkSheet.Cells(intCtr, COL_COLD_TEMPERATURE_FINALE), Excel.Range)
                 strReadValue = objRange.Text.ToString()
                 If Not Decimal.TryParse(strReadValue, decCStParT2) Then
@@ -254,7 +254,7 @@ Public Class ExchangerFileReducer
                 End If
             End If
 
-            res = Marshal.ReleaseComObject(objRange)
+            res = ReleaseComObject(objRange)
             objRange = CType(objWkSheet.Cells(intCtr, COL_COMMENTS), Excel.Range)
             strComment = objRange.Text.ToString()
 
@@ -297,23 +297,23 @@ Public Class ExchangerFileReducer
             ' The ID and name ranges are reacquired for the next row, which is then tested by the
             ' loop condition.
             intCtr += 1
-            res = Marshal.ReleaseComObject(idRange)
+            res = ReleaseComObject(idRange)
             idRange = CType(objWkSheet.Cells(intCtr, COL_ID), Excel.Range)
-            res = Marshal.ReleaseComObject(nameRange)
+            res = ReleaseComObject(nameRange)
             nameRange = CType(objWkSheet.Cells(intCtr, COL_NAME), Excel.Range)
         End While
 
         objWkBook.Close()
-        res = Marshal.ReleaseComObject(objRange)
+        res = ReleaseComObject(objRange)
         objRange = Nothing
-        res = Marshal.ReleaseComObject(idRange)
+        res = ReleaseComObject(idRange)
         idRange = Nothing
-        res = Marshal.ReleaseComObject(objWkSheet)
+        res = ReleaseComObject(objWkSheet)
         objWkSheet = Nothing
-        res = Marshal.ReleaseComObject(objWkBook)
+        res = ReleaseComObject(objWkBook)
         objWkBook = Nothing
         objExcelApp.Quit()
-        res = Marshal.ReleaseComObject(objExcelApp)
+        res = ReleaseComObject(objExcelApp)
         objExcelApp = Nothing
         ExcelParsing.COMCollect()
 

@@ -155,6 +155,7 @@ Public Class frmHeatExchangerDetails
         AddHandler cboHotFluidType.SelectedIndexChanged, AddressOf EquipmentChanged
         AddHandler cboHotFluid.SelectedIndexChanged, AddressOf HotFluidChanged
         AddHandler cboHotState.SelectedIndexChanged, AddressOf EquipmentChanged
+        AddHandler cboHotState.SelectedIndexChanged, AddressOf HotStateChanged
 
         AddHandler cboColdFluidType.SelectedIndexChanged, AddressOf EquipmentChanged
         AddHandler cboColdFluid.SelectedIndexChanged, AddressOf ColdFluidChanged

@@ -149,6 +149,7 @@ Public Class frmModuleGlobal
         AddHandler txtDT.Validated, AddressOf txtDT_TextChanged
         AddHandler txtDT.TextChanged, AddressOf Textbox_TextChanged
         AddHandler txtDT.KeyPress, AddressOf Key_Pressed
+        AddHandler UcCoolDTMin.ComboBox1.SelectedIndexChanged, AddressOf DTMinUnitChanged
 
         AddHandler panelHeatExchangers.FullScreen, AddressOf ShowFullScreen_Exchanger
         AddHandler panelStreams.FullScreen, AddressOf ShowFullScreen_Streams
@@ -324,15 +325,15 @@ Public Class frmModuleGlobal
 
     ''' <summary>
     ''' The unit control is kept read-only. It is unlocked only long enough to show the default
-    ''' temperature unit. The value is converted into that same unit before formatting, so the
+    ''' temperature-difference unit. The value is converted into that same unit before formatting, so the
     ''' number and the symbol always agree.
     ''' </summary>
     Private Sub RefreshDeltaT()
         UcCoolDTMin.ReadOnly = False
-        UcCoolDTMin.Button.Text = Me.mobjController.DefaultUnits(enumUnitType.Temperature).Symbol
-        UcCoolDTMin.ComboBox1.SelectedItem = Me.mobjController.DefaultUnits(enumUnitType.Temperature)
+        UcCoolDTMin.Button.Text = Me.mobjController.DefaultUnits(enumUnitType.DeltaTemperature).Symbol
+        UcCoolDTMin.ComboBox1.SelectedItem = Me.mobjController.DefaultUnits(enumUnitType.DeltaTemperature)
         UcCoolDTMin.ReadOnly = True
-        Me.txtDT.Text = UtilModule.FormatNumber(Me.mobjController.DeltaT.Value(Me.mobjController.DefaultUnits(enumUnitType.Temperature)), MINIMUM_DECIMAL_TEMPERATURE, Nothing)
+        Me.txtDT.Text = UtilModule.FormatNumber(Me.mobjController.DeltaT.Value(Me.mobjController.DefaultUnits(enumUnitType.DeltaTemperature)), MINIMUM_DECIMAL_TEMPERATURE, Nothing)
     End Sub
 
     Private Sub RefreshContributionMethod()
@@ -776,12 +777,12 @@ Public Class frmModuleGlobal
                 mobjController.DeltaT = New DeltaTemperature(10, DeltaTemperature.Unit.Celsius)
 
                 Me.UcCoolDTMin.ReadOnly = False
-                Me.UcCoolDTMin.Button.Text = Me.mobjController.DefaultUnits(enumUnitType.Temperature).Symbol
-                Me.UcCoolDTMin.ComboBox1.SelectedItem = Me.mobjController.DefaultUnits(enumUnitType.Temperature)
+                Me.UcCoolDTMin.Button.Text = Me.mobjController.DefaultUnits(enumUnitType.DeltaTemperature).Symbol
+                Me.UcCoolDTMin.ComboBox1.SelectedItem = Me.mobjController.DefaultUnits(enumUnitType.DeltaTemperature)
                 Me.UcCoolDTMin.ReadOnly = True
 
 
-                Me.txtDT.Text = UtilModule.FormatNumber(Me.mobjController.DeltaT.Value(Me.mobjController.DefaultUnits(enumUnitType.Temperature)), MINIMUM_DECIMAL_TEMPERATURE, Nothing)
+                Me.txtDT.Text = UtilModule.FormatNumber(Me.mobjController.DeltaT.Value(Me.mobjController.DefaultUnits(enumUnitType.DeltaTemperature)), MINIMUM_DECIMAL_TEMPERATURE, Nothing)
 
 
             Case AnalysisType.enumDutyType.IndividualContribution

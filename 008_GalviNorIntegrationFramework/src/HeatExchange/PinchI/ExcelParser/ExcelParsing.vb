@@ -1,5 +1,14 @@
 Namespace HeatExchange.PinchI.ExcelParser
 Public Module ExcelParsing
+    ''' <summary>
+    ''' Releases an Excel COM object; an object of a workbook reader that is not COM has nothing
+    ''' to release.
+    ''' </summary>
+    Public Function ReleaseComObject(ByVal o As Object) As Integer
+        If o Is Nothing OrElse Not System.Runtime.InteropServices.Marshal.IsComObject(o) Then Return 0
+        Return System.Runtime.InteropServices.Marshal.ReleaseComObject(o)
+    End Function
+
     Public Enum enumParseSelection
         Streams
         Exchangers
@@ -174,12 +183,12 @@ Public Module ExcelParsing
         For i = 1 To Workbook.Sheets.Count
             wSheet = CType(Workbook.Sheets.Item(i), Microsoft.Office.Interop.Excel.Worksheet)
             If wSheet.Name.ToUpper.Equals(Name.ToUpper) Then
-                intRefCount = System.Runtime.InteropServices.Marshal.ReleaseComObject(wSheet)
+                intRefCount = ReleaseComObject(wSheet)
                 wSheet = Nothing
                 res = i
                 Exit For
             End If
-            intRefCount = System.Runtime.InteropServices.Marshal.ReleaseComObject(wSheet)
+            intRefCount = ReleaseComObject(wSheet)
         Next
         wSheet = Nothing
         COMCollect()

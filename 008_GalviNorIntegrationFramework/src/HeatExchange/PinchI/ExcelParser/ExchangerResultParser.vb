@@ -71,7 +71,7 @@ Public Class ExchangerResultParser
             structResult.Name = strName
             ' Each Range is released before the variable is pointed at the next cell. Otherwise
             ' the COM reference is left behind and the Excel process may stay running after Quit.
-            intRetval = System.Runtime.InteropServices.Marshal.ReleaseComObject(xlsRange)
+            intRetval = ReleaseComObject(xlsRange)
             xlsRange = CType(exchangerSheet.Cells(lineNumber, COL_DELTAT), Excel.Range)
             strNum = xlsRange.Value.ToString
             If Decimal.TryParse(strNum, decDeltaT) = False Then
@@ -81,7 +81,7 @@ Public Class ExchangerResultParser
                 ' on Decimal rounds half to even, so 12.25 gives 12.2 and 1234.5 gives 1234.
                 structResult.DeltaT = Math.Round(decDeltaT, 1)
             End If
-            intRetval = System.Runtime.InteropServices.Marshal.ReleaseComObject(xlsRange)
+            intRetval = ReleaseComObject(xlsRange)
 
             xlsRange = CType(exchangerSheet.Cells(lineNumber, COL_HOTPINCH), Excel.Range)
             strNum = xlsRange.Value.ToString
@@ -97,7 +97,7 @@ Public Class ExchangerResultParser
             Else
                 structResult.HotPinchTemperature = Math.Round(decHotPinchTemp, 1)
             End If
-            intRetval = System.Runtime.InteropServices.Marshal.ReleaseComObject(xlsRange)
+            intRetval = ReleaseComObject(xlsRange)
 
             xlsRange = CType(exchangerSheet.Cells(lineNumber, COL_COLDPINCH), Excel.Range)
             strNum = xlsRange.Value.ToString
@@ -110,7 +110,7 @@ Public Class ExchangerResultParser
             Else
                 structResult.ColdPinchTemperature = Math.Round(decColdPinchTemp, 1)
             End If
-            intRetval = System.Runtime.InteropServices.Marshal.ReleaseComObject(xlsRange)
+            intRetval = ReleaseComObject(xlsRange)
             xlsRange = CType(exchangerSheet.Cells(lineNumber, COL_MINHOTTEMP), Excel.Range)
             strNum = xlsRange.Value.ToString
             If Decimal.TryParse(strNum, decMinTempHotUtil) = False Then
@@ -118,7 +118,7 @@ Public Class ExchangerResultParser
             Else
                 structResult.MinTemperatureForHotUtilityUsage = Math.Round(decMinTempHotUtil, 1)
             End If
-            intRetval = System.Runtime.InteropServices.Marshal.ReleaseComObject(xlsRange)
+            intRetval = ReleaseComObject(xlsRange)
             xlsRange = CType(exchangerSheet.Cells(lineNumber, COL_MAXCOLDTEMP), Excel.Range)
             strNum = xlsRange.Value.ToString
             If Decimal.TryParse(strNum, decMaxTempColdUtil) = False Then
@@ -126,7 +126,7 @@ Public Class ExchangerResultParser
             Else
                 structResult.MaxTemperatureForColdUtilityUsage = Math.Round(decMaxTempColdUtil, 1)
             End If
-            intRetval = System.Runtime.InteropServices.Marshal.ReleaseComObject(xlsRange)
+            intRetval = ReleaseComObject(xlsRange)
             xlsRange = CType(exchangerSheet.Cells(lineNumber, COL_HOTSTREAMLOAD), Excel.Range)
             strNum = xlsRange.Value.ToString
             If Decimal.TryParse(strNum, decHotLoad) = False Then
@@ -134,7 +134,7 @@ Public Class ExchangerResultParser
             Else
                 structResult.HotStreamLoad = Math.Round(decHotLoad, 0)
             End If
-            intRetval = System.Runtime.InteropServices.Marshal.ReleaseComObject(xlsRange)
+            intRetval = ReleaseComObject(xlsRange)
             xlsRange = CType(exchangerSheet.Cells(lineNumber, COL_COLDSTREAMLOAD), Excel.Range)
             strNum = xlsRange.Value.ToString
             If Decimal.TryParse(strNum, decColdLoad) = False Then
@@ -142,7 +142,7 @@ Public Class ExchangerResultParser
             Else
                 structResult.ColdstreamLoad = Math.Round(decColdLoad, 0)
             End If
-            intRetval = System.Runtime.InteropServices.Marshal.ReleaseComObject(xlsRange)
+            intRetval = ReleaseComObject(xlsRange)
 
             xlsRange = CType(exchangerSheet.Cells(lineNumber, COL_HOTUTILITY), Excel.Range)
             strNum = xlsRange.Value.ToString
@@ -155,7 +155,7 @@ Public Class ExchangerResultParser
             Else
                 structResult.MinimumHotUtility = Math.Round(decHotUtil, 0)
             End If
-            intRetval = System.Runtime.InteropServices.Marshal.ReleaseComObject(xlsRange)
+            intRetval = ReleaseComObject(xlsRange)
             xlsRange = CType(exchangerSheet.Cells(lineNumber, COL_COLDUTILITY), Excel.Range)
             strNum = xlsRange.Value.ToString
             If Decimal.TryParse(strNum, decColdUtil) = False Then
@@ -167,7 +167,7 @@ Public Class ExchangerResultParser
             Else
                 structResult.MinimumColdUtility = Math.Round(decColdUtil, 0)
             End If
-            intRetval = System.Runtime.InteropServices.Marshal.ReleaseComObject(xlsRange)
+            intRetval = ReleaseComObject(xlsRange)
 
             xlsRange = CType(exchangerSheet.Cells(lineNumber, COL_SCOPE), Excel.Range)
             strNum = xlsRange.Value.ToString
@@ -184,29 +184,29 @@ Public Class ExchangerResultParser
                 marrResults.Add(structResult)
             End If
             lineNumber += 1
-            intRetval = Runtime.InteropServices.Marshal.ReleaseComObject(xlsRange)
+            intRetval = ReleaseComObject(xlsRange)
             xlsRange = CType(exchangerSheet.Cells(lineNumber, COL_NAME), Excel.Range)
             ' A single blank row between entries is skipped, but two blank rows in a row end the
             ' table.
             If xlsRange.Text.ToString.Equals("") Then
                 lineNumber += 1
-                intRetval = System.Runtime.InteropServices.Marshal.ReleaseComObject(xlsRange)
+                intRetval = ReleaseComObject(xlsRange)
                 xlsRange = CType(exchangerSheet.Cells(lineNumber, COL_NAME), Excel.Range)
             End If
         End While
 
         ' COM objects are released innermost first (range, sheet, workbook, application) before
         ' the final collection.
-        intRetval = System.Runtime.InteropServices.Marshal.ReleaseComObject(xlsRange)
+        intRetval = ReleaseComObject(xlsRange)
         xlsRange = Nothing
-        intRetval = System.Runtime.InteropServices.Marshal.ReleaseComObject(exchangerSheet)
+        intRetval = ReleaseComObject(exchangerSheet)
         exchangerSheet = Nothing
         xlsWB.Close()
-        intRetval = System.Runtime.InteropServices.Marshal.ReleaseComObject(xlsWB)
+        intRetval = ReleaseComObject(xlsWB)
         xlsWB = Nothing
         xlsApp.Workbooks.Close()
         xlsApp.Quit()
-        intRetval = System.Runtime.InteropServices.Marshal.ReleaseComObject(xlsApp)
+        intRetval = ReleaseComObject(xlsApp)
         xlsApp = Nothing
 
         ExcelParsing.COMCollect()

@@ -92,62 +92,62 @@ Namespace HeatExchange.PinchI.ExcelParser
                 name = excelRange.Value.ToString()
                 ' Each Range from Cells is released before the variable is reassigned, so that no
                 ' COM reference to Excel is left behind.
-                result = System.Runtime.InteropServices.Marshal.ReleaseComObject(excelRange)
+                result = ReleaseComObject(excelRange)
                 excelRange = excelWorksheet.Cells(currentRow, COL_DELTAT)
                 ' A value that is not a number ends parsing with False, and the results added
                 ' before that row stay in the list.
                 If Not Decimal.TryParse(excelRange.Value.ToString(), deltaT) Then Return False
-                result = System.Runtime.InteropServices.Marshal.ReleaseComObject(excelRange)
+                result = ReleaseComObject(excelRange)
                 excelRange = excelWorksheet.Cells(currentRow, COL_HOTPINCH)
                 If Not Decimal.TryParse(excelRange.Value.ToString(), hotPinch) Then Return False
-                result = System.Runtime.InteropServices.Marshal.ReleaseComObject(excelRange)
+                result = ReleaseComObject(excelRange)
                 excelRange = excelWorksheet.Cells(currentRow, COL_COLDPINCH)
                 If Not Decimal.TryParse(excelRange.Value.ToString(), ColdPinch) Then Return False
-                result = System.Runtime.InteropServices.Marshal.ReleaseComObject(excelRange)
+                result = ReleaseComObject(excelRange)
                 excelRange = excelWorksheet.Cells(currentRow, COL_MINHOTUTILITY)
                 If Not Decimal.TryParse(excelRange.Value.ToString(), MinHotUtility) Then Return False
-                result = System.Runtime.InteropServices.Marshal.ReleaseComObject(excelRange)
+                result = ReleaseComObject(excelRange)
                 excelRange = excelWorksheet.Cells(currentRow, COL_MINCOLDUTILITY)
                 If Not Decimal.TryParse(excelRange.Value.ToString(), MinColdUtility) Then Return False
-                result = System.Runtime.InteropServices.Marshal.ReleaseComObject(excelRange)
+                result = ReleaseComObject(excelRange)
                 excelRange = excelWorksheet.Cells(currentRow, COL_POTENTIAL)
                 If Not Decimal.TryParse(excelRange.Value.ToString(), potential) Then Return False
-                result = System.Runtime.InteropServices.Marshal.ReleaseComObject(excelRange)
+                result = ReleaseComObject(excelRange)
                 excelRange = excelWorksheet.Cells(currentRow, COL_HEATRECOVERED)
                 If Not Decimal.TryParse(excelRange.Value.ToString(), heatRecovered) Then Return False
-                result = System.Runtime.InteropServices.Marshal.ReleaseComObject(excelRange)
+                result = ReleaseComObject(excelRange)
                 excelRange = excelWorksheet.Cells(currentRow, COL_HOTSTREAMLOAD)
                 If Not Decimal.TryParse(excelRange.Value.ToString(), hotStreamLoad) Then Return False
-                result = System.Runtime.InteropServices.Marshal.ReleaseComObject(excelRange)
+                result = ReleaseComObject(excelRange)
                 excelRange = excelWorksheet.Cells(currentRow, COL_COLDSTREAMLOAD)
                 If Not Decimal.TryParse(excelRange.Value.ToString(), coldStreamLoad) Then Return False
-                result = System.Runtime.InteropServices.Marshal.ReleaseComObject(excelRange)
+                result = ReleaseComObject(excelRange)
                 ' The arguments follow the column constants from COL_NAME to COL_COLDSTREAMLOAD.
                 pinchResults = New ExcelParsing.structExpectedPinchResult(name, deltaT, hotPinch, ColdPinch, MinHotUtility, MinColdUtility, potential, heatRecovered, hotStreamLoad, coldStreamLoad)
                 _Results.Add(pinchResults)
                 currentRow += 1
-                result = System.Runtime.InteropServices.Marshal.ReleaseComObject(excelRange)
+                result = ReleaseComObject(excelRange)
                 excelRange = excelWorksheet.Cells(currentRow, COL_NAME)
                 ' A single blank name row is skipped, so results may be separated by one empty
                 ' row. Two blank rows in a row end the list.
                 If excelRange.Text.ToString.Equals("") Then
                     currentRow += 1
-                    result = System.Runtime.InteropServices.Marshal.ReleaseComObject(excelRange)
+                    result = ReleaseComObject(excelRange)
                     excelRange = excelWorksheet.Cells(currentRow, COL_NAME)
                 End If
             End While
             ' References are released innermost first (range, sheet, workbook) and the application
             ' last, after Quit.
-            result = System.Runtime.InteropServices.Marshal.ReleaseComObject(excelRange)
+            result = ReleaseComObject(excelRange)
             excelRange = Nothing
-            result = System.Runtime.InteropServices.Marshal.ReleaseComObject(excelWorksheet)
+            result = ReleaseComObject(excelWorksheet)
             excelWorksheet = Nothing
             excelWorkbook.Close()
-            result = System.Runtime.InteropServices.Marshal.ReleaseComObject(excelWorkbook)
+            result = ReleaseComObject(excelWorkbook)
             excelWorkbook = Nothing
             excelApp.Workbooks.Close()
             excelApp.Quit()
-            result = System.Runtime.InteropServices.Marshal.ReleaseComObject(excelApp)
+            result = ReleaseComObject(excelApp)
             excelApp = Nothing
             ExcelParsing.COMCollect()
             Return True

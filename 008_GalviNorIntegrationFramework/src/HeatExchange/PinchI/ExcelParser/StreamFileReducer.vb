@@ -123,10 +123,10 @@ Namespace HeatExchange.PinchI.ExcelParser
                 ' Everything opened so far is released before returning, because the main cleanup
                 ' at the end is not reached on this path.
                 objExcelWorkbook.Close()
-                result = System.Runtime.InteropServices.Marshal.ReleaseComObject(objExcelWorkbook)
+                result = ReleaseComObject(objExcelWorkbook)
                 objExcelWorkbook = Nothing
                 objExcelApp.Quit()
-                result = System.Runtime.InteropServices.Marshal.ReleaseComObject(objExcelApp)
+                result = ReleaseComObject(objExcelApp)
                 objExcelApp = Nothing
                 ExcelParsing.COMCollect()
                 Return False
@@ -139,15 +139,15 @@ Namespace HeatExchange.PinchI.ExcelParser
             If Not Decimal.TryParse(excelRange.Text.ToString(), mdblDeltaT) Then StreamFileSucceeded = False 'Not a number
             ' Row 2 is a header row, so streams start at row 3.
             currentRow = 3
-            result = System.Runtime.InteropServices.Marshal.ReleaseComObject(excelRange)
+            result = ReleaseComObject(excelRange)
             excelRange = excelWorksheet.Cells(currentRow, COL_ACTIVITY)
             ' The activity column drives the loop. A row with a blank activity cell ends the list
             ' even if its name is filled in.
             While Not excelRange.Text.Equals("") And StreamFileSucceeded
-                result = System.Runtime.InteropServices.Marshal.ReleaseComObject(excelRange)
+                result = ReleaseComObject(excelRange)
                 excelRange = excelWorksheet.Cells(currentRow, COL_NAME)
                 streamName = excelRange.Text.ToString()
-                result = System.Runtime.InteropServices.Marshal.ReleaseComObject(excelRange)
+                result = ReleaseComObject(excelRange)
                 excelRange = excelWorksheet.Cells(currentRow, COL_STREAMTYPE)
                 ' The stream type text is kept in activity, and GenerateNewStream later receives
                 ' it as Type.
@@ -160,7 +160,7 @@ Namespace HeatExchange.PinchI.ExcelParser
                     deltaTMin = 1000
                     deltaTMax = 999
                 Else
-                    result = System.Runtime.InteropServices.Marshal.ReleaseComObject(excelRange)
+                    result = ReleaseComObject(excelRange)
                     excelRange = excelWorksheet.Cells(currentRow, COL_SUPPLYTEMPERATURE)
                     value = excelRange.Value.ToString()
                     ' deltaTMin holds the supply temperature and deltaTMax holds the target
@@ -169,7 +169,7 @@ Namespace HeatExchange.PinchI.ExcelParser
                         StreamFileSucceeded = False
                         Exit While
                     End If
-                    result = System.Runtime.InteropServices.Marshal.ReleaseComObject(excelRange)
+                    result = ReleaseComObject(excelRange)
                     excelRange = excelWorksheet.Cells(currentRow, COL_TARGETTEMPERATURE)
                     value = excelRange.Value.ToString()
                     If Not Decimal.TryParse(value, deltaTMax) Then
@@ -177,11 +177,11 @@ Namespace HeatExchange.PinchI.ExcelParser
                         Exit While
                     End If
                 End If
-                result = System.Runtime.InteropServices.Marshal.ReleaseComObject(excelRange)
+                result = ReleaseComObject(excelRange)
                 excelRange = excelWorksheet.Cells(currentRow, COL_HEATLOAD)
                 value = excelRange.Value.ToString()
                 If Not Decimal.TryParse(value, HeatLoad) Then
-                    result = System.Runtime.InteropServices.Marshal.ReleaseComObject(excelRange)
+                    result = ReleaseComObject(excelRange)
                     StreamFileSucceeded = False
                     Exit While
                 Else
@@ -191,15 +191,15 @@ Namespace HeatExchange.PinchI.ExcelParser
                 ' The values are rounded before the units are attached. With NumberOfDigits 1, a
                 ' supply of 150.04 becomes 150.0.
                 newStream = GenerateNewStream(streamName, Math.Round(deltaTMin, mintNbdigits), Math.Round(deltaTMax, mintNbdigits), Math.Round(HeatLoad, mintNbdigits), activity)
-                result = System.Runtime.InteropServices.Marshal.ReleaseComObject(excelRange)
+                result = ReleaseComObject(excelRange)
                 excelRange = excelWorksheet.Cells(currentRow, COL_HEATRATE)
                 value = excelRange.Value.ToString()
                 If Not Decimal.TryParse(value, shift_temperature) Then
-                    result = System.Runtime.InteropServices.Marshal.ReleaseComObject(excelRange)
+                    result = ReleaseComObject(excelRange)
                     StreamFileSucceeded = False
                     Exit While
                 End If
-                result = System.Runtime.InteropServices.Marshal.ReleaseComObject(excelRange)
+                result = ReleaseComObject(excelRange)
                 excelRange = excelWorksheet.Cells(currentRow, COL_ACTIVITY)
                 value = excelRange.Text.ToString()
                 ' Only the text "off", in any letter case, unchecks the stream. Any other
@@ -214,20 +214,20 @@ Namespace HeatExchange.PinchI.ExcelParser
                 If mobjStreams.Contains(newStream.Name) Then newStream.Name = FindNewStreamName(newStream.Name, mobjStreams)
                 mobjStreams.Add(newStream)
                 currentRow += 1
-                result = System.Runtime.InteropServices.Marshal.ReleaseComObject(excelRange)
+                result = ReleaseComObject(excelRange)
                 ' This fetches the next row's activity cell for the loop test.
                 excelRange = excelWorksheet.Cells(currentRow, COL_ACTIVITY)
             End While
-            result = System.Runtime.InteropServices.Marshal.ReleaseComObject(excelRange)
+            result = ReleaseComObject(excelRange)
             excelRange = Nothing
-            result = System.Runtime.InteropServices.Marshal.ReleaseComObject(excelWorksheet)
+            result = ReleaseComObject(excelWorksheet)
             excelWorksheet = Nothing
             objExcelWorkbook.Close()
-            result = System.Runtime.InteropServices.Marshal.ReleaseComObject(objExcelWorkbook)
+            result = ReleaseComObject(objExcelWorkbook)
             objExcelWorkbook = Nothing
             objExcelApp.Workbooks.Close()
             objExcelApp.Quit()
-            result = System.Runtime.InteropServices.Marshal.ReleaseComObject(objExcelApp)
+            result = ReleaseComObject(objExcelApp)
             objExcelApp = Nothing
             ExcelParsing.COMCollect()
             Return StreamFileSucceeded
