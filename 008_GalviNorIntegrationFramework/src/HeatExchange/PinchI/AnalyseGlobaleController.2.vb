@@ -333,8 +333,8 @@ Partial Public Class AnalyseGlobaleController
 #Region "Constructors"
 
     ''' <summary>
-    ''' Without a main controller: the one the project file reads (the main controller then builds
-    ''' its own from it), and the one the workbook readers calculate with in the default units.
+    ''' For the XML serializer and for the Excel readers, which use a bare controller to work out
+    ''' scopes; New(AnalyseGlobaleData, MainController) builds the working controller from it.
     ''' </summary>
     Public Sub New()
         MyBase.New(Nothing)

@@ -281,8 +281,8 @@ Namespace HeatExchange.PinchI
                     Exit Sub
                 End If
 
-                ' The formulas work on these local flows, in kg/s like the fields, and each computed
-                ' flow is stored back in its field. Where a flow is unknown, the value read from
+                ' The formulas work on these local flows (kg/s, as read), and each computed flow is
+                ' stored back in its field. Where a flow is unknown, the value read from
                 ' the stream only fills this local until the branch overwrites it.
                 decHotFlowRate = mdecHotFlowRate
                 decColdFlowRate = mdecColdFlowRate

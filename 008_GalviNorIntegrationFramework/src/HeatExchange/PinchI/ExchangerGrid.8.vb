@@ -157,7 +157,7 @@ Partial Public Class ExchangerGrid
 
 
     ''' <summary>
-    ''' The data and extraction modes tick the selected rows in the grid, then report them.
+    ''' Data (design) and Extraction (utility system) modes tick the selected rows in the grid, then report them.
     ''' Analysis mode leaves the grid unchanged and only reports through IgnoreListUpdated. Any
     ''' other mode does nothing.
     ''' </summary>
@@ -182,7 +182,7 @@ Partial Public Class ExchangerGrid
     End Sub
 
     ''' <summary>
-    ''' Mirror of OnCheckRows: rows are unticked in the data and extraction modes, and Analysis
+    ''' Mirror of OnCheckRows: rows are unticked in Data and Extraction modes, and Analysis
     ''' mode reports IsSelected False.
     ''' </summary>
     Protected Sub OnUncheckRows()
