@@ -111,6 +111,16 @@ Namespace HeatExchange.HeatRecovery
 #End Region
 
 #Region "Creator"
+        ''' <summary>
+        ''' For the XML serializer (the project file and its cache): the two models and no main
+        ''' controller; the main controller takes the streams over through the copy constructor.
+        ''' </summary>
+        Public Sub New()
+            MyBase.New(Nothing)
+            Me.mobjModelBase = New HeatRecoveryModel(Me, False)
+            Me.mobjModelProposed = New HeatRecoveryModel(Me, True)
+        End Sub
+
         Public Sub New(ByRef MainController As BaseMainController)
             MyBase.New(MainController)
             Me.mobjModelBase = New HeatRecoveryModel(Me, False)
