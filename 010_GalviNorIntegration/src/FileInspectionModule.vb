@@ -426,9 +426,9 @@ Module FileInspectionModule
             ' opening tag. StartCompressor stays valid, so the next search from
             ' StartCompressor + 1 reaches the following entry.
             RefrigerationStringWork = RefrigerationStringWork.Remove(StartCompressorCapacity + "<CompressorType>".Length, TemporaryEnumStringValue.Length)
-            ' When the text parses to Custom, the original text is written back as it was.
+            ' When the text parses to None, the original text is written back as it was.
             ' Otherwise it is replaced by the ToString name of the parsed value.
-            If Not Parser.CompressorType.Custom = Parser.ParseCompressorType(TemporaryEnumStringValue) Then
+            If Not Parser.CompressorType.None = Parser.ParseCompressorType(TemporaryEnumStringValue) Then
                 TemporaryEnumStringValue = Parser.ParseCompressorType(TemporaryEnumStringValue).ToString
             End If
             RefrigerationStringWork = RefrigerationStringWork.Insert(StartCompressorCapacity + "<CompressorType>".Length, TemporaryEnumStringValue)
@@ -451,8 +451,8 @@ Module FileInspectionModule
             TemporaryEnumStringValue = RefrigerationStringWork.Substring(StartRefrigerant + ("<Refrigerant>").Length, EndRefrigerant - StartRefrigerant - ("<Refrigerant>").Length)
             RefrigerationStringWork = RefrigerationStringWork.Remove(StartRefrigerant + "<Refrigerant>".Length, TemporaryEnumStringValue.Length)
             ' Both sides are compared as integers through CInt, so only the underlying values
-            ' of Refrigerant.Custom and the parsed result count.
-            If CInt(Refrigerant.Custom) <> CInt(Parser.ParseRefrigerant(TemporaryEnumStringValue)) Then
+            ' of Refrigerant.None and the parsed result count.
+            If CInt(GalviNor.Physics.Refrigerants.Refrigerant.None) <> CInt(Parser.ParseRefrigerant(TemporaryEnumStringValue)) Then
                 TemporaryEnumStringValue = Parser.ParseRefrigerant(TemporaryEnumStringValue).ToString
             End If
             RefrigerationStringWork = RefrigerationStringWork.Insert(StartRefrigerant + "<Refrigerant>".Length, TemporaryEnumStringValue)
@@ -474,7 +474,7 @@ Module FileInspectionModule
             EndCalculationMethod = RefrigerationStringWork.IndexOf("</CalculationMethod>", StartCalculationMethod)
             TemporaryEnumStringValue = RefrigerationStringWork.Substring(StartCalculationMethod + ("<CalculationMethod>").Length, EndCalculationMethod - StartCalculationMethod - ("<CalculationMethod>").Length)
             RefrigerationStringWork = RefrigerationStringWork.Remove(StartCalculationMethod + "<CalculationMethod>".Length, TemporaryEnumStringValue.Length)
-            If Not Parser.CompressorEfficiencyCalculation.Custom = Parser.ParseCompressorEfficiencyCalculation(TemporaryEnumStringValue) Then
+            If Not Parser.CompressorEfficiencyCalculation.None = Parser.ParseCompressorEfficiencyCalculation(TemporaryEnumStringValue) Then
                 TemporaryEnumStringValue = Parser.ParseCompressorEfficiencyCalculation(TemporaryEnumStringValue).ToString
             End If
             RefrigerationStringWork = RefrigerationStringWork.Insert(StartCalculationMethod + "<CalculationMethod>".Length, TemporaryEnumStringValue)
@@ -519,8 +519,8 @@ Module FileInspectionModule
             EndCalculationMethod = RefrigerationStringWork.IndexOf("</CalculationMethod>", StartCalculationMethod)
             TemporaryEnumStringValue = RefrigerationStringWork.Substring(StartCalculationMethod + ("<CalculationMethod>").Length, EndCalculationMethod - StartCalculationMethod - ("<CalculationMethod>").Length)
             RefrigerationStringWork = RefrigerationStringWork.Remove(StartCalculationMethod + "<CalculationMethod>".Length, TemporaryEnumStringValue.Length)
-            ' Here SatteliteSteamConsumption is the result that keeps the text as it was.
-            If Not Parser.SuperchargerCalculationMethod.SatteliteSteamConsumption = Parser.ParseSuperchargerCalculationMethod(TemporaryEnumStringValue) Then
+            ' Here None is the result that keeps the text as it was.
+            If Not Parser.SuperchargerCalculationMethod.None = Parser.ParseSuperchargerCalculationMethod(TemporaryEnumStringValue) Then
                 TemporaryEnumStringValue = Parser.ParseSuperchargerCalculationMethod(TemporaryEnumStringValue).ToString
             End If
             RefrigerationStringWork = RefrigerationStringWork.Insert(StartCalculationMethod + "<CalculationMethod>".Length, TemporaryEnumStringValue)
@@ -561,7 +561,7 @@ Module FileInspectionModule
             EndType_Compressor = CompressedAirString.IndexOf("</Type_Compressor>", StartType_Compressor)
             TemporaryItemStringValue = CompressedAirString.Substring(StartType_Compressor + ("<Type_Compressor>").Length, EndType_Compressor - StartType_Compressor - ("<Type_Compressor>").Length)
             CompressedAirString = CompressedAirString.Remove(StartType_Compressor + "<Type_Compressor>".Length, TemporaryItemStringValue.Length)
-            If Not Parser.CompressorType.Custom = Parser.ParseCompressorType(TemporaryItemStringValue) Then
+            If Not Parser.CompressorType.None = Parser.ParseCompressorType(TemporaryItemStringValue) Then
                 TemporaryItemStringValue = Parser.ParseCompressorType(TemporaryItemStringValue).ToString
             End If
             CompressedAirString = CompressedAirString.Insert(StartType_Compressor + "<Type_Compressor>".Length, TemporaryItemStringValue)
@@ -580,7 +580,7 @@ Module FileInspectionModule
             EndModulationStrategy = CompressedAirString.IndexOf("</ModulationStrategy>", StartModulationStrategy)
             TemporaryItemStringValue = CompressedAirString.Substring(StartModulationStrategy + ("<ModulationStrategy>").Length, EndModulationStrategy - StartModulationStrategy - ("<ModulationStrategy>").Length)
             CompressedAirString = CompressedAirString.Remove(StartModulationStrategy + "<ModulationStrategy>".Length, TemporaryItemStringValue.Length)
-            If CInt(ModulationStrategy.Custom) <> CInt(Parser.ParseModulationStrategy(TemporaryItemStringValue)) Then
+            If CInt(ModulationStrategy.None) <> CInt(Parser.ParseModulationStrategy(TemporaryItemStringValue)) Then
                 TemporaryItemStringValue = Parser.ParseModulationStrategy(TemporaryItemStringValue).ToString
             End If
             CompressedAirString = CompressedAirString.Insert(StartModulationStrategy + "<ModulationStrategy>".Length, TemporaryItemStringValue)
@@ -600,7 +600,7 @@ Module FileInspectionModule
             EndCalculationMethod = CompressedAirString.IndexOf("</CalculationMethod>", StartCalculationMethod)
             TemporaryItemStringValue = CompressedAirString.Substring(StartCalculationMethod + ("<CalculationMethod>").Length, EndCalculationMethod - StartCalculationMethod - ("<CalculationMethod>").Length)
             CompressedAirString = CompressedAirString.Remove(StartCalculationMethod + "<CalculationMethod>".Length, TemporaryItemStringValue.Length)
-            If Not Parser.CalculationMethod.Custom = Parser.ParseCalculationMethod(TemporaryItemStringValue) Then
+            If Not Parser.CalculationMethod.None = Parser.ParseCalculationMethod(TemporaryItemStringValue) Then
                 TemporaryItemStringValue = Parser.ParseCalculationMethod(TemporaryItemStringValue).ToString
             End If
             CompressedAirString = CompressedAirString.Insert(StartCalculationMethod + "<CalculationMethod>".Length, TemporaryItemStringValue)
@@ -620,7 +620,7 @@ Module FileInspectionModule
             EndGasType = CompressedAirString.IndexOf("</GasType>", StartGasType)
             TemporaryItemStringValue = CompressedAirString.Substring(StartGasType + ("<GasType>").Length, EndGasType - StartGasType - ("<GasType>").Length)
             CompressedAirString = CompressedAirString.Remove(StartGasType + "<GasType>".Length, TemporaryItemStringValue.Length)
-            If CInt(Parser.EnumGasType.Custom) <> CInt(Parser.ParseGasType(TemporaryItemStringValue)) Then
+            If CInt(Parser.EnumGasType.None) <> CInt(Parser.ParseGasType(TemporaryItemStringValue)) Then
                 TemporaryItemStringValue = Parser.ParseGasType(TemporaryItemStringValue).ToString
             End If
             CompressedAirString = CompressedAirString.Insert(StartGasType + "<GasType>".Length, TemporaryItemStringValue)

@@ -427,9 +427,7 @@ Partial Public Class MainController
             lDefaultUnits.Add(enumUnitType.SpecificHeat, UnitUtil.SymbolToUnit(mDefaultUnitSpecificHeat.CurrentUnitSymbol, SpecificHeat.Unit.BaseUnit))
             lDefaultUnits.Add(enumUnitType.SpecificConsumptionCompressedAir, UnitUtil.SymbolToUnit(mDefaultUnitSpecificConsumptionCompressedAir.CurrentUnitSymbol, SpecificConsumptionCompressedAir.Unit.BaseUnit))
             lDefaultUnits.Add(enumUnitType.SteamProduction, UnitUtil.SymbolToUnit(mDefaultUnitSteamProduction.CurrentUnitSymbol, SteamProduction.Unit.BaseUnit))
-            ' The refrigeration specific consumption unit is stored under the
-            ' SpecificConsumption key, not under a key of its own name.
-            lDefaultUnits.Add(enumUnitType.SpecificConsumption, UnitUtil.SymbolToUnit(mDefaultUnitSpecificConsumptionRefrigeration.CurrentUnitSymbol, SpecificConsumptionRefrigeration.Unit.BaseUnit))
+            lDefaultUnits.Add(enumUnitType.SpecificConsumptionRefrigeration, UnitUtil.SymbolToUnit(mDefaultUnitSpecificConsumptionRefrigeration.CurrentUnitSymbol, SpecificConsumptionRefrigeration.Unit.BaseUnit))
 
             lDefaultUnits.Add(enumUnitType.VolumeFlowLiquid, UnitUtil.SymbolToUnit(mDefaultUnitVolumeFlowLiquid.CurrentUnitSymbol, VolumeFlowLiquid.Unit.BaseUnit))
             lDefaultUnits.Add(enumUnitType.VolumeFlowGas, UnitUtil.SymbolToUnit(mDefaultUnitVolumeFlowGas.CurrentUnitSymbol, VolumeFlowGas.Unit.BaseUnit))

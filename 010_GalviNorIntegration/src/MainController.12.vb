@@ -80,7 +80,7 @@ Partial Public Class MainController
                 End Using
             End Using
 
-            Using objZipFile As New ZipFile()
+            Using objZipFile As New Ionic.Zip.ZipFile()
                 objZipFile.AddDirectory(GetWorkspacePath())
                 objZipFile.Save(mstrDefaultFilePath)
             End Using

@@ -149,7 +149,7 @@ Partial Public Class MainController
     Private Sub ExtractWorkspaceCompressedFile()
         Dim strWorkspacePath As String = GetWorkspacePath() + Path.DirectorySeparatorChar
         Dim strFullWorkspacePath As String = Path.GetFullPath(strWorkspacePath)
-        Using objZipFile As ZipFile = Ionic.Zip.ZipFile.Read(mstrDefaultFilePath)
+        Using objZipFile As Ionic.Zip.ZipFile = Ionic.Zip.ZipFile.Read(mstrDefaultFilePath)
             For Each objEntry As ZipEntry In objZipFile
                 Dim strTargetPath As String = Path.GetFullPath(Path.Combine(strFullWorkspacePath, objEntry.FileName))
                 ' Every entry is checked before anything is extracted, so one entry whose path
@@ -213,7 +213,7 @@ Partial Public Class MainController
     Private Function IsWorkspaceCompressedFile() As Boolean
         Try
             ' Read throws for a file that is not a zip archive, and any exception means False.
-            Using objZipFile As ZipFile = Ionic.Zip.ZipFile.Read(mstrDefaultFilePath)
+            Using objZipFile As Ionic.Zip.ZipFile = Ionic.Zip.ZipFile.Read(mstrDefaultFilePath)
                 If Ionic.Zip.ZipFile.IsZipFile(mstrDefaultFilePath) Then
                     Return True
                 End If

@@ -245,9 +245,9 @@ Partial Public Class MainController
                     If Not mobjCompressionController Is Nothing Then objList.AddRange(mobjCompressionController.GenerateHeatExchangers(objItem.IsProposed))
                 Case enumHeatRecoveryModule.Refrigeration
                     If Not mobjRefrigerationController Is Nothing Then objList.AddRange(mobjRefrigerationController.GenerateHeatExchangers(objItem.IsProposed))
-                Case enumHeatRecoveryModule.OtherEquipment
+                Case enumHeatRecoveryModule.HeatRecovery
                     If Not mobjHeatRecoveryController Is Nothing Then objList.AddRange(mobjHeatRecoveryController.GenerateHeatExchangers(objItem.IsProposed))
-                Case enumHeatRecoveryModule.GeneralHeatRecovery
+                Case enumHeatRecoveryModule.None
             End Select
         Next
         Return objList

@@ -216,7 +216,7 @@ Partial Public Class MainController
     End Sub
 
     Public Sub OpenHXTool()
-        Dim HXToolPath As String = Application.StartupPath & Path.DirectorySeparatorChar & "HXTool" & Path.DirectorySeparatorChar
+        Dim HXToolPath As String = System.Windows.Forms.Application.StartupPath & Path.DirectorySeparatorChar & "HXTool" & Path.DirectorySeparatorChar
         Dim HXToolFilename As String = "HXTool.exe"
         Dim Arguments As String = "integration " & GetLanguageResources() & " " & GetWorkspacePath()
 

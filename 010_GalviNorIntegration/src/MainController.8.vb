@@ -41,19 +41,19 @@ Partial Public Class MainController : Inherits BaseMainController : Implements I
     Public Overrides Sub RemoveItemFromErrorLog(ByVal Name As String, Optional ByVal InBase As Boolean = True, Optional ByVal InProposed As Boolean = True)
         Dim args As New Stack(Of Framework.BaseFramework.ValidationItem)
 
-        args.Push(New Framework.BaseFramework.ValidationItem(Name, "", -1, -1))
-        MyBase.AddErrorLog(args)
+        args.Push(New Framework.BaseFramework.ValidationItem(Name, "", -1, CType(-1, BaseEquipmentType)))
+        AddErrorLog(args)
 
         If InBase = True Then
             args = New Stack(Of Framework.BaseFramework.ValidationItem)
-            args.Push(New Framework.BaseFramework.ValidationItem(Name & LanguageResources.ResourcesUtil.GetString(STR_BASE_SMALL), "", -1, -1))
-            MyBase.AddErrorLog(args)
+            args.Push(New Framework.BaseFramework.ValidationItem(Name & LanguageResources.ResourcesUtil.GetString(STR_BASE_SMALL), "", -1, CType(-1, BaseEquipmentType)))
+            AddErrorLog(args)
         End If
 
         If InProposed = True Then
             args = New Stack(Of Framework.BaseFramework.ValidationItem)
-            args.Push(New Framework.BaseFramework.ValidationItem(Name & LanguageResources.ResourcesUtil.GetString(STR_PROPOSED_SMALL), "", -1, -1))
-            MyBase.AddErrorLog(args)
+            args.Push(New Framework.BaseFramework.ValidationItem(Name & LanguageResources.ResourcesUtil.GetString(STR_PROPOSED_SMALL), "", -1, CType(-1, BaseEquipmentType)))
+            AddErrorLog(args)
         End If
     End Sub
 

@@ -9,6 +9,7 @@ Imports GalviNor.Integration.Framework.HeatExchange.PinchI
 Imports GalviNor.Integration.Framework.Libraries_Common
 Imports GalviNor.Integration.Framework.GeneralInfo
 Imports GalviNor.Integration.Framework.HeatExchange.PinchII
+Imports GalviNor.Integration.Framework.ToolsOptions
 Imports GalviNor.Integration.LanguageResources
 Imports SandDock
 Imports TD.SandBar
@@ -42,7 +43,6 @@ Partial Public Class MainController
     Private mfrmErrorLog As frmErrorLog
     Private mCurrentFocusForm As Form
 
-    Private menumProjectMode As enumProjectMode
     Private mstrVerticalMenuSelectedItemName As String = ""
 
     Private mobjBoilerController As BoilerRoomController
@@ -99,7 +99,6 @@ Partial Public Class MainController
     Private mobjVisibilityManager As VisibilityManager
 
     Private menumColorTheme As GalviNor.Util.Form.ColorThemeType = GalviNor.Util.Form.ColorThemeType.Auto
-    Private menumTemporaryFilter As GalviNor.Integration.Framework.HeatExchange.PinchI.AnalysisType.enumExtractionFilter = GalviNor.Integration.Framework.HeatExchange.PinchI.AnalysisType.enumExtractionFilter.enumADP
     Private marrOpenTabs As List(Of String) = New List(Of String)
 
     Private mboolAdmin As Boolean = True

@@ -73,7 +73,7 @@ Partial Public Class MainController
         End If
 
         'Add hr stream equipments to list
-        ResultList.Add(Parser.HeatRecoveryStepToString(Framework.BaseFramework.Parser.enumHeatRecoveryStep.HeatStreams))
+        ResultList.Add(Parser.HeatRecoveryStepToString(Framework.BaseFramework.Parser.enumHeatRecoveryStep.OtherHeatRecovery))
 
         Return ResultList
     End Function
@@ -329,7 +329,7 @@ Partial Public Class MainController
                 ' under the equipment name.
                 Dim log As Stack(Of BaseFramework.ValidationItem) = New Stack(Of ValidationItem)
 
-                log.Push(New ValidationItem(EquipmentName, -1))
+                log.Push(New ValidationItem(EquipmentName, CType(-1, BaseEquipmentType)))
 
                 AddErrorLog(log)
             End If
@@ -340,7 +340,7 @@ Partial Public Class MainController
     ''' Builds the NTU calculator inputs from base and proposed equipment and their recovery
     ''' streams. Any side that is missing gets -1 placeholders.
     ''' </summary>
-    Private Function UpdateNTUCalculator(ByVal EquipmentName As String, _
+    Private Overloads Function UpdateNTUCalculator(ByVal EquipmentName As String, _
                                          ByVal BaseEquip As HeatExchange.HeatExchanger.NTU.INTUEquipment, _
                                          ByVal ProposedEquip As HeatExchange.HeatExchanger.NTU.INTUEquipment, _
                                          ByVal BaseStream As HeatExchange.Stream.HeatRecoveryStream, _
