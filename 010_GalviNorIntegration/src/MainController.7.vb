@@ -156,7 +156,13 @@ Partial Public Class MainController
         lstResult = New List(Of Control)
         lstResult.Add(NavigationPaneBuilder.CreateGroupBox(ResourcesUtil.GetString(7134), mobjPinchIIController.CreateProjectsBox(Reinitialize), New Size(100, 100)))
         lstResult.Add(NavigationPaneBuilder.CreateGroupBox(ResourcesUtil.GetString(30005), mobjPinchIIController.CreateOthersBox(Reinitialize), New Size(100, 80)))
-        lstResult.Add(NavigationPaneBuilder.CreateGroupBox(ResourcesUtil.GetString(13021), mobjPinchIIController.CreateNetworksTree, New Size(100, 300)))
+        Dim objNetworksTree As Control = Nothing
+        Try
+            objNetworksTree = mobjPinchIIController.CreateNetworksTree
+        Catch ex As IO.FileNotFoundException
+            ' The networks tree is a WPF control: without WPF (Mono) its group stays empty.
+        End Try
+        lstResult.Add(NavigationPaneBuilder.CreateGroupBox(ResourcesUtil.GetString(13021), objNetworksTree, New Size(100, 300)))
         ' The pinch tab uses PinchProject for its small icon and PinchAnalysis for its large one.
         NavigationPaneBuilder.CreateNavigationPaneTab(mfrmMain.NaviBar1, ResourcesUtil.GetString(STR_PINCH_ANALYSIS), EquipmentTypetoImage(BaseEquipmentType.PinchProject, enumImageSize.SIZE_16x16), EquipmentTypetoImage(BaseEquipmentType.PinchAnalysis, enumImageSize.SIZE_32x32), lstResult)
 
