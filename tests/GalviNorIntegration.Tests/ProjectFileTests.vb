@@ -35,7 +35,8 @@ Public Class ProjectFileTests
     End Function
 
     ''' <summary>
-    ''' Answers the next dialog box (message box or form) that shows on this thread.
+    ''' Answers the next dialog box (message box or form) that shows on this thread; disposing the
+    ''' timer returned withdraws the answer.
     ''' </summary>
     Friend Shared Function AnswerNextDialog(Answer As Action(Of Form)) As Timer
         Dim objTimer As New Timer With {.Interval = 100}
@@ -43,7 +44,13 @@ Public Class ProjectFileTests
                                       For Each objForm As Form In Application.OpenForms
                                           If objForm.Modal Then
                                               objTimer.Stop()
-                                              Answer(objForm)
+                                              Try
+                                                  Answer(objForm)
+                                              Catch
+                                                  ' A failed answer still closes the dialog, so the test fails instead of waiting.
+                                                  objForm.DialogResult = DialogResult.Cancel
+                                                  Throw
+                                              End Try
                                               Return
                                           End If
                                       Next
@@ -82,18 +89,19 @@ Public Class ProjectFileTests
         Dim strFileName As String = SaveProject(NewProject("Plant C"))
         Dim objController As New MainController()
         ' A new controller may ask whether to save its empty project first.
-        Dim objTimer As Timer = AnswerNextDialog(Sub(objForm) objForm.DialogResult = DialogResult.No)
-        objController.OpenPreviousFile_Click(New Control() With {.Tag = strFileName}, EventArgs.Empty)
-        objTimer.Stop()
+        Using AnswerNextDialog(Sub(objForm) objForm.DialogResult = DialogResult.No)
+            objController.OpenPreviousFile_Click(New Control() With {.Tag = strFileName}, EventArgs.Empty)
+        End Using
         Assert.Equal(DialogResult.No, objController.NeedSaving())
 
         objController.GeneralInformations.ProjectName = "Plant D"
         Dim boolAsked As Boolean = False
-        AnswerNextDialog(Sub(objForm)
-                             boolAsked = True
-                             objForm.DialogResult = DialogResult.Cancel
-                         End Sub)
-        Assert.Equal(DialogResult.Cancel, objController.NeedSaving())
+        Using AnswerNextDialog(Sub(objForm)
+                                   boolAsked = True
+                                   objForm.DialogResult = DialogResult.Cancel
+                               End Sub)
+            Assert.Equal(DialogResult.Cancel, objController.NeedSaving())
+        End Using
         Assert.True(boolAsked)
     End Sub
 
@@ -103,8 +111,9 @@ Public Class ProjectFileTests
         Dim objController As New MainController()
         objController.DefaultFilename = strFileName
         ' The open dialog starts on the default file name: its Open button takes it.
-        AnswerNextDialog(Sub(objForm) FindButton(objForm, "Open").PerformClick())
-        objController.OpenProject()
+        Using AnswerNextDialog(Sub(objForm) FindButton(objForm, "Open").PerformClick())
+            objController.OpenProject()
+        End Using
 
         Assert.Contains(strFileName, objController.GetRecentProjectsList())
         Assert.Equal("Plant E", objController.GeneralInformations.ProjectName)

@@ -13,16 +13,27 @@ Public Class ToolsOptionsTests
     Private Shared Function ShowOptions(Choose As Action(Of Form), Button As String) As MainController
         Dim objController As New MainController()
         Dim objOptions As New ToolsOptionsController(objController)
-        ProjectFileTests.AnswerNextDialog(Sub(objForm)
-                                              Choose(objForm)
-                                              CType(objForm.Controls.Find(Button, True)(0), Button).PerformClick()
-                                          End Sub)
-        objOptions.ShowOptionsForm()
+        Using ProjectFileTests.AnswerNextDialog(Sub(objForm)
+                                                    Choose(objForm)
+                                                    Click(objForm, Button)
+                                                End Sub)
+            objOptions.ShowOptionsForm()
+        End Using
         Return objController
     End Function
 
+    ''' <summary>
+    ''' Shows the tab that holds the control, as a user would, then clicks it (buttons and radio
+    ''' buttons both have PerformClick; a control on a hidden tab ignores it).
+    ''' </summary>
     Private Shared Sub Click(objForm As Form, Name As String)
-        CType(objForm.Controls.Find(Name, True)(0), ButtonBase).PerformClick()
+        Dim objControl As Object = objForm.Controls.Find(Name, True)(0)
+        Dim objParent As Control = CType(objControl, Control).Parent
+        While objParent IsNot Nothing
+            If TypeOf objParent Is TabPage Then CType(objParent.Parent, TabControl).SelectedTab = CType(objParent, TabPage)
+            objParent = objParent.Parent
+        End While
+        objControl.PerformClick()
     End Sub
 
     <Fact>
