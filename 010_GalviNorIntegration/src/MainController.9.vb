@@ -163,8 +163,8 @@ Inherits BaseMainController
       Controller = FindEquipmentController(SanitizeBlowdownName(EquipmentName))
       ' A -1 temperature is the "no result" value. TypeOf on Nothing is False, so an unknown name
       ' also lands here.
-      If Not TypeOf Controller Is IUtilityController Then Return New Units.Temperature(-1)
-      Return CType(Controller, IUtilityController).CalculateNTU_StreamTout(EquipmentName)
+      If Not TypeOf Controller Is AUtilityController Then Return New Units.Temperature(-1)
+      Return CType(Controller, AUtilityController).CalculateNTU_StreamTout(EquipmentName)
    End Function
 
    ''' <summary>

@@ -258,7 +258,7 @@ Partial Public Class MainController
             ' Validation is logged only when both base and proposed parts name a stream.
             ' Otherwise the calculator is stored without a check.
             If _base_bd IsNot Nothing And _proposed_bd IsNot Nothing Then
-                If Not IsNullOrEmptyString(_base_bd.BlowdownFlash.StreamName) And Not IsNullOrEmptyString(_proposed_bd.BlowdownFlash.StreamName) Then
+                If Not UtilModule.IsNullOrEmptyString(_base_bd.BlowdownFlash.StreamName) And Not UtilModule.IsNullOrEmptyString(_proposed_bd.BlowdownFlash.StreamName) Then
                     AddErrorLog(_proposed_bd.BlowdownFlash.NTUCalculator.Validate(EquipmentName))
                 End If
             End If
@@ -279,7 +279,7 @@ Partial Public Class MainController
 
             ' Same rule for the liquid part as for the flash part.
             If _base_bd IsNot Nothing And _proposed_bd IsNot Nothing Then
-                If Not IsNullOrEmptyString(_base_bd.BlowdownLiquid.StreamName) And Not IsNullOrEmptyString(_proposed_bd.BlowdownLiquid.StreamName) Then
+                If Not UtilModule.IsNullOrEmptyString(_base_bd.BlowdownLiquid.StreamName) And Not UtilModule.IsNullOrEmptyString(_proposed_bd.BlowdownLiquid.StreamName) Then
                     AddErrorLog(_proposed_bd.BlowdownLiquid.NTUCalculator.Validate(EquipmentName))
                 End If
             End If
@@ -319,7 +319,7 @@ Partial Public Class MainController
             End If
 
             If _base_NTUEquip IsNot Nothing And _proposed_NTUEquip IsNot Nothing Then
-                If Not IsNullOrEmptyString(_base_NTUEquip.StreamName) And Not IsNullOrEmptyString(_proposed_NTUEquip.StreamName) Then
+                If Not UtilModule.IsNullOrEmptyString(_base_NTUEquip.StreamName) And Not UtilModule.IsNullOrEmptyString(_proposed_NTUEquip.StreamName) Then
                     ' Validation runs only when both sides have a stream and the proposed
                     ' equipment uses the NTU method.
                     If _proposed_NTUEquip.UseNTUMethod Then AddErrorLog(_proposed_NTUEquip.NTUCalculator.Validate(EquipmentName))
@@ -385,10 +385,10 @@ Partial Public Class MainController
                 If BaseEquip IsNot Nothing And _base_exch IsNot Nothing Then
                     ' Every input to the back-calculation must be a valid number; otherwise
                     ' the inlet is set to -1.
-                    If AreValidNumbers(BaseEquip.Flowrate) And Units.UnitUtil.AreValidNumbers(_base_exch.ColdSide.FlowRate, _base_exch.ColdSide.FinalTemperature, BaseEquip.Tin, BaseEquip.Tout, BaseEquip.Cp, BaseStream.Substance.Cp) Then
+                    If UtilModule.AreValidNumbers(BaseEquip.Flowrate) And Units.UnitUtil.AreValidNumbers(_base_exch.ColdSide.FlowRate, _base_exch.ColdSide.FinalTemperature, BaseEquip.Tin, BaseEquip.Tout, BaseEquip.Cp, BaseStream.Substance.Cp) Then
                         ' Flow times cp is the divisor below, so a zero flow or zero cp falls
                         ' through to the -1 inlet instead of dividing.
-                        If IsValidDenominator(_base_exch.ColdSide.FlowRate.Value(Units.MassFlow.Unit.KiloPerSecond) * BaseStream.Substance.Cp.Value(Units.SpecificHeat.Unit.KiloJoulePerKilogramCelsius)) Then
+                        If UtilModule.IsValidDenominator(_base_exch.ColdSide.FlowRate.Value(Units.MassFlow.Unit.KiloPerSecond) * BaseStream.Substance.Cp.Value(Units.SpecificHeat.Unit.KiloJoulePerKilogramCelsius)) Then
                             ' Condensing two-phase case: the stream inlet is worked back from
                             ' the cold-side outlet. The formula is Tin = FinalTemperature - Q
                             ' / (flow * cp), with Q the base equipment heat load in kW, flow
@@ -430,7 +430,7 @@ Partial Public Class MainController
             ' assigned here.
             If _proposed_exch IsNot Nothing Then _NTUCalculator.ProposedStreamFlowRate = _proposed_exch.ColdSide.FlowRate.Value(Units.MassFlow.Unit.KiloPerSecond)
 
-            If AreValidNumbers(_NTUCalculator.ProposedStreamFlowRate, _NTUCalculator.ProposedStreamTin.Value(Units.Temperature.Unit.Celsius), ProposedEquip.Flowrate) And Units.UnitUtil.AreValidNumbers(ProposedStream.FinalTemperature, ProposedEquip.Cp, ProposedStream.Substance.Cp, ProposedEquip.Tin, ProposedEquip.Tout) Then
+            If UtilModule.AreValidNumbers(_NTUCalculator.ProposedStreamFlowRate, _NTUCalculator.ProposedStreamTin.Value(Units.Temperature.Unit.Celsius), ProposedEquip.Flowrate) And Units.UnitUtil.AreValidNumbers(ProposedStream.FinalTemperature, ProposedEquip.Cp, ProposedStream.Substance.Cp, ProposedEquip.Tin, ProposedEquip.Tout) Then
                 ' When the stream ends hotter than the equipment inlet, the equipment's own
                 ' heat load is used. Otherwise the load is taken from the stream side, from
                 ' flow, cp, final temperature and the exchanger inlet.
