@@ -343,13 +343,8 @@ Partial Public Class MainController
 #Region "Close File Events"
 
     Private Sub ExitMenu_Click(ByVal sender As Object, ByVal e As System.EventArgs)
-        ' Cancel keeps the application open; the workspace is removed before the main form is
-        ' closed.
-        If NeedSaving() = DialogResult.Cancel Then Return
-
-        'Clean the workspace
-        RemoveWorkspace()
-
+        ' Closing the main form asks to save the project (Cancel keeps the application open) and
+        ' removes the workspace, so the question is asked once.
         ' Close the mdi form
         mfrmMain.Close()
     End Sub
