@@ -34,6 +34,10 @@ Namespace BaseFramework
         PinchAnalysis = AnalyseGlobale
         ThermalEquipmentConfig = ThermalEquipment
         ThermalExchanger = ThermalEquipment
+        ''' <summary>The process streams' module.</summary>
+        SteamSystem = ProcessStream
+        ''' <summary>The heat-recovery (process heating and cooling) module.</summary>
+        HeatRecovery = ProcessHeatingAndCooling
     End Enum
 
     ''' <summary>

@@ -6,9 +6,9 @@ Imports GalviNor.Units
 ''' (measures) under their shared names, for the code of this assembly that imports both modules:
 ''' each name is found here first, and each overload hands the call to the module that holds it.
 ''' The tests on one value (IsValidNumber, IsTreshold, IsNullOrEmptyString) are extensions too, for the code that
-''' writes them after the value (Value.IsValidNumber).
+''' writes them after the value (Value.IsValidNumber). Friend: the parts that reference this one keep their own imports.
 ''' </summary>
-Public Module NumberModule
+Friend Module NumberModule
 
     Public Function FormatNumber(ByVal Value As Integer, Optional ByVal FormatProvider As IFormatProvider = Nothing) As String
         Return GalviNor.Util.UtilModule.FormatNumber(Value, FormatProvider)

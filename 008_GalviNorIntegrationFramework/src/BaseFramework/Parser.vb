@@ -210,6 +210,8 @@ Namespace BaseFramework
             None
             SingleScrew
             TwinScrew
+            ''' <summary>What an unknown text parses to (the project-file check keeps such a text as written).</summary>
+            Custom = None
         End Enum
 
         ''' <summary>
@@ -335,6 +337,8 @@ Namespace BaseFramework
             BasedOnMotorSize
             SpecificConsumption
             None
+            ''' <summary>What an unknown text parses to (the project-file check keeps such a text as written).</summary>
+            Custom = None
         End Enum
 
 
@@ -417,6 +421,8 @@ Namespace BaseFramework
             None
             OperationWithMinimumWorkingPressure
             UserProvidedWorkingPressure
+            ''' <summary>What an unknown text parses to (the project-file check keeps such a text as written).</summary>
+            SatteliteSteamConsumption = None
         End Enum
 
         ''' <summary>
@@ -474,6 +480,8 @@ Namespace BaseFramework
             TurnValve_LowUnload
             InletVane_Blowoff
             MultipleUnload
+            ''' <summary>What an unknown text parses to (the project-file check keeps such a text as written).</summary>
+            Custom = None
         End Enum
 
         ''' <summary>
@@ -554,6 +562,8 @@ Namespace BaseFramework
             EstimationBasedOnMotorSize
             BasedOnCompressorCapacity
             None = 3
+            ''' <summary>What an unknown text parses to (the project-file check keeps such a text as written).</summary>
+            Custom = None
         End Enum
 
         ''' <summary>
@@ -587,6 +597,8 @@ Namespace BaseFramework
             None = 0
             Air = 1
             OtherGas = 2
+            ''' <summary>What an unknown text parses to (the project-file check keeps such a text as written).</summary>
+            Custom = None
         End Enum
 
         Public Function GasTypeToString(ByVal Type As EnumGasType) As String
@@ -624,6 +636,8 @@ Namespace BaseFramework
             OtherHeatRecovery
             HotUtility
             FeedWater
+            ''' <summary>The heat-recovery streams, listed under the other-heat-recovery text.</summary>
+            HeatStreams = OtherHeatRecovery
         End Enum
 
         ''' <summary>
@@ -1024,6 +1038,10 @@ Namespace BaseFramework
             CompressedAir = 2 ^ 1
             Refrigeration = 2 ^ 2
             HeatRecovery = 2 ^ 3
+            ''' <summary>The heat-recovery module's own equipment (its streams' exchangers).</summary>
+            OtherEquipment = HeatRecovery
+            ''' <summary>The plant's general heat recovery: no equipment of its own.</summary>
+            GeneralHeatRecovery = 2 ^ 4
         End Enum
 
         ''' <summary>

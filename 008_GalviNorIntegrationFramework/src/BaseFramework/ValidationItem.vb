@@ -90,6 +90,18 @@ Public Structure ValidationItem
         RC_INVALID_INCORRECT_VALUE = -2
     End Enum
 
+    ''' <summary>
+    ''' A name alone with its object type as a number: the items that clear a name's rows from the error log.
+    ''' </summary>
+    Public Sub New(name As String, objectType As Integer)
+        Me.New(name, "", -1, CType(objectType, BaseEquipmentType))
+    End Sub
+    ''' <summary>
+    ''' The property ID and the object type as numbers (the error log's clearing items give -1 for both).
+    ''' </summary>
+    Public Sub New(name As String, comment As String, propertyID As Integer, objectType As Integer)
+        Me.New(name, comment, enumSeverity.Warning, propertyID, CType(objectType, BaseEquipmentType))
+    End Sub
     Public Sub New(name As String, Optional objectType As BaseEquipmentType = BaseEquipmentType.NONE)
         ' With no comment given, the comment is empty and PropertyID is -1.
         Me.New(name, "", -1, objectType)

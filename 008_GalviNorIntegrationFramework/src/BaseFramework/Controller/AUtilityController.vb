@@ -47,8 +47,8 @@ Public MustInherit Class AUtilityController
     ''' Outlet temperatures from the NTU calculator. The AComplexUtilityController implementations
     ''' return Decimal.MaxValue when they have no result.
     ''' </summary>
-    Public MustOverride Function CalculateNTU_EquipmentTout(EquipmentName As String) As Units.Temperature
-    Public MustOverride Function CalculateNTU_StreamTout(EquipmentName As String) As Units.Temperature
+    Public MustOverride Function CalculateNTU_EquipmentTout(EquipmentName As String) As Units.Temperature Implements IUtilityController.CalculateNTU_EquipmentTout
+    Public MustOverride Function CalculateNTU_StreamTout(EquipmentName As String) As Units.Temperature Implements IUtilityController.CalculateNTU_StreamTout
     ''' <summary>
     ''' AUtilityController method used to find all equipments and create hxloop(exchanger) for NTUhxloop 
     ''' </summary>

@@ -114,6 +114,8 @@ Namespace BaseFramework.Controller
     Public Interface IUtilityController
         Event UpdateStream(ByVal StreamName As String, ByVal IsProposed As Boolean)
         Function CalculateTMax(ByVal StreamName As String, ByVal EquipmentName As String, ByVal IsProposedCase As Boolean) As Units.Temperature
+        Function CalculateNTU_EquipmentTout(ByVal EquipmentName As String) As Units.Temperature
+        Function CalculateNTU_StreamTout(ByVal EquipmentName As String) As Units.Temperature
         Function GenerateAvailableHeatingEquipments(ByVal IsProposed As Boolean) As List(Of HeatExchange.Stream.Exchanger.AHRExchanger)
         Function GenerateHeatExchangers(ByVal IsProposed As Boolean) As HeatExchange.HeatExchanger.ExchangerList
         Function GenerateHeatRecoveryStreamsNames(ByVal IsProposed As Boolean) As List(Of String)
