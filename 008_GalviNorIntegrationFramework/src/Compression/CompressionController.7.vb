@@ -63,7 +63,7 @@ Namespace Compression
                 ' A name is also rejected when it matches the Text of any form open in a tabbed
                 ' document, not only names held by the models. The comparison is exact and
                 ' case-sensitive.
-                Dim dControls() As TD.SandDock.DockControl = mobjDockingManager.GetDockControls()
+                Dim dControls() As TD.SandDock.DockControl = OpenDockControls()
                 For Each dc As TD.SandDock.DockControl In dControls
                     If TypeOf dc Is TD.SandDock.TabbedDocument Then
                         If TypeOf CType(dc, TD.SandDock.TabbedDocument).Controls.Item(0) Is System.Windows.Forms.Form Then
@@ -411,7 +411,7 @@ Namespace Compression
         Public Overrides Sub ShowDefaultForm()
 
             ' Brings forward the first open tab that belongs to this controller's equipment.
-            For Each dc As TD.SandDock.DockControl In mobjDockingManager.GetDockControls()
+            For Each dc As TD.SandDock.DockControl In OpenDockControls()
                 If TypeOf dc Is TD.SandDock.TabbedDocument Then
                     If Me.ContainEquipment(dc.Text) Then
                         CType(dc, TD.SandDock.TabbedDocument).Show()
@@ -508,7 +508,7 @@ Namespace Compression
             Me.AddEventHandlers()
 
             'Close tab for equipment that do not exist in base model
-            Dim dControls() As TD.SandDock.DockControl = mobjDockingManager.GetDockControls()
+            Dim dControls() As TD.SandDock.DockControl = OpenDockControls()
             ' The proposed model now mirrors the base, so tabs for equipment that has no base
             ' instance are closed. Results forms are pointed at the new proposed model, since they
             ' were built on the one just discarded.

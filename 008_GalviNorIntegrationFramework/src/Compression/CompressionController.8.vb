@@ -60,7 +60,7 @@ Namespace Compression
             Next
             AddEventHandlers()
             'Loop through all forms and refresh the model
-            For Each ctrl As TD.SandDock.DockControl In mobjDockingManager.GetDockControls
+            For Each ctrl As TD.SandDock.DockControl In OpenDockControls()
                 If TypeOf ctrl Is TD.SandDock.TabbedDocument Then
                     Dim frm As TD.SandDock.TabbedDocument = DirectCast(ctrl, TD.SandDock.TabbedDocument)
                     For Each subControl As Control In frm.Controls
@@ -295,7 +295,7 @@ Namespace Compression
             Select Case CheckedListType
                 Case BaseEquipmentType.COMPRESSORCOMPRESSEDAIR
 
-                    For Each ctrl As TD.SandDock.DockControl In mobjDockingManager.GetDockControls
+                    For Each ctrl As TD.SandDock.DockControl In OpenDockControls()
                         If TypeOf ctrl Is TD.SandDock.TabbedDocument Then
                             If TypeOf ctrl.Controls(0) Is frmCoolingSystem Then
                                 If IsProposed = False Then
@@ -314,7 +314,7 @@ Namespace Compression
                     Next
 
                 Case BaseEquipmentType.CENTRALIZEDAFTERCOOLER
-                    For Each ctrl As TD.SandDock.DockControl In mobjDockingManager.GetDockControls
+                    For Each ctrl As TD.SandDock.DockControl In OpenDockControls()
                         If TypeOf ctrl Is TD.SandDock.TabbedDocument Then
                             If TypeOf ctrl.Controls(0) Is frmCoolingSystem Then
                                 If IsProposed = False Then

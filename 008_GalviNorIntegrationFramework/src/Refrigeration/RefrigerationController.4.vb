@@ -65,7 +65,7 @@ Namespace Refrigeration
             ' Streams are fetched again after the tree-change event, so the room ends up with the
             ' list as it stands once that event's handlers have run.
             ProposedRoom.Streams = _MainController.GetAllHeatRecoveryStreams(True)
-            Dim lobjDocs() As DockControl = mobjDockingManager.GetDockControls
+            Dim lobjDocs() As DockControl = OpenDockControls()
             For Each lobjDoc As DockControl In lobjDocs
                 If TypeOf lobjDoc Is TabbedDocument Then
                     Dim lobjTabbedDoc As TabbedDocument = CType(lobjDoc, TabbedDocument)
@@ -115,7 +115,7 @@ Namespace Refrigeration
             AddEventHandlers()
             RaiseControllerTreeChanged()
             BaseRoom.Streams = _MainController.GetAllHeatRecoveryStreams(False)
-            Dim lobjDocs() As DockControl = mobjDockingManager.GetDockControls
+            Dim lobjDocs() As DockControl = OpenDockControls()
             For Each lobjDoc As DockControl In lobjDocs
                 If TypeOf lobjDoc Is TabbedDocument Then
                     Dim lobjTabbedDoc As TabbedDocument = CType(lobjDoc, TabbedDocument)
@@ -217,7 +217,7 @@ Namespace Refrigeration
                 ' are always evaluated.
                 restartDialogBox = Not (_MainController.IsValidName(returnValue.Name, False) And _MainController.IsValidName(returnValue.Name, True))
                 'Check is name correspond to an open tab
-                Dim lobjDocs As DockControl() = mobjDockingManager.GetDockControls
+                Dim lobjDocs As DockControl() = OpenDockControls()
                 For Each lobjDoc As DockControl In lobjDocs
                     If TypeOf lobjDoc Is TabbedDocument Then
                         Dim lobjtabbed As TabbedDocument = CType(lobjDoc, TabbedDocument)

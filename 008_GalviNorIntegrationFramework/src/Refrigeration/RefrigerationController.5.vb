@@ -309,7 +309,7 @@ Partial Public Class RefrigerationController
             RefrigerationModel(mobjModelProposed).CompressorLinkUpdate(CompressorName, EquipmentName, IsLinked, IsProposed)
         End If
 
-        For Each docControl As TD.SandDock.DockControl In mobjDockingManager.GetDockControls()
+        For Each docControl As TD.SandDock.DockControl In OpenDockControls()
             If TypeOf docControl Is TD.SandDock.TabbedDocument Then
                 ' Controls.Item(0) is taken to be the equipment form, which matches how
                 ' ShowEquipment builds each tab. Both the base and proposed lists are refreshed
@@ -351,7 +351,7 @@ Partial Public Class RefrigerationController
 
         ' Only desuperheater and supercharger forms list desuperheaters, so oil cooler, subcooler
         ' and compressor tabs are left as they are.
-        For Each docControl As TD.SandDock.DockControl In mobjDockingManager.GetDockControls()
+        For Each docControl As TD.SandDock.DockControl In OpenDockControls()
             If TypeOf docControl Is TD.SandDock.TabbedDocument Then
                 If TypeOf (CType(docControl, TD.SandDock.TabbedDocument).Controls.Item(0)) Is frmDesuperheater Then
                     CType(CType(docControl, TD.SandDock.TabbedDocument).Controls.Item(0), frmDesuperheater).RefreshBaseDesuperheaterList()
@@ -370,7 +370,7 @@ Partial Public Class RefrigerationController
 
     Public Overrides Sub ShowDefaultForm()
         'Verify if a form associated with this controller is currently opened
-        For Each DocumentToTest As TD.SandDock.DockControl In mobjDockingManager.GetDockControls
+        For Each DocumentToTest As TD.SandDock.DockControl In OpenDockControls()
             If TypeOf DocumentToTest Is TD.SandDock.TabbedDocument Then
                 If ContainEquipment(DocumentToTest.Text) Then
                     DirectCast(DocumentToTest, TD.SandDock.TabbedDocument).Show()

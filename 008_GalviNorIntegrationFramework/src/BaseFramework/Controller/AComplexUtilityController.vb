@@ -566,7 +566,7 @@ Public MustInherit Class AComplexUtilityController
         If mobjDockingManager IsNot Nothing Then
             ' Renames only the first tabbed document whose text is OldName, because Exit For stops
             ' the search there.
-            For Each objDockControl As TD.SandDock.DockControl In mobjDockingManager.GetDockControls()
+            For Each objDockControl As TD.SandDock.DockControl In OpenDockControls()
                 If TypeOf objDockControl Is TD.SandDock.TabbedDocument Then
                     If CType(objDockControl, TD.SandDock.TabbedDocument).Text = OldName Then
                         CType(objDockControl, TD.SandDock.TabbedDocument).Text = NewName

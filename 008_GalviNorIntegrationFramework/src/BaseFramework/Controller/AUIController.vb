@@ -25,6 +25,15 @@ Partial Public MustInherit Class AUIController
 
     Protected mobjDockingManager As TD.SandDock.SandDockManager
 
+    ''' <summary>
+    ''' The documents and windows open in the main window's dock manager; none before the main window exists (a
+    ''' controller used without the program's window, as the tests use it, has no forms to refresh).
+    ''' </summary>
+    Protected Function OpenDockControls() As TD.SandDock.DockControl()
+        If mobjDockingManager Is Nothing Then Return New TD.SandDock.DockControl() {}
+        Return mobjDockingManager.GetDockControls()
+    End Function
+
 
 #Region " Class Property Declarations "
     ''' <summary>
