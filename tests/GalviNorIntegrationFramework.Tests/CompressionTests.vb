@@ -6,54 +6,63 @@ Imports GalviNor.Units
 
 ''' <summary>
 ''' Issue 13: the compressed-air module through the main controller's compression controller, as the program
-''' joins them (the compressor form writes a Compressor into the base model, the controller calculates it).
+''' joins them (the compressor form writes a Compressor into the base model and has the room calculate it).
 ''' </summary>
 Public Class CompressionTests
 
     ''' <summary>
-    ''' A new compressor is reciprocating, 1000 cfm at 100 psig from 25 degC with two stages: its first stage's
-    ''' intercooler (stage 1) and its aftercooler (stage -1, down to 32 degC).
+    ''' A new compressor is reciprocating, 1000 cfm at 100 psig from 25 degC with two stages: stage 1, which its
+    ''' intercooler cools to 32 degC, and stage -1, which its aftercooler cools to 32 degC.
     ''' </summary>
     Private Shared Function NewCompressedAir(ByRef Controller As CompressionController) As MainController
         Dim objMain As New MainController()
         Controller = objMain.CompressionController
-        Dim objCompressor As New Compressor("C1")
-        Controller.UpdateEquipment(objCompressor, False)
+        Controller.UpdateEquipment(New Compressor("C1"), False)
         Return objMain
+    End Function
+
+    ''' <summary>
+    ''' The results as the compressor form has them calculated.
+    ''' </summary>
+    Private Shared Function ResultsOf(Controller As CompressionController, Name As String) As CompressorResults
+        Return CType(Controller.ModelBase.Room.CalculateEquipment(Name, BaseEquipmentType.COMPRESSORCOMPRESSEDAIR), CompressorResults)
     End Function
 
     <Fact>
     Public Sub TwoStageCompressorWithAftercooler_PowerTemperaturesEnergyCostAndCo2()
         Dim objController As CompressionController = Nothing
         NewCompressedAir(objController)
-
         Dim objCompressor As Compressor = CType(objController.GetEquipment("C1", False), Compressor)
         Assert.Equal(2, objCompressor.NbOfStage)
-        Dim objResults As CompressorResults = objController.GetCompressorResults("C1", False)
 
+        Dim objResults As CompressorResults = ResultsOf(objController, "C1")
+
+        ' Air: 1000 cfm of air at 25 degC is about 0.55 kg/s at full load.
+        Assert.Equal(0.55D, objResults.FullLoadAirDeliveryKgS.Value(MassFlow.Unit.KiloPerSecond), 2)
         ' Power: the motor draws the shaft power plus its losses (94 % efficiency).
         Dim decShaft As Decimal = objResults.AverageShaftPowerUsage.Value(ElectricPower.Unit.KiloWatt)
         Dim decMotor As Decimal = objResults.AverageMotorPowerUsage.Value(ElectricPower.Unit.KiloWatt)
-        Assert.InRange(decShaft, 50D, 400D)
+        Assert.InRange(decShaft, 50D, 200D)
         Assert.True(decMotor > decShaft)
         Assert.Equal(decMotor, objResults.PowerUsage.Value(ElectricPower.Unit.KiloWatt))
 
-        ' Discharge temperatures: each stage heats the air above its inlet; the air leaves the
-        ' compressor above the ambient 25 degC.
-        Assert.True(objResults.DischargeTemperature.Value(Temperature.Unit.Celsius) > 25D)
-        For Each intStage As Integer In New Integer() {1, -1}
-            Assert.True(objResults.CompressorStage.ContainsKey(intStage), "stage " & intStage)
-        Next
+        ' Discharge temperatures: stage 1 takes the air at the ambient 25 degC, stage -1 after the intercooler at
+        ' 32 degC; each heats it well above its inlet, and the compressor's discharge temperature is their mean.
+        Dim objFirst As CompressorStage = objResults.CompressorStage(1)
+        Dim objSecond As CompressorStage = objResults.CompressorStage(-1)
+        Assert.Equal(298.15D, objFirst.Tin, 2)
+        Assert.Equal(305.15D, objSecond.Tin, 2)
+        Assert.True(objFirst.ToutFullLoad > objFirst.Tin + 50D)
+        Assert.True(objSecond.ToutFullLoad > objSecond.Tin + 50D)
+        Assert.True(objSecond.Pout > objFirst.Pout)
+        Assert.InRange(objResults.DischargeTemperature.Value(Temperature.Unit.Celsius), 100D, 250D)
 
-        ' Energy: a reciprocating compressor has no oil; the heat the air carries to its coolers
-        ' is taken from the shaft power.
-        Dim decAir As Decimal = objResults.EnergyAvailableInAir.Value(HeatLoad.Unit.KiloWatt)
-        Dim decOil As Decimal = objResults.EnergyAvailableInOil.Value(HeatLoad.Unit.KiloWatt)
-        Assert.True(decAir > 0D)
-        Assert.Equal(0D, decOil)
-        Assert.True(decAir <= decShaft * 1.05D)
+        ' Energy: the heat the air carries to its coolers comes from the shaft power; a reciprocating compressor
+        ' has no oil (-1, the module's mark for "not this compressor").
+        Assert.InRange(objResults.EnergyAvailableInAir.Value(HeatLoad.Unit.KiloWatt), decShaft * 0.5D, decShaft)
+        Assert.Equal(-1D, objResults.EnergyAvailableInOil.Value(HeatLoad.Unit.KiloWatt))
 
-        ' Cost and CO2 of the motor's electricity over the operating hours.
+        ' Cost (in thousands) and CO2 of the motor's electricity over the operating hours.
         Dim decKWh As Decimal = decMotor * objCompressor.OperatingHours
         Assert.Equal(decKWh * Fuels.Electricity.Cost.Value(EnergyCost.EnergyUnit.DollarPerKiloWattHour) / 1000D, objResults.ElectricityCost, 6)
         Assert.Equal(decKWh * Fuels.Electricity.CO2.Value(Co2Ratio.Co2RatioUnit.KiloPerKiloWattHour), objResults.ElectricityCO2Emissions, 6)
@@ -67,15 +76,17 @@ Public Class CompressionTests
         objCompressor.Type_Compressor = CompressorType.ScrewOilInjected
         objController.UpdateEquipment(objCompressor, False)
 
-        Dim objResults As CompressorResults = objController.GetCompressorResults("C1", False)
+        Dim objResults As CompressorResults = ResultsOf(objController, "C1")
 
-        Assert.True(objResults.EnergyAvailableInOil.Value(HeatLoad.Unit.KiloWatt) > 0D)
+        Dim decShaft As Decimal = objResults.AverageShaftPowerUsage.Value(ElectricPower.Unit.KiloWatt)
+        Dim decOil As Decimal = objResults.EnergyAvailableInOil.Value(HeatLoad.Unit.KiloWatt)
+        Assert.InRange(decOil, 0.01D, decShaft)
         ' An oil-injected screw reports the discharge temperature it was given (80 degC).
         Assert.Equal(80D, objResults.DischargeTemperature.Value(Temperature.Unit.Celsius), 3)
     End Sub
 
     <Fact>
-    Public Sub CoolingSystemLinkedToTheStages_TakesTheirHeat()
+    Public Sub CoolingSystemLinkedToTheAftercooler_TakesItsHeat()
         Dim objController As CompressionController = Nothing
         NewCompressedAir(objController)
         objController.UpdateEquipment(New CoolingSystem("CS1"), False)
@@ -85,14 +96,16 @@ Public Class CompressionTests
         Dim objModel As CompressionModel = objController.CompressionModel(objController.ModelBase)
         Dim objCompressor As Compressor = CType(objModel.Equipments.Find("C1"), Compressor)
         Assert.Equal("CS1", objCompressor.CompressorStage(-1).CoolingSystemName)
-        Assert.True(objModel.IsLinkedWithCompressor("CS1", BaseEquipmentType.COOLINGSYSTEM))
+        Assert.True(objModel.IsLinkedWithCompressor("CS1", BaseEquipmentType.AFTERCOOLER))
+        Assert.NotEqual("CS1", objCompressor.CompressorStage(1).CoolingSystemName)
 
+        ' The controller calculates every equipment of both cases, as after each change.
         objController.ValidateAll(New Stack(Of ValidationItem))
         Dim objCoolingSystem As CoolingSystem = CType(objModel.Equipments.Find("CS1"), CoolingSystem)
         Dim objAftercooler As CompressorStage = objController.GetCompressorResults("C1", False).CompressorStage(-1)
-        Assert.True(objCoolingSystem.CoolingSystemResults.EnergyAvailable.Value(HeatLoad.Unit.KiloWatt) > 0D)
-        Assert.Equal(objAftercooler.QAirAverageLoad.Value(HeatLoad.Unit.KiloWatt),
-                     objCoolingSystem.CoolingSystemResults.EnergyAvailableInAftercooler.Value(HeatLoad.Unit.KiloWatt), 3)
+        Dim decAftercooler As Decimal = objCoolingSystem.CoolingSystemResults.EnergyAvailableInAftercooler.Value(HeatLoad.Unit.KiloWatt)
+        Assert.True(decAftercooler > 0D)
+        Assert.Equal(objAftercooler.QAirAverageLoad.Value(HeatLoad.Unit.KiloWatt), decAftercooler, 3)
     End Sub
 
     <Fact>
@@ -100,17 +113,18 @@ Public Class CompressionTests
         Dim objController As CompressionController = Nothing
         NewCompressedAir(objController)
         objController.UpdateEquipment(New Compressor("C2"), False)
+        objController.ValidateAll(New Stack(Of ValidationItem))
         Dim objRoom As CompressionRoom = CType(objController.ModelBase.Room, CompressionRoom)
 
-        Dim decTotal As Decimal = objRoom.AveragePowerUsage().Value(ElectricPower.Unit.KiloWatt)
         Dim decOne As Decimal = objController.GetCompressorResults("C1", False).AverageMotorPowerUsage.Value(ElectricPower.Unit.KiloWatt)
-        Assert.Equal(2D * decOne, decTotal, 3)
+        Assert.True(decOne > 0D)
+        Assert.Equal(2D * decOne, objRoom.AveragePowerUsage().Value(ElectricPower.Unit.KiloWatt), 3)
 
         Dim objLine As Framework.BaseFramework.CustomControl.AbstractLineNode =
             objController.ResultsBuilder.BuildLine(enumResultsSummary.AveragePowerUsage)
         Assert.NotNull(objLine)
-        Assert.False(String.IsNullOrEmpty(objLine.BaseToString))
         Assert.False(String.IsNullOrEmpty(objLine.Topic))
+        Assert.False(String.IsNullOrEmpty(objLine.BaseToString))
     End Sub
 
     <Fact>
@@ -122,7 +136,7 @@ Public Class CompressionTests
         objController.UpdateEquipment(objCompressor, False)
         objController.UpdateEquipment(New CoolingSystem("CS1"), False)
         objController.CompressorLinkChanged("C1", "CS1", True, False, BaseEquipmentType.AFTERCOOLER)
-        Dim decPower As Decimal = objController.GetCompressorResults("C1", False).AverageMotorPowerUsage.Value(ElectricPower.Unit.KiloWatt)
+        Dim decPower As Decimal = ResultsOf(objController, "C1").AverageMotorPowerUsage.Value(ElectricPower.Unit.KiloWatt)
         objMain.DefaultFilename = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString() & ".hra")
         objMain.Serialize()
 
@@ -133,8 +147,9 @@ Public Class CompressionTests
         Dim objReopened As CompressionController = objOpened.CompressionController
         Dim objSaved As Compressor = CType(objReopened.GetEquipment("C1", False), Compressor)
         Assert.Equal(5000D, objSaved.OperatingHours)
+        Assert.Equal(1000D, objSaved.CompressorCapacity.Value(CType(VolumeFlowGas.Unit.cfm, AbstractVolumeFlow.Unit)), 3)
         Assert.Equal("CS1", objSaved.CompressorStage(-1).CoolingSystemName)
-        Assert.Equal(decPower, objReopened.GetCompressorResults("C1", False).AverageMotorPowerUsage.Value(ElectricPower.Unit.KiloWatt), 3)
+        Assert.Equal(decPower, ResultsOf(objReopened, "C1").AverageMotorPowerUsage.Value(ElectricPower.Unit.KiloWatt), 3)
     End Sub
 
 End Class

@@ -64,7 +64,7 @@ Public Class RefrigerationTests
 
         ' The desuperheater takes the superheat of the compressor's discharge gas: part of what the
         ' condensers reject.
-        Dim decSuperheat As Decimal = objDesuperheater.EnergyAvailableFromRefrigerant
+        Dim decSuperheat As Decimal = objDesuperheater.EnergyAvailableFromRefrigerant.Value(HeatLoad.Unit.KiloWatt)
         Assert.True(decSuperheat > 0D)
         Assert.True(decSuperheat < objResults.CondensersLoad)
         ' The subcooler cools the liquid below the condenser outlet.
