@@ -144,10 +144,9 @@ Namespace HeatExchange.PinchI
         ''' Returns the parent directory of the file to simplify navigation
         ''' </summary>
         Public Function ExtractPath(ByVal Filename As String) As String
-            ' Filename must contain a backslash, otherwise LastIndexOf returns -1 and Substring
-            ' throws. "C:\data\plant.xls" gives "C:\data", with no trailing backslash.
-            Dim lintIndex As Integer = Filename.LastIndexOf("\")
-            Return Filename.Substring(0, lintIndex)
+            ' "C:\data\plant.xls" gives "C:\data", with no trailing separator; the separator is the
+            ' system's own, so a path of any system the program runs on gives its folder.
+            Return System.IO.Path.GetDirectoryName(Filename)
         End Function
 #End Region
 
