@@ -1,0 +1,135 @@
+Imports System.Windows.Forms
+Imports GalviNor.Integration
+Imports GalviNor.Integration.Framework.BaseFramework
+Imports GalviNor.Integration.Framework.HeatExchange.HeatExchanger
+Imports GalviNor.Integration.Framework.HeatExchange.PinchI
+Imports GalviNor.Integration.Framework.HeatExchange.Stream
+Imports GalviNor.Units
+
+''' <summary>
+''' Issue 17: Pinch I (global analysis) through its controller, as the program joins it: the data form's grids
+''' hand their rows to AddNewUnmatchedStream / AddNewExchanger, the analysis form asks CalculateBaseDiagnosisResults
+''' and GenerateDiagnosisExchangersBase, the import box calls ImportStreams.
+''' </summary>
+Public Class PinchITests
+
+    Private Const P As StreamType.enumStreamType = StreamType.enumStreamType.ProcessLiquid
+
+    ''' <summary>
+    ''' A checked row of the stream table, as the stream grid builds it.
+    ''' </summary>
+    Private Shared Function NewStream(name As String, tin As Decimal, tout As Decimal, mcp As Decimal) As ProcessStream
+        Return New ProcessStream(New structStreamGridInfo() With {
+            .Selected = True, .StreamName = name, .FluidType = P, .Comment = "",
+            .InitialTemperature = New Temperature(tin, Temperature.Unit.Celsius),
+            .FinalTemperature = New Temperature(tout, Temperature.Unit.Celsius),
+            .Duty = New HeatLoad(mcp * Math.Abs(tin - tout), HeatLoad.Unit.KiloWatt)})
+    End Function
+
+    ''' <summary>
+    ''' A checked row of the exchanger table (°C, kW), as the exchanger grid builds it; a utility side has no
+    ''' temperatures (the grid leaves them unparsed).
+    ''' </summary>
+    Private Shared Function NewExchanger(name As String, duty As Decimal,
+                                         hot As String, hotType As StreamType.enumStreamType, hotIn As Decimal, hotOut As Decimal,
+                                         cold As String, coldType As StreamType.enumStreamType, coldIn As Decimal, coldOut As Decimal) As structExchanger
+        Return New structExchanger() With {.Selected = True, .ExchangerName = name, .Duty = duty, .Comment = "",
+            .HotStreamName = hot, .HotFluidType = hotType, .HotInitialTemperature = hotIn, .HotFinalTemperature = hotOut,
+            .ColdStreamName = cold, .ColdFluidType = coldType, .ColdInitialTemperature = coldIn, .ColdFinalTemperature = coldOut}
+    End Function
+
+    Private Shared Sub SetGlobalDeltaT(controller As AnalyseGlobaleController, celsius As Decimal)
+        controller.GlobalDeltaT = True
+        controller.DeltaT = New DeltaTemperature(celsius, DeltaTemperature.Unit.Celsius)
+    End Sub
+
+    ''' <summary>
+    ''' Stream-only analysis (the mode the project file and the import set), four streams, global ΔTmin 10 °C:
+    ''' hot 170 to 60 °C (3 kW/°C) and 150 to 30 °C (1.5 kW/°C), cold 20 to 135 °C (2 kW/°C) and 80 to 140 °C
+    ''' (4 kW/°C). Problem table on shifted temperatures 165, 145, 140, 85, 55, 25 °C: interval surpluses +60,
+    ''' +2.5, -82.5, +75, -15 kW; cascade 0, 60, 62.5, -20, 55, 40, so the minimum hot utility is 20 kW; fed
+    ''' with it the cascade ends at 60 kW (minimum cold utility) and is zero at 85 °C: hot pinch 90 °C, cold 80 °C.
+    ''' </summary>
+    <Fact>
+    Public Sub CanPinchGivesPinchAndMinimumUtilitiesOfFourStreams()
+        Dim controller As New AnalyseGlobaleController(New MainController()) With {.UnitTesting = True, .IsStreamOnly = True}
+        For Each stream In {NewStream("H1", 170, 60, 3), NewStream("H2", 150, 30, 1.5D), NewStream("C1", 20, 135, 2), NewStream("C2", 80, 140, 4)}
+            controller.AddNewUnmatchedStream(stream)
+        Next
+        SetGlobalDeltaT(controller, 10)
+
+        Dim results = controller.CalculateBaseDiagnosisResults()
+
+        Assert.Equal(20D, results.MinimumHotUtility.Value(HeatLoad.Unit.KiloWatt))
+        Assert.Equal(60D, results.MinimumColdUtility.Value(HeatLoad.Unit.KiloWatt))
+        Assert.Equal(90D, results.HotPinchTemperature.Value(Temperature.Unit.Celsius))
+        Assert.Equal(80D, results.ColdPinchTemperature.Value(Temperature.Unit.Celsius))
+        Assert.Equal(510D, results.TotalHotStreamLoad.Value(HeatLoad.Unit.KiloWatt))
+        Assert.Equal(470D, results.TotalColdStreamLoad.Value(HeatLoad.Unit.KiloWatt))
+    End Sub
+
+    ''' <summary>
+    ''' Existing plant on the same four streams (pinch 90 / 80 °C, minimum hot utility 20 kW): E1 recovers 240 kW
+    ''' from H1 (170 to 90 °C) into C2, steam heats all of C1 (230 kW, of which 2 × (80 - 20) = 120 kW below the
+    ''' pinch) and cooling water takes the rest of H1 (90 to 60 °C, below the pinch) and all of H2 (180 kW, of
+    ''' which 1.5 × (150 - 90) = 90 kW above the pinch). The diagnosis finds those two cross-pinch loads and a
+    ''' savings scope of 230 - 20 = 210 kW.
+    ''' </summary>
+    <Fact>
+    Public Sub DiagnosisFindsCrossPinchExchangersAndScope()
+        Dim controller As New AnalyseGlobaleController(New MainController()) With {.UnitTesting = True}
+        Dim none = Decimal.MaxValue
+        controller.AddNewExchanger(NewExchanger("E1", 240, "H1", P, 170, 90, "C2", P, 80, 140))
+        controller.AddNewExchanger(NewExchanger("HU1", 230, "Steam", StreamType.enumStreamType.HotUtility, none, none, "C1", P, 20, 135))
+        controller.AddNewExchanger(NewExchanger("CU1", 90, "H1", P, 90, 60, "CW", StreamType.enumStreamType.ColdUtility, none, none))
+        controller.AddNewExchanger(NewExchanger("CU2", 180, "H2", P, 150, 30, "CW", StreamType.enumStreamType.ColdUtility, none, none))
+        SetGlobalDeltaT(controller, 10)
+
+        Dim crossPinch = controller.GenerateDiagnosisExchangersBase(Parser.enumStreamDiagnosisFilter.All).ToDictionary(Function(d) d.Name, Function(d) d.CrossPinch)
+        Dim results = controller.CalculateBaseDiagnosisResults()
+
+        Assert.Equal(New Dictionary(Of String, Decimal) From {{"E1", 0}, {"HU1", 120}, {"CU1", 0}, {"CU2", 90}}, crossPinch)
+        Assert.Equal(230D, results.HotUtilityLoad.Value(HeatLoad.Unit.KiloWatt))
+        Assert.Equal(240D, results.CurrentHeatRecovered.Value(HeatLoad.Unit.KiloWatt))
+        Assert.Equal(20D, results.MinimumHotUtility.Value(HeatLoad.Unit.KiloWatt))
+        Assert.Equal(210D, results.ScopeExcludingEffluent.Value(HeatLoad.Unit.KiloWatt))
+    End Sub
+
+    ''' <summary>
+    ''' The streams import reads the workbook's Stream sheet (ΔTmin in C1, a header row, then one stream a row)
+    ''' through the Excel stand-in, in the import's own unit-testing mode (no main window). Excel's registry key
+    ''' is not found here, so the program asks whether to go on: OK.
+    ''' </summary>
+    <Fact>
+    Public Sub ImportsStreamsFromAWorkbook()
+        Dim book As New TestWorkbook()
+        Dim sheet = book.AddSheet("Stream")
+        TestWorkbook.SetRow(sheet, 1, "Global DTmin", Nothing, 15)
+        TestWorkbook.SetRow(sheet, 2, "ID", "Name", "Supply", "Target", "Heat rate", "Heat load", "Type", "Activity", "Comment")
+        TestWorkbook.SetRow(sheet, 3, "1", "H1", 170, 60, 3, 330, "P-L", "on")
+        TestWorkbook.SetRow(sheet, 4, "2", "C1", 20, 135, 2, 230, "P-G", "off")
+        Dim path = IO.Path.Combine(IO.Path.GetTempPath(), "pinch1-streams-" & Guid.NewGuid().ToString("N") & ".xlsx")
+        book.Save(path)
+        Try
+            Dim controller As New AnalyseGlobaleController() With {.UnitTesting = True}
+            Using AnswerNextDialog(Sub(objForm As Form) objForm.DialogResult = DialogResult.OK)
+                controller.ImportStreams(path, True)
+            End Using
+
+            Assert.True(controller.IsStreamOnly)
+            Assert.Equal(15D, controller.DeltaT.Value(DeltaTemperature.Unit.Celsius))
+            Assert.Equal(2, controller.AllStreams.Count)
+            Dim h1 = controller.AllStreams.Find("H1")
+            Assert.Equal(170D, h1.InitialTemperature.Value(Temperature.Unit.Celsius))
+            Assert.Equal(60D, h1.FinalTemperature.Value(Temperature.Unit.Celsius))
+            Assert.Equal(330D, h1.Duty.Value(HeatLoad.Unit.KiloWatt))
+            Assert.True(h1.ModuleGlobalChecked)
+            Dim c1 = controller.AllStreams.Find("C1")
+            Assert.Equal(StreamType.enumStreamType.ProcessGas, c1.FluidType)
+            Assert.False(c1.ModuleGlobalChecked)
+        Finally
+            IO.File.Delete(path)
+        End Try
+    End Sub
+
+End Class
