@@ -20,15 +20,19 @@ Public Class BoilerRoomTests
 
     ''' <summary>
     ''' A base room holding one new steam boiler, B1 (natural gas, 25 t/h at 200 psig, 4 % blowdown, flue gas at
-    ''' 248 degC), and an empty proposed room, as AddNewBoilerOrWaterHeater leaves them for the base case.
+    ''' 248 degC), and an empty proposed room, as AddNewBoilerOrWaterHeater leaves them for the base case, the boiler
+    ''' validated as its form validates it.
     ''' </summary>
     Private Shared Function NewBoilerRoom(ByRef Controller As BoilerRoomController) As MainController
         Dim objMain As New MainController()
         Controller = objMain.BoilerController
         Controller.Project.BaseBoilerroom = New Boilerroom(Controller)
         Controller.Project.ProposedBoilerroom = New Boilerroom(Controller)
-        Controller.Project.BaseBoilerroom.Boilers.Add(New Boiler("B1"))
+        Dim objBoiler As New Boiler("B1")
+        Controller.Project.BaseBoilerroom.Boilers.Add(objBoiler)
         Controller.Project.BaseBoilerroom.UpdateNames()
+        ' The boiler form validates its boiler (and the boiler its combustion) before asking for results.
+        objBoiler.ValidateEquipment("")
         Return objMain
     End Function
 
@@ -82,6 +86,8 @@ Public Class BoilerRoomTests
         objController.Project.BaseBoilerroom.Blowdowns.Add(objBlowdown)
         objController.Project.BaseBoilerroom.UpdateNames()
         BaseBoiler(objController).BlowdownName = "BL1"
+        ' Entered on the blowdown form: the blowdown leaves the boiler at 190 degC.
+        objBlowdown.TemperatureBeforeHeatRecovery = New Temperature(190D, Temperature.Unit.Celsius)
 
         Dim objResults As structBlowdownActualResults = objController.BlowdownCalculateActualResults(objBlowdown, True, False)
 
@@ -187,8 +193,10 @@ Public Class BoilerRoomTests
         Dim objController As BoilerRoomController = Nothing
         NewBoilerRoom(objController)
         objController.CopyBaseToProposed(True)
+        ' The proposed boiler runs 6000 h a year instead of 8760.
         Dim objProposedBoiler As Boiler = objController.Project.ProposedBoilerroom.Boilers.Find("B1")
-        objProposedBoiler.SteamProduced = New SteamProduction(20D, objProposedBoiler.SteamProduced.Enthalpie, SteamProduction.Unit.MetricTonPerHour)
+        objProposedBoiler.OperatingHours = 6000D
+        objProposedBoiler.ValidateEquipment("")
 
         Dim lstLines As List(Of AbstractLineNode) = objController.ResultsSummaryLines()
 
@@ -196,8 +204,11 @@ Public Class BoilerRoomTests
         ' The first line is the steam production, with one line per boiler under it.
         Dim objSteam As MeasureLineNode = CType(lstLines(0), MeasureLineNode)
         Assert.Equal(25D, objSteam.Base.Value(SteamProduction.Unit.MetricTonPerHour), 3)
+        Assert.Equal(25D, objSteam.Proposed.Value(SteamProduction.Unit.MetricTonPerHour), 3)
         Assert.Equal("B1", objSteam.Nodes.Single().Topic)
-        Assert.True(objSteam.Proposed.Value(SteamProduction.Unit.MetricTonPerHour) < 25D)
+        ' The last line, the annual fuel cost, follows the hours: 6000 / 8760 of the base's.
+        Dim objCost As AbstractLineNode = lstLines(15)
+        Assert.InRange(Decimal.Parse(objCost.ProposedToString) / Decimal.Parse(objCost.BaseToString), 0.684D, 0.686D)
         For Each objLine As AbstractLineNode In lstLines
             Assert.False(String.IsNullOrEmpty(objLine.Topic))
             Assert.False(String.IsNullOrEmpty(objLine.BaseToString))

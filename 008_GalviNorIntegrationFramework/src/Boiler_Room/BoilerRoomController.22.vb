@@ -44,7 +44,8 @@ Namespace Boiler_Room
                 _HashProposed = hash Xor _HashBase
 
                 _Result = structBoilerActualResults.Reset
-                _Result.FlueGasTemperature = New Temperature(-1D)
+                ' The flue gas temperature stays unset here: a -1 would make the results look computed and
+                ' the check below would never let them be worked out.
                 _Result.Recalculated = False
                 If _Result.IsResultAllNull Then
 
@@ -197,7 +198,8 @@ Namespace Boiler_Room
 
                 _Result = structBoilerActualResults.Reset
 
-                _Result.FlueGasTemperature = New Temperature(-1D)
+                ' The flue gas temperature stays unset here: a -1 would make the results look computed and
+                ' the check below would never let them be worked out.
                 _Result.Recalculated = False
                 If _Result.IsResultAllNull Then
                     'Recalculate boiler.

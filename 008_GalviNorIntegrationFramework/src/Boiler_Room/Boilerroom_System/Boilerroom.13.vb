@@ -430,16 +430,10 @@ Namespace Boiler_Room.Boilerroom_System
    ' largest type value used as an index.
    arrNames = New List(Of IList(Of String))()
 
-   arrNames.Add(New List(Of String))
-   arrNames.Add(New List(Of String))
-   arrNames.Add(New List(Of String))
-   arrNames.Add(New List(Of String))
-   arrNames.Add(New List(Of String))
-   arrNames.Add(New List(Of String))
-   arrNames.Add(New List(Of String))
-   arrNames.Add(New List(Of String))
-   arrNames.Add(New List(Of String))
-   arrNames.Add(New List(Of String))
+   ' The flash condensers' slot is the highest, 18.
+   For intSlot As Integer = 0 To BaseFramework.BaseEquipmentType.FLASHCONDENSER
+    arrNames.Add(New List(Of String))
+   Next
 
 
   End Sub

@@ -1739,7 +1739,7 @@ Namespace ThermalEquipment.ThermalEquipment_Room
                 ' Every direct furnace needs an entry under its name in both tables. The members
                 ' are read late-bound from the Hashtable items, and one furnace failing the checks
                 ' makes the whole result -1.
-                If (UnitUtil.AreValidNumbers(HashTableCharge(Furnace.Name).EnergyAbsorbed_Charge_AddMat_Prod_Total, HashTableCharge(Furnace.Name).Energy_Exo, HashTableEnergy(Furnace.Name).Energy_TotalConsumption) AndAlso UtilModule.IsValidDenominator(HashTableEnergy(Furnace.Name).Energy_TotalConsumption + HashTableCharge(Furnace.Name).Energy_Exo)) Then
+                If (UtilModule.AreValidNumbers(HashTableCharge(Furnace.Name).EnergyAbsorbed_Charge_AddMat_Prod_Total, HashTableCharge(Furnace.Name).Energy_Exo, HashTableEnergy(Furnace.Name).Energy_TotalConsumption) AndAlso UtilModule.IsValidDenominator(HashTableEnergy(Furnace.Name).Energy_TotalConsumption + HashTableCharge(Furnace.Name).Energy_Exo)) Then
                     EnergyConsumption = EnergyConsumption + HashTableCharge(Furnace.Name).EnergyAbsorbed_Charge_AddMat_Prod_Total
                     TotalMasterBalanceUsed = TotalMasterBalanceUsed + (HashTableEnergy(Furnace.Name).Energy_TotalConsumption + HashTableCharge(Furnace.Name).Energy_Exo)
                 Else
