@@ -1,6 +1,7 @@
 Imports System.Windows.Forms
 Imports GalviNor.Integration
 Imports GalviNor.Integration.Framework.BaseFramework.CustomControl
+Imports GalviNor.Integration.LanguageResources
 Imports GalviNor.Integration.Framework.Boiler_Room
 Imports GalviNor.Integration.Framework.Boiler_Room.Blowdown_System
 Imports GalviNor.Integration.Framework.Boiler_Room.Boiler_System
@@ -213,6 +214,10 @@ Public Class BoilerRoomTests
             Assert.False(String.IsNullOrEmpty(objLine.Topic))
             Assert.False(String.IsNullOrEmpty(objLine.BaseToString))
         Next
+
+        ' The results summary form shows these lines (the tree's and the toolbar's results summary).
+        objController.AddBoilerResults()
+        Assert.True(objController.ContainForm(ResourcesUtil.GetString(1033)))
     End Sub
 
     <Fact>

@@ -5,6 +5,7 @@ Imports GalviNor.Integration.Framework.ThermalEquipment.Direct_Furnace
 Imports GalviNor.Integration.Framework.ThermalEquipment.Economizer
 Imports GalviNor.Integration.Framework.ThermalEquipment.ThermalEquipment_Model
 Imports GalviNor.Integration.Framework.ThermalEquipment.ThermalEquipment_Room
+Imports GalviNor.Integration.LanguageResources
 Imports GalviNor.Units
 
 ''' <summary>
@@ -105,6 +106,9 @@ Public Class ThermalEquipmentTests
             Assert.False(String.IsNullOrEmpty(objLine.BaseToString))
             Assert.False(String.IsNullOrEmpty(objLine.ProposedToString))
         Next
+
+        ' The results summary form shows this report (the tree's results summary node).
+        objController.ShowControllerTreeItem("", "node" & ResourcesUtil.GetString("ResultsSummary_ThermalEquipment"), False)
     End Sub
 
     <Fact>
