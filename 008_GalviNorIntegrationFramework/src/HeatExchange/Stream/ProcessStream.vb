@@ -36,13 +36,6 @@ Namespace HeatExchange.Stream
         ''' </summary>
         Private mintFluid As Integer = 30
         ''' <summary>
-        ''' Fluids given by name: their index in the fluid list (water is the liquid list's 30, the
-        ''' default fluid).
-        ''' </summary>
-        Public Enum UtilityEnum
-            Water = 30
-        End Enum
-        ''' <summary>
         ''' Fluid Type (Process, Effluent)
         ''' </summary>
         Protected menumFluidType As StreamType.enumStreamType = StreamType.enumStreamType.LiquidEffluent
