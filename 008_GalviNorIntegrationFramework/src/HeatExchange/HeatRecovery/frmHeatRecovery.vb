@@ -164,5 +164,13 @@ Partial Public Class frmHeatRecovery
         RefreshForm()
     End Sub
 
+    ''' <summary>
+    ''' The controller names the form after the stream once it is built, so the bar is filled when
+    ''' the form is shown.
+    ''' </summary>
+    Private Sub OnFormShown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        RefreshForm()
+    End Sub
+
 End Class
 End Namespace
