@@ -162,6 +162,26 @@ Public Class BoilerRoomTests
     End Sub
 
     <Fact>
+    Public Sub HotWaterHeater_EfficiencyAndFuel()
+        Dim objController As BoilerRoomController = Nothing
+        NewBoilerRoom(objController)
+        ' As AddNewBoilerOrWaterHeater does for the hot-water choice, then its form validates it.
+        Dim objHeater As New WaterHeater("WH1")
+        objHeater.ContentType = enumWaterHeaterContentType.Water
+        objController.Project.BaseBoilerroom.WaterHeaters.Add(objHeater)
+        objController.Project.BaseBoilerroom.UpdateNames()
+        objHeater.ValidateEquipment("")
+
+        Dim objResults As structWaterHeaterActualResults = objController.WaterheaterCalculateActualResults(objHeater, False)
+
+        Assert.True(objResults.Recalculated)
+        Assert.InRange(objResults.Efficiency, 60D, 99D)
+        Assert.Equal(100D - objResults.Efficiency, objResults.HeatLosses)
+        Assert.True(objResults.FuelConsumptionKW.Value(HeatLoad.Unit.KiloWatt) > 0D)
+        Assert.True(objResults.AnnualCost > 0D)
+    End Sub
+
+    <Fact>
     Public Sub CopyBaseToProposed_ProposedRoomGetsItsOwnCopies()
         Dim objController As BoilerRoomController = Nothing
         NewBoilerRoom(objController)
