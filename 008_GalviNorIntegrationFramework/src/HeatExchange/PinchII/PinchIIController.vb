@@ -33,12 +33,13 @@ Namespace HeatExchange.PinchII
 
 		''' <summary>
 		''' The four caches are keyed by network name. ShowEquipment fills them and TabClosedHandler
-		''' empties them.
+		''' empties them. The WPF views are held as Object, so the controller (and the project file that holds it)
+		''' loads where WPF is absent.
 		''' </summary>
-		Private _ucNetwork As New Dictionary(Of String, NetworkMain)
+		Private _ucNetwork As New Dictionary(Of String, Object)
 		Private _wpfHoster As New Dictionary(Of String, Form)
-		Private _wpfHosted As New Dictionary(Of String, System.Windows.Forms.Integration.ElementHost)
-		Private _networkCreator As New Dictionary(Of String, NetworkCreator)
+		Private _wpfHosted As New Dictionary(Of String, Object)
+		Private _networkCreator As New Dictionary(Of String, Object)
 
 		Private Const STR_COPY As Integer = 14162
 		Private Const STR_CONFIRM_DUPLICATE_NETWORK As Integer = 14160
