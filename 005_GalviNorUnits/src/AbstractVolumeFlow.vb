@@ -37,6 +37,15 @@ Public MustInherit Class AbstractVolumeFlow
         End Set
     End Property
 
+    ''' <summary>
+    ''' The short form m(unit) converts through this class, with the flow's density, as Value does.
+    ''' </summary>
+    Default Public Shadows ReadOnly Property Item(ByVal unit As AMeasure.Unit) As Decimal
+        Get
+            Return Value(CType(unit, Unit))
+        End Get
+    End Property
+
     Public Shadows ReadOnly Property Value(ByVal unit As Unit) As Decimal
         Get
             ' Decimal.MaxValue marks an unset or invalid amount throughout this class, so each

@@ -92,6 +92,12 @@ Public Class VolumeFlowGas : Inherits AbstractVolumeFlow
     ''' <returns></returns>
     ''' <remarks></remarks>
     ''' <history></history>
+    Default Public Shadows ReadOnly Property Item(ByVal unit As AMeasure.Unit) As Decimal
+        Get
+            Return Value(unit)
+        End Get
+    End Property
+
     Public Overloads ReadOnly Property Value(ByVal unit As AMeasure.Unit) As Decimal
         Get
             ' For gas units the result depends only on mdecNumberOfMoles, not on

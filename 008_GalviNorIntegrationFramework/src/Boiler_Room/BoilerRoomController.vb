@@ -79,8 +79,8 @@ Namespace Boiler_Room
         End Property
         Private mboolIsLoadingBoiler As Boolean = False
         Private mboolShowingDeaeratorDialog As Boolean = False
-        Public DeaeratorDialogForm As frmDeaeratorResults = Nothing
-        Public DiagramViewerForm As frmDiagramViewer = Nothing
+        <System.Xml.Serialization.XmlIgnore()> Public DeaeratorDialogForm As frmDeaeratorResults = Nothing
+        <System.Xml.Serialization.XmlIgnore()> Public DiagramViewerForm As frmDiagramViewer = Nothing
 
         Private mintBaseBoilerRoomHashCode As Integer = 0
         Private mintProposedBoilerRoomHashCode As Integer = 0
@@ -132,6 +132,14 @@ Namespace Boiler_Room
         ''' InitializeValues must run first. The unit manager setup and the event handlers below
         ''' expect the form tables and an empty project to exist.
         ''' </summary>
+        ''' <summary>
+        ''' For the XML serializer, which reads the controller of a project file into a bare one;
+        ''' New(BoilerControllerData, MainController) then builds the working controller from it.
+        ''' </summary>
+        Public Sub New()
+            Me.New(CType(Nothing, BaseMainController))
+        End Sub
+
         Public Sub New(ByVal MainModuleController As BaseMainController)
             MyBase.New(MainModuleController)
 

@@ -136,6 +136,17 @@ Namespace ThermalEquipment
         ''' Default constructor for the ThermalEquipment controller.
         ''' </summary>
         ''' <remarks></remarks>
+        ''' <summary>
+        ''' For the XML serializer, which reads the controller of a project file into a bare one;
+        ''' New(ThermalEquipmentData, MainController) then builds the working controller from it.
+        ''' </summary>
+        Public Sub New()
+            MyBase.New(Nothing)
+            marrForms = New Hashtable
+            mobjModelBase = New ThermalEquipment_Model.ThermalEquipmentModel(False)
+            mobjModelProposed = New ThermalEquipment_Model.ThermalEquipmentModel(True)
+        End Sub
+
         Public Sub New(ByVal MainController As BaseMainController, Optional ByVal EventHandlers As Boolean = True)
             ' Pass EventHandlers False when the models will be replaced right after construction,
             ' so handlers are attached only once, to the final state.
