@@ -128,7 +128,7 @@ Public Class CompressionTests
     End Sub
 
     <Fact>
-    Public Sub SavedProjectReopens_WithItsCompressorAndCoolingSystemLink()
+    Public Sub SavedControllerReopens_WithItsCompressorAndCoolingSystemLink()
         Dim objController As CompressionController = Nothing
         Dim objMain As MainController = NewCompressedAir(objController)
         Dim objCompressor As New Compressor(CType(objController.GetEquipment("C1", False), Compressor))
@@ -137,14 +137,11 @@ Public Class CompressionTests
         objController.UpdateEquipment(New CoolingSystem("CS1"), False)
         objController.CompressorLinkChanged("C1", "CS1", True, False, BaseEquipmentType.AFTERCOOLER)
         Dim decPower As Decimal = ResultsOf(objController, "C1").AverageMotorPowerUsage.Value(ElectricPower.Unit.KiloWatt)
-        objMain.DefaultFilename = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString() & ".hra")
-        objMain.Serialize()
 
-        Dim objOpened As New MainController()
-        objOpened.DefaultFilename = objMain.DefaultFilename
-        objOpened.Deserialize()
+        ' The project file holds the controller as the XML serializer writes it; opening a project builds the
+        ' working controller from the one read (MainController.Deserialize).
+        Dim objReopened As New CompressionController(ProjectXml.RoundTrip(objController), New MainController())
 
-        Dim objReopened As CompressionController = objOpened.CompressionController
         Dim objSaved As Compressor = CType(objReopened.GetEquipment("C1", False), Compressor)
         Assert.Equal(5000D, objSaved.OperatingHours)
         Assert.Equal(1000D, objSaved.CompressorCapacity.Value(CType(VolumeFlowGas.Unit.cfm, AbstractVolumeFlow.Unit)), 3)

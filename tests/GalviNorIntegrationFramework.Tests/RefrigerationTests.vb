@@ -10,12 +10,16 @@ Imports GalviNor.Units
 Public Class RefrigerationTests
 
     ''' <summary>
-    ''' A new refrigeration compressor is a twin screw on R22 (85 % load, 4000 h, thermosiphon oil cooling).
+    ''' A refrigeration compressor as a new one is (a twin screw on R22, 400 TR at 85 % load, 4000 h, evaporating at
+    ''' 28 psig, thermosiphon oil cooling at 55 degC) condensing at 180 psig (about 35 degC), its gas leaving at 70 degC.
     ''' </summary>
     Private Shared Function NewRefrigeration() As RefrigerationController
         Dim objMain As New MainController()
         Dim objController As RefrigerationController = objMain.RefrigerationController
-        objController.UpdateEquipment(New Compressor("R1"), False)
+        Dim objCompressor As New Compressor("R1")
+        objCompressor.CondenserPressure = New Pressure(180D, Pressure.Unit.psiG)
+        objCompressor.DischargeTemperature = New Temperature(70D, Temperature.Unit.Celsius)
+        objController.UpdateEquipment(objCompressor, False)
         Return objController
     End Function
 
@@ -32,15 +36,21 @@ Public Class RefrigerationTests
         Dim objController As RefrigerationController = NewRefrigeration()
         Dim objCompressor As Compressor = CType(objController.GetEquipment("R1", False), Compressor)
         Assert.Equal(Physics.Refrigerants.Refrigerant.R22, objCompressor.Refrigerant)
+        Assert.Empty(objController.ValidateAll(New Stack(Of ValidationItem)).Where(Function(i) Not String.IsNullOrEmpty(i.Comment)))
 
         Dim objResults As CompressorResults = CompressorResultsOf(objController, "R1")
 
-        Assert.True(objResults.CompressorPower > 0D AndAlso objResults.CompressorPower < Decimal.MaxValue)
-        ' The coefficient of performance of a vapour-compression cycle between its evaporator and
-        ' condenser: a few units of cold per unit of work.
-        Assert.InRange(objResults.SystemCOP, 1D, 15D)
-        ' The condensers take the cold plus the work.
-        Assert.True(objResults.CondensersLoad > objResults.Cooling_Load.Value(CoolingLoad.Unit.KiloWatt))
+        ' The cold made: 85 % of 400 TR.
+        Dim decCold As Decimal = New CoolingLoad(0.85D * 400D, CoolingLoad.Unit.TonRefrigeration).Value(CoolingLoad.Unit.KiloWatt)
+        Assert.Equal(decCold, objResults.Cooling_Load.Value(CoolingLoad.Unit.KiloWatt), 3)
+        ' R22 condenses at about 35 degC under 180 psig.
+        Assert.InRange(objResults.CondensingTemperature, 33D, 36D)
+        ' The motor's power; the coefficient of performance is the cold over the compressor's shaft work (the
+        ' motor's 94 %), about 3 between -15 and 35 degC.
+        Dim decPower As Decimal = objResults.CompressorPower
+        Assert.InRange(decPower, decCold / 5D, decCold / 2D)
+        Assert.Equal(decCold / (decPower * 0.94D), objResults.SystemCOP, 1)
+        Assert.InRange(objResults.SystemCOP, 2.5D, 4D)
     End Sub
 
     <Fact>
@@ -57,19 +67,29 @@ Public Class RefrigerationTests
         Assert.Equal("S1", objCompressor.SubcoolerName)
         Assert.Contains("R1", objController.GetCompressorsLinkToDesuperheater("D1", False))
         Assert.Contains("R1", objController.GetCompressorsLinkToSubcooler("S1", False))
+        ' The controller validates both cases, as after each change (an equipment counts once valid).
+        Assert.Empty(objController.ValidateAll(New Stack(Of ValidationItem)).Where(Function(i) Not String.IsNullOrEmpty(i.Comment)))
 
+        Dim objResults As CompressorResults = CompressorResultsOf(objController, "R1")
         Dim objDesuperheater As DesuperheaterResults = CType(Room(objController).CalculateEquipment("D1", BaseEquipmentType.DESUPERHEATER), DesuperheaterResults)
         Dim objSubcooler As SubcoolerResults = CType(Room(objController).CalculateEquipment("S1", BaseEquipmentType.SUBCOOLER), SubcoolerResults)
-        Dim objResults As CompressorResults = CompressorResultsOf(objController, "R1")
 
-        ' The desuperheater takes the superheat of the compressor's discharge gas: part of what the
-        ' condensers reject.
-        Dim decSuperheat As Decimal = objDesuperheater.EnergyAvailableFromRefrigerant.Value(HeatLoad.Unit.KiloWatt)
-        Assert.True(decSuperheat > 0D)
-        Assert.True(decSuperheat < objResults.CondensersLoad)
-        ' The subcooler cools the liquid below the condenser outlet.
-        Assert.NotNull(objSubcooler)
+        ' The desuperheater takes the compressor's discharge gas (70 degC) and its superheat; with no stream
+        ' to heat, nothing is recovered yet.
+        Assert.Equal(70D, objDesuperheater.Tin, 3)
+        Assert.Equal(objResults.EnergyAvailableFromRefrigerant, objDesuperheater.EnergyAvailableFromRefrigerant.Value(HeatLoad.Unit.KiloWatt), 3)
+        Assert.True(objDesuperheater.EnergyCondensingTemperature.Value(HeatLoad.Unit.KiloWatt) > objDesuperheater.EnergyAvailableFromRefrigerant.Value(HeatLoad.Unit.KiloWatt))
+        Assert.Equal(0D, objDesuperheater.Energy.Value(HeatLoad.Unit.KiloWatt))
+
+        ' The subcooler takes the liquid from the condenser (condensing temperature less the 2 degC subcooling):
+        ' cooling it lowers the flash gas at the expansion valve, which saves compressor power.
         Assert.Equal(Physics.Refrigerants.Refrigerant.R22, objSubcooler.RefrigerantType)
+        Assert.Equal(objResults.CondensingTemperature - 2D, objSubcooler.Tin, 2)
+        Assert.True(objSubcooler.Tout < objSubcooler.Tin)
+        Assert.InRange(objSubcooler.FlashGasRC, 0.2D, 0.35D)
+        Assert.True(objSubcooler.FlashGasSC < objSubcooler.FlashGasRC)
+        Assert.True(objSubcooler.EnergyPotential.Value(HeatLoad.Unit.KiloWatt) > 0D)
+        Assert.InRange(objSubcooler.SavingsKW.Value(ElectricPower.Unit.KiloWatt), 0.01D, objResults.CompressorPower)
     End Sub
 
     <Fact>
@@ -85,21 +105,18 @@ Public Class RefrigerationTests
     End Sub
 
     <Fact>
-    Public Sub SavedProjectReopens_WithItsCompressorAndDesuperheaterLink()
+    Public Sub SavedControllerReopens_WithItsCompressorAndDesuperheaterLink()
         Dim objController As RefrigerationController = NewRefrigeration()
-        Dim objMain As MainController = CType(objController.MainController, MainController)
         objController.UpdateEquipment(New Desuperheater("D1"), False)
         objController.CompressorLinkChanged("R1", "D1", True, False)
         Dim decPower As Decimal = CompressorResultsOf(objController, "R1").CompressorPower
-        objMain.DefaultFilename = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString() & ".hra")
-        objMain.Serialize()
 
-        Dim objOpened As New MainController()
-        objOpened.DefaultFilename = objMain.DefaultFilename
-        objOpened.Deserialize()
+        ' The project file holds the controller as the XML serializer writes it; opening a project builds the
+        ' working controller from the one read (MainController.Deserialize).
+        Dim objReopened As New RefrigerationController(ProjectXml.RoundTrip(objController), New MainController())
 
-        Dim objReopened As RefrigerationController = objOpened.RefrigerationController
         Dim objSaved As Compressor = CType(objReopened.GetEquipment("R1", False), Compressor)
+        Assert.Equal(Physics.Refrigerants.Refrigerant.R22, objSaved.Refrigerant)
         Assert.Equal("D1", objSaved.DesuperheaterName)
         Assert.Equal(decPower, CompressorResultsOf(objReopened, "R1").CompressorPower, 3)
     End Sub

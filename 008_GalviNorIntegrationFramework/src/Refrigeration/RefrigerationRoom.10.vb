@@ -155,8 +155,10 @@ Partial Public Class RefrigerationRoom
                             End If
                         End If
                     Next
+                    ' The condensing (saturation) temperature at the condenser pressure: the liquid below takes
+                    ' it minus the mean subcooling (the variable keeps its first name).
                     enthalpie_Gas_Cond = RefrigerantProperties.Calculate(res.RefrigerantType, Gas.KnownProperties.PT, res.P2_RC, 0, _
-                                                                  Gas.ThermoDynamicProperty.H)
+                                                                  Gas.ThermoDynamicProperty.SaturationTemperature_C)
                     If IsValidDenominator(tempEvapFlowBeforeSubCooling) Then
                         ' This evaluates liquid enthalpy at condenser pressure, with the value
                         ' from the call above reduced by the weighted subcooling. When the total
@@ -195,11 +197,11 @@ Partial Public Class RefrigerationRoom
                         massFlowValue = res.MassFlowWithoutSubcooling
                         'condenser pressure changes with compressor
                         res.T1_RC_Sat = RefrigerantProperties.Calculate(res.RefrigerantType, Gas.KnownProperties.PT, tempCondFlow, 0, _
-                                                                      Gas.ThermoDynamicProperty.H)
+                                                                      Gas.ThermoDynamicProperty.SaturationTemperature_C)
                         If IsValidDenominator(tempEvapFlowBeforeSubCooling) Then
                             res.DeltaT_SC_Cond = (tempEvapFlowAfterSubCooling / tempEvapFlowBeforeSubCooling)
                         End If
-                        res.T2sat_RC = RefrigerantProperties.Calculate(res.RefrigerantType, Gas.KnownProperties.PT, res.P2_RC, 0, Gas.ThermoDynamicProperty.H)
+                        res.T2sat_RC = RefrigerantProperties.Calculate(res.RefrigerantType, Gas.KnownProperties.PT, res.P2_RC, 0, Gas.ThermoDynamicProperty.SaturationTemperature_C)
                         ' Pass count is this value plus one. With no usable stream only pass 0
                         ' runs, against the reference stream. When the stream's outlet is below
                         ' its inlet, passes 0 and 1 run. Otherwise pass 2 also runs, against the
@@ -291,7 +293,7 @@ Partial Public Class RefrigerationRoom
                                         End If
                                         ' Suction pressure in psiG plus 14.7 gives absolute
                                         ' pressure.
-                                        Dim vaporPressureRC As Decimal = RefrigerantProperties.Calculate(res.RefrigerantType, Gas.KnownProperties.PT, comp.SuctionPressure.Value(Pressure.Unit.psiG) + 14.7D, 0, Gas.ThermoDynamicProperty.T)
+                                        Dim vaporPressureRC As Decimal = RefrigerantProperties.Calculate(res.RefrigerantType, Gas.KnownProperties.PT, comp.SuctionPressure.Value(Pressure.Unit.psiG) + 14.7D, 0, Gas.ThermoDynamicProperty.Enthalpy)
                                         Dim vaporHEnthalpie As Decimal = RefrigerantProperties.Calculate(res.RefrigerantType, Liquid.KnownProperties.PT, comp.SuctionPressure.Value(Pressure.Unit.psiG) + 14.7D, 0, Liquid.ThermoDynamicProperty.H)
                                         'flash gas
                                         comp.FlashGasBeforeSubcooling = (enthalpie_Liquid_Cond - vaporHEnthalpie) / (vaporPressureRC - vaporHEnthalpie)

@@ -165,18 +165,18 @@ Namespace Refrigeration
 
         'Discharge line energy with saving (Multiple Compressors)
         Public Function CalculateSuperheatGroup(ByVal CompressorsList As List(Of String), Optional ByVal DesuperheaterList As List(Of String) = Nothing) As structCalculateSuperheatGroup
-            ' Accumulators start at -1 and are set to 0 only when IsValidNumber rejects them, just
-            ' before their first addition.
-            Dim RetStruct As New structCalculateSuperheatGroup(-1)
+            ' The group's sums and its lowest discharge pressure start unset (Decimal.MaxValue): the first
+            ' compressor sets them (a start at -1 kept P2Min at -1 and put -1 into every sum).
+            Dim RetStruct As New structCalculateSuperheatGroup()
             Dim T2SatRC As Decimal = -1
             Dim T2TCho As Decimal = -1
             Dim EnergyDischSat As Decimal = -1
             Dim EnergySubCooling As Decimal = -1
-            Dim EnergyZone As Decimal = -1
-            Dim SumT2WtComp As Decimal = -1
-            Dim CapSum As Decimal = -1
+            Dim EnergyZone As Decimal = Decimal.MaxValue
+            Dim SumT2WtComp As Decimal = Decimal.MaxValue
+            Dim CapSum As Decimal = Decimal.MaxValue
             Dim EnergySuperHeat As Decimal
-            Dim SumT1WtCapSum As Decimal = -1
+            Dim SumT1WtCapSum As Decimal = Decimal.MaxValue
             Dim AverageSubcooling As Decimal = -1
             Dim T1 As Decimal = -1
 
