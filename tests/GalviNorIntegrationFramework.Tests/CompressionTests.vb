@@ -149,4 +149,19 @@ Public Class CompressionTests
         Assert.Equal(decPower, ResultsOf(objReopened, "C1").AverageMotorPowerUsage.Value(ElectricPower.Unit.KiloWatt), 3)
     End Sub
 
+    <Fact>
+    Public Sub ShowEquipment_BuildsEveryFormJoinedToTheController()
+        Dim objController As CompressionController = Nothing
+        NewCompressedAir(objController)
+        objController.UpdateEquipment(New CoolingSystem("CS1"), False)
+        objController.UpdateEquipment(New CentralizedAftercooler("CA1"), False)
+
+        ' As the tree and the links open them: each form is built around its equipment and joined.
+        For Each strName As String In {"C1", "CS1", "CA1"}
+            objController.ShowEquipment(strName, False)
+            Assert.True(objController.ContainForm(strName), strName)
+        Next
+        objController.ShowGlobalResults()
+    End Sub
+
 End Class

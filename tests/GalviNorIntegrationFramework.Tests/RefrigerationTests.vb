@@ -121,4 +121,20 @@ Public Class RefrigerationTests
         Assert.Equal(decPower, CompressorResultsOf(objReopened, "R1").CompressorPower, 3)
     End Sub
 
+    <Fact>
+    Public Sub ShowEquipment_BuildsEveryFormJoinedToTheController()
+        Dim objController As RefrigerationController = NewRefrigeration()
+        objController.UpdateEquipment(New Desuperheater("D1"), False)
+        objController.UpdateEquipment(New Subcooler("S1"), False)
+        objController.UpdateEquipment(New Oilcooler("O1"), False)
+        objController.UpdateEquipment(New Supercharger("SC1"), False)
+
+        ' As the tree and the links open them: each form is built around its equipment and joined.
+        For Each strName As String In {"R1", "D1", "S1", "O1", "SC1"}
+            objController.ShowEquipment(strName, False)
+            Assert.True(objController.ContainForm(strName), strName)
+        Next
+        objController.ShowGlobalResults()
+    End Sub
+
 End Class

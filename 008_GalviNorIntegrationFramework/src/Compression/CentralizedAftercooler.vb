@@ -286,6 +286,8 @@ Namespace Compression
             ' A Nothing aftercooler returns a new empty stack, not the ErrorStack passed in, and
             ' IsValid is left untouched.
             If CentralizedAftercooler Is Nothing Then Return New Stack(Of ValidationItem)
+            ' As the other validations: a call without a stack (the aftercooler's page) gets a new one.
+            If ErrorStack Is Nothing Then ErrorStack = New Stack(Of ValidationItem)
             ' IsValid is set to True first so that only the checks in this call can clear it.
             CentralizedAftercooler.IsValid = True
 

@@ -223,7 +223,8 @@ Public Class ucCollapsiblePanel
     System.ComponentModel.Category("Look and feel")> _
     Public Property HeaderTitle() As String
         Set(ByVal value As String)
-            mstrHeaderTitle = value
+            ' A text read from a string the tables lack (Nothing) shows as none, as a label's does.
+            mstrHeaderTitle = If(value, "")
             Display()
         End Set
         Get
@@ -235,7 +236,7 @@ Public Class ucCollapsiblePanel
     System.ComponentModel.Category("Look and feel")> _
     Public Property HeaderCol1() As String
         Set(ByVal value As String)
-            mstrHeaderCol1 = value
+            mstrHeaderCol1 = If(value, "")
             Display()
         End Set
         Get
@@ -247,7 +248,7 @@ Public Class ucCollapsiblePanel
     System.ComponentModel.Category("Look and feel")> _
     Public Property HeaderCol2() As String
         Set(ByVal value As String)
-            mstrHeaderCol2 = value
+            mstrHeaderCol2 = If(value, "")
             Display()
         End Set
         Get
@@ -259,7 +260,7 @@ Public Class ucCollapsiblePanel
     System.ComponentModel.Category("Look and feel")> _
     Public Property HeaderCol3() As String
         Set(ByVal value As String)
-            mstrHeaderCol3 = value
+            mstrHeaderCol3 = If(value, "")
             Display()
         End Set
         Get
@@ -271,7 +272,7 @@ Public Class ucCollapsiblePanel
     System.ComponentModel.Category("Look and feel")> _
     Public Property HeaderCol4() As String
         Set(ByVal value As String)
-            mstrHeaderCol4 = value
+            mstrHeaderCol4 = If(value, "")
             Display()
         End Set
         Get
