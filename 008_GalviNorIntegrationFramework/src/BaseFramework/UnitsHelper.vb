@@ -10,6 +10,33 @@ Namespace BaseFramework
 Public Module UnitsHelper
 
 
+    ' The Windows Forms overload stands first: a caller in another assembly finds it before the WPF ones,
+    ' so it runs where WPF is absent.
+    ''' <summary>
+    ''' Feed a combo box with the unit given
+    ''' </summary>
+    ''' <param name="Index">if the combo contain multi unit grouping</param>
+    Public Sub FeedUnitsToComboBox(ByVal Combo As System.Windows.Forms.ComboBox, ByVal Unit As AUnit, Optional ByVal Index As Integer = 0, Optional ByVal DefaultUnit As AUnit = Nothing)
+
+        Combo.Items.Clear()
+        Dim ListOfUnit As List(Of AUnit) = Unit.Grouping(index)
+
+        For Each objUnit In ListOfUnit
+            Combo.Items.Add(objUnit)
+        Next
+
+        If DefaultUnit Is Nothing Then
+            Combo.SelectedItem = ListOfUnit(0)
+        Else
+            If ListOfUnit.Contains(DefaultUnit) Then
+                Combo.SelectedItem = DefaultUnit
+            End If
+        End If
+
+        ' Runs after the items are added, so the width it computes takes them into account.
+        AdjustDropDownWidth(Combo)
+    End Sub
+
     ''' <summary>
     ''' Feed a combo box with the unit given
     ''' </summary>
@@ -58,30 +85,6 @@ Public Module UnitsHelper
     End Sub
 
 
-    ''' <summary>
-    ''' Feed a combo box with the unit given
-    ''' </summary>
-    ''' <param name="Index">if the combo contain multi unit grouping</param>
-    Public Sub FeedUnitsToComboBox(ByVal Combo As System.Windows.Forms.ComboBox, ByVal Unit As AUnit, Optional ByVal Index As Integer = 0, Optional ByVal DefaultUnit As AUnit = Nothing)
-
-        Combo.Items.Clear()
-        Dim ListOfUnit As List(Of AUnit) = Unit.Grouping(index)
-
-        For Each objUnit In ListOfUnit
-            Combo.Items.Add(objUnit)
-        Next
-
-        If DefaultUnit Is Nothing Then
-            Combo.SelectedItem = ListOfUnit(0)
-        Else
-            If ListOfUnit.Contains(DefaultUnit) Then
-                Combo.SelectedItem = DefaultUnit
-            End If
-        End If
-
-        ' Runs after the items are added, so the width it computes takes them into account.
-        AdjustDropDownWidth(Combo)
-    End Sub
 
 End Module
 End Namespace
