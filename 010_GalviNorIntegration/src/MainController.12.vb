@@ -153,6 +153,9 @@ Partial Public Class MainController
         If mobjPinchIIController IsNot Nothing Then mobjPinchIIController.Dispose()
         mobjPinchIIController = New PinchIIController(objDeserialization.PinchIIController, Me)
 
+        If mobjModuleGlobalController IsNot Nothing Then mobjModuleGlobalController.RemoveControllerEventHandlers()
+        mobjModuleGlobalController = New GalviNor.Integration.Framework.HeatExchange.PinchI.AnalyseGlobaleController(objDeserialization.ModuleGlobalController, Me)
+
         marrOpenTabs = objDeserialization.OpenTabs
 
         OnDeserialized()

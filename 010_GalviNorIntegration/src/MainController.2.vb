@@ -74,7 +74,7 @@ Partial Public Class MainController
     End Sub
 
     Public Overrides Sub ShowModuleGlobal()
-
+        ModuleGlobalController.ShowDataForm()
     End Sub
 
     Public Overrides Sub ShowPlantInformation()
@@ -202,6 +202,11 @@ Partial Public Class MainController
             mobjHeatRecoveryController = Nothing
         End If
         mobjHeatRecoveryController = New HeatRecoveryController(Me)
+    End Sub
+
+    Private Sub InitializeModuleGlobalController()
+        If Not mobjModuleGlobalController Is Nothing Then mobjModuleGlobalController.RemoveControllerEventHandlers()
+        mobjModuleGlobalController = New GalviNor.Integration.Framework.HeatExchange.PinchI.AnalyseGlobaleController(Me)
     End Sub
 
     Private Sub InitializePinchIIController()

@@ -384,6 +384,7 @@ Partial Public Class MainController : Inherits BaseMainController : Implements I
             'Initialize the General Information form
             InitializeGeneralInformations()
             InitializePinchIIController()
+            InitializeModuleGlobalController()
             InitializeHeatRecoveryController()
             InitializeProcessStreamController()
             InitializeRefrigerationController()

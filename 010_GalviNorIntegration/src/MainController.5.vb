@@ -228,6 +228,14 @@ Partial Public Class MainController
     End Sub
 
     Public Overrides Sub ImportModules_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+        Dim lstModules As New List(Of Parser.structModuleSelection)
+        For Each blnIsProposed As Boolean In {False, True}
+            If mobjBoilerController IsNot Nothing Then lstModules.Add(New Parser.structModuleSelection(Parser.enumHeatRecoveryModule.Boiler, blnIsProposed))
+            If mobjCompressionController IsNot Nothing Then lstModules.Add(New Parser.structModuleSelection(Parser.enumHeatRecoveryModule.CompressedAir, blnIsProposed))
+            If mobjRefrigerationController IsNot Nothing Then lstModules.Add(New Parser.structModuleSelection(Parser.enumHeatRecoveryModule.Refrigeration, blnIsProposed))
+            If mobjHeatRecoveryController IsNot Nothing Then lstModules.Add(New Parser.structModuleSelection(Parser.enumHeatRecoveryModule.HeatRecovery, blnIsProposed))
+        Next
+        ModuleGlobalController.ImportModules(lstModules)
     End Sub
 
     ''' <summary>

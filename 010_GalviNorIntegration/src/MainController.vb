@@ -52,6 +52,7 @@ Partial Public Class MainController
     Private mobjProcessStreamController As Framework.ProcessStreamController
     Private mobjHeatRecoveryController As HeatRecoveryController
     Private mobjPinchIIController As PinchIIController
+    Private mobjModuleGlobalController As AnalyseGlobaleController
     Private mobjToolsOptionsController As IToolsOptionsController
 
 
@@ -412,12 +413,13 @@ Partial Public Class MainController
         End Set
     End Property
 
-    <XmlIgnore()> Public Overrides Property ModuleGlobalController() As AnalyseGlobaleController
+    Public Overrides Property ModuleGlobalController() As AnalyseGlobaleController
         Get
-            Return Nothing
+            If (mobjModuleGlobalController Is Nothing) Then InitializeModuleGlobalController()
+            Return mobjModuleGlobalController
         End Get
         Set(ByVal Value As AnalyseGlobaleController)
-
+            mobjModuleGlobalController = Value
         End Set
     End Property
 
