@@ -282,6 +282,7 @@ Namespace TD.SandDock
 
         Friend ReadOnly Property SelectedDocument() As DockControl
             Get
+                If mobjTabs.SelectedIndex < 0 OrElse mobjTabs.SelectedIndex >= mobjTabs.TabPages.Count Then Return Nothing
                 If mobjTabs.SelectedTab Is Nothing OrElse mobjTabs.SelectedTab.Controls.Count = 0 Then Return Nothing
                 Return TryCast(mobjTabs.SelectedTab.Controls(0), DockControl)
             End Get
@@ -313,7 +314,7 @@ Namespace TD.SandDock
                 objPage.Dispose()
             End If
             ' The page left selected is shown again (Mono leaves it blank after a removal).
-            If mobjTabs.SelectedTab IsNot Nothing Then mobjTabs.SelectedTab.Show()
+            If mobjTabs.SelectedIndex >= 0 AndAlso mobjTabs.SelectedIndex < mobjTabs.TabPages.Count AndAlso mobjTabs.SelectedTab IsNot Nothing Then mobjTabs.SelectedTab.Show()
             RefreshTabs()
         End Sub
 

@@ -23,8 +23,9 @@ Public Class CustomContextMenuStrip
                 Dim item As ToolStripItem = disposableList.Pop
                 item.Dispose()
             End While
+            ' Cleared only on Dispose: from the finalizer the items' windows are gone already.
+            Me.Items.Clear()
         End If
-        Me.Items.Clear()
         MyBase.Dispose(disposing)
     End Sub
 
