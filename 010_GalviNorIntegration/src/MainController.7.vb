@@ -169,6 +169,15 @@ Partial Public Class MainController
         'End pinch analysis
         If Reinitialize = False Then PopulateGlobalTree()
 
+        ' A module that adds, renames or removes equipment tells it through ControllerTreeChanged:
+        ' the trees of the pane are drawn again.
+        For Each objController As Framework.BaseFramework.Controller.IController In GetAllControllers()
+            If TypeOf objController Is Framework.BaseFramework.Controller.IUITreeController Then
+                RemoveHandler CType(objController, Framework.BaseFramework.Controller.IUITreeController).ControllerTreeChanged, AddressOf RefreshTrees
+                AddHandler CType(objController, Framework.BaseFramework.Controller.IUITreeController).ControllerTreeChanged, AddressOf RefreshTrees
+            End If
+        Next
+
         mfrmMain.NaviBar1.ActiveBand = mfrmMain.NaviBar1.Bands(0)
         mfrmMain.ChangeRender()
 
@@ -275,6 +284,8 @@ Partial Public Class MainController
     End Sub
 
     Public Overrides Sub SelectNavigationPaneTab(ByVal Tab As enumModuleType)
+        ' Without the main window (the controller used alone) there is no pane to show.
+        If mfrmMain Is Nothing Then Return
         ' While this flag is set, NavigationPane_TabChanged returns at once, so changing
         ' ActiveBand here shows no default form.
         mboolIsSelectingNavigationPaneTab = True
@@ -290,7 +301,9 @@ Partial Public Class MainController
             Case enumModuleType.PinchAnalysis
                 mfrmMain.NaviBar1.ActiveBand = mfrmMain.NaviBar1.Bands(4)
             Case enumModuleType.ThermalEquipmentConfig
-                mfrmMain.NaviBar1.ActiveBand = mfrmMain.NaviBar1.Bands(5)
+                ' The thermal equipment has no band of its own among the five built: the pane stays
+                ' on the band shown.
+                If mfrmMain.NaviBar1.Bands.Count > 5 Then mfrmMain.NaviBar1.ActiveBand = mfrmMain.NaviBar1.Bands(5)
         End Select
         mboolIsSelectingNavigationPaneTab = False
     End Sub

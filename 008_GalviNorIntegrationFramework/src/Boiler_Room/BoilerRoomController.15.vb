@@ -64,8 +64,11 @@ Namespace Boiler_Room
             ' Actually close the form
             If Not objForm.Form Is Nothing Then
                 ' The entry was already removed from marrForms above. A Nothing form means nothing
-                ' is open to close, and the entry is still dropped.
+                ' is open to close, and the entry is still dropped. While it closes, its controls
+                ' validate and hand back the equipment under the old name: that is not taken.
+                IsClosing = True
                 objForm.Form.Close()
+                IsClosing = False
             End If
 
             ' Manually remove the TDI tab
