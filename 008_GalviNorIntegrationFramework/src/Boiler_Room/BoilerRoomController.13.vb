@@ -68,7 +68,9 @@ Namespace Boiler_Room
             RaiseControllerTreeChanged()
 
             ' The tab is closed outright when both sides are deleted; the branches below decide
-            ' whether a one-sided delete closes it or only clears that side.
+            ' whether a one-sided delete closes it or only clears that side. A closing form's
+            ' controls validate and hand back the equipment just deleted: that is not taken.
+            IsClosing = True
             If (DeleteInBase) And (DeleteInProposed) Then
                 _MainController.CloseTabbedDocument(Name)
                 If Me.mboolShowingDeaeratorDialog AndAlso Me.DeaeratorDialogForm IsNot Nothing Then
@@ -102,6 +104,7 @@ Namespace Boiler_Room
                     Me.DeaeratorDialogForm.RefreshProposed()
                 End If
             End If
+            IsClosing = False
 
             ' Each deleted side gets its own entry, keyed by the name plus the Base or Proposed
             ' suffix. This also covers blowdowns, for which DeleteEquipment pushes no such entry.
@@ -563,6 +566,8 @@ Namespace Boiler_Room
 
             ' Every collection delete runs against the existing project before it is replaced by
             ' an empty one. False is passed here, while DeleteCollection passes True.
+            ' The forms of the deleted equipment close without handing it back.
+            IsClosing = True
             Me.DeleteBoilers(False)
             Me.DeleteDeaeartors(False)
             Me.DeleteBlowdowns(False)
@@ -577,6 +582,7 @@ Namespace Boiler_Room
             ' Tabs are closed after the project is replaced, so no open tab is left for the old
             ' equipment.
             Me._MainController.CloseAllTabbedDocument()
+            IsClosing = False
 
 
             ' The log cleanup runs last, after every deletion and tab close.
@@ -593,6 +599,8 @@ Namespace Boiler_Room
         Public Overrides Sub DeleteCollection(ByVal CollectionType As GalviNor.Integration.Framework.BaseFramework.BaseEquipmentType)
             ' Only these five types are handled; any other value, water heaters included, returns
             ' without deleting anything.
+            ' The forms of the deleted equipment close without handing it back.
+            IsClosing = True
             Select Case CollectionType
                 Case BaseEquipmentType.BOILER
 
@@ -615,6 +623,7 @@ Namespace Boiler_Room
                     Me.DeleteFlashCondensers(True)
 
             End Select
+            IsClosing = False
         End Sub
 #End Region
 
