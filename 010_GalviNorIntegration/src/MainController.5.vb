@@ -600,6 +600,12 @@ Partial Public Class MainController
                 If EquipmentType.ToString.Contains(EquipmentTypeToString(BaseEquipmentType.BoilerEquipment)) Then
                     If mobjBoilerController Is Nothing Then InitializeBoilerController()
                     EquipmentType = EquipmentType.Replace(EquipmentTypeToString(BaseEquipmentType.BoilerEquipment), "")
+                    ' The steam boilers' collection has the module's own text: its menu's Tag tells
+                    ' it, as for a new boiler.
+                    If EquipmentType = "" AndAlso "Steam".Equals(objItem.GetCurrentParent.Tag) Then
+                        mobjBoilerController.DeleteCollection(BaseEquipmentType.BOILER)
+                        Return
+                    End If
                     mobjBoilerController.DeleteCollection(ParseEquipementType(EquipmentType))
                     Return
                 End If
