@@ -1,7 +1,7 @@
 Imports System.Windows.Forms
 Imports Guifreaks.NavigationBar
 Public Module NavigationPaneBuilder
-    Public Sub CreateNavigationPaneTab(ByRef Navigationpane As NaviBar, ByVal TabName As String, ByVal LargeImage As Image, ByVal SmallImage As Image, ByVal InnerControls As List(Of Control))
+    Public Sub CreateNavigationPaneTab(ByRef Navigationpane As NaviBar, ByVal TabName As String, ByVal SmallImage As Image, ByVal LargeImage As Image, ByVal InnerControls As List(Of Control))
         If Navigationpane IsNot Nothing Then
             Dim tmpTab As NaviBand = New NaviBand
             tmpTab.Text = TabName
