@@ -252,17 +252,21 @@ Partial Public Class MainController
 
     Private Sub StartHXTool(ByVal directory As String, ByVal filename As String, ByVal arguments As String)
         Dim iProcess As New Process
-        ' With the default UseShellExecute of True, the working directory is where the bare file
-        ' name is looked for, so the full path is not needed in FileName.
+        ' The full path is given: only Windows' shell looks for a bare file name in the working
+        ' directory, Mono's does not.
         iProcess.StartInfo.WorkingDirectory = directory
-        iProcess.StartInfo.FileName = filename
+        iProcess.StartInfo.FileName = directory & filename
         iProcess.StartInfo.Arguments = arguments
         iProcess.Start()
         ' WaitForExit blocks the UI thread until the tool closes; clicks and keys the user sent to
         ' the main window meanwhile stay queued, so they are discarded next instead of being
         ' replayed on return.
         iProcess.WaitForExit()
-        FlushMouseAndKeyBoardMessages()
+        Try
+            FlushMouseAndKeyBoardMessages()
+        Catch ex As TypeLoadException
+            ' Without user32 (Mono) there is no Windows message queue to empty.
+        End Try
     End Sub
 
     ''' <summary>

@@ -676,6 +676,8 @@ Partial Public Class MainController
         'Docking Menu 
         InitializeMenuBar()
         InitializeEquipmentToolBar()
+        ' The bars' layout kept at the last close (SaveConfigFile), once the module bars exist.
+        LoadToolBarConfigFile()
         InitializerDockingMenu()
 
         'Add Event Handler to the toolbar

@@ -161,6 +161,7 @@ Public Class VisibilityManager
                 Me.PlantTreeVisible = Configured.PlantTreeVisible
                 Me.RefrigerationBarVisible = Configured.RefrigerationBarVisible
                 Me.StandardBarVisible = Configured.StandardBarVisible
+                Me.ThermalEquipmentBarVisible = Configured.ThermalEquipmentBarVisible
                 tmpFileStream.Close()
             End If
         Catch ex As Exception
@@ -171,6 +172,7 @@ Public Class VisibilityManager
             Me.PlantTreeVisible = True
             Me.RefrigerationBarVisible = True
             Me.StandardBarVisible = True
+            Me.ThermalEquipmentBarVisible = True
             If tmpFileStream IsNot Nothing Then tmpFileStream.Close()
         End Try
     End Sub

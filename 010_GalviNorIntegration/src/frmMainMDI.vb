@@ -198,6 +198,7 @@ Public Partial Class frmMainMDI
         ToolBarTools.TabIndex = 58
         ToolBarTools.Text = "Tools"
         ToolBarTools.Closable = False
+        Me.mobjToolBarContainer.Controls.Add(ToolBarTools)
 
         ' The designer's left container holds no toolbars.
         Me.ToolBarContainer1.Dispose()

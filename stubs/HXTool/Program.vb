@@ -4,18 +4,17 @@ Imports System.IO
 Module Program
 
     ''' <summary>
-    ''' Checks the call the program makes: the word "integration", a culture (en-CA or fr-CA) and an
-    ''' existing workspace folder (the program does not quote it, so a path with spaces arrives in
-    ''' pieces and is joined again). Returns 0 for that call and 1 for any other, with a line on the
-    ''' console either way.
+    ''' Checks the call the program makes: the word "integration", a culture (en-CA or fr-CA) and the
+    ''' workspace folder (the program does not quote it, so a path with spaces arrives in pieces and
+    ''' is joined again; the folder is made only once a project is made, opened or saved). Returns 0
+    ''' for that call and 1 for any other, with a line on the console either way.
     ''' </summary>
     Function Main(ByVal Args() As String) As Integer
         If Args.Length >= 3 AndAlso Args(0) = "integration" AndAlso (Args(1) = "en-CA" OrElse Args(1) = "fr-CA") Then
             Dim strWorkspace As String = String.Join(" ", Args, 2, Args.Length - 2)
-            If Directory.Exists(strWorkspace) Then
-                Console.WriteLine("HX Tool stand-in: no heat exchanger tool here; workspace " & strWorkspace & " (" & Args(1) & ") left unchanged.")
-                Return 0
-            End If
+            Console.WriteLine("HX Tool stand-in: no heat exchanger tool here; workspace " & strWorkspace & " (" & Args(1) &
+                              If(Directory.Exists(strWorkspace), "", ", not made yet") & ") left unchanged.")
+            Return 0
         End If
         Console.Error.WriteLine("Usage: HXTool integration <en-CA|fr-CA> <workspace folder>")
         Return 1
