@@ -946,7 +946,7 @@ Namespace HeatExchange.PinchII
 						Next
 					End If
 					If _wpfHosted IsNot Nothing Then
-						For Each networkControl As System.Windows.Forms.Integration.ElementHost In _wpfHosted.Values
+						For Each networkControl As IDisposable In _wpfHosted.Values
 							networkControl.Dispose()
 						Next
 					End If
@@ -956,7 +956,7 @@ Namespace HeatExchange.PinchII
 						Next
 					End If
 					If _ucNetwork IsNot Nothing Then
-						For Each mainControl As NetworkMain In _ucNetwork.Values
+						For Each mainControl As IDisposable In _ucNetwork.Values
 							mainControl.Dispose()
 						Next
 					End If
