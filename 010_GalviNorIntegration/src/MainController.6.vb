@@ -364,7 +364,7 @@ Partial Public Class MainController
             ' Process.Start on a .chm opens it through the shell's file association.
             Process.Start(HelpPath)
         Else
-            mfrmMain.StatusBar1.Text = "Impossible de trouver " & HelpPath
+            mfrmMain.StatusBarItem1.Text = "Impossible de trouver " & HelpPath
         End If
     End Sub
 

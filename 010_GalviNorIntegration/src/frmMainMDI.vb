@@ -34,6 +34,7 @@ Public Partial Class frmMainMDI
 #Region "Properties"
 
     Dim WithEvents cmdHXTool As TD.SandBar.ButtonItem
+    Dim WithEvents cmdGettingStarted As TD.SandBar.ButtonItem
 
     ''' <summary>
     ''' Assigning a new manager moves the Handles-based handlers to it, but the DockControlClosing
@@ -81,6 +82,11 @@ Public Partial Class frmMainMDI
         Me.cmdTheme4.Visible = False
         Me.cmdTheme5.Visible = False
         Me.cmdTheme6.Visible = False
+
+        'Getting started button, beside the help button of the standard toolbar
+        Me.cmdGettingStarted = New TD.SandBar.ButtonItem()
+        Me.cmdGettingStarted.Text = "Getting Started"
+        Me.ToolBarStandard.Items.Add(Me.cmdGettingStarted)
 
         'store mainController 
         Me.mobjController = Controller
@@ -441,7 +447,7 @@ Public Partial Class frmMainMDI
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub cmdGettingStarted_Activate(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdGettingStarted_Activate(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdGettingStarted.Activate
 
         ' The current directory depends on how the process was started, not on where the
         ' executable is.
