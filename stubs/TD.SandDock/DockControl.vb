@@ -223,10 +223,20 @@ Namespace TD.SandDock
                 Dim frmHosted As Form = CType(Control, Form)
                 frmHosted.TopLevel = False
                 frmHosted.FormBorderStyle = FormBorderStyle.None
+                AddHandler frmHosted.EnabledChanged, AddressOf HostedForm_EnabledChanged
             End If
             Control.Dock = DockStyle.Fill
             Controls.Add(Control)
             Control.Visible = True
+        End Sub
+
+        ''' <summary>
+        ''' Mono's ShowDialog disables every open form, one hosted in a tab too, until that dialog
+        ''' ends (for the main window: the program's end); a hosted form follows its window instead.
+        ''' </summary>
+        Private Sub HostedForm_EnabledChanged(ByVal sender As Object, ByVal e As EventArgs)
+            Dim frmHosted As Form = CType(sender, Form)
+            If Not frmHosted.Enabled AndAlso frmHosted.TopLevelControl IsNot Nothing AndAlso frmHosted.TopLevelControl.Enabled Then frmHosted.Enabled = True
         End Sub
 
         Friend Overrides Sub OpenCore()
