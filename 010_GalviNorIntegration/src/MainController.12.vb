@@ -386,11 +386,13 @@ Partial Public Class MainController
 #Region "End of the application"
 
     ''' <summary>
-    ''' Once the main window's own closing has not been cancelled, the docking and tool bar
-    ''' layouts and the bars' visibility are kept for the next start.
+    ''' Once the main window's own closing has not been cancelled, its size, place and state
+    ''' (read while it still stands), the docking and tool bar layouts and the bars' visibility
+    ''' are kept for the next start.
     ''' </summary>
     Private Sub ApplicationClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs)
         If e.Cancel Then Return
+        SaveUserSettings()
         SaveConfigFile(sender, e)
         If mobjVisibilityManager IsNot Nothing Then
             mobjVisibilityManager.SaveConfigFile(Application.UserAppDataPath & "\" & Application.ProductName)

@@ -3,8 +3,8 @@ Imports System.Runtime.CompilerServices
 
 ''' <summary>
 ''' The start of the program: the WPF application object where WPF exists, the main controller
-''' with the command line (a .hra path opens that project), its main window, and at the end the
-''' user settings kept for the next start.
+''' with the command line (a .hra path opens that project) and its main window, whose closing
+''' keeps the user settings for the next start.
 ''' </summary>
 Module Program
 
@@ -26,7 +26,6 @@ Module Program
         Next
 
         objController.ShowMain()
-        objController.SaveUserSettings()
         objController.Dispose()
     End Sub
 
