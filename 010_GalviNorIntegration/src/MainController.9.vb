@@ -21,6 +21,7 @@ Imports GalviNor.Integration.LanguageResources
 Imports GalviNor.Util
 Imports MigraDocCore.DocumentObjectModel
 Imports MigraDocCore.Rendering
+Imports MigraDocCore.DocumentObjectModel.MigraDoc.DocumentObjectModel.Shapes
 
 Partial Public Class MainController
 Inherits BaseMainController
@@ -288,6 +289,8 @@ Inherits BaseMainController
       ' The result is never Nothing. If the controller cannot report equipment, the document has
       ' only a title and no styles or content.
       Dim NewDocument As New Document
+      ' MigraDocCore reads the report's image files through ImageSharp.
+      ImageSource.ImageSourceImpl = New PdfSharpCore.Utils.ImageSharpImageSource(Of SixLabors.ImageSharp.PixelFormats.Rgba32)
 
       NewDocument.Info.Title = ResourcesUtil.GetString(STR_IHRTOOL)
 
@@ -310,6 +313,7 @@ Inherits BaseMainController
    ''' <remarks></remarks>
    Private Function BuildProjectReport() As Document
       Dim NewDocument As New Document
+      ImageSource.ImageSourceImpl = New PdfSharpCore.Utils.ImageSharpImageSource(Of SixLabors.ImageSharp.PixelFormats.Rgba32)
 
       NewDocument = DefineHeaderAndFooter(NewDocument, enumReportType.PROJECT)
       NewDocument = DefineStyle(NewDocument)
@@ -491,7 +495,7 @@ Inherits BaseMainController
       Dim splashPath As String = System.IO.Path.GetTempFileName
       GetSplashScreen.Save(splashPath)
 
-      Dim image1 As MigraDocCore.DocumentObjectModel.Shapes.Image = TitleStyleParagraph.AddImage(splashPath)
+      Dim image1 As MigraDocCore.DocumentObjectModel.Shapes.Image = TitleStyleParagraph.AddImage(ImageSource.FromFile(splashPath))
       ' Only the width is set, so the height follows the image's aspect ratio.
       image1.Width = "12cm"
       ' These line breaks space the logo from the information table.

@@ -194,7 +194,7 @@ Partial Public Class BoilerRoomController
         ' whose Combustion exists. A side that fails either test gets placeholders. When both
         ' sides fail, no heading is added here.
         If ((objBaseBoiler Is Nothing OrElse Not objBaseBoiler.IsUsingCombustion) _
-            And (objProposedBoiler IsNot Nothing AndAlso objProposedBoiler.IsUsingCombustion And objProposedBoiler.Combustion IsNot Nothing)) Then
+            And (objProposedBoiler IsNot Nothing AndAlso objProposedBoiler.IsUsingCombustion AndAlso objProposedBoiler.Combustion IsNot Nothing)) Then
 
             CurParagraph = Document.LastSection.AddParagraph(LanguageResources.ResourcesUtil.GetString(1218), "Equipment sub section")
             CurParagraph.AddLineBreak()
@@ -208,7 +208,7 @@ Partial Public Class BoilerRoomController
             CurInputLine = New InputLine(LanguageResources.ResourcesUtil.GetString(1215), "%", Util.FormatNumber(Decimal.MaxValue), Util.FormatNumber(objProposedBoiler.Combustion.Humidity.Value(AirSteam.Units.Humidity.Unit.RelativeHumidity)))
             InputList.Add(CurInputLine)
 
-        ElseIf ((objProposedBoiler Is Nothing OrElse Not objProposedBoiler.IsUsingCombustion) And (objBaseBoiler IsNot Nothing AndAlso objBaseBoiler.IsUsingCombustion And objBaseBoiler.Combustion IsNot Nothing)) Then
+        ElseIf ((objProposedBoiler Is Nothing OrElse Not objProposedBoiler.IsUsingCombustion) And (objBaseBoiler IsNot Nothing AndAlso objBaseBoiler.IsUsingCombustion AndAlso objBaseBoiler.Combustion IsNot Nothing)) Then
 
             CurParagraph = Document.LastSection.AddParagraph(LanguageResources.ResourcesUtil.GetString(1218), "Equipment sub section")
             CurParagraph.AddLineBreak()
@@ -251,7 +251,7 @@ Partial Public Class BoilerRoomController
         Dim Proposed_HasFeedwaterPreeheater As String = LanguageResources.ResourcesUtil.GetString(STR_NO)
         Dim Proposed_InletFeedwaterTemperature As String = Util.FormatNumber(Decimal.MaxValue)
 
-        If ((objBaseBoiler Is Nothing OrElse Not objBaseBoiler.IsUsingCombustion) And (objProposedBoiler IsNot Nothing AndAlso objProposedBoiler.IsUsingCombustion And objProposedBoiler.Combustion IsNot Nothing)) Then
+        If ((objBaseBoiler Is Nothing OrElse Not objBaseBoiler.IsUsingCombustion) And (objProposedBoiler IsNot Nothing AndAlso objProposedBoiler.IsUsingCombustion AndAlso objProposedBoiler.Combustion IsNot Nothing)) Then
             ' Mode 0 reports the excess air itself. Any other mode reports the flue gas O2
             ' percentage to two decimals. The row label comes from the same mode, so the label and
             ' the value stay consistent.
@@ -293,7 +293,7 @@ Partial Public Class BoilerRoomController
             CurInputLine = New InputLine(LanguageResources.ResourcesUtil.GetString(1224), CurUnit.Symbol, Util.FormatNumber(Decimal.MaxValue), Util.FormatNumber(objProposedBoiler.Combustion.FlueGasFinalTemperature.Value(CurUnit)))
             InputList.Add(CurInputLine)
 
-        ElseIf ((objProposedBoiler Is Nothing OrElse Not objProposedBoiler.IsUsingCombustion) And (objBaseBoiler IsNot Nothing AndAlso objBaseBoiler.IsUsingCombustion And objBaseBoiler.Combustion IsNot Nothing)) Then
+        ElseIf ((objProposedBoiler Is Nothing OrElse Not objProposedBoiler.IsUsingCombustion) And (objBaseBoiler IsNot Nothing AndAlso objBaseBoiler.IsUsingCombustion AndAlso objBaseBoiler.Combustion IsNot Nothing)) Then
             If (objBaseBoiler.Combustion.ExcessAirCalculation = 0) Then
                 CurInputLine = New InputLine(GalviNor.Combustion.CombustionUtil.ExcessAirCalculationToString(objBaseBoiler.Combustion.ExcessAirCalculation), "%", Util.FormatNumber(objBaseBoiler.Combustion.ExcessAir), Util.FormatNumber(Decimal.MaxValue))
             Else

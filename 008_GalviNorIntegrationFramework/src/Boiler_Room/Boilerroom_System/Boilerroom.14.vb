@@ -475,7 +475,7 @@ Namespace Boiler_Room.Boilerroom_System
 
         ''' <summary>
         ''' The room's list of one kind of equipment (its Count, IndexOf / Contains by name, items);
-        ''' Nothing for a kind the room does not hold.
+        ''' an empty list for a kind the room does not hold (feedwater), as GetEquipmentNames gives.
         ''' </summary>
         Default Public ReadOnly Property Item(ByVal EquipmentType As BaseEquipmentType) As Object
             Get
@@ -493,7 +493,7 @@ Namespace Boiler_Room.Boilerroom_System
                     Case BaseEquipmentType.WATERHEATER
                         Return marrWaterHeaters
                     Case Else
-                        Return Nothing
+                        Return New List(Of String)
                 End Select
             End Get
         End Property
