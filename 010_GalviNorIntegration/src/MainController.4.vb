@@ -168,6 +168,7 @@ Partial Public Class MainController : Inherits BaseMainController : Implements I
 
             'Print Preview
             objMenuItemLevel2 = New MenuButtonItem(ResourcesUtil.GetString(STR_PRINT_PREVIEW_SHORTCUT, 0))
+            AddHandler objMenuItemLevel2.Activate, AddressOf PrintPreviewMenu_Click
             objMenuItemLevel2.Image = Framework.My.Resources.ImagesIcone.PrintPreview_16x16px
             objMenuItemLevel2.Enabled = mboolIsPrintable
             objMenuItemLevel1.Items.Add(objMenuItemLevel2)
@@ -332,6 +333,7 @@ Partial Public Class MainController : Inherits BaseMainController : Implements I
             AddHandler mfrmMain.cmdOpen.Activate, AddressOf OpenMenu_Click
             AddHandler mfrmMain.cmdSave.Activate, AddressOf SaveMenu_Click
             AddHandler mfrmMain.cmdPrint.Activate, AddressOf PrintMenu_Click
+            AddHandler mfrmMain.ButtonItem5.Activate, AddressOf PrintPreviewMenu_Click
             AddHandler mfrmMain.ToolBarStandard.VisibleChanged, AddressOf StandardToolbar_VisibilityChanged
             AddHandler mfrmMain.ToolBarBoiler.VisibleChanged, AddressOf BoilerToolbar_VisibilityChanged
             AddHandler mfrmMain.ToolBarRefrigeration.VisibleChanged, AddressOf RefrigerationToolbar_VisibilityChanged

@@ -343,8 +343,27 @@ Partial Public Class MainController
     End Function
 
     Private Sub PrintMenu_Click(ByVal sender As Object, ByVal e As System.EventArgs)
-
+        ' The printable form prints its own report (PrintReport).
+        Dim objForm As BaseFramework.View.IReportBuilderForm = CurrentReportForm()
+        If objForm IsNot Nothing Then objForm.PrintReport()
     End Sub
+
+    Private Sub PrintPreviewMenu_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+        ' The preview of that report is its PDF (ShowPdfReport).
+        Dim objForm As BaseFramework.View.IReportBuilderForm = CurrentReportForm()
+        If objForm IsNot Nothing Then objForm.ShowPdfReport()
+    End Sub
+
+    ''' <summary>
+    ''' The form that has the focus or, when none has told it (a hosted form raises no Enter under
+    ''' Mono), the form of the active tab; Nothing when that form has no report.
+    ''' </summary>
+    Private Function CurrentReportForm() As BaseFramework.View.IReportBuilderForm
+        Dim objForm As Control = mCurrentFocusForm
+        Dim objTab As TD.SandDock.DockControl = mfrmMain.SandDockManager1.ActiveTabbedDocument
+        If objForm Is Nothing AndAlso objTab IsNot Nothing AndAlso objTab.Controls.Count > 0 Then objForm = objTab.Controls(0)
+        Return TryCast(objForm, BaseFramework.View.IReportBuilderForm)
+    End Function
 
 #End Region
 
