@@ -284,8 +284,6 @@ Partial Public Class MainController
     End Sub
 
     Public Overrides Sub SelectNavigationPaneTab(ByVal Tab As enumModuleType)
-        ' Without the main window (the controller used alone) there is no pane to show.
-        If mfrmMain Is Nothing Then Return
         ' While this flag is set, NavigationPane_TabChanged returns at once, so changing
         ' ActiveBand here shows no default form.
         mboolIsSelectingNavigationPaneTab = True

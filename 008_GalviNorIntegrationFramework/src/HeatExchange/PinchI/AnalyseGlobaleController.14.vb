@@ -159,7 +159,7 @@ Namespace HeatExchange.PinchI
             objCurves.SetIncludeEffluent(AreEffluentsInclude)
             ' Uses the same 605, 400 arguments as the grand composite image. Change both together
             ' to keep the two curve images alike.
-            objParagraph.AddImage(objCurves.GraphToImagePath(605, 400, Parser.CurveType.Composite))
+            objParagraph.AddImage(MigraDocCore.DocumentObjectModel.MigraDoc.DocumentObjectModel.Shapes.ImageSource.FromFile(objCurves.GraphToImagePath(605, 400, Parser.CurveType.Composite)))
             ' Dispose runs only after GraphToImagePath has returned, so the graph is rendered
             ' before the curves object is released.
             objCurves.Dispose()
@@ -181,7 +181,7 @@ Namespace HeatExchange.PinchI
             Dim objCurves As New ExchangerCurves(Me, enumScreenSize.Normal)
             objCurves.CaseAnalysed = CaseAnalysed
             objCurves.SetIncludeEffluent(AreEffluentsInclude)
-            objParagraph.AddImage(objCurves.GraphToImagePath(605, 400, Parser.CurveType.GrandComposite))
+            objParagraph.AddImage(MigraDocCore.DocumentObjectModel.MigraDoc.DocumentObjectModel.Shapes.ImageSource.FromFile(objCurves.GraphToImagePath(605, 400, Parser.CurveType.GrandComposite)))
             objCurves.Dispose()
 
             AddEffluentStreamsCommment(Document, AreEffluentsInclude)

@@ -638,7 +638,7 @@ Namespace HeatExchange.PinchII
 				encoderPNG.Save(fs)
 				fs.Flush()
 				fs.Close()
-				parCurrentParagraph.AddImage(imagePath)
+				parCurrentParagraph.AddImage(MigraDocCore.DocumentObjectModel.MigraDoc.DocumentObjectModel.Shapes.ImageSource.FromFile(imagePath))
 				gridControl.Dispose()
 			End Try
 
@@ -696,7 +696,7 @@ Namespace HeatExchange.PinchII
 
 			Dim graph = New NetworkForm.ExchangerCurves(Network, BaseFramework.enumScreenSize.Normal, CType(Me.UnitManager, PinchIIUnitManager))
 			graph.SetIncludeEffluent(Network.TargetingTool.IncludeEffluent)
-			parCurrentParagraph.AddImage(graph.GraphToImagePath(605, 400, BaseFramework.Parser.CurveType.Composite))
+			parCurrentParagraph.AddImage(MigraDocCore.DocumentObjectModel.MigraDoc.DocumentObjectModel.Shapes.ImageSource.FromFile(graph.GraphToImagePath(605, 400, BaseFramework.Parser.CurveType.Composite)))
 			graph.Dispose()
 
 			AddEffluentStreamsCommment(Document, Network.TargetingTool.IncludeEffluent)
@@ -731,7 +731,7 @@ Namespace HeatExchange.PinchII
 
 			Dim graph = New NetworkForm.ExchangerCurves(Network, BaseFramework.enumScreenSize.Normal, CType(Me.UnitManager, PinchIIUnitManager))
 			graph.SetIncludeEffluent(Network.TargetingTool.IncludeEffluent)
-			parCurrentParagraph.AddImage(graph.GraphToImagePath(605, 400, BaseFramework.Parser.CurveType.GrandComposite))
+			parCurrentParagraph.AddImage(MigraDocCore.DocumentObjectModel.MigraDoc.DocumentObjectModel.Shapes.ImageSource.FromFile(graph.GraphToImagePath(605, 400, BaseFramework.Parser.CurveType.GrandComposite)))
 			graph.Dispose()
 			AddEffluentStreamsCommment(Document, Network.TargetingTool.IncludeEffluent)
 
