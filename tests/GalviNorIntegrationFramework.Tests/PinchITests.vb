@@ -69,6 +69,33 @@ Public Class PinchITests
     End Sub
 
     ''' <summary>
+    ''' The report's composite curve image (GraphToImagePath, as BuildCompositeCurveReport asks it) of a threshold
+    ''' problem: hot 170 to 60 °C (3 kW/°C), cold 20 to 135 °C (2 kW/°C), ΔTmin 10 °C, no hot utility, 100 kW of
+    ''' cold utility. The hot curve runs 0 to 330 kW, the cold one 100 to 330 kW; the points the curve code marks
+    ''' as off a curve (no hot stream at 20 °C, no cold one at 170 °C) stay out of the chart, so its X axis ends
+    ''' near 330 kW.
+    ''' </summary>
+    <Fact>
+    Public Sub CompositeCurveImageLeavesOutTheMarkedPoints()
+        Dim controller As New AnalyseGlobaleController(New MainController()) With {.UnitTesting = True, .IsStreamOnly = True}
+        controller.AddNewUnmatchedStream(NewStream("H1", 170, 60, 3))
+        controller.AddNewUnmatchedStream(NewStream("C1", 20, 135, 2))
+        SetGlobalDeltaT(controller, 10)
+        Using curves As New ExchangerCurves(controller, enumScreenSize.Normal) With {.CaseAnalysed = Parser.enumCaseAnalysed.BaseCase}
+            IO.File.Delete(curves.GraphToImagePath(605, 400, Parser.CurveType.Composite))
+
+            Dim controls As New List(Of Control) From {curves}
+            Dim i = 0
+            Do While i < controls.Count
+                controls.AddRange(controls(i).Controls.Cast(Of Control)())
+                i += 1
+            Loop
+            Dim composite = controls.OfType(Of DataVisualization.Charting.Chart)().Single(Function(c) c.Series.FindByName("ColdCurve") IsNot Nothing)
+            Assert.InRange(composite.ChartAreas(0).AxisX.Maximum, 330.0, 400.0)
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' Existing plant on the same four streams (pinch 90 / 80 °C, minimum hot utility 20 kW): E1 recovers 240 kW
     ''' from H1 (170 to 90 °C) into C2, steam heats all of C1 (230 kW, of which 2 × (80 - 20) = 120 kW below the
     ''' pinch) and cooling water takes the rest of H1 (90 to 60 °C, below the pinch) and all of H2 (180 kW, of

@@ -381,16 +381,16 @@ Public Class XYGraphsWrapper
             marrGraphInfo(CurveType.Composite).Chart.Series(SERIE_COLD_HIGHLIGHT).Points.Clear()
 
             For i As Integer = 0 To PinchPoints.Count - 1
-                ' Rows whose Courbe2XCold compares equal to Decimal.MinValue are left out of the
+                ' Rows whose Courbe2XCold compares equal to Decimal.MaxValue are left out of the
                 ' cold curve, so one row can feed only the hot curve, only the cold curve, or
                 ' both.
-                If Not PinchPoints(i).Courbe2XCold.Equals(Decimal.MinValue) Then
+                If Not PinchPoints(i).Courbe2XCold.Equals(Decimal.MaxValue) Then
                     marrGraphInfo(CurveType.Composite).Chart.Series(SERIE_COLD_CURVE).Points.Add(GenerateGraphPoint( _
                         New PointF(CSng(PinchPoints(i).Courbe2XCold.Value(marrDefaultUnits(enumUnitType.HeatLoad))), _
                                     CSng(PinchPoints(i).Courbe2Y.Value(marrDefaultUnits(enumUnitType.Temperature))))))
                     If PinchPoints(i).Courbe2Y.Value(marrDefaultUnits(enumUnitType.Temperature)) < Maximum Then Maximum = PinchPoints(i).Courbe2Y.Value(marrDefaultUnits(enumUnitType.Temperature))
                 End If
-                If Not PinchPoints(i).Courbe2XHot.Equals(Decimal.MinValue) Then
+                If Not PinchPoints(i).Courbe2XHot.Equals(Decimal.MaxValue) Then
                     ' A hot point whose temperature-unit value is exactly zero is dropped, unless
                     ' its Courbe2Y equals StartingPosition. This keeps the zero point only at the
                     ' starting position.
@@ -440,8 +440,8 @@ Public Class XYGraphsWrapper
         marrGraphInfo(CurveType.Composite).Chart.Series(SERIE_HOT_HIGHLIGHT).Points.Clear()
         marrGraphInfo(CurveType.Composite).Chart.Series(SERIE_COLD_HIGHLIGHT).Points.Clear()
         For i As Integer = 0 To PinchPoints.Count - 1
-            If Not PinchPoints(i).Courbe2XCold.Equals(Decimal.MinValue) Then marrGraphInfo(CurveType.Composite).Chart.Series(SERIE_COLD_CURVE).Points.Add(GenerateGraphPoint(New PointF(CSng(PinchPoints(i).Courbe2XCold.Value(marrDefaultUnits(enumUnitType.HeatLoad))), CSng(PinchPoints(i).Courbe2Y.Value(marrDefaultUnits(enumUnitType.Temperature))))))
-            If Not PinchPoints(i).Courbe2XHot.Equals(Decimal.MinValue) Then
+            If Not PinchPoints(i).Courbe2XCold.Equals(Decimal.MaxValue) Then marrGraphInfo(CurveType.Composite).Chart.Series(SERIE_COLD_CURVE).Points.Add(GenerateGraphPoint(New PointF(CSng(PinchPoints(i).Courbe2XCold.Value(marrDefaultUnits(enumUnitType.HeatLoad))), CSng(PinchPoints(i).Courbe2Y.Value(marrDefaultUnits(enumUnitType.Temperature))))))
+            If Not PinchPoints(i).Courbe2XHot.Equals(Decimal.MaxValue) Then
                 marrGraphInfo(CurveType.Composite).Chart.Series(SERIE_HOT_CURVE).Points.Add(GenerateGraphPoint(New PointF(CSng(PinchPoints(i).Courbe2XHot.Value(marrDefaultUnits(enumUnitType.HeatLoad))), CSng(PinchPoints(i).Courbe2Y.Value(marrDefaultUnits(enumUnitType.Temperature))))))
             End If
         Next
@@ -516,7 +516,7 @@ Public Class XYGraphsWrapper
         End If
 
         For i As Integer = 0 To PinchPoints.Count - 1
-            If Not PinchPoints(i).Courbe2XCold.Equals(Decimal.MinValue) Then
+            If Not PinchPoints(i).Courbe2XCold.Equals(Decimal.MaxValue) Then
                 If Not IsHot Then
                     marrGraphInfo(CurveType.Composite).Chart.Series(SERIE_COLD_HIGHLIGHT).Points.Add(GenerateGraphPoint(New PointF(CSng(PinchPoints(i).Courbe2XCold.Value(marrDefaultUnits(enumUnitType.HeatLoad))), CSng(PinchPoints(i).Courbe2Y.Value(marrDefaultUnits(enumUnitType.Temperature))))))
                 End If
@@ -528,7 +528,7 @@ Public Class XYGraphsWrapper
             If Not compositeCurveProduced Then
                 compositeCurveProduced = UnitUtil.IsValidNumber(PinchPoints(i).Courbe2XHot)
             End If
-            If Not PinchPoints(i).Courbe2XHot.Equals(Decimal.MinValue) And compositeCurveProduced Then
+            If Not PinchPoints(i).Courbe2XHot.Equals(Decimal.MaxValue) And compositeCurveProduced Then
                 If IsHot Then
                     marrGraphInfo(CurveType.Composite).Chart.Series(SERIE_HOT_HIGHLIGHT).Points.Add(GenerateGraphPoint(New PointF(CSng(PinchPoints(i).Courbe2XHot.Value(marrDefaultUnits(enumUnitType.HeatLoad))), CSng(PinchPoints(i).Courbe2Y.Value(marrDefaultUnits(enumUnitType.Temperature))))))
                 End If
