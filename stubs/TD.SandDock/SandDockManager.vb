@@ -147,9 +147,10 @@ Namespace TD.SandDock
                     objGroup = CreateGroup()
                     mobjDocumentArea.Controls.Add(objGroup)
                 End If
+                ' Shown first: a form added to a hidden group loads before it can be seen.
+                objGroup.Visible = True
                 objGroup.AddDocument(Document)
             End If
-            objGroup.Visible = True
             mobjActiveGroup = objGroup
             objGroup.SelectDocument(Document)
             SetActiveDocument(Document)
