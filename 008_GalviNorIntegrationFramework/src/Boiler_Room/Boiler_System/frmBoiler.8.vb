@@ -249,6 +249,8 @@ Partial Public Class frmBoiler
             ValidateGeneralDescription(False)
             ValidateCombustionAir(False)
             ValidateBaseConnection(sender, e)
+            ' As in RefreshForm, the base is validated before RefreshProposed calculates from it.
+            ValidateBase(Nothing)
             ' IsLoading is cleared before RefreshProposed and mboolIsLoading is set again right
             ' after it, so the events raised below run with the guard on and any control changes
             ' they cause do not re-enter these handlers.
