@@ -42,38 +42,10 @@ Partial Public Class frmDiagramViewerComp
     End Sub
 
     ''' <summary>
-    ''' Joins (or leaves) the inputs under Parent to SomethingChanged (text boxes when the user leaves
-    ''' them, combo boxes, numeric and check boxes; not the unit lists) and the help icons to the help.
+    ''' Joins (or leaves) this viewer's inputs and help icons to its own handlers.
     ''' </summary>
     Private Sub JoinInputs(ByVal Parent As Control, ByVal Join As Boolean)
-        For Each ctl As Control In Parent.Controls
-            If TypeOf ctl Is TextBox AndAlso Not ctl.Name.StartsWith("Label") Then
-                If Join Then
-                    AddHandler ctl.Validated, AddressOf SomethingChanged
-                    AddHandler ctl.KeyPress, AddressOf OnKeyPressed
-                Else
-                    RemoveHandler ctl.Validated, AddressOf SomethingChanged
-                    RemoveHandler ctl.KeyPress, AddressOf OnKeyPressed
-                End If
-            ElseIf TypeOf ctl Is ComboBox Then
-                If Join Then AddHandler CType(ctl, ComboBox).SelectedIndexChanged, AddressOf SomethingChanged Else RemoveHandler CType(ctl, ComboBox).SelectedIndexChanged, AddressOf SomethingChanged
-            ElseIf TypeOf ctl Is NumericUpDown Then
-                If Join Then AddHandler CType(ctl, NumericUpDown).ValueChanged, AddressOf SomethingChanged Else RemoveHandler CType(ctl, NumericUpDown).ValueChanged, AddressOf SomethingChanged
-            ElseIf TypeOf ctl Is CheckBox Then
-                If Join Then AddHandler CType(ctl, CheckBox).CheckedChanged, AddressOf SomethingChanged Else RemoveHandler CType(ctl, CheckBox).CheckedChanged, AddressOf SomethingChanged
-            ElseIf TypeOf ctl Is PictureBox AndAlso ctl.Name.StartsWith("cmdHelp") Then
-                If Join Then
-                    AddHandler ctl.Click, AddressOf ShowHelp
-                    AddHandler ctl.MouseEnter, AddressOf ShowHandCursor
-                    AddHandler ctl.MouseLeave, AddressOf ShowDefaultCursor
-                Else
-                    RemoveHandler ctl.Click, AddressOf ShowHelp
-                    RemoveHandler ctl.MouseEnter, AddressOf ShowHandCursor
-                    RemoveHandler ctl.MouseLeave, AddressOf ShowDefaultCursor
-                End If
-            End If
-            If Not TypeOf ctl Is BaseFramework.CustomControl.ucCoolCombobox Then JoinInputs(ctl, Join)
-        Next
+        BaseFramework.View.DiagramViewerInputs.JoinInputs(Parent, Join, AddressOf SomethingChanged, AddressOf OnKeyPressed, AddressOf ShowHelp, AddressOf ShowHandCursor, AddressOf ShowDefaultCursor)
     End Sub
 
 End Class
