@@ -60,24 +60,7 @@ Partial Class frmSubcooler
         Init()
         InitializeCboUnits()
 
-        'The form's name is the equipment's name: the refreshes look the equipment up by it
-        If EquipBase IsNot Nothing Then
-            Me.Name = EquipBase.Name
-        ElseIf EquipProposed IsNot Nothing Then
-            Me.Name = EquipProposed.Name
-        End If
-
-        If mobjBaseEquip Is Nothing Then
-            InitializeControls(False)
-            SetControlsEnableStatus(False, False)
-        End If
-        If mobjProposedEquip Is Nothing Then
-            InitializeControls(True)
-            SetControlsEnableStatus(False, True)
-        End If
-
-        RefreshBaseEquipment()
-        RefreshProposedEquipment()
+        ShowEquipments(EquipBase, EquipProposed)
     End Sub
 
 #Region "Event handlers"

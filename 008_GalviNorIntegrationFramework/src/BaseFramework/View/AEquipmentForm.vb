@@ -36,6 +36,31 @@ Namespace BaseFramework.View
             MyBase.New(Controller, ModelBase, ModelProposed)
         End Sub
 
+        ''' <summary>
+        ''' The end of a form's construction for the base and the proposed equipment of one name
+        ''' (either may be Nothing): the form takes the equipment's name, which the refreshes look the
+        ''' equipment up by; a side without equipment is cleared and disabled; both sides are shown.
+        ''' </summary>
+        Protected Sub ShowEquipments(ByVal EquipBase As BaseEquipment, ByVal EquipProposed As BaseEquipment)
+            If EquipBase IsNot Nothing Then
+                Me.Name = EquipBase.Name
+            ElseIf EquipProposed IsNot Nothing Then
+                Me.Name = EquipProposed.Name
+            End If
+
+            If EquipBase Is Nothing Then
+                InitializeControls(False)
+                SetControlsEnableStatus(False, False)
+            End If
+            If EquipProposed Is Nothing Then
+                InitializeControls(True)
+                SetControlsEnableStatus(False, True)
+            End If
+
+            RefreshBaseEquipment()
+            RefreshProposedEquipment()
+        End Sub
+
 #End Region
 
 #Region " Event Handler "
