@@ -1262,12 +1262,9 @@ Partial Class frmProcessStreamManagement
         '
         Me.ImageList1.ImageStream = CType(resources.GetObject("ImageList1.ImageStream"), System.Windows.Forms.ImageListStreamer)
         Me.ImageList1.TransparentColor = System.Drawing.Color.Transparent
-        ' The image list's images are blank placeholders that may be absent: name only those present.
-        If Me.ImageList1.Images.Count >= 3 Then
-            Me.ImageList1.Images.SetKeyName(0, "warning.jpg")
-            Me.ImageList1.Images.SetKeyName(1, "comments.gif")
-            Me.ImageList1.Images.SetKeyName(2, "error.gif")
-        End If
+        Me.ImageList1.Images.SetKeyName(0, "warning.jpg")
+        Me.ImageList1.Images.SetKeyName(1, "comments.gif")
+        Me.ImageList1.Images.SetKeyName(2, "error.gif")
         '
         'lbCommentairesEquipments
         '

@@ -70,12 +70,9 @@ Partial Class frmErrorLog
         '
         Me.ImageList1.ImageStream = CType(resources.GetObject("ImageList1.ImageStream"), System.Windows.Forms.ImageListStreamer)
         Me.ImageList1.TransparentColor = System.Drawing.Color.Transparent
-        ' The image list's images are blank placeholders that may be absent: name only those present.
-        If Me.ImageList1.Images.Count >= 3 Then
-            Me.ImageList1.Images.SetKeyName(0, "info.png")
-            Me.ImageList1.Images.SetKeyName(1, "warning.png")
-            Me.ImageList1.Images.SetKeyName(2, "error2.png")
-        End If
+        Me.ImageList1.Images.SetKeyName(0, "info.png")
+        Me.ImageList1.Images.SetKeyName(1, "warning.png")
+        Me.ImageList1.Images.SetKeyName(2, "error2.png")
         '
         'CNetHelpProvider
         '

@@ -81,10 +81,7 @@ Partial Class frmEditTemperature
     '
     Me.ImageList1.ImageStream = CType(resources.GetObject("ImageList1.ImageStream"), System.Windows.Forms.ImageListStreamer)
     Me.ImageList1.TransparentColor = System.Drawing.Color.Transparent
-    ' The image list's images are blank placeholders that may be absent: name only those present.
-    If Me.ImageList1.Images.Count >= 1 Then
-        Me.ImageList1.Images.SetKeyName(0, "error.png")
-    End If
+    Me.ImageList1.Images.SetKeyName(0, "error.png")
     '
     'Label1
     '

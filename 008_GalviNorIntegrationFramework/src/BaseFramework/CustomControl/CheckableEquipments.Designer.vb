@@ -45,11 +45,8 @@ Partial Class CheckableEquipments
         '
         Me.ImageList1.ImageStream = CType(resources.GetObject("ImageList1.ImageStream"), System.Windows.Forms.ImageListStreamer)
         Me.ImageList1.TransparentColor = System.Drawing.Color.Transparent
-        ' The image list's images are blank placeholders that may be absent: name only those present.
-        If Me.ImageList1.Images.Count >= 2 Then
-            Me.ImageList1.Images.SetKeyName(0, "ZoomHS.png")
-            Me.ImageList1.Images.SetKeyName(1, "compressor_refri_16x16px.png")
-        End If
+        Me.ImageList1.Images.SetKeyName(0, "ZoomHS.png")
+        Me.ImageList1.Images.SetKeyName(1, "compressor_refri_16x16px.png")
         '
         'ToolTip1
         '
