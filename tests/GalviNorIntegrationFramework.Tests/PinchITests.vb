@@ -159,4 +159,25 @@ Public Class PinchITests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' The data form's exchanger grid as a new user fills it: Add opens the new row's name cell, the name left
+    ''' empty is refused, then the name E1 typed in that cell reaches the project.
+    ''' </summary>
+    <Fact>
+    Public Sub ExchangerGridTakesANameAfterARefusedOne()
+        Dim controller As New AnalyseGlobaleController(New MainController()) With {.UnitTesting = True}
+        Using form As New frmModuleGlobal(controller)
+            form.Show()
+            Dim grid = CType(form.Controls.Find("HxGrid", True)(0), XPTable.Models.Table)
+            CType(form.Controls.Find("cmdAdd", True)(0), Button).PerformClick()
+            grid.StopEditing()
+
+            grid.EditCell(0, 1)
+            grid.Controls.OfType(Of TextBox)().Single().Text = "E1"
+            grid.StopEditing()
+
+            Assert.NotNull(controller.HeatExchangers.Find("E1"))
+        End Using
+    End Sub
+
 End Class

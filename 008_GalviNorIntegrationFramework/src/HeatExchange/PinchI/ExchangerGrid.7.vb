@@ -172,17 +172,20 @@ Namespace HeatExchange.PinchI
             Select Case menumExchangerGridMode
                 Case enumExchangerGridMode.Data_WithoutDTMin
                     If Not ValidateEmptyExchangerName(Row, Column, Name, OldName) Then
+                        mboolIsLoading = False
                         GridHelper.SetCursor(Cursors.Default, Me)
                         Exit Sub
                     End If
 
                     If Not ValidateName(Row, Column, Name, OldName) Then
+                        mboolIsLoading = False
                         GridHelper.SetCursor(Cursors.Default, Me)
                         Exit Sub
                     End If
 
                     ' A row whose exchanger name cell is empty is not parsed and raises no event.
                     If UtilModule.IsNullOrEmptyString(HxGrid.TableModel.Rows(Row).Cells(1).Text) Then
+                        mboolIsLoading = False
                         GridHelper.SetCursor(Cursors.Default, Me)
                         Exit Sub
                     End If
@@ -261,16 +264,19 @@ Namespace HeatExchange.PinchI
 
                 Case enumExchangerGridMode.Data_WithDTMin
                     If Not ValidateEmptyExchangerName(Row, Column, Name, OldName) Then
+                        mboolIsLoading = False
                         GridHelper.SetCursor(Cursors.Default, Me)
                         Exit Sub
                     End If
 
                     If Not ValidateName(Row, Column, Name, OldName) Then
+                        mboolIsLoading = False
                         GridHelper.SetCursor(Cursors.Default, Me)
                         Exit Sub
                     End If
 
                     If UtilModule.IsNullOrEmptyString(HxGrid.TableModel.Rows(Row).Cells(1).Text) Then
+                        mboolIsLoading = False
                         GridHelper.SetCursor(Cursors.Default, Me)
                         Exit Sub
                     End If
