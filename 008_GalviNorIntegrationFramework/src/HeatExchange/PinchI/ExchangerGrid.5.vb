@@ -410,6 +410,7 @@ Partial Public Class ExchangerGrid
             Case enumExchangerGridMode.Data_WithoutDTMin, enumExchangerGridMode.Data_WithDTMin
                 cmdAdd.Visible = True
                 cmdRemove.Visible = True
+                cmdHeatExchangerDetails.Visible = True
                 PanelImport.Visible = True
                 PanelDTMin.Visible = False
                 HxGrid.Height = Me.Height - HxGrid.Top
