@@ -301,6 +301,7 @@ Partial Public Class frmDiagramViewerRef
         cboBaseRefrigerant.Items.Add(BaseFramework.Parser.RefrigerantToString(Physics.Refrigerants.Refrigerant.R410A))
         cboBaseRefrigerant.Items.Add(BaseFramework.Parser.RefrigerantToString(Physics.Refrigerants.Refrigerant.R600a))
         cboBaseRefrigerant.Items.Add(BaseFramework.Parser.RefrigerantToString(Physics.Refrigerants.Refrigerant.R600))
+        cboBaseRefrigerant.Items.Add(BaseFramework.Parser.RefrigerantToString(Physics.Refrigerants.Refrigerant.R717))
         AdjustDropDownWidth(cboBaseRefrigerant)
 
         cboBaseCalculationMethod.Items.Clear()

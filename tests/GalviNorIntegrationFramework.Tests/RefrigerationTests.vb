@@ -1,3 +1,4 @@
+Imports System.Windows.Forms
 Imports GalviNor.Integration
 Imports GalviNor.Integration.Framework.BaseFramework
 Imports GalviNor.Integration.Framework.Refrigeration
@@ -31,6 +32,19 @@ Public Class RefrigerationTests
         Return CType(Room(Controller).CalculateEquipment(Name, BaseEquipmentType.COMPRESSORREFRIGERATION), CompressorResults)
     End Function
 
+    ''' <summary>
+    ''' The compressor R1's form as the controller builds it (ShowEquipment), its handlers joined.
+    ''' </summary>
+    Private Shared Function CompressorForm(Controller As RefrigerationController) As frmCompressor
+        Dim objForm As New frmCompressor(Controller, Controller.ModelBase, Controller.ModelProposed, Controller.GetEquipment("R1", False), Nothing)
+        CType(objForm, Framework.BaseFramework.View.IForm).AddEventHandlers()
+        Return objForm
+    End Function
+
+    Private Shared Function Find(Of T As Control)(Parent As Control, Name As String) As T
+        Return CType(Parent.Controls.Find(Name, True)(0), T)
+    End Function
+
     <Fact>
     Public Sub R22Compressor_PowerAndCop()
         Dim objController As RefrigerationController = NewRefrigeration()
@@ -51,6 +65,50 @@ Public Class RefrigerationTests
         Assert.InRange(decPower, decCold / 5D, decCold / 2D)
         Assert.Equal(decCold / (decPower * 0.94D), objResults.SystemCOP, 1)
         Assert.InRange(objResults.SystemCOP, 2.5D, 4D)
+    End Sub
+
+    <Fact>
+    Public Sub NewCompressorForm_KeepsR22ThroughAnEditAndNamesEveryRefrigerant()
+        Dim objController As RefrigerationController = NewRefrigeration()
+        Using objForm As frmCompressor = CompressorForm(objController)
+            Dim cboRefrigerant As ComboBox = Find(Of ComboBox)(objForm, "cboBaseRefrigerant")
+            Dim tbCapacity As TextBox = Find(Of TextBox)(objForm, "tbBaseCompressorCapacity")
+            tbCapacity.Text = "100"
+            ' As the box's Validated event does once the user leaves it.
+            objForm.SomethingChanged(tbCapacity, EventArgs.Empty)
+            Assert.Equal("R22", cboRefrigerant.Text)
+            Assert.Equal(Physics.Refrigerants.Refrigerant.R22, CType(objController.GetEquipment("R1", False), Compressor).Refrigerant)
+
+            ' A refrigerant without property data shows its name; chosen, it ends in the error list.
+            Assert.DoesNotContain("", cboRefrigerant.Items.Cast(Of String)())
+            cboRefrigerant.SelectedItem = "R12"
+            Assert.Equal(Physics.Refrigerants.Refrigerant.R12, CType(objController.GetEquipment("R1", False), Compressor).Refrigerant)
+            Assert.NotEmpty(objController.ValidateAll(New Stack(Of ValidationItem)).Where(Function(i) Not String.IsNullOrEmpty(i.Comment)))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DiagramViewer_ShowsTheCompressorsR717()
+        Dim objController As RefrigerationController = NewRefrigeration()
+        Dim strShown As String = Nothing
+        Using objForm As frmCompressor = CompressorForm(objController)
+            Find(Of ComboBox)(objForm, "cboBaseRefrigerant").SelectedItem = "R717 (NH3)"
+            ' As the equipment bar's diagram button has the form open it.
+            Using AnswerNextDialog(Sub(objViewer As Form)
+                                       strShown = Find(Of ComboBox)(objViewer, "cboBaseRefrigerant").Text
+                                       objViewer.Close()
+                                   End Sub)
+                objController.ShowDiagram(objForm, CType(objController.ModelBase, RefrigerationModel), CType(objController.ModelProposed, RefrigerationModel), CType(objForm.EquipmentBase, Compressor), Nothing)
+            End Using
+        End Using
+        Assert.Equal("R717 (NH3)", strShown)
+    End Sub
+
+    <Fact>
+    Public Sub SaturationPressureFromATemperature_AsTheSuperchargerAsksIt()
+        ' The supercharger's minimum working pressure (P2_HP): R134a condensing at 40 degC, about 1015 kPa.
+        Dim decPsi As Decimal = RefrigerantProperties.Calculate(Physics.Refrigerants.Refrigerant.R134a, Physics.Refrigerants.Gas.KnownProperties.SaturationTemperature, 40D, Decimal.Zero, Physics.Refrigerants.Gas.ThermoDynamicProperty.Pressure)
+        Assert.InRange(New Pressure(decPsi, Pressure.Unit.psi).Value(Pressure.Unit.KiloPascal), 1005D, 1025D)
     End Sub
 
     <Fact>

@@ -286,6 +286,8 @@ Namespace BaseFramework
                 Case Physics.Refrigerants.Refrigerant.R422c : Return "R422c"
                 Case Physics.Refrigerants.Refrigerant.R422d : Return "R422d"
                 Case Physics.Refrigerants.Refrigerant.R507 : Return "R507"
+                ' The listed refrigerants without property data show their own enum names.
+                Case Physics.Refrigerants.Refrigerant.R11 To Physics.Refrigerants.Refrigerant.ISC55 : Return Type.ToString()
                 Case Physics.Refrigerants.Refrigerant.None : Return ""
                 Case Else : Return ""
             End Select
@@ -323,7 +325,11 @@ Namespace BaseFramework
                 Case "R422c" : Return Refrigerant.R422c
                 Case "R422d" : Return Refrigerant.R422d
                 Case "R507" : Return Refrigerant.R507
-                Case Else : Return Refrigerant.None
+                Case Else
+                    ' An enum name that RefrigerantToString gives as it is (a refrigerant without property data).
+                    Dim Parsed As Refrigerant
+                    If [Enum].TryParse(Type, Parsed) AndAlso RefrigerantToString(Parsed) = Type Then Return Parsed
+                    Return Refrigerant.None
             End Select
 
         End Function

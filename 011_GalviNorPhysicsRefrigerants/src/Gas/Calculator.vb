@@ -90,8 +90,8 @@ Namespace Gas
                             Temperature = NewCalculator.ZBrent(KnownValue1, 0, 0, PressureTemperatureZBrentBounds, PressureZBrentBounds, FilteredRefrigerantBestFit, 7, Nothing)
                         Case KnownProperties.PSatg
                             PressureTemperatureZBrentBounds = ThermoDynamicProperty.PSatg
-                            ' Pressure is not set in this case and stays at its default of zero.
                             Temperature = KnownValue1 'In that case the temperature is a Psat
+                            Pressure = NewCalculator.PSaturation(0, Temperature, FilteredRefrigerantBestFit, ThermoDynamicProperty.PSatg)
                         Case KnownProperties.Other
                             PressureTemperatureZBrentBounds = ThermoDynamicProperty.Other
                             Pressure = KnownValue1
