@@ -219,12 +219,12 @@ Partial Public Class MainController
         ' The PinchII controller is created on first use; importing exchangers and importing
         ' streams open the same dialog.
         If mobjPinchIIController Is Nothing Then Me.InitializePinchIIController()
-        mobjPinchIIController.ShowImportationDialog()
+        ShowWpfScreen(AddressOf mobjPinchIIController.ShowImportationDialog)
     End Sub
 
     Private Sub ImportStreams_Click(ByVal sender As Object, ByVal e As System.EventArgs)
         If mobjPinchIIController Is Nothing Then Me.InitializePinchIIController()
-        mobjPinchIIController.ShowImportationDialog()
+        ShowWpfScreen(AddressOf mobjPinchIIController.ShowImportationDialog)
     End Sub
 
     Public Overrides Sub ImportModules_Click(ByVal sender As Object, ByVal e As System.EventArgs)

@@ -3,6 +3,7 @@ Imports GalviNor.Integration
 Imports GalviNor.Integration.Framework.BaseFramework
 Imports GalviNor.Integration.Framework.Boiler_Room.Boiler_System
 Imports GalviNor.Integration.Framework.Boiler_Room.Boilerroom_System
+Imports GalviNor.Integration.Framework.HeatExchange.Stream
 
 Public Class NavigationTests
 
@@ -49,6 +50,42 @@ Public Class NavigationTests
         End Using
 
         Assert.NotNull(objController.BoilerController.Project.BaseBoilerroom.Boilers.Find("Boiler 3"))
+    End Sub
+
+    ''' <summary>
+    ''' The tests run where WPF is absent: the stream form cannot load, the program says so and the stream stays.
+    ''' </summary>
+    <Fact>
+    Public Sub HeatRecoveryStreamShownWithoutWpfEndsOnAMessage()
+        Dim objController As New MainController()
+        objController.HeatRecoveryController.UpdateEquipment(New HeatRecoveryStream("HR1"), False)
+        Dim boolAsked As Boolean = False
+
+        Using ProjectFileTests.AnswerNextDialog(Sub(objForm)
+                                                    boolAsked = True
+                                                    objForm.DialogResult = DialogResult.OK
+                                                End Sub)
+            objController.ShowHeatRecoveryStream("HR1")
+        End Using
+
+        Assert.True(boolAsked)
+        Assert.True(objController.HeatRecoveryController.ContainEquipment("HR1", False))
+    End Sub
+
+    <Fact>
+    Public Sub PinchNewNetworkWithoutWpfEndsOnAMessage()
+        Dim objController As New MainController()
+        Dim objButton As Button = DirectCast(objController.PinchIIController.CreateProjectsBox().Controls(0), Button)
+        Dim boolAsked As Boolean = False
+
+        Using ProjectFileTests.AnswerNextDialog(Sub(objForm)
+                                                    boolAsked = True
+                                                    objForm.DialogResult = DialogResult.OK
+                                                End Sub)
+            objButton.PerformClick()
+        End Using
+
+        Assert.True(boolAsked)
     End Sub
 
 End Class

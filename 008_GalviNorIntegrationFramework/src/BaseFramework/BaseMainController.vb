@@ -524,6 +524,19 @@ Namespace BaseFramework
             End Select
             Return ""
         End Function
+
+        ''' <summary>
+        ''' Runs a command that opens a WPF screen (Pinch II, a heat-recovery stream form). Without
+        ''' WPF (Mono) the screen's types do not load: as with the networks tree, the program goes
+        ''' on, here after its "feature not available" message.
+        ''' </summary>
+        Public Shared Sub ShowWpfScreen(ByVal Show As Action)
+            Try
+                Show()
+            Catch ex As Exception When TypeOf ex Is TypeLoadException OrElse TypeOf ex Is System.IO.FileNotFoundException
+                MessageBox.Show(ResourcesUtil.GetString(554), ResourcesUtil.GetString(555))
+            End Try
+        End Sub
 #End Region
 
 #Region "IController"

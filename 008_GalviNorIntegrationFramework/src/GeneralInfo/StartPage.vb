@@ -228,7 +228,7 @@ Public Class StartPage
 
 
     Private Sub NewPinchProject_Click(ByVal sender As Object, ByVal e As System.EventArgs)
-        mobjMainController.PinchIIController.ShowNewNetworkWizard()
+        BaseFramework.BaseMainController.ShowWpfScreen(AddressOf mobjMainController.PinchIIController.ShowNewNetworkWizard)
     End Sub
 
 
@@ -308,7 +308,7 @@ Public Class StartPage
     End Sub
 
     Private Sub ImportFromExcel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        mobjMainController.PinchIIController.ShowImportationDialog()
+        BaseFramework.BaseMainController.ShowWpfScreen(AddressOf mobjMainController.PinchIIController.ShowImportationDialog)
     End Sub
 
     Private Sub ImportFromUtilitySystem_Click(sender As Object, e As EventArgs)

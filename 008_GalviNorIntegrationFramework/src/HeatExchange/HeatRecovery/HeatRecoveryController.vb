@@ -704,6 +704,11 @@ Namespace HeatExchange.HeatRecovery
             If _MainController.ChangeSelectedTab(EquipmentName) Then : Exit Sub
             End If
 
+            ' The stream form (and the make-up and condensate tabs in it) hosts WPF.
+            ShowWpfScreen(Sub() ShowStreamForm(EquipmentName))
+        End Sub
+
+        Private Sub ShowStreamForm(ByVal EquipmentName As String)
             Dim objBase As BaseEquipment = Nothing
             Dim objProposed As BaseEquipment = Nothing
             Dim objForm As Form = Nothing

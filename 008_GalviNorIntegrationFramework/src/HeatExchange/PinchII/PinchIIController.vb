@@ -825,11 +825,11 @@ Namespace HeatExchange.PinchII
 		End Function
 
 		Private Sub HandleCreateProjectClick(sender As Object, e As EventArgs)
-			Me.ShowNewNetworkWizard()
+			BaseMainController.ShowWpfScreen(AddressOf Me.ShowNewNetworkWizard)
 		End Sub
 
 		Private Sub HandleShowDesignComparisonsClick(sender As Object, e As EventArgs)
-			Me.ShowDesignComparisons()
+			BaseMainController.ShowWpfScreen(AddressOf Me.ShowDesignComparisons)
 		End Sub
 
 		Private _otherBox As Control
@@ -849,7 +849,7 @@ Namespace HeatExchange.PinchII
 			Return _otherBox
 		End Function
 		Private Sub HandleImportClick(sender As Object, e As EventArgs)
-			Me.ShowImportationDialog()
+			BaseMainController.ShowWpfScreen(AddressOf Me.ShowImportationDialog)
 		End Sub
 
 #End Region
