@@ -1,5 +1,6 @@
 ' Stand-in for TD.SandDock.DockControl, DockableWindow and TabbedDocument: the windows a SandDockManager docks or shows as tabs.
 Imports System.Drawing
+Imports System.Reflection
 Imports System.Windows.Forms
 
 Namespace TD.SandDock
@@ -151,6 +152,16 @@ Namespace TD.SandDock
         Friend Overridable Sub OpenCore()
         End Sub
 
+        ''' <summary>
+        ''' Activates the window, as the library does when it opens one or its tab is chosen: on Windows
+        ''' the focus coming in raises Enter on what the window hosts. Mono raises none for a form hosted
+        ''' in another, so that Enter is raised here.
+        ''' </summary>
+        Friend Sub Activate()
+            If Not CanFocus OrElse ContainsFocus OrElse Controls.Count = 0 Then Return
+            GetType(Control).GetMethod("OnEnter", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Controls(0), New Object() {EventArgs.Empty})
+        End Sub
+
         Friend Overridable Sub BeforeClose()
         End Sub
 
@@ -240,7 +251,9 @@ Namespace TD.SandDock
         End Sub
 
         Friend Overrides Sub OpenCore()
-            If Manager IsNot Nothing Then Manager.OpenDocument(Me)
+            If Manager Is Nothing Then Return
+            Manager.OpenDocument(Me)
+            Activate()
         End Sub
 
         Friend Overrides Sub BeforeClose()

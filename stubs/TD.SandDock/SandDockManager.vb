@@ -255,7 +255,7 @@ Namespace TD.SandDock
             mobjTabs.ImageList = mobjImages
             Controls.Add(mobjTabs)
             Controls.Add(mobjCloseButton)
-            AddHandler mobjTabs.SelectedIndexChanged, Sub(sender, e) If Not mblnChanging Then mobjManager.GroupActivated(Me)
+            AddHandler mobjTabs.SelectedIndexChanged, AddressOf Tabs_SelectedIndexChanged
             AddHandler mobjTabs.Enter, Sub(sender, e) mobjManager.GroupActivated(Me)
             AddHandler mobjTabs.MouseUp, AddressOf Tabs_MouseUp
             AddHandler mobjCloseButton.Click, AddressOf CloseButton_Click
@@ -342,6 +342,13 @@ Namespace TD.SandDock
                     objPage.ImageIndex = -1
                 End If
             Next
+        End Sub
+
+        ''' <summary>A tab the user selects activates its document.</summary>
+        Private Sub Tabs_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs)
+            If mblnChanging Then Return
+            mobjManager.GroupActivated(Me)
+            If SelectedDocument IsNot Nothing Then SelectedDocument.Activate()
         End Sub
 
         Private Sub CloseButton_Click(ByVal sender As Object, ByVal e As EventArgs)

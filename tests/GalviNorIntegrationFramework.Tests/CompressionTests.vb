@@ -3,6 +3,8 @@ Imports GalviNor.Integration
 Imports GalviNor.Integration.Framework.BaseFramework
 Imports GalviNor.Integration.Framework.Compression
 Imports GalviNor.Units
+Imports System.Windows.Forms
+Imports TD.SandDock
 
 ''' <summary>
 ''' Issue 13: the compressed-air module through the main controller's compression controller, as the program
@@ -125,6 +127,46 @@ Public Class CompressionTests
         Assert.NotNull(objLine)
         Assert.False(String.IsNullOrEmpty(objLine.Topic))
         Assert.False(String.IsNullOrEmpty(objLine.BaseToString))
+    End Sub
+
+    ''' <summary>
+    ''' The program's main controller with a window whose docking manager shows the tabs, as ShowMain joins them.
+    ''' </summary>
+    Private Class WindowedMainController
+        Inherits MainController
+
+        Public ReadOnly Window As New Form()
+        Private mobjDockingManager As SandDockManager
+
+        Public Overrides ReadOnly Property DockingManager As SandDockManager
+            Get
+                If mobjDockingManager Is Nothing Then mobjDockingManager = New SandDockManager() With {.DockSystemContainer = Window}
+                Return mobjDockingManager
+            End Get
+        End Property
+
+        ''' <summary>As the main controller answers: the tab of that name is shown.</summary>
+        Public Overrides Function IsTabbedDocumentVisible(TabName As String) As Boolean
+            Return DockingManager.GetDockControls().Any(Function(objTab) objTab.Text = TabName AndAlso objTab.Visible)
+        End Function
+    End Class
+
+    <Fact>
+    Public Sub ResultsSummaryOpenedInItsTab_ShowsTheRoomTotalsAtOnce()
+        Dim objMain As New WindowedMainController()
+        Using objMain.Window
+            objMain.Window.Show()
+            Dim objController As CompressionController = objMain.CompressionController
+            objController.UpdateEquipment(New Compressor("C1"), False)
+            objController.UpdateEquipment(New Compressor("C2"), False)
+
+            ' From the tool bar's summary button, with no edit after.
+            objController.ShowGlobalResults()
+
+            Dim objLine As Framework.BaseFramework.CustomControl.ucLineNode =
+                CType(objMain.Window.Controls.Find("LineAveragePowerUsage", True).Single(), Framework.BaseFramework.CustomControl.ucLineNode)
+            Assert.Equal(objController.ResultsBuilder.BuildLine(enumResultsSummary.AveragePowerUsage).BaseToString, objLine.Node.BaseToString)
+        End Using
     End Sub
 
     <Fact>
