@@ -1336,16 +1336,17 @@ Public Class Combustion
 
     ''' <summary>
     ''' Credit for the enthalpy the dry air carries into the economizer preheater, measured from 0
-    ''' °C to match the 0 °C reference of the dry-gas loss.
+    ''' °C to match the 0 °C reference of the dry-gas loss. An unset air temperature or humidity
+    ''' gives no credit.
     ''' </summary>
     Private Sub CalculateAirCredit()
         Dim DryAirMassFlow As Decimal = _Fluegas.RatioDryAirMassFlow
         Dim RatioAirCredit As Decimal = 0
         If _IsUsingEconomizerAirPreheating Then
             ' Ratio Air credit corresponding to preheated air with the economizer
-            If CombustionUtil.IsValidDenominator(Me.Fuel.HHV.Value(LatentHeat.Unit.KiloJouleKilo)) And UnitUtil.IsValidNumber(EconomizerAirPreheatingInitialTemperature) Then RatioAirCredit = ((DryAirMassFlow * (AirProp.EnthalpyAbsoluteHumidity(Me.EconomizerAirPreheatingInitialTemperature.Value(Temperature.Unit.Celsius), Me.AirAbsoluteHumidity) - AirProp.EnthalpyAbsoluteHumidity(0, Me.AirAbsoluteHumidity))) / Me.Fuel.HHV.Value(LatentHeat.Unit.KiloJouleKilo)) * 100
+            If CombustionUtil.IsValidDenominator(Me.Fuel.HHV.Value(LatentHeat.Unit.KiloJouleKilo)) And UnitUtil.IsValidNumber(EconomizerAirPreheatingInitialTemperature) And CombustionUtil.IsValidNumber(Me.AirAbsoluteHumidity) Then RatioAirCredit = ((DryAirMassFlow * (AirProp.EnthalpyAbsoluteHumidity(Me.EconomizerAirPreheatingInitialTemperature.Value(Temperature.Unit.Celsius), Me.AirAbsoluteHumidity) - AirProp.EnthalpyAbsoluteHumidity(0, Me.AirAbsoluteHumidity))) / Me.Fuel.HHV.Value(LatentHeat.Unit.KiloJouleKilo)) * 100
         Else
-            If CombustionUtil.IsValidDenominator(Me.Fuel.HHV.Value(LatentHeat.Unit.KiloJouleKilo)) And UnitUtil.IsValidNumber(EconomizerAirPreheatingInitialTemperature) Then RatioAirCredit = ((DryAirMassFlow * (AirProp.EnthalpyAbsoluteHumidity(Me.EconomizerAirPreheatingInitialTemperature.Value(Temperature.Unit.Celsius), Me.AirAbsoluteHumidity) - AirProp.EnthalpyAbsoluteHumidity(0, Me.AirAbsoluteHumidity))) / Me.Fuel.HHV.Value(LatentHeat.Unit.KiloJouleKilo)) * 100
+            If CombustionUtil.IsValidDenominator(Me.Fuel.HHV.Value(LatentHeat.Unit.KiloJouleKilo)) And UnitUtil.IsValidNumber(EconomizerAirPreheatingInitialTemperature) And CombustionUtil.IsValidNumber(Me.AirAbsoluteHumidity) Then RatioAirCredit = ((DryAirMassFlow * (AirProp.EnthalpyAbsoluteHumidity(Me.EconomizerAirPreheatingInitialTemperature.Value(Temperature.Unit.Celsius), Me.AirAbsoluteHumidity) - AirProp.EnthalpyAbsoluteHumidity(0, Me.AirAbsoluteHumidity))) / Me.Fuel.HHV.Value(LatentHeat.Unit.KiloJouleKilo)) * 100
         End If
 
         _Efficiency.AirCredit = RatioAirCredit

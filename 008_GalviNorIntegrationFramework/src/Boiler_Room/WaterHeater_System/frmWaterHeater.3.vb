@@ -171,7 +171,7 @@ Namespace Boiler_Room.WaterHeater_System
 
 
             Dim objFuel As Fuel.IFuel = Nothing
-            objFuel = CType(Fuel.Fuels.SearchFuel(cboBaseFuelType.SelectedItem), Fuel.IFuel)
+            objFuel = CType(Fuel.Fuels.SearchFuel(CStr(cboBaseFuelType.SelectedItem)), Fuel.IFuel)
 
             Dim CAirTempUnit As Units.Temperature.Unit
             CAirTempUnit = CType(UcCoolCombustionAirTemperatureUnit.ComboBox1.SelectedItem, Units.Temperature.Unit)
@@ -397,7 +397,7 @@ Namespace Boiler_Room.WaterHeater_System
                 End If
             End If
             Dim objFuel As Fuel.IFuel = Nothing
-            objFuel = CType(Fuel.Fuels.SearchFuel(cboProposedFuelType.SelectedItem), Fuel.IFuel)
+            objFuel = CType(Fuel.Fuels.SearchFuel(CStr(cboProposedFuelType.SelectedItem)), Fuel.IFuel)
 
             Dim CAirTempUnit As Units.Temperature.Unit
             CAirTempUnit = CType(UcCoolCombustionAirTemperatureUnit.ComboBox1.SelectedItem, Units.Temperature.Unit)
