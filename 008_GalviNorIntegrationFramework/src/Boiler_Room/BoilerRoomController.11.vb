@@ -23,9 +23,16 @@ Partial Public Class BoilerRoomController
             ' This replaces the whole base room, so every base reference a form holds must be
             ' reassigned in the loop below before the form is refreshed.
             mobjBoilerRoomProject.BaseBoilerroom = New Boilerroom(mobjBoilerRoomProject.ProposedBoilerroom, True)
+            ' Only the proposed room's primary boiler takes its production from the other room: the
+            ' base copies keep their own.
+            For Each _baseBoiler As Boiler_System.Boiler In mobjBoilerRoomProject.BaseBoilerroom.Boilers
+                _baseBoiler.ResetSpecialCaseBoilerProduction()
+            Next
 
             'copy boiler back to the base
-            For Each _form As Equipmentform In marrForms.Values
+            ' The tabs of equipment the proposed room lacks close inside the loop, which takes
+            ' their forms out of marrForms: the loop runs over a copy of its values.
+            For Each _form As Equipmentform In New ArrayList(marrForms.Values)
                 _form.BoilerForm.BaseRoomIndex = mobjBoilerRoomProject.ProposedBoilerroom(_form.EquipmentType).IndexOf(_form.Form.Name)
                 Select Case _form.EquipmentType
                     Case BaseEquipmentType.BOILER
@@ -38,7 +45,7 @@ Partial Public Class BoilerRoomController
                         UpdateDeaeratorList(CType(_form.BoilerForm, Blowdown_System.frmBlowdown), False)
                         If CType(_form.BoilerForm, Blowdown_System.frmBlowdown).Proposed Is Nothing Then _MainController.CloseTabbedDocument(_form.Form.Name)
                     Case BaseEquipmentType.DEAERATOR
-                        If _form.BoilerForm.BaseRoomIndex > -1 Then CType(_form.BoilerForm, Deaerator_System.frmDeaerator).Proposed = New Deaerator_System.Deaerator(CType(mobjBoilerRoomProject.BaseBoilerroom.Deaerators.Item(_form.BoilerForm.BaseRoomIndex), Deaerator_System.IDeaerator), True)
+                        If _form.BoilerForm.BaseRoomIndex > -1 Then CType(_form.BoilerForm, Deaerator_System.frmDeaerator).Base = New Deaerator_System.Deaerator(CType(mobjBoilerRoomProject.BaseBoilerroom.Deaerators.Item(_form.BoilerForm.BaseRoomIndex), Deaerator_System.IDeaerator), True)
                         UpdateBoilerList(CType(_form.BoilerForm, Deaerator_System.frmDeaerator), False)
                         If CType(_form.BoilerForm, Deaerator_System.frmDeaerator).Proposed Is Nothing Then _MainController.CloseTabbedDocument(_form.Form.Name)
                     Case BaseEquipmentType.ECONOMIZER
