@@ -171,13 +171,14 @@ Namespace Boiler_Room.Boiler_System
         End Sub
 
         ''' <summary>
-        ''' Unlike the deaerator list, this list offers only None and has no New entry. The selection
-        ''' comes from the boiler when there is no deaerator and from the deaerator when there is
-        ''' one. Items.Clear drops the old selection, so without a base boiler nothing is selected.
+        ''' Like the deaerator list, this list starts with New and None. The selection comes from the
+        ''' boiler when there is no deaerator and from the deaerator when there is one. Items.Clear
+        ''' drops the old selection, so without a base boiler nothing is selected.
         ''' </summary>
         Public Sub RefreshBaseFeedWaterList()
 
             cboBaseFeedWaterName.Items.Clear()
+            cboBaseFeedWaterName.Items.Add(ResourcesUtil.GetString(902))
             cboBaseFeedWaterName.Items.Add(ResourcesUtil.GetString(903))
 
             For Each item As String In mobjController.GenerateFeedwaterStreamNames(False)
@@ -200,6 +201,7 @@ Namespace Boiler_Room.Boiler_System
         Public Sub RefreshProposedFeedWaterList()
 
             cboProposedFeedWaterName.Items.Clear()
+            cboProposedFeedWaterName.Items.Add(ResourcesUtil.GetString(902))
             cboProposedFeedWaterName.Items.Add(ResourcesUtil.GetString(903))
             For Each item As String In mobjController.GenerateFeedwaterStreamNames(True)
                 cboProposedFeedWaterName.Items.Add(item)

@@ -429,7 +429,9 @@ Partial Public Class frmDeaerator
         Dim names As List(Of String)
 
         cboBaseFeedWaterName.Items.Clear()
-        ' Index 0 is always the Unassigned entry, and the base stream names follow it.
+        ' The New entry (it makes a feed water) and the Unassigned entry come first, and the base
+        ' stream names follow them.
+        cboBaseFeedWaterName.Items.Add(ResourcesUtil.GetString(902, LanguageSelection.Default))
         cboBaseFeedWaterName.Items.Add(ResourcesUtil.GetString(903, LanguageSelection.Primary))
 
         names = mobjController.GenerateFeedwaterStreamNames(False)
@@ -444,6 +446,7 @@ Partial Public Class frmDeaerator
         Dim names As List(Of String)
 
         cboProposedFeedWaterName.Items.Clear()
+        cboProposedFeedWaterName.Items.Add(ResourcesUtil.GetString(902, LanguageSelection.Default))
         cboProposedFeedWaterName.Items.Add(ResourcesUtil.GetString(903, LanguageSelection.Primary))
         ' True requests the stream names of the proposed case.
         names = mobjController.GenerateFeedwaterStreamNames(True)
