@@ -90,7 +90,7 @@ Public Class MeasureLineNode
 
                 ' Value is converted into the selected Unit before it is rounded to
                 ' DecimalPrecision.
-                Return FormatNumber(munitBase.Value(Unit), DecimalPrecision)
+                Return FormatNumber(ValueInUnit(munitBase), DecimalPrecision)
             End Get
         End Property
 #End Region
@@ -104,7 +104,7 @@ Public Class MeasureLineNode
                     Return String.Empty
                 End If
 
-                Return FormatNumber(munitProposed.Value(Unit), DecimalPrecision)
+                Return FormatNumber(ValueInUnit(munitProposed), DecimalPrecision)
             End Get
         End Property
 #End Region
@@ -203,12 +203,7 @@ Public Class MeasureLineNode
                     Return -1D
                 End If
 
-                ' For volume flows, Value is called through the AbstractVolumeFlow type.
-                If TypeOf (munitBase) Is AbstractVolumeFlow Then
-                    dcmlDifference = CType(munitProposed, AbstractVolumeFlow).Value(Unit) - CType(munitBase, AbstractVolumeFlow).Value(Unit)
-                Else
-                    dcmlDifference = munitProposed.Value(Unit) - munitBase.Value(Unit)
-                End If
+                dcmlDifference = ValueInUnit(munitProposed) - ValueInUnit(munitBase)
             Catch ex As Exception
                 ' The exception is recorded and not rethrown, so callers only ever see the -1
                 ' result.
@@ -217,6 +212,15 @@ Public Class MeasureLineNode
             End Try
 
             Return dcmlDifference
+        End Function
+
+        ''' <summary>
+        ''' The measure in the selected Unit. A volume flow's Value shadows AMeasure's, so it is
+        ''' called through the AbstractVolumeFlow type, which converts with the flow's density.
+        ''' </summary>
+        Private Function ValueInUnit(Measure As AMeasure) As Decimal
+            If TypeOf (Measure) Is AbstractVolumeFlow Then Return CType(Measure, AbstractVolumeFlow).Value(Unit)
+            Return Measure.Value(Unit)
         End Function
 #End Region
 
