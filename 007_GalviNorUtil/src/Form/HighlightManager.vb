@@ -107,8 +107,9 @@ Public Class HighlightManager
 
     Private Sub Control_MouseLeave(ByVal sender As Object, ByVal e As EventArgs)
         ' MouseLeave also fires when the cursor moves onto a child control. The position check
-        ' keeps the panel highlighted in that case.
-        If Not CBool(IsCursorOverControl(mobjActualControl)) Then UnHighLightControl(mobjActualControl)
+        ' keeps the panel highlighted in that case. Under Mono a control the cursor never entered
+        ' (shown under a still cursor) can get a MouseLeave while none is highlighted.
+        If mobjActualControl IsNot Nothing AndAlso Not CBool(IsCursorOverControl(mobjActualControl)) Then UnHighLightControl(mobjActualControl)
     End Sub
 
     Private Sub ChildControl_MouseEnter(ByVal sender As Object, ByVal e As EventArgs)
