@@ -1,3 +1,4 @@
+Imports System.Reflection
 Imports System.Windows.Forms
 Imports GalviNor.Integration
 Imports GalviNor.Integration.Framework.BaseFramework.CustomControl
@@ -51,6 +52,23 @@ Public Class BoilerRoomTests
                 CType(objForm.Controls.Find("rbBoth", True)(0), RadioButton).Checked = True
                 objForm.DialogResult = DialogResult.OK
             End Sub)
+    End Function
+
+    ''' <summary>
+    ''' The form the controller keeps for the named equipment.
+    ''' </summary>
+    Private Shared Function FormOf(Controller As BoilerRoomController, Name As String) As Form
+        Dim objForms As Hashtable = CType(GetType(BoilerRoomController).GetField("marrForms", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Controller), Hashtable)
+        Return CType(objForms(Name), Equipmentform).Form
+    End Function
+
+    ''' <summary>
+    ''' Builds the named equipment's form as on opening it (the base room's names updated first).
+    ''' </summary>
+    Private Shared Function LoadForm(Controller As BoilerRoomController, Name As String) As Form
+        Controller.Project.BaseBoilerroom.UpdateNames()
+        Controller.LoadEquipment(Name, False, False)
+        Return FormOf(Controller, Name)
     End Function
 
     <Fact>
@@ -258,6 +276,110 @@ Public Class BoilerRoomTests
         For Each strName As String In {"B1", "BL1", "D1", "E1", "FC1", "WH1"}
             Assert.True(objController.ContainForm(strName), strName)
         Next
+    End Sub
+
+    ''' <summary>
+    ''' A new hot-water heater's form, its fuel list without a selection: its heating type picked, then
+    ''' its fields typed one by one (the air temperature before the humidity). Each edit reaches the
+    ''' heater, which then computes.
+    ''' </summary>
+    <Fact>
+    Public Sub HotWaterHeater_NewHeatersFormTakesItsEdits()
+        Dim objController As BoilerRoomController = Nothing
+        NewBoilerRoom(objController)
+        objController.Project.BaseBoilerroom.WaterHeaters.Add(New WaterHeater("WH1") With {.ContentType = enumWaterHeaterContentType.Water})
+        Dim objForm As frmWaterHeater = CType(LoadForm(objController, "WH1"), frmWaterHeater)
+
+        CType(objForm.Controls.Find("cboBaseHeatingType", True)(0), ComboBox).SelectedIndex = 0
+        For Each strField As String In {"Flow=300", "TemperatureIn=60", "TemperatureOut=80", "CpIn=4.19", "CpOut=4.19", "CombustionAirTemperature=25",
+                                        "RelativeHumidity=50", "OptionalOperatingHours=6000", "MakeupWaterTemperature=15", "ReturnPercentage=100"}
+            objForm.Controls.Find("txtBase" & strField.Split("="c)(0), True)(0).Text = strField.Split("="c)(1)
+            objForm.BaseEquipmentChanged(objForm, EventArgs.Empty)
+        Next
+
+        Dim objResults As structWaterHeaterActualResults = objController.WaterheaterCalculateActualResults(objForm.Base, False)
+        Assert.True(objResults.Recalculated)
+        ' 300 l/min of water heated 20 K takes some 420 kW of heat.
+        Assert.InRange(objResults.FuelConsumptionKW.Value(HeatLoad.Unit.KiloWatt) * objResults.Efficiency / 100D, 400D, 440D)
+    End Sub
+
+    ''' <summary>
+    ''' The boiler band's room copy, proposed to base, with B1 in both rooms (the proposed one the
+    ''' primary boiler), D1 in both and B2 in the base only, each with its form.
+    ''' </summary>
+    <Fact>
+    Public Sub CopyRoomProposedToBase_BaseTakesTheProposedRoom()
+        Dim objController As BoilerRoomController = Nothing
+        NewBoilerRoom(objController)
+        objController.Project.BaseBoilerroom.Deaerators.Add(New Deaerator("D1"))
+        objController.CopyBaseToProposed(True)
+        objController.Project.ProposedBoilerroom.Deaerators.Find("D1").Temperature = New Temperature(115D, Temperature.Unit.Celsius)
+        objController.Project.BaseBoilerroom.Boilers.Add(New Boiler("B2"))
+        For Each strName As String In {"B1", "B2", "D1"}
+            LoadForm(objController, strName)
+        Next
+
+        objController.CopyProposedToBase(True)
+
+        Assert.Null(objController.Project.BaseBoilerroom.Boilers.Find("B2"))
+        ' Only the proposed primary boiler takes its production from the other room.
+        Assert.False(BaseBoiler(objController).IsSpecialCase)
+        Assert.Equal(25D, objController.BoilerCalculateActualResult(BaseBoiler(objController), False).SteamProduction.Value(SteamProduction.Unit.MetricTonPerHour), 3)
+        ' The deaerator form's base side holds the base room's new deaerator.
+        Assert.Equal(115D, CType(FormOf(objController, "D1"), frmDeaerator).Base.Temperature.Value(Temperature.Unit.Celsius), 3)
+    End Sub
+
+    ''' <summary>
+    ''' The deaerator form's feed water list offers the new feed water, which the heat-recovery module
+    ''' creates (name box answered) and the deaerator takes.
+    ''' </summary>
+    <Fact>
+    Public Sub Deaerator_NewFeedWaterFromItsFormsList()
+        Dim objController As BoilerRoomController = Nothing
+        NewBoilerRoom(objController)
+        objController.Project.BaseBoilerroom.Deaerators.Add(New Deaerator("D1"))
+        Dim objForm As Form = LoadForm(objController, "D1")
+        objForm.Show()
+        Dim objList As ComboBox = CType(objForm.Controls.Find("cboBaseFeedWaterName", True)(0), ComboBox)
+
+        Using AnswerName("FW1")
+            objList.SelectedItem = ResourcesUtil.GetString(902)
+        End Using
+
+        Assert.Equal("FW1", objController.Project.BaseBoilerroom.Deaerators.Find("D1").FeedWaterName)
+        objForm.Dispose()
+    End Sub
+
+    ''' <summary>
+    ''' The boiler form's fuel volume line shows the fuel's volume (natural gas, some 0.7 kg/m3).
+    ''' </summary>
+    <Fact>
+    Public Sub SteamBoiler_FuelVolumeLineShowsTheVolume()
+        Dim objController As BoilerRoomController = Nothing
+        NewBoilerRoom(objController)
+        Dim objResults As structBoilerActualResults = objController.BoilerCalculateActualResult(BaseBoiler(objController), False)
+        Dim objVolume As MeasureLineNode = CType(New structBoilerLineNodes(objResults, objResults, objController).AnnualFuelConsumption.Nodes(0), MeasureLineNode)
+        objVolume.Unit = AbstractVolumeFlow.Unit.CubicMetrePerHour
+
+        Dim decExpected As Decimal = objResults.FuelMassFlowCalcul.Value(MassFlow.Unit.KiloPerHour) / BaseBoiler(objController).Fuel.Density.Value(Density.Unit.KiloPerCubicMeter)
+        Assert.InRange(Decimal.Parse(objVolume.BaseToString), decExpected - 1D, decExpected + 1D)
+    End Sub
+
+    ''' <summary>
+    ''' The boiler form's highlighted panels: under Mono a panel can get a MouseLeave without a
+    ''' MouseEnter (shown under a still cursor, as when a tab closes over it).
+    ''' </summary>
+    <Fact>
+    Public Sub SteamBoiler_FormPanelLeftWithoutBeingEntered()
+        Dim objController As BoilerRoomController = Nothing
+        NewBoilerRoom(objController)
+        Dim objForm As Form = LoadForm(objController, "B1")
+        objForm.Show()
+        Dim objPanel As Control = objForm.Controls.Find("PanelSteamProduction", True)(0)
+
+        GetType(Control).GetMethod("OnMouseLeave", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(objPanel, {EventArgs.Empty})
+
+        objForm.Dispose()
     End Sub
 
 End Class
