@@ -22,7 +22,9 @@ Namespace Boiler_Room
             ' While the proposed objects are swapped in, the forms are flagged as loading. They
             ' are refreshed only after the flag is cleared at the end.
             SetAllFormsIsLoading(True)
-            For Each frmEquipmentform As Equipmentform In marrForms.Values
+            ' The tabs of equipment the base room lacks close inside the loop, which takes their forms
+            ' out of marrForms: the loop runs over a copy of its values.
+            For Each frmEquipmentform As Equipmentform In New ArrayList(marrForms.Values)
                 ' IndexOf gives -1 when the form's equipment is not in the proposed room. In that
                 ' case the form keeps its current Proposed object.
                 frmEquipmentform.BoilerForm.ProposedRoomIndex = mobjBoilerRoomProject.ProposedBoilerroom(frmEquipmentform.EquipmentType).IndexOf(frmEquipmentform.Form.Name)
