@@ -394,17 +394,8 @@ Partial Public Class MainController
 
 
     Private Sub PlantInformation_Click(ByVal sender As Object, ByVal e As EventArgs)
-        Dim f As New GalviNor.Integration.Framework.GeneralInfo.frmGeneralInformation( _
-            Me, GalviNor.Integration.Framework.GeneralInfo.frmGeneralInformation.NewProjectTab.OPTION_NONE, menumColorTheme)
-
-        'Open general information form
-        If DialogResult.OK = f.ShowDialog() Then
-            mobjGeneralInformations = f.GeneralInformations
-        End If
-
-        ' Raised whether the dialog was accepted or cancelled; on cancel the stored information is
-        ' unchanged.
-        MyBase.RaiseGeneralInformationChanged()
+        ' Taken as the navigation pane takes it, with the fuel list the project saves.
+        ShowGeneralInformations(GalviNor.Integration.Framework.GeneralInfo.frmGeneralInformation.NewProjectTab.OPTION_NONE)
     End Sub
 
     Sub HowDoI_OnClick(ByVal sender As Object, ByVal e As EventArgs)

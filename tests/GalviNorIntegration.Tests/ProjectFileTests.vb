@@ -1,9 +1,11 @@
 Imports System.IO
 Imports System.Windows.Forms
+Imports GalviNor.Combustion.Fuel
 Imports GalviNor.Integration
 Imports GalviNor.Integration.Framework.Boiler_Room
 Imports GalviNor.Integration.Framework.Boiler_Room.Boiler_System
 Imports GalviNor.Integration.Framework.Boiler_Room.Boilerroom_System
+Imports GalviNor.Units
 Imports Ionic.Zip
 
 Public Class ProjectFileTests
@@ -117,6 +119,34 @@ Public Class ProjectFileTests
 
         Assert.Contains(strFileName, objController.GetRecentProjectsList())
         Assert.Equal("Plant E", objController.GeneralInformations.ProjectName)
+    End Sub
+
+    ''' <summary>
+    ''' Tools > Plant information (the menu item) takes the prices with the fuel list the project
+    ''' file keeps, as the navigation pane's button does.
+    ''' </summary>
+    <Fact>
+    Public Sub PriceEnteredThroughToolsPlantInformationIsSavedWithTheProject()
+        Dim objDefault As EnergyCost = Fuels.NaturalGas.Cost
+        Try
+            Dim objController As New MainController()
+            Using AnswerNextDialog(Sub(objForm)
+                                       objForm.Controls.Find("txtNaturalGasCost", True)(0).Text = "0.42"
+                                       objForm.ValidateChildren(ValidationConstraints.None)
+                                       objForm.DialogResult = DialogResult.OK
+                                   End Sub)
+                objController.ShowPlantInformation()
+            End Using
+            Dim strFileName As String = SaveProject(objController)
+            ' A new start holds the default price until the project is opened.
+            Fuels.NaturalGas.Cost = objDefault
+
+            OpenProject(strFileName)
+
+            Assert.Equal(0.42D, Math.Round(Fuels.NaturalGas.Cost.Value(EnergyCost.EnergyUnit.DollarPerCubicMetre), 2))
+        Finally
+            Fuels.NaturalGas.Cost = objDefault
+        End Try
     End Sub
 
     Private Shared Function FindButton(objParent As Control, Text As String) As Button
