@@ -92,11 +92,6 @@ Namespace GeneralInfo
         ''' collection.
         ''' </summary>
         Private marrCustomFuels As IEnumerable(Of AFuel) = New List(Of AFuel)
-        Private mobjNaturalGasCost As EnergyCost
-        Private mobjOil2Cost As EnergyCost
-        Private mobjOil2LowCost As EnergyCost
-        Private mobjOil6Cost As EnergyCost
-        Private mobjOil6LowCost As EnergyCost
 
         Private Disposed As Boolean = False
         Private mobjControllerCopyBox As Control
@@ -303,11 +298,6 @@ Namespace GeneralInfo
         Public Sub New(MainController As BaseMainController, Optional InitializeNaturalGas As Boolean = True)
             MyBase.New(MainController)
             FuelList = New List(Of AFuel)
-            mobjNaturalGasCost = Fuels.NaturalGas.Cost
-            mobjOil2Cost = Fuels.Oil2.Cost
-            mobjOil2LowCost = Fuels.Oil2LowSulphur.Cost
-            mobjOil6Cost = Fuels.Oil6.Cost
-            mobjOil6LowCost = Fuels.Oil6LowSulphur.Cost
             marrCustomFuels = Fuels.Custom
 
             ' Natural gas starts selected unless the caller opts out. Electricity is selected on
@@ -339,12 +329,6 @@ Namespace GeneralInfo
                 mstrLocation = Copie.Location
                 mstrIndustrialSector = Copie.IndustrialSector
                 mstrMainActivity = Copie.MainActivity
-                ' Only the oil costs are cloned from the source. The natural gas cost stays the
-                ' one taken from Fuels.NaturalGas.Cost by the chained constructor.
-                mobjOil2Cost = Copie.mobjOil2Cost.Clone
-                mobjOil2LowCost = Copie.mobjOil2LowCost.Clone
-                mobjOil6Cost = Copie.mobjOil6Cost.Clone
-                mobjOil6LowCost = Copie.mobjOil6LowCost.Clone
                 marrExpandedTreeNodes = Copie.ExpandedTreeNodes
                 mobjHHVUnit = Copie.HHVUnit
                 mobjLHVUnit = Copie.LHVUnit
@@ -539,11 +523,11 @@ Namespace GeneralInfo
             For Each objFuel As IFuel In marrCustomFuels
                 intHashCode = intHashCode Xor objFuel.GetHashCode()
             Next
-            intHashCode = intHashCode Xor mobjNaturalGasCost.GetHashCode
-            intHashCode = intHashCode Xor mobjOil2Cost.GetHashCode
-            intHashCode = intHashCode Xor mobjOil2LowCost.GetHashCode
-            intHashCode = intHashCode Xor mobjOil6Cost.GetHashCode
-            intHashCode = intHashCode Xor mobjOil6LowCost.GetHashCode
+            intHashCode = intHashCode Xor Fuels.NaturalGas.Cost.GetHashCode
+            intHashCode = intHashCode Xor Fuels.Oil2.Cost.GetHashCode
+            intHashCode = intHashCode Xor Fuels.Oil2LowSulphur.Cost.GetHashCode
+            intHashCode = intHashCode Xor Fuels.Oil6.Cost.GetHashCode
+            intHashCode = intHashCode Xor Fuels.Oil6LowSulphur.Cost.GetHashCode
             intHashCode = intHashCode Xor mdecWaterCost.GetHashCode
             intHashCode = intHashCode Xor menumWaterUnit.GetHashCode
             intHashCode = intHashCode Xor mstrIndustrialSector.GetHashCode
@@ -724,11 +708,11 @@ Namespace GeneralInfo
                 ' HHV and LHV. Natural gas values are shown with 0 decimals here and the oils with
                 ' 2.
                 ObjSolidFuel = New GasFuel(Fuels.NaturalGas, Fuels.NaturalGas.Name)
-                costUnit = EnergyCost.SymbolToUnit(mobjNaturalGasCost.CurrentUnitSymbol)
+                costUnit = EnergyCost.SymbolToUnit(Fuels.NaturalGas.Cost.CurrentUnitSymbol)
                 If costUnit Is Nothing Then costUnit = EnergyCost.EnergyUnit.DollarPerCubicMetre
 
                 ProjectNameNode.Topic = Fuels.NaturalGas.Name
-                ProjectNameNode.Unit = FormatNumber(mobjNaturalGasCost.Value, 2)
+                ProjectNameNode.Unit = FormatNumber(Fuels.NaturalGas.Cost.Value, 2)
                 ProjectNameNode.Base = FormatNumber(ObjSolidFuel.HHV.Value(LatentHeat.Unit.KiloJouleKilo), 0)
                 ProjectNameNode.Proposed = FormatNumber(ObjSolidFuel.LHV.Value(LatentHeat.Unit.KiloJouleKilo), 0)
                 ProjectNameNode.Difference = FormatNumber(ObjSolidFuel.Cost.Value(EnergyCost.EnergyUnit.DollarPerGigaJoule), 2)
@@ -739,11 +723,11 @@ Namespace GeneralInfo
             If Fuels.Oil2.Selected = True Then
                 ProjectNameNode = New StringLineNode
                 ObjSolidFuel = New SolidFuel(Fuels.Oil2)
-                costUnit = EnergyCost.SymbolToUnit(mobjOil2Cost.CurrentUnitSymbol)
+                costUnit = EnergyCost.SymbolToUnit(Fuels.Oil2.Cost.CurrentUnitSymbol)
                 If costUnit Is Nothing Then costUnit = EnergyCost.EnergyUnit.DollarPerLitre
 
                 ProjectNameNode.Topic = Fuels.Oil2.Name
-                ProjectNameNode.Unit = FormatNumber(mobjOil2Cost.Value, 2)
+                ProjectNameNode.Unit = FormatNumber(Fuels.Oil2.Cost.Value, 2)
                 ProjectNameNode.Base = FormatNumber(ObjSolidFuel.HHV.Value(LatentHeat.Unit.KiloJouleKilo), 2)
                 ProjectNameNode.Proposed = FormatNumber(ObjSolidFuel.LHV.Value(LatentHeat.Unit.KiloJouleKilo), 2)
                 ProjectNameNode.Difference = FormatNumber(ObjSolidFuel.Cost.Value(EnergyCost.EnergyUnit.DollarPerGigaJoule), 2)
@@ -754,11 +738,11 @@ Namespace GeneralInfo
             If Fuels.Oil2LowSulphur.Selected = True Then
                 ProjectNameNode = New StringLineNode
                 ObjSolidFuel = New SolidFuel(Fuels.Oil2LowSulphur)
-                costUnit = EnergyCost.SymbolToUnit(mobjOil2LowCost.CurrentUnitSymbol)
+                costUnit = EnergyCost.SymbolToUnit(Fuels.Oil2LowSulphur.Cost.CurrentUnitSymbol)
                 If costUnit Is Nothing Then costUnit = EnergyCost.EnergyUnit.DollarPerLitre
 
                 ProjectNameNode.Topic = Fuels.Oil2LowSulphur.Name
-                ProjectNameNode.Unit = FormatNumber(mobjOil2LowCost.Value, 2)
+                ProjectNameNode.Unit = FormatNumber(Fuels.Oil2LowSulphur.Cost.Value, 2)
                 ProjectNameNode.Base = FormatNumber(ObjSolidFuel.HHV.Value(LatentHeat.Unit.KiloJouleKilo), 2)
                 ProjectNameNode.Proposed = FormatNumber(ObjSolidFuel.LHV.Value(LatentHeat.Unit.KiloJouleKilo), 2)
                 ProjectNameNode.Difference = FormatNumber(ObjSolidFuel.Cost.Value(EnergyCost.EnergyUnit.DollarPerGigaJoule), 2)
@@ -770,11 +754,11 @@ Namespace GeneralInfo
             If Fuels.Oil6.Selected = True Then
                 ProjectNameNode = New StringLineNode
                 ObjSolidFuel = New SolidFuel(Fuels.Oil6)
-                costUnit = EnergyCost.SymbolToUnit(mobjOil6Cost.CurrentUnitSymbol)
+                costUnit = EnergyCost.SymbolToUnit(Fuels.Oil6.Cost.CurrentUnitSymbol)
                 If costUnit Is Nothing Then costUnit = EnergyCost.EnergyUnit.DollarPerLitre
 
                 ProjectNameNode.Topic = Fuels.Oil6.Name
-                ProjectNameNode.Unit = FormatNumber(mobjOil6Cost.Value, 2)
+                ProjectNameNode.Unit = FormatNumber(Fuels.Oil6.Cost.Value, 2)
                 ProjectNameNode.Base = FormatNumber(ObjSolidFuel.HHV.Value(LatentHeat.Unit.KiloJouleKilo), 2)
                 ProjectNameNode.Proposed = FormatNumber(ObjSolidFuel.LHV.Value(LatentHeat.Unit.KiloJouleKilo), 2)
                 ProjectNameNode.Difference = FormatNumber(ObjSolidFuel.Cost.Value(EnergyCost.EnergyUnit.DollarPerGigaJoule), 2)
@@ -786,11 +770,11 @@ Namespace GeneralInfo
             If Fuels.Oil6LowSulphur.Selected = True Then
                 ProjectNameNode = New StringLineNode
                 ObjSolidFuel = New SolidFuel(Fuels.Oil6LowSulphur)
-                costUnit = EnergyCost.SymbolToUnit(mobjOil6LowCost.CurrentUnitSymbol)
+                costUnit = EnergyCost.SymbolToUnit(Fuels.Oil6LowSulphur.Cost.CurrentUnitSymbol)
                 If costUnit Is Nothing Then costUnit = EnergyCost.EnergyUnit.DollarPerLitre
 
                 ProjectNameNode.Topic = Fuels.Oil6LowSulphur.Name
-                ProjectNameNode.Unit = FormatNumber(mobjOil6LowCost.Value, 2)
+                ProjectNameNode.Unit = FormatNumber(Fuels.Oil6LowSulphur.Cost.Value, 2)
                 ProjectNameNode.Base = FormatNumber(ObjSolidFuel.HHV.Value(LatentHeat.Unit.KiloJouleKilo), 2)
                 ProjectNameNode.Proposed = FormatNumber(ObjSolidFuel.LHV.Value(LatentHeat.Unit.KiloJouleKilo), 2)
                 ProjectNameNode.Difference = FormatNumber(ObjSolidFuel.Cost.Value(EnergyCost.EnergyUnit.DollarPerGigaJoule), 2)
@@ -830,19 +814,15 @@ Namespace GeneralInfo
         End Function
 
         ''' <summary>
-        ''' Equality covers the water cost, the HHV and LHV units, the five standard fuel costs and
-        ''' FuelList membership. The water unit and the project text fields take no part in it.
+        ''' Equality covers the water cost, the HHV and LHV units and FuelList membership. The fuel
+        ''' costs are the shared Fuels' own; the water unit and the project text fields take no part
+        ''' in it.
         ''' </summary>
         Public Overloads Function Equals(other As GeneralInformations) As Boolean
             If other Is Nothing Then Return False
             If Not mdecWaterCost.Equals(other.mdecWaterCost) Then Return False
             If Not mobjHHVUnit.Equals((other.mobjHHVUnit)) Then Return False
             If Not mobjLHVUnit.Equals((other.mobjLHVUnit)) Then Return False
-            If Not mobjNaturalGasCost.Equals(other.mobjNaturalGasCost) Then Return False
-            If Not mobjOil2Cost.Equals(other.mobjOil2Cost) Then Return False
-            If Not mobjOil2LowCost.Equals(other.mobjOil2LowCost) Then Return False
-            If Not mobjOil6Cost.Equals(other.mobjOil6Cost) Then Return False
-            If Not mobjOil6LowCost.Equals(other.mobjOil6LowCost) Then Return False
 
 
             ' The fuel lists are compared by count and then by Contains on each entry, so their
@@ -1073,10 +1053,10 @@ Namespace GeneralInfo
                 Row.Cells(0).AddParagraph(Fuels.NaturalGas.Name)
                 ' The cost column uses the cost's own current unit symbol. The last column
                 ' converts the same cost to $/GJ.
-                Row.Cells(1).AddParagraph(FormatNumber(mobjNaturalGasCost.Value, 2).ToString + " " + mobjNaturalGasCost.CurrentUnitSymbol)
+                Row.Cells(1).AddParagraph(FormatNumber(Fuels.NaturalGas.Cost.Value, 2).ToString + " " + Fuels.NaturalGas.Cost.CurrentUnitSymbol)
                 Row.Cells(2).AddParagraph(FormatNumber(ObjGazFuel.HHV.Value(LatentHeat.Unit.KiloJouleKilo), 0).ToString)
                 Row.Cells(3).AddParagraph(FormatNumber(ObjGazFuel.LHV.Value(LatentHeat.Unit.KiloJouleKilo), 0).ToString)
-                Row.Cells(4).AddParagraph(FormatNumber(mobjNaturalGasCost.Value(EnergyCost.EnergyUnit.DollarPerGigaJoule), 2).ToString)
+                Row.Cells(4).AddParagraph(FormatNumber(Fuels.NaturalGas.Cost.Value(EnergyCost.EnergyUnit.DollarPerGigaJoule), 2).ToString)
             End If
 
             'Oil2
@@ -1085,10 +1065,10 @@ Namespace GeneralInfo
 
                 Row = table.AddRow()
                 Row.Cells(0).AddParagraph(Fuels.Oil2.Name)
-                Row.Cells(1).AddParagraph(FormatNumber(mobjOil2Cost.Value, 2).ToString + " " + mobjOil2Cost.CurrentUnitSymbol)
+                Row.Cells(1).AddParagraph(FormatNumber(Fuels.Oil2.Cost.Value, 2).ToString + " " + Fuels.Oil2.Cost.CurrentUnitSymbol)
                 Row.Cells(2).AddParagraph(FormatNumber(ObjSolidFuel.HHV.Value(LatentHeat.Unit.KiloJouleKilo), 0).ToString)
                 Row.Cells(3).AddParagraph(FormatNumber(ObjSolidFuel.LHV.Value(LatentHeat.Unit.KiloJouleKilo), 0).ToString)
-                Row.Cells(4).AddParagraph(FormatNumber(mobjOil2Cost.Value(EnergyCost.EnergyUnit.DollarPerGigaJoule), 2).ToString)
+                Row.Cells(4).AddParagraph(FormatNumber(Fuels.Oil2.Cost.Value(EnergyCost.EnergyUnit.DollarPerGigaJoule), 2).ToString)
             End If
 
             'Oil2 Low
@@ -1097,10 +1077,10 @@ Namespace GeneralInfo
 
                 Row = table.AddRow()
                 Row.Cells(0).AddParagraph(Fuels.Oil2LowSulphur.Name)
-                Row.Cells(1).AddParagraph(FormatNumber(mobjOil2LowCost.Value, 2).ToString + " " + mobjOil2LowCost.CurrentUnitSymbol)
+                Row.Cells(1).AddParagraph(FormatNumber(Fuels.Oil2LowSulphur.Cost.Value, 2).ToString + " " + Fuels.Oil2LowSulphur.Cost.CurrentUnitSymbol)
                 Row.Cells(2).AddParagraph(FormatNumber(ObjSolidFuel.HHV.Value(LatentHeat.Unit.KiloJouleKilo), 0).ToString)
                 Row.Cells(3).AddParagraph(FormatNumber(ObjSolidFuel.LHV.Value(LatentHeat.Unit.KiloJouleKilo), 0).ToString)
-                Row.Cells(4).AddParagraph(FormatNumber(mobjOil2LowCost.Value(EnergyCost.EnergyUnit.DollarPerGigaJoule), 2).ToString)
+                Row.Cells(4).AddParagraph(FormatNumber(Fuels.Oil2LowSulphur.Cost.Value(EnergyCost.EnergyUnit.DollarPerGigaJoule), 2).ToString)
             End If
 
             'Oil6
@@ -1109,10 +1089,10 @@ Namespace GeneralInfo
 
                 Row = table.AddRow()
                 Row.Cells(0).AddParagraph(Fuels.Oil6.Name)
-                Row.Cells(1).AddParagraph(FormatNumber(mobjOil6Cost.Value, 2).ToString + " " + mobjOil6Cost.CurrentUnitSymbol)
+                Row.Cells(1).AddParagraph(FormatNumber(Fuels.Oil6.Cost.Value, 2).ToString + " " + Fuels.Oil6.Cost.CurrentUnitSymbol)
                 Row.Cells(2).AddParagraph(FormatNumber(ObjSolidFuel.HHV.Value(LatentHeat.Unit.KiloJouleKilo), 0).ToString)
                 Row.Cells(3).AddParagraph(FormatNumber(ObjSolidFuel.LHV.Value(LatentHeat.Unit.KiloJouleKilo), 0).ToString)
-                Row.Cells(4).AddParagraph(FormatNumber(mobjOil6Cost.Value(EnergyCost.EnergyUnit.DollarPerGigaJoule), 2).ToString)
+                Row.Cells(4).AddParagraph(FormatNumber(Fuels.Oil6.Cost.Value(EnergyCost.EnergyUnit.DollarPerGigaJoule), 2).ToString)
             End If
 
             'Oil6 Low
@@ -1121,10 +1101,10 @@ Namespace GeneralInfo
 
                 Row = table.AddRow()
                 Row.Cells(0).AddParagraph(Fuels.Oil6LowSulphur.Name)
-                Row.Cells(1).AddParagraph(FormatNumber(mobjOil6LowCost.Value, 2).ToString + " " + mobjOil6LowCost.CurrentUnitSymbol)
+                Row.Cells(1).AddParagraph(FormatNumber(Fuels.Oil6LowSulphur.Cost.Value, 2).ToString + " " + Fuels.Oil6LowSulphur.Cost.CurrentUnitSymbol)
                 Row.Cells(2).AddParagraph(FormatNumber(ObjSolidFuel.HHV.Value(LatentHeat.Unit.KiloJouleKilo), 0).ToString)
                 Row.Cells(3).AddParagraph(FormatNumber(ObjSolidFuel.LHV.Value(LatentHeat.Unit.KiloJouleKilo), 0).ToString)
-                Row.Cells(4).AddParagraph(FormatNumber(mobjOil6LowCost.Value(EnergyCost.EnergyUnit.DollarPerGigaJoule), 2).ToString)
+                Row.Cells(4).AddParagraph(FormatNumber(Fuels.Oil6LowSulphur.Cost.Value(EnergyCost.EnergyUnit.DollarPerGigaJoule), 2).ToString)
             End If
 
             '------########----------Others Custom-------$------		#################
