@@ -5,6 +5,7 @@ Imports GalviNor.Integration
 Imports GalviNor.Integration.Framework.Boiler_Room
 Imports GalviNor.Integration.Framework.Boiler_Room.Boiler_System
 Imports GalviNor.Integration.Framework.Boiler_Room.Boilerroom_System
+Imports GalviNor.Integration.Framework.Boiler_Room.Economizer_System
 Imports GalviNor.Units
 Imports Ionic.Zip
 
@@ -147,6 +148,53 @@ Public Class ProjectFileTests
         Finally
             Fuels.NaturalGas.Cost = objDefault
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' New project (File > New, the start page's link) with an economizer's form open, never entered:
+    ''' its tab closes with the others and nothing is thrown out of a handler (under Mono that closes
+    ''' the main window and ends the program).
+    ''' </summary>
+    <Fact>
+    Public Sub NewProjectWithAnEconomizerOpenThrowsNothingAndEmptiesTheProject()
+        Dim objController As New MainController()
+        Dim objError As Exception = Nothing
+        Dim blnEmptied As Boolean = False
+        ' Every question (save? plant information) is answered No; the main window is left alone.
+        Dim objAnswers As New Timer With {.Interval = 100}
+        AddHandler objAnswers.Tick, Sub()
+                                        For Each objForm As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                            If objForm.Modal AndAlso Not TypeOf objForm Is frmMainMDI Then objForm.DialogResult = DialogResult.No
+                                        Next
+                                    End Sub
+        Dim objSteps As New Timer With {.Interval = 200}
+        AddHandler objSteps.Tick, Sub()
+                                      Dim objMain As frmMainMDI = Application.OpenForms.OfType(Of frmMainMDI)().FirstOrDefault()
+                                      If objMain Is Nothing OrElse Not objMain.Visible Then Return
+                                      objSteps.Stop()
+                                      Dim objProject As BoilerroomProject = objController.BoilerController.Project
+                                      objProject.BaseBoilerroom = New Boilerroom(objController.BoilerController)
+                                      objProject.ProposedBoilerroom = New Boilerroom(objController.BoilerController)
+                                      objProject.BaseBoilerroom.Economizers.Add(New Economizer("Eco 1"))
+                                      objController.ShowForm("Eco 1")
+                                      objAnswers.Start()
+                                      objController.NewProject()
+                                      blnEmptied = objController.IsValidName("Eco 1", False)
+                                      objMain.Close()
+                                  End Sub
+        Dim objHandler As New Threading.ThreadExceptionEventHandler(Sub(sender, e) objError = e.Exception)
+        AddHandler Application.ThreadException, objHandler
+        Try
+            objSteps.Start()
+            objController.ShowMain()
+        Finally
+            RemoveHandler Application.ThreadException, objHandler
+            objAnswers.Dispose()
+            objSteps.Dispose()
+        End Try
+
+        Assert.Null(objError)
+        Assert.True(blnEmptied)
     End Sub
 
     Private Shared Function FindButton(objParent As Control, Text As String) As Button
