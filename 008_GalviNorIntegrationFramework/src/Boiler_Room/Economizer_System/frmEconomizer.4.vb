@@ -148,9 +148,6 @@ Partial Public Class frmEconomizer
         'Validate form content
         ValidateForm(Nothing)
         mboolIsLoading = False
-        ' Shown filled as the other boiler-room forms are on load, not only once entered: a closing
-        ' form validates its controls and hands back what they show.
-        RefreshForm()
     End Sub
 #End Region
 #Region " Implements IBoilerLinkForm "
