@@ -124,29 +124,39 @@ Public Class ProjectFileTests
 
     ''' <summary>
     ''' Tools > Plant information (the menu item) takes the prices with the fuel list the project
-    ''' file keeps, as the navigation pane's button does.
+    ''' file keeps, as the navigation pane's button does; a price of three decimals stays whole when
+    ''' a fuel ticked afterwards shows the prices again to two.
     ''' </summary>
     <Fact>
     Public Sub PriceEnteredThroughToolsPlantInformationIsSavedWithTheProject()
         Dim objDefault As EnergyCost = Fuels.NaturalGas.Cost
+        Dim objElectricity As EnergyCost = Fuels.Electricity.Cost
+        Dim blnOil2 As Boolean = Fuels.Oil2.Selected
         Try
             Dim objController As New MainController()
             Using AnswerNextDialog(Sub(objForm)
                                        objForm.Controls.Find("txtNaturalGasCost", True)(0).Text = "0.42"
+                                       objForm.Controls.Find("txtElectricityCost", True)(0).Text = "0.082"
+                                       objForm.ValidateChildren(ValidationConstraints.None)
+                                       CType(objForm.Controls.Find("chkOil2Cost", True)(0), CheckBox).Checked = True
                                        objForm.ValidateChildren(ValidationConstraints.None)
                                        objForm.DialogResult = DialogResult.OK
                                    End Sub)
                 objController.ShowPlantInformation()
             End Using
             Dim strFileName As String = SaveProject(objController)
-            ' A new start holds the default price until the project is opened.
+            ' A new start holds the default prices until the project is opened.
             Fuels.NaturalGas.Cost = objDefault
+            Fuels.Electricity.Cost = objElectricity
 
             OpenProject(strFileName)
 
             Assert.Equal(0.42D, Math.Round(Fuels.NaturalGas.Cost.Value(EnergyCost.EnergyUnit.DollarPerCubicMetre), 2))
+            Assert.Equal(0.082D, Math.Round(Fuels.Electricity.Cost.Value(EnergyCost.EnergyUnit.DollarPerKiloWattHour), 3))
         Finally
             Fuels.NaturalGas.Cost = objDefault
+            Fuels.Electricity.Cost = objElectricity
+            Fuels.Oil2.Selected = blnOil2
         End Try
     End Sub
 

@@ -23,6 +23,14 @@ Partial Public Class frmGeneralInformation
 #Region "Private"
 
     ''' <summary>
+    ''' The price boxes show their prices to 2 decimals (RefreshPremadeFuels): a box that still
+    ''' shows its price that way leaves the price as it is, so 0.082 $/kWh is not taken back as 0.08.
+    ''' </summary>
+    Private Function IsShownPrice(Box As TextBox, Cost As EnergyCost, Unit As EnergyCost.EnergyUnit) As Boolean
+        Return Box.Text = Util.UtilModule.FormatNumber(Cost.Value(Unit), 2, Nothing)
+    End Function
+
+    ''' <summary>
     ''' Reads every input, writes project details and prices into mobjGeneralInformations and the
     ''' shared Fuels, refreshes the derived labels, then hands the collected errors to the
     ''' controller. A failed field never stops the run, so all invalid fields are logged together.
@@ -80,7 +88,7 @@ Partial Public Class frmGeneralInformation
         If Decimal.TryParse(txtElectricityCost.Text, dblCost) Then
             ' Electricity takes a fixed 1 GJ/kg heating value and no density, unlike the fuels,
             ' which pass their own HHV and density.
-            Fuels.Electricity.Cost = New EnergyCost(dblCost, LatentHeat.OneGigaJoulePerKilo, elecUnit)
+            If Not IsShownPrice(txtElectricityCost, Fuels.Electricity.Cost, elecUnit) Then Fuels.Electricity.Cost = New EnergyCost(dblCost, LatentHeat.OneGigaJoulePerKilo, elecUnit)
         Else
             mboolIsValid = False
             oValidationStack.Push(New BaseFramework.ValidationItem(res.GetString(STR_GENERAL_INFORMATION, lang.currLanguage), res.GetString(STR_ELECTRICITY_COST_IS_INVALID, lang.currLanguage), intCursorID, BaseFramework.BaseEquipmentType.NONE))
@@ -102,7 +110,7 @@ Partial Public Class frmGeneralInformation
             If Decimal.TryParse(txtNaturalGasCost.Text, dblCost) Then
                 ' HHV and density go with the price so a per-mass or per-volume price can be
                 ' stated per unit of energy, e.g. 10 per kg at an HHV of 50 MJ/kg is 200 per GJ.
-                Fuels.NaturalGas.Cost = New EnergyCost(dblCost, Fuels.NaturalGas.HHV, naturalGasUnit, Fuels.NaturalGas.Density)
+                If Not IsShownPrice(txtNaturalGasCost, Fuels.NaturalGas.Cost, naturalGasUnit) Then Fuels.NaturalGas.Cost = New EnergyCost(dblCost, Fuels.NaturalGas.HHV, naturalGasUnit, Fuels.NaturalGas.Density)
             Else
                 mboolIsValid = False
                 oValidationStack.Push(New BaseFramework.ValidationItem(res.GetString(STR_GENERAL_INFORMATION, lang.currLanguage), res.GetString(STR_NATURAL_GAS_COST_IS_INVALID, lang.currLanguage), intCursorID, BaseFramework.BaseEquipmentType.NONE))
@@ -116,7 +124,7 @@ Partial Public Class frmGeneralInformation
         If chkOil2Cost.Checked Then
 
             If Decimal.TryParse(txtOil2Cost.Text, dblCost) Then
-                Fuels.Oil2.Cost = New EnergyCost(dblCost, Fuels.Oil2.HHV, oil2Unit, Fuels.Oil2.Density)
+                If Not IsShownPrice(txtOil2Cost, Fuels.Oil2.Cost, oil2Unit) Then Fuels.Oil2.Cost = New EnergyCost(dblCost, Fuels.Oil2.HHV, oil2Unit, Fuels.Oil2.Density)
             Else
                 mboolIsValid = False
                 oValidationStack.Push(New BaseFramework.ValidationItem(res.GetString(STR_GENERAL_INFORMATION, lang.currLanguage), res.GetString(STR_OIL_NO_2_COST_IS_INVALID, lang.currLanguage), intCursorID, BaseFramework.BaseEquipmentType.NONE))
@@ -129,7 +137,7 @@ Partial Public Class frmGeneralInformation
         If chkOil2LowSulphurCost.Checked Then
 
             If Decimal.TryParse(txtOil2LowSulphurCost.Text, dblCost) Then
-                Fuels.Oil2LowSulphur.Cost = New EnergyCost(dblCost, Fuels.Oil2LowSulphur.HHV, oil2LowSulphurUnit, Fuels.Oil2LowSulphur.Density)
+                If Not IsShownPrice(txtOil2LowSulphurCost, Fuels.Oil2LowSulphur.Cost, oil2LowSulphurUnit) Then Fuels.Oil2LowSulphur.Cost = New EnergyCost(dblCost, Fuels.Oil2LowSulphur.HHV, oil2LowSulphurUnit, Fuels.Oil2LowSulphur.Density)
             Else
                 mboolIsValid = False
                 oValidationStack.Push(New BaseFramework.ValidationItem(res.GetString(STR_GENERAL_INFORMATION, lang.currLanguage), res.GetString(STR_OIL_NO_2_COST_LOW_SULPHUR_IS_INVALID, lang.currLanguage), intCursorID, BaseFramework.BaseEquipmentType.NONE))
@@ -141,7 +149,7 @@ Partial Public Class frmGeneralInformation
         If chkOil6Cost.Checked Then
 
             If Decimal.TryParse(txtOil6Cost.Text, dblCost) Then
-                Fuels.Oil6.Cost = New EnergyCost(dblCost, Fuels.Oil6.HHV, oil6Unit, Fuels.Oil6.Density)
+                If Not IsShownPrice(txtOil6Cost, Fuels.Oil6.Cost, oil6Unit) Then Fuels.Oil6.Cost = New EnergyCost(dblCost, Fuels.Oil6.HHV, oil6Unit, Fuels.Oil6.Density)
             Else
                 mboolIsValid = False
                 oValidationStack.Push(New BaseFramework.ValidationItem(res.GetString(STR_GENERAL_INFORMATION, lang.currLanguage), res.GetString(STR_OIL_NO_6_COST_IS_INVALID, lang.currLanguage), intCursorID, BaseFramework.BaseEquipmentType.NONE))
@@ -153,7 +161,7 @@ Partial Public Class frmGeneralInformation
         If chkOil6LowSulphurCost.Checked Then
 
             If Decimal.TryParse(txtOil6LowSulphurCost.Text, dblCost) Then
-                Fuels.Oil6LowSulphur.Cost = New EnergyCost(dblCost, Fuels.Oil6LowSulphur.HHV, oil6LowSulphurUnit, Fuels.Oil6LowSulphur.Density)
+                If Not IsShownPrice(txtOil6LowSulphurCost, Fuels.Oil6LowSulphur.Cost, oil6LowSulphurUnit) Then Fuels.Oil6LowSulphur.Cost = New EnergyCost(dblCost, Fuels.Oil6LowSulphur.HHV, oil6LowSulphurUnit, Fuels.Oil6LowSulphur.Density)
             Else
                 mboolIsValid = False
                 oValidationStack.Push(New BaseFramework.ValidationItem(res.GetString(STR_GENERAL_INFORMATION, lang.currLanguage), res.GetString(STR_OIL_NO_6_COST_LOW_SULPHUR_IS_INVALID, lang.currLanguage), intCursorID, BaseFramework.BaseEquipmentType.NONE))
