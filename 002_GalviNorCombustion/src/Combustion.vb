@@ -918,7 +918,7 @@ Public Class Combustion
     End Sub
 
     Public Overrides Function GetHashCode() As Integer
-        Dim hash As Integer = Name.GetHashCode
+        Dim hash As Integer = 17
         hash = CInt(hash Xor Convert.ToInt64(_InitialTemperature.Value(Temperature.Unit.Celsius) Mod Integer.MaxValue))
         hash = hash Xor _Fuel.ID.GetHashCode
         hash = hash Xor _Humidity.GetHashCode
@@ -926,17 +926,12 @@ Public Class Combustion
         hash = CInt(hash Xor Convert.ToInt64(_COLevel Mod Integer.MaxValue))
         hash = hash Xor _SourceName.GetHashCode
         hash = hash Xor _HeatSource.GetHashCode
-        hash = CInt(hash Xor Convert.ToInt64(_FlueGasO2Percentage Mod Integer.MaxValue))
         If _ExcessAirCalculation = GalviNor.Combustion.ExcessAirCalculation.ExcessAir Then
-            hash = hash Xor _ExcessAir.GetHashCode
+            hash = hash Xor Math.Round(_ExcessAir, 2).GetHashCode
         Else
             hash = hash Xor _FlueGasO2Percentage.GetHashCode
-            hash = hash Xor _Nitrogen.GetHashCode
         End If
         hash = hash Xor _ExcessAirCalculation.GetHashCode
-        hash = hash Xor (_IsFlueGasAdjusted.GetHashCode + 2316961)
-        hash = hash Xor _Efficiency.GetHashCode
-        hash = hash Xor (CInt(_IsFuelPropertiesCalculated) + 2316961)
         hash = hash Xor _FlueGasTemperatureBeforeAirHeater.GetHashCode
         hash = hash Xor _FlueGasFinalTemperature.GetHashCode
         hash = hash Xor _FlueGasTemperatureBeforeFeedwaterEconomizer.GetHashCode
@@ -946,8 +941,11 @@ Public Class Combustion
         hash = hash Xor (_IsUsingSteamPreheating.GetHashCode + 17333)
         hash = hash Xor _SteamPreheatingFinalTemperature.GetHashCode
         hash = hash Xor (CInt(_IsUsingEconomizerAirPreheating) + 51031)
-        hash = hash Xor _EconomizerAirPreheatingAirFinalTemperature.GetHashCode
-        hash = hash Xor _EconomizerAirPreheatingFluegasTemperature.GetHashCode
+        If _EconomizerAirPreheatingFinalTemperatureSelected = EconomizerAirPreheatingFinalTemperatureSelection.AirTemperature Then
+            hash = hash Xor _EconomizerAirPreheatingAirFinalTemperature.GetHashCode
+        Else
+            hash = hash Xor _EconomizerAirPreheatingFluegasTemperature.GetHashCode
+        End If
         hash = hash Xor (_IsUsingLoadPreheater.GetHashCode + 2316961)
         If _AshesTemperature.Value(Temperature.Unit.Celsius) > 0 Then
             hash = hash Xor _AshesTemperature.GetHashCode
@@ -1280,7 +1278,8 @@ Public Class Combustion
     Private Sub CalculateRatioLossesResidue()
         Dim AshTempF As Decimal = _AshesTemperature.Value(Temperature.Unit.Fahrenheit)
         If (CombustionUtil.IsValidNumber(AshTempF)) AndAlso AshTempF < 3000 Then
-            _LossesResidue = (Me.Fuel.Properties.Ash / 100) * _
+            _LossesResidue = 0
+            If CombustionUtil.IsValidDenominator(Me.Fuel.HHV.Value(LatentHeat.Unit.KiloJouleKilo)) Then _LossesResidue = (Me.Fuel.Properties.Ash / 100) * _
             ((0.16D * AshTempF) + (0.000109 * Math.Pow(AshTempF, 2)) - (2.843 * (10 ^ -8) * Math.Pow(AshTempF, 3)) - (12.95)) * 100 * 2.326 / Me.Fuel.HHV.Value(LatentHeat.Unit.KiloJouleKilo)
             _Efficiency.RatioLossesResidue = _LossesResidue
         Else
@@ -1294,12 +1293,12 @@ Public Class Combustion
     ''' Latent and sensible water loss in % of HHV, as three terms. The first is combustion water
     ''' from liquid at 0 °C. The second is the remaining water from saturated vapour at 0 °C. The
     ''' third is atomization steam from liquid at 106 °C. All are taken to vapour at the final
-    ''' temperature. The result is 0 when HHV is invalid or the final temperature is 1500 °C or
-    ''' more.
+    ''' temperature. The result is 0 when HHV is invalid or zero or the final temperature is 1500
+    ''' °C or more.
     ''' </summary>
     Private Sub CalculateRatioLossesLatentHeatBoiler()
 
-        If (UnitUtil.IsValidNumber(Me.Fuel.HHV)) And Me.FluegasFinalTemperature.Value(Temperature.Unit.Celsius) < 1500 Then
+        If (UnitUtil.IsValidNumber(Me.Fuel.HHV)) And CombustionUtil.IsValidDenominator(Me.Fuel.HHV.Value(LatentHeat.Unit.KiloJouleKilo)) And Me.FluegasFinalTemperature.Value(Temperature.Unit.Celsius) < 1500 Then
             Dim RatioH2OCondensedInOutput As Decimal = 1
             Dim FinalFluegasTemp As Decimal = Me.FluegasFinalTemperature.Value(Temperature.Unit.Celsius)
             ' Below the dew point, only the fraction held by saturation at the final temperature
@@ -1353,7 +1352,8 @@ Public Class Combustion
     End Sub
 
     Private Sub AtomizationCredits()
-        Dim RatioAtomizationCredit As Decimal = Me.AtomizationRatioPerKgOfFuel * 2352.6107912879302849773909912D / Me.Fuel.HHV.Value(LatentHeat.Unit.KiloJouleKilo) * 100
+        Dim RatioAtomizationCredit As Decimal = 0
+        If CombustionUtil.IsValidDenominator(Me.Fuel.HHV.Value(LatentHeat.Unit.KiloJouleKilo)) Then RatioAtomizationCredit = Me.AtomizationRatioPerKgOfFuel * 2352.6107912879302849773909912D / Me.Fuel.HHV.Value(LatentHeat.Unit.KiloJouleKilo) * 100
         _Efficiency.AtomizationCredit = RatioAtomizationCredit
     End Sub
 
@@ -1502,13 +1502,13 @@ Public Class Combustion
     End Function
 
     ''' <summary>
-    ''' Heat from the air heater is the dry air ratio times the enthalpy rise from the
-    ''' steam-preheating final temperature to the economizer air final temperature. It is zero when
-    ''' there is no rise.
+    ''' Heat from the air heater is the dry air ratio times the enthalpy rise from the economizer
+    ''' air inlet temperature to the economizer air final temperature. It is zero when there is no
+    ''' rise.
     ''' </summary>
     Public Function CalculateEnergyAirHeaterHeatRecoveyRatio() As HeatLoad
         Dim EnergyRecovery As Decimal = Nothing
-        Dim SourceAirTemperature As Decimal = _SteamPreheatingFinalTemperature.Value(Temperature.Unit.Celsius)
+        Dim SourceAirTemperature As Decimal = Me.EconomizerAirPreheatingInitialTemperature.Value(Temperature.Unit.Celsius)
         Dim AirTemperature As Decimal = CalculateAirHeaterEconomizerAirFinalTemperature.Value(Temperature.Unit.Celsius)
         If SourceAirTemperature >= AirTemperature Then
             Return New HeatLoad(0, HeatLoad.Unit.KiloWatt)
@@ -1734,7 +1734,7 @@ Public Class Combustion
 
 
 
-                        _Fluegas.Calculate(_ExcessAir, Me.AirAbsoluteHumidity, Me.AtomizationRatioPerKgOfFuel)
+                        _Fluegas.Calculate(FExcessO2WetConversion, Me.AirAbsoluteHumidity, Me.AtomizationRatioPerKgOfFuel)
 
                         ' Initialiser la condition de sortie de boucle
                         ExcessO2WetConversionLast = FExcessO2WetConversion
