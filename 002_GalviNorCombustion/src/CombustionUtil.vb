@@ -480,8 +480,8 @@ Public Module CombustionUtil
 
                     If Not IsValidNumber(absoluteHumidityFlueGas) Then Return NaN
 
-                    'CO is a percent so has to be in between 0-20.49
-                    If value > 20.49D Then Return NaN
+                    'CO is in ppm so has to be in between 0 and 20.49 % expressed in ppm
+                    If value > 20.49D * 1_000_000 / 100 Then Return NaN
 
                     ppmCOWetInFlueGas = value
                     ' The wet ppm value is made dry first, then scaled to percent. For
