@@ -121,8 +121,9 @@ Public Structure FlueGasMassFlowRatio
         Else
             FlueGasAbsoluteHumidity = Decimal.Zero
         End If
-        ' Calculate always leaves the total flue gas ratio at zero.
-        RatioTotalFlueGasMassFlow = Decimal.Zero
+        ' The total flue gas ratio sums the components, the excess air and its water, as
+        ' Combustion does.
+        RatioTotalFlueGasMassFlow = CO2MassFlow + H2OMassFlowCombustion + SO2MassFlow + N2MassFlow + N2AirMassFlow + O2ExcessAirMassFlow + N2ExcessAirMassFlow + H2OExcessAirMassFlow
     End Sub
 
     ''' <summary>
