@@ -237,9 +237,12 @@ Imports AirSteam
             result.Humidity = 0D
         End If
 
-        ' Unlike the humidity, this division has no zero guard, so a zero total flow makes Decimal
-        ' division throw DivideByZeroException.
-        result.GasTemperature = New Temperature((value1.DryGasFlow.Value(MassFlow.Unit.KiloPerSecond) * value1.GasTemperature.Value(Temperature.Unit.Celsius) + value2.DryGasFlow.Value(MassFlow.Unit.KiloPerSecond) * value2.GasTemperature.Value(Temperature.Unit.Celsius)) / result.DryGasFlow.Value(MassFlow.Unit.KiloPerSecond), Temperature.Unit.Celsius)
+        ' As with the humidity, a zero total flow gives 0 °C, matching CalculateDewPoint.
+        If result.DryGasFlow.Value(MassFlow.Unit.KiloPerSecond) <> 0D Then
+            result.GasTemperature = New Temperature((value1.DryGasFlow.Value(MassFlow.Unit.KiloPerSecond) * value1.GasTemperature.Value(Temperature.Unit.Celsius) + value2.DryGasFlow.Value(MassFlow.Unit.KiloPerSecond) * value2.GasTemperature.Value(Temperature.Unit.Celsius)) / result.DryGasFlow.Value(MassFlow.Unit.KiloPerSecond), Temperature.Unit.Celsius)
+        Else
+            result.GasTemperature = New Temperature(0D, Temperature.Unit.Celsius)
+        End If
 
         Return result
 
