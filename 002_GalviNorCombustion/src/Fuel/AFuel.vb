@@ -354,7 +354,7 @@ Namespace Fuel
         ''' out.
         ''' </summary>
         Public Overrides Function GetHashCode() As Integer
-            Dim hash As Integer = ID.GetHashCode()
+            Dim hash As Integer = PrototypeID.GetHashCode()
             hash = hash Xor Name.GetHashCode()
             hash = hash Xor Category.GetHashCode()
             hash = hash Xor Density.GetHashCode()
