@@ -4,10 +4,11 @@ Namespace Fuel
     ''' </summary>
     <Serializable()> Public Class FuelMixFlowList : Inherits Collections.Generic.List(Of FuelMixFlowProperties) : Implements ICloneable
         ''' <summary>
-        ''' Blended composition of all flows, rebuilt on every Add.
+        ''' Blended composition of all flows, rebuilt from the current flows on every read.
         ''' </summary>
         Public ReadOnly Property FuelProperties() As FuelProperties
             Get
+                CalculateFuelProperties()
                 Return _FuelProperties
             End Get
         End Property
