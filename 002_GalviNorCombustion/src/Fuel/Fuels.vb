@@ -422,6 +422,12 @@ Namespace Fuel
                 SolidFuel.Prototypes.Add(fuel.ID, fuel)
             End If
 
+            ' Keep the standard fuels on the same objects as their prototype entries
+            If fuel.ID.Equals(Oil2.ID) Then Oil2 = fuel
+            If fuel.ID.Equals(Oil2LowSulphur.ID) Then Oil2LowSulphur = fuel
+            If fuel.ID.Equals(Oil6.ID) Then Oil6 = fuel
+            If fuel.ID.Equals(Oil6LowSulphur.ID) Then Oil6LowSulphur = fuel
+
             Return True
         End Function
 
@@ -454,6 +460,9 @@ Namespace Fuel
             Else
                 GasFuel.Prototypes.Add(fuel.ID, fuel)
             End If
+
+            ' Keep the standard fuel on the same object as its prototype entry
+            If fuel.ID.Equals(NaturalGas.ID) Then NaturalGas = fuel
 
             Return True
         End Function
