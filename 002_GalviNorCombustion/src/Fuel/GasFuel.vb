@@ -204,11 +204,11 @@ Namespace Fuel
     ''' <param name="value">The object to clone</param>
     Private Sub New(ByVal value As Fuel.IGasFuel)
       MyBase.New(value)
-      Me.HasCustomDensity = value.HasCustomDensity
 
       If Not value Is Nothing Then
         ' The composition is cloned so that the copy and its source can be edited independently.
         Me.GasProperties = DirectCast(value.GasProperties.Clone(), Fuel.FuelGasProperties)
+        Me.HasCustomDensity = value.HasCustomDensity
 
       End If
 
@@ -270,7 +270,7 @@ Namespace Fuel
       ' or LHV never changes the hash. The flag lines below use Boolean.GetHashCode, which is 1
       ' for True and 0 for False. For example, HasCustomCO2 adds 7310 when set and 7309 when
       ' clear, so switching any flag changes the result.
-      Dim hashCodeResult As Integer = Me.ID.GetHashCode()
+      Dim hashCodeResult As Integer = Me.PrototypeID.GetHashCode()
 
       hashCodeResult = hashCodeResult Xor Me.Name.GetHashCode()
       hashCodeResult = hashCodeResult Xor Me.Category.GetHashCode()
