@@ -74,9 +74,9 @@ Namespace Fuel
                 If HasCustomDensity Then
                     Return MyBase.Density
                 Else
-                    ' Only exactly 1 g/cm³ counts as not yet calculated here. The zero set by the
-                    ' base constructor is returned as is.
-                    If MyBase.Density.Value(GalviNor.Units.Density.Unit.GramsPerCubicCentimeter) = 1D Then
+                    ' A zero density, such as the one set by the base constructor, counts as not
+                    ' yet calculated here.
+                    If MyBase.Density.Value(GalviNor.Units.Density.Unit.GramsPerCubicCentimeter) = 0D Then
                         MyBase.Density = CalculateDensity()
                     End If
                     Return MyBase.Density
@@ -133,6 +133,7 @@ Namespace Fuel
             MyBase.New(value, value.Name)
             _Fuels = CType(value.MixList.Clone(), FuelMixFlowList)
             HasCustomCost = value.HasCustomCost
+            HasCustomDensity = value.HasCustomDensity
         End Sub
 
         ''' <summary>
