@@ -113,16 +113,17 @@ Namespace Fuel
             Me.Name = name
         End Sub
         ''' <summary>
-        ''' Components are re-added through AddUpdateFuel so every derived value is recalculated for
-        ''' the copy.
+        ''' Components are re-added through AddUpdateFuel so every derived value without a custom
+        ''' flag is recalculated for the copy.
         ''' </summary>
         Private Sub New(ByVal value As MixedFuelPercentage)
             MyBase.New(value, value.Name)
             Me._Fuels = New FuelMixPercentList
+            Me.HasCustomCost = value.HasCustomCost
+            Me.HasCustomDensity = value.HasCustomDensity
             For Each Fuel As FuelMixPercentProperties In value.MixList
                 Me.AddUpdateFuel(Fuel.Fuel, Fuel.Percentage)
             Next
-            Me.HasCustomCost = value.HasCustomCost
         End Sub
         ''' <summary>
         ''' Starts with an empty list, so Properties falls back to the values copied from the source
