@@ -17,7 +17,7 @@ Public Class SerializableDictionnaryList(Of TKey, TValue) : Implements IDictiona
             ' The current value is read through the inner indexer, so a missing key throws
             ' KeyNotFoundException. This setter only replaces existing entries and never adds
             ' one. Setting an equal value raises no event.
-            If Not value.Equals(Me._Dictionnary(key)) Then
+            If Not EqualityComparer(Of TValue).Default.Equals(value, Me._Dictionnary(key)) Then
                 Dim old As TValue = Me._Dictionnary(key)
                 Me._Dictionnary(key) = value
                 Me.OnCollectionChanged(New NotifyCollectionChangedEventArgs(Specialized.NotifyCollectionChangedAction.Replace, New TValue() {value}, New TValue() {old}))
@@ -61,6 +61,12 @@ Public Class SerializableDictionnaryList(Of TKey, TValue) : Implements IDictiona
     End Sub
 
     Public Overridable Sub Clear() Implements System.Collections.Generic.ICollection(Of System.Collections.Generic.KeyValuePair(Of TKey, TValue)).Clear
+        For Each oldItem As Object In Me._Dictionnary.Values
+            Dim notifier As INotifyPropertyChanged = TryCast(oldItem, INotifyPropertyChanged)
+            If notifier IsNot Nothing Then
+                RemoveHandler notifier.PropertyChanged, AddressOf Me.OnItemPropertyChanged
+            End If
+        Next
         Me._Dictionnary.Clear()
         Me.OnCollectionChanged(New NotifyCollectionChangedEventArgs(Specialized.NotifyCollectionChangedAction.Reset))
     End Sub
@@ -75,8 +81,11 @@ Public Class SerializableDictionnaryList(Of TKey, TValue) : Implements IDictiona
 
     Public Overridable Function Remove(item As System.Collections.Generic.KeyValuePair(Of TKey, TValue)) As Boolean Implements System.Collections.Generic.ICollection(Of System.Collections.Generic.KeyValuePair(Of TKey, TValue)).Remove
         ' Removes by key alone; the value of the given pair is not compared.
-        Dim Removed As Boolean = Me._Dictionnary.Remove(item.Key)
-        Me.OnCollectionChanged(New NotifyCollectionChangedEventArgs(Specialized.NotifyCollectionChangedAction.Remove, item.Value))
+        Dim storedValue As TValue = Nothing
+        Dim Removed As Boolean = Me._Dictionnary.TryGetValue(item.Key, storedValue) AndAlso Me._Dictionnary.Remove(item.Key)
+        If Removed Then
+            Me.OnCollectionChanged(New NotifyCollectionChangedEventArgs(Specialized.NotifyCollectionChangedAction.Remove, storedValue))
+        End If
         Return Removed
     End Function
 
@@ -99,7 +108,9 @@ Public Class SerializableDictionnaryList(Of TKey, TValue) : Implements IDictiona
         ' key it stays at the default of TValue.
         Me._Dictionnary.TryGetValue(key, oldValue)
         Dim removed As Boolean = Me._Dictionnary.Remove(key)
-        Me.OnCollectionChanged(New NotifyCollectionChangedEventArgs(Specialized.NotifyCollectionChangedAction.Remove, oldValue))
+        If removed Then
+            Me.OnCollectionChanged(New NotifyCollectionChangedEventArgs(Specialized.NotifyCollectionChangedAction.Remove, oldValue))
+        End If
         Return removed
     End Function
 
@@ -148,7 +159,7 @@ Public Class SerializableDictionnaryList(Of TKey, TValue) : Implements IDictiona
         End If
         For Each key In Me.Keys
             If other.ContainsKey(key) Then
-                If Not Me(key).Equals(other(key)) Then
+                If Not EqualityComparer(Of TValue).Default.Equals(Me(key), other(key)) Then
                     Return False
                 End If
             Else
@@ -163,7 +174,7 @@ Public Class SerializableDictionnaryList(Of TKey, TValue) : Implements IDictiona
         For Each key In Me.Keys
             ' XOR of the value hashes ignores both order and keys, so equal dictionaries hash
             ' alike. Example: values hashing to 5 and 3 give 5 Xor 3 = 6.
-            HashCode = HashCode Xor Me(key).GetHashCode()
+            HashCode = HashCode Xor EqualityComparer(Of TValue).Default.GetHashCode(Me(key))
         Next
         Return HashCode
     End Function
@@ -270,7 +281,7 @@ Public Class SerializableDictionnaryList(Of TKey, TValue) : Implements IDictiona
 
     Protected Overridable Sub OnCollectionChanged(ByVal e As NotifyCollectionChangedEventArgs)
         Dim value As INotifyPropertyChanged
-        If e.Action = NotifyCollectionChangedAction.Add Then
+        If e.Action = NotifyCollectionChangedAction.Add OrElse e.Action = NotifyCollectionChangedAction.Replace Then
             For Each newItem As Object In e.NewItems
                 value = TryCast(newItem, INotifyPropertyChanged)
                 If value IsNot Nothing Then
@@ -279,6 +290,14 @@ Public Class SerializableDictionnaryList(Of TKey, TValue) : Implements IDictiona
                     ' is stored under several keys or added again. Each property change then
                     ' raises a single Reset.
                     AddHandler value.PropertyChanged, AddressOf Me.OnItemPropertyChanged
+                End If
+            Next
+        End If
+        If e.Action = NotifyCollectionChangedAction.Remove OrElse e.Action = NotifyCollectionChangedAction.Replace Then
+            For Each oldItem As Object In e.OldItems
+                value = TryCast(oldItem, INotifyPropertyChanged)
+                If value IsNot Nothing AndAlso Not Me._Dictionnary.ContainsValue(DirectCast(oldItem, TValue)) Then
+                    RemoveHandler value.PropertyChanged, AddressOf Me.OnItemPropertyChanged
                 End If
             Next
         End If
