@@ -37,10 +37,10 @@ Public Class SerializableLinkedList(Of T)
 
     Public Function Contains(ByVal value As T) As Boolean
         Dim [each] As Object
-        ' Elements are compared with Equals on the stored element, so a Nothing element cannot be
-        ' compared this way.
+        ' Elements are compared with the shared Object.Equals, so a Nothing element is compared
+        ' safely.
         For Each [each] In Me
-            If [each].Equals(value) Then
+            If Object.Equals([each], value) Then
                 Return True
             End If
         Next
@@ -71,9 +71,9 @@ Public Class SerializableLinkedList(Of T)
         If array Is Nothing Then
             ' The SetValue calls below check the array bounds and element type. For example, 3
             ' items copied at index 2 fill slots 2, 3 and 4.
-            Throw New ArgumentNullException("Null array reference", "array")
+            Throw New ArgumentNullException("array", "Null array reference")
         ElseIf index < 0 Then
-            Throw New ArgumentOutOfRangeException("Index is out of range", "index")
+            Throw New ArgumentOutOfRangeException("index", "Index is out of range")
         ElseIf array.Rank > 1 Then
             Throw New ArgumentException("Array is multi-dimensional", "array")
         Else
@@ -293,9 +293,9 @@ Public Class SerializableLinkedList(Of T)
 
         'first seek for the hash code
         Do While (Not currentNode Is Nothing)
-            ' A different value with an equal hash code is returned by this pass before the Equals
-            ' pass runs. Only the first match is returned.
-            If currentNode.Value.GetHashCode.Equals(value.GetHashCode) Then
+            ' A node is returned by this pass only when its value also passes Equals. Only the
+            ' first match is returned.
+            If currentNode.Value.GetHashCode.Equals(value.GetHashCode) AndAlso currentNode.Value.Equals(value) Then
                 Return currentNode
             Else
                 currentNode = currentNode.Next
@@ -326,12 +326,12 @@ Public Class SerializableLinkedList(Of T)
     End Function
 
     Public Overrides Function GetHashCode() As Integer
-        Dim myHash As Integer = MyBase.GetHashCode
+        Dim myHash As Integer = 0
         Dim [each] As Object
         For Each [each] In Me
-            ' XOR makes the result independent of element order. The base identity hash ties the
-            ' result to this instance.
-            myHash = myHash Xor [each].GetHashCode
+            ' XOR makes the result independent of element order. The result depends only on the
+            ' elements, and Nothing elements are skipped.
+            If Not [each] Is Nothing Then myHash = myHash Xor [each].GetHashCode
         Next
         Return myHash
     End Function
@@ -361,9 +361,9 @@ Public Class SerializableLinkedList(Of T)
         Else
             Dim [each] As Object
             For Each [each] In Me
-                ' Each entry is named by the element's ToString. SerializationInfo rejects
-                ' duplicate names, so elements must have distinct ToString values.
-                info.AddValue([each].ToString, [each])
+                ' Each entry is named by its position in the list, so equal elements get distinct
+                ' names.
+                info.AddValue(info.MemberCount.ToString, [each])
             Next
         End If
     End Sub
@@ -499,9 +499,8 @@ Public Class SerializableLinkedList(Of T)
             If Not tempPrevious Is Nothing Then
                 tempPrevious.Next = tmpNext
                 tempPrevious.Previous = objNodeForValue
-                ' The head is updated when its value's hash code equals that of the displaced
-                ' node's value.
-                If mobjFirst.Value.GetHashCode.Equals(tempPrevious.Value.GetHashCode) Then
+                ' The head is updated when the displaced node was the head.
+                If mobjFirst Is tempPrevious Then
                     mobjFirst = objNodeForValue
                 End If
             End If
@@ -538,7 +537,7 @@ Public Class SerializableLinkedList(Of T)
             If Not tmpNext Is Nothing Then
                 tmpNext.Next = objNodeForValue
                 tmpNext.Previous = tempPrevious
-                If mobjFirst.Value.GetHashCode.Equals(value.GetHashCode) Then
+                If mobjFirst Is objNodeForValue Then
                     mobjFirst = tmpNext
                 End If
             End If
