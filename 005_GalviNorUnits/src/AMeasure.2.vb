@@ -114,7 +114,11 @@ Public MustInherit Class AMeasure
             Return Me(CType(mobjCurrentUnit, Unit))
         End Get
         Set(ByVal Value As Decimal)
-            mdecValueBaseUnit = Value
+            If Value = NaN OrElse Value = THRESHOLD Then
+                mdecValueBaseUnit = Value
+            Else
+                mdecValueBaseUnit = mobjCurrentUnit.ToBaseUnit(Value)
+            End If
             RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("Value"))
         End Set
     End Property
@@ -285,7 +289,9 @@ Public MustInherit Class AMeasure
     Public Sub New(ByVal Base As AMeasure, ByVal Proposed As AMeasure)
         ' Both measures must be non-Nothing, and the current unit of Base must derive from
         ' AMeasure.Unit or the cast fails.
-        Me.New(Proposed.mdecValueBaseUnit - Base.mdecValueBaseUnit, CType(Base.mobjCurrentUnit, Unit))
+        ' The difference is already a base-unit value, so it is stored as is.
+        Me.New(0D, CType(Base.mobjCurrentUnit, Unit))
+        mdecValueBaseUnit = Proposed.mdecValueBaseUnit - Base.mdecValueBaseUnit
     End Sub
 
     ''' -----------------------------------------------------------------------------
@@ -479,11 +485,10 @@ Public MustInherit Class AMeasure
             Return 0
         End If
 
-        ' Compares values in each measure's own current unit rather than base values. Measures
-        ' shown in different units are ordered by their displayed numbers, which can differ
-        ' from the order given by the < operator.
-        Dim v1 As Decimal = Me.Value
-        Dim v2 As Decimal = m.Value
+        ' Compares base-unit values, so measures shown in different units are ordered by
+        ' quantity, as the < operator orders them.
+        Dim v1 As Decimal = Me.mdecValueBaseUnit
+        Dim v2 As Decimal = m.mdecValueBaseUnit
         If v1 < v2 Then
             Return -1
         ElseIf v1 > v2 Then
