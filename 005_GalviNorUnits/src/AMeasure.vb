@@ -111,7 +111,7 @@ Public Class HeatLoad
          ' empty list gives zero. Each entry is read in the given Unit before summing.
          If IsValidNumber(objEnergy) Then decTotal += objEnergy(Unit)
       Next
-      mdecValueBaseUnit = decTotal
+      mdecValueBaseUnit = Unit.ToBaseUnit(decTotal)
    End Sub
 
    Public Sub New(ByVal Flow As VolumeFlowLiquid, ByVal Value1 As Decimal, ByVal Value2 As Decimal)
