@@ -939,7 +939,9 @@ Public MustInherit Class AbstractVolumeFlow
             End Function
 
             Public Overrides Function ToBaseUnitDensity(ByVal Value As Decimal, ByVal Density As Density) As Decimal
-                If Not UnitUtil.IsValidNumber(Density) Then
+                If Not UnitUtil.IsValidNumber(Value) Then
+                    Return Decimal.MaxValue
+                ElseIf Not UnitUtil.IsValidNumber(Density) Then
                     Return Decimal.MaxValue
                 Else
                     Return ToBaseUnit(Value) * Density(GalviNor.Units.Density.Unit.KiloPerCubicMeter)
