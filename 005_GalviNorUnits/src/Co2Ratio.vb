@@ -132,7 +132,7 @@ Public Class Co2Ratio
                 ' A Nothing unit yields 0, not a sentinel.
                 Return 0
             ElseIf Not UnitUtil.IsValidDenominator(mobjHHV.Value(LatentHeat.Unit.KiloJouleKilo)) Then
-                If Unit.IsMass Then
+                If Not Unit.IsMass Then
                     Return AUnit.NO_VALUE
                 Else
                     Return Unit.FromBaseUnit(mdecBaseValue, LatentHeat.OneGigaJoulePerKilo)
@@ -205,10 +205,10 @@ Public Class Co2Ratio
         ' This constructor does not chain to New(), so fields start from their initializers.
         If Unit Is Nothing Then Throw New ArgumentNullException("Unit", "New Co2Ratio invalid Unit parameter")
 
-        ' Nothing is rejected only for mass units. For energy units, mobjHHV then keeps the
+        ' Nothing is rejected only for energy units. For mass units, mobjHHV then keeps the
         ' zero kJ/kg initializer. And evaluates both sides, which is fine here because Unit is
         ' already known to be non-null.
-        If HHV Is Nothing And Unit.IsMass Then Throw New ArgumentNullException("HHV", "New Co2Ratio invalid HHV parameter")
+        If HHV Is Nothing And Not Unit.IsMass Then Throw New ArgumentNullException("HHV", "New Co2Ratio invalid HHV parameter")
 
         If HHV IsNot Nothing Then
             mobjHHV = New LatentHeat(HHV)
@@ -257,7 +257,7 @@ Public Class Co2Ratio
             If mobjHHV.Value = 0 Then
                 Return mdecBaseValue.Equals(dim_co2ratio.mdecBaseValue) And mobjHHV.Equals(dim_co2ratio.mobjHHV)
             Else
-                Return mdecBaseValue.Equals(dim_co2ratio.Value(mobjCurrentUnit)) And mobjHHV.Equals(dim_co2ratio.HHV)
+                Return mdecBaseValue.Equals(dim_co2ratio.mdecBaseValue) And mobjHHV.Equals(dim_co2ratio.HHV)
             End If
         Else
             ' Any object that is not a Co2Ratio, including Nothing, falls to Object.Equals and
