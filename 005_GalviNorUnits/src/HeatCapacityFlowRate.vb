@@ -18,9 +18,9 @@ Public Class HeatCapacityFlowRate
             Return Me(mobjCurrentUnit)
         End Get
         Set(ByVal value As Decimal)
-            ' The number is stored as is in the base field, with no conversion from the current
-            ' unit.
-            mdecValueBaseUnit = value
+            ' The number is read in the current unit and converted to the base field; invalid
+            ' markers are stored as is.
+            If UnitUtil.IsValidNumber(value) Then mdecValueBaseUnit = mobjCurrentUnit.ToBaseUnit(value) Else mdecValueBaseUnit = value
         End Set
     End Property
 
@@ -37,9 +37,9 @@ Public Class HeatCapacityFlowRate
             ' into ordinary numbers.
             If mdecValueBaseUnit = NOT_VALID_NUMBER Then Return NOT_VALID_NUMBER
             If mdecValueBaseUnit = NOT_VALID_NUMBER_NEGATIVE Then Return NOT_VALID_NUMBER_NEGATIVE 'Preserve neg and pos infinity values - Consequences in the rule "Forget most values" 
-            ' A Nothing unit yields 0, the Decimal value of Nothing. A unit of another measure
+            ' A Nothing unit yields the value in the current unit. A unit of another measure
             ' falls back to kJ/(h·°C), which returns the stored base value.
-            If unit Is Nothing Then Return Nothing Else If Not TypeOf (unit) Is HeatCapacityFlowRate.Unit Then Return HeatCapacityFlowRate.Unit.KiloJoulePerCelsiusHour.FromBaseUnit(mdecValueBaseUnit)
+            If unit Is Nothing Then Return mobjCurrentUnit.FromBaseUnit(mdecValueBaseUnit) Else If Not TypeOf (unit) Is HeatCapacityFlowRate.Unit Then Return HeatCapacityFlowRate.Unit.KiloJoulePerCelsiusHour.FromBaseUnit(mdecValueBaseUnit)
             Return unit.FromBaseUnit(mdecValueBaseUnit)
         End Get
     End Property
@@ -193,9 +193,10 @@ Public Class HeatCapacityFlowRate
     Public Shared Function Convert(ByVal value As Double, ByVal From As HeatCapacityFlowRate.Unit, ByVal [To] As HeatCapacityFlowRate.Unit) As Double
         If From Is Nothing Or [To] Is Nothing Then Return NOT_VALID_NUMBER_DOUBLE
         Dim val As Decimal
-        ' NaN has no Decimal form, so it is mapped to the invalid marker here and mapped back to
-        ' NaN below. Every other Double goes through the implicit Decimal conversion.
-        If Double.IsNaN(value) Then
+        ' NaN, infinities and values beyond the Decimal range have no Decimal form, so they are
+        ' mapped to the invalid marker here and mapped back to NaN below. Every other Double goes
+        ' through the implicit Decimal conversion.
+        If Double.IsNaN(value) OrElse Math.Abs(value) >= CDbl(Decimal.MaxValue) Then
             val = NOT_VALID_NUMBER_DECIMAL
         Else
             val = value
