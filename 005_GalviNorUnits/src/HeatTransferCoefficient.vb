@@ -63,17 +63,18 @@ Public Class HeatTransferCoefficient
 #Region "S: Utilities"
     ''' <summary>
     ''' Combines the two stream coefficients as resistances in series, U = 1/(1/hc + 1/hh), always
-    ''' computed and returned in kW/(m²·°C) whatever the input units. Example: hot 2 and cold 3
+    ''' computed and returned in kW/(m²·°C) whatever the input units, except the marker, which is held
+    ''' in the base unit. Example: hot 2 and cold 3
     ''' kW/(m²·°C) give 1/(0.5 + 0.333) = 1.2.
     ''' </summary>
     Public Shared Function CalculateU(hotStreamHTC As HeatTransferCoefficient, coldStreamHTC As HeatTransferCoefficient) As HeatTransferCoefficient
         Dim retval As HeatTransferCoefficient
         ' A missing stream yields the Decimal.MaxValue marker instead of throwing.
         If (hotStreamHTC Is Nothing) Or (coldStreamHTC Is Nothing) Then
-            retval = New HeatTransferCoefficient(Decimal.MaxValue, Unit.KiloWattSquareMetreCelsius)
+            retval = New HeatTransferCoefficient(Decimal.MaxValue, Unit.BaseUnit)
         ElseIf (Not UnitUtil.IsValidDenominator(hotStreamHTC(Unit.KiloWattSquareMetreCelsius))) _
             Or (Not UnitUtil.IsValidDenominator(coldStreamHTC(Unit.KiloWattSquareMetreCelsius))) Then
-            retval = New HeatTransferCoefficient(Decimal.MaxValue, Unit.KiloWattSquareMetreCelsius)
+            retval = New HeatTransferCoefficient(Decimal.MaxValue, Unit.BaseUnit)
         Else
             Dim val As Decimal = 1 / ((1 / coldStreamHTC(Unit.KiloWattSquareMetreCelsius)) + (1 / hotStreamHTC(Unit.KiloWattSquareMetreCelsius)))
             retval = New HeatTransferCoefficient(val, Unit.KiloWattSquareMetreCelsius)
