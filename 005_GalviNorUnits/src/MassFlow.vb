@@ -28,7 +28,7 @@ Public Class MassFlow
 
     Public Overrides ReadOnly Property GetBaseUnit As AMeasure.Unit
         Get
-            Return MassFlow.Unit.MetricTonPerYear
+            Return MassFlow.Unit.KiloPerYear
         End Get
     End Property
 
@@ -70,10 +70,10 @@ Public Class MassFlow
             Return Me.mobjCurrentUnit.Denotation
         End Get
         Set(ByVal value As String)
-            For Each obj As AUnit In DirectCast(MassFlow.Unit.BaseUnit.AllUnits, List(Of AUnit))
-                ' The first unit in AllUnits order whose denotation appears in the text wins,
-                ' ignoring case, so list order decides between denotations that contain one
-                ' another. A Nothing value throws NullReferenceException on ToLower. Text with
+            For Each obj As AUnit In DirectCast(MassFlow.Unit.BaseUnit.AllUnits, List(Of AUnit)).OrderByDescending(Function(u) u.Denotation.Length)
+                ' The unit with the longest denotation that appears in the text wins, ignoring
+                ' case, then AllUnits order, so a denotation wins over one it contains. A
+                ' Nothing value throws NullReferenceException on ToLower. Text with
                 ' no match leaves both unit and value unchanged.
                 If value.ToLower.Contains(obj.Denotation.ToLower) = True Then
                     Me.mobjCurrentUnit = obj
@@ -738,7 +738,7 @@ Public Class MassFlow
             Inherits Unit
 
             Public Sub New()
-                MyBase.New("ADt/d", "OvenDryMetricTonPerDay")
+                MyBase.New("ADt/d", "AirDryMetricTonPerDay")
             End Sub
 
 
