@@ -245,6 +245,7 @@ Public Class SteamProduction
         If Not UnitUtil.IsValidNumber(newNumeratorSum) Then
             Return New SteamProduction(UnitUtil.cInvalidValue, DEFAULT_ENTHALPIE, mobjCurrentUnit)
         End If
+        newNumeratorSum *= Me.Enthalpie
 
         Dim currentFlow As SteamProduction
         For Each currentFlow In Flows
