@@ -83,9 +83,9 @@ Public Class Surface
             ElseIf Me.mobjCurrentUnit.Equals(equivalent.mobjCurrentUnit) Then
                 '-> ne marche pas sur Pocket PC, a cause de l'instanciation des objets static meme 
                 'resultat avec les 2 objets & method eguals car la methode instancie..
-                Return False
+                Return True
             Else
-                Return False
+                Return True
             End If
         End If
     End Function
