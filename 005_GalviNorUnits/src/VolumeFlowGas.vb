@@ -78,9 +78,19 @@ Public Class VolumeFlowGas : Inherits AbstractVolumeFlow
             End If
         End Get
         Set(ByVal value As Decimal)
-            ' The value is stored into the base-unit field as given; unlike the getter, no
-            ' unit or mole conversion is applied.
-            mdecValueBaseUnit = value
+            ' A gas unit (Nm³/h) is written back to the number of moles and the base value is
+            ' rebuilt from it; every other unit is converted to the base unit.
+            If TypeOf mobjCurrentUnit Is VolumeFlowGas.Unit Then
+                Dim objGasUnit As VolumeFlowGas.Unit = CType(mobjCurrentUnit, VolumeFlowGas.Unit)
+                If UnitUtil.IsValidNumber(value) Then
+                    mdecNumberOfMoles = value / CType(objGasUnit.FromBaseUnitNumberOfMol(1D), Decimal)
+                Else
+                    mdecNumberOfMoles = Decimal.MaxValue
+                End If
+                mdecValueBaseUnit = objGasUnit.ToBaseUnitNumberOfMol(mobjDensity, mdecMolecularWeight, mdecNumberOfMoles)
+            Else
+                mdecValueBaseUnit = CType(mobjCurrentUnit, AbstractVolumeFlow.Unit).ToBaseUnitDensity(value, mobjDensity)
+            End If
         End Set
     End Property
 
