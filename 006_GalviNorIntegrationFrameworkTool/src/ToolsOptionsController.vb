@@ -166,6 +166,7 @@ Public Class ToolsOptionsController
         Dim objErrorForm As frmOptions
         objErrorForm = New frmOptions(Me, mobjOptions, GenerateOptionTabs(), ColorTheme())
         objErrorForm.ShowDialog()
+        objErrorForm.Dispose()
     End Sub
 
 #End Region
