@@ -194,7 +194,8 @@ Public Class HighlightManager
 
         'For each child control of the given one, remove all registered events handlers.
         For Each ChildControl As Control In Control.Controls
-            RemoveEventHandlersOn(ChildControl)
+            RemoveHandler ChildControl.MouseEnter, AddressOf ChildControl_MouseEnter
+            RemoveHandler ChildControl.MouseLeave, AddressOf ChildControl_MouseLeave
         Next
     End Sub
 #End Region
