@@ -22,9 +22,9 @@ Namespace Form.WPF
 
         Private Sub OnTextBoxKeyUp(ByVal sender As Object, ByVal e As KeyEventArgs)
             If e.Key = Key.Return Then
-                ' Enter moves focus to the next control as if Tab were pressed. SendKeys sends the
-                ' keystroke to the active window.
-                System.Windows.Forms.SendKeys.Send("{TAB}")
+                ' Enter moves focus to the next control as if Tab were pressed. Focus moves in
+                ' tab order from the text box.
+                CType(sender, UIElement).MoveFocus(New TraversalRequest(FocusNavigationDirection.Next))
                 e.Handled = True
             End If
         End Sub
