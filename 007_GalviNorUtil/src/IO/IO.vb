@@ -87,8 +87,9 @@ Public Module IO
             obj = xs.Deserialize(streamReader)
         Catch ex As Exception
             Throw ex
+        Finally
+            streamReader.Close()
         End Try
-        streamReader.Close()
         Return obj
     End Function
 
