@@ -93,9 +93,14 @@ Public Module Image
         objBitmap = New Bitmap(Original.Width, Original.Height)
         objGraphic = Graphics.FromImage(objBitmap)
         objImageAttributes = New ImageAttributes()
-        objImageAttributes.SetColorMatrix(ColorMatrix)
-        objGraphic.DrawImage(Original, New Rectangle(0, 0, Original.Width, Original.Height) _
-                                       , 0, 0, Original.Width, Original.Height, GraphicsUnit.Pixel, objImageAttributes)
+        Try
+            objImageAttributes.SetColorMatrix(ColorMatrix)
+            objGraphic.DrawImage(Original, New Rectangle(0, 0, Original.Width, Original.Height) _
+                                           , 0, 0, Original.Width, Original.Height, GraphicsUnit.Pixel, objImageAttributes)
+        Finally
+            objImageAttributes.Dispose()
+            objGraphic.Dispose()
+        End Try
         objImage = objBitmap
 
         Return objImage
