@@ -23,18 +23,18 @@ Public Class RegistryAccessPoller
         Dim CanRead As Boolean = False
         Dim CanWrite As Boolean = False
         Try
-            ' Demand checks the code-access permission of the call stack and throws if it is not
-            ' granted. It neither opens the key nor reads its access list.
-            Dim rp As New Security.Permissions.RegistryPermission(Security.Permissions.RegistryPermissionAccess.Read, Path)
-            rp.Demand()
-            CanRead = True
+            ' Opening the key checks the access list of the key for the current user and throws
+            ' if the requested access is not granted.
+            Using key As RegistryKey = OpenKey(Path, False)
+                CanRead = key IsNot Nothing
+            End Using
         Catch
             CanRead = False
         End Try
         Try
-            Dim rp As New Security.Permissions.RegistryPermission(Security.Permissions.RegistryPermissionAccess.Write, Path)
-            rp.Demand()
-            CanWrite = True
+            Using key As RegistryKey = OpenKey(Path, True)
+                CanWrite = key IsNot Nothing
+            End Using
         Catch ex As Exception
             CanWrite = False
         End Try
@@ -46,6 +46,22 @@ Public Class RegistryAccessPoller
             End If
         End If
         Return menumresult
+    End Function
+    Private Shared Function OpenKey(Path As String, Writable As Boolean) As RegistryKey
+        Dim i As Integer = Path.IndexOf("\"c)
+        Dim hive As String = If(i < 0, Path, Path.Substring(0, i)).ToUpperInvariant()
+        Dim subKey As String = If(i < 0, String.Empty, Path.Substring(i + 1))
+        Dim root As RegistryKey
+        Select Case hive
+            Case "HKEY_LOCAL_MACHINE" : root = Registry.LocalMachine
+            Case "HKEY_CURRENT_USER" : root = Registry.CurrentUser
+            Case "HKEY_CLASSES_ROOT" : root = Registry.ClassesRoot
+            Case "HKEY_USERS" : root = Registry.Users
+            Case "HKEY_CURRENT_CONFIG" : root = Registry.CurrentConfig
+            Case "HKEY_PERFORMANCE_DATA" : root = Registry.PerformanceData
+            Case Else : Throw New ArgumentException("Unknown registry hive.", "Path")
+        End Select
+        Return root.OpenSubKey(subKey, Writable)
     End Function
     Public ReadOnly Property Result() As enumRegistryAccessRights
         Get
