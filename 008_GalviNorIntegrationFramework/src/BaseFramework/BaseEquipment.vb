@@ -278,18 +278,22 @@ Public MustInherit Class BaseEquipment
                         Case "name"
                             If Not reader.IsEmptyElement Then
                                 reader.Read()
-                                If reader.HasValue Then Equipment.Name = reader.Value
+                                If reader.HasValue Then
+                                    Equipment.Name = reader.Value
+                                    reader.Read()
+                                End If
                             End If
                             count += 1
-                            reader.Read()
 
                         Case "isvalid"
                             If Not reader.IsEmptyElement Then
                                 reader.Read()
-                                If reader.HasValue Then Equipment.IsValid = CBool(reader.Value)
+                                If reader.HasValue Then
+                                    Equipment.IsValid = CBool(reader.Value)
+                                    reader.Read()
+                                End If
                             End If
                             count += 1
-                            reader.Read()
 
                         Case "equipmenttype", "baseequipmenttype"
                             If Not reader.IsEmptyElement Then
@@ -297,10 +301,12 @@ Public MustInherit Class BaseEquipment
                                 ' Serialize writes the enum member name, so this parse
                                 ' round-trips. An unknown name makes Enum.Parse throw, which ends
                                 ' the whole read.
-                                If reader.HasValue Then Equipment.EquipmentType = [Enum].Parse(GetType(BaseEquipmentType), reader.Value)
+                                If reader.HasValue Then
+                                    Equipment.EquipmentType = [Enum].Parse(GetType(BaseEquipmentType), reader.Value)
+                                    reader.Read()
+                                End If
                             End If
                             count += 1
-                            reader.Read()
 
                         Case "guid"
                             If Not reader.IsEmptyElement Then
@@ -308,10 +314,12 @@ Public MustInherit Class BaseEquipment
                                 ' A property passed ByRef is written back after the call, so an
                                 ' unparseable value sets GUID to Guid.Empty through the setter
                                 ' rather than leaving the old value.
-                                If reader.HasValue Then Guid.TryParse(reader.Value, Equipment.GUID)
+                                If reader.HasValue Then
+                                    Guid.TryParse(reader.Value, Equipment.GUID)
+                                    reader.Read()
+                                End If
                             End If
                             count += 1
-                            reader.Read()
 
                         Case Else
                             Exit While
@@ -324,7 +332,7 @@ Public MustInherit Class BaseEquipment
 
 
     Public Overrides Function GetHashCode() As Integer
-        Return MyBase.GetHashCode() Xor _Name.GetHashCode Xor _EquipmentType.GetHashCode() Xor _GUID.GetHashCode
+        Return _Name.GetHashCode Xor _EquipmentType.GetHashCode()
     End Function
 
     'Compare 2 equipments: Sort first the different equipment types and return 0 for equal type
@@ -638,13 +646,9 @@ Public Class BaseEquipmentList
     End Function
 
     Public Overrides Function GetHashCode() As Integer
-        Dim hash As Integer = marrList.GetHashCode
-        For Each Itm As IEquipment In marrList
-            If Itm IsNot Nothing Then
-                hash = hash Xor Itm.GetHashCode
-            End If
-        Next
-        Return hash
+        ' Equals ignores order and matches names only by containment, so the count is the only
+        ' part that equal lists always share.
+        Return marrList.Count.GetHashCode
     End Function
 
     ''' <summary>
