@@ -11,11 +11,12 @@ Public Class BaseEquipmentNameComparer
 
     Private mboolIsReverse As Boolean = False
     ''' <summary>
-    ''' Nothing sorts before any equipment, and two Nothing arguments give -1, not 0. Names use
+    ''' Nothing sorts before any equipment, and two Nothing arguments give 0. Names use
     ''' culture-aware String.CompareTo, and a Nothing x.Name throws.
     ''' </summary>
     Public Function Compare(x As BaseEquipment, y As BaseEquipment) As Integer Implements IComparer(Of BaseEquipment).Compare
         If x Is Nothing Then
+            If y Is Nothing Then Return 0
             Return -1
         End If
         If y Is Nothing Then
