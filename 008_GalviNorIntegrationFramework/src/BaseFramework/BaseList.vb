@@ -101,7 +101,6 @@ Public MustInherit Class BaseList(Of T)
             marrList.Add(itm)
         Next
         CalculateHashCode()
-        AddEventsHandlers()
     End Sub
 #End Region
     Private Sub AddEventsHandlers()
@@ -121,8 +120,6 @@ Public MustInherit Class BaseList(Of T)
     Public Sub AddT(ByVal item As T) Implements ICollection(Of T).Add
         ' Add(Object) stores the item, recalculates the hash and raises ItemAdded.
         Me.Add(CType(item, Object))
-        ' raise the event so the calling form can take an action
-        RaiseEvent ItemAdded(item)
     End Sub
 
     ''' <summary>
@@ -271,10 +268,10 @@ Public MustInherit Class BaseList(Of T)
     ''' </summary>
     ''' <remarks></remarks>
     Private Sub CalculateHashCode()
-        ' Each non-null item's hash is XORed onto the inner list's own hash. Example: seed 8 with
-        ' items hashing 5 and 3 gives 8 Xor 5 = 13, then 13 Xor 3 = 14. XOR ignores order, and an
+        ' Each non-null item's hash is XORed onto a seed of zero. Example: items hashing 5 and 3
+        ' give 0 Xor 5 = 5, then 5 Xor 3 = 6. XOR ignores order, and an
         ' item hashing the same twice cancels itself out (5 Xor 5 = 0).
-        mintHashCode = marrList.GetHashCode()
+        mintHashCode = 0
         For Each Item As T In marrList
             ' Nothing items are skipped because calling GetHashCode on Nothing throws a
             ' NullReferenceException.
@@ -306,11 +303,12 @@ Public MustInherit Class BaseList(Of T)
         Else
             objList = DirectCast(other, BaseList(Of T))
         End If
-        ' Counts must match, and each item only has to be found somewhere in the other list, so
+        ' Counts must match, and each item must be matched by a separate item in the other list, so
         ' order is ignored.
         If Not marrList.Count.Equals(objList.Count) Then Return False
+        Dim lstOther As New List(Of T)(objList.marrList)
         For Each objBase As T In marrList
-            If Not objList.Contains(objBase) Then
+            If Not lstOther.Remove(objBase) Then
                 Return False
             End If
         Next
