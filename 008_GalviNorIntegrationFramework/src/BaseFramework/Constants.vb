@@ -6,8 +6,8 @@ Namespace BaseFramework
 Public Module Constants
 #Region " Constants"
     'Strings and TranslateString code equivalent
-    Public CR As String = Convert.ToChar(10)
-    Public LF As String = Convert.ToChar(13)
+    Public CR As String = Convert.ToChar(13)
+    Public LF As String = Convert.ToChar(10)
     Public CRLF As String = CR & LF
 
     'Abbreviation for ressource string only
