@@ -164,6 +164,10 @@ Namespace BaseFramework.Controller
         End Sub
 
         Public Sub FormFocus(ByVal frm As System.Windows.Forms.Form) Implements Controller.IUIFormManagerController.FormFocus
+            If _MainController Is Nothing Then
+                Exit Sub
+            End If
+
             Dim IsNewFrm As Boolean = False
             _MainController.FocusFormChanged(frm, IsNewFrm)
         End Sub
