@@ -171,9 +171,8 @@ Namespace BaseFramework.CustomControl
             Me.mboolProposedVisible = Copie.ProposedVisible
             Me.mboolDifferenceVisible = Copie.DifferenceVisible
             Me.mboolSelected = Copie.Selected
-            ' The child list is shared, not copied. Adding or removing children on the copy also
-            ' changes the original.
-            Me.marrNodes = Copie.Nodes
+            ' The child list is copied, but the child nodes themselves are shared with the original.
+            Me.marrNodes = If(Copie.Nodes Is Nothing, Nothing, New List(Of AbstractLineNode)(Copie.Nodes))
         End Sub
 
         Public Sub New(ByVal Topic As String, ByVal Unit As String, ByVal Base As AMeasure, ByVal Proposed As String, ByVal Difference As String, ByVal DecimalPrecision As Integer)
@@ -253,7 +252,7 @@ Namespace BaseFramework.CustomControl
 
         Public Overrides Function GetHashCode() As Integer
             Dim result As Integer
-            result = MyBase.GetHashCode() Xor mintItemIndentation.GetHashCode Xor
+            result = mintItemIndentation.GetHashCode Xor
                      Me.mstrTopic.GetHashCode Xor
                      Me.mintDecimalPrecision.GetHashCode Xor
                      Me.mboolTopicLinked.GetHashCode Xor
@@ -264,7 +263,7 @@ Namespace BaseFramework.CustomControl
                      Me.mboolBaseVisible.GetHashCode Xor
                      Me.mboolProposedVisible.GetHashCode Xor
                      Me.mboolDifferenceVisible.GetHashCode Xor
-                     Me.marrNodes.GetHashCode
+                     If(Me.marrNodes Is Nothing, 0, Me.marrNodes.Count).GetHashCode
             Return result
         End Function
 
