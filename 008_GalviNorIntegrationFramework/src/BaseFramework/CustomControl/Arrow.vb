@@ -179,7 +179,9 @@ Public Class Arrow
         pathGraphics.AddPolygon( _
             New Point() {Me.Point1, Me.Point2, Me.Point3, Me.Point4, Me.Point5, Me.Point6, Me.Point7})
         ' Trace la bordure
-        e.Graphics.DrawPath(New Pen(Me.mobjBorderColor, Me.mintBorderWidth), pathGraphics)
+        Using objPen As New Pen(Me.mobjBorderColor, Me.mintBorderWidth)
+            e.Graphics.DrawPath(objPen, pathGraphics)
+        End Using
         ' Délimitation de la région qui sera coloriée
         Dim objRegion As New Region(pathGraphics)
         ' The gradient rectangle is the whole control, not the arrow's bounds, so the colour range
@@ -187,12 +189,16 @@ Public Class Arrow
         ' LinearGradientBrush throw.
         Dim objGradientBrush As New Drawing2D.LinearGradientBrush( _
             New Point(0, 0), New Point(100, 100), Me.mobjColor1, Me.mobjColor2)
+        objGradientBrush.Dispose()
         ' on défini nous meme le rectangle de départ du gradient (TopLeft et buttomRight)
         objGradientBrush = New Drawing2D.LinearGradientBrush( _
                 New Rectangle(0, 0, Me.Width, Me.Height), mobjColor1, mobjColor2, Me.mobjGradientDirection)
         ' Remplit la région avec le dégradé
         e.Graphics.FillRegion(objGradientBrush, objRegion)
         objGradientBrush.Dispose()
+        objRegion.Dispose()
+        pathGraphics.Dispose()
+        MyBase.OnPaint(e)
     End Sub
 #End Region
 
