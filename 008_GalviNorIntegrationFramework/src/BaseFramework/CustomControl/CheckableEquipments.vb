@@ -178,6 +178,10 @@ Public Class CheckableEquipments
             For Each objCtl As Control In flpPanel.Controls
                 If Not mcolAllItems.Contains(objCtl.Name) Then
                     flpPanel.Controls.Remove(objCtl)
+                    For Each objChild As Control In objCtl.Controls
+                        ToolTip1.SetToolTip(objChild, Nothing)
+                    Next
+                    objCtl.Dispose()
                     bDone = True
                     Exit For
                 End If
@@ -282,6 +286,7 @@ Public Class CheckableEquipments
         Next
     End Sub
     Public Sub ChangeRender(ByVal Theme As Form.ColorThemeType) Implements Form.IRenderControl.ChangeRender
+        mobjColorTheme = Theme
         Form.ColorTheme.RefreshControlBackColor(Me, Theme)
     End Sub
 
