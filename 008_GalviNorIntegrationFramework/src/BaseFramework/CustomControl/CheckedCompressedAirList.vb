@@ -248,6 +248,15 @@ Public Class CheckedCompressedAirList
         mboolIsPositionning = False
     End Sub
 
+    Private Sub DisposeRows()
+        For Each pnl As Control In New Control() {SplitContainer2.Panel1, SplitContainer2.Panel2}
+            For i As Integer = pnl.Controls.Count - 1 To 0 Step -1
+                pnl.Controls(i).Dispose()
+            Next
+            pnl.Controls.Clear()
+        Next
+    End Sub
+
     Private Sub DisplayLines()
         Dim lbLoupe As New System.Windows.Forms.Label
         Dim ckName As System.Windows.Forms.CheckBox
@@ -272,6 +281,7 @@ Public Class CheckedCompressedAirList
             mlbEmptyLabel.Visible = True
             mlbEmptyLabel.BringToFront()
             mlbEmptyLabel.Location = CalculateCenterPosition(mlbEmptyLabel.Size, panelBottom.Size)
+            DisposeRows()
             Exit Sub
         ElseIf mcolAllItems.Count = 0 Then
             SplitContainer2.BackColor = SystemColors.Control
@@ -282,6 +292,7 @@ Public Class CheckedCompressedAirList
             mlbEmptyLabel.BringToFront()
 
             mlbEmptyLabel.Location = CalculateCenterPosition(mlbEmptyLabel.Size, panelBottom.Size)
+            DisposeRows()
             Exit Sub
         Else
             SplitContainer2.BackColor = System.Drawing.SystemColors.Window
@@ -309,6 +320,7 @@ Public Class CheckedCompressedAirList
         Next
 
         If Not boolGoodTag Then
+            DisposeRows()
             SplitContainer2.Panel1.Controls.Clear()
             SplitContainer2.Panel2.Controls.Clear()
             cknNameDic = New Dictionary(Of String, CheckBox)
@@ -421,7 +433,7 @@ Public Class CheckedCompressedAirList
                 End If
 
                 'Set temperature out enabled
-                If ckName IsNot Nothing AndAlso ckName.Checked Then
+                If ckName IsNot Nothing AndAlso ckName.Checked AndAlso Not mcolDisabledItems.Contains(mcolAllItems(strName).Name) Then
                     txbTemperature.Enabled = True
                 Else
                     txbTemperature.Enabled = False
@@ -566,7 +578,12 @@ Public Class CheckedCompressedAirList
             TemperatureOut_Validating(sender, e)
             If TypeOf sender Is Control Then
                 Dim ctrSender As Control = sender
-                Me.SelectNextControl(ctrSender, True, True, True, True)
+                mboolToutChanging = True
+                Try
+                    Me.SelectNextControl(ctrSender, True, True, True, True)
+                Finally
+                    mboolToutChanging = False
+                End Try
             End If
         Else
             ' Any other character that IsValidDigit rejects is dropped before it reaches the text
