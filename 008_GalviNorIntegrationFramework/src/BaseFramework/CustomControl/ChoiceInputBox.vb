@@ -147,6 +147,7 @@ Namespace BaseFramework.CustomControl
             Else
                 structInput.Name = ""
             End If
+            dlg.Dispose()
             Return structInput
         End Function
 
