@@ -43,7 +43,7 @@ Public Class DataGridTextButtonCell
         sb.Append("</ControlTemplate>")
 
         ' Create memory stream to load the XAML data
-        Dim array() As Byte = Encoding.ASCII.GetBytes(sb.ToString())
+        Dim array() As Byte = Encoding.UTF8.GetBytes(sb.ToString())
         Dim stream As New MemoryStream(array)
         Return CType(Markup.XamlReader.Load(stream), ControlTemplate)
     End Function
