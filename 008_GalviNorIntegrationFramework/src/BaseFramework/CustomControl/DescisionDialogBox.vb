@@ -50,22 +50,23 @@ Public Class DescisionDialogBox
       ' and the index stays 0.
       If mstrChoiceList.Count > 0 Then
          Dim t As String
+         Dim idx As Integer = 0
          For Each t In mstrChoiceList
 
             Dim choiceButton As New RadioButton()
             AddHandler choiceButton.Click, AddressOf Me.SelectedIndexChanged
             panelChoice.Controls.Add(choiceButton)
             Me.Refresh()
-            ' IndexOf returns the first match, so a repeated choice text gets the index and name
-            ' of its first occurrence.
-            If mstrChoiceList.IndexOf(t) = 0 Then
+            ' Each entry gets the index and name of its own position, even when a choice text
+            ' repeats.
+            If idx = 0 Then
 
                choiceButton.Checked = True
             End If
             choiceButton.AutoSize = True
             ' The index is carried in the name as "rb" plus the index; SelectedIndexChanged strips
             ' "rb" and parses the rest, so both places must keep this format.
-            choiceButton.Name = "rb" & CType(mstrChoiceList.IndexOf(t), String)
+            choiceButton.Name = "rb" & CType(idx, String)
             choiceButton.Text = t
             choiceButton.Left = 0
 
@@ -88,6 +89,7 @@ Public Class DescisionDialogBox
             ' plus 2 pixels.
             YPos = (choiceButton.Height + choiceButton.Top + 5)
             panelChoice.Height = choiceButton.Top + choiceButton.Height + 2
+            idx = idx + 1
          Next
          Me.Refresh()
          cmdOK.Top = panelChoice.Top + panelChoice.Height + 5
