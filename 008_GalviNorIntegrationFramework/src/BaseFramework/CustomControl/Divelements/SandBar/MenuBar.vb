@@ -42,6 +42,7 @@ Public Class MenuBar
         Dim mobjBackColor1 As Color = GalviNor.Util.Form.ColorTheme.MenuBar_BackColor1(menumColorTheme)
         Dim mobjBackColor2 As Color = GalviNor.Util.Form.ColorTheme.MenuBar_BackColor2(menumColorTheme)
         '-----------------------------------------------------------------------------
+        If mobjBackBrush IsNot Nothing Then mobjBackBrush.Dispose()
         mobjBackBrush = New Drawing2D.LinearGradientBrush(Me.ClientRectangle, mobjBackColor1, mobjBackColor2, 90, True)
         ' Angle 90 runs colour 1 top to colour 2 bottom. True also invalidates the child controls.
         Me.Invalidate(True)
@@ -73,6 +74,11 @@ Public Class MenuBar
         CreateBackBrush()
         '-----------------
 
+    End Sub
+
+    Private Sub MenuBar_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+        If mobjBackBrush IsNot Nothing Then mobjBackBrush.Dispose()
+        mobjBackBrush = Nothing
     End Sub
 
 End Class
