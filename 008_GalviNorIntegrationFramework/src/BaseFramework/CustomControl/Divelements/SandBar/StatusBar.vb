@@ -43,6 +43,7 @@ Public Class StatusBar
         Dim mobjBackColor1 As Color = GalviNor.Util.Form.ColorTheme.StatusBar_BackColor1(menumColorTheme)
         Dim mobjBackColor2 As Color = GalviNor.Util.Form.ColorTheme.StatusBar_BackColor2(menumColorTheme)
         '-----------------------------------------------------------------------------
+        If mobjBackBrush IsNot Nothing Then mobjBackBrush.Dispose()
         mobjBackBrush = New Drawing2D.LinearGradientBrush(Me.ClientRectangle, mobjBackColor1, mobjBackColor2, 90, True)
         ' Angle 90 puts colour 1 at the top and colour 2 at the bottom. Child controls repaint
         ' too.
@@ -75,6 +76,14 @@ Public Class StatusBar
         CreateBackBrush()
         '-----------------
 
+    End Sub
+
+    Protected Overrides Sub OnHandleDestroyed(ByVal e As System.EventArgs)
+        If mobjBackBrush IsNot Nothing Then
+            mobjBackBrush.Dispose()
+            mobjBackBrush = Nothing
+        End If
+        MyBase.OnHandleDestroyed(e)
     End Sub
 
 End Class
