@@ -46,6 +46,7 @@ Public Class ToolBar
         Dim mobjBackColor1 As Color = GalviNor.Util.Form.ColorTheme.ToolBar_BackColor1(menumColorTheme)
         Dim mobjBackColor2 As Color = GalviNor.Util.Form.ColorTheme.ToolBar_BackColor2(menumColorTheme)
         '-----------------------------------------------------------------------------
+        If mobjBackBrush IsNot Nothing Then mobjBackBrush.Dispose()
         mobjBackBrush = New Drawing2D.LinearGradientBrush(Me.ClientRectangle, mobjBackColor1, mobjBackColor2, 90, True)
         ' Angle 90 runs colour 1 at the top down to colour 2 at the bottom. True repaints children
         ' as well.
@@ -78,6 +79,15 @@ Public Class ToolBar
         CreateBackBrush()
         '-----------------
 
+    End Sub
+
+    Protected Overrides Sub OnHandleDestroyed(ByVal e As System.EventArgs)
+        ' The brush is made again on the next paint if the handle is recreated.
+        If mobjBackBrush IsNot Nothing Then
+            mobjBackBrush.Dispose()
+            mobjBackBrush = Nothing
+        End If
+        MyBase.OnHandleDestroyed(e)
     End Sub
 
 End Class
