@@ -40,6 +40,7 @@ Public Class ToolBarContainer
         Dim mobjBackColor1 As Color = GalviNor.Util.Form.ColorTheme.ToolBarContainer_BackColor1(menumColorTheme)
         Dim mobjBackColor2 As Color = GalviNor.Util.Form.ColorTheme.ToolBarContainer_BackColor2(menumColorTheme)
         '-----------------------------------------------------------------------------
+        If mobjBackBrush IsNot Nothing Then mobjBackBrush.Dispose()
         mobjBackBrush = New Drawing2D.LinearGradientBrush(Me.ClientRectangle, mobjBackColor1, mobjBackColor2, 90, True)
         ' At angle 90, colour 1 is at the top and colour 2 at the bottom. Children repaint too.
         Me.Invalidate(True)
