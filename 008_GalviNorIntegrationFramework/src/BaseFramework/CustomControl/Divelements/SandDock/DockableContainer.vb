@@ -41,6 +41,7 @@ Public Class DockableContainer
         Dim mobjBackColor1 As Color = GalviNor.Util.Form.ColorTheme.MenuBar_BackColor1(menumColorTheme)
         Dim mobjBackColor2 As Color = GalviNor.Util.Form.ColorTheme.MenuBar_BackColor2(menumColorTheme)
         '-----------------------------------------------------------------------------
+        If mobjBackBrush IsNot Nothing Then mobjBackBrush.Dispose()
         mobjBackBrush = New Drawing2D.LinearGradientBrush(Me.ClientRectangle, mobjBackColor1, mobjBackColor2, 90, True)
         ' Angle 90 runs colour 1 at the top to colour 2 at the bottom. True also repaints the
         ' child controls.
