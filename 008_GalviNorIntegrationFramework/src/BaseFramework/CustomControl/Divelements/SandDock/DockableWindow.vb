@@ -42,6 +42,7 @@ Public Class DockableWindow
         Dim mobjBackColor1 As Color = GalviNor.Util.Form.ColorTheme.MenuBar_BackColor1(menumColorTheme)
         Dim mobjBackColor2 As Color = GalviNor.Util.Form.ColorTheme.MenuBar_BackColor2(menumColorTheme)
         '-----------------------------------------------------------------------------
+        If mobjBackBrush IsNot Nothing Then mobjBackBrush.Dispose()
         mobjBackBrush = New Drawing2D.LinearGradientBrush(Me.ClientRectangle, mobjBackColor1, mobjBackColor2, 90, True)
         ' At angle 90, colour 1 sits at the top and colour 2 at the bottom. Children are repainted
         ' too.
