@@ -63,6 +63,7 @@ Public Class GradientPanel
     ''' Disposes the previous brush before replacing it. Every rebuild goes through here.
     ''' </summary>
     Private Sub CreateBackBrush()
+        If Me.ClientRectangle.Width <= 0 OrElse Me.ClientRectangle.Height <= 0 Then Return
         'DISPOSE DE L,ANCIEN
         If Not mobjBackBrush Is Nothing Then mobjBackBrush.Dispose()
         '=======================================================
