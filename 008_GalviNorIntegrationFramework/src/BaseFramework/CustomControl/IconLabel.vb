@@ -17,6 +17,7 @@ Namespace BaseFramework.CustomControl
 
         Private mstrText As String = Me.Name
         Private mobjImage As System.Drawing.Image = Nothing
+        Private mobjDisabledImage As System.Drawing.Image = Nothing
         Private mstrToolTip As String = ""
 
         <Description("Texte du label"), Category(MISC)>
@@ -106,7 +107,11 @@ Namespace BaseFramework.CustomControl
             Else
                 ' When disabled, the stored image goes through ToGrayScale and then
                 ' SetImageTransparency with 150.
-                Return SetImageTransparency(ToGrayScale(Me.mobjImage), 150)
+                If Me.mobjDisabledImage IsNot Nothing Then Me.mobjDisabledImage.Dispose()
+                Using objGrayImage As System.Drawing.Image = ToGrayScale(Me.mobjImage)
+                    Me.mobjDisabledImage = SetImageTransparency(objGrayImage, 150)
+                End Using
+                Return Me.mobjDisabledImage
             End If
         End Function
 
