@@ -81,12 +81,16 @@ Public Class InputBox
         iBox.TextBox1.Focus()
 
         ' Cancel, Escape or closing the window all return an empty string.
-        If Windows.Forms.DialogResult.OK.Equals(iBox.ShowDialog()) Then
+        Try
+            If Windows.Forms.DialogResult.OK.Equals(iBox.ShowDialog()) Then
 
-            Return iBox.TextBox1.Text
-        Else
-            Return ""
-        End If
+                Return iBox.TextBox1.Text
+            Else
+                Return ""
+            End If
+        Finally
+            iBox.Dispose()
+        End Try
     End Function
 
     Public Shared Function GetInputAndCaseType(ByVal Caption As String, ByVal Title As String,
@@ -100,16 +104,20 @@ Public Class InputBox
         End If
         iBox.TextBox1.Focus()
         Dim retval As StructInput = New StructInput()
-        If Windows.Forms.DialogResult.OK.Equals(iBox.ShowDialog()) Then
-            retval.Name = iBox.TextBox1.Text
-            retval.IsBase = iBox.IsBaseOn
-            retval.IsProposed = iBox.IsProposedOn
-            Return retval
-        Else
-            ' On cancel, IsBase and IsProposed keep their default False.
-            retval.Name = ""
-            Return retval
-        End If
+        Try
+            If Windows.Forms.DialogResult.OK.Equals(iBox.ShowDialog()) Then
+                retval.Name = iBox.TextBox1.Text
+                retval.IsBase = iBox.IsBaseOn
+                retval.IsProposed = iBox.IsProposedOn
+                Return retval
+            Else
+                ' On cancel, IsBase and IsProposed keep their default False.
+                retval.Name = ""
+                Return retval
+            End If
+        Finally
+            iBox.Dispose()
+        End Try
     End Function
 
     Private Sub ChangeRender(ByVal ColorTheme As ColorThemeType)
