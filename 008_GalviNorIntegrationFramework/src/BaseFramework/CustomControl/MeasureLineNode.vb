@@ -236,16 +236,16 @@ Public Class MeasureLineNode
                 Return False
             End If
 
-            ' Base is compared only when this node has one. If this Base is Nothing, the other
-            ' node's Base is not checked. Proposed follows the same rule.
-            If munitBase IsNot Nothing Then
-                If Not munitBase.Equals(local.Base) Then
+            ' Base must match on both nodes, and two missing Base values match. Proposed follows
+            ' the same rule.
+            If munitBase IsNot Nothing OrElse local.Base IsNot Nothing Then
+                If Not Object.Equals(munitBase, local.Base) Then
                     Return False
                 End If
             End If
 
-            If munitProposed IsNot Nothing Then
-                If Not munitProposed.Equals(local.Proposed) Then
+            If munitProposed IsNot Nothing OrElse local.Proposed IsNot Nothing Then
+                If Not Object.Equals(munitProposed, local.Proposed) Then
                     Return False
                 End If
             End If
@@ -280,11 +280,13 @@ Public Class MeasureLineNode
                 intHashCode = intHashCode Xor munitProposed.GetHashCode
             End If
             If marrUnitsList IsNot Nothing Then
-                intHashCode = intHashCode Xor marrUnitsList.GetHashCode
+                For Each objUnit As AUnit In marrUnitsList
+                    If objUnit IsNot Nothing Then
+                        intHashCode = intHashCode Xor objUnit.GetHashCode
+                    End If
+                Next
             End If
-            If mobjSelectedUnit IsNot Nothing Then
-                intHashCode = intHashCode Xor mobjSelectedUnit.GetHashCode
-            End If
+            ' The selected Unit takes no part in Equals, so it is not hashed.
 
             Return intHashCode
         End Function
