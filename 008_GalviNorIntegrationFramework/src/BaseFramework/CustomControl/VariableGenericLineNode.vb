@@ -164,7 +164,7 @@ Namespace BaseFramework.CustomControl
             If Copie.CurrentUnit IsNot Nothing Then Me.CurrentUnit = Copie.CurrentUnit
             Me.DecimalPrecision = Copie.DecimalPrecision
             Me.ItemIndentation = Copie.ItemIndentation
-            Me.Nodes = Copie.Nodes
+            Me.Nodes = If(Copie.Nodes Is Nothing, Nothing, New List(Of VariableGenericLineNode)(Copie.Nodes))
             Me.Results = New List(Of Object)
 
             For Each resp In Copie.Results
@@ -185,6 +185,8 @@ Namespace BaseFramework.CustomControl
             ' CurrentUnit.Symbol.
             Me.UnitSymbol = Copie.UnitSymbol
             Me.UnitVisible = Copie.UnitVisible
+            Me._FunctionResultToString = Copie._FunctionResultToString
+            Me._Unit = Copie._Unit
         End Sub
 
         ''' <summary>
