@@ -55,6 +55,10 @@ Public Class VerticalLabel
 
         e.Graphics.DrawString(labelText, Me.Font, myBrushText, 0, 0)
 
+        myPen.Dispose()
+        myBrushFill.Dispose()
+        myBrushText.Dispose()
+
     End Sub
 
     ''' <summary>
