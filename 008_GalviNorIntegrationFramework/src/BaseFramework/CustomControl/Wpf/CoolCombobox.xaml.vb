@@ -34,7 +34,7 @@ Namespace BaseFramework.CustomControl.Wpf
                 Return cbo
             End Get
             Set(ByVal value As ComboBox)
-                value = cbo
+                cbo = value
             End Set
         End Property
 
