@@ -10,8 +10,10 @@ Partial Class ucCollapsiblePanel
             If disposing AndAlso components IsNot Nothing Then
                 components.Dispose()
             End If
-            ToolTip1.Dispose()
-            FlowLayoutPanel1.Dispose()
+            If disposing Then
+                ToolTip1.Dispose()
+                FlowLayoutPanel1.Dispose()
+            End If
         Finally
             MyBase.Dispose(disposing)
         End Try
