@@ -47,6 +47,13 @@ Public Class ucCollapsiblePanel
     Private mintMarginCol3 As Integer
     Private mintMarginCol4 As Integer
 
+    ' Designer tops of the captions, kept unscaled like the margins.
+    Private mintTopTitle As Integer
+    Private mintTopCol1 As Integer
+    Private mintTopCol2 As Integer
+    Private mintTopCol3 As Integer
+    Private mintTopCol4 As Integer
+
 
     Private _IsCalculatingDPIOffSet As Boolean = False
     Private _RatioX As Single = 1
@@ -85,6 +92,10 @@ Public Class ucCollapsiblePanel
     ''' This flag is true for the whole of Display, and Control_AutoSizeChanged checks it.
     ''' </summary>
     Private mboolIsDisplaying As Boolean = False
+    ' True while the collapsed size limits are applied.
+    Private mboolIsCollapsedLayout As Boolean = False
+    ' True while the pointer is over the header.
+    Private mboolIsHeaderHovered As Boolean = False
 
     ''' <summary>
     ''' These buffers hold the size limits to restore on expand, since collapsing overrides
@@ -98,6 +109,9 @@ Public Class ucCollapsiblePanel
     ''' </summary>
     Private IMAGE_ARROW_EXPAND As Bitmap = My.Resources.ImagesIcone.white_arrow_expand
     Private IMAGE_ARROW_COLLAPSE As Bitmap = My.Resources.ImagesIcone.white_arrow_collapse
+    ' Untinted button images, so each recolor starts from the original.
+    Private mobjHelpImage As Image
+    Private mobjFullScreenImage As Image
 
     '' Context menu
     Private mboolCanCopyImage As Boolean = True
@@ -140,6 +154,8 @@ Public Class ucCollapsiblePanel
 
         '- Set buttons Image
         cmdExpandCollapse.Image = IMAGE_ARROW_COLLAPSE
+        Me.mobjHelpImage = cmdHelp.Image
+        Me.mobjFullScreenImage = cmdFullScreen.Image
 
         ' The designer height is the first remembered expanded height. PanelHeight_Changed keeps
         ' it current, and Display restores it on expand.
@@ -150,6 +166,11 @@ Public Class ucCollapsiblePanel
         Me.mintMarginCol2 = lbHeaderCol2.Left
         Me.mintMarginCol3 = lbHeaderCol3.Left
         Me.mintMarginCol4 = lbHeaderCol4.Left
+        Me.mintTopTitle = lbHeaderTitle.Top
+        Me.mintTopCol1 = lbHeaderCol1.Top
+        Me.mintTopCol2 = lbHeaderCol2.Top
+        Me.mintTopCol3 = lbHeaderCol3.Top
+        Me.mintTopCol4 = lbHeaderCol4.Top
 
         Me.PanelHeader.BackColor = GalviNor.Util.Form.DefaultBehavior.DefaultBehavior.PANEL_HEADER_COLOR()
         ' The designer limits are copied here before the collapse logic starts changing them.
@@ -506,10 +527,10 @@ Public Class ucCollapsiblePanel
             'If CalculateDPIOffSet=true calculate the Ratio of the Dpi in Screen
             If _IsCalculatingDPIOffSet Then
                 ' At 120 DPI the ratio is 120 / 96 = 1.25. At 96 DPI it stays 1.
-                With Me.CreateGraphics
-                    _RatioX = .DpiX / 96
-                    _RatioY = .DpiY / 96
-                End With
+                Using objGraphics As Graphics = Me.CreateGraphics
+                    _RatioX = objGraphics.DpiX / 96
+                    _RatioY = objGraphics.DpiY / 96
+                End Using
             End If
         End Set
     End Property
@@ -563,13 +584,13 @@ Public Class ucCollapsiblePanel
 
         ' Margins are kept unscaled and multiplied by the DPI ratio on each Display. At a ratio of
         ' 1.25, a margin of 280 places the label at 350.
-        Me.lbHeaderTitle.Location = New Point(CInt(mintMarginTitle * _RatioY), CInt(lbHeaderTitle.Top * _RatioX))
-        Me.lbHeaderCol1.Location = New Point(CInt(mintMarginCol1 * _RatioY), CInt(lbHeaderCol1.Top * _RatioX))
-        Me.lbHeaderCol2.Location = New Point(CInt(mintMarginCol2 * _RatioY), CInt(lbHeaderCol2.Top * _RatioX))
+        Me.lbHeaderTitle.Location = New Point(CInt(mintMarginTitle * _RatioX), CInt(mintTopTitle * _RatioY))
+        Me.lbHeaderCol1.Location = New Point(CInt(mintMarginCol1 * _RatioX), CInt(mintTopCol1 * _RatioY))
+        Me.lbHeaderCol2.Location = New Point(CInt(mintMarginCol2 * _RatioX), CInt(mintTopCol2 * _RatioY))
 
-        Me.lbHeaderCol3.Location = New Point(CInt(mintMarginCol3 * _RatioY), CInt(lbHeaderCol3.Top * _RatioX))
+        Me.lbHeaderCol3.Location = New Point(CInt(mintMarginCol3 * _RatioX), CInt(mintTopCol3 * _RatioY))
 
-        Me.lbHeaderCol4.Location = New Point(CInt(mintMarginCol4 * _RatioY), CInt(lbHeaderCol4.Top * _RatioX))
+        Me.lbHeaderCol4.Location = New Point(CInt(mintMarginCol4 * _RatioX), CInt(mintTopCol4 * _RatioY))
         ' The header height is scaled the same way. A height of 20 at a ratio of 1.5 gives 30.
         Me.PanelHeader.Height = CInt(mintHeaderHeight * _RatioX)
         '########################################################################
@@ -594,11 +615,14 @@ Public Class ucCollapsiblePanel
                 Me.cmdExpandCollapse.Visible = False
 
             End If
-            ' The minimum comes from the buffer filled in the constructor and the maximum from the
-            ' value saved at the last collapse. Copies are assigned so later edits do not share
+            ' Both limits come from the values saved at the last collapse, restored once when
+            ' leaving the collapsed layout. Copies are assigned so later edits do not share
             ' the buffers.
-            Me.MinimumSize = New Size(mobjMinSizeBuffer)
-            Me.MaximumSize = New Size(mobjMaxSizeBuffer)
+            If mboolIsCollapsedLayout Then
+                Me.MinimumSize = New Size(mobjMinSizeBuffer)
+                Me.MaximumSize = New Size(mobjMaxSizeBuffer)
+                mboolIsCollapsedLayout = False
+            End If
             'Set the size of the panel
             MyBase.Size = New Drawing.Size(MyBase.Width, mintPanelHeight)
 
@@ -616,9 +640,13 @@ Public Class ucCollapsiblePanel
             Else
                 Me.cmdExpandCollapse.Visible = False
             End If
-            ' The current MaximumSize is saved for the next expand. A Size of (0, 0) means no
+            ' The current limits are saved once per collapse for the next expand. A Size of (0, 0) means no
             ' maximum, and the minimum height is raised to at least the header height.
-            mobjMaxSizeBuffer = New Size(Me.MaximumSize)
+            If Not mboolIsCollapsedLayout Then
+                mobjMinSizeBuffer = New Size(Me.MinimumSize)
+                mobjMaxSizeBuffer = New Size(Me.MaximumSize)
+                mboolIsCollapsedLayout = True
+            End If
             If Me.MinimumSize.Height < PanelHeader.Height Then
                 Me.MinimumSize = New Size(Me.MinimumSize.Width, PanelHeader.Height)
             End If
@@ -658,8 +686,8 @@ Public Class ucCollapsiblePanel
         IMAGE_ARROW_COLLAPSE = GalviNor.Util.Image.Image.AddColorFilter(IMAGE_ARROW_COLLAPSE, Me.mobjHeaderForeColor, 255.0F)
 
         ' Correct the buttons.
-        Me.cmdHelp.Image = GalviNor.Util.Image.Image.AddColorFilter(cmdHelp.Image, Me.mobjHeaderForeColor, 255.0F)
-        Me.cmdFullScreen.Image = GalviNor.Util.Image.Image.AddColorFilter(cmdFullScreen.Image, Me.mobjHeaderForeColor, 255.0F)
+        Me.cmdHelp.Image = GalviNor.Util.Image.Image.AddColorFilter(mobjHelpImage, Me.mobjHeaderForeColor, 255.0F)
+        Me.cmdFullScreen.Image = GalviNor.Util.Image.Image.AddColorFilter(mobjFullScreenImage, Me.mobjHeaderForeColor, 255.0F)
     End Sub
 
     ''' <summary>
@@ -728,17 +756,18 @@ Public Class ucCollapsiblePanel
     Private Sub CopyImageToClipboard()
         ' The bitmap matches the control size and the client area is drawn into it.
         ' Clipboard.SetImage needs the calling thread to be STA, which holds on the UI thread.
-        Dim objBitmap As New Bitmap(Width, Height)
-        Me.DrawToBitmap(objBitmap, Me.ClientRectangle)
-        Clipboard.SetImage(objBitmap)
+        Using objBitmap As New Bitmap(Width, Height)
+            Me.DrawToBitmap(objBitmap, Me.ClientRectangle)
+            Clipboard.SetImage(objBitmap)
+        End Using
     End Sub
     ''' <summary>
     ''' Size changes made by Display itself are ignored, so the collapsed height never replaces the
-    ''' remembered expanded height. Any other resize of this control records the new height, and the
-    ''' next expand restores it.
+    ''' remembered expanded height. Any other resize while the panel is expanded records the new
+    ''' height, and the next expand restores it.
     ''' </summary>
     Private Sub PanelHeight_Changed(ByVal sender As Object, ByVal e As System.EventArgs)
-        If mboolIsExpandingOrCollapsing Then Exit Sub
+        If mboolIsExpandingOrCollapsing OrElse mboolIsCollapsedLayout Then Exit Sub
         If sender.Equals(Me) Then mintPanelHeight = MyBase.Height
 
     End Sub
@@ -772,16 +801,21 @@ Public Class ucCollapsiblePanel
     End Sub
 
     ''' <summary>
-    ''' Mouse enter and mouse leave both swap the two gradient colors, so leaving restores the
+    ''' Mouse enter shows the two gradient colors swapped, and mouse leave restores the
     ''' original pair. Headers that cannot collapse get no hover effect.
     ''' </summary>
     Private Sub HeaderPanel_MouseOver(ByVal sender As Object, ByVal e As System.EventArgs)
+        mboolIsHeaderHovered = Not mboolIsHeaderHovered
         If Not mboolIsCollapsible Then Exit Sub
         CType(sender, CustomPanelControl.CustomPanel).Cursor = Cursors.Hand
         With CType(sender, CustomPanelControl.CustomPanel)
-            Dim objColor As Color = .BackColor
-            .BackColor = .BackColor2
-            .BackColor2 = objColor
+            If mboolIsHeaderHovered Then
+                .BackColor = mobjHeaderBackColor2
+                .BackColor2 = mobjHeaderBackColor1
+            Else
+                .BackColor = mobjHeaderBackColor1
+                .BackColor2 = mobjHeaderBackColor2
+            End If
             .Invalidate()
         End With
     End Sub
