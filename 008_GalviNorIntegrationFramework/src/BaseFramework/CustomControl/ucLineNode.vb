@@ -202,6 +202,11 @@ Public Class ucLineNode : Implements GalviNor.Util.Form.IRenderControl
         End Get
         Set(ByVal Value As Boolean)
             mboolIsExpanded = Value
+            If mboolIsExpanded Then
+                cmdExpandCollapse.Image = My.Resources.ImagesIcone.Minus
+            Else
+                cmdExpandCollapse.Image = My.Resources.ImagesIcone.Plus
+            End If
             If mboolPerformLayout Then Display()
         End Set
     End Property
@@ -283,6 +288,7 @@ Public Class ucLineNode : Implements GalviNor.Util.Form.IRenderControl
                 Dim g As Graphics = Me.CreateGraphics()
                 _RatioX = (g.DpiX / 96)
                 _RatioY = (g.DpiY / 96)
+                g.Dispose()
             Else
                 _RatioX = 1
                 _RatioY = 1
@@ -539,7 +545,7 @@ Public Class ucLineNode : Implements GalviNor.Util.Form.IRenderControl
         Me.UcCoolUnit.Visible = mobjNode.UnitVisible
         lbBase.Visible = mobjNode.BaseVisible
         lbProposed.Visible = mobjNode.ProposedVisible
-        lbDifference.Visible = mobjNode.DifferenceVisible
+        lbDifference.Visible = mobjNode.DifferenceVisible And mboolDifferenceVisible
 
 
         FlowLayoutPanel.SuspendLayout()
@@ -572,6 +578,7 @@ Public Class ucLineNode : Implements GalviNor.Util.Form.IRenderControl
                                 uc.SpaceBetweenTxtBox = mintSpaceBetweenTxtBox
                                 uc.TxtBoxWidth = mintTxtBoxWidth
                                 uc.Node = node
+                                RemoveHandler uc.UnitChanged, AddressOf RaiseUnitChanged
                                 AddHandler uc.UnitChanged, AddressOf RaiseUnitChanged
                                 uc.ResumeLayout(mboolPerformLayout)
                                 Exit For
@@ -585,6 +592,7 @@ Public Class ucLineNode : Implements GalviNor.Util.Form.IRenderControl
                     ' named after being added so that ContainsKey finds them on the next Display.
                     ucnode = New ucLineNode(node, mintTopicLeftMargin + 15, mintBaseLeftMargin, mintUnitLeftMargin, mintSpaceBetweenTxtBox, mintTxtBoxWidth)
                     AddHandler ucnode.LinkClicked, AddressOf LinkLabel_Clicked
+                    AddHandler ucnode.UnitChanged, AddressOf RaiseUnitChanged
                     FlowLayoutPanel.Controls.Add(ucnode)
                     ucnode.Name = node.Topic & GalviNor.Util.UtilModule.RemoveSpecialCarac(node.UnitType)
                     ucnode.MaximumSize = Me.MaximumSize
@@ -626,6 +634,7 @@ Public Class ucLineNode : Implements GalviNor.Util.Form.IRenderControl
                     Dim uc As ucLineNode = CType(ctrl, ucLineNode)
                     If Not mobjNode.ContainChild(uc.Node.Topic) Then
                         FlowLayoutPanel.Controls.Remove(ctrl)
+                        ctrl.Dispose()
                         boolremoved = True
                         Exit For
                     End If
@@ -697,7 +706,7 @@ Public Class ucLineNode : Implements GalviNor.Util.Form.IRenderControl
                     End If
                 End If
 
-                If .VariablePrecision Then
+                If .VariablePrecision And unit IsNot Nothing Then
                     lbDifference.Text = Util.UtilModule.FormatNumber(.Difference(), mobjNode.DecimalPrecision + unit.DecimalPrecisionBonus)
                 Else
                     lbDifference.Text = Util.UtilModule.FormatNumber(.Difference(), mobjNode.DecimalPrecision)
@@ -756,7 +765,7 @@ Public Class ucLineNode : Implements GalviNor.Util.Form.IRenderControl
             MyCursor = Cursors.Hand
         End If
         ' The hand cursor appears only on lines that have children and can therefore expand.
-        If mobjNode.Nodes.Count > 0 Then
+        If mobjNode IsNot Nothing AndAlso mobjNode.Nodes.Count > 0 Then
             Cursor.Current = MyCursor
             Me.Cursor = MyCursor
             lbTopic.Cursor = MyCursor
