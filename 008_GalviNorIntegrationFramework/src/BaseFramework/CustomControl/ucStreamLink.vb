@@ -104,7 +104,7 @@ Category("Look and feel")> Public Property IsLabelVisible() As Boolean
             Return Me.marrStreams
         End Get
         Set(ByVal [value] As IEnumerable(Of String))
-            Me.marrStreams = value
+            Me.marrStreams = If(TryCast(value, List(Of String)), New List(Of String)(value))
             Me.DisplayControl()
         End Set
     End Property
@@ -168,7 +168,7 @@ Category("Look and feel")> Public Property IsLabelVisible() As Boolean
         If Me.lbStream.Left <> Me.mintStreamLabelLeftMargin Then Me.lbStream.Location = New Drawing.Point(Me.mintStreamLabelLeftMargin, Me.lbStream.Top)
         If Me.cboStreams.Left <> Me.mintComboboxLeftMargin Then Me.cboStreams.Location = New Drawing.Point(Me.mintComboboxLeftMargin, Me.cboStreams.Top)
         If Me.cmdShowStream.Left <> Me.mintIconeShowLeftMargin Then Me.cmdShowStream.Location = New Drawing.Point(Me.mintIconeShowLeftMargin, Me.cmdShowStream.Top)
-        If Me.cboStreams.Width <> Me.mintComboboxWidth Then Me.cboStreams.Size = New Drawing.Size(Me.mintComboboxWidth, Me.cboStreams.Width)
+        If Me.cboStreams.Width <> Me.mintComboboxWidth Then Me.cboStreams.Size = New Drawing.Size(Me.mintComboboxWidth, Me.cboStreams.Height)
         If Me.lbStream.Text <> Me.mstrStreamLabel Then Me.lbStream.Text = Me.mstrStreamLabel
         Me.lbStream.Visible = Me.mboolIsLabelVisible
         Me.picStream.Visible = Me.mboolIsIconVisible
