@@ -9,7 +9,9 @@ Partial Class ucToolBox
             If disposing Then
                 GalviNor.Util.UtilModule.RemoveAllHandlers(Me)
                 If FlowLayoutPanel1 IsNot Nothing Then
-                    For Each ctrl As Control In FlowLayoutPanel1.Controls
+                    Dim ctrls(FlowLayoutPanel1.Controls.Count - 1) As Control
+                    FlowLayoutPanel1.Controls.CopyTo(ctrls, 0)
+                    For Each ctrl As Control In ctrls
                         Dim btn As RibbonStyle.RibbonMenuButton = TryCast(ctrl, RibbonStyle.RibbonMenuButton)
                         If btn IsNot Nothing Then
                             RemoveHandler btn.Click, AddressOf Item_Click
