@@ -202,9 +202,9 @@ Public Class ucToolBox
 
         ' Must exist before the RefreshControl call below, which enumerates it.
         marrItems = New Dictionary(Of String, ToolBoxItem)
-        mintImageSize = New Size(32, 32)
-        mintItemMinSize = New Size(72, 40)
-        mintItemMaxSize = New Size(0, 40)
+        mintImageSize = New Size(24, 24)
+        mintItemMinSize = New Size(72, 32)
+        mintItemMaxSize = New Size(0, 32)
         ' ColorTheme only decides the text colour of enabled items.
         mobjForeColor = GalviNor.Util.Form.ColorTheme.TreeView_ForeColor(ColorTheme)
 
@@ -248,13 +248,11 @@ Public Class ucToolBox
         Else
             mboolIsLoading = True
         End If
-        mintImageSize = New Size(24, 24)
-        mintItemMinSize = New Size(72, 32)
-        mintItemMaxSize = New Size(0, 32)
 
         FlowLayoutPanel1.BackColor = mobjBackColor
 
-        For Each ctrl As Control In FlowLayoutPanel1.Controls
+        For i As Integer = FlowLayoutPanel1.Controls.Count - 1 To 0 Step -1
+            Dim ctrl As Control = FlowLayoutPanel1.Controls(i)
             If TypeOf ctrl Is IDisposable Then
                 ctrl.Dispose()
             End If
@@ -321,12 +319,17 @@ Public Class ucToolBox
 #Region "Methods"
 
     Public Sub RenameItem(OldName As String, NewName As String)
-        ' An unknown OldName is ignored. If NewName already exists, Add throws after OldName has
-        ' been removed.
+        ' An unknown OldName is ignored. If NewName already exists, Add throws and OldName is
+        ' kept.
         If Not marrItems.ContainsKey(OldName) Then Exit Sub
         Dim selItem As ToolBoxItem = marrItems(OldName)
         marrItems.Remove(OldName)
-        marrItems.Add(NewName, selItem)
+        Try
+            marrItems.Add(NewName, selItem)
+        Catch
+            marrItems.Add(OldName, selItem)
+            Throw
+        End Try
         RefreshControl()
     End Sub
 
