@@ -51,7 +51,7 @@ Namespace BaseFramework.CustomControl
 #End Region
 
 #Region "Properties"
-        <DefaultValue(15)>
+        <DefaultValue(12)>
         <CategoryAttribute("Look and feel"), DescriptionAttribute("Indentation du topic")>
         Public Property TopicLeftMargin As Integer
             Set(value As Integer)
@@ -111,7 +111,7 @@ Namespace BaseFramework.CustomControl
         End Property
 
         <CategoryAttribute("Look and feel"), DescriptionAttribute("Couleur de fond des textboxs base, proposed et difference")>
-        <Browsable(True), DesignerSerializationVisibility(DesignerSerializationVisibility.Content)>
+        <Browsable(True), DesignerSerializationVisibility(DesignerSerializationVisibility.Visible)>
         Public Property TxtBoxBackColor As Color
             Set(value As Color)
                 Me.mobjTxtBoxBackColor = value
@@ -338,6 +338,10 @@ Namespace BaseFramework.CustomControl
             Me.lblBase.Location = New Point(mintBaseLeftMargin, lblBase.Top)
             Me.lblProposed.Location = New Point(mintProposedLeftMargin, lblProposed.Top)
             Me.lblDifference.Location = New Point(mintDifferenceLeftMargin, lblDifference.Top)
+            Me.lblBase.BackColor = mobjTxtBoxBackColor
+            Me.lblProposed.BackColor = mobjTxtBoxBackColor
+            Me.lblDifference.BackColor = mobjTxtBoxBackColor
+            Me.lblDifference.Visible = mboolDifferenceVisible
 
             Me.lblXTopic.Text = Me.mstrTopic
 
@@ -378,7 +382,7 @@ Namespace BaseFramework.CustomControl
                     Me.lblProposed.Text = UtilModule.FormatNumber(-1)
                 End If
 
-                If AreValidNumbers(mdecBaseValue, Me.mdecProposedValue) Then
+                If AreValidNumbers(mdecBaseValue, Me.mdecProposedValue) And IsValidDenominator(Efficiency) Then
                     Dim TotalCostDifference As Decimal = TotalCostProposed - TotalCostBase
                     Me.lblDifference.Text = UtilModule.FormatNumber(TotalCostDifference, 0)
                 Else
