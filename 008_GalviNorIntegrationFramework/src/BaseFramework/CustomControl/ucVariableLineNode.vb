@@ -92,9 +92,15 @@ Public Class ucVariableLineNode
     Private _UnitWidth As Integer = 55
     Private _UnitLeftMargin As Integer = 235
     Private _UnitStyle As VarLineNodeUnitStyle = VarLineNodeUnitStyle.Button
+    Private _TopicTop As Integer
+    Private _UnitTop As Integer
+    Private _ExpandTop As Integer
 
     Public Sub New()
         InitializeComponent()
+        _TopicTop = lbTopic.Top
+        _UnitTop = UcCoolUnit.Top
+        _ExpandTop = cmdExpandCollapse.Top
         _InputMode = False
 
         Me.SetStyle(ControlStyles.OptimizedDoubleBuffer Or _
@@ -284,6 +290,7 @@ Public Class ucVariableLineNode
                 Dim g As Graphics = Me.CreateGraphics()
                 _RatioX = g.DpiX / 96
                 _RatioY = g.DpiY / 96
+                g.Dispose()
             Else
                 _RatioX = 1.0
                 _RatioY = 1.0
@@ -512,7 +519,7 @@ Public Class ucVariableLineNode
     Private Sub ClearResultFlowPanel()
         If _InputMode Then
             Dim Txt As TextBox
-            For Each obj In ResultFlowPanel.Controls
+            For Each obj In New System.Collections.ArrayList(ResultFlowPanel.Controls)
                 If TypeOf obj Is TextBox Then
                     Txt = obj
                     RemoveHandler Txt.MouseEnter, AddressOf On_MouseEnter
@@ -524,7 +531,7 @@ Public Class ucVariableLineNode
             Next
         Else
             Dim Txt As Label
-            For Each obj In ResultFlowPanel.Controls
+            For Each obj In New System.Collections.ArrayList(ResultFlowPanel.Controls)
                 If TypeOf obj Is Label Then
                     Txt = obj
                     RemoveHandler Txt.MouseEnter, AddressOf On_MouseEnter
@@ -562,8 +569,8 @@ Public Class ucVariableLineNode
 
 
         ' Set all location of labels, button or combobox
-        Me.lbTopic.Location = New Drawing.Point(_TopicLeftMargin * _RatioX, lbTopic.Top * _RatioY)
-        Me.UcCoolUnit.Location = New Drawing.Point(_UnitLeftMargin * _RatioX, UcCoolUnit.Top * _RatioY)
+        Me.lbTopic.Location = New Drawing.Point(_TopicLeftMargin * _RatioX, _TopicTop * _RatioY)
+        Me.UcCoolUnit.Location = New Drawing.Point(_UnitLeftMargin * _RatioX, _UnitTop * _RatioY)
 
         If _InputMode Then
             ' Results start right of the unit selector plus ResultsPadding. With the defaults at
@@ -574,7 +581,7 @@ Public Class ucVariableLineNode
         End If
         ' The expand button sits one spacing step left of the topic. At the default margin of 15
         ' it is at 0, and a first-level child row has it at 15.
-        Me.cmdExpandCollapse.Location = New Drawing.Point((Me._TopicLeftMargin - topicSpacing) * _RatioX, Me.cmdExpandCollapse.Top * _RatioY)
+        Me.cmdExpandCollapse.Location = New Drawing.Point((Me._TopicLeftMargin - topicSpacing) * _RatioX, _ExpandTop * _RatioY)
 
         ' Result controls are rebuilt only when their count differs from the result count.
         ' Otherwise the existing controls are kept and only their text is refreshed. Switching
@@ -654,6 +661,7 @@ Public Class ucVariableLineNode
                                 CurLine.ResultsWidth = _ResultsWidth * _RatioX
                                 CurLine.Node = Node
                                 CurLine.Height = 19 * _RatioY
+                                RemoveHandler CurLine.UnitChanged, AddressOf RaiseUnitChanged
                                 AddHandler CurLine.UnitChanged, AddressOf RaiseUnitChanged
                                 ' The child redraws on resume only if this row is not itself
                                 ' suspended.
@@ -668,6 +676,7 @@ Public Class ucVariableLineNode
                     NewVarLine = New ucVariableLineNode(Node, _TopicLeftMargin + topicSpacing, _ResultsPadding, _UnitLeftMargin, _ResultsWidth)
                     NewVarLine.ResultsHeight = _ResultsHeight
                     AddHandler NewVarLine.LinkClicked, AddressOf LinkLabel_Clicked
+                    AddHandler NewVarLine.UnitChanged, AddressOf RaiseUnitChanged
                     FlowLayoutPanel.Controls.Add(NewVarLine)
                     ' The Name must equal the key looked up when the row is expanded again, or a
                     ' duplicate row is created.
