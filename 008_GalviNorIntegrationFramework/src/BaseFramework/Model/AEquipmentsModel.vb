@@ -49,7 +49,7 @@ Public MustInherit Class AEquipmentsModel
       If Not TypeOf (obj) Is AEquipmentsModel Then Return False
 
       Dim item = CType(obj, AEquipmentsModel)
-      If Not Me.Equipments.Equals(item.Equipments) Then Return False
+      If Not Object.Equals(Me.Equipments, item.Equipments) Then Return False
 
       Return True
    End Function
