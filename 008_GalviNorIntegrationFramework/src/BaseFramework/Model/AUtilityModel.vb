@@ -94,6 +94,7 @@ Public MustInherit Class AUtilityModel
 #Region "Method "
 
    Public Overrides Function Contains(ByVal Name As String) As Boolean
+      If mobjRoom Is Nothing Then Return False
       Return mobjRoom.Equipments.Contains(Name)
    End Function
 
