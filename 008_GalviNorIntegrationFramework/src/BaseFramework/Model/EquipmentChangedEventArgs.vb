@@ -45,12 +45,13 @@ Public Class EquipmentChangedEventArgs
         If otherArgs Is Nothing Then Return False
         If Not Equipment Is Nothing AndAlso Not Equipment.Equals(otherArgs.Equipment) Then Return False
         If Not Change.Equals(otherArgs.Change) Then Return False
+        If Not String.Equals(EquipmentName, otherArgs.EquipmentName) Then Return False
 
-        Return MyBase.Equals(obj)
+        Return True
     End Function
 
     Public Overrides Function GetHashCode() As Integer
-        Dim hashCode = MyBase.GetHashCode()
+        Dim hashCode = 0
         If Not Equipment Is Nothing Then hashCode = hashCode Xor Equipment.GetHashCode()
         hashCode = hashCode Xor Change.GetHashCode
         Return hashCode
