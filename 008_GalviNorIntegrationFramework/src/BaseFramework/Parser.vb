@@ -682,7 +682,7 @@ Namespace BaseFramework
                 Case enumHeatRecoveryStep.OtherHeatRecovery : Return ResourcesUtil.GetString(STR_OTHER_HEAT_RECOVERY)
                 Case enumHeatRecoveryStep.HotUtility : Return ResourcesUtil.GetString(STR_HOT_UTILITY)
                 Case enumHeatRecoveryStep.FeedWater : Return ResourcesUtil.GetString(STR_MIX_WITH_CONDENSATE_RETURN)
-                Case Else : Return CType(0, Integer)
+                Case Else : Return ""
 
             End Select
 
