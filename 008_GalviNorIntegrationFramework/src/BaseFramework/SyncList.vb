@@ -27,14 +27,14 @@ Namespace BaseFramework
     Public Overloads ReadOnly Property Count() As Integer
         Get
             SyncLock Root
-                Return MyBase.Count
+                Return Coll.Count
             End SyncLock
         End Get
     End Property
     Public Overloads ReadOnly Property IsReadOnly() As Boolean
         Get
             SyncLock Root
-                Return MyBase.IsReadOnly
+                Return Coll.IsReadOnly
             End SyncLock
         End Get
     End Property
@@ -42,39 +42,39 @@ Namespace BaseFramework
     Default Public Overloads Property Item(ByVal index As Integer) As T
         Get
             SyncLock Root
-                Return CType(MyBase.Item(index), T)
+                Return CType(Coll.Item(index), T)
             End SyncLock
         End Get
         Set(ByVal Value As T)
             SyncLock Root
-                MyBase.Item(index) = Value
+                Coll.Item(index) = Value
             End SyncLock
         End Set
     End Property
 
     Public Overloads Sub Add(ByVal item As T)
         SyncLock Root
-            MyBase.Add(item)
+            Coll.Add(item)
         End SyncLock
     End Sub
     Public Overloads Sub RemoveAt(ByVal index As Integer)
         SyncLock Root
-            MyBase.RemoveAt(index)
+            Coll.RemoveAt(index)
         End SyncLock
     End Sub
     Public Overloads Sub Insert(ByVal index As Integer, ByVal item As T)
         SyncLock Root
-            MyBase.Insert(index, item)
+            Coll.Insert(index, item)
         End SyncLock
     End Sub
     Public Overloads Sub Clear()
         SyncLock Root
-            MyBase.Clear()
+            Coll.Clear()
         End SyncLock
     End Sub
     Public Overloads Function Contains(ByVal item As T) As Boolean
         SyncLock Root
-            Return MyBase.Contains(item)
+            Return Coll.Contains(item)
         End SyncLock
     End Function
 
@@ -87,18 +87,18 @@ Namespace BaseFramework
         ' The base copies the items while the lock is held. Walking that copy takes no lock, but
         ' the items themselves are still shared.
         SyncLock Root
-            Return MyBase.GetEnumerator()
+            Return Coll.GetEnumerator()
         End SyncLock
     End Function
 
     Public Overloads Function IndexOf(ByVal item As T) As Integer
         SyncLock Root
-            Return MyBase.IndexOf(item)
+            Return Coll.IndexOf(item)
         End SyncLock
     End Function
     Public Overloads Function Remove(ByVal item As T) As Boolean
         SyncLock Root
-            Return MyBase.Remove(item)
+            Return Coll.Remove(item)
         End SyncLock
     End Function
     Public Overloads Sub Replace(ByVal Name As String, ByVal NewItem As T)
@@ -121,8 +121,8 @@ Namespace BaseFramework
 
             ' Walks backwards so that removals do not shift slots not yet visited. Null entries
             ' are passed to func.
-            For i As Integer = Me.marrList.Count - 1 To 0 Step -1
-                If func(Me.Item(i)) Then Me.marrList.RemoveAt(i)
+            For i As Integer = Coll.Count - 1 To 0 Step -1
+                If func(Coll.Item(i)) Then Coll.RemoveAt(i)
             Next
         End SyncLock
     End Sub
@@ -130,19 +130,19 @@ Namespace BaseFramework
 
     Public Overloads Function Contains(ByVal Name As String) As Boolean
         SyncLock Root
-            Return MyBase.Contains(Name)
+            Return Coll.Contains(Name)
         End SyncLock
     End Function
 
     Public Overloads Function IndexOf(ByVal Name As String) As Integer
         SyncLock Root
-            Return MyBase.IndexOf(Name)
+            Return Coll.IndexOf(Name)
         End SyncLock
     End Function
 
     Public Overloads Function Find(ByVal Name As String) As T
         SyncLock Root
-            Dim index As Integer = MyBase.IndexOf(Name)
+            Dim index As Integer = Coll.IndexOf(Name)
             If index = -1 Then
                 Return Nothing
             Else
@@ -156,9 +156,7 @@ Namespace BaseFramework
             Dim index As Integer = IndexOf(OldName)
 
             If index = -1 Then Return
-            If Me.marrList(index) Is Nothing Then Return
-
-            Me.marrList(index).Name = NewName
+            Coll.Rename(OldName, NewName)
         End SyncLock
     End Sub
 
