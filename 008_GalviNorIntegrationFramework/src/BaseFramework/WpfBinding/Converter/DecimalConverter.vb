@@ -21,12 +21,17 @@ Public Class DecimalConverter
 
 #Region " Methods "
     ''' <summary>
-    ''' Anything but a boxed Decimal, including Nothing or a Double, shows the shared
-    ''' Decimal.MaxValue text at one decimal.
+    ''' Other numeric values are converted to Decimal; Nothing or anything that cannot be
+    ''' converted shows the NaNValue text at one decimal.
     ''' </summary>
     Public Function Convert(ByVal value As Object, ByVal targetType As System.Type, ByVal parameter As Object, ByVal culture As System.Globalization.CultureInfo) As Object Implements IValueConverter.Convert
+        If value Is Nothing Then Return FormatNumber(NaNValue, 1)
         If (TypeOf (value) IsNot Decimal) Then
-            Return FormatNumber(Decimal.MaxValue, 1)
+            Try
+                value = System.Convert.ToDecimal(value, culture)
+            Catch ex As Exception
+                Return FormatNumber(NaNValue, 1)
+            End Try
         End If
         Dim dblValue As Decimal
 
