@@ -37,7 +37,7 @@ Namespace BaseFramework.WpfBinding.Converter
 
             If values IsNot Nothing Then
                 If values.Count > 0 Then
-                    If values(0).Equals(DependencyProperty.UnsetValue) Then
+                    If values(0) Is DependencyProperty.UnsetValue Then
                         objMeasure = Nothing
                     End If
                 End If
