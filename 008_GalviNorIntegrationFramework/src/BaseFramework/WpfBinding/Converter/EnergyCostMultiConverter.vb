@@ -126,7 +126,7 @@ Namespace BaseFramework.WpfBinding.Converter
             ' shown.
             If Not values Is Nothing Then
                 If values.Count > 0 Then
-                    If values(0).Equals(DependencyProperty.UnsetValue) Then
+                    If DependencyProperty.UnsetValue.Equals(values(0)) Then
                         objEnergyCost = Nothing
                     End If
                 End If
@@ -142,7 +142,7 @@ Namespace BaseFramework.WpfBinding.Converter
                         _DefaultMeasure = objEnergyCost.Clone
                         ' When the unit binding is unset, the unit follows the cost's current
                         ' unit.
-                        If values.Count > 1 AndAlso values(1).Equals(DependencyProperty.UnsetValue) Then
+                        If values.Count > 1 AndAlso DependencyProperty.UnsetValue.Equals(values(1)) Then
                             _Unit = EnergyCost.SymbolToUnit(objEnergyCost.CurrentUnitSymbol)
                         End If
                     Case TypeOf objItem Is String
