@@ -51,7 +51,11 @@ Public Class ExchangerLMTDConverter
     End Function
 
     Public Function ConvertBack(ByVal value As Object, ByVal targetTypes() As System.Type, ByVal parameter As Object, ByVal culture As System.Globalization.CultureInfo) As Object() Implements System.Windows.Data.IMultiValueConverter.ConvertBack
-        Return System.Windows.Data.Binding.DoNothing
+        Dim arrValues(targetTypes.Length - 1) As Object
+        For i As Integer = 0 To arrValues.Length - 1
+            arrValues(i) = System.Windows.Data.Binding.DoNothing
+        Next
+        Return arrValues
     End Function
 
 End Class
