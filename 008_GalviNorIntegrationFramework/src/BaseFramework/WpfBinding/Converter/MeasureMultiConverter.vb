@@ -19,6 +19,7 @@ Public Class MeasureMultiConverter
     ''' </summary>
     Protected _DefaultMeasure As AMeasure 'to be clone
     Protected _Unit As AUnit
+    Private _UnitIsDerived As Boolean = False
     Protected _DisplayParenthesis As Boolean = False
     Protected _UseDefaultUnit As Boolean = True
 #End Region
@@ -66,6 +67,7 @@ Public Class MeasureMultiConverter
         End Get
         Set(ByVal value As AUnit)
             _Unit = value
+            _UnitIsDerived = False
         End Set
     End Property
 
@@ -100,7 +102,7 @@ Public Class MeasureMultiConverter
                     strFormat = ".00"
                 Case 3
                     strFormat = ".000"
-                Case Is > 4
+                Case Is >= 4
                     strFormat = ".0000"
             End Select
             If (DisplayUnitSymbol()) Then
@@ -140,15 +142,17 @@ Public Class MeasureMultiConverter
             ElseIf TypeOf (obj) Is AUnit Then
                 ' A unit, once supplied, stays in _Unit for later calls even when they bind none.
                 _Unit = obj
+                _UnitIsDerived = False
             End If
 
         Next
         If (measurableObjectFrom Is Nothing) Then Return strValue
         _DefaultMeasure = measurableObjectFrom.Clone()
 
-        ' With no unit, UseDefaultUnit takes the measure's current unit. Otherwise a String symbol
-        ' is required, and without one the text is empty.
-        If (_Unit Is Nothing) Then
+        ' With no supplied unit, UseDefaultUnit takes the measure's current unit on each call. Otherwise
+        ' a String symbol is required, and without one the text is empty.
+        If (_Unit Is Nothing OrElse _UnitIsDerived) Then
+            _UnitIsDerived = True
             If _UseDefaultUnit = True Then
                 _Unit = UnitUtil.SymbolToUnit(_DefaultMeasure.CurrentUnitSymbol, _DefaultMeasure.GetBaseUnit())
             Else
@@ -196,6 +200,10 @@ Public Class MeasureMultiConverter
         Else
             strValue = CStr(value)
         End If
+        strValue = strValue.Trim()
+        If _DisplayParenthesis Then strValue = strValue.TrimStart("("c).TrimEnd(")"c).Trim()
+        If Not String.IsNullOrEmpty(Prefix) AndAlso strValue.StartsWith(Prefix) Then strValue = strValue.Substring(Prefix.Length).Trim()
+        If Not String.IsNullOrEmpty(_Unit.Symbol) AndAlso strValue.EndsWith(_Unit.Symbol) Then strValue = strValue.Substring(0, strValue.Length - _Unit.Symbol.Length).Trim()
         Dim dblValue As Decimal
         ' Unparsable text stores Decimal.MaxValue in the measure, in the current unit. Parsing
         ' uses the current thread culture.
