@@ -92,8 +92,8 @@ Public Class MeasureUnitConverter
         End If
 
         Dim strUnitSymbol As String = ""
-        strUnitSymbol = mobjUnit.Symbol
-        ' The displayed symbol always comes from the stored unit, even when a String was bound.
+        If mobjUnit IsNot Nothing Then strUnitSymbol = mobjUnit.Symbol Else strUnitSymbol = strSymbol
+        ' The displayed symbol comes from the stored unit when there is one, even when a String was bound.
         If mboolDisplayParenthesis = True Then strReturnValue = "(" & Prefix & strUnitSymbol & Suffix & ")" Else strReturnValue = Prefix & strUnitSymbol & Suffix
         Return strReturnValue
     End Function
