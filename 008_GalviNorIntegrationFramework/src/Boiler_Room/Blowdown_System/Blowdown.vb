@@ -211,8 +211,8 @@ Namespace Boiler_Room.Blowdown_System
                 mdblTemperatureBeforeHeatRecovery = New Temperature(TemperatureBeforeHeatrecovery)
             End If
             mstrUsedBy = UsedBy
-            menumFlashUtilisation = enumFlashUtilisation.FlashNotRecovered
-            mboolIsLiquidEnergyRecovered = False
+            menumFlashUtilisation = FlashUtilisation
+            mboolIsLiquidEnergyRecovered = IsLiquidenergyRecovered
             ' Each child gets this blowdown's name plus its suffix, and its own stream name.
             mobjBlowdownFlash = New BlowdownNTU(Me.Name + ResourcesUtil.GetString(STR_FLASH_SUFFIX, LanguageSelection.Default), FlashStreamName)
             mobjBlowdownLiquid = New BlowdownNTU(Me.Name + ResourcesUtil.GetString(STR_LIQUID_SUFFIX, LanguageSelection.Default), LiquidStreamName)
