@@ -34,7 +34,7 @@ Namespace Boiler_Room.Blowdown_System
         Public Overrides Function GetHashCode() As Integer
             GetHashCode = marrList.GetHashCode
             For Each objblowdown As Blowdown In marrList
-                If objblowdown IsNot Nothing Then GetHashCode = mintHashCode Xor objblowdown.GetHashCode
+                If objblowdown IsNot Nothing Then GetHashCode = GetHashCode Xor objblowdown.GetHashCode
             Next
         End Function
 
