@@ -49,10 +49,9 @@ Partial Public Class frmBlowdown
                 ' If the flow rate combo has no selection, the base unit is used.
                 If wobjUnit Is Nothing Then wobjUnit = MassFlow.Unit.BaseUnit
 
-                If Not UcCoolFlowrate.ComboBox1.SelectedItem.Equals(wobjUnit) Then
+                If Not wobjUnit.Equals(UcCoolFlowrate.ComboBox1.SelectedItem) Then
                     mboolIsLoading = True
                     UcCoolFlowrate.ComboBox1.SelectedItem = wobjUnit
-                    mboolIsLoading = False
                 End If
 
                 ' The flow rate comes from the base boiler room's calculation for this blowdown,
@@ -124,7 +123,6 @@ Partial Public Class frmBlowdown
                     If Not UcCoolInitialTemperature.ComboBox1.SelectedItem.Equals(wobjTempUnit) Then
                         mboolIsLoading = True
                         UcCoolInitialTemperature.ComboBox1.SelectedItem = wobjTempUnit
-                        mboolIsLoading = False
                     End If
 
                     txtBaseInitialTemperature.Text = UtilModule.FormatNumber(wobjTemperature.Value(wobjTempUnit), 1, Nothing)
@@ -218,10 +216,9 @@ Partial Public Class frmBlowdown
                 '//Get Flowrate unit
                 Dim wobjUnit As MassFlow.Unit = UcCoolFlowrate.ComboBox1.SelectedItem
                 If wobjUnit Is Nothing Then wobjUnit = MassFlow.Unit.BaseUnit
-                If Not UcCoolFlowrate.ComboBox1.SelectedItem.Equals(wobjUnit) Then
+                If Not wobjUnit.Equals(UcCoolFlowrate.ComboBox1.SelectedItem) Then
                     mboolIsLoading = True
                     UcCoolFlowrate.ComboBox1.SelectedItem = wobjUnit
-                    mboolIsLoading = False
                 End If
                 txtProposedFlowRate.Text = UtilModule.FormatNumber(mobjController.Project.ProposedBoilerroom.BlowdownFlow(mobjProposedBlowdown).Value(wobjUnit), 1, Nothing)
 
@@ -496,8 +493,7 @@ Partial Public Class frmBlowdown
             cboProposedDestination.Items.Add(wstrDeaeratorName)
         Next
 
-        If mobjProposedBlowdown Is Nothing Then Exit Sub
-        cboProposedDestination.SelectedItem = mobjProposedBlowdown.UsedBy
+        If Not mobjProposedBlowdown Is Nothing Then cboProposedDestination.SelectedItem = mobjProposedBlowdown.UsedBy
 
         mboolIsLoading = False
     End Sub
