@@ -107,6 +107,7 @@ Namespace Boiler_Room.Blowdown_System
             ' it raises must reach this form while it is open.
             AddHandler frmHx.NTUCalculatorChanged, AddressOf FlashNTUCalculatorChanged
             frmHx.ShowDialog()
+            frmHx.Dispose()
         End Sub
 
         ''' <summary>
@@ -122,6 +123,7 @@ Namespace Boiler_Room.Blowdown_System
             Dim frmHx As New frmHxDefinition(mobjProposedBlowdown.BlowdownLiquid.NTUCalculator)
             AddHandler frmHx.NTUCalculatorChanged, AddressOf LiquidNTUCalculatorChanged
             frmHx.ShowDialog()
+            frmHx.Dispose()
         End Sub
 
         ''' <summary>
