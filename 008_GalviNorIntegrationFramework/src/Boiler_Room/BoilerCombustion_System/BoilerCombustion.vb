@@ -364,7 +364,7 @@ Namespace Boiler_Room.BoilerCombustion_System
             If Me.ExcessAirCalculation <> ExcessAirCalculation.ExcessAir Then
                 If UtilModule.IsValidNumber(Me.FlueGasO2Percentage) Then
                     Dim decMin As Decimal = 0.0
-                    Dim decMax As Decimal = 1000
+                    Dim decMax As Decimal = 100
 
                     If Me.FlueGasO2Percentage < decMin Or Me.FlueGasO2Percentage > decMax Then
                         ErrorStack.Push(New ValidationItem(String.Concat(Name, NameSuffix), String.Concat(ResourcesUtil.GetString(STR_FLUE_GAS_TEMP_OUTSIDE_EXPECTED_RANGE), UtilModule.FormatNumber(decMin, 0), ResourcesUtil.GetString(994), UtilModule.FormatNumber(decMax, 0), ")."), enumSeverity.Errors, Boiler_System.enumBoiler.ExcessAir, BaseEquipmentType.NONE))
