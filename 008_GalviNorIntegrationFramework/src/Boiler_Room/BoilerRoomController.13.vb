@@ -90,10 +90,10 @@ Namespace Boiler_Room
                     Me.DeaeratorDialogForm.Base = Nothing
                     Me.DeaeratorDialogForm.RefreshBase()
                 End If
-            ElseIf DeleteInProposed And Me.Project.BaseBoilerroom.IsValidName(Name) Then
-                If Not Me.DeaeratorDialogForm Is Nothing Then
+            ElseIf DeleteInProposed Then
+                If Me.Project.BaseBoilerroom.IsValidName(Name) Then
                     _MainController.CloseTabbedDocument(Name)
-                    If Me.mboolShowingDeaeratorDialog Then
+                    If Me.mboolShowingDeaeratorDialog AndAlso Me.DeaeratorDialogForm IsNot Nothing Then
                         Me.DeaeratorDialogForm.Close()
                     End If
 
