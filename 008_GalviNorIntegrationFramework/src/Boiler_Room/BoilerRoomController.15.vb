@@ -29,10 +29,11 @@ Namespace Boiler_Room
             ' Identify equipment type
             If Not mobjBoilerRoomProject.BaseBoilerroom Is Nothing Then
                 ' The type is looked up before the project rename below, while the lookup still
-                ' uses OldName. Only the base room is asked when it exists; the proposed room is
-                ' asked only when there is no base room.
+                ' uses OldName. The base room is asked first when it exists; the proposed room is
+                ' asked when there is no base room or the base room does not know the name.
                 EquipmentType = mobjBoilerRoomProject.BaseBoilerroom.FindEquipmentType(OldName)
-            ElseIf Not mobjBoilerRoomProject.ProposedBoilerroom Is Nothing Then
+            End If
+            If EquipmentType = BaseEquipmentType.NONE AndAlso Not mobjBoilerRoomProject.ProposedBoilerroom Is Nothing Then
                 EquipmentType = mobjBoilerRoomProject.ProposedBoilerroom.FindEquipmentType(OldName)
             End If
 
@@ -148,8 +149,12 @@ Namespace Boiler_Room
         Public Sub EquipmentHasBeenRenamed(OldName As String, NewName As String)
             ' The rename is passed to both rooms, so references held in either one follow the new
             ' name.
-            mobjBoilerRoomProject.BaseBoilerroom.ReferenceRenamed(OldName, NewName)
-            mobjBoilerRoomProject.ProposedBoilerroom.ReferenceRenamed(OldName, NewName)
+            If Not mobjBoilerRoomProject.BaseBoilerroom Is Nothing Then
+                mobjBoilerRoomProject.BaseBoilerroom.ReferenceRenamed(OldName, NewName)
+            End If
+            If Not mobjBoilerRoomProject.ProposedBoilerroom Is Nothing Then
+                mobjBoilerRoomProject.ProposedBoilerroom.ReferenceRenamed(OldName, NewName)
+            End If
         End Sub
 
         Public Sub BoilerController_FormGotFocus(sender As Object, e As System.EventArgs)
@@ -200,8 +205,9 @@ Namespace Boiler_Room
         Private Function ContainNoBoiler() As Boolean
             If mobjBoilerRoomProject Is Nothing Then Return False
             If Not mobjBoilerRoomProject.BaseBoilerroom Is Nothing And Not mobjBoilerRoomProject.ProposedBoilerroom Is Nothing Then
-                If mobjBoilerRoomProject.BaseBoilerroom.Boilers.Count = 0 And mobjBoilerRoomProject.ProposedBoilerroom.Boilers.Count = 0 Then Return True
-                If mobjBoilerRoomProject.BaseBoilerroom.WaterHeaters.Count = 0 And mobjBoilerRoomProject.ProposedBoilerroom.WaterHeaters.Count = 0 Then Return True
+                If mobjBoilerRoomProject.BaseBoilerroom.Boilers.Count = 0 And mobjBoilerRoomProject.ProposedBoilerroom.Boilers.Count = 0 Then
+                    If mobjBoilerRoomProject.BaseBoilerroom.WaterHeaters.Count = 0 And mobjBoilerRoomProject.ProposedBoilerroom.WaterHeaters.Count = 0 Then Return True
+                End If
             End If
             Return False
         End Function
