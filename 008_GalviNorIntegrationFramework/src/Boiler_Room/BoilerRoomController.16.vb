@@ -207,13 +207,15 @@ Namespace Boiler_Room
             ' Decimal.MaxValue is returned when there is no project or no boiler room for the
             ' requested design.
             Dim mResult As New Temperature(Decimal.MaxValue)
+            If mobjBoilerRoomProject Is Nothing Then Return mResult
             Dim HashID As Integer = mobjBoilerRoomProject.GetHashCode()
-            HashID = HashID Xor _MainController.GeneralInformations.GetHashCode()
+            If _MainController IsNot Nothing Then HashID = HashID Xor _MainController.GeneralInformations.GetHashCode()
 
-            ' The cache key joins the method name, the boiler name, and the project hash XORed
-            ' with the general-information hash. If either object's hash changes, earlier entries
-            ' are no longer found and the value is recomputed.
-            Dim cachedDecimal As Decimal = marrProposedDecimalCache.GetValue("CalculateBoilerFeedwaterFinalTemperature", Boiler.Name, HashID)
+            ' The cache key joins the method name with the design, the boiler name, and the project
+            ' hash XORed with the general-information hash. If either object's hash changes, earlier
+            ' entries are no longer found and the value is recomputed.
+            Dim cacheKey As String = "CalculateBoilerFeedwaterFinalTemperature" & If(IsProposed, "(Proposed)", "(Base)")
+            Dim cachedDecimal As Decimal = marrProposedDecimalCache.GetValue(cacheKey, Boiler.Name, HashID)
             ' Only a positive cached value counts as a hit, so a stored result of 0 °C or below is
             ' recomputed on every call.
             If cachedDecimal > 0 Then Return New Temperature(cachedDecimal, Temperature.Unit.Celsius)
@@ -223,7 +225,7 @@ Namespace Boiler_Room
             mResult = mobjBoilerRoom.BoilerFeedWaterFinalTemp(Boiler, IsProposed, -1D)
             ' The value is stored in Celsius, the same unit used above when a cache hit is turned
             ' back into a Temperature.
-            marrProposedDecimalCache.SetValue("CalculateBoilerFeedwaterFinalTemperature", Boiler.Name, HashID, mResult.Value(Temperature.Unit.Celsius))
+            marrProposedDecimalCache.SetValue(cacheKey, Boiler.Name, HashID, mResult.Value(Temperature.Unit.Celsius))
             Return mResult
         End Function
 
