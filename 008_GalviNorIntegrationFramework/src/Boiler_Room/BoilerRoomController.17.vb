@@ -128,6 +128,7 @@ Namespace Boiler_Room
                                 End If
                             End If
                         Case Boilerroom_System.enumFlashUtilisation.FlashNotRecovered
+                            modelizedInitialTemperature = New Temperature(101, Temperature.Unit.Celsius)
 
 
                             CorrespondingStream = GetHeatRecoveryStream(Blowdown.BlowdownFlash.StreamName, IsProposed)
