@@ -227,8 +227,8 @@ Namespace Boiler_Room
 							OutputExchanger.IsExtractedExchanger = True
 							OutputExchanger.IsUnmatchedStream = False
 							OutputExchanger.IsProposed = IsProposed
-							Exchangers.Add(OutputExchanger)
 							OutputExchanger.SystemSelection = enumSystemSelection.BlowdownFlash
+							Exchangers.Add(OutputExchanger)
 						End If
 					End If
 				Else
