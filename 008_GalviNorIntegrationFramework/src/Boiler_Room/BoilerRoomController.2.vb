@@ -169,12 +169,12 @@ Namespace Boiler_Room
             If OldFlashName = "" Then
                 OldFlashName = _Boilerroom.Blowdowns(e.Index).BlowdownLiquid.StreamName
             End If
-            ' If the edit clears UsedBy, the deaerator stored before the edit is kept, so its feed
+            ' If the edit changes UsedBy, the deaerator stored before the edit is kept, so its feed
             ' water stream is recalculated after losing this blowdown. Otherwise strDeaeratorName
             ' is emptied and only OldUsedBy is refreshed.
             strDeaeratorName = _Boilerroom.Blowdowns(e.Index).UsedBy
-            If Util.UtilModule.IsNullOrEmptyString(OldUsedBy) And Not strDeaeratorName.Equals(OldUsedBy) Then
-                OldUsedBy = strDeaeratorName
+            If Not strDeaeratorName.Equals(OldUsedBy) Then
+                If Util.UtilModule.IsNullOrEmptyString(OldUsedBy) Then OldUsedBy = strDeaeratorName
             Else
                 strDeaeratorName = ""
             End If
@@ -183,7 +183,7 @@ Namespace Boiler_Room
             If Not e.Value.IsLiquidEnergyRecovered Then e.Value.BlowdownLiquid.StreamName = ""
             If Not _Boilerroom.Blowdowns.Item(e.Index).Equals(e.Value) Then
                 _Boilerroom.Blowdowns(e.Index) = New Blowdown_System.Blowdown(e.Value, True)
-                ValidateBoilerRoom(False)
+                ValidateBoilerRoom(e.IsProposed)
             End If
             ' Combustion air and deaerators are updated before the feed water heat recovery
             ' streams, because those streams are calculated from the deaerator results.
