@@ -365,7 +365,7 @@ Partial Public Class BoilerRoomController
         Next
         ' With positive flash flow, the remaining duty sits in a fixed 1 °C band from 101 to 100
         ' °C. Otherwise the initial temperature is 0.
-        If FlowNow > 0 Then
+        If FlowRateAvg > 0 Then
             Exchanger.HotInitialTemperature = 101
         Else
             Exchanger.HotInitialTemperature = 0
