@@ -179,15 +179,17 @@ Namespace Boiler_Room
                     If UtilModule.IsValidNumber(fc.Flowrate) Then ttlFlowrate = ttlFlowrate.Add(New Units.MassFlow(fc.Flowrate, Units.MassFlow.Unit.KiloPerSecond))
                     ' This weights the temperature by the flowrate, in the same way as the
                     ' blowdown sum.
-                    If Units.UnitUtil.IsValidNumber(fc.TemperatureBeforeFlash) Then ttlTemperature += fc.TemperatureBeforeFlash.Value(Units.Temperature.Unit.Celsius) * fc.Flowrate
+                    If Units.UnitUtil.IsValidNumber(fc.TemperatureBeforeFlash) AndAlso UtilModule.IsValidNumber(fc.Flowrate) Then ttlTemperature += fc.TemperatureBeforeFlash.Value(Units.Temperature.Unit.Celsius) * fc.Flowrate
                 End If
             Next
-            ' If the total duty is invalid or below MINIMUM_DUTY_ENERGY, the default exchanger is
-            ' returned with no field set.
-            If Units.UnitUtil.AreValidNumbers(New Units.AMeasure() {ttlDuty, ttlFlowrate}) And UtilModule.IsValidNumber(ttlTemperature) AndAlso ttlDuty >= PinchI.AnalyseGlobaleController.MINIMUM_DUTY_ENERGY Then
+            ' If the total duty is invalid or below MINIMUM_DUTY_ENERGY, or no condenser has a
+            ' valid flowrate to weight the temperature by, the default exchanger is returned with
+            ' no field set.
+            If Units.UnitUtil.AreValidNumbers(New Units.AMeasure() {ttlDuty, ttlFlowrate}) And UtilModule.IsValidNumber(ttlTemperature) AndAlso ttlDuty >= PinchI.AnalyseGlobaleController.MINIMUM_DUTY_ENERGY AndAlso ttlFlowrate.Value(Units.MassFlow.Unit.KiloPerSecond) > 0 Then
                 Dim inputTemperature As Decimal = ttlTemperature / ttlFlowrate.Value(Units.MassFlow.Unit.KiloPerSecond)
                 Dim outputTemperature As Decimal = inputTemperature - 1     'temperature drop if 1 deg
                 exchangerOutput.HotFlowrate = ttlFlowrate.Value(Units.MassFlow.Unit.KiloPerSecond)
+                exchangerOutput.Duty = ttlDuty.Value(Units.HeatLoad.Unit.KiloWatt)
                 exchangerOutput.HotInitialTemperature = inputTemperature
                 exchangerOutput.HotFinalTemperature = outputTemperature
                 exchangerOutput.HotFluidType = Stream.StreamType.enumStreamType.UtilityWasteHeat
