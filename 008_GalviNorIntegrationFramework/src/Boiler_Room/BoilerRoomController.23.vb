@@ -68,9 +68,14 @@ Namespace Boiler_Room
                             lstrName = Blowdown.Name & LanguageResources.ResourcesUtil.GetString(STR_BLOWDOWN_FLASH_SUFFIX, LanguageResources.LanguageSelection.Default)
                             If BlowdownCalculateActualResults.FlashStream.Exchangers.Contains(lstrName) Then objExchanger = BlowdownCalculateActualResults.FlashStream.Exchangers.Find(lstrName).Value
 
-                            BlowdownCalculateActualResults.FlashStreamFlow = objExchanger.ColdSide.FlowRate.Clone
+                            If objExchanger Is Nothing Then
+                                BlowdownCalculateActualResults.FlashStreamFlow = New Units.MassFlow(-1)
+                                BlowdownCalculateActualResults.FlashStreamTemperatureOut = New Units.Temperature(-1)
+                            Else
+                                BlowdownCalculateActualResults.FlashStreamFlow = objExchanger.ColdSide.FlowRate.Clone
+                                BlowdownCalculateActualResults.FlashStreamTemperatureOut = objExchanger.ColdSide.FinalTemperature.Clone
+                            End If
                             BlowdownCalculateActualResults.FlashStreamTemperatureIn = BlowdownCalculateActualResults.FlashStream.GetExchangerTin(lstrName)
-                            BlowdownCalculateActualResults.FlashStreamTemperatureOut = objExchanger.ColdSide.FinalTemperature.Clone
                             BlowdownCalculateActualResults.FlashHeatRecovery = New Units.HeatLoad(BlowdownCalculateActualResults.FlashStream.GetExchangerEnergy(lstrName))
                             ' Remaining energy is taken in kilowatts and clamped at zero. For
                             ' example, 80 kW in the flash with 50 kW recovered leaves 30 kW, while
@@ -125,9 +130,14 @@ Namespace Boiler_Room
                         Dim objExchanger As HeatExchange.Stream.Exchanger.AHRExchanger = Nothing
                         lstrName = Blowdown.Name & LanguageResources.ResourcesUtil.GetString(STR_BLOWDOWN_LIQUID_SUFFIX, LanguageResources.LanguageSelection.Default)
                         If BlowdownCalculateActualResults.LiquidStream.Exchangers.Contains(lstrName) Then objExchanger = BlowdownCalculateActualResults.LiquidStream.Exchangers.Find(lstrName).Value
-                        BlowdownCalculateActualResults.LiquidStreamFlow = objExchanger.ColdSide.FlowRate.Clone
+                        If objExchanger Is Nothing Then
+                            BlowdownCalculateActualResults.LiquidStreamFlow = New Units.MassFlow(-1)
+                            BlowdownCalculateActualResults.LiquidStreamTemperatureOut = New Units.Temperature(-1)
+                        Else
+                            BlowdownCalculateActualResults.LiquidStreamFlow = objExchanger.ColdSide.FlowRate.Clone
+                            BlowdownCalculateActualResults.LiquidStreamTemperatureOut = objExchanger.ColdSide.FinalTemperature.Clone
+                        End If
                         BlowdownCalculateActualResults.LiquidStreamTemperatureIn = BlowdownCalculateActualResults.LiquidStream.GetExchangerTin(lstrName)
-                        BlowdownCalculateActualResults.LiquidStreamTemperatureOut = objExchanger.ColdSide.FinalTemperature.Clone
                         BlowdownCalculateActualResults.LiquidHeatRecovery = New Units.HeatLoad(BlowdownCalculateActualResults.LiquidStream.GetExchangerEnergy(lstrName))
                         BlowdownCalculateActualResults.LiquidRemainingEnergy = New Units.HeatLoad(Math.Max(BlowdownCalculateActualResults.EnergyInLiquid.Substract(BlowdownCalculateActualResults.LiquidHeatRecovery).Value(Units.HeatLoad.Unit.KiloWatt), 0), Units.HeatLoad.Unit.KiloWatt)
 
