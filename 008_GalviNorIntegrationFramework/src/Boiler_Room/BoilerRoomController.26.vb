@@ -187,7 +187,7 @@ Namespace Boiler_Room
                 If (Boiler Is Nothing) Then
                     BoilerCostperTon.Proposed = New Units.MassCost(-1)
                 Else
-                    BoilerCostperTon.Proposed = Me.BoilerSteamCostPerTon(Boiler, True)
+                    BoilerCostperTon.Proposed = Me.BoilerNetSteamCostPerTon(Boiler, True)
                 End If
             Next
             For Each Boiler In mobjBoilerRoomProject.ProposedBoilerroom.Boilers
