@@ -326,7 +326,7 @@ Namespace Boiler_Room
 					Dim linkArgs As New Boilerroom_System.LinkUpdatedArg(list, objCheck.Name, False)
 					EconomizerChildForm_EconomizerLinkUpdated(Me, linkArgs)
 
-					RaiseUpdateStream(Name, IsProposed)
+					RaiseUpdateStream(Name, False)
 
 					If Not frm Is Nothing Then
 						UpdateEconomizerList(DirectCast(frm, Economizer_System.frmEconomizer), False)
@@ -353,7 +353,7 @@ Namespace Boiler_Room
 					Dim linkArgs As New Boilerroom_System.LinkUpdatedArg(list, objCheck.Name, True)
 					EconomizerChildForm_EconomizerLinkUpdated(Me, linkArgs)
 
-					RaiseUpdateStream(Name, IsProposed)
+					RaiseUpdateStream(Name, True)
 
 					If Not frm Is Nothing Then
 						UpdateEconomizerList(DirectCast(frm, Economizer_System.frmEconomizer), True)
