@@ -99,7 +99,7 @@ Partial Public Class BoilerRoomController
         ' Base entries are added before proposed ones. The proposed call also receives the base
         ' name list.
         If mobjBoilerRoomProject.BaseBoilerroom IsNot Nothing Then AddEquipmentNodes(BoilersNode, mobjBoilerRoomProject.BaseBoilerroom.Boilers.NameList, BaseEquipmentType.BOILER)
-        If mobjBoilerRoomProject.ProposedBoilerroom IsNot Nothing Then AddProposedEquipmentNodes(BoilersNode, mobjBoilerRoomProject.BaseBoilerroom.Boilers.NameList, mobjBoilerRoomProject.ProposedBoilerroom.Boilers.NameList, BaseEquipmentType.BOILER)
+        If mobjBoilerRoomProject.BaseBoilerroom IsNot Nothing And mobjBoilerRoomProject.ProposedBoilerroom IsNot Nothing Then AddProposedEquipmentNodes(BoilersNode, mobjBoilerRoomProject.BaseBoilerroom.Boilers.NameList, mobjBoilerRoomProject.ProposedBoilerroom.Boilers.NameList, BaseEquipmentType.BOILER)
 
         '-----waterheaters-----'
         Waterheaters_Node = New TreeNode
@@ -186,7 +186,7 @@ Partial Public Class BoilerRoomController
 
         ' The heat-recovery node from the main controller goes after every equipment folder and
         ' before the results summary.
-        If DisplayUtilityHeatRecovery Then NodeList.Add(_MainController.GetUtilityHeatRecoveryNode) : marrRefTreeNodes.Add(NodeList(NodeList.Count - 2))
+        If DisplayUtilityHeatRecovery Then NodeList.Add(_MainController.GetUtilityHeatRecoveryNode) : marrRefTreeNodes.Add(NodeList(NodeList.Count - 1))
 
         ' Boilers, Water heaters and Oil heaters are always added, so NodeList never falls below
         ' three here and the results summary is always appended. The top level has five to eight
