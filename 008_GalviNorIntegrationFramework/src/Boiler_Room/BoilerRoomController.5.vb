@@ -134,8 +134,9 @@ Namespace Boiler_Room
             Loop
 
             Dim lBoilerForm As Equipmentform = marrForms(lActiveForm)
-            ' Only the base boiler room is renamed here.
+            ' The base boiler room is renamed, and the proposed boiler room when it exists.
             mobjBoilerRoomProject.BaseBoilerroom.Rename(lActiveForm, lName, lBoilerForm.EquipmentType)
+            If mobjBoilerRoomProject.ProposedBoilerroom IsNot Nothing Then mobjBoilerRoomProject.ProposedBoilerroom.Rename(lActiveForm, lName, lBoilerForm.EquipmentType)
             RemoveErrorLog(lActiveForm) 'Clean all the errors
             lBoilerForm.Form.Text = lName
 
