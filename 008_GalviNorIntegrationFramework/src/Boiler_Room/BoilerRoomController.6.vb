@@ -185,7 +185,7 @@ Namespace Boiler_Room
         ''' Same flow as the parameterless overload. EquipmentType only chooses which list entry
         ''' starts selected.
         ''' </summary>
-        Public Function AddNewBoilerOrWaterHeater(Optional EquipmentType As BaseEquipmentType = BaseEquipmentType.BOILER) As String
+        Public Function AddNewBoilerOrWaterHeater(EquipmentType As BaseEquipmentType) As String
             Dim strEquipmentName As String = ""
             Dim structChoice As New CustomControl.StructInputChoice
             structChoice.Choice = ""
