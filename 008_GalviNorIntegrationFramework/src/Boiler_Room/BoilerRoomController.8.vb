@@ -1,3 +1,4 @@
+Imports System.Collections.Generic
 Imports System.Runtime.CompilerServices
 Imports GalviNor.Combustion.Fuel
 Imports GalviNor.Integration.Framework.BaseFramework
@@ -154,6 +155,43 @@ Partial Public Class BoilerRoomController
         End If
     End Sub
 
+    <NonSerialized> Private mhsProposedRefreshedBoilerForms As HashSet(Of String)
+    <NonSerialized> Private mhsBaseRefreshedBoilerForms As HashSet(Of String)
+
+    ''' <summary>
+    ''' Names of the boiler forms refreshed since the case's room hash was last stored.
+    ''' </summary>
+    Private Function RefreshedBoilerForms(IsProposed As Boolean) As HashSet(Of String)
+        If mhsProposedRefreshedBoilerForms Is Nothing Then
+            mhsProposedRefreshedBoilerForms = New HashSet(Of String)
+        End If
+        If mhsBaseRefreshedBoilerForms Is Nothing Then
+            mhsBaseRefreshedBoilerForms = New HashSet(Of String)
+        End If
+        If IsProposed Then
+            Return mhsProposedRefreshedBoilerForms
+        End If
+        Return mhsBaseRefreshedBoilerForms
+    End Function
+
+    ''' <summary>
+    ''' Stores RoomHash for the case; when it differs from the stored one, every boiler form of
+    ''' that case refreshes again on its next update.
+    ''' </summary>
+    Private Sub StoreBoilerRoomHashcode(IsProposed As Boolean, RoomHash As Integer)
+        If IsProposed Then
+            If Not RoomHash.Equals(mintProposedBoilerRoomHashCode) Then
+                RefreshedBoilerForms(True).Clear()
+                mintProposedBoilerRoomHashCode = RoomHash
+            End If
+        Else
+            If Not RoomHash.Equals(mintBaseBoilerRoomHashCode) Then
+                RefreshedBoilerForms(False).Clear()
+                mintBaseBoilerRoomHashCode = RoomHash
+            End If
+        End If
+    End Sub
+
     ''' <summary>
     ''' True if any of Names matches the boiler's blowdown, deaerator, or economizer name.
     ''' </summary>
@@ -302,19 +340,21 @@ Partial Public Class BoilerRoomController
             End If
 
             If IsProposed Then
-                ' The cached hash covers the whole room, not this boiler. Once one boiler form
-                ' stores it, other boiler forms for the same case skip their refresh until the
-                ' room changes or ResetBoilerRoomHashcode sets it to -1.
-                If mobjBoilerRoomProject.ProposedBoilerroom.GetHashCode(False).Equals(mintProposedBoilerRoomHashCode) = False Then
+                ' The cached hash covers the whole room; each boiler form refreshes once per
+                ' stored hash, until the room changes or ResetBoilerRoomHashcode sets it to -1.
+                StoreBoilerRoomHashcode(True, mobjBoilerRoomProject.ProposedBoilerroom.GetHashCode(False))
+                If Not RefreshedBoilerForms(True).Contains(EquipmentUpdate.Name) Then
                     boilerForm.Proposed = EquipmentUpdate
                     boilerForm.ResetCache()
                     If Not boilerForm.IsLoading Then
                         boilerForm.RefreshProposed()
                     End If
-                    mintProposedBoilerRoomHashCode = mobjBoilerRoomProject.ProposedBoilerroom.GetHashCode(False)
+                    StoreBoilerRoomHashcode(True, mobjBoilerRoomProject.ProposedBoilerroom.GetHashCode(False))
+                    RefreshedBoilerForms(True).Add(EquipmentUpdate.Name)
                 End If
             Else
-                If mobjBoilerRoomProject.BaseBoilerroom.GetHashCode(False).Equals(mintBaseBoilerRoomHashCode) = False Then
+                StoreBoilerRoomHashcode(False, mobjBoilerRoomProject.BaseBoilerroom.GetHashCode(False))
+                If Not RefreshedBoilerForms(False).Contains(EquipmentUpdate.Name) Then
                     ' The base case gets a new Boiler built from the update. The proposed case
                     ' gets the update instance itself.
                     boilerForm.Base = New Boiler(EquipmentUpdate, True)
@@ -322,7 +362,8 @@ Partial Public Class BoilerRoomController
                     If Not boilerForm.IsLoading Then
                         boilerForm.RefreshBase()
                     End If
-                    mintBaseBoilerRoomHashCode = mobjBoilerRoomProject.BaseBoilerroom.GetHashCode(False)
+                    StoreBoilerRoomHashcode(False, mobjBoilerRoomProject.BaseBoilerroom.GetHashCode(False))
+                    RefreshedBoilerForms(False).Add(EquipmentUpdate.Name)
                 End If
             End If
             boilerForm.IsLoading = False
@@ -340,15 +381,15 @@ Partial Public Class BoilerRoomController
             If IsProposed Then
                 boilerForm.Proposed = EquipmentUpdate
                 boilerForm.RefreshProposed()
-                ' Storing the room hash here also makes a later boiler-form update for the
-                ' proposed case skip its refresh, unless the room has changed since.
-                mintProposedBoilerRoomHashCode = mobjBoilerRoomProject.ProposedBoilerroom.GetHashCode(False)
+                ' Storing a new room hash here makes every boiler form for the proposed case
+                ' refresh on its next update.
+                StoreBoilerRoomHashcode(True, mobjBoilerRoomProject.ProposedBoilerroom.GetHashCode(False))
             Else
                 boilerForm.Base = EquipmentUpdate
                 boilerForm.RefreshBase()
-                ' Same for the base case: a boiler-form update right after this one skips its
-                ' refresh while the base room hash is unchanged.
-                mintBaseBoilerRoomHashCode = mobjBoilerRoomProject.BaseBoilerroom.GetHashCode(False)
+                ' Same for the base case: a new base room hash makes every boiler form refresh
+                ' on its next update.
+                StoreBoilerRoomHashcode(False, mobjBoilerRoomProject.BaseBoilerroom.GetHashCode(False))
             End If
             boilerForm.IsLoading = False
         End If
