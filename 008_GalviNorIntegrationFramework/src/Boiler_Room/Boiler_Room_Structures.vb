@@ -113,6 +113,7 @@ Namespace Boiler_Room
                 If Not other.LiquidStream Is Nothing Then Return False
             End If
 
+            If Not String.Equals(FlashStreamName, other.FlashStreamName) Then Return False
             If Not FlashStreamFlow.Equals(other.FlashStreamFlow, 5, True) Then Return False
             If Not FlashStreamTemperatureIn.Equals(other.FlashStreamTemperatureIn, 5, True) Then Return False
             If Not FlashStreamTemperatureOut.Equals(other.FlashStreamTemperatureOut, 5, True) Then Return False
