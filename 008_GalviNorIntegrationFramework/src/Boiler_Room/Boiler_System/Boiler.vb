@@ -617,7 +617,7 @@ Namespace Boiler_Room.Boiler_System
             mdecSuperheat = New DeltaTemperature(Copie.Superheat)
             mdblBlowdownRate = Copie.BlowdownRate
             menumBoilerType = Copie.BoilerType
-            mdblCapacity = Copie.Capacity
+            mdblCapacity = New SteamProduction(Copie.Capacity)
             ' The source's combustion object is not shared. The copy keeps the result of its
             ' Clone.
             mobjCombustion = CType(Copie.Combustion.Clone, IBoilerCombustion)
@@ -824,7 +824,7 @@ Namespace Boiler_Room.Boiler_System
         End Function
 
         Public Function EnergyAboveAcidDewpoint(ByVal StackFlowLocal As Decimal, ByVal SourceTemp As Decimal, ByVal AbsoluteHumidity As Decimal) As Decimal
-            If SourceTemp > ACIDDEWPOINT Then
+            If SourceTemp > ACIDDEWPOINT + 40D Then
                 ' Heat is counted only for gas above the acid dew point. For example, a 200 °C
                 ' source gives a span of 200 − 140 − 40 = 20 °C, times the average humid Cp, times
                 ' the flow.
@@ -977,7 +977,8 @@ Namespace Boiler_Room.Boiler_System
             If Not mdblOperatingWeeks.Equals(B.OperatingWeeks) Then Return False
             If Not mdblInitialAirTemp.Equals(B.InitialAirTemp) Then Return False
             If Not mstrDeaeratorName.Equals(B.DeaeratorName) Then Return False
-            If Not mstrFeedWaterName.Equals(B.FeedWaterName) Then Return False
+            If Not FeedWaterName.Equals(B.FeedWaterName) Then Return False
+            If Not mdblBoilerFeedWaterFinalTemperature.Equals(B.BoilerFeedWaterFinalTemperature) Then Return False
             If Not mstrBlowdownName.Equals(B.BlowdownName) Then Return False
             If Not mstrEconomizerName.Equals(B.EconomizerName) Then Return False
 
@@ -1030,7 +1031,7 @@ Namespace Boiler_Room.Boiler_System
             A = A Xor mdblOperatingWeeks.GetHashCode
             A = A Xor mdblInitialAirTemp.GetHashCode
             A = A Xor mstrDeaeratorName.GetHashCode
-            A = A Xor mstrFeedWaterName.GetHashCode
+            A = A Xor FeedWaterName.GetHashCode
             A = A Xor mstrBlowdownName.GetHashCode
             A = A Xor mstrEconomizerName.GetHashCode
             A = A Xor mdblBoilerFeedWaterFinalTemperature.GetHashCode
@@ -1483,7 +1484,7 @@ Namespace Boiler_Room.Boiler_System
                 IntervalMinimum = New SteamProduction(0D, 2257D, SteamProduction.Unit.MetricTonPerHour)
                 IntervalMaximum = New SteamProduction(mdblSteamProduced)
                 If mobjOtherConstantSteamUsage > IntervalMaximum Or mobjOtherConstantSteamUsage < IntervalMinimum Then
-                    CorrectUnit = CType(UnitUtil.SymbolToUnit(mobjSoothBlowing.CurrentUnitSymbol, SteamProduction.Unit.BaseUnit), AMeasure.Unit)
+                    CorrectUnit = CType(UnitUtil.SymbolToUnit(mobjOtherConstantSteamUsage.CurrentUnitSymbol, SteamProduction.Unit.BaseUnit), AMeasure.Unit)
                     ErrorStack.Push(New BaseFramework.ValidationItem(Name & NameSuffix, ResourcesUtil.GetString(STR_OTHER_CONSTANT_BETWEEN,
                                                                          {UtilModule.FormatNumber(IntervalMinimum.Value(CorrectUnit), 1),
                                                                          UtilModule.FormatNumber(IntervalMaximum.Value(CorrectUnit), 1),
