@@ -265,8 +265,8 @@ Public Class Boilers
                         And Not IsNullOrEmptyString(CType(Equipment, Boiler).FeedWaterName) Then
                         If Not CType(Equipment, Boiler).FeedWaterName.Equals(FeedWaterName) Then list.Add(Equipment.Name)
                     End If
-                    ' This check runs even when the check above has already added the boiler.
-                    If Not IsNullOrEmptyString(CType(Equipment, Boiler).DeaeratorName) Then list.Add(Equipment.Name)
+                    ' This check adds the boiler only when the check above has not already added it.
+                    If Not IsNullOrEmptyString(CType(Equipment, Boiler).DeaeratorName) AndAlso Not list.Contains(Equipment.Name) Then list.Add(Equipment.Name)
                 End If
             End If
         Next
