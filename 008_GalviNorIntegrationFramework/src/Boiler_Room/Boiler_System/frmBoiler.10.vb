@@ -372,7 +372,7 @@ Partial Public Class frmBoiler
                         mobjProposedBoiler.HasDeaeratorInPlace = True
                     End If
                     If DeaeratorVal.IsBase Then
-                        If (mobjBaseBoiler IsNot Nothing) And cboProposedFeedWaterName.SelectedItem = "" Then
+                        If (mobjBaseBoiler IsNot Nothing) And cboBaseFeedWaterName.SelectedItem = "" Then
                             mobjBaseBoiler.DeaeratorName = DeaeratorVal.Name
                             ReloadBaseDeaeratorInfo()
                             mboolIsLoading = False
@@ -439,7 +439,7 @@ Partial Public Class frmBoiler
                         mobjProposedDeaerator.FeedWaterName = CType(cboProposedFeedWaterName.SelectedItem, String)
                     End If
             End Select
-            ReloadBaseFeedwaterInformation()
+            ReloadProposedFeedwaterInformation()
         End If
     End Sub
 #End Region
@@ -512,7 +512,9 @@ Partial Public Class frmBoiler
             End If
         End If
         If mobjProposedBoiler IsNot Nothing Then
-            PuHash = mobjProposedBoiler.Fuel.GetHashCode()
+            If Not mobjProposedBoiler.Fuel Is Nothing Then
+                PuHash = mobjProposedBoiler.Fuel.GetHashCode()
+            End If
         End If
         mobjController.ShowGeneralInformation(1)
         If mobjBaseBoiler IsNot Nothing Then
