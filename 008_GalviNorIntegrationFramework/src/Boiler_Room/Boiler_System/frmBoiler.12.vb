@@ -128,8 +128,8 @@ Partial Public Class frmBoiler
         lblXTemperatureBoilerroomInlet.Text = ResourcesUtil.GetString(STR_MAKEUP_WATER_INIT_TEMP)
         lblXFlashCondenserPercent.Text = ResourcesUtil.GetString(STR_PERCENT_MAKEUP_WATER)
         lblXCondensateTemperature.Text = ResourcesUtil.GetString(STR_CONDENSATE_RETURN_TEMP)
-        cmdBaseHeatRecoverySequence.Text = ResourcesUtil.GetString(STR_AIR_PREHEATING_SEQUENCE) & "..."
-        cmdProposedHeatRecoverySequence.Text = ResourcesUtil.GetString(STR_AIR_PREHEATING_SEQUENCE) & "..."
+        cmdBaseHeatRecoverySequence.Text = ResourcesUtil.GetString(STR_FEEDWATER_PREHEATING_SEQUENCE) & "..."
+        cmdProposedHeatRecoverySequence.Text = ResourcesUtil.GetString(STR_FEEDWATER_PREHEATING_SEQUENCE) & "..."
         lblXFeedwaterPreheatingSequence.Text = ResourcesUtil.GetString(STR_FEEDWATER_PREHEATING_SEQUENCE)
 
         'Results Panel
