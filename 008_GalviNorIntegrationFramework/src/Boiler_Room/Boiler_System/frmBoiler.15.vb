@@ -101,7 +101,7 @@ Partial Public Class frmBoiler
                 ' The comparison is made in the unit picked on the form. For example, 60 °C is
                 ' shown as 140 °F, so typing 140 with °F selected leaves the stored temperature as
                 ' it is.
-                If Not objMakeupWater.InitialTemperature.Value(WaterTemperatureUnit).Equals(decTempValue) Then
+                If Not objMakeupWater Is Nothing AndAlso Not objMakeupWater.InitialTemperature.Value(WaterTemperatureUnit).Equals(decTempValue) Then
                     objMakeupWater.InitialTemperature = New Temperature(decTempValue, WaterTemperatureUnit)
                     ' Only the textbox that raised the event sends its stream to the tunnel. The
                     ' other textboxes still write their values into the local objects, but they do
@@ -114,7 +114,7 @@ Partial Public Class frmBoiler
 
             'Condensate temperature textbox.
             If Decimal.TryParse(txtProposedCondensateTemperature.Text, decTempValue) Then
-                If Not objCondensateReturn.InitialTemperature.Value(CondensateTemperatureUnit).Equals(decTempValue) Then
+                If Not objCondensateReturn Is Nothing AndAlso Not objCondensateReturn.InitialTemperature.Value(CondensateTemperatureUnit).Equals(decTempValue) Then
                     objCondensateReturn.InitialTemperature = New Temperature(decTempValue, CondensateTemperatureUnit)
                     If sender Is txtProposedCondensateTemperature Then
                         mobjController.HeatRecoveryTunnel.UpdateHeatRecoveryStream(objCondensateReturn, True, True)
@@ -182,7 +182,7 @@ Partial Public Class frmBoiler
 
             'Makeup water temperature textbox.
             If Decimal.TryParse(txtBaseMakeUpWaterInitialTemp.Text, decTempValue) Then
-                If Not objMakeupWater.InitialTemperature.Value(WaterTemperatureUnit).Equals(decTempValue) Then
+                If Not objMakeupWater Is Nothing AndAlso Not objMakeupWater.InitialTemperature.Value(WaterTemperatureUnit).Equals(decTempValue) Then
                     objMakeupWater.InitialTemperature = New Temperature(decTempValue, WaterTemperatureUnit)
                     If sender Is txtBaseMakeUpWaterInitialTemp Then
                         mobjController.HeatRecoveryTunnel.UpdateHeatRecoveryStream(objMakeupWater, False, True)
@@ -193,7 +193,7 @@ Partial Public Class frmBoiler
 
             'Condensate temperature textbox.
             If Decimal.TryParse(txtBaseCondensateTemperature.Text, decTempValue) Then
-                If Not objCondensateReturn.InitialTemperature.Value(CondensateTemperatureUnit).Equals(decTempValue) Then
+                If Not objCondensateReturn Is Nothing AndAlso Not objCondensateReturn.InitialTemperature.Value(CondensateTemperatureUnit).Equals(decTempValue) Then
                     objCondensateReturn.InitialTemperature = New Temperature(decTempValue, CondensateTemperatureUnit)
                     If sender Is txtBaseCondensateTemperature Then
                         mobjController.HeatRecoveryTunnel.UpdateHeatRecoveryStream(objCondensateReturn, False, True)
