@@ -370,11 +370,11 @@ Namespace Boiler_Room.Boiler_System
 
                 If mobjBaseBoiler.IsUsingCombustion = True Then
                     If Decimal.TryParse(txtBaseSoothBlowing.Text, decValue) Then
-                        ' On the base side these flows are built with a fixed enthalpy of 2257,
-                        ' not with the boiler's steam production.
-                        mobjBaseBoiler.SoothBlowing = New SteamProduction(decValue, 2257, enuSoothBlowingUnit)
+                        ' These flows take the base steam production enthalpy, so
+                        ' SteamProduced must already be set. ValidateGeneralDescription sets it.
+                        mobjBaseBoiler.SoothBlowing = New SteamProduction(decValue, mobjBaseBoiler.SteamProduced.Enthalpie, enuSoothBlowingUnit)
                     Else
-                        mobjBaseBoiler.SoothBlowing = New SteamProduction(Decimal.MaxValue, 2257, enuSoothBlowingUnit)
+                        mobjBaseBoiler.SoothBlowing = New SteamProduction(Decimal.MaxValue, mobjBaseBoiler.SteamProduced.Enthalpie, enuSoothBlowingUnit)
                     End If
 
                     If Decimal.TryParse(txtBasePulverization.Text, decValue) Then
@@ -383,7 +383,7 @@ Namespace Boiler_Room.Boiler_System
                         mobjBaseBoiler.PulverizationRatio = Decimal.MaxValue
                     End If
                 Else
-                    mobjBaseBoiler.SoothBlowing = New SteamProduction(0, 2257, enuSoothBlowingUnit)
+                    mobjBaseBoiler.SoothBlowing = New SteamProduction(0, mobjBaseBoiler.SteamProduced.Enthalpie, enuSoothBlowingUnit)
                     mobjBaseBoiler.PulverizationRatio = 0
                 End If
 
@@ -394,9 +394,9 @@ Namespace Boiler_Room.Boiler_System
                 End If
 
                 If Decimal.TryParse(txtBaseOtherConstantSteamUsage.Text, decValue) Then
-                    mobjBaseBoiler.OtherConstantSteamUsage = New SteamProduction(decValue, 2257, enuOtherConstantSteamUsageUnit)
+                    mobjBaseBoiler.OtherConstantSteamUsage = New SteamProduction(decValue, mobjBaseBoiler.SteamProduced.Enthalpie, enuOtherConstantSteamUsageUnit)
                 Else
-                    mobjBaseBoiler.OtherConstantSteamUsage = New SteamProduction(Decimal.MaxValue, 2257, enuOtherConstantSteamUsageUnit)
+                    mobjBaseBoiler.OtherConstantSteamUsage = New SteamProduction(Decimal.MaxValue, mobjBaseBoiler.SteamProduced.Enthalpie, enuOtherConstantSteamUsageUnit)
                 End If
                 mobjBaseBoiler.PulverizationRatioUnit = strPulverizationUnit
             End If
