@@ -21,8 +21,8 @@ Namespace Boiler_Room.Boilerroom_System
 
 		''' <summary>
 		''' This sums the feedwater of every boiler tied to this deaerator by name, using
-		''' ModifiedProduction for special-case boilers. It adds the vent flow and passes the total
-		''' to the flow overload.
+		''' ModifiedProduction for special-case boilers. It passes the total to the flow overload,
+		''' which adds the vent flow.
 		''' </summary>
 		Public Overloads Function DeaeratorTotalSteamUsed(ByVal Deaerator As IDeaerator, ByVal IsProposed As Boolean, ByVal ModifiedProduction As SteamProduction) As SteamProduction
 			If Deaerator Is Nothing Then Return New SteamProduction(-1)
@@ -62,9 +62,6 @@ Namespace Boiler_Room.Boilerroom_System
 				If dblSteamFlowingThroughDeaerator = 0.0 Then
 					Return New SteamProduction(0.0, 2257, SteamProduction.Unit.MetricTonPerHour)
 				End If
-
-				Dim dblFlashFlow As Decimal = CalculateDeaeratorVentFlow(Deaerator, New MassFlow(dblSteamFlowingThroughDeaerator, MassFlow.Unit.MetricTonPerHour)).Value(SteamProduction.Unit.MetricTonPerHour)
-				dblSteamFlowingThroughDeaerator = dblSteamFlowingThroughDeaerator + dblFlashFlow
 
 				Return New SteamProduction(Me.DeaeratorTotalSteamUsed(Deaerator, IsProposed, dblSteamFlowingThroughDeaerator))
 			Catch ex As System.Exception
@@ -212,7 +209,7 @@ Namespace Boiler_Room.Boilerroom_System
 				End If
 
 				If UtilModule.IsValidDenominator(-dblPipeVentFlowRateDimetreCorrelationParametre * dblOrificePressure + 1) Then
-					dblPressureInfluenceCoefficient = (1 - dblPipeLossExponentConstant) / -dblPipeVentFlowRateDimetreCorrelationParametre * dblOrificePressure + 1
+					dblPressureInfluenceCoefficient = (1 - dblPipeLossExponentConstant) / (-dblPipeVentFlowRateDimetreCorrelationParametre * dblOrificePressure + 1)
 				End If
 
 				If UtilModule.IsValidDenominator(dblPipeVentDimetreCorrelationParametre * deaerator.Temperature.Value(Temperature.Unit.Kelvin) * 0.6206896551724137931034482759D) Then
