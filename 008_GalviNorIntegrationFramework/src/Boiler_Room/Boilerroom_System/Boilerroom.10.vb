@@ -136,14 +136,14 @@ Partial Public Class Boilerroom
                 End If
 
                 ' Heat the dry part gives the stream between the handover point and the target.
-                HeatReycploedFromExchanger = New HeatLoad(heatEx.ColdSide.FlowRate, ProcessStream.Substance.Cp, ValidTargetTemperatureProcessStream, NewTTMGS)
+                HeatReycploedFromExchanger = New HeatLoad(If(heatEx IsNot Nothing, heatEx.ColdSide.FlowRate, ProcessStream.FlowRate), ProcessStream.Substance.Cp, ValidTargetTemperatureProcessStream, NewTTMGS)
 
                 'dry part of the Economizer
                 HeatExchange = CalculateAirHeater.CalculHeatExchanger(FlueGasProperty.GasTemperature, FluegasDewPoint, HeatGained, New DeltaTemperature(5, DeltaTemperature.Unit.Celsius), NewTTMGS, ValidTargetTemperatureProcessStream, HeatReycploedFromExchanger, New DeltaTemperature(5, DeltaTemperature.Unit.Celsius))
 
                 ' Heat the condensing part must give the stream between its inlet and the handover
                 ' point.
-                HeatNeeded = New HeatLoad(heatEx.ColdSide.FlowRate, ProcessStream.Substance.Cp, NewTTMGS, ProcessStreamHeatingMaxInTemperature)
+                HeatNeeded = New HeatLoad(If(heatEx IsNot Nothing, heatEx.ColdSide.FlowRate, ProcessStream.FlowRate), ProcessStream.Substance.Cp, NewTTMGS, ProcessStreamHeatingMaxInTemperature)
 
                 ' First trial: the gas leaves the condensing part at the stream inlet temperature.
                 Dim CapHexEquivalentOutToAchieveHeatedCoilIn As New Temperature(ProcessStreamHeatingMaxInTemperature.Value(Temperature.Unit.Celsius) + 0, Temperature.Unit.Celsius)
