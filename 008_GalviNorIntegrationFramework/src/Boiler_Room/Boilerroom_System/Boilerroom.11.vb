@@ -80,7 +80,7 @@ Namespace Boiler_Room.Boilerroom_System
                         marrfgTempInJacket = WaterStream.InitialTemperature.Value(Temperature.Unit.Celsius)
                     End If
                 End If
-                marrHeatLoadSavedRegain = marrWaterTempInStream * SteamProp.EnthalpyGasSaturated(FlueGasProperty.CalculateDewPoint.Value(Temperature.Unit.Celsius) - SteamProp.EnthalpyLiquidSaturated(marrfgTempInJacket))
+                marrHeatLoadSavedRegain = marrWaterTempInStream * (SteamProp.EnthalpyGasSaturated(FlueGasProperty.CalculateDewPoint.Value(Temperature.Unit.Celsius)) - SteamProp.EnthalpyLiquidSaturated(marrfgTempInJacket))
                 ' Multiplying GJ/ton by 1000 gives kJ/kg. For example, 0.35 GJ/t becomes 350
                 ' kJ/kg.
                 marrSpecificEnthalpy = FlueGasProperty.CalculateSpecificEnthalpy.Value(HeatLoadPerMass.Unit.GJPerton) * 1000
@@ -148,8 +148,8 @@ Namespace Boiler_Room.Boilerroom_System
                         ' The gas leaves saturated at jacket inlet plus approach plus exchanger
                         ' delta.
                         marrfgTempAboveDew = marrfgTempInJacket + Economizer.ApproachTemperature.Value(Temperature.Unit.Celsius) + Economizer.DeltaExchanger.Value(Temperature.Unit.Celsius)
-                        FlueGasHumidity = AirProp.ConvertToAbsoluteHumidity(marrfgTempAboveDew, 1)
                         CondensedWaterFlow = (FlueGasHumidity - AirProp.ConvertToAbsoluteHumidity(marrfgTempAboveDew, 1)) * FlueGasProperty.DryGasFlow.Value(MassFlow.Unit.KiloPerSecond)
+                        FlueGasHumidity = AirProp.ConvertToAbsoluteHumidity(marrfgTempAboveDew, 1)
                         LiquidFlowOut = marrWaterTempInStream - marrfgTempBelowDew + CondensedWaterFlow
                     Else
                         marrWaterTempOut = FlueGasProperty.WetBulbTemperature.Value(Temperature.Unit.Celsius)
@@ -174,7 +174,7 @@ Namespace Boiler_Room.Boilerroom_System
                 If (Economizer.HasLoop) Then
                     ' With a loop, the stream limit is the loop water outlet minus the exchanger
                     ' delta, and no liquid is passed to the stream.
-                    Economizer.StreamMaxTemperature = New Temperature(marrWaterTempOut - Economizer.DeltaExchanger.Value(Temperature.Unit.Celsius), Temperature.Unit.Celsius)
+                    Economizer.StreamMaxTemperature = New Temperature(If(marrWaterTempOut = Decimal.MaxValue, Decimal.MaxValue, marrWaterTempOut - Economizer.DeltaExchanger.Value(Temperature.Unit.Celsius)), Temperature.Unit.Celsius)
                     Economizer.StreamFlowrate = New MassFlow(0, MassFlow.Unit.KiloPerSecond)
                 Else
                     Economizer.StreamFlowrate = New MassFlow(LiquidFlowrate, MassFlow.Unit.KiloPerSecond)
@@ -279,7 +279,7 @@ Namespace Boiler_Room.Boilerroom_System
                 Try
                     ' The density uses fixed arguments, so it does not follow the real air
                     ' conditions. The factor 3600 turns per second into per hour.
-                    Return New VolumeFlowLiquid(AirProp.Density(25D, 101.325D, 0.3D) * CombustionAirHumidFlow(Boiler, IsProposed).Value(MassFlow.Unit.KiloPerSecond) * 3600D,
+                    Return New VolumeFlowLiquid(CombustionAirHumidFlow(Boiler, IsProposed).Value(MassFlow.Unit.KiloPerSecond) / AirProp.Density(25D, 101.325D, 0.3D) * 3600D,
                                                 New Density(AirProp.Density(25D, 101.325D, 0.3D), Density.Unit.KiloPerCubicMeter),
                                                 AbstractVolumeFlow.Unit.CubicMetrePerHour)
                 Catch ex As Exception
