@@ -28,6 +28,7 @@ Namespace Boiler_Room.Boilerroom_System
         ''' </summary>
         Private Function GetEconomizerNTU(ByVal EconomizerName As String, ByVal IsProposed As Boolean) As INTUEquipment
             Dim objEconomizer As IEconomizer = marrEconomizers.Find(EconomizerName)
+            If objEconomizer Is Nothing Then Return Nothing
             Try
                 If objEconomizer Is Nothing Then
                     objEconomizer.Cp = New SpecificHeat(Decimal.MaxValue)
@@ -61,6 +62,7 @@ Namespace Boiler_Room.Boilerroom_System
         Private Function GetFlashCondenserNTU(ByVal FlashCondenserName As String, ByVal IsProposed As Boolean) As INTUEquipment
             Dim objFlashCondenser As FlashCondenser = marrFlashCondensers.Find(FlashCondenserName)
             Dim objHeatExchangerCalculationResults As New HeatExchangerCalculationResults(Decimal.MaxValue)
+            If objFlashCondenser Is Nothing Then Return Nothing
             Try
                 objHeatExchangerCalculationResults = mobjController.FlashCondenserHeatExchanger(objFlashCondenser, IsProposed, False)
                 If objFlashCondenser Is Nothing Or objHeatExchangerCalculationResults.LMTD = Decimal.MaxValue Then
@@ -201,7 +203,11 @@ Namespace Boiler_Room.Boilerroom_System
                             ' The flash recovery runs from saturation temperature down to the
                             ' hot-stream target temperature from the flash heat exchange.
                             numTargetTemperatureBlowdown = mobjController.BlowdownFlashHeatExchange(objBlowdown, IsProposed, False).CalculatedTargetTemperatureHotStream
-                            blowdowntosteamenergy = New HeatLoad(objBoiler.BlowdownFlow, SpecificHeat.GenerateWaterCP, objBoiler.SaturationSteamTemperature.Value(Temperature.Unit.Celsius), numTargetTemperatureBlowdown).Value(HeatLoad.Unit.KiloWatt)
+                            If Not numTargetTemperatureBlowdown.Equals(Decimal.MaxValue) Then
+                                blowdowntosteamenergy = New HeatLoad(objBoiler.BlowdownFlow, SpecificHeat.GenerateWaterCP, objBoiler.SaturationSteamTemperature.Value(Temperature.Unit.Celsius), numTargetTemperatureBlowdown).Value(HeatLoad.Unit.KiloWatt)
+                            Else
+                                blowdowntosteamenergy = 0
+                            End If
                         Else
                             blowdowntosteamenergy = 0
                         End If
