@@ -142,7 +142,7 @@ Namespace Boiler_Room.Boilerroom_System
     ' value in kW instead and does not cache it.
     If dblFuelEnergy.Equals(Decimal.Zero) Then
      Dim outlets As Decimal = BoilerFeedWaterFinalTemp(objBoiler, IsProposed, Decimal.MinusOne).Value(Units.Temperature.Unit.Celsius)
-     If AreValidNumbers(outlets, objBoiler.OperatingPressure.Value, dblBlowdownEnergyLost) Then
+     If Not AreValidNumbers(outlets, objBoiler.OperatingPressure.Value, dblBlowdownEnergyLost) Then
       Return Decimal.MaxValue
      End If
 
