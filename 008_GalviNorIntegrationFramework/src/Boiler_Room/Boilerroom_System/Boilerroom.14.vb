@@ -382,9 +382,9 @@ Namespace Boiler_Room.Boilerroom_System
             ' kg/s.
             decGasFlow = Boiler.Combustion.Fluegas.RatioDryflueGasFlow * BoilerFuelFlow(Boiler, IsProposed).Value(MassFlow.Unit.KiloPerSecond) ' Kg/s
 
-            ' With no gas flow, humidity, temperature and flow are all reported as zero instead of
-            ' the combustion values.
-            If decGasFlow.Equals(0) Then
+            ' With no gas flow, or a negative one from an invalid fuel flow, humidity, temperature
+            ' and flow are all reported as zero instead of the combustion values.
+            If decGasFlow <= 0 Then
                 objDegreeDay.Humidity = 0
                 objDegreeDay.GasTemperature = New Temperature(0, Temperature.Unit.Celsius)
                 objDegreeDay.DryGasFlow = New MassFlow(0, MassFlow.Unit.KiloPerSecond)
