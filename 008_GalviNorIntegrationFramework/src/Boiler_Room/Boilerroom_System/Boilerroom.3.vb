@@ -165,10 +165,10 @@ Namespace Boiler_Room.Boilerroom_System
 
             Dim Energy As Decimal = -1
 
-            ' Cache entries are keyed by method name, flash condenser name and the room's
-            ' GetHashCode(False) value. A stored 0 reads as a miss, so a true zero result is
-            ' recalculated on every call.
-            Dim intVal As Decimal = marrDecimalCache.GetValue("FlashCondenserEnergy", FlashCondenser.Name, GetHashCode(False))
+            ' Cache entries are keyed by method name with the condensate temperature, flash
+            ' condenser name and the room's GetHashCode(False) value. A stored 0 reads as a miss,
+            ' so a true zero result is recalculated on every call.
+            Dim intVal As Decimal = marrDecimalCache.GetValue("FlashCondenserEnergy" & FlashTemperature1.Value(Temperature.Unit.Celsius).ToString(), FlashCondenser.Name, GetHashCode(False))
             If Not intVal = 0.0 Then Return New HeatLoad(intVal, HeatLoad.Unit.KiloWatt)
 
             Try
@@ -194,7 +194,7 @@ Namespace Boiler_Room.Boilerroom_System
                 Energy = mypatm * (myhg - SteamProp.EnthalpyLiquidSaturated(FlashTemperature1.Value(Temperature.Unit.Celsius))) / 3.6
 
                 'On peut reporter dans la variable globale
-                marrDecimalCache.SetValue("FlashCondenserEnergy", FlashCondenser.Name, GetHashCode(False), Energy)
+                marrDecimalCache.SetValue("FlashCondenserEnergy" & FlashTemperature1.Value(Temperature.Unit.Celsius).ToString(), FlashCondenser.Name, GetHashCode(False), Energy)
                 Return New HeatLoad(Energy, HeatLoad.Unit.KiloWatt)
             Catch ex As Exception
                 ExceptionAppend(ex)
@@ -285,9 +285,8 @@ Namespace Boiler_Room.Boilerroom_System
                     If Boiler.Combustion.Name.Equals(CombustionAir.Name) Then
                         If Not Boiler.IsValid Then Return New MassFlow(-1)
                         FuelFlow = BoilerFuelFlow(Boiler, IsProposed).Value(MassFlow.Unit.KiloPerSecond)
-                        ' A fuel flow of -1 or less makes the whole result a flow of 0 rather than
-                        ' -1, and it also drops the air already summed for other boilers.
-                        If FuelFlow <= -1 Then Return New MassFlow(0, MassFlow.Unit.KiloPerSecond)
+                        ' A fuel flow of -1 or less makes the whole result a flow of -1.
+                        If FuelFlow <= -1 Then Return New MassFlow(-1)
                         ' Dry air is the flue gas dry-flow ratio times the fuel flow, summed over
                         ' every boiler that uses this combustion air. For example, a ratio of 15
                         ' with 0.1 kg/s of fuel adds 1.5 kg/s.
