@@ -160,14 +160,14 @@ Namespace Boiler_Room.Boilerroom_System
                 If marrBoilers.Count <= 0 Then Return New HeatLoad(Decimal.MaxValue)
                 ' A cached zero counts as a miss here too, so an all-zero room is recomputed on
                 ' each call.
-                Dim decOverallFuelUsed As Decimal = marrDecimalCache.GetValue("FuelUsageKW", "BoilerRoom", decHashCode)
+                Dim decOverallFuelUsed As Decimal = marrDecimalCache.GetValue("FuelUsageKW", "BoilerRoom" & IsProposed.ToString, decHashCode)
                 If decOverallFuelUsed <> 0 Then Return New HeatLoad(decOverallFuelUsed, HeatLoad.Unit.KiloWatt)
                 For Each Boiler As Boiler_System.IBoiler In marrBoilers
                     If Not Boiler.IsValid Then Return New HeatLoad(Decimal.MaxValue)
                     If Not IsValidNumber(decOverallFuelUsed) Then decOverallFuelUsed = 0
                     decOverallFuelUsed += BoilerFuelEnergy(Boiler, IsProposed, Nothing).Value(HeatLoad.Unit.KiloWatt)
                 Next
-                marrDecimalCache.SetValue("FuelUsageKW", "BoilerRoom", decHashCode, decOverallFuelUsed)
+                marrDecimalCache.SetValue("FuelUsageKW", "BoilerRoom" & IsProposed.ToString, decHashCode, decOverallFuelUsed)
                 Return New HeatLoad(decOverallFuelUsed, HeatLoad.Unit.KiloWatt)
 
             Catch ex As Exception
@@ -314,13 +314,14 @@ Namespace Boiler_Room.Boilerroom_System
                         decTotalSteam += .Value(SteamProduction.Unit.MetricTonPerHour)
                         Dim outTemperature As Temperature = mobjController.CalculateBoilerFeedwaterFinalTemperature(Boiler, IsProposed)
                         If decTotalEnthalpyEnergy = 0 Then
-                            decTotalEnthalpyEnergy = Boiler.SteamProductionEnthalpy(outTemperature)
+                            decTotalEnthalpyEnergy = Boiler.SteamProductionEnthalpy(outTemperature) * .Value(SteamProduction.Unit.MetricTonPerHour)
                         Else
-                            decTotalEnthalpyEnergy = (decTotalEnthalpyEnergy + Boiler.SteamProductionEnthalpy(outTemperature) * .Value(SteamProduction.Unit.KiloPerSecond)) / (.Value(SteamProduction.Unit.KiloPerSecond) + 1)
+                            decTotalEnthalpyEnergy = decTotalEnthalpyEnergy + Boiler.SteamProductionEnthalpy(outTemperature) * .Value(SteamProduction.Unit.MetricTonPerHour)
                         End If
                     End With
                 Next
-                Return decTotalEnthalpyEnergy
+                If decTotalSteam > 0 Then decAverageEnthalpy = decTotalEnthalpyEnergy / decTotalSteam
+                Return decAverageEnthalpy
             Catch ex As Exception
                 Call ExceptionAppend(ex)
                 Return Decimal.MaxValue
