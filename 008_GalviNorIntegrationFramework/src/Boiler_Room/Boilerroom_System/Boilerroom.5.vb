@@ -356,7 +356,7 @@ Namespace Boiler_Room.Boilerroom_System
                     ' which skip invalid entries.
                     If Not _boilerInstance.IsValid Then Return New MassFlow(-1, MassFlow.Unit.MetricTonPerYear)
                     Dim _emission = BoilerAnnualCO2Emissions(_boilerInstance, IsProposed)
-                    If Not UnitUtil.AreValidNumbers(rtotEmission, _emission) Then rtotEmission = New MassFlow(0, MassFlow.Unit.MetricTonPerYear)
+                    If Not UnitUtil.AreValidNumbers(rtotEmission, _emission) Then Return New MassFlow(-1, MassFlow.Unit.MetricTonPerYear)
                     rtotEmission = rtotEmission.Add(_emission)
                 Next
 
@@ -364,7 +364,7 @@ Namespace Boiler_Room.Boilerroom_System
                     ' An invalid water heater also aborts the whole total with -1.
                     If Not _waterheaterinstance.IsValid Then Return New MassFlow(-1, MassFlow.Unit.MetricTonPerYear)
                     Dim _emission = WaterHeaterAnnualCO2Emissions(_waterheaterinstance)
-                    If Not UnitUtil.AreValidNumbers(rtotEmission, _emission) Then rtotEmission = New MassFlow(0, MassFlow.Unit.MetricTonPerYear)
+                    If Not UnitUtil.AreValidNumbers(rtotEmission, _emission) Then Return New MassFlow(-1, MassFlow.Unit.MetricTonPerYear)
                     rtotEmission = rtotEmission.Add(_emission)
                 Next
 
