@@ -230,10 +230,10 @@ Partial Public Class Boilerroom
 
             'Verify block has a feedwater stream.
             If Not txObjFeedwaterStream Is Nothing AndAlso txObjFeedwaterStream.IsValid Then
-                ' At 100 % make-up or more, the stream's own flow is not used; the room-wide
-                ' make-up flow over all streams is returned instead.
+                ' At 100 % make-up or more, the stream's own flow is not used; the stream's
+                ' make-up flow is returned instead.
                 If txObjFeedwaterStream.MakeUpPercentage >= 100 Then
-                    txDblRes = Me.FeedWaterMakeupFlow(IsProposed)
+                    txDblRes = Me.FeedWaterMakeupFlow(txObjFeedwaterStream, IsProposed)
                 Else
                     txDblRes = CType(txObjFeedwaterStream.FlowRate.Clone, MassFlow)
                 End If
