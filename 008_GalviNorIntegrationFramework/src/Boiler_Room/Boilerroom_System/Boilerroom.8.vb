@@ -315,9 +315,9 @@ Partial Public Class Boilerroom
         ' invalid marker.
         If FeedWater Is Nothing Then Return MassFlow.Null
         Dim decValid As Decimal = Decimal.MaxValue
-        ' The cache is keyed by stream name and GetHashCode(False). A cached zero reads as a miss,
+        ' The cache is keyed by case, stream name and GetHashCode(False). A cached zero reads as a miss,
         ' so a true zero makeup is recomputed on every call.
-        Dim decMakeup As Decimal = marrDecimalCache.GetValue("FeedWaterMakeupFlow", FeedWater.Name, GetHashCode(False))
+        Dim decMakeup As Decimal = marrDecimalCache.GetValue(If(Isproposed, "FeedWaterMakeupFlowProposed", "FeedWaterMakeupFlow"), FeedWater.Name, GetHashCode(False))
         If Not decMakeup = 0 Then
             Return New MassFlow(decMakeup, MassFlow.Unit.KiloPerSecond)
         End If
@@ -329,7 +329,7 @@ Partial Public Class Boilerroom
             ' Makeup is the share not returned as condensate. For example, 20 kg/s at 30 % return
             ' gives 14 kg/s, and FeedWaterCondensateFlow gives the other 6 kg/s.
             decValid = TotalFlow * (1 - FeedWater.CondensateReturnPercentage / 100)
-            marrDecimalCache.SetValue("FeedWaterMakeupFlow", FeedWater.Name, Me.GetHashCode(False), decValid)
+            marrDecimalCache.SetValue(If(Isproposed, "FeedWaterMakeupFlowProposed", "FeedWaterMakeupFlow"), FeedWater.Name, Me.GetHashCode(False), decValid)
             Return New MassFlow(decValid, MassFlow.Unit.KiloPerSecond)
         Catch ex As Exception
             UtilModule.ExceptionAppend(ex)
@@ -341,7 +341,7 @@ Partial Public Class Boilerroom
         If FeedWater Is Nothing Then Return New MassFlow(Decimal.MaxValue)
         Dim decValid As Decimal = Decimal.MaxValue
         ' As with makeup, a stored zero is treated as absent and recomputed.
-        Dim decCondReturn As Decimal = marrDecimalCache.GetValue("FeedWaterCondensateFlow", FeedWater.Name, GetHashCode(False))
+        Dim decCondReturn As Decimal = marrDecimalCache.GetValue(If(Isproposed, "FeedWaterCondensateFlowProposed", "FeedWaterCondensateFlow"), FeedWater.Name, GetHashCode(False))
         If Not decCondReturn = 0 Then
             Return New MassFlow(decCondReturn, MassFlow.Unit.KiloPerSecond)
         End If
@@ -353,7 +353,7 @@ Partial Public Class Boilerroom
             ' Condensate is the returned share of the adjusted total, for example 20 kg/s × 30 /
             ' 100 = 6 kg/s.
             decValid = TotalFlow * (FeedWater.CondensateReturnPercentage / 100)
-            marrDecimalCache.SetValue("FeedWaterCondensateFlow", FeedWater.Name, Me.GetHashCode(False), decValid)
+            marrDecimalCache.SetValue(If(Isproposed, "FeedWaterCondensateFlowProposed", "FeedWaterCondensateFlow"), FeedWater.Name, Me.GetHashCode(False), decValid)
             Return New MassFlow(decValid, MassFlow.Unit.KiloPerSecond)
         Catch ex As Exception
             UtilModule.ExceptionAppend(ex)
