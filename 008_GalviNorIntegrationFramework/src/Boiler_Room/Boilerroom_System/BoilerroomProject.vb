@@ -178,9 +178,9 @@ Namespace Boiler_Room.Boilerroom_System
 
 
                         If BRBBoiler.HasWaterHeater Or BRBBoiler.Combustion.IsUsingSteamAirPreheating = True Then
-                            ' Fuel flow is taken for a feed flow of 1 / (1 - blowdown/100) t/h.
-                            ' Example: 5% blowdown gives about 1.0526 t/h.
-                            Dim fBaseboilerFuelFlowrate As MassFlow = Me.BaseBoilerroom.BoilerFuelFlow(BRBBoiler, New MassFlow((1 / (1 - (BRBBoiler.BlowdownRate / 100))), MassFlow.Unit.MetricTonPerHour), False)
+                            ' Fuel flow is taken for a feed flow of production / (1 - blowdown/100) t/h.
+                            ' Example: 50 t/h at 5% blowdown gives about 52.63 t/h.
+                            Dim fBaseboilerFuelFlowrate As MassFlow = Me.BaseBoilerroom.BoilerFuelFlow(BRBBoiler, New MassFlow((BoilerFlowchange / (1 - (BRBBoiler.BlowdownRate / 100))), MassFlow.Unit.MetricTonPerHour), False)
 
                             If BRBBoiler.HasWaterHeater Then
                                 dblSoothblowingSteamConsumption = Me.BaseBoilerroom.WaterHeaterSteamConsumption(BRBBoiler, BRBBoiler.SteamProduced).Value(SteamProduction.Unit.MetricTonPerHour)
@@ -238,7 +238,7 @@ Namespace Boiler_Room.Boilerroom_System
 
 
                         If PRBBoiler.HasWaterHeater Or PRBBoiler.Combustion.IsUsingSteamAirPreheating = True Then
-                            Dim fProposedBoilerFuelFlowrate As MassFlow = Me.ProposedBoilerroom.BoilerFuelFlow(PRBBoiler, New MassFlow((1 / (1 - (PRBBoiler.BlowdownRate / 100))), MassFlow.Unit.MetricTonPerHour), True)
+                            Dim fProposedBoilerFuelFlowrate As MassFlow = Me.ProposedBoilerroom.BoilerFuelFlow(PRBBoiler, New MassFlow((BoilerFlowchange / (1 - (PRBBoiler.BlowdownRate / 100))), MassFlow.Unit.MetricTonPerHour), True)
 
                             If PRBBoiler.HasWaterHeater Then
                                 dblSoothblowingSteamConsumption = Me.ProposedBoilerroom.WaterHeaterSteamConsumption(PRBBoiler, PRBBoiler.SteamProduced).Value(SteamProduction.Unit.MetricTonPerHour)
@@ -279,13 +279,12 @@ Namespace Boiler_Room.Boilerroom_System
                 Dim PRBBoilerFuelFlowrateForDeaerator As New MassFlow((1 / (1 - (PRBBoilerForDeaerator.BlowdownRate / 100))), MassFlow.Unit.MetricTonPerHour)
                 Dim dblProposedBoilerFuelFlowrateForDeaerator As MassFlow = Me.ProposedBoilerroom.BoilerFuelFlow(PRBBoilerForDeaerator, PRBBoilerFuelFlowrateForDeaerator, True)
 
-                Dim BRBBoilerFuelFlowrateForDeaerator As New MassFlow((1 / (1 - (BRBBoilerForDeaerator.BlowdownRate / 100))), MassFlow.Unit.MetricTonPerHour)
+                Dim BRBBoilerFuelFlowrateForDeaerator As New MassFlow((BRBBoilerForDeaerator.mdblSteamProduced.Value(SteamProduction.Unit.MetricTonPerHour) / (1 - (BRBBoilerForDeaerator.BlowdownRate / 100))), MassFlow.Unit.MetricTonPerHour)
                 Dim dblBaseBoilerFuelFlowrateForDeaerator As MassFlow = Me.BaseBoilerroom.BoilerFuelFlow(BRBBoilerForDeaerator, BRBBoilerFuelFlowrateForDeaerator, False)
 
                 Dim PRBSteamFlowrateCausedBoilerAirPreheaterForDeaerator As Decimal = Decimal.MaxValue
 
-                ' Uses the primary boiler's actual base fuel flow, unlike the unit feed flow used
-                ' in the loop above.
+                ' Uses the primary boiler's actual base fuel flow.
                 Dim BRBSteamFlowrateCausedBoilerAirPreheaterForDeaerator As Decimal = BoilerRoomController.CalculateSteamFlowrateForAirPreheater(BRBBoilerForDeaerator.Combustion, Me.BaseBoilerroom.BoilerFuelFlow(BRBBoilerForDeaerator, False)).Value(SteamProduction.Unit.MetricTonPerHour)
 
                 Dim PRBSteamFlowrateCausedWaterHeaterForDeaerator As Decimal = Decimal.MaxValue
@@ -351,8 +350,8 @@ Namespace Boiler_Room.Boilerroom_System
                                    PRBOtherProcessSteamChanged, _
                                    BRBSteamFlowrateCausedWaterHeaterForDeaerator, BRBSteamFlowrateCausedBoilerAirPreheaterForDeaerator) Then
                     ' Base process steam minus what the proposed room already covers outside the
-                    ' primary boiler, plus the other adjustments. It is used only to seed the
-                    ' search when there is no deaerator.
+                    ' primary boiler, plus the other adjustments. It is used only to check that
+                    ' the inputs give a valid number.
                     Dim PRBProcessSteamIncreased As Decimal = BaseBoilerroom.TotalSteamToProcess(False).Value(SteamProduction.Unit.MetricTonPerHour) - _
                         PRBBoilerForDeaerator.ProcessSteamReduction.Value(SteamProduction.Unit.MetricTonPerHour) - _
                         dblProposedTotalProcessSteamIncreaed - TotalBaseSteamToDeaerators + PRBTotalDeaeratorUtilitySteam + _
@@ -430,8 +429,8 @@ Namespace Boiler_Room.Boilerroom_System
                     ' Without a deaerator for the primary boiler, no deaerator steam term enters
                     ' the balance.
                     If PRBHasDeaeratorFlag Then
-                        ' The deaerator steam and fuel-dependent terms for both starting errors
-                        ' are evaluated at the first estimate X2.
+                        ' The deaerator steam and fuel-dependent terms for the starting errors
+                        ' are evaluated at each starting point, X2 and then x3.
                         S0 = Me.ProposedBoilerroom.DeaeratorUtilitySteamUsed(PRBDeaeratorForBoiler, True, TemporaryBoilerProduction).Value(SteamProduction.Unit.MetricTonPerHour)
 
                         PRBBoilerFuelFlowrateForDeaerator = New MassFlow(X2 / (1 - (PRBBoilerForDeaerator.BlowdownRate / 100)), MassFlow.Unit.MetricTonPerHour)
@@ -449,6 +448,14 @@ Namespace Boiler_Room.Boilerroom_System
                                    dblProposedSteamUsageofFuelForDeaerator + S0 + PRBSteamFlowrateCausedWaterHeaterForDeaerator + _
                                    PRBSteamFlowrateCausedBoilerAirPreheaterForDeaerator)
 
+                        PRBBoilerFuelFlowrateForDeaerator = New MassFlow(x3 / (1 - (PRBBoilerForDeaerator.BlowdownRate / 100)), MassFlow.Unit.MetricTonPerHour)
+                        dblProposedBoilerFuelFlowrateForDeaerator = Me.ProposedBoilerroom.BoilerFuelFlow(PRBBoilerForDeaerator, PRBBoilerFuelFlowrateForDeaerator, True)
+                        PRBSteamFlowrateCausedBoilerAirPreheaterForDeaerator = BoilerRoomController.CalculateSteamFlowrateForAirPreheater(PRBBoilerForDeaerator.Combustion, dblProposedBoilerFuelFlowrateForDeaerator).Value(SteamProduction.Unit.MetricTonPerHour)
+                        PRBSteamFlowrateCausedWaterHeaterForDeaerator = Me.ProposedBoilerroom.WaterHeaterSteamConsumption(PRBBoilerForDeaerator, PRBBoilerFuelFlowrateForDeaerator).Value(SteamProduction.Unit.MetricTonPerHour)
+                        dblProposedSteamUsageofFuelForDeaerator = PRBBoilerForDeaerator.CalculatePulverizationUsage(dblProposedBoilerFuelFlowrateForDeaerator).Value(MassFlow.Unit.MetricTonPerHour)
+                        S0 = Me.ProposedBoilerroom.DeaeratorUtilitySteamUsed(PRBDeaeratorForBoiler, True, TemporaryBoilerCapacity).Value(SteamProduction.Unit.MetricTonPerHour)
+                        If Not UtilModule.AreValidNumbers(S0, PRBSteamFlowrateCausedWaterHeaterForDeaerator, PRBSteamFlowrateCausedBoilerAirPreheaterForDeaerator) Then Return 0
+
                         dblCurrentMassFlowError = x3 - (dblProductionValueNotBalance + (x3 * dblProposedSteamMakeupForDeaeratorBoiler) + _
                                    dblProposedSteamUsageofFuelForDeaerator + S0 + PRBSteamFlowrateCausedWaterHeaterForDeaerator + _
                                    PRBSteamFlowrateCausedBoilerAirPreheaterForDeaerator)
@@ -460,9 +467,19 @@ Namespace Boiler_Room.Boilerroom_System
                         PRBSteamFlowrateCausedWaterHeaterForDeaerator = Me.ProposedBoilerroom.WaterHeaterSteamConsumption(PRBBoilerForDeaerator, PRBBoilerFuelFlowrateForDeaerator).Value(SteamProduction.Unit.MetricTonPerHour)
                         dblProposedSteamUsageofFuelForDeaerator = PRBBoilerForDeaerator.CalculatePulverizationUsage(dblProposedBoilerFuelFlowrateForDeaerator).Value(MassFlow.Unit.MetricTonPerHour)
 
-                        A1 = PRBProcessSteamIncreased - (TemporaryBoilerProduction.Value(SteamProduction.Unit.MetricTonPerHour) * (1 + dblProposedSteamMakeupForDeaeratorBoiler) + dblProposedSteamUsageofFuelForDeaerator + PRBSteamFlowrateCausedWaterHeaterForDeaerator + PRBSteamFlowrateCausedBoilerAirPreheaterForDeaerator)
+                        A1 = X2 - (dblProductionValueNotBalance + (X2 * dblProposedSteamMakeupForDeaeratorBoiler) + _
+                                   dblProposedSteamUsageofFuelForDeaerator + PRBSteamFlowrateCausedWaterHeaterForDeaerator + _
+                                   PRBSteamFlowrateCausedBoilerAirPreheaterForDeaerator)
 
-                        dblCurrentMassFlowError = PRBProcessSteamIncreased - (TemporaryBoilerCapacity.Value(SteamProduction.Unit.MetricTonPerHour) * (1 + dblProposedSteamMakeupForDeaeratorBoiler) + dblProposedSteamUsageofFuelForDeaerator + PRBSteamFlowrateCausedWaterHeaterForDeaerator + PRBSteamFlowrateCausedBoilerAirPreheaterForDeaerator)
+                        PRBBoilerFuelFlowrateForDeaerator = New MassFlow(x3 / (1 - (PRBBoilerForDeaerator.BlowdownRate / 100)), MassFlow.Unit.MetricTonPerHour)
+                        dblProposedBoilerFuelFlowrateForDeaerator = Me.ProposedBoilerroom.BoilerFuelFlow(PRBBoilerForDeaerator, PRBBoilerFuelFlowrateForDeaerator, True)
+                        PRBSteamFlowrateCausedBoilerAirPreheaterForDeaerator = BoilerRoomController.CalculateSteamFlowrateForAirPreheater(PRBBoilerForDeaerator.Combustion, dblProposedBoilerFuelFlowrateForDeaerator).Value(SteamProduction.Unit.MetricTonPerHour)
+                        PRBSteamFlowrateCausedWaterHeaterForDeaerator = Me.ProposedBoilerroom.WaterHeaterSteamConsumption(PRBBoilerForDeaerator, PRBBoilerFuelFlowrateForDeaerator).Value(SteamProduction.Unit.MetricTonPerHour)
+                        dblProposedSteamUsageofFuelForDeaerator = PRBBoilerForDeaerator.CalculatePulverizationUsage(dblProposedBoilerFuelFlowrateForDeaerator).Value(MassFlow.Unit.MetricTonPerHour)
+
+                        dblCurrentMassFlowError = x3 - (dblProductionValueNotBalance + (x3 * dblProposedSteamMakeupForDeaeratorBoiler) + _
+                                   dblProposedSteamUsageofFuelForDeaerator + PRBSteamFlowrateCausedWaterHeaterForDeaerator + _
+                                   PRBSteamFlowrateCausedBoilerAirPreheaterForDeaerator)
 
                     End If
 
@@ -578,8 +595,7 @@ Namespace Boiler_Room.Boilerroom_System
                             If Not UtilModule.IsValidNumber(S0) Then Return 0
 
                             ' In both branches the loop measures the error against
-                            ' dblFixedSteamFlow. PRBProcessSteamIncreased only seeds the first
-                            ' errors in the branch without a deaerator.
+                            ' dblFixedSteamFlow, as the starting errors do.
                             dblCurrentMassFlowError = x3 - (dblFixedSteamFlow + (x3 * dblProposedSteamMakeupForDeaeratorBoiler) + _
                                        dblProposedSteamUsageofFuelForDeaerator + S0 + PRBSteamFlowrateCausedWaterHeaterForDeaerator + _
                                        PRBSteamFlowrateCausedBoilerAirPreheaterForDeaerator)
@@ -713,10 +729,13 @@ Namespace Boiler_Room.Boilerroom_System
             ' Takes the boiler at index 0 without regard to capacity. An empty proposed room
             ' leaves the name "". ProposedBoilerroom must not be Nothing.
             Me.mstrPrimaryBoilerName = ""
+            For intIndex As Integer = 0 To ProposedBoilerroom.Boilers.Count - 1
+                ProposedBoilerroom.Boilers(intIndex).IsSpecialCase = False
+            Next
             If ProposedBoilerroom.Boilers.Count > 0 Then
                 Me.mstrPrimaryBoilerName = ProposedBoilerroom.Boilers(0).Name
                 ' The flag makes the calculation treat this boiler as the primary. Flags on other
-                ' boilers are left as they are.
+                ' boilers were cleared above.
                 Me.ProposedBoilerroom.Boilers(0).IsSpecialCase = True
                 ' The controller's method is registered as the way this boiler's production is
                 ' computed.
