@@ -116,8 +116,13 @@ Namespace Boiler_Room.Boilerroom_System
         End Function
 
         Public Function BlowdownRemainingLiquidFlow(Blowdown As Blowdown_System.IBlowdown) As Decimal
-            ' This is the difference in kg/s. A -1 from either call feeds straight into it.
-            Return Me.BlowdownFlow(Blowdown).Value(MassFlow.Unit.KiloPerSecond) - Me.BlowdownFlashFlow(Blowdown)
+            ' This is the difference in kg/s. A blowdown that is not flashed has no flash flow,
+            ' and a -1 from either call gives -1.
+            Dim BlowdownFlow As MassFlow = Me.BlowdownFlow(Blowdown)
+            Dim decFlashFlow As Decimal = 0
+            If Blowdown Is Nothing OrElse Blowdown.FlashUtilisation <> enumFlashUtilisation.NotFlashed Then decFlashFlow = Me.BlowdownFlashFlow(Blowdown)
+            If UnitUtil.IsValidNumber(BlowdownFlow) = False OrElse decFlashFlow = -1 Then Return -1
+            Return BlowdownFlow.Value(MassFlow.Unit.KiloPerSecond) - decFlashFlow
         End Function
 
         Public Function BoilerEnergyExchangeInStandardEconomizer(Boiler As Boiler_System.IBoiler,
@@ -132,6 +137,7 @@ Namespace Boiler_Room.Boilerroom_System
             Dim NewReturn As New HeatLoad(-1)
 
             Try
+                mdblEnergyExchangedInStdEcono = New HeatLoad(-1)
                 NewReturn = BoilerStandardEconomizerHeatExchanger(Boiler, IsProposed).EnergyExchanged
                 ' This returns the field that BoilerStandardEconomizerHeatExchanger sets as a side
                 ' effect, not its result, so that call must run first on every path.
@@ -185,7 +191,7 @@ Namespace Boiler_Room.Boilerroom_System
             If UnitUtil.IsValidNumber(Boiler.WaterHeaterTargetTemperature) = False Then Return New SteamProduction(0, 2257, SteamProduction.Unit.MetricTonPerHour)
             Dim stFWTemp As Temperature = BoilerFeedWaterTemperatureFromDeaeratorIfPresent(Boiler)
 
-            If UnitUtil.IsValidNumber(stFWTemp) = False Then Return New SteamProduction(0, 2257, SteamProduction.Unit.MetricTonPerHour)
+            If UnitUtil.IsValidNumber(stFWTemp) = False OrElse stFWTemp.Value(Temperature.Unit.Celsius) = 0 OrElse stFWTemp.Value(Temperature.Unit.Celsius) = -1 Then Return New SteamProduction(0, 2257, SteamProduction.Unit.MetricTonPerHour)
             ' Steam needed = feedwater flow × ΔT × 4.185 / 2257. Feedwater flow is steam
             ' production grossed up by the blowdown percentage. Example: 10 t/h steam, 5%
             ' blowdown, 60→105 °C gives 10/0.95 × 45 × 4.185/2257 ≈ 0.878 t/h. A BlowdownRate of
@@ -198,7 +204,7 @@ Namespace Boiler_Room.Boilerroom_System
             If UnitUtil.IsValidNumber(Boiler.WaterHeaterTargetTemperature) = False Then Return New SteamProduction(0, 2257, SteamProduction.Unit.MetricTonPerHour)
             Dim stFWTemp As Temperature = BoilerFeedWaterTemperatureFromDeaeratorIfPresent(Boiler)
 
-            If UnitUtil.IsValidNumber(stFWTemp) = False Then Return New SteamProduction(0, 2257, SteamProduction.Unit.MetricTonPerHour)
+            If UnitUtil.IsValidNumber(stFWTemp) = False OrElse stFWTemp.Value(Temperature.Unit.Celsius) = 0 OrElse stFWTemp.Value(Temperature.Unit.Celsius) = -1 Then Return New SteamProduction(0, 2257, SteamProduction.Unit.MetricTonPerHour)
             ' Same balance as the other overload, but the feedwater flow is given directly, so
             ' there is no blowdown gross-up.
             Return New SteamProduction((SpecificFeedwaterFlow.Value(MassFlow.Unit.MetricTonPerHour) * (Boiler.WaterHeaterTargetTemperature.Value(Temperature.Unit.Celsius) - stFWTemp.Value(Temperature.Unit.Celsius))) * 4.185 / 2257, 2257, SteamProduction.Unit.MetricTonPerHour)
@@ -311,6 +317,7 @@ Namespace Boiler_Room.Boilerroom_System
                     HeatExchangerCalculationResults.LMTD = -1
                 Else
                     'HeatLoad = (Tgin(°C) - Tgout(°C)) * masse_sèche_effluent_gaz (Aggregate CP)
+                    If BFWTemp.Value(Temperature.Unit.Celsius) = -1 Then Return HeatExchangerCalculationResults
                     selHeatLoad = Boiler.BFWEnergyNeed(BFWTemp)
                     ' -1 is the default for FuelFlow and means use the boiler's own fuel flow.
                     If UsedFuelFlow = -1 Then UsedFuelFlow = BoilerFuelFlow(Boiler, IsProposed).Value(MassFlow.Unit.KiloPerSecond)
