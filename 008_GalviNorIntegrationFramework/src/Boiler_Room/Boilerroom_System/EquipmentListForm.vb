@@ -274,6 +274,7 @@ Public Class EquipmentListForm
             '--REMOVING : Removing process
             RemoveHandler objControl.Click, AddressOf Me.chkbox_Click
             mobjControls.Remove(objControl)
+            objControl.Dispose()
 
         End While
 
