@@ -259,8 +259,8 @@ Namespace Boiler_Room.Deaerator_System
             ' before it is combined.
             ldecHashcode = ldecHashcode Xor IsTemperatureSelected.GetHashCode + 23
             ldecHashcode = ldecHashcode Xor mstrFeedWaterName.GetHashCode
-            ldecHashcode = ldecHashcode Xor _Temperature.GetHashCode
-            ldecHashcode = ldecHashcode Xor _Pressure.GetHashCode
+            ldecHashcode = ldecHashcode Xor Me.Temperature.GetHashCode
+            ldecHashcode = ldecHashcode Xor Me.Pressure.GetHashCode
             ldecHashcode = ldecHashcode Xor VentEstimationMethod.GetHashCode
             ldecHashcode = ldecHashcode Xor VentDiametre.GetHashCode
             ldecHashcode = ldecHashcode Xor OrificeDiametre.GetHashCode
