@@ -103,10 +103,10 @@ Namespace Boiler_Room.Deaerator_System
                         Dim bl As Boiler_System.Boiler = DirectCast(eq, Boiler_System.Boiler)
                         ' An empty feed water name counts as unassigned, so that equipment is
                         ' listed along with the matching ones.
-                        If Not bl.HasDeaeratorInPlace And (bl.FeedWaterName.Equals(FeedWaterName) Or Util.IsNullOrEmptyString(bl.FeedWaterName)) Then lst.Add(eq.Name)
+                        If Not bl.HasDeaeratorInPlace And (Util.IsNullOrEmptyString(bl.FeedWaterName) OrElse bl.FeedWaterName.Equals(FeedWaterName)) Then lst.Add(eq.Name)
                     ElseIf eq.EquipmentType = BaseFramework.BaseEquipmentType.DEAERATOR Then
                         Dim de As Deaerator = DirectCast(eq, Deaerator)
-                        If de.FeedWaterName.Equals(FeedWaterName) Or Util.IsNullOrEmptyString(de.FeedWaterName) Then lst.Add(eq.Name)
+                        If Util.IsNullOrEmptyString(de.FeedWaterName) OrElse de.FeedWaterName.Equals(FeedWaterName) Then lst.Add(eq.Name)
                     End If
                 End If
             Next
