@@ -79,19 +79,24 @@ Partial Public Class frmDeaerator
     End Sub
 
 
+    Private mboolLayoutSuspended As Boolean
+
     Private Sub frmDeaerator_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Enter
         ' Layout stays suspended while this form's tab is hidden; it resumes and the form is
         ' refreshed only once the tab is visible.
         If Not mobjController.IsTabbedDocumentVisible(Me.Name) Then
-            Me.SuspendLayout()
+            If Not mboolLayoutSuspended Then Me.SuspendLayout()
+            mboolLayoutSuspended = True
         Else
             Me.ResumeLayout()
+            mboolLayoutSuspended = False
             RefreshForm()
         End If
     End Sub
 
     Private Sub frmDeaerator_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Me.SuspendLayout()
+        If Not mboolLayoutSuspended Then Me.SuspendLayout()
+        mboolLayoutSuspended = True
         ' Wiring handlers and setting the title happen under the loading flag; the flag is cleared
         ' before RefreshForm.
         mboolIsLoading = True
