@@ -54,6 +54,7 @@ Partial Public Class frmDiagramViewer
         Me.DrawToBitmap(bm, New Rectangle(0, 0, bm.Width, bm.Height))
         ' The image replaces whatever the clipboard held before.
         Clipboard.SetImage(bm)
+        bm.Dispose()
     End Sub
     ''' <summary>
     ''' With an air preheater, the feedwater economizer panel takes over the location of the hidden
@@ -248,6 +249,7 @@ Partial Public Class frmDiagramViewer
         Util.Form.ColorTheme.RefreshControlBackColor(themeControl, mobjController.ColorTheme)
     End Sub
     Private Sub RefreshBaseGeneralDescription()
+        Dim wasLoading As Boolean = mboolIsLoading
         ' The unit manager can return Nothing for a slot. The base unit is then used, both for the
         ' combo box and for formatting the values further down.
         Dim baseMainPressureUnit As Pressure.Unit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, 3)
@@ -258,7 +260,7 @@ Partial Public Class frmDiagramViewer
         If Not Me.ucCoolOperatingPressureUnit.ComboBox1.SelectedItem.Equals(baseMainPressureUnit) Then
             mboolIsLoading = True
             Me.ucCoolOperatingPressureUnit.ComboBox1.SelectedItem = baseMainPressureUnit
-            mboolIsLoading = False
+            mboolIsLoading = wasLoading
         End If
 
         Dim baseMainProductionUnit As SteamProduction.Unit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, 1)
@@ -266,7 +268,7 @@ Partial Public Class frmDiagramViewer
         If Not Me.UcCoolBoilerCapacityUnit.ComboBox1.SelectedItem.Equals(baseMainProductionUnit) Then
             mboolIsLoading = True
             Me.UcCoolBoilerCapacityUnit.ComboBox1.SelectedItem = baseMainProductionUnit
-            mboolIsLoading = False
+            mboolIsLoading = wasLoading
         End If
 
         Dim baseMainProduction2Unit As SteamProduction.Unit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, 2)
@@ -274,7 +276,7 @@ Partial Public Class frmDiagramViewer
         If Not Me.ucCoolSteamProductionUnit.ComboBox1.SelectedItem.Equals(baseMainProduction2Unit) Then
             mboolIsLoading = True
             Me.ucCoolSteamProductionUnit.ComboBox1.SelectedItem = baseMainProduction2Unit
-            mboolIsLoading = False
+            mboolIsLoading = wasLoading
         End If
 
         Dim baseMainSuperheatsUnit As DeltaTemperature.Unit = mobjController.UnitManager.GetUnitFor(BaseEquipmentType.BOILER, 4)
@@ -282,25 +284,25 @@ Partial Public Class frmDiagramViewer
         If Not Me.ucCoolSuperheatUnit.ComboBox1.SelectedItem.Equals(baseMainSuperheatsUnit) Then
             mboolIsLoading = True
             Me.ucCoolSuperheatUnit.ComboBox1.SelectedItem = baseMainSuperheatsUnit
-            mboolIsLoading = False
+            mboolIsLoading = wasLoading
         End If
 
         Dim baseMainProcessSteamReductionUnit As SteamProduction.Unit = Me.ucCoolProcessSteamReduction.ComboBox1.SelectedItem
         If baseMainProcessSteamReductionUnit Is Nothing Then baseMainProcessSteamReductionUnit = SteamProduction.Unit.BaseUnit
-        If Not Me.ucCoolProcessSteamReduction.ComboBox1.SelectedItem.Equals(baseMainProcessSteamReductionUnit) Then
+        If Not baseMainProcessSteamReductionUnit.Equals(Me.ucCoolProcessSteamReduction.ComboBox1.SelectedItem) Then
             mboolIsLoading = True
             Me.ucCoolProcessSteamReduction.ComboBox1.SelectedItem = baseMainProcessSteamReductionUnit
-            mboolIsLoading = False
+            mboolIsLoading = wasLoading
         End If
 
         ' Unlike the units above, this unit is read from the combo box itself rather than from the
         ' unit manager. The steam temperature below is converted to whatever unit that box shows.
         Dim baseMainSaturationTemperatureUnit As Temperature.Unit = Me.ucCoolSaturationTemperatureUnit.ComboBox1.SelectedItem
         If baseMainSaturationTemperatureUnit Is Nothing Then baseMainSaturationTemperatureUnit = Temperature.Unit.BaseUnit
-        If Not Me.ucCoolSaturationTemperatureUnit.ComboBox1.SelectedItem.Equals(baseMainSaturationTemperatureUnit) Then
+        If Not baseMainSaturationTemperatureUnit.Equals(Me.ucCoolSaturationTemperatureUnit.ComboBox1.SelectedItem) Then
             mboolIsLoading = True
             Me.ucCoolSaturationTemperatureUnit.ComboBox1.SelectedItem = baseMainSaturationTemperatureUnit
-            mboolIsLoading = False
+            mboolIsLoading = wasLoading
         End If
 
         ' The steam temperature label is only written when both the boiler and its steam
