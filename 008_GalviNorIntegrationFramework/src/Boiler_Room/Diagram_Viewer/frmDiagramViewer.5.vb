@@ -15,6 +15,7 @@ Namespace Boiler_Room.Diagram_Viewer
         ''' Proposed: general description panel. Refreshes the information displayed.
         ''' </summary>
         Private Sub RefreshProposedGeneralDescription()
+            Dim wasLoading As Boolean = mboolIsLoading
             Dim oPressureUnit As Units.Pressure.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILER, Boiler_System.enumBoiler.OperatingPressure)
             ' A missing user preference falls back to the base unit, so the value lines below
             ' always have a unit to convert to.
@@ -23,11 +24,11 @@ Namespace Boiler_Room.Diagram_Viewer
             ' The combo is written only when its unit differs, so an unchanged unit raises no
             ' selection event. SelectedItem must not be Nothing here, or the Equals call throws.
             If ucCoolOperatingPressureUnit.ComboBox1.SelectedItem.Equals(oPressureUnit) = False Then
-                ' The flag is True only while the selection is set from code. Change events raised
-                ' during the assignment see it set, and it is cleared right after.
+                ' The flag is True while the selection is set from code. Change events raised
+                ' during the assignment see it set, and it is put back as it was right after.
                 mboolIsLoading = True
                 ucCoolOperatingPressureUnit.ComboBox1.SelectedItem = oPressureUnit
-                mboolIsLoading = False
+                mboolIsLoading = wasLoading
             End If
 
             Dim oBoilerCapacityUnit As Units.SteamProduction.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILER, Boiler_System.enumBoiler.BoilerCapacity)
@@ -35,7 +36,7 @@ Namespace Boiler_Room.Diagram_Viewer
             If UcCoolBoilerCapacityUnit.ComboBox1.SelectedItem.Equals(oBoilerCapacityUnit) = False Then
                 mboolIsLoading = True
                 UcCoolBoilerCapacityUnit.ComboBox1.SelectedItem = oBoilerCapacityUnit
-                mboolIsLoading = False
+                mboolIsLoading = wasLoading
             End If
 
             Dim oSteamProductionUnit As Units.SteamProduction.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILER, Boiler_System.enumBoiler.SteamProduction)
@@ -43,7 +44,7 @@ Namespace Boiler_Room.Diagram_Viewer
             If ucCoolSteamProductionUnit.ComboBox1.SelectedItem.Equals(oSteamProductionUnit) = False Then
                 mboolIsLoading = True
                 ucCoolSteamProductionUnit.ComboBox1.SelectedItem = oSteamProductionUnit
-                mboolIsLoading = False
+                mboolIsLoading = wasLoading
             End If
 
             Dim oSuperheatUnit As Units.DeltaTemperature.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILER, Boiler_System.enumBoiler.Superheat)
@@ -51,17 +52,17 @@ Namespace Boiler_Room.Diagram_Viewer
             If ucCoolSuperheatUnit.ComboBox1.SelectedItem.Equals(oSuperheatUnit) = False Then
                 mboolIsLoading = True
                 ucCoolSuperheatUnit.ComboBox1.SelectedItem = oSuperheatUnit
-                mboolIsLoading = False
+                mboolIsLoading = wasLoading
             End If
 
             ' This unit is read back from its own combo, not from the UnitManager, so the check
             ' below only matters when that combo had no selection.
             Dim oSaturationTempUnit As GalviNor.Units.Temperature.Unit = ucCoolSaturationTemperatureUnit.ComboBox1.SelectedItem
             If oSaturationTempUnit Is Nothing Then oSaturationTempUnit = GalviNor.Units.Temperature.Unit.BaseUnit
-            If ucCoolSaturationTemperatureUnit.ComboBox1.SelectedItem.Equals(oSaturationTempUnit) = False Then
+            If oSaturationTempUnit.Equals(ucCoolSaturationTemperatureUnit.ComboBox1.SelectedItem) = False Then
                 mboolIsLoading = True
                 ucCoolSaturationTemperatureUnit.ComboBox1.SelectedItem = oSaturationTempUnit
-                mboolIsLoading = False
+                mboolIsLoading = wasLoading
             End If
 
             ' Steam temperature is shown in the saturation temperature unit with no decimals. The
@@ -109,6 +110,7 @@ Namespace Boiler_Room.Diagram_Viewer
         ''' Base: combustion efficiency panel. Refreshes the information displayed.
         ''' </summary>
         Private Sub RefreshBaseCombustionEfficiency()
+            Dim wasLoading As Boolean = mboolIsLoading
             ' Without a base boiler the panel is left exactly as it was, including units.
             If mobjBaseBoiler IsNot Nothing Then
                 Dim oTemperatureUnit As Units.Temperature.Unit = CType(mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILER, Boiler_System.enumBoiler.CombustionAirInitialTemperature), Units.Temperature.Unit)
@@ -116,7 +118,7 @@ Namespace Boiler_Room.Diagram_Viewer
                 If ucCoolCombustionAirInitialTemperatureUnit.ComboBox1.SelectedItem.Equals(oTemperatureUnit) = False Then
                     mboolIsLoading = True
                     ucCoolCombustionAirInitialTemperatureUnit.ComboBox1.SelectedItem = oTemperatureUnit
-                    mboolIsLoading = False
+                    mboolIsLoading = wasLoading
                 End If
 
                 Dim oPreheaterTemperatureUnit As Units.Temperature.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILER, Boiler_System.enumBoiler.FlueGasTempBeforeFeedwaterEcono)
@@ -124,7 +126,7 @@ Namespace Boiler_Room.Diagram_Viewer
                 If ucCoolFlueGasTemperatureBeforeFeedwaterUnit.ComboBox1.SelectedItem.Equals(oPreheaterTemperatureUnit) = False Then
                     mboolIsLoading = True
                     ucCoolFlueGasTemperatureBeforeFeedwaterUnit.ComboBox1.SelectedItem = oPreheaterTemperatureUnit
-                    mboolIsLoading = False
+                    mboolIsLoading = wasLoading
                 End If
 
                 Dim oAirHeaterTemperatureUnit As Units.Temperature.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILER, Boiler_System.enumBoiler.FluegasTemperatureBeforeAirHeater)
@@ -132,7 +134,7 @@ Namespace Boiler_Room.Diagram_Viewer
                 If ucCoolFlueGasTemperatureBeforeAirHeaterUnit.ComboBox1.SelectedItem.Equals(oAirHeaterTemperatureUnit) = False Then
                     mboolIsLoading = True
                     ucCoolFlueGasTemperatureBeforeAirHeaterUnit.ComboBox1.SelectedItem = oAirHeaterTemperatureUnit
-                    mboolIsLoading = False
+                    mboolIsLoading = wasLoading
                 End If
 
                 Dim oFinalTemperatureUnit As Units.Temperature.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILER, Boiler_System.enumBoiler.FluegasFinalTemperature)
@@ -140,7 +142,7 @@ Namespace Boiler_Room.Diagram_Viewer
                 If ucCoolFlueGasFinalTemperatureUnit.ComboBox1.SelectedItem.Equals(oFinalTemperatureUnit) = False Then
                     mboolIsLoading = True
                     ucCoolFlueGasFinalTemperatureUnit.ComboBox1.SelectedItem = oFinalTemperatureUnit
-                    mboolIsLoading = False
+                    mboolIsLoading = wasLoading
                 End If
 
                 Dim oHumidityUnit As AirSteam.Units.Humidity.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILER, Boiler_System.enumBoiler.HumidityAtInitialTemp)
@@ -148,7 +150,7 @@ Namespace Boiler_Room.Diagram_Viewer
                 If ucCoolCombustionAirHumidityUnit.ComboBox1.SelectedItem.Equals(oHumidityUnit) = False Then
                     mboolIsLoading = True
                     ucCoolCombustionAirHumidityUnit.ComboBox1.SelectedItem = oHumidityUnit
-                    mboolIsLoading = False
+                    mboolIsLoading = wasLoading
                 End If
 
                 ' The excess air combo selects the mode by its short string. The value box then
@@ -179,6 +181,7 @@ Namespace Boiler_Room.Diagram_Viewer
         ''' Proposed: combustion efficiency panel. Refreshes the information displayed.
         ''' </summary>
         Private Sub RefreshProposedCombustionEfficiency()
+            Dim wasLoading As Boolean = mboolIsLoading
             ' This fills the same unit combos and txtBase boxes as the base refresh, so whichever
             ' of the two runs last decides what the panel shows.
             If mobjProposedBoiler IsNot Nothing Then
@@ -187,7 +190,7 @@ Namespace Boiler_Room.Diagram_Viewer
                 If ucCoolCombustionAirInitialTemperatureUnit.ComboBox1.SelectedItem.Equals(oTemperatureUnit) = False Then
                     mboolIsLoading = True
                     ucCoolCombustionAirInitialTemperatureUnit.ComboBox1.SelectedItem = oTemperatureUnit
-                    mboolIsLoading = False
+                    mboolIsLoading = wasLoading
                 End If
 
                 Dim oFinalTemperatureUnit As Units.Temperature.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILER, Boiler_System.enumBoiler.FluegasFinalTemperature)
@@ -195,7 +198,7 @@ Namespace Boiler_Room.Diagram_Viewer
                 If ucCoolFlueGasFinalTemperatureUnit.ComboBox1.SelectedItem.Equals(oFinalTemperatureUnit) = False Then
                     mboolIsLoading = True
                     ucCoolFlueGasFinalTemperatureUnit.ComboBox1.SelectedItem = oFinalTemperatureUnit
-                    mboolIsLoading = False
+                    mboolIsLoading = wasLoading
                 End If
 
                 Dim oEconomizerTemperatureUnit As Units.Temperature.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILER, Boiler_System.enumBoiler.FlueGasTempBeforeFeedwaterEcono)
@@ -203,7 +206,7 @@ Namespace Boiler_Room.Diagram_Viewer
                 If ucCoolFlueGasTemperatureBeforeFeedwaterUnit.ComboBox1.SelectedItem.Equals(oEconomizerTemperatureUnit) = False Then
                     mboolIsLoading = True
                     ucCoolFlueGasTemperatureBeforeFeedwaterUnit.ComboBox1.SelectedItem = oEconomizerTemperatureUnit
-                    mboolIsLoading = False
+                    mboolIsLoading = wasLoading
                 End If
 
                 Dim oAirHeaterTemperatureUnit As Units.Temperature.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILER, Boiler_System.enumBoiler.FluegasTemperatureBeforeAirHeater)
@@ -211,7 +214,7 @@ Namespace Boiler_Room.Diagram_Viewer
                 If ucCoolFlueGasTemperatureBeforeAirHeaterUnit.ComboBox1.SelectedItem.Equals(oAirHeaterTemperatureUnit) = False Then
                     mboolIsLoading = True
                     ucCoolFlueGasTemperatureBeforeAirHeaterUnit.ComboBox1.SelectedItem = oAirHeaterTemperatureUnit
-                    mboolIsLoading = False
+                    mboolIsLoading = wasLoading
                 End If
 
                 Dim oHumidityUnit As AirSteam.Units.Humidity.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILER, Boiler_System.enumBoiler.HumidityAtInitialTemp)
@@ -219,7 +222,7 @@ Namespace Boiler_Room.Diagram_Viewer
                 If ucCoolCombustionAirHumidityUnit.ComboBox1.SelectedItem.Equals(oHumidityUnit) = False Then
                     mboolIsLoading = True
                     ucCoolCombustionAirHumidityUnit.ComboBox1.SelectedItem = oHumidityUnit
-                    mboolIsLoading = False
+                    mboolIsLoading = wasLoading
                 End If
 
                 ucCoolExcessAirUnit.ComboBox1.SelectedItem = Combustion.CombustionUtil.ExcessAirCalculationToShortString(mobjProposedBoiler.Combustion.ExcessAirCalculation)
@@ -294,6 +297,7 @@ Namespace Boiler_Room.Diagram_Viewer
         ''' Update deaerator information on base diagram
         ''' </summary>
         Private Sub RefreshBaseDeaeratorInformation()
+            Dim wasLoading As Boolean = mboolIsLoading
             'Refresh deaerator Information unit of measure 
             Dim oTemperatureUnit As Units.Temperature.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DEAERATOR, Deaerator_System.enumDeaerator.OperatingTemperature)
             ' The temperature and pressure units are settled before the base boiler is checked, so
@@ -309,7 +313,7 @@ Namespace Boiler_Room.Diagram_Viewer
             If ucCoolDeaeratorOperatingTemperatureUnit.ComboBox1.SelectedItem.Equals(oTemperatureUnit) = False Then
                 mboolIsLoading = True
                 ucCoolDeaeratorOperatingTemperatureUnit.ComboBox1.SelectedItem = oTemperatureUnit
-                mboolIsLoading = False
+                mboolIsLoading = wasLoading
             End If
 
             ' The unit is never Nothing at this point, so calling Equals on it does not depend on
@@ -317,7 +321,7 @@ Namespace Boiler_Room.Diagram_Viewer
             If oPressureUnit.Equals(ucCoolDeaeratorOperatingPressureUnit.ComboBox1.SelectedItem) = False Then
                 mboolIsLoading = True
                 ucCoolDeaeratorOperatingPressureUnit.ComboBox1.SelectedItem = oPressureUnit
-                mboolIsLoading = False
+                mboolIsLoading = wasLoading
             End If
 
             If mobjBaseBoiler IsNot Nothing Then
@@ -339,7 +343,7 @@ Namespace Boiler_Room.Diagram_Viewer
                         txtBaseDeaeratorOperatingTemperature.Text = UtilModule.FormatNumber(mobjBaseDeaerator.Temperature.Value(oTemperatureUnit), 0)
                         txtBaseDeaeratorPressure.Enabled = Not mobjBaseDeaerator.IsTemperatureSelected
                         txtBaseDeaeratorPressure.Text = UtilModule.FormatNumber(mobjBaseDeaerator.Pressure.Value(oPressureUnit), 2)
-                        mboolIsLoading = False
+                        mboolIsLoading = wasLoading
                     Else
                         ' A deaerator is named but not loaded, so both boxes are emptied and
                         ' disabled. PanelRadioBase stays enabled in this case.
@@ -348,7 +352,7 @@ Namespace Boiler_Room.Diagram_Viewer
                         txtBaseDeaeratorPressure.Enabled = False
                         txtBaseDeaeratorOperatingTemperature.Text = ""
                         txtBaseDeaeratorPressure.Text = ""
-                        mboolIsLoading = False
+                        mboolIsLoading = wasLoading
                     End If
                 Else
                     ' disable deaerator panel 
@@ -365,7 +369,7 @@ Namespace Boiler_Room.Diagram_Viewer
                     txtBaseDeaeratorOperatingTemperature.Text = ""
                     txtBaseDeaeratorPressure.Enabled = False
                     txtBaseDeaeratorPressure.Text = ""
-                    mboolIsLoading = False
+                    mboolIsLoading = wasLoading
                 End If
                 ' The label copies whatever the combo ends on, including the fallback entries.
                 LblDeaeratorName.Text = CType(cboBaseDeaeratorName.SelectedItem, String)
