@@ -104,7 +104,7 @@ Partial Public Class frmDiagramViewer
                 ' The stored value is read in the unit shown in the combo before it is compared.
                 ' If 60 °C is stored and the combo shows °C, typing "60" writes nothing and sends
                 ' no update.
-                If mustream.InitialTemperature.Value(coUnit).Equals(number) = False Then
+                If Not mustream Is Nothing AndAlso mustream.InitialTemperature.Value(coUnit).Equals(number) = False Then
                     mustream.InitialTemperature = New Temperature(number, coUnit)
                     ' A stream is pushed to the tunnel only when the text box that raised the
                     ' event is the one for that stream. The other two fields may still be written
@@ -116,7 +116,7 @@ Partial Public Class frmDiagramViewer
             End If
 
             If Decimal.TryParse(txtBaseCondensateTemperature.Text, number) Then
-                If condstream.InitialTemperature.Value(retUnit).Equals(number) = False Then
+                If Not condstream Is Nothing AndAlso condstream.InitialTemperature.Value(retUnit).Equals(number) = False Then
                     condstream.InitialTemperature = New Temperature(number, retUnit)
                     If sender Is txtBaseCondensateTemperature Then
                         mobjController.HeatRecoveryTunnel.UpdateHeatRecoveryStream(condstream, False, True)
@@ -175,7 +175,7 @@ Partial Public Class frmDiagramViewer
             ' Both tabs use the same txtBase text boxes. IsProposed only decides which boiler's
             ' streams receive the values and which flag goes to the tunnel.
             If Decimal.TryParse(txtBaseMakeUpWaterInitialTemp.Text, number) Then
-                If mustream.InitialTemperature.Value(coUnit).Equals(number) = False Then
+                If Not mustream Is Nothing AndAlso mustream.InitialTemperature.Value(coUnit).Equals(number) = False Then
                     mustream.InitialTemperature = New Temperature(number, coUnit)
                     If sender Is txtBaseMakeUpWaterInitialTemp Then
                         mobjController.HeatRecoveryTunnel.UpdateHeatRecoveryStream(mustream, True, True)
@@ -184,7 +184,7 @@ Partial Public Class frmDiagramViewer
             End If
 
             If Decimal.TryParse(txtBaseCondensateTemperature.Text, number) Then
-                If condstream.InitialTemperature.Value(retUnit).Equals(number) = False Then
+                If Not condstream Is Nothing AndAlso condstream.InitialTemperature.Value(retUnit).Equals(number) = False Then
                     condstream.InitialTemperature = New Temperature(number, retUnit)
                     If sender Is txtBaseCondensateTemperature Then
                         mobjController.HeatRecoveryTunnel.UpdateHeatRecoveryStream(condstream, True, True)
