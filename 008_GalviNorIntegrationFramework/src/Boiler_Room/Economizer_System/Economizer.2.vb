@@ -124,7 +124,7 @@ Public Class Economizers : Inherits EquipmentList(Of Economizer)
             If Not Obj Is Nothing Then
                 If (Obj.EquipmentType = BaseEquipmentType.BOILER) Then
                     Dim objBoiler As Boiler_System.Boiler = CType(Obj, Boiler_System.Boiler)
-                    If ((objBoiler.EconomizerName.Equals(EconomizerName)) And (IsNullOrEmptyString(objBoiler.EconomizerName))) Then
+                    If ((objBoiler.EconomizerName.Equals(EconomizerName)) Or (IsNullOrEmptyString(objBoiler.EconomizerName))) Then
                         listNames.Add(Obj.Name)
                     End If
                 ElseIf (Obj.EquipmentType = BaseEquipmentType.ECONOMIZER) Then
