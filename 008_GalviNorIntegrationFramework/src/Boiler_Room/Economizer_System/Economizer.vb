@@ -199,6 +199,8 @@ Public Class Economizer
         If CopyReferences Then
             mstrStreamName = Economizer.StreamName
             mstrNextEconomizer = Economizer.EconomizerName
+        Else
+            mstrStreamName = ""
         End If
         ' Assigned directly, not wrapped in a new Temperature like Tin and Tout above.
         mdecStreamMaxTemperature = Economizer.StreamMaxTemperature
@@ -328,7 +330,7 @@ Public Class Economizer
         ' Both bounds pass: 0 and 100 are valid, and -0.5 or 100.5 give a warning.
         If FluegasUsed < dblMinimumCalues Or _
             FluegasUsed > dblMaximumCalues Then
-            ErrorStack.Push(New ValidationItem(Name & NameSuffix, GetString(STR_PERCENTAGE_BETWEEN, {Util.UtilModule.FormatNumber(dblMinimumCalues, 0, Nothing), Util.UtilModule.FormatNumber(dblMaximumCalues, 0, Nothing)}), enumSeverity.Warning, 2, BaseEquipmentType.PROCESSHEATERS))
+            ErrorStack.Push(New ValidationItem(Name & NameSuffix, GetString(STR_PERCENTAGE_BETWEEN, {Util.UtilModule.FormatNumber(dblMinimumCalues, 0, Nothing), Util.UtilModule.FormatNumber(dblMaximumCalues, 0, Nothing)}), enumSeverity.Warning, 2, BaseEquipmentType.ECONOMIZER))
             IsValid = False
         End If
         ' Pushed on every call, after any warning, so it always ends up on top of the stack.
