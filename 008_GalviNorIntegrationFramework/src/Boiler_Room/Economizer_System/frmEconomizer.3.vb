@@ -18,6 +18,7 @@ Namespace Boiler_Room.Economizer_System
 #End Region
 
 #Region " Privates fields "
+        Private mboolEnterLayoutSuspended As Boolean = False
 
 #Region " Delegates "
 
@@ -223,6 +224,15 @@ Namespace Boiler_Room.Economizer_System
 
             RemoveHandler cmdAddBaseEconomizer.Click, AddressOf AddBaseEconomizer
 
+            RemoveHandler txtBaseApproachTemperature.Validating, AddressOf BaseEquipmentChanged
+            RemoveHandler txtBaseExchangerDeltaTemperature.Validating, AddressOf BaseEquipmentChanged
+            RemoveHandler chkBaseHasLoop.Click, AddressOf BaseCboEquipmentChanged
+            RemoveHandler cboBaseEconomizerType.SelectedValueChanged, AddressOf BaseCboEquipmentChanged
+            RemoveHandler txtBaseApproachTemperature.KeyPress, AddressOf BaseKey_Pressed
+            RemoveHandler txtBaseExchangerDeltaTemperature.KeyPress, AddressOf BaseKey_Pressed
+            RemoveHandler txtBaseFluegasUsed.Validating, AddressOf BaseEquipmentChanged
+            RemoveHandler txtBaseFluegasUsed.KeyPress, AddressOf BaseKey_Pressed
+
             ' Update form when equipment checkbox is clicked
             RemoveHandler ProposedConnectors.StatusChanged, AddressOf BoilerList_StatusChanged
             RemoveHandler ProposedEconomizers.StatusChanged, AddressOf mEconomizerListForm_StatusChanged
@@ -235,6 +245,15 @@ Namespace Boiler_Room.Economizer_System
 
             ' Add proposed
             RemoveHandler cmdAddProposedEconomizer.Click, AddressOf AddProposedEconomizer
+
+            RemoveHandler txtProposedApproachTemperature.Validating, AddressOf ProposedEquipmentChanged
+            RemoveHandler txtProposedExchangerDeltaTemperature.Validating, AddressOf ProposedEquipmentChanged
+            RemoveHandler chkProposedHasLoop.Click, AddressOf ProposedCboEquipmentChanged
+            RemoveHandler cboProposedEconomizerType.SelectedValueChanged, AddressOf ProposedCboEquipmentChanged
+            RemoveHandler txtProposedApproachTemperature.KeyPress, AddressOf ProposedKey_Pressed
+            RemoveHandler txtProposedExchangerDeltaTemperature.KeyPress, AddressOf ProposedKey_Pressed
+            RemoveHandler txtProposedFluegasUsed.Validating, AddressOf ProposedEquipmentChanged
+            RemoveHandler txtProposedFluegasUsed.KeyPress, AddressOf ProposedKey_Pressed
 
             ' Show help on mouse enter
             RemoveHandler cmdHelpBoilerConnectedToCondensingEconomizer.MouseEnter, AddressOf ShowHandCursor
@@ -373,8 +392,12 @@ Namespace Boiler_Room.Economizer_System
             If Not mobjController.IsTabbedDocumentVisible(Me.Name) Then
                 ' While the tab is hidden, layout stays suspended and nothing is refreshed. Layout
                 ' resumes and the form refreshes only once the tab is visible.
-                SuspendLayout()
+                If Not mboolEnterLayoutSuspended Then
+                    SuspendLayout()
+                    mboolEnterLayoutSuspended = True
+                End If
             Else
+                mboolEnterLayoutSuspended = False
                 ResumeLayout()
                 RefreshForm()
             End If
