@@ -148,6 +148,7 @@ Partial Public Class frmEconomizer
         'Validate form content
         ValidateForm(Nothing)
         mboolIsLoading = False
+        ResumeLayout()
     End Sub
 #End Region
 #Region " Implements IBoilerLinkForm "
@@ -465,6 +466,8 @@ Partial Public Class frmEconomizer
         ' Each opening creates a new dialog, and its handler is attached to that dialog alone.
         AddHandler frmHx.NTUCalculatorChanged, AddressOf NTUCalculatorChanged
         frmHx.ShowDialog()
+        RemoveHandler frmHx.NTUCalculatorChanged, AddressOf NTUCalculatorChanged
+        frmHx.Dispose()
     End Sub
     Private Sub NTUCalculatorChanged(ByVal NTUCalculator As NTUCalculator)
         If NTUCalculator Is Nothing Then Exit Sub
