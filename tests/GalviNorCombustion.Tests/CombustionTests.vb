@@ -59,6 +59,39 @@ Public Class CombustionTests
     End Sub
 
     <Fact>
+    Public Sub ExcessAir_FromWetO2Reading()
+        Dim boiler As New Combustion.Combustion("Boiler")
+        boiler.ExcessAirCalculation = Combustion.ExcessAirCalculation.O2InFlueGasWet
+        boiler.FlueGasO2Percentage = 3D
+        boiler.CalculateFuelPropertiesRatios()
+        Dim excessAir As Decimal = boiler.ExcessAir
+
+        ' The solved excess air must give back the wet reading with the flue-gas water at that
+        ' excess air: O2 dry = 0.2682 N2 EA / (100 + EA), O2 wet = O2 dry / (1 + humidity).
+        Dim m = boiler.Fuel.Properties.CalculateMolarRatios()
+        Dim o = m.OxygenRequirements
+        Dim dry As Decimal = m.MolCarbon + o.NitrogenFromAir + m.MolNitrogen + o.TotalStochio * excessAir / 79.05D * 20.95D / 100
+        Dim n2 As Decimal = (o.NitrogenFromAir + m.MolNitrogen) / dry * 100
+        Dim o2Wet As Decimal = 0.2682D * n2 * excessAir / (100 + excessAir) / (1 + boiler.Fluegas.FlueGasAbsoluteHumidity)
+        Assert.Equal(3D, o2Wet, 2)
+    End Sub
+
+    <Fact>
+    Public Sub AirHeaterRecovery_FromAirInletTemperature()
+        ' Economizer air preheating to 100 °C, no steam preheating: the air enters at its initial
+        ' temperature (25 °C).
+        Dim boiler As New Combustion.Combustion("Boiler")
+        boiler.IsUsingEconomizerAirPreheating = True
+        boiler.EconomizerAirPreheatingFinalTemperatureSelected = Combustion.EconomizerAirPreheatingFinalTemperatureSelection.AirTemperature
+        boiler.EconomizerAirPreheatingAirTemperature = New Temperature(100, Temperature.Unit.Celsius)
+
+        Dim air As New AirSteam.AirProperties
+        Dim h As Decimal = boiler.AirAbsoluteHumidity
+        Dim expected As Decimal = boiler.Fluegas.RatioDryAirMassFlow * (air.EnthalpyAbsoluteHumidity(100, h) - air.EnthalpyAbsoluteHumidity(boiler.InitialTemperature.Value(Temperature.Unit.Celsius), h))
+        Assert.Equal(expected, boiler.CalculateEnergyAirHeaterHeatRecoveyRatio().Value(HeatLoad.Unit.KiloWatt), 6)
+    End Sub
+
+    <Fact>
     Public Sub FlueGasDewPoint()
         ' 0.1 kg water / kg dry gas: vapour pressure 0.1 / (0.622 + 0.1) x 101.325 = 14.03 kPa.
         Dim gas As New Combustion.FlueGasProperties(New Temperature(180, Temperature.Unit.Celsius), 0.1D, New MassFlow(1, MassFlow.Unit.KiloPerSecond))
@@ -117,6 +150,18 @@ Public Class CombustionTests
         Assert.Equal(mixHHV, mixBack.HHV.Value(LatentHeat.Unit.KiloJouleKilo), 3)
         Fuels.RemoveCustomFuel(custom.ID)
         Fuels.RemoveCustomFuel(mix.ID)
+    End Sub
+
+    <Fact>
+    Public Sub FlowMix_RemovedFuelLeavesTheComposition()
+        Dim mix As New MixedFuelFlow("Gas and oil flows")
+        mix.AddUpdateFuel(Fuels.NaturalGas, New VolumeFlowLiquid(1, Fuels.NaturalGas.Density, AbstractVolumeFlow.Unit.KiloPerSecond))
+        mix.AddUpdateFuel(Fuels.Oil2, New VolumeFlowLiquid(1, Fuels.Oil2.Density, AbstractVolumeFlow.Unit.KiloPerSecond))
+        ' A zero flow removes the oil, so the mix is natural gas alone.
+        mix.AddUpdateFuel(Fuels.Oil2, New VolumeFlowLiquid(0, Fuels.Oil2.Density, AbstractVolumeFlow.Unit.KiloPerSecond))
+        Assert.Equal(1, mix.MixList.Count)
+        Assert.Equal(Fuels.NaturalGas.Properties.Carbon, mix.Properties.Carbon)
+        Assert.Equal(Fuels.NaturalGas.Properties.Hydrogen, mix.Properties.Hydrogen)
     End Sub
 
 End Class
