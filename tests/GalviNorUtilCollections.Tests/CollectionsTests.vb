@@ -84,6 +84,17 @@ Public Class CollectionsTests
     End Sub
 
     <Fact>
+    Public Sub LinkedList_MovesAnItemPastEqualOnes()
+        Dim list As New SerializableLinkedList(Of String)
+        list.Add("a")
+        list.Add("a")
+        list.Add("b")
+        list.DownOneLevel("b")
+        Assert.Equal({"a", "b", "a"}, list.Cast(Of String).ToArray())
+        Assert.Equal(3, list.Count)
+    End Sub
+
+    <Fact>
     Public Sub LinkedList_RoundTripsThroughSerialization()
         Dim list As New SerializableLinkedList(Of String)
         list.Add("x")
