@@ -30,10 +30,9 @@ Public MustInherit Class AbstractVolumeFlow
             Return Me(mobjCurrentUnit)
         End Get
         Set(value As Decimal)
-            ' The number is stored as given, as kg/s, with no conversion from the current
-            ' unit. The getter returns it converted to the current unit, so a number set here
-            ' reads back unchanged only while the unit is kg/s.
-            mdecValueBaseUnit = value
+            ' The number is read in the current unit and converted to kg/s with the flow's
+            ' density, as the constructor converts it.
+            mdecValueBaseUnit = CType(mobjCurrentUnit, Unit).ToBaseUnitDensity(value, mobjDensity)
         End Set
     End Property
 
