@@ -55,4 +55,28 @@ Public Class UnitsTests
         Assert.Equal("klb/h", New MassFlow(Setting.ImperialUnits.MassFlowUnit).CurrentUnitSymbol)
     End Sub
 
+    <Fact>
+    Public Sub MassFlowInKilopoundsPerHourReadsBackFromXml()
+        ' The project file holds a measure as its value in the current unit and the unit's
+        ' denotation; klb/h is the imperial preset's mass flow unit.
+        Dim objSerializer As New Xml.Serialization.XmlSerializer(GetType(MassFlow))
+        Dim objWriter As New IO.StringWriter()
+        objSerializer.Serialize(objWriter, New MassFlow(2D, MassFlow.Unit.KiloPoundsPerHour))
+        Dim objRead As MassFlow = CType(objSerializer.Deserialize(New IO.StringReader(objWriter.ToString())), MassFlow)
+
+        Assert.Equal("klb/h", objRead.CurrentUnitSymbol)
+        Assert.Equal(2D, Math.Round(objRead.Value(MassFlow.Unit.KiloPoundsPerHour), 4))
+    End Sub
+
+    <Fact>
+    Public Sub SteamFlowsAddWithTheirFlowWeightedEnthalpy()
+        Dim objA As New SteamProduction(10D, 2800D, SteamProduction.Unit.MetricTonPerHour)
+        Dim objB As New SteamProduction(30D, 2600D, SteamProduction.Unit.MetricTonPerHour)
+
+        Dim objTotal As SteamProduction = objA.Add(objB)
+
+        Assert.Equal(40D, Math.Round(objTotal.Value(SteamProduction.Unit.MetricTonPerHour), 6))
+        Assert.Equal(2650D, Math.Round(objTotal.Enthalpie, 6))
+    End Sub
+
 End Class
