@@ -90,4 +90,56 @@ Public Class BaseFrameworkTests
         Assert.True(objInputs.Rows.Count > 1)
     End Sub
 
+    ''' <summary>
+    ''' A collapsed panel that its anchors widen (its form grows) opens again at the height it had.
+    ''' </summary>
+    <Fact>
+    Public Sub CollapsiblePanel_WidenedWhileCollapsed_OpensAtItsHeight()
+        Using objPanel As New CustomControl.ucCollapsiblePanel()
+            objPanel.Size = New System.Drawing.Size(300, 200)
+            objPanel.IsExpanded = False
+            objPanel.Width = 400
+
+            objPanel.IsExpanded = True
+
+            Assert.Equal(200, objPanel.Height)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' A results line with a sub-line, opened: a unit picked on the sub-line reaches the line's
+    ''' listener (the form keeping the choice) once, also after the line was shown again.
+    ''' </summary>
+    <Fact>
+    Public Sub LineNode_UnitPickedOnASubLine_ReachesTheLineOnce()
+        Dim objNode As New CustomControl.MeasureLineNode("Steam", GalviNor.Units.SteamProduction.Unit.MetricTonPerHour,
+                                                         New GalviNor.Units.SteamProduction(10D), New GalviNor.Units.SteamProduction(12D), 1, "Steam production")
+        objNode.UnitsList = GalviNor.Units.SteamProduction.Unit.BaseUnit.Grouping(1)
+        Dim objSubNode As New CustomControl.MeasureLineNode("B1", GalviNor.Units.SteamProduction.Unit.MetricTonPerHour,
+                                                            New GalviNor.Units.SteamProduction(10D), New GalviNor.Units.SteamProduction(12D), 1, "Steam production")
+        objSubNode.UnitsList = GalviNor.Units.SteamProduction.Unit.BaseUnit.Grouping(1)
+        objSubNode.Tag = 35
+        objNode.Nodes.Add(objSubNode)
+        Dim lstTags As New List(Of Integer)
+
+        Using objForm As New System.Windows.Forms.Form()
+            Dim objLine As New CustomControl.ucLineNode(objNode)
+            AddHandler objLine.UnitChanged, Sub(Unit, Tag) lstTags.Add(Tag)
+            objForm.Controls.Add(objLine)
+            objForm.Show()
+            objLine.IsExpanded = True
+            Dim objSubLine As CustomControl.ucLineNode = objLine.Controls.Find("FlowLayoutPanel", False).Single().Controls.OfType(Of CustomControl.ucLineNode)().Single()
+            Dim objCombo As System.Windows.Forms.ComboBox = CType(objSubLine.Controls.Find("ComboBox1", True).Single(), System.Windows.Forms.ComboBox)
+
+            objCombo.SelectedIndex = If(objCombo.SelectedIndex = 0, 1, 0)
+            Assert.Equal({35}, lstTags)
+
+            ' Shown again twice, as a refresh of the results does.
+            objLine.RefreshControl()
+            objLine.RefreshControl()
+            objCombo.SelectedIndex = If(objCombo.SelectedIndex = 0, 1, 0)
+            Assert.Equal({35, 35}, lstTags)
+        End Using
+    End Sub
+
 End Class
