@@ -153,6 +153,7 @@ Namespace Boiler_Room.FlashCondenser_System
             Dim frmHxDefinition As New frmHxDefinition(mobjProposedFlashCondenser.NTUCalculator)
             AddHandler frmHxDefinition.NTUCalculatorChanged, AddressOf NTUCalculatorChanged
             frmHxDefinition.ShowDialog()
+            frmHxDefinition.Dispose()
         End Sub
         Private Sub NTUCalculatorChanged(ByVal NTUCalculator As NTUCalculator)
             If NTUCalculator Is Nothing Then Return
