@@ -115,6 +115,7 @@ Partial Public Class frmCoolingSystem
             ' dialog is open reach NTUCalculatorChanged.
             AddHandler form.NTUCalculatorChanged, AddressOf NTUCalculatorChanged
             form.ShowDialog()
+            form.Dispose()
         End If
 
     End Sub
