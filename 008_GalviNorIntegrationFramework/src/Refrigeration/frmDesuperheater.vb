@@ -928,6 +928,7 @@ Public Class frmDesuperheater
         Dim frm As frmHxDefinition = New frmHxDefinition(mobjProposedEquip.NTUCalculator)
         AddHandler frm.NTUCalculatorChanged, AddressOf NTUCalculatorChanged
         frm.ShowDialog()
+        frm.Dispose()
     End Sub
 
     ''' <summary>
