@@ -1070,6 +1070,7 @@ Partial Public Class frmOilcooler
             ' click.
             AddHandler frm.NTUCalculatorChanged, AddressOf NTUCalculatorChanged
             frm.ShowDialog()
+            frm.Dispose()
         End If
 
     End Sub
