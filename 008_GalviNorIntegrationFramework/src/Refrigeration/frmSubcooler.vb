@@ -932,6 +932,7 @@ Public Class frmSubcooler
 
         AddHandler myForm.NTUCalculatorChanged, AddressOf NTUCalculatorChanged
         myForm.ShowDialog()
+        myForm.Dispose()
     End Sub
 
 #End Region
