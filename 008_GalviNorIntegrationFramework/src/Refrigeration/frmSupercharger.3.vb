@@ -467,6 +467,7 @@ Partial Public Class frmSupercharger : Inherits AUtilityEquipmentForm : Implemen
         AddHandler L_frmHxDefinition.NTUCalculatorChanged, AddressOf NTUCalculatorChanged
 
         L_frmHxDefinition.ShowDialog()
+        L_frmHxDefinition.Dispose()
     End Sub
 
     Public Overrides Sub ShowHelp(ByVal sender As System.Object, ByVal e As System.EventArgs)
