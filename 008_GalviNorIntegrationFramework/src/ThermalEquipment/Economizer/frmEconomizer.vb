@@ -1007,6 +1007,7 @@ Public Class frmEconomizer
         AddHandler frm.NTUCalculatorChanged, AddressOf NTUCalculatorChanged
 
         frm.ShowDialog()
+        frm.Dispose()
     End Sub
 
     Private Sub NTUCalculatorChanged(ByVal NTUCalculator As GalviNor.Integration.Framework.HeatExchange.HeatExchanger.NTU.NTUCalculator)
