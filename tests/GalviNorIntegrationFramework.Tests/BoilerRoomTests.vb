@@ -116,6 +116,50 @@ Public Class BoilerRoomTests
         Assert.True(objResults.EnergyInLiquid.Value(HeatLoad.Unit.KiloWatt) > 0D)
     End Sub
 
+    ''' <summary>
+    ''' A new blowdown, as AddNewBlowdown creates it, sends its flash to other heat recovery and recovers
+    ''' its liquid, so the heat-recovery module is offered both as heating equipment.
+    ''' </summary>
+    <Fact>
+    Public Sub Blowdown_NewBlowdownsFlashAndLiquidOfferedForHeatRecovery()
+        Dim objController As BoilerRoomController = Nothing
+        NewBoilerRoom(objController)
+        Dim objBlowdown As New Blowdown("BL1", 0, 0, True, "", "", Nothing, "", enumFlashUtilisation.OtherHeatRecovery, True)
+        objController.Project.BaseBoilerroom.Blowdowns.Add(objBlowdown)
+        objController.Project.BaseBoilerroom.UpdateNames()
+        BaseBoiler(objController).BlowdownName = "BL1"
+
+        Dim lstNames As New List(Of String)
+        For Each objExchanger As Framework.HeatExchange.Stream.Exchanger.AHRExchanger In objController.GenerateAvailableHeatingEquipments(False)
+            lstNames.Add(CType(objExchanger, Framework.HeatExchange.Stream.Exchanger.EquipmentExchanger).Equipment.Name)
+        Next
+
+        Assert.Equal({objBlowdown.BlowdownFlash.Name, objBlowdown.BlowdownLiquid.Name}, lstNames)
+    End Sub
+
+    ''' <summary>
+    ''' Two blowdowns in the room, B1's BL1 the first: its temperature before heat recovery edited after its
+    ''' results were shown, the flash it gives follows the edit.
+    ''' </summary>
+    <Fact>
+    Public Sub Blowdown_EditOfTheFirstOfTwoBlowdownsIsRecalculated()
+        Dim objController As BoilerRoomController = Nothing
+        NewBoilerRoom(objController)
+        Dim objBlowdown As New Blowdown("BL1", 0, 0, True, "", "", Nothing, "", enumFlashUtilisation.OtherHeatRecovery, True)
+        objController.Project.BaseBoilerroom.Blowdowns.Add(objBlowdown)
+        objController.Project.BaseBoilerroom.Blowdowns.Add(New Blowdown("BL2", 0, 0, True, "", "", Nothing, "", enumFlashUtilisation.OtherHeatRecovery, True))
+        objController.Project.BaseBoilerroom.UpdateNames()
+        BaseBoiler(objController).BlowdownName = "BL1"
+        objBlowdown.TemperatureBeforeHeatRecovery = New Temperature(190D, Temperature.Unit.Celsius)
+        Dim decFlashAt190 As Decimal = objController.BlowdownCalculateActualResults(objBlowdown, True, False).EnergyInFlash.Value(HeatLoad.Unit.KiloWatt)
+
+        objBlowdown.TemperatureBeforeHeatRecovery = New Temperature(150D, Temperature.Unit.Celsius)
+        Dim decFlashAt150 As Decimal = objController.BlowdownCalculateActualResults(objBlowdown, True, False).EnergyInFlash.Value(HeatLoad.Unit.KiloWatt)
+
+        ' Less flash steam from water at 150 degC than at 190 degC.
+        Assert.True(decFlashAt150 < decFlashAt190, decFlashAt150 & " < " & decFlashAt190)
+    End Sub
+
     <Fact>
     Public Sub Deaerator_OnItsFeedwater_HeatsTheBoilersFeedwater()
         Dim objController As BoilerRoomController = Nothing
