@@ -11,6 +11,7 @@ Imports GalviNor.Integration.Framework.Boiler_Room.Deaerator_System
 Imports GalviNor.Integration.Framework.Boiler_Room.Economizer_System
 Imports GalviNor.Integration.Framework.Boiler_Room.FlashCondenser_System
 Imports GalviNor.Integration.Framework.Boiler_Room.WaterHeater_System
+Imports GalviNor.Integration.Framework.HeatExchange.HeatExchanger
 Imports GalviNor.Units
 
 ''' <summary>
@@ -224,6 +225,32 @@ Public Class BoilerRoomTests
     End Sub
 
     <Fact>
+    Public Sub FlashCondensers_GroupedForThePinchKeepTheirDuty()
+        Dim objController As BoilerRoomController = Nothing
+        NewBoilerRoom(objController)
+        ' FC1's flowrate is known (the heat recovery sets it to the flash steam flow), FC2's not yet.
+        Dim objFC1 As New FlashCondenser("FC1")
+        objFC1.Flowrate = objFC1.SteamFlow.Value(SteamProduction.Unit.KiloPerSecond)
+        objController.Project.BaseBoilerroom.FlashCondensers.Add(objFC1)
+        objController.Project.BaseBoilerroom.FlashCondensers.Add(New FlashCondenser("FC2"))
+        objController.Project.BaseBoilerroom.UpdateNames()
+        ' The pinch analysis takes the room's exchangers and groups the two flash condensers'.
+        Dim objExchangers As ExchangerList = objController.GenerateHeatExchangers(False)
+        Dim objGroup As New ExchangerList()
+        objGroup.Add(objExchangers.Find("FC1"))
+        objGroup.Add(objExchangers.Find("FC2"))
+
+        Dim objResult As structExchanger = objController.CalculateGroupFlashCondenser(objGroup, False)
+
+        ' Both condensers' duty (5 t/h of flash steam at 110 degC each), at FC1's 110 degC.
+        Assert.Equal(objExchangers.Find("FC1").Duty + objExchangers.Find("FC2").Duty, objResult.Duty, 3)
+        Assert.Equal(110D, objResult.HotInitialTemperature, 3)
+        ' A group of FC2 alone has no flowrate to weight its temperature by: no result, the group keeps its own.
+        objGroup.Remove("FC1")
+        Assert.Equal(0D, objController.CalculateGroupFlashCondenser(objGroup, False).Duty)
+    End Sub
+
+    <Fact>
     Public Sub HotWaterHeater_EfficiencyAndFuel()
         Dim objController As BoilerRoomController = Nothing
         NewBoilerRoom(objController)
@@ -269,6 +296,25 @@ Public Class BoilerRoomTests
         objBoiler.OperatingHours = 5000D
         objController.CopyEquipmentProposedToBase("B1", False)
         Assert.Equal(5000D, BaseBoiler(objController).OperatingHours)
+    End Sub
+
+    <Fact>
+    Public Sub FeedwaterFinalTemperature_EachRoomItsOwn()
+        Dim objController As BoilerRoomController = Nothing
+        NewBoilerRoom(objController)
+        objController.CopyBaseToProposed(True)
+        ' The proposed B1 gets a feedwater heater that brings its water to 80 degC.
+        Dim objProposedBoiler As Boiler = objController.Project.ProposedBoilerroom.Boilers.Find("B1")
+        objProposedBoiler.HasWaterHeater = True
+        objProposedBoiler.WaterHeaterTargetTemperature = New Temperature(80D, Temperature.Unit.Celsius)
+        objProposedBoiler.ValidateEquipment("")
+
+        ' The boiler forms ask for each room's B1 in turn.
+        Dim decBase As Decimal = objController.CalculateBoilerFeedwaterFinalTemperature(BaseBoiler(objController), False).Value(Temperature.Unit.Celsius)
+        Dim decProposed As Decimal = objController.CalculateBoilerFeedwaterFinalTemperature(objProposedBoiler, True).Value(Temperature.Unit.Celsius)
+
+        Assert.Equal(objController.Project.ProposedBoilerroom.BoilerFeedWaterFinalTemp(objProposedBoiler, True).Value(Temperature.Unit.Celsius), decProposed, 3)
+        Assert.NotEqual(decBase, decProposed)
     End Sub
 
     <Fact>
