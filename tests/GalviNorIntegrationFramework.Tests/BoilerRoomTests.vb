@@ -188,6 +188,58 @@ Public Class BoilerRoomTests
         Assert.True(objResults.InletTemperature.Value(Temperature.Unit.Celsius) < objDeaerator.Temperature.Value(Temperature.Unit.Celsius))
     End Sub
 
+    ''' <summary>
+    ''' A deaerator venting 2 kg per tonne of feedwater: its steam use is the same whether or not the
+    ''' boiler's production is handed in (B1 is no special case), the vent counted once.
+    ''' </summary>
+    <Fact>
+    Public Sub Deaerator_SteamUsedCountsItsVentOnce()
+        Dim objController As BoilerRoomController = Nothing
+        NewBoilerRoom(objController)
+        Dim objRoom As Boilerroom = objController.Project.BaseBoilerroom
+        Dim objDeaerator As New Deaerator("D1")
+        objDeaerator.VentEstimationMethod = VentFlowEstimation.TwoKilo
+        objRoom.Deaerators.Add(objDeaerator)
+        objRoom.UpdateNames()
+        BaseBoiler(objController).DeaeratorName = "D1"
+        BaseBoiler(objController).HasDeaeratorInPlace = True
+
+        Dim decSteam As Decimal = objRoom.DeaeratorTotalSteamUsed(objDeaerator, False).Value(SteamProduction.Unit.KiloPerHour)
+        Dim decWithProduction As Decimal = objRoom.DeaeratorTotalSteamUsed(objDeaerator, False, BaseBoiler(objController).SteamProduced).Value(SteamProduction.Unit.KiloPerHour)
+
+        Assert.True(decSteam > 0D)
+        Assert.Equal(decSteam, decWithProduction, 3)
+    End Sub
+
+    ''' <summary>
+    ''' Two boilers, each on its own feed water with no condensate returned (100 % make-up): the
+    ''' room's feed water flow is the two boilers' feed water.
+    ''' </summary>
+    <Fact>
+    Public Sub FeedWaterTotalFlow_TwoMakeUpOnlyFeedWaters()
+        Dim objController As BoilerRoomController = Nothing
+        NewBoilerRoom(objController)
+        Dim objRoom As Boilerroom = objController.Project.BaseBoilerroom
+        Dim objB2 As New Boiler("B2")
+        objRoom.Boilers.Add(objB2)
+        objRoom.UpdateNames()
+        objB2.ValidateEquipment("")
+        Dim decBoilers As Decimal = 0D
+        For Each objBoiler As Boiler In {BaseBoiler(objController), objB2}
+            ' The boiler form's new feed water (name box answered), then its make-up share.
+            Using AnswerName("FW" & objBoiler.Name)
+                objController.AddNewFeedWater()
+            End Using
+            objBoiler.FeedWaterName = "FW" & objBoiler.Name
+            Dim objStream As Framework.HeatExchange.Stream.BoilerStreams.FeedwaterStream = objController.HeatRecoveryTunnel.GetFeedwaterStream("FW" & objBoiler.Name, False)
+            objStream.MakeUpPercentage = 100D
+            objController.HeatRecoveryTunnel.UpdateHeatRecoveryStream(objStream, False, True)
+            decBoilers += objBoiler.BoilerFeedWaterFlow.Value(AbstractVolumeFlow.Unit.KiloPerSecond)
+        Next
+
+        Assert.Equal(decBoilers, objRoom.FeedWaterTotalFlowRate(False).Value(MassFlow.Unit.KiloPerSecond), 3)
+    End Sub
+
     <Fact>
     Public Sub CondensingEconomizer_OnTheBoilersFlueGas()
         Dim objController As BoilerRoomController = Nothing
