@@ -32,6 +32,7 @@ Partial Public Class frmDiagramViewer
     ''' </summary>
     ''' <remarks></remarks>
     Private Sub RefreshProposedDeaeratorInformation()
+        Dim wasLoading As Boolean = mboolIsLoading
         'Update the unit
         Dim lobjTemperatureUnit As Units.Temperature.Unit
         ' If no unit is configured for the variable, the base unit of the quantity is used.
@@ -58,13 +59,13 @@ Partial Public Class frmDiagramViewer
         If Not (ucCoolDeaeratorOperatingTemperatureUnit.ComboBox1.SelectedItem.Equals(lobjTemperatureUnit)) Then
             mboolIsLoading = True
             ucCoolDeaeratorOperatingTemperatureUnit.ComboBox1.SelectedItem = lobjTemperatureUnit
-            mboolIsLoading = False
+            mboolIsLoading = wasLoading
         End If
         ' The unit is never Nothing here because of the fallback above, so Equals is called on it.
         If Not lobjPressureUnit.Equals(ucCoolDeaeratorOperatingPressureUnit.ComboBox1.SelectedItem) Then
             mboolIsLoading = True
             ucCoolDeaeratorOperatingPressureUnit.ComboBox1.SelectedItem = lobjPressureUnit
-            mboolIsLoading = False
+            mboolIsLoading = wasLoading
         End If
         'Update the values
         If mobjProposedBoiler IsNot Nothing Then
@@ -86,7 +87,7 @@ Partial Public Class frmDiagramViewer
                     txtBaseDeaeratorOperatingTemperature.Text = FormatNumber(mobjProposedDeaerator.Temperature.Value(lobjTemperatureUnit), 0)
                     txtBaseDeaeratorPressure.Enabled = Not mobjProposedDeaerator.IsTemperatureSelected
                     txtBaseDeaeratorPressure.Text = FormatNumber(mobjProposedDeaerator.Pressure.Value(lobjPressureUnit), 2)
-                    mboolIsLoading = False
+                    mboolIsLoading = wasLoading
 
                 Else
                     mboolIsLoading = True
@@ -96,7 +97,7 @@ Partial Public Class frmDiagramViewer
                     txtBaseDeaeratorOperatingTemperature.Text = ""
                     txtBaseDeaeratorPressure.Text = ""
 
-                    mboolIsLoading = False
+                    mboolIsLoading = wasLoading
                 End If
             Else
                 mboolIsLoading = True
@@ -111,7 +112,7 @@ Partial Public Class frmDiagramViewer
                 txtBaseDeaeratorOperatingTemperature.Text = ""
                 txtBaseDeaeratorPressure.Enabled = False
                 txtBaseDeaeratorPressure.Text = ""
-                mboolIsLoading = False
+                mboolIsLoading = wasLoading
             End If
 
             ' The label follows the combo selection even when the combo was not changed above.
@@ -162,6 +163,7 @@ Partial Public Class frmDiagramViewer
     ''' </summary>
     ''' <remarks></remarks>
     Private Sub ReloadBaseFeedwaterInformation()
+        Dim wasLoading As Boolean = mboolIsLoading
         If mobjBaseBoiler Is Nothing Then Exit Sub
         'Reload the feedwater
         Dim lstrName As String = ""
@@ -186,7 +188,7 @@ Partial Public Class frmDiagramViewer
         If Not (MakeUpTemperatureUnit.Equals(ucCoolMakeupWaterInitialTemperature.ComboBox1.SelectedItem)) Then
             mboolIsLoading = True
             ucCoolMakeupWaterInitialTemperature.ComboBox1.SelectedItem = MakeUpTemperatureUnit
-            mboolIsLoading = False
+            mboolIsLoading = wasLoading
         End If
         Dim CondensateReturnTemperatureUnit As Units.Temperature.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILER, CInt(Boiler_System.enumBoiler.CondensateReturnTemperature))
         If CondensateReturnTemperatureUnit Is Nothing Then
@@ -195,7 +197,7 @@ Partial Public Class frmDiagramViewer
         If Not (CondensateReturnTemperatureUnit.Equals(ucCoolCondensateReturnTemperature.ComboBox1.SelectedItem)) Then
             mboolIsLoading = True
             ucCoolCondensateReturnTemperature.ComboBox1.SelectedItem = CondensateReturnTemperatureUnit
-            mboolIsLoading = False
+            mboolIsLoading = wasLoading
         End If
 
         ' With no feedwater name, the inputs are cleared and disabled and the method returns
@@ -265,6 +267,7 @@ Partial Public Class frmDiagramViewer
     ''' </summary>
     ''' <remarks></remarks>
     Private Sub ReloadProposedFeedwaterInformation()
+        Dim wasLoading As Boolean = mboolIsLoading
         If mobjProposedBoiler Is Nothing Then Exit Sub
         'Reload the feedwater
         Dim lstrName As String = ""
@@ -289,7 +292,7 @@ Partial Public Class frmDiagramViewer
         If Not (MakeUpTemperatureUnit.Equals(ucCoolMakeupWaterInitialTemperature.ComboBox1.SelectedItem)) Then
             mboolIsLoading = True
             ucCoolMakeupWaterInitialTemperature.ComboBox1.SelectedItem = MakeUpTemperatureUnit
-            mboolIsLoading = False
+            mboolIsLoading = wasLoading
         End If
         Dim CondensateReturnTemperatureUnit As Units.Temperature.Unit = mobjController.UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.BOILER, CInt(Boiler_System.enumBoiler.CondensateReturnTemperature))
         If CondensateReturnTemperatureUnit Is Nothing Then
@@ -298,7 +301,7 @@ Partial Public Class frmDiagramViewer
         If Not (CondensateReturnTemperatureUnit.Equals(ucCoolCondensateReturnTemperature.ComboBox1.SelectedItem)) Then
             mboolIsLoading = True
             ucCoolCondensateReturnTemperature.ComboBox1.SelectedItem = CondensateReturnTemperatureUnit
-            mboolIsLoading = False
+            mboolIsLoading = wasLoading
         End If
         If IsNullOrEmptyString(lstrName) Then
             txtBaseMakeUpWaterInitialTemp.Enabled = False
