@@ -400,6 +400,48 @@ Public Class BoilerRoomTests
         Assert.True(objController.ContainForm(ResourcesUtil.GetString(1033)))
     End Sub
 
+    ''' <summary>
+    ''' The proposed room, a copy of the base, has the same primary boiler: it still produces 25 t/h when
+    ''' it takes steam to pulverize its fuel (0.2 kg per kg of fuel), as much in both rooms.
+    ''' </summary>
+    <Fact>
+    Public Sub CopyBaseToProposed_PrimaryBoilerPulverizingItsFuelKeepsItsProduction()
+        Dim objController As BoilerRoomController = Nothing
+        NewBoilerRoom(objController)
+        BaseBoiler(objController).PulverizationRatio = 0.2D
+
+        objController.CopyBaseToProposed(True)
+
+        Dim objProposedBoiler As Boiler = objController.Project.ProposedBoilerroom.Boilers.Find("B1")
+        Assert.Equal(25D, objProposedBoiler.SteamProduced.Value(SteamProduction.Unit.MetricTonPerHour), 2)
+    End Sub
+
+    ''' <summary>
+    ''' A second boiler, B2 (25 t/h), preheats its combustion air with steam, to 80 degC in the base and
+    ''' to 120 degC in the proposed room: the proposed primary boiler, B1, makes up the extra steam that
+    ''' B2's preheater takes at B2's production.
+    ''' </summary>
+    <Fact>
+    Public Sub ProposedPrimaryBoiler_MakesUpTheSteamOfAnotherBoilersAirPreheater()
+        Dim objController As BoilerRoomController = Nothing
+        NewBoilerRoom(objController)
+        Dim objBoiler As New Boiler("B2")
+        objController.Project.BaseBoilerroom.Boilers.Add(objBoiler)
+        objController.Project.BaseBoilerroom.UpdateNames()
+        objBoiler.Combustion.IsUsingSteamAirPreheating = True
+        objBoiler.Combustion.SteamAirPreheatingFinalTemperature = New Temperature(80D, Temperature.Unit.Celsius)
+        objBoiler.ValidateEquipment("")
+        objController.CopyBaseToProposed(True)
+        Dim objProposed As Boilerroom = objController.Project.ProposedBoilerroom
+        objProposed.Boilers.Find("B2").Combustion.SteamAirPreheatingFinalTemperature = New Temperature(120D, Temperature.Unit.Celsius)
+        objProposed.ResetCalcul()
+
+        Dim decBase As Decimal = objController.Project.BaseBoilerroom.CombustionAirPreheatingSteamConsumption(objBoiler, False).Value(SteamProduction.Unit.MetricTonPerHour)
+        Dim decProposed As Decimal = objProposed.CombustionAirPreheatingSteamConsumption(objProposed.Boilers.Find("B2"), True).Value(SteamProduction.Unit.MetricTonPerHour)
+        Assert.True(decProposed > decBase + 0.1D)
+        Assert.Equal(25D + decProposed - decBase, objProposed.Boilers.Find("B1").SteamProduced.Value(SteamProduction.Unit.MetricTonPerHour), 2)
+    End Sub
+
     <Fact>
     Public Sub LoadAllEquipment_BuildsEveryEquipmentsForm()
         Dim objController As BoilerRoomController = Nothing
