@@ -404,7 +404,7 @@ Namespace Boiler_Room.Boilerroom_System
                         Dim boilerEnergy = BoilerEnergyExchangeInStandardEconomizer(bInstance, IsProposed).Value(HeatLoad.Unit.KiloWatt)
                         ' An invalid boiler result returns zero kW, not the -1 sentinel, so
                         ' callers can tell a failed exchange from invalid input.
-                        If Not AreValidNumbers(totalEnergy, boilerEnergy) Then
+                        If Not AreValidNumbers(totalEnergy, boilerEnergy) OrElse boilerEnergy = -1 Then
                             Return New HeatLoad(0, HeatLoad.Unit.KiloWatt)
                         End If
                         totalEnergy += boilerEnergy
