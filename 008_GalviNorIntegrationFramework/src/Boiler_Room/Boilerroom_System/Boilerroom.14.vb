@@ -281,7 +281,7 @@ Namespace Boiler_Room.Boilerroom_System
                 decSteamTemperature = BoilerFeedWaterTemperatureFromDeaeratorIfPresent(Boiler).Value(Temperature.Unit.Celsius)
             End If
 
-            If UtilModule.IsValidNumber(decSteamTemperature) = False Then
+            If UtilModule.IsValidNumber(decSteamTemperature) = False OrElse decSteamTemperature = -1 Then
                 Return New HeatLoad(0.0, HeatLoad.Unit.KiloWatt)
             End If
             ' A zero feedwater temperature is replaced by 106 °C rather than being used as 0 °C.
