@@ -619,37 +619,37 @@ Namespace ThermalEquipment.Direct_Furnace
         ''' </summary>
         Public Function ToString(Optional FormatProvider As IFormatProvider = Nothing) As String
             ' Builds one text line per result, with each value shown to six decimals and lines
-            ' ended by Constants.CR.
+            ' ended by Constants.LF.
             Dim strText As String = ""
-            strText = strText & "Molar flowrate of CO2 in the stack, mole/sec =" & UtilModule.FormatNumber(mdecN_CO2_MolarFlowrate_FlueGases, 6, FormatProvider) & Constants.CR
-            strText = strText & "Molar flowrate of N2 in the stack, mole/sec =" & UtilModule.FormatNumber(mdecN_N2_MolarFlowrate_FlueGases, 6, FormatProvider) & Constants.CR
-            strText = strText & "Molar flowrate of SO2 in the stack, mole/sec =" & UtilModule.FormatNumber(mdecN_SO2_MolarFlowrate_FlueGases, 6, FormatProvider) & Constants.CR
+            strText = strText & "Molar flowrate of CO2 in the stack, mole/sec =" & UtilModule.FormatNumber(mdecN_CO2_MolarFlowrate_FlueGases, 6, FormatProvider) & Constants.LF
+            strText = strText & "Molar flowrate of N2 in the stack, mole/sec =" & UtilModule.FormatNumber(mdecN_N2_MolarFlowrate_FlueGases, 6, FormatProvider) & Constants.LF
+            strText = strText & "Molar flowrate of SO2 in the stack, mole/sec =" & UtilModule.FormatNumber(mdecN_SO2_MolarFlowrate_FlueGases, 6, FormatProvider) & Constants.LF
 
-            strText = strText & "Molar flowrate of H2O in the stack, mole/sec =" & UtilModule.FormatNumber(mdecN_H2O_MolarFlowrate_FlueGases, 6, FormatProvider) & Constants.CR
-            strText = strText & "Molar flowrate of Air infiltrating into the furnace in the stack, mole/sec =" & UtilModule.FormatNumber(mdecN_InfiltratedAir_MolarFlowrate, 6, FormatProvider) & Constants.CR
-            strText = strText & "Molar flowrate of dry flue gases in the stack, mole/sec =" & UtilModule.FormatNumber(mdecN_TotalDryFlueGases_MolarFlowrate, 6, FormatProvider) & Constants.CR
-            strText = strText & "Molar flowrate of humid flue gases in the stack, mole/sec. =" & UtilModule.FormatNumber(mdecN_TotalHumidFlueGases_MolarFlowrate, 6, FormatProvider) & Constants.CR
+            strText = strText & "Molar flowrate of H2O in the stack, mole/sec =" & UtilModule.FormatNumber(mdecN_H2O_MolarFlowrate_FlueGases, 6, FormatProvider) & Constants.LF
+            strText = strText & "Molar flowrate of Air infiltrating into the furnace in the stack, mole/sec =" & UtilModule.FormatNumber(mdecN_InfiltratedAir_MolarFlowrate, 6, FormatProvider) & Constants.LF
+            strText = strText & "Molar flowrate of dry flue gases in the stack, mole/sec =" & UtilModule.FormatNumber(mdecN_TotalDryFlueGases_MolarFlowrate, 6, FormatProvider) & Constants.LF
+            strText = strText & "Molar flowrate of humid flue gases in the stack, mole/sec. =" & UtilModule.FormatNumber(mdecN_TotalHumidFlueGases_MolarFlowrate, 6, FormatProvider) & Constants.LF
 
-            strText = strText & "Molar flowrate of O2 in the stack, mole/sec =" & UtilModule.FormatNumber(mdecN_O2_MolarFlowrate_FlueGases, 6, FormatProvider) & Constants.CR
-            strText = strText & "Molar fraction of O2 in flue gases, dry basis =" & UtilModule.FormatNumber(mdecX_O2_FlueGases_Dry, 6, FormatProvider) & Constants.CR
-            strText = strText & "Molar fraction of O2 in flue gases, humid basis =" & UtilModule.FormatNumber(mdecX_O2_FlueGases_Humid, 6, FormatProvider) & Constants.CR
+            strText = strText & "Molar flowrate of O2 in the stack, mole/sec =" & UtilModule.FormatNumber(mdecN_O2_MolarFlowrate_FlueGases, 6, FormatProvider) & Constants.LF
+            strText = strText & "Molar fraction of O2 in flue gases, dry basis =" & UtilModule.FormatNumber(mdecX_O2_FlueGases_Dry, 6, FormatProvider) & Constants.LF
+            strText = strText & "Molar fraction of O2 in flue gases, humid basis =" & UtilModule.FormatNumber(mdecX_O2_FlueGases_Humid, 6, FormatProvider) & Constants.LF
 
-            strText = strText & "Molar fraction of N2 in flue gases, dry basis =" & UtilModule.FormatNumber(mdecX_N2_FlueGases_Dry, 6, FormatProvider) & Constants.CR
-            strText = strText & "Molar fraction of N2 in flue gases, humid basis =" & UtilModule.FormatNumber(mdecX_N2_FlueGases_Humid, 6, FormatProvider) & Constants.CR
+            strText = strText & "Molar fraction of N2 in flue gases, dry basis =" & UtilModule.FormatNumber(mdecX_N2_FlueGases_Dry, 6, FormatProvider) & Constants.LF
+            strText = strText & "Molar fraction of N2 in flue gases, humid basis =" & UtilModule.FormatNumber(mdecX_N2_FlueGases_Humid, 6, FormatProvider) & Constants.LF
 
-            strText = strText & "Molar fraction of CO2 in flue gases, dry basis =" & UtilModule.FormatNumber(mdecX_CO2_FlueGases_Dry, 6, FormatProvider) & Constants.CR
-            strText = strText & "Molar fraction of CO2 in flue gases, humid basis =" & UtilModule.FormatNumber(mdecX_CO2_FlueGases_Humid, 6, FormatProvider) & Constants.CR
-            strText = strText & "X_H2O_FlueGases_Dry=" & UtilModule.FormatNumber(mdecX_H2O_FlueGases_Dry, 6, FormatProvider) & Constants.CR
-            strText = strText & "Molar fraction of H2O in flue gases, humid basis =" & UtilModule.FormatNumber(mdecX_H2O_FlueGases_Humid, 6, FormatProvider) & Constants.CR
-            strText = strText & "Molar flowrate of CO in the stack, mole/sec =" & UtilModule.FormatNumber(mdecN_CO_MolarFlowrate_FlueGases, 6, FormatProvider) & Constants.CR
-            strText = strText & "Molar fraction of CO in flue gases, dry basis =" & UtilModule.FormatNumber(mdecX_CO_FlueGases_Dry, 6, FormatProvider) & Constants.CR
-            strText = strText & "Molar fraction of CO in flue gases, humid basis =" & UtilModule.FormatNumber(mdecX_CO_FlueGases_Humid, 6, FormatProvider) & Constants.CR
+            strText = strText & "Molar fraction of CO2 in flue gases, dry basis =" & UtilModule.FormatNumber(mdecX_CO2_FlueGases_Dry, 6, FormatProvider) & Constants.LF
+            strText = strText & "Molar fraction of CO2 in flue gases, humid basis =" & UtilModule.FormatNumber(mdecX_CO2_FlueGases_Humid, 6, FormatProvider) & Constants.LF
+            strText = strText & "X_H2O_FlueGases_Dry=" & UtilModule.FormatNumber(mdecX_H2O_FlueGases_Dry, 6, FormatProvider) & Constants.LF
+            strText = strText & "Molar fraction of H2O in flue gases, humid basis =" & UtilModule.FormatNumber(mdecX_H2O_FlueGases_Humid, 6, FormatProvider) & Constants.LF
+            strText = strText & "Molar flowrate of CO in the stack, mole/sec =" & UtilModule.FormatNumber(mdecN_CO_MolarFlowrate_FlueGases, 6, FormatProvider) & Constants.LF
+            strText = strText & "Molar fraction of CO in flue gases, dry basis =" & UtilModule.FormatNumber(mdecX_CO_FlueGases_Dry, 6, FormatProvider) & Constants.LF
+            strText = strText & "Molar fraction of CO in flue gases, humid basis =" & UtilModule.FormatNumber(mdecX_CO_FlueGases_Humid, 6, FormatProvider) & Constants.LF
 
-            strText = strText & "Molar flowrate of H2 in the stack, mole/sec =" & UtilModule.FormatNumber(mdecN_H2_MolarFlowrate_FlueGases, 6, FormatProvider) & Constants.CR
-            strText = strText & "Molar fraction of H2 in flue gases, dry basis =" & UtilModule.FormatNumber(mdecX_H2_FlueGases_Dry, 6, FormatProvider) & Constants.CR
-            strText = strText & "Molar fraction of H2 in flue gases, humid basis =" & UtilModule.FormatNumber(mdecX_H2_FlueGases_Humid, 6, FormatProvider) & Constants.CR
-            strText = strText & "Molar fraction of SO2 in flue gases, dry basis =" & UtilModule.FormatNumber(mdecX_SO2_FlueGases_Dry, 6, FormatProvider) & Constants.CR
-            strText = strText & "Molar fraction of SO2 in flue gases, humid basis =" & UtilModule.FormatNumber(mdecX_SO2_FlueGases_Humid, 6, FormatProvider) & Constants.CR
+            strText = strText & "Molar flowrate of H2 in the stack, mole/sec =" & UtilModule.FormatNumber(mdecN_H2_MolarFlowrate_FlueGases, 6, FormatProvider) & Constants.LF
+            strText = strText & "Molar fraction of H2 in flue gases, dry basis =" & UtilModule.FormatNumber(mdecX_H2_FlueGases_Dry, 6, FormatProvider) & Constants.LF
+            strText = strText & "Molar fraction of H2 in flue gases, humid basis =" & UtilModule.FormatNumber(mdecX_H2_FlueGases_Humid, 6, FormatProvider) & Constants.LF
+            strText = strText & "Molar fraction of SO2 in flue gases, dry basis =" & UtilModule.FormatNumber(mdecX_SO2_FlueGases_Dry, 6, FormatProvider) & Constants.LF
+            strText = strText & "Molar fraction of SO2 in flue gases, humid basis =" & UtilModule.FormatNumber(mdecX_SO2_FlueGases_Humid, 6, FormatProvider) & Constants.LF
 
             Return strText
         End Function
