@@ -206,4 +206,25 @@ Public Class CompressionTests
         objController.ShowGlobalResults()
     End Sub
 
+    <Fact>
+    Public Sub CoolingSystemsCompressorList_EmptiedKeepsNoRow()
+        ' The cooling system form's list of compressors: C1 shown, then the list set again without it.
+        Dim ucList As New CustomControl.CheckedCompressedAirList()
+        ucList.AllItems = New Dictionary(Of String, StructCoolingSystemLink) From {
+            {"C1", New StructCoolingSystemLink With {.Name = "C1", .Tout = New Temperature(32D, Temperature.Unit.Celsius)}}}
+        Assert.Contains(CheckBoxesOf(ucList), Function(c) c.Text = "C1")
+
+        ucList.AllItems = New Dictionary(Of String, StructCoolingSystemLink)
+        Assert.DoesNotContain(CheckBoxesOf(ucList), Function(c) c.Text = "C1")
+    End Sub
+
+    Private Shared Function CheckBoxesOf(Parent As Control) As List(Of CheckBox)
+        Dim lstBoxes As New List(Of CheckBox)
+        For Each objControl As Control In Parent.Controls
+            If TypeOf objControl Is CheckBox Then lstBoxes.Add(CType(objControl, CheckBox))
+            lstBoxes.AddRange(CheckBoxesOf(objControl))
+        Next
+        Return lstBoxes
+    End Function
+
 End Class
