@@ -168,7 +168,7 @@ Public Class MeasureLineNode
             MyBase.TopicLinked = value.TopicLinked
             MyBase.TopicVisible = value.TopicVisible
             MyBase.UnitVisible = value.UnitVisible
-            MyBase.Nodes = value.Nodes
+            MyBase.Nodes = If(value.Nodes Is Nothing, Nothing, New List(Of AbstractLineNode)(value.Nodes))
 
             Me.mstrUnitType = value.mstrUnitType
             Me.munitBase = value.Base
@@ -421,7 +421,7 @@ Public Class StringLineNode
             MyBase.TopicLinked = value.TopicLinked
             MyBase.TopicVisible = value.TopicVisible
             MyBase.UnitVisible = value.UnitVisible
-            MyBase.Nodes = value.Nodes
+            MyBase.Nodes = If(value.Nodes Is Nothing, Nothing, New List(Of AbstractLineNode)(value.Nodes))
 
             MyBase.UnitVisible = value.UnitVisible
             Me.mstrUnit = value.Unit
