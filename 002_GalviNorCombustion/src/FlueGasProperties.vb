@@ -233,14 +233,10 @@ Imports AirSteam
 
         If result.DryGasFlow.Value(MassFlow.Unit.KiloPerSecond) <> 0D Then
             result.Humidity = (value1.DryGasFlow.Value(MassFlow.Unit.KiloPerSecond) * value1.Humidity + value2.DryGasFlow.Value(MassFlow.Unit.KiloPerSecond) * value2.Humidity) / result.DryGasFlow.Value(MassFlow.Unit.KiloPerSecond)
-        Else
-            result.Humidity = 0D
-        End If
-
-        ' As with the humidity, a zero total flow gives 0 °C, matching CalculateDewPoint.
-        If result.DryGasFlow.Value(MassFlow.Unit.KiloPerSecond) <> 0D Then
             result.GasTemperature = New Temperature((value1.DryGasFlow.Value(MassFlow.Unit.KiloPerSecond) * value1.GasTemperature.Value(Temperature.Unit.Celsius) + value2.DryGasFlow.Value(MassFlow.Unit.KiloPerSecond) * value2.GasTemperature.Value(Temperature.Unit.Celsius)) / result.DryGasFlow.Value(MassFlow.Unit.KiloPerSecond), Temperature.Unit.Celsius)
         Else
+            ' A zero total flow gives humidity 0 and 0 °C, matching CalculateDewPoint.
+            result.Humidity = 0D
             result.GasTemperature = New Temperature(0D, Temperature.Unit.Celsius)
         End If
 

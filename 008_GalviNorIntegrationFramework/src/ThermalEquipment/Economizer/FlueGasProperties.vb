@@ -182,17 +182,14 @@ Namespace ThermalEquipment.Economizer
     Public Shared Operator +(ByVal value1 As FlueGasProperties, ByVal value2 As FlueGasProperties) As FlueGasProperties
         Dim output As New FlueGasProperties
         output.Flow1 = value1.Flow1.Add(value2.Flow1)
-        ' Humidity is flow-weighted: 1 kg/s at 0.04 and 3 kg/s at 0.08 give 0.07. Like the
-        ' temperature below, two zero flows give 0, matching CalculateDewPoint.
+        ' Humidity is flow-weighted: 1 kg/s at 0.04 and 3 kg/s at 0.08 give 0.07. Temperature is
+        ' flow-weighted in °C: 1 kg/s at 100 °C and 3 kg/s at 200 °C give 175 °C. Two zero flows
+        ' give 0 for both, matching CalculateDewPoint.
         If output.Flow1.Value(MassFlow.Unit.KiloPerSecond) <> 0 Then
             output.Humidity = ((value1.Flow1.Value(MassFlow.Unit.KiloPerSecond) * value1.Humidity) + (value2.Flow1.Value(MassFlow.Unit.KiloPerSecond) * value2.Humidity)) / output.Flow1.Value(MassFlow.Unit.KiloPerSecond)
-        Else
-            output.Humidity = 0D
-        End If
-        ' Temperature is flow-weighted in °C: 1 kg/s at 100 °C and 3 kg/s at 200 °C give 175 °C.
-        If output.Flow1.Value(MassFlow.Unit.KiloPerSecond) <> 0 Then
             output.Temperature = New Temperature(((value1.Flow1.Value(MassFlow.Unit.KiloPerSecond) * value1.Temperature.Value(Temperature.Unit.Celsius)) + (value2.Flow1.Value(MassFlow.Unit.KiloPerSecond) * value2.Temperature.Value(Temperature.Unit.Celsius))) / output.Flow1.Value(MassFlow.Unit.KiloPerSecond), Temperature.Unit.Celsius)
         Else
+            output.Humidity = 0D
             output.Temperature = New Temperature(0D, Temperature.Unit.Celsius)
         End If
         Return output
