@@ -187,11 +187,8 @@ Public Class Arrow
         ' The gradient rectangle is the whole control, not the arrow's bounds, so the colour range
         ' runs across the full client area. A control with zero width or height makes
         ' LinearGradientBrush throw.
-        Dim objGradientBrush As New Drawing2D.LinearGradientBrush( _
-            New Point(0, 0), New Point(100, 100), Me.mobjColor1, Me.mobjColor2)
-        objGradientBrush.Dispose()
         ' on défini nous meme le rectangle de départ du gradient (TopLeft et buttomRight)
-        objGradientBrush = New Drawing2D.LinearGradientBrush( _
+        Dim objGradientBrush As New Drawing2D.LinearGradientBrush( _
                 New Rectangle(0, 0, Me.Width, Me.Height), mobjColor1, mobjColor2, Me.mobjGradientDirection)
         ' Remplit la région avec le dégradé
         e.Graphics.FillRegion(objGradientBrush, objRegion)
