@@ -78,15 +78,8 @@ Public Class Surface
         Else
             Dim equivalent As Surface
             equivalent = CType(value, Surface)
-            If Not Me.mdecValueBaseUnit.Equals(equivalent.mdecValueBaseUnit) Then
-                Return False
-            ElseIf Me.mobjCurrentUnit.Equals(equivalent.mobjCurrentUnit) Then
-                '-> ne marche pas sur Pocket PC, a cause de l'instanciation des objets static meme 
-                'resultat avec les 2 objets & method eguals car la methode instancie..
-                Return True
-            Else
-                Return True
-            End If
+            ' Equal areas are equal whatever unit each one is shown in.
+            Return Me.mdecValueBaseUnit.Equals(equivalent.mdecValueBaseUnit)
         End If
     End Function
 #End Region
