@@ -321,8 +321,6 @@ Public Class CheckedCompressedAirList
 
         If Not boolGoodTag Then
             DisposeRows()
-            SplitContainer2.Panel1.Controls.Clear()
-            SplitContainer2.Panel2.Controls.Clear()
             cknNameDic = New Dictionary(Of String, CheckBox)
         End If
 
