@@ -348,7 +348,7 @@ Public Class FlashCondenser
             Return False
         ElseIf Not mdecLiquidflow.Equals( objTest.LiquidFlow ) Then
             Return False
-        ElseIf Not mdecSteamFlow.Equals( objTest.SteamFlow ) Then
+        ElseIf Not SteamFlow.Equals( objTest.SteamFlow ) Then
             Return False
         ElseIf Not mdblTemperatureBeforeFlash.Equals( objTest.TemperatureBeforeFlash ) Then
             Return False
@@ -378,7 +378,7 @@ Public Class FlashCondenser
         intHash = intHash Xor menumFlashUtilisation.GetHashCode
         intHash = intHash Xor mstrFlashStreamName.GetHashCode
         intHash = intHash Xor mdecLiquidflow.GetHashCode
-        intHash = intHash Xor mdecSteamFlow.GetHashCode
+        intHash = intHash Xor SteamFlow.GetHashCode
         intHash = intHash Xor mdblTemperatureBeforeFlash.GetHashCode
         ' + binds tighter than Xor, so the Boolean hash, 1 for True and 0 for False, is offset
         ' first. The hash is Xored with 24 when two-phase and with 23 otherwise.
@@ -531,10 +531,10 @@ Public Class FlashCondenser
             If UtilModule.IsValidNumber( LiquidTemperatureBeforeFlash ) And
                UnitUtil.IsValidNumber( objFlash.SteamFlow ) And
                objFlash.TemperatureBeforeFlash.Value( Temperature.Unit.Celsius ) > 100 Then
-                ' The latent heat is taken at the pipe temperature, unlike SteamEnthalpie, which
-                ' uses 100. The product is taken as kW, so 2 kg/s with a latent-heat difference of
+                ' The latent heat is taken at 100, the condensing temperature at atmospheric
+                ' pressure, as in SteamEnthalpie. The product is taken as kW, so 2 kg/s with a latent-heat difference of
                 ' 2000 gives 4000 kW.
-                Return New HeatLoad( ( SteamPro.EnthalpyGasSaturated( LiquidTemperatureBeforeFlash ) - SteamPro.EnthalpyLiquidSaturated( LiquidTemperatureBeforeFlash ) ) * objFlash.SteamFlow.Value( SteamProduction.Unit.KiloPerSecond ), HeatLoad.Unit.KiloWatt )
+                Return New HeatLoad( ( SteamPro.EnthalpyGasSaturated( 100 ) - SteamPro.EnthalpyLiquidSaturated( 100 ) ) * objFlash.SteamFlow.Value( SteamProduction.Unit.KiloPerSecond ), HeatLoad.Unit.KiloWatt )
             Else
                 Return New HeatLoad( Decimal.MaxValue )
             End If
