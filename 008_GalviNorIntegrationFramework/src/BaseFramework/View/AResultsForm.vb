@@ -39,6 +39,8 @@ Namespace BaseFramework.View
 
 #End Region
 
+        Private mboolIsLayoutSuspended As Boolean = False
+
         ''' <summary>
         ''' While the equipment tab is hidden, layout stays suspended. Once the tab is visible,
         ''' layout resumes, the form takes focus and the results refresh if flagged.
@@ -47,9 +49,11 @@ Namespace BaseFramework.View
             If mobjController Is Nothing Then Exit Sub
 
             If Not mobjController.IsEquipmentTabVisibile(Me.Name) Then
-                Me.SuspendLayout()
+                If Not mboolIsLayoutSuspended Then Me.SuspendLayout()
+                mboolIsLayoutSuspended = True
             Else
                 Me.ResumeLayout()
+                mboolIsLayoutSuspended = False
                 mobjController.FormFocus(Me)
                 If mboolMustBeRefresh Then RefreshResults()
             End If
@@ -57,6 +61,7 @@ Namespace BaseFramework.View
 
         Protected Sub OnFormLoad(sender As Object, e As EventArgs) Handles Me.Load
             Me.SuspendLayout()
+            mboolIsLayoutSuspended = True
             mboolMustBeRefresh = True
         End Sub
 

@@ -327,19 +327,24 @@ Partial Public Class frmBlowdown
     End Sub
 
 
+    Private mboolIsLayoutSuspended As Boolean = False
+
     Private Sub frmBlowdown_Enter(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Enter
         ' Layout is held while the tab is hidden and resumed with a full refresh once it becomes
         ' visible.
         If Not mobjController.IsTabbedDocumentVisible(Me.Name) Then
-            Me.SuspendLayout()
+            If Not mboolIsLayoutSuspended Then Me.SuspendLayout()
+            mboolIsLayoutSuspended = True
         Else
             Me.ResumeLayout()
+            mboolIsLayoutSuspended = False
             RefreshForm()
         End If
     End Sub
 
     Private Sub frmBlowdown_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         Me.SuspendLayout()
+        mboolIsLayoutSuspended = True
 
         ' Handlers are attached before the controls are filled, so the changes made while filling
         ' must be ignored through mboolIsLoading.

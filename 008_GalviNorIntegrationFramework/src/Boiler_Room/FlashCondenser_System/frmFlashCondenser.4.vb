@@ -342,18 +342,24 @@ Partial Class frmFlashCondenser
     End Sub
 
 
+    Private mboolIsLayoutSuspended As Boolean = False
+
     ''' <summary>
     ''' Entry while the tab is hidden leaves layout suspended and skips the refresh. Layout is
     ''' resumed and the form refreshed only on an entry while visible.
     ''' </summary>
     Private Sub frmFlashCondenser_Enter(sender As System.Object, e As System.EventArgs) Handles Me.Enter
         If Not mobjController.IsTabbedDocumentVisible(Me.Name) Then
-            Me.SuspendLayout()
+            If Not mboolIsLayoutSuspended Then
+                Me.SuspendLayout()
+                mboolIsLayoutSuspended = True
+            End If
 
             Exit Sub
         End If
 
         Me.ResumeLayout()
+        mboolIsLayoutSuspended = False
 
         RefreshForm()
     End Sub
@@ -362,6 +368,7 @@ Partial Class frmFlashCondenser
         ' Layout is not resumed in Load. It stays suspended until frmFlashCondenser_Enter resumes
         ' it.
         Me.SuspendLayout()
+        mboolIsLayoutSuspended = True
 
         ' The handlers are attached before the combos are filled, so this flag is what stops
         ' filling from being treated as edits.

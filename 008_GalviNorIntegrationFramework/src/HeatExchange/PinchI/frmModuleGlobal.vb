@@ -818,6 +818,8 @@ Public Class frmModuleGlobal
     End Sub
 
 
+    Private mboolIsLayoutSuspended As Boolean = False
+
     ''' <summary>
     ''' Layout stays suspended while this form's tab is not the visible document, and resumes only
     ''' when the form is entered as the visible tab.
@@ -825,11 +827,13 @@ Public Class frmModuleGlobal
     Private Sub Form_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Enter
 
         If Not mobjController.MainController.IsTabbedDocumentVisible(UcEquipmentBar1.Title) Then
-            Me.SuspendLayout()
+            If Not mboolIsLayoutSuspended Then Me.SuspendLayout()
+            mboolIsLayoutSuspended = True
             Exit Sub
         End If
 
         Me.ResumeLayout()
+        mboolIsLayoutSuspended = False
         Me.OnGotFocus(e)
 
     End Sub
@@ -837,6 +841,7 @@ Public Class frmModuleGlobal
     Private Sub Form_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         ' Suspended here and resumed only in Form_Enter.
         Me.SuspendLayout()
+        mboolIsLayoutSuspended = True
     End Sub
 
 

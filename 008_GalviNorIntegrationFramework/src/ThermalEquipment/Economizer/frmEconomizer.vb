@@ -631,6 +631,8 @@ Public Class frmEconomizer
         OnGotFocus(e)
     End Sub
 
+    Private mboolIsLayoutSuspended As Boolean = False
+
     ''' <summary>
     ''' When the tab is hidden, layout is suspended instead of refreshed. Reentering while visible
     ''' resumes layout and rebuilds everything.
@@ -639,10 +641,12 @@ Public Class frmEconomizer
 
         If Not mobjController.IsEquipmentTabVisibile(Me.Name) Then
             'No update
-            Me.SuspendLayout()
+            If Not mboolIsLayoutSuspended Then Me.SuspendLayout()
+            mboolIsLayoutSuspended = True
         Else
             'Refresh form
             Me.ResumeLayout()
+            mboolIsLayoutSuspended = False
             RefreshForm()
         End If
 
@@ -854,6 +858,7 @@ Public Class frmEconomizer
     Private Sub frmEconomizer_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         ' Layout stays suspended until frmEconomizer_Enter finds the tab visible and resumes it.
         Me.SuspendLayout()
+        mboolIsLayoutSuspended = True
         mboolIsLoading = True
 
         ' Handlers are attached here, not in the constructor. Each call attaches another copy of
