@@ -548,7 +548,7 @@ Namespace Boiler_Room
             strConsole.Append(vbCrLf)
             strConsole.Append("expectedBoilerResults.FuelConsumptionKW = New HeatLoad(" & CType(FuelConsumptionKW.Value(HeatLoad.Unit.KiloWatt), String) & "D, HeatLoad.Unit.KiloWatt)")
             strConsole.Append(vbCrLf)
-            strConsole.Append("expectedBoilerResults.FuelFlowCalcul = " & FuelMassFlowCalcul.ToString & "D")
+            strConsole.Append("expectedBoilerResults.FuelMassFlowCalcul = " & FuelMassFlowCalcul.ToString & "D")
             strConsole.Append(vbCrLf)
             strConsole.Append("expectedBoilerResults.FuelVolumeFlow = " & FuelVolumeFlow.ToString & "D")
             strConsole.Append(vbCrLf)
