@@ -83,22 +83,22 @@ Namespace Boiler_Room
         ''' </summary>
         Public Function IsResultAllNull(ByVal value As structWaterHeaterActualResults) As Boolean
 
-            If Not Efficiency = Decimal.Zero Then Return False
-            If Not HeatLosses = Decimal.Zero Then Return False
-            If Not DryGasLosses = Decimal.Zero Then Return False
-            If Not LatentHeatLosses = Decimal.Zero Then Return False
-            If Not RadiationLosses = Decimal.Zero Then Return False
+            If Not value.Efficiency = Decimal.Zero Then Return False
+            If Not value.HeatLosses = Decimal.Zero Then Return False
+            If Not value.DryGasLosses = Decimal.Zero Then Return False
+            If Not value.LatentHeatLosses = Decimal.Zero Then Return False
+            If Not value.RadiationLosses = Decimal.Zero Then Return False
             ' The Nothing check comes first so that a missing measure counts as empty instead of
             ' failing on Value.
-            If Not DirectCast(FuelConsumptionKW, AMeasure) Is Nothing AndAlso Not DirectCast(FuelConsumptionKW, AMeasure).Value = Decimal.Zero Then Return False
-            If Not DirectCast(AnnualFuelConsumption, AMeasure) Is Nothing AndAlso Not DirectCast(AnnualFuelConsumption, AMeasure).Value = Decimal.Zero Then Return False
-            If Not FuelConsumptionMass Is Nothing AndAlso Not FuelConsumptionMass.Value = Decimal.Zero Then Return False
-            If Not DirectCast(TotalEnergyAvailableInFluegas, AMeasure) Is Nothing AndAlso Not DirectCast(TotalEnergyAvailableInFluegas, AMeasure).Value = Decimal.Zero Then Return False
-            If Not FluegasFlowRate Is Nothing AndAlso Not FluegasFlowRate.Value = Decimal.Zero Then Return False
-            If Not FluegasWaterDewPoint Is Nothing AndAlso Not DirectCast(FluegasWaterDewPoint, AMeasure).Value = Decimal.Zero Then Return False
-            If Not CO2Emission Is Nothing AndAlso Not CO2Emission.Value = Decimal.Zero Then Return False
-            If Not AnnualCost = Decimal.Zero Then Return False
-            If Not Condensate Is Nothing AndAlso Not Condensate.Value = Decimal.Zero Then Return False
+            If Not DirectCast(value.FuelConsumptionKW, AMeasure) Is Nothing AndAlso Not DirectCast(value.FuelConsumptionKW, AMeasure).Value = Decimal.Zero Then Return False
+            If Not DirectCast(value.AnnualFuelConsumption, AMeasure) Is Nothing AndAlso Not DirectCast(value.AnnualFuelConsumption, AMeasure).Value = Decimal.Zero Then Return False
+            If Not value.FuelConsumptionMass Is Nothing AndAlso Not value.FuelConsumptionMass.Value = Decimal.Zero Then Return False
+            If Not DirectCast(value.TotalEnergyAvailableInFluegas, AMeasure) Is Nothing AndAlso Not DirectCast(value.TotalEnergyAvailableInFluegas, AMeasure).Value = Decimal.Zero Then Return False
+            If Not value.FluegasFlowRate Is Nothing AndAlso Not value.FluegasFlowRate.Value = Decimal.Zero Then Return False
+            If Not value.FluegasWaterDewPoint Is Nothing AndAlso Not DirectCast(value.FluegasWaterDewPoint, AMeasure).Value = Decimal.Zero Then Return False
+            If Not value.CO2Emission Is Nothing AndAlso Not value.CO2Emission.Value = Decimal.Zero Then Return False
+            If Not value.AnnualCost = Decimal.Zero Then Return False
+            If Not value.Condensate Is Nothing AndAlso Not value.Condensate.Value = Decimal.Zero Then Return False
             Return True
 
         End Function
@@ -145,7 +145,7 @@ Namespace Boiler_Room
             If TypeOf obj Is structWaterHeatersTotalActualResults Then
                 Return Equals(CType(obj, structWaterHeatersTotalActualResults))
             Else
-                Return obj.Equals(Me)
+                Return obj IsNot Nothing AndAlso obj.Equals(Me)
             End If
         End Function
         ''' <summary>
