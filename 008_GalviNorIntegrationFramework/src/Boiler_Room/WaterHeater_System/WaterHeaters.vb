@@ -41,6 +41,7 @@ Namespace Boiler_Room.WaterHeater_System
         ''' </summary>
         Public Function ContainsOilHeater() As Boolean
             For Each OneWaterHeater As IWaterHeater In marrList
+                If OneWaterHeater Is Nothing Then Continue For
                 If OneWaterHeater.ContentType = enumWaterHeaterContentType.Oil Then Return True
             Next
             Return False
@@ -48,6 +49,7 @@ Namespace Boiler_Room.WaterHeater_System
 
         Public Function ContainsWaterHeater() As Boolean
             For Each OneWaterHeater As IWaterHeater In marrList
+                If OneWaterHeater Is Nothing Then Continue For
                 If OneWaterHeater.ContentType = enumWaterHeaterContentType.Water Then Return True
             Next
             Return False
@@ -57,6 +59,7 @@ Namespace Boiler_Room.WaterHeater_System
 
             Dim arrResult As New List(Of String)
             For Each OneWaterHeater As IWaterHeater In marrList
+                If OneWaterHeater Is Nothing Then Continue For
                 If OneWaterHeater.ContentType = enumWaterHeaterContentType.Water Then arrResult.Add(OneWaterHeater.Name)
             Next
             Return arrResult
@@ -66,6 +69,7 @@ Namespace Boiler_Room.WaterHeater_System
         Public Function OilHeaterNameList() As List(Of String)
             Dim arrResult As New List(Of String)
             For Each OneWaterHeater As IWaterHeater In marrList
+                If OneWaterHeater Is Nothing Then Continue For
                 If OneWaterHeater.ContentType = enumWaterHeaterContentType.Oil Then arrResult.Add(OneWaterHeater.Name)
             Next
             Return arrResult
