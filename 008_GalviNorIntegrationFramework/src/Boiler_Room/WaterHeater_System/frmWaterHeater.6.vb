@@ -139,15 +139,15 @@ Partial Public Class frmWaterHeater
         If (mobjProposedWaterHeater Is Nothing) Then Return ValidationItems
 
         If (Not mobjProposedWaterHeater Is Nothing AndAlso mobjProposedWaterHeater.IsUsingCombustion) Then
+            Dim PreviousCount As Integer = ValidationItems.Count
             ValidationItems = mobjProposedWaterHeater.Combustion.ValidateEquipment(ResourcesUtil.GetString(STR_PROPOSED_SMALL), ValidationItems)
             If (ValidationItems.Count > 0) Then
                 Dim MyTmp As New Stack(Of ValidationItem)
                 Dim TmpItem As New ValidationItem
-                While (ValidationItems.Count > 0)
+                While (ValidationItems.Count > PreviousCount)
                     TmpItem = ValidationItems.Pop
-                    ' This pass covers every item on the stack, including items the caller passed
-                    ' in. From ValidateForm that includes the base results, so they pass through
-                    ' the ID remap and the dew-point filter a second time.
+                    ' This pass covers only the items the combustion check added. Items the caller
+                    ' passed in, such as the base results from ValidateForm, stay below untouched.
                     If (TmpItem.PropertyID = 14) Then TmpItem.PropertyID = TmpItem.PropertyID + COMBUSTION_PROPERTY_INDICATOR
                     If (TmpItem.Comment <> ResourcesUtil.GetString(STR_FLUE_GAS_TEMP_AFTER_ECONOMIZER_BELOW_ACID_DEW_POINT)) Then MyTmp.Push(TmpItem)
                 End While
