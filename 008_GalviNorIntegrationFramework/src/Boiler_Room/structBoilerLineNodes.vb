@@ -189,7 +189,7 @@ Namespace Boiler_Room
 			1, _
 			"Steam production")
 			SubLine.UnitsList = SteamProduction.Unit.BaseUnit.Grouping(1)
-			DefaultLineNode.VariablePrecision = True
+			SubLine.VariablePrecision = True
 			SubLine.Tag = 46
 			DefaultLineNode.Nodes.Add(SubLine)
 
@@ -201,7 +201,7 @@ Namespace Boiler_Room
 			1, _
 			"Steam production")
 			SubLine.UnitsList = SteamProduction.Unit.BaseUnit.Grouping(1)
-			DefaultLineNode.VariablePrecision = True
+			SubLine.VariablePrecision = True
 			SubLine.Tag = 47
 			DefaultLineNode.Nodes.Add(SubLine)
 
@@ -213,7 +213,7 @@ Namespace Boiler_Room
 			1, _
 			"Steam production")
 			SubLine.UnitsList = SteamProduction.Unit.BaseUnit.Grouping(1)
-			DefaultLineNode.VariablePrecision = True
+			SubLine.VariablePrecision = True
 			SubLine.Tag = 42
 			DefaultLineNode.Nodes.Add(SubLine)
 
@@ -225,7 +225,7 @@ Namespace Boiler_Room
 			1, _
 			"Steam production")
 			SubLine.UnitsList = SteamProduction.Unit.BaseUnit.Grouping(1)
-			DefaultLineNode.VariablePrecision = True
+			SubLine.VariablePrecision = True
 			SubLine.Tag = 43
 			DefaultLineNode.Nodes.Add(SubLine)
 
@@ -237,7 +237,7 @@ Namespace Boiler_Room
 			1, _
 			"Steam production")
 			SubLine.UnitsList = SteamProduction.Unit.BaseUnit.Grouping(1)
-			DefaultLineNode.VariablePrecision = True
+			SubLine.VariablePrecision = True
 			SubLine.Tag = 48
 			DefaultLineNode.Nodes.Add(SubLine)
 
