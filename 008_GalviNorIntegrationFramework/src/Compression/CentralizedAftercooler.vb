@@ -342,7 +342,7 @@ Namespace Compression
                                                        ResourcesUtil.GetString(STR_COMPRESSED_AIR_TEMP_AFTER_CENTRALIZED_AFTERCOOLER_OUTSIDE_EXPECTED_RANGE_OF_OPERATION, LanguageSelection.Default), _
                                                    enumSeverity.Errors, 3, BaseEquipmentType.NONE))
                 CentralizedAftercooler.IsValid = False
-            ElseIf CentralizedAftercooler.ToutCoolingWaterAir.Value(Temperature.Unit.Celsius) < CoolingTemperature(CentralizedAftercooler) Then
+            ElseIf CentralizedAftercooler.CompressedAirTempAfterCA < CoolingTemperature(CentralizedAftercooler) Then
                 ErrorStack.Push(New ValidationItem(CentralizedAftercooler.Name & " (" & NameSuffix & ")", _
                                                    ResourcesUtil.GetString(STR_COMPRESSED_AIR_TEMP_AFTER_CENTRALIZED_AFTERCOOLER_OUTSIDE_EXPECTED_RANGE_OF_OPERATION, LanguageSelection.Default), _
                                                enumSeverity.Errors, 3, BaseEquipmentType.NONE))
