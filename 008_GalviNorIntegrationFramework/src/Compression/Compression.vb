@@ -444,6 +444,8 @@ Namespace Compression
                 Return False
             ElseIf Not mdblPowerUsageIdealCompressor.Equals(o.PowerUsageIdealCompressor) Then
                 Return False
+            ElseIf Not mdblCoolingWaterAirFlowRate.Equals(o.CoolingWaterAirFlowRate) Then
+                Return False
             Else : Return True
             End If
         End Function
@@ -567,6 +569,7 @@ Namespace Compression
                     TOT = TOT Xor _eqp.GetHashCode()
                 End If
             Next
+            Return TOT
         End Function
 #End Region 'Methods
     End Class
