@@ -255,7 +255,7 @@ Namespace Compression
 
                 'Evaluate if field visible in results for the base case
                 If BC_Compressor.IsFieldVisible(enumCompressor.UnregulatedGasUsage) Then
-                    BC_Unregulated_Gas_Usage = FormatNumber(Decimal.MaxValue, 1)
+                    BC_Unregulated_Gas_Usage = FormatNumber(BC_Compressor.UnregulatedAirUsage, BC_Compressor.GetDecimalPrecision(enumCompressor.UnregulatedGasUsage))
                 End If
                 If BC_Compressor.IsFieldVisible(enumCompressor.CompressorType) Then
                     BC_Compressor_Type = CompressorTypeToString(BC_Compressor.Type_Compressor)
@@ -336,7 +336,7 @@ Namespace Compression
                     BC_Average_Air_Gas_Intake = FormatNumber(BC_Compressor.CompressorResults.AverageAirIntake.Value(CType(unitAirIntake_ACFM, GalviNor.Units.AMeasure.Unit)), BC_Compressor.GetDecimalPrecision(enumCompressor.AverageAirGasIntake))
                 End If
                 If BC_Compressor.IsFieldVisible(enumCompressor.PressureDropInIntercooler) Then
-                    BC_Pressure_Drop_In_Intercooler = FormatNumber(BC_Compressor.PressureDropInIntercooler.Value(unitPressureDrop), BC_Compressor.GetDecimalPrecision(enumCompressor.PressureDropInletFilter))
+                    BC_Pressure_Drop_In_Intercooler = FormatNumber(BC_Compressor.PressureDropInIntercooler.Value(unitPressureDrop), BC_Compressor.GetDecimalPrecision(enumCompressor.PressureDropInIntercooler))
                 End If
                 If BC_Compressor.IsFieldVisible(enumCompressor.PressureDropInletFilter) Then
                     BC_Pressure_Drop_Inlet_Filter = FormatNumber(BC_Compressor.PressureDropInletFilter.Value(unitPressureDropInletFilter), BC_Compressor.GetDecimalPrecision(enumCompressor.PressureDropInletFilter))
