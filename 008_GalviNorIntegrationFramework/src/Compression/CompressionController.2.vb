@@ -166,7 +166,7 @@ Partial Public Class CompressionController
                         Compressor.CompressorStage.Item(-1).CoolingType = Parser.enumCoolingType.Centralized
                         Compressor.CompressorStage.Item(-1).CoolingSystemName = ResourcesUtil.GetString(903)
                 End Select
-                Cbo.SelectedItem = Compressor.CompressorStage.Item(-1).CoolingType
+                Cbo.SelectedItem = Parser.CompressorCoolingToString(Compressor.CompressorStage.Item(-1).CoolingType)
 
             Else
                 Dim Mess As String = ResourcesUtil.GetString(STR_DIALBOX_THE_AFTERCOOLER_COOLING_TYPE_FOR_COMPRESSOR) & Compressor.Name & _
