@@ -181,6 +181,7 @@ Namespace Compression
             If TypeOf objEquip Is Compressor Then : objCompressor = CType(objEquip, Compressor) : End If
             'Body of function
             If objCompressor Is Nothing Then : Return False : End If
+            If Not objCompressor.CompressorStage.ContainsKey(-2) Then : Return False : End If
             If objCompressor.CompressorStage.Item(-2).CoolingType = CoolingSystem.CoolingSystemResults.CoolingType _
                 Or CoolingSystem.CoolingSystemResults.CoolingType = enumCoolingType.None Then
                 Return True
