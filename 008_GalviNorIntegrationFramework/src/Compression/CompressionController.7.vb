@@ -132,7 +132,7 @@ Namespace Compression
 
         ''' <summary>
         ''' The dialog offers a base or proposed choice only when the name exists in both models.
-        ''' Any answer other than No goes on to delete.
+        ''' Any answer other than Yes cancels.
         ''' </summary>
         Public Overrides Sub Delete(ByVal Name As String)
             Dim DeleteInCompare As Boolean = False
@@ -145,7 +145,7 @@ Namespace Compression
             End If
 
             Dim oResultMessageBox = CustomControl.ModeMessageBox.Show(LanguageResources.ResourcesUtil.GetString(STR_MESS_BOX_DELETE, LanguageResources.LanguageSelection.Current) & Name, LanguageResources.ResourcesUtil.GetString(STR_MESS_BOX_DELETE_TITLE, LanguageResources.LanguageSelection.Current), DeleteInCompare, _MainController.ColorTheme)
-            If oResultMessageBox.Result = DialogResult.No Then Exit Sub
+            If oResultMessageBox.Result <> DialogResult.Yes Then Exit Sub
             Me.Delete(Name, oResultMessageBox.IsBase, oResultMessageBox.IsProposed)
             If Me.ContainNoCompressor() Then
                 Me._MainController.RefreshDisabledEquipment(BaseEquipmentType.COMPRESSEDAIRROOM)
@@ -445,7 +445,7 @@ Namespace Compression
         Private Function GetNewEquipmentName(ByVal currentName As String) As String
             Dim lstOfNames As New List(Of String)
             ' Copy names are checked only against base-case equipment.
-            For Each eq As Compressor In mobjModelBase.Equipments
+            For Each eq As BaseEquipment In mobjModelBase.Equipments
                 If Not lstOfNames.Contains(eq.Name) Then
                     lstOfNames.Add(eq.Name)
                 End If
