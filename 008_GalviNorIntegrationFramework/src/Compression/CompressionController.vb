@@ -278,10 +278,12 @@ Namespace Compression
                 DirectCast(mobjModelBase.Room, CompressionRoom).Streams = _MainController.GetAllHeatRecoveryStreams(False)
                 DirectCast(mobjModelProposed.Room, CompressionRoom).Streams = _MainController.GetAllHeatRecoveryStreams(True)
 
-                ' The unit manager created by Me.New is detached from the main controller before
-                ' the source's unit manager replaces it.
-                If mobjUnitManager IsNot Nothing Then mobjUnitManager.MainController = Nothing
+                ' The unit manager created by Me.New is disposed, which also detaches it from the
+                ' main controller, before the source's unit manager replaces it. The source then
+                ' drops its reference, so only this controller owns and disposes that unit manager.
+                If mobjUnitManager IsNot Nothing Then mobjUnitManager.Dispose()
                 mobjUnitManager = CompressionData.UnitManager
+                CompressionData.mobjUnitManager = Nothing
                 ' If the source had no unit manager, a fresh one is built so the assignment below
                 ' never runs on Nothing.
                 If mobjUnitManager Is Nothing Then InitializeUnitManager()
