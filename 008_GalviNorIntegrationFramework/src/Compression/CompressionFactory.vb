@@ -40,7 +40,7 @@ Namespace Compression
         Public Overrides Function CreateEquipment(Equipment As BaseEquipment, CopyReferences As Boolean) As Object
             If Equipment Is Nothing Then Return Nothing
             Select Case Equipment.EquipmentType
-                Case BaseEquipmentType.COMPRESSORCOMPRESSEDAIR
+                Case BaseEquipmentType.COMPRESSORREFRIGERATION, BaseEquipmentType.COMPRESSORCOMPRESSEDAIR
                     If Not TypeOf (Equipment) Is Compressor Then Return Nothing
                     Return New Compressor(CType(Equipment, Compressor), CopyReferences)
                 Case BaseEquipmentType.COOLINGSYSTEM
@@ -51,7 +51,7 @@ Namespace Compression
                     Return New CentralizedAftercooler(CType(Equipment, CentralizedAftercooler), CopyReferences)
                 Case BaseEquipmentType.COMPRESSOR_STAGE
                     If Not TypeOf (Equipment) Is CompressorStage Then Return Nothing
-                    Return New CompressorStage(CType(Equipment, CompressorStage), True)
+                    Return New CompressorStage(CType(Equipment, CompressorStage), CopyReferences)
             End Select
             Return Nothing
         End Function
