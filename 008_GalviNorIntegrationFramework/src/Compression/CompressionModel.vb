@@ -427,9 +427,9 @@ Namespace Compression
                             objCompressor.CompressorStage.Add(intStageIndex, objCompressorStageCopy)
                         End If
                     Case BaseEquipmentType.AFTERCOOLER
-                        objCompressor.CompressorStage(-1).CoolingSystemName = strName
+                        If objCompressor.CompressorStage.ContainsKey(-1) Then objCompressor.CompressorStage(-1).CoolingSystemName = strName
                     Case BaseEquipmentType.OILCOOLERCOMPRESSEDAIR
-                        objCompressor.CompressorStage(-2).CoolingSystemName = strName
+                        If objCompressor.CompressorStage.ContainsKey(-2) Then objCompressor.CompressorStage(-2).CoolingSystemName = strName
                     Case BaseEquipmentType.CENTRALIZEDAFTERCOOLER
                         objCompressor.CentralizedAftercoolerName = strName
                     ' For a cooling system, the optional EquipmentType chooses the stage slot.
@@ -455,7 +455,7 @@ Namespace Compression
                                     objCompressor.CompressorStage(-1).CoolingSystemName = strName
                                     ' The aftercooler stage gets its default outlet temperature
                                     ' reset too. The oil cooler case below resets no temperature.
-                                    objCompressor.CompressorStage(-1).ToutCoolingStage = New Temperature(GetDefaultStageTout(DirectCast(objLinkEquipment, CoolingSystem).IsDirectHeatRecovery, GalviNor.Integration.Framework.BaseFramework.Parser.ParseCompressorCooling(GalviNor.Integration.Framework.BaseFramework.Parser.CompressorTypeToString(objCompressor.Type_Compressor)), objCompressor.CompressorStage(-1).CoolingType), Temperature.Unit.Celsius)
+                                    objCompressor.CompressorStage(-1).ToutCoolingStage = New Temperature(GetDefaultStageTout(DirectCast(objLinkEquipment, CoolingSystem).IsDirectHeatRecovery, objCompressor.Type_Compressor, objCompressor.CompressorStage(-1).CoolingType), Temperature.Unit.Celsius)
                                 End If
                             Case BaseEquipmentType.OILCOOLERCOMPRESSEDAIR
                                 If objCompressor.CompressorStage.ContainsKey(-2) Then
@@ -507,11 +507,11 @@ Namespace Compression
                                 End If
                             Next
                         Case BaseEquipmentType.AFTERCOOLER
-                            If objCompressor.CompressorStage(-1).CoolingSystemName = Name Then
+                            If objCompressor.CompressorStage.ContainsKey(-1) AndAlso objCompressor.CompressorStage(-1).CoolingSystemName = Name Then
                                 Return True
                             End If
                         Case BaseEquipmentType.OILCOOLERCOMPRESSEDAIR
-                            If objCompressor.CompressorStage(-2).CoolingSystemName = Name Then
+                            If objCompressor.CompressorStage.ContainsKey(-2) AndAlso objCompressor.CompressorStage(-2).CoolingSystemName = Name Then
                                 Return True
                             End If
                         Case BaseEquipmentType.CENTRALIZEDAFTERCOOLER
