@@ -158,10 +158,9 @@ Namespace Compression
                                             If TypeOf objBaseEquipment Is Compressor Then
                                                 Dim objBaseCompressor As Compressor = objBaseEquipment
                                                 ' A stage is skipped when the base compressor of the
-                                                ' same name has the same key, whatever cooling
-                                                ' system that base stage uses. This is the same test
-                                                ' the first pass used to fill the proposed column.
-                                                If objBaseCompressor.CompressorStage.ContainsKey(intCompStageKey) Then
+                                                ' same name has the same key on this same cooling
+                                                ' system, as the first pass has already shown it.
+                                                If objBaseCompressor.CompressorStage.ContainsKey(intCompStageKey) AndAlso objBaseCompressor.CompressorStage(intCompStageKey).CoolingSystemName = strCoolingSystemName Then
                                                     boolFoundFound = True
                                                 End If
                                             End If

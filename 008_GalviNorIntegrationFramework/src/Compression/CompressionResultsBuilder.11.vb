@@ -162,10 +162,9 @@ Namespace Compression
                                         Dim equip = mobjControllerTunnel.ModelBase.Equipments.Find(comp.Name)
                                         If (TypeOf equip Is Compressor) Then
                                             Dim comp2 As Compressor = CType(equip, Compressor)
-                                            ' Here a base compressor with the same name and stage
-                                            ' key is enough to skip the row. The base stage's
-                                            ' cooling system name is not compared.
-                                            If (comp2.CompressorStage.ContainsKey(i)) Then
+                                            ' A base compressor with the same name and stage key
+                                            ' on this same cooling system was shown by the base pass.
+                                            If (comp2.CompressorStage.ContainsKey(i) AndAlso comp2.CompressorStage.Item(i).CoolingSystemName = lstrValue) Then
                                                 found = True
                                             End If
                                         End If
