@@ -307,7 +307,7 @@ Namespace Compression
                             CompStageNode.Unit = lenuUnit
                             CompStageNode.UnitsList = llstUnit
                             CompStageNode.DecimalPrecision = 1
-                            If (BaseEquip.IsDirectHeatRecovery) Then
+                            If (BaseEquip.IsDirectHeatRecovery Or UtilModule.IsNullOrEmptyString(BaseEquip.StreamName)) Then
                                 CompStageNode.Base = MassFlow.Null()
                             Else
                                 CompStageNode.Base = New MassFlow(cooler.CoolingWaterAirFlowRate)
@@ -402,7 +402,7 @@ Namespace Compression
                                 InterCoolerNode.Nodes.Add(CompStageNode)
                                 CompStageNode.Topic = compressor.Name
                                 CompStageNode.TopicLinked = True
-                                CompStageNode.Unit = MassFlow.Unit.KiloPerMinute
+                                CompStageNode.Unit = lenuUnit
                                 CompStageNode.UnitsList = llstUnit
                                 CompStageNode.DecimalPrecision = 1
                                 If (BaseEquip.IsDirectHeatRecovery Or UtilModule.IsNullOrEmptyString(BaseEquip.StreamName)) Then
