@@ -84,6 +84,7 @@ Namespace Compression
                             Dim l_CoolingSystemFound As Boolean = False
 
                             For Each l_Position As Integer In l_Compressor.CompressorStage.Keys
+                                l_CoolingSystemFound = False
                                 ' Key -1 is read by the aftercooler blocks and key -2 by the oil
                                 ' cooler blocks. Excluding both here keeps those stages from also
                                 ' being listed as intercooler rows. Every other key is treated as
@@ -147,6 +148,7 @@ Namespace Compression
 
                             Dim l_CoolingSystemFound As Boolean = False
                             For Each l_Position As Integer In l_Compressor.CompressorStage.Keys
+                                l_CoolingSystemFound = False
                                 If l_Compressor.CompressorStage.Item(l_Position).CoolingSystemName = l_CoolingSystemName And l_Position <> -1 And l_Position <> -2 Then
 
                                     'Use the position index in the base model to display the corresponding values in the proposed column
@@ -202,7 +204,7 @@ Namespace Compression
                             Dim l_Compressor As Compressor = CType(l_BaseEquip, Compressor)
                             Dim l_CoolingSystemFound As Boolean = False
 
-                            If CType(l_Compressor.CompressorStage.Item(-1), CompressorStage).CoolingSystemName = l_CoolingSystemName Then
+                            If l_Compressor.CompressorStage.ContainsKey(-1) AndAlso CType(l_Compressor.CompressorStage.Item(-1), CompressorStage).CoolingSystemName = l_CoolingSystemName Then
                                 l_MeasureLineNode = New MeasureLineNode("Delta temperature")
                                 l_DTLMTDParentNode.Nodes.Add(l_MeasureLineNode)
 
@@ -224,7 +226,7 @@ Namespace Compression
                                         ' The proposed value is set only when the same-named
                                         ' proposed compressor's aftercooler is on this cooling
                                         ' system. Otherwise the column is blanked below.
-                                        If CType(l_ProposedCompressor.CompressorStage.Item(-1), CompressorStage).CoolingSystemName = l_CoolingSystemName Then
+                                        If l_ProposedCompressor.CompressorStage.ContainsKey(-1) AndAlso CType(l_ProposedCompressor.CompressorStage.Item(-1), CompressorStage).CoolingSystemName = l_CoolingSystemName Then
                                             'Display proposed values if cooling system is proposed
                                             If l_ProposedCompressor.CompressorStage.ContainsKey(-1) Then
                                                 l_MeasureLineNode.Proposed = New DeltaTemperature(CType(mobjControllerTunnel.ModelProposed.Room, CompressionRoom).CalculateLMTD(l_ProposedCompressor, BaseEquipmentType.AFTERCOOLER, l_IndexAftercooler))
@@ -253,11 +255,11 @@ Namespace Compression
                         If TypeOf l_ProposedEquip Is Compressor Then
                             Dim l_Compressor As Compressor = CType(l_ProposedEquip, Compressor)
                             Dim l_CoolingSystemFound As Boolean = False
-                            If CType(l_Compressor.CompressorStage.Item(-1), CompressorStage).CoolingSystemName = l_CoolingSystemName Then
+                            If l_Compressor.CompressorStage.ContainsKey(-1) AndAlso CType(l_Compressor.CompressorStage.Item(-1), CompressorStage).CoolingSystemName = l_CoolingSystemName Then
                                 Dim l_BaseEquip As BaseEquipment = mobjControllerTunnel.ModelBase.Equipments.Find(l_Compressor.Name)
                                 If TypeOf l_BaseEquip Is Compressor Then
                                     Dim l_BaseCompressor As Compressor = CType(l_BaseEquip, Compressor)
-                                    If CType(l_BaseCompressor.CompressorStage.Item(-1), CompressorStage).CoolingSystemName = l_CoolingSystemName Then
+                                    If l_BaseCompressor.CompressorStage.ContainsKey(-1) AndAlso CType(l_BaseCompressor.CompressorStage.Item(-1), CompressorStage).CoolingSystemName = l_CoolingSystemName Then
                                         l_CoolingSystemFound = True
                                     End If
                                 End If
