@@ -348,10 +348,10 @@ Namespace Compression
 						End If
 					End If
 
-					' The missing proposed side here is built as a CoolingLoad, while every other
-					' value on this line is a HeatLoad.
+					' The missing proposed side here is built as a HeatLoad, like every other
+					' value on this line.
 					If (bPropFind = False) Then
-						chN.Proposed = New Units.CoolingLoad(Decimal.MaxValue)
+						chN.Proposed = New Units.HeatLoad(Decimal.MaxValue)
 					End If
 					chN.DifferenceVisible = True
 				End If
