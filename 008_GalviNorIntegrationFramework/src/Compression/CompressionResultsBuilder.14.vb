@@ -271,6 +271,7 @@ Namespace Compression
                         If Not bExists_ProposedEquipment Then
                             ML1_Sub.Proposed = New HeatLoad(Decimal.MaxValue)
                         End If
+                        ML1_Sub.DifferenceVisible = True
                     Next
                 End If
             Next
