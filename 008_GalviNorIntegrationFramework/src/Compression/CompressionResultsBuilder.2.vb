@@ -234,11 +234,9 @@ Namespace Compression
                     mesline.Base = New Units.MassFlow(Decimal.MaxValue)
                 End If
                 If Not ProposedEquip Is Nothing Then
-                    ' The proposed -1 value is only used when the base also has -1. Otherwise it
-                    ' shows Decimal.MaxValue even if the proposed compressor has its own -1 entry.
-                    ' Both checks are plain lookups, so using And instead of AndAlso has no side
-                    ' effect.
-                    If ProposedEquip.CompressorResults.CompressorStage.ContainsKey(-1) And BaseEquip.CompressorResults.CompressorStage.ContainsKey(-1) Then
+                    ' The proposed -1 value is used whenever the proposed compressor has its own
+                    ' -1 entry. Otherwise it shows Decimal.MaxValue.
+                    If ProposedEquip.CompressorResults.CompressorStage.ContainsKey(-1) Then
                         mesline.Proposed = New Units.MassFlow(ProposedEquip.CompressorResults.CompressorStage(-1).CoolingWaterAirFlowRate)
                     Else
                         mesline.Proposed = New Units.MassFlow(Decimal.MaxValue)
