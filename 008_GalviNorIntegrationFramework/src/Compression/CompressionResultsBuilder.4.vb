@@ -112,6 +112,7 @@ Namespace Compression
                                         objYearNode.UnitsList = lstrUnitList
                                         objYearNode.DecimalPrecision = 1
                                         objYearNode.Base = New HeatLoad(lobjcompresssor.CompressorStage(li).QAirAverageLoad)
+                                        lblnFound = False
                                         If Not ProposedEquip Is Nothing Then
                                             ' Find goes by name only. A missing name, or an item
                                             ' of another type, fails the TypeOf test (TypeOf on
@@ -157,6 +158,7 @@ Namespace Compression
                                         ' a compressor of the same name whose same stage key feeds
                                         ' this system. The first pass has already built that row
                                         ' with both values.
+                                        lblnFound = False
                                         If Not BaseEquip Is Nothing Then
                                             Dim lobjCompBase As BaseEquipment = mobjControllerTunnel.ModelBase.Equipments.Find(lobjcompresssor.Name)
                                             If TypeOf (lobjCompBase) Is Compressor Then
@@ -216,7 +218,7 @@ Namespace Compression
                         Dim lblnFound As Boolean = False
                         ' Stage -1 carries the compressor's aftercooler load. A dictionary holds
                         ' at most one -1 entry, so the row topic is just the compressor name.
-                        If lobjcompresssor.CompressorStage(-1).CoolingSystemName = lstr Then
+                        If lobjcompresssor.CompressorStage.ContainsKey(-1) AndAlso lobjcompresssor.CompressorStage(-1).CoolingSystemName = lstr Then
                             objYearNode = New MeasureLineNode("Heat load")
                             lobjLineNode.Nodes.Add(objYearNode)
                             objYearNode.Topic = lobjcompresssor.Name
@@ -236,7 +238,7 @@ Namespace Compression
                                     ' Pairing requires the proposed compressor's -1 stage to feed
                                     ' the same cooling system. Otherwise this row keeps
                                     ' Decimal.MaxValue as its proposed value.
-                                    If lobjcompresssorProposed.CompressorStage(-1).CoolingSystemName = lstr Then
+                                    If lobjcompresssorProposed.CompressorStage.ContainsKey(-1) AndAlso lobjcompresssorProposed.CompressorStage(-1).CoolingSystemName = lstr Then
                                         If lobjcompresssorProposed.CompressorStage.ContainsKey(-1) Then
                                             objYearNode.Proposed = New HeatLoad(lobjcompresssorProposed.CompressorStage(-1).QAirAverageLoad)
                                         Else
@@ -258,13 +260,13 @@ Namespace Compression
                     If TypeOf (lobjEquipment) Is Compressor Then
                         Dim lobjcompresssor As Compressor = DirectCast(lobjEquipment, Compressor)
                         Dim lblnFound As Boolean = False
-                        If lobjcompresssor.CompressorStage(-1).CoolingSystemName = lstr Then
+                        If lobjcompresssor.CompressorStage.ContainsKey(-1) AndAlso lobjcompresssor.CompressorStage(-1).CoolingSystemName = lstr Then
                             ' A base compressor of the same name whose -1 stage feeds this system
                             ' already has a row from the first pass, so no second row is made.
                             Dim lobjCompBase As BaseEquipment = mobjControllerTunnel.ModelBase.Equipments.Find(lobjcompresssor.Name)
                             If TypeOf (lobjCompBase) Is Compressor Then
                                 Dim lobjcompresssorBase As Compressor = DirectCast(lobjCompBase, Compressor)
-                                If lobjcompresssorBase.CompressorStage(-1).CoolingSystemName = lstr Then
+                                If lobjcompresssorBase.CompressorStage.ContainsKey(-1) AndAlso lobjcompresssorBase.CompressorStage(-1).CoolingSystemName = lstr Then
                                     lblnFound = True
                                 End If
                             End If
