@@ -240,7 +240,7 @@ Namespace Compression
 
                         Dim ProposedCompressorExist As Boolean = False
 
-                        If baseeq.CompressorStage(-1).CoolingSystemName = coolingSystemName Then
+                        If baseeq.CompressorStage.ContainsKey(-1) AndAlso baseeq.CompressorStage(-1).CoolingSystemName = coolingSystemName Then
 
                             vline2 = New MeasureLineNode("Temperature")
                             vLines.Nodes.Add(vline2)
@@ -261,7 +261,7 @@ Namespace Compression
                                 If TypeOf (propeq) Is Compressor Then
 
                                     Dim prcompr As Compressor = CType(propeq, Compressor)
-                                    If prcompr.CompressorStage(-1).CoolingSystemName = coolingSystemName Then
+                                    If prcompr.CompressorStage.ContainsKey(-1) AndAlso prcompr.CompressorStage(-1).CoolingSystemName = coolingSystemName Then
 
                                         If prcompr.CompressorStage.ContainsKey(-1) Then
                                             vline2.Proposed = New Units.Temperature(prcompr.CompressorStage(-1).ToutPartLoad)
@@ -297,14 +297,14 @@ Namespace Compression
 
                         Dim baseCompressorExist As Boolean = False
 
-                        If proeq.CompressorStage(-1).CoolingSystemName = coolingSystemName Then
+                        If proeq.CompressorStage.ContainsKey(-1) AndAlso proeq.CompressorStage(-1).CoolingSystemName = coolingSystemName Then
 
 
                             Dim beq As BaseEquipment = mobjControllerTunnel.ModelBase.Equipments.Find(proeq.Name)
                             If TypeOf (beq) Is Compressor Then
 
                                 Dim becompr As Compressor = CType(beq, Compressor)
-                                If becompr.CompressorStage(-1).CoolingSystemName = coolingSystemName Then
+                                If becompr.CompressorStage.ContainsKey(-1) AndAlso becompr.CompressorStage(-1).CoolingSystemName = coolingSystemName Then
                                     baseCompressorExist = True
                                 End If
 
