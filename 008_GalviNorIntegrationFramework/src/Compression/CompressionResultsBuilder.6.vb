@@ -106,25 +106,25 @@ Namespace Compression
                                         ' is False.
                                         Dim proposedcompressor As Compressor = TryCast(mobjControllerTunnel.ModelProposed.Equipments.Find(basecompressor.Name), Compressor)
                                         If TypeOf proposedcompressor Is Compressor Then
-                                            ' The proposed compressor may not have this stage id.
-                                            ' This check keeps the lookup from reaching a key it
-                                            ' does not hold.
-                                            If proposedcompressor.CompressorStage.ContainsKey(stageId) Then
-                                                If proposedcompressor.CompressorStage(stageId).CoolingSystemName = sCoolingSystem Then
-                                                    CompressorAirTemperatureAfterIntercoolers_PL.Proposed = New Units.Temperature(proposedcompressor.TemperatureAfterIntercoolers)
-                                                    IsProposedExisting = True
+                                            ' The proposed compressor matches if any of its
+                                            ' intercooler stages uses this cooling system.
+                                            For Each propStgID As Integer In proposedcompressor.CompressorStage.Keys
+                                                If Not propStgID = -2 And Not propStgID = -1 Then
+                                                    If proposedcompressor.CompressorStage(propStgID).CoolingSystemName = sCoolingSystem Then
+                                                        IsProposedExisting = True
+                                                    End If
                                                 End If
-                                            End If
+                                            Next
+                                            If IsProposedExisting Then CompressorAirTemperatureAfterIntercoolers_PL.Proposed = New Units.Temperature(proposedcompressor.TemperatureAfterIntercoolers)
                                         End If
                                     End If
                                     ' This covers every way the proposed side can fail to match:
-                                    ' no proposed system, no compressor with that name, no such
-                                    ' stage, or a stage on another cooling system.
+                                    ' no proposed system, no compressor with that name, or no
+                                    ' intercooler stage on this cooling system.
                                     If Not IsProposedExisting Then CompressorAirTemperatureAfterIntercoolers_PL.Proposed = New Units.Temperature(Decimal.MaxValue)
                                     ' This gives one line per compressor even if several stages
-                                    ' use this cooling system. Only the first matching stage, in
-                                    ' key order, is checked against the proposed compressor's
-                                    ' stages.
+                                    ' use this cooling system. The proposed compressor is matched
+                                    ' on any of its stages on this cooling system.
                                     Exit For
                                 End If
                             End If
@@ -151,11 +151,13 @@ Namespace Compression
                                     If BaseEquip IsNot Nothing Then
                                         Dim basecompressor As Compressor = TryCast(mobjControllerTunnel.ModelBase.Equipments.Find(proposedcompressor.Name), Compressor)
                                         If TypeOf basecompressor Is Compressor Then
-                                            If basecompressor.CompressorStage.ContainsKey(StgID) Then
-                                                If basecompressor.CompressorStage(StgID).CoolingSystemName = sCoolingSystem Then
-                                                    IsbaseExisting = True
+                                            For Each baseStgID As Integer In basecompressor.CompressorStage.Keys
+                                                If Not baseStgID = -2 And Not baseStgID = -1 Then
+                                                    If basecompressor.CompressorStage(baseStgID).CoolingSystemName = sCoolingSystem Then
+                                                        IsbaseExisting = True
+                                                    End If
                                                 End If
-                                            End If
+                                            Next
                                         End If
                                     End If
                                     If Not IsbaseExisting Then
