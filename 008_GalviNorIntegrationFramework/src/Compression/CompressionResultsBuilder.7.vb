@@ -231,7 +231,7 @@ Namespace Compression
                         Dim blnFound As Boolean = False
                         ' Only the stage under key -1 is considered here, giving at most one row
                         ' per compressor in this section.
-                        If objComp.CompressorStage(-1).CoolingSystemName = strCollingSystemName Then
+                        If objComp.CompressorStage.ContainsKey(-1) AndAlso objComp.CompressorStage(-1).CoolingSystemName = strCollingSystemName Then
                             Subpart = New MeasureLineNode("Temperature")
                             objPartOfLine.Nodes.Add(Subpart)
                             Subpart.Topic = objComp.Name
@@ -248,7 +248,7 @@ Namespace Compression
                                 Dim objProposedEquipParent As BaseEquipment = mobjControllerTunnel.ModelProposed.Equipments.Find(objComp.Name)
                                 If TypeOf objProposedEquipParent Is Compressor Then
                                     Dim objComp2 As Compressor = CType(objProposedEquipParent, Compressor)
-                                    If objComp2.CompressorStage(-1).CoolingSystemName = strCollingSystemName Then
+                                    If objComp2.CompressorStage.ContainsKey(-1) AndAlso objComp2.CompressorStage(-1).CoolingSystemName = strCollingSystemName Then
                                         If objComp2.CompressorStage.ContainsKey(-1) And (blnProposedHR = False) Then
                                             Subpart.Proposed = New Temperature(objComp2.CompressorStage(-1).ToutCoolingStage)
                                         Else : Subpart.Proposed = New Temperature()
@@ -275,15 +275,15 @@ Namespace Compression
                 For Each objEquip As BaseEquipment In mobjControllerTunnel.ModelProposed.Equipments
                     If TypeOf objEquip Is Compressor Then
                         Dim objComp As Compressor = CType(objEquip, Compressor)
-                        If objComp.CompressorStage(-1).CoolingSystemName = strCollingSystemName Then
+                        If objComp.CompressorStage.ContainsKey(-1) AndAlso objComp.CompressorStage(-1).CoolingSystemName = strCollingSystemName Then
                             Dim blnBaseEquipFound As Boolean = False
                             ' Rows are added in this pass only when no same-named base compressor
                             ' has its -1 stage on this cooling system; the Base value of such a
                             ' row is always empty.
                             Dim objBaseEquipParent As BaseEquipment = mobjControllerTunnel.ModelBase.Equipments.Find(objComp.Name)
-                            If TypeOf objBaseEquipParent Is Compressor Then
+                            If Not BaseEquip Is Nothing AndAlso TypeOf objBaseEquipParent Is Compressor Then
                                 Dim objComp2 As Compressor = CType(objBaseEquipParent, Compressor)
-                                If objComp2.CompressorStage(-1).CoolingSystemName = strCollingSystemName Then
+                                If objComp2.CompressorStage.ContainsKey(-1) AndAlso objComp2.CompressorStage(-1).CoolingSystemName = strCollingSystemName Then
                                     blnBaseEquipFound = True
                                 End If
                             End If
