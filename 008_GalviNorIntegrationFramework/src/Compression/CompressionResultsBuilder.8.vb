@@ -109,6 +109,7 @@ Namespace Compression
 
                             'Map Base Value
                             mainNode.Base = New MassFlow(TempCompressor.CompressorResults.AirDelivery)
+                            mainNode.Proposed = New MassFlow(Decimal.MaxValue)
 
                             If ProposedEquip IsNot Nothing Then
                                 'Map Proposed Value
@@ -172,12 +173,12 @@ Namespace Compression
                         If TempBool Then
                             'Check if new or cooling system change
                             TempBaseCompressor = mobjControllerTunnel.ModelBase.Equipments.Find(TempProposedCompressor.Name)
-                            ' A leaf is added in this pass only when the base model holds a
-                            ' Compressor of the same name that is not linked to this cooling
-                            ' system.
+                            ' A leaf is added in this pass when the base model holds no
+                            ' Compressor of the same name, or one that is not linked to this
+                            ' cooling system.
+                            Dim TempBool2 As Boolean = False
                             If TypeOf TempBaseCompressor Is Compressor Then
                                 Dim BaseCompressor As Compressor = DirectCast(TempBaseCompressor, Compressor)
-                                Dim TempBool2 As Boolean = False
                                 'Check if the compressor point to the cooling system
                                 If BaseCompressor.CompressorStage.ContainsKey(CType(CompressorStageType.Main, Integer)) AndAlso BaseCompressor.CompressorStage.Item(CompressorStageType.Main).CoolingSystemName = tempName Then
                                     TempBool2 = True
@@ -191,23 +192,24 @@ Namespace Compression
                                     Next
                                 End If
 
-                                If Not TempBool2 Then
-                                    'New reference add new compressor node
-                                    mainNode = New MeasureLineNode("Mass flow")
-                                    rootNode.Nodes.Add(mainNode)
+                            End If
 
-                                    'Create Leaf
-                                    mainNode.Topic = TempProposedCompressor.Name
-                                    mainNode.TopicLinked = True
-                                    mainNode.Unit = Unite
-                                    mainNode.UnitsList = UniteList
-                                    mainNode.DecimalPrecision = 2
-                                    ' No base value exists for a link that only appears in the
-                                    ' proposed case.
-                                    mainNode.Base = New MassFlow(Decimal.MaxValue)
-                                    'Map Proposed Value
-                                    mainNode.Proposed = New MassFlow(TempProposedCompressor.CompressorResults.AirDelivery)
-                                End If
+                            If Not TempBool2 Then
+                                'New reference add new compressor node
+                                mainNode = New MeasureLineNode("Mass flow")
+                                rootNode.Nodes.Add(mainNode)
+
+                                'Create Leaf
+                                mainNode.Topic = TempProposedCompressor.Name
+                                mainNode.TopicLinked = True
+                                mainNode.Unit = Unite
+                                mainNode.UnitsList = UniteList
+                                mainNode.DecimalPrecision = 2
+                                ' No base value exists for a link that only appears in the
+                                ' proposed case.
+                                mainNode.Base = New MassFlow(Decimal.MaxValue)
+                                'Map Proposed Value
+                                mainNode.Proposed = New MassFlow(TempProposedCompressor.CompressorResults.AirDelivery)
                             End If
                         End If
                     End If
