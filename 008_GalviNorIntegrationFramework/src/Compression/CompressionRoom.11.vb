@@ -310,6 +310,7 @@ Namespace Compression
                             ' entries after it in the sorted order are not counted.
                             If HR_F_CP_average_denominateur_MaxEnergy > Stream.FlowRate.Value(MassFlow.Unit.KiloPerSecond) Then
 
+                                EquipmentIDNotRequired = Results.Equipment_TemperatureList.IndexOf(oTemp) + 1
                                 Exit For
 
                             End If
@@ -365,9 +366,9 @@ Namespace Compression
                         ' assigns TMax and HeatRecovery.
                         If (HR_F_CP_average_denominateur_MaxEnergy < Stream.FlowRate.Value(MassFlow.Unit.KiloPerSecond)) And HR_F_CP_average < Stream.FinalTemperature.Value(Temperature.Unit.Celsius) Then 'If equipments don't require all the energy available of the stream
 
-                            ' For example, with weighted sum 113.4, flow 2 kg/s, Cp 4.18 and inlet
+                            ' For example, with recovered energy 113.4 kW, flow 2 kg/s, Cp 4.18 and inlet
                             ' 20 °C, TMax = 113.4 / 2 / 4.18 + 20 = 33.6 °C.
-                            Results.TMax = ((SumWeightedCollectedHeat / Stream.FlowRate.Value(MassFlow.Unit.KiloPerSecond)) / Stream.Substance.Cp.Value(SpecificHeat.Unit.KiloJoulePerKilogramCelsius)) + HR_TinWater.Value(Temperature.Unit.Celsius)
+                            Results.TMax = ((SumFlowRateCpDeltaT / Stream.FlowRate.Value(MassFlow.Unit.KiloPerSecond)) / Stream.Substance.Cp.Value(SpecificHeat.Unit.KiloJoulePerKilogramCelsius)) + HR_TinWater.Value(Temperature.Unit.Celsius)
                             Results.HeatRecovery = New HeatLoad(Stream.FlowRate, Stream.Substance.Cp, New Temperature(Results.TMax, Temperature.Unit.Celsius), HR_TinWater)
 
                         ElseIf (HR_F_CP_average_denominateur_MaxEnergy >= Stream.FlowRate.Value(MassFlow.Unit.KiloPerSecond)) And HR_F_CP_average >= Stream.FinalTemperature.Value(Temperature.Unit.Celsius) Then
@@ -379,11 +380,11 @@ Namespace Compression
 
                         ElseIf (HR_F_CP_average_denominateur_MaxEnergy < Stream.FlowRate.Value(MassFlow.Unit.KiloPerSecond)) And HR_F_CP_average >= Stream.FinalTemperature.Value(Temperature.Unit.Celsius) Then
 
-                            HR_F_CP = ((SumWeightedCollectedHeat / Stream.FlowRate.Value(MassFlow.Unit.KiloPerSecond)) / Stream.Substance.Cp.Value(SpecificHeat.Unit.KiloJoulePerKilogramCelsius)) + HR_TinWater.Value(Temperature.Unit.Celsius)
+                            HR_F_CP = ((SumFlowRateCpDeltaT / Stream.FlowRate.Value(MassFlow.Unit.KiloPerSecond)) / Stream.Substance.Cp.Value(SpecificHeat.Unit.KiloJoulePerKilogramCelsius)) + HR_TinWater.Value(Temperature.Unit.Celsius)
                             ' TMax never exceeds the stream final temperature, and the recovered
                             ' heat is computed up to at most the exchanger outlet temperature.
                             Results.TMax = Math.Min(HR_F_CP, Stream.FinalTemperature.Value(Temperature.Unit.Celsius))
-                            HR_MassFlowCumulative = Math.Min(((SumWeightedCollectedHeat / Stream.FlowRate.Value(MassFlow.Unit.KiloPerSecond)) / Stream.Substance.Cp.Value(SpecificHeat.Unit.KiloJoulePerKilogramCelsius)) + HR_TinWater.Value(Temperature.Unit.Celsius), HR_ToutWater.Value(Temperature.Unit.Celsius))
+                            HR_MassFlowCumulative = Math.Min(((SumFlowRateCpDeltaT / Stream.FlowRate.Value(MassFlow.Unit.KiloPerSecond)) / Stream.Substance.Cp.Value(SpecificHeat.Unit.KiloJoulePerKilogramCelsius)) + HR_TinWater.Value(Temperature.Unit.Celsius), HR_ToutWater.Value(Temperature.Unit.Celsius))
                             Results.HeatRecovery = New HeatLoad(Stream.FlowRate, Stream.Substance.Cp, New Temperature(HR_MassFlowCumulative, Temperature.Unit.Celsius), HR_TinWater)
 
                         ElseIf (HR_F_CP_average_denominateur_MaxEnergy >= Stream.FlowRate.Value(MassFlow.Unit.KiloPerSecond)) And HR_F_CP_average < Stream.FinalTemperature.Value(Temperature.Unit.Celsius) Then
@@ -440,7 +441,7 @@ Namespace Compression
 
                                 ' Multiplying by 60 converts the per-second value to the
                                 ' per-minute unit it is stored in.
-                                Results.FlowByPass = New MassFlow((Stream.FlowRate.Value(MassFlow.Unit.KiloPerSecond) - SumFlowRateCpDeltaT) * 60, MassFlow.Unit.KiloPerMinute)
+                                Results.FlowByPass = New MassFlow((Stream.FlowRate.Value(MassFlow.Unit.KiloPerSecond) - HR_F_CP_average_denominateur) * 60, MassFlow.Unit.KiloPerMinute)
                             End If
 
                         End If
