@@ -454,10 +454,8 @@ Namespace Compression
                         End If
 
                         If (Not Stream Is Nothing) Then
-                            Dim ValueToControl As Decimal = Results.TMax
-
                             If Not Stream.IsValid Then
-                                Results.TMax = ValueToControl
+                                Results.TMax = Decimal.MaxValue
                             End If
 
                         End If

@@ -80,6 +80,13 @@ Namespace Compression
                             UtilModule.TryParse(Results.CoolingWaterAirFlowRateInIntercooler.Value(MassFlow.Unit.KiloPerMinute)) + _
                             UtilModule.TryParse(Results.CoolingWaterAirFlowRateInOilcooler.Value(MassFlow.Unit.KiloPerMinute))
 
+                ' Linked equipment without a coolant flow to blend leaves no exchange to compute: the
+                ' heat-recovery results keep the MaxValue marker and the cooling system stays valid.
+                If Results.Equipment_TemperatureList.Count > 0 AndAlso Not UtilModule.IsValidDenominator(totalFlow) Then
+                    Results.SetHeatRecoveryResults(Decimal.MaxValue)
+                    Return Results
+                End If
+
                 If UtilModule.IsValidDenominator(totalFlow) Then
                     ' Flow-weighted mean of the three inlet temperatures. For example, aftercooler
                     ' 20 kg/min at 30 °C, intercooler 10 kg/min at 45 °C and oilcooler 0 gives
@@ -211,8 +218,7 @@ Namespace Compression
                 Results.FlowByPass = New MassFlow(Decimal.MaxValue)
 
                 If stream IsNot Nothing Then
-                    Dim tmax As Decimal = Results.TMax
-                    If Not stream.IsValid Then Results.TMax = tmax
+                    If Not stream.IsValid Then Results.TMax = Decimal.MaxValue
                 End If
 
                 Return Results
