@@ -31,9 +31,8 @@ Namespace Compression
 
             Dim pobjTemp As ProcessStream = Nothing
             Dim pdblWaterTin As Decimal = 0
-            ' The water inlet comes from the StageIndex entry in every case, including the
-            ' aftercooler and oil cooler cases. With the default index of -3 and no such key, it
-            ' stays 0.
+            ' The water inlet comes from the StageIndex entry for the intercooler case. The
+            ' aftercooler and oil cooler cases read it from their own stage below.
             If Compressor.CompressorStage.ContainsKey(StageIndex) Then
                 pdblWaterTin = Compressor.CompressorStage(StageIndex).TinCoolingStage
             End If
@@ -43,6 +42,7 @@ Namespace Compression
                     If Not Compressor.CompressorStage.ContainsKey(-1) Then
                         Return New DeltaTemperature(Decimal.MaxValue)
                     End If
+                    pdblWaterTin = Compressor.CompressorStage(-1).TinCoolingStage
                     Return New DeltaTemperature(CalculateLMTD(Compressor.CompressorStage(-1).Tin, Compressor.TemperatureAfterAftercooler.Value(Units.Temperature.Unit.Celsius),
                                                               pdblWaterTin,
                                                               Compressor.CompressorStage(-1).ToutCoolingStage.Value(Units.Temperature.Unit.Celsius)),
@@ -54,6 +54,7 @@ Namespace Compression
                     If Not Compressor.CompressorStage.ContainsKey(-2) Then
                         Return New DeltaTemperature(Decimal.MaxValue)
                     End If
+                    pdblWaterTin = Compressor.CompressorStage(-2).TinCoolingStage
                     Return New DeltaTemperature(CalculateLMTD(Compressor.CompressorDischargeTemperature.Value(Units.Temperature.Unit.Celsius), Compressor.OilReturnTemperature.Value(Units.Temperature.Unit.Celsius),
                                                               pdblWaterTin,
                                                               Compressor.CompressorStage(-2).ToutCoolingStage.Value(Units.Temperature.Unit.Celsius)),
