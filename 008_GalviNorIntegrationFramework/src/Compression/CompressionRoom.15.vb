@@ -405,9 +405,9 @@ Partial Public Class CompressionRoom
                 MinValue = (New Pressure(0, Pressure.Unit.psi)).Value(SystemUnit)
                 MaxValue = Compressor.InitialPressure.Value(SystemUnit)
                 If UtilModule.IsValidNumber(MaxValue) Then
-                    MaxValue = (New Pressure(3, Pressure.Unit.psi)).Value(SystemUnit)
+                    MaxValue = Math.Min((New Pressure(3, Pressure.Unit.psi)).Value(SystemUnit), MaxValue)
                 Else
-                    MaxValue = (New Pressure(Math.Min(3D, MaxValue), Pressure.Unit.psi)).Value(SystemUnit)
+                    MaxValue = (New Pressure(3, Pressure.Unit.psi)).Value(SystemUnit)
                 End If
                 If Compressor.PressureDropInletFilter.Value(SystemUnit) < MinValue Or Compressor.PressureDropInletFilter.Value(SystemUnit) > MaxValue Then
 
