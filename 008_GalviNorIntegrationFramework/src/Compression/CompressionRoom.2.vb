@@ -424,8 +424,8 @@ Namespace Compression
         Return PowerFullLoad_Result2
       Catch ex As Exception
         Console.WriteLine(ex.ToString)
-        ' Nothing converts to 0 for Decimal, so a failure reports zero power.
-        Return Nothing
+        ' A failure is passed to the caller rather than reported as zero power.
+        Throw
       End Try
     End Function
 
