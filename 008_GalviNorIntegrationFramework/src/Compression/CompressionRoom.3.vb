@@ -162,9 +162,9 @@ Namespace Compression
                                         ' Aver_load/55 before dividing by mass flow, so the
                                         ' enthalpy rise is P55 × load / (55 × flow). For example,
                                         ' P55 = 71.4, load 40 and flow 1 add 71.4 / 1.375 ≈ 51.9
-                                        ' to the inlet enthalpy. A load of 0 divides by zero here,
-                                        ' and the catch then returns Decimal.MaxValue.
-                                        tmin = PowerAverageLoad1 / ((AirMassFlow * 55) / Aver_load) + AmbientEnthalpy
+                                        ' to the inlet enthalpy. A load of 0 adds nothing and
+                                        ' gives the inlet temperature.
+                                        tmin = PowerAverageLoad1 * Aver_load / (AirMassFlow * 55) + AmbientEnthalpy
                                         mToutPartLoad = air_props.TemperatureEnthalpyAbsHum(tmin, 0) + 273.15D
 
                                 End Select
@@ -179,7 +179,7 @@ Namespace Compression
                                         If Not IsValidDenominator(AirMassFlow) Then
                                             Return Decimal.MaxValue
                                         End If
-                                        tmin = PowerAverageLoad1 / ((AirMassFlow * 70) / Aver_load) + AmbientEnthalpy
+                                        tmin = PowerAverageLoad1 * Aver_load / (AirMassFlow * 70) + AmbientEnthalpy
                                         mToutPartLoad = air_props.TemperatureEnthalpyAbsHum(tmin, 0) + 273.15D
                                 End Select
                             ElseIf Compressor.ModulationStrategy = ModulationStrategy.InletVane_LowUnload And Compressor.Type_Compressor = CompressorType.Centrifugal And Aver_load / 100 < 0.7 Then
@@ -195,7 +195,7 @@ Namespace Compression
                                         If Not IsValidDenominator(AirMassFlow) Then
                                             Return Decimal.MaxValue
                                         End If
-                                        tmin = PowerAverageLoad1 / ((AirMassFlow * 70) / Aver_load) + AmbientEnthalpy
+                                        tmin = PowerAverageLoad1 * Aver_load / (AirMassFlow * 70) + AmbientEnthalpy
                                         mToutPartLoad = air_props.TemperatureEnthalpyAbsHum(tmin, 0) + 273.15D
                                 End Select
 
@@ -214,7 +214,7 @@ Namespace Compression
                                         End If
                                         ' Same scaling as the fixed thresholds: the flow is scaled
                                         ' by blowoff load / actual load.
-                                        tmin = PowerAverageLoad1 / ((AirMassFlow * blowoffLoadPercentage) / Aver_load) + AmbientEnthalpy
+                                        tmin = PowerAverageLoad1 * Aver_load / (AirMassFlow * blowoffLoadPercentage) + AmbientEnthalpy
                                         mToutPartLoad = air_props.TemperatureEnthalpyAbsHum(tmin, 0) + 273.15D
 
                                 End Select
