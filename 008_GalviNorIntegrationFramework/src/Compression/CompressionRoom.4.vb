@@ -34,7 +34,7 @@ Namespace Compression
                 End If
 
                 If Not UtilModule.AreValidNumbers(New Decimal() {Compressor.AverageLoad, PressureRatio}) Then Return New Units.Temperature
-                If Not UtilModule.IsValidDenominator(PowerPartLoad.[Value](CoolingLoad.Unit.KiloWatt)) Then
+                If Not UtilModule.IsValidDenominator(PowerFullLoad.[Value](CoolingLoad.Unit.KiloWatt)) Then
                     Return New Units.Temperature
                 End If
 
