@@ -33,8 +33,8 @@ Namespace Compression
                 Else
                     TemperatureAfter_AfterCooler_Kelvin = CType(Compressor.TemperatureAfterIntercoolers, GalviNor.Units.Temperature).Value(GalviNor.Units.Temperature.Unit.Kelvin)
                 End If
-                If Not IsValidNumber(QOilFullLoad) Then
-                    QOilFullLoad = 0
+                If Not IsValidNumber(QOilpartload) OrElse QOilpartload = -1 Then
+                    QOilpartload = 0
                 End If
                 Dim TIn_Celcius = Tin - Constante.Zero_Celcius
                 ' Humidity 0 means these are dry-air enthalpies.
