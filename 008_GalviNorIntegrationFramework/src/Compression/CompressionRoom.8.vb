@@ -164,13 +164,13 @@ Namespace Compression
 		Private Function MinTemperatureOilReturn(ByRef Compressor As Compressor) As Decimal
 
 			If Not Compressor.CompressorStage.ContainsKey(-2) Then
-				Return Compressor.TemperatureAfterAftercooler.Value(Temperature.Unit.Celsius)
+				Return Compressor.OilReturnTemperature.Value(Temperature.Unit.Celsius)
 			ElseIf IsNullOrEmptyString(Compressor.CompressorStage(-2).CoolingSystemName) Then
-				Return Compressor.TemperatureAfterAftercooler.Value(Temperature.Unit.Celsius)
+				Return Compressor.OilReturnTemperature.Value(Temperature.Unit.Celsius)
 			Else
 				Dim Tin As Decimal = GetCoolingSystemTinStream(Compressor.CompressorStage(-2).CoolingSystemName)
 				If Not IsValidNumber(Tin) Then
-					Return Compressor.TemperatureAfterAftercooler.Value(Temperature.Unit.Celsius)
+					Return Compressor.OilReturnTemperature.Value(Temperature.Unit.Celsius)
 				Else
 					Return Tin
 				End If
