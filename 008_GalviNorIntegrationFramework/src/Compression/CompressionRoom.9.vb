@@ -74,7 +74,7 @@ Namespace Compression
                         ' back on the compressor object. This method therefore changes the
                         ' compressors as well as Results.
                         Compressor.CompressorResults = CalculateCompressor(Compressor.Name)
-                        If Compressor.CompressorResults.CompressorStage.Item(-1).CoolingSystemName = CoolingSystem.Name Then
+                        If Compressor.CompressorResults.CompressorStage.ContainsKey(-1) AndAlso Compressor.CompressorResults.CompressorStage.Item(-1).CoolingSystemName = CoolingSystem.Name Then
                             ' One invalid compressor linked to this system marks the whole cooling
                             ' system invalid. The method then returns empty results instead of
                             ' partial sums. Results filled so far stay in the caller's variable,
@@ -355,7 +355,7 @@ Namespace Compression
                                 If Not IsValidNumber(Results.CoolingWaterAirFlowRateInOilcooler) Then Results.CoolingWaterAirFlowRateInOilcooler = New MassFlow(0, MassFlow.Unit.KiloPerMinute)
                                 Results.CoolingWaterAirFlowRateInOilcooler = Results.CoolingWaterAirFlowRateInOilcooler.Add(Compressor.CompressorStage.Item(-2).CoolingWaterAirFlowRate)
 
-                                AftercoolerFinalTcwaMultMassSum += CoolingSystem.CoolingWaterAirTemp.Value(Temperature.Unit.Kelvin) * Compressor.CompressorStage.Item(-2).CoolingWaterAirFlowRate.Value(MassFlow.Unit.KiloPerMinute)
+                                AftercoolerFinalTcwaMultMassSum += CoolingSystem.CoolingWaterAirTemp.Value(Temperature.Unit.Celsius) * Compressor.CompressorStage.Item(-2).CoolingWaterAirFlowRate.Value(MassFlow.Unit.KiloPerMinute)
 
                             End If
                         End If
@@ -385,7 +385,7 @@ Namespace Compression
                     Results.OilReturnTemperature = New Temperature(AftercoolerInitialMoilSum / Results.OilFlowRate.Value(VolumeFlowLiquid.Unit.USGallonPerMinute), Temperature.Unit.Celsius)
                     Results.InitialOilTemperature = New Temperature(OilFlowRateMultTemperatureSum / Results.OilFlowRate.Value(VolumeFlowLiquid.Unit.USGallonPerMinute), Temperature.Unit.Celsius)
                     Results.InitialCoolingWaterAirTemperatureWithoutHRInOilcooler = New Temperature((AftercoolerInitialTcwaMultMassSum / Results.CoolingWaterAirFlowRateInOilcooler.Value(MassFlow.Unit.KiloPerMinute)), Temperature.Unit.Kelvin)
-                    Results.FinalCoolingWaterAirTemperatureWithoutHRInOilcooler = New Temperature(AftercoolerFinalTcwaMultMassSum / Results.CoolingWaterAirFlowRateInOilcooler.Value(MassFlow.Unit.KiloPerMinute), Temperature.Unit.Kelvin)
+                    Results.FinalCoolingWaterAirTemperatureWithoutHRInOilcooler = New Temperature(AftercoolerFinalTcwaMultMassSum / Results.CoolingWaterAirFlowRateInOilcooler.Value(MassFlow.Unit.KiloPerMinute), Temperature.Unit.Celsius)
 
                 Else
                     Results.OilReturnTemperature = New Temperature(Decimal.MaxValue)
