@@ -676,6 +676,7 @@ Namespace Compression
 
             'Results
             '1) Sorted List
+            If mobjCompressorResults Is Nothing Then mobjCompressorResults = New CompressorResults
             For Each stage As Integer In mobjCompressorResults.CompressorStage.Keys
                 If Not Comp.CompressorStage.ContainsKey(stage) Then Return False
                 If Not Me.mobjCompressorResults.CompressorStage(stage).Equals(Comp.CompressorStage(stage)) Then Return False
@@ -773,6 +774,7 @@ Namespace Compression
                                                   Me.mdblMotorSize, _
                                                   Me.AmbientAirTemperature, _
                                                   Me.mdbPressureDropInIntercooler, _
+                                                  Me.mdblTemperatureAfterIntercoolers, _
                                                   Me.mdblCompressorDischargeTemperature, _
                                                   Me.mdblOilReturnTemperature, _
                                                   Me.mdblInitialPressure, _
