@@ -134,7 +134,7 @@ Public Class CompressorResults
     ''' result.
     ''' </summary>
     Public Overrides Function GetHashCode() As Integer
-        GetHashCode = MyBase.GetHashCode() Xor
+        GetHashCode =
             AirDelivery.GetHashCode() Xor AverageAirDeliveryKgS.GetHashCode() Xor FullLoadAirDeliveryKgS.GetHashCode() Xor AverageAirDeliveryCFM.GetHashCode() Xor FullLoadAirDeliveryCFM.GetHashCode() Xor DischargeTemperature.GetHashCode() Xor
             PowerUsage.GetHashCode() Xor
             AverageShaftPowerUsage.GetHashCode() Xor AverageMotorPowerUsage.GetHashCode() Xor FullLoadMotorPowerUsage.GetHashCode() Xor FullLoadShaftPowerUsage.GetHashCode() Xor IdealFullLoadShaftPowerUsage.GetHashCode() Xor SpecificPowerUsage.GetHashCode() Xor
@@ -183,9 +183,8 @@ Public Class CompressorResults
         If Not AdiabaticEfficiency.Equals(other.AdiabaticEfficiency) Then Return False
         If Not Perc_Load3.Equals(other.Perc_Load3) Then Return False
 
-        ' Unlike GetHashCode, this does not check CompressorStage for Nothing before calling
-        ' Equals on it.
-        If Not CompressorStage.Equals(other.CompressorStage) Then Return False
+        ' Like GetHashCode, this allows CompressorStage to be Nothing.
+        If Not Object.Equals(CompressorStage, other.CompressorStage) Then Return False
         Return True
     End Function
 End Class
