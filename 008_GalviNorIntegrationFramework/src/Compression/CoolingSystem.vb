@@ -1098,10 +1098,10 @@ Namespace Compression
             ' side.
             If Not (Object.Equals(mstrStreamName, othercoolingBox.StreamName)) Then Return False
 
-            ' The calculators are compared only when this instance has one. If this instance has
-            ' none, whatever the other holds is accepted.
-            If mobjNTUCalculator IsNot Nothing Then
-                If Not mobjNTUCalculator.Equals(othercoolingBox.NTUCalculator) Then Return False
+            ' The calculators are compared when either side has one, so a system without one equals
+            ' only another without one.
+            If mobjNTUCalculator IsNot Nothing OrElse othercoolingBox.NTUCalculator IsNot Nothing Then
+                If mobjNTUCalculator Is Nothing OrElse Not mobjNTUCalculator.Equals(othercoolingBox.NTUCalculator) Then Return False
             End If
 
             If Not Object.Equals(mboolUseNTUMethod, othercoolingBox.UseNTUMethod) Then Return False
@@ -1124,11 +1124,9 @@ Namespace Compression
                                               Xor mstrStreamName.GetHashCode _
                                               Xor mboolUseNTUMethod.GetHashCode
 
-            ' The NTU calculator is mixed in only when present, so a missing calculator leaves the
-            ' hash unchanged.
+            ' The NTU calculator is mixed in only when present, as Equals compares it. The results
+            ' are left out, because Equals does not compare them.
             If mobjNTUCalculator IsNot Nothing Then gint = gint Xor mobjNTUCalculator.GetHashCode
-
-            If mobjCoolingSystemResults IsNot Nothing Then gint = gint Xor mobjCoolingSystemResults.GetHashCode
 
             Return gint
 
@@ -1177,18 +1175,17 @@ Namespace Compression
                     If mboolUseNTUMethod Or mboolIsDirectHeatRecovery Then Return False
 
                 Case enumCoolingSystem.BuildingHeating
-                    ' VB And evaluates both operands, so CoolingType is read even when
-                    ' IsDirectHeatRecovery is False. CoolingSystemResults must be set before
-                    ' asking about BuildingHeating, CombustionAir or StreamName.
-                    If Not (mboolIsDirectHeatRecovery And mobjCoolingSystemResults.CoolingType = BaseFramework.Parser.enumCoolingType.Air) Then Return False
+                    ' AndAlso reads CoolingType only for direct heat recovery with results present.
+                    ' Without results, the cooling type is treated as not Air.
+                    If Not (mboolIsDirectHeatRecovery AndAlso mobjCoolingSystemResults IsNot Nothing AndAlso mobjCoolingSystemResults.CoolingType = BaseFramework.Parser.enumCoolingType.Air) Then Return False
 
                 Case enumCoolingSystem.CombustionAir
-                    If Not (mboolIsDirectHeatRecovery And mobjCoolingSystemResults.CoolingType = BaseFramework.Parser.enumCoolingType.Air) Then Return False
+                    If Not (mboolIsDirectHeatRecovery AndAlso mobjCoolingSystemResults IsNot Nothing AndAlso mobjCoolingSystemResults.CoolingType = BaseFramework.Parser.enumCoolingType.Air) Then Return False
 
                 Case enumCoolingSystem.StreamName
                     ' StreamName is hidden in exactly the case where BuildingHeating and
                     ' CombustionAir are shown: direct heat recovery with air cooling.
-                    If (mboolIsDirectHeatRecovery And mobjCoolingSystemResults.CoolingType = BaseFramework.Parser.enumCoolingType.Air) Then Return False
+                    If (mboolIsDirectHeatRecovery AndAlso mobjCoolingSystemResults IsNot Nothing AndAlso mobjCoolingSystemResults.CoolingType = BaseFramework.Parser.enumCoolingType.Air) Then Return False
 
                 ' The three associated-cooler fields, and any field not listed, fall through and
                 ' are always visible.
