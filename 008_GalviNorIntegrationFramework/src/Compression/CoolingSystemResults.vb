@@ -442,11 +442,11 @@ Public Class CoolingSystemResults
 #Region "Overrides methods"
 
     ''' <summary>
-    ''' CoolingType and both lists are left out of the hash, and any unit-typed field left as
+    ''' Both lists are left out of the hash, and any unit-typed field left as
     ''' Nothing makes this call throw NullReferenceException.
     ''' </summary>
     Public Overrides Function GetHashCode() As Integer
-        Return MyBase.GetHashCode() Xor _
+        Return Me.CoolingType.GetHashCode() Xor _
             Me.EnergyAvailable.GetHashCode() Xor _
             Me.EnergyAvailableInAftercooler.GetHashCode() Xor _
             Me.EnergyAvailableInIntercooler.GetHashCode() Xor _
