@@ -12,6 +12,7 @@ Partial Class frmCompressionResults
             End If
         End If
         RemoveEventHandlers()
+        MyBase.Dispose(disposing)
     End Sub
 
     ' Requise par le Concepteur Windows Form
