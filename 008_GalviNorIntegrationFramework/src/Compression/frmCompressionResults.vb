@@ -33,9 +33,8 @@ Public Class frmCompressionResults
     Private Sub RefreshGeneralInformations()
         Me.tbProjectName.Text = mobjCompressionController.MainController.GeneralInformations.ProjectName
         Me.tbPreparedFor.Text = mobjCompressionController.MainController.GeneralInformations.PreparedFor
-        ' The scenario box always shows a placeholder here. The stored ScenarioName is not read
-        ' back into it.
-        Me.tbScenario.Text = "---"
+        ' The scenario box shows the stored ScenarioName.
+        Me.tbScenario.Text = mobjCompressionController.MainController.GeneralInformations.ScenarioName
         Me.tbPreparedBy.Text = mobjCompressionController.MainController.GeneralInformations.PreparedBy
         Me.tbLocation.Text = mobjCompressionController.MainController.GeneralInformations.Location
     End Sub

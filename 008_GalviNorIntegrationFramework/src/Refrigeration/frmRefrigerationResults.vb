@@ -54,8 +54,7 @@ Public Class frmRefrigerationResults
 
         tbProjectName.Text = mobjRefrigerationController.MainController.GeneralInformations.ProjectName
         tbPreparedFor.Text = mobjRefrigerationController.MainController.GeneralInformations.PreparedFor
-        ' ScenarioName is not read here, so this box always starts as "---".
-        tbScenario.Text = "---"
+        tbScenario.Text = mobjRefrigerationController.MainController.GeneralInformations.ScenarioName
         tbPreparedBy.Text = mobjRefrigerationController.MainController.GeneralInformations.PreparedBy
         tbLocation.Text = mobjRefrigerationController.MainController.GeneralInformations.Location
         mboolIsDisplaying = False
