@@ -338,6 +338,7 @@ Partial Public Class frmCompressor
             Me.tbProposedBlowoffLoadPercentage.Enabled = IsEnabled
             Me.tbProposedCompressibilityFactor.Enabled = IsEnabled
             Me.tbProposedUnregulatedGasUsage.Enabled = IsEnabled
+            Me.tbProposedUnregulatedGasUsageReduction.Enabled = IsEnabled
             Me.tbProposedRegulatedGasUsageReduction.Enabled = IsEnabled
             Me.tbProposedAirLeakReduction.Enabled = IsEnabled
             Me.Label3.Enabled = IsEnabled
