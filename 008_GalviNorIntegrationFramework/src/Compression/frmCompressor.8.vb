@@ -350,6 +350,8 @@ Partial Public Class frmCompressor
             End If
 
         End If
+        blnSuccess = True
+        Return blnSuccess
     End Function
 End Class
 End Namespace

@@ -529,9 +529,7 @@ Partial Class frmCoolingSystem
             End If
         End If
 
-        ' Nothing converts to False for a Boolean, so this always returns False. The useful result
-        ' is the set of values written onto the equipment.
-        Return Nothing
+        Return True
     End Function
 
     ''' <summary>
