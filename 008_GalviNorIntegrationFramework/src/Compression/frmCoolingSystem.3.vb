@@ -167,8 +167,6 @@ Partial Class frmCoolingSystem
             tbBaseBuildingHeating.Enabled = IsEnabled
             tbBaseCombustionAir.Enabled = IsEnabled
             UcBaseStreamLink.Enabled = IsEnabled
-            cbDefineHxToBeReuse.Enabled = IsEnabled
-            cmdHxDefinition.Enabled = IsEnabled
             mboolIsDisplayingInBase = False
         Else
             mboolIsDisplayingInProposed = True
@@ -183,6 +181,8 @@ Partial Class frmCoolingSystem
             tbProposedBuildingHeating.Enabled = IsEnabled
             tbProposedCombustionAir.Enabled = IsEnabled
             UcProposedStreamLink.Enabled = IsEnabled
+            cbDefineHxToBeReuse.Enabled = IsEnabled
+            cmdHxDefinition.Enabled = IsEnabled
             mboolIsDisplayingInProposed = False
         End If
 
