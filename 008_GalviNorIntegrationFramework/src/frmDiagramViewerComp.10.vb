@@ -272,10 +272,12 @@ Partial Class frmDiagramViewerComp
             Dim objEdit As New frmEditTemperature(mobjBaseEquip, mintStageIndex, mobjCompressionController, False)
             objEdit.ShowDialog()
             mobjCompressionController.UpdateEquipment(New Compressor(mobjBaseEquip, True), False, False)
+            objEdit.Dispose()
         ElseIf sender.Equals(cmdBaseEdit) And showBase = False Then
             Dim objEdit As New frmEditTemperature(mobjProposedEquip, mintStageIndex, mobjCompressionController, True)
             objEdit.ShowDialog()
             mobjCompressionController.UpdateEquipment(New Compressor(mobjProposedEquip, True), True, False)
+            objEdit.Dispose()
         End If
     End Sub
     Private Sub HyperLinkClick(ByVal sender As Object, ByVal e As EventArgs)

@@ -572,7 +572,7 @@ Partial Public Class ucCompressorStage
         ' Ignores selection changes made by the code itself. Otherwise each refresh would write
         ' the model back and raise a new update.
         If mboolIsDisplaying Then Exit Sub
-        If mobjBaseStage Is Nothing Then Exit Sub
+        If mobjBaseStage Is Nothing AndAlso mobjProposedStage Is Nothing Then Exit Sub
 
         If TypeOf (sender) Is Control Then
             If CType(sender, Control).Tag = "base" Then
@@ -777,11 +777,13 @@ Partial Public Class ucCompressorStage
             ' The compressor is written back however the dialog was closed. Unlike combo edits,
             ' the third argument is False here.
             mobjController.UpdateEquipment(New Compressor(CType(mobjBaseCompressor, Compressor), True), False, False)
+            Form.Dispose()
         ElseIf sender.Equals(cmdProposedEdit) Then
             Dim Form As New frmEditTemperature(mobjProposedCompressor, mintStageIndex, mobjController, True)
             AddHandler Form.Compressor_Validated, AddressOf ValidateError
             Form.ShowDialog()
             mobjController.UpdateEquipment(New Compressor(CType(mobjProposedCompressor, Compressor), True), True, False)
+            Form.Dispose()
         End If
     End Sub
 
