@@ -354,7 +354,9 @@ Namespace GeneralInfo
         ''' </summary>
         Public Sub AddControllerEventHandlers()
             RemoveEventHandlers()
-            AddHandler _MainController.Deserialized, AddressOf OnMainControllerDeserialized
+            If _MainController IsNot Nothing Then
+                AddHandler _MainController.Deserialized, AddressOf OnMainControllerDeserialized
+            End If
         End Sub
 
         ''' <summary>
@@ -519,7 +521,7 @@ Namespace GeneralInfo
         ''' cancel each other out.
         ''' </summary>
         Public Overrides Function GetHashCode() As Integer
-            Dim intHashCode As Integer = MyBase.GetHashCode
+            Dim intHashCode As Integer = 0
             For Each objFuel As IFuel In marrCustomFuels
                 intHashCode = intHashCode Xor objFuel.GetHashCode()
             Next
@@ -802,6 +804,7 @@ Namespace GeneralInfo
                 End If
             Next
 
+            objResultsNodes.Add(ProjectInformationNode)
             Return objResultsNodes
         End Function
 
@@ -814,15 +817,19 @@ Namespace GeneralInfo
         End Function
 
         ''' <summary>
-        ''' Equality covers the water cost, the HHV and LHV units and FuelList membership. The fuel
-        ''' costs are the shared Fuels' own; the water unit and the project text fields take no part
-        ''' in it.
+        ''' Equality covers the water cost and unit, the project text fields, the HHV and LHV units
+        ''' and FuelList membership. The fuel costs are the shared Fuels' own.
         ''' </summary>
         Public Overloads Function Equals(other As GeneralInformations) As Boolean
             If other Is Nothing Then Return False
             If Not mdecWaterCost.Equals(other.mdecWaterCost) Then Return False
             If Not mobjHHVUnit.Equals((other.mobjHHVUnit)) Then Return False
             If Not mobjLHVUnit.Equals((other.mobjLHVUnit)) Then Return False
+            If Not menumWaterUnit.Equals(other.menumWaterUnit) Then Return False
+            If Not String.Equals(mstrProjectName, other.mstrProjectName) OrElse Not String.Equals(mstrPreparedBy, other.mstrPreparedBy) OrElse
+               Not String.Equals(mstrPreparedFor, other.mstrPreparedFor) OrElse Not String.Equals(mstrScenarioName, other.mstrScenarioName) OrElse
+               Not String.Equals(mstrLocation, other.mstrLocation) OrElse Not String.Equals(mstrIndustrialSector, other.mstrIndustrialSector) OrElse
+               Not String.Equals(mstrMainActivity, other.mstrMainActivity) Then Return False
 
 
             ' The fuel lists are compared by count and then by Contains on each entry, so their
@@ -1036,8 +1043,8 @@ Namespace GeneralInfo
             ' Electricity cost is shown in $/kWh with 3 decimals. Its $/GJ figure is in the last
             ' column.
             Row.Cells(1).AddParagraph(FormatNumber(Fuels.Electricity.Cost.Value(EnergyCost.EnergyUnit.DollarPerKiloWattHour), 3).ToString + " $/kWh")
-            Row.Cells(2).AddParagraph(FormatNumber(Decimal.MaxValue, 1).ToString)
-            Row.Cells(3).AddParagraph(FormatNumber(Decimal.MaxValue, 1).ToString)
+            Row.Cells(2).AddParagraph("")
+            Row.Cells(3).AddParagraph("")
             Row.Cells(4).AddParagraph(FormatNumber(Fuels.Electricity.Cost.Value(EnergyCost.EnergyUnit.DollarPerGigaJoule), 2).ToString)
 
 
