@@ -585,6 +585,7 @@ Public Class frmCustomGasFuel
         If HHVUnit Is Nothing Then HHVUnit = Units.LatentHeat.Unit.BaseUnit
         If chkCustomHHV.Checked Then
             _Fuel.HHV = New Units.LatentHeat(_Fuel.HHV.Value(HHVUnit), HHVUnit)
+            txtHHV.Text = UtilModule.FormatNumber(_Fuel.HHV.Value(HHVUnit), 0)
         Else
             txtHHV.Text = UtilModule.FormatNumber(_Fuel.HHV.Value(HHVUnit), 0)
         End If
@@ -601,6 +602,7 @@ Public Class frmCustomGasFuel
         If LHVUnit Is Nothing Then LHVUnit = Units.LatentHeat.Unit.BaseUnit
         If chkCustomLHV.Checked Then
             _Fuel.LHV = New Units.LatentHeat(_Fuel.LHV.Value(LHVUnit), LHVUnit)
+            txtLHV.Text = UtilModule.FormatNumber(_Fuel.LHV.Value(LHVUnit), 0)
         Else
             txtLHV.Text = UtilModule.FormatNumber(_Fuel.LHV.Value(LHVUnit), 0)
         End If

@@ -420,6 +420,7 @@ Public Class frmCustomMixFuel
         ' quantity. Otherwise only the text is redrawn. Heating values are shown with no decimals.
         If Me.CheckBoxHHVCustomValue.Checked Then
             Me.mobjCustomMixFuel.HHV = New LatentHeat(Me.mobjCustomMixFuel.HHV.Value(myUnit), myUnit)
+            Me.txtHHV.Text = FormatNumber(Me.mobjCustomMixFuel.HHV.Value(myUnit), 0)
         Else
             Me.txtHHV.Text = FormatNumber(Me.mobjCustomMixFuel.HHV.Value(myUnit), 0)
         End If
@@ -436,6 +437,7 @@ Public Class frmCustomMixFuel
 
         If Me.CheckBoxLHVCustomValue.Checked Then
             Me.mobjCustomMixFuel.LHV = New LatentHeat(Me.mobjCustomMixFuel.LHV.Value(myUnit), myUnit)
+            Me.txtLHV.Text = FormatNumber(Me.mobjCustomMixFuel.LHV.Value(myUnit), 0)
         Else
             Me.txtLHV.Text = FormatNumber(Me.mobjCustomMixFuel.LHV.Value(myUnit), 0)
         End If
@@ -881,6 +883,7 @@ Public Class frmCustomMixFuel
         Me.GroupCustomFuels.Controls.Remove(fuelCtrl.txtPercentage)
         Me.GroupCustomFuels.Controls.Remove(fuelCtrl.cmdRemove)
         fuelCtrl.Dispose()
+        marrCustomFuelControls.RemoveAt(ControlIndex)
     End Sub
 
 #End Region

@@ -1283,6 +1283,7 @@ Public Class frmCustomSolidFuel
             ' A custom HHV stays the same quantity, expressed in the new unit. Otherwise it is
             ' recalculated from the properties.
             _Fuel.HHV = New Units.LatentHeat(_Fuel.HHV.Value(lOriginal), lOriginal)
+            txtHHV.Text = FormatNumber(_Fuel.HHV.Value(lOriginal), 0)
         Else
             _Fuel.HHV =
                 New Units.LatentHeat(_Fuel.CalculateHHV().Value(lOriginal),
@@ -1304,6 +1305,7 @@ Public Class frmCustomSolidFuel
         If _Fuel.HasCustomLHV Then
             ' Same rule as for HHV: a custom LHV is re-expressed, otherwise it is recalculated.
             _Fuel.LHV = New Units.LatentHeat(_Fuel.LHV.Value(lOriginal), lOriginal)
+            txtLHV.Text = FormatNumber(_Fuel.LHV.Value(lOriginal), 0)
         Else
             _Fuel.LHV =
                 New Units.LatentHeat(_Fuel.CalculateLHV().Value(lOriginal),
