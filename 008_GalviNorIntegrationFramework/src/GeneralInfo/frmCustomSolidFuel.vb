@@ -656,7 +656,7 @@ Public Class frmCustomSolidFuel
         ' Validate fuel
         Dim lProperty As FuelProperties = _Fuel.Properties
         ' Taken from the properties and HHV as they stand on entry, before this call stores new
-        ' ones. This is the value written to lblCarbonEmission at the end.
+        ' ones. It is recalculated from the new ones before lblCarbonEmission is written at the end.
         Dim lEmission As Units.Co2Ratio = lProperty.CalculateCO2Ratio(_Fuel.HHV)
         Dim lWetOrDry As WetDryOrNone = IsSenderWetOrDry(sender)
 
@@ -968,6 +968,7 @@ Public Class frmCustomSolidFuel
         lblLHVCalculated.Text = FormatNumber(lModFuel.CalculateLHV().Value(lLHVunit), 0)
 
         'Update Emission Factor
+        lEmission = lModFuel.CalculateCO2Ratio(_Fuel.HHV)
         lblCarbonEmission.Text = FormatNumber(lEmission.Value(lCO2Unit), 2)
     End Sub
 
