@@ -54,6 +54,7 @@ Partial Public Class frmGeneralInformation
         ' For example, 144 dpi gives 1.5, so the 26 pixel row pitch becomes 39 and every X offset
         ' grows by half.
         Dim fltScale As Single = objGraphics.DpiX / 96
+        objGraphics.Dispose()
         ' A density above zero in g/cm3 marks the row as solid. Zero or a negative density counts
         ' as not solid.
         Dim booIsSolid As Boolean = (CustomFuel.Density.Value(Density.Unit.GramsPerCubicCentimeter) > 0)
@@ -239,10 +240,6 @@ Partial Public Class frmGeneralInformation
                 End If
 
                 RefreshCustomFuels()
-                ' This rewrites Cost from the label text, which shows only two decimals. For
-                ' example, a stored cost of 3.456 is shown as 3.46 and saved back as 3.46. It also
-                ' runs after a cancelled dialog.
-                CustomFuelTextChanged(Me.marrCustomControls(vintIndex).lblCost)
                 vobjForm.Dispose()
             End Using
         End If
@@ -290,7 +287,6 @@ Partial Public Class frmGeneralInformation
                 End If
 
                 RefreshCustomFuels()
-                CustomFuelTextChanged(Me.marrCustomControls(vintIndex).lblCost)
                 vobjForm.Dispose()
             End Using
         End If
@@ -350,7 +346,6 @@ Partial Public Class frmGeneralInformation
                 End If
 
                 RefreshCustomFuels()
-                CustomFuelTextChanged(Me.marrCustomControls(vintIndex).lblCost)
                 vobjForm.Dispose()
             End Using
         End If
