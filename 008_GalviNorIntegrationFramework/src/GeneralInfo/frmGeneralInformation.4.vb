@@ -270,7 +270,7 @@ Partial Public Class frmGeneralInformation
         For Each custFuelsIndexes In marrCustomControls
             Dim customFuel = Fuels.GetCustomFuel(custFuelsIndexes.FuelsIndex)
             If customFuel IsNot Nothing Then
-                If Not Decimal.TryParse(custFuelsIndexes.lblCost.Text, dblCost) Then
+                If Decimal.TryParse(custFuelsIndexes.lblCost.Text, dblCost) Then
 
                     unit = EnergyCost.SymbolToUnit(CType(custFuelsIndexes.cboUnits.ComboBox1.SelectedItem, String))
                     If unit Is Nothing Then unit = EnergyCost.GetBaseUnit
@@ -278,7 +278,10 @@ Partial Public Class frmGeneralInformation
                     ' The cost gets a clone of the fuel's density rather than the fuel's own
                     ' instance.
                     fuelDensity = CType(customFuel.Density.Clone(), Units.Density)
-                    customFuel.Cost = New EnergyCost(dblCost, hhv, unit, fuelDensity)
+                    ' As for the built-in prices (IsShownPrice), a label that still shows the stored
+                    ' cost to 2 decimals leaves it whole.
+                    If custFuelsIndexes.lblCost.Text <> Util.UtilModule.FormatNumber(customFuel.Cost.Value(unit), 2, Nothing) Then customFuel.Cost = New EnergyCost(dblCost, hhv, unit, fuelDensity)
+                Else
 
                     ' The row's Name is used as the section of this error instead of the
                     ' general-information header.
