@@ -130,7 +130,7 @@ Namespace HeatExchange.HeatExchanger
         ''' </summary>
         Public Sub UpdateExchanger(ByVal Info As structExchanger, ByVal DefaultUnits As Util.Collections.SerializableSortedList(Of Units.enumUnitType, Units.AUnit))
             ' An Info equal to Nothing leaves the exchanger unchanged.
-            If Info.Equals(Nothing) Then Exit Sub
+            If Info.Equals(New structExchanger()) Then Exit Sub
             Name = Info.ExchangerName
             mdblDuty = New Units.HeatLoad(Info.Duty, CType(DefaultUnits(Units.enumUnitType.HeatLoad), Units.HeatLoad.Unit))
             mstrHotStreamName = Info.HotStreamName
@@ -342,9 +342,9 @@ Namespace HeatExchange.HeatExchanger
             If mstrColdStreamName.Equals(CType(other, HeatExchanger).ColdStreamName) = False Then Return False
             If mstrInconnu1.Equals(CType(other, HeatExchanger).Inconnu1) = False Then Return False
             If mstrInconnu2.Equals(CType(other, HeatExchanger).Inconnu2) = False Then Return False
-            ' Duty, CrossPinch and MatchPenalty are compared only when this instance's value is
-            ' not Nothing.
-            If mdblDuty Is Nothing = False AndAlso mdblDuty.Equals(CType(other, HeatExchanger).Duty) = False Then Return False
+            ' CrossPinch and MatchPenalty are compared only when this instance's value is
+            ' not Nothing. Duty must match on both sides, Nothing included.
+            If Object.Equals(mdblDuty, CType(other, HeatExchanger).Duty) = False Then Return False
             If mboolModuleGlobalChecked.Equals(CType(other, HeatExchanger).ModuleGlobalChecked) = False Then Return False
             If mboolAnalysisChecked.Equals(CType(other, HeatExchanger).AnalysisChecked) = False Then Return False
             If mstrComment.Equals(CType(other, HeatExchanger).Comment) = False Then Return False

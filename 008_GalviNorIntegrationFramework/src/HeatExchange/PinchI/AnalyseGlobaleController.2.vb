@@ -439,7 +439,7 @@ Partial Public Class AnalyseGlobaleController
     Public Sub UpdateExchanger(ByVal Exchanger As HeatExchanger.structExchanger)
         ' Exchanger is a structure passed ByVal. Changes below stay local and only feed the stream
         ' updates, not the caller.
-        If Exchanger.Equals(Nothing) Then Exit Sub
+        If Exchanger.Equals(New HeatExchanger.structExchanger()) Then Exit Sub
         Dim i As Integer = mobjHeatExchangers.IndexOf(Exchanger.ExchangerName)
 
         If i > -1 Then
