@@ -311,7 +311,7 @@ Public Class NTUCalculator
     Public Overrides Function GetHashCode() As Integer
         ' In VB, + binds tighter than Xor, so 23 is added to the CanCondense hash before it is
         ' combined.
-        Dim hashCode As Integer = MyBase.GetHashCode() Xor menumHxType.GetHashCode() Xor
+        Dim hashCode As Integer = menumHxType.GetHashCode() Xor
         menumFlowArrangement.GetHashCode() Xor menumMixedStream.GetHashCode() Xor
         mintShellPasses.GetHashCode() Xor mdecBaseEquipTin.GetHashCode() Xor
         mdecBaseEquipTout.GetHashCode() Xor mdecBaseEquipFlowRate.GetHashCode() Xor
@@ -705,6 +705,7 @@ Public Class NTUCalculator
 				End If
 			End If
 
+			Return -1
 		Catch ex As Exception
 			ExceptionAppend(ex)
 			Return -1
