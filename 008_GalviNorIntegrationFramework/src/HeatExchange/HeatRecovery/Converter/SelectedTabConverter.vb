@@ -27,7 +27,7 @@ Namespace HeatExchange.HeatRecovery.Converter
             For Each tab As TabItem In MainTabControl.Items
                 ' Exact, case-sensitive match on the header. A header that is not a string never
                 ' matches.
-                If tab.Header.Equals(TabName) Then
+                If tab.Header IsNot Nothing AndAlso tab.Header.Equals(TabName) Then
                     Return tab
                 End If
             Next
