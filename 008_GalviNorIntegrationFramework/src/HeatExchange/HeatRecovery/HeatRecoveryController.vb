@@ -1179,7 +1179,7 @@ Namespace HeatExchange.HeatRecovery
                             If TypeOf objProposedExchanger Is EquipmentExchanger Then
                                 ' The proposed Tmax precision comes from ProcessStream rather than
                                 ' a fixed one decimal.
-                                objLine.ProposedTmax = ResourcesUtil.GetString(3512) + ": " + FormatNumber(CType(objProposedExchanger, EquipmentExchanger).ColdSide.MaxTemperature.Value(objRefTemperature), ProcessStream.GetDecimalPrecision(ProcessStream.GetDecimalPrecision(enumProcessStream.DivisionTMax))) + objRefTemperature.Symbol
+                                objLine.ProposedTmax = ResourcesUtil.GetString(3512) + ": " + FormatNumber(CType(objProposedExchanger, EquipmentExchanger).ColdSide.MaxTemperature.Value(objRefTemperature), ProcessStream.GetDecimalPrecision(enumProcessStream.DivisionTMax)) + objRefTemperature.Symbol
                             Else
                                 objLine.ProposedTmax = ResourcesUtil.GetString(3512) + ": " + FormatNumber(Decimal.MaxValue, 1)
                             End If
@@ -1220,7 +1220,7 @@ Namespace HeatExchange.HeatRecovery
                             If TypeOf objProposedExchanger Is EquipmentExchanger Then
                                 ' Tmax is shown only for equipment exchangers; other exchangers
                                 ' get the placeholder.
-                                objLine.ProposedTmax = ResourcesUtil.GetString(3512) + ": " + FormatNumber(CType(objProposedExchanger, EquipmentExchanger).ColdSide.MaxTemperature.Value(objRefTemperature), ProcessStream.GetDecimalPrecision(ProcessStream.GetDecimalPrecision(enumProcessStream.DivisionTMax))) + objRefTemperature.Symbol
+                                objLine.ProposedTmax = ResourcesUtil.GetString(3512) + ": " + FormatNumber(CType(objProposedExchanger, EquipmentExchanger).ColdSide.MaxTemperature.Value(objRefTemperature), ProcessStream.GetDecimalPrecision(enumProcessStream.DivisionTMax)) + objRefTemperature.Symbol
                             Else
                                 objLine.ProposedTmax = ResourcesUtil.GetString(3512) + ": " + FormatNumber(Decimal.MaxValue, 1)
                             End If
@@ -2114,19 +2114,22 @@ Namespace HeatExchange.HeatRecovery
             'Update recursivly streams that contained one or more exchanger.
             ' -not the feedwaterLoopElement, because it contains itself this stream.
             If Not TypeOf (Stream) Is FeedwaterLoopElement Then
+                Dim lstMixedStreams As List(Of BaseEquipment) = New List(Of BaseEquipment)
                 ' The stream that was just updated is skipped by name.
                 For Each objCurrentEquipment As BaseEquipment In Model.Equipments
                     If Not objCurrentEquipment.Name.Equals(strStreamName) Then
                         If TypeOf (objCurrentEquipment) Is HeatRecoveryStream Then
                             ' Only streams that mix the updated stream are refreshed.
                             If CType(objCurrentEquipment, HeatRecoveryStream).IsResultingFromAMixOf(strStreamName) Then
-                                ' CheckIfEqual is False, which forces the mixed stream to be
-                                ' recomputed even when it compares equal to the stored one.
-                                Me.UpdateEquipment(objCurrentEquipment, CType(Model, HeatRecoveryModel), False)
-                                Exit For
+                                lstMixedStreams.Add(objCurrentEquipment)
                             End If
                         End If
                     End If
+                Next
+                For Each objMixedStream As BaseEquipment In lstMixedStreams
+                    ' CheckIfEqual is False, which forces the mixed stream to be
+                    ' recomputed even when it compares equal to the stored one.
+                    Me.UpdateEquipment(objMixedStream, CType(Model, HeatRecoveryModel), False)
                 Next
             End If
         End Sub
