@@ -131,7 +131,9 @@ Namespace HeatExchange.HeatRecovery
                         Return UnitUtil.SymbolToUnit(marrAStreamFieldsUnit(Field).CurrentUnitSymbol, SpecificHeat.Unit.BaseUnit)
                     End If
                 Case Stream.enumAStream.SteamPressure
-                    If marrAStreamFieldsUnit(Field) Is Nothing Then
+                    ' The list is not seeded with this field, so a missing entry also means no unit
+                    ' was chosen.
+                    If Not marrAStreamFieldsUnit.ContainsKey(Field) OrElse marrAStreamFieldsUnit(Field) Is Nothing Then
                         Return UnitUtil.SymbolToUnit(mobjMainController.DefaultUnitPressure.CurrentUnitSymbol, Pressure.Unit.Baseunit)
                     Else
                         Return UnitUtil.SymbolToUnit(marrAStreamFieldsUnit(Field).CurrentUnitSymbol, Pressure.Unit.Baseunit)
