@@ -152,7 +152,9 @@ Partial Public Class ucFeedwaterInfo
         Dim chkCheck As Controls.CheckBox = DirectCast(sender, Controls.CheckBox)
 
         ' Checked and Unchecked also fire when the one-way binding sets IsChecked, not only on
-        ' user clicks. Content is the dictionary key, used as the equipment name.
+        ' user clicks; a value set by the binding matches the link and is skipped. Content is the
+        ' dictionary key, used as the equipment name.
+        If chkCheck.IsChecked.Value = DirectCast(chkCheck.DataContext, KeyValuePair(Of String, LinkedEquipmentInfo)).Value.IsLinked Then Return
         DirectCast(mobjController, IHRViewToControllerTunnel) _
         .LinkEquipmentToFeedwater(chkCheck.Content.ToString, Stream.Name, chkCheck.IsChecked.Value, mobjModel)
     End Sub
