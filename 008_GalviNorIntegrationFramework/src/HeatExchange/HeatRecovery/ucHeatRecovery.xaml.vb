@@ -123,6 +123,12 @@ Partial Public Class ucHeatRecovery
         Me.MainGrid.Children.Remove(Me.ProposedStream)
         Me.MainGrid.Children.Remove(Me.PanelResults)
 
+        ' The panels are built once; a later Loaded only refreshes the results.
+        If mucBaseStream IsNot Nothing Then
+            RefreshResults()
+            Exit Sub
+        End If
+
         ' Create and Bind Streams
         mucBaseStream = New ucHeatRecoveryStream(mobjController, mobjBaseModel, mobjBaseStream)
         mucBaseStream.SetValue(Grid.RowProperty, 0)
