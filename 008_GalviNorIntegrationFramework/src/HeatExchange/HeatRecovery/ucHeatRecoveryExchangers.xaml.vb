@@ -374,7 +374,7 @@ Namespace HeatExchange.HeatRecovery
                     strOtherStreamName = GetExchangerStreamName(DirectCast(newExchanger, EquipmentExchanger))
                     Dim res As MessageBoxResult
                     res = MessageBox.Show(String.Format(ResourcesUtil.GetString(STR_EQUIPMENT_ALREADY_USED_MESSAGE), strOtherStreamName), ResourcesUtil.GetString(STR_EQUIPMENT_ALREADY_USED), MessageBoxButton.YesNo, MessageBoxImage.Exclamation, MessageBoxResult.No)
-                    If res = MessageBoxResult.Yes Then
+                    If res = MessageBoxResult.Yes AndAlso selectedPosition.Key IsNot Nothing Then
                         ' If no position matches below, the exchanger is not inserted. This
                         ' removal from the other stream still stands.
                         mobjController.RemoveDivisionFrom(newExchanger.Name, strOtherStreamName, IsProposed)
@@ -485,7 +485,7 @@ Namespace HeatExchange.HeatRecovery
             h.Duration = TimeSpan.FromSeconds(ft)
             Dim o As New System.Windows.Media.Animation.DoubleAnimation()
             o.From = 0
-            o.To = 0
+            o.To = 1
             o.Duration = TimeSpan.FromSeconds(5)
 
             PopupExchangerDetail.BeginAnimation(FrameworkElement.OpacityProperty, o)
