@@ -343,6 +343,7 @@ Namespace HeatExchange.HeatRecovery
         End Sub
 
         Protected Sub OnStreamPropertyChanged(sender As Object, e As PropertyChangedEventArgs)
+            If Me.mobjController Is Nothing Then Exit Sub
             ' Every property change sends the whole stream back to the controller.
             mobjController.UpdateEquipment(Stream, mobjModel, True)
             Dim test As New DataTemplate
