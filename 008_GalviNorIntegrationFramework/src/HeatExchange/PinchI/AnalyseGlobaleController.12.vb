@@ -114,6 +114,7 @@ Namespace HeatExchange.PinchI
                     End If
 
                     objStream = GenerateUnmatchedColdStream(objGroup.Exchanger)
+                    objStream.IsExtractedStream = True
                     intIndex = mobjAllStreams.IndexOfExchanger(objStream.ExchangerName, objStream.Name)
                     If intIndex > -1 Then
                         mobjAllStreams.RemoveAt(intIndex)
