@@ -582,14 +582,18 @@ Partial Public Class AnalyseGlobaleController
                 If iIndex > -1 Then mobjAllStreams(iIndex).ExchangerName = Info.ExchangerName
                 iIndex = mobjAllStreams.IndexOfExchanger(OldName, Info.ColdStreamName)
                 If iIndex > -1 Then mobjAllStreams(iIndex).ExchangerName = Info.ExchangerName
+                iIndex = mobjSelectedStreams.IndexOfExchanger(OldName, mobjHeatExchangers.Item(i).HotStreamName)
+                If iIndex > -1 Then mobjSelectedStreams(iIndex).ExchangerName = Info.ExchangerName
+                iIndex = mobjSelectedStreams.IndexOfExchanger(OldName, mobjHeatExchangers.Item(i).ColdStreamName)
+                If iIndex > -1 Then mobjSelectedStreams(iIndex).ExchangerName = Info.ExchangerName
             End If
 
             ' Stream renames apply only when a stream with the old name is found; otherwise the
             ' exchanger keeps its old stream name.
             If mobjHeatExchangers.Item(i).HotStreamName <> Info.HotStreamName Then
-                ' Looked up by stream name alone, not by exchanger, so the first stream with that
-                ' name is the one renamed.
-                objStream = mobjAllStreams.Find(mobjHeatExchangers(i).HotStreamName)
+                ' Looked up by the old exchanger name and the old stream name, so only this
+                ' exchanger's stream is renamed.
+                objStream = mobjAllStreams.Find(OldName, mobjHeatExchangers(i).HotStreamName)
                 If objStream IsNot Nothing Then
                     objStream.ExchangerName = Info.ExchangerName
                     If objStream IsNot Nothing Then objStream.Name = Info.HotStreamName
@@ -598,7 +602,7 @@ Partial Public Class AnalyseGlobaleController
             End If
 
             If mobjHeatExchangers.Item(i).ColdStreamName <> Info.ColdStreamName Then
-                objStream = mobjAllStreams.Find(mobjHeatExchangers(i).ColdStreamName)
+                objStream = mobjAllStreams.Find(OldName, mobjHeatExchangers(i).ColdStreamName)
                 If objStream IsNot Nothing Then
                     objStream.ExchangerName = Info.ExchangerName
                     If objStream IsNot Nothing Then objStream.Name = Info.ColdStreamName
