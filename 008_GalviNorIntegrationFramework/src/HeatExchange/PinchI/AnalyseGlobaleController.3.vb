@@ -52,6 +52,8 @@ Namespace HeatExchange.PinchI
         Public Sub DeleteUnmatchedStream(ByVal Name As String)
             Dim lintIndex As Integer = mobjAllStreams.IndexOf(Name)
             mobjAllStreams.RemoveAt(lintIndex)
+            lintIndex = mobjSelectedStreams.IndexOf(Name)
+            If lintIndex > -1 Then mobjSelectedStreams.RemoveAt(lintIndex)
             PublishUpdate(mstrName)
             Dim larrValidation As New Stack(Of ValidationItem)
             larrValidation.Push(New ValidationItem(Name, "", -1, BaseEquipmentType.NONE))
@@ -315,23 +317,23 @@ Namespace HeatExchange.PinchI
                         '=H24-(K10+J10)H21-(I10+L10)H22-(G10+N10)
                         'added the heating down in the sum
 
-                        Dim larrExHeatingStream As ProcessStream = larrStreamMatched.Find(lobjExchanger.Name, larrHotStream.Name)
-                        Dim larrExCoolingStream As ProcessStream = larrStreamMatched.Find(lobjExchanger.Name, larrColdStream.Name)
+                        Dim larrExHeatingStream As ProcessStream = If(larrHotStream Is Nothing, Nothing, larrStreamMatched.Find(lobjExchanger.Name, larrHotStream.Name))
+                        Dim larrExCoolingStream As ProcessStream = If(larrColdStream Is Nothing, Nothing, larrStreamMatched.Find(lobjExchanger.Name, larrColdStream.Name))
 
                         'mcanCheck
                         Dim larrMinimumHotUtility As New DllCanPinch(mboolIsStreamOnly)
                         ' This exchanger's streams are taken out so the minimum hot utility is
                         ' worked out for the rest of the network. They go back in straight after,
                         ' so the next exchanger sees the full set.
-                        larrStreamMatched.Remove(larrExHeatingStream)
-                        larrStreamMatched.Remove(larrExCoolingStream)
+                        If larrExHeatingStream IsNot Nothing Then larrStreamMatched.Remove(larrExHeatingStream)
+                        If larrExCoolingStream IsNot Nothing Then larrStreamMatched.Remove(larrExCoolingStream)
                         ' When no stream is left, Calculus is skipped and the minimum hot utility
                         ' comes from a freshly built DllCanPinch.
                         If larrStreamMatched.Count > 0 Then
                             larrMinimumHotUtility.Calculus(mdecDeltaT.Value(Temperature.Unit.Celsius), mboolGlobalDeltaT, larrStreamMatched)
                         End If
-                        larrStreamMatched.Add(larrExHeatingStream)
-                        larrStreamMatched.Add(larrExCoolingStream)
+                        If larrExHeatingStream IsNot Nothing Then larrStreamMatched.Add(larrExHeatingStream)
+                        If larrExCoolingStream IsNot Nothing Then larrStreamMatched.Add(larrExCoolingStream)
 
                         'End mcanCheck
 
@@ -369,8 +371,8 @@ Namespace HeatExchange.PinchI
                         ' These streams are appended at the end, so stream indices differ from one
                         ' exchanger to the next. Lookups in this loop therefore go by exchanger
                         ' and stream name, never by a kept index.
-                        larrStreamMatched.Add(larrHotStream)
-                        larrStreamMatched.Add(larrColdStream)
+                        If larrHotStream IsNot Nothing Then larrStreamMatched.Add(larrHotStream)
+                        If larrColdStream IsNot Nothing Then larrStreamMatched.Add(larrColdStream)
                     End If
                 Next
 
