@@ -394,21 +394,21 @@ Partial Public Class AnalyseGlobaleController
 
                     End If
 
-                    objFoundHotStream = objCalculationList.Find(objCurrentExchanger.Name, objCurrentHotStream.Name)
-                    objFoundColdStream = objCalculationList.Find(objCurrentExchanger.Name, objCurrentColdStream.Name)
+                    objFoundHotStream = objCalculationList.Find(objCurrentExchanger.Name, objCurrentExchanger.HotStreamName)
+                    objFoundColdStream = objCalculationList.Find(objCurrentExchanger.Name, objCurrentExchanger.ColdStreamName)
                     ' The penalty reruns the pinch on all remaining streams with this exchanger's
                     ' two streams taken out, then puts them back. When no other stream is left,
                     ' Calculus is skipped and the new DllCanPinch's default MinimumHotUtility is
                     ' used.
                     objHIPinch = New CanPinch.DllCanPinch(Me.mboolIsStreamOnly)
 
-                    objCalculationList.Remove(objFoundHotStream)
-                    objCalculationList.Remove(objFoundColdStream)
+                    If objFoundHotStream IsNot Nothing Then objCalculationList.Remove(objFoundHotStream)
+                    If objFoundColdStream IsNot Nothing Then objCalculationList.Remove(objFoundColdStream)
                     If objCalculationList.Count > 0 Then
                         objHIPinch.Calculus(Me.mdecDeltaT.Value(Units.Temperature.Unit.Celsius), Me.mboolGlobalDeltaT, objCalculationList)
                     End If
-                    objCalculationList.Add(objFoundHotStream)
-                    objCalculationList.Add(objFoundColdStream)
+                    If objFoundHotStream IsNot Nothing Then objCalculationList.Add(objFoundHotStream)
+                    If objFoundColdStream IsNot Nothing Then objCalculationList.Add(objFoundColdStream)
 
                     decHotPinchCalculation = objHIPinch.MinimumHotUtility
 
@@ -451,8 +451,8 @@ Partial Public Class AnalyseGlobaleController
                         arrResult.Add(New AnalysisType.structExchangerDiagnosis(objCurrentExchanger, New Units.HeatLoad(New Units.HeatLoad(decSumDutyExchanger, Units.HeatLoad.Unit.KiloWatt)), New Units.HeatLoad(New Units.HeatLoad(decHotUtilityPenalty, Units.HeatLoad.Unit.KiloWatt)), Me.DefaultUnits(), blnIsEffluentOnly, blnIsContainEffluent))
                     End If
 
-                    objCalculationList.Add(objCurrentHotStream)
-                    objCalculationList.Add(objCurrentColdStream)
+                    If objCurrentHotStream IsNot Nothing Then objCalculationList.Add(objCurrentHotStream)
+                    If objCurrentColdStream IsNot Nothing Then objCalculationList.Add(objCurrentColdStream)
                 End If
 
             Next
