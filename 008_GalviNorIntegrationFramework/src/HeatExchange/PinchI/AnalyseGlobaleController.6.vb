@@ -442,6 +442,8 @@ Namespace HeatExchange.PinchI
             Dim lColdStreamFluidType As StreamType.enumStreamType = StreamType.enumStreamType.Other
 
             For Each lExchangerOn As AnalysisType.structExchangerDiagnosis In Exchangers
+                lHotStreamFluidType = StreamType.enumStreamType.Other
+                lColdStreamFluidType = StreamType.enumStreamType.Other
                 lobjhotStream = mobjAllStreams.Find(lExchangerOn.Name, lExchangerOn.HotStreamName)
                 lobjColdStream = mobjAllStreams.Find(lExchangerOn.Name, lExchangerOn.ColdStreamName)
                 If lobjhotStream IsNot Nothing Then
