@@ -55,11 +55,11 @@ Namespace HeatExchange.PinchI
             AirSousLMTD = 0
             For Indice = 0 To tabLMTD.GetLength(0) - 1
                 If X1 < tabLMTD(Indice, 3) And X2 > tabLMTD(Indice, 2) Then
-                    ' Each segment that overlaps the open interval (X1, X2) adds its whole width
-                    ' times its column-1 value, not just the overlapping part. For segments (10, 0
+                    ' Each segment that overlaps the open interval (X1, X2) adds only the width of
+                    ' that overlap times its column-1 value. For segments (10, 0
                     ' to 50) and (20, 50 to 100) with X1 = 0 and X2 = 100, the area is 10*50 +
                     ' 20*50 = 1500, giving 1500 / 100 = 15.
-                    AirSousLMTD = AirSousLMTD + tabLMTD(Indice, 1) * (tabLMTD(Indice, 3) - tabLMTD(Indice, 2))
+                    AirSousLMTD = AirSousLMTD + tabLMTD(Indice, 1) * (Math.Min(X2, tabLMTD(Indice, 3)) - Math.Max(X1, tabLMTD(Indice, 2)))
                 End If
             Next Indice
             If IsValidDenominator(X2 - X1) Then
@@ -211,6 +211,7 @@ Namespace HeatExchange.PinchI
         Public Sub ShowExchangerDetailsForm(ByVal ExchangerName As String)
             Dim objfrmDetails As New frmDetails(Me, ExchangerName)
             objfrmDetails.ShowDialog()
+            objfrmDetails.Dispose()
         End Sub
 
         Private Function ShowInconsistantInputWarning() As System.Windows.Forms.DialogResult
