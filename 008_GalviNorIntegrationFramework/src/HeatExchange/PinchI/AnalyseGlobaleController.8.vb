@@ -69,6 +69,9 @@ Namespace HeatExchange.PinchI
 
       ' The total comes from the remaining-exchanger diagnoses filtered on cross-pinch, summing
       ' each diagnosis's CrossPinch value.
+      InitializeDllCanPinch()
+      DllCanPinchCalculus(objScopeAnalyseStreams)
+      CopyCanPinchTemperature()
       Dim lstobjStreamDiagnosis = GenerateDiagnosisExchangersRemaining(enumStreamDiagnosisFilter.CrossPinch)
       Dim decTotalCrosspinch As Decimal
       For Each objStreamDiagnosis In lstobjStreamDiagnosis
@@ -269,11 +272,6 @@ Namespace HeatExchange.PinchI
         _MainController.MainForm.Cursor = System.Windows.Forms.Cursors.WaitCursor
       End If
 
-      ' Existing data and the error log are cleared before parsing, so a failed import leaves the
-      ' module empty.
-      ResetData()
-      CleanUpErrorLog()
-      mstrImportPath = ExtractPath(strFileName)
       Dim objParser = New FileMapReducer(strFileName)
       objParser.ParseSelection = ExcelParsing.enumParseSelection.Streams
       'Parse only Streams
@@ -294,6 +292,11 @@ Namespace HeatExchange.PinchI
       End If
 
 
+      ' Existing data and the error log are cleared before parsing, so a failed import leaves the
+      ' module empty.
+      ResetData()
+      CleanUpErrorLog()
+      mstrImportPath = ExtractPath(strFileName)
       Dim mboolContinue As Boolean = True
 
       Try

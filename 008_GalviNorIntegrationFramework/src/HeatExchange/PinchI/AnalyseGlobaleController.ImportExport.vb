@@ -16,11 +16,6 @@ Namespace HeatExchange.PinchI
             If lstrFileName = "" Then lstrFileName = InvokeFileOpenDialog()
             If lstrFileName = "" Then Exit Sub
             If _MainController IsNot Nothing Then _MainController.MainForm.Cursor = Cursors.WaitCursor
-            ' Existing streams, exchangers and pinch results are discarded before parsing starts.
-            ' A failed or cancelled import therefore leaves the module empty.
-            ResetData()
-            CleanUpErrorLog()
-            mstrImportPath = ExtractPath(lstrFileName)
             Dim objFReader As FileMapReducer = New FileMapReducer(lstrFileName)
             objFReader.ParseSelection = ExcelParsing.enumParseSelection.Exchangers
             If _MainController IsNot Nothing Then
@@ -32,6 +27,11 @@ Namespace HeatExchange.PinchI
                 objFReader.DefaultUnitHeatLoad =
                     GalviNor.Units.UnitUtil.SymbolToUnit(CType(_MainController.DefaultUnitHeatLoad, GalviNor.Units.AMeasure).CurrentUnitSymbol, GalviNor.Units.HeatLoad.Unit.BaseUnit)
             End If
+            ' Existing streams, exchangers and pinch results are discarded before parsing starts.
+            ' A failed import therefore leaves the module empty.
+            ResetData()
+            CleanUpErrorLog()
+            mstrImportPath = ExtractPath(lstrFileName)
 
 
             Dim lboolSuccess As Boolean = True
