@@ -183,6 +183,7 @@ Namespace HeatExchange.PinchI.CanPinch
                 Else
                     mdblDTmin = Decimal.MaxValue
                 End If
+                Dim dblHalfDT As Decimal = If(IsValidNumber(mdblDTmin), mdblDTmin, 0)
 
                 arrStreamInfos = New List(Of structMinStreamInfo)
                 For Each ps In Streams
@@ -235,10 +236,10 @@ Namespace HeatExchange.PinchI.CanPinch
                     If IsHotStream(sinf) Then
                         intNHot += 1 'cpthot Courbes Composites
                         intIndex += 1
-                        marrCourbesComposites(intIndex, 0) = sinf.InitialTemperature - mdblDTmin
+                        marrCourbesComposites(intIndex, 0) = sinf.InitialTemperature - dblHalfDT
                         marrGrandeComposite(intIndex, 0) = sinf.InitialTemperature
                         intIndex += 1
-                        marrCourbesComposites(intIndex, 0) = sinf.FinalTemperature - mdblDTmin
+                        marrCourbesComposites(intIndex, 0) = sinf.FinalTemperature - dblHalfDT
                         marrGrandeComposite(intIndex, 0) = sinf.FinalTemperature
 
                         ' Over hot streams, dblColdParameter ends as the highest inlet and
@@ -251,10 +252,10 @@ Namespace HeatExchange.PinchI.CanPinch
                     Else
                         intNCold += 1 'cpt cold
                         intIndex += 1
-                        marrCourbesComposites(intIndex, 0) = sinf.InitialTemperature + mdblDTmin
+                        marrCourbesComposites(intIndex, 0) = sinf.InitialTemperature + dblHalfDT
                         marrGrandeComposite(intIndex, 0) = sinf.InitialTemperature
                         intIndex += 1
-                        marrCourbesComposites(intIndex, 0) = sinf.FinalTemperature + mdblDTmin
+                        marrCourbesComposites(intIndex, 0) = sinf.FinalTemperature + dblHalfDT
                         marrGrandeComposite(intIndex, 0) = sinf.FinalTemperature
 
                         ' Over cold streams, dblColdColdParameter ends as the highest outlet and
@@ -292,8 +293,8 @@ Namespace HeatExchange.PinchI.CanPinch
                 intIndexHotColumn = 2
                 For Each sinf As structMinStreamInfo In arrStreamInfos
                     If IsHotStream(sinf) Then
-                        dblDoubleHotPinch = sinf.InitialTemperature - mdblDTmin
-                        dblDoubleColdPinch = sinf.FinalTemperature - mdblDTmin
+                        dblDoubleHotPinch = sinf.InitialTemperature - dblHalfDT
+                        dblDoubleColdPinch = sinf.FinalTemperature - dblHalfDT
                         marrCorrections(intIndexColdColumn) = True
                         ' A stream's heat rate is credited to each row whose shifted temperature
                         ' lies in the range (outlet, inlet]. That row stands for the interval
@@ -317,8 +318,8 @@ Namespace HeatExchange.PinchI.CanPinch
                         intIndexColdColumn = intIndexColdColumn + 1
                         intIndexHotColumn = intIndexHotColumn + 1
                     Else
-                        dblDoubleHotPinch = sinf.InitialTemperature + mdblDTmin
-                        dblDoubleColdPinch = sinf.FinalTemperature + mdblDTmin
+                        dblDoubleHotPinch = sinf.InitialTemperature + dblHalfDT
+                        dblDoubleColdPinch = sinf.FinalTemperature + dblHalfDT
                         marrCorrections(intIndexColdColumn) = False
 
                         For intRow = 1 To intIndex
@@ -566,8 +567,8 @@ Namespace HeatExchange.PinchI.CanPinch
                 ' A pinch point of exactly 0 is read as no pinch. For example, a pinch of 95 with
                 ' DT = 10 gives a hot pinch of 100 and a cold pinch of 90.
                 If Not mdblPinchPoint.Equals(0) Then
-                    mdblHotPinchTemperature = mdblPinchPoint + mdblDTmin
-                    mdblColdPinchTemperature = mdblPinchPoint - mdblDTmin
+                    mdblHotPinchTemperature = mdblPinchPoint + dblHalfDT
+                    mdblColdPinchTemperature = mdblPinchPoint - dblHalfDT
                 Else
                     mdblHotPinchTemperature = 0
                     mdblColdPinchTemperature = 0
