@@ -181,7 +181,12 @@ Public Module ExcelParsing
         Dim res As Integer = -1
         Dim intRefCount As Integer
         For i = 1 To Workbook.Sheets.Count
-            wSheet = CType(Workbook.Sheets.Item(i), Microsoft.Office.Interop.Excel.Worksheet)
+            Dim objSheet As Object = Workbook.Sheets.Item(i)
+            wSheet = TryCast(objSheet, Microsoft.Office.Interop.Excel.Worksheet)
+            If wSheet Is Nothing Then
+                intRefCount = System.Runtime.InteropServices.Marshal.ReleaseComObject(objSheet)
+                Continue For
+            End If
             If wSheet.Name.ToUpper.Equals(Name.ToUpper) Then
                 intRefCount = ReleaseComObject(wSheet)
                 wSheet = Nothing
