@@ -144,13 +144,15 @@ Public Class FileMapReducer
         ' Parsing runs under en-US so decimal text uses "." as the separator whatever the user's
         ' locale is. The previous culture is put back once mapping finishes.
         System.Threading.Thread.CurrentThread.CurrentCulture = usEnglishCulture
-        If menumParseSelection = ExcelParsing.enumParseSelection.Streams Then
-            MapStreams(arrFiles)
-        Else
-            MapExchangers(arrFiles)
-        End If
-
-        System.Threading.Thread.CurrentThread.CurrentCulture = previousCulture
+        Try
+            If menumParseSelection = ExcelParsing.enumParseSelection.Streams Then
+                MapStreams(arrFiles)
+            Else
+                MapExchangers(arrFiles)
+            End If
+        Finally
+            System.Threading.Thread.CurrentThread.CurrentCulture = previousCulture
+        End Try
     End Sub
 
     ''' <summary>
