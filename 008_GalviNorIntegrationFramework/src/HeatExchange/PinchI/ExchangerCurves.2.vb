@@ -66,6 +66,10 @@ Partial Public Class ExchangerCurves
                 UpdateExchangersAndStreams()
                 AddEventHandlers()
                 InitializeGraphs()
+                RemoveHandler mobjGraphs.GraphMouseMove, AddressOf GraphMouseMove
+                RemoveHandler mobjGraphs.GraphZoomChanged, AddressOf GraphZoomChanged
+                AddHandler mobjGraphs.GraphMouseMove, AddressOf GraphMouseMove
+                AddHandler mobjGraphs.GraphZoomChanged, AddressOf GraphZoomChanged
                 ' The composite graph is shown directly here only when no streams are loaded.
                 If (marrStreams.Count <= 0) Then
                     ShowGraph(BaseFramework.Parser.CurveType.Composite)
@@ -198,8 +202,8 @@ Partial Public Class ExchangerCurves
         RenameContainerNameOccur()
         ' The guide line defaults to vertical.
         cboCursorLine.ComboBox.SelectedItem = GuideLine.GuideLineOrientationToString(GuideLine.GuideLineOrientation.Vertical)
-        ' These graph mouse handlers are attached only in this constructor. Assigning a controller
-        ' through the Controller property does not attach them.
+        ' These graph mouse handlers are attached here, and also when a controller is assigned
+        ' through the Controller property.
         AddHandler mobjGraphs.GraphMouseMove, AddressOf GraphMouseMove
         AddHandler mobjGraphs.GraphZoomChanged, AddressOf GraphZoomChanged
     End Sub
