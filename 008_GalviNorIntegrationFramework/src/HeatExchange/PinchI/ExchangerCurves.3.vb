@@ -319,9 +319,9 @@ Partial Public Class ExchangerCurves
             ' follow the sorted order.
             marrStreams.Sort()
             For Each objStream In marrStreams
-                ' boolUnMatched is changed only by effluent streams. Its last value then applies
-                ' to each stream that follows it in sorted order.
-                If objStream.IsEffluent And rbIncludeUnmatchedEffluent.Checked = True Then
+                ' boolUnMatched is set again for each stream. It is False only for an effluent
+                ' stream when unmatched effluent is not included.
+                If Not objStream.IsEffluent Or rbIncludeUnmatchedEffluent.Checked = True Then
                     boolUnMatched = True
                 ElseIf objStream.IsEffluent And rbIncludeUnmatchedEffluent.Checked = False Then
                     boolUnMatched = False
