@@ -58,11 +58,12 @@ Partial Public Class ExchangerCurves
       End If
 
       If Decimal.TryParse(tbDTSteps.Text, tmpSupertargetCurveStep) Then 'The aTextBox value is a number.
-         If Not mdecDTSteps.Equals(tmpSupertargetCurveStep) Then isDirty = True
          If tmpSupertargetCurveStep < 0 Then
             tbDTSteps.Text = UnitUtil.FormatNumber(mdecDTSteps)
+         Else
+            If Not mdecDTSteps.Equals(tmpSupertargetCurveStep) Then isDirty = True
+            mdecDTSteps = New DeltaTemperature(tmpSupertargetCurveStep, objDeltaT)
          End If
-         mdecDTSteps = New DeltaTemperature(tmpSupertargetCurveStep, objDeltaT)
       End If
 
       ' The graph is redrawn only when a range value changed, so pressing Enter on unchanged
