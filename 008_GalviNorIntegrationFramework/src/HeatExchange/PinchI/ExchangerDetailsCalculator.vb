@@ -354,7 +354,7 @@ Namespace HeatExchange.PinchI
                             mdecHotTout = decSteamTemperature - 0.1
                         ElseIf IsColdTinUnknown() And IsDutyUnknown() And IsEfficiencyUnknown() And Not IsSteamFluid() Then
                             'If this is true only cold Tin and Duty are unknown.
-                            mdecDuty = (New HeatLoad(decHotFlowRate, mobjColdStream.SpecificHeat, mdecHotTin, mdecHotTout)).Value(HeatLoad.Unit.KiloWatt)
+                            mdecDuty = (New HeatLoad(decHotFlowRate, mobjHotStream.SpecificHeat, mdecHotTin, mdecHotTout)).Value(HeatLoad.Unit.KiloWatt)
                             ' This is the cold balance solved for the inlet: ColdTin = ColdTout −
                             ' duty / (cold flow × specific heat).
                             mdecColdTin = ((decColdFlowRate * mobjColdStream.SpecificHeat.Value(SpecificHeat.Unit.KiloJoulePerKilogramCelsius) * _
@@ -362,7 +362,6 @@ Namespace HeatExchange.PinchI
                                                       ) / (decColdFlowRate * mobjColdStream.SpecificHeat.Value(SpecificHeat.Unit.KiloJoulePerKilogramCelsius))
                         ElseIf IsColdTinUnknown() And IsDutyUnknown() And IsEfficiencyUnknown() And IsSteamFluid() Then
                             'If this is true only cold Tin and Duty are unknown.
-                            mdecDuty = (New HeatLoad(decColdFlowRate, mobjColdStream.SpecificHeat, mdecColdTout, mdecColdTin)).Value(HeatLoad.Unit.KiloWatt)
                             decSteamTemperature = objSteamProp.SaturationTemperature((mobjHotStream.SteamPressure + 14.50377) / 14.50377)
                             decHigherSpecificEnthalpy = objSteamProp _
                                 .EnthalpyGasSaturated(decSteamTemperature) - _
@@ -370,10 +369,12 @@ Namespace HeatExchange.PinchI
 
                             mdecHotTin = decSteamTemperature
                             mdecHotTout = decSteamTemperature - 0.1
+                            mdecDuty = decHotFlowRate * decHigherSpecificEnthalpy
+                            mdecColdTin = mdecColdTout - (mdecDuty / (decColdFlowRate * mobjColdStream.SpecificHeat.Value(SpecificHeat.Unit.KiloJoulePerKilogramCelsius)))
 
                         ElseIf IsColdToutUnknown() And IsDutyUnknown() And IsEfficiencyUnknown() And Not IsSteamFluid() Then
                             'If this is true only cold Tout and Duty are unknown.
-                            mdecDuty = (New HeatLoad(decHotFlowRate, mobjColdStream.SpecificHeat, mdecHotTin, mdecHotTout)).Value(HeatLoad.Unit.KiloWatt)
+                            mdecDuty = (New HeatLoad(decHotFlowRate, mobjHotStream.SpecificHeat, mdecHotTin, mdecHotTout)).Value(HeatLoad.Unit.KiloWatt)
                             mdecColdTout = (mdecDuty + (decColdFlowRate * mobjColdStream.SpecificHeat.Value(SpecificHeat.Unit.KiloJoulePerKilogramCelsius) * _
                                                      mdecColdTin)) / (decColdFlowRate * mobjColdStream.SpecificHeat.Value(SpecificHeat.Unit.KiloJoulePerKilogramCelsius))
                         ElseIf IsColdToutUnknown() And IsDutyUnknown() And IsEfficiencyUnknown() And IsSteamFluid() Then
@@ -394,7 +395,7 @@ Namespace HeatExchange.PinchI
 
                         ElseIf IsColdFlowRateUnknown() And IsDutyUnknown() And IsEfficiencyUnknown() And Not IsSteamFluid() Then
                             'If this is true only cold flow rate and Duty are unknown.
-                            mdecDuty = (New HeatLoad(decHotFlowRate, mobjColdStream.SpecificHeat, mdecHotTin, mdecHotTout)).Value(HeatLoad.Unit.KiloWatt)
+                            mdecDuty = (New HeatLoad(decHotFlowRate, mobjHotStream.SpecificHeat, mdecHotTin, mdecHotTout)).Value(HeatLoad.Unit.KiloWatt)
                             ' When both cold temperatures are known, Validate has already required
                             ' ColdTin to be below ColdTout, so this rise is not zero.
                             decColdFlowRate = mdecDuty / (mobjColdStream.SpecificHeat.Value(SpecificHeat.Unit.KiloJoulePerKilogramCelsius) * (mdecColdTout - mdecColdTin))
@@ -1052,7 +1053,7 @@ Namespace HeatExchange.PinchI
                     End If
                 End If
             End If
-            If Not IsHotToutUnknown() And Not IsColdTinUnknown() Then
+            If Not IsHotToutUnknown() And Not IsColdTinUnknown() And Not IsSteamFluid() Then
                 ' hot final temperature must be above cold initial temperature
 
                 If UtilModule.IsValidNumber(mdecColdTin) And UtilModule.IsValidNumber(mdecColdTout) Then
