@@ -40,7 +40,7 @@ Partial Public Class ExchangerGrid
 
 #Region "Global variables: defaults.."
     Public FORE_COLOR As System.Drawing.Color = SystemColors.WindowText
-    Public DEFAULT_FONT As System.Drawing.Font = DEFAULT_FONT
+    Public DEFAULT_FONT As System.Drawing.Font = GalviNor.Util.Constants.DEFAULT_FONT
 #End Region
 
 #Region "Global variables: controls"
