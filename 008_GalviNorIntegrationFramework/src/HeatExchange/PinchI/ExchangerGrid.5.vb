@@ -176,6 +176,8 @@ Partial Public Class ExchangerGrid
                 Next
                 If RowToRemove > -1 Then HxGrid.TableModel.Rows.RemoveAt(RowToRemove)
         End Select
+        ' Row indexes shift after removal, so the name keys must be rebuilt.
+        If RowToRemove > -1 Then RefreshArrayNames()
     End Sub
 
     ''' <summary>
