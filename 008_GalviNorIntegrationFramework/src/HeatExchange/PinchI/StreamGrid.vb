@@ -328,14 +328,13 @@ Partial Public Class StreamGrid : Inherits UserControl : Implements IRenderContr
         mboolIsLoading = True
         InitializeGrid()
         For Each Stream As ProcessStream In Streams.Filter(AddressOf ProcessStreams.IsNotInExchanger)
-            index = Streams.IndexOf(Stream.Name)
+            index = StreamsGrid1.TableModel.Rows.Count
             If marrNames.ContainsKey(index) Then
                 marrNames.Remove(index)
             End If
             ' marrNames maps a row number, stored as text, to a stream name: index 3 becomes key
-            ' "3". Here the index is the stream's position in the full Streams collection, counted
-            ' before the exchanger filter is applied. Any existing key is removed first because
-            ' Dictionary.Add throws on a duplicate key.
+            ' "3". Here the index is the grid row that AddStream fills next. Any existing key is
+            ' removed first because Dictionary.Add throws on a duplicate key.
             marrNames.Add(index, Stream.Name)
             AddStream(Stream)
         Next
@@ -1762,7 +1761,7 @@ Partial Public Class StreamGrid : Inherits UserControl : Implements IRenderContr
                 ' A new row is recorded in marrNames under its row number and announced with
                 ' RowAdded only once it passes ValidateRow2. The flag is cleared first, so later
                 ' edits on that row raise RowUpdated.
-                If mboolAddNewRow And mboolIsValid Then
+                If mboolAddNewRow And mboolIsValid And Not marrNames.ContainsKey(Row) Then
                     mboolAddNewRow = False
                     marrNames.Add(Row, InfoStream.Name)
                     RaiseEvent RowAdded(InfoStream)
@@ -1780,8 +1779,14 @@ Partial Public Class StreamGrid : Inherits UserControl : Implements IRenderContr
                     End If
                 End If
             Case enumStreamGridMode.DataStreamMode_WithDTMin
-                If Not ValidateEmptyStreamName(Row, Column, Name, OldName) Then Exit Sub
-                If Not ValidateName(Row, Column, Name, OldName) Then Exit Sub
+                If Not ValidateEmptyStreamName(Row, Column, Name, OldName) Then
+                    GridHelper.SetCursor(Cursors.Default, Me)
+                    Exit Sub
+                End If
+                If Not ValidateName(Row, Column, Name, OldName) Then
+                    GridHelper.SetCursor(Cursors.Default, Me)
+                    Exit Sub
+                End If
                 If Util.IsNullOrEmptyString(StreamsGrid1.TableModel.Rows(Row).Cells(INDEX_DATA_WITH_STREAMNAME).Text) Then
                     GridHelper.SetCursor(Cursors.Default, Me)
                     Exit Sub
@@ -1803,7 +1808,7 @@ Partial Public Class StreamGrid : Inherits UserControl : Implements IRenderContr
                         InfoStream.TemperatureContribution = New DeltaTemperature(Decimal.MaxValue)
                     End If
                 End If
-                If mboolAddNewRow And mboolIsValid Then
+                If mboolAddNewRow And mboolIsValid And Not marrNames.ContainsKey(Row) Then
                     mboolAddNewRow = False
                     marrNames.Add(Row, InfoStream.Name)
                     RaiseEvent RowAdded(InfoStream)
