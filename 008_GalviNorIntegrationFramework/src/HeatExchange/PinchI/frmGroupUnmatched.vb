@@ -540,6 +540,9 @@ Public Class frmGroupUnmatched
             radioCompressorAir.Enabled = IsCompressorAirAvailable()
             radioCompressorOil.Enabled = IsCompressorOilAvailable()
 
+            ' Checked only when compressed air is the sole module available.
+            If (menumHeatRecoveryModule = Parser.enumHeatRecoveryModule.CompressedAir) Then radioCompressedAir.Checked = True
+
             ' Compares the numeric value of the combined flags rather than testing a bit.
             If (CInt(menumHeatRecoveryModule) >= CInt(Parser.enumHeatRecoveryModule.CompressedAir)) Then
                 If (IsCompressorAirAvailable()) Then
@@ -988,9 +991,9 @@ Public Class frmGroupUnmatched
 
             ' A different number of checked rows always counts as a change.
             If (marrGroups(mintGroupIndex).ExchangerList.Count = StreamGrid1.CountSelected) Then
-                For Each Row As XPTable.Models.Row In StreamGrid1.StreamsGrid1.TableModel.Rows
-                    If Not (marrGroups(mintGroupIndex).ExchangerList.Contains(CStr(Row.Cells(0).Checked))) Then mboolGroupCompositionChanged = True
-                Next Row
+                For Each ex In mobjGroup.ExchangerList
+                    If (marrGroups(mintGroupIndex).ExchangerList.IndexOf(CType(ex, HeatExchanger.structExchanger).ExchangerName) = -1) Then mboolGroupCompositionChanged = True
+                Next
             Else
                 mboolGroupCompositionChanged = True
             End If
