@@ -122,16 +122,28 @@ Public Class frmHeatExchangerDetails
         mobjColdStream = New ProcessStream(ColdStream, True)
 
         ' RefreshForm sets mboolIsLoading, so the combo and text assignments it makes do not
-        ' recalculate. The explicit EquipmentChanged call then pushes the loaded values into the
-        ' objects and the calculator in one pass. Its sender is Nothing, so no fluid list is
-        ' rebuilt.
+        ' recalculate. The fluid lists are then rebuilt while loading, the stored fluid and
+        ' specific heat are put back, and the explicit EquipmentChanged call pushes the loaded
+        ' values into the objects and the calculator in one pass. Its sender is Nothing, so no
+        ' fluid list is rebuilt again.
         RefreshForm()
-        EquipmentChanged(Nothing, EventArgs.Empty)
         ' To avoid a lot of popup, the update should be done once
         mboolIsInitializing = True
+        mboolIsLoading = True
         UpdateHotFluidList()
         UpdateColdFluidList()
+        ' The rebuilt lists select their first fluid, so the stored fluid and specific heat are restored.
+        If mobjHotStream.Fluid >= 0 AndAlso mobjHotStream.Fluid < cboHotFluid.Items.Count Then
+            cboHotFluid.SelectedIndex = mobjHotStream.Fluid
+            tbHotCp.Text = UnitUtil.FormatNumber(mobjHotStream.SpecificHeat)
+        End If
+        If mobjColdStream.Fluid >= 0 AndAlso mobjColdStream.Fluid < cboColdFluid.Items.Count Then
+            cboColdFluid.SelectedIndex = mobjColdStream.Fluid
+            tbColdCp.Text = UnitUtil.FormatNumber(mobjColdStream.SpecificHeat)
+        End If
+        mboolIsLoading = False
         mboolIsInitializing = False
+        EquipmentChanged(Nothing, EventArgs.Empty)
 
         ' Needed because every RefreshControlStatus call made above exited early while
         ' mboolIsInitializing was set.
