@@ -249,7 +249,7 @@ Public Class frmHeatExchangerExtraction
         Dim exc As ExchangerList = marrUnmatched
         Dim grp As New structExchanger
 
-        Dim frm As New frmGroupUnmatched(exc, marrGroups, mboolIsProposed, -1, mobjcontroller.MainController.ColorTheme)
+        Using frm As New frmGroupUnmatched(exc, marrGroups, mboolIsProposed, -1, mobjcontroller.MainController.ColorTheme)
         If frm.ShowDialog(Me) = DialogResult.OK Then
             Dim obj As structExchanger
             Dim grpIn As StreamGroup
@@ -306,7 +306,7 @@ Public Class frmHeatExchangerExtraction
 
                 ' A result equal to Nothing, or one whose duty or hot temperature is not a valid
                 ' number, ends the click without adding the group or tagging any exchanger.
-                If grp.Equals(Nothing) Then Exit Sub
+                If grp.Equals(New structExchanger) Then Exit Sub
                 If TestForNaN(grp) Then Exit Sub
 
                 grp.GroupName = ""
@@ -341,6 +341,7 @@ Public Class frmHeatExchangerExtraction
                 RefreshForm()
             End If
         End If
+        End Using
     End Sub
 
     Private Sub EditGroup(ByVal Group As StreamGroup)
@@ -348,7 +349,7 @@ Public Class frmHeatExchangerExtraction
         Dim intSelection As Int32 = marrGroups.IndexOf(Group)
 
         If intSelection > -1 Then
-            Dim frm As New frmGroupUnmatched(marrExchangers, marrGroups, mboolIsProposed, intSelection, mobjcontroller.MainController.ColorTheme)
+            Using frm As New frmGroupUnmatched(marrExchangers, marrGroups, mboolIsProposed, intSelection, mobjcontroller.MainController.ColorTheme)
             If frm.ShowDialog(Me) = DialogResult.OK Then
                 ' On OK, the group and exchanger lists are taken wholesale from the editing
                 ' dialog.
@@ -368,6 +369,7 @@ Public Class frmHeatExchangerExtraction
                 End If
                 RefreshForm()
             End If
+            End Using
         End If
     End Sub
 
