@@ -103,16 +103,15 @@ Public Class frmHeatExchangerStreamInfo
         txtComments.Text = mstructExchanger.Comment.Replace("?           ", "")
 
         txtHotStreamName.Text = mstructExchanger.HotStreamName
-        ' N0 rounds to a whole number with group separators, e.g. 1234.6 shows as "1,235".
-        ' Decimal.TryParse accepts the separator, but the fraction is lost once UpdateObject reads
-        ' the box back.
-        txtHotStreamInitialTemperature.Text = mstructExchanger.HotInitialTemperature.ToString("N0")
-        txtHotStreamFinalTemperature.Text = mstructExchanger.HotFinalTemperature.ToString("N0")
+        ' Temperatures are shown at full precision, so UpdateObject reads back the same value
+        ' with Decimal.TryParse.
+        txtHotStreamInitialTemperature.Text = mstructExchanger.HotInitialTemperature.ToString()
+        txtHotStreamFinalTemperature.Text = mstructExchanger.HotFinalTemperature.ToString()
         cboHotStreamType.SelectedItem = Stream.StreamType.StreamTypeToString(mstructExchanger.HotFluidType)
 
         txtColdStreamName.Text = mstructExchanger.ColdStreamName
-        txtColdStreamInitialTemperature.Text = mstructExchanger.ColdInitialTemperature.ToString("N0")
-        txtColdStreamFinalTemperature.Text = mstructExchanger.ColdFinalTemperature.ToString("N0")
+        txtColdStreamInitialTemperature.Text = mstructExchanger.ColdInitialTemperature.ToString()
+        txtColdStreamFinalTemperature.Text = mstructExchanger.ColdFinalTemperature.ToString()
         cboColdStreamType.SelectedItem = Stream.StreamType.StreamTypeToString(mstructExchanger.ColdFluidType)
 
         ' Label and button texts come from the language resources and replace the designer texts
@@ -284,21 +283,21 @@ Public Class frmHeatExchangerStreamInfo
     Private Sub txtHotStreamName_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
         If mboolIsLoading Then Return
         UpdateObject()
-        ' The whole form is validated here, not only this box. Focus stays in the name box while
-        ' any field is invalid, including a temperature.
-        e.Cancel = Not mboolValid
+        ' The whole form is updated here, but focus stays in the name box only while this name
+        ' is already taken.
+        e.Cancel = IsNameAlreadyTaken(txtHotStreamName.Text, enumTextType.HotStreamName)
     End Sub
 
     Private Sub txtColdStreamName_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
         If mboolIsLoading Then Return
         UpdateObject()
-        e.Cancel = Not mboolValid
+        e.Cancel = IsNameAlreadyTaken(txtColdStreamName.Text, enumTextType.ColdStreamName)
     End Sub
 
     Private Sub txtExchangerName_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
         If mboolIsLoading Then Return
         UpdateObject()
-        e.Cancel = Not mboolValid
+        e.Cancel = IsNameAlreadyTaken(txtExchangerName.Text, enumTextType.ExchangerName)
     End Sub
     ''' <summary>
     ''' Names live in one table: key i holds row i's exchanger name, "ih" its hot stream name and
@@ -307,7 +306,7 @@ Public Class frmHeatExchangerStreamInfo
     ''' still count. With mintRowIndex = -1 no row is skipped.
     ''' </summary>
     Private Function IsNameAlreadyTaken(ByVal Name As String, ByVal Type As enumTextType) As Boolean
-        For i As Integer = 0 To marrNames.Count - 1
+        For i As Integer = 0 To marrNames.Count \ 3 - 1
 
             If i <> mintRowIndex Then
 
