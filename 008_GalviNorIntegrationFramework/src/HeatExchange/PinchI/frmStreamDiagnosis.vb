@@ -190,11 +190,15 @@ Public Class frmStreamDiagnosis
 		End If
 		If ExchangerCurves1 IsNot Nothing Then
 			RemoveHandler ExchangerCurves1.RenameContainerName, AddressOf RenameCurve1Panel
+			RemoveHandler mobjController.IncludeEffluentChanged, AddressOf ExchangerCurves1.SetIncludeEffluent
 		End If
 		If ExchangerCurves2 IsNot Nothing Then
 			RemoveHandler ExchangerCurves2.RenameContainerName, AddressOf RenameCurve2Panel
+			RemoveHandler mobjController.IncludeEffluentChanged, AddressOf ExchangerCurves2.SetIncludeEffluent
 		End If
 		RemoveHandler mobjController.ModuleInformationUpdated, AddressOf Controller_ModuleInformationUpdated
+		RemoveHandler mobjController.IncludeEffluentChanged, AddressOf RefreshDiagnosisList
+		RemoveHandler mobjController.IncludeEffluentChanged, AddressOf RefreshDiagnosisResults
         RemoveHandler mobjController.DeltaTUpdated, AddressOf UpdateDeltaT
         RemoveHandler mobjController.DeltaTValidated, AddressOf UpdateInvalidTextbox
         RemoveHandler Me.Enter, AddressOf Form_Enter
@@ -574,6 +578,7 @@ Public Class frmStreamDiagnosis
 		AddHandler objGrid.ShowExchangerDetails, AddressOf mobjController.ShowExchangerDetailsForm
 		AddHandler objGrid.FilterChanged, AddressOf FilterChanged
 		AddHandler objGrid.DTminChanged, AddressOf DTMinChanged
+		AddHandler objGrid.ExchangerCommentChanged, AddressOf mobjController.UpdateExchangerComment
 		AddHandler mobjController.DiagnosisListUpdated, AddressOf objGrid.SetHeatExchangersCollection
 		AddHandler UpdateDiagnosisExchangerList, AddressOf objGrid.SetHeatExchangersCollection
 		objGrid.Mode = enumExchangerGridMode.Analysis
@@ -589,6 +594,8 @@ Public Class frmStreamDiagnosis
 		objGrid.SetHeatExchangersCollection(mobjController.StreamDiagnosisFilter, mobjController.DeltaT, mobjController.GenerateDiagnosisExchangersRemaining(mobjController.StreamDiagnosisFilter), mobjController.DiagnosisIgnoreList, mobjController.GenerateIgnoreListEffluentExchangers(), mobjController.IncludeEffluent)
 
 		frmDialog.ShowDialog()
+		RemoveHandler mobjController.DiagnosisListUpdated, AddressOf objGrid.SetHeatExchangersCollection
+		RemoveHandler UpdateDiagnosisExchangerList, AddressOf objGrid.SetHeatExchangersCollection
 	End Sub
 
 
