@@ -221,6 +221,7 @@ Namespace HeatExchange.PinchII.Editor
                     defaultUtilityTable.Dispose()
                 End If
             Next
+            defaultUtilityHoster.Children.Clear()
         End Sub
 
         Private Sub HandleUtilityPopupCloseButtonClick(sender As Object, e As RoutedEventArgs)

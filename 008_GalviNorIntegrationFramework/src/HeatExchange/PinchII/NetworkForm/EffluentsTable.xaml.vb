@@ -335,6 +335,7 @@ Namespace HeatExchange.PinchII.NetworkForm
                     defaultHtcTable.Dispose()
                 End If
             Next
+            DefaultHtcHoster.Children.Clear()
         End Sub
 
         Private Sub HandleHtcPopupCloseButtonClick(sender As Object, e As RoutedEventArgs)

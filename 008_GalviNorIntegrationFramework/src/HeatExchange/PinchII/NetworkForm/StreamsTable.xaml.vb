@@ -346,6 +346,7 @@ Partial Public Class StreamsTable
                 htcTable.Dispose()
             End If
         Next
+        DefaultHtcHoster.Children.Clear()
 
     End Sub
     Private Sub HandleHtcPopupCloseButtonClick(ByVal sender As Object, ByVal e As RoutedEventArgs)
