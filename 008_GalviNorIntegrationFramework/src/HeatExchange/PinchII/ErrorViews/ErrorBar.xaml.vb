@@ -155,6 +155,8 @@ Namespace HeatExchange.PinchII.ErrorViews
 
             Next
 
+            ErrorLogHoster.Children.Clear()
+
         End Sub
 
         Private Sub HandleErrorLogPopupCloseButtonClick(ByVal sender As Object, ByVal e As RoutedEventArgs)
