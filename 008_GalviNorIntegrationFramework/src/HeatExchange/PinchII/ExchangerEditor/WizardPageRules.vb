@@ -193,8 +193,8 @@ Namespace HeatExchange.PinchII.ExchangerEditor
             End If
          End If
 
-         ' Three flags on is the cap: no further box is offered, whatever property this is.
-         If v_unknowns.CountFlagsOn() >= 3 Then
+         ' Three flags on is the cap: only a box already on stays offered, whatever property this is.
+         If v_unknowns.CountFlagsOn() >= 3 AndAlso Not v_unknowns.IsOn(CurrentProperty) Then
             Return Visibility.Hidden
          End If
 
