@@ -17,6 +17,11 @@ Namespace HeatExchange.PinchII.GoXam
 
         Private _ExchangerAdded As Boolean = False
         ''' <summary>
+        ''' SizeChanged delegate and the diagram it is attached to, so it can be detached again.
+        ''' </summary>
+        Private _SizeChangedHandler As System.Windows.SizeChangedEventHandler = Nothing
+        Private _SizeChangedDiagram As Northwoods.GoXam.Diagram = Nothing
+        ''' <summary>
         ''' Signature of the last input laid out; DoLayout compares against it.
         ''' </summary>
         Private _CurrentHashCode As Integer = 0
@@ -1917,7 +1922,7 @@ Namespace HeatExchange.PinchII.GoXam
 
 
                 If MyradsLink(i).ToNode.Equals(correspondMergingNode) Then
-                    AddFakeNodes(i, _LinksWithFromNodeDictionnary(MyradsLink(i).FromNode), links, GetMemberWithNode(MyradsLink(i).FromNode, listOfMembers), listOfMembers, originY, upDownFactor, isColdStreamGroup, nblevelsSplitted, nblevelsSplittedUp, nblevelsSplitted2)
+                    AddFakeNodes(i, MyradsLink, links, GetMemberWithNode(MyradsLink(i).FromNode, listOfMembers), listOfMembers, originY, upDownFactor, isColdStreamGroup, nblevelsSplitted, nblevelsSplittedUp, nblevelsSplitted2)
 
                 Else
                     secondaryLinks = New List(Of Northwoods.GoXam.Link)
@@ -2007,6 +2012,8 @@ Namespace HeatExchange.PinchII.GoXam
                             If newMergingNode IsNot Nothing Then
                                 SetBranchNodeYCoordinate(secondaryLinks(0).FromNode, links, listOfMembers, CInt(GetMemberWithNode(secondaryLinks(0).FromNode, listOfMembers).LevelY), isColdStreamGroup)
                                 secondaryLinks = _LinksWithFromNodeDictionnary(newMergingNode)
+                            Else
+                                Exit While
                             End If
 
                         Else
@@ -2625,7 +2632,9 @@ Namespace HeatExchange.PinchII.GoXam
             End If
 
             If Me.Diagram IsNot Nothing Then
-                AddHandler Me.Diagram.SizeChanged, AddressOf ChangedSizeGrid
+                _SizeChangedHandler = AddressOf ChangedSizeGrid
+                AddHandler Me.Diagram.SizeChanged, _SizeChangedHandler
+                _SizeChangedDiagram = Me.Diagram
             End If
         End Sub
 
@@ -2645,6 +2654,14 @@ Namespace HeatExchange.PinchII.GoXam
             If monModel IsNot Nothing Then
                 RemoveHandler monModel.ProcessExchangerAdded, AddressOf ExchangerAdded
             End If
+            RemoveSizeChangedHandler()
+        End Sub
+
+        Private Sub RemoveSizeChangedHandler()
+            If _SizeChangedDiagram IsNot Nothing Then
+                RemoveHandler _SizeChangedDiagram.SizeChanged, _SizeChangedHandler
+                _SizeChangedDiagram = Nothing
+            End If
         End Sub
 
 #Region "IDisposable Support"
@@ -2655,6 +2672,7 @@ Namespace HeatExchange.PinchII.GoXam
             ' Every map cleared here is recreated by the next layout that is not skipped.
             If Not Me.disposedValue Then
                 If disposing Then
+                    RemoveSizeChangedHandler()
                     If _NextLinksByLinkGroupDictionnary IsNot Nothing Then
                         _NextLinksByLinkGroupDictionnary.Clear()
                     End If
