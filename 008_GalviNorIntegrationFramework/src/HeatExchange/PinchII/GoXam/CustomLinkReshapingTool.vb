@@ -196,7 +196,7 @@ Public Class CustomLinkReshapingTool
     ''' the projection lies within the segment. Vertical and horizontal segments take their own
     ''' branches, so r is never zero below.
     ''' </summary>
-    Public Shared Function NearestPointOnLine(a As Point, b As Point, p As Point, result As Point) As Boolean
+    Public Shared Function NearestPointOnLine(a As Point, b As Point, p As Point, ByRef result As Point) As Boolean
         Dim x1 As Double = a.X
         Dim y1 As Double = a.Y
         Dim x2 As Double = b.X
