@@ -126,9 +126,12 @@ Namespace HeatExchange.PinchII.GoXam
 
             If branchLinks.Count = 0 Then Return False
             Dim nb_splits As Integer = 0, nb_merge As Integer = 0
+            Dim visited_links As New List(Of Guid)            'List of pass-by links to prevent infinite loop
             ' The walk stops on reaching the merge point, so neither the starting split nor the
             ' target merge is counted. Only the splits and merges in between are tallied.
             While branchLinks(0).To <> mergingPoint.Key
+                If visited_links.Contains(branchLinks(0).Key) Then Return False
+                visited_links.Add(branchLinks(0).Key)
                 If model.IsBranchSplittingPoint(model.FindNodeByKey(branchLinks(0).To)) Then nb_splits += 1
                 If model.IsBranchMerginPoint(model.FindNodeByKey(branchLinks(0).To)) Then nb_merge += 1
                 branchLinks = model.FindStreamLinksByFromNode(branchLinks(0).To)
@@ -205,7 +208,7 @@ Namespace HeatExchange.PinchII.GoXam
                 End If
             End If
 
-            Return True
+            Return MyBase.IsValidLink(fromnode, fromport, tonode, toport)
         End Function
         ''' <summary>
         ''' Refuses to start at a stream node whose incoming links are labeled by, or preceded by,
