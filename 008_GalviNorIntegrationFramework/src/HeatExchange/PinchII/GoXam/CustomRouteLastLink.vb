@@ -43,7 +43,7 @@ Public Class CustomRouteLastLink
 
         Dim returnValue As Boolean = MyBase.ComputePoints()
 
-        If returnValue And Me.PointsCount >= 2 Then
+        If returnValue And Me.PointsCount >= 4 Then
             Dim point1 As New Point
 
             If _IsCold Then
