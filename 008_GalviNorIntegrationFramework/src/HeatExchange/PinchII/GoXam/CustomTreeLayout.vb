@@ -43,17 +43,19 @@ Namespace HeatExchange.PinchII.GoXam
 
             If _ExchangerAdded = True Then
 
-                ' Each exchanger link yields both of its ends, so every exchanger is handled once
-                ' from each side.
-                For Each tempGuid As Guid In FindAllExchangerConnectorsGuids()
+                ' Each exchanger link yields both of its ends, so only the From end of each pair
+                ' is taken and every exchanger is handled once.
+                Dim tempExchangerGuids As List(Of Guid) = FindAllExchangerConnectorsGuids()
+                For i As Integer = 0 To tempExchangerGuids.Count - 1 Step 2
+                    Dim tempGuid As Guid = tempExchangerGuids(i)
 
                     vertexArray = FindAllVertexesAttachedToExchangerConnector(tempGuid)
 
                     ' Index 0/1 are the From/To vertices of the stream on this connector, and 2/3
                     ' are those of the stream at the exchanger's other end. The stream whose From
                     ' sits in the lower layer is raised to match the other one. Its earlier
-                    ' vertices are then pushed down, and its first vertex goes past the deepest
-                    ' layer.
+                    ' vertices are then pushed down, and its first vertex, unless it is the raised
+                    ' one, goes past the deepest layer.
                     If vertexArray(0).Layer > vertexArray(2).Layer Then 'hot stream
 
                         vertexArray(2).Layer = vertexArray(0).Layer
@@ -61,7 +63,8 @@ Namespace HeatExchange.PinchII.GoXam
 
                         MoveVertexBefore(vertexArray(2))
 
-                        FindFirstVertex(vertexArray(2), vertexArray(3)).Layer = FindMaxNumberOfLayers() + 1
+                        Dim tempFirstHot As LayeredDigraphVertex = FindFirstVertex(vertexArray(2), vertexArray(3))
+                        If tempFirstHot IsNot vertexArray(2) Then tempFirstHot.Layer = FindMaxNumberOfLayers() + 1
 
 
                     Else  'cold stream
@@ -71,7 +74,8 @@ Namespace HeatExchange.PinchII.GoXam
 
                         MoveVertexBefore(vertexArray(0))
 
-                        FindFirstVertex(vertexArray(0), vertexArray(1)).Layer = FindMaxNumberOfLayers() + 1
+                        Dim tempFirstCold As LayeredDigraphVertex = FindFirstVertex(vertexArray(0), vertexArray(1))
+                        If tempFirstCold IsNot vertexArray(0) Then tempFirstCold.Layer = FindMaxNumberOfLayers() + 1
 
 
                     End If
@@ -422,7 +426,7 @@ Namespace HeatExchange.PinchII.GoXam
         Private Function GetAllStreamsGroups() As List(Of System.Guid)
 
             ' The outer loop returns on its first pass, so the list is built once from all
-            ' vertices. With no vertices the function returns Nothing. Each group GUID appears
+            ' vertices. With no vertices the function returns an empty list. Each group GUID appears
             ' once, in the order its first vertex is met.
             For Each tempVertex As LayeredDigraphVertex In MyBase.Network.Vertexes
 
@@ -444,6 +448,7 @@ Namespace HeatExchange.PinchII.GoXam
                 Next
                 Return tempListReturn
             Next
+            Return New List(Of Guid)
 
 
         End Function
