@@ -25,14 +25,14 @@ Namespace HeatExchange.PinchII.GoXam
             eGroupj = TryCast(y.Data, EffluentStreamGroup)
             groupj = TryCast(y.Data, ProcessStreamGroup)
 
-            ' Both process groups. When either one is Undefined, or both share a side, the earlier
-            ' CreationTime sorts first.
+            ' Both process groups. Hot sorts before Undefined and Undefined before Cold; when both
+            ' share a side, the earlier CreationTime sorts first.
             If groupi IsNot Nothing And groupj IsNot Nothing Then
 
 
-                If groupi.IsHotColdOrUndefined = HotColdOrUndefined.Hot And groupj.IsHotColdOrUndefined = HotColdOrUndefined.Cold Then
+                If SideRank(groupi.IsHotColdOrUndefined) < SideRank(groupj.IsHotColdOrUndefined) Then
                     Return -1
-                ElseIf groupi.IsHotColdOrUndefined = HotColdOrUndefined.Cold And groupj.IsHotColdOrUndefined = HotColdOrUndefined.Hot Then
+                ElseIf SideRank(groupi.IsHotColdOrUndefined) > SideRank(groupj.IsHotColdOrUndefined) Then
                     Return 1
                 Else
 
@@ -70,6 +70,17 @@ Namespace HeatExchange.PinchII.GoXam
                 Return 0
             End If
 
+        End Function
+
+        Private Shared Function SideRank(side As HotColdOrUndefined) As Integer
+            Select Case side
+                Case HotColdOrUndefined.Hot
+                    Return 0
+                Case HotColdOrUndefined.Cold
+                    Return 2
+                Case Else
+                    Return 1
+            End Select
         End Function
     End Class
 
