@@ -62,6 +62,7 @@ Namespace HeatExchange.PinchII.GoXam
 #Region "Constructors"
         Public Sub New()
             _Data = New Model.Stream
+            AddEventHandlers()
         End Sub
 
         Public Sub New(ByVal data As Model.IGraphLink)
@@ -76,6 +77,7 @@ Namespace HeatExchange.PinchII.GoXam
         ''' </summary>
         Protected Sub New(copy As Link)
             _Data = CType(copy.Data.Clone(), Model.IGraphLink)
+            _IsUpdating = True
             Category = copy.Category
             From = copy.From
             FromPort = copy.FromPort
@@ -84,6 +86,7 @@ Namespace HeatExchange.PinchII.GoXam
             [To] = copy.To
             ToPort = copy.ToPort
             Text = copy.Text
+            _IsUpdating = False
             AddEventHandlers()
             UpdateLinkProperties()
         End Sub
