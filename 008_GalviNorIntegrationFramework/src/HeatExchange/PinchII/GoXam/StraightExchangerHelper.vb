@@ -115,7 +115,9 @@ Namespace HeatExchange.PinchII.GoXam
 
                         End If
 
-                    ElseIf x.FromNodeSecond.GroupId = y.FromNodeFirst.GroupId And x.FromNodeFirst.GroupId = y.FromNodeSecond.GroupId Then
+                    End If
+
+                    If x.FromNodeSecond.GroupId = y.FromNodeFirst.GroupId And x.FromNodeFirst.GroupId = y.FromNodeSecond.GroupId Then
 
                         ' Same test with the group pairing swapped: x's second group matches y's
                         ' first.
