@@ -67,7 +67,7 @@ Public Class VerticalInsertionDraggingTool
     End Sub
 
 
-    Protected Sub DragOver(ByVal pt As Point, ByVal moving As Boolean, ByVal copying As Boolean)
+    Protected Overrides Sub DragOver(ByVal pt As Point, ByVal moving As Boolean, ByVal copying As Boolean)
         Try
 
             ' The line is positioned only while the adding tool is idle, so it does not move
