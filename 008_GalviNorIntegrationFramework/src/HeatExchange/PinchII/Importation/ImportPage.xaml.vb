@@ -50,7 +50,7 @@ Namespace HeatExchange.PinchII.Importation
                                                                          {AnalysisTypeUtil.NetworkModeToString(AnalysisTypeUtil.AnalysisType.Design)
                                                                    })
 
-         cboNetworkMode.SelectedItem = AnalysisTypeUtil.AnalysisType.Design
+         cboNetworkMode.SelectedItem = AnalysisTypeUtil.NetworkModeToString(AnalysisTypeUtil.AnalysisType.Design)
          ' Only Design is listed and clicks are ignored, so the mode cannot be changed from the
          ' page.
          cboNetworkMode.IsHitTestVisible = False
@@ -155,9 +155,9 @@ Namespace HeatExchange.PinchII.Importation
                End If
             End If
 
-            ' The wait cursor is restored only on this path, just before closing.
+            ' The wait cursor is restored, then the page closes when hosted in a NavigationWindow.
+            Cursor = v_oldCursor
             If TypeOf (Parent) Is NavigationWindow Then
-               Cursor = v_oldCursor
                DirectCast(Parent, NavigationWindow).Close()
             End If
          End If
