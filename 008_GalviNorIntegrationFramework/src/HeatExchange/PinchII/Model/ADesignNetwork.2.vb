@@ -49,18 +49,18 @@ Namespace HeatExchange.PinchII.Model
             Dim otherNetwork As ADesignNetwork = TryCast(other, ADesignNetwork)
 
             If Not Me._CoolerHeaterInsallationConstraints.Equals(otherNetwork.CoolerHeaterInstallationConstraints) Then Return False
-            ' Optional parts are compared only when this instance has them. When this side is
-            ' Nothing, the other side's value is not looked at.
-            If Not Me._EconomicsTool Is Nothing Then If Not Me._EconomicsTool.Equals(otherNetwork.EconomicsTool) Then Return False
-            If Not Me._EconomicValidationTool Is Nothing Then If Not Me._EconomicValidationTool.Equals(otherNetwork.EconomicValidationTool) Then Return False
-            If Not Me._GridValidationTool Is Nothing Then If Not Me._GridValidationTool.Equals(otherNetwork.GridValidationTool) Then Return False
-            If Not Me._NetworkBalancingTool Is Nothing Then If Not Me._NetworkBalancingTool.Equals(otherNetwork.NetworkBalancingTool) Then Return False
+            ' Optional parts match when both sides are Nothing, or when both are set and equal.
+            ' A part set on only one side makes the networks differ.
+            If Not Object.Equals(Me._EconomicsTool, otherNetwork.EconomicsTool) Then Return False
+            If Not Object.Equals(Me._EconomicValidationTool, otherNetwork.EconomicValidationTool) Then Return False
+            If Not Object.Equals(Me._GridValidationTool, otherNetwork.GridValidationTool) Then Return False
+            If Not Object.Equals(Me._NetworkBalancingTool, otherNetwork.NetworkBalancingTool) Then Return False
             If Not Me._MatchConstraints.Equals(otherNetwork.MatchConstraints) Then Return False
             If Not Me.OptimizationMode.Equals(otherNetwork.OptimizationMode) Then Return False
-            If Not Me.StreamsTemperatureLinks Is Nothing Then If Not Me.StreamsTemperatureLinks.Equals(otherNetwork.StreamsTemperatureLinks) Then Return False
-            If Not Me._StreamsValidationTool Is Nothing Then If Not Me._StreamsValidationTool.Equals(otherNetwork.StreamsValidationTool) Then Return False
-            If Not Me._TemperaturesBinders Is Nothing Then If Not Me.TemperaturesBinders.Equals(otherNetwork.TemperaturesBinders) Then Return False
-            If Not Me.UnknownsCalculators Is Nothing Then If Not Me.UnknownsCalculators.Equals(otherNetwork.UnknownsCalculators) Then Return False
+            If Not Object.Equals(Me.StreamsTemperatureLinks, otherNetwork.StreamsTemperatureLinks) Then Return False
+            If Not Object.Equals(Me._StreamsValidationTool, otherNetwork.StreamsValidationTool) Then Return False
+            If Not Object.Equals(Me.TemperaturesBinders, otherNetwork.TemperaturesBinders) Then Return False
+            If Not Object.Equals(Me.UnknownsCalculators, otherNetwork.UnknownsCalculators) Then Return False
 
             ' The base comparison runs last, after all design-specific parts have matched.
             Return MyBase.Equals(other)
@@ -860,12 +860,10 @@ Namespace HeatExchange.PinchII.Model
 
                     'Il y a plusieures flux! recurse
                     ChildIStrmLabCnt = Nothing
-                    ' At a split, each branch is searched from its own label connector. A branch
-                    ' stream with no connector yields an empty list, because the recursion returns
-                    ' at once on Nothing.
+                    ' At a split, each branch is searched starting from its own first stream,
+                    ' which is itself tested for a unit.
                     For Each tmpStream As Stream In aNextStreamList
-                        ChildIStrmLabCnt = Me.FindStreamLabelConnectorByStream(tmpStream.GUID)
-                        foundIUnits.AddRange(Me.GetNextIUnits(ChildIStrmLabCnt))
+                        foundIUnits.AddRange(Me.GetIUnitsFromStream(tmpStream))
                     Next
                     ' Results from all branches are concatenated in the order of the next streams.
                     Return foundIUnits
@@ -875,6 +873,22 @@ Namespace HeatExchange.PinchII.Model
                 End If
 
             Loop
+        End Function
+
+        ''' <summary>
+        ''' Finds the next IUnits starting at a specified stream, the stream itself included.
+        ''' </summary>
+        Private Function GetIUnitsFromStream(ByVal currentStream As Stream) As IEnumerable(Of IUnit)
+            Dim result As New List(Of IUnit)
+            If Me.IsMergingPoint(currentStream.To) Then Return result
+            If Me.IsStreamConnectedToIUnit(currentStream) Then
+                result.Add(Me.GetIUnitByStream(currentStream))
+                Return result
+            End If
+            For Each nextStream As Stream In Me.FindNextStreams(currentStream)
+                result.AddRange(Me.GetIUnitsFromStream(nextStream))
+            Next
+            Return result
         End Function
 
         ''' <summary>
