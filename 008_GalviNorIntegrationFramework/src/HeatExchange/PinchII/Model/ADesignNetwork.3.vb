@@ -282,9 +282,15 @@ Namespace HeatExchange.PinchII.Model
                reader.Name = GetType(OriginalNetwork).Name Or reader.Name = GetType(TargetingNetwork).Name Then
 
                 networkType = reader.Name
-                ' An empty root element ends reading here, before IsValid, AddEventHandlers and
-                ' the deserializing flag at the end of this method are reached.
-                If reader.IsEmptyElement Then Return Else reader.Read()
+                ' An empty root element ends reading here, after the same final steps as at the
+                ' end of this method: IsValid, AddEventHandlers and the deserializing flag.
+                If reader.IsEmptyElement Then
+                    Me.IsValid = True
+                    Me.AddEventHandlers()
+                    Me._IsDeserializing = False
+                    Return
+                End If
+                reader.Read()
             End If
 
             Dim nbLoop As Integer = 0
