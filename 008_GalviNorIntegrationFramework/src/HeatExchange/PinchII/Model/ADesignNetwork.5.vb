@@ -32,6 +32,7 @@ Namespace HeatExchange.PinchII.Model
             ' flag is cleared only at the end of the method.
             If _IsUpdatingBranches Then Return
             _IsUpdatingBranches = True
+            Try
             ' The branch runs between two successive points, so an existing stream leaving the
             ' same From connector is found and split into segments. The new branch then runs
             ' beside it.
@@ -284,10 +285,14 @@ Namespace HeatExchange.PinchII.Model
                         AddOrUpdateNetworkItem(connectorbefore)
                         AddOrUpdateNetworkItem(connectorafter)
                         Dim streamBeforeNewBranch As Stream = Nothing, streamAfterNewBranch As Stream = Nothing
+                        ' The steps above may have added a feed or outlet segment or moved the branch ends onto
+                        ' new connectors, so the neighbours are looked up again.
+                        previousStreams = FindPreviousStreams(newBranch)
+                        nextStream = FindNextStreams(newBranch)
                         If previousStreams.Count = 1 Then streamBeforeNewBranch = previousStreams(0)
                         If nextStream.Count = 1 Then streamAfterNewBranch = nextStream(0)
-                        streamBeforeNewBranch.To = connectorbefore.GUID
-                        streamAfterNewBranch.From = connectorafter.GUID
+                        If Not streamBeforeNewBranch Is Nothing Then streamBeforeNewBranch.To = connectorbefore.GUID
+                        If Not streamAfterNewBranch Is Nothing Then streamAfterNewBranch.From = connectorafter.GUID
                         firstBranchStream.From = connectorbefore.GUID
                         ' The old From and To of newBranch are read here, before they are
                         ' reassigned below. The two bridge segments reconnect the wrapped section,
@@ -299,8 +304,8 @@ Namespace HeatExchange.PinchII.Model
                         newBranch.To = connectorafter.GUID
                         AddOrUpdateNetworkItem(secondtBranchStream)
                         AddOrUpdateNetworkItem(firstBranchStream)
-                        UpdateStreamInGridDiagramModel(streamBeforeNewBranch)
-                        UpdateStreamInGridDiagramModel(streamAfterNewBranch)
+                        If Not streamBeforeNewBranch Is Nothing Then UpdateStreamInGridDiagramModel(streamBeforeNewBranch)
+                        If Not streamAfterNewBranch Is Nothing Then UpdateStreamInGridDiagramModel(streamAfterNewBranch)
                     End If
                 End If
             End If
@@ -384,7 +389,9 @@ Namespace HeatExchange.PinchII.Model
                 Exit For
             Next
 
-            _IsUpdatingBranches = False
+            Finally
+                _IsUpdatingBranches = False
+            End Try
 
         End Sub
 
@@ -510,8 +517,10 @@ Namespace HeatExchange.PinchII.Model
                             en1 = _GridDiagramModel.FindNodeByKey(sl1.LabelNode)
                             _GridDiagramModel.SetLinkFromPort(sl1, streamsContaningTheSameTargetPointAsBranch(0).From, "")
                             _GridDiagramModel.SetLinkToPort(sl1, streamsContaningTheSameTargetPointAsBranch(0).To, "")
-                            _GridDiagramModel.AddOrUpdateNode(en1)
-                            _GridDiagramModel.SetLinkLabelKey(sl1, en1.Key)
+                            If Not en1 Is Nothing Then
+                                _GridDiagramModel.AddOrUpdateNode(en1)
+                                _GridDiagramModel.SetLinkLabelKey(sl1, en1.Key)
+                            End If
                         End If
                     End If
                 End If
