@@ -169,7 +169,7 @@ Namespace HeatExchange.PinchII.Model
 
                 ElseIf otherStreams.Count > 1 Then
                     'Check if the previous object is a splitting point.  If it is the case, then add a StreamConnetor in the bypass and a branch.
-                    If IsSplittingPoint(newBypass.To) Then
+                    If IsSplittingPoint(newBypass.To) AndAlso FindStreamsByToConnector(newBypass.To).Count = 2 Then
 
                         ' Several streams leave the bypass end, so it is also a splitting point.
                         ' The bypass and the other stream entering that end (s1) are moved onto a
@@ -189,7 +189,7 @@ Namespace HeatExchange.PinchII.Model
                         End If
 
                         Dim newStreamConnector As New StreamConnector With {.StreamGroupId = streamGroup.GUID}
-                        Dim s2 As New Stream(otherStream) With {.TrunkBranchOrBypass = TrunkBranchOrBypass.Branch, .GUID = Guid.NewGuid()}
+                        Dim s2 As New Stream(s1) With {.TrunkBranchOrBypass = TrunkBranchOrBypass.Branch, .GUID = Guid.NewGuid()}
 
                         AddOrUpdateNetworkItem(newStreamConnector)
                         s2.To = newBypass.To
@@ -232,7 +232,7 @@ Namespace HeatExchange.PinchII.Model
                         AddOrUpdateNetworkItem(newStreamConnector)
 
                         newBranch.To = otherStream.To
-                        connectedStreams.Item(0).To = newStreamConnector.GUID
+                        otherStream.To = newStreamConnector.GUID
                         newBranch.From = newStreamConnector.GUID
 
                         AddOrUpdateNetworkItem(newBranch)
