@@ -51,9 +51,16 @@ Partial Public MustInherit Class ADesignNetwork
         ' Check if one of streams involved is in an environment area, in that case the exchanger cannot be created
 
         If ContainsEnvironmentBefore(s1) OrElse ContainsEnvironmentBefore(s2) Then
-            ' Only the diagram link is removed here; the exchanger item itself is left in
-            ' NetworkItems.
+            ' The diagram link is removed, then the exchanger item itself is taken out of
+            ' NetworkItems. Its ends are cleared first so the removal handling finds no split to
+            ' undo, and put back after, as the tools still to hear of the add read them.
             If _GridDiagramModel IsNot Nothing Then _GridDiagramModel.RemoveLinkByKey(newExchanger.GUID)
+            Dim exchangerFrom As Guid = newExchanger.From, exchangerTo As Guid = newExchanger.To
+            newExchanger.From = Guid.Empty
+            newExchanger.To = Guid.Empty
+            NetworkItems.Remove(newExchanger.GUID)
+            newExchanger.From = exchangerFrom
+            newExchanger.To = exchangerTo
             Exit Sub
         End If
 
