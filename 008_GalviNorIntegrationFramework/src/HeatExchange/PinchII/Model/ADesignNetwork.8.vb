@@ -187,6 +187,14 @@ Namespace HeatExchange.PinchII.Model
                 Exit Sub
             End If
 
+            ' The calculator added with the exchanger is registered under the exchanger's GUID.
+            ' An exchanger that never occupied its stream has none, and the stream is left as is.
+            Dim utilityExchangerCalculator As UnknownsCalculator = FindUnknownsCalculatorByIUnitId(utilityExchanger.GUID)
+
+            If utilityExchangerCalculator Is Nothing Then
+                Exit Sub
+            End If
+
             Dim streamExchangerConnector As Stream = Nothing
 
             NetworkItems.TryGetValue(utilityExchanger.StreamId, streamExchangerConnector)
@@ -240,9 +248,6 @@ Namespace HeatExchange.PinchII.Model
                 _GridDiagramModel.SetLinkLabelKey(streamLink, newUtilityExchangerConnector.GUID)
             End If
 
-
-            ' The calculator added with the exchanger is registered under the exchanger's GUID.
-            Dim utilityExchangerCalculator As UnknownsCalculator = FindUnknownsCalculatorByIUnitId(utilityExchanger.GUID)
 
             UnknownsCalculators.Remove(utilityExchangerCalculator)
             utilityExchangerCalculator.Dispose()
