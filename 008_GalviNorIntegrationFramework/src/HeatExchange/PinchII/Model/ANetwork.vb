@@ -304,7 +304,12 @@ Namespace HeatExchange.PinchII.Model
                 Return _TargetingTool
             End Get
             Set(ByVal value As TargetingTool)
+                If _TargetingTool IsNot Nothing Then RemoveHandler _TargetingTool.PropertyChanged, AddressOf HandleTargetingToolPropertyChanged
+                Dim index As Integer = NetworkTools.IndexOf(_TargetingTool)
+                If index >= 0 Then NetworkTools.RemoveAt(index) Else index = NetworkTools.Count
                 _TargetingTool = value
+                If value IsNot Nothing Then NetworkTools.Insert(index, value)
+                If value IsNot Nothing Then AddHandler value.PropertyChanged, AddressOf HandleTargetingToolPropertyChanged
                 NotifyPropertyChanged(PROPERTY_TARGETINGTOOL)
             End Set
         End Property
@@ -734,7 +739,11 @@ Namespace HeatExchange.PinchII.Model
             If _TargetingTool IsNot Nothing Then
                 result = result Xor _TargetingTool.GetHashCode
             End If
-            If AttachmentFiles IsNot Nothing Then result = result Xor AttachmentFiles.GetHashCode
+            If AttachmentFiles IsNot Nothing Then
+                For Each attachmentFile In AttachmentFiles
+                    If attachmentFile IsNot Nothing Then result = result Xor attachmentFile.GetHashCode
+                Next
+            End If
             If _HasExistingAttachmentFile Then result = result Xor _HasExistingAttachmentFile.GetHashCode
             Return result
         End Function
@@ -1284,13 +1293,13 @@ Namespace HeatExchange.PinchII.Model
                         Me._NetworkItems = Nothing
                     End If
 
+                    If Me._DesignComparisonsTool IsNot Nothing Then
+                        Me._DesignComparisonsTool.Dispose()
+                    End If
                     Me._DesignComparisonsTool = Nothing
 
                     If Me._GlobalDt IsNot Nothing Then
                         Me._GlobalDt.Dispose()
-                    End If
-                    If Me._DesignComparisonsTool IsNot Nothing Then
-                        Me._DesignComparisonsTool.Dispose()
                     End If
                     If Me._TargetingTool IsNot Nothing Then
                         Me._TargetingTool.Dispose()
