@@ -142,9 +142,10 @@ Namespace HeatExchange.PinchII.Model
       If pinchingExchanger.Equals(previousIUnit) Then Return
       If pinchingExchanger.Equals(nextIUnit) Then Return
 
-      ' The new exchanger runs from the supplied connector to this stream's label connector. CType
-      ' throws InvalidCastException if that connector is not an ExchangerConnector.
-      Dim connectorTo = CType(network.FindStreamLabelConnectorByStream(aStream.GUID), ExchangerConnector)
+      ' The new exchanger runs from the supplied connector to this stream's label connector. A
+      ' stream whose connector is missing or not an ExchangerConnector adds no candidate.
+      Dim connectorTo = TryCast(network.FindStreamLabelConnectorByStream(aStream.GUID), ExchangerConnector)
+      If connectorTo Is Nothing Then Return
       Dim newExchanger As New Exchanger With {.From = fromConnector.GUID,
                 .[To] = connectorTo.GUID,
                 .WasAdded = True}
