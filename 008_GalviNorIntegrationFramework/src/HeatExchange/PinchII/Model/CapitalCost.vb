@@ -55,7 +55,7 @@ Namespace HeatExchange.PinchII.Model
                 If value.Equals(_ParamB) Then
                     Exit Property
                 End If
-                _ParamB = value
+                _ParamB = value.Clone
                 NotifyPropertyChanged(PROPERTY_PARAM_B)
             End Set
         End Property
