@@ -320,9 +320,10 @@ Namespace HeatExchange.PinchII.Model
         ''' </remarks>
         Private _retrofitedDictionnary As Dictionary(Of Guid, Guid)
         ''' <summary>
-        ''' These caches are keyed by stream GUID alone, not by network, and are never cleared. A
-        ''' stream GUID met again in another retrofit network gets the first cached result back.
+        ''' These caches are keyed by stream GUID and hold the results of one retrofit network at
+        ''' a time; they are cleared whenever another network is looked at.
         ''' </summary>
+        Private _cachedNetworkGuid As Guid = Guid.Empty
         Private _nextExchangerDictionnary As Dictionary(Of Guid, Exchanger)
         Private _previousExchangerDictionnary As Dictionary(Of Guid, Exchanger)
         Private _streamToConnectorDictionnary As Dictionary(Of Guid, Guid)
@@ -338,6 +339,15 @@ Namespace HeatExchange.PinchII.Model
             _previousExchangerDictionnary = New Dictionary(Of Guid, Exchanger)()
             _streamToConnectorDictionnary = New Dictionary(Of Guid, Guid)()
             _streamFromConnectorDictionnary = New Dictionary(Of Guid, Guid)()
+        End Sub
+
+        Private Sub UseCachesOf(ByVal network As ADesignNetwork)
+            If network.GUID = _cachedNetworkGuid Then Return
+            _cachedNetworkGuid = network.GUID
+            _nextExchangerDictionnary.Clear()
+            _previousExchangerDictionnary.Clear()
+            _streamToConnectorDictionnary.Clear()
+            _streamFromConnectorDictionnary.Clear()
         End Sub
 
         ''' <summary>
@@ -514,6 +524,7 @@ Namespace HeatExchange.PinchII.Model
         ''' next stream with several predecessors, ends the walk with Nothing.
         ''' </summary>
         Protected Function GetNextNoRetrofitedExchanger(ByRef network As ADesignNetwork, ByVal stream As Stream) As Exchanger
+            Me.UseCachesOf(network)
             If _nextExchangerDictionnary.ContainsKey(stream.GUID) Then
                 Return _nextExchangerDictionnary.Item(stream.GUID)
             Else
@@ -562,6 +573,7 @@ Namespace HeatExchange.PinchII.Model
         ''' Mirror of GetNextNoRetrofitedExchanger, walking upstream.
         ''' </summary>
         Protected Function GetPreviousNoRetrofitedExchanger(ByRef network As ADesignNetwork, ByVal stream As Stream) As Exchanger
+            Me.UseCachesOf(network)
             If _previousExchangerDictionnary.ContainsKey(stream.GUID) Then
                 Return _previousExchangerDictionnary.Item(stream.GUID)
             Else
@@ -592,7 +604,7 @@ Namespace HeatExchange.PinchII.Model
                             Return Nothing
                         End If
 
-                        nextStreams = network.FindPreviousStreams(previousStreams(0))
+                        nextStreams = network.FindNextStreams(previousStreams(0))
                         If nextStreams.Count <> 1 Then
                             _previousExchangerDictionnary.Add(stream.GUID, Nothing)
                             Return Nothing
@@ -603,6 +615,7 @@ Namespace HeatExchange.PinchII.Model
         End Function
 
         Protected Function GetStreamToConnector(ByRef network As ADesignNetwork, ByVal stream As Stream) As Guid
+            Me.UseCachesOf(network)
             If _streamToConnectorDictionnary.ContainsKey(stream.GUID) Then
                 Return _streamToConnectorDictionnary.Item(stream.GUID)
             Else
@@ -623,6 +636,7 @@ Namespace HeatExchange.PinchII.Model
         End Function
 
         Protected Function GetStreamFromConnector(ByRef network As ADesignNetwork, ByVal stream As Stream) As Guid
+            Me.UseCachesOf(network)
             If _streamFromConnectorDictionnary.ContainsKey(stream.GUID) Then
                 Return _streamFromConnectorDictionnary.Item(stream.GUID)
             Else
@@ -646,8 +660,7 @@ Namespace HeatExchange.PinchII.Model
     Public Class RetrofitOptionEqualityComparer
         Implements IEqualityComparer(Of RetrofitOption)
         ''' <summary>
-        ''' One comparer serves all Equals calls, so its caches persist for the life of this
-        ''' instance.
+        ''' One comparer serves all Equals calls, so its caches are shared by all of them.
         ''' </summary>
         Private _comparer As RetrofitOptionComparer
 
