@@ -237,15 +237,19 @@ Namespace HeatExchange.PinchII.Model
             Me.HotStreamName = value.HotStreamName
             Me.ColdStreamName = value.ColdStreamName
 
-            ' Only Duty is cloned, and the source's Duty must be set. MatchPenalty, CrossPinch and
-            ' the streams are shared, so Dispose on either copy also disposes the other's
-            ' MatchPenalty and CrossPinch.
+            ' Duty, MatchPenalty and CrossPinch are cloned when set, and the source's Duty must be
+            ' set. The streams are shared, so Dispose on either copy leaves the other's loads
+            ' alone.
             Me.Duty = CType(value.Duty.Clone, HeatLoad)
             Me.IsChecked = value.IsChecked
             Me.ContainEffluentStream = value.ContainEffluentStream
             Me.ContainUnmatchedEffluentStream = value.ContainUnmatchedEffluentStream
-            Me.MatchPenalty = value.MatchPenalty
-            Me.CrossPinch = value.CrossPinch
+            If (value.MatchPenalty IsNot Nothing) Then
+                Me.MatchPenalty = CType(value.MatchPenalty.Clone, HeatLoad)
+            End If
+            If (value.CrossPinch IsNot Nothing) Then
+                Me.CrossPinch = CType(value.CrossPinch.Clone, HeatLoad)
+            End If
             Me.ColdStream = value.ColdStream
             Me.HotStream = value.HotStream
         End Sub
