@@ -11,7 +11,7 @@ Public Class CustomNotifyCollectionChangedEventArgs
     Inherits NotifyCollectionChangedEventArgs
 
     Private Const PROPERTY_NEW_ITEMS As String = "_newItems"
-    Private Const PROPERTY_OLD_ITEM As String = "oldItems"
+    Private Const PROPERTY_OLD_ITEM As String = "_oldItems"
 
     Public Property ItemPropertyName As String
 
@@ -31,7 +31,7 @@ Public Class CustomNotifyCollectionChangedEventArgs
     ''' <param name="itemPropertyName">Property of the item that is changed</param>
     ''' <remarks></remarks>
     Public Sub New(action As NotifyCollectionChangedAction, changedItem As Object, itemPropertyName As String)
-        MyBase.New(action)
+        MyBase.New(action, If(action = NotifyCollectionChangedAction.Reset, Nothing, changedItem))
         ' The changed item is wrapped in a one-element list, since NewItems and OldItems are
         ' exposed as IList.
         Dim i As IList = New List(Of Object)({changedItem})
