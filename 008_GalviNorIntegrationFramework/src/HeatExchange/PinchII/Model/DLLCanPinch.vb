@@ -138,6 +138,7 @@ Namespace HeatExchange.PinchII.Model
                     DTminimum = DT.Value(DeltaTemperature.Unit.Celsius) / 2
                 Else
                     DTminimum = Decimal.MaxValue
+                    Return PinchPoints
                 End If
 
                 StreamInfos = New List(Of IMinimumStreamInfo)
