@@ -307,7 +307,7 @@ Namespace HeatExchange.PinchII.Model
                             Dim utilityConnector As UtilityExchangerConnector = DirectCast(unit, UtilityExchangerConnector)
                             Dim utilityalgo As UtilityExchangerEditorCalculator = TryCast(CType(Me.Network, ADesignNetwork).FindUnknownsCalculatorByIUnitId(unit.GUID), UtilityExchangerEditorCalculator)
                             If UnitUtil.IsValidNumber(utilityConnector.Area) Then
-                                designComparisonResults.TotalArea += utilityConnector.OriginalArea
+                                designComparisonResults.TotalArea += utilityConnector.Area
                             End If
                         End If
                     Else
@@ -328,7 +328,7 @@ Namespace HeatExchange.PinchII.Model
                 Next
                 If TypeOf Me.Network Is ADesignNetwork Then
                     Dim designNetwork As ADesignNetwork = DirectCast(Me.Network, ADesignNetwork)
-                    If AreValidNumbers(designComparisonResults.CapitalCost, designComparisonResults.UtilityCost, designNetwork.EconomicsTool.AvailabilityFactor) Then
+                    If AreValidNumbers(designComparisonResults.CapitalCost, designComparisonResults.UtilityCost, designNetwork.EconomicsTool.AvailabilityFactor, designNetwork.EconomicsTool.AnnualizationFactor) Then
                         ' The capital cost is annualized and added to the yearly utility cost. For
                         ' example, 100,000 + 500,000 × 0.2 gives 200,000.
                         designComparisonResults.TotalAnnualCost = designComparisonResults.UtilityCost + (designComparisonResults.CapitalCost * designNetwork.EconomicsTool.AnnualizationFactor)
