@@ -8,6 +8,7 @@ Imports GalviNor.Integration.LanguageResources.ResourcesUtil
 Imports GalviNor.Integration.Framework.BaseFramework
 Imports GalviNor.Util.Collections
 Imports System.ComponentModel
+Imports System.Globalization
 
 Namespace HeatExchange.PinchII.Model
 
@@ -674,7 +675,7 @@ Namespace HeatExchange.PinchII.Model
                                         ' does not parse. Fields are set directly, so no
                                         ' notifications fire and the factor is not recomputed from
                                         ' the loaded rate and life.
-                                        Decimal.TryParse(reader.Value, _AnnualizationFactor)
+                                        Decimal.TryParse(reader.Value, NumberStyles.Number, CultureInfo.InvariantCulture, _AnnualizationFactor)
                                     End If
                                     reader.Read()
                                 End If
@@ -683,7 +684,7 @@ Namespace HeatExchange.PinchII.Model
                                 If Not reader.IsEmptyElement Then
                                     reader.Read()
                                     If reader.HasValue Then
-                                        Decimal.TryParse(reader.Value, _AvailabilityFactor)
+                                        Decimal.TryParse(reader.Value, NumberStyles.Number, CultureInfo.InvariantCulture, _AvailabilityFactor)
                                     End If
                                     reader.Read()
                                 End If
@@ -692,7 +693,7 @@ Namespace HeatExchange.PinchII.Model
                                 If Not reader.IsEmptyElement Then
                                     reader.Read()
                                     If reader.HasValue Then
-                                        Decimal.TryParse(reader.Value, _OperatingHours)
+                                        Decimal.TryParse(reader.Value, NumberStyles.Number, CultureInfo.InvariantCulture, _OperatingHours)
                                     End If
                                     reader.Read()
                                 End If
@@ -701,7 +702,7 @@ Namespace HeatExchange.PinchII.Model
                                 If Not reader.IsEmptyElement Then
                                     reader.Read()
                                     If reader.HasValue Then
-                                        Decimal.TryParse(reader.Value, _PlantLife)
+                                        Decimal.TryParse(reader.Value, NumberStyles.Number, CultureInfo.InvariantCulture, _PlantLife)
                                     End If
                                     reader.Read()
                                 End If
@@ -710,7 +711,7 @@ Namespace HeatExchange.PinchII.Model
                                 If Not reader.IsEmptyElement Then
                                     reader.Read()
                                     If reader.HasValue Then
-                                        Decimal.TryParse(reader.Value, _RateOfInterest)
+                                        Decimal.TryParse(reader.Value, NumberStyles.Number, CultureInfo.InvariantCulture, _RateOfInterest)
                                     End If
                                     reader.Read()
                                 End If

@@ -408,7 +408,7 @@ Namespace HeatExchange.PinchII.Model
                                     ' TryParse writes its result even on failure. Unreadable text
                                     ' therefore sets the field to zero, Guid.Empty, the enum's
                                     ' zero value or False, rather than keeping the previous value.
-                                    If reader.HasValue Then Decimal.TryParse(reader.Value, _AbsoluteSplitRatio)
+                                    If reader.HasValue Then Decimal.TryParse(reader.Value, Globalization.NumberStyles.Number, Globalization.CultureInfo.InvariantCulture, _AbsoluteSplitRatio)
                                     reader.Read()
                                 End If
                                 blnAlreadyReadXML = True
@@ -422,7 +422,7 @@ Namespace HeatExchange.PinchII.Model
                             Case PROPERTY_RELATIVE_SPLIT_RATIO
                                 If Not reader.IsEmptyElement Then
                                     reader.Read()
-                                    If reader.HasValue Then Decimal.TryParse(reader.Value, _RelativeSplitRatio)
+                                    If reader.HasValue Then Decimal.TryParse(reader.Value, Globalization.NumberStyles.Number, Globalization.CultureInfo.InvariantCulture, _RelativeSplitRatio)
                                     reader.Read()
                                 End If
                                 blnAlreadyReadXML = True
