@@ -306,6 +306,7 @@ Namespace HeatExchange.PinchII.Model
             ' missing unit leaves the stream unbound.
             Network.NetworkItems.TryGetValue(UnitId, Unit)
             If Unit Is Nothing Then
+                IsInitializingProperties = False
                 Return
             End If
             _Energy = TryCast(Unit, EnergyConnector)

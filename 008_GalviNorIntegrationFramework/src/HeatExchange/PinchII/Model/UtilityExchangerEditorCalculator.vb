@@ -490,6 +490,7 @@ Partial Public Class UtilityExchangerEditorCalculator
         IsInitializingProperties = True
         Network.NetworkItems.TryGetValue(UnitId, Unit)
         If Unit Is Nothing Then
+            IsInitializingProperties = False
             Exit Sub
         End If
 
