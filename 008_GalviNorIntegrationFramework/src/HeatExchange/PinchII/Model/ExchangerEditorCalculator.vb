@@ -2153,10 +2153,10 @@ Namespace HeatExchange.PinchII.Model
             alpha1 = Decimal.One / (Me.HotSplitRatio * mCPh1)
             If AreValidNumbers(New Decimal() {tHin, tCin, qHos, Me.HotSplitRatio, mCPh1}) Then _
                 beta1 = tHin - tCin - qHos / (Me.HotSplitRatio * mCPh1)
-            If AreValidNumbers(New Decimal() {Me.ColdSplitRatio, Me.ColdSplitRatio, mCPc2}) Then _
-            alpha2 = (Decimal.One / (Me.ColdSplitRatio * (Me.ColdSplitRatio * mCPc2)))
-            If AreValidNumbers(New Decimal() {tHout, tCout, qCos, mCPc2}) Then _
-            beta2 = tHout - tCout - (qCos / mCPc2)
+            If AreValidNumbers(New Decimal() {Me.ColdSplitRatio, mCPc2}) Then _
+            alpha2 = (Decimal.One / (Me.ColdSplitRatio * mCPc2))
+            If AreValidNumbers(New Decimal() {tHout, tCout, qCos, Me.ColdSplitRatio, mCPc2}) Then _
+            beta2 = tHout - tCout - (qCos / (Me.ColdSplitRatio * mCPc2))
             Dim qMins As Decimal = Me.CalculateQMin(alpha1, beta1, alpha2, beta2)
             Dim qMaxs As Decimal = Me.CalculateQMax(alpha1, beta1, alpha2, beta2)
             Return New HeatLoad(SolveWithNewton(AddressOf Me.FunctionOfQ, AddressOf Me.DerivativeFunctionOfQ, qMin, qMins, qMaxs, New Decimal() {alpha1, beta1, alpha2, beta2}), HeatLoad.Unit.KiloWatt)
