@@ -100,7 +100,7 @@ Namespace Boiler_Room.FlashCondenser_System
                             Case Else
                                 mobjProposedFlashCondenser.StreamName = Name
                                 mobjProposedFlashCondenser.DeaeratorName = ""
-                                RaiseEvent ObjectUpdated(Me, New UpdateEquipmentArg(Of FlashCondenser)(mintBaseBoilerRoomIndex, DirectCast(mobjProposedFlashCondenser, FlashCondenser), True))
+                                RaiseEvent ObjectUpdated(Me, New UpdateEquipmentArg(Of FlashCondenser)(mintProposedBoilerRoomIndex, DirectCast(mobjProposedFlashCondenser, FlashCondenser), True))
                                 mobjController.ShowHeatRecovery(Name, False)
                         End Select
                 End Select
