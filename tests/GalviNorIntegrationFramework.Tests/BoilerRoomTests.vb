@@ -303,6 +303,23 @@ Public Class BoilerRoomTests
     End Sub
 
     <Fact>
+    Public Sub FlashCondenser_UnrecoveredFlashForThePinchCondensesAtAtmosphericPressure()
+        Dim objController As BoilerRoomController = Nothing
+        NewBoilerRoom(objController)
+        ' 5 t/h of flash steam from liquid at 180 degC, not recovered: the pinch takes it as waste heat.
+        Dim objFC1 As New FlashCondenser("FC1")
+        objFC1.TemperatureBeforeFlash = New Temperature(180, Temperature.Unit.Celsius)
+        objController.Project.BaseBoilerroom.FlashCondensers.Add(objFC1)
+        objController.Project.BaseBoilerroom.UpdateNames()
+
+        Dim objExchangers As ExchangerList = objController.GenerateHeatExchangers(False)
+
+        ' Flashed to atmospheric pressure, the steam gives up the latent heat at 100 degC, some 2257 kJ/kg
+        ' (about 3135 kW), not the 2015 kJ/kg of 180 degC (about 2800 kW).
+        Assert.InRange(objExchangers.Find("FC1").Duty, 3100D, 3170D)
+    End Sub
+
+    <Fact>
     Public Sub HotWaterHeater_EfficiencyAndFuel()
         Dim objController As BoilerRoomController = Nothing
         NewBoilerRoom(objController)
