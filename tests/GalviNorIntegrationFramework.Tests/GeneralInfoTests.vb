@@ -2,6 +2,7 @@ Imports System.Windows.Forms
 Imports GalviNor.Combustion.Fuel
 Imports GalviNor.Integration
 Imports GalviNor.Integration.Framework.BaseFramework
+Imports GalviNor.Integration.Framework.BaseFramework.CustomControl
 Imports GalviNor.Integration.Framework.GeneralInfo
 
 ''' <summary>
@@ -69,6 +70,21 @@ Public Class GeneralInfoTests
         ' 3.78 litres to the US gallon.
         objInfo.WaterUnit = enumWaterUnit.UsGallon : objInfo.WaterCost = 1D
         Assert.Equal(264.55D, Math.Round(objInfo.CalculateWaterCostPerCubicMeter(), 2))
+    End Sub
+
+    ''' <summary>
+    ''' What the print preview lists for the plant: the project lines and, after them, the energy data.
+    ''' </summary>
+    <Fact>
+    Public Sub ResultNodesHoldTheProjectAndItsEnergyData()
+        Dim objInfo As New GeneralInformations()
+        objInfo.ProjectName = "Plant N"
+
+        Dim lstNodes As List(Of AbstractLineNode) = objInfo.GenerateResultNodes()
+
+        Assert.Equal(2, lstNodes.Count)
+        Assert.Equal(Fuels.Electricity.Name, lstNodes(1).Nodes(0).Topic)
+        Assert.Contains(lstNodes(1).Nodes, Function(objNode) objNode.Topic = Fuels.NaturalGas.Name)
     End Sub
 
     <Fact>
