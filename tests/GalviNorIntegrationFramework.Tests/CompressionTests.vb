@@ -129,6 +129,59 @@ Public Class CompressionTests
         Assert.False(String.IsNullOrEmpty(objLine.BaseToString))
     End Sub
 
+    <Fact>
+    Public Sub OilInjectedScrewAftercoolerOnDirectHeatRecovery_TakesItsDefaultOutletTemperature()
+        Dim objController As CompressionController = Nothing
+        NewCompressedAir(objController)
+        Dim objCompressor As New Compressor(CType(objController.GetEquipment("C1", False), Compressor))
+        objCompressor.Type_Compressor = CompressorType.ScrewOilInjected
+        objController.UpdateEquipment(objCompressor, False)
+        objController.UpdateEquipment(New CoolingSystem("CS1") With {.IsDirectHeatRecovery = True}, False)
+
+        objController.CompressorLinkChanged("C1", "CS1", True, False, BaseEquipmentType.AFTERCOOLER)
+
+        ' The water-cooled aftercooler of an oil-injected screw on direct heat recovery starts at 70 degC.
+        Dim objStage As CompressorStage = CType(objController.GetEquipment("C1", False), Compressor).CompressorStage(-1)
+        Assert.Equal(70D, objStage.ToutCoolingStage.Value(Temperature.Unit.Celsius), 3)
+    End Sub
+
+    <Fact>
+    Public Sub CoolingSystemResults_ListAnIntercoolerMovedOntoItInTheProposedCase()
+        ' C1's intercooler (stage 1) is on CS2 in the base case and on CS1 in the proposed case.
+        Dim objController As CompressionController = Nothing
+        NewCompressedAir(objController)
+        For Each blnProposed As Boolean In {False, True}
+            objController.UpdateEquipment(New CoolingSystem("CS1"), blnProposed)
+            objController.UpdateEquipment(New CoolingSystem("CS2"), blnProposed)
+        Next
+        Dim objBase As New Compressor(CType(objController.GetEquipment("C1", False), Compressor))
+        objBase.CompressorStage(1).CoolingSystemName = "CS2"
+        objController.UpdateEquipment(objBase, False)
+        Dim objProposed As New Compressor(objBase)
+        objProposed.CompressorStage(1).CoolingSystemName = "CS1"
+        objController.UpdateEquipment(objProposed, True)
+
+        ' CS1's inlet water temperature and its water flow each list the intercooler once.
+        For Each enuField As enumCoolingSystem In {enumCoolingSystem.HR_InletCoolingWaterAirTemperature, enumCoolingSystem.HR_CoolingWaterAirFlowRate}
+            Dim objIntercoolers As Framework.BaseFramework.CustomControl.AbstractLineNode = objController.ResultsBuilder.BuildLine(enuField, "CS1").Nodes(0)
+            Assert.Single(objIntercoolers.Nodes, Function(objRow) objRow.Topic.StartsWith("C1"))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub CopyAsNewEquipment_BesideACoolingSystem_AddsTheCopy()
+        Dim objController As CompressionController = Nothing
+        NewCompressedAir(objController)
+        objController.UpdateEquipment(New CoolingSystem("CS1"), False)
+
+        ' As the tree's copy command does.
+        objController.CopyAsNewEquipment("C1")
+
+        Dim lstCompressors As List(Of Compressor) = objController.ModelBase.Equipments.OfType(Of Compressor)().ToList()
+        Assert.Equal(2, lstCompressors.Count)
+        Assert.Contains(lstCompressors, Function(objCopy) objCopy.Name.StartsWith("C1 - "))
+    End Sub
+
     ''' <summary>
     ''' The program's main controller with a window whose docking manager shows the tabs, as ShowMain joins them.
     ''' </summary>
