@@ -111,6 +111,30 @@ Public Class CompressionTests
     End Sub
 
     <Fact>
+    Public Sub CoolingSystemOnTheAftercoolerAndTheOilCooler_TakesBackItsCoolantAtItsOwnTemperature()
+        Dim objController As CompressionController = Nothing
+        NewCompressedAir(objController)
+        Dim objCompressor As New Compressor(CType(objController.GetEquipment("C1", False), Compressor))
+        objCompressor.Type_Compressor = CompressorType.ScrewOilInjected
+        objController.UpdateEquipment(objCompressor, False)
+        objController.UpdateEquipment(New CoolingSystem("CS1"), False)
+        objController.ValidateAll(New Stack(Of ValidationItem))
+
+        objController.CompressorLinkChanged("C1", "CS1", True, False, BaseEquipmentType.AFTERCOOLER)
+        objController.CompressorLinkChanged("C1", "CS1", True, False, BaseEquipmentType.OILCOOLERCOMPRESSEDAIR)
+        objController.ValidateAll(New Stack(Of ValidationItem))
+
+        Dim objModel As CompressionModel = objController.CompressionModel(objController.ModelBase)
+        Dim objCoolingSystem As CoolingSystem = CType(objModel.Equipments.Find("CS1"), CoolingSystem)
+        Dim objResults As CoolingSystemResults = objCoolingSystem.CoolingSystemResults
+        Assert.True(objResults.CoolingWaterAirFlowRateInAftercooler.Value(MassFlow.Unit.KiloPerMinute) > 0D)
+        Assert.True(objResults.CoolingWaterAirFlowRateInOilcooler.Value(MassFlow.Unit.KiloPerMinute) > 0D)
+        ' Both coolers take their coolant from the system at its 15 degC, so their blend is at 15 degC too.
+        Assert.Equal(15D, objResults.FinalCoolingWaterAirTemperatureWithoutHRInOilcooler.Value(Temperature.Unit.Celsius), 3)
+        Assert.Equal(15D, objResults.FinalCoolingWaterAirTemperatureWithoutHR, 3)
+    End Sub
+
+    <Fact>
     Public Sub ResultsSummary_ShowsTheRoomTotals()
         Dim objController As CompressionController = Nothing
         NewCompressedAir(objController)
