@@ -247,6 +247,24 @@ Public Class CompressionTests
     End Sub
 
     <Fact>
+    Public Sub ResultsSummaryRefreshedInItsTab_ShowsTheScenarioName()
+        Dim objMain As New WindowedMainController()
+        Using objMain.Window
+            objMain.Window.Show()
+            objMain.GeneralInformations.ScenarioName = "Night shift"
+            Dim objController As CompressionController = objMain.CompressionController
+            objController.UpdateEquipment(New Compressor("C1"), False)
+
+            objController.ShowGlobalResults()
+            ' The shown summary refreshes on the next change.
+            objController.UpdateEquipment(New Compressor("C2"), False)
+
+            Dim tbScenario As TextBox = CType(objMain.Window.Controls.Find("tbScenario", True).Single(), TextBox)
+            Assert.Equal("Night shift", tbScenario.Text)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SavedControllerReopens_WithItsCompressorAndCoolingSystemLink()
         Dim objController As CompressionController = Nothing
         Dim objMain As MainController = NewCompressedAir(objController)
