@@ -180,4 +180,21 @@ Public Class PinchITests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Renaming an exchanger in the data form's grid (its name cell: RowRenamed, then RowUpdated) after an edit
+    ''' has put its streams in the selected list: the selected streams follow the new name, so none is left
+    ''' under the old one.
+    ''' </summary>
+    <Fact>
+    Public Sub RenamedExchangerKeepsItsSelectedStreams()
+        Dim controller As New AnalyseGlobaleController(New MainController()) With {.UnitTesting = True}
+        controller.AddNewExchanger(NewExchanger("E1", 240, "H1", P, 170, 90, "C1", P, 80, 140))
+        controller.UpdateExchanger(NewExchanger("E1", 240, "H1", P, 170, 90, "C1", P, 80, 140))
+
+        controller.RenameExchanger("E1", NewExchanger("E2", 240, "H1", P, 170, 90, "C1", P, 80, 140))
+        controller.UpdateExchanger(NewExchanger("E2", 240, "H1", P, 170, 90, "C1", P, 80, 140))
+
+        Assert.Equal({"E2/C1", "E2/H1"}, controller.SelectedStreams.Cast(Of ProcessStream)().Select(Function(s) s.ExchangerName & "/" & s.Name).OrderBy(Function(n) n))
+    End Sub
+
 End Class
