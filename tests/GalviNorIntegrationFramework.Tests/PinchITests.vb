@@ -197,4 +197,33 @@ Public Class PinchITests
         Assert.Equal({"E2/C1", "E2/H1"}, controller.SelectedStreams.Cast(Of ProcessStream)().Select(Function(s) s.ExchangerName & "/" & s.Name).OrderBy(Function(n) n))
     End Sub
 
+    ''' <summary>
+    ''' A stream-only project with S1 recorded in the data form's stream grid: Add opens a blank row, the user
+    ''' leaves it unnamed and changes S1's supply temperature instead, then names the blank row S2. The edit
+    ''' reaches S1 and S2 is added.
+    ''' </summary>
+    <Fact>
+    Public Sub StreamGridTakesAnEditOfARecordedRowWhileANewRowIsOpen()
+        Dim controller As New AnalyseGlobaleController(New MainController()) With {.UnitTesting = True, .IsStreamOnly = True}
+        controller.AddNewUnmatchedStream(NewStream("S1", 170, 60, 3))
+        SetGlobalDeltaT(controller, 10)
+        Using form As New frmModuleGlobal(controller)
+            form.Show()
+            Dim streams = CType(form.Controls.Find("UnmatchedGrid", True)(0), StreamGrid)
+            Dim grid = CType(streams.Controls.Find("StreamsGrid1", True)(0), XPTable.Models.Table)
+            CType(streams.Controls.Find("cmdAdd", True)(0), Button).PerformClick()
+            grid.StopEditing()
+
+            grid.EditCell(0, 3)
+            grid.Controls.OfType(Of TextBox)().Single().Text = "180"
+            grid.StopEditing()
+            grid.EditCell(1, 1)
+            grid.Controls.OfType(Of TextBox)().Single().Text = "S2"
+            grid.StopEditing()
+
+            Assert.Equal(180D, controller.AllStreams.Find("S1").InitialTemperature.Value(Temperature.Unit.Celsius))
+            Assert.NotNull(controller.AllStreams.Find("S2"))
+        End Using
+    End Sub
+
 End Class
