@@ -226,4 +226,48 @@ Public Class PinchITests
         End Using
     End Sub
 
+    Private Shared Function NewSide(type As StreamType.enumStreamType, tin As Decimal, tout As Decimal, flow As Decimal, cp As Decimal) As ProcessStream
+        Return New ProcessStream() With {.FluidType = type,
+            .InitialTemperature = New Temperature(tin, Temperature.Unit.Celsius),
+            .FinalTemperature = New Temperature(tout, Temperature.Unit.Celsius),
+            .FlowRate = New MassFlow(flow, MassFlow.Unit.KiloPerSecond),
+            .SpecificHeat = New SpecificHeat(cp, SpecificHeat.Unit.KiloJoulePerKilogramCelsius)}
+    End Function
+
+    Private Shared Function Calculate(hot As ProcessStream, cold As ProcessStream, unknown1 As Parser.enumExchangerUnknownInput) As ExchangerDetailsCalculator
+        Dim calculator As New ExchangerDetailsCalculator() With {
+            .CalculationMethod = Parser.enumExchangerCalculationMethod.DutyUnknown,
+            .Unknown1 = unknown1, .Unknown2 = Parser.enumExchangerUnknownInput.Duty, .Unknown3 = Parser.enumExchangerUnknownInput.Efficiency,
+            .HeatExchanger = New HeatExchanger() With {.Duty = New HeatLoad(Decimal.MaxValue)},
+            .HotStream = hot, .ColdStream = cold}
+        calculator.CalculateUnknowns()
+        Return calculator
+    End Function
+
+    ''' <summary>
+    ''' The exchanger details dialog's calculation with the duty unknown. A hot liquid 150 to 100 °C at 2 kg/s
+    ''' and 2 kJ/kg°C gives 200 kW; cold water leaving at 80 °C at 1 kg/s and 4 kJ/kg°C then enters at 30 °C.
+    ''' Steam at 0 psig (1 bar, 99.6 °C, about 2257 kJ/kg of latent heat), 1 kg/s, gives about 2257 kW; water
+    ''' leaving at 80 °C at 10 kg/s and 4.18 kJ/kg°C then enters at about 26 °C. A steam utility keeps a new
+    ''' stream's 5 / 60 °C, which the calculation replaces: water from 20 to 80 °C at 10 kg/s takes 2508 kW,
+    ''' about 1.11 kg/s of that steam.
+    ''' </summary>
+    <Fact>
+    Public Sub ExchangerDetailsBalanceTheUnknownDuty()
+        Dim liquid = Calculate(NewSide(P, 150, 100, 2, 2), NewSide(P, Decimal.MaxValue, 80, 1, 4), Parser.enumExchangerUnknownInput.ColdInitialTemperature)
+        Assert.Equal(200D, liquid.Duty)
+        Assert.Equal(30D, liquid.ColdTin)
+
+        Dim steam = NewSide(StreamType.enumStreamType.HotUtility, 5, 60, 1, 2.26D)
+        steam.Fluid = 0
+        steam.SteamPressure = 0
+        Dim condensing = Calculate(steam, NewSide(P, Decimal.MaxValue, 80, 10, 4.18D), Parser.enumExchangerUnknownInput.ColdInitialTemperature)
+        Assert.InRange(condensing.Duty, 2250D, 2265D)
+        Assert.InRange(condensing.ColdTin, 25.8D, 26.2D)
+
+        Dim raising = Calculate(steam, NewSide(P, 20, 80, 10, 4.18D), Parser.enumExchangerUnknownInput.HotFlowRate)
+        Assert.Equal(2508D, raising.Duty)
+        Assert.InRange(raising.HotFlowRate, 1.105D, 1.115D)
+    End Sub
+
 End Class
