@@ -270,4 +270,25 @@ Public Class PinchITests
         Assert.InRange(raising.HotFlowRate, 1.105D, 1.115D)
     End Sub
 
+    ''' <summary>
+    ''' The exchanger details dialog opened on a liquid hot stream of the list's sixth fluid (ammonia, 104 °F)
+    ''' whose specific heat was set to 3.3 kJ/kg°C: OK gives back that fluid and that specific heat.
+    ''' </summary>
+    <Fact>
+    Public Sub ExchangerDetailsKeepTheStreamsFluidAndSpecificHeat()
+        Dim hot = NewSide(P, 150, 100, 2, 3.3D)
+        hot.Fluid = 5
+        Dim cold = NewSide(P, 20, 80, 1, 4.18D)
+        Dim exchanger As New HeatExchanger() With {.Duty = New HeatLoad(100, HeatLoad.Unit.KiloWatt)}
+        Dim saved As ProcessStream = Nothing
+        Using form As New frmHeatExchangerDetails(exchanger, hot, cold)
+            AddHandler form.ExchangerChanged, Sub(e, h, c) saved = h
+            form.Show()
+            CType(form.Controls.Find("cmdOK", True)(0), Button).PerformClick()
+        End Using
+
+        Assert.Equal(5, saved.Fluid)
+        Assert.Equal(3.3D, saved.SpecificHeat.Value(SpecificHeat.Unit.KiloJoulePerKilogramCelsius))
+    End Sub
+
 End Class
