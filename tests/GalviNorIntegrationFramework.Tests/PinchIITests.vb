@@ -136,6 +136,34 @@ Public Class PinchIITests
     End Sub
 
     ''' <summary>
+    ''' An exchanger drawn onto an effluent after its environment connector is refused: it is taken
+    ''' out of the network again and no stream is split for it.
+    ''' </summary>
+    <Fact>
+    Public Sub RefusesAnExchangerAfterTheEnvironment()
+        Dim network = CreateOriginalNetwork("Design")
+        Dim c1 = NewStream("C1", 20, 60, 2)
+        network.AddOrUpdateNetworkItem(c1)
+        ' The effluent is added empty and given its values after, and gets its environment connector.
+        Dim effluent As New EffluentStreamGroup() With {.Name = "E1", .StreamType = StreamType.enumStreamType.ProcessLiquid}
+        network.AddOrUpdateNetworkItem(effluent)
+        effluent.InitialTemperature = New Temperature(90, Temperature.Unit.Celsius)
+        effluent.FinalTemperature = New Temperature(30, Temperature.Unit.Celsius)
+        effluent.MCp = New HeatCapacityFlowRate(2, HeatCapacityFlowRate.Unit.KiloWattPerCelsius)
+        network.NetworkBalancingTool.BalanceNetwork()
+        Dim segments = network.GetNetworkItems(Of Model.Stream)().Select(Function(s) s.GUID).OrderBy(Function(g) g).ToList()
+        Dim afterEnvironment = network.GetNetworkItems(Of Model.Stream)().Single(Function(s) network.ContainsEnvironmentBefore(s))
+
+        Dim exchanger As New Exchanger() With {
+            .From = DirectCast(network.FindStreamLabelConnectorByStream(afterEnvironment.GUID), INetworkItem).GUID,
+            .To = DirectCast(network.FindStreamLabelConnectorByStream(Segment(network, c1).GUID), INetworkItem).GUID}
+        network.AddOrUpdateNetworkItem(exchanger)
+
+        Assert.False(network.NetworkItems.ContainsKey(exchanger.GUID))
+        Assert.Equal(segments, network.GetNetworkItems(Of Model.Stream)().Select(Function(s) s.GUID).OrderBy(Function(g) g))
+    End Sub
+
+    ''' <summary>
     ''' Two designs of the same streams on utilities only; the second heats C1 to 100 °C only.
     ''' </summary>
     <Fact>
