@@ -164,6 +164,33 @@ Public Class PinchIITests
     End Sub
 
     ''' <summary>
+    ''' A network saved with a 7.5 % rate of interest and opened where the decimal separator is a
+    ''' comma keeps its economics.
+    ''' </summary>
+    <Fact>
+    Public Sub ReadsSavedEconomicsUnderACommaCulture()
+        Dim network = CreateOriginalNetwork("Design")
+        AddFourStreams(network)
+        network.EconomicsTool.RateOfInterest = 7.5D
+        Dim factor = network.EconomicsTool.AnnualizationFactor
+        Dim networks As New Networks()
+        networks.Add(network)
+
+        Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Dim reopened As Networks
+        Try
+            reopened = ProjectXml.RoundTrip(networks)
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
+
+        Dim economics = DirectCast(reopened.Item(0), OriginalNetwork).EconomicsTool
+        Assert.Equal(7.5D, economics.RateOfInterest)
+        Assert.Equal(factor, economics.AnnualizationFactor)
+    End Sub
+
+    ''' <summary>
     ''' Two designs of the same streams on utilities only; the second heats C1 to 100 °C only.
     ''' </summary>
     <Fact>
