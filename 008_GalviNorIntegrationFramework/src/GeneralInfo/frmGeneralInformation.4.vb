@@ -23,10 +23,11 @@ Partial Public Class frmGeneralInformation
 #Region "Private"
 
     ''' <summary>
-    ''' The price boxes show their prices to 2 decimals (RefreshPremadeFuels): a box that still
-    ''' shows its price that way leaves the price as it is, so 0.082 $/kWh is not taken back as 0.08.
+    ''' The price boxes and the custom fuels' cost labels show their prices to 2 decimals
+    ''' (RefreshPremadeFuels and the custom fuel rows): a box that still shows its price that way
+    ''' leaves the price as it is, so 0.082 $/kWh is not taken back as 0.08.
     ''' </summary>
-    Private Function IsShownPrice(Box As TextBox, Cost As EnergyCost, Unit As EnergyCost.EnergyUnit) As Boolean
+    Private Function IsShownPrice(Box As Control, Cost As EnergyCost, Unit As EnergyCost.EnergyUnit) As Boolean
         Return Box.Text = Util.UtilModule.FormatNumber(Cost.Value(Unit), 2, Nothing)
     End Function
 
@@ -278,9 +279,7 @@ Partial Public Class frmGeneralInformation
                     ' The cost gets a clone of the fuel's density rather than the fuel's own
                     ' instance.
                     fuelDensity = CType(customFuel.Density.Clone(), Units.Density)
-                    ' As for the built-in prices (IsShownPrice), a label that still shows the stored
-                    ' cost to 2 decimals leaves it whole.
-                    If custFuelsIndexes.lblCost.Text <> Util.UtilModule.FormatNumber(customFuel.Cost.Value(unit), 2, Nothing) Then customFuel.Cost = New EnergyCost(dblCost, hhv, unit, fuelDensity)
+                    If Not IsShownPrice(custFuelsIndexes.lblCost, customFuel.Cost, unit) Then customFuel.Cost = New EnergyCost(dblCost, hhv, unit, fuelDensity)
                 Else
 
                     ' The row's Name is used as the section of this error instead of the
