@@ -154,6 +154,8 @@ Namespace HeatExchange.PinchII.Model
                     currentBranch = futureStreams(0)
                 ElseIf futureStreams.Count() >= 2 AndAlso futureStreams(1).TrunkBranchOrBypass = TrunkBranchOrBypass.Branch Then
                     currentBranch = futureStreams(1)
+                Else
+                    Return currentBranch
                 End If
 
                 futureStreams = _CurrentNetwork.FindNextStreams(currentBranch)
@@ -641,7 +643,8 @@ Namespace HeatExchange.PinchII.Model
                 Dim currenthotStream As Stream = _CurrentNetwork.FindStreamByStreamLabelConnector(exchanger.From)
                 Dim currentColdStream As Stream = _CurrentNetwork.FindStreamByStreamLabelConnector(exchanger.To)
 
-                If hotStream.GUID = currenthotStream.StreamGroupId And
+                If currenthotStream IsNot Nothing AndAlso currentColdStream IsNot Nothing AndAlso
+                    hotStream.GUID = currenthotStream.StreamGroupId AndAlso
                     coldStream.GUID = currentColdStream.StreamGroupId Then
 
                     Dim calculator As ExchangerEditorCalculator = TryCast(_CurrentNetwork.FindUnknownsCalculatorByIUnitId(exchanger.GUID), ExchangerEditorCalculator)
