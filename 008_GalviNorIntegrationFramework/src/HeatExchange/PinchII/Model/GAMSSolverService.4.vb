@@ -679,11 +679,12 @@ Namespace HeatExchange.PinchII.Model
 
 					Dim sg As StreamGroup = CType(item, StreamGroup)
 					' Supply and target temperatures, and the segment data below, come from the
-					' root network's copy of this stream group. MCp, htc, flexibility and the
+					' root network's copy of this stream group, or from this stream group when
+					' there is no root network. MCp, htc, flexibility and the
 					' segment count come from the current network. The root network must hold
 					' every stream group of the current one under the same GUID, and with the same
 					' number of segments.
-					Dim sgImmediateParent As StreamGroup = CType(RootNetwork.NetworkItems(item.GUID), StreamGroup)
+					Dim sgImmediateParent As StreamGroup = If(RootNetwork Is Nothing, sg, CType(RootNetwork.NetworkItems(item.GUID), StreamGroup))
 
 					' Every stream that is not hot falls into this Else and gets cold-side bounds,
 					' although only hot and cold streams are added to the i and j sets below.
