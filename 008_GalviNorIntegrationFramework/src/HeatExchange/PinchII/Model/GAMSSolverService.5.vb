@@ -195,7 +195,7 @@ Namespace HeatExchange.PinchII.Model
                 End While
 
             Catch ex As Exception
-
+                Throw
             End Try
 
         End Sub
