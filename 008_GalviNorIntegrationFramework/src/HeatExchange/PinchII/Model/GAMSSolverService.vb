@@ -122,6 +122,8 @@ Namespace HeatExchange.PinchII.Model
         Public Sub DefinesMissingInputs(ByVal workingDirectory As String)
 
             Dim sw As New Stopwatch()
+            Dim updatingSuspended As Boolean = False
+            Dim balancingSuspended As Boolean = False
 
 
             Try
@@ -188,15 +190,16 @@ Namespace HeatExchange.PinchII.Model
                 ' Updating stays suspended while results are written and is restarted only near
                 ' the end, before diagnosis and validation.
                 _CurrentNetwork.SuspendUpdating()
+                updatingSuspended = True
 
                 Dim mstat = -1
                 Dim sstat = -1
                 Dim ninfes = -1
                 Dim mtype = -1
                 ' Each status starts at -1 so a missing parameter fails the acceptance tests
-                ' below. These are Integer variables, so CInt rounds sinfes and the later <
-                ' 0.000001 tests pass whenever the rounded value is 0 or less.
-                Dim sinfes = -1
+                ' below. The other statuses are Integer variables; sinfes is a Double so the
+                ' later < 0.000001 tests compare its unrounded value.
+                Dim sinfes As Double = -1
 
                 ' These are scalars, so each loop runs at most once. With several records the last
                 ' one would win.
@@ -213,7 +216,7 @@ Namespace HeatExchange.PinchII.Model
                     mtype = CInt(rec.Value)
                 Next
                 For Each rec As GAMSParameterRecord In _GamsJob.OutDB.GetParameter("sinfes")
-                    sinfes = CInt(rec.Value)
+                    sinfes = rec.Value
                 Next
 
                 'Model Solved to optimality (1) or Integer solution (8) or locally optimal(2)  
@@ -341,6 +344,7 @@ Namespace HeatExchange.PinchII.Model
                 ' from the 4 Dictionaries generated
                 '  Into the network
                 _CurrentNetwork.NetworkBalancingTool.Suspend()
+                balancingSuspended = True
                 ' All unknowns are cleared first so each stream below recalculates only pressure.
                 ' The unknowns for the final balance are set afterwards.
                 For Each Unknowncalculator As UnitUnknownCalculator In _CurrentNetwork.UnknownsCalculators
@@ -494,6 +498,7 @@ Namespace HeatExchange.PinchII.Model
                 _CurrentNetwork.NetworkBalancingTool.RecalculateUnknownCalculators()
 
                 _CurrentNetwork.NetworkBalancingTool.Restart()
+                balancingSuspended = False
                 For Each item In _CurrentNetwork.NetworkItems.Values
                     If TypeOf item Is Exchanger Then
                         Dim exchItem As Exchanger = TryCast(item, Exchanger)
@@ -511,8 +516,8 @@ Namespace HeatExchange.PinchII.Model
                         ' Duties are likewise compared at one decimal, and the flag is only ever
                         ' set.
                         If UnitUtil.AreValidNumbers(utilExch.Duty, utilExch.OriginalDuty) Then
-                            If Math.Round(utilExch.Duty.Value(Surface.Unit.SquareMetre), 1) >
-                                    Math.Round(utilExch.OriginalDuty.Value(Surface.Unit.SquareMetre), 1) Then _
+                            If Math.Round(utilExch.Duty.Value(HeatLoad.Unit.KiloWatt), 1) >
+                                    Math.Round(utilExch.OriginalDuty.Value(HeatLoad.Unit.KiloWatt), 1) Then _
                             utilExch.DutyImproved = True
                         End If
                     End If
@@ -530,6 +535,7 @@ Namespace HeatExchange.PinchII.Model
                 ' Updating is restarted before diagnosis and validation so they see the written
                 ' values.
                 _CurrentNetwork.RestartUpdating()
+                updatingSuspended = False
                 _CurrentNetwork.TargetingTool.RecalculateDiagnosis()
 
                 _CurrentNetwork.StreamsValidationTool.ValidateNetwork()
@@ -567,6 +573,9 @@ Namespace HeatExchange.PinchII.Model
                 _Opt = Nothing
 
                 _WorkSpace = Nothing
+
+                If balancingSuspended Then _CurrentNetwork.NetworkBalancingTool.Restart()
+                If updatingSuspended Then _CurrentNetwork.RestartUpdating()
             End Try
         End Sub
 
