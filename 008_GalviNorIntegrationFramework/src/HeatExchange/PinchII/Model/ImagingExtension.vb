@@ -25,11 +25,12 @@ Namespace HeatExchange.PinchII.Model
         <Runtime.CompilerServices.Extension>
         Public Sub CopyImageToClipboard(ByVal control As System.Windows.Forms.DataVisualization.Charting.Chart)
             ' Create bitmap from chart
-            Dim chrtBitmap As New Bitmap(control.Width, control.Height)
+            Using chrtBitmap As New Bitmap(control.Width, control.Height)
             ' Draw chart to bitmap  
             control.DrawToBitmap(chrtBitmap, control.ClientRectangle)
             ' Copy bitmap in Clipboard  
             Clipboard.SetImage(chrtBitmap)
+            End Using
         End Sub
 
         <Runtime.CompilerServices.Extension>
@@ -49,6 +50,7 @@ Namespace HeatExchange.PinchII.Model
                 ' may ignore it.
                 myEncoderParameter = New System.Drawing.Imaging.EncoderParameter(myEncoder, 80L)
                 myEncoderParameters.Param(0) = myEncoderParameter
+                Try
                 ' Get image format and edit preset
                 Dim codecInfo As ImageCodecInfo = Nothing
                 ' Formats are compared by their ToString text. Any format other than these five
@@ -85,16 +87,20 @@ Namespace HeatExchange.PinchII.Model
                     Dim chartRectangle = New Rectangle(0, 0, Width, Height)
 
                     'Creates a bitmap to encode
-                    Dim bmp As Bitmap = New Bitmap(Width, Height)
+                    Using bmp As Bitmap = New Bitmap(Width, Height)
 
                     'Draw chart to Bitmap
                     control.DrawToBitmap(bmp, chartRectangle)
 
                     'Encode the Image to the path of the file
                     bmp.Save(filename, codecInfo, myEncoderParameters)
+                    End Using
 
                 End If
 
+                Finally
+                    myEncoderParameters.Dispose()
+                End Try
 
             End If
         End Sub
