@@ -440,7 +440,7 @@ Public Class NetworkCreator
     End Sub
 
     ''' <summary>
-    ''' AllowCoolerHeaterInstallation, InitialNetwork, the callbacks and NewHeaterAndCoolerIds take
+    ''' AllowCoolerHeaterInstallation, the callbacks and NewHeaterAndCoolerIds take
     ''' no part in equality. Dictionaries and lists are compared through their own Equals.
     ''' </summary>
     Public Overrides Function Equals(obj As Object) As Boolean
@@ -461,6 +461,7 @@ Public Class NetworkCreator
         If Me.RetrofitChanges <> networkCreator.RetrofitChanges Then Return False
         If Me.RetrofitSpecifications <> networkCreator.RetrofitSpecifications Then Return False
         If Not _RetrofitOptions.Equals(networkCreator.RetrofitOptions) Then Return False
+        If Not Object.Equals(_InitialNetwork, networkCreator.InitialNetwork) Then Return False
 
         Return True
     End Function
