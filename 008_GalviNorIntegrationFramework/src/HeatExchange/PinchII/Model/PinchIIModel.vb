@@ -159,10 +159,11 @@ Namespace HeatExchange.PinchII.Model
             ' Updated.
             If _Networks Is Nothing Then Exit Sub
             If Equipment Is Nothing Then Exit Sub
-            If Me.Equipments.Contains(Equipment.GUID) Then
+            Dim list As BaseEquipmentList = _Networks
+            If list.Contains(Equipment.GUID) Then
                 OnEquipmentChanged(New EquipmentChangedEventArgs(Equipment, EquipmentChanged.Updated))
             Else
-                Me.Equipments.Add(Equipment)
+                list.Add(Equipment)
                 OnEquipmentChanged(New EquipmentChangedEventArgs(Equipment, EquipmentChanged.Updated))
             End If
         End Sub
