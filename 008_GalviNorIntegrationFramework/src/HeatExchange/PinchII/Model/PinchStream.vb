@@ -163,9 +163,9 @@ Namespace HeatExchange.PinchII.Model
                 If value.Equals(_Htc) Then
                     Return
                 End If
-                ' This setter stores the given instance without cloning, so the caller and this
-                ' stream share the same object.
-                _Htc = value
+                ' This setter stores a clone of the given instance, so the caller and this
+                ' stream do not share the same object.
+                _Htc = value.Clone()
 
                 NotifyPropertyChanged(PinchStream.PROPERTY_HTC)
             End Set
@@ -176,6 +176,9 @@ Namespace HeatExchange.PinchII.Model
                 Return _MCp
             End Get
             Set(ByVal value As HeatCapacityFlowRate)
+                If (value Is Nothing) Then
+                    value = HeatCapacityFlowRate.Null()
+                End If
                 If (_MCp Is Nothing OrElse (_MCp.Equals(value) = False)) Then
                     _MCp = value.Clone()
                     NotifyPropertyChanged(PinchStream.PROPERTY_MCP)
