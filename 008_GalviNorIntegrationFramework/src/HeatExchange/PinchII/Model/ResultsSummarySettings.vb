@@ -156,7 +156,7 @@ Namespace HeatExchange.PinchII.Model
             End Get
             Set(value As Boolean)
                 _PaybackperiodCostVisibility = value
-                NotifyPropertyChanged("PaybackperiodCostVisibility")
+                NotifyPropertyChanged("PaybackPeriodCostVisibility")
             End Set
         End Property
         Private _PaybackperiodCostVisibility As Boolean

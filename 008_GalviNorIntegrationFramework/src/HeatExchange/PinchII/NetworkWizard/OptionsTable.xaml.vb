@@ -46,7 +46,7 @@ Namespace HeatExchange.PinchII.NetworkWizard
         Private Const VISIBILITY_ADDITIONAL_AREA As String = "AdditionnalAreaVisibility"
         Private Const VISIBILITY_TOTAL_AREA As String = "TotalAreaVisibility"
         Private Const VISIBILITY_CAPITAL_INSTALLATION_COST As String = "CapitalAndInstallationCostVisibility"
-        Private Const VISIBILITY_PAYBACK_COST As String = "PaybackperiodCostVisibility"
+        Private Const VISIBILITY_PAYBACK_COST As String = "PaybackPeriodCostVisibility"
         Private Const VISIBILITY_TOTAL_ANNUAL_COST As String = "TotalAnnualCostVisibility"
 #End Region
 
