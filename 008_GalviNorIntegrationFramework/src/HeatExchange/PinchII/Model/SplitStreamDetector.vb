@@ -404,6 +404,11 @@ Namespace HeatExchange.PinchII.Model
 
 
                                 End While
+                                If successiveExchangerPath.Count > 1 Then
+                                    Dim pinchingPath As New List(Of ExchangerInfos)(successiveExchangerPath)
+                                    successiveExchangers.Add(pinchingPath)
+                                End If
+                                successiveExchangerPath.Clear()
                             Next
                         End If
                     Next
