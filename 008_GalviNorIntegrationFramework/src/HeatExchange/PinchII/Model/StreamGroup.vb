@@ -129,7 +129,9 @@ Namespace HeatExchange.PinchII.Model
             If stream_group Is Nothing Then
                 Return False
             Else
-                _Segments = stream_group.Segments
+                Me.RemoveEventHandlers()
+                _Segments = DirectCast(stream_group.Segments.Clone, CustomObservableCollection(Of Stream))
+                Me.AddEventHandlers()
                 'because of MVVM pattern, we have to update the original reference, I suspect it is because of binding
                 Me.TemperatureFlexibility = DirectCast(stream_group.TemperatureFlexibility.Clone(), DeltaTemperature)
                 Return MyBase.CopyObjectProperties(stream_group)
