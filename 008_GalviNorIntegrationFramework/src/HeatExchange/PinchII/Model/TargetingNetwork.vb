@@ -123,11 +123,13 @@ Partial Public Class TargetingNetwork
         If Me._InputDataFormat <> targetingNetwork.InputDataFormat Then
             Return False
         End If
-        ' The validation tool is compared only when this network has one.
+        ' The validation tools are compared, and a network without one only equals another without one.
         If Me._ValidationTool IsNot Nothing Then
             If Not Me._ValidationTool.Equals(targetingNetwork.ValidationTool) Then
                 Return False
             End If
+        ElseIf targetingNetwork.ValidationTool IsNot Nothing Then
+            Return False
         End If
         Return MyBase.Equals(other)
     End Function
