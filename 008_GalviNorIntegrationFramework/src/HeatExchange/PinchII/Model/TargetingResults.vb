@@ -579,6 +579,7 @@ Namespace HeatExchange.PinchII.Model
 
             value.ScopeExcludingEffluent = New HeatLoad(Decimal.Zero, HeatLoad.Unit.KiloWatt)
             value.ScopeIncludingEffluent = New HeatLoad(Decimal.Zero, HeatLoad.Unit.KiloWatt)
+            value.ScopeIncludingEffluentWhenDTIsZero = New HeatLoad(Decimal.Zero, HeatLoad.Unit.KiloWatt)
             value.CurrentHeatRecovered = New HeatLoad(Decimal.Zero, HeatLoad.Unit.KiloWatt)
             value.HotUtilityLoad = New HeatLoad(Decimal.Zero, HeatLoad.Unit.KiloWatt)
             value.ColdUtilityLoad = New HeatLoad(Decimal.Zero, HeatLoad.Unit.KiloWatt)
