@@ -385,7 +385,7 @@ Namespace HeatExchange.PinchII.Model
         Private Sub New(ByVal targetsTool As TargetingTool)
             ' The source's _TargetingResults must not be Nothing, since Clone is called on it.
             ' _NoEffluentTargetingResults is not copied. BaseList and IgnoreList get new
-            ' collections with the same IDs, while the diagnosis entries are the same instances.
+            ' collections with the same IDs, and each diagnosis entry is copied.
             MyBase.New(targetsTool)
 
             _IsBatchUpdating = targetsTool._IsBatchUpdating
@@ -398,7 +398,7 @@ Namespace HeatExchange.PinchII.Model
 
             _DiagnosisList = New List(Of ExchangerDiagnosis)
             For Each exchanger As ExchangerDiagnosis In targetsTool._DiagnosisList
-                _DiagnosisList.Add(exchanger)
+                _DiagnosisList.Add(New ExchangerDiagnosis(exchanger))
             Next
 
             _IgnoreList = New ObservableCollection(Of Guid)
@@ -828,7 +828,7 @@ Namespace HeatExchange.PinchII.Model
             End If
 
             If Not _TargetingResults Is Nothing Then
-                If Not _TargetingResults.Equals(value.TargetingResults) Then
+                If Not _TargetingResults.Equals(value._TargetingResults) Then
                     Return False
                 End If
             End If
@@ -1133,7 +1133,7 @@ Namespace HeatExchange.PinchII.Model
                     _DiagnosisList = New List(Of ExchangerDiagnosis)
                 Else
                     ' Entries are disposed before the list is cleared. A clone made with the copy
-                    ' constructor holds these same instances.
+                    ' constructor holds its own copies.
                     For Each Exchanger As ExchangerDiagnosis In _DiagnosisList
                         Exchanger.Dispose()
                     Next
@@ -1773,10 +1773,14 @@ Namespace HeatExchange.PinchII.Model
 
             Dim ret As Integer = MyBase.GetHashCode()
             If _BaseList IsNot Nothing Then
-                ret = ret Xor _BaseList.GetHashCode()
+                For Each id As Guid In _BaseList
+                    ret = ret Xor id.GetHashCode()
+                Next
             End If
             If _FilteredList IsNot Nothing Then
-                ret = ret Xor _FilteredList.GetHashCode()
+                For Each id As Guid In _FilteredList
+                    ret = ret Xor id.GetHashCode()
+                Next
             End If
 
             If Not _TargetingResults Is Nothing Then
@@ -1786,7 +1790,9 @@ Namespace HeatExchange.PinchII.Model
                 ret = ret Xor 239
             End If
             If Not _IgnoreList Is Nothing Then
-                ret = ret Xor _IgnoreList.GetHashCode()
+                For Each id As Guid In _IgnoreList
+                    ret = ret Xor id.GetHashCode()
+                Next
             End If
             Return ret
 
@@ -2431,30 +2437,32 @@ Namespace HeatExchange.PinchII.Model
             'remove Effluents from diagnosislist when _IncludeEffluent is false.
             'Since the targetting results don't care about the Effluents we then have
             'to set it to true to do the calculation.
-            If Not _IncludeEffluent Then
-                'we need to set _IncludeEffluent to true for the diagnosis and scope calculation
-                '_IncludeEffluent need to be put back to old value "includeShowEffluent" at the end of function
-                _IncludeEffluent = True
-                ' _IncludeEffluent is set through the field, not the property, so no
-                ' PropertyChanged is raised and HandlePropertyChanged does not start another
-                ' recalculation. The diagnosis is rebuilt with effluent included so the scope
-                ' covers effluent exchangers.
-                CalculateDiagnosisExchangers()
-                l_BaseDiagnosisList = _DiagnosisList
-                scopeAndCurrentUtilityLoad = CalculateScope(l_BaseDiagnosisList, Network)
-            End If
+            Try
+                If Not _IncludeEffluent Then
+                    'we need to set _IncludeEffluent to true for the diagnosis and scope calculation
+                    '_IncludeEffluent need to be put back to old value "includeShowEffluent" at the end of function
+                    _IncludeEffluent = True
+                    ' _IncludeEffluent is set through the field, not the property, so no
+                    ' PropertyChanged is raised and HandlePropertyChanged does not start another
+                    ' recalculation. The diagnosis is rebuilt with effluent included so the scope
+                    ' covers effluent exchangers.
+                    CalculateDiagnosisExchangers()
+                    l_BaseDiagnosisList = _DiagnosisList
+                    scopeAndCurrentUtilityLoad = CalculateScope(l_BaseDiagnosisList, Network)
+                End If
 
-            rslts.ScopeIncludingEffluent = New Units.HeatLoad(scopeAndCurrentUtilityLoad.Scope, Units.HeatLoad.Unit.KiloWatt)
-            ' Same diagnosis list, with the scope recomputed at a DT of 0 °C.
-            rslts.ScopeIncludingEffluentWhenDTIsZero = New Units.HeatLoad(CalculateScope(l_BaseDiagnosisList, Network, New Units.DeltaTemperature(0D, Units.DeltaTemperature.Unit.Celsius)).Scope, Units.HeatLoad.Unit.KiloWatt)
-
-            If Not includeShowEffluent Then
-                ' The setting must be restored before the storage slot below is chosen; otherwise
-                ' the results land in the with-effluent slot. The diagnosis is rebuilt again so
-                ' the list matches the restored setting.
-                _IncludeEffluent = includeShowEffluent
-                CalculateDiagnosisExchangers()
-            End If
+                rslts.ScopeIncludingEffluent = New Units.HeatLoad(scopeAndCurrentUtilityLoad.Scope, Units.HeatLoad.Unit.KiloWatt)
+                ' Same diagnosis list, with the scope recomputed at a DT of 0 °C.
+                rslts.ScopeIncludingEffluentWhenDTIsZero = New Units.HeatLoad(CalculateScope(l_BaseDiagnosisList, Network, New Units.DeltaTemperature(0D, Units.DeltaTemperature.Unit.Celsius)).Scope, Units.HeatLoad.Unit.KiloWatt)
+            Finally
+                If Not includeShowEffluent Then
+                    ' The setting must be restored before the storage slot below is chosen; otherwise
+                    ' the results land in the with-effluent slot. The diagnosis is rebuilt again so
+                    ' the list matches the restored setting.
+                    _IncludeEffluent = includeShowEffluent
+                    CalculateDiagnosisExchangers()
+                End If
+            End Try
 
             rslts.TotalHotStreamLoad = New Units.HeatLoad(pinchInfo.HotStreamLoad, Units.HeatLoad.Unit.KiloWatt)
             rslts.TotalColdStreamLoad = New Units.HeatLoad(pinchInfo.ColdStreamLoad, Units.HeatLoad.Unit.KiloWatt)
@@ -3004,7 +3012,7 @@ Namespace HeatExchange.PinchII.Model
                 If (Not TypeOf l_Unit Is EnvironmentConnector Or _IncludeEffluent) And Not (TypeOf l_Unit Is EnergyLossConnector OrElse TypeOf l_Unit Is EnergyConnector) Then
                     _FilteredList.Add(l_BExchangerID)
                 End If
-                l_Unit.Dispose()
+                l_Unit = Nothing
             Next
 
             l_Units.Dispose()
@@ -3034,9 +3042,12 @@ Namespace HeatExchange.PinchII.Model
             If Not Me.Active Then Exit Sub
             If _IsBatchUpdating Then Exit Sub
             _IsBatchUpdating = True
-            CalculateTargetingResults()
-            CalculateDiagnosisExchangers()
-            _IsBatchUpdating = False
+            Try
+                CalculateTargetingResults()
+                CalculateDiagnosisExchangers()
+            Finally
+                _IsBatchUpdating = False
+            End Try
             Dim l_IsUpdating As Boolean = Me.IsUpdating
             ' IsUpdating is cleared for the notification and restored after it.
             Me.IsUpdating = False
@@ -3051,9 +3062,12 @@ Namespace HeatExchange.PinchII.Model
             If Not Me.Active Then Exit Sub
             If _IsBatchUpdating Then Exit Sub
             _IsBatchUpdating = True
-            CalculateTargetingResults()
-            CalculateDiagnosisExchangers()
-            _IsBatchUpdating = False
+            Try
+                CalculateTargetingResults()
+                CalculateDiagnosisExchangers()
+            Finally
+                _IsBatchUpdating = False
+            End Try
             Dim l_IsUpdating As Boolean = Me.IsUpdating
             NotifyPropertyChanged(EVENTPROPERTY_DIAGNOSTIC_RECALCULATED)
             Me.IsUpdating = l_IsUpdating
