@@ -118,10 +118,14 @@ Namespace HeatExchange.PinchII.Model
                 ' An unchanged id returns before InitializeProperties would re-apply the binding
                 ' and raise a notification.
                 If value = _Unit1Id Then Return
+                'REMOVE EVENT HANDLERS
+                RemoveEventHandlers()
                 'SET ID
                 _Unit1Id = value
                 'INITIALIZE PROPERTIES
                 InitializeProperties()
+                'ADD EVENT HANDLERS
+                AddEventHandlers()
                 'NOTIFY
                 NotifyPropertyChanged("Unit1Id")
             End Set
@@ -137,10 +141,14 @@ Namespace HeatExchange.PinchII.Model
             End Get
             Set(value As Guid)
                 If value = _Unit2Id Then Return
+                'REMOVE EVENT HANDLERS
+                RemoveEventHandlers()
                 'SET ID
                 _Unit2Id = value
                 'INITIALIZE PROPERTIES
                 InitializeProperties()
+                'ADD EVENT HANDLERS
+                AddEventHandlers()
                 'NOTIFY
                 NotifyPropertyChanged("Unit2Id")
             End Set
@@ -151,7 +159,10 @@ Namespace HeatExchange.PinchII.Model
             End Get
             Set(value As HeatExchange.Stream.HotColdOrUndefined)
                 If value = _UnitsSide Then Return
+                RemoveEventHandlers()
                 _UnitsSide = value
+                InitializeProperties()
+                AddEventHandlers()
                 NotifyPropertyChanged("UnitsSide")
             End Set
         End Property
@@ -433,6 +444,8 @@ Namespace HeatExchange.PinchII.Model
             _Stream1 = Nothing
             _Stream2 = Nothing
             _StreamGroup = Nothing
+            _UnknownCalculator1 = Nothing
+            _UnknownCalculator2 = Nothing
             _Network.NetworkItems.TryGetValue(Unit1Id, _Unit1)
             _Network.NetworkItems.TryGetValue(Unit2Id, _Unit2)
             If _Unit1 IsNot Nothing Then
@@ -580,15 +593,19 @@ Namespace HeatExchange.PinchII.Model
         Private Sub HandleNetworkPropertyChanged(sender As Object, e As ComponentModel.PropertyChangedEventArgs)
             If _Stream1 IsNot Nothing Then
                 If Not _Network.NetworkItems.ContainsKey(_Stream1.GUID) Then
+                    RemoveEventHandlers()
                     _Stream1 = Nothing
                     InitializeProperties()
+                    AddEventHandlers()
                     Return
                 End If
             End If
             If _Stream2 IsNot Nothing Then
                 If Not _Network.NetworkItems.ContainsKey(_Stream2.GUID) Then
+                    RemoveEventHandlers()
                     _Stream2 = Nothing
                     InitializeProperties()
+                    AddEventHandlers()
                     Return
                 End If
             End If
