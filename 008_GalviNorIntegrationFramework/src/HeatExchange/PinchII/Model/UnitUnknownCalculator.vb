@@ -69,7 +69,7 @@ Namespace HeatExchange.PinchII.Model
             Set(ByVal value As HeatLoad)
                 ' Stores a clone, not the caller's instance. Unknowns are recalculated before the
                 ' change is announced, so listeners read updated values.
-                If Not _Unit.Duty.Equals(value) Then
+                If _Unit IsNot Nothing AndAlso Not _Unit.Duty.Equals(value) Then
                     _Unit.Duty = DirectCast((value.Clone), HeatLoad)
                     CalculateUnknowns()
                     NotifyPropertyChanged(PROPERTY_DUTY)
@@ -103,6 +103,7 @@ Namespace HeatExchange.PinchII.Model
         <XmlIgnore()>
         Public Property UnitName As String
             Get
+                If _Unit Is Nothing Then Return String.Empty
                 Return _Unit.Name
             End Get
             Set(ByVal value As String)
