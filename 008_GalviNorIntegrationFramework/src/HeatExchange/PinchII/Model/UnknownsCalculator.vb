@@ -114,13 +114,13 @@ Public MustInherit Class UnknownsCalculator
     Public Overrides Function Equals(ByVal other As Object) As Boolean
         Dim otherCalculator As UnknownsCalculator = TryCast(other, UnknownsCalculator)
         If otherCalculator Is Nothing Then Return False
-        ' When this instance has no Unknowns, any other calculator compares equal.
-        If Me.Unknowns IsNot Nothing AndAlso Not Me.Unknowns.Equals(otherCalculator.Unknowns) Then Return False
-        Return True
+        ' A calculator without Unknowns compares equal only to another calculator without Unknowns.
+        If Me.Unknowns Is Nothing Then Return otherCalculator.Unknowns Is Nothing
+        Return Me.Unknowns.Equals(otherCalculator.Unknowns)
     End Function
 
     Public Overrides Function GetHashCode() As Integer
-        Dim coderet As Integer = MyBase.GetHashCode()
+        Dim coderet As Integer = 0
         If Me.Unknowns IsNot Nothing Then
             coderet = coderet Xor Me.Unknowns.GetHashCode()
         End If
