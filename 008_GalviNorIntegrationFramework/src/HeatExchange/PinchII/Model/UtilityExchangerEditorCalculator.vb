@@ -373,7 +373,7 @@ Partial Public Class UtilityExchangerEditorCalculator
             IsCalculating = True
             ' A group with segments has a different mCp per temperature range, so the
             ' segment-aware calculations are used.
-            If _StreamGroup.ContainsSegments Then
+            If _StreamGroup IsNot Nothing AndAlso _StreamGroup.ContainsSegments Then
                 If Unknowns.IsOn(8) Then
                     Duty = CalculateDutyWithSegment()
                 ElseIf Unknowns.IsOn(2) Then
