@@ -142,10 +142,9 @@ Namespace HeatExchange.PinchII.Model.ValidationRules
                         End If
                     End If
                 End If
-                ' On the cold side the bound is applied when the stream does not follow a
-                ' splitting point, the same test EnergyTinRule uses, not the merging-point test
-                ' used on the hot side.
-                If Not tmpValue.Network.FollowsSplittingPoint(tmpValue.ProcessStream) Then
+                ' On the cold side the bound is applied when the stream does not precede a
+                ' merging point, the same test used on the hot side.
+                If Not tmpValue.Network.PrecedesMergingPoint(tmpValue.ProcessStream) Then
                     Dim sinkTemp As Temperature = tmpValue.Network.GetStreamToutBound(tmpValue.ProcessStream.GUID)
                     If UnitUtil.AreValidNumbers(New AMeasure() {tmpValue.Tout, sinkTemp}) Then
                         If Math.Round(sinkTemp.Value(Temperature.Unit.Celsius), 5) < Math.Round(tmpValue.Tout.Value(
