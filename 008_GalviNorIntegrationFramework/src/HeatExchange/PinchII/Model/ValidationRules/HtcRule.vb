@@ -33,8 +33,8 @@ Public Class HtcRule
         ' A missing or invalid number gets the "specify" message, so only a valid value reaches
         ' the sign check.
         If UnitUtil.IsValidNumber(m.Htc) Then
-            ' Zero passes; only a value below zero fails.
-            If m.Htc.Value(HeatTransferCoefficient.Unit.KiloWattSquareMetreCelsius) < 0 Then
+            ' Only a value above zero passes; zero or below fails.
+            If m.Htc.Value(HeatTransferCoefficient.Unit.KiloWattSquareMetreCelsius) <= 0 Then
                 Return ResourcesUtil.GetString(STR_H_MUST_BE_POSITIVE, LanguageSelection.Default)
             End If
         Else
