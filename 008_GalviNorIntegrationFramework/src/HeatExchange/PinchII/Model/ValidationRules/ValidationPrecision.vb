@@ -4,7 +4,7 @@ Namespace HeatExchange.PinchII.Model.ValidationRules
         ''' These are constants, so a change reaches callers only after they are recompiled.
         ''' </summary>
         Public Const TemperatureDecimalPrecision As Integer = 5
-        Public Const Temperature5DecimalPrecision As Integer = 4
+        Public Const Temperature5DecimalPrecision As Integer = 5
 
     End Module
 End Namespace
