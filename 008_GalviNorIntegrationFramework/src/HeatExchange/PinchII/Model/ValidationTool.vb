@@ -134,7 +134,7 @@ Namespace HeatExchange.PinchII.Model
         ''' The base is disposed before the logs. The logs are always released to Nothing, even when
         ''' disposing is False.
         ''' </summary>
-        Protected Sub Dispose(ByVal disposing As Boolean)
+        Protected Overrides Sub Dispose(ByVal disposing As Boolean)
             If Not disposedValue Then
                 MyBase.Dispose(disposing)
                 If disposing Then
