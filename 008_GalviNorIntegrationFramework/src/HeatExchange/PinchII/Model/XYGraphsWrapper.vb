@@ -252,7 +252,8 @@ Namespace HeatExchange.PinchII.Model
             End If
 
             Dim chart As Chart = Nothing
-            For Each ctrl As System.Windows.Forms.Control In Me._GraphInfo(curveType).ClientContainer.Controls
+            For ctrlIndex As Integer = Me._GraphInfo(curveType).ClientContainer.Controls.Count - 1 To 0 Step -1
+                Dim ctrl As System.Windows.Forms.Control = Me._GraphInfo(curveType).ClientContainer.Controls(ctrlIndex)
                 If TypeOf ctrl Is Chart Then
                     chart = CType(ctrl, Chart)
                     Me._GraphInfo(curveType).ClientContainer.Controls.Remove(chart)
