@@ -41,6 +41,7 @@ Namespace HeatExchange.PinchII.NetworkForm
                     image = "../../../../../Images/PinchII/StreamHot.png"
             End Select
 
+            If image = "" Then Return ""
             Return New System.Windows.Media.Imaging.BitmapImage(New System.Uri(image, System.UriKind.RelativeOrAbsolute))
         End Function
 
