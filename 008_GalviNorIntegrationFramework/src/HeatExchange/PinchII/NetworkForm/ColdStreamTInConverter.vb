@@ -113,8 +113,8 @@ Namespace HeatExchange.PinchII.NetworkForm
             Dim temperatureIn As Decimal
             Dim tmp As PinchStream = Nothing
             ' Parsing uses the current culture. Text that does not parse, including an empty
-            ' value, becomes -1 in the chosen unit and is still written.
-            If Not Decimal.TryParse(CStr(value), temperatureIn) Then temperatureIn = -1
+            ' value, returns UnsetValue and is not written.
+            If Not Decimal.TryParse(CStr(value), temperatureIn) Then Return {DependencyProperty.UnsetValue}
             If _Network Is Nothing Then Return {DependencyProperty.UnsetValue}
             If _Exchanger Is Nothing Then Return {DependencyProperty.UnsetValue}
             ' Each missing piece returns UnsetValue, and no stream is changed.
