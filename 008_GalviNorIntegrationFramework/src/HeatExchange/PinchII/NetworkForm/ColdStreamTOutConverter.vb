@@ -116,8 +116,8 @@ Namespace HeatExchange.PinchII.NetworkForm
             Dim temperatureOut As Decimal
             Dim tmp As PinchStream = Nothing
             ' Parsing uses the current culture. Text that does not parse, including an empty
-            ' value, becomes -1 in the chosen unit and is still written.
-            If Not Decimal.TryParse(CStr(value), temperatureOut) Then temperatureOut = -1
+            ' value, returns UnsetValue and no stream is changed.
+            If Not Decimal.TryParse(CStr(value), temperatureOut) Then Return {DependencyProperty.UnsetValue}
             If _Network Is Nothing Then Return {DependencyProperty.UnsetValue}
             If _Exchanger Is Nothing Then Return {DependencyProperty.UnsetValue}
             ' Each missing piece returns UnsetValue, and no stream is changed.
