@@ -27,7 +27,7 @@ Namespace HeatExchange.PinchII.NetworkForm
             For Each value As Object In values
                 If TypeOf value Is Model.Stream Then
                     stream = CType(value, Model.Stream)
-                ElseIf TypeOf value Is ANetwork Then
+                ElseIf TypeOf value Is ADesignNetwork Then
                     network = CType(value, ADesignNetwork)
                 End If
             Next
