@@ -125,7 +125,7 @@ Namespace HeatExchange.PinchII.NetworkForm
                 previousKey = key
             Next
 
-            If (lowestPoint.X.Equals(Double.MinValue) Or lowestPoint.Y.Equals(Double.MinValue) Or highestPoint.X.Equals(Double.MaxValue) Or highestPoint.Y.Equals(Double.MaxValue)) Then
+            If (Single.IsNegativeInfinity(lowestPoint.X) Or Single.IsNegativeInfinity(lowestPoint.Y) Or Single.IsPositiveInfinity(highestPoint.X) Or Single.IsPositiveInfinity(highestPoint.Y)) Then
                 'something is wrong
                 Return Double.NaN
             Else
