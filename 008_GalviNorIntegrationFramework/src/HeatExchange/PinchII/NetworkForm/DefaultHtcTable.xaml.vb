@@ -107,6 +107,7 @@ Namespace HeatExchange.PinchII.NetworkForm
             ' Runs on every selection change, so moving through the list with the arrow keys
             ' already updates the stream before Enter is pressed. A clone is assigned, not the
             ' row's own object.
+            If lvHtcList.SelectedItem Is Nothing Then Return
             _Stream.Htc = CType(CType(lvHtcList.SelectedItem, DefaultHtc).Value2.Clone, HeatTransferCoefficient)
         End Sub
 
