@@ -138,6 +138,7 @@ Namespace HeatExchange.PinchII.NetworkForm
         ''' Both lists write to the same Stream, so the last selection made in either list wins.
         ''' </summary>
         Private Sub HandleChangeOfCellCold(ByVal sender As Object, ByVal e As System.Windows.Controls.SelectionChangedEventArgs)
+            If lvUtilityListCold.SelectedItem Is Nothing Then Return
             ' Both temperatures are cleared first, so the new initial temperature is never set
             ' while the old final one is still there.
             Me.Stream.InitialTemperature = Temperature.Null
@@ -154,6 +155,7 @@ Namespace HeatExchange.PinchII.NetworkForm
         ''' Mirrors the cold handler for the hot list. Keep the two in the same order.
         ''' </summary>
         Private Sub HandleChangeOfCellHot(ByVal sender As Object, ByVal e As System.Windows.Controls.SelectionChangedEventArgs)
+            If lvUtilityListHot.SelectedItem Is Nothing Then Return
             Me.Stream.InitialTemperature = Temperature.Null
             Me.Stream.FinalTemperature = Temperature.Null
             Me.Stream.InitialTemperature = CType(CType(lvUtilityListHot.SelectedItem, UtilityStream).InitialTemperature.Clone, Temperature)
