@@ -179,8 +179,9 @@ Namespace HeatExchange.PinchII.NetworkForm
                             Case UtilitySavings.CostSavings
                                 Return FormatNumber(designCompareResults.HotCostSavings, 13)
                             Case UtilitySavings.EnergyUnit
-                                ' This branch reads unitMgr.DefaultHeatLoadUnit, so it relies on a
-                                ' unit manager being bound.
+                                ' Without a unit manager the quantity goes to UnitUtil.FormatNumber
+                                ' unconverted, as in the other load columns.
+                                If unitMgr Is Nothing Then Return UnitUtil.FormatNumber(designCompareResults.HotEnergyUnit, 13)
                                 Return FormatNumber(designCompareResults.HotEnergyUnit.Value(unitMgr.DefaultHeatLoadUnit), 13)
                             Case UtilitySavings.PercentageOfBaseCaseConsumption
                                 Return FormatNumber(designCompareResults.HotPercentageBaseConsumption, 13)
@@ -192,6 +193,7 @@ Namespace HeatExchange.PinchII.NetworkForm
                             Case UtilitySavings.CostSavings
                                 Return FormatNumber(designCompareResults.HotCostSavings, 2)
                             Case UtilitySavings.EnergyUnit
+                                If unitMgr Is Nothing Then Return UnitUtil.FormatNumber(designCompareResults.HotEnergyUnit, 2)
                                 Return FormatNumber(designCompareResults.HotEnergyUnit.Value(unitMgr.DefaultHeatLoadUnit), 2)
                             Case UtilitySavings.PercentageOfBaseCaseConsumption
                                 Return FormatNumber(designCompareResults.HotPercentageBaseConsumption, 2)
