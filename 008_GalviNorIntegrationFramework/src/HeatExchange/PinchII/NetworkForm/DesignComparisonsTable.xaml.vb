@@ -176,8 +176,6 @@ Namespace HeatExchange.PinchII.NetworkForm
 
             'Build Table Header
             Dim strNetworkName = ResourcesUtil.GetString(13007)
-            Dim strCapitalCost = ResourcesUtil.GetString(1101)
-            Dim strPaybackPeriod = ResourcesUtil.GetString(974)
 
             Dim strUtilityCost = ResourcesUtil.GetString(13332)
             Dim strHotUtility = ResourcesUtil.GetString(13333)
@@ -192,8 +190,8 @@ Namespace HeatExchange.PinchII.NetworkForm
             Dim strTotalCost = ResourcesUtil.GetString(13342)
 
             stringBuilder.Append(strNetworkName + vbTab)
-            stringBuilder.Append(strCapitalCost + vbTab)
-            stringBuilder.Append(strPaybackPeriod + vbTab)
+            stringBuilder.Append(strHotUtility + vbTab)
+            stringBuilder.Append(strColdUtility + vbTab)
             ' The header, the unit row and GenerateNetworkClipboardLine must test the same
             ' visibility flags in the same order. If one changes without the others, the pasted
             ' columns no longer line up.
