@@ -200,7 +200,7 @@ Namespace HeatExchange.PinchII.NetworkForm
             ' Only a change to the whole item set or a finished diagnosis recalculation rebuilds
             ' the list. Other network changes leave it as is.
             If e.PropertyName.Equals(PROPERTY_NETWORK_ITEMS) Or e.PropertyName.Equals(PROPERTY_TARGETING_TOOL_PREFIX & "DiagnosisRecalculated") Then
-                UpdateDataGridItemsSource()
+                Application.Current.Dispatcher.BeginInvoke(New Action(AddressOf UpdateDataGridItemsSource))
             End If
         End Sub
 
