@@ -11,6 +11,8 @@ Namespace HeatExchange.PinchII.NetworkForm
     Public Class DiagramCursorConverter
         Inherits AOneWayConverter
 
+        Private Shared _unavailableCursor As Cursor
+
         ''' <summary>
         ''' An enabled diagram shows the unavailable cross, a disabled one the plain arrow. CBool of
         ''' Nothing is False, so a null value gives the arrow.
@@ -21,8 +23,13 @@ Namespace HeatExchange.PinchII.NetworkForm
             If Not isEnabled Then Return Cursors.Arrow
 
             Dim cursorUri As New Uri("pack://application:,,,/GalviNor.Integration.Framework;component/Cursors/Cross-Unavailable.cur")
-            Dim resourceInfo As StreamResourceInfo = Application.GetResourceStream(cursorUri)
-            Return New Cursor(resourceInfo.Stream)
+            If _unavailableCursor Is Nothing Then
+                Dim resourceInfo As StreamResourceInfo = Application.GetResourceStream(cursorUri)
+                Using cursorStream = resourceInfo.Stream
+                    _unavailableCursor = New Cursor(cursorStream)
+                End Using
+            End If
+            Return _unavailableCursor
 
         End Function
 
