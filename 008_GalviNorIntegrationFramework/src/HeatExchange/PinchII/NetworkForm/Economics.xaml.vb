@@ -132,7 +132,6 @@ Namespace HeatExchange.PinchII.NetworkForm
                     RemoveEventHandlers()
                     If EconomicMatrix IsNot Nothing Then EconomicMatrix.Dispose()
                     If UtilityStreams IsNot Nothing Then UtilityStreams.Dispose()
-                    If EconomicsTool IsNot Nothing Then EconomicsTool.Dispose()
                     Dim Disposable As IDisposable = TryCast(TryFindResource("EnergyCostMultiConverter"), IDisposable)
                     If Disposable IsNot Nothing Then Disposable.Dispose()
                 End If
@@ -195,8 +194,10 @@ Namespace HeatExchange.PinchII.NetworkForm
         Private Sub UpdateMatrixItems()
             ' Network must be an OriginalNetwork, or the cast throws. Raising MatrixItems makes
             ' the ItemsControl rebind to the new matrix.
+            Dim OldMatrix As EconomicsMatrix = _EconomicsMatrix
             _EconomicsMatrix = New EconomicsMatrix(CType(Network, OriginalNetwork).EconomicsTool.GetEconomicsMatrixItems)
             RaisePropertyChanged("MatrixItems")
+            If OldMatrix IsNot Nothing Then OldMatrix.Dispose()
         End Sub
 
         Private Sub RaisePropertyChanged(propertyName As String)
