@@ -57,9 +57,8 @@ Namespace HeatExchange.PinchII.NetworkForm
         End Property
 
         ''' <summary>
-        ''' Each FullScreen assignment adds one more Validating subscription, and each other
-        ''' assignment removes one. Avoid setting FullScreen twice in a row, or DeltaTMinChanged
-        ''' runs once per extra subscription.
+        ''' A FullScreen assignment subscribes DeltaTMinChanged to Validating at most once, and
+        ''' each other assignment removes that subscription.
         ''' </summary>
         Public Property ScreenSize() As BaseFramework.enumScreenSize
             Get
@@ -68,6 +67,7 @@ Namespace HeatExchange.PinchII.NetworkForm
             Set(ByVal value As BaseFramework.enumScreenSize)
                 _ScreenSize = value
                 If value = BaseFramework.enumScreenSize.FullScreen Then
+                    RemoveHandler tbDTMin.Validating, AddressOf DeltaTMinChanged
                     AddHandler tbDTMin.Validating, AddressOf DeltaTMinChanged
                 Else
                     RemoveHandler tbDTMin.Validating, AddressOf DeltaTMinChanged
@@ -100,9 +100,9 @@ Namespace HeatExchange.PinchII.NetworkForm
             End Get
             Set(ByVal value As DeltaTemperature)
                 _DeltaTMaximum = value
-                ' The maximum is always shown in BaseUnit, even when the minimum is shown in
-                ' _DTUnit.
-                tbDTMaximum.Text = GalviNor.Util.FormatNumber(_DeltaTMaximum.Value(DeltaTemperature.Unit.BaseUnit), 0)
+                ' The maximum is shown in the same unit as the minimum, falling back to BaseUnit
+                ' when no display unit is set.
+                tbDTMaximum.Text = GalviNor.Util.FormatNumber(_DeltaTMaximum.Value(If(_DTUnit IsNot Nothing, _DTUnit, DeltaTemperature.Unit.BaseUnit)), 0)
                 RefreshForm()
             End Set
         End Property
