@@ -544,6 +544,7 @@ Partial Public Class ExchangerCurves
 
         Next
 
+        Me.Cursor = Cursors.Default
     End Sub
 
     Private Sub RefreshSourceAndDemandListsExchangerMode()
@@ -611,11 +612,11 @@ Partial Public Class ExchangerCurves
 
                                     ' The list is chosen by the IsHotStream flag given when the
                                     ' info was built, True on the hot side.
-                                    curIndex = Me.lstSource.Items.Add(Me._CompositeCurveInfo(Me._CompositeCurveInfo.Count - 1))
+                                    Me.lstSource.Items.Add(Me._CompositeCurveInfo(Me._CompositeCurveInfo.Count - 1))
 
                                 Else
 
-                                    curIndex = Me.lstDemand.Items.Add(Me._CompositeCurveInfo(Me._CompositeCurveInfo.Count - 1))
+                                    Me.lstDemand.Items.Add(Me._CompositeCurveInfo(Me._CompositeCurveInfo.Count - 1))
 
                                 End If
                             End If
@@ -627,7 +628,7 @@ Partial Public Class ExchangerCurves
                     If b IsNot Nothing Then
                         Me._CompositeCurveInfo.Add(New CompositeCurveStreamInfo(pinchStreamInfo, exchanger.GUID, curIndex))
 
-                        If rbIncludeUnmatchedEffluent.Checked Then
+                        If Not rbIncludeUnmatchedEffluent.Checked Then
                             showStream = Not b.IsEffluent
                         Else
                             showStream = True
