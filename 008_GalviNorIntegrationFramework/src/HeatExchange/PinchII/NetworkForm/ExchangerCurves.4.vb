@@ -73,7 +73,7 @@ Partial Public Class ExchangerCurves
 				End If
 			Next
 
-			PinchPoints = Cal.Calculus(_Network.GlobalDt, _Streams, _Network.DTMinType = DTMinType.IndividualContribution)
+			PinchPoints = Cal.Calculus(_Network.GlobalDt, streams, _Network.DTMinType = DTMinType.IndividualContribution)
 			' The wait cursor is reset on this early exit as well.
 			If PinchPoints Is Nothing OrElse PinchPoints.Count = 0 Then
 				Cursor = System.Windows.Forms.Cursors.Default
