@@ -197,6 +197,8 @@ Partial Public Class ExchangerCurves
         control.RefreshForm()
         form.ShowDialog()
         RemoveHandler control.RenameContainerName, AddressOf form.RenameForm
+        form.Dispose()
+        control.Dispose()
         control = Nothing
     End Sub
 
