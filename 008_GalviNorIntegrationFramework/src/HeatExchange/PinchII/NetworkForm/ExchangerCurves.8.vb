@@ -471,7 +471,7 @@ UtilModule.FormatNumber(coldStream.FinalTemperature.Value(CType(temperatureUnit,
 
     Private Sub OnMenuSaveAsClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim imageFormatSelectedGraphic As ImageFormat = ImageFormat.Emf
-        Dim sfd As FileDialog = New SaveFileDialog
+        Using sfd As FileDialog = New SaveFileDialog
         sfd.CheckPathExists = True
         sfd.AddExtension = True
         sfd.ValidateNames = True
@@ -497,6 +497,7 @@ UtilModule.FormatNumber(coldStream.FinalTemperature.Value(CType(temperatureUnit,
             Me._GraphWrapper.SaveAs(sfd.FileName,
                      Me._TypeSelectedGraphic, imageFormatSelectedGraphic)
         End If
+        End Using
     End Sub
 
     Private Sub cmdExport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdExport.Click
