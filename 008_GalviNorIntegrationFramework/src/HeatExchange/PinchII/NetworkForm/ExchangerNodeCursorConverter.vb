@@ -99,7 +99,9 @@ Namespace HeatExchange.PinchII.NetworkForm
             ' Each call loads the .cur file from the assembly's pack resources and builds a new
             ' Cursor from its stream.
             resourceInfo = Application.GetResourceStream(cursorUri)
-            Return New Cursor(resourceInfo.Stream)
+            Using cursorStream As System.IO.Stream = resourceInfo.Stream
+                Return New Cursor(cursorStream)
+            End Using
         End Function
 
         ''' <summary>
