@@ -26,7 +26,7 @@ Namespace HeatExchange.PinchII.NetworkForm
 
         Public Function ConvertBack(ByVal value As Object, ByVal targetTypes() As System.Type, ByVal parameter As Object, ByVal culture As System.Globalization.CultureInfo) As Object() Implements IMultiValueConverter.ConvertBack
             ' Before any successful Convert there is no network to write to, so nothing is stored.
-            If value Is Nothing Or _Network Is Nothing Then Return DirectCast(DependencyProperty.UnsetValue, Object())
+            If value Is Nothing Or _Network Is Nothing Then Return New Object() {Binding.DoNothing, Binding.DoNothing}
 
             ' The comment is written straight into the network rather than pushed through the
             ' binding sources.
