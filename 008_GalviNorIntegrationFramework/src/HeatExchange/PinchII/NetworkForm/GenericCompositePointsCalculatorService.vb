@@ -109,8 +109,10 @@ Namespace HeatExchange.PinchII.NetworkForm
 
             'The Pinch point coordinate. 
             'The Pinch Point is the Threshold point
-            If _HotPinchTemperature.Value(TemperatureUnit).Equals(-1) Or _ColdPinchTemperature.Value(TemperatureUnit).Equals(-1) Then
-                ' Early exit leaves _PinchPointXValue and _intPinchIndex as they were.
+            If _HotPinchTemperature.Value(Temperature.Unit.Celsius).Equals(-1) Or _ColdPinchTemperature.Value(Temperature.Unit.Celsius).Equals(-1) Then
+                ' Early exit sets _PinchPointXValue to 0 and _intPinchIndex to -1, as with no match.
+                _PinchPointXValue = 0
+                _intPinchIndex = -1
                 Exit Sub
             End If
             ' The first point whose temperature exactly equals either pinch temperature wins, and
