@@ -292,6 +292,8 @@ Partial Public Class HeaterCoolerInstallationConstraintsTable
                 ' _UtilityStreams is filled only in the constructor, so the new utility must be
                 ' added to it as well as to the network.
                 _UtilityStreams.Add(workingUtilityStream)
+                heaterCoolerConstraint.UtilityStream = workingUtilityStream
+                UpdateCoolerHeaterInstallationConstraints(heaterCoolerConstraint)
 
                 ' Rebuilding the rows is what puts the new utility into every combo box, filtered
                 ' by temperature like the others.
