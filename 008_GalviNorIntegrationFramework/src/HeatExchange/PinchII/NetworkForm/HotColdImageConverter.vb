@@ -27,13 +27,16 @@ Namespace HeatExchange.PinchII.NetworkForm
             If currentGroup Is Nothing Then
                 Return ""
             Else
-                ' Undefined groups keep the empty path. A missing group returns an empty string
+                ' Undefined groups keep the empty path and show no image. A missing group returns an empty string
                 ' rather than an image.
                 imagePath = ""
                 If currentGroup.IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Cold Then
                     imagePath = "../../../../../Images/PinchII/StreamCold.png"
                 ElseIf currentGroup.IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Hot Then
                     imagePath = "../../../../../Images/PinchII/StreamHot.png"
+                End If
+                If imagePath = "" Then
+                    Return Nothing
                 End If
                 Return New BitmapImage(New Uri(imagePath, UriKind.RelativeOrAbsolute))
             End If
