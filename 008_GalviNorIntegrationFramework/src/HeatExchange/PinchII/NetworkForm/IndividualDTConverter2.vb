@@ -24,6 +24,8 @@ Public Class IndividualDTConverter2
                                ByVal culture As System.Globalization.CultureInfo) As Object Implements System.Windows.Data.IMultiValueConverter.Convert
 
 
+        _ExchangerID = Guid.Empty
+        _Exchanger = Nothing
         For Each value As Object In values
             If TypeOf (value) Is ANetwork Then
                 _Network = DirectCast(value, ANetwork)
