@@ -132,6 +132,8 @@ Namespace HeatExchange.PinchII.NetworkForm
             NextViewModel.IncludeWastedHeatControlsVisibility = IncludeWastedHeatControlsVisibility
             NextViewModel.IncludeWastedHeat = IncludeWastedHeat
             View.ShowDialog(NextViewModel, ResourcesUtil.GetString(STR_PINCH_CURVE_VIEWER))
+            NextViewModel.RemoveEventHandlers()
+            RemoveHandler NextViewModel._Intervale.PropertyChanged, AddressOf NextViewModel.HandleIntervalTemperaturePropertyChanged
 
         End Sub
         Private Sub AddEventHandlers()
@@ -362,7 +364,7 @@ Namespace HeatExchange.PinchII.NetworkForm
         Private Sub HandleNetworkPropertyChanged(ByVal sender As Object, ByVal e As System.ComponentModel.PropertyChangedEventArgs)
             ' Names are compared lower-cased, so "GlobalDT", "globalDt" and similar spellings all
             ' pass. Every other property name stops here.
-            If Not (e.PropertyName.ToLower = "globaldt" OrElse e.PropertyName.ToLower = "dtmintype") Then
+            If Not (e.PropertyName.ToLower = "globaldt" OrElse e.PropertyName.ToLower = "dtmintype" OrElse e.PropertyName = "IsLocked") Then
                 Return
             End If
 
@@ -1005,7 +1007,7 @@ Namespace HeatExchange.PinchII.NetworkForm
             End Get
             Set(ByVal value As Double)
                 _Network.GlobalDt = New DeltaTemperature(New Decimal(value), UnitManager.DefaultDeltaTemperatureUnit)
-                Me.RaisePropertyChanged("MinimunTemperature")
+                Me.RaisePropertyChanged("MinimumTemperature")
                 UpdatePlotter()
             End Set
         End Property
