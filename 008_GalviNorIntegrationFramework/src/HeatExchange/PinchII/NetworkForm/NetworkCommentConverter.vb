@@ -25,7 +25,7 @@ Namespace HeatExchange.PinchII.NetworkForm
         End Function
 
         Public Function ConvertBack(ByVal value As Object, ByVal targetTypes() As System.Type, ByVal parameter As Object, ByVal culture As System.Globalization.CultureInfo) As Object() Implements IMultiValueConverter.ConvertBack
-            If value Is Nothing Or _Network Is Nothing Then Return DirectCast(DependencyProperty.UnsetValue, Object())
+            If value Is Nothing Or _Network Is Nothing Then Return Nothing
 
             ' The text goes directly into the network. The binding sources are left untouched.
             _Network.NetworkComments = CType(value, String)
