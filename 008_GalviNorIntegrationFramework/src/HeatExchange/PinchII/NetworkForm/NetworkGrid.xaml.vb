@@ -291,7 +291,7 @@ Namespace HeatExchange.PinchII.NetworkForm
                     Dim nlData As Northwoods.GoXam.Model.GraphLinksModelNodeData(Of Guid) = partData.Data
                     Dim item As INetworkItem = Nothing
                     Network.NetworkItems.TryGetValue(nlData.Key, item)
-                    Return item
+                    Return TryCast(item, GalviNor.Integration.Framework.HeatExchange.PinchII.Model.IUnit)
                 End If
                 Return Nothing
             End If
@@ -497,6 +497,7 @@ Namespace HeatExchange.PinchII.NetworkForm
             _IsUpdating = True
 
             'Change to Process
+            RemoveEventHandlers()
             Network.GridDiagramModel = Nothing
             objDiagram.Model = Nothing
             ' Conversion must run after both models are detached and before
@@ -504,6 +505,7 @@ Namespace HeatExchange.PinchII.NetworkForm
             Network.ConvertEffluentToProcess(streamGroup.GUID)
             Network.RebuiltGridDiagramModel()
             objDiagram.Model = Network.GridDiagramModel
+            AddEventHandlers()
 
             _IsUpdating = False
         End Sub
@@ -564,12 +566,14 @@ Namespace HeatExchange.PinchII.NetworkForm
             _IsUpdating = True
 
             'Change to Effluent
+            RemoveEventHandlers()
             Network.GridDiagramModel = Nothing
             objDiagram.Model = Nothing
 
             Network.ConvertProcessToEffluent(streamGroup.GUID)
             Network.RebuiltGridDiagramModel()
             objDiagram.Model = Network.GridDiagramModel
+            AddEventHandlers()
 
             _IsUpdating = False
 
@@ -743,19 +747,19 @@ Namespace HeatExchange.PinchII.NetworkForm
         Private Sub HandleUnitManagerChanged(ByVal sender As System.Object, ByVal e As System.ComponentModel.PropertyChangedEventArgs)
             Dim relayout As Boolean = False
 
-            ' A remeasure is triggered only for a unit change on a label that is not currently
+            ' A remeasure is triggered only for a unit change on a label that is currently
             ' Visible. Other property names never trigger one.
             Select Case (e.PropertyName)
                 Case "DefaultAreaUnit"
-                    If (AreaVisibility <> Visibility.Visible) Then
+                    If (AreaVisibility = Visibility.Visible) Then
                         relayout = True
                     End If
                 Case "DefaultHeatLoadUnit"
-                    If (LoadVisibility <> Visibility.Visible) Then
+                    If (LoadVisibility = Visibility.Visible) Then
                         relayout = True
                     End If
                 Case "DefaultTemperatureUnit"
-                    If (TemperatureVisibility <> Visibility.Visible) Then
+                    If (TemperatureVisibility = Visibility.Visible) Then
                         relayout = True
                     End If
             End Select
@@ -1237,8 +1241,9 @@ Namespace HeatExchange.PinchII.NetworkForm
                 ' The clipboard is set only if an image was actually produced.
                 If Not postCopy Is Nothing Then
                     System.Windows.Forms.Clipboard.SetImage(postCopy)
-
+                    postCopy.Dispose()
                 End If
+                menuOptions.Dispose()
 
             End Try
         End Sub
