@@ -29,7 +29,7 @@ Public Class OptimizationModeIsEnabledConverter
     End Function
 
     Public Function ConvertBack(value As Object, targetTypes() As System.Type, parameter As Object, culture As System.Globalization.CultureInfo) As Object() Implements System.Windows.Data.IMultiValueConverter.ConvertBack
-        Return CType(DependencyProperty.UnsetValue, Object())
+        Return Nothing
 
     End Function
 End Class
