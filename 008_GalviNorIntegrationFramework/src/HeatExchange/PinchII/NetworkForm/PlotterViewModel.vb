@@ -454,7 +454,10 @@ Namespace HeatExchange.PinchII.NetworkForm
             Dim scaledBM As New System.Drawing.Bitmap(Convert.ToInt32(regentedByteArray.Width * DpiRatio), Convert.ToInt32(regentedByteArray.Height * DpiRatio))
             Dim g As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(scaledBM)
 
-            g.DrawImage(System.Drawing.Image.FromStream(memoryStream), 0, 0)
+            Using sourceImage As System.Drawing.Image = System.Drawing.Image.FromStream(memoryStream)
+                g.DrawImage(sourceImage, 0, 0)
+            End Using
+            g.Dispose()
 
             'Resize Now
             Dim percent As Double = scaledBM.Width / scaledBM.Height
@@ -465,7 +468,9 @@ Namespace HeatExchange.PinchII.NetworkForm
             If scaledBM.Height > (1050 * DpiRatio) Then
                 Dim newHeight As Double = (1050 * DpiRatio)
                 Dim newWidth As Double = (1050 * DpiRatio) * percent
-                scaledBM = ResizeBitmap(scaledBM, newWidth, newHeight)
+                Dim resizedBM As System.Drawing.Bitmap = ResizeBitmap(scaledBM, newWidth, newHeight)
+                scaledBM.Dispose()
+                scaledBM = resizedBM
 
             End If
 
@@ -475,10 +480,11 @@ Namespace HeatExchange.PinchII.NetworkForm
             If scaledBM.Width > (674 * DpiRatio) - 20 Then
                 Dim newWidth As Double = (674 * DpiRatio) - 20
                 Dim newHeight As Double = ((674 * DpiRatio) - 20) / percent
-                scaledBM = ResizeBitmap(scaledBM, newWidth, newHeight)
+                Dim resizedBM As System.Drawing.Bitmap = ResizeBitmap(scaledBM, newWidth, newHeight)
+                scaledBM.Dispose()
+                scaledBM = resizedBM
             End If
 
-            g.Dispose()
             memoryStream.Dispose()
 
             'Shows the preview
@@ -497,6 +503,7 @@ Namespace HeatExchange.PinchII.NetworkForm
             ' The source is drawn one pixel wider and taller than the output bitmap, and that
             ' extra pixel falls outside the output's bounds.
             g.DrawImage(bm_source, 0, 0, (bm_out.Width + 1), (bm_out.Height + 1))
+            g.Dispose()
             Return bm_out
         End Function
 
