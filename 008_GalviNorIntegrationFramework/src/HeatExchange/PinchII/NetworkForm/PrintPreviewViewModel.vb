@@ -49,9 +49,9 @@ Namespace HeatExchange.PinchII.NetworkForm
             bitmap.Margin = New Thickness(2, 5, 0, 0)
             'Center the image if it is narrower than PrintPreviewViewModel.DOCUMENT_WIDTH
             If bitmap.Source.Width < 672 Then
-                ' Uniform margin, so top and sides are all offset. Example: an image 474 wide
+                ' Horizontal margin only, so just the sides are offset. Example: an image 474 wide
                 ' gives (674 - 474) / 2 = 100 on each side.
-                stack.Margin = New Thickness(((PrintPreviewViewModel.DOCUMENT_WIDTH - bitmap.Source.Width) / 2))
+                stack.Margin = New Thickness(((PrintPreviewViewModel.DOCUMENT_WIDTH - bitmap.Source.Width) / 2), 0, ((PrintPreviewViewModel.DOCUMENT_WIDTH - bitmap.Source.Width) / 2), 0)
             End If
             stack.Children.Add(bitmap)
             myPage.Children.Add(stack)
