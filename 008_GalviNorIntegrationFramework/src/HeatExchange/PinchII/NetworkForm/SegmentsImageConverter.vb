@@ -38,6 +38,9 @@ Namespace HeatExchange.PinchII.NetworkForm
                         imagePath = "../../../../../Images/PinchII/SegmentHot.png"
                     End If
                 End If
+                If imagePath = "" Then
+                    Return Nothing
+                End If
                 Return New BitmapImage(New Uri(imagePath, UriKind.RelativeOrAbsolute))
             End If
         End Function
