@@ -10,6 +10,8 @@ Namespace HeatExchange.PinchII.NetworkForm
     Public Class StreamLinkCursorConverter
         Implements IMultiValueConverter
 
+        Private Shared ReadOnly _cursorCache As New System.Collections.Generic.Dictionary(Of String, System.Windows.Input.Cursor)()
+
         ''' <summary>
         ''' Inputs are matched by runtime type. The arrow means no tool feedback applies. The
         ''' unavailable cursor means the hovered link cannot take the current tool.
@@ -105,9 +107,15 @@ Namespace HeatExchange.PinchII.NetworkForm
                 filename = New Uri("pack://application:,,,/GalviNor.Integration.Framework;component/" & "Cursors/Cross-Unavailable.cur")
             End If
 
-            ' A new Cursor is loaded from the embedded .cur resource on each call.
+            ' A Cursor is loaded from the embedded .cur resource once per file and then reused.
+            Dim cachedCursor As System.Windows.Input.Cursor = Nothing
+            If _cursorCache.TryGetValue(filename.OriginalString, cachedCursor) Then Return cachedCursor
             Dim iStream As System.Windows.Resources.StreamResourceInfo = System.Windows.Application.GetResourceStream(filename)
-            Return New System.Windows.Input.Cursor(iStream.Stream)
+            Using resourceStream As System.IO.Stream = iStream.Stream
+                cachedCursor = New System.Windows.Input.Cursor(resourceStream)
+            End Using
+            _cursorCache(filename.OriginalString) = cachedCursor
+            Return cachedCursor
 
         End Function
 
