@@ -105,7 +105,7 @@ Namespace HeatExchange.PinchII.NetworkForm
 
         Return gradientBrush
 
-      ElseIf sameFromStreams.Count = 0 OrElse (sameToStreams.Count = 0 And (Not addingTool.ItemType = AdditionType.Split)) Then
+      ElseIf sameFromStreams.Count = 0 OrElse (sameToStreams.Count = 0 AndAlso (addingTool Is Nothing OrElse Not addingTool.ItemType = AdditionType.Split)) Then
         Return Brushes.Transparent
 
       ElseIf TypeOf streamGroup Is EffluentStreamGroup Then
