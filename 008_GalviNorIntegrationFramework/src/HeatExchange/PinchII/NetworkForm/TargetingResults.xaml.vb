@@ -104,15 +104,18 @@ Namespace HeatExchange.PinchII.NetworkForm
             ' refreshes of this panel.
             RemoveEventHandlers()
             _Network = newNetwork
-            ' For a null network or missing results this returns before AddEventHandlers, so the
-            ' panel stays unsubscribed and keeps its previous BaseResults and row visibility.
-            If newNetwork Is Nothing OrElse newNetwork.TargetingTool.TargetingResults Is Nothing Then Exit Sub
+            ' For a null network or missing results this re-subscribes and returns, so the panel
+            ' keeps its previous BaseResults and row visibility.
+            If newNetwork Is Nothing OrElse newNetwork.TargetingTool.TargetingResults Is Nothing Then
+                AddEventHandlers()
+                Exit Sub
+            End If
             ' Equal results are not reassigned, so the bindings keep their current source object.
             If Not newNetwork.TargetingTool.TargetingResults.Equals(BaseResults) Then
                 BaseResults = newNetwork.TargetingTool.TargetingResults
             End If
             ' Streams-only input hides rows 7 to 11 and the scope message. The other input formats
-            ' show rows 7 to 11 again but leave ScopeMessage as it is.
+            ' show rows 7 to 11 and the scope message again.
             If Model.TargetingTool.GetAnalysisType(newNetwork) = InputDataFormatUtil.InputDataFormat.StreamsOnly Then
                 Me.ScopeMessage.Visibility = Windows.Visibility.Collapsed
                 Me.HeaderPotentialIncEffluents.Visibility = Windows.Visibility.Collapsed
@@ -131,6 +134,7 @@ Namespace HeatExchange.PinchII.NetworkForm
                 Me.ColdUtilityConsumptionUnits.Visibility = Windows.Visibility.Collapsed
                 Me.ColdUtilityConsumptionBase.Visibility = Windows.Visibility.Collapsed
             Else
+                Me.ScopeMessage.Visibility = Windows.Visibility.Visible
                 Me.HeaderPotentialIncEffluents.Visibility = Windows.Visibility.Visible
                 Me.PotentialIncEffluentsUnits.Visibility = Windows.Visibility.Visible
                 Me.PotentialIncEffluentsBase.Visibility = Windows.Visibility.Visible
