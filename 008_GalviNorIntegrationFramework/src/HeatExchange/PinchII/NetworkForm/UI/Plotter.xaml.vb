@@ -96,7 +96,7 @@ Partial Public Class Plotter
     ''' item. Any other change, such as a reset, clears every curve.
     ''' </summary>
     Private Sub HandleChange(ByVal sender As Object, ByVal e As System.Collections.Specialized.NotifyCollectionChangedEventArgs)
-        If CType(e.NewItems, IList) IsNot Nothing Then
+        If CType(e.NewItems, IList) IsNot Nothing AndAlso CType(e.OldItems, IList) Is Nothing Then
             For Each item As ICurve In CType(e.NewItems, IList)
 
                 ' An item that is an IHighlightCurve must be a HighlightCurveViewModel, and any
@@ -131,6 +131,7 @@ Partial Public Class Plotter
                                       ' This keeps a stale model from feeding curves into this
                                       ' plotter.
                                       _PlotterVM = TryCast(Me.DataContext, PlotterViewModel)
+                                      If _PlotterVM Is Nothing Then Return
                                       _PlotterVM.SetPlotter(Me)
                                       _PlotterVM.SelectedTrackerOrientation = _PlotterVM.SelectedTrackerOrientation
 
@@ -152,7 +153,7 @@ Partial Public Class Plotter
 
 
                                       SetColors()
-                                      ResetPlotterZoom()
+                                      If lastVisibleRect = Nothing Then ResetPlotterZoom()
                                   End Sub
         currentUI.Invoke()
     End Sub
@@ -213,6 +214,7 @@ Partial Public Class Plotter
         Me.UpdateLayout()
         Dim currentDisplay As System.Drawing.Graphics = System.Drawing.Graphics.FromHwnd(IntPtr.Zero)
         Dim currentDpiWidth As Double = currentDisplay.DpiX
+        currentDisplay.Dispose()
         ' Pixel size scales with desktop DPI. For example, an 800-wide control at 120 DPI gives
         ' 800 * 120 / 96 = 1000 pixels. The horizontal DPI is used for both axes.
         Dim screenBitmap As New RenderTargetBitmap(CInt(Me.ActualWidth * (currentDpiWidth / 96)),
