@@ -158,6 +158,7 @@ Partial Public Class UtilitiesTable
                 ' also ignores changes.
                 If Not _IsManualEditCommmit Then
                     _IsManualEditCommmit = True
+                    Try
                     Dim TextBox As TextBox = Nothing
                     ' The editing element is either a TextBox or a Grid that hosts one. For a
                     ' Grid, the first TextBox child is used.
@@ -209,7 +210,9 @@ Partial Public Class UtilitiesTable
                     If Not e.Cancel Then
                         StreamsDataGrid.CommitEdit(DataGridEditingUnit.Row, True)
                     End If
+                    Finally
                     _IsManualEditCommmit = False
+                    End Try
                 End If
 
 
