@@ -48,6 +48,8 @@ Namespace HeatExchange.PinchII.NetworkWizard
         ''' navigated to.
         ''' </summary>
         Private Sub HandlePageLoaded(sender As Object, e As RoutedEventArgs) Handles MyBase.Loaded
+            RemoveEventHandlers()
+            If _WizardLauncher IsNot Nothing Then _WizardLauncher.Dispose()
             _WizardLauncher = New WizardLauncher(_NetworkCreator, _UnitManager)
             ' The Return handler is attached before navigating, so the launcher's return always
             ' reaches this page.
