@@ -44,6 +44,8 @@ Namespace HeatExchange.PinchII.NetworkWizard
                 Return UtilModule.FormatNumber(-1, 1)
             ElseIf unitManager Is Nothing Then
                 Return UtilModule.FormatNumber(-1, 1)
+            ElseIf retrofitOption Is Nothing Then
+                Return UtilModule.FormatNumber(-1, 1)
             End If
 
             If utilityLoad = "hot" Then
