@@ -448,8 +448,8 @@ Partial Public Class ag : Inherits UserControl : Implements IDisposable
     Private Sub HandlePrintNetworkCommandCanExecute(ByVal sender As Object, ByVal e As CanExecuteRoutedEventArgs)
         ' Without a controller, CanExecute stays false.
         If _Controller Is Nothing Then Return
-        ' We can always print - let the controller figure out what kind of report to show.
-        If GetSelectedNetwork() Is Nothing Then e.CanExecute = False
+        ' We can print any selected network - let the controller figure out what kind of report to show.
+        If GetSelectedNetwork() Is Nothing Then Return
 
         e.CanExecute = True
     End Sub
@@ -464,8 +464,8 @@ Partial Public Class ag : Inherits UserControl : Implements IDisposable
     Private Sub HandleShowPDFNetworkCommandCanExecute(ByVal sender As Object, ByVal e As CanExecuteRoutedEventArgs)
         ' Without a controller, CanExecute stays false.
         If _Controller Is Nothing Then Return
-        ' We can always print - let the controller figure out what kind of report to show.
-        If GetSelectedNetwork() Is Nothing Then e.CanExecute = False
+        ' We can print any selected network - let the controller figure out what kind of report to show.
+        If GetSelectedNetwork() Is Nothing Then Return
 
         e.CanExecute = True
     End Sub
