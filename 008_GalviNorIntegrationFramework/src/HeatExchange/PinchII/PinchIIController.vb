@@ -98,9 +98,11 @@ Namespace HeatExchange.PinchII
 					Call AddEventHandlers()
 				End If
 
+				If mobjUnitManager IsNot Nothing Then mobjUnitManager.MainController = Nothing
 				Me.mobjUnitManager = Copy.UnitManager
 				If mobjUnitManager Is Nothing Then Call InitializeUnitManager()
 				mobjUnitManager.MainController = _MainController
+				If mobjResultsBuilder IsNot Nothing Then mobjResultsBuilder.UnitManager = mobjUnitManager
 				marrExpandedTreeNodes = Copy.ExpandedTreeNodes
 
 			End If
@@ -315,6 +317,17 @@ Namespace HeatExchange.PinchII
 			If _Model Is Nothing Then Return
 			Call _MainController.RemoveItemFromErrorLog(OldName)
 			Call _Model.RenameEquipment(OldName, NewName)
+			Call RekeyCache(_wpfHoster, OldName, NewName)
+			Call RekeyCache(_wpfHosted, OldName, NewName)
+			Call RekeyCache(_networkCreator, OldName, NewName)
+			Call RekeyCache(_ucNetwork, OldName, NewName)
+		End Sub
+
+		Private Shared Sub RekeyCache(Of T)(ByVal cache As Dictionary(Of String, T), ByVal oldName As String, ByVal newName As String)
+			If cache Is Nothing OrElse oldName Is Nothing OrElse newName Is Nothing Then Return
+			If Not cache.ContainsKey(oldName) Then Return
+			cache(newName) = cache(oldName)
+			cache.Remove(oldName)
 		End Sub
 
 #End Region
