@@ -181,6 +181,7 @@ Namespace HeatExchange.PinchII
                        _EnergyCost)
             End Get
             Set(value As Units.EnergyCost.EnergyUnit)
+                If value Is Nothing Then Return
                 ' The equality check also keeps listeners from being notified when the unit does
                 ' not change.
                 If value.Equals(_EnergyCost) Then Return
