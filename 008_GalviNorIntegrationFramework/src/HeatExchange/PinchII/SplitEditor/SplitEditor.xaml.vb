@@ -124,7 +124,7 @@ End Class
 
         ' Add any initialization after the InitializeComponent() call.
         If network Is Nothing Then
-            Throw New ArgumentNullException("You have to specify a value for the network argument")
+            Throw New ArgumentNullException("network", "You have to specify a value for the network argument")
         End If
         Me.Network = network
 
