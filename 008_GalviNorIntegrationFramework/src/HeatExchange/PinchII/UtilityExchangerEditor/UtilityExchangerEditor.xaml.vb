@@ -590,6 +590,7 @@ Namespace HeatExchange.PinchII.UtilityExchangerEditor
             ' block at GetColdStream does the same.
             Dim HotStream As PinchStream = Me.UnknownCalculator.GetHotStream
             If HotStream Is Nothing Then HotStream = Me.UnknownCalculator.UtilityStream
+            If HotStream Is Nothing Then HotStream = Me._NewUtilityStream
             result &= StrClient
 
             result &= Environment.NewLine
@@ -603,6 +604,7 @@ Namespace HeatExchange.PinchII.UtilityExchangerEditor
 
             Dim ColdStream As PinchStream = Me.UnknownCalculator.GetColdStream
             If ColdStream Is Nothing Then ColdStream = Me.UnknownCalculator.UtilityStream
+            If ColdStream Is Nothing Then ColdStream = Me._NewUtilityStream
             result &= StrFournisseur
             result &= Environment.NewLine
             result &= StrRefro & vbTab & ColdStream.Name
