@@ -106,6 +106,7 @@ Namespace HeatExchange.Stream
                 ' AddEventHanlders hooks the new substance so its property changes are forwarded
                 ' through OnPropertyChanged.
                 If Value IsNot Nothing AndAlso Value.Equals(_Substance) Then Return
+                If _Substance IsNot Nothing Then RemoveHandler _Substance.PropertyChanged, AddressOf OnPropertyChanged
                 _Substance = Value : NotifyPropertyChanged(SubstancePropertyName) : AddEventHanlders()
             End Set
         End Property : Private _Substance As ASubstance
@@ -258,12 +259,12 @@ Namespace HeatExchange.Stream
 
             Me.CanBeDisplayed = other.CanBeDisplayed
             Me.FinalTemperature = other.FinalTemperature
-            ' The FlowRate and Substance setters store the given instance, so both streams share
-            ' those objects. Only the temperature setters store clones.
-            Me.FlowRate = other.FlowRate
+            ' The FlowRate and Substance setters store the given instance, so clones are passed
+            ' to them. Only the temperature setters store clones.
+            Me.FlowRate = If(other.FlowRate Is Nothing, Nothing, other.FlowRate.Clone)
             Me.InitialTemperature = other.InitialTemperature
             Me.IsHotColdOrUndefined = other.IsHotColdOrUndefined
-            Me.Substance = other.Substance
+            Me.Substance = If(other.Substance Is Nothing, Nothing, other.Substance.Clone)
             Me.StreamType = other.StreamType
             Me.SteamPressure = other.SteamPressure
 
