@@ -46,6 +46,7 @@ Namespace HeatExchange.Stream.Exchanger
                 ' The setter stores a clone, so later changes to the caller's stream do not reach
                 ' this exchanger.
                 _ColdSide = DirectCast(value.Clone, ExchangerStream)
+                Call AddEventHandlers()
                 NotifyPropertyChanged(ColdSidePropertyName)
             End Set
         End Property
@@ -295,11 +296,17 @@ Namespace HeatExchange.Stream.Exchanger
             ' disposedValue makes repeated Dispose calls do nothing after the first.
             If Not disposedValue Then
 
+                disposedValue = True
+
                 MyBase.Dispose(disposing)
 
                 If disposing Then
-                    _Next.Dispose()
-                    _Previous.Dispose()
+                    If _Next IsNot Nothing Then
+                        _Next.Dispose()
+                    End If
+                    If _Previous IsNot Nothing Then
+                        _Previous.Dispose()
+                    End If
                     _ColdSide.Dispose()
                 End If
 
