@@ -70,6 +70,10 @@ Namespace HeatExchange.Stream.Exchanger
             Dim currentStreamName As String = DirectCast(mobjEquipment, IHeatRecoveryEquipment).StreamName
             ' The equipment is fetched again by this exchanger's name. When the lookup finds
             ' nothing, the field is left Nothing.
+            If ControllerAccessor Is Nothing Then
+                MyBase.UpdateExchanger(IsProposed, PreviousExchangerFlow, ControllerAccessor)
+                Return
+            End If
             mobjEquipment = ControllerAccessor.GetHeatingEquipment(Name, IsProposed)
 
             If mobjEquipment Is Nothing Then
