@@ -232,7 +232,7 @@ Namespace HeatExchange.Stream.Exchanger
 
             ' In the proposed network with NTU equipment, the NTU result sets both maximum and
             ' final temperatures. The equipment must then implement INTUEquipment.
-            If isProposed And DirectCast(Me.mobjEquipment, INTUEquipment).UseNTUMethod Then
+            If isProposed AndAlso DirectCast(Me.mobjEquipment, INTUEquipment).UseNTUMethod Then
                 controllerAccessor.UpdateNTUCalculator(Me.Name)
                 ColdSide.MaxTemperature = controllerAccessor.CalculateNTU(Me.Name)
                 ' Cloned so that later edits to the final temperature leave the maximum untouched.
@@ -254,7 +254,11 @@ Namespace HeatExchange.Stream.Exchanger
                     JustBeenSwapped = False
                 End If
             End If
-            Me.Equipment = controllerAccessor.GetHeatingEquipment(Name, isProposed)
+            Dim refreshedEquipment As BaseEquipment = controllerAccessor.GetHeatingEquipment(Name, isProposed)
+            If refreshedEquipment IsNot Nothing Then
+                Me.Equipment = refreshedEquipment
+                CType(mobjEquipment, IHeatRecoveryEquipment).StreamName = equipmentStreamName
+            End If
         End Sub
 
         Public Overrides Function ValidateEquipment(ByVal streamName As String, Optional ByVal errorStack As Stack(Of Framework.BaseFramework.ValidationItem) = Nothing) As Stack(Of Framework.BaseFramework.ValidationItem)
