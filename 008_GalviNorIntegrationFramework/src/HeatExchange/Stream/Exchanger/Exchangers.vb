@@ -45,11 +45,15 @@ Namespace HeatExchange.Stream.Exchanger
         End Sub
 
         ''' <summary>
-        ''' This constructor does not call AddEventHandlers, so base item events are not routed to
-        ''' the handlers in this class.
+        ''' This constructor hooks the exchangers and calls AddEventHandlers, so base item events are
+        ''' routed to the handlers in this class.
         ''' </summary>
         Protected Sub New(ByVal info As SerializationInfo, ByVal context As StreamingContext)
             MyBase.New(info, context)
+            For Each item As AHRExchanger In Me
+                AttachExchangerToEventHandler(item)
+            Next
+            Call AddEventHandlers()
         End Sub
 #End Region
 
@@ -80,6 +84,13 @@ Namespace HeatExchange.Stream.Exchanger
             ' forwards each change only once.
             RemoveHandler exchanger.PropertyChanged, AddressOf Me.OnPropertyChanged
             AddHandler exchanger.PropertyChanged, AddressOf OnPropertyChanged
+        End Sub
+
+        Private Sub DetachExchangerFromEventHandler(ByVal exchanger As AHRExchanger)
+            If exchanger Is Nothing Then
+                Exit Sub
+            End If
+            RemoveHandler exchanger.PropertyChanged, AddressOf Me.OnPropertyChanged
         End Sub
 
         ''' <summary>
@@ -217,6 +228,7 @@ Namespace HeatExchange.Stream.Exchanger
             Dim node = First
             While Not node Is Nothing
                 If node.Value.Name.Equals(exchangerName) Then
+                    DetachExchangerFromEventHandler(node.Value)
                     MyBase.Remove(node)
                     Return
                 End If
@@ -225,6 +237,7 @@ Namespace HeatExchange.Stream.Exchanger
         End Sub
 
         Public Overloads Sub ReplaceBy(ByRef actualValue As AHRExchanger, ByRef newValue As AHRExchanger)
+            DetachExchangerFromEventHandler(actualValue)
             AttachExchangerToEventHandler(newValue)
             MyBase.ReplaceBy(actualValue, newValue)
         End Sub
@@ -258,6 +271,7 @@ Namespace HeatExchange.Stream.Exchanger
         ''' applying a delta.
         ''' </summary>
         Protected Overloads Sub OnItemAdded(ByVal item As AHRExchanger)
+            AttachExchangerToEventHandler(item)
             Call UpdateExchangerNextPrevious()
             Call NotifyPropertyChanged("Exchangers")
             RaiseEvent CollectionChanged(Me, New System.Collections.Specialized.NotifyCollectionChangedEventArgs(System.Collections.Specialized.NotifyCollectionChangedAction.Reset))
