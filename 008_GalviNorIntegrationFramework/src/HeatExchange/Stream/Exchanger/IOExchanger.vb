@@ -66,8 +66,8 @@ Namespace HeatExchange.Stream.Exchanger
 
         Public Sub New(ByVal Exchanger As IOExchanger)
             MyBase.New(Exchanger)
-            ' The list reference is taken as is, so the copy and the source share one list.
-            marrStreamNames = Exchanger.StreamNames
+            ' The copy gets its own list holding the same names; a Nothing list stays Nothing.
+            If Exchanger.StreamNames IsNot Nothing Then marrStreamNames = New List(Of String)(Exchanger.StreamNames)
         End Sub
 
 #End Region
