@@ -81,6 +81,7 @@ Namespace HeatExchange.Stream.Exchanger
             Dim FlowRate As Decimal = -1
             Dim Cp As Decimal = -1
             Dim Temper As Decimal = -1
+            Dim StreamFound As Boolean = False
 
             Try
                 ' Without a previous stage, the first valid stream decides the substance. The
@@ -94,6 +95,7 @@ Namespace HeatExchange.Stream.Exchanger
                     HeatRecoveryStream = DirectCast(GetHeatRecoveryStream.Invoke(Name), HeatRecoveryStream)
                     ' Names that resolve to Nothing are skipped. They add nothing to the totals.
                     If (HeatRecoveryStream IsNot Nothing) Then
+                        StreamFound = True
                         FlowRate = HeatRecoveryStream.GetLastExchangerFlow.Value(Units.MassFlow.Unit.KiloPerSecond)
                         Cp = HeatRecoveryStream.Substance.Cp.Value(Units.SpecificHeat.Unit.KiloJoulePerKilogramCelsius)
                         Temper = HeatRecoveryStream.FinalTemperature.Value(Units.Temperature.Unit.Celsius)
@@ -164,7 +166,11 @@ Namespace HeatExchange.Stream.Exchanger
                         TotalEnergyFromFlowRateCp += (FlowRate * Cp)
                     End If
                 End If
-                ColdSide.FlowRate = New Units.MassFlow(TotalMCp, Units.MassFlow.Unit.KiloPerSecond)
+                If StreamFound OrElse Me.Previous IsNot Nothing Then
+                    ColdSide.FlowRate = New Units.MassFlow(TotalMCp, Units.MassFlow.Unit.KiloPerSecond)
+                Else
+                    ColdSide.FlowRate = Units.MassFlow.Null
+                End If
                 ' The temperature is Null when there is no valid heat-capacity total to divide by.
                 If UtilModule.AreValidNumbers(TotalEnergyFromFlowRate, TotalEnergyFromFlowRateCp) AndAlso UtilModule.IsValidDenominator(TotalEnergyFromFlowRateCp) Then
                     ColdSide.FinalTemperature = New Units.Temperature(TotalEnergyFromFlowRate / TotalEnergyFromFlowRateCp, Units.Temperature.Unit.Celsius)
