@@ -142,8 +142,11 @@ Namespace HeatExchange.Stream
                         If UnitUtil.IsValidNumber(_MinInitialTemperature) Then
                             If Math.Round(FinalTemperature.Value(Temperature.Unit.Celsius), 1) < Math.Round(_MinInitialTemperature.Value(Temperature.Unit.Celsius), 1) Then
                                 ' The same between-range message is used for both the
-                                ' minimum-initial and the maximum-final failure.
-                                Return String.Format(ResourcesUtil.GetString(STR_SHOULD_BE_BETWEEN_THE_TIN_AND_TOUT_OF_THE_STREAM), Me.Name, _MinInitialTemperature.Value(unit), _MaxFinalTemperature.Value(unit), unit.Symbol)
+                                ' minimum-initial and the maximum-final failure when both limits are set.
+                                If UnitUtil.IsValidNumber(_MaxFinalTemperature) Then
+                                    Return String.Format(ResourcesUtil.GetString(STR_SHOULD_BE_BETWEEN_THE_TIN_AND_TOUT_OF_THE_STREAM), Me.Name, _MinInitialTemperature.Value(unit), _MaxFinalTemperature.Value(unit), unit.Symbol)
+                                End If
+                                Return Me.Name & ResourcesUtil.GetString(STR_MUST_BE_HIGHER_THAN) & FormatNumber(_MinInitialTemperature.Value(unit), 2) & unit.Symbol
                             End If
                         End If
 
