@@ -68,6 +68,8 @@ Namespace HeatExchange.Stream.FurnaceStreams
 
     Public Sub New(ByVal Stream As HeatRecoveryStream)
       MyBase.New(Stream)
+      MyBase.EquipmentType = BaseEquipmentType.COMBUSTION_AIR_STREAM
+      MyBase.StreamType = HeatExchange.Stream.StreamType.enumStreamType.ProcessGas
       MyBase._XsiType = "CombustionAirStream"
     End Sub
 #End Region
