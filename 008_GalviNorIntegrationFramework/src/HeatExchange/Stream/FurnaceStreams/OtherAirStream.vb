@@ -77,6 +77,8 @@ Namespace HeatExchange.Stream.FurnaceStreams
 
         Public Sub New(ByVal Stream As HeatRecoveryStream)
             MyBase.New(Stream)
+            MyBase.StreamType = HeatExchange.Stream.StreamType.enumStreamType.ProcessGas
+            MyBase.Substance = SubstancesInventory.GetInventory().GetGasSubstance(GasSubstance.enumGasSubstance.Air)
             _XsiType = "OtherAirStream"
         End Sub
 
