@@ -726,6 +726,7 @@ Namespace HeatExchange.Stream
                 reader.Read()
                 Dim Serializer As New XmlSerializer(GetType(Exchangers))
                 _Exchangers = Serializer.Deserialize(reader)
+                AddEventHandlers()
                 doRead = True
               Case STR_FUELTYPE
                 If Not reader.IsEmptyElement Then
