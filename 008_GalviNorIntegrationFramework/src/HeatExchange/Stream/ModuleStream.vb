@@ -544,7 +544,7 @@ Namespace HeatExchange.Stream
             Dim List() As PhysicalProperty = _
                     {New PhysicalProperty(ResourcesUtil.GetString(STR_STEAM), 2.26D),
                      New PhysicalProperty(ResourcesUtil.GetString(STR_THERMAL_OIL), 2.3D),
-                     New PhysicalProperty(ResourcesUtil.GetString(STR_COMBUSTION_GAS), Decimal.MaxValue),
+                     New PhysicalProperty(ResourcesUtil.GetString(STR_COMBUSTION_GAS), 1.0D),
                      New PhysicalProperty(ResourcesUtil.GetString(STR_OTHER), 2.3D)}
 
             Return List
