@@ -156,9 +156,10 @@ Namespace HeatExchange.Stream
             If Not mstrComment.Equals(other.Comment) Then Return False
             If Not mstrExchangerName.Equals(other.ExchangerName) Then Return False
             If Not mstrID.Equals(other.mstrID) Then Return False
-            ' With CompareDivisons False, streams match on stream-level data alone. Only keys
-            ' present in this stream are looked up in the other.
+            ' With CompareDivisons False, streams match on stream-level data alone. Otherwise both
+            ' streams must hold the same number of divisions under the same keys.
             If CompareDivisons Then
+                If marrDivision.Count <> other.Divisions.Count Then Return False
                 For Each Key In marrDivision.Keys
                     If Not other.Divisions.Keys.Contains(Key) Then Return False
                     If Not marrDivision.Item(Key).Equals(other.Divisions.Item(Key)) Then Return False
@@ -1063,10 +1064,12 @@ Namespace HeatExchange.Stream
         ''' </summary>
         ''' <returns>Temperature</returns>
         Public Function GetLastDivisionPreviousTemperatureOut() As Temperature
-            ' Reads the key before the last, Count − 1. With no divisions, the stream outlet
-            ' temperature is returned.
-            If marrDivision.Count > 0 Then
+            ' Reads the key before the last, Count − 1. With one division, the stream inlet
+            ' temperature is returned. With no divisions, the stream outlet temperature is returned.
+            If marrDivision.Count > 1 Then
                 Return New Temperature(marrDivision.Item(marrDivision.Count - 1).TemperatureOut)
+            ElseIf marrDivision.Count = 1 Then
+                Return New Temperature(mdblInitialTemperature)
             Else
                 Return New Temperature(Me.mdblFinalTemperature)
             End If
