@@ -240,7 +240,7 @@ Namespace HeatExchange.Stream
 
             For Each Stream As ProcessStream In marrList
 
-                If Stream.ModuleGlobalChecked Then
+                If Stream IsNot Nothing AndAlso Stream.ModuleGlobalChecked Then
 
                 End If
 
