@@ -140,7 +140,7 @@ Namespace HeatExchange.Stream.Substance
         End Function
 
         Public Overrides Function GetHashCode() As Integer
-            Dim hash As Integer = MyBase.GetHashCode
+            Dim hash As Integer = 0
 
             ' A null Cp is left out of the hash.
             If Me.mdecCp IsNot Nothing Then hash = hash Xor Me.mdecCp.GetHashCode
