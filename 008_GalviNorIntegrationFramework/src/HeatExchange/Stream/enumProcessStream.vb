@@ -12,7 +12,7 @@ Namespace HeatExchange.Stream
         Fluid = 5
         SpecificHeat = 6
         NumberOfStage = 7
-        SteamPressure = 23
+        SteamPressure = 37
         Duty = 34 'Duty instead of DutyStage1
         TemperatureContribution = 35
         HeatRate = 36
@@ -41,7 +41,7 @@ Namespace HeatExchange.Stream
         Division5Name = 20
         Division5Tout = 21
         Division5TMax = 22
-        Division5Duty = 26
+        Division5Duty = 38
         ''' <summary>
         ''' DivisionTout, DivisionTMax and DivisionDuty (27 to 29) carry no division number.
         ''' </summary>
@@ -58,6 +58,6 @@ Namespace HeatExchange.Stream
         HotUtility = 32
         HotUtilityAnnualCost = 33
 
-        UtilityEfficiency = 34
+        UtilityEfficiency = 39
     End Enum
 End Namespace
