@@ -74,7 +74,7 @@ Namespace HeatExchange.Stream
         Public Overrides Function GetHashCode() As Integer
 
             Dim hash As Integer = 17
-            hash = hash Xor Name.GetHashCode()
+            hash = hash Xor If(Name Is Nothing, 0, Name.GetHashCode())
             hash = hash Xor MaxTemperature.GetHashCode()
             hash = hash Xor TemperatureOut.GetHashCode()
             hash = hash Xor Flow.GetHashCode()
@@ -91,7 +91,7 @@ Namespace HeatExchange.Stream
 
             Dim result As Boolean = True
 
-            If Not Name.Equals(other.Name) Then
+            If Not String.Equals(Name, other.Name) Then
                 result = False
             ElseIf Not Flow.Equals(other.Flow) Then
                 result = False
