@@ -351,7 +351,11 @@ Public Class MBo_EnergyInput_ProposedCase
                 ' This is a relative change, not an absolute one. For example, going from 400 kW
                 ' to 420 kW gives (420 - 400) / 400 = 0.05, which is not above MIN_PRECISION, so
                 ' the loop stops.
-                mdecCurrent_Precision_FossilFuelEnergyIn = (mdecCurrent_FossilFuelEnergyIn - mdecPrevious_FossilFuelEnergyIn) / mdecPrevious_FossilFuelEnergyIn
+                If mdecPrevious_FossilFuelEnergyIn = 0 Then
+                    If mdecCurrent_FossilFuelEnergyIn = 0 Then mdecCurrent_Precision_FossilFuelEnergyIn = 0 Else mdecCurrent_Precision_FossilFuelEnergyIn = 1
+                Else
+                    mdecCurrent_Precision_FossilFuelEnergyIn = (mdecCurrent_FossilFuelEnergyIn - mdecPrevious_FossilFuelEnergyIn) / mdecPrevious_FossilFuelEnergyIn
+                End If
 
                 ' The burner is updated again after each pass so that the next pass's balances use
                 ' the newest firing rate.
@@ -438,7 +442,11 @@ Public Class MBo_EnergyInput_ProposedCase
 
                 mdecCurrent_ElectricEnergyIn = (ElectricLoadPercentage_Proposed * energy_value_proposed) / 100
                 mdecPrevious_Precision_ElectricEnergyIn = mdecCurrent_Precision_ElectricEnergyIn
-                mdecCurrent_Precision_ElectricEnergyIn = (mdecCurrent_ElectricEnergyIn - mdecPrevious_ElectricEnergyIn) / mdecPrevious_ElectricEnergyIn
+                If mdecPrevious_ElectricEnergyIn = 0 Then
+                    If mdecCurrent_ElectricEnergyIn = 0 Then mdecCurrent_Precision_ElectricEnergyIn = 0 Else mdecCurrent_Precision_ElectricEnergyIn = 1
+                Else
+                    mdecCurrent_Precision_ElectricEnergyIn = (mdecCurrent_ElectricEnergyIn - mdecPrevious_ElectricEnergyIn) / mdecPrevious_ElectricEnergyIn
+                End If
 
                 ' The percentage is stored on the furnace after each pass so that the next balance
                 ' uses it.
@@ -506,15 +514,19 @@ Public Class MBo_EnergyInput_ProposedCase
                 - EnergyStreams_Proposed.ElectricActualPower _
                 - EnergyStreams_Proposed.SteamPower
 
-                ' Clamping to zero here means the next relative change is computed against a
-                ' previous value of zero whenever the pass before it was clamped.
+                ' Clamping to zero here means the next pass may start from a previous value of
+                ' zero, in which case no relative change is computed against it.
                 If mdecOtherEnergyIn_Proposed < 0 Then
                     mdecOtherEnergyIn_Proposed = 0
                 End If
 
                 mdecCurrent_OtherEnergyIn = mdecOtherEnergyIn_Proposed
                 mdecPrevious_Precision_OtherEnergyIn = mdecCurrent_Precision_OtherEnergyIn
-                mdecCurrent_Precision_OtherEnergyIn = (mdecCurrent_OtherEnergyIn - mdecPrevious_OtherEnergyIn) / mdecPrevious_OtherEnergyIn
+                If mdecPrevious_OtherEnergyIn = 0 Then
+                    If mdecCurrent_OtherEnergyIn = 0 Then mdecCurrent_Precision_OtherEnergyIn = 0 Else mdecCurrent_Precision_OtherEnergyIn = 1
+                Else
+                    mdecCurrent_Precision_OtherEnergyIn = (mdecCurrent_OtherEnergyIn - mdecPrevious_OtherEnergyIn) / mdecPrevious_OtherEnergyIn
+                End If
 
                 ' The furnace is updated on each pass so that the next mass and energy balance
                 ' includes this source.
