@@ -82,14 +82,16 @@ Public Class PrintNodeInformation
     End Sub
 
     ''' <summary>
-    ''' Unhooks and removes only the first child with this name. The cached flags are not recomputed
-    ''' here.
+    ''' Unhooks and removes only the first child with this name. The cached flags are recomputed
+    ''' afterwards.
     ''' </summary>
     Public Sub RemoveNode(ByVal name As String)
         For i As Integer = 0 To _Children.Count - 1
             If _Children.Item(i).Name.Equals(name) Then
                 RemoveHandler _Children.Item(i).Selected_Changed, AddressOf Child_SelectedChanged
                 _Children.RemoveAt(i)
+                _AnyChildSelected = FindAnyChildSelected()
+                _AllChildSelected = FindAllChildSelected()
                 Exit For
             End If
         Next
