@@ -105,6 +105,8 @@ Public Class ProcessStreamController
         ' Removing first keeps repeated calls from subscribing RefreshTrees twice.
         RemoveControllerEventHandlers()
         If mobjMainController IsNot Nothing Then
+            AddHandler mobjMainController.CopyBaseToProposed, AddressOf Me.CopyBaseToProposed
+            AddHandler mobjMainController.CopyProposedToBase, AddressOf Me.CopyProposedToBase
             AddHandler ArborescenceChanged, AddressOf mobjMainController.RefreshTrees
         End If
     End Sub
