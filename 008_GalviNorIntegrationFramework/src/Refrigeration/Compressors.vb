@@ -41,6 +41,7 @@ Namespace Refrigeration
                 If Not item Is Nothing Then _
                     result = result Xor item.GetHashCode()
             Next
+            Return result
         End Function
 
     End Class
