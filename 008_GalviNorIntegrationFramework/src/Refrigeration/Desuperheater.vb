@@ -394,7 +394,7 @@ Namespace Refrigeration
               ' three operands are always evaluated. A zero end difference makes the Decimal
               ' division throw, and the Catch then returns -1.
               If _
-                IsValidDenominator(mobjDesuperheaterResults.Tout - mobjDesuperheaterResults.ToutStream) And _
+                IsValidDenominator(mobjDesuperheaterResults.Tout - mobjDesuperheaterResults.TinStream) And _
                 IsValidDenominator(Math.Log(CDbl((mobjDesuperheaterResults.Tin - mobjDesuperheaterResults.ToutStream) / (mobjDesuperheaterResults.Tout - mobjDesuperheaterResults.TinStream)))) _
                 And (mobjDesuperheaterResults.Tin - mobjDesuperheaterResults.ToutStream) / (mobjDesuperheaterResults.Tout - mobjDesuperheaterResults.TinStream) > 0 _
               Then
