@@ -45,6 +45,7 @@ Namespace Refrigeration
                     HashCode = HashCode Xor Equipment.GetHashCode
                 End If
             Next
+            Return HashCode
         End Function
     End Class
 End Namespace
