@@ -51,10 +51,11 @@ Public Module RefrigerantProperties
                 End Select
                 Return result
             Catch ex As Exception
+                Return Decimal.MaxValue
 
             End Try
         End If
-        ' Return Nothing on a Decimal gives 0, so invalid input or any caught exception reads the
+        ' Return Nothing on a Decimal gives 0, so invalid input reads the
         ' same as a real result of 0.
         Return Nothing
     End Function
@@ -67,8 +68,8 @@ Public Module RefrigerantProperties
                               ByVal firstProperty As Decimal, ByVal secondProperty As Decimal,
                               ByVal unknownProperty As Physics.Refrigerants.Liquid.ThermoDynamicProperty) As Decimal
 
-        ' This overload has no input guard like the gas one, so every failure ends in the 0
-        ' return.
+        ' This overload has no input guard like the gas one; a caught exception gives
+        ' Decimal.MaxValue, the calculators' own failure value.
         Try
             Select Case knownProperties
                 Case Liquid.KnownProperties.Pressure_PropEnthalpy, Liquid.KnownProperties.Pressure_PropSqrt
@@ -89,6 +90,7 @@ Public Module RefrigerantProperties
             End Select
             Return result
         Catch ex As Exception
+            Return Decimal.MaxValue
 
         End Try
         Return Nothing
