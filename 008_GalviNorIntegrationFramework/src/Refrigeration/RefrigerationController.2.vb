@@ -51,8 +51,8 @@ Namespace Refrigeration
                 mlstButtons.Add(ResourcesUtil.GetString(STR_DIALBOXCHOICE_DONT_MODIFY_COMPRESSOR_TYPE))
                 ' The button order fixes the returned index: thermosiphon is 1 and external cooler
                 ' is 2.
-                mlstButtons.Add(ResourcesUtil.GetString(STR_DIALBOXCHOICE_SET_COMPRESSOR_TYPE_AS) & Parser.CompressorTypeToString(Parser.CompressorType.Screw).ToLower & ResourcesUtil.GetString(STR_DIALBOXCHOICE_AND_OIL_COOLING_TYPE_AS) & Parser.OilcoolingTypeToString(Parser.OilcoolingType.Thermosiphon).ToLower)
-                mlstButtons.Add(ResourcesUtil.GetString(STR_DIALBOXCHOICE_SET_COMPRESSOR_TYPE_AS) & Parser.CompressorTypeToString(Parser.CompressorType.Screw).ToLower & ResourcesUtil.GetString(STR_DIALBOXCHOICE_AND_OIL_COOLING_TYPE_AS) & Parser.OilcoolingTypeToString(Parser.OilcoolingType.ExternalCooler).ToLower)
+                mlstButtons.Add(ResourcesUtil.GetString(STR_DIALBOXCHOICE_SET_COMPRESSOR_TYPE_AS) & Parser.CompressorTypeToString(Parser.CompressorType.TwinScrew).ToLower & ResourcesUtil.GetString(STR_DIALBOXCHOICE_AND_OIL_COOLING_TYPE_AS) & Parser.OilcoolingTypeToString(Parser.OilcoolingType.Thermosiphon).ToLower)
+                mlstButtons.Add(ResourcesUtil.GetString(STR_DIALBOXCHOICE_SET_COMPRESSOR_TYPE_AS) & Parser.CompressorTypeToString(Parser.CompressorType.TwinScrew).ToLower & ResourcesUtil.GetString(STR_DIALBOXCHOICE_AND_OIL_COOLING_TYPE_AS) & Parser.OilcoolingTypeToString(Parser.OilcoolingType.ExternalCooler).ToLower)
 
                 Dim boxumsg As New DescisionDialogBox(mStrTitle, mStrText, mlstButtons)
                 Dim mintChoice As Integer = boxumsg.GetSelectedIndex
@@ -371,7 +371,8 @@ Namespace Refrigeration
                 CurrentModel = mobjModelBase
             End If
 
-            Dim mobjRoom As RefrigerationRoom = CurrentModel.Room
+            Dim mobjRoom As RefrigerationRoom = Nothing
+            If CurrentModel IsNot Nothing Then mobjRoom = CurrentModel.Room
 
             ' A Type other than DESUPERHEATER or SUPERCHARGER, or a name that does not resolve to
             ' equipment of that class, returns an empty list.
@@ -471,7 +472,8 @@ Namespace Refrigeration
                 CurrentModel = mobjModelBase
             End If
 
-            Dim mobjRoom As RefrigerationRoom = CurrentModel.Room
+            Dim mobjRoom As RefrigerationRoom = Nothing
+            If CurrentModel IsNot Nothing Then mobjRoom = CurrentModel.Room
 
             ' Types other than the four handled, or a name that does not resolve to the matching
             ' class, give an empty list.
