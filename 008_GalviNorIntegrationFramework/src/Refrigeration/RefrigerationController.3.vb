@@ -346,6 +346,8 @@ Namespace Refrigeration
                                     CurrentDesuperheater = CType(Condenser, Desuperheater)
                                     If (CurrentDesuperheater Is Nothing) Then Exit Do
                                     If (CurrentDesuperheater.CondenserName = TopDesuperheater.Name) Then Return True
+                                Else
+                                    Exit Do
                                 End If
                             Loop Until IsNullOrEmptyString(CurrentDesuperheater.CondenserName)
                         End If
@@ -361,14 +363,11 @@ Namespace Refrigeration
                             Return True
                         Else
                             Dim CurrentCompressor As Compressor = Comp
-                            ' This walks DesuperheaterName links, looking each name up in the
-                            ' model. A name not found ends the walk, and the function returns
-                            ' False.
-                            Do
-                                CurrentCompressor = model.Equipments.Find(CurrentCompressor.DesuperheaterName)
-                                If (CurrentCompressor Is Nothing) Then Exit Do
-                                If (CurrentCompressor.DesuperheaterName = TopDesuperheater.Name) Then Return True
-                            Loop Until IsNullOrEmptyString(CurrentCompressor.DesuperheaterName)
+                            ' This looks the DesuperheaterName up in the model and follows the
+                            ' series of that desuperheater. A name not found, or one that is not
+                            ' a desuperheater, gives False.
+                            Dim FoundDesuperheater As BaseFramework.BaseEquipment = model.Equipments.Find(CurrentCompressor.DesuperheaterName)
+                            If (TypeOf FoundDesuperheater Is Desuperheater) Then Return IsBranchMemberOf(CType(FoundDesuperheater, Desuperheater), TopDesuperheater, isProposedCase)
                         End If
                     End If
 
