@@ -374,7 +374,7 @@ Partial Public Class RefrigerationController
             If TypeOf DocumentToTest Is TD.SandDock.TabbedDocument Then
                 If ContainEquipment(DocumentToTest.Text) Then
                     DirectCast(DocumentToTest, TD.SandDock.TabbedDocument).Show()
-                    Exit For
+                    Exit Sub
                 End If
             End If
         Next
