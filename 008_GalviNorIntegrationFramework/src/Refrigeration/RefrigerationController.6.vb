@@ -363,6 +363,7 @@ Namespace Refrigeration
 
                     If oCompressor IsNot Nothing Then
 
+                        oExch = Nothing
                         oStream = _MainController.GetHeatRecoveryStream(oCompressor.StreamName, IsProposed)
                         If oStream IsNot Nothing Then
                             ' This looks up the exchanger already registered on the stream under
