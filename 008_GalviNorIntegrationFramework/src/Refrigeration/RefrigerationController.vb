@@ -479,6 +479,10 @@ Namespace Refrigeration
                 _Comp = DirectCast(_Equip, Compressor)
             End If
 
+            If _Comp Is Nothing Then
+                Return Nothing
+            End If
+
             ' The oil cooling type is turned into text here and parsed back below to pick the
             ' message.
             Dim _CompType As String = Parser.OilcoolingTypeToString(_Comp.Oil_Cooling)
@@ -517,12 +521,6 @@ Namespace Refrigeration
             '++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++
             ' MessageBox auto capture the index of selected item
             Dim _messageCancel As Integer = _messageBox.GetSelectedIndex()
-
-            ' The dialog has already been shown at this point. A name that does not match a
-            ' compressor returns 0, so nothing is changed.
-            If _Comp Is Nothing Then
-                Return Nothing
-            End If
 
             Select Case (_messageCancel)
                 ' + -----------------------------------------------------------------------------------------
@@ -597,7 +595,7 @@ Namespace Refrigeration
                 ' The option text names the compressor's current oil cooling type, not a new one.
                 ' Choosing it keeps that type and unlinks the oil cooler.
                 _MessageBoxOpts.Add(ResourcesUtil.GetString(STR_DIALBOXCHOICE_SET_OIL_COOLING_TYPE_AS, LanguageSelection.System) & Parser.OilcoolingTypeToString(Compressor.Oil_Cooling) & _
-                                    ResourcesUtil.GetString(STR_DIALBOXCHOICE_AND_UNLINKED, LanguageSelection.System) & _Desup.Name & ResourcesUtil.GetString(STR_DIALBOXCHOICE_OF_THIS_COMPRESSOR, LanguageSelection.System))
+                                    ResourcesUtil.GetString(STR_DIALBOXCHOICE_AND_UNLINKED, LanguageSelection.System) & If(_Desup IsNot Nothing, _Desup.Name, Compressor.OilCoolerName) & ResourcesUtil.GetString(STR_DIALBOXCHOICE_OF_THIS_COMPRESSOR, LanguageSelection.System))
                 Dim _messageBox As New DescisionDialogBox(_dialBoxTitle, _message, _MessageBoxOpts)
 
                 '++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++
