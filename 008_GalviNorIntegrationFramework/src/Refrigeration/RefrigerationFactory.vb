@@ -34,10 +34,10 @@ Namespace Refrigeration
 
         Public Overrides Function CreateEquipment(ByVal Equipment As BaseFramework.BaseEquipment, ByVal CopyReferences As Boolean) As Object
             If Equipment Is Nothing Then Return Nothing
-            ' Only COMPRESSORREFRIGERATION copies a Compressor, so copying an item typed
-            ' COMPRESSORCOMPRESSEDAIR returns Nothing.
+            ' Both compressor types copy a Compressor, matching the create method above.
             Select Case Equipment.EquipmentType
-                Case BaseFramework.BaseEquipmentType.COMPRESSORREFRIGERATION
+                Case BaseFramework.BaseEquipmentType.COMPRESSORREFRIGERATION, _
+                    BaseFramework.BaseEquipmentType.COMPRESSORCOMPRESSEDAIR
                     ' The type check guards the DirectCast below, which would throw if
                     ' EquipmentType disagreed with the runtime class. A mismatch returns Nothing
                     ' instead.
