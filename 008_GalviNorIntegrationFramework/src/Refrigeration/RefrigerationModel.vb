@@ -298,6 +298,14 @@ Namespace Refrigeration
                             End If
                         End If
                     Next
+                    For Each EquipIter As BaseEquipment In mobjRoom.Equipments
+                        If TypeOf EquipIter Is Desuperheater Then
+                            Dim objDesuperheater = CType(EquipIter, Desuperheater)
+                            If objDesuperheater.SuperchargerName = OldName Then
+                                objDesuperheater.SuperchargerName = NewName
+                            End If
+                        End If
+                    Next
                 Case BaseEquipmentType.STREAM
             End Select
             RaiseUpdateStream(strStreamName, _Controller.IsModelBaseOrProposed(Me))
@@ -369,6 +377,14 @@ Namespace Refrigeration
                                 Dim objCompressor = CType(EquipIter, Compressor)
                                 If objCompressor.SuperchargerName = EquipmentName Then
                                     objCompressor.SuperchargerName = ResourcesUtil.GetString(903, LanguageSelection.Current)
+                                End If
+                            End If
+                        Next
+                        For Each EquipIter As BaseEquipment In mobjRoom.Equipments
+                            If TypeOf EquipIter Is Desuperheater Then
+                                Dim objDesuperheater = CType(EquipIter, Desuperheater)
+                                If objDesuperheater.SuperchargerName = EquipmentName Then
+                                    objDesuperheater.SuperchargerName = ResourcesUtil.GetString(903, LanguageSelection.Current)
                                 End If
                             End If
                         Next
