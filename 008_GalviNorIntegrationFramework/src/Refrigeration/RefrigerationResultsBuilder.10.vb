@@ -100,10 +100,10 @@ Namespace Refrigeration
                     LineNodeTertiaryParent.Unit = Unit
 
                     Found = False
-                    ' Equipment is matched across the models by name only. The CType below throws
-                    ' InvalidCastException if that name belongs to something other than a
-                    ' compressor in the proposed model.
-                    If ModelProposed.Equipments.Contains(BaseCompressor.Name) Then 'dans le model proposes
+                    ' Equipment is matched across the models by name. If that name belongs to
+                    ' something other than a compressor in the proposed model, the row keeps
+                    ' the missing marker set below.
+                    If ModelProposed.Equipments.Contains(BaseCompressor.Name) AndAlso TypeOf ModelProposed.Equipments.Find(BaseCompressor.Name) Is Compressor Then 'dans le model proposes
                         Dim PropCompressor As Compressor = CType(ModelProposed.Equipments.Find(BaseCompressor.Name), Compressor)
                         LineNodeTertiaryParent.Proposed = New RU.HeatLoad(PropCompressor.RemainingEnergySuperheat)
                         LineNodeTertiaryParent.ProposedLinked = False
@@ -137,7 +137,7 @@ Namespace Refrigeration
                         LineNodeTertiaryParent.TopicLinked = True
                         ' Decimal.MaxValue on the base side marks equipment present only in the
                         ' proposed model.
-                        LineNodeTertiaryParent.Base = New RU.CoolingLoad(Decimal.MaxValue)
+                        LineNodeTertiaryParent.Base = New RU.HeatLoad(Decimal.MaxValue)
                         LineNodeTertiaryParent.BaseLinked = False
                         LineNodeTertiaryParent.Proposed = New RU.HeatLoad(PropCompressor.RemainingEnergySuperheat)
                         LineNodeTertiaryParent.ProposedLinked = False
@@ -171,9 +171,9 @@ Namespace Refrigeration
                     LineNodeTertiaryParent.Unit = Unit
 
                     Found = False
-                    ' Matched by name only. The CType below throws if the proposed item with this
-                    ' name is not a desuperheater.
-                    If ModelProposed.Equipments.Contains(BaseDesuperheater.Name) Then 'dans le model proposes
+                    ' Matched by name. If the proposed item with this name is not a
+                    ' desuperheater, the row keeps the missing marker.
+                    If ModelProposed.Equipments.Contains(BaseDesuperheater.Name) AndAlso TypeOf ModelProposed.Equipments.Find(BaseDesuperheater.Name) Is Desuperheater Then 'dans le model proposes
                         Dim PropDesuperheater As Desuperheater = CType(ModelProposed.Equipments.Find(BaseDesuperheater.Name), Desuperheater)
                         LineNodeTertiaryParent.Proposed = New RU.HeatLoad(PropDesuperheater.RemainingEnergySuperheat)
                         LineNodeTertiaryParent.ProposedLinked = False
@@ -202,7 +202,7 @@ Namespace Refrigeration
                         LineNodeSecondaryParent.Nodes.Add(LineNodeTertiaryParent)
                         LineNodeTertiaryParent.Topic = PropDesuperheater.Name
                         LineNodeTertiaryParent.TopicLinked = True
-                        LineNodeTertiaryParent.Base = New RU.CoolingLoad(Decimal.MaxValue)
+                        LineNodeTertiaryParent.Base = New RU.HeatLoad(Decimal.MaxValue)
                         LineNodeTertiaryParent.BaseLinked = False
                         LineNodeTertiaryParent.Proposed = New RU.HeatLoad(PropDesuperheater.RemainingEnergySuperheat)
                         LineNodeTertiaryParent.ProposedLinked = False
@@ -252,9 +252,9 @@ Namespace Refrigeration
                     LineNodeTertiaryParent.Unit = Unit
 
                     Found = False
-                    ' Matched by name only. The CType below throws if the proposed item with this
-                    ' name is not a compressor.
-                    If ModelProposed.Equipments.Contains(BaseCompressor.Name) Then 'dans le model proposes
+                    ' Matched by name. If the proposed item with this name is not a
+                    ' compressor, the row keeps the missing marker.
+                    If ModelProposed.Equipments.Contains(BaseCompressor.Name) AndAlso TypeOf ModelProposed.Equipments.Find(BaseCompressor.Name) Is Compressor Then 'dans le model proposes
                         Dim PropCompressor As Compressor = CType(ModelProposed.Equipments.Find(BaseCompressor.Name), Compressor)
                         LineNodeTertiaryParent.Proposed = New RU.HeatLoad(PropCompressor.RemainingEnergyOil)
                         LineNodeTertiaryParent.ProposedLinked = False
@@ -281,7 +281,7 @@ Namespace Refrigeration
                         LineNodeSecondaryParent.Nodes.Add(LineNodeTertiaryParent)
                         LineNodeTertiaryParent.Topic = PropCompressor.Name
                         LineNodeTertiaryParent.TopicLinked = True
-                        LineNodeTertiaryParent.Base = New RU.CoolingLoad(Decimal.MaxValue)
+                        LineNodeTertiaryParent.Base = New RU.HeatLoad(Decimal.MaxValue)
                         LineNodeTertiaryParent.BaseLinked = False
                         LineNodeTertiaryParent.Proposed = New RU.HeatLoad(PropCompressor.RemainingEnergyOil)
                         LineNodeTertiaryParent.ProposedLinked = False
@@ -313,9 +313,9 @@ Namespace Refrigeration
                     LineNodeTertiaryParent.Unit = Unit
 
                     Found = False
-                    ' Matched by name only. The CType below throws if the proposed item with this
-                    ' name is not an oil cooler.
-                    If ModelProposed.Equipments.Contains(BaseOilcooler.Name) Then 'dans le model proposes
+                    ' Matched by name. If the proposed item with this name is not an oil
+                    ' cooler, the row keeps the missing marker.
+                    If ModelProposed.Equipments.Contains(BaseOilcooler.Name) AndAlso TypeOf ModelProposed.Equipments.Find(BaseOilcooler.Name) Is Oilcooler Then 'dans le model proposes
                         Dim PropOilcooler As Oilcooler = CType(ModelProposed.Equipments.Find(BaseOilcooler.Name), Oilcooler)
                         LineNodeTertiaryParent.Proposed = New RU.HeatLoad(PropOilcooler.RemainingEnergyOil)
                         LineNodeTertiaryParent.ProposedLinked = False
@@ -343,7 +343,7 @@ Namespace Refrigeration
                         LineNodeSecondaryParent.Nodes.Add(LineNodeTertiaryParent)
                         LineNodeTertiaryParent.Topic = PropOilcooler.Name
                         LineNodeTertiaryParent.TopicLinked = True
-                        LineNodeTertiaryParent.Base = New RU.CoolingLoad(Decimal.MaxValue)
+                        LineNodeTertiaryParent.Base = New RU.HeatLoad(Decimal.MaxValue)
                         LineNodeTertiaryParent.BaseLinked = False
                         LineNodeTertiaryParent.Proposed = New RU.HeatLoad(PropOilcooler.RemainingEnergyOil)
                         LineNodeTertiaryParent.ProposedLinked = False
