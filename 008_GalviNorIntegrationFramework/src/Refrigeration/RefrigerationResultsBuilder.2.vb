@@ -57,10 +57,10 @@ Partial Public Class RefrigerationResultsBuilder
     ''' no line is built.
     ''' </summary>
     Private Function BuildDesuperheaterResult(ByVal Field As enumDesuperheater, ByVal ObjectBase As Object, ByVal ObjectProposed As Object) As GalviNor.Integration.Framework.BaseFramework.CustomControl.AbstractLineNode
-        ' Both type tests are always evaluated. The early exit fires only when base and proposed
-        ' are each something other than a Desuperheater or Nothing; otherwise the Object arguments
+        ' Both type tests are always evaluated. The early exit fires when either base or proposed
+        ' is something other than a Desuperheater or Nothing; otherwise the Object arguments
         ' are converted to Desuperheater implicitly when passed to the builders below.
-        If Not ((TypeOf ObjectBase Is Desuperheater) Or (ObjectBase Is Nothing)) And Not ((TypeOf ObjectProposed Is Desuperheater) Or (ObjectProposed Is Nothing)) Then
+        If Not ((TypeOf ObjectBase Is Desuperheater) Or (ObjectBase Is Nothing)) Or Not ((TypeOf ObjectProposed Is Desuperheater) Or (ObjectProposed Is Nothing)) Then
             Return Nothing
         End If
         Select Case Field
