@@ -173,10 +173,10 @@ Namespace Refrigeration
         ''' handed to builders that take Oilcooler.
         ''' </summary>
         Private Function BuildOilcoolerResult(ByVal Field As enumOilcooler, ByVal ObjectBase As Object, ByVal ObjectProposed As Object) As AbstractLineNode
-            ' A row is built only when at least one side is an Oilcooler or Nothing; any other
+            ' A row is built only when each side is an Oilcooler or Nothing; any other
             ' pair gives no row. Or does not short-circuit, so all four tests run every time.
-            If TypeOf ObjectBase Is Oilcooler Or ObjectBase Is Nothing Or
-                TypeOf ObjectProposed Is Oilcooler Or ObjectProposed Is Nothing Then
+            If (TypeOf ObjectBase Is Oilcooler Or ObjectBase Is Nothing) And
+                (TypeOf ObjectProposed Is Oilcooler Or ObjectProposed Is Nothing) Then
                 Select Case Field
                     Case enumOilcooler.HRP_OilInitialTemperature : Return BuildOilcooler_OilInitialTemperatureLine(ObjectBase, ObjectProposed)
                     Case enumOilcooler.HRP_OilReturnTemperature : Return BuildOilcooler_OilReturnTemperatureLine(ObjectBase, ObjectProposed)
