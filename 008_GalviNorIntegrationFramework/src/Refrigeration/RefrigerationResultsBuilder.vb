@@ -78,9 +78,9 @@ Partial Public Class RefrigerationResultsBuilder
     Private Function BuildCompressorResult(ByVal Field As enumCompressor, ByVal ObjectBase As Object, ByVal ObjectProposed As Object) As BaseFramework.CustomControl.AbstractLineNode
 
         ' A Nothing side passes this check, so a compressor present in only one of the two models
-        ' still gets a row. The method returns Nothing here only when both sides are
-        ' non-compressor objects.
-        If Not (TypeOf ObjectBase Is Compressor Or ObjectBase Is Nothing) And Not (TypeOf ObjectProposed Is Compressor Or ObjectProposed Is Nothing) Then Return Nothing
+        ' still gets a row. The method returns Nothing here when either side is a
+        ' non-compressor object.
+        If Not (TypeOf ObjectBase Is Compressor Or ObjectBase Is Nothing) OrElse Not (TypeOf ObjectProposed Is Compressor Or ObjectProposed Is Nothing) Then Return Nothing
 
         ' The numbers after each case are the resource string ids that the matching builder uses
         ' as its topic.
