@@ -594,6 +594,8 @@ Partial Public Class RefrigerationRoom
                     chargerResults.TemperatureMax = chargerResults.TinStream
                     chargerResults.Energy = New HeatLoad(Decimal.Zero, HeatLoad.Unit.KiloWatt)
                     chargerResults.M_Refri_Supercharger = Decimal.MaxValue
+                    ' Puts P2_HP on the absolute basis so the conversion below keeps its value.
+                    chargerResults.P2_HP = chargerResults.P2_HP + 14.7D
                 End If
                 Dim ElectricityPower_Under_Condi As Decimal = Decimal.Zero
                 ' Electrical input = shaft power / (motor efficiency / 100). For example, 90 / 0.9
