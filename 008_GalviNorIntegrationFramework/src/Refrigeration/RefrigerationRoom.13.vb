@@ -348,12 +348,12 @@ Namespace Refrigeration
             End If
 
             'Discharge temperature
-            If UnitUtil.IsValidNumber(Compressor.SuctionPressure) Then
+            If UnitUtil.IsValidNumber(Compressor.DischargeTemperature) Or Compressor.CompressorType = BaseFramework.Parser.CompressorType.Reciprocating Then
                 ' Reciprocating compressors skip the discharge temperature range entirely. For
-                ' other types it is checked only when all five inputs below are valid; otherwise
+                ' other types it is checked only when all six inputs below are valid; otherwise
                 ' it is silently skipped.
                 If Compressor.CompressorType <> BaseFramework.Parser.CompressorType.Reciprocating Then
-                    If UnitUtil.IsValidNumber(Compressor.PaDischLosses) And
+                    If UnitUtil.IsValidNumber(Compressor.SuctionPressure) And UnitUtil.IsValidNumber(Compressor.PaDischLosses) And
                         UtilModule.IsValidNumber(Compressor.T2) And
                         UtilModule.IsValidNumber(Compressor.CondensingTemperature) And UnitUtil.IsValidNumber(Compressor.CondenserPressure) And UnitUtil.IsValidNumber(Compressor.CondenserSubcooling) Then
 
@@ -394,7 +394,7 @@ Namespace Refrigeration
                 ' Add error to list if value is not a valid number
                 ErrorStack.Push(New BaseFramework.ValidationItem(Compressor.Name & " (" & NameSuffix & ")", LanguageResources.ResourcesUtil.GetString(Me.STR_COMPRESSOR_DISCHARGE_TEMP_INVALID), BaseFramework.enumSeverity.Errors, 15, BaseFramework.BaseEquipmentType.NONE))
                 Compressor.IsValid = False
-                ' A missing suction pressure therefore also suppresses the subcooling range check
+                ' A missing discharge temperature therefore also suppresses the subcooling range check
                 ' below.
                 IsTemperatureOutletCondenserWithinLimits = False
             End If
