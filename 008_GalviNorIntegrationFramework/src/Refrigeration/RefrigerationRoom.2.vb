@@ -58,7 +58,7 @@ Namespace Refrigeration
                     ' recovery give 0. Recoveries of 3 and 4 kW go -1 -> 0 -> 3 -> 7.
                     Dim decTotalHeatRecovery As Decimal = -1
                     For Each Equip As BaseEquipment In marrEquipments
-                        If TypeOf Equip Is Desuperheater And IsValid Then
+                        If TypeOf Equip Is Desuperheater And Equip.IsValid Then
                             Dim Desuperheater As Desuperheater = DirectCast(Equip, Desuperheater)
 
                             ' Each read recalculates and stores the results on the item before
@@ -438,6 +438,8 @@ Namespace Refrigeration
                         Return CalculateIsentropicEfficiency(Compressor)
                 End Select
             Catch ex As Exception
+                mboolCanModifyAverageLoad = True
+                mboolCanModifyCompressorCapacity = True
                 Call ExceptionAppend(ex)
                 Return -1
             End Try
