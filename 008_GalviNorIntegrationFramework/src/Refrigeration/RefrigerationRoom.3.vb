@@ -419,7 +419,7 @@ Namespace Refrigeration
 
                 Dim Compressor As Compressor
 
-                For Each itm In GetCompressorsNames()
+                For Each itm In CompressorList
                     CurComp = marrEquipments.Find(itm)
                     If TypeOf CurComp Is Compressor Then
                         Compressor = CurComp
