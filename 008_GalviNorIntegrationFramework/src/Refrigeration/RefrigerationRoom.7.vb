@@ -58,10 +58,10 @@ Partial Public Class RefrigerationRoom
             Decimal.Zero, Gas.ThermoDynamicProperty.Temperature) - Compressor.CondenserSubcooling.Value(GalviNor.Units.DeltaTemperature.Unit.Celsius)
 
             Results.H3_RC = RefrigerantProperties.Calculate(Compressor.Refrigerant, _
-            Liquid.KnownProperties.Density, _
+            Liquid.KnownProperties.Pressure, _
             AverDischPress - Compressor.PaDischLosses.Value(Pressure.Unit.psi), _
                S2_Rc, _
-               Liquid.ThermoDynamicProperty.Temperature)
+               Liquid.ThermoDynamicProperty.Enthalpy)
 
             H3_RC = Results.H3_RC
             ' Example: 100 TR gives 100 * 4.72 * 0.746 = 352.112, which is divided by the
@@ -88,8 +88,8 @@ Partial Public Class RefrigerationRoom
                 ' caller's value is kept.
                 If Compressor.Oil_Cooling = Parser.OilcoolingType.LiquidInjection Then
                     Results.H2_Screw = RefrigerantProperties.Calculate(Compressor.Refrigerant, _
-                    Gas.KnownProperties.Enthalpy, AverDischPress, Compressor.DischargeTemperature.Value(Temperature.Unit.Celsius), _
-                    Gas.ThermoDynamicProperty.Entropy)
+                    Gas.KnownProperties.Temperature, AverDischPress, Compressor.DischargeTemperature.Value(Temperature.Unit.Celsius), _
+                    Gas.ThermoDynamicProperty.Enthalpy)
 
                     ' Injected liquid flow from an enthalpy balance between H2_Losses and
                     ' H2_Screw, the enthalpy at the set discharge temperature.
