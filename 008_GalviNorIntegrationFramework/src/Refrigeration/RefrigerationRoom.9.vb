@@ -398,7 +398,7 @@ Namespace Refrigeration
                                         Econo = 0
                                     End If
                                     ' Calcul le flowrate de l'huile , pour chacun des compresseurs.
-                                    If IsValidDenominator(objOilReturn.Energy.Value(HeatLoad.Unit.KiloWatt)) Then comp1.StreamFlowRate = Econo * QAvail_lat * 60 / WSumEnErgAv
+                                    If IsValidDenominator(objOilReturn.Energy.Value(HeatLoad.Unit.KiloWatt)) And IsValidDenominator(WSumEnErgAv) Then comp1.StreamFlowRate = Econo * QAvail_lat * 60 / WSumEnErgAv
                                 End If
                             End If
                         Next
