@@ -906,7 +906,7 @@ Namespace Refrigeration
                     End If
 
                 Case enumCompressor.Result_RefrigerantFlowRate, enumCompressor.Result_ElectricityCO2Emissions
-                    If UnitUtil.SymbolToUnit(mobjMainController.DefaultUnitMassFlow.CurrentUnitSymbol, MassFlow.Unit.BaseUnit).Equals(Value) Then
+                    If If(Field = enumCompressor.Result_ElectricityCO2Emissions, MassFlow.Unit.MetricTonPerYear, UnitUtil.SymbolToUnit(mobjMainController.DefaultUnitMassFlow.CurrentUnitSymbol, MassFlow.Unit.BaseUnit)).Equals(Value) Then
                         marrCompressorFieldsUnit.Item(Field) = Nothing
                     Else
                         If TypeOf Value Is MassFlow.Unit Then
@@ -1200,6 +1200,15 @@ Namespace Refrigeration
                         End If
                     End If
 
+                Case enumSupercharger.HR_ElectricityCO2Emissions
+                    If MassFlow.Unit.MetricTonPerYear.Equals(Value) Then
+                        marrSuperchargerFieldsUnit.Item(Field) = Nothing
+                    Else
+                        If TypeOf Value Is MassFlow.Unit Then
+                            marrSuperchargerFieldsUnit.Item(Field) = (New MassFlow(0, CType(Value, MassFlow.Unit)))
+                        End If
+                    End If
+
                 Case enumSupercharger.SuperchargerDischargePressure, enumSupercharger.HR_SuperchargerDischargePressure
                     If UnitUtil.SymbolToUnit(mobjMainController.DefaultUnitPressure.CurrentUnitSymbol, Pressure.Unit.Baseunit).Equals(Value) Then
                         marrSuperchargerFieldsUnit.Item(Field) = Nothing
@@ -1250,7 +1259,7 @@ Namespace Refrigeration
                     End If
 
                 Case enumResultsSummary.ElectricityCO2Emissions
-                    If UnitUtil.SymbolToUnit(mobjMainController.DefaultUnitMassFlow.CurrentUnitSymbol, MassFlow.Unit.BaseUnit).Equals(Value) Then
+                    If MassFlow.Unit.MetricTonPerYear.Equals(Value) Then
                         marrResultsSummaryFieldsUnit.Item(Field) = Nothing
                     Else
                         If TypeOf Value Is MassFlow.Unit Then
