@@ -68,6 +68,7 @@ Namespace Refrigeration
                 TIntermediate = Obj.TIntermediate
                 Mass_Flow_Remaining = Obj.Mass_Flow_Remaining
                 P2_min = Obj.P2_min
+                RefrigerantType = Obj.RefrigerantType
                 CanLookForDesuperheatersLink = Obj.CanLookForDesuperheatersLink
                 EnergyRemainingCondensingDesup = Obj.EnergyRemainingCondensingDesup
                 ' Cp1 is rebuilt through the SpecificHeat copy constructor. The other unit-typed
@@ -124,7 +125,7 @@ Namespace Refrigeration
             Hash = Hash Xor Mass_Flow_Remaining.GetHashCode
             Hash = Hash Xor P2_min.GetHashCode
             Hash = Hash Xor EnergyRemainingCondensingDesup.GetHashCode
-            Cp1.GetHashCode()
+            Hash = Hash Xor Cp1.GetHashCode
             Return Hash
         End Function
     End Class
@@ -195,7 +196,7 @@ Namespace Refrigeration
         Public Overrides Function GetHashCode() As Integer
             ' XOR does not depend on order, so swapping the values of two Decimal fields leaves
             ' the hash unchanged.
-            Dim Hash As Integer = MyBase.GetHashCode()
+            Dim Hash As Integer = 0
             Hash = Hash Xor QReduction_cond.GetHashCode
             Hash = Hash Xor Energy.GetHashCode
             Hash = Hash Xor Tdisch_rcNum.GetHashCode
@@ -426,7 +427,7 @@ Namespace Refrigeration
         End Sub
 
         Public Overrides Function GetHashCode() As Integer
-            Dim Hash As Integer = MyBase.GetHashCode()
+            Dim Hash As Integer = 0
             Hash = Hash Xor Tout.GetHashCode()
             Hash = Hash Xor ToutStream.GetHashCode()
             Hash = Hash Xor Tin.GetHashCode()
@@ -484,6 +485,7 @@ Namespace Refrigeration
             If Not Object.Equals(MassFlowSubcoolerBeforeSubcooling, other.MassFlowSubcoolerBeforeSubcooling) Then Return False
             If Not Object.Equals(MassFlowSubcoolerAfterSubcooling, other.MassFlowSubcoolerAfterSubcooling) Then Return False
             If Not Object.Equals(DeltaT_SC_Cond, other.DeltaT_SC_Cond) Then Return False
+            If Not Object.Equals(T2sat_RC, other.T2sat_RC) Then Return False
             If Not Object.Equals(P2_RC, other.P2_RC) Then Return False
             If Not Object.Equals(RefrigerantType, other.RefrigerantType) Then Return False
 
@@ -579,7 +581,7 @@ Namespace Refrigeration
         End Sub
 
         Public Overrides Function GetHashCode() As Integer
-            Dim Hash As Integer = MyBase.GetHashCode()
+            Dim Hash As Integer = 0
             Hash = Hash Xor ToutStream.GetHashCode
             Hash = Hash Xor TinStream.GetHashCode
             Hash = Hash Xor M_Refri_Supercharger.GetHashCode
