@@ -502,7 +502,7 @@ Namespace Refrigeration
 
                             ' Equal end differences make the log zero. That case fails this test
                             ' and falls through to -1.
-                            If IsValidDenominator(mobjSubcoolerResults.Tout - mobjSubcoolerResults.ToutStream) And _
+                            If IsValidDenominator(mobjSubcoolerResults.Tout - mobjSubcoolerResults.TinStream) And _
                                IsValidDenominator(Math.Log((mobjSubcoolerResults.Tin - mobjSubcoolerResults.ToutStream) / _
                                           (mobjSubcoolerResults.Tout - mobjSubcoolerResults.TinStream))) And _
                                ((mobjSubcoolerResults.Tin - mobjSubcoolerResults.ToutStream) / _
