@@ -458,15 +458,13 @@ Namespace Refrigeration
                                                                                        KnownProperties.VapourQuality, mobjSuperchargerResults.P2_RC, Tin.Value(Temperature.Unit.Celsius), ThermoDynamicProperty.Enthalpy)
                     Dim H_Refrigerant_After As Decimal = RefrigerantProperties.Calculate(mobjSuperchargerResults.RefrigerantType,
                                                                                        KnownProperties.VapourQuality, mobjSuperchargerResults.P2_RC, Tout.Value(Temperature.Unit.Celsius), ThermoDynamicProperty.Enthalpy)
-                    Dim dblFlowrate As Decimal = Flowrate
 
-                    ' Guards against division by zero, which happens when the flowrate is zero or
-                    ' when Tin equals Tout.
-                    If UtilModule.IsValidDenominator(dblFlowrate * (Tin.Value(Temperature.Unit.Celsius) - Tout.Value(Temperature.Unit.Celsius))) Then
-                        ' The result divides the enthalpy drop by flowrate times the temperature
-                        ' drop. For example, enthalpies of 1500 and 300, a flowrate of 2 and Tin
-                        ' 80 °C, Tout 20 °C give 1200 / (2 × 60) = 10 kJ/(kg·°C).
-                        Return New SpecificHeat((H_Refrigerant_Before - H_Refrigerant_After) / (dblFlowrate * (Tin.Value(Temperature.Unit.Celsius) - Tout.Value(Temperature.Unit.Celsius))), SpecificHeat.Unit.KiloJoulePerKilogramCelsius)
+                    ' Guards against division by zero, which happens when Tin equals Tout.
+                    If UtilModule.IsValidDenominator(Tin.Value(Temperature.Unit.Celsius) - Tout.Value(Temperature.Unit.Celsius)) Then
+                        ' The result divides the enthalpy drop by the temperature drop. For
+                        ' example, enthalpies of 1500 and 300 and Tin 80 °C, Tout 20 °C give
+                        ' 1200 / 60 = 20 kJ/(kg·°C).
+                        Return New SpecificHeat((H_Refrigerant_Before - H_Refrigerant_After) / (Tin.Value(Temperature.Unit.Celsius) - Tout.Value(Temperature.Unit.Celsius)), SpecificHeat.Unit.KiloJoulePerKilogramCelsius)
                     End If
                 End If
                 ' Decimal.MaxValue marks "not computable" here, the same as in the result
@@ -838,11 +836,12 @@ Namespace Refrigeration
 #Region "Methods"
 
         Public Overrides Function GetHashCode() As Integer
-            Dim hash As Integer = marrList.GetHashCode()
+            Dim hash As Integer = 0
             For Each supercharger As Supercharger In marrList
                 ' Nothing entries are skipped so a gap in the list does not throw.
                 If Not supercharger Is Nothing Then hash = hash Xor supercharger.GetHashCode()
             Next
+            Return hash
         End Function
 
 #End Region
