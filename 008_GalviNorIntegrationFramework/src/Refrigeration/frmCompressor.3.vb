@@ -138,7 +138,7 @@ Partial Public Class frmCompressor
                     ' CalculateEquipment.
                     tbBaseSpecificConsumption.Text = UtilModule.FormatNumber(CType(mobjModelBase.Room, RefrigerationRoom).CompressorSpecificConsumption(Me.Name).Value(sconsumptionUnit), Compressor.GetDecimalPrecision(enumCompressor.SpecificConsumption))
                 Case Parser.CompressorEfficiencyCalculation.SpecificConsumption
-                    tbBaseIsentropicEfficiency.Text = UtilModule.FormatNumber(mobjBaseEquip.IsentropicEfficiency, Compressor.GetDecimalPrecision(enumCompressor.SpecificConsumption))
+                    tbBaseIsentropicEfficiency.Text = UtilModule.FormatNumber(mobjBaseEquip.IsentropicEfficiency, Compressor.GetDecimalPrecision(enumCompressor.IsentropicEfficiency))
                 Case Parser.CompressorEfficiencyCalculation.BasedOnMotorSize
                     tbBaseSpecificConsumption.Text = UtilModule.FormatNumber(CType(mobjModelBase.Room, RefrigerationRoom).CompressorSpecificConsumption(Me.Name).Value(sconsumptionUnit), Compressor.GetDecimalPrecision(enumCompressor.SpecificConsumption))
                     tbBaseCompressorCapacity.Text = UtilModule.FormatNumber(mobjBaseEquip.CompressorCapacity.Value(CoolingCapacity), Compressor.GetDecimalPrecision(enumCompressor.CompressorCapacity))
@@ -205,7 +205,7 @@ Partial Public Class frmCompressor
                 Case Parser.CompressorEfficiencyCalculation.IsentropicEfficiency
                     tbProposedSpecificConsumption.Text = UtilModule.FormatNumber(CType(mobjModelProposed.Room, RefrigerationRoom).CompressorSpecificConsumption(Me.Name).Value(sconsumptionUnit), Compressor.GetDecimalPrecision(enumCompressor.SpecificConsumption))
                 Case Parser.CompressorEfficiencyCalculation.SpecificConsumption
-                    tbProposedIsentropicEfficiency.Text = UtilModule.FormatNumber(mobjProposedEquip.IsentropicEfficiency, Compressor.GetDecimalPrecision(enumCompressor.SpecificConsumption))
+                    tbProposedIsentropicEfficiency.Text = UtilModule.FormatNumber(mobjProposedEquip.IsentropicEfficiency, Compressor.GetDecimalPrecision(enumCompressor.IsentropicEfficiency))
                 Case Parser.CompressorEfficiencyCalculation.BasedOnMotorSize
                     tbProposedSpecificConsumption.Text = UtilModule.FormatNumber(CType(mobjModelProposed.Room, RefrigerationRoom).CompressorSpecificConsumption(Me.Name).Value(sconsumptionUnit), Compressor.GetDecimalPrecision(enumCompressor.SpecificConsumption))
                     tbProposedCompressorCapacity.Text = UtilModule.FormatNumber(mobjProposedEquip.CompressorCapacity.Value(CoolingCapacity), Compressor.GetDecimalPrecision(enumCompressor.CompressorCapacity))
