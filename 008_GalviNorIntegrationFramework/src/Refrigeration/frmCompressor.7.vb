@@ -27,7 +27,7 @@ Partial Public Class frmCompressor
         Dim SelectedUnit As Units.AUnit = CType(Me.UcCoolDischargePressure.ComboBox1.SelectedItem, Units.AUnit)
         ' With no selection, a base unit is saved instead, so the unit manager never holds Nothing
         ' for this field.
-        If SelectedUnit Is Nothing Then SelectedUnit = Units.Temperature.Unit.BaseUnit
+        If SelectedUnit Is Nothing Then SelectedUnit = Units.Pressure.Unit.BaseUnit
         'update unit manager
         mobjRefrigerationController.UnitManager.SetUnitFor(BaseEquipmentType.COMPRESSORREFRIGERATION, enumCompressor.CompressorDischargePressure, SelectedUnit)
 
@@ -86,7 +86,7 @@ Partial Public Class frmCompressor
             Exit Sub
         End If
         Dim SelectedUnit As Units.AUnit = CType(Me.UcCoolEvaporatorPressure.ComboBox1.SelectedItem, Units.AUnit)
-        If SelectedUnit Is Nothing Then SelectedUnit = Units.Temperature.Unit.BaseUnit
+        If SelectedUnit Is Nothing Then SelectedUnit = Units.Pressure.Unit.BaseUnit
 
         'update unit manager
         mobjRefrigerationController.UnitManager.SetUnitFor(BaseEquipmentType.COMPRESSORREFRIGERATION, enumCompressor.EvaporatorPressure, SelectedUnit)
