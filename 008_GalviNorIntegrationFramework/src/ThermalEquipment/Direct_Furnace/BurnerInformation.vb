@@ -303,7 +303,7 @@ Namespace ThermalEquipment.Direct_Furnace
                 objMinimumValue = New Temperature(-20, Temperature.Unit.Celsius)
                 objMaximumValue = New Temperature(50, Temperature.Unit.Celsius)
                 If (Me.mobjOxidizerTemperature > objMaximumValue) Or (Me.mobjOxidizerTemperature < objMinimumValue) Then
-                    enumUnit = UnitUtil.SymbolToUnit(Me.mobjFuelTemperature.CurrentUnitSymbol, Temperature.Unit.BaseUnit)
+                    enumUnit = UnitUtil.SymbolToUnit(Me.mobjOxidizerTemperature.CurrentUnitSymbol, Temperature.Unit.BaseUnit)
                     ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_FUEL_INFORMATION_OXIDIZER_TEMPERATURE_BETWEEN, _
                                                                     UtilModule.FormatNumber(objMinimumValue.Value(enumUnit)), _
                                                                       UtilModule.FormatNumber(objMaximumValue.Value(enumUnit)), enumUnit.Symbol), _
