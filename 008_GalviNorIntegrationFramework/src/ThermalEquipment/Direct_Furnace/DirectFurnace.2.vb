@@ -259,7 +259,7 @@ Namespace ThermalEquipment.Direct_Furnace
                 ' Replacing the list notifies, but editing its items does not. Storing Nothing is
                 ' allowed and HasCoolingSystems then reads False.
                 marrCoolingCircuits = Value
-                NotifyPropertyChanged("Coolingcircuits")
+                NotifyPropertyChanged("CoolingCircuits")
             End Set
         End Property
 
