@@ -276,10 +276,11 @@ Namespace ThermalEquipment.Direct_Furnace
             ' of 3.
             marrCoolingCircuits = New System.Collections.Generic.List(Of DirectFurnaceCoolingCircuit)
             For Each coolingCircuit As IDirectFurnaceCoolingCircuit In Copie.CoolingCircuits
-                marrCoolingCircuits.Add(New DirectFurnaceCoolingCircuit(coolingCircuit))
-                ' The index is assigned to the item being read from the source, not to the copy
-                ' just added.
-                coolingCircuit.Index = marrCoolingCircuits.Count
+                Dim copiedCircuit As IDirectFurnaceCoolingCircuit = New DirectFurnaceCoolingCircuit(coolingCircuit)
+                marrCoolingCircuits.Add(CType(copiedCircuit, DirectFurnaceCoolingCircuit))
+                ' The index is assigned to the copy just added, not to the item being read from the
+                ' source.
+                copiedCircuit.Index = marrCoolingCircuits.Count
             Next
 
             ' Burners are rebuilt one by one in source order, like the other lists.
