@@ -27,7 +27,7 @@ Namespace ThermalEquipment.Direct_Furnace
             Dim decMax As Decimal = 0
             Dim UnitToUse As AMeasure.Unit = Nothing
             Dim unitMin As AMeasure = Nothing
-            ' Running total in kW of burner, steam and electric input, despite its name.
+            ' Running total in kW of burner, steam, electric and other input, despite its name.
             ' Percentages are multiplied as entered, so 50 kW at 80 adds 4000. Only the sign of
             ' the total is tested at the end.
             Dim decTotalElectricPower As Decimal = 0
@@ -123,8 +123,8 @@ Namespace ThermalEquipment.Direct_Furnace
 
                 End If
             End If
-            ' Checked whatever energy sources are enabled. This value is never added to the total,
-            ' so it does not stop the zero-energy warning.
+            ' Checked whatever energy sources are enabled. A valid value is added to the total,
+            ' so a positive value stops the zero-energy warning.
             If UnitUtil.IsValidNumber(Me.mobjOtherEnergySources) Then
                 unitMin = New HeatLoad(0, HeatLoad.Unit.KiloWatt)
                 UnitToUse = UnitUtil.SymbolToUnit(Me.mobjOtherEnergySources.CurrentUnitSymbol, HeatLoad.Unit.BaseUnit)
@@ -132,6 +132,7 @@ Namespace ThermalEquipment.Direct_Furnace
                     ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_OTHER_ENERGY_SOURCE_HIGHER_THAN, UtilModule.FormatNumber(unitMin.Value(UnitToUse), 0), UnitToUse.Symbol), enumSeverity.Errors, 15, BaseEquipmentType.NONE))
                     Me.IsValid = False
                 End If
+                decTotalElectricPower += CType(Me.mobjOtherEnergySources, AMeasure).Value(HeatLoad.Unit.KiloWatt)
             Else
                 ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_OTHER_ENERGY_SOURCE_INVALID), enumSeverity.Errors, 13, BaseEquipmentType.NONE))
                 Me.IsValid = False
