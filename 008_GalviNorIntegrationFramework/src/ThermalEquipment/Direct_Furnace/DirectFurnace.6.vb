@@ -62,7 +62,7 @@ Namespace ThermalEquipment.Direct_Furnace
                 objBegin = New DryWet(0D, DryWet.Unit.Wet)
                 objEnd = New DryWet(100D, DryWet.Unit.Wet)
                 If mobjFluegasPercentageO2 > objEnd Or mobjFluegasPercentageO2 < objBegin Then
-                    currentSymbol = UnitUtil.SymbolToUnit(CType(mobjFluegasPercentageCO, AMeasure).CurrentUnitSymbol, DryWet.Unit.BaseUnit)
+                    currentSymbol = UnitUtil.SymbolToUnit(CType(mobjFluegasPercentageO2, AMeasure).CurrentUnitSymbol, DryWet.Unit.BaseUnit)
                     If currentSymbol Is Nothing Then currentSymbol = DryWet.Unit.Dry
 
                     ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_FLUEGAS_FLUEGAS_PERCENTAGE_O2_BETWEEN, FormatNumber(objBegin.Value(DirectCast(currentSymbol, AMeasure.Unit)), 0), FormatNumber(objEnd.Value(DirectCast(currentSymbol, AMeasure.Unit)), 0), currentSymbol.Symbol), enumSeverity.Errors, CInt(enumDirectFurnace.FluegasO2), BaseEquipmentType.NONE))
@@ -95,7 +95,7 @@ Namespace ThermalEquipment.Direct_Furnace
                 objBegin = New DryWet(0D, DryWet.Unit.Dry)
                 objEnd = New DryWet(100D, DryWet.Unit.Dry)
                 If mobjFluegasPercentageH2 > objEnd Or mobjFluegasPercentageH2 < objBegin Then
-                    currentSymbol = UnitUtil.SymbolToUnit(CType(mobjFluegasPercentageCO, AMeasure).CurrentUnitSymbol, DryWet.Unit.BaseUnit)
+                    currentSymbol = UnitUtil.SymbolToUnit(CType(mobjFluegasPercentageH2, AMeasure).CurrentUnitSymbol, DryWet.Unit.BaseUnit)
                     If currentSymbol Is Nothing Then currentSymbol = DryWet.Unit.Dry
 
                     ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_FLUEGAS_FLUEGAS_PERCENTAGE_H2_BETWEEN, FormatNumber(objBegin.Value(DirectCast(currentSymbol, AMeasure.Unit)), 0), FormatNumber(objEnd.Value(DirectCast(currentSymbol, AMeasure.Unit)), 0), currentSymbol.Symbol), enumSeverity.Errors, CInt(enumDirectFurnace.FluegasH2), BaseEquipmentType.NONE))
@@ -111,7 +111,7 @@ Namespace ThermalEquipment.Direct_Furnace
                 objBegin = New DryWet(0D, DryWet.Unit.Dry)
                 objEnd = New DryWet(100D, DryWet.Unit.Dry)
                 If mobjFluegasPercentageCO2 > objEnd Or mobjFluegasPercentageCO2 < objBegin Then
-                    currentSymbol = UnitUtil.SymbolToUnit(CType(mobjFluegasPercentageCO, AMeasure).CurrentUnitSymbol, DryWet.Unit.BaseUnit)
+                    currentSymbol = UnitUtil.SymbolToUnit(CType(mobjFluegasPercentageCO2, AMeasure).CurrentUnitSymbol, DryWet.Unit.BaseUnit)
                     If currentSymbol Is Nothing Then currentSymbol = DryWet.Unit.Dry
 
                     ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_FLUEGAS_FLUEGAS_PERCENTAGE_CO2_BETWEEN, FormatNumber(objBegin.Value(DirectCast(currentSymbol, AMeasure.Unit)), 0), FormatNumber(objEnd.Value(DirectCast(currentSymbol, AMeasure.Unit)), 0), currentSymbol.Symbol), enumSeverity.Errors, CInt(enumDirectFurnace.FluegasCO2), BaseEquipmentType.NONE))
@@ -127,7 +127,7 @@ Namespace ThermalEquipment.Direct_Furnace
                 objBegin = New DryWet(0D, DryWet.Unit.Dry)
                 objEnd = New DryWet(100D, DryWet.Unit.Dry)
                 If mobjFluegasPercentageH2O > objEnd Or mobjFluegasPercentageH2O < objBegin Then
-                    currentSymbol = UnitUtil.SymbolToUnit(CType(mobjFluegasPercentageCO, AMeasure).CurrentUnitSymbol, DryWet.Unit.BaseUnit)
+                    currentSymbol = UnitUtil.SymbolToUnit(CType(mobjFluegasPercentageH2O, AMeasure).CurrentUnitSymbol, DryWet.Unit.BaseUnit)
                     If currentSymbol Is Nothing Then currentSymbol = DryWet.Unit.Dry
 
                     ErrorStack.Push(New ValidationItem(NameSuffix, ResourcesUtil.GetString(STR_FLUEGAS_FLUEGAS_PERCENTAGE_H2O_BETWEEN, FormatNumber(objBegin.Value(DirectCast(currentSymbol, AMeasure.Unit)), 0), FormatNumber(objEnd.Value(DirectCast(currentSymbol, AMeasure.Unit)), 0), currentSymbol.Symbol), enumSeverity.Errors, CInt(enumDirectFurnace.FluegasH2O), BaseEquipmentType.NONE))
