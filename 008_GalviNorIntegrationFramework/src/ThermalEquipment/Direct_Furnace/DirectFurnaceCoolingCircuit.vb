@@ -117,10 +117,10 @@ Namespace ThermalEquipment.Direct_Furnace
                 ' objTemperatureMin is reused here to hold a flow limit of 0 L/min. The test is
                 ' strict, so a flow of exactly zero passes.
                 objTemperatureMin = New VolumeFlowLiquid(0, Density.GenerateWaterDensity(New Temperature(25, Temperature.Unit.Celsius)), VolumeFlowLiquid.Unit.LitrePerMinute)
-                ' The flow check only runs while mboolIsValid is still True, so an out-of-range or
-                ' invalid inlet temperature hides a negative-flow message. Moving the inlet check
-                ' after this one changes which messages appear.
-                If mobjFlowrate < objTemperatureMin And mboolIsValid Then
+                ' The flow check runs whatever the inlet result, so an out-of-range or invalid
+                ' inlet temperature does not hide a negative-flow message. Moving the inlet check
+                ' after this one only changes the order of the messages.
+                If mobjFlowrate < objTemperatureMin Then
                     objTemperatureUnit = UnitUtil.SymbolToUnit(mobjFlowrate.CurrentUnitSymbol, VolumeFlowLiquid.Unit.BaseUnit)
                     ErrorStack.Push(New BaseFramework.ValidationItem(NameSuffix, _
                                                    ResourcesUtil.GetString(STR_FLOWRATE_HIGHER_THAN, _
