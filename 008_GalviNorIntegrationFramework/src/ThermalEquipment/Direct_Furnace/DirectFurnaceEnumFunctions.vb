@@ -87,6 +87,7 @@ Module DirectFurnaceEnumFunctions
       
     Public Sub FeedFurnacePreheatingToCombobbox(ByVal Combo As System.Windows.Forms.ComboBox)
         If Combo Is Nothing Then Return
+        Combo.Items.Clear()
         Combo.Items.Add(FurnacePreheatingToString(enumFurnacePreheating.NoPreheating))
         Combo.Items.Add(FurnacePreheatingToString(enumFurnacePreheating.Material))
         Combo.Items.Add(FurnacePreheatingToString(enumFurnacePreheating.Fluegas))
