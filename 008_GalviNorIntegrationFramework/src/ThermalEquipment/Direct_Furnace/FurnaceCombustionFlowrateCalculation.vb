@@ -444,7 +444,7 @@ Namespace ThermalEquipment.Direct_Furnace
 
                 ' A negative remainder is clamped to 0 so other energy never goes below zero.
                 If decEnergy_Proposed_Other < 0 Then decEnergy_Proposed_Other = 0
-                decOtherEnergyPrev = decOtherEnergy
+                decOtherEnergy = decEnergy_Proposed_Other
                 If UtilModule.IsValidDenominator(decOtherEnergyPrev) Then
                     decIterNumDiff = ((decOtherEnergy - decOtherEnergyPrev) / decOtherEnergyPrev)
                 Else
@@ -583,9 +583,9 @@ Namespace ThermalEquipment.Direct_Furnace
                 decProposedBurner0Rated = ProposedFurnace.Burners(0).RatedPower().Value(Units.HeatLoad.Unit.KiloWatt)
             End If
             Dim decNewRateP0 As Decimal = Decimal.MaxValue
-            ' A negative remainder, or a value that fails the validity check, sets burner 0 to 0%.
-            ' The percentage is therefore never negative.
-            If decEnergy_Proposed_Burner0_2 < 0 Or UtilModule.AreValidNumbers(New Decimal() {decEnergy_Proposed_Burner0_2, decProposedBurner0Rated}) = False Then
+            ' A negative remainder, a value that fails the validity check, or a rated power that is
+            ' not a usable divisor sets burner 0 to 0%. The percentage is therefore never negative.
+            If decEnergy_Proposed_Burner0_2 < 0 Or UtilModule.AreValidNumbers(New Decimal() {decEnergy_Proposed_Burner0_2, decProposedBurner0Rated}) = False Or UtilModule.IsValidDenominator(decProposedBurner0Rated) = False Then
                 decNewRateP0 = 0
             Else
                 ' For example, a remainder of 450 kW on a burner 0 rated at 600 kW gives 100 * 450
