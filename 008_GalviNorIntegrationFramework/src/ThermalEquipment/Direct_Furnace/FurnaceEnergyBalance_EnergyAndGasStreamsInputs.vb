@@ -195,7 +195,7 @@ Namespace ThermalEquipment.Direct_Furnace
                         'ratio
                         decBurnerPowerRatio = profBurner.MassRatio
                         'fraction
-                        If UtilModule.IsValidNumber(decBurnerPowerRatio) Then
+                        If UtilModule.AreValidNumbers(decBurnerPowerRatio, decBurnerFuelMassFlowRate) Then
                             ' Mass ratio times fuel mass flow. For example, 17.2 * 0.008 = 0.1376.
                             decBurnerPowerFraction = decBurnerPowerRatio * decBurnerFuelMassFlowRate
                         Else
@@ -352,7 +352,7 @@ Namespace ThermalEquipment.Direct_Furnace
                 decInjectedAirAbsoluteHumidity = Furnace.AirInjectionAbsoluteHumidity.Value(AirSteam.Units.Humidity.Unit.GramPerGramDry)
                 'Molar humidity
                 If UtilModule.IsValidNumber(decInjectedAirAbsoluteHumidity) Then
-                    decInjectedAirMolHumidity = decInjectedAirAbsoluteHumidity * 1.601444002842044495759136729D
+                    decInjectedAirMolHumidity = decInjectedAirAbsoluteHumidity * 100 * 1.601444002842044495759136729D
                 Else
                     ' An invalid humidity is treated as dry air rather than marking the result
                     ' invalid.
