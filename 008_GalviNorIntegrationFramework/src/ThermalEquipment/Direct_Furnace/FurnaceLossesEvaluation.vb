@@ -319,10 +319,13 @@ Namespace ThermalEquipment.Direct_Furnace
             Dim decFlueGases_MoleFraction2_H2O_Wet As Decimal = 0
             '------------- END Humid Base---------------
             '---------------- END For calculation of Cp, H_Specific and RecovPot-----------
-            If Furnace.IsUsingFossilFuels = False Then Exit Sub
+            If Furnace.IsUsingFossilFuels = False Then
+                OtherLossesEvaluation(Furnace)
+                Exit Sub
+            End If
 
-            ' Reached only for fossil-fuel furnaces. Otherwise the method returns above, and every
-            ' flue-gas result and the cooling, wall and opening losses keep their earlier values.
+            ' Reached only for fossil-fuel furnaces. Otherwise the method computes the cooling, wall
+            ' and opening losses and returns above, and every flue-gas result keeps its earlier value.
             ' Saturation pressure at 25 matches the 298.15 K reference used below.
             decPSAT = thermodyn.SaturationPressure(25)
             ' Kelvin, because the property functions receive the 298.15 K reference through the
