@@ -1097,6 +1097,14 @@ Namespace ThermalEquipment.Direct_Furnace
         marrIsFuelRichMixture.Clear()
 
         If Furnace.IsUsingFossilFuels Then
+            mdecC_FromFuel_MolarFlowrate_Sum = 0D
+            mdecH_FromFuel_MolarFlowrate_Sum = 0D
+            mdecO_FromFuel_MolarFlowrate_Sum = 0D
+            mdecN_FromFuel_MolarFlowrate_Sum = 0D
+            mdecS_FromFuel_MolarFlowrate_Sum = 0D
+            mdecO2_Oxidizer_MolarFlowRate_Sum = 0D
+            mdecH2O_Oxidizer_MolarFlowRate_Sum = 0D
+            mdecN2_Oxidizer_MolarFlowRate_Sum = 0D
             For Each FuelInfo As IBurnerInformation In Furnace.Burners
                 ' -- heat load :
                 If UnitUtil.IsValidNumber(FuelInfo.RatedPower) Then
@@ -1151,10 +1159,9 @@ Namespace ThermalEquipment.Direct_Furnace
                 decMoles_S_Total = decS_AtomicRatio * decMoles_O2_InOxidStoich_Sum
                 ' --
                 decSumMixture = 2D * decC_AtomicRatio + decH_AtomicRatio / 2D - decO_AtomicRatio + 2D * decN_AtomicRatio + 2D * decS_AtomicRatio
-                ' These five are running sums over all burners and are not zeroed in this method.
-                ' They start from whatever the instance already holds, which is zero on a new
-                ' instance. Running CombustionElementFlow twice on the same instance adds every
-                ' burner again. mdecSumMixture, by contrast, is assigned rather than summed, so it
+                ' These five are running sums over all burners, zeroed before the burner loop.
+                ' They start from zero on every call. Running CombustionElementFlow twice on the
+                ' same instance gives the same totals. mdecSumMixture, by contrast, is assigned rather than summed, so it
                 ' only describes the burner in hand. Example: 62.44 mol C/kg × 0.016 kg/s = 0.999
                 ' mol/s of C.
                 If IsValidNumber(decMoles_O2_Fuel_Sum) And AreValidNumbers(mdecC_FromFuel_MolarFlowrate_Sum, mdecH_FromFuel_MolarFlowrate_Sum, _
@@ -1426,7 +1433,7 @@ Namespace ThermalEquipment.Direct_Furnace
                 decMoles_N2_WetAir = 0D
             End If
             ' --
-            If UnitUtil.IsValidNumber(Furnace.O2InjectionFlowrate) Then
+            If UnitUtil.IsValidNumber(Furnace.O2InjectionFlowrate) AndAlso IsValidDenominator(decOxygenPurity / 100D * 0.0319988D + decMoles_N2_WetAir / 100D * 0.0280134D) Then
                 ' The divisor is the stream's mean molar mass in kg/mol, built from the O2 and N2
                 ' molar masses, so decOxygenMassFlowrate holds the total mol/s of the stream.
                 ' Example: 95 % purity gives 0.95 × 0.0319988 + 0.05 × 0.0280134 = 0.0317995
@@ -1536,7 +1543,7 @@ Namespace ThermalEquipment.Direct_Furnace
                 mobjCpOtherAir = Nothing
             End If
         End If
-        mboolDisposed = False
+        mboolDisposed = True
     End Sub
     ''' <summary>
     ''' This code added by Visual Basic to correctly implement the disposable pattern.
