@@ -502,8 +502,8 @@ Public Class frmAdditionalMaterial
     ''' </summary>
     Public Function ValidateForm(Optional ByVal ValidationItems As Stack(Of BaseFramework.ValidationItem) = Nothing) As Stack(Of ValidationItem)
         ' Runs the base case first and then the proposed case on the stack passed in.
-        ValidateBase(ValidationItems)
-        ValidateProposed(ValidationItems)
+        ValidationItems = ValidateBase(ValidationItems)
+        ValidationItems = ValidateProposed(ValidationItems)
         Return ValidationItems
     End Function
 
