@@ -813,10 +813,10 @@ Public Class frmByProducts
         Return ValidationItems
     End Function
     Public Function ValidateForm(Optional ByVal ValidationItems As Stack(Of ValidationItem) = Nothing) As Stack(Of ValidationItem)
-        ' The return values of ValidateBase and ValidateProposed are not used. With no stack
-        ' passed in, each builds its own and this function returns Nothing.
-        ValidateBase(ValidationItems)
-        ValidateProposed(ValidationItems)
+        ' The stack returned by ValidateBase is passed on to ValidateProposed, and its result is
+        ' returned, so with no stack passed in this function still returns the items found.
+        ValidationItems = ValidateBase(ValidationItems)
+        ValidationItems = ValidateProposed(ValidationItems)
         Return ValidationItems
     End Function
     Public Function ValidateProposed(Optional ByVal ValidationItems As Stack(Of ValidationItem) = Nothing) As Stack(Of ValidationItem)
