@@ -24,10 +24,10 @@ Namespace ThermalEquipment.Direct_Furnace
             ' The flag stops this handler from running again while the controller and the refresh
             ' below change the unit controls.
             If mboolIsLoading Then Exit Sub
-            mboolIsLoading = True
             ' The unit is read from the combo that raised the event, so only a ucCoolCombobox
             ' sender is handled.
             If Not TypeOf sender Is BaseFramework.CustomControl.ucCoolCombobox Then Exit Sub
+            mboolIsLoading = True
             Dim cbo As BaseFramework.CustomControl.ucCoolCombobox = CType(sender, BaseFramework.CustomControl.ucCoolCombobox)
             ' With no item selected, SelectedItem is Nothing and the base unit is used. An item of
             ' another unit type makes CType throw.
@@ -61,8 +61,8 @@ Namespace ThermalEquipment.Direct_Furnace
         ''' <remarks></remarks>
         Private Sub AdditionalMaterialEnergyReactingMaterial_UnitChanged(ByVal sender As Object, ByVal e As EventArgs)
             If mboolIsLoading Then Exit Sub
-            mboolIsLoading = True
             If Not TypeOf sender Is BaseFramework.CustomControl.ucCoolCombobox Then Exit Sub
+            mboolIsLoading = True
             Dim cbo As BaseFramework.CustomControl.ucCoolCombobox = CType(sender, BaseFramework.CustomControl.ucCoolCombobox)
             Dim unit As unitsnet.LatentHeat.Unit = CType(cbo.ComboBox1.SelectedItem, unitsnet.LatentHeat.Unit)
             If unit Is Nothing Then
@@ -155,11 +155,11 @@ Namespace ThermalEquipment.Direct_Furnace
 
         Private Sub OpeningSurface_Unitchanged(ByVal sender As Object, ByVal e As EventArgs)
             If mboolIsLoading Then Exit Sub
-            mboolIsLoading = True
 
             ' This handler serves any surface combo wired to it, so the unit is read from the
             ' sender.
             If Not TypeOf sender Is BaseFramework.CustomControl.ucCoolCombobox Then Exit Sub
+            mboolIsLoading = True
             Dim cbo As BaseFramework.CustomControl.ucCoolCombobox = CType(sender, BaseFramework.CustomControl.ucCoolCombobox)
             Dim unit As unitsnet.Surface.Unit = CType(cbo.ComboBox1.SelectedItem, unitsnet.Surface.Unit)
             If unit Is Nothing Then unit = unitsnet.Surface.Unit.Baseunit
@@ -180,11 +180,11 @@ Namespace ThermalEquipment.Direct_Furnace
 
         Private Sub OpeningTemperatureInside_UnitChanged(ByVal sender As Object, ByVal e As EventArgs)
             If mboolIsLoading Then Exit Sub
-            mboolIsLoading = True
 
             ' The inside and ambient opening temperatures have separate handlers, so each can keep
             ' its own unit.
             If Not TypeOf sender Is BaseFramework.CustomControl.ucCoolCombobox Then Exit Sub
+            mboolIsLoading = True
             Dim cbo As BaseFramework.CustomControl.ucCoolCombobox = CType(sender, BaseFramework.CustomControl.ucCoolCombobox)
             Dim unit As unitsnet.Temperature.Unit = CType(cbo.ComboBox1.SelectedItem, unitsnet.Temperature.Unit)
             If unit Is Nothing Then unit = unitsnet.Temperature.Unit.BaseUnit
@@ -205,8 +205,8 @@ Namespace ThermalEquipment.Direct_Furnace
 
         Private Sub OpeningAmbientTemperature_UnitChanged(ByVal sender As Object, ByVal e As EventArgs)
             If mboolIsLoading Then Exit Sub
-            mboolIsLoading = True
             If Not TypeOf sender Is BaseFramework.CustomControl.ucCoolCombobox Then Exit Sub
+            mboolIsLoading = True
             Dim cbo As BaseFramework.CustomControl.ucCoolCombobox = CType(sender, BaseFramework.CustomControl.ucCoolCombobox)
             Dim unit As unitsnet.Temperature.Unit = CType(cbo.ComboBox1.SelectedItem, unitsnet.Temperature.Unit)
             If unit Is Nothing Then unit = unitsnet.Temperature.Unit.BaseUnit
