@@ -224,7 +224,7 @@ Namespace ThermalEquipment.Direct_Furnace
             ' Only the base case walks the stack. For the proposed case the stack is left exactly
             ' as it was passed in.
             If Not IsProposed Then
-                ' This loop drains the caller's stack, which is empty when the method returns.
+                ' This loop drains the caller's stack; the loop after it refills it in the original order.
                 ' tempErrorStack ends up with the same items in reverse order: popping C, B, A (C
                 ' on top) pushes them so that A is on top.
                 While ErrorStack.Count > 0
@@ -237,6 +237,9 @@ Namespace ThermalEquipment.Direct_Furnace
                     If data.Name = Me.Name & ResourcesUtil.GetString(900) Or data.Name = ResourcesUtil.GetString(906) & Me.Name & ResourcesUtil.GetString(900) Then 'General Info
 
                     End If
+                End While
+                While tempErrorStack.Count > 0
+                    ErrorStack.Push(tempErrorStack.Pop)
                 End While
             Else
 
