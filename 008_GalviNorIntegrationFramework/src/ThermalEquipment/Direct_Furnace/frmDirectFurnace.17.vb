@@ -73,8 +73,8 @@ Partial Public Class frmDirectFurnace
     ''' side first.
     ''' </summary>
     Public Function ValidateForm(Optional ByVal ValidationItems As Stack(Of BaseFramework.ValidationItem) = Nothing) As Stack(Of BaseFramework.ValidationItem) Implements Boiler_Room.Boilerroom_System.IBoilerForm.ValidateForm
-        ValidateBase(ValidationItems)
-        ValidateProposed(ValidationItems)
+        ValidationItems = ValidateBase(ValidationItems)
+        ValidationItems = ValidateProposed(ValidationItems)
         Return ValidationItems
     End Function
     ''' <summary>
@@ -274,6 +274,7 @@ Partial Public Class frmDirectFurnace
             RefreshProposed()
         End If
         RemoveHandler mobjForm.RefreshingValidation, AddressOf AdditionalForm_RefreshingValidation
+        mobjForm.Dispose()
     End Sub
     ''' <summary>
     ''' Sends the dialog's stack to the matching side. This also raises ValidationError on this
@@ -312,6 +313,7 @@ Partial Public Class frmDirectFurnace
             RefreshProposed()
         End If
         RemoveHandler mobjForm.RefreshingValidation, AddressOf AdditionalForm_RefreshingValidation
+        mobjForm.Dispose()
     End Sub
 
     ''' <summary>
