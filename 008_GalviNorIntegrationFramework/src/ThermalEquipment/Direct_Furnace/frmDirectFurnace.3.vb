@@ -72,7 +72,7 @@ Namespace ThermalEquipment.Direct_Furnace
                 Return mboolIsLoading
             End Get
             Set(value As Boolean)
-                mboolIsLoading = False
+                mboolIsLoading = value
             End Set
         End Property
 
