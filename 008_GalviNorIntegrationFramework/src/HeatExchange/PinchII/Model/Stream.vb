@@ -294,12 +294,11 @@ Namespace HeatExchange.PinchII.Model
             If Not RelativeSplitRatio = objStream.RelativeSplitRatio Then
                 Return False
             End If
-            ' An empty From or To on this instance matches any connector on the other stream. The
-            ' other stream's connector is only compared when this one is set.
-            If Not From.Equals(Guid.Empty) AndAlso Not From.Equals(objStream.From) Then
+            ' From and To must match exactly, an empty connector included.
+            If Not From.Equals(objStream.From) Then
                 Return False
             End If
-            If Not [To].Equals(Guid.Empty) AndAlso Not [To].Equals(objStream.To) Then
+            If Not [To].Equals(objStream.To) Then
                 Return False
             End If
             If Not StreamGroupId.Equals(objStream.StreamGroupId) Then
@@ -328,7 +327,7 @@ Namespace HeatExchange.PinchII.Model
             hashCode = hashCode Xor StreamGroupId.GetHashCode()
             hashCode = hashCode Xor RelativeSplitRatio.GetHashCode()
 
-            ' Empty connectors are left out, in line with the wildcard treatment in Equals.
+            ' Empty connectors are left out of the hash.
             If Not From.Equals(Guid.Empty) Then
                 hashCode = hashCode Xor From.GetHashCode()
             End If
