@@ -92,9 +92,9 @@ Public Class ExchangerColdToutRule
             End If
         End If
 
-        ' The network bound is only checked when the cold stream does not follow a splitting
+        ' The network bound is only checked when the cold stream does not precede a merging
         ' point.
-        If Not x.Network.FollowsSplittingPoint(x.ColdStream) Then
+        If Not x.Network.PrecedesMergingPoint(x.ColdStream) Then
             Dim minimalTempLimit As Temperature = x.Network.GetStreamToutBound(x.ColdStream.GUID)
             'If the matrix containes a minimum Delta T between those two streams, we can verify the limits of this stream
             'otherwise, we do not have access temperature limit, reaction stream for example

@@ -84,8 +84,8 @@ Public Class ExchangerHotToutRule
             End If
         End If
 
-        ' This check is guarded by PrecedesMergingPoint, whereas the other exchanger rules use
-        ' FollowsSplittingPoint.
+        ' This check is guarded by PrecedesMergingPoint, as in the cold outlet rule; the inlet
+        ' rules use FollowsSplittingPoint.
         If Not x.Network.PrecedesMergingPoint(x.HotStream) Then
             Dim minimalTempLimit As Temperature = x.Network.GetStreamToutBound(x.HotStream.GUID)
             'If the matrix containes a minimum Delta T between those two streams, we can verify the limits of this stream

@@ -260,8 +260,8 @@ Namespace HeatExchange.PinchII.Model.ValidationRules
                         End If
                     End If
                 End If
-                ' For a hot stream the outlet bound is skipped when the stream precedes a merging
-                ' point. The cold branch below keys on following a splitting point instead.
+                ' The outlet bound is skipped when the stream precedes a merging point, on the
+                ' hot side as on the cold side below.
                 If Not calculator.Network.PrecedesMergingPoint(calculator.ProcessStream) Then
                     Dim limit As Temperature = calculator.Network.GetStreamToutBound(calculator.ProcessStream.GUID)
                     If UnitUtil.AreValidNumbers(calculator.ProcessTout, limit) Then
@@ -299,7 +299,7 @@ Namespace HeatExchange.PinchII.Model.ValidationRules
                         End If
                     End If
                 End If
-                If Not calculator.Network.FollowsSplittingPoint(calculator.ProcessStream) Then
+                If Not calculator.Network.PrecedesMergingPoint(calculator.ProcessStream) Then
                     Dim limit As Temperature = calculator.Network.GetStreamToutBound(calculator.ProcessStream.GUID)
                     If UnitUtil.AreValidNumbers(calculator.ProcessTout, limit) Then
                         ' For a cold stream the outlet must not exceed the network bound.
