@@ -333,7 +333,8 @@ Public Class XYGraphsWrapper
         ' Entries made by the Initialize methods have no container, and for those this does
         ' nothing.
         If marrGraphInfo(CurveType).ClientContainer Is Nothing Then Exit Sub
-        For Each clientControl As Control In marrGraphInfo(CurveType).ClientContainer.Controls
+        For controlIndex As Integer = marrGraphInfo(CurveType).ClientContainer.Controls.Count - 1 To 0 Step -1
+            Dim clientControl As Control = marrGraphInfo(CurveType).ClientContainer.Controls(controlIndex)
             ' This is an exact type match, so controls of a type derived from Chart are left in
             ' place.
             If clientControl.GetType().Equals(GetType(Chart)) Then
