@@ -367,4 +367,25 @@ Public Class PinchIITests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Hiding the effluent in the targeting (IncludeEffluent off) rebuilds the list of exchangers
+    ''' taken into account; the exchangers themselves stay whole in the network.
+    ''' </summary>
+    <Fact>
+    Public Sub HidingTheEffluentKeepsTheExchangers()
+        Dim network = CreateOriginalNetwork("Design")
+        Dim h1 = NewStream("H1", 170, 60, 3), c1 = NewStream("C1", 20, 135, 2)
+        network.AddOrUpdateNetworkItem(h1)
+        network.AddOrUpdateNetworkItem(c1)
+        Dim exchanger As New Exchanger() With {.Name = "E1",
+            .From = DirectCast(network.FindStreamLabelConnectorByStream(Segment(network, h1).GUID), INetworkItem).GUID,
+            .To = DirectCast(network.FindStreamLabelConnectorByStream(Segment(network, c1).GUID), INetworkItem).GUID}
+        network.AddOrUpdateNetworkItem(exchanger)
+
+        network.TargetingTool.IncludeEffluent = False
+
+        Assert.True(network.NetworkItems.ContainsKey(exchanger.GUID))
+        Assert.NotNull(exchanger.Duty)
+    End Sub
+
 End Class
