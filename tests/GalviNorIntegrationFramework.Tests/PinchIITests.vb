@@ -388,4 +388,16 @@ Public Class PinchIITests
         Assert.NotNull(exchanger.Duty)
     End Sub
 
+    ''' <summary>
+    ''' A heat transfer coefficient of zero is refused like a negative one: the stream table shows
+    ''' the "must be positive" error.
+    ''' </summary>
+    <Fact>
+    Public Sub RefusesAZeroHeatTransferCoefficient()
+        Dim h1 = NewStream("H1", 170, 60, 3)
+        h1.Htc = New HeatTransferCoefficient(0, HeatTransferCoefficient.Unit.KiloWattSquareMetreCelsius)
+
+        Assert.NotEqual("", h1.Item("Htc"))
+    End Sub
+
 End Class
