@@ -621,6 +621,7 @@ Public Class frmStreamDiagnosis
 
 		frmDialog.ShowDialog()
 		RemoveHandler objCurve.RenameContainerName, AddressOf CType(frmDialog, Integration.Framework.BaseFramework.CustomControl.FinishDialogBox).RenameForm
+		frmDialog.Dispose()
 		objCurve = Nothing
 	End Sub
 
@@ -647,6 +648,7 @@ Public Class frmStreamDiagnosis
 		frmDialog.ShowDialog()
 
 		RemoveHandler objCurve.RenameContainerName, AddressOf CType(frmDialog, Integration.Framework.BaseFramework.CustomControl.FinishDialogBox).RenameForm
+		frmDialog.Dispose()
 		objCurve = Nothing
 	End Sub
 
