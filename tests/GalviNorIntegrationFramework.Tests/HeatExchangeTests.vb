@@ -147,4 +147,17 @@ Public Class HeatExchangeTests
         Return String.Concat(objParagraph.Elements.OfType(Of MigraDocCore.DocumentObjectModel.Text)().Select(Function(t) t.Content))
     End Function
 
+    ''' <summary>
+    ''' A heat-recovery stream read back from the project file: raising its first stage's outlet to 60 degC
+    ''' moves the hot utility's inlet to 60 degC.
+    ''' </summary>
+    <Fact>
+    Public Sub HeatRecoveryStreamReadBack_ChainsItsStagesAgain()
+        Dim objStream As HeatRecoveryStream = ProjectXml.RoundTrip(NewHeatRecoveryStream(New MainController().HeatRecoveryController))
+
+        SetOutlet(objStream.Exchangers.First.Value, 60)
+
+        Assert.Equal(60D, objStream.Exchangers.Last.Value.ColdSide.InitialTemperature.Value(Temperature.Unit.Celsius))
+    End Sub
+
 End Class
