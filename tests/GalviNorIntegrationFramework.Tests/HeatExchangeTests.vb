@@ -160,4 +160,23 @@ Public Class HeatExchangeTests
         Assert.Equal(60D, objStream.Exchangers.Last.Value.ColdSide.InitialTemperature.Value(Temperature.Unit.Celsius))
     End Sub
 
+    ''' <summary>
+    ''' Copying the whole project from the base case to the proposed case copies its process streams too.
+    ''' </summary>
+    <Fact>
+    Public Sub CopyProjectBaseToProposed_CopiesTheProcessStreams()
+        Dim objMain As New MainController()
+        objMain.ProcessStreamController.UpdateStream("S1", New ProcessStream("S1") With {
+            .FluidType = StreamType.enumStreamType.ProcessLiquid,
+            .InitialTemperature = New Temperature(20, Temperature.Unit.Celsius),
+            .FinalTemperature = New Temperature(80, Temperature.Unit.Celsius),
+            .FlowRate = New MassFlow(2, MassFlow.Unit.KiloPerSecond)}, False)
+
+        Using AnswerNextDialog(Sub(objForm As System.Windows.Forms.Form) objForm.DialogResult = System.Windows.Forms.DialogResult.Yes)
+            objMain.CopyProjectBaseToProposed()
+        End Using
+
+        Assert.NotNull(objMain.ProcessStreamController.GetStream("S1", True))
+    End Sub
+
 End Class
