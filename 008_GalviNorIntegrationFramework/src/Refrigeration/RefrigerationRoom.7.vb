@@ -40,9 +40,7 @@ Partial Public Class RefrigerationRoom
             ' Part one, calculate Mass flow rate
             S2 = RefrigerantProperties.Calculate(Compressor.Refrigerant, Gas.KnownProperties.Entropy, AverDischPress, S1, Gas.ThermoDynamicProperty.Enthalpy)
 
-            Results.H2S = RefrigerantProperties.Calculate(Compressor.Refrigerant, _
-            Gas.KnownProperties.Enthalpy, _
-            AverDischPress, S2, Gas.ThermoDynamicProperty.Entropy)
+            Results.H2S = S2
 
             ' Efficiency at load is a percentage, so 75 becomes 0.75.
             Dim ValueEff100 As Decimal = Compressor.Eff_Load.Value(SpecificConsumptionRefrigeration.Unit.BhpPerTR) / 100
