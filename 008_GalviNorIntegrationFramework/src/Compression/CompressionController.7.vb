@@ -415,12 +415,12 @@ Namespace Compression
                 If TypeOf dc Is TD.SandDock.TabbedDocument Then
                     If Me.ContainEquipment(dc.Text) Then
                         CType(dc, TD.SandDock.TabbedDocument).Show()
-                        Exit For
+                        Exit Sub
                     End If
                 End If
             Next
 
-            ' Also shows a compressor, or a cooling system when no compressor could be shown.
+            ' Otherwise shows a compressor, or a cooling system when no compressor could be shown.
             If Not Me.ShowRandomEquipement(BaseEquipmentType.COMPRESSORCOMPRESSEDAIR) Then
                 Me.ShowRandomEquipement(BaseEquipmentType.COOLINGSYSTEM)
             End If
