@@ -523,14 +523,14 @@ Namespace Boiler_Room
 
 
         ''' <summary>
-        ''' Exit For only leaves the tab loop, so the search by equipment type below still runs.
+        ''' An open tab of this module is brought forward; otherwise the first equipment by type is shown.
         ''' </summary>
         Public Overrides Sub ShowDefaultForm()
             For Each Doc As DockControl In mobjDockingManager.GetDockControls
                 If TypeOf Doc Is TabbedDocument Then
                     If ContainEquipment(Doc.Text) Then
                         Doc.Show()
-                        Exit For
+                        Exit Sub
                     End If
                 End If
             Next
