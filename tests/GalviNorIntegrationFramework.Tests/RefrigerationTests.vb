@@ -195,4 +195,21 @@ Public Class RefrigerationTests
         objController.ShowGlobalResults()
     End Sub
 
+    <Fact>
+    Public Sub CompressorSizedByItsMotor_TakesNinetyPercentOfItAtFullLoad()
+        ' R1 with liquid injection, its capacity found from its 100 hp motor (the motor at 90 % at full load): at its
+        ' 85 % average load the compressor takes 85 % of that.
+        Dim objController As RefrigerationController = NewRefrigeration()
+        Dim objCompressor As Compressor = CType(objController.GetEquipment("R1", False), Compressor)
+        objCompressor.CalculationMethod = Parser.CompressorEfficiencyCalculation.BasedOnMotorSize
+        objCompressor.Oil_Cooling = Parser.OilcoolingType.LiquidInjection
+        objCompressor.MotorSize = New ElectricPower(100D, ElectricPower.Unit.HorsePower)
+        objController.UpdateEquipment(objCompressor, False)
+
+        Dim objResults As CompressorResults = CompressorResultsOf(objController, "R1")
+        Assert.True(CType(objController.GetEquipment("R1", False), Compressor).CompressorCapacity.Value(CoolingLoad.Unit.TonRefrigeration) > 0D)
+        Dim decExpected As Decimal = 0.85D * 0.9D * 100D * 0.746D
+        Assert.InRange(objResults.CompressorPowerUsage, decExpected * 0.99D, decExpected * 1.01D)
+    End Sub
+
 End Class
