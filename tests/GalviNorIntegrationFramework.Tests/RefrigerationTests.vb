@@ -212,4 +212,29 @@ Public Class RefrigerationTests
         Assert.InRange(objResults.CompressorPowerUsage, decExpected * 0.99D, decExpected * 1.01D)
     End Sub
 
+    <Fact>
+    Public Sub HotOilGroupOfOneCompressor_CarriesOnlyItsOil()
+        ' R1 and R2 alike each give a hot oil stream: a group of R1's alone carries half the oil of a group of both.
+        Dim objController As RefrigerationController = NewRefrigeration()
+        Dim objSecond As New Compressor("R2")
+        objSecond.CondenserPressure = New Pressure(180D, Pressure.Unit.psiG)
+        objSecond.DischargeTemperature = New Temperature(70D, Temperature.Unit.Celsius)
+        objController.UpdateEquipment(objSecond, False)
+        CompressorResultsOf(objController, "R1")
+        CompressorResultsOf(objController, "R2")
+
+        Dim objOne As New Framework.HeatExchange.HeatExchanger.ExchangerList()
+        Dim objBoth As New Framework.HeatExchange.HeatExchanger.ExchangerList()
+        For Each objExchanger As Framework.HeatExchange.HeatExchanger.structExchanger In objController.GenerateHeatExchangers(False)
+            If objExchanger.SystemSelection = enumSystemSelection.HotOil Then
+                objBoth.Add(objExchanger)
+                If objExchanger.ExtractedEquipmentName = "R1" Then objOne.Add(objExchanger)
+            End If
+        Next
+        Assert.Equal(2, objBoth.Count)
+        Dim decBoth As Decimal = objController.CalculateGroupHotOil(objBoth, False).Duty
+        Assert.True(decBoth > 0D)
+        Assert.InRange(objController.CalculateGroupHotOil(objOne, False).Duty, decBoth * 0.45D, decBoth * 0.55D)
+    End Sub
+
 End Class
