@@ -237,4 +237,18 @@ Public Class RefrigerationTests
         Assert.InRange(objController.CalculateGroupHotOil(objOne, False).Duty, decBoth * 0.45D, decBoth * 0.55D)
     End Sub
 
+    <Fact>
+    Public Sub DesuperheaterTakenOffAnother_IsOfferedItAgain()
+        ' D1 sent into D2, then taken off it, as D1's form does: D1's list offers D2 again (and the listing ends).
+        Dim objController As RefrigerationController = NewRefrigeration()
+        objController.UpdateEquipment(New Desuperheater("D1"), False)
+        objController.UpdateEquipment(New Desuperheater("D2"), False)
+        objController.DesuperheaterLinkChanged("D1", "D2", True, False)
+        objController.DesuperheaterLinkChanged("D1", "D2", False, False)
+
+        Dim lstOffered As List(Of String) = Nothing
+        Assert.True(Task.Run(Sub() lstOffered = objController.GenerateAvailableDesuperheatersFor("D1", BaseEquipmentType.DESUPERHEATER, False)).Wait(10000))
+        Assert.Contains("D2", lstOffered)
+    End Sub
+
 End Class
