@@ -736,14 +736,13 @@ Namespace Refrigeration
         End Sub
 
         Public Overrides Function GetHashCode() As Integer
-            Dim intHash As Integer
             Dim intHashCode As Integer = marrList.GetHashCode()
 
             For Each objSubcooler As Subcooler In marrList
                 If objSubcooler IsNot Nothing Then intHashCode = intHashCode Xor objSubcooler.GetHashCode()
             Next
 
-            Return intHash
+            Return intHashCode
         End Function
 
     End Class
