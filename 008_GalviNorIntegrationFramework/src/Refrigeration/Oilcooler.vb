@@ -431,7 +431,7 @@ Namespace Refrigeration
                                 ' The ratio of the end differences must be positive for the
                                 ' logarithm to exist. Its logarithm must be non-zero, because
                                 ' equal end differences would make the division zero over zero.
-                                If ((mobjOilcoolerResults.T_final_oil - mobjOilcoolerResults.ToutProcessStream) <> 0 And
+                                If ((mobjOilcoolerResults.T_final_oil - mobjOilcoolerResults.TinProcessStream) <> 0 And
                                     Math.Log((mobjOilcoolerResults.Tdisch_rc - mobjOilcoolerResults.ToutProcessStream) / (mobjOilcoolerResults.T_final_oil - mobjOilcoolerResults.TinProcessStream)) <> 0 And
                                      (mobjOilcoolerResults.Tdisch_rc - mobjOilcoolerResults.ToutProcessStream) / (mobjOilcoolerResults.T_final_oil - mobjOilcoolerResults.TinProcessStream) > 0) Then
                                     ' (dT1 - dT2) / ln(dT1 / dT2). Example: discharge 80, process
