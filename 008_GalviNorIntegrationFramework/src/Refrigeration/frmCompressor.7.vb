@@ -155,7 +155,7 @@ Partial Public Class frmCompressor
             Exit Sub
         End If
         Dim SelectedUnit As Units.AUnit = CType(Me.UcCoolMotorSize.ComboBox1.SelectedItem, Units.AUnit)
-        If SelectedUnit Is Nothing Then SelectedUnit = Units.CoolingLoad.Unit.BaseUnit
+        If SelectedUnit Is Nothing Then SelectedUnit = Units.ElectricPower.Unit.BaseUnit
 
         'update unit manager
         mobjRefrigerationController.UnitManager.SetUnitFor(BaseEquipmentType.COMPRESSORREFRIGERATION, enumCompressor.MotorSize, SelectedUnit)
