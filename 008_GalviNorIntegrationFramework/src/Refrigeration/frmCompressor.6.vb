@@ -386,7 +386,7 @@ Namespace Refrigeration
             If mboolIsDisplayingInProposed Then Exit Sub
             Dim udtNewUnit As AUnit = Nothing
             If ucCoolCondenserSubcooling.ComboBox1.SelectedItem IsNot Nothing Then udtNewUnit = CType(ucCoolCondenserSubcooling.ComboBox1.SelectedItem, AUnit)
-            If udtNewUnit Is Nothing Then udtNewUnit = Temperature.Unit.BaseUnit
+            If udtNewUnit Is Nothing Then udtNewUnit = DeltaTemperature.Unit.BaseUnit
 
             mobjRefrigerationController.UnitManager.SetUnitFor(Integration.Framework.BaseFramework.BaseEquipmentType.COMPRESSORREFRIGERATION, 16, udtNewUnit)
 
@@ -412,7 +412,7 @@ Namespace Refrigeration
             If mboolIsDisplayingInProposed Then Exit Sub
             Dim udtNewUnit As AUnit = Nothing
             If ucCoolCondensingTemperature.ComboBox1.SelectedItem IsNot Nothing Then udtNewUnit = CType(ucCoolCondensingTemperature.ComboBox1.SelectedItem, AUnit)
-            If udtNewUnit Is Nothing Then udtNewUnit = DeltaTemperature.Unit.BaseUnit
+            If udtNewUnit Is Nothing Then udtNewUnit = Temperature.Unit.BaseUnit
 
             ' The unit is still recorded with the unit manager, so the choice applies even though
             ' no stored value is converted.
