@@ -251,4 +251,27 @@ Public Class RefrigerationTests
         Assert.Contains("D2", lstOffered)
     End Sub
 
+    <Fact>
+    Public Sub FirstDesuperheaterApproachEmptiedThenTypedAgain_TheSecondIsWorkedOutAgain()
+        Dim objController As RefrigerationController = NewRefrigeration()
+        objController.UpdateEquipment(New Desuperheater("D0") With {.CondenserName = "D1"}, False)
+        objController.UpdateEquipment(New Desuperheater("D1"), False)
+        objController.CompressorLinkChanged("R1", "D0", True, False)
+        objController.ValidateAll(New Stack(Of ValidationItem))
+        Dim decAvailable As Decimal = CType(Room(objController).CalculateEquipment("D1", BaseEquipmentType.DESUPERHEATER), DesuperheaterResults).EnergyAvailableFromRefrigerant.Value(HeatLoad.Unit.KiloWatt)
+        Assert.InRange(decAvailable, 1D, CompressorResultsOf(objController, "R1").EnergyAvailableFromRefrigerant)
+
+        ' As the form hands the first desuperheater back when its approach box is emptied, then when 5 is typed again;
+        ' the controller validates both cases after each change.
+        For Each objApproach As DeltaTemperature In {New DeltaTemperature(Decimal.MaxValue), New DeltaTemperature(5D, DeltaTemperature.Unit.Celsius)}
+            Dim objDesuperheater As New Desuperheater(CType(objController.GetEquipment("D0", False), Desuperheater), True)
+            objDesuperheater.DeltaTHX = objApproach
+            objController.UpdateEquipment(objDesuperheater, False)
+            objController.ValidateAll(New Stack(Of ValidationItem))
+        Next
+
+        Dim objResults As DesuperheaterResults = CType(Room(objController).CalculateEquipment("D1", BaseEquipmentType.DESUPERHEATER), DesuperheaterResults)
+        Assert.Equal(decAvailable, objResults.EnergyAvailableFromRefrigerant.Value(HeatLoad.Unit.KiloWatt), 3)
+    End Sub
+
 End Class
