@@ -274,4 +274,23 @@ Public Class RefrigerationTests
         Assert.Equal(decAvailable, objResults.EnergyAvailableFromRefrigerant.Value(HeatLoad.Unit.KiloWatt), 3)
     End Sub
 
+    <Fact>
+    Public Sub Lmtd_WithTheRefrigerantLeavingAtTheStreamOutletTemperature()
+        ' Counter-flow ends of 40 and 10 degC, the refrigerant (or the oil) leaving at the stream's outlet temperature:
+        ' (40 - 10) / ln 4, about 21.64 degC.
+        Dim decLmtd As Decimal = 30D / CDec(Math.Log(4))
+        Dim objDesuperheater As New Desuperheater("D1")
+        objDesuperheater.DesuperheaterResults = New DesuperheaterResults With {.Energy_condensing_desuperheater = 0D, .Energy = New HeatLoad(50D, HeatLoad.Unit.KiloWatt),
+                                                                               .Tin = 80D, .ToutStream = 40D, .Tout = 40D, .TinStream = 30D}
+        Assert.Equal(decLmtd, objDesuperheater.LMTD.Value(DeltaTemperature.Unit.Celsius), 3)
+
+        Dim objSubcooler As New Subcooler("S1")
+        objSubcooler.SubcoolerResults = New SubcoolerResults With {.Tin = 80D, .ToutStream = 40D, .Tout = 40D, .TinStream = 30D}
+        Assert.Equal(decLmtd, objSubcooler.LMTD.Value(DeltaTemperature.Unit.Celsius), 3)
+
+        Dim objOilcooler As New Oilcooler("O1")
+        objOilcooler.OilcoolerResults = New OilcoolerResults With {.Tdisch_rc = 80D, .ToutProcessStream = 40D, .T_final_oil = 40D, .TinProcessStream = 30D}
+        Assert.Equal(decLmtd, objOilcooler.LMTD.Value(DeltaTemperature.Unit.Celsius), 3)
+    End Sub
+
 End Class
