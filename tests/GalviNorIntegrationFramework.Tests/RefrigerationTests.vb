@@ -293,4 +293,21 @@ Public Class RefrigerationTests
         Assert.Equal(decLmtd, objOilcooler.LMTD.Value(DeltaTemperature.Unit.Celsius), 3)
     End Sub
 
+    <Fact>
+    Public Sub Co2EmissionUnitPicks_AreKeptForTheCompressorSuperchargerAndSummary()
+        Dim objController As RefrigerationController = NewRefrigeration()
+        Dim objManager As Framework.BaseFramework.Controller.AUnitManager = objController.UnitManager
+        Dim objDefault As AUnit = UnitUtil.SymbolToUnit(objController.MainController.DefaultUnitMassFlow.CurrentUnitSymbol, MassFlow.Unit.BaseUnit)
+        Assert.NotEqual(Of AUnit)(MassFlow.Unit.MetricTonPerYear, objDefault)
+
+        ' As the CO2 lines' unit buttons hand the pick to the unit manager (the emissions show in t/yr until then).
+        objManager.SetUnitFor(BaseEquipmentType.COMPRESSORREFRIGERATION, enumCompressor.Result_ElectricityCO2Emissions, objDefault)
+        objManager.SetUnitFor(BaseEquipmentType.SUPERCHARGER, enumSupercharger.HR_ElectricityCO2Emissions, objDefault)
+        objManager.SetUnitFor(BaseEquipmentType.RESULTS_SUMMARY, enumResultsSummary.ElectricityCO2Emissions, objDefault)
+
+        Assert.Equal(objDefault, objManager.GetUnitFor(BaseEquipmentType.COMPRESSORREFRIGERATION, enumCompressor.Result_ElectricityCO2Emissions))
+        Assert.Equal(objDefault, objManager.GetUnitFor(BaseEquipmentType.SUPERCHARGER, enumSupercharger.HR_ElectricityCO2Emissions))
+        Assert.Equal(objDefault, objManager.GetUnitFor(BaseEquipmentType.RESULTS_SUMMARY, enumResultsSummary.ElectricityCO2Emissions))
+    End Sub
+
 End Class
