@@ -52,10 +52,9 @@ Partial Public Class RefrigerationResultsBuilder
                 NodeEqui.DecimalPrecision = 1
                 NodeEqui.Unit = DefaultUnitCoolingLoad
                 Dim CompressorFinded As Boolean = False
-                ' Equipment is paired across the two cases by Name only. The same name must refer
-                ' to a Compressor in the proposed model, or the DirectCast throws
-                ' InvalidCastException.
-                If ModelProposed.Equipments.Contains(Compressor.Name) Then
+                ' Equipment is paired across the two cases by Name. If the proposed item with this
+                ' name is not a Compressor, the row keeps the missing marker.
+                If ModelProposed.Equipments.Contains(Compressor.Name) AndAlso TypeOf ModelProposed.Equipments.Find(Compressor.Name) Is Compressor Then
                     Dim CompressorPropose = DirectCast(ModelProposed.Equipments.Find(Compressor.Name), Compressor)
                     NodeEqui.Proposed = New CoolingLoad(CompressorPropose.Cooling_Load.Value(DefaultUnitCoolingLoad), DefaultUnitCoolingLoad)
                     NodeEqui.ProposedLinked = False
@@ -145,7 +144,7 @@ Partial Public Class RefrigerationResultsBuilder
                 NodeCOP.BaseLinked = False
                 NodeCOP.DecimalPrecision = 2
                 Dim CompressorFinded As Boolean = False
-                If ModelProposed.Equipments.Contains(Compressor.Name) Then
+                If ModelProposed.Equipments.Contains(Compressor.Name) AndAlso TypeOf ModelProposed.Equipments.Find(Compressor.Name) Is Compressor Then
                     Dim CompressorPropose = DirectCast(ModelProposed.Equipments.Find(Compressor.Name), Compressor)
                     CopProposed = CompressorPropose.SystemCOPWithSaving
                     NodeCOP.Proposed = UtilModule.FormatNumber(CopProposed, 2)
@@ -232,7 +231,7 @@ Partial Public Class RefrigerationResultsBuilder
                 NodeEqui.UnitsList = UnitsElectricPower
                 NodeEqui.DecimalPrecision = 1
                 Dim CompressorFinded As Boolean = False
-                If ModelProposed.Equipments.Contains(Compressor.Name) Then
+                If ModelProposed.Equipments.Contains(Compressor.Name) AndAlso TypeOf ModelProposed.Equipments.Find(Compressor.Name) Is Compressor Then
                     Dim CompressorPropose = DirectCast(ModelProposed.Equipments.Find(Compressor.Name), Compressor)
                     NodeEqui.Proposed = New ElectricPower(CompressorPropose.CompressorPowerUsageWithSaving.Value(DefaultUnitElectricPower), DefaultUnitElectricPower)
 
@@ -290,9 +289,9 @@ Partial Public Class RefrigerationResultsBuilder
                 NodeEqui.UnitsList = UnitsElectricPower
                 NodeEqui.DecimalPrecision = 1
                 Dim CompressorFinded As Boolean = False
-                ' The name lookup covers all proposed equipment. A proposed Compressor with the
-                ' same name as this Supercharger would make the DirectCast throw.
-                If ModelProposed.Equipments.Contains(Supercharger.Name) Then
+                ' The name lookup covers all proposed equipment. A proposed item of another type
+                ' with the same name as this Supercharger leaves the missing marker.
+                If ModelProposed.Equipments.Contains(Supercharger.Name) AndAlso TypeOf ModelProposed.Equipments.Find(Supercharger.Name) Is Supercharger Then
                     Dim CompressorPropose = DirectCast(ModelProposed.Equipments.Find(Supercharger.Name), Supercharger)
                     NodeEqui.Proposed = New ElectricPower(CompressorPropose.PowerUsageWithoutMotorEfficiency.Value(DefaultUnitElectricPower), DefaultUnitElectricPower)
 

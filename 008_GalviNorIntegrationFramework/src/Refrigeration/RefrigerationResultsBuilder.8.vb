@@ -77,9 +77,9 @@ Namespace Refrigeration
 
                     Dim pSuperchargerProposedFound As Boolean = False
 
-                    ' A name match is taken as a type match. If the proposed equipment with this
-                    ' name is not a Compressor, the CType below throws InvalidCastException.
-                    If ModelProposed.Equipments.Contains(pCompressorBase.Name) Then
+                    ' A name match counts only if the proposed equipment with this name is also a
+                    ' Compressor; otherwise the proposed side is marked missing below.
+                    If ModelProposed.Equipments.Contains(pCompressorBase.Name) AndAlso TypeOf ModelProposed.Equipments.Find(pCompressorBase.Name) Is Compressor Then
 
                         Dim pCompressorProposed As Compressor = CType(ModelProposed.Equipments.Find(pCompressorBase.Name), Compressor)
 
@@ -168,9 +168,8 @@ Namespace Refrigeration
 
                     Dim pSuperchargerProposedFound As Boolean = False
 
-                    ' As with compressors, a name match must also be a Supercharger, or the CType
-                    ' below throws.
-                    If ModelProposed.Equipments.Contains(pSuperchargerBase.Name) Then
+                    ' As with compressors, a name match counts only if it is also a Supercharger.
+                    If ModelProposed.Equipments.Contains(pSuperchargerBase.Name) AndAlso TypeOf ModelProposed.Equipments.Find(pSuperchargerBase.Name) Is Supercharger Then
 
                         Dim pSuperchargerProposed As Supercharger = CType(ModelProposed.Equipments.Find(pSuperchargerBase.Name), Supercharger)
 
@@ -295,7 +294,7 @@ Namespace Refrigeration
                     Dim pCompressorProposedFound As Boolean = False
 
                     ' Only when both designs have this compressor is a real difference computed.
-                    If ModelProposed.Equipments.Contains(pCompressorBase.Name) Then
+                    If ModelProposed.Equipments.Contains(pCompressorBase.Name) AndAlso TypeOf ModelProposed.Equipments.Find(pCompressorBase.Name) Is Compressor Then
 
                         Dim pCompressorProposed As Compressor = CType(ModelProposed.Equipments.Find(pCompressorBase.Name), Compressor)
 
@@ -390,9 +389,8 @@ Namespace Refrigeration
 
                     Dim pSuperchargerProposedFound As Boolean = False
 
-                    ' As with compressors, a name match must also be a Supercharger, or the CType
-                    ' below throws.
-                    If ModelProposed.Equipments.Contains(pSuperchargerBase.Name) Then
+                    ' As with compressors, a name match counts only if it is also a Supercharger.
+                    If ModelProposed.Equipments.Contains(pSuperchargerBase.Name) AndAlso TypeOf ModelProposed.Equipments.Find(pSuperchargerBase.Name) Is Supercharger Then
 
                         Dim pSuperchargerProposed As Supercharger = CType(ModelProposed.Equipments.Find(pSuperchargerBase.Name), Supercharger)
 

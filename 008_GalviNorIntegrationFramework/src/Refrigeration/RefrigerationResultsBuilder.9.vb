@@ -71,10 +71,10 @@ Namespace Refrigeration
                     ' Reset for each equipment, so a match found for an earlier item does not
                     ' carry over to this one.
                     exist = False
-                    ' Equipment is matched across designs by name only. The proposed item with
-                    ' this name must also be a Desuperheater, or the CType below throws
-                    ' InvalidCastException. The same holds for the other three groups.
-                    If ModelProposed.Equipments.Contains(obj.Name) Then
+                    ' Equipment is matched across designs by name. A proposed item with this name
+                    ' that is not a Desuperheater leaves the proposed side undefined, as in the
+                    ' other three groups.
+                    If ModelProposed.Equipments.Contains(obj.Name) AndAlso TypeOf ModelProposed.Equipments.Find(obj.Name) Is Desuperheater Then
                         Dim objProposed = CType(ModelProposed.Equipments.Find(obj.Name), Desuperheater)
                         baseLine.Proposed = New HeatLoad(objProposed.HeatRecovery.Value(unit), unit)
                         baseLine.ProposedLinked = False
@@ -133,7 +133,7 @@ Namespace Refrigeration
                     baseLine.Unit = unit
 
                     exist = False
-                    If ModelProposed.Equipments.Contains(obj.Name) Then
+                    If ModelProposed.Equipments.Contains(obj.Name) AndAlso TypeOf ModelProposed.Equipments.Find(obj.Name) Is Oilcooler Then
                         Dim objProposed = CType(ModelProposed.Equipments.Find(obj.Name), Oilcooler)
                         baseLine.Proposed = New HeatLoad(objProposed.HeatRecovery.Value(unit), unit)
                         baseLine.ProposedLinked = False
@@ -184,7 +184,7 @@ Namespace Refrigeration
                     baseLine.Unit = unit
 
                     exist = False
-                    If ModelProposed.Equipments.Contains(obj.Name) Then
+                    If ModelProposed.Equipments.Contains(obj.Name) AndAlso TypeOf ModelProposed.Equipments.Find(obj.Name) Is Subcooler Then
                         Dim objProposed = CType(ModelProposed.Equipments.Find(obj.Name), Subcooler)
                         baseLine.Proposed = New HeatLoad(objProposed.HeatRecovery.Value(unit), unit)
                         baseLine.ProposedLinked = False
@@ -235,7 +235,7 @@ Namespace Refrigeration
                     baseLine.Unit = unit
 
                     exist = False
-                    If ModelProposed.Equipments.Contains(obj.Name) Then
+                    If ModelProposed.Equipments.Contains(obj.Name) AndAlso TypeOf ModelProposed.Equipments.Find(obj.Name) Is Supercharger Then
                         Dim objProposed = CType(ModelProposed.Equipments.Find(obj.Name), Supercharger)
                         baseLine.Proposed = New HeatLoad(objProposed.HeatRecovery.Value(unit), unit)
                         baseLine.ProposedLinked = False
