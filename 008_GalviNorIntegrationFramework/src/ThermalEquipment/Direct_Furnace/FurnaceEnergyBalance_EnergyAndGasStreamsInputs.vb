@@ -104,8 +104,8 @@ Namespace ThermalEquipment.Direct_Furnace
 
 #Region "Methods"
         ''' <summary>
-        ''' Fills every field from the furnace settings. Use a new instance for each call, because
-        ''' the burner sums are only added to.
+        ''' Fills every field from the furnace settings. The burner sums start from zero on every
+        ''' call.
         ''' </summary>
         Public Sub FurnaceEnergyBalance_EnergyAndGasStreamsInputsCalcs(ByVal Furnace As IDirectFurnace, ByVal FurnaceMassBalance As FurnaceMassBalance)
             Dim oFuelProperties As Fuel.FuelProperties = Fuel.FuelProperties.Reset
@@ -158,6 +158,8 @@ Namespace ThermalEquipment.Direct_Furnace
 
 
             If Furnace.IsUsingFossilFuels Then
+                mdecFossilFuelPower_Sum = 0
+                mdecOxidizerEnthalpy_Sum = 0
                 For Each profBurner As IBurnerInformation In Furnace.Burners
                     ' Validation runs before the IsValid test. Burners that fail it add nothing to
                     ' either sum.
