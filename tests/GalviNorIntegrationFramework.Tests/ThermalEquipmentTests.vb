@@ -123,4 +123,21 @@ Public Class ThermalEquipmentTests
         objController.ShowEquipment("E1")
     End Sub
 
+    <Fact>
+    Public Sub ElectricFurnace_TotalLossesCountTheWalls()
+        Dim objController As ThermalEquipmentController = Nothing
+        Dim objFurnace As DirectFurnace = NewFurnace(objController)
+        ' The same furnace heated by 40 MW of electricity instead of its burner.
+        objFurnace.Burners.Clear()
+        objFurnace.ElectricRatedPower = New HeatLoad(40000D, HeatLoad.Unit.KiloWatt)
+        objFurnace.ElectricRatedPowerPercentage = 100D
+        objFurnace.ValidateEquipment("")
+        BaseModel(objController).UpdateEquipment(objFurnace)
+
+        Dim objLosses As structDirectFurnaceLossesResults = CType(BaseModel(objController).Room, ThermalEquipmentRoom).DirectFurnaceCalculateLossesResults(objFurnace)
+
+        Assert.True(objLosses.TotalRadiationLosses.Value(HeatLoad.Unit.KiloWatt) > 0D)
+        Assert.True(objLosses.TotalLosses.Value(HeatLoad.Unit.KiloWatt) >= objLosses.TotalRadiationLosses.Value(HeatLoad.Unit.KiloWatt))
+    End Sub
+
 End Class
