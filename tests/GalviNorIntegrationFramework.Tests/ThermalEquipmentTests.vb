@@ -140,4 +140,19 @@ Public Class ThermalEquipmentTests
         Assert.True(objLosses.TotalLosses.Value(HeatLoad.Unit.KiloWatt) >= objLosses.TotalRadiationLosses.Value(HeatLoad.Unit.KiloWatt))
     End Sub
 
+    <Fact>
+    Public Sub ProposedBurnerRatedAtZero_GetsNoLoadPercentage()
+        Dim objController As ThermalEquipmentController = Nothing
+        Dim objFurnace As DirectFurnace = NewFurnace(objController)
+        ' The proposed furnace's only burner is rated at 0 kW, so nothing of the base energy is covered.
+        Dim objProposed As New DirectFurnace(objFurnace)
+        objProposed.Burners(0).RatedPower = New HeatLoad(0D, HeatLoad.Unit.KiloWatt)
+        objProposed.ValidateEquipment("")
+
+        Dim objCalculator As New FurnaceCombustionFlowrateCalculation(objController.HeatRecoveryTunnel)
+        objCalculator.UpdatePowerRatingPercentage(objFurnace, objProposed)
+
+        Assert.Equal(0D, objProposed.Burners(0).RatedPowerPercentage)
+    End Sub
+
 End Class
