@@ -123,7 +123,6 @@ Namespace HeatExchange.PinchII.Model
 
             Dim sw As New Stopwatch()
             Dim updatingSuspended As Boolean = False
-            Dim balancingSuspended As Boolean = False
 
 
             Try
@@ -344,7 +343,6 @@ Namespace HeatExchange.PinchII.Model
                 ' from the 4 Dictionaries generated
                 '  Into the network
                 _CurrentNetwork.NetworkBalancingTool.Suspend()
-                balancingSuspended = True
                 ' All unknowns are cleared first so each stream below recalculates only pressure.
                 ' The unknowns for the final balance are set afterwards.
                 For Each Unknowncalculator As UnitUnknownCalculator In _CurrentNetwork.UnknownsCalculators
@@ -498,7 +496,6 @@ Namespace HeatExchange.PinchII.Model
                 _CurrentNetwork.NetworkBalancingTool.RecalculateUnknownCalculators()
 
                 _CurrentNetwork.NetworkBalancingTool.Restart()
-                balancingSuspended = False
                 For Each item In _CurrentNetwork.NetworkItems.Values
                     If TypeOf item Is Exchanger Then
                         Dim exchItem As Exchanger = TryCast(item, Exchanger)
@@ -574,7 +571,7 @@ Namespace HeatExchange.PinchII.Model
 
                 _WorkSpace = Nothing
 
-                If balancingSuspended Then _CurrentNetwork.NetworkBalancingTool.Restart()
+                ' RestartUpdating restarts every network tool, the balancing tool among them.
                 If updatingSuspended Then _CurrentNetwork.RestartUpdating()
             End Try
         End Sub
