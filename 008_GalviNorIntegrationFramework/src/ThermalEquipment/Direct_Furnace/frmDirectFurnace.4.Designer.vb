@@ -347,7 +347,7 @@ Partial Class frmDirectFurnace
         '
         Me.UcCoolWallsTotalAverageSurfaceUnit.ColorTheme = GalviNor.Util.Form.ColorThemeType.Orange
         Me.UcCoolWallsTotalAverageSurfaceUnit.ConserveDefaultValue = False
-        Me.UcCoolWallsTotalAverageSurfaceUnit.DefaultValue = "kg/s"
+        Me.UcCoolWallsTotalAverageSurfaceUnit.DefaultValue = "m²"
         Me.UcCoolWallsTotalAverageSurfaceUnit.IgnoreComboBox = False
         Me.UcCoolWallsTotalAverageSurfaceUnit.Location = New System.Drawing.Point(324, 0)
         Me.UcCoolWallsTotalAverageSurfaceUnit.MaximumSize = New System.Drawing.Size(0, 21)
