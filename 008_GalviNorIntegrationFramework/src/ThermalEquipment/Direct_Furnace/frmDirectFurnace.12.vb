@@ -375,6 +375,9 @@ Namespace ThermalEquipment.Direct_Furnace
         Private Sub ValidateBaseFuel1Information()
             UcFossilFuel1.ValidateBase()
         End Sub
+        Private Sub ValidateProposedFuel1Information()
+            UcFossilFuel1.ValidateProposed()
+        End Sub
         Private Sub ValidateBaseFuel2Information()
             UcFossilFuel2.ValidateBase()
         End Sub

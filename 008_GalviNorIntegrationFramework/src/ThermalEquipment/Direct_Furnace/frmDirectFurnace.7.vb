@@ -210,6 +210,7 @@ Partial Public Class frmDirectFurnace
 		If mobjProposedDirectFurnace Is Nothing Then Exit Sub
 
 		If mobjProposedDirectFurnace.Burners.Count > 0 Then
+			ValidateProposedFuel1Information()
 		End If
 		If mobjProposedDirectFurnace.Burners.Count > 1 Then ValidateProposedFuel2Information()
 		If mobjProposedDirectFurnace.Burners.Count > 2 Then ValidateProposedFuel3Information()
