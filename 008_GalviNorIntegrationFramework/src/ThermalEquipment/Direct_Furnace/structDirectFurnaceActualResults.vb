@@ -55,8 +55,8 @@ Public Structure structDirectFurnaceActualResults
     Public IsRichFuelMixture As List(Of Boolean)
 
     ''' <summary>
-    ''' Use this rather than New. New leaves both lists as Nothing, and Equals reads
-    ''' OpeningLosses.Count and calls IsRichFuelMixture.Equals, so either one being Nothing throws.
+    ''' Use this rather than New. New leaves both lists as Nothing, and Equals reads the
+    ''' OpeningLosses and IsRichFuelMixture elements, so either one being Nothing throws.
     ''' Every quantity starts at zero and every flag at False.
     ''' </summary>
     Public Shared Function Reset() As structDirectFurnaceActualResults
@@ -133,6 +133,7 @@ Public Structure structDirectFurnaceActualResults
         If Not Me.ElectricityConsumption.Equals(Value.ElectricityConsumption) Then Return False
         If Not Me.EmissionCO2.Equals(Value.EmissionCO2) Then Return False
         If Not Me.EmissionCO2PerTonOfProduct.Equals(Value.EmissionCO2PerTonOfProduct) Then Return False
+        If Not Me.EnergyAvailableInFluegas.Equals(Value.EnergyAvailableInFluegas) Then Return False
         ' Decimal fields compare by numeric value, so for example 0.5 and 0.50 count as equal.
         If Not Me.FluegasAbsoluteHumidity.Equals(Value.FluegasAbsoluteHumidity) Then Return False
         If Not Me.FluegasDewpoint.Equals(Value.FluegasDewpoint) Then Return False
@@ -159,8 +160,14 @@ Public Structure structDirectFurnaceActualResults
         If Not Me.SteamConsumption.Equals(Value.SteamConsumption) Then Return False
         If Not Me.OpeningLossesTotal.Equals(Value.OpeningLossesTotal) Then Return False
         If Not Me.OpeningLosses.Count.Equals(Value.OpeningLosses.Count) Then Return False
+        For i As Integer = 0 To Me.OpeningLosses.Count - 1
+            If Not Me.OpeningLosses(i).Equals(Value.OpeningLosses(i)) Then Return False
+        Next
         If Not Me.IsFluegasConcentrationInconsistent.Equals(Value.IsFluegasConcentrationInconsistent) Then Return False
-        If Not Me.IsRichFuelMixture.Equals(Value.IsRichFuelMixture) Then Return False
+        If Not Me.IsRichFuelMixture.Count.Equals(Value.IsRichFuelMixture.Count) Then Return False
+        For i As Integer = 0 To Me.IsRichFuelMixture.Count - 1
+            If Not Me.IsRichFuelMixture(i).Equals(Value.IsRichFuelMixture(i)) Then Return False
+        Next
         Return True
     End Function
 End Structure
