@@ -51,13 +51,21 @@ Public Structure structDirectFurnaceLossesResults
         If Not Me.LossesFromH2.Equals(Value.LossesFromH2) Then Return False
         If Not Me.HeatLossesFromFlueGases.Equals(Value.HeatLossesFromFlueGases) Then Return False
         If Not Me.TotalLossesOpenings.Equals(Value.TotalLossesOpenings) Then Return False
-        If Not Me.LosseOpening.Equals(Value.LosseOpening) Then Return False
+        If Not ListsEqual(Me.LosseOpening, Value.LosseOpening) Then Return False
         If Not Me.TotalRadiationLosses.Equals(Value.TotalRadiationLosses) Then Return False
         If Not Me.TotalCoolingCircuitLosses.Equals(Value.TotalCoolingCircuitLosses) Then Return False
-        If Not Me.LossesCoolingCircuits.Equals(Value.LossesCoolingCircuits) Then Return False
+        If Not ListsEqual(Me.LossesCoolingCircuits, Value.LossesCoolingCircuits) Then Return False
         If Not Me.TotalLosses.Equals(Value.TotalLosses) Then Return False
         If Not Me.PercentageCO2.Equals(Value.PercentageCO2) Then Return False
         If Not Me.PercentageH2O.Equals(Value.PercentageH2O) Then Return False
+        Return True
+    End Function
+
+    Private Shared Function ListsEqual(ByVal A As List(Of HeatLoad), ByVal B As List(Of HeatLoad)) As Boolean
+        If B Is Nothing OrElse A.Count <> B.Count Then Return False
+        For i As Integer = 0 To A.Count - 1
+            If Not A(i).Equals(B(i)) Then Return False
+        Next
         Return True
     End Function
 
