@@ -254,9 +254,9 @@ Namespace ThermalEquipment.Direct_Furnace
             AddHandler txtProposedTemperature.Validating, AddressOf ProposedEquipmentChanged
             AddHandler txtProposedHumidity.Validating, AddressOf ProposedEquipmentChanged
             AddHandler txtProposedCp.Validating, AddressOf ProposedEquipmentChanged
-            AddHandler txtProposedMaterialReactingPercentage.Validating, AddressOf ProposedEquipmentChanged
             ' This field goes to the Cbo handler, unlike the other proposed text boxes.
-            AddHandler txtProposedEnergyReactingMaterial.Validating, AddressOf ProposedCboEquipmentChanged
+            AddHandler txtProposedMaterialReactingPercentage.Validating, AddressOf ProposedCboEquipmentChanged
+            AddHandler txtProposedEnergyReactingMaterial.Validating, AddressOf ProposedEquipmentChanged
             AddHandler txtProposedPercentageFoundInEndProduct.Validating, AddressOf ProposedEquipmentChanged
             AddHandler txtProposedCOReleased.Validating, AddressOf ProposedEquipmentChanged
             AddHandler txtProposedCO2Released.Validating, AddressOf ProposedEquipmentChanged
