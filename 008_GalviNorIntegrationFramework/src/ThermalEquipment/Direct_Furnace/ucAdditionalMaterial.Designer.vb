@@ -1050,7 +1050,7 @@ Partial Class ucAdditionalMaterial
 	'
 	Me.UcCoolFusingLatentHeat.ColorTheme = GalviNor.Util.Form.ColorThemeType.Standard
 	Me.UcCoolFusingLatentHeat.ConserveDefaultValue = false
-	Me.UcCoolFusingLatentHeat.DefaultValue = "t/h"
+	Me.UcCoolFusingLatentHeat.DefaultValue = "kJ/kg"
 	Me.UcCoolFusingLatentHeat.IgnoreComboBox = false
 	Me.UcCoolFusingLatentHeat.Location = New System.Drawing.Point(307, 0)
 	Me.UcCoolFusingLatentHeat.MaximumSize = New System.Drawing.Size(0, 21)
