@@ -586,7 +586,7 @@ Public Class ucBurnerInfo
             Me.txtBaseFuel1MassRatio.Text = FormatNumber(mobjBaseFuelInfo.MassRatio, 2, Nothing)
             Me.txtBaseFuel1RatedPowerPercentage.Text = FormatNumber(mobjBaseFuelInfo.RatedPowerPercentage, 2, Nothing)
             Me.txtBaseFuel1Temperature.Text = FormatNumber(mobjBaseFuelInfo.FuelTemperature.Value(objUnit), 0, Nothing)
-            Me.cboBaseFuel1Type.SelectedItem = mobjBaseFuelInfo.Fuel.Properties
+            Me.cboBaseFuel1Type.SelectedItem = mobjBaseFuelInfo.Fuel.Name
         End If
         mboolIsLoading = False
     End Sub
