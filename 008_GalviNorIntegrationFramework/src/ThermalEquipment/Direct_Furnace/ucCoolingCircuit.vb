@@ -527,7 +527,7 @@ Public Class ucCoolingCircuit
             If objCurrentTOUnit Is Nothing Then objCurrentTOUnit = Temperature.Unit.BaseUnit
             ' The stored quantity is shown converted into the current display unit. Changing the
             ' unit re-displays the same quantity; it does not alter the stored value.
-            Me.txtBaseCoolingCircuit1Flowrate.Text = UtilModule.FormatNumber(mobjBaseCoolingCircuit.Flowrate.Value(objCurrentUnit), 0)
+            Me.txtBaseCoolingCircuit1Flowrate.Text = UtilModule.FormatNumber(mobjBaseCoolingCircuit.Flowrate.Value(objCurrentUnit), 2)
             Me.txtBaseCoolingCircuit1TemperatureIn.Text = UtilModule.FormatNumber(mobjBaseCoolingCircuit.TemperatureIn.Value(objCurrentTUnit), 0)
             Me.txtBaseCoolingCircuit1TemperatureOut.Text = UtilModule.FormatNumber(mobjBaseCoolingCircuit.TemperatureOut.Value(objCurrentTOUnit), 0)
 
@@ -566,7 +566,7 @@ Public Class ucCoolingCircuit
             If objCurrentTOUnit Is Nothing Then objCurrentTOUnit = Temperature.Unit.BaseUnit
             ' The stored quantities are converted into the display units currently saved in the
             ' unit manager.
-            Me.txtProposedCoolingCircuit1Flowrate.Text = UtilModule.FormatNumber(mobjProposedCoolingCircuit.Flowrate.Value(objCurrentUnit), 0)
+            Me.txtProposedCoolingCircuit1Flowrate.Text = UtilModule.FormatNumber(mobjProposedCoolingCircuit.Flowrate.Value(objCurrentUnit), 2)
             Me.txtProposedCoolingCircuit1TemperatureIn.Text = UtilModule.FormatNumber(mobjProposedCoolingCircuit.TemperatureIn.Value(objCurrentTUnit), 0)
             Me.txtProposedCoolingCircuit1TemperatureOut.Text = UtilModule.FormatNumber(mobjProposedCoolingCircuit.TemperatureOut.Value(objCurrentTOUnit), 0)
 
