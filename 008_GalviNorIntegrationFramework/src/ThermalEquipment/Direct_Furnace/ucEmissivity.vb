@@ -269,7 +269,7 @@ Public Class ucEmissivity
         ' values stay as they are.
         If mobjController Is Nothing OrElse Not mboolBaseEnabled Then
             txtBaseWallsConvectionCoefficient.Text = ""
-            cboBaseMaterial.SelectedValue = ""
+            cboBaseMaterial.SelectedIndex = -1
             txtBaseWallsEmissivity.Text = ""
             mboolIsLoading = False
         Else
@@ -288,7 +288,7 @@ Public Class ucEmissivity
         txtProposedWallsConvectionCoefficient.Visible = mboolShowConvectionCoefficient
         If mobjController Is Nothing OrElse Not mboolProposedEnabled Then
             txtProposedWallsConvectionCoefficient.Text = ""
-            cboProposedMaterial.SelectedValue = ""
+            cboProposedMaterial.SelectedIndex = -1
             txtProposedWallsEmissivity.Text = ""
             mboolIsLoading = False
         Else
