@@ -340,7 +340,7 @@ Partial Class ucOpening
         '
         Me.UcCoolOpening1Surface.ColorTheme = GalviNor.Util.Form.ColorThemeType.ControlPaintDark
         Me.UcCoolOpening1Surface.ConserveDefaultValue = False
-        Me.UcCoolOpening1Surface.DefaultValue = "kg/s"
+        Me.UcCoolOpening1Surface.DefaultValue = "m2"
         Me.UcCoolOpening1Surface.IgnoreComboBox = False
         Me.UcCoolOpening1Surface.Location = New System.Drawing.Point(322, -1)
         Me.UcCoolOpening1Surface.MaximumSize = New System.Drawing.Size(0, 21)
