@@ -481,7 +481,7 @@ Public Class ucOpening
     ''' Writes all five base boxes, not only the sender, then reports the whole base opening.
     ''' </summary>
     Private Sub BaseEquipmentChanged(ByVal sender As Object, ByVal e As EventArgs)
-        If (mboolIsLoading) Then Return
+        If (mboolIsLoading) OrElse mobjBaseOpening Is Nothing Then Return
 
         ValidateBase()
         Dim objArg As OpeningUpdateArgs = New OpeningUpdateArgs(mobjBaseOpening, False)
@@ -492,7 +492,7 @@ Public Class ucOpening
     ''' opening.
     ''' </summary>
     Private Sub ProposedEquipmentChanged(ByVal sender As Object, ByVal e As EventArgs)
-        If (mboolIsLoading) Then Return
+        If (mboolIsLoading) OrElse mobjProposedOpening Is Nothing Then Return
 
         ValidateProposed()
         Dim objArg As OpeningUpdateArgs = New OpeningUpdateArgs(mobjProposedOpening, True)
