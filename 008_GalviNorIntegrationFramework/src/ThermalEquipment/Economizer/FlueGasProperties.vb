@@ -32,7 +32,7 @@ Namespace ThermalEquipment.Economizer
         HashCode = Me.Temperature.GetHashCode()
         HashCode = HashCode Xor System.Convert.ToInt32(Me.Humidity Mod System.Int32.MaxValue)
         HashCode = HashCode Xor Me.Flow1.GetHashCode()
-        Return GetHashCode
+        Return HashCode
     End Function
 
     ''' <summary>
