@@ -223,9 +223,9 @@ Namespace ThermalEquipment
                 End If
 
             Next
-            ' The total row always comes last and reads both results structs, whichever side has
-            ' openings.
-            objLine = New InputLine(ResourcesUtil.GetString("Chaleur perdue par les ouvertures"), objUnit.Symbol, GalviNor.Util.FormatNumber((BaseResults.TotalLossesOpenings.Value(objUnit)), 1), GalviNor.Util.FormatNumber((ProposedResults.TotalLossesOpenings.Value(objUnit)), 1))
+            ' The total row always comes last and reads the results struct of each side whose
+            ' furnace exists; a missing side's column stays blank.
+            objLine = New InputLine(ResourcesUtil.GetString("Chaleur perdue par les ouvertures"), objUnit.Symbol, If(Base Is Nothing, "", GalviNor.Util.FormatNumber((BaseResults.TotalLossesOpenings.Value(objUnit)), 1)), If(Proposed Is Nothing, "", GalviNor.Util.FormatNumber((ProposedResults.TotalLossesOpenings.Value(objUnit)), 1)))
             objList.Add(objLine)
 
             If objList.Count > 0 Then Document = ReportUtil.BuildTable_Input(Document, objList)
@@ -301,9 +301,9 @@ Namespace ThermalEquipment
                 For Each obj As BaseEquipment In objModel.Equipments.Filter(AddressOf FurnaceEconomizer.IsFilter)
                     Dim Economizer2 As IFurnaceEconomizer = CType(obj, IFurnaceEconomizer)
                     If Economizer2.NextEconomizer.Equals(Economizer.Name) Then
-                        ' Only the first economizer whose NextEconomizer matches is followed, and
-                        ' its answer is returned as is; any later matches are not examined.
-                        Return IsEconomizerLinkedToAtLeastOneFurnace(Economizer2, IsProposed)
+                        ' Every economizer whose NextEconomizer matches is followed until one of
+                        ' them is found to be linked.
+                        If IsEconomizerLinkedToAtLeastOneFurnace(Economizer2, IsProposed) Then Return True
                     End If
                 Next
                 Return False
