@@ -156,6 +156,7 @@ Partial Public Class ThermalEquipmentController
         ' Base furnaces use cache key False and proposed furnaces use True, so the two scenarios
         ' never share cached results. Hashtable.Add throws on a repeated key, so two furnaces with
         ' the same Name in one model make this method throw.
+        If mobjModelBase IsNot Nothing Then
         For Each furnace As IDirectFurnace In mobjModelBase.Equipments.Filter(AddressOf DirectFurnace.IsFilter)
             ' The mass balance must come first, because every later step in this loop takes ffmb2
             ' as input.
@@ -202,9 +203,11 @@ Partial Public Class ThermalEquipmentController
             furnacelossesValues.Furnace_Losses_FlueGasLosses_Calcs(furnace, ffmb2, cmingredient2)
             lossesBase.Add(furnace.Name, furnacelossesValues)
         Next
+        End If
 
         ' Same steps as the base loop, keyed True for the proposed scenario; both loops must stay
         ' in step so that each Generate call below gets matching base and proposed tables.
+        If mobjModelProposed IsNot Nothing Then
         For Each furnace As IDirectFurnace In mobjModelProposed.Equipments.Filter(AddressOf DirectFurnace.IsFilter)
             Dim ffmb2 = New FurnaceMassBalance
             If (FurnaceMassBalance.IsInCache(furnace, True)) Then
@@ -246,6 +249,7 @@ Partial Public Class ThermalEquipmentController
             furnacelossesValues.Furnace_Losses_FlueGasLosses_Calcs(furnace, ffmb2, cmingredient2)
             losses.Add(furnace.Name, furnacelossesValues)
         Next
+        End If
 
         ' The order of these assignments does not set the report order;
         ' ResultsSummaryGenerateReport decides that.
