@@ -60,7 +60,7 @@ Namespace ThermalEquipment
                         HeatRecoveryTunnel.DeleteStream(String.Concat(objEquipement.Name, ResourcesUtil.GetString(STR_STREAM_COMBUSTION_AIR)), True, False)
                         RaiseUpdateStream(String.Concat(objEquipement.Name, ResourcesUtil.GetString(STR_STREAM_COMBUSTION_AIR)), False)
                         HeatRecoveryTunnel.DeleteStream(String.Concat(objEquipement.Name, ResourcesUtil.GetString(STR_STREAM_LOAD)), True, False)
-                        RaiseUpdateStream(String.Concat(objEquipement.Name, ResourcesUtil.GetString(STR_STREAM_LOAD)), True)
+                        RaiseUpdateStream(String.Concat(objEquipement.Name, ResourcesUtil.GetString(STR_STREAM_LOAD)), False)
                         HeatRecoveryTunnel.DeleteStream(String.Concat(objEquipement.Name, ResourcesUtil.GetString(STR_STREAM_OTHER_AIR)), True, False)
                         RaiseUpdateStream(String.Concat(objEquipement.Name, ResourcesUtil.GetString(STR_STREAM_OTHER_AIR)), False)
                     ElseIf TypeOf objEquipement Is Economizer.IFurnaceEconomizer Then
@@ -132,6 +132,17 @@ Namespace ThermalEquipment
                         Dim objEqForm As Equipmentform = marrForms(objEquipement.Name)
                         objEqForm.Form.Close()
                         marrForms.Remove(objEquipement.Name)
+
+                        Dim objDockControls As TD.SandDock.DockControl() = mobjDockingManager.GetDockControls()
+
+                        For Each objDockControl As TD.SandDock.DockControl In objDockControls
+                            If TypeOf objDockControl Is TD.SandDock.TabbedDocument Then
+                                If objDockControl.Text = Name Then
+                                    CType(objDockControl, TD.SandDock.TabbedDocument).Close()
+                                    Exit For
+                                End If
+                            End If
+                        Next
                     End If
 
                     _MainController.RefreshTrees()
@@ -257,8 +268,8 @@ Namespace ThermalEquipment
             objErrorStack.Push(New ValidationItem(OldName & ResourcesUtil.GetString(901), BaseEquipmentType.NONE)) 'Form tab doit avoir nom temp
 
             ' Both models are renamed together, so the unit keeps one name across cases.
-            mobjModelBase.RenameEquipment(OldName, NewName)
-            mobjModelProposed.RenameEquipment(OldName, NewName)
+            If Not mobjModelBase Is Nothing Then mobjModelBase.RenameEquipment(OldName, NewName)
+            If Not mobjModelProposed Is Nothing Then mobjModelProposed.RenameEquipment(OldName, NewName)
 
             If marrForms.ContainsKey(OldName) Then
                 Dim objForm As Equipmentform = marrForms(OldName)
