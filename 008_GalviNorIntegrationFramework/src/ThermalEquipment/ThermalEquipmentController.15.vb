@@ -57,7 +57,7 @@ Namespace ThermalEquipment
                     ' the last flag marks which design the link belongs to.
                     LinkUpdate = New Boiler_Room.Boilerroom_System.LinkUpdatedArg(llstNames, mstructNewName.Name, False)
                     EconomizerChildForm_EconomizerLinkUpdated(Me, LinkUpdate)
-                    Me.RaiseUpdateStream(Name, IsProposed)    'Add stream link
+                    Me.RaiseUpdateStream(Name, False)    'Add stream link
                     If Not frm Is Nothing Then
                         UpdateEconomizerList(frm, False)
                         frm.RefreshBase()
@@ -250,9 +250,9 @@ Namespace ThermalEquipment
                 Next
             End If
 
-            ' Both models must already exist, since And evaluates both sides; the summary opens if
+            ' A model may not exist yet; the summary opens if
             ' at least one design has a room, and the missing side is passed on as Nothing.
-            If (mobjModelBase.Room Is Nothing And mobjModelProposed.Room Is Nothing) Then
+            If ((mobjModelBase Is Nothing OrElse mobjModelBase.Room Is Nothing) AndAlso (mobjModelProposed Is Nothing OrElse mobjModelProposed.Room Is Nothing)) Then
                 Return
             End If
 
@@ -260,8 +260,8 @@ Namespace ThermalEquipment
             Inventorysummary.Dock = DockStyle.Fill
             DirectCast(Inventorysummary, Windows.Forms.Form).Text = GetString(STR_THERMAL_EQUIPMENT_RESULT_TITLE)
             Inventorysummary.Name = GetString(STR_RESULT_SUMMARY)
-            Inventorysummary.Base = Me.mobjModelBase.Room
-            Inventorysummary.Proposed = Me.mobjModelProposed.Room
+            Inventorysummary.Base = If(Me.mobjModelBase Is Nothing, Nothing, Me.mobjModelBase.Room)
+            Inventorysummary.Proposed = If(Me.mobjModelProposed Is Nothing, Nothing, Me.mobjModelProposed.Room)
             AddHandler Inventorysummary.GotFocus, AddressOf Me.ThermalEquipmentController_FormGotFocus
             AddHandler Inventorysummary.Disposed, AddressOf Me.ThermalEquipmentController_Disposed
             Dim Tabctrl As New TD.SandDock.TabbedDocument(mobjDockingManager, Inventorysummary, GetString(STR_THERMAL_EQUIPMENT_RESULTS))
@@ -300,9 +300,9 @@ Namespace ThermalEquipment
                     End If
                 Next
             End If
-            ' Names found in neither design are ignored; Or checks both models, so both must be
-            ' non-null.
-            If (Not (Me.mobjModelBase.Contains(Name) Or Me.mobjModelProposed.Contains(Name))) Then
+            ' Names found in neither design are ignored; a model that does not exist yet
+            ' contains nothing.
+            If (Not ((Me.mobjModelBase IsNot Nothing AndAlso Me.mobjModelBase.Contains(Name)) OrElse (Me.mobjModelProposed IsNot Nothing AndAlso Me.mobjModelProposed.Contains(Name)))) Then
                 Exit Sub
             Else
                 LoadEquipment(Name, OpenBeside)
@@ -319,7 +319,7 @@ Namespace ThermalEquipment
             '--------------------------------------
             Dim mEquipBase As BaseEquipment = Nothing
 
-            If Me.mobjModelBase.Contains(Name) Then
+            If Me.mobjModelBase IsNot Nothing AndAlso Me.mobjModelBase.Contains(Name) Then
                 mEquipBase = Me.mobjModelBase.GetEquipment(Name)
                 If mEquipBase IsNot Nothing Then
                     Select Case mEquipBase.EquipmentType
@@ -332,7 +332,7 @@ Namespace ThermalEquipment
                     End Select
                 End If
 
-            ElseIf Me.mobjModelProposed.Contains(Name) Then
+            ElseIf Me.mobjModelProposed IsNot Nothing AndAlso Me.mobjModelProposed.Contains(Name) Then
                 mEquipBase = Me.mobjModelProposed.GetEquipment(Name)
                 If mEquipBase IsNot Nothing Then
                     Select Case mEquipBase.EquipmentType
