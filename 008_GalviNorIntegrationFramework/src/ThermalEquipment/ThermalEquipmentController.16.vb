@@ -137,9 +137,9 @@ Namespace ThermalEquipment
                             EconomizerActualResults.StreamFlow = New MassFlow(Stream.FlowRate)
                             If Stream.Exchangers.Contains(Economizer.Name) Then
                                 Exchanger = Stream.Exchangers.Find(Economizer.Name).Value
+                                EconomizerActualResults.StreamTemperatureOut = CType(Exchanger.ColdSide.FinalTemperature.Clone, Temperature)
                             End If
                             EconomizerActualResults.StreamTemperatureIn = Stream.GetExchangerTin(Economizer.Name)
-                            EconomizerActualResults.StreamTemperatureOut = CType(Exchanger.ColdSide.FinalTemperature.Clone, Temperature)
                         Else
                             ' The stream's flow is copied even when it is not a valid number, so
                             ' callers see that value rather than the Decimal.MaxValue marker.
@@ -204,9 +204,9 @@ Namespace ThermalEquipment
                         End If
                         If Stream.Exchangers.Contains(Economizer.Name) Then
                             Exchanger = Stream.Exchangers.Find(Economizer.Name).Value
+                            EconomizerActualResults.StreamTemperatureOut = CType(Exchanger.ColdSide.FinalTemperature.Clone, Temperature)
                         End If
                         EconomizerActualResults.StreamTemperatureIn = Stream.GetExchangerTin(Economizer.Name)
-                        EconomizerActualResults.StreamTemperatureOut = CType(Exchanger.ColdSide.FinalTemperature.Clone, Temperature)
                     Else
                         EconomizerActualResults.StreamName = GalviNor.Util.UtilModule.FormatNumber(Decimal.MaxValue, 1)
                         EconomizerActualResults.StreamFlow = New MassFlow(Decimal.MaxValue)
