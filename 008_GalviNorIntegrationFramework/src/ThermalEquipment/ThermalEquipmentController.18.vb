@@ -257,6 +257,7 @@ Namespace ThermalEquipment
                     oLine.UnitsList = MassFlow.Unit.BaseUnit.Grouping(2)
                     oLine.Tag = 0
                     oLine.Base = New MassFlow(0, GalviNor.Units.MassFlow.Unit.MetricTonPerHour)
+                    oLine.DecimalPrecision = DecimalPrecision
                     If HashTableChargeProposed.ContainsKey(oNewProposedFurnace.Name) Then
                         oProductMassflowrateProposed = ThermalEquipmentRoom.CalculateDirectFurnaceProductFlowrate(HashTableChargeProposed(oNewProposedFurnace.Name))
                     Else
