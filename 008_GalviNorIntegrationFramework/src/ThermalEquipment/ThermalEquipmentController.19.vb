@@ -84,7 +84,7 @@ Namespace ThermalEquipment
                     mlnDirectFurnaceResults.Proposed = New HeatLoad(Decimal.MaxValue)
                 Else
                     If HashTableEnergyProposed.ContainsKey(objDirectFurnaceEquipment.Name) Then
-                        mobjHeatLoadProposed = ThermalEquipment_Room.ThermalEquipmentRoom.CalculateDirectFurnaceOverallEnergyConsumption(objDirectFurnaceEquipment, DirectCast(HashTableEnergyProposed(objDirectFurnaceEquipment.Name), FurnaceEnergyBalance_EnergyAndGasStreamsInputs))
+                        mobjHeatLoadProposed = ThermalEquipment_Room.ThermalEquipmentRoom.CalculateDirectFurnaceOverallEnergyConsumption(objDirectFurnaceEquipmentProposed, DirectCast(HashTableEnergyProposed(objDirectFurnaceEquipment.Name), FurnaceEnergyBalance_EnergyAndGasStreamsInputs))
                     Else
                         mobjHeatLoadProposed = New HeatLoad(Decimal.MaxValue)
                     End If
@@ -173,7 +173,7 @@ Namespace ThermalEquipment
                     mlnDirectFurnaceResults.Proposed = New HeatLoadPerMass(Decimal.MaxValue)
                 Else
                     If HashTableChargeProposed.ContainsKey(objDirectFurnaceEquipment.Name) And HashTableEnergyProposed.ContainsKey(objDirectFurnaceEquipment.Name) Then
-                        mlnDirectFurnaceResults.Proposed = ThermalEquipment_Room.ThermalEquipmentRoom.CalculateDirectFurnaceSpecificEnergyConsumption(objDirectFurnaceEquipment, DirectCast(HashTableChargeProposed(objDirectFurnaceEquipment.Name), FurnaceEnergyBalance_ChargeMaterialAndAdditionalMaterial), DirectCast(HashTableEnergyProposed(objDirectFurnaceEquipment.Name), FurnaceEnergyBalance_EnergyAndGasStreamsInputs))
+                        mlnDirectFurnaceResults.Proposed = ThermalEquipment_Room.ThermalEquipmentRoom.CalculateDirectFurnaceSpecificEnergyConsumption(objDirectFurnaceEquipmentProposed, DirectCast(HashTableChargeProposed(objDirectFurnaceEquipment.Name), FurnaceEnergyBalance_ChargeMaterialAndAdditionalMaterial), DirectCast(HashTableEnergyProposed(objDirectFurnaceEquipment.Name), FurnaceEnergyBalance_EnergyAndGasStreamsInputs))
                     Else
                         mlnDirectFurnaceResults.Proposed = New HeatLoadPerMass(Decimal.MaxValue)
                     End If
@@ -189,7 +189,7 @@ Namespace ThermalEquipment
                     mlnDirectFurnaceResults.UnitsList = HeatLoadPerMass.Unit.BaseUnit.Grouping(0)
                     mlnDirectFurnaceResults.Unit = GetThermalEquipmentResultsUnits(enumThermalEquipmentResults.EnergyUsageEfficiency)
                     mlnDirectFurnaceResults.Base = New HeatLoadPerMass(Decimal.MaxValue)
-                    If HashTableEnergyProposed.ContainsKey(objDirectFurnaceEquipment.Name) Then
+                    If HashTableChargeProposed.ContainsKey(objDirectFurnaceEquipment.Name) And HashTableEnergyProposed.ContainsKey(objDirectFurnaceEquipment.Name) Then
                         mlnDirectFurnaceResults.Proposed = ThermalEquipment_Room.ThermalEquipmentRoom.CalculateDirectFurnaceSpecificEnergyConsumption(objDirectFurnaceEquipment, DirectCast(HashTableChargeProposed(objDirectFurnaceEquipment.Name), FurnaceEnergyBalance_ChargeMaterialAndAdditionalMaterial), DirectCast(HashTableEnergyProposed(objDirectFurnaceEquipment.Name), FurnaceEnergyBalance_EnergyAndGasStreamsInputs))
                     Else
                         mlnDirectFurnaceResults.Proposed = New HeatLoadPerMass(Decimal.MaxValue)
