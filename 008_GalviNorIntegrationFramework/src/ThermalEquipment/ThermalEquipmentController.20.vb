@@ -90,7 +90,7 @@ Namespace ThermalEquipment
                     lobjTempNode.Proposed = UtilModule.FormatNumber(Decimal.MaxValue, lintPrecision)
                 Else
                     If HashTableChargeProposed.ContainsKey(lequipmentBase.Name) And HashTableEnergyProposed.ContainsKey(lequipmentBase.Name) Then
-                        lWeightedEnergyUsageEfficiencyProposed = ThermalEquipmentRoom.CalculateDirectFurnaceOverallEfficiency(lequipmentBase, DirectCast(HashTableChargeProposed(lequipmentBase.Name), FurnaceEnergyBalance_ChargeMaterialAndAdditionalMaterial), DirectCast(HashTableEnergyProposed(lequipmentBase.Name), FurnaceEnergyBalance_EnergyAndGasStreamsInputs))
+                        lWeightedEnergyUsageEfficiencyProposed = ThermalEquipmentRoom.CalculateDirectFurnaceOverallEfficiency(lequipmentProposed, DirectCast(HashTableChargeProposed(lequipmentBase.Name), FurnaceEnergyBalance_ChargeMaterialAndAdditionalMaterial), DirectCast(HashTableEnergyProposed(lequipmentBase.Name), FurnaceEnergyBalance_EnergyAndGasStreamsInputs))
                     Else
                         lWeightedEnergyUsageEfficiencyProposed = Decimal.MaxValue
                     End If
