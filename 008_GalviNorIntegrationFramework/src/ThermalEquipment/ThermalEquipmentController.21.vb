@@ -273,7 +273,7 @@ Partial Public Class ThermalEquipmentController
         Next
         '---------To add the thermalequipments to the Proposed Model----------
         For Each thermalEquipment As IDirectFurnace In ProposedThermalEquipmentRoom.Equipments.Filter(AddressOf DirectFurnace.IsFilter)
-            If Not BaseThermalEquipmentRoom.Equipments.Contains(thermalEquipment) Then
+            If Not Me.mobjModelBase.Equipments.Contains(thermalEquipment.Name) Then
                 stringLineNode1 = New StringLineNode
                 stringLineNode1.Topic = thermalEquipment.Name
                 stringLineNode1.TopicLinked = True
