@@ -269,7 +269,10 @@ Namespace ThermalEquipment
                     If Economizer.StreamMaxTemperature > StreamTemperatureMaxOUt Then
                         Economizer.StreamMaxTemperature = New Units.Temperature(StreamTemperatureMaxOUt)
                     End If
-                    Dim ExchangerPowerLimit As New Units.HeatLoad(HRExchanger.ColdSide.FlowRate, HRStream.Substance.Cp, Economizer.StreamMaxTemperature, ExchangerCTin)
+                    Dim ExchangerPowerLimit As New Units.HeatLoad(0.0, HeatLoad.Unit.KiloWatt)
+                    If HRExchanger IsNot Nothing Then
+                        ExchangerPowerLimit = New Units.HeatLoad(HRExchanger.ColdSide.FlowRate, HRStream.Substance.Cp, Economizer.StreamMaxTemperature, ExchangerCTin)
+                    End If
 
                     If UnitUtil.IsValidDenominator(ReturnValue.Flow1, Units.MassFlow.Unit.KiloPerSecond) Then
                         ' Enthalpy left per kg of dry gas after the exchanger takes its limited
