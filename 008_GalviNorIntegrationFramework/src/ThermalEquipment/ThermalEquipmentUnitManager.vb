@@ -119,6 +119,8 @@ Namespace ThermalEquipment
             ' MainController's defaults.
             MyBase.New(MainController)
 
+            marrFurnaceEconomizerUnit = Value.marrFurnaceEconomizerUnit
+
             marrDirectFurnaceFieldsUnit = Value.marrDirectFurnaceFieldsUnit
             marrDirectFurnaceHumidityUnit = Value.marrDirectFurnaceHumidityUnit
 
@@ -665,7 +667,7 @@ Namespace ThermalEquipment
 
             ' Only fields that already have a key get a new unit. Other fields are ignored, not
             ' added.
-            If marrThermalEquipmentResultsUnit.ContainsKey(Field) Then
+            If marrThermalEquipmentResultsUnit IsNot Nothing AndAlso marrThermalEquipmentResultsUnit.ContainsKey(Field) Then
 
                 Select Case Field
 
@@ -674,8 +676,11 @@ Namespace ThermalEquipment
 
                         marrThermalEquipmentResultsUnit(Field) = New MassFlow(0, Value)
 
+                    Case Direct_Furnace.enumThermalEquipmentResults.SpecificEnergyConsumption
+
+                        marrThermalEquipmentResultsUnit(Field) = New HeatLoadPerMass(0, Value)
+
                     Case Direct_Furnace.enumThermalEquipmentResults.EnergyConsumption, _
-                         Direct_Furnace.enumThermalEquipmentResults.SpecificEnergyConsumption, _
                          Direct_Furnace.enumThermalEquipmentResults.EnergyConsumptionPerSource, _
                          Direct_Furnace.enumThermalEquipmentResults.EnergyRequiredForProcessing, _
                          Direct_Furnace.enumThermalEquipmentResults.HeatRecovered, _
@@ -834,7 +839,8 @@ Namespace ThermalEquipment
                          Direct_Furnace.enumDirectFurnace.ByProductFlowrate_Form, _
                          Direct_Furnace.enumDirectFurnace.FluegasFlowrate, _
                          Direct_Furnace.enumDirectFurnace.ProductFlowrate, _
-                         Direct_Furnace.enumDirectFurnace.ByProductFlowrate_Report
+                         Direct_Furnace.enumDirectFurnace.ByProductFlowrate_Report, _
+                         Direct_Furnace.enumDirectFurnace.Co2Emissions
 
                         marrDirectFurnaceFieldsUnit(Field) = New MassFlow(0, Value)
 
