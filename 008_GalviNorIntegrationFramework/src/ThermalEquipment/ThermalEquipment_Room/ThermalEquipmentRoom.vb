@@ -364,10 +364,14 @@ Namespace ThermalEquipment.ThermalEquipment_Room
             LossesEvaluation.Furnace_Losses_FlueGasLosses_Calcs(Furnace, Charge, Fluegas)
 
             'Cooling Circuit
-            Result.LossesCoolingCircuits = CalculateDirectFurnaceCoolingCircuitLosses(Furnace, AddMaterialEnergyBalance, EnergyBalance, LossesEvaluation)
+            Result.LossesCoolingCircuits = New List(Of HeatLoad)
+            For Each CC As IDirectFurnaceCoolingCircuit In Furnace.CoolingCircuits
+                Dim LossesTempValue As Decimal = CC.CalculateEnergy.Value(HeatLoad.Unit.KiloWatt)
+                If IsValidNumber(LossesTempValue) Then Result.LossesCoolingCircuits.Add(New HeatLoad(LossesTempValue, HeatLoad.Unit.KiloWatt))
+            Next
 
             'Total Cooling Circuit Losses
-            Dim TotalCoolingCircuitLossesTempValue As Decimal = CalculateDirectFurnaceTotalCoolingCircuitLosses(Furnace, AddMaterialEnergyBalance, EnergyBalance, LossesEvaluation)
+            Dim TotalCoolingCircuitLossesTempValue As Decimal = LossesEvaluation.Losses_WaterCoolingSystem_Total
             Result.TotalCoolingCircuitLosses = New HeatLoad(TotalCoolingCircuitLossesTempValue, HeatLoad.Unit.KiloWatt)
 
             'Opening Losses
@@ -618,9 +622,9 @@ Namespace ThermalEquipment.ThermalEquipment_Room
 
 
         ''' <summary>
-        ''' Sum of the wet gas, CO, H2, cooling circuit, wall and opening shares. Each is a
-        ''' percentage of total consumption plus exothermic energy. The dry gas share is not part of
-        ''' this sum. The first component that fails IsValidNumber makes the whole result -1.
+        ''' Sum of the dry gas, wet gas, CO, H2, cooling circuit, wall and opening shares. Each is a
+        ''' percentage of total consumption plus exothermic energy.
+        ''' The first component that fails IsValidNumber makes the whole result -1.
         ''' </summary>
         Private Shared Function CalculateDirectFurnaceEnergyLosses(ByVal Furnace As Direct_Furnace.IDirectFurnace, _
                                                                    ByVal Charge As FurnaceEnergyBalance_ChargeMaterialAndAdditionalMaterial, _
@@ -635,8 +639,17 @@ Namespace ThermalEquipment.ThermalEquipment_Room
                 Return Result
             End If
 
+            'Dry gas losses
+            Dim TempVal As Decimal = CalculateDirectFurnaceDrygasLosses(Furnace, Charge, EnergyAndGasStreamsInputs, LossesEvaluation)
+            If IsValidNumber(TempVal) Then
+                Temp += TempVal
+            Else
+                Result = -1
+                Return Result
+            End If
+
             'Wet gas losses
-            Dim TempVal As Decimal = CalculateDirectFurnaceWetgasLosses(Furnace, Charge, EnergyAndGasStreamsInputs, LossesEvaluation)
+            TempVal = CalculateDirectFurnaceWetgasLosses(Furnace, Charge, EnergyAndGasStreamsInputs, LossesEvaluation)
             If UtilModule.IsValidNumber(TempVal) Then
                 Temp += TempVal
             Else
@@ -1028,8 +1041,8 @@ Namespace ThermalEquipment.ThermalEquipment_Room
 
             Dim Result As Decimal = -1
             If UtilModule.AreValidNumbers(EnergyBalance.ElectricActualPower, Furnace.OperatingHours) Then
-                'kW * 3600 * h/yr * MW/1000kW => GJ/yr
-                Result = (EnergyBalance.ElectricActualPower / 1000) * 3600 * Furnace.OperatingHours
+                'kW * 3600 s/h * h/yr => kJ/yr, / 1000000 => GJ/yr
+                Result = (EnergyBalance.ElectricActualPower / 1000000) * 3600 * Furnace.OperatingHours
             End If
             Return New FuelConsumption(Result, FuelConsumption.Unit.Gigajoule)
 
@@ -1041,8 +1054,8 @@ Namespace ThermalEquipment.ThermalEquipment_Room
 
             Dim Result As Decimal = -1
             If UtilModule.AreValidNumbers(EnergyBalance.SteamPower, Furnace.OperatingHours) Then
-                'kW * 3600 * h/yr * MW/1000kW => GJ/yr
-                Result = (EnergyBalance.SteamPower / 1000) * 3600 * Furnace.OperatingHours
+                'kW * 3600 s/h * h/yr => kJ/yr, / 1000000 => GJ/yr
+                Result = (EnergyBalance.SteamPower / 1000000) * 3600 * Furnace.OperatingHours
             End If
             Return New FuelConsumption(Result, FuelConsumption.Unit.Gigajoule)
 
@@ -1054,8 +1067,8 @@ Namespace ThermalEquipment.ThermalEquipment_Room
 
             Dim Result As Decimal = -1
             If UtilModule.AreValidNumbers(EnergyBalance.OtherEnergyPower, Furnace.OperatingHours) Then
-                'kW * 3600 * h/yr * MW/1000kW => GJ/yr
-                Result = (EnergyBalance.OtherEnergyPower / 1000) * 3600 * Furnace.OperatingHours
+                'kW * 3600 s/h * h/yr => kJ/yr, / 1000000 => GJ/yr
+                Result = (EnergyBalance.OtherEnergyPower / 1000000) * 3600 * Furnace.OperatingHours
             End If
             Return New FuelConsumption(Result, FuelConsumption.Unit.Gigajoule)
 
