@@ -8,11 +8,12 @@ Partial Public Class frmDiagramViewerComp
     ''' outer Width and Height rather than the client area.
     ''' </summary>
     Private Sub CopyImageToClipboard()
-        Dim bmpScreenshot As New Bitmap(Me.Width, Me.Height)
+        Using bmpScreenshot As New Bitmap(Me.Width, Me.Height)
         Me.DrawToBitmap(bmpScreenshot, New Rectangle(0, 0, bmpScreenshot.Width, bmpScreenshot.Height))
         ' Clipboard access needs a single-threaded apartment thread, so call this from the
         ' form's UI thread.
         Clipboard.SetImage(bmpScreenshot)
+        End Using
     End Sub
 
     ''' <summary>
