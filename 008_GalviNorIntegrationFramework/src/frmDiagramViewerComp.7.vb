@@ -65,23 +65,16 @@ Partial Public Class frmDiagramViewerComp
                     End If
 
 
-                    ' The proposed setup goes to the controller twice, each time as a new
-                    ' Compressor built from mobjProposedEquip. The third argument is False in the
-                    ' first call only when the sender is the average load box, and False in the
-                    ' second call only when the sender is the air leak box.
-                    If Sender.Equals(tbBaseAverageLoad) Then
+                    ' The proposed setup goes to the controller once, as a new Compressor built
+                    ' from mobjProposedEquip. The third argument is False only when the sender is
+                    ' the average load box or the air leak box.
+                    If Sender.Equals(tbBaseAverageLoad) Or Sender.Equals(tbBaseAverageAirLeakPerc) Then
                         mobjCompressionController.UpdateEquipment(New Compression.Compressor(mobjProposedEquip, True), mobjModelProposed, False)
                     Else
                         mobjCompressionController.UpdateEquipment(New Compression.Compressor(mobjProposedEquip, True), mobjModelProposed, True)
                     End If
 
-                    If Sender.Equals(tbBaseAverageAirLeakPerc) Then
-                        mobjCompressionController.UpdateEquipment(New Compression.Compressor(mobjProposedEquip, True), mobjModelProposed, False)
-                    Else
-                        mobjCompressionController.UpdateEquipment(New Compression.Compressor(mobjProposedEquip, True), mobjModelProposed, True)
-                    End If
-
-                    ' Cleared only after both updates have run, so events raised during the
+                    ' Cleared only after the update has run, so events raised during the
                     ' recalculation are still suppressed.
                     mboolIsDisplayingInProposed = False
                 End If
