@@ -85,7 +85,7 @@ Partial Public Class frmDiagramViewerComp
             Exit Sub
         End If
         Dim selUnit As AUnit = UcCoolPressureDropInIntercooler.ComboBox1.SelectedItem
-        If selUnit Is Nothing Then selUnit = Pressure.Unit.Baseunit
+        If selUnit Is Nothing Then selUnit = PressureDrop.Unit.Baseunit
         mobjCompressionController.UnitManager.SetUnitFor(BaseEquipmentType.COMPRESSORCOMPRESSEDAIR, enumCompressor.PressureDropInIntercooler, selUnit)
 
         If Not mobjBaseEquip Is Nothing Then
