@@ -140,7 +140,7 @@ Partial Public Class frmDiagramViewerRef
                 Case CompressorEfficiencyCalculation.IsentropicEfficiency
                     tbBaseSpecificConsumption.Text = FormatNumber((CType(mobjModelBase.Room, RefrigerationRoom)).CompressorSpecificConsumption(Me.Name).Value(CType(aUnitCompressorSpecificConsumption, AMeasure.Unit)), Compressor.GetDecimalPrecision(enumCompressor.SpecificConsumption))
                 Case CompressorEfficiencyCalculation.SpecificConsumption
-                    tbBaseIsentropicEfficiency.Text = FormatNumber(mobjBaseEquip.IsentropicEfficiency, Compressor.GetDecimalPrecision(enumCompressor.SpecificConsumption))
+                    tbBaseIsentropicEfficiency.Text = FormatNumber(mobjBaseEquip.IsentropicEfficiency, Compressor.GetDecimalPrecision(enumCompressor.IsentropicEfficiency))
                 Case CompressorEfficiencyCalculation.BasedOnMotorSize
                     tbBaseSpecificConsumption.Text = FormatNumber((CType(mobjModelBase.Room, RefrigerationRoom)).CompressorSpecificConsumption(Me.Name).Value(CType(aUnitCompressorSpecificConsumption, AMeasure.Unit)), Compressor.GetDecimalPrecision(enumCompressor.SpecificConsumption))
                     tbBaseCompressorCapacity.Text = FormatNumber(mobjBaseEquip.CompressorCapacity.Value(CType(aUnitCompressorCapacity, AMeasure.Unit)), Compressor.GetDecimalPrecision(enumCompressor.CompressorCapacity))
@@ -202,7 +202,7 @@ Partial Public Class frmDiagramViewerRef
                 Case CompressorEfficiencyCalculation.IsentropicEfficiency
                     tbBaseSpecificConsumption.Text = FormatNumber((CType(mobjModelProposed.Room, RefrigerationRoom)).CompressorSpecificConsumption(Me.Name).Value(CType(aUnitCompressorSpecificConsumption, AMeasure.Unit)), Compressor.GetDecimalPrecision(enumCompressor.SpecificConsumption))
                 Case CompressorEfficiencyCalculation.SpecificConsumption
-                    tbBaseIsentropicEfficiency.Text = FormatNumber(mobjProposedEquip.IsentropicEfficiency, Compressor.GetDecimalPrecision(enumCompressor.SpecificConsumption))
+                    tbBaseIsentropicEfficiency.Text = FormatNumber(mobjProposedEquip.IsentropicEfficiency, Compressor.GetDecimalPrecision(enumCompressor.IsentropicEfficiency))
                 Case CompressorEfficiencyCalculation.BasedOnMotorSize
                     tbBaseSpecificConsumption.Text = FormatNumber((CType(mobjModelProposed.Room, RefrigerationRoom)).CompressorSpecificConsumption(Me.Name).Value(CType(aUnitCompressorSpecificConsumption, AMeasure.Unit)), Compressor.GetDecimalPrecision(enumCompressor.SpecificConsumption))
                     tbBaseCompressorCapacity.Text = FormatNumber(mobjProposedEquip.CompressorCapacity.Value(CType(aUnitCompressorCapacity, AMeasure.Unit)), Compressor.GetDecimalPrecision(enumCompressor.CompressorCapacity))
