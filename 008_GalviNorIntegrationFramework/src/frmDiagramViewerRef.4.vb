@@ -140,6 +140,7 @@ Partial Public Class frmDiagramViewerRef
 
             'Changes to the Base system are enable for the base system edit like the average load
             tbBaseAverageLoad.Enabled = True
+            tbBaseAverageLoad.ReadOnly = False
             ' Following the base case is a proposed-only setting.
             PanelProposedBasedOnBaseCase.Enabled = False
 
