@@ -19,7 +19,7 @@ Partial Public Class frmDiagramViewerRef
     ''' entry from a real zero.
     ''' </summary>
     Public Function ValidateEquipment(ByVal IsProposed As Boolean) As Boolean
-        Dim lboolIsValid As Boolean
+        Dim lboolIsValid As Boolean = True
         ' This one buffer is reused by every parse below. TryParse sets it to 0 when parsing
         ' fails, so each Else branch reads it only after a successful parse.
         Dim ldecOut As Decimal = Decimal.MinValue
@@ -46,7 +46,7 @@ Partial Public Class frmDiagramViewerRef
         If lunitEvapSuperheat Is Nothing Then lunitEvapSuperheat = DeltaTemperature.Unit.Celsius
         If lunitHeatIngress Is Nothing Then lunitHeatIngress = DeltaTemperature.Unit.Celsius
         If lunitDischargeTemperature Is Nothing Then lunitDischargeTemperature = Temperature.Unit.Celsius
-        If lunitCondenserSubcooling Is Nothing Then lunitCondenserSubcooling = Temperature.Unit.Celsius
+        If lunitCondenserSubcooling Is Nothing Then lunitCondenserSubcooling = DeltaTemperature.Unit.Celsius
         If lunitOilReturnTemperature Is Nothing Then lunitOilReturnTemperature = Temperature.Unit.Celsius
         If lunitSuctionPressure Is Nothing Then lunitSuctionPressure = Pressure.Unit.psiG
         If lunitCondenserPressure Is Nothing Then lunitCondenserPressure = Pressure.Unit.psiG
