@@ -44,7 +44,7 @@ Partial Public Class frmDiagramViewerRef
             txtBaseSaturatedEvaporatorTemp.Text = FormatNumber(mobjBaseEquip.Tsat_evaporator.Value(UcCoolSaturatedEvaporatorTemperature.ComboBox1.SelectedItem), GetDecimalPrecision(enumCompressor.SaturatedEvaporatorTemperature))
         End If
 
-        If mobjProposedEquip IsNot Nothing Then
+        If mobjProposedEquip IsNot Nothing AndAlso Not showBase Then
             txtBaseSaturatedEvaporatorTemp.Text = FormatNumber(mobjProposedEquip.Tsat_evaporator.Value(UcCoolSaturatedEvaporatorTemperature.ComboBox1.SelectedItem), GetDecimalPrecision(enumCompressor.SaturatedEvaporatorTemperature))
         End If
 
@@ -107,7 +107,7 @@ Partial Public Class frmDiagramViewerRef
             tbBaseTemperatureCompressorInlet.Text = FormatNumber(mobjBaseEquip.T1_Gas.Value(UcCoolTemperatureAtCompressorInlet.ComboBox1.SelectedItem), GetDecimalPrecision(enumCompressor.TemperatureAtCompressorInlet))
         End If
 
-        If mobjProposedEquip IsNot Nothing Then
+        If mobjProposedEquip IsNot Nothing AndAlso Not showBase Then
             tbBaseTemperatureCompressorInlet.Text = FormatNumber(mobjProposedEquip.T1_Gas.Value(UcCoolTemperatureAtCompressorInlet.ComboBox1.SelectedItem), GetDecimalPrecision(enumCompressor.TemperatureAtCompressorInlet))
         End If
 
@@ -326,11 +326,12 @@ Partial Public Class frmDiagramViewerRef
     Private Sub CopyImageToClipboard()
         ' Width and Height are the outer size of the form, so the image includes the border and
         ' title bar.
-        Dim bmpImage As New Bitmap(Me.Width, Me.Height)
+        Using bmpImage As New Bitmap(Me.Width, Me.Height)
         Me.DrawToBitmap(bmpImage, New Rectangle(0, 0, bmpImage.Width, bmpImage.Height))
         ' Clipboard.SetImage needs an STA thread. This runs from a menu click on the form's UI
         ' thread.
         Clipboard.SetImage(bmpImage)
+        End Using
     End Sub
 #End Region
 #End Region
