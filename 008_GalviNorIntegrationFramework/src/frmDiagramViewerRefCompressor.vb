@@ -79,7 +79,7 @@ Partial Public Class frmDiagramViewerRef
 
         If mboolIsDisplayingInBase Then Return
         Dim objOldUnit As AUnit = CType(UcCoolCondenserSubcooling.ComboBox1.SelectedItem, AUnit)
-        If objOldUnit Is Nothing Then objOldUnit = Units.Temperature.Unit.BaseUnit
+        If objOldUnit Is Nothing Then objOldUnit = Units.DeltaTemperature.Unit.BaseUnit
 
 
         mobjRefrigerationController.UnitManager.SetUnitFor(BaseEquipmentType.COMPRESSORREFRIGERATION, 16, objOldUnit)
