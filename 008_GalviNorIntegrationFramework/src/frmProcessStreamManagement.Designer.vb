@@ -951,7 +951,7 @@ Partial Class frmProcessStreamManagement
         'cmdUnmatchStreamBackModuleGlobal
         '
         Me.cmdUnmatchStreamBackModuleGlobal.ImeMode = System.Windows.Forms.ImeMode.NoControl
-        Me.cmdUnmatchStreamBackModuleGlobal.Location = New System.Drawing.Point(364, 445)
+        Me.cmdUnmatchStreamBackModuleGlobal.Location = New System.Drawing.Point(550, 396)
         Me.cmdUnmatchStreamBackModuleGlobal.Name = "cmdUnmatchStreamBackModuleGlobal"
         Me.cmdUnmatchStreamBackModuleGlobal.Size = New System.Drawing.Size(168, 23)
         Me.cmdUnmatchStreamBackModuleGlobal.TabIndex = 38
