@@ -172,7 +172,7 @@ Partial Public Class SteamProperties
             reSum = 0
             Dim reSum2 As Decimal = 0
             For j = 1 To n(i)
-                reSum = reSum + B2(i, j) * SommeX ^ X(i, j)
+                reSum = reSum + B2(i, j) * SommeX ^ Z(i, j)
             Next
             For j = 1 To l(i)
                 reSum2 = reSum2 + BB(i, j) * SommeX ^ X(i, j)
@@ -449,7 +449,7 @@ Partial Public Class SteamProperties
         For i = 0 To 2
             Sum = Sum + CDec(D(5, i) * Volume ^ i)
         Next
-        Gibbs4 = Gibbs4 + CDec(Kab ^ 31 * Sum)
+        Gibbs4 = Gibbs4 + CDec(Kab ^ 32 * Sum)
 
         Gibbs4 = Gibbs4 * 22120000 * 0.00317D
         Gibbs4 = Gibbs4 / 1000
