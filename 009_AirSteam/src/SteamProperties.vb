@@ -310,10 +310,11 @@ Partial Public Class SteamProperties
                 Return 2
             End If
         End If
-        ' Any pair not matched above lands here as region 1. That includes a temperature outside
-        ' 273.16–1073.15 K, a negative Beta, or Beta above 100/22.12 (about 4.5209). Callers then
-        ' get a region-1 result rather than Decimal.MaxValue.
-        Return 1
+        ' Any pair not matched above lands here as code 0, and callers get Decimal.MaxValue: a
+        ' temperature above 1073.15 K, a negative Beta, or Beta above 100/22.12 (about 4.5209). Below
+        ' 273.16 K the region-1 equations are extended, as for air injected into a furnace at -20 °C.
+        If Theta < ThetaLiquid Then Return 1
+        Return 0
     End Function
 
 #Region "Public Methods"
