@@ -575,8 +575,8 @@ Namespace Units
             Inherits AMeasure.Unit
 
             ''' <summary>
-            ''' Builds a new list on each call. KilogramPerKilogramDry is defined below but not
-            ''' listed here, so the denotation and symbol setters cannot select it.
+            ''' Builds a new list on each call. The denotation and symbol setters can select only
+            ''' the units listed here.
             ''' </summary>
             Public Overrides ReadOnly Property AllUnits As IEnumerable(Of AUnit)
                 Get
@@ -584,7 +584,8 @@ Namespace Units
                         GramPerGramDry,
                         GramPerKilogramDry,
                         PoundsPerPoundsDry,
-                        RelativeHumidity
+                        RelativeHumidity,
+                        KilogramPerKilogramDry
                     }
                 End Get
             End Property
