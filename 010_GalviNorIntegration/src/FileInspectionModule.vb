@@ -140,15 +140,18 @@ Module FileInspectionModule
                 ModuleString = UtilModule.ByteArrayToString(ByteArray)
                 ' The address is the block offset plus the character index in the decoded
                 ' block, so it equals the byte offset only while each byte decodes to one
-                ' character. Example: a tag at index 200 of the third 1030-byte block gives
-                ' 2060 + 200 = 2260.
+                ' character. Example: a tag at index 200 of a block read from offset 2000
+                ' gives 2000 + 200 = 2200.
                 If ModuleLimits.StartAddress < 0 Then If ModuleString.Contains(ModuleLimits.StartingTag) Then ModuleLimits.StartAddress = ReadStart + ModuleString.IndexOf(ModuleLimits.StartingTag)
                 ' The first closing tag in the stream is used even if it lies before
                 ' StartAddress. GetModuleString then gets a size of zero or less and returns
                 ' "".
                 If ModuleLimits.EndAddress < 0 Then If ModuleString.Contains(ModuleLimits.EndTag) Then ModuleLimits.EndAddress = ReadStart + ModuleString.IndexOf(ModuleLimits.EndTag)
                 If ModuleLimits.IsBothAddressFound Then Exit Do
-                ReadStart += ModuleBlockSize
+                ' Consecutive blocks overlap by the closing-tag length, so a tag that crosses
+                ' a block boundary is still found whole in the next block.
+                ReadStart += Math.Max(ModuleBlockSize - ModuleLimits.EndTag.Length, 1)
+                Stream.Seek(ReadStart, SeekOrigin.Begin)
                 ReadSize = Stream.Read(ByteArray, 0, ModuleBlockSize)
             Loop
         End If
@@ -212,6 +215,7 @@ Module FileInspectionModule
             ' after the '<' of the closing tag, or the '<' is lost.
             Stream.Seek(ModuleCode.StartAddress + NewModuleSize - 1, SeekOrigin.Begin)
             Stream.Write(ByteArray, 0, ReadSize)
+            Stream.SetLength(Stream.Position)
         End If
         Stream.Flush()
     End Sub
@@ -255,44 +259,43 @@ Module FileInspectionModule
             ModuleString = Upgrade4StreamUnits(ModuleString)
             SetModuleString(ModuleInfo, Stream, ModuleString)
             If Stream.CanSeek Then Stream.Seek(0, SeekOrigin.Begin)
+        End If
 
-            ' Each module is located again after the previous write. A rewritten section
-            ' changes length and shifts everything after it, so addresses taken earlier could
-            ' point into the wrong text.
-            ModuleInfo = GetModuleInformation(enumModuleType.Boiler, Stream)
-            ' Each later module in this chain is processed only when every module before it
-            ' was found.
-            If ModuleInfo.IsBothAddressFound Then
-                ModuleString = GetModuleString(ModuleInfo, Stream)
-                ModuleString = Upgrade4BoilerUnits(ModuleString)
-                SetModuleString(ModuleInfo, Stream, ModuleString)
-                If Stream.CanSeek Then Stream.Seek(0, SeekOrigin.Begin)
+        ' Each module is located again after the previous write. A rewritten section
+        ' changes length and shifts everything after it, so addresses taken earlier could
+        ' point into the wrong text.
+        ModuleInfo = GetModuleInformation(enumModuleType.Boiler, Stream)
+        ' Each later module in this chain is processed whether or not the modules before it
+        ' were found.
+        If ModuleInfo.IsBothAddressFound Then
+            ModuleString = GetModuleString(ModuleInfo, Stream)
+            ModuleString = Upgrade4BoilerUnits(ModuleString)
+            SetModuleString(ModuleInfo, Stream, ModuleString)
+            If Stream.CanSeek Then Stream.Seek(0, SeekOrigin.Begin)
+        End If
 
-                ModuleInfo = GetModuleInformation(enumModuleType.Refrigeration, Stream)
-                If ModuleInfo.IsBothAddressFound Then
-                    ModuleString = GetModuleString(ModuleInfo, Stream)
-                    ModuleString = Upgrade4RefrigerationSystem(ModuleString)
-                    SetModuleString(ModuleInfo, Stream, ModuleString)
-                    If Stream.CanSeek Then Stream.Seek(0, SeekOrigin.Begin)
+        ModuleInfo = GetModuleInformation(enumModuleType.Refrigeration, Stream)
+        If ModuleInfo.IsBothAddressFound Then
+            ModuleString = GetModuleString(ModuleInfo, Stream)
+            ModuleString = Upgrade4RefrigerationSystem(ModuleString)
+            SetModuleString(ModuleInfo, Stream, ModuleString)
+            If Stream.CanSeek Then Stream.Seek(0, SeekOrigin.Begin)
+        End If
 
-                    ModuleInfo = GetModuleInformation(enumModuleType.CompressedAir, Stream)
-                    If ModuleInfo.IsBothAddressFound Then
-                        ModuleString = GetModuleString(ModuleInfo, Stream)
-                        ModuleString = Upgrade4CompressedAir(ModuleString)
-                        SetModuleString(ModuleInfo, Stream, ModuleString)
-                        If Stream.CanSeek Then Stream.Seek(0, SeekOrigin.Begin)
+        ModuleInfo = GetModuleInformation(enumModuleType.CompressedAir, Stream)
+        If ModuleInfo.IsBothAddressFound Then
+            ModuleString = GetModuleString(ModuleInfo, Stream)
+            ModuleString = Upgrade4CompressedAir(ModuleString)
+            SetModuleString(ModuleInfo, Stream, ModuleString)
+            If Stream.CanSeek Then Stream.Seek(0, SeekOrigin.Begin)
+        End If
 
-                        ModuleInfo = GetModuleInformation(enumModuleType.AnalyseGlobale, Stream)
-                        If ModuleInfo.IsBothAddressFound Then
-                            ModuleString = GetModuleString(ModuleInfo, Stream)
-                            ModuleString = Upgrade4AnalyseGlobaleUnits(ModuleString)
-                            SetModuleString(ModuleInfo, Stream, ModuleString)
-                            If Stream.CanSeek Then Stream.Seek(0, SeekOrigin.Begin)
-                        End If
-                    End If
-                End If
-            End If
-
+        ModuleInfo = GetModuleInformation(enumModuleType.AnalyseGlobale, Stream)
+        If ModuleInfo.IsBothAddressFound Then
+            ModuleString = GetModuleString(ModuleInfo, Stream)
+            ModuleString = Upgrade4AnalyseGlobaleUnits(ModuleString)
+            SetModuleString(ModuleInfo, Stream, ModuleString)
+            If Stream.CanSeek Then Stream.Seek(0, SeekOrigin.Begin)
         End If
     End Sub
     Public Sub ReplaceRefrigerationUnits(Stream As Stream)
@@ -373,12 +376,12 @@ Module FileInspectionModule
                                                                      "<Cp>", "CoolingSystem", SPECIFICHEAT_PADDING_SUFFIX_KILOJOULEPERKILOGRAMCELSIUS, enumModuleType.CompressedAir)
     End Function
     Private Function Upgrade4RefrigerationSystem(RefrigerationString As String) As String
-        ' Type names must match the xsi:type attribute verbatim, including the space in "Oil
-        ' cooler". A name that differs leaves those entries unpadded.
+        ' Type names must match the xsi:type attribute verbatim, which is the class name
+        ' ("Oilcooler"). A name that differs leaves those entries unpadded.
         Return ReplaceCollection(ReplaceCollection(ReplaceCollection(ReplaceCollection(
                                  ReplaceCollection(ReplaceCollection(ReplaceCollection(ReplaceCollection(RefrigerationString,
                                                                      "<Cp>", "Desuperheater", SPECIFICHEAT_PADDING_SUFFIX_KILOJOULEPERKILOGRAMCELSIUS, enumModuleType.Refrigeration),
-                                                                     "<Cp>", "Oil cooler", SPECIFICHEAT_PADDING_SUFFIX_KILOJOULEPERKILOGRAMCELSIUS, enumModuleType.Refrigeration),
+                                                                     "<Cp>", "Oilcooler", SPECIFICHEAT_PADDING_SUFFIX_KILOJOULEPERKILOGRAMCELSIUS, enumModuleType.Refrigeration),
                                                                      "<Cp>", "Subcooler", SPECIFICHEAT_PADDING_SUFFIX_KILOJOULEPERKILOGRAMCELSIUS, enumModuleType.Refrigeration),
                                                                      "<Tin>", "Subcooler", TEMPERATURE_PADDING_SUFFIX_CELSIUS, enumModuleType.Refrigeration),
                                                                      "<Tout>", "Subcooler", TEMPERATURE_PADDING_SUFFIX_CELSIUS, enumModuleType.Refrigeration),
@@ -806,6 +809,7 @@ Module FileInspectionModule
                             ' case means no match.
                             If ProcessStreamSection.Substring(StartFluidType, EndFluidType - StartFluidType).Replace(PropertyTag, "").Replace(EndFluidTypeTag, "").Equals(ValueSeek) Then
                                 ProcessStreamSection = ProcessStreamSection.Substring(0, StartFluidType + PropertyTag.Length) + ValueReplacement + ProcessStreamSection.Substring(EndFluidType)
+                                EndFluidType = StartFluidType + PropertyTag.Length + ValueReplacement.Length
                                 ModificationMade = True
                             End If
                         End If
@@ -815,6 +819,7 @@ Module FileInspectionModule
                     StartFluidType = ProcessStreamSection.IndexOf(PropertyTag, EndFluidType + 1)
                 Loop
                 ProcessStreamWork = ProcessStreamWork.Substring(0, StartProcessStream) + ProcessStreamSection + ProcessStreamWork.Substring(EndProcessStream)
+                EndProcessStream = StartProcessStream + ProcessStreamSection.Length
             End If
             StartProcessStream = ProcessStreamWork.IndexOf(CollectionTag, EndProcessStream)
             If StartProcessStream = -1 Then Exit Do
@@ -1005,6 +1010,7 @@ Module FileInspectionModule
                 SatetliteModuleSection = SatetliteModuleSection.Replace(PropertyTagBefore, PropertyTagAfter)
                 SatetliteModuleSection = SatetliteModuleSection.Replace(SubCollectionFirstTagClose, SubCollectionSecondTagReplacementClose)
                 RefrigerationStringWork = RefrigerationStringWork.Substring(0, SubCollectionFirstTag) + SatetliteModuleSection + RefrigerationStringWork.Substring(SubCollectionSecondTagClose)
+                SubCollectionSecondTagClose = SubCollectionFirstTag + SatetliteModuleSection.Length
                 SubCollectionFirstTag = RefrigerationStringWork.IndexOf(CollectionStartingTag, SubCollectionSecondTagClose)
                 If SubCollectionFirstTag = -1 Then Exit Do
                 SubCollectionSecondTagClose = RefrigerationStringWork.IndexOf(CollectionEndingTag, SubCollectionFirstTag)
