@@ -136,6 +136,7 @@ Partial Public Class MainController
             End If
             RaiseGeneralInformationChanged()
         End If
+        frm.Dispose()
     End Sub
 
     Private Sub UpdateApplicationMainTitle()
