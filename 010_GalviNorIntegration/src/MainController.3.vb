@@ -57,13 +57,14 @@ Partial Public Class MainController
         mboolIsDeserializing = True
 
         InitializedLoadingProgressBar(ResourcesUtil.GetString(STR_MENU_LOADING_DOTS, LanguageSelection.CurrentLanguage))
+        Try
         'Close all current tabs.
         CloseAllTabbedDocument()
         ClearErrorList()
 
         AMeasure.CompatibilityMode = True
 
-        objFileStream = New FileStream(mstrDefaultFilePath, FileMode.Open)
+        objFileStream = New FileStream(mstrDefaultFilePath, FileMode.Open, FileAccess.Read)
 
         If IsXmlFile(objFileStream) Then
             Deserialize(objFileStream)
@@ -75,7 +76,7 @@ Partial Public Class MainController
                 objFileStream.Close()
             End If
 
-            objFileStream = New FileStream(mstrDefaultFilePath, FileMode.Open)
+            objFileStream = New FileStream(mstrDefaultFilePath, FileMode.Open, FileAccess.Read)
             objGzipStream = New GZipStream(objFileStream, CompressionMode.Decompress)
             If IsSimpleCompressedFile(objGzipStream) Then
                 If objFileStream.CanRead Then
@@ -92,7 +93,7 @@ Partial Public Class MainController
                 End If
                 ' The probe above consumed the gzip stream by deserializing the whole project,
                 ' so a fresh file and gzip stream are opened for the real load.
-                objFileStream = New FileStream(mstrDefaultFilePath, FileMode.Open)
+                objFileStream = New FileStream(mstrDefaultFilePath, FileMode.Open, FileAccess.Read)
                 objGzipStream = New GZipStream(objFileStream, CompressionMode.Decompress)
                 Deserialize(objGzipStream)
             ElseIf IsWorkspaceCompressedFile() Then
@@ -120,6 +121,12 @@ Partial Public Class MainController
                 Throw New IOException("Cannot read file")
             End If
         End If
+        Catch
+            AMeasure.CompatibilityMode = False
+            RemoveLoadingProgressBar()
+            mboolIsDeserializing = False
+            Throw
+        End Try
 
         If AMeasure.CompatibilityMode Then
             AMeasure.CompatibilityMode = False
@@ -239,7 +246,7 @@ Partial Public Class MainController
     End Function
 
     Private Function InspectStreamVersion(ByVal FileName As String) As StreamReader
-        Dim objFileStream As FileStream
+        Dim objFileStream As FileStream = Nothing
         Try
             objFileStream = New FileStream(FileName, FileMode.Open)
             Dim intBufferSize As Integer = 0
@@ -323,6 +330,9 @@ Partial Public Class MainController
         Catch ex As Exception
             ' Errors are recorded, not rethrown, so a failed upgrade still returns a reader
             ' whenever the file exists.
+            If objFileStream IsNot Nothing Then
+                objFileStream.Close()
+            End If
             ExceptionAppend(ex)
         End Try
         ' The reader is opened after the inspection stream is closed and starts at the
