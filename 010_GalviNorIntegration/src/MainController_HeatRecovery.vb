@@ -298,7 +298,9 @@ Partial Public Class MainController
             If _base_NTUEquip IsNot Nothing Then _base_hr_stream = GetHeatRecoveryStream(_base_NTUEquip.StreamName, False)
             If _proposed_NTUEquip IsNot Nothing Then _proposed_hr_stream = GetHeatRecoveryStream(_proposed_NTUEquip.StreamName, True)
 
-            If TypeOf (_proposed_exch) Is Desuperheater Then
+            If _proposed_NTUEquip Is Nothing Then
+                ' Nothing can hold a calculator; the missing NTU equipment is logged below.
+            ElseIf TypeOf (_proposed_exch) Is Desuperheater Then
                 ' The desuperheater is passed with its outlet set to the T2_SatRC temperature
                 ' in Celsius. The resulting calculator is still stored on _proposed_NTUEquip.
                 Dim _proposed_Desuperheater As INTUEquipment = New Desuperheater(_proposed_exch)
