@@ -130,7 +130,7 @@ Public Class PrintManager
         Dim list As List(Of AbstractLineNode) = Nothing
         If mboolInformationGenerale Then
             list = mobjMainController.GeneralInformations.GenerateResultNodes
-            mDictionaryNodeList.Add(STR_GENERALINFO, list)
+            mDictionaryNodeList(STR_GENERALINFO) = list
         End If
     End Sub
 
