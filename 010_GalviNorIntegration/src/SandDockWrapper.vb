@@ -107,8 +107,11 @@ Public Class SandDockWrapper
 		lobjDeserializer.Binder = New SandDockInfoBinder()
         Dim lobjSerialInfo As New SandDockInfo()
 
-        lobjSerialInfo = DirectCast(lobjDeserializer.Deserialize(lstrmReader), SandDockInfo)
-		lstrmReader.Close()
+		Try
+			lobjSerialInfo = DirectCast(lobjDeserializer.Deserialize(lstrmReader), SandDockInfo)
+		Finally
+			lstrmReader.Close()
+		End Try
 
 		mobjDockingManager.SetLayout(lobjSerialInfo.PanelsLayoutInfo)
 
