@@ -26,7 +26,8 @@ Public NotInheritable Class SplashScreen
 	''' whole window.
 	''' </summary>
 	Protected Overrides Sub OnPaintBackground(ByVal paintEvent As System.Windows.Forms.PaintEventArgs)
-		Dim bm As New System.Drawing.Bitmap(Me._mimgSplash)
-		paintEvent.Graphics.DrawImage(bm, New System.Drawing.PointF(0, 0))
+		Using bm As New System.Drawing.Bitmap(Me._mimgSplash)
+			paintEvent.Graphics.DrawImage(bm, New System.Drawing.PointF(0, 0))
+		End Using
 	End Sub
 End Class
