@@ -68,7 +68,7 @@ Public NotInheritable Class frmAboutUs
         ' String 129 is joined into the format string, so any brace in that text is read as a
         ' format item.
         lbVersion.Text = String.Format(ResourcesUtil.GetString(129) + " {0}", My.Application.Info.Version.ToString)
-        lbCopyright.Text = ResourcesUtil.GetString(123)
+        lbCopyright.Text = ResourcesUtil.GetString(STR_COPYRIGHT)
     End Sub
 
     Private Sub OKButton_Click(ByVal sender As Object, ByVal e As System.EventArgs)
