@@ -42,11 +42,11 @@ Public Class frmArborescence
         End Get
         Set(ByVal Value As TreeNode)
             ' Clear drops the selection, so it is saved first and reassigned once the new root is
-            ' added.
+            ' added, if the saved node still belongs to the tree.
             Dim temp As TreeNode = TreeView1.SelectedNode
             TreeView1.Nodes.Clear()
             TreeView1.Nodes.Add(Value)
-            TreeView1.SelectedNode = temp
+            If temp IsNot Nothing AndAlso temp.TreeView Is TreeView1 Then TreeView1.SelectedNode = temp
         End Set
     End Property
 
