@@ -114,7 +114,7 @@ Partial Class frmMainMDI
         '
         'CNetHelpProvider
         '
-        Me.CNetHelpProvider.HelpNamespace = "C:\Documents and Settings\jdoe\Desktop\Répertoire de travail\IHRTool.chm"
+        Me.CNetHelpProvider.HelpNamespace = System.IO.Path.Combine(System.Windows.Forms.Application.StartupPath, "IHRTool.chm")
         '
         'SandDockManager1
         '
