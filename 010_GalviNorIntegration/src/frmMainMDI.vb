@@ -377,7 +377,9 @@ Public Partial Class frmMainMDI
         Dim tabDocument As TD.SandDock.TabbedDocument = TryCast(e.DockControl, TD.SandDock.TabbedDocument)
         'clean and dispose all ressources used in all controls of the tab
         If Not tabDocument Is Nothing Then
-            For Each ctrl As Control In tabDocument.Controls
+            Dim ctrls(tabDocument.Controls.Count - 1) As Control
+            tabDocument.Controls.CopyTo(ctrls, 0)
+            For Each ctrl As Control In ctrls
                 If Not ctrl Is Nothing Then
                     ctrl.Dispose()
                 End If
