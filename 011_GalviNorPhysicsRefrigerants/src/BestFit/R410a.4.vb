@@ -36,7 +36,7 @@ Namespace BestFit
 
                 ' P still holds the kPa value here, because the first branch returns whenever it
                 ' converts P.
-                If P >= GasValidityRange2.LowerBounds And P <= GasValidityRange3.UpperBounds Then
+                If P >= GasValidityRange2.LowerBounds And P <= GasValidityRange2.UpperBounds Then
 
                     P = Util.kPaToPsi(P)
 
