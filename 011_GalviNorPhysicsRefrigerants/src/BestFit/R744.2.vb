@@ -32,8 +32,8 @@ Partial Public Class R744
             End If
 
             ' This test spans from the lower bound of range 2 to the upper bound of range 3. It is
-            ' split on temperature: above 321 K a polynomial is used, and below it interpolation
-            ' is used.
+            ' split on temperature: above 321 K a polynomial is used, and at or below it
+            ' interpolation is used.
             If P >= GasValidityRange2.LowerBounds And P <= GasValidityRange3.UpperBounds And T > 321 Then
                 'Convert to PSI
                 P = Util.kPaToPsi(P)
@@ -43,10 +43,9 @@ Partial Public Class R744
                 Return 72.15429912587008 - (0.5315907504518178 * P) + (0.0017657070197425578 * P ^ 2) - (0.0000032144618061395105 * P ^ 3) + (3.5288489698761226 * 10 ^ -9 * P ^ 4) - (2.32361878254984 * 10 ^ -12 * P ^ 5) + (8.511315139358249 * 10 ^ -16 * P ^ 6) - (1.3374429371104981 * 10 ^ -19 * P ^ 7) + (0.004511190331159669 * T) - (0.0003926817053283509 * P * T) + (8.424772640594861 * 10 ^ -7 * P ^ 2 * T) - (1.4052204945885065 * 10 ^ -9 * P ^ 3 * T) + (1.1770067357202569 * 10 ^ -12 * P ^ 4 * T) - (5.431676804935848 * 10 ^ -16 * P ^ 5 * T) + (1.0372525973130781 * 10 ^ -19 * P ^ 6 * T) + (0.000371476995201064 * T ^ 2) + (3.710447473745129 * 10 ^ -7 * P * T ^ 2) + (7.127453260652216 * 10 ^ -10 * P ^ 2 * T ^ 2) - (3.2112768007945413 * 10 ^ -13 * P ^ 3 * T ^ 2) + (2.7214323724041435 * 10 ^ -16 * P ^ 4 * T ^ 2) - (5.927458438978376 * 10 ^ -20 * P ^ 5 * T ^ 2) - (0.0000015623968376147312 * T ^ 3) - (2.0058576329635166 * 10 ^ -9 * P * T ^ 3) - (8.557958685689078 * 10 ^ -13 * P ^ 2 * T ^ 3) - (2.8453194876662657 * 10 ^ -16 * P ^ 3 * T ^ 3) + (9.251569581159204 * 10 ^ -21 * P ^ 4 * T ^ 3) + (4.303090880517319 * 10 ^ -9 * T ^ 4) + (4.0223700821697635 * 10 ^ -12 * P * T ^ 4) + (1.3281697614618496 * 10 ^ -15 * P ^ 2 * T ^ 4) + (1.3016158702866685 * 10 ^ -19 * P ^ 3 * T ^ 4) - (7.02173848875465 * 10 ^ -12 * T ^ 5) - (4.422757043483042 * 10 ^ -15 * P * T ^ 5) - (7.087888788362499 * 10 ^ -19 * P ^ 2 * T ^ 5) + (6.341858280876101 * 10 ^ -15 * T ^ 6) + (1.99748386383947823630228301 * 10 ^ -18 * P * T ^ 6) - (2.4384512093244436 * 10 ^ -18 * T ^ 7)
             End If
 
-            ' A T of exactly 321 K matches neither this branch nor the one before it. Such a call
-            ' falls through to the supercritical test, and if P is outside that range it gets the
-            ' sentinel.
-            If P >= GasValidityRange2.LowerBounds And P <= GasValidityRange3.UpperBounds And T < 321 Then
+            ' A T of exactly 321 K is handled by this branch, so together with the one before it
+            ' every temperature in ranges 2-3 is covered.
+            If P >= GasValidityRange2.LowerBounds And P <= GasValidityRange3.UpperBounds And T <= 321 Then
                 ' The interpolation takes pressure in psi, the same unit as the fits above.
                 P = Util.kPaToPsi(P)
                 ' Both arguments are passed as Double, with P in psi and T in K.
