@@ -233,10 +233,10 @@ Namespace BestFit
                 End If
 
                 ' This branch and the next both cover the span from GasValidityRange2.LowerBounds
-                ' to GasValidityRange3.UpperBounds, and temperature alone separates them. Both
-                ' comparisons are strict, so T equal to 321 matches neither. Such a point falls
-                ' through to the supercritical check or to the sentinel.
-                If P >= GasValidityRange2.LowerBounds And P <= GasValidityRange3.UpperBounds And T > 321 Then
+                ' to GasValidityRange3.UpperBounds, and temperature alone separates them. This
+                ' branch takes T equal to 321 and above, and the next takes T below 321, so every
+                ' temperature in the span matches one of them.
+                If P >= GasValidityRange2.LowerBounds And P <= GasValidityRange3.UpperBounds And T >= 321 Then
                     ' Each branch converts P itself because the conversion sits after its own
                     ' range test. This keeps the test in kPa and the fit in psi.
                     Dim v2 As Decimal
@@ -491,8 +491,8 @@ Namespace BestFit
 
                 End If
 
-                ' This is reached only when no fit above matched. That includes T equal to 321 in
-                ' the shared span, and pressures that fall outside the fitted ranges.
+                ' This is reached only when no fit above matched. That includes pressures that
+                ' fall outside the fitted ranges.
                 If P >= SuperCriticalRange.LowerBounds And P <= SuperCriticalRange.UpperBounds Then
                     ' The helper's result is held as Double and narrowed to Decimal on return. A
                     ' Double outside the Decimal range throws OverflowException on that
