@@ -113,7 +113,7 @@ Partial Public Class R744
         dRetVal(40) = 58
         dRetVal(41) = 60
         dRetVal(42) = 62
-        dRetVal(43) = 60
+        dRetVal(43) = 64
         dRetVal(44) = 66
         dRetVal(45) = 68
         dRetVal(46) = 70
