@@ -10,28 +10,29 @@ Namespace IO
 ''' </summary>
 Public Module ResourceFileReader
     Function LoadPointsFromFile(ByVal fileName As String) As List(Of Point)
-        Dim stream As New System.IO.StreamReader(Reflection.Assembly.GetExecutingAssembly().GetManifestResourceStream(String.Concat("GalviNor.Physics.Refrigerants.", fileName)))
+        Using stream As New System.IO.StreamReader(Reflection.Assembly.GetExecutingAssembly().GetManifestResourceStream(String.Concat("GalviNor.Physics.Refrigerants.", fileName)))
         Dim listeDePoints As New List(Of Point)
         Dim row As String()
         Dim doubleValue As Double
         Dim newPoint As Point
         While stream.Peek <> -1
-            ' Splits on commas only, with no quoting. Values parse in the current culture.
+            ' Splits on commas only, with no quoting. Values parse in the invariant culture.
             row = stream.ReadLine.Split(",".ToCharArray)
 
             ' And does not short-circuit, so every index is read. A line with too few fields
             ' throws IndexOutOfRangeException. Lines with non-numeric fields, such as headers, are
             ' skipped.
-            If Double.TryParse(row(0), doubleValue) And Double.TryParse(row(1), doubleValue) And Double.TryParse(row(2), doubleValue) Then
-                newPoint = New Point(Double.Parse(row(0)), Double.Parse(row(1)), Double.Parse(row(2)))
+            If Double.TryParse(row(0), System.Globalization.NumberStyles.Float Or System.Globalization.NumberStyles.AllowThousands, System.Globalization.CultureInfo.InvariantCulture, doubleValue) And Double.TryParse(row(1), System.Globalization.NumberStyles.Float Or System.Globalization.NumberStyles.AllowThousands, System.Globalization.CultureInfo.InvariantCulture, doubleValue) And Double.TryParse(row(2), System.Globalization.NumberStyles.Float Or System.Globalization.NumberStyles.AllowThousands, System.Globalization.CultureInfo.InvariantCulture, doubleValue) Then
+                newPoint = New Point(Double.Parse(row(0), System.Globalization.CultureInfo.InvariantCulture), Double.Parse(row(1), System.Globalization.CultureInfo.InvariantCulture), Double.Parse(row(2), System.Globalization.CultureInfo.InvariantCulture))
                 listeDePoints.Add(newPoint)
             End If
         End While
         Return listeDePoints
+        End Using
     End Function
 
     Function LoadPointsFromFile(ByVal fileName As String, ByVal rowNumber As Integer) As List(Of Point)
-        Dim stream As New System.IO.StreamReader(Reflection.Assembly.GetExecutingAssembly().GetManifestResourceStream(String.Concat("GalviNor.Physics.Refrigerants.", fileName)))
+        Using stream As New System.IO.StreamReader(Reflection.Assembly.GetExecutingAssembly().GetManifestResourceStream(String.Concat("GalviNor.Physics.Refrigerants.", fileName)))
         Dim listeDePoints As New List(Of Point)
         Dim row As String()
         Dim doubleValue As Double
@@ -46,10 +47,11 @@ Public Module ResourceFileReader
             End If
         End While
         Return listeDePoints
+        End Using
     End Function
 
     Function LoadPointsFromFile(ByVal fileName As String, ByVal rowNumber1 As Integer, ByVal rowNumber2 As Integer, ByVal rowNumber3 As Integer) As List(Of Point)
-        Dim stream As New System.IO.StreamReader(Reflection.Assembly.GetExecutingAssembly().GetManifestResourceStream(String.Concat("GalviNor.Physics.Refrigerants.", fileName)))
+        Using stream As New System.IO.StreamReader(Reflection.Assembly.GetExecutingAssembly().GetManifestResourceStream(String.Concat("GalviNor.Physics.Refrigerants.", fileName)))
         Dim listeDePoints As New List(Of Point)
         Dim row As String()
         Dim doubleValue As Double
@@ -65,6 +67,7 @@ Public Module ResourceFileReader
             End If
         End While
         Return listeDePoints
+        End Using
     End Function
 End Module
 End Namespace
