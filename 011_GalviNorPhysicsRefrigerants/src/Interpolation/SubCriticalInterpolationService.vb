@@ -16,8 +16,7 @@ Public Class SubCriticalInterpolationService
             Dim z2 As Double = Double.NaN
             Dim z3 As Double = Double.NaN
             Dim z4 As Double = Double.NaN
-            ' x1, x2, y1, y2 start at 0. GetClosePoints keeps 0 as X1 or Y1 when no positive table
-            ' value lies below the target.
+            ' x1, x2, y1, y2 start at 0. GetClosePoints resets them before searching the table.
             GetClosePoints(x1, x2, y1, y2, z1, z2, z3, z4, listeDePoints)
             Point1 = New Point(x1, y1, z1)
             Point2 = New Point(x2, y2, z2)
@@ -33,6 +32,10 @@ Public Class SubCriticalInterpolationService
     Protected Overrides Sub GetClosePoints(ByRef X1 As Double, ByRef X2 As Double, ByRef Y1 As Double, ByRef Y2 As Double, _
             ByRef Z1 As Double, ByRef Z2 As Double, ByRef Z3 As Double, ByRef Z4 As Double, ByVal listeDePoints As List(Of Point))
 
+        X1 = Double.NegativeInfinity
+        Y1 = Double.NegativeInfinity
+        X2 = Double.NegativeInfinity
+        Y2 = Double.NegativeInfinity
         ' Seeds X2 and Y2 with the table maxima so the next pass can only lower them.
         For Each currentPoint As Point In listeDePoints
             If currentPoint.X > X2 Then
@@ -45,12 +48,12 @@ Public Class SubCriticalInterpolationService
 
 
         For Each currentPoint As Point In listeDePoints
-            ' Both tests are inclusive. When the target X is in the table, X1 = X2 and dLnP
-            ' becomes 0/0.
-            If currentPoint.X <= SelectedPoint.X And currentPoint.X > X1 Then
+            ' X1 is inclusive and X2 is strict, so a target X found in the table never gives
+            ' X1 = X2.
+            If currentPoint.X <= SelectedPoint.X And currentPoint.X > X1 And currentPoint.X < X2 Then
                 X1 = currentPoint.X
             End If
-            If currentPoint.X >= SelectedPoint.X And currentPoint.X < X2 Then
+            If currentPoint.X > SelectedPoint.X And currentPoint.X < X2 Then
                 X2 = currentPoint.X
             End If
         Next
