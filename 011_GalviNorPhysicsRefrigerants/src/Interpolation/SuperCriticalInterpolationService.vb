@@ -361,6 +361,8 @@ Public Class SuperCriticalInterpolationService
 
             ' Bounds left by the branches above are reset to the table extremes by the first pass
             ' of GetClosePoints.
+            Z1 = Double.NaN
+            Z2 = Double.NaN
             GetClosePoints(X1, X2, Y1, Y2, Z1, Z2, Z3, Z4, listeDePoints)
             Point1 = New Point(X1, Y1, Z1)
             Point2 = New Point(X2, Y1, Z2)
