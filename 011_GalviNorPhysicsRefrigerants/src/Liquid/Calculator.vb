@@ -239,7 +239,7 @@ Namespace Liquid
 
             Select Case CType(Unknown, ThermoDynamicProperty)
                 Case ThermoDynamicProperty.PSatl
-                    Return RefrigerantBestFit.PSatGas(Tsat)
+                    Return RefrigerantBestFit.PSatLiquid(Tsat)
 
                 Case ThermoDynamicProperty.TSatl
                     Dim lPl As Decimal = RefrigerantBestFit.PSatLiquid(Tsat)
