@@ -670,7 +670,7 @@ Partial Class frmByProducts
         '
         Me.UcCoolByProductFusingLatentHeat.ColorTheme = GalviNor.Util.Form.ColorThemeType.Light
         Me.UcCoolByProductFusingLatentHeat.ConserveDefaultValue = False
-        Me.UcCoolByProductFusingLatentHeat.DefaultValue = "t/h"
+        Me.UcCoolByProductFusingLatentHeat.DefaultValue = "kJ/kg"
         Me.UcCoolByProductFusingLatentHeat.IgnoreComboBox = False
         Me.UcCoolByProductFusingLatentHeat.Location = New System.Drawing.Point(324, 0)
         Me.UcCoolByProductFusingLatentHeat.MaximumSize = New System.Drawing.Size(0, 21)

@@ -374,7 +374,7 @@ Namespace ThermalEquipment.Direct_Furnace
             '
             Me.UcCoolFusingLatentHeat.ColorTheme = GalviNor.Util.Form.ColorThemeType.Blue
             Me.UcCoolFusingLatentHeat.ConserveDefaultValue = False
-            Me.UcCoolFusingLatentHeat.DefaultValue = "t/h"
+            Me.UcCoolFusingLatentHeat.DefaultValue = "kJ/kg"
             Me.UcCoolFusingLatentHeat.IgnoreComboBox = False
             Me.UcCoolFusingLatentHeat.Location = New System.Drawing.Point(324, 0)
             Me.UcCoolFusingLatentHeat.MaximumSize = New System.Drawing.Size(0, 21)
