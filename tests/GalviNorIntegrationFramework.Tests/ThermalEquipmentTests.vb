@@ -155,4 +155,19 @@ Public Class ThermalEquipmentTests
         Assert.Equal(0D, objProposed.Burners(0).RatedPowerPercentage)
     End Sub
 
+    <Fact>
+    Public Sub BurnerPanel_KeepsTheFuelOnTheNextBaseEdit()
+        Dim objController As ThermalEquipmentController = New MainController().ThermalEquipmentController
+        ' The furnace form's first burner panel shows a natural-gas burner; the user then edits one of its boxes.
+        Dim objPanel As New ucBurnerInfo()
+        objPanel.Initialize(objController, GalviNor.Combustion.Fuel.Fuels.GenerateFuelNameList(False).ToList(), 0)
+        objPanel.Base = New BurnerInformation
+        objPanel.RefreshBase()
+
+        objPanel.ValidateBase()
+
+        Assert.NotNull(objPanel.Base.Fuel)
+        Assert.Equal(GalviNor.Combustion.Fuel.Fuels.NaturalGas.Name, objPanel.Base.Fuel.Name)
+    End Sub
+
 End Class
