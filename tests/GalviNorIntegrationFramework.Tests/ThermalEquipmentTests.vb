@@ -170,4 +170,22 @@ Public Class ThermalEquipmentTests
         Assert.Equal(GalviNor.Combustion.Fuel.Fuels.NaturalGas.Name, objPanel.Base.Fuel.Name)
     End Sub
 
+    <Fact>
+    Public Sub CoolingCircuitPanel_KeepsAFractionalFlowOnTheNextEdit()
+        Dim objController As ThermalEquipmentController = New MainController().ThermalEquipmentController
+        ' A cooling circuit of 12.5 (in the flow unit the panel shows); the panel shows it, then the user edits one of
+        ' its boxes.
+        Dim objUnit As AbstractVolumeFlow.Unit = CType(objController.UnitManager.GetUnitFor(Framework.BaseFramework.BaseEquipmentType.DIRECTFURNANCE, enumDirectFurnace.CoolingCircuitFlowrate), AbstractVolumeFlow.Unit)
+        Dim objCircuit As New DirectFurnaceCoolingCircuit()
+        objCircuit.Flowrate = New VolumeFlowLiquid(12.5D, Density.GenerateWaterDensity(New Temperature(25D, Temperature.Unit.Celsius)), objUnit)
+        Dim objPanel As New ucCoolingCircuit()
+        objPanel.Initialize(objController, 0)
+        objPanel.Base = objCircuit
+        objPanel.RefreshBase()
+
+        objPanel.ValidateBase()
+
+        Assert.Equal(12.5D, objPanel.Base.Flowrate.Value(objUnit), 6)
+    End Sub
+
 End Class
