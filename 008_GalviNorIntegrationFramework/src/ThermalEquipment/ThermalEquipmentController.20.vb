@@ -114,7 +114,7 @@ Namespace ThermalEquipment
                     lobjTempNode.Unit = "%"
                     lobjTempNode.Base = UtilModule.FormatNumber(Decimal.MaxValue, lintPrecision)
 
-                    If HashTableEnergyProposed.ContainsKey(lequipmentProposed.Name) Then
+                    If HashTableChargeProposed.ContainsKey(lequipmentProposed.Name) And HashTableEnergyProposed.ContainsKey(lequipmentProposed.Name) Then
                         lWeightedEnergyUsageEfficiencyProposed = ThermalEquipmentRoom.CalculateDirectFurnaceOverallEfficiency(lequipmentProposed, DirectCast(HashTableChargeProposed(lequipmentProposed.Name), FurnaceEnergyBalance_ChargeMaterialAndAdditionalMaterial), DirectCast(HashTableEnergyProposed(lequipmentProposed.Name), FurnaceEnergyBalance_EnergyAndGasStreamsInputs))
                     Else
                         lWeightedEnergyUsageEfficiencyProposed = Decimal.MaxValue
