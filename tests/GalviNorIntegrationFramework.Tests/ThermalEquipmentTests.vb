@@ -188,4 +188,23 @@ Public Class ThermalEquipmentTests
         Assert.Equal(12.5D, objPanel.Base.Flowrate.Value(objUnit), 6)
     End Sub
 
+    <Fact>
+    Public Sub ElectricFurnace_AnnualElectricityInGigajoules()
+        Dim objController As ThermalEquipmentController = Nothing
+        Dim objFurnace As DirectFurnace = NewFurnace(objController)
+        ' The same furnace heated by 40 MW of electricity instead of its burner.
+        objFurnace.Burners.Clear()
+        objFurnace.ElectricRatedPower = New HeatLoad(40000D, HeatLoad.Unit.KiloWatt)
+        objFurnace.ElectricRatedPowerPercentage = 100D
+        objFurnace.ValidateEquipment("")
+        BaseModel(objController).UpdateEquipment(objFurnace)
+
+        Dim objResults As structDirectFurnaceActualResults = ThermalEquipmentRoom.DirectFurnaceCalculateActualResults(objFurnace)
+
+        ' kW x h / 1000 = MWh a year, as the overall annual consumption counts it.
+        Dim decMWh As Decimal = objResults.ElectricityConsumption.Value(HeatLoad.Unit.KiloWatt) * objFurnace.OperatingHours / 1000D
+        Assert.True(decMWh > 0D)
+        Assert.Equal(decMWh, objResults.AnnualElectricityConsumption.Value(FuelConsumption.Unit.MegaWattHours), 0)
+    End Sub
+
 End Class
