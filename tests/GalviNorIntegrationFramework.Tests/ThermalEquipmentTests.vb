@@ -207,4 +207,18 @@ Public Class ThermalEquipmentTests
         Assert.Equal(decMWh, objResults.AnnualElectricityConsumption.Value(FuelConsumption.Unit.MegaWattHours), 0)
     End Sub
 
+    <Fact>
+    Public Sub DirectFurnace_EnergyLossesAreTheSumOfTheirShares()
+        Dim objController As ThermalEquipmentController = Nothing
+        Dim objFurnace As DirectFurnace = NewFurnace(objController)
+
+        Dim objResults As structDirectFurnaceActualResults = ThermalEquipmentRoom.DirectFurnaceCalculateActualResults(objFurnace)
+
+        ' The energy losses row is the sum of the rows listed under it, the dry flue gas first.
+        Assert.True(objResults.PercentageDryGasLosses > 0D)
+        Assert.Equal(objResults.PercentageDryGasLosses + objResults.PercentageWetGasLosses + objResults.PercentageCOLosses +
+                     objResults.PercentageH2Losses + objResults.PercentageCoolingCircuitLosses + objResults.PercentageWallsLosses +
+                     objResults.PercentageOpeningLosses, objResults.PercentageEnergyLosses, 3)
+    End Sub
+
 End Class
