@@ -221,4 +221,22 @@ Public Class ThermalEquipmentTests
                      objResults.PercentageOpeningLosses, objResults.PercentageEnergyLosses, 3)
     End Sub
 
+    <Fact>
+    Public Sub DirectFurnace_CoolingCircuitLossesInKilowatts()
+        Dim objController As ThermalEquipmentController = Nothing
+        Dim objFurnace As DirectFurnace = NewFurnace(objController)
+        ' One cooling circuit: 100 L/min of water from 12 to 36 degC, about 167 kW.
+        objFurnace.IsUsingCoolingCircuit = True
+        objFurnace.CoolingCircuits.Add(New DirectFurnaceCoolingCircuit(1))
+        objFurnace.ValidateEquipment("")
+        BaseModel(objController).UpdateEquipment(objFurnace)
+
+        Dim objLosses As structDirectFurnaceLossesResults = CType(BaseModel(objController).Room, ThermalEquipmentRoom).DirectFurnaceCalculateLossesResults(objFurnace)
+
+        Dim decCircuit As Decimal = objFurnace.CoolingCircuits(0).CalculateEnergy.Value(HeatLoad.Unit.KiloWatt)
+        Assert.InRange(decCircuit, 160D, 175D)
+        Assert.Equal(decCircuit, objLosses.LossesCoolingCircuits.Single().Value(HeatLoad.Unit.KiloWatt), 1)
+        Assert.Equal(decCircuit, objLosses.TotalCoolingCircuitLosses.Value(HeatLoad.Unit.KiloWatt), 1)
+    End Sub
+
 End Class
