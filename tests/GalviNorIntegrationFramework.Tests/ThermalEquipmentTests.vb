@@ -239,4 +239,20 @@ Public Class ThermalEquipmentTests
         Assert.Equal(decCircuit, objLosses.TotalCoolingCircuitLosses.Value(HeatLoad.Unit.KiloWatt), 1)
     End Sub
 
+    <Fact>
+    Public Sub SummaryReport_ProposedFurnaceNotValid_OneCostRow()
+        Dim objController As ThermalEquipmentController = Nothing
+        Dim objFurnace As DirectFurnace = NewFurnace(objController)
+        ' The proposed furnace is the same one, left with an input to correct.
+        Dim objProposed As New DirectFurnace(objFurnace)
+        objProposed.FlowLoadIn = New MassFlow(-1D, MassFlow.Unit.MetricTonPerHour)
+        objProposed.ValidateEquipment("")
+        Assert.False(objProposed.IsValid)
+        CType(objController.ModelProposed, ThermalEquipmentModel).UpdateEquipment(objProposed)
+
+        Dim objReport As frmFurnaceResults.ThermalEquipmentSummaryReport = objController.CalculateActualSummaryReport()
+
+        Assert.Equal("F1", objReport.LineEnergyAnnualCost.Nodes.Single().Topic)
+    End Sub
+
 End Class
