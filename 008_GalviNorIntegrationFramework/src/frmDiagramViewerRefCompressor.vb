@@ -257,7 +257,7 @@ Partial Public Class frmDiagramViewerRef
             tbBaseEvaporatorPressure.Text = Util.FormatNumber(mobjBaseEquip.EvaporatorPressure().Value(UcCoolEvaporatorPressure.ComboBox1.SelectedItem()), Refrigeration.Compressor.GetDecimalPrecision(Refrigeration.enumCompressor.EvaporatorPressure), Nothing)
 
         End If
-        If mobjProposedEquip IsNot Nothing Then
+        If mobjProposedEquip IsNot Nothing AndAlso Not showBase Then
             tbBaseEvaporatorPressure.Text = Util.FormatNumber(mobjProposedEquip.EvaporatorPressure().Value(UcCoolEvaporatorPressure.ComboBox1.SelectedItem()), Refrigeration.Compressor.GetDecimalPrecision(Refrigeration.enumCompressor.EvaporatorPressure), Nothing)
 
         End If
@@ -282,7 +282,7 @@ Partial Public Class frmDiagramViewerRef
             txtBaseCondensingTemperature.Text = Util.FormatNumber(mobjBaseEquip.CondensingTemperatureAtCondenser().Value(UcCoolCondensingTemperature.ComboBox1.SelectedItem()), Refrigeration.Compressor.GetDecimalPrecision(Refrigeration.enumCompressor.CondensingTemperature), Nothing)
 
         End If
-        If mobjProposedEquip IsNot Nothing Then
+        If mobjProposedEquip IsNot Nothing AndAlso Not showBase Then
             txtBaseCondensingTemperature.Text = Util.FormatNumber(mobjProposedEquip.CondensingTemperatureAtCondenser().Value(UcCoolCondensingTemperature.ComboBox1.SelectedItem()), Refrigeration.Compressor.GetDecimalPrecision(Refrigeration.enumCompressor.CondensingTemperature), Nothing)
 
         End If
@@ -306,7 +306,7 @@ Partial Public Class frmDiagramViewerRef
             tbBaseDischargePressure.Text = Util.FormatNumber(mobjBaseEquip.CompressorDischargePressure().Value(UcCoolDischargePressure.ComboBox1.SelectedItem()), Refrigeration.Compressor.GetDecimalPrecision(Refrigeration.enumCompressor.CompressorDischargePressure), Nothing)
 
         End If
-        If mobjProposedEquip IsNot Nothing Then
+        If mobjProposedEquip IsNot Nothing AndAlso Not showBase Then
             tbBaseDischargePressure.Text = Util.FormatNumber(mobjProposedEquip.CompressorDischargePressure().Value(UcCoolDischargePressure.ComboBox1.SelectedItem()), Refrigeration.Compressor.GetDecimalPrecision(Refrigeration.enumCompressor.CompressorDischargePressure), Nothing)
 
         End If
