@@ -209,7 +209,7 @@ Partial Public Class frmDiagramViewerRef
 
         If mboolIsDisplayingInBase Then Return
         Dim objOldUnit As AUnit = CType(UcCoolMotorSize.ComboBox1.SelectedItem, AUnit)
-        If objOldUnit Is Nothing Then objOldUnit = Units.CoolingLoad.Unit.BaseUnit
+        If objOldUnit Is Nothing Then objOldUnit = Units.ElectricPower.Unit.BaseUnit
 
 
         mobjRefrigerationController.UnitManager.SetUnitFor(BaseEquipmentType.COMPRESSORREFRIGERATION, 20, objOldUnit)
@@ -245,7 +245,7 @@ Partial Public Class frmDiagramViewerRef
         ' shows the same unit. It runs before objOldUnit is read.
         mobjFormCompressor.UcCoolEvaporatorPressure.ComboBox1.SelectedItem = UcCoolEvaporatorPressure.ComboBox1.SelectedItem()
         Dim objOldUnit As AUnit = CType(UcCoolEvaporatorPressure.ComboBox1.SelectedItem, AUnit)
-        If objOldUnit Is Nothing Then objOldUnit = Units.Temperature.Unit.BaseUnit
+        If objOldUnit Is Nothing Then objOldUnit = Units.Pressure.Unit.Baseunit
 
 
         mobjRefrigerationController.UnitManager.SetUnitFor(BaseEquipmentType.COMPRESSORREFRIGERATION, 21, objOldUnit)
@@ -270,7 +270,7 @@ Partial Public Class frmDiagramViewerRef
         ' 24.
         mobjFormCompressor.UcCoolCondensingTemperature.ComboBox1.SelectedItem = UcCoolCondensingTemperature.ComboBox1.SelectedItem()
         Dim objOldUnit As AUnit = CType(UcCoolCondensingTemperature.ComboBox1.SelectedItem, AUnit)
-        If objOldUnit Is Nothing Then objOldUnit = Units.DeltaTemperature.Unit.BaseUnit
+        If objOldUnit Is Nothing Then objOldUnit = Units.Temperature.Unit.BaseUnit
 
 
         mobjRefrigerationController.UnitManager.SetUnitFor(BaseEquipmentType.COMPRESSORREFRIGERATION, 24, objOldUnit)
@@ -294,7 +294,7 @@ Partial Public Class frmDiagramViewerRef
         ' 25.
         mobjFormCompressor.UcCoolDischargePressure.ComboBox1.SelectedItem = UcCoolDischargePressure.ComboBox1.SelectedItem()
         Dim objOldUnit As AUnit = CType(UcCoolDischargePressure.ComboBox1.SelectedItem, AUnit)
-        If objOldUnit Is Nothing Then objOldUnit = Units.Temperature.Unit.BaseUnit
+        If objOldUnit Is Nothing Then objOldUnit = Units.Pressure.Unit.Baseunit
 
 
         mobjRefrigerationController.UnitManager.SetUnitFor(BaseEquipmentType.COMPRESSORREFRIGERATION, 25, objOldUnit)
