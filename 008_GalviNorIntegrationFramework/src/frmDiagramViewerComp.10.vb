@@ -9,7 +9,7 @@ Partial Class frmDiagramViewerComp
     ''' field that is empty or does not parse as a decimal is stored as -1.
     ''' </summary>
     Public Function ValidateEquipment(ByVal IsProposed As Boolean) As Boolean
-        Dim blnOK As Boolean
+        Dim blnOK As Boolean = True
         ' Despite its name, this is the scratch value for every parsed entry. Each TryParse
         ' overwrites it, and a failed parse leaves 0, so read it only right after its own parse.
         Dim dblValMolecularWeight As Decimal = -1
