@@ -984,7 +984,7 @@ Partial Class frmProcessStreamManagement
         '
         'cmdSaveStream
         '
-        Me.cmdSaveStream.Location = New System.Drawing.Point(364, 416)
+        Me.cmdSaveStream.Location = New System.Drawing.Point(364, 396)
         Me.cmdSaveStream.Name = "cmdSaveStream"
         Me.cmdSaveStream.Size = New System.Drawing.Size(168, 23)
         Me.cmdSaveStream.TabIndex = 11
