@@ -310,4 +310,24 @@ Public Class RefrigerationTests
         Assert.Equal(objDefault, objManager.GetUnitFor(BaseEquipmentType.RESULTS_SUMMARY, enumResultsSummary.ElectricityCO2Emissions))
     End Sub
 
+    <Fact>
+    Public Sub DiagramViewerInTheBaseCase_KeepsTheBaseEvaporatorTemperatureThroughAUnitChange()
+        Dim objController As RefrigerationController = NewRefrigeration()
+        ' The proposed R1 evaporates at 40 psig, warmer than the base's 28 psig.
+        Dim objProposed As New Compressor(CType(objController.GetEquipment("R1", False), Compressor))
+        objProposed.SuctionPressure = New Pressure(40D, Pressure.Unit.psiG)
+        objController.UpdateEquipment(objProposed, True)
+        Dim decBase As Decimal = CompressorResultsOf(objController, "R1").Tsat_evaporator.Value(Temperature.Unit.Fahrenheit)
+
+        Using objForm As frmCompressor = CompressorForm(objController)
+            Using objViewer As New Framework.frmDiagramViewerRef(objController, objForm, CType(objController.ModelBase, RefrigerationModel), CType(objController.ModelProposed, RefrigerationModel),
+                                                      CType(objController.GetEquipment("R1", False), Compressor), CType(objController.GetEquipment("R1", True), Compressor))
+                objViewer.AddEventHandlers()
+                ' The base case is shown; the user picks degF for the saturated evaporator temperature.
+                Find(Of ComboBox)(Find(Of Control)(objViewer, "UcCoolSaturatedEvaporatorTemperature"), "ComboBox1").SelectedItem = Temperature.Unit.Fahrenheit
+                Assert.InRange(Decimal.Parse(Find(Of TextBox)(objViewer, "txtBaseSaturatedEvaporatorTemp").Text), decBase - 0.1D, decBase + 0.1D)
+            End Using
+        End Using
+    End Sub
+
 End Class
