@@ -49,4 +49,12 @@ Public Class SteamPropertiesTests
         Assert.Equal(Decimal.MaxValue, Steam.SaturationTemperature(250D))
     End Sub
 
+    <Fact>
+    Public Sub SteamOutsideTheFormulationGivesTheMarker()
+        ' 900 °C is above the formulation's 800 °C: the marker, not a liquid-region figure
+        Assert.Equal(Decimal.MaxValue, Steam.Enthalpy(900D, 1D))
+        ' Air injected into a furnace at -10 °C: its water keeps the extended liquid figure
+        Assert.InRange(Steam.Enthalpy(-10D, 1.01325D), -43D, -41D)
+    End Sub
+
 End Class
