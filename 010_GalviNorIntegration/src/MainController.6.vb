@@ -416,6 +416,7 @@ Partial Public Class MainController
     Sub About_OnClick(ByVal sender As Object, ByVal e As EventArgs)
         Dim frmAboutUs As frmAboutUs = New frmAboutUs(Me)
         frmAboutUs.ShowDialog()
+        frmAboutUs.Dispose()
     End Sub
 
     Private Sub NotFunctionYet_Click(ByVal sender As Object, ByVal e As EventArgs)
