@@ -41,8 +41,8 @@ Public Module ResourceFileReader
             row = stream.ReadLine.Split(",".ToCharArray)
 
             ' rowNumber is used as a column index here.
-            If Double.TryParse(row(0), doubleValue) And Double.TryParse(row(2), doubleValue) And Double.TryParse(row(rowNumber), doubleValue) Then
-                newPoint = New Point(Double.Parse(row(0)), Double.Parse(row(2)), Double.Parse(row(rowNumber)))
+            If Double.TryParse(row(0), System.Globalization.NumberStyles.Float Or System.Globalization.NumberStyles.AllowThousands, System.Globalization.CultureInfo.InvariantCulture, doubleValue) And Double.TryParse(row(2), System.Globalization.NumberStyles.Float Or System.Globalization.NumberStyles.AllowThousands, System.Globalization.CultureInfo.InvariantCulture, doubleValue) And Double.TryParse(row(rowNumber), System.Globalization.NumberStyles.Float Or System.Globalization.NumberStyles.AllowThousands, System.Globalization.CultureInfo.InvariantCulture, doubleValue) Then
+                newPoint = New Point(Double.Parse(row(0), System.Globalization.CultureInfo.InvariantCulture), Double.Parse(row(2), System.Globalization.CultureInfo.InvariantCulture), Double.Parse(row(rowNumber), System.Globalization.CultureInfo.InvariantCulture))
                 listeDePoints.Add(newPoint)
             End If
         End While
@@ -59,10 +59,10 @@ Public Module ResourceFileReader
         While stream.Peek <> -1
             row = stream.ReadLine.Split(",".ToCharArray)
 
-            If Double.TryParse(row(rowNumber1), doubleValue) And Double.TryParse(row(rowNumber2), doubleValue) And Double.TryParse(row(rowNumber3), doubleValue) Then
+            If Double.TryParse(row(rowNumber1), System.Globalization.NumberStyles.Float Or System.Globalization.NumberStyles.AllowThousands, System.Globalization.CultureInfo.InvariantCulture, doubleValue) And Double.TryParse(row(rowNumber2), System.Globalization.NumberStyles.Float Or System.Globalization.NumberStyles.AllowThousands, System.Globalization.CultureInfo.InvariantCulture, doubleValue) And Double.TryParse(row(rowNumber3), System.Globalization.NumberStyles.Float Or System.Globalization.NumberStyles.AllowThousands, System.Globalization.CultureInfo.InvariantCulture, doubleValue) Then
                 ' W comes from column 2, which TryParse does not check, so a non-numeric column 2
                 ' throws FormatException.
-                newPoint = New Point(Double.Parse(row(2)), Double.Parse(row(rowNumber1)), Double.Parse(row(rowNumber2)), Double.Parse(row(rowNumber3)))
+                newPoint = New Point(Double.Parse(row(2), System.Globalization.CultureInfo.InvariantCulture), Double.Parse(row(rowNumber1), System.Globalization.CultureInfo.InvariantCulture), Double.Parse(row(rowNumber2), System.Globalization.CultureInfo.InvariantCulture), Double.Parse(row(rowNumber3), System.Globalization.CultureInfo.InvariantCulture))
                 listeDePoints.Add(newPoint)
             End If
         End While
