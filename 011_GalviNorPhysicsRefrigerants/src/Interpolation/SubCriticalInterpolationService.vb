@@ -60,11 +60,12 @@ Public Class SubCriticalInterpolationService
 
         For Each currentPoint As Point In listeDePoints
             ' Y1 is searched only on column X1 and Y2 only on column X2. That gives a lower-left
-            ' and an upper-right point.
-            If currentPoint.X = X1 And currentPoint.Y <= SelectedPoint.Y And currentPoint.Y > Y1 Then
+            ' and an upper-right point. As for X, Y1 is inclusive and Y2 is strict, so a target Y
+            ' found in the table never gives Y1 = Y2.
+            If currentPoint.X = X1 And currentPoint.Y <= SelectedPoint.Y And currentPoint.Y > Y1 And currentPoint.Y < Y2 Then
                 Y1 = currentPoint.Y
             End If
-            If currentPoint.X = X2 And currentPoint.Y >= SelectedPoint.Y And currentPoint.Y < Y2 Then
+            If currentPoint.X = X2 And currentPoint.Y > SelectedPoint.Y And currentPoint.Y < Y2 Then
                 Y2 = currentPoint.Y
             End If
         Next
