@@ -73,4 +73,22 @@ Public Class RefrigerantPropertiesTests
         Assert.Equal(ErrorValue, Gas.Calculator.CalculateProperty(Refrigerant.R134a, Gas.KnownProperties.P_Hg, 500D, 5000D, Gas.ThermoDynamicProperty.T))
     End Sub
 
+    ' The embedded CO2 tables are written with dot decimals and read the same in a comma-decimal
+    ' culture: 0.08344 W/m.K at 860 psi and 290 K, 124.47 kJ/kg at 1071 psi and 240 K.
+    <Fact>
+    Public Sub CarbonDioxideTablesReadInCommaDecimalCulture()
+        Dim previous = System.Threading.Thread.CurrentThread.CurrentCulture
+        System.Threading.Thread.CurrentThread.CurrentCulture = New System.Globalization.CultureInfo("fr-FR")
+        Try
+            Dim conductivity = GalviNor.Physics.Refrigerants.IO.ResourceFileReader.LoadPointsFromFile("DataOfConductivitySubcritical.csv")
+            Dim enthalpy = GalviNor.Physics.Refrigerants.IO.ResourceFileReader.LoadPointsFromFile("DataSuperSatCO2points.csv", 4)
+            Assert.Equal(136, conductivity.Count)
+            Assert.Equal(0.08344, conductivity(0).Z)
+            Assert.Equal(369, enthalpy.Count)
+            Assert.Equal(124.47, enthalpy(0).Z)
+        Finally
+            System.Threading.Thread.CurrentThread.CurrentCulture = previous
+        End Try
+    End Sub
+
 End Class
