@@ -91,4 +91,12 @@ Public Class RefrigerantPropertiesTests
         End Try
     End Sub
 
+    ' CO2 gas at 6500 kPa and 300 K, a temperature on a row of the conductivity table: about
+    ' 0.027 W/m.K, as the table gives at 920 and 950 psi.
+    <Fact>
+    Public Sub CarbonDioxideConductivityAtTabulatedTemperature()
+        Dim k = Gas.Calculator.CalculateProperty(Refrigerant.R744, Gas.KnownProperties.P_T, 6500D, 300D, Gas.ThermoDynamicProperty.Cg)
+        Assert.InRange(CDbl(k), 0.025, 0.029)
+    End Sub
+
 End Class
