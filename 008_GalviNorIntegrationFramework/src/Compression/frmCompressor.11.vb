@@ -181,7 +181,7 @@ Partial Public Class frmCompressor : Inherits AEquipmentForm : Implements ICompr
         If mboolIsDisplayingInBase Then Exit Sub
         If mboolIsDisplayingInProposed Then Exit Sub
         Dim newUnit As AUnit = CType(Me.UcCoolPressureDropInIntercooler.ComboBox1.SelectedItem, AUnit)
-        If newUnit Is Nothing Then newUnit = Pressure.Unit.Baseunit
+        If newUnit Is Nothing Then newUnit = PressureDrop.Unit.Baseunit
 
         mobjCompressionController.UnitManager.SetUnitFor(BaseEquipmentType.COMPRESSORCOMPRESSEDAIR, enumCompressor.PressureDropInIntercooler, newUnit)
 
