@@ -962,7 +962,7 @@ Public Class frmEconomizer
         ' Skips changes made from code, such as those in RefreshProposed and ResetControls.
         If mboolIsLoading Then Exit Sub
 
-        mobjProposedEconomizer.UseNTUMethod = cbDefineHxToBeReuse.Checked
+        If mobjProposedEconomizer IsNot Nothing Then mobjProposedEconomizer.UseNTUMethod = cbDefineHxToBeReuse.Checked
 
         mboolIsLoading = True
         If Not mobjProposedEconomizer Is Nothing Then
