@@ -66,7 +66,7 @@ Namespace ThermalEquipment
                 If mstructNewName.IsProposed Then
                     LinkUpdate = New Boiler_Room.Boilerroom_System.LinkUpdatedArg(llstNames, mstructNewName.Name, True)
                     EconomizerChildForm_EconomizerLinkUpdated(Me, LinkUpdate)
-                    Me.RaiseUpdateStream(Name, IsProposed)
+                    Me.RaiseUpdateStream(Name, True)
                     If Not frm Is Nothing Then
                         UpdateEconomizerList(frm, True)
                         frm.RefreshProposed()
