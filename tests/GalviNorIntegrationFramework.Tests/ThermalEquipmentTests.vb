@@ -255,4 +255,28 @@ Public Class ThermalEquipmentTests
         Assert.Equal("F1", objReport.LineEnergyAnnualCost.Nodes.Single().Topic)
     End Sub
 
+    ''' <summary>
+    ''' The economizer on the furnace's flue gas names a heat-recovery stream (water at 2 kg/s from 20 degC) that
+    ''' has no stage of its own: its results still come, with the stream's name and flow.
+    ''' </summary>
+    <Fact>
+    Public Sub FurnaceEconomizer_OnAStreamWithoutItsStage()
+        Dim objController As ThermalEquipmentController = Nothing
+        Dim objFurnace As DirectFurnace = NewFurnace(objController)
+        Dim objStream As New Framework.HeatExchange.Stream.HeatRecoveryStream("HR1") With {
+            .InitialTemperature = New Temperature(20, Temperature.Unit.Celsius),
+            .FlowRate = New MassFlow(2, MassFlow.Unit.KiloPerSecond)}
+        objController.HeatRecoveryTunnel.UpdateHeatRecoveryStream(objStream, False)
+        Dim objEconomizer As New FurnaceEconomizer("E1")
+        objEconomizer.StreamName = "HR1"
+        BaseModel(objController).UpdateEquipment(objEconomizer)
+        objFurnace.EconomizerName = "E1"
+        BaseModel(objController).UpdateEquipment(objFurnace)
+
+        Dim objResults As structEconomizerActualResults = objController.EconomizerCalculateActualResults(objEconomizer, Nothing, True, False)
+
+        Assert.Equal("HR1", objResults.StreamName)
+        Assert.Equal(2D, objResults.StreamFlow.Value(MassFlow.Unit.KiloPerSecond), 3)
+    End Sub
+
 End Class
