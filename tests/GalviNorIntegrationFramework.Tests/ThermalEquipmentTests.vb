@@ -279,4 +279,28 @@ Public Class ThermalEquipmentTests
         Assert.Equal(2D, objResults.StreamFlow.Value(MassFlow.Unit.KiloPerSecond), 3)
     End Sub
 
+    ''' <summary>
+    ''' The form of an economizer of the base case only, as LoadEconomizer builds it: ticking the proposed Hx
+    ''' checkbox, which stays enabled, leaves the form without a proposed economizer.
+    ''' </summary>
+    <Fact>
+    Public Sub EconomizerForm_BaseOnly_HxCheckboxTicked()
+        Dim objController As ThermalEquipmentController = Nothing
+        NewFurnace(objController)
+        BaseModel(objController).UpdateEquipment(New FurnaceEconomizer("E1"))
+
+        Using frm As New frmEconomizer(objController)
+            frm.Name = "E1"
+            frm.BaseRoomIndex = BaseModel(objController).Equipments.IndexOf("E1")
+            frm.ProposedRoomIndex = -1
+            frm.Base = CType(BaseModel(objController).Equipments(frm.BaseRoomIndex), FurnaceEconomizer)
+            ' Load joins the form's handlers.
+            frm.Show()
+            Dim cbHx As Windows.Forms.CheckBox = CType(frm.Controls.Find("cbDefineHxToBeReuse", True).Single(), Windows.Forms.CheckBox)
+            cbHx.Checked = True
+
+            Assert.Null(frm.Proposed)
+        End Using
+    End Sub
+
 End Class
