@@ -110,6 +110,7 @@ Namespace ThermalEquipment
                     ' A furnace with no base counterpart shows Decimal.MaxValue on the base side,
                     ' the same value used wherever inputs are missing.
                     mlnDirectFurnaceResults.Base = New HeatLoad(Decimal.MaxValue)
+                    mlnDirectFurnaceResults.DecimalPrecision = intDecimalPrecision
 
                     If HashTableEnergyProposed.ContainsKey(objDirectFurnaceEquipment.Name) Then
                         mobjHeatLoadProposed = ThermalEquipment_Room.ThermalEquipmentRoom.CalculateDirectFurnaceOverallEnergyConsumption(objDirectFurnaceEquipment, DirectCast(HashTableEnergyProposed(objDirectFurnaceEquipment.Name), FurnaceEnergyBalance_EnergyAndGasStreamsInputs))
@@ -189,6 +190,7 @@ Namespace ThermalEquipment
                     mlnDirectFurnaceResults.UnitsList = HeatLoadPerMass.Unit.BaseUnit.Grouping(0)
                     mlnDirectFurnaceResults.Unit = GetThermalEquipmentResultsUnits(enumThermalEquipmentResults.EnergyUsageEfficiency)
                     mlnDirectFurnaceResults.Base = New HeatLoadPerMass(Decimal.MaxValue)
+                    mlnDirectFurnaceResults.DecimalPrecision = intDecimalPrecision
                     If HashTableChargeProposed.ContainsKey(objDirectFurnaceEquipment.Name) And HashTableEnergyProposed.ContainsKey(objDirectFurnaceEquipment.Name) Then
                         mlnDirectFurnaceResults.Proposed = ThermalEquipment_Room.ThermalEquipmentRoom.CalculateDirectFurnaceSpecificEnergyConsumption(objDirectFurnaceEquipment, DirectCast(HashTableChargeProposed(objDirectFurnaceEquipment.Name), FurnaceEnergyBalance_ChargeMaterialAndAdditionalMaterial), DirectCast(HashTableEnergyProposed(objDirectFurnaceEquipment.Name), FurnaceEnergyBalance_EnergyAndGasStreamsInputs))
                     Else
