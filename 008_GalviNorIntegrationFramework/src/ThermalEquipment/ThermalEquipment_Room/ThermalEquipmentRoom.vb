@@ -364,11 +364,7 @@ Namespace ThermalEquipment.ThermalEquipment_Room
             LossesEvaluation.Furnace_Losses_FlueGasLosses_Calcs(Furnace, Charge, Fluegas)
 
             'Cooling Circuit
-            Result.LossesCoolingCircuits = New List(Of HeatLoad)
-            For Each CC As IDirectFurnaceCoolingCircuit In Furnace.CoolingCircuits
-                Dim LossesTempValue As Decimal = CC.CalculateEnergy.Value(HeatLoad.Unit.KiloWatt)
-                If IsValidNumber(LossesTempValue) Then Result.LossesCoolingCircuits.Add(New HeatLoad(LossesTempValue, HeatLoad.Unit.KiloWatt))
-            Next
+            Result.LossesCoolingCircuits = CalculateDirectFurnaceCoolingCircuitLosses(Furnace, AddMaterialEnergyBalance, EnergyBalance, LossesEvaluation)
 
             'Total Cooling Circuit Losses
             Dim TotalCoolingCircuitLossesTempValue As Decimal = LossesEvaluation.Losses_WaterCoolingSystem_Total
@@ -816,10 +812,9 @@ Namespace ThermalEquipment.ThermalEquipment_Room
         End Function
 
         ''' <summary>
-        ''' One percentage per cooling circuit: that circuit's energy in kW divided by total
-        ''' consumption plus exothermic energy, times 100. Circuits whose energy fails IsValidNumber
-        ''' are left out, so the list can be shorter than Furnace.CoolingCircuits and positions need
-        ''' not match.
+        ''' One power per cooling circuit: that circuit's energy in kW. Circuits whose energy fails
+        ''' IsValidNumber are left out, so the list can be shorter than Furnace.CoolingCircuits and
+        ''' positions need not match.
         ''' </summary>
         Public Shared Function CalculateDirectFurnaceCoolingCircuitLosses(ByVal Furnace As Direct_Furnace.IDirectFurnace, _
                                                                           ByVal Charge As FurnaceEnergyBalance_ChargeMaterialAndAdditionalMaterial, _
@@ -828,23 +823,12 @@ Namespace ThermalEquipment.ThermalEquipment_Room
             Dim Result As New List(Of HeatLoad)
             If Furnace Is Nothing OrElse Charge Is Nothing OrElse EnergyAndGasStreamsInputs Is Nothing OrElse LossesEvaluation Is Nothing Then Return Result
 
-            Dim OverallEnergyConsumption As Decimal = -1
-            If UtilModule.AreValidNumbers(EnergyAndGasStreamsInputs.Energy_TotalConsumption, Charge.Energy_Exo) AndAlso UtilModule.IsValidDenominator((EnergyAndGasStreamsInputs.Energy_TotalConsumption + Charge.Energy_Exo) * 100) Then
-                OverallEnergyConsumption = EnergyAndGasStreamsInputs.Energy_TotalConsumption + Charge.Energy_Exo
-            Else
-                OverallEnergyConsumption = -1
-            End If
-
-            ' The loop runs only when the input total passes IsValidDenominator. Otherwise the
-            ' list comes back empty.
-            If UtilModule.IsValidDenominator(OverallEnergyConsumption) Then
-                For Each CC As IDirectFurnaceCoolingCircuit In Furnace.CoolingCircuits
-                    Dim LossesTempValue As Decimal = CC.CalculateEnergy.Value(HeatLoad.Unit.KiloWatt)
-                    If UtilModule.IsValidNumber(LossesTempValue) Then
-                        Result.Add(New HeatLoad((LossesTempValue / OverallEnergyConsumption) * 100, HeatLoad.Unit.KiloWatt))
-                    End If
-                Next
-            End If
+            For Each CC As IDirectFurnaceCoolingCircuit In Furnace.CoolingCircuits
+                Dim LossesTempValue As Decimal = CC.CalculateEnergy.Value(HeatLoad.Unit.KiloWatt)
+                If UtilModule.IsValidNumber(LossesTempValue) Then
+                    Result.Add(New HeatLoad(LossesTempValue, HeatLoad.Unit.KiloWatt))
+                End If
+            Next
 
             Return Result
 
