@@ -574,8 +574,8 @@ Public Class frmCustomGasFuel
 
     End Sub
     ''' <summary>
-    ''' The stored HHV is re-expressed in the new unit. The box is rewritten only when the value is
-    ''' calculated. The calculated label always follows the new unit, with no decimals.
+    ''' The stored HHV is re-expressed in the new unit. The box is rewritten in it, custom or
+    ''' calculated, as is the calculated label, with no decimals.
     ''' </summary>
     Private Sub HHV_UnitChanged(ByVal sender As Object, ByVal e As EventArgs)
         If mboolIsLoading Then Return
@@ -585,10 +585,8 @@ Public Class frmCustomGasFuel
         If HHVUnit Is Nothing Then HHVUnit = Units.LatentHeat.Unit.BaseUnit
         If chkCustomHHV.Checked Then
             _Fuel.HHV = New Units.LatentHeat(_Fuel.HHV.Value(HHVUnit), HHVUnit)
-            txtHHV.Text = UtilModule.FormatNumber(_Fuel.HHV.Value(HHVUnit), 0)
-        Else
-            txtHHV.Text = UtilModule.FormatNumber(_Fuel.HHV.Value(HHVUnit), 0)
         End If
+        txtHHV.Text = UtilModule.FormatNumber(_Fuel.HHV.Value(HHVUnit), 0)
         lblHHVCalculated.Text = UtilModule.FormatNumber(_Fuel.GasProperties.CalculateHHV.Value(HHVUnit), 0)
 
         mboolIsLoading = False
@@ -602,10 +600,8 @@ Public Class frmCustomGasFuel
         If LHVUnit Is Nothing Then LHVUnit = Units.LatentHeat.Unit.BaseUnit
         If chkCustomLHV.Checked Then
             _Fuel.LHV = New Units.LatentHeat(_Fuel.LHV.Value(LHVUnit), LHVUnit)
-            txtLHV.Text = UtilModule.FormatNumber(_Fuel.LHV.Value(LHVUnit), 0)
-        Else
-            txtLHV.Text = UtilModule.FormatNumber(_Fuel.LHV.Value(LHVUnit), 0)
         End If
+        txtLHV.Text = UtilModule.FormatNumber(_Fuel.LHV.Value(LHVUnit), 0)
         lblLHVCalculated.Text = UtilModule.FormatNumber(_Fuel.GasProperties.CalculateLHV.Value(LHVUnit), 0)
 
         mboolIsLoading = False

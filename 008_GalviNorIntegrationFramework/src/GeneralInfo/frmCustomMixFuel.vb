@@ -417,13 +417,11 @@ Public Class frmCustomMixFuel
         If myUnit Is Nothing Then myUnit = LatentHeat.Unit.BaseUnit
 
         ' With a custom HHV, the stored value is rebuilt in the new unit, keeping the same
-        ' quantity. Otherwise only the text is redrawn. Heating values are shown with no decimals.
+        ' quantity. The text is redrawn in either case. Heating values are shown with no decimals.
         If Me.CheckBoxHHVCustomValue.Checked Then
             Me.mobjCustomMixFuel.HHV = New LatentHeat(Me.mobjCustomMixFuel.HHV.Value(myUnit), myUnit)
-            Me.txtHHV.Text = FormatNumber(Me.mobjCustomMixFuel.HHV.Value(myUnit), 0)
-        Else
-            Me.txtHHV.Text = FormatNumber(Me.mobjCustomMixFuel.HHV.Value(myUnit), 0)
         End If
+        Me.txtHHV.Text = FormatNumber(Me.mobjCustomMixFuel.HHV.Value(myUnit), 0)
         Me.lbHHV.Text = FormatNumber(Me.mobjCustomMixFuel.CalculateHHV.Value(myUnit), 0)
         mboolIsLoading = False
         Txt_TextChanged(sender, e)
@@ -437,10 +435,8 @@ Public Class frmCustomMixFuel
 
         If Me.CheckBoxLHVCustomValue.Checked Then
             Me.mobjCustomMixFuel.LHV = New LatentHeat(Me.mobjCustomMixFuel.LHV.Value(myUnit), myUnit)
-            Me.txtLHV.Text = FormatNumber(Me.mobjCustomMixFuel.LHV.Value(myUnit), 0)
-        Else
-            Me.txtLHV.Text = FormatNumber(Me.mobjCustomMixFuel.LHV.Value(myUnit), 0)
         End If
+        Me.txtLHV.Text = FormatNumber(Me.mobjCustomMixFuel.LHV.Value(myUnit), 0)
         Me.lblLHV.Text = FormatNumber(Me.mobjCustomMixFuel.CalculateLHV.Value(myUnit), 0)
         mboolIsLoading = False
         Txt_TextChanged(sender, e)
