@@ -79,24 +79,24 @@ Partial Public Class frmDeaerator
     End Sub
 
 
-    Private mboolLayoutSuspended As Boolean
+    Private mboolIsLayoutSuspended As Boolean
 
     Private Sub frmDeaerator_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Enter
         ' Layout stays suspended while this form's tab is hidden; it resumes and the form is
         ' refreshed only once the tab is visible.
         If Not mobjController.IsTabbedDocumentVisible(Me.Name) Then
-            If Not mboolLayoutSuspended Then Me.SuspendLayout()
-            mboolLayoutSuspended = True
+            If Not mboolIsLayoutSuspended Then Me.SuspendLayout()
+            mboolIsLayoutSuspended = True
         Else
             Me.ResumeLayout()
-            mboolLayoutSuspended = False
+            mboolIsLayoutSuspended = False
             RefreshForm()
         End If
     End Sub
 
     Private Sub frmDeaerator_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        If Not mboolLayoutSuspended Then Me.SuspendLayout()
-        mboolLayoutSuspended = True
+        If Not mboolIsLayoutSuspended Then Me.SuspendLayout()
+        mboolIsLayoutSuspended = True
         ' Wiring handlers and setting the title happen under the loading flag; the flag is cleared
         ' before RefreshForm.
         mboolIsLoading = True

@@ -350,10 +350,8 @@ Partial Class frmFlashCondenser
     ''' </summary>
     Private Sub frmFlashCondenser_Enter(sender As System.Object, e As System.EventArgs) Handles Me.Enter
         If Not mobjController.IsTabbedDocumentVisible(Me.Name) Then
-            If Not mboolIsLayoutSuspended Then
-                Me.SuspendLayout()
-                mboolIsLayoutSuspended = True
-            End If
+            If Not mboolIsLayoutSuspended Then Me.SuspendLayout()
+            mboolIsLayoutSuspended = True
 
             Exit Sub
         End If
