@@ -11,8 +11,6 @@ Namespace HeatExchange.PinchII.NetworkForm
     Public Class DiagramCursorConverter
         Inherits AOneWayConverter
 
-        Private Shared _unavailableCursor As Cursor
-
         ''' <summary>
         ''' An enabled diagram shows the unavailable cross, a disabled one the plain arrow. CBool of
         ''' Nothing is False, so a null value gives the arrow.
@@ -23,13 +21,7 @@ Namespace HeatExchange.PinchII.NetworkForm
             If Not isEnabled Then Return Cursors.Arrow
 
             Dim cursorUri As New Uri("pack://application:,,,/GalviNor.Integration.Framework;component/Cursors/Cross-Unavailable.cur")
-            If _unavailableCursor Is Nothing Then
-                Dim resourceInfo As StreamResourceInfo = Application.GetResourceStream(cursorUri)
-                Using cursorStream = resourceInfo.Stream
-                    _unavailableCursor = New Cursor(cursorStream)
-                End Using
-            End If
-            Return _unavailableCursor
+            Return StreamLinkCursorConverter.LoadCursor(cursorUri)
 
         End Function
 

@@ -26,7 +26,6 @@ Namespace HeatExchange.PinchII.NetworkForm
             Dim currentStream As Model.Stream
             Dim currentGroup As StreamGroup
             Dim cursorUri As Uri
-            Dim resourceInfo As StreamResourceInfo
 
             ' Values are matched by type. A missing Boolean leaves isEnabled False, so the arrow
             ' is shown.
@@ -96,12 +95,8 @@ Namespace HeatExchange.PinchII.NetworkForm
                         Return Cursors.Arrow
                 End Select
             End If
-            ' Each call loads the .cur file from the assembly's pack resources and builds a new
-            ' Cursor from its stream.
-            resourceInfo = Application.GetResourceStream(cursorUri)
-            Using cursorStream As System.IO.Stream = resourceInfo.Stream
-                Return New Cursor(cursorStream)
-            End Using
+            ' The .cur file is loaded from the assembly's pack resources once and then reused.
+            Return StreamLinkCursorConverter.LoadCursor(cursorUri)
         End Function
 
         ''' <summary>

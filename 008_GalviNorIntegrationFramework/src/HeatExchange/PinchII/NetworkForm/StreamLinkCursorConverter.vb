@@ -107,7 +107,15 @@ Namespace HeatExchange.PinchII.NetworkForm
                 filename = New Uri("pack://application:,,,/GalviNor.Integration.Framework;component/" & "Cursors/Cross-Unavailable.cur")
             End If
 
-            ' A Cursor is loaded from the embedded .cur resource once per file and then reused.
+            Return LoadCursor(filename)
+
+        End Function
+
+        ''' <summary>
+        ''' A Cursor is loaded from the embedded .cur resource once per file and then reused, here
+        ''' and by the other cursor converters.
+        ''' </summary>
+        Friend Shared Function LoadCursor(ByVal filename As Uri) As System.Windows.Input.Cursor
             Dim cachedCursor As System.Windows.Input.Cursor = Nothing
             If _cursorCache.TryGetValue(filename.OriginalString, cachedCursor) Then Return cachedCursor
             Dim iStream As System.Windows.Resources.StreamResourceInfo = System.Windows.Application.GetResourceStream(filename)
@@ -116,7 +124,6 @@ Namespace HeatExchange.PinchII.NetworkForm
             End Using
             _cursorCache(filename.OriginalString) = cachedCursor
             Return cachedCursor
-
         End Function
 
         Public Function ConvertBack(value As Object, targetTypes() As Type, parameter As Object, culture As System.Globalization.CultureInfo) As Object() Implements System.Windows.Data.IMultiValueConverter.ConvertBack

@@ -5,12 +5,9 @@ Imports System.Windows
 Imports System.Windows.Data
 Imports System.Windows.Input
 Imports System.IO
-Imports System.Collections.Generic
 Namespace HeatExchange.PinchII.NetworkForm
     Public Class StreamNodeCursorConverter
         Implements IMultiValueConverter
-
-        Private Shared ReadOnly _cursorCache As New Dictionary(Of String, System.Windows.Input.Cursor)
 
         ''' <summary>
         ''' Inputs are matched by runtime type rather than position, and a later value of the same
@@ -52,15 +49,7 @@ Namespace HeatExchange.PinchII.NetworkForm
 
 
                 ' A Cursor is built from the embedded .cur resource once and then reused.
-                Dim cached As System.Windows.Input.Cursor = Nothing
-                If Not _cursorCache.TryGetValue(fileName.OriginalString, cached) Then
-                    Dim iStream As System.Windows.Resources.StreamResourceInfo = System.Windows.Application.GetResourceStream(fileName)
-                    Using resStream As System.IO.Stream = iStream.Stream
-                        cached = New System.Windows.Input.Cursor(resStream)
-                    End Using
-                    _cursorCache(fileName.OriginalString) = cached
-                End If
-                Return cached
+                Return StreamLinkCursorConverter.LoadCursor(fileName)
             End If
 
         End Function
