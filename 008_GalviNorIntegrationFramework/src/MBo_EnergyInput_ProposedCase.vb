@@ -351,11 +351,7 @@ Public Class MBo_EnergyInput_ProposedCase
                 ' This is a relative change, not an absolute one. For example, going from 400 kW
                 ' to 420 kW gives (420 - 400) / 400 = 0.05, which is not above MIN_PRECISION, so
                 ' the loop stops.
-                If mdecPrevious_FossilFuelEnergyIn = 0 Then
-                    If mdecCurrent_FossilFuelEnergyIn = 0 Then mdecCurrent_Precision_FossilFuelEnergyIn = 0 Else mdecCurrent_Precision_FossilFuelEnergyIn = 1
-                Else
-                    mdecCurrent_Precision_FossilFuelEnergyIn = (mdecCurrent_FossilFuelEnergyIn - mdecPrevious_FossilFuelEnergyIn) / mdecPrevious_FossilFuelEnergyIn
-                End If
+                mdecCurrent_Precision_FossilFuelEnergyIn = RelativeChange(mdecCurrent_FossilFuelEnergyIn, mdecPrevious_FossilFuelEnergyIn)
 
                 ' The burner is updated again after each pass so that the next pass's balances use
                 ' the newest firing rate.
@@ -442,11 +438,7 @@ Public Class MBo_EnergyInput_ProposedCase
 
                 mdecCurrent_ElectricEnergyIn = (ElectricLoadPercentage_Proposed * energy_value_proposed) / 100
                 mdecPrevious_Precision_ElectricEnergyIn = mdecCurrent_Precision_ElectricEnergyIn
-                If mdecPrevious_ElectricEnergyIn = 0 Then
-                    If mdecCurrent_ElectricEnergyIn = 0 Then mdecCurrent_Precision_ElectricEnergyIn = 0 Else mdecCurrent_Precision_ElectricEnergyIn = 1
-                Else
-                    mdecCurrent_Precision_ElectricEnergyIn = (mdecCurrent_ElectricEnergyIn - mdecPrevious_ElectricEnergyIn) / mdecPrevious_ElectricEnergyIn
-                End If
+                mdecCurrent_Precision_ElectricEnergyIn = RelativeChange(mdecCurrent_ElectricEnergyIn, mdecPrevious_ElectricEnergyIn)
 
                 ' The percentage is stored on the furnace after each pass so that the next balance
                 ' uses it.
@@ -522,11 +514,7 @@ Public Class MBo_EnergyInput_ProposedCase
 
                 mdecCurrent_OtherEnergyIn = mdecOtherEnergyIn_Proposed
                 mdecPrevious_Precision_OtherEnergyIn = mdecCurrent_Precision_OtherEnergyIn
-                If mdecPrevious_OtherEnergyIn = 0 Then
-                    If mdecCurrent_OtherEnergyIn = 0 Then mdecCurrent_Precision_OtherEnergyIn = 0 Else mdecCurrent_Precision_OtherEnergyIn = 1
-                Else
-                    mdecCurrent_Precision_OtherEnergyIn = (mdecCurrent_OtherEnergyIn - mdecPrevious_OtherEnergyIn) / mdecPrevious_OtherEnergyIn
-                End If
+                mdecCurrent_Precision_OtherEnergyIn = RelativeChange(mdecCurrent_OtherEnergyIn, mdecPrevious_OtherEnergyIn)
 
                 ' The furnace is updated on each pass so that the next mass and energy balance
                 ' includes this source.
@@ -537,6 +525,17 @@ Public Class MBo_EnergyInput_ProposedCase
         End If
 
         Return mproposedFrnce
+    End Function
+
+    ''' <summary>
+    ''' Relative change of a pass against the previous one. Against a previous value of zero no
+    ''' change is computed: 0 when the current value is zero too, else 1, above MIN_PRECISION.
+    ''' </summary>
+    Private Shared Function RelativeChange(ByVal Current As Decimal, ByVal Previous As Decimal) As Decimal
+        If Previous = 0 Then
+            If Current = 0 Then Return 0 Else Return 1
+        End If
+        Return (Current - Previous) / Previous
     End Function
 
 End Class
