@@ -31,6 +31,19 @@ Public Class ThermalEquipmentTests
         Return objFurnace
     End Function
 
+    ''' <summary>
+    ''' The same furnace F1 heated by 40 MW of electricity instead of its burner.
+    ''' </summary>
+    Private Shared Function NewElectricFurnace(ByRef Controller As ThermalEquipmentController) As DirectFurnace
+        Dim objFurnace As DirectFurnace = NewFurnace(Controller)
+        objFurnace.Burners.Clear()
+        objFurnace.ElectricRatedPower = New HeatLoad(40000D, HeatLoad.Unit.KiloWatt)
+        objFurnace.ElectricRatedPowerPercentage = 100D
+        objFurnace.ValidateEquipment("")
+        BaseModel(Controller).UpdateEquipment(objFurnace)
+        Return objFurnace
+    End Function
+
     Private Shared Function BaseModel(Controller As ThermalEquipmentController) As ThermalEquipmentModel
         Return CType(Controller.ModelBase, ThermalEquipmentModel)
     End Function
@@ -126,13 +139,7 @@ Public Class ThermalEquipmentTests
     <Fact>
     Public Sub ElectricFurnace_TotalLossesCountTheWalls()
         Dim objController As ThermalEquipmentController = Nothing
-        Dim objFurnace As DirectFurnace = NewFurnace(objController)
-        ' The same furnace heated by 40 MW of electricity instead of its burner.
-        objFurnace.Burners.Clear()
-        objFurnace.ElectricRatedPower = New HeatLoad(40000D, HeatLoad.Unit.KiloWatt)
-        objFurnace.ElectricRatedPowerPercentage = 100D
-        objFurnace.ValidateEquipment("")
-        BaseModel(objController).UpdateEquipment(objFurnace)
+        Dim objFurnace As DirectFurnace = NewElectricFurnace(objController)
 
         Dim objLosses As structDirectFurnaceLossesResults = CType(BaseModel(objController).Room, ThermalEquipmentRoom).DirectFurnaceCalculateLossesResults(objFurnace)
 
@@ -191,13 +198,7 @@ Public Class ThermalEquipmentTests
     <Fact>
     Public Sub ElectricFurnace_AnnualElectricityInGigajoules()
         Dim objController As ThermalEquipmentController = Nothing
-        Dim objFurnace As DirectFurnace = NewFurnace(objController)
-        ' The same furnace heated by 40 MW of electricity instead of its burner.
-        objFurnace.Burners.Clear()
-        objFurnace.ElectricRatedPower = New HeatLoad(40000D, HeatLoad.Unit.KiloWatt)
-        objFurnace.ElectricRatedPowerPercentage = 100D
-        objFurnace.ValidateEquipment("")
-        BaseModel(objController).UpdateEquipment(objFurnace)
+        Dim objFurnace As DirectFurnace = NewElectricFurnace(objController)
 
         Dim objResults As structDirectFurnaceActualResults = ThermalEquipmentRoom.DirectFurnaceCalculateActualResults(objFurnace)
 
