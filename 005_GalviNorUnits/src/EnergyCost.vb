@@ -57,7 +57,6 @@ Public Class EnergyCost
                 AndAlso Not UnitUtil.IsValidDenominator(mobjHHV, LatentHeat.Unit.KiloJouleKilo) Then
                 OK = False
             End If
-            'bug Catch on issue n°409
             If Unit.IsMass And Not OK _
                  And mobjHHV.Value(LatentHeat.Unit.KiloJouleKilo) <= 0 Then
                 Return UnitUtil.Null
