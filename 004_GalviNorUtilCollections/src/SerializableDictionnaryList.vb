@@ -258,7 +258,7 @@ Public Class SerializableDictionnaryList(Of TKey, TValue) : Implements IDictiona
 
     Public Overridable Sub WriteXml(ByVal Writer As System.Xml.XmlWriter) Implements System.Xml.Serialization.IXmlSerializable.WriteXml
         Dim keyserializer As New XmlSerializer(GetType(TKey))
-        Dim valueseriaIizer As New XmlSerializer(GetType(TValue))
+        Dim valueserializer As New XmlSerializer(GetType(TValue))
         For Each key In Me.Keys
             ' Writes the item/key/value layout that ReadXml expects.
             Writer.WriteStartElement("item")
@@ -269,7 +269,7 @@ Public Class SerializableDictionnaryList(Of TKey, TValue) : Implements IDictiona
             Try
                 If Me.ContainsKey(key) Then
                     Dim value As TValue = Me(key)
-                    valueseriaIizer.Serialize(Writer, value)
+                    valueserializer.Serialize(Writer, value)
                 End If
             Finally
                 ' The value element is closed even when serialization throws.
