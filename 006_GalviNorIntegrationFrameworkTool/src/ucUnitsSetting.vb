@@ -172,27 +172,27 @@ Public Class ucUnitsSetting
             ' only find items that InitializeUnitsList has already added. When the index changes,
             ' the assignment raises SelectedIndexChanged, so the matching _Changed handler runs
             ' and writes a new unit object back into _mobjOptions.
-            cboPressure.SelectedItem = UnitUtil.SymbolToUnit(CStr(_mobjOptions.DefaultUnitPressure.CurrentUnitSymbol), Pressure.Unit.Baseunit)
-            cboPressureDrop.SelectedItem = UnitUtil.SymbolToUnit(CStr(_mobjOptions.DefaultUnitPressureDrop.CurrentUnitSymbol), PressureDrop.Unit.Baseunit)
-            cboDensity.SelectedItem = UnitUtil.SymbolToUnit(CStr(_mobjOptions.DefaultUnitDensity.CurrentUnitSymbol), Density.Unit.BaseUnit)
-            cboElectricPower.SelectedItem = UnitUtil.SymbolToUnit(CStr(_mobjOptions.DefaultUnitElectricPower.CurrentUnitSymbol), ElectricPower.Unit.BaseUnit)
+            cboPressure.SelectedItem = UnitUtil.SymbolToUnit(_mobjOptions.DefaultUnitPressure.CurrentUnitSymbol, Pressure.Unit.Baseunit)
+            cboPressureDrop.SelectedItem = UnitUtil.SymbolToUnit(_mobjOptions.DefaultUnitPressureDrop.CurrentUnitSymbol, PressureDrop.Unit.Baseunit)
+            cboDensity.SelectedItem = UnitUtil.SymbolToUnit(_mobjOptions.DefaultUnitDensity.CurrentUnitSymbol, Density.Unit.BaseUnit)
+            cboElectricPower.SelectedItem = UnitUtil.SymbolToUnit(_mobjOptions.DefaultUnitElectricPower.CurrentUnitSymbol, ElectricPower.Unit.BaseUnit)
 
-            cboCoolingLoad.SelectedItem = UnitUtil.SymbolToUnit(CStr(_mobjOptions.DefaultUnitCoolingLoad.CurrentUnitSymbol), CoolingLoad.Unit.BaseUnit)
-            cboMassFlow.SelectedItem = UnitUtil.SymbolToUnit(CStr(_mobjOptions.DefaultUnitMassFlow.CurrentUnitSymbol), MassFlow.Unit.BaseUnit)
-            cboMolecularWeight.SelectedItem = UnitUtil.SymbolToUnit(CStr(_mobjOptions.DefaultUnitMolecularWeight.CurrentUnitSymbol), MolecularWeight.Unit.BaseUnit)
-            cboHeatLoad.SelectedItem = UnitUtil.SymbolToUnit(CStr(_mobjOptions.DefaultUnitHeatLoad.CurrentUnitSymbol), HeatLoad.Unit.BaseUnit)
-            cboSpecificHeat.SelectedItem = UnitUtil.SymbolToUnit(CStr(_mobjOptions.DefaultUnitSpecificHeat.CurrentUnitSymbol), SpecificHeat.Unit.BaseUnit)
-            cboSpecificConsumptionCompressedAir.SelectedItem = UnitUtil.SymbolToUnit(CStr(_mobjOptions.DefaultUnitSpecificConsumptionCompressedAir.CurrentUnitSymbol), SpecificConsumptionCompressedAir.Unit.BaseUnit)
-            cboSteamProduction.SelectedItem = UnitUtil.SymbolToUnit(CStr(_mobjOptions.DefaultUnitSteamProduction.CurrentUnitSymbol), SteamProduction.Unit.BaseUnit)
+            cboCoolingLoad.SelectedItem = UnitUtil.SymbolToUnit(_mobjOptions.DefaultUnitCoolingLoad.CurrentUnitSymbol, CoolingLoad.Unit.BaseUnit)
+            cboMassFlow.SelectedItem = UnitUtil.SymbolToUnit(_mobjOptions.DefaultUnitMassFlow.CurrentUnitSymbol, MassFlow.Unit.BaseUnit)
+            cboMolecularWeight.SelectedItem = UnitUtil.SymbolToUnit(_mobjOptions.DefaultUnitMolecularWeight.CurrentUnitSymbol, MolecularWeight.Unit.BaseUnit)
+            cboHeatLoad.SelectedItem = UnitUtil.SymbolToUnit(_mobjOptions.DefaultUnitHeatLoad.CurrentUnitSymbol, HeatLoad.Unit.BaseUnit)
+            cboSpecificHeat.SelectedItem = UnitUtil.SymbolToUnit(_mobjOptions.DefaultUnitSpecificHeat.CurrentUnitSymbol, SpecificHeat.Unit.BaseUnit)
+            cboSpecificConsumptionCompressedAir.SelectedItem = UnitUtil.SymbolToUnit(_mobjOptions.DefaultUnitSpecificConsumptionCompressedAir.CurrentUnitSymbol, SpecificConsumptionCompressedAir.Unit.BaseUnit)
+            cboSteamProduction.SelectedItem = UnitUtil.SymbolToUnit(_mobjOptions.DefaultUnitSteamProduction.CurrentUnitSymbol, SteamProduction.Unit.BaseUnit)
             ' If the temperature selection changes here, TemperatureUnit_Changed runs and replaces
             ' DefaultUnitDeltaTemperature with the delta unit that shares the temperature symbol.
             ' This overrides a delta unit a preset has just set.
-            cboTemperature.SelectedItem = UnitUtil.SymbolToUnit(CStr(_mobjOptions.DefaultUnitTemperature.CurrentUnitSymbol), Temperature.Unit.BaseUnit)
-            cboSpecificConsumptionRefrigeration.SelectedItem = UnitUtil.SymbolToUnit(CStr(_mobjOptions.DefaultUnitSpecificConsumptionRefrigeration.CurrentUnitSymbol), SpecificConsumptionRefrigeration.Unit.BaseUnit)
-            cboVolumetricFlowLiquid.SelectedItem = UnitUtil.SymbolToUnit(CStr(_mobjOptions.DefaultUnitVolumeFlowLiquid.CurrentUnitSymbol), VolumeFlowLiquid.Unit.BaseUnit)
-            cboVolumetricFlowGas.SelectedItem = UnitUtil.SymbolToUnit(CStr(_mobjOptions.DefaultUnitVolumeFlowGas.CurrentUnitSymbol), VolumeFlowGas.Unit.BaseUnit)
-            cboMassCost.SelectedItem = UnitUtil.SymbolToUnit(CStr(_mobjOptions.DefaultUnitMassCost.CurrentUnitSymbol), MassCost.Unit.BaseUnit)
-            cboMassCostTime.SelectedItem = UnitUtil.SymbolToUnit(CStr(_mobjOptions.DefaultUnitMassCostTime.CurrentUnitSymbol), MassCostTime.Unit.BaseUnit)
+            cboTemperature.SelectedItem = UnitUtil.SymbolToUnit(_mobjOptions.DefaultUnitTemperature.CurrentUnitSymbol, Temperature.Unit.BaseUnit)
+            cboSpecificConsumptionRefrigeration.SelectedItem = UnitUtil.SymbolToUnit(_mobjOptions.DefaultUnitSpecificConsumptionRefrigeration.CurrentUnitSymbol, SpecificConsumptionRefrigeration.Unit.BaseUnit)
+            cboVolumetricFlowLiquid.SelectedItem = UnitUtil.SymbolToUnit(_mobjOptions.DefaultUnitVolumeFlowLiquid.CurrentUnitSymbol, VolumeFlowLiquid.Unit.BaseUnit)
+            cboVolumetricFlowGas.SelectedItem = UnitUtil.SymbolToUnit(_mobjOptions.DefaultUnitVolumeFlowGas.CurrentUnitSymbol, VolumeFlowGas.Unit.BaseUnit)
+            cboMassCost.SelectedItem = UnitUtil.SymbolToUnit(_mobjOptions.DefaultUnitMassCost.CurrentUnitSymbol, MassCost.Unit.BaseUnit)
+            cboMassCostTime.SelectedItem = UnitUtil.SymbolToUnit(_mobjOptions.DefaultUnitMassCostTime.CurrentUnitSymbol, MassCostTime.Unit.BaseUnit)
 
         End If
 
@@ -245,7 +245,7 @@ Public Class ucUnitsSetting
         ' Delta temperature has no combo of its own. It follows the temperature choice: the same
         ' symbol is looked up among the DeltaTemperature units, so both always change together
         ' here.
-        Dim deltaTempuCorrespond = UnitUtil.SymbolToUnit(CStr(_mobjOptions.DefaultUnitTemperature.CurrentUnitSymbol), DeltaTemperature.Unit.BaseUnit)
+        Dim deltaTempuCorrespond = UnitUtil.SymbolToUnit(_mobjOptions.DefaultUnitTemperature.CurrentUnitSymbol, DeltaTemperature.Unit.BaseUnit)
         _mobjOptions.DefaultUnitDeltaTemperature = New DeltaTemperature(0, deltaTempuCorrespond)
     End Sub
 
