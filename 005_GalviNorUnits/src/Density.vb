@@ -63,7 +63,7 @@ Public Class Density
 			' 101325 Pa, 28.97 g/mol and 288.15 K give 2935.4 / 2395.7 ≈ 1.225 kg/m³. A
 			' temperature of 0 K makes the divisor zero, and the exception is caught below as an
 			' invalid density.
-			Dim Value As Decimal = CType(((Pressure(Pressure.Unit.Pascals) * (MolarMass / 1000)) / (R * Temperature(Temperature.Unit.Kelvin))), Decimal)
+			Dim Value As Decimal = ((Pressure(Pressure.Unit.Pascals) * (MolarMass / 1000)) / (R * Temperature(Temperature.Unit.Kelvin)))
 			Return New Density(Value, Density.Unit.KiloPerCubicMeter)
 		Catch e As Exception
 			Return New Density(UnitUtil.INVALID_NUMBER)

@@ -96,11 +96,11 @@ Partial Public Class SurfaceCost : Inherits AMeasure
             End Sub
 
             Public Overrides Function FromBaseUnit(ByVal Value As Decimal) As Decimal
-                Return CType(Value / SQUAREMETRE_TO_SQUAREFEET, Decimal)
+                Return Value / SQUAREMETRE_TO_SQUAREFEET
             End Function
 
             Public Overrides Function ToBaseUnit(ByVal Value As Decimal) As Decimal
-                Return CType(Value * SQUAREMETRE_TO_SQUAREFEET, Decimal)
+                Return Value * SQUAREMETRE_TO_SQUAREFEET
             End Function
         End Class
         Protected Class mDollarPerSquareCentimetre : Inherits Unit
