@@ -195,8 +195,7 @@ Public Class Surface
             Return Double.NaN
         End If
         ' The Decimal result widens to Double on return.
-        Dim H As Decimal = sourceValue.Value([To])
-        Return H
+        Return sourceValue.Value([To])
     End Function
 
 
