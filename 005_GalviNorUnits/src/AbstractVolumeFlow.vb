@@ -530,9 +530,8 @@ Public MustInherit Class AbstractVolumeFlow
             Inherits AbstractVolumeFlow.Unit
 
             Public Sub New(ByVal UsesDensity As Boolean)
-                ' This constructor takes a symbol index instead of a symbol string. 148 is the
-                ' same number as STR_LITRE_PER_DAY.
-                MyBase.New(148, "LitrePerDay")
+                ' This constructor takes a symbol index instead of a symbol string.
+                MyBase.New(STR_LITRE_PER_DAY, "LitrePerDay")
                 Me.mboolUsesDensity = UsesDensity
             End Sub
 
@@ -611,8 +610,7 @@ Public MustInherit Class AbstractVolumeFlow
             Inherits AbstractVolumeFlow.Unit
 
             Public Sub New(ByVal UsesDensity As Boolean)
-                ' 103 is the same number as STR_US_GALLON_PER_DAY.
-                MyBase.New(103, "US gallon per day")
+                MyBase.New(STR_US_GALLON_PER_DAY, "US gallon per day")
                 Me.mboolUsesDensity = UsesDensity
             End Sub
 
@@ -724,8 +722,7 @@ Public MustInherit Class AbstractVolumeFlow
             Inherits AbstractVolumeFlow.Unit
 
             Public Sub New(ByVal UsesDensity As Boolean)
-                ' 11058 is the same number as STR_IMP_GALLON_PER_DAY.
-                MyBase.New(11058, "IMP gallon per day")
+                MyBase.New(STR_IMP_GALLON_PER_DAY, "IMP gallon per day")
                 Me.mboolUsesDensity = UsesDensity
             End Sub
 
@@ -913,8 +910,7 @@ Public MustInherit Class AbstractVolumeFlow
             Inherits AbstractVolumeFlow.Unit
 
             Public Sub New(ByVal UsesDensity As Boolean)
-                ' 102 is the same number as STR_CUBIC_METER_PER_DAY.
-                MyBase.New(102, "CubicMetrePerDay")
+                MyBase.New(STR_CUBIC_METER_PER_DAY, "CubicMetrePerDay")
                 Me.mboolUsesDensity = UsesDensity
             End Sub
 
@@ -1068,8 +1064,7 @@ Public MustInherit Class AbstractVolumeFlow
             Inherits AbstractVolumeFlow.Unit
 
             Public Sub New(ByVal UsesDensity As Boolean)
-                ' 111 is the same number as STR_CFM.
-                MyBase.New(111, "Cubic feet minute")
+                MyBase.New(STR_CFM, "Cubic feet minute")
                 Me.mboolUsesDensity = UsesDensity
             End Sub
 
