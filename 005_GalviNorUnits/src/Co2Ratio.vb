@@ -731,12 +731,12 @@ Public Class Co2Ratio
 
             Public Overrides Function FromBaseUnit(ByVal Value As Decimal, ByVal HHV As LatentHeat) As Decimal
                 ' Scales by 1000 g per kg, so 0.198 kg CO2/kWh becomes 198 g CO2/kWh.
-                Return KiloPerKiloWattHour.FromBaseUnit(Value, HHV) * 1000
+                Return KiloPerKiloWattHour.FromBaseUnit(Value, HHV) * GRAM_TO_KILOGRAM
 
             End Function
 
             Public Overrides Function ToBaseUnit(ByVal Value As Decimal, ByVal HHV As LatentHeat) As Decimal
-                Return KiloPerKiloWattHour.ToBaseUnit(Value, HHV) / 1000
+                Return KiloPerKiloWattHour.ToBaseUnit(Value, HHV) / GRAM_TO_KILOGRAM
             End Function
 
         End Class

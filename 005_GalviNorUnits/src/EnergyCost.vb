@@ -924,7 +924,7 @@ Public Class EnergyCost
                     Return EnergyCost.FromMassCostToBaseUnit(oVolumeCost, HHV)
                 Else
                     ' Inverse of FromBaseUnit: $/kg = $/l × 1000 / density, then HHV gives $/GJ.
-                    Return EnergyCost.FromMassCostToBaseUnit(oVolumeCost, HHV) * 1000 / Density.Value(Density.Unit.KiloPerCubicMeter)
+                    Return EnergyCost.FromMassCostToBaseUnit(oVolumeCost, HHV) * LITRE_PER_CUBIC_METRE / Density.Value(Density.Unit.KiloPerCubicMeter)
                 End If
 
             End Function
@@ -945,7 +945,7 @@ Public Class EnergyCost
 
                 ' $/l = $/kg × density / 1000 litres per m³, so 0.5 $/kg at 800 kg/m³ gives 0.4
                 ' $/l.
-                Return VolumeCost * Density.Value(Density.Unit.KiloPerCubicMeter) / 1000
+                Return VolumeCost * Density.Value(Density.Unit.KiloPerCubicMeter) / LITRE_PER_CUBIC_METRE
 
             End Function
 
@@ -982,7 +982,7 @@ Public Class EnergyCost
                 Else
                     ' Inverse of FromBaseUnit: multiply by 1000, divide by density and by 158.987
                     ' to reach $/kg, then HHV gives $/GJ.
-                    Return EnergyCost.FromMassCostToBaseUnit(oVolumeCost, HHV) * 1000 / Density.Value(Density.Unit.KiloPerCubicMeter) / 158.987D
+                    Return EnergyCost.FromMassCostToBaseUnit(oVolumeCost, HHV) * LITRE_PER_CUBIC_METRE / Density.Value(Density.Unit.KiloPerCubicMeter) / 158.987D
                 End If
 
             End Function
@@ -1001,7 +1001,7 @@ Public Class EnergyCost
                         ' $/bbl = $/kg × density × 158.987 litres per barrel / 1000, so 0.5 $/kg
                         ' at 800 kg/m³ gives 63.5948 $/bbl.
                         Return EnergyCost.FromBaseUnitToMassCost(Value, HHV).Value(MassCost.Unit.DollarPerKilo) _
-                        * Density.Value(Density.Unit.KiloPerCubicMeter) * 158.987D / 1000
+                        * Density.Value(Density.Unit.KiloPerCubicMeter) * 158.987D / LITRE_PER_CUBIC_METRE
                     End If
                 End If
             End Function

@@ -272,7 +272,7 @@ Public Class Temperature : Inherits AMeasure
             Public Overrides Function FromBaseUnit(ByVal Value As Decimal) As Decimal
                 ' Rankine is Kelvin scaled by 1.8: 0 °C gives 273.15 × 1.8 = 491.67 °R, the offset
                 ' that ToBaseUnit subtracts.
-                Return (Value + KELVIN_ADJUSTMENT) * 1.8D
+                Return (Value + KELVIN_ADJUSTMENT) * CELSIUS_TO_Fahrenheit
             End Function
 
             Public Overrides Function ToBaseUnit(ByVal Value As Decimal) As Decimal
