@@ -12,11 +12,11 @@ Partial Public Class SteamProperties
     Private Function Enthalpy1(ByVal Temperature As Decimal, ByVal Pression As Decimal) As Decimal
         'Déclaration des variables locales
         Dim Teta, Beta, Y, Z As Decimal
-        Dim yP, Sediment As Decimal
+        Dim yP, Sum As Decimal
         Dim i As Integer
 
         'Initialisation de la fonction
-        Sediment = 0.0
+        Sum = 0.0
 
         ' La formulation est basée sur la température en Kelvin ( T/K )
         Temperature = ConvertirCelsiusEnKelvin(Temperature)
@@ -42,9 +42,9 @@ Partial Public Class SteamProperties
             ' The ^ operator returns Double, so each term is evaluated in Double and CDec brings
             ' it back. A term outside Decimal range throws OverflowException. The factor i - 2
             ' makes the i = 2 term zero and the i = 1 term -A(1).
-            Sediment = Sediment + CDec((i - 2) * A(i) * (Teta ^ (i - 1)))
+            Sum = Sum + CDec((i - 2) * A(i) * (Teta ^ (i - 1)))
         Next
-        Enthalpy1 = Enthalpy1 - Sediment
+        Enthalpy1 = Enthalpy1 - Sum
 
 
         ' Deuxième Sommation : Deuxième Partie de l'Aire Spécific
