@@ -529,7 +529,7 @@ Partial Public Class SteamProperties
         Do While (S - S1) < 0
             ' This increment must equal Pas, because the back-step of 5 and the halving steps Pas
             ' / 2 ^ Nombre assume a bracket of width Pas.
-            Temperature += 10
+            Temperature += Pas
             V = VolumeGasSaturatedSurCritic(Temperature)
             S1 = EntropyGasSaturatedSurCritic(Temperature, V)
         Loop
