@@ -423,29 +423,29 @@ Namespace Gas
         Private Function CalculateAlpha(P As Decimal, T As Decimal, RefrigerantBestFit As ARefrigerantBestFit) As Decimal
             Try
                 Dim deltaP As Decimal = 20
-                Dim PlusP As Decimal = P - deltaP
-                Dim MinusP As Decimal = P + deltaP
-                ' PlusP holds the lower pressure and MinusP the higher one. Near the ends of the
+                Dim MinusP As Decimal = P - deltaP
+                Dim PlusP As Decimal = P + deltaP
+                ' MinusP holds the lower pressure and PlusP the higher one. Near the ends of the
                 ' validity ranges the step is clamped and mirrored so that P stays in the middle.
                 ' Example: lower bound 10 and P 15 give 10 and 20.
-                If PlusP < RefrigerantBestFit.GasValidityRange1.LowerBounds Then
-                    PlusP = RefrigerantBestFit.GasValidityRange1.LowerBounds
-                    MinusP = (P - RefrigerantBestFit.GasValidityRange1.LowerBounds) + P
+                If MinusP < RefrigerantBestFit.GasValidityRange1.LowerBounds Then
+                    MinusP = RefrigerantBestFit.GasValidityRange1.LowerBounds
+                    PlusP = (P - RefrigerantBestFit.GasValidityRange1.LowerBounds) + P
                     ' When P sits exactly on the bound, both points round to the same value and
                     ' the division below would be by zero; the extra 5 keeps them apart. Example:
                     ' P 10 on bound 10 gives 10 and 15.
-                    If System.Math.Round(PlusP, 0) = System.Math.Round(MinusP, 0) Then
-                        MinusP += 5
+                    If System.Math.Round(MinusP, 0) = System.Math.Round(PlusP, 0) Then
+                        PlusP += 5
                     End If
-                ElseIf MinusP > RefrigerantBestFit.GasValidityRange3.UpperBounds Then
-                    MinusP = RefrigerantBestFit.GasValidityRange3.UpperBounds
-                    PlusP = P - (RefrigerantBestFit.GasValidityRange3.UpperBounds - P)
-                    If System.Math.Round(PlusP, 0) = System.Math.Round(MinusP, 0) Then
-                        PlusP -= 5
+                ElseIf PlusP > RefrigerantBestFit.GasValidityRange3.UpperBounds Then
+                    PlusP = RefrigerantBestFit.GasValidityRange3.UpperBounds
+                    MinusP = P - (RefrigerantBestFit.GasValidityRange3.UpperBounds - P)
+                    If System.Math.Round(MinusP, 0) = System.Math.Round(PlusP, 0) Then
+                        MinusP -= 5
                     End If
                 End If
                 ' Alpha = -density * dv/dP, where v comes from CalculateMu.
-                Return -RefrigerantBestFit.DensityGas(P, T) * ((CalculateMu(MinusP, T, RefrigerantBestFit) - CalculateMu(PlusP, T, RefrigerantBestFit)) / (MinusP - PlusP))
+                Return -RefrigerantBestFit.DensityGas(P, T) * ((CalculateMu(PlusP, T, RefrigerantBestFit) - CalculateMu(MinusP, T, RefrigerantBestFit)) / (PlusP - MinusP))
             Catch ex As Exception
                 Return Decimal.MaxValue
             End Try
