@@ -194,7 +194,6 @@ Partial Public Class SteamProperties
     End Function
 
     Private Function FLASH2(BLOW As Decimal, TS As Decimal, PS As Decimal, PST As Decimal) As Object
-        Dim result As Object
         ' The rows are saturation temperature, inlet enthalpy, h_g, h_f, flash steam and remaining
         ' liquid, in that order.
         Dim values(5, 0) As Decimal
@@ -204,8 +203,7 @@ Partial Public Class SteamProperties
         values(3, 0) = EnthalpyLiquidSaturatedSurCritique(values(0, 0), VolumeLiquidSaturatedSurCritic(values(0, 0)))
         values(4, 0) = BLOW * (values(1, 0) - values(3, 0)) / (values(2, 0) - values(3, 0))
         values(5, 0) = BLOW - values(4, 0)
-        result = values
-        Return result
+        Return values
     End Function
 
     Public Function LatentHeat(Temperature As Decimal) As Decimal
