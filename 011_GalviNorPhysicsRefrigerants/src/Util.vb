@@ -25,20 +25,20 @@ Module Util
 
         ' The result is rounded to 0.1 kPa. For example, 100 psi gives 689.4757, which rounds
         ' to 689.5.
-        Return Math.Round(CDec(Value * 6.894757293168361D), 1)
+        Return Math.Round(Value * 6.894757293168361D, 1)
     End Function
 
     Public Function kPaToPa(ByVal Value As Decimal) As Decimal
         If Not IsValidNumber(Value) Then Return Util.NaN
 
-        Return CDec(Value * 1000)
+        Return Value * 1000
     End Function
 
     Public Function kPaToPsi(ByVal Value As Decimal) As Decimal
         If Not IsValidNumber(Value) Then Return Util.NaN
 
         ' Not rounded, so a psi-to-kPa-to-psi round trip is not exact.
-        Return CDec(Value / 6.894757293168361D)
+        Return Value / 6.894757293168361D
     End Function
 
     Public Function IsValidDenominator(ByVal Value As Decimal) As Boolean
