@@ -6,7 +6,7 @@ Imports MigraDocCore.DocumentObjectModel
 Imports MigraDocCore.DocumentObjectModel.Tables
 
 ''' <summary>
-''' Issue 10: the rules the base holds for every module, shown on the compressed-air module.
+''' The rules the base holds for every module, shown on the compressed-air module.
 ''' </summary>
 Public Class BaseFrameworkTests
 

@@ -15,7 +15,7 @@ Imports GalviNor.Integration.Framework.HeatExchange.HeatExchanger
 Imports GalviNor.Units
 
 ''' <summary>
-''' Issue 11: the boiler room through the main controller's boiler-room controller and the rooms, as the
+''' The boiler room through the main controller's boiler-room controller and the rooms, as the
 ''' program joins them (the Add* methods fill both rooms this way once a name is chosen, the forms ask the
 ''' controller for their results).
 ''' </summary>

@@ -7,7 +7,7 @@ Imports System.Windows.Forms
 Imports TD.SandDock
 
 ''' <summary>
-''' Issue 13: the compressed-air module through the main controller's compression controller, as the program
+''' The compressed-air module through the main controller's compression controller, as the program
 ''' joins them (the compressor form writes a Compressor into the base model and has the room calculate it).
 ''' </summary>
 Public Class CompressionTests

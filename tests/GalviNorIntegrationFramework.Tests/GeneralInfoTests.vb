@@ -6,7 +6,7 @@ Imports GalviNor.Integration.Framework.BaseFramework.CustomControl
 Imports GalviNor.Integration.Framework.GeneralInfo
 
 ''' <summary>
-''' Issue 15: the plant's general information as the main controller shows it and the modules read it.
+''' The plant's general information as the main controller shows it and the modules read it.
 ''' </summary>
 Public Class GeneralInfoTests
 

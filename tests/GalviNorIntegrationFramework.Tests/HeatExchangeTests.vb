@@ -10,7 +10,7 @@ Imports GalviNor.Units
 Imports MigraDocCore.DocumentObjectModel
 
 ''' <summary>
-''' Issue 16: process streams, the NTU exchanger definition and heat recovery, through the main controller's
+''' Process streams, the NTU exchanger definition and heat recovery, through the main controller's
 ''' process-stream and heat-recovery controllers as the program joins them.
 ''' </summary>
 Public Class HeatExchangeTests

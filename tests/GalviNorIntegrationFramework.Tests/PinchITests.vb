@@ -7,7 +7,7 @@ Imports GalviNor.Integration.Framework.HeatExchange.Stream
 Imports GalviNor.Units
 
 ''' <summary>
-''' Issue 17: Pinch I (global analysis) through its controller, as the program joins it: the data form's grids
+''' Pinch I (global analysis) through its controller, as the program joins it: the data form's grids
 ''' hand their rows to AddNewUnmatchedStream / AddNewExchanger, the analysis form asks CalculateBaseDiagnosisResults
 ''' and GenerateDiagnosisExchangersBase, the import box calls ImportStreams.
 ''' </summary>

@@ -5,7 +5,7 @@ Imports GalviNor.Integration.Framework.Refrigeration
 Imports GalviNor.Units
 
 ''' <summary>
-''' Issue 14: the refrigeration module through the main controller's refrigeration controller, as the program
+''' The refrigeration module through the main controller's refrigeration controller, as the program
 ''' joins them (the forms write equipment into the base model and link it by name; the room calculates).
 ''' </summary>
 Public Class RefrigerationTests

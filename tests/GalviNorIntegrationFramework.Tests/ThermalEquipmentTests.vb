@@ -9,7 +9,7 @@ Imports GalviNor.Integration.LanguageResources
 Imports GalviNor.Units
 
 ''' <summary>
-''' Issue 12: the direct furnace and its economizer through the main controller's thermal-equipment controller
+''' The direct furnace and its economizer through the main controller's thermal-equipment controller
 ''' and the rooms, as the program joins them (AddNewThermalEquipment puts a furnace with one burner in the
 ''' model, the furnace form asks the room for its results).
 ''' </summary>
