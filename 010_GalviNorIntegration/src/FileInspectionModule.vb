@@ -16,7 +16,7 @@ Module FileInspectionModule
     Private Const PRESSION_PADDING_SUFFIX_KILOPASCAL As String = "</Value><CurrentUnitDenotation>kilo Pascals</CurrentUnitDenotation>"
     Private Const PRESSION_PADDING_SUFFIX_KILOPASCALG As String = "</Value><CurrentUnitDenotation>Kilo pascal gauge</CurrentUnitDenotation>"
     Private Const PRESSION_PADDING_SUFFIX_PASCAL As String = "</Value><CurrentUnitDenotation>Pascals</CurrentUnitDenotation>"
-    Private Const PRESSION_PADDING_SUFFIX_PASCALG As String = "</Value><CurrentUnitDenotation>Pascal gauge</CurrentUnitDenotation>" 'added for bug 1439 (LPMT)
+    Private Const PRESSION_PADDING_SUFFIX_PASCALG As String = "</Value><CurrentUnitDenotation>Pascal gauge</CurrentUnitDenotation>"
     Private Const PRESSION_PADDING_SUFFIX_PSI As String = "</Value><CurrentUnitDenotation>Pounds per square inches</CurrentUnitDenotation>"
     Private Const PRESSION_PADDING_SUFFIX_PSIG As String = "</Value><CurrentUnitDenotation>Pounds per square inches gauge</CurrentUnitDenotation>"
     Private Const PRESSION_PADDING_SUFFIX_ATM As String = "</Value><CurrentUnitDenotation>Atmosphere</CurrentUnitDenotation>"
@@ -645,7 +645,7 @@ Module FileInspectionModule
     Private Function UpdateProcessHeatingUnits_v0400C(ProcessHeatingString As String) As String
         ' The AnalyseGlobale handler ignores "ModuleGlobalController", so every bare <DeltaT>
         ' in the module gets the Celsius label.
-        Return ReplaceCollection(ProcessHeatingString, "<DeltaT>", "ModuleGlobalController", TEMPERATURE_PADDING_SUFFIX_CELSIUS, enumModuleType.AnalyseGlobale) 'TFS 1915 Analyse Globale unit system selection option 
+        Return ReplaceCollection(ProcessHeatingString, "<DeltaT>", "ModuleGlobalController", TEMPERATURE_PADDING_SUFFIX_CELSIUS, enumModuleType.AnalyseGlobale) 'Analyse Globale unit system selection option 
     End Function
 #End Region
 
@@ -674,8 +674,8 @@ Module FileInspectionModule
         ' reverse. Only a <Name> inside <structDivision> that equals the sought text exactly
         ' is changed.
         If EnglishToFrench = True Then
-            DivisionCodeSeek = ResourcesUtil.GetString(938, LanguageSelection.French)  'bug 1356
-            DivisionCodeReplacement = ResourcesUtil.GetString(938, LanguageSelection.English) 'bug 1356
+            DivisionCodeSeek = ResourcesUtil.GetString(938, LanguageSelection.French)
+            DivisionCodeReplacement = ResourcesUtil.GetString(938, LanguageSelection.English)
         Else
             DivisionCodeSeek = ResourcesUtil.GetString(938, LanguageSelection.English)
             DivisionCodeReplacement = ResourcesUtil.GetString(938, LanguageSelection.French)
@@ -710,12 +710,12 @@ Module FileInspectionModule
                                                                                                                                               "<Capacity>", "<Boilers>", STEAMPRODUCTION_PADDING_SUFFIX, enumModuleType.Boiler),
                                                                                                                                               "<OperatingPressure>", "<Boilers>", PRESSION_PADDING_SUFFIX_KILOPASCALG, enumModuleType.Boiler),
                                                                                                                                               "<Flow>", "<FlashCondensers>", MASSVOLUMEFLOW_PADDING_SUFFIX_KILOPERMINUTE, enumModuleType.Boiler),
-                                                                                                                                              "<EstimationMethod>", "<FlashCondensers>") ' BUG 1836 change back to english text
+                                                                                                                                              "<EstimationMethod>", "<FlashCondensers>") ' change back to english text
 
     End Function
 
     Private Function UpdateRefrigerationString(RefrigerationString As String) As String
-        'bug 1701 refrigeration replace units when open old version   Convert Pa to PSIG, Btu/lbm to kJ/kg℃ , lb/min  to kg/min.
+        'refrigeration replace units when open old version   Convert Pa to PSIG, Btu/lbm to kJ/kg℃ , lb/min  to kg/min.
         Return ReplaceCollection(ReplaceCollection(UpdateRefrigerationPropertyName(
                                  ReplaceCollection(ReplaceCollection(ReplaceCollection(ReplaceCollection(
                                  ReplaceCollection(ReplaceCollection(ReplaceCollection(ReplaceCollection(
@@ -747,8 +747,7 @@ Module FileInspectionModule
     End Function
 
     Private Function UpdateCompressedAirString(CompressedAirString As String) As String
-        'BUG 1502 Start
-        'bug 1701 compressed_air     replace units when open old version Convert °F to °C, Btu/lbm to kJ/kg℃ , lb/min  to kg/min.
+        'compressed_air     replace units when open old version Convert °F to °C, Btu/lbm to kJ/kg℃ , lb/min  to kg/min.
         Return ReplaceCollection(ReplaceCollection(ReplaceCollection(ReplaceCollection(ReplaceCollection(
                                  ReplaceCollection(ReplaceCollection(ReplaceCollection(ReplaceCollection(ReplaceCollection(
                                  ReplaceCollection(ReplaceCollection(ReplaceCollection(ReplaceCollection(ReplaceCollection(
@@ -770,7 +769,6 @@ Module FileInspectionModule
                                                                                                                                                                                                          "<MotorSize>", "CompressorCompressedAir", ENERGYLOAD_PADDING_SUFFIX_HP, enumModuleType.CompressedAir),
                                                                                                                                                                                                          "<DeltaTHX>", "CoolingSystem", TEMPERATURE_PADDING_SUFFIX_CELSIUS, enumModuleType.CompressedAir),
                                                                                                                                                                                                          "<CoolingWaterAirTemp>", "CoolingSystem", TEMPERATURE_PADDING_SUFFIX_CELSIUS, enumModuleType.CompressedAir)
-        'BUG 1502 End
 
     End Function
     ''' <summary>
@@ -1044,10 +1042,8 @@ Module FileInspectionModule
     End Function
 
 #End Region
-    '' Bug #1302
-    '' Bug #1342
     Private Function ReplaceEnumEstimationMethod(BoilerString As String, EstimationMethodStartingTag As String, CollectionStartingTag As String) As String
-        ' bug 1104 change enumeration. Replace maincollection ok but  Deaerator specify EstimationMethodStartingTag as 'Quantitative' exist in flash condener..
+        ' change enumeration. Replace maincollection ok but  Deaerator specify EstimationMethodStartingTag as 'Quantitative' exist in flash condener..
         '<FlashCondensers>
         '<EstimationMethod>Quantitative</EstimationMethod>
         'Replace Boiler enumerations for better identification and internationalization purposes

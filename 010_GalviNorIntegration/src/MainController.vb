@@ -91,9 +91,8 @@ Partial Public Class MainController
     ''' properties it is visible to XmlSerializer.
     ''' </summary>
     Private mstrVersionNumber As String = My.Application.Info.Version.ToString()
-    '## Bug #118 GENERIC: There is some error reading a file from a different location
+    'There is some error reading a file from a different location
     Private mstrCommandLineArguments As String = ""
-    '## Bug #118
 
     Private mintApplicationHashCode As Integer = 0
 
@@ -486,7 +485,7 @@ Partial Public Class MainController
         End Set
     End Property
 
-    '## Bug #118 GENERIC: There is some error reading a file from a different location
+    'There is some error reading a file from a different location
     ''' <summary>
     ''' Gets or sets the stored command line arguments when running the program from the command line.
     ''' </summary>
@@ -498,7 +497,6 @@ Partial Public Class MainController
             mstrCommandLineArguments = Value
         End Set
     End Property
-    '## Bug #118
 
     <XmlIgnore()> _
     Public Overrides Property Language() As LanguageResources.LanguageSelection
