@@ -271,19 +271,19 @@ Partial Public Class MainController
 
     ''' <summary>
     ''' Empties the calling thread's queue of mouse and keyboard messages; the last PeekMessage
-    ''' argument 1 removes each message, and each loop runs until none in its range is left.
+    ''' argument PM_REMOVE removes each message, and each loop runs until none in its range is left.
     ''' </summary>
     Private Sub FlushMouseAndKeyBoardMessages()
         '-- Debounce button, make sure that no mouse button is down at this point
         Dim msg As NativeMessage
 
         ' Read all mouse/button down messages
-        While PeekMessage(msg, IntPtr.Zero, WM_MOUSEFIRST, WM_MOUSELAST, 1)
+        While PeekMessage(msg, IntPtr.Zero, WM_MOUSEFIRST, WM_MOUSELAST, PM_REMOVE)
 
         End While
 
         ' Read all keyboard messages
-        While PeekMessage(msg, IntPtr.Zero, WM_KeyFIRST, WM_KeyLAST, 1)
+        While PeekMessage(msg, IntPtr.Zero, WM_KeyFIRST, WM_KeyLAST, PM_REMOVE)
 
         End While
     End Sub
