@@ -214,7 +214,7 @@ Partial Public Class MainController : Inherits BaseMainController : Implements I
             AddHandler mobjMenuStandardItem.Activate, AddressOf MenuViewItemClick
 
 
-            mobjMenuBoilerItem = New MenuButtonItem(ResourcesUtil.GetString(606, 0))
+            mobjMenuBoilerItem = New MenuButtonItem(ResourcesUtil.GetString(STR_MENU_BOILER, 0))
             objMenuItemLevel2.Items.Add(mobjMenuBoilerItem)
             mobjMenuBoilerItem.Tag = "objBoiler"
             mobjMenuBoilerItem.Checked = True

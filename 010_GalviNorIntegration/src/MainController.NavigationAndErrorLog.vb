@@ -135,7 +135,7 @@ Partial Public Class MainController
         lstResult.Add(NavigationPaneBuilder.CreateGroupBox(ResourcesUtil.GetString(30000), mobjBoilerController.CreateControllerToolBox(Reinitialize), New Size(100, 210)))
         lstResult.Add(NavigationPaneBuilder.CreateGroupBox(ResourcesUtil.GetString(STR_COPY), mobjBoilerController.CreateControllerCopyBox(Reinitialize), New Size(100, 85)))
         lstResult.Add(NavigationPaneBuilder.CreateGroupBox(ResourcesUtil.GetString(30001), mobjBoilerController.PopulateControllerTree(), New Size(100, 300)))
-        NavigationPaneBuilder.CreateNavigationPaneTab(mfrmMain.NaviBar1, ResourcesUtil.GetString(606), EquipmentTypetoImage(BaseEquipmentType.Boiler, enumImageSize.SIZE_16x16), EquipmentTypetoImage(BaseEquipmentType.Boiler, enumImageSize.SIZE_32x32), lstResult)
+        NavigationPaneBuilder.CreateNavigationPaneTab(mfrmMain.NaviBar1, ResourcesUtil.GetString(STR_BOILERS), EquipmentTypetoImage(BaseEquipmentType.Boiler, enumImageSize.SIZE_16x16), EquipmentTypetoImage(BaseEquipmentType.Boiler, enumImageSize.SIZE_32x32), lstResult)
 
         If mobjRefrigerationController Is Nothing Then InitializeRefrigerationController()
         lstResult = New List(Of Control)
@@ -194,7 +194,7 @@ Partial Public Class MainController
         'Boilers 
         Dim rootBoiler As New TreeNode
         lstTreeNodes.Add(rootBoiler)
-        rootBoiler.Text = ResourcesUtil.GetString(606)
+        rootBoiler.Text = ResourcesUtil.GetString(STR_BOILERS)
         rootBoiler.ContextMenuStrip = GenerateContextMenu_LevelRoom(BaseEquipmentType.BoilerRoom)
         If mobjBoilerController IsNot Nothing Then
             TreeViewHelper.AddRangeTo(rootBoiler, mobjBoilerController.PopulateControllerNodes(False))
@@ -271,7 +271,7 @@ Partial Public Class MainController
             Case ResourcesUtil.GetString(STR_PLANT_INFORMATION)
             Case ResourcesUtil.GetString(STR_REFRIGERATION)
                 If mobjRefrigerationController IsNot Nothing Then mobjRefrigerationController.ShowDefaultForm()
-            Case ResourcesUtil.GetString(606) 'Boiler
+            Case ResourcesUtil.GetString(STR_BOILERS) 'Boiler
                 If mobjBoilerController IsNot Nothing Then mobjBoilerController.ShowDefaultForm()
             Case ResourcesUtil.GetString(STR_COMPRESSED_AIR)
                 If mobjCompressionController IsNot Nothing Then mobjCompressionController.ShowDefaultForm()
