@@ -303,12 +303,12 @@ Partial Public Class MainController
         If Not mobjHeatRecoveryController Is Nothing Then
             Dim MakeupDefaultName As String
             If My.Settings.DefaultLanguage = LanguageSelection.EN Then
-                MakeupDefaultName = ResourcesUtil.GetString(5113, LanguageSelection.FR)
+                MakeupDefaultName = ResourcesUtil.GetString(HeatExchange.Stream.BoilerStreams.MakeUpStream.MAKEUP_SUFFIX, LanguageSelection.FR)
                 ' The resource language is switched only when a heat recovery controller
                 ' exists, and the switch happens even when neither model exists.
                 ResourcesUtil.SetLanguage(LanguageSelection.EN)
             Else
-                MakeupDefaultName = ResourcesUtil.GetString(5113, LanguageSelection.EN)
+                MakeupDefaultName = ResourcesUtil.GetString(HeatExchange.Stream.BoilerStreams.MakeUpStream.MAKEUP_SUFFIX, LanguageSelection.EN)
                 ResourcesUtil.SetLanguage(LanguageSelection.FR)
             End If
 
@@ -318,7 +318,7 @@ Partial Public Class MainController
                         ' Only the trailing default text is replaced and the prefix is kept.
                         ' For example, a 20-character name ending in 6 characters of default
                         ' text keeps its first 14 characters.
-                        Dim StrNewName As String = objEquipment.Name.Substring(0, objEquipment.Name.Length - MakeupDefaultName.Length) & ResourcesUtil.GetString(5113)
+                        Dim StrNewName As String = objEquipment.Name.Substring(0, objEquipment.Name.Length - MakeupDefaultName.Length) & ResourcesUtil.GetString(HeatExchange.Stream.BoilerStreams.MakeUpStream.MAKEUP_SUFFIX)
                         mobjHeatRecoveryController.Rename(objEquipment.Name, StrNewName)
                     End If
                 Next
@@ -326,7 +326,7 @@ Partial Public Class MainController
             If Not mobjHeatRecoveryController.ModelProposed Is Nothing Then
                 For Each objEquipment As IEquipment In mobjHeatRecoveryController.ModelProposed.Equipments
                     If TypeOf objEquipment Is HeatExchange.Stream.BoilerStreams.MakeUpStream AndAlso objEquipment.Name.EndsWith(MakeupDefaultName) Then
-                        Dim StrNewName As String = objEquipment.Name.Substring(0, objEquipment.Name.Length - MakeupDefaultName.Length) & ResourcesUtil.GetString(5113)
+                        Dim StrNewName As String = objEquipment.Name.Substring(0, objEquipment.Name.Length - MakeupDefaultName.Length) & ResourcesUtil.GetString(HeatExchange.Stream.BoilerStreams.MakeUpStream.MAKEUP_SUFFIX)
                         mobjHeatRecoveryController.Rename(objEquipment.Name, StrNewName)
                     End If
                 Next
