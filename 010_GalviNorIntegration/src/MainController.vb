@@ -758,7 +758,7 @@ Partial Public Class MainController
             If TypeOf ldockControl Is TabbedDocument Then
                 ' The match is by the localized caption. Any tabbed document whose title equals
                 ' the start page text is reopened instead of a new one being created.
-                If CType(ldockControl, DockControl).Text = ResourcesUtil.GetString(STR_START_PAGE) Then
+                If ldockControl.Text = ResourcesUtil.GetString(STR_START_PAGE) Then
                     ldockControl.Open()
                     Return
                 End If

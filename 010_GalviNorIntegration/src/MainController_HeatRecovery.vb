@@ -305,14 +305,14 @@ Partial Public Class MainController
                 ' in Celsius. The resulting calculator is still stored on _proposed_NTUEquip.
                 Dim _proposed_Desuperheater As INTUEquipment = New Desuperheater(_proposed_exch)
                 _proposed_Desuperheater.Tout = New Units.Temperature(CType(_proposed_exch, Desuperheater).T2_SatRC.Value(Units.Temperature.Unit.Celsius), Units.Temperature.Unit.Celsius)
-                DirectCast(_proposed_NTUEquip, INTUEquipment).NTUCalculator = UpdateNTUCalculator(EquipmentName, _
+                _proposed_NTUEquip.NTUCalculator = UpdateNTUCalculator(EquipmentName, _
                     _base_NTUEquip, _
                     _proposed_Desuperheater, _
                     _base_hr_stream, _
                     _proposed_hr_stream, _
                     TypeOf _base_NTUEquip Is Desuperheater Or TypeOf _base_NTUEquip Is Economizer)
             Else
-                DirectCast(_proposed_NTUEquip, INTUEquipment).NTUCalculator = UpdateNTUCalculator(EquipmentName, _
+                _proposed_NTUEquip.NTUCalculator = UpdateNTUCalculator(EquipmentName, _
                     _base_NTUEquip, _
                     _proposed_NTUEquip, _
                     _base_hr_stream, _

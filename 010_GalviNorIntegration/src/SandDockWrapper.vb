@@ -48,7 +48,7 @@ Public Class SandDockWrapper
 			Return False
 		Else
             For Each lobjControl As DockControl In mobjDockingManager.GetDockControls()
-				If TypeOf lobjControl Is TabbedDocument AndAlso (CType(lobjControl, DockControl)).Text = TabName Then
+				If TypeOf lobjControl Is TabbedDocument AndAlso lobjControl.Text = TabName Then
 					lobjControl.Open()
 					Return True
 				End If

@@ -397,7 +397,7 @@ Public Partial Class frmMainMDI
 
     Private Sub SandDockManager1_ShowControlContextMenu(ByVal sender As Object, ByVal e As TD.SandDock.ShowControlContextMenuEventArgs) Handles SandDockManager1.ShowControlContextMenu
         ' The menu opens over the dock control that was right-clicked, at the reported position.
-        ctxWindow.Show(DirectCast(e.DockControl, Control), e.Position)
+        ctxWindow.Show(e.DockControl, e.Position)
     End Sub
 
     Private Sub SandDockManager1_ActiveTabbedDocumentChanged(ByVal sender As Object, ByVal e As EventArgs) Handles SandDockManager1.ActiveTabbedDocumentChanged
