@@ -306,9 +306,7 @@ Partial Public Class MainController
         Dim asm As System.Reflection.Assembly = System.Reflection.Assembly.GetEntryAssembly()
         If asm Is Nothing Then asm = System.Reflection.Assembly.GetExecutingAssembly()
         Dim ver As System.Version = asm.GetName().Version
-        Dim Version As String = String.Format("{0}.{1}.{2}.{3}", ver.Major, ver.Minor, ver.Build, ver.Revision)
-
-        Return Version
+        Return String.Format("{0}.{1}.{2}.{3}", ver.Major, ver.Minor, ver.Build, ver.Revision)
     End Function
 
     ''' <summary>
