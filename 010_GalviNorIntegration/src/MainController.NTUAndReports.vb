@@ -193,16 +193,16 @@ Inherits BaseMainController
          ' Pages are laid out once here, before the printer is chosen.
          docRenderer.PrepareDocument()
 
-         Dim ppd As New MigraDocCore.Rendering.Printing.MigraDocPrintDocument(docRenderer)
-         Dim dia As New PrintDialog
+         Dim objPrintDocument As New MigraDocCore.Rendering.Printing.MigraDocPrintDocument(docRenderer)
+         Dim objPrintDialog As New PrintDialog
          Dim result As DialogResult
 
-         result = dia.ShowDialog()
+         result = objPrintDialog.ShowDialog()
          ' Settings are copied even on Cancel; only OK prints.
-         ppd.PrinterSettings = dia.PrinterSettings
+         objPrintDocument.PrinterSettings = objPrintDialog.PrinterSettings
 
          If result = DialogResult.OK Then
-            ppd.Print()
+            objPrintDocument.Print()
          End If
 
          RefreshStatusBar()
