@@ -43,10 +43,10 @@ Public Class frmArborescence
         Set(ByVal Value As TreeNode)
             ' Clear drops the selection, so it is saved first and reassigned once the new root is
             ' added, if the saved node still belongs to the tree.
-            Dim temp As TreeNode = TreeView1.SelectedNode
+            Dim objSelectedNode As TreeNode = TreeView1.SelectedNode
             TreeView1.Nodes.Clear()
             TreeView1.Nodes.Add(Value)
-            If temp IsNot Nothing AndAlso temp.TreeView Is TreeView1 Then TreeView1.SelectedNode = temp
+            If objSelectedNode IsNot Nothing AndAlso objSelectedNode.TreeView Is TreeView1 Then TreeView1.SelectedNode = objSelectedNode
         End Set
     End Property
 
