@@ -322,7 +322,7 @@ Namespace Boiler_Room
 						Dim eco_form = CType(frm.BoilerForm, frmEconomizer)
 						eco_form.ProposedRoomIndex = mobjBoilerRoomProject.ProposedBoilerroom.Economizers.IndexOf(EquipmentName)
 						eco_form.Proposed = mobjBoilerRoomProject.ProposedBoilerroom.Economizers(eco_form.ProposedRoomIndex)
-						UpdateEconomizerList(eco_form, True) '#424
+						UpdateEconomizerList(eco_form, True)
 						eco_form.RefreshProposed()
 					End If
 				' Feedwater has no per-type step, but it still goes through the common refresh

@@ -87,7 +87,7 @@ Partial Public Class Boilerroom
                 ValidTargetTemperatureProcessStream = CType(FlueGasProperty.GasTemperature.Clone, Temperature)
             End If
 
-            'Issue 1420 - The feedwater maximum temperature should be lower than the single phase 
+            'The feedwater maximum temperature should be lower than the single phase 
             'temperature of the flue gases
             If ValidTargetTemperatureProcessStream.Value(Temperature.Unit.Celsius) > (FlueGasProperty.GasTemperature.Value(Temperature.Unit.Celsius) - 0) Then
                 ValidTargetTemperatureProcessStream = New Temperature(FlueGasProperty.GasTemperature.Value(Temperature.Unit.Celsius) - 0, Temperature.Unit.Celsius)
@@ -230,7 +230,7 @@ Partial Public Class Boilerroom
                 Dim DeltaTemp = Math.Round(Economizer.NTUCalculator.BaseEquipTin.Value(Temperature.Unit.Celsius) - Economizer.NTUCalculator.BaseEquipTout.Value(Temperature.Unit.Celsius), 10)
                 Dim TotalFlowRate = FlueGasProperty.CalculateTotalFlow().Value(MassFlow.Unit.KiloPerSecond)
 
-                'Issue 1086 - Only replace the value of Cp when correct value is sure
+                'Only replace the value of Cp when correct value is sure
                 If UnitUtil.IsValidNumber(HeatGained) And
                     UtilModule.IsValidDenominator(DeltaTemp) And
                     UtilModule.IsValidDenominator(TotalFlowRate) Then
