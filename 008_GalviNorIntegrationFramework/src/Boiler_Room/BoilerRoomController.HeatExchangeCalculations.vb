@@ -481,8 +481,7 @@ Namespace Boiler_Room
         ''' <returns>Temperature Deaerator - Blowdown Flash Temperature</returns>
         ''' <remarks></remarks>
         Function CondensateLiquidHeatExchange(ByVal FlashCondenser As FlashCondenser_System.IFlashCondenser, ByVal IsProposed As Boolean) As Decimal Implements IFlashCondenserFormController.CondensateLiquidHeatExchange
-            Dim dReturnTemperature As Decimal = -1
-            Return dReturnTemperature
+            Return -1
         End Function
 
 

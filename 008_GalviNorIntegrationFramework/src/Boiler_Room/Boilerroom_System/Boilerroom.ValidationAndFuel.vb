@@ -318,15 +318,15 @@ Namespace Boiler_Room.Boilerroom_System
             ' fraction. Example with illustrative enthalpy rises: 10 × 400 + 9.5 × 2000 = 23000;
             ' at 80 % that is 23000 / 0.8 = 28750 kW.
             If Boiler.Superheat.Value(Temperature.Unit.Celsius) = 0 Then
-                decFuelEnergy = (CDec(FeedwaterFlow.Value(MassFlow.Unit.KiloPerSecond)) * (SteamProp.EnthalpyLiquidSaturated(CDec(Boiler.SaturationSteamTemperature.Value(Temperature.Unit.Celsius))) - SteamProp.EnthalpyLiquidSaturated(CDec(decSteamTemperature))) _
+                decFuelEnergy = (FeedwaterFlow.Value(MassFlow.Unit.KiloPerSecond) * (SteamProp.EnthalpyLiquidSaturated(Boiler.SaturationSteamTemperature.Value(Temperature.Unit.Celsius)) - SteamProp.EnthalpyLiquidSaturated(decSteamTemperature)) _
                         + decSteamFlow * (SteamProp.EnthalpyGasSaturated(objSaturationTemp.Value(Temperature.Unit.Celsius)) - SteamProp.EnthalpyLiquidSaturated(objSaturationTemp.Value(Temperature.Unit.Celsius)) _
-                      )) / CDec(objFuelEfficiency.FuelToSteamEfficiency / 100)
+                      )) / (objFuelEfficiency.FuelToSteamEfficiency / 100)
 
             Else
-                decFuelEnergy = (CDec(FeedwaterFlow.Value(MassFlow.Unit.KiloPerSecond)) * (SteamProp.EnthalpyLiquidSaturated(CDec(Boiler.SaturationSteamTemperature.Value(Temperature.Unit.Celsius))) - SteamProp.EnthalpyLiquidSaturated(CDec(decSteamTemperature))) _
+                decFuelEnergy = (FeedwaterFlow.Value(MassFlow.Unit.KiloPerSecond) * (SteamProp.EnthalpyLiquidSaturated(Boiler.SaturationSteamTemperature.Value(Temperature.Unit.Celsius)) - SteamProp.EnthalpyLiquidSaturated(decSteamTemperature)) _
                         + decSteamFlow * (SteamProp.EnthalpyGasSaturated(objSaturationTemp.Value(Temperature.Unit.Celsius)) - SteamProp.EnthalpyLiquidSaturated(objSaturationTemp.Value(Temperature.Unit.Celsius))) _
-                          + decSteamFlow * (SteamProp.Enthalpy(CDec(Boiler.SteamTemperature.Value(Temperature.Unit.Celsius)), CDec(Boiler.OperatingPressure.Value(Pressure.Unit.bar)), SteamProp.VolumeGasSaturatedSurCritic(CDec(Boiler.SteamTemperature.Value(Temperature.Unit.Celsius)))) - SteamProp.EnthalpyGasSaturated(CDec(objSaturationTemp.Value(Temperature.Unit.Celsius)))) _
-                      ) / CDec(objFuelEfficiency.FuelToSteamEfficiency / 100)
+                          + decSteamFlow * (SteamProp.Enthalpy(Boiler.SteamTemperature.Value(Temperature.Unit.Celsius), Boiler.OperatingPressure.Value(Pressure.Unit.bar), SteamProp.VolumeGasSaturatedSurCritic(Boiler.SteamTemperature.Value(Temperature.Unit.Celsius))) - SteamProp.EnthalpyGasSaturated(objSaturationTemp.Value(Temperature.Unit.Celsius))) _
+                      ) / (objFuelEfficiency.FuelToSteamEfficiency / 100)
             End If
 
             Return New HeatLoad(decFuelEnergy, HeatLoad.Unit.KiloWatt)
