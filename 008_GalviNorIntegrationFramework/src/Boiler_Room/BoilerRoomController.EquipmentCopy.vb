@@ -40,7 +40,7 @@ Namespace Boiler_Room
 				Dim CostPerMetricTon As Decimal = -1
 
 				' The Boolean selects the base or the proposed boiler room.
-				Dim irc = mobjBoilerRoomProject(IsProposed)
+				Dim Room = mobjBoilerRoomProject(IsProposed)
 
 
 				' The cache key mixes the general information, the heat recovery model and this
@@ -50,19 +50,19 @@ Namespace Boiler_Room
 				key = key Xor HeatRecoveryTunnel.GetHeatRecoveryModelHashCode(IsProposed)
 
 				If IsProposed Then
-					key = key Xor irc.GetHashCode(False)
+					key = key Xor Room.GetHashCode(False)
 					Dim value As Decimal = marrProposedDecimalCache.GetValue("BoilerSteamCostPerTon", "BoilerRoom", key)
 					' A cached zero counts as a miss, so an average of exactly zero is worked out
 					' again on every call.
 					If Not value = 0 Then Return New MassCost(value, MassCost.Unit.DollarPerMetricTon)
 				Else
-					key = key Xor irc.GetHashCode(False)
+					key = key Xor Room.GetHashCode(False)
 					Dim value As Decimal = marrBaseDecimalCache.GetValue("BoilerSteamCostPerTon", "BoilerRoom", key)
 					If Not value = 0 Then Return New MassCost(value, MassCost.Unit.DollarPerMetricTon)
 				End If
 
 
-				For Each bl In irc.Boilers
+				For Each bl In Room.Boilers
 					' One invalid boiler makes the whole average -1, and nothing is cached for
 					' this key.
 					If Not bl.IsValid Then
@@ -73,7 +73,7 @@ Namespace Boiler_Room
 					If Not Util.UtilModule.IsValidNumber(SteamCostProdProductPerTon) Then SteamCostProdProductPerTon = New Decimal
 					' TotalSteamProd holds only the current boiler's net production, not a running
 					' total.
-					TotalSteamProd = irc.BoilerSteamNetProduction(bl, IsProposed).Value(SteamProduction.Unit.MetricTonPerHour)
+					TotalSteamProd = Room.BoilerSteamNetProduction(bl, IsProposed).Value(SteamProduction.Unit.MetricTonPerHour)
 
 					' This builds the production-weighted average. For example, 10 t/h at $20/t
 					' and 30 t/h at $40/t give (200 + 1200) / 40 = $35/t.
