@@ -1,6 +1,0 @@
-Namespace Compression
-Partial Class frmCompressor
-    Implements ICompressionForm
-
-End Class
-End Namespace

@@ -1,6 +1,0 @@
-Namespace Compression
-Partial Class frmCompressor
-    Inherits GalviNor.Integration.Framework.BaseFramework.View.AEquipmentForm
-
-End Class
-End Namespace
