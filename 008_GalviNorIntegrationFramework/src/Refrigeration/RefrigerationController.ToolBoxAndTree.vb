@@ -139,7 +139,7 @@ Namespace Refrigeration
             Dim lstExpandedNodes As List(Of String) = TreeViewHelper.ListExpandedNodes(mobjControllerTree)
 
             If Not mobjControllerTree Is Nothing Then
-                ' RemoveHandler of treenodes context menustrip before clearing (bugfix #6137)
+                ' RemoveHandler of treenodes context menustrip before clearing
                 For Each objControllerTreeNode As TreeNode In mobjControllerTree.Nodes
                     ' Context-menu handlers are detached before Nodes.Clear discards the nodes.
                     ' The loop covers top-level nodes only.
