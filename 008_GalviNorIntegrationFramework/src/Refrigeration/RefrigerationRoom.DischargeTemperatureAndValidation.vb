@@ -29,8 +29,7 @@ Namespace Refrigeration
                 End If
                 ' Gauge pressure plus 14.7 gives absolute psi, e.g. 100 psiG becomes 114.7 psia;
                 ' the result is read as Celsius.
-                Dim ctemp As Temperature = New Temperature(RefrigerantProperties.Calculate(refusd, Physics.Refrigerants.Gas.KnownProperties.TD, sc.DischargePressure.Value(Pressure.Unit.psiG) + 14.7D, 0, Physics.Refrigerants.Gas.ThermoDynamicProperty.Temperature), Temperature.Unit.Celsius)
-                Return ctemp
+                Return New Temperature(RefrigerantProperties.Calculate(refusd, Physics.Refrigerants.Gas.KnownProperties.TD, sc.DischargePressure.Value(Pressure.Unit.psiG) + 14.7D, 0, Physics.Refrigerants.Gas.ThermoDynamicProperty.Temperature), Temperature.Unit.Celsius)
             Catch ex As Exception
                 ' The error is recorded and -1 returned instead of rethrowing.
                 ExceptionAppend(ex)

@@ -480,8 +480,7 @@ Namespace Refrigeration
             Get
                 ' Always returns Decimal.MaxValue. The setter keeps nothing, so an assigned
                 ' flowrate cannot be read back through this property.
-                Dim dblFlowrate As Decimal = Decimal.MaxValue
-                Return dblFlowrate
+                Return Decimal.MaxValue
             End Get
             Set(ByVal value As Decimal)
 
