@@ -199,8 +199,8 @@ Namespace Compression
                     Case Parser.EnumGasType.Air
                         ' Tin and Tout arrive in kelvin and are converted to Celsius. Humidity 0
                         ' means dry air enthalpy.
-                        hout = Air_prop.EnthalpyAbsoluteHumidity(Tout - 273.15D, 0)
-                        hin = Air_prop.EnthalpyAbsoluteHumidity(Tin - 273.15D, 0)
+                        hout = Air_prop.EnthalpyAbsoluteHumidity(Tout - Zero_Celcius, 0)
+                        hin = Air_prop.EnthalpyAbsoluteHumidity(Tin - Zero_Celcius, 0)
                         ' Mass flow in kg/s times the enthalpy rise, minus the oil heat, gives the
                         ' heat left in the air.
                         Return Capacity.Value(CType(AbstractVolumeFlow.Unit.KiloPerSecond, GalviNor.Units.AMeasure.Unit)) * (hout - hin) - QOilFullLoad

@@ -179,11 +179,11 @@ Namespace Compression
             ' Gauge plus 14.7 minus the filter drop gives absolute pressure, e.g. 0 psig with a
             ' 0.5 psi drop gives 14.2 psia; clamped at 0.
             Result.Pin = ps + 14.7D - DPinletfilter
-            Result.Tin = ts + 273.15D
+            Result.Tin = ts + Zero_Celcius
             If Result.Pin < 0 Then Result.Pin = 0
           Else
             Result.Pin = Previous_Pout - dp_interco
-            Result.Tin = tintercooler + 273.15D
+            Result.Tin = tintercooler + Zero_Celcius
           End If
 
 
@@ -416,8 +416,8 @@ Namespace Compression
             PowerFullLoad_Result2 = Compressor.CompressibilityFactor * Q.Value(CType(VolumeFlowGas.Unit.KiloPerSecond, GalviNor.Units.AMeasure.Unit)) / (Compressor.MolarMass.Value(MolecularWeight.Unit.GramPerMol)) * 8.314 * Tin * (Beta_per_stage2 / (Beta_per_stage2 - 1)) * (P_Ratio_Per_Stage ^ ((Beta_per_stage2 - 1) / Beta_per_stage2) - 1) / EfficiencyPoly
 
           Case EnumGasType.Air
-            Dim HsortieAtm_par_kg_sec_sec As Decimal = Air.EnthalpyAbsoluteHumidity(Tout - 273.15D, 0)
-            Dim HEntreeAtm_par_kg_sec_sec As Decimal = Air.EnthalpyAbsoluteHumidity(Tin - 273.15D, 0)
+            Dim HsortieAtm_par_kg_sec_sec As Decimal = Air.EnthalpyAbsoluteHumidity(Tout - Zero_Celcius, 0)
+            Dim HEntreeAtm_par_kg_sec_sec As Decimal = Air.EnthalpyAbsoluteHumidity(Tin - Zero_Celcius, 0)
             PowerFullLoad_Result2 = Q.Value(CType(VolumeFlowGas.Unit.KiloPerSecond, GalviNor.Units.AMeasure.Unit)) * (HsortieAtm_par_kg_sec_sec - HEntreeAtm_par_kg_sec_sec)
         End Select
         ' Gas types other than OtherGas and Air return -1.

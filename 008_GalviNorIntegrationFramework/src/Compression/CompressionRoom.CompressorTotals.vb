@@ -256,9 +256,9 @@ Namespace Compression
                 If ([Compressor].CompressorStage.ContainsKey(1)) Then
                     ' Ambient Celsius + 273.15 gives Kelvin. Results are in metric units, and 0 is
                     ' returned when neither first-stage key 1 nor -1 exists.
-                    Return AirFlowAverageLoad([Compressor], TryParse([Compressor].AmbientAirTemperature.Value(Temperature.Unit.Celsius)) + 273.15D, Units.enumUnit.SI)
+                    Return AirFlowAverageLoad([Compressor], TryParse([Compressor].AmbientAirTemperature.Value(Temperature.Unit.Celsius)) + Zero_Celcius, Units.enumUnit.SI)
                 ElseIf ([Compressor].CompressorStage.ContainsKey(-1)) Then
-                    Return AirFlowAverageLoad([Compressor], TryParse([Compressor].AmbientAirTemperature.Value(Temperature.Unit.Celsius)) + 273.15D, Units.enumUnit.SI)
+                    Return AirFlowAverageLoad([Compressor], TryParse([Compressor].AmbientAirTemperature.Value(Temperature.Unit.Celsius)) + Zero_Celcius, Units.enumUnit.SI)
                 Else
                     Return 0
                 End If
@@ -297,7 +297,7 @@ Namespace Compression
                     If (StageKey = -2) Then Continue For
                     If (UnitUtil.IsValidNumber([Compressor].CompressorStage(StageKey).ToutPartLoad)) Then
                         Dim iTmp As Decimal = [Compressor].CompressorStage(StageKey).ToutPartLoad.Value(Temperature.Unit.Kelvin)
-                        iTmp = iTmp - 273.15D
+                        iTmp = iTmp - Zero_Celcius
                         If (Not IsValidNumber(dSumTotTemp)) Then dSumTotTemp = 0
                         dSumTotTemp += iTmp
                     End If
@@ -400,7 +400,7 @@ Namespace Compression
         'Active power store droit total kW (PowerTotal / EnergyEfficiencyConstant)
         Private Function SpecificPowerUsage(ByRef [Compressor] As Compressor) As Decimal
             Try
-                Dim _AirFlowAverageLoad As Decimal = AirFlowAverageLoad([Compressor], [Compressor].AmbientAirTemperature.Value(Temperature.Unit.Celsius) + 273.15D, Units.enumUnit.US)
+                Dim _AirFlowAverageLoad As Decimal = AirFlowAverageLoad([Compressor], [Compressor].AmbientAirTemperature.Value(Temperature.Unit.Celsius) + Zero_Celcius, Units.enumUnit.US)
                 If (IsValidDenominator(_AirFlowAverageLoad)) Then
                     ' Power including motor losses per imperial average-load air flow, scaled by
                     ' 100. For example, 97.83 kW over 450 gives ≈ 21.74. A zero or invalid flow

@@ -110,11 +110,11 @@ Namespace Compression
                                     Else
                                         CompressedAirMultTairSum += Compressor.CompressorStage.Item(-1).ToutPartLoad.Value(Temperature.Unit.Kelvin) * Compressor.CompressorResults.AirDelivery.Value(MassFlow.Unit.KiloPerSecond) 'kg/s * K = kg*K/s
                                     End If
-                                    CompressedAirMultAirMassSum += Compressor.CompressorResults.AirDelivery.Value(MassFlow.Unit.KiloPerSecond) * (Compressor.TemperatureAfterAftercooler.Value(Temperature.Unit.Celsius) + 273.15D) 'kg/s * K
+                                    CompressedAirMultAirMassSum += Compressor.CompressorResults.AirDelivery.Value(MassFlow.Unit.KiloPerSecond) * (Compressor.TemperatureAfterAftercooler.Value(Temperature.Unit.Celsius) + Zero_Celcius) 'kg/s * K
                                     FinalEnergyAvailable += Compressor.CompressorStage.Item(-1).QAirAverageLoad.Value(HeatLoad.Unit.KiloWatt)
                                     FinalAirMassFlowIntercoolerSum += Compressor.CompressorResults.AirDelivery.Value(MassFlow.Unit.KiloPerSecond)
                                     AftercoolerFinalTcwaMultMassSum += CoolingSystem.CoolingWaterAirTemp.Value(Temperature.Unit.Celsius) * Compressor.CompressorStage.Item(-1).CoolingWaterAirFlowRate.Value(MassFlow.Unit.KiloPerMinute)
-                                    AftercoolerInitialTcwaMultMassSum += (Compressor.CompressorStage.Item(-1).ToutCoolingStage.Value(Temperature.Unit.Celsius) + 273.15D) * Compressor.CompressorStage.Item(-1).CoolingWaterAirFlowRate.Value(MassFlow.Unit.KiloPerMinute)
+                                    AftercoolerInitialTcwaMultMassSum += (Compressor.CompressorStage.Item(-1).ToutCoolingStage.Value(Temperature.Unit.Celsius) + Zero_Celcius) * Compressor.CompressorStage.Item(-1).CoolingWaterAirFlowRate.Value(MassFlow.Unit.KiloPerMinute)
                                 End If
                             End If
                         End If
@@ -154,7 +154,7 @@ Namespace Compression
                             End If
                             ' CompressedAirFlowRate is a plain number treated as kg/s, and the
                             ' temperature after the aftercooler is converted from °C to kelvin.
-                            CompressedAirMultAirMassSum += CentralizedAftercooler.CompressedAirFlowRate * (CentralizedAftercooler.CompressedAirTempAfterCA + 273.15D) 'kg/s * K
+                            CompressedAirMultAirMassSum += CentralizedAftercooler.CompressedAirFlowRate * (CentralizedAftercooler.CompressedAirTempAfterCA + Zero_Celcius) 'kg/s * K
                             FinalEnergyAvailable += CentralizedAftercooler.EnergyAvailableInAir.Value(HeatLoad.Unit.KiloWatt)
                             FinalAirMassFlowIntercoolerSum += CentralizedAftercooler.CompressedAirFlowRate
                             AftercoolerFinalTcwaMultMassSum += CoolingSystem.CoolingWaterAirTemp.Value(Temperature.Unit.Celsius) * CentralizedAftercooler.CoolingWaterAirFlowRate.Value(MassFlow.Unit.KiloPerMinute)
@@ -196,12 +196,12 @@ Namespace Compression
                     ' This is a mass-weighted average. With 10 kg/min at 308.15 K and 30 kg/min at
                     ' 318.15 K, the sum is 3081.5 + 9544.5 = 12626. Dividing by 40 gives 315.65 K,
                     ' which is 42.5 °C.
-                    Results.InitialCoolingWaterAirTemperatureWithoutHRInAftercooler = New Temperature((AftercoolerInitialTcwaMultMassSum / Results.CoolingWaterAirFlowRateInAftercooler.Value(MassFlow.Unit.KiloPerMinute)) - 273.15D, Temperature.Unit.Celsius)
-                    Results.FinalAirTemperatureInAftercooler = New Temperature(CompressedAirMultAirMassSum / FinalAirMassFlowIntercoolerSum - 273.15D, Temperature.Unit.Celsius)
+                    Results.InitialCoolingWaterAirTemperatureWithoutHRInAftercooler = New Temperature((AftercoolerInitialTcwaMultMassSum / Results.CoolingWaterAirFlowRateInAftercooler.Value(MassFlow.Unit.KiloPerMinute)) - Zero_Celcius, Temperature.Unit.Celsius)
+                    Results.FinalAirTemperatureInAftercooler = New Temperature(CompressedAirMultAirMassSum / FinalAirMassFlowIntercoolerSum - Zero_Celcius, Temperature.Unit.Celsius)
                     ' The air temperature is weighted by air mass flow. With 0.5 kg/s at 360 K and
                     ' 1.5 kg/s at 340 K, the sum is 180 + 510 = 690. Dividing by 2.0 gives 345 K,
                     ' which is 71.85 °C.
-                    Results.InitialAirTemperatureInAftercooler = New Temperature(CompressedAirMultTairSum / FinalAirMassFlowIntercoolerSum - 273.15D, Temperature.Unit.Celsius)
+                    Results.InitialAirTemperatureInAftercooler = New Temperature(CompressedAirMultTairSum / FinalAirMassFlowIntercoolerSum - Zero_Celcius, Temperature.Unit.Celsius)
 
                 Else
                     Results.FinalCoolingWaterAirTemperatureWithoutHRInAftercooler = New Temperature(Decimal.MaxValue)
@@ -256,8 +256,8 @@ Namespace Compression
                                     Else
                                         CompressedAirMultTairSum += Compressor.CompressorStage.Item(i).ToutPartLoad.Value(Temperature.Unit.Kelvin) * Compressor.CompressorResults.AirDelivery.Value(MassFlow.Unit.KiloPerSecond) 'kg/s * K = kg*K/s
                                     End If
-                                    AftercoolerInitialTcwaMultMassSum += (Compressor.CompressorStage.Item(i).ToutCoolingStage.Value(Temperature.Unit.Celsius) + 273.15D) * Compressor.CompressorStage.Item(i).CoolingWaterAirFlowRate.Value(MassFlow.Unit.KiloPerMinute)
-                                    CompressedAirMultAirMassSum += Compressor.CompressorResults.AirDelivery.Value(MassFlow.Unit.KiloPerSecond) * (Compressor.TemperatureAfterIntercoolers.Value(Temperature.Unit.Celsius) + 273.15D) 'kg/s * K
+                                    AftercoolerInitialTcwaMultMassSum += (Compressor.CompressorStage.Item(i).ToutCoolingStage.Value(Temperature.Unit.Celsius) + Zero_Celcius) * Compressor.CompressorStage.Item(i).CoolingWaterAirFlowRate.Value(MassFlow.Unit.KiloPerMinute)
+                                    CompressedAirMultAirMassSum += Compressor.CompressorResults.AirDelivery.Value(MassFlow.Unit.KiloPerSecond) * (Compressor.TemperatureAfterIntercoolers.Value(Temperature.Unit.Celsius) + Zero_Celcius) 'kg/s * K
                                     FinalEnergyAvailable += Compressor.CompressorStage.Item(i).QAirAverageLoad.Value(HeatLoad.Unit.KiloWatt)
                                     FinalAirMassFlowIntercoolerSum += Compressor.CompressorResults.AirDelivery.Value(MassFlow.Unit.KiloPerSecond)
                                     ' The intercooler coolant flow starts from zero on the first
@@ -296,9 +296,9 @@ Namespace Compression
                 ' be usable or the marker stays.
                 If IsValidDenominator(FinalAirMassFlowIntercoolerSum) And IsValidDenominator(Results.CoolingWaterAirFlowRateInIntercooler.Value(MassFlow.Unit.KiloPerMinute)) Then
                     Results.FinalCoolingWaterAirTemperatureWithoutHRInIntercooler = New Temperature(AftercoolerFinalTcwaMultMassSum / Results.CoolingWaterAirFlowRateInIntercooler.Value(MassFlow.Unit.KiloPerMinute), Temperature.Unit.Celsius)
-                    Results.InitialCoolingWaterAirTemperatureWithoutHRInIntercooler = New Temperature((AftercoolerInitialTcwaMultMassSum / Results.CoolingWaterAirFlowRateInIntercooler.Value(MassFlow.Unit.KiloPerMinute)) - 273.15D, Temperature.Unit.Celsius)
-                    Results.FinalAirTemperatureInIntercooler = New Temperature(CompressedAirMultAirMassSum / FinalAirMassFlowIntercoolerSum - 273.15D, Temperature.Unit.Celsius)
-                    Results.InitialAirTemperatureInIntercooler = New Temperature(CompressedAirMultTairSum / FinalAirMassFlowIntercoolerSum - 273.15D, Temperature.Unit.Celsius)
+                    Results.InitialCoolingWaterAirTemperatureWithoutHRInIntercooler = New Temperature((AftercoolerInitialTcwaMultMassSum / Results.CoolingWaterAirFlowRateInIntercooler.Value(MassFlow.Unit.KiloPerMinute)) - Zero_Celcius, Temperature.Unit.Celsius)
+                    Results.FinalAirTemperatureInIntercooler = New Temperature(CompressedAirMultAirMassSum / FinalAirMassFlowIntercoolerSum - Zero_Celcius, Temperature.Unit.Celsius)
+                    Results.InitialAirTemperatureInIntercooler = New Temperature(CompressedAirMultTairSum / FinalAirMassFlowIntercoolerSum - Zero_Celcius, Temperature.Unit.Celsius)
                 Else
                     Results.FinalCoolingWaterAirTemperatureWithoutHRInIntercooler = New Temperature(Decimal.MaxValue)
                     Results.InitialCoolingWaterAirTemperatureWithoutHRInIntercooler = New Temperature(Decimal.MaxValue)
@@ -404,13 +404,13 @@ Namespace Compression
                 End If
 
                 If IsValidDenominator(FinalTotalMassFlow) Then
-                    Results.InitialAirTemperature = New Temperature(FinalTotalMassFlowTemperature / FinalTotalMassFlow - 273.15D, Temperature.Unit.Celsius)
+                    Results.InitialAirTemperature = New Temperature(FinalTotalMassFlowTemperature / FinalTotalMassFlow - Zero_Celcius, Temperature.Unit.Celsius)
                 Else
                     Results.InitialAirTemperature = New Temperature(Decimal.MaxValue)
                 End If
 
                 If IsValidDenominator(CompressorsFinalAirMassFlowbeforeAftercoolerSum) Then
-                    Results.FinalAirTemperature = New Temperature(CompressorsFinalAirTempbeforeAftercoolerSum / CompressorsFinalAirMassFlowbeforeAftercoolerSum - 273.15D, Temperature.Unit.Celsius)
+                    Results.FinalAirTemperature = New Temperature(CompressorsFinalAirTempbeforeAftercoolerSum / CompressorsFinalAirMassFlowbeforeAftercoolerSum - Zero_Celcius, Temperature.Unit.Celsius)
                 Else
                     Results.FinalAirTemperature = New Temperature(Decimal.MaxValue, Temperature.Unit.Celsius)
                 End If
@@ -418,7 +418,7 @@ Namespace Compression
                 If IsValidDenominator(AftercoolerFinalMprocessSum) Then
                     ' The numerator holds kelvin-based products from every category, so 273.15 is
                     ' subtracted once here to give °C.
-                    Results.InitialCoolingWaterAirTemperatureWithoutHR = New Temperature(AftercoolerFinalTprocessAfterHRMultAirMassSum / AftercoolerFinalMprocessSum - 273.15D, Temperature.Unit.Celsius)
+                    Results.InitialCoolingWaterAirTemperatureWithoutHR = New Temperature(AftercoolerFinalTprocessAfterHRMultAirMassSum / AftercoolerFinalMprocessSum - Zero_Celcius, Temperature.Unit.Celsius)
                 Else
                     Results.InitialCoolingWaterAirTemperatureWithoutHR = New Temperature(Decimal.MaxValue)
                 End If

@@ -121,7 +121,7 @@ Namespace Compression
 
                 ' The air property calls take Celsius, so 273.15 is subtracted here and added back
                 ' to every result. Humidity 0 means dry air.
-                AmbientEnthalpy = air_props.EnthalpyAbsoluteHumidity(Tin - 273.15D, 0)
+                AmbientEnthalpy = air_props.EnthalpyAbsoluteHumidity(Tin - Zero_Celcius, 0)
                 ' Mass flow is read for every gas type but used only for air.
                 AirMassFlow = AirFlowrate(Compressor)
 
@@ -165,7 +165,7 @@ Namespace Compression
                                         ' to the inlet enthalpy. A load of 0 adds nothing and
                                         ' gives the inlet temperature.
                                         tmin = PowerAverageLoad1 * Aver_load / (AirMassFlow * 55) + AmbientEnthalpy
-                                        mToutPartLoad = air_props.TemperatureEnthalpyAbsHum(tmin, 0) + 273.15D
+                                        mToutPartLoad = air_props.TemperatureEnthalpyAbsHum(tmin, 0) + Zero_Celcius
 
                                 End Select
                             ElseIf Compressor.ModulationStrategy = ModulationStrategy.InletVane_LowUnload And Compressor.Type_Compressor = CompressorType.ScrewOilFree And Aver_load < 70 Then
@@ -180,7 +180,7 @@ Namespace Compression
                                             Return Decimal.MaxValue
                                         End If
                                         tmin = PowerAverageLoad1 * Aver_load / (AirMassFlow * 70) + AmbientEnthalpy
-                                        mToutPartLoad = air_props.TemperatureEnthalpyAbsHum(tmin, 0) + 273.15D
+                                        mToutPartLoad = air_props.TemperatureEnthalpyAbsHum(tmin, 0) + Zero_Celcius
                                 End Select
                             ElseIf Compressor.ModulationStrategy = ModulationStrategy.InletVane_LowUnload And Compressor.Type_Compressor = CompressorType.Centrifugal And Aver_load / 100 < 0.7 Then
 
@@ -196,7 +196,7 @@ Namespace Compression
                                             Return Decimal.MaxValue
                                         End If
                                         tmin = PowerAverageLoad1 * Aver_load / (AirMassFlow * 70) + AmbientEnthalpy
-                                        mToutPartLoad = air_props.TemperatureEnthalpyAbsHum(tmin, 0) + 273.15D
+                                        mToutPartLoad = air_props.TemperatureEnthalpyAbsHum(tmin, 0) + Zero_Celcius
                                 End Select
 
                             ElseIf Compressor.ModulationStrategy = ModulationStrategy.InletVane_Blowoff And Aver_load < blowoffLoadPercentage Then
@@ -215,7 +215,7 @@ Namespace Compression
                                         ' Same scaling as the fixed thresholds: the flow is scaled
                                         ' by blowoff load / actual load.
                                         tmin = PowerAverageLoad1 * Aver_load / (AirMassFlow * blowoffLoadPercentage) + AmbientEnthalpy
-                                        mToutPartLoad = air_props.TemperatureEnthalpyAbsHum(tmin, 0) + 273.15D
+                                        mToutPartLoad = air_props.TemperatureEnthalpyAbsHum(tmin, 0) + Zero_Celcius
 
                                 End Select
 
@@ -242,7 +242,7 @@ Namespace Compression
                                 ' All part-load power goes into the air: outlet enthalpy = inlet
                                 ' enthalpy + power / mass flow. For example, 50 over 0.5 adds 100.
                                 tmin = Power_AverageLoad / AirMassFlow + AmbientEnthalpy
-                                mToutPartLoad = air_props.TemperatureEnthalpyAbsHum(tmin, 0) + 273.15D
+                                mToutPartLoad = air_props.TemperatureEnthalpyAbsHum(tmin, 0) + Zero_Celcius
 
                         End Select
 

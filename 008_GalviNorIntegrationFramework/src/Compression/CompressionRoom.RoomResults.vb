@@ -72,7 +72,7 @@ Namespace Compression
                                 CentralizedAftercoolerResults.EnergyAvailableInAir = CentralizedAftercoolerResults.EnergyAvailableInAir.Add(Compressor.CompressorStage(-1).QAirAverageLoad)
                                 CentralizedAftercoolerResults.CompressedAirFlowRate += Compressor.CompressorResults.AirDelivery.Value(MassFlow.Unit.KiloPerSecond)
 
-                                SumToutCpQAir += (Compressor.CompressorStage(-1).ToutFullLoad - 273.15D) *
+                                SumToutCpQAir += (Compressor.CompressorStage(-1).ToutFullLoad - Zero_Celcius) *
                                     Compressor.CompressorStage(-1).QAirAverageLoad.Value(HeatLoad.Unit.KiloWatt)
                                 SumQAir += Compressor.CompressorStage(-1).QAirAverageLoad.Value(HeatLoad.Unit.KiloWatt)
                                 ' The outlet temperature is weighted by the same heat loads, so

@@ -94,7 +94,7 @@ Namespace Compression
         Private Function AverageAirIntake(ByRef Compressor As Compressor) As Decimal
             Try
                 Dim myPercTime As Decimal = TryParse(Compressor.PercentageTimeStop)
-                Dim myTambient As Decimal = TryParse(Compressor.AmbientAirTemperature.Value(Temperature.Unit.Celsius)) + 273.15D
+                Dim myTambient As Decimal = TryParse(Compressor.AmbientAirTemperature.Value(Temperature.Unit.Celsius)) + Zero_Celcius
                 Dim myAverageLoad As Decimal = TryParse(Average_Load(Compressor))
                 Dim myAirIntake As Decimal = -1
                 Dim myCompressorCapacity As VolumeFlowGas = GetCompressorCapacity(Compressor)
@@ -203,7 +203,7 @@ Namespace Compression
         Private Function Perc_Load2(ByRef Compressor As Compressor) As Decimal
             Try
                 Dim myPercTime As Decimal = TryParse(Compressor.PercentageTimeStop)
-                Dim myTambient As Decimal = TryParse(Compressor.AmbientAirTemperature.Value(Temperature.Unit.Celsius)) + 273.15D
+                Dim myTambient As Decimal = TryParse(Compressor.AmbientAirTemperature.Value(Temperature.Unit.Celsius)) + Zero_Celcius
                 ' The running capacity is the rated capacity reduced by the share of time stopped.
                 ' A zero result means the load cannot be formed, so 0 is returned.
                 Dim myMuiltemp As Decimal = (Compressor.CompressorCapacity.Value(CType(VolumeFlowGas.Unit.cfm, GalviNor.Units.AMeasure.Unit))) * (1 - (myPercTime / 100D)) 'cfm volume flow rate of compressed air
@@ -231,8 +231,8 @@ Namespace Compression
                 ' The ratio stays 1 when either inlet pressure is invalid, leaving the load
                 ' uncorrected for pressure.
                 Dim PressureRatio As Decimal = 1.0
-                baseAmbientAirTemperature = TryParse(baseAmbientAirTemperature) + 273.15D
-                proposedAmbientAirTemperature = TryParse(proposedAmbientAirTemperature) + 273.15D
+                baseAmbientAirTemperature = TryParse(baseAmbientAirTemperature) + Zero_Celcius
+                proposedAmbientAirTemperature = TryParse(proposedAmbientAirTemperature) + Zero_Celcius
                 Dim BaseAbsoluteInitialPressure As Decimal = mCompressedAirController.GetCompressorProperty(enumCompressor.InitialPressure, Compressor.Name, True)
                 ' The proposed inlet pressure comes from the compressor itself in psiG, and the
                 ' base inlet pressure comes from the controller.
