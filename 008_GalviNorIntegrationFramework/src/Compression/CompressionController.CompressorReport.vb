@@ -356,10 +356,10 @@ Namespace Compression
                 If BC_Compressor.IsFieldVisible(enumCompressor.AftercoolerCoolingType) Then
                     ' The -1 entry is read without a ContainsKey check, unlike -2 below. So a
                     ' compressor whose aftercooler field is visible must have a -1 stage.
-                    BC_Aftercooler_Cooling_Type = CompressorCoolingToString(BC_Compressor.CompressorStage(-1).CoolingType)
+                    BC_Aftercooler_Cooling_Type = CompressorCoolingToString(BC_Compressor.CompressorStage(AFTERCOOLER_INDEX).CoolingType)
                 End If
                 If BC_Compressor.IsFieldVisible(enumCompressor.AftercoolerCoolingSystemName) Then
-                    BC_Aftercooler_Cooling_System_Name = BC_Compressor.CompressorStage(-1).CoolingSystemName
+                    BC_Aftercooler_Cooling_System_Name = BC_Compressor.CompressorStage(AFTERCOOLER_INDEX).CoolingSystemName
                 End If
                 ' This runs whether or not the field is visible. An empty or null cooling system
                 ' name falls back to the marker, so the cell is never blank. A hidden field
@@ -369,12 +369,12 @@ Namespace Compression
                 End If
                 ' The oil cooler (-2) entry is optional. When it is absent, both oil cooler cells
                 ' keep the marker, but the oil cooler table is still printed further down.
-                If BC_Compressor.CompressorStage.ContainsKey(-2) Then
+                If BC_Compressor.CompressorStage.ContainsKey(OILCOOLER_INDEX) Then
                     If BC_Compressor.IsFieldVisible(enumCompressor.OilcoolerCoolingType) Then
-                        BC_Oilcooler_Cooling_Type = CompressorCoolingToString(BC_Compressor.CompressorStage(-2).CoolingType)
+                        BC_Oilcooler_Cooling_Type = CompressorCoolingToString(BC_Compressor.CompressorStage(OILCOOLER_INDEX).CoolingType)
                     End If
                     If BC_Compressor.IsFieldVisible(enumCompressor.OilcoolerCoolingSystemname) Then
-                        BC_Oilcooler_Cooling_System_Name = BC_Compressor.CompressorStage(-2).CoolingSystemName
+                        BC_Oilcooler_Cooling_System_Name = BC_Compressor.CompressorStage(OILCOOLER_INDEX).CoolingSystemName
                     End If
                     If IsNullOrEmptyString(BC_Oilcooler_Cooling_System_Name) Then
                         BC_Oilcooler_Cooling_System_Name = FormatNumber(Decimal.MaxValue, 1)
@@ -504,20 +504,20 @@ Namespace Compression
                     PR_Temperature_After_Aftercooler = FormatNumber(PR_Compressor.TemperatureAfterAftercooler.Value(unitTemperatureAftercooler), PR_Compressor.GetDecimalPrecision(enumCompressor.TemperatureAfterAftercooler))
                 End If
                 If PR_Compressor.IsFieldVisible(enumCompressor.AftercoolerCoolingType) Then
-                    PR_Aftercooler_Cooling_Type = CompressorCoolingToString(PR_Compressor.CompressorStage(-1).CoolingType)
+                    PR_Aftercooler_Cooling_Type = CompressorCoolingToString(PR_Compressor.CompressorStage(AFTERCOOLER_INDEX).CoolingType)
                 End If
                 If PR_Compressor.IsFieldVisible(enumCompressor.AftercoolerCoolingSystemName) Then
-                    PR_Aftercooler_Cooling_System_Name = PR_Compressor.CompressorStage(-1).CoolingSystemName
+                    PR_Aftercooler_Cooling_System_Name = PR_Compressor.CompressorStage(AFTERCOOLER_INDEX).CoolingSystemName
                 End If
                 If IsNullOrEmptyString(PR_Aftercooler_Cooling_System_Name) Then
                     PR_Aftercooler_Cooling_System_Name = FormatNumber(Decimal.MaxValue, 1)
                 End If
-                If PR_Compressor.CompressorStage.ContainsKey(-2) Then
+                If PR_Compressor.CompressorStage.ContainsKey(OILCOOLER_INDEX) Then
                     If PR_Compressor.IsFieldVisible(enumCompressor.OilcoolerCoolingType) Then
-                        PR_Oilcooler_Cooling_Type = CompressorCoolingToString(PR_Compressor.CompressorStage(-2).CoolingType)
+                        PR_Oilcooler_Cooling_Type = CompressorCoolingToString(PR_Compressor.CompressorStage(OILCOOLER_INDEX).CoolingType)
                     End If
                     If PR_Compressor.IsFieldVisible(enumCompressor.OilcoolerCoolingSystemname) Then
-                        PR_Oilcooler_Cooling_System_name = PR_Compressor.CompressorStage(-2).CoolingSystemName
+                        PR_Oilcooler_Cooling_System_name = PR_Compressor.CompressorStage(OILCOOLER_INDEX).CoolingSystemName
                     End If
                     If IsNullOrEmptyString(PR_Oilcooler_Cooling_System_name) Then
                         PR_Oilcooler_Cooling_System_name = FormatNumber(Decimal.MaxValue, 1)

@@ -57,8 +57,8 @@ Namespace Compression
                             ' Stage keys follow one convention throughout this controller: -1 is
                             ' the aftercooler, -2 is the oil cooler, and every other key is an
                             ' intercooler stage numbered by its key.
-                            If myCompressor.CompressorStage.ContainsKey(-1) Then
-                                If myCompressor.CompressorStage.Item(-1).CoolingSystemName = CoolingSystemName Then
+                            If myCompressor.CompressorStage.ContainsKey(AFTERCOOLER_INDEX) Then
+                                If myCompressor.CompressorStage.Item(AFTERCOOLER_INDEX).CoolingSystemName = CoolingSystemName Then
                                     myReturn.Add(myCompressor.Name)
                                 End If
                             End If
@@ -75,8 +75,8 @@ Namespace Compression
                                 End If
                             Next
                         Case BaseEquipmentType.OILCOOLERCOMPRESSEDAIR
-                            If myCompressor.CompressorStage.ContainsKey(-2) Then
-                                If myCompressor.CompressorStage.Item(-2).CoolingSystemName = CoolingSystemName Then
+                            If myCompressor.CompressorStage.ContainsKey(OILCOOLER_INDEX) Then
+                                If myCompressor.CompressorStage.Item(OILCOOLER_INDEX).CoolingSystemName = CoolingSystemName Then
                                     myReturn.Add(myCompressor.Name)
                                 End If
                             End If
@@ -110,8 +110,8 @@ Namespace Compression
                 If Not myCompressor Is Nothing Then
                     Select Case EquipmentType
                         Case BaseEquipmentType.AFTERCOOLER
-                            If myCompressor.CompressorStage.ContainsKey(-1) Then
-                                If myCompressor.CompressorStage.Item(-1).CoolingSystemName <> CoolingSystemName And Not Util.IsNullOrEmptyString(myCompressor.CompressorStage.Item(-1).CoolingSystemName) Then
+                            If myCompressor.CompressorStage.ContainsKey(AFTERCOOLER_INDEX) Then
+                                If myCompressor.CompressorStage.Item(AFTERCOOLER_INDEX).CoolingSystemName <> CoolingSystemName And Not Util.IsNullOrEmptyString(myCompressor.CompressorStage.Item(AFTERCOOLER_INDEX).CoolingSystemName) Then
                                     myReturn.Add(myCompressor.Name)
                                 End If
                             End If
@@ -124,8 +124,8 @@ Namespace Compression
                                 End If
                             Next
                         Case BaseEquipmentType.OILCOOLERCOMPRESSEDAIR
-                            If myCompressor.CompressorStage.ContainsKey(-2) Then
-                                If myCompressor.CompressorStage.Item(-2).CoolingSystemName <> CoolingSystemName And Not Util.IsNullOrEmptyString(myCompressor.CompressorStage.Item(-2).CoolingSystemName) Then
+                            If myCompressor.CompressorStage.ContainsKey(OILCOOLER_INDEX) Then
+                                If myCompressor.CompressorStage.Item(OILCOOLER_INDEX).CoolingSystemName <> CoolingSystemName And Not Util.IsNullOrEmptyString(myCompressor.CompressorStage.Item(OILCOOLER_INDEX).CoolingSystemName) Then
                                     myReturn.Add(myCompressor.Name)
                                 End If
                             End If
@@ -372,8 +372,8 @@ Namespace Compression
                 myCompressor = myCompressor.Clone
                 Select Case EquipmentType
                     Case BaseEquipmentType.AFTERCOOLER
-                        If myCompressor.CompressorStage.ContainsKey(-1) Then
-                            myCompressor.CompressorStage.Item(-1).ToutCoolingStage = New Units.Temperature(Tout, Units.Temperature.Unit.Celsius)
+                        If myCompressor.CompressorStage.ContainsKey(AFTERCOOLER_INDEX) Then
+                            myCompressor.CompressorStage.Item(AFTERCOOLER_INDEX).ToutCoolingStage = New Units.Temperature(Tout, Units.Temperature.Unit.Celsius)
                         End If
                     Case BaseEquipmentType.INTERCOOLER
                         ' For intercoolers the stage key is parsed from StageName. The aftercooler
@@ -382,8 +382,8 @@ Namespace Compression
                             myCompressor.CompressorStage.Item(myModel.ParseCompressorStageIndex(StageName)).ToutCoolingStage = New Units.Temperature(Tout, Units.Temperature.Unit.Celsius)
                         End If
                     Case BaseEquipmentType.OILCOOLERCOMPRESSEDAIR
-                        If myCompressor.CompressorStage.ContainsKey(-2) Then
-                            myCompressor.CompressorStage.Item(-2).ToutCoolingStage = New Units.Temperature(Tout, Units.Temperature.Unit.Celsius)
+                        If myCompressor.CompressorStage.ContainsKey(OILCOOLER_INDEX) Then
+                            myCompressor.CompressorStage.Item(OILCOOLER_INDEX).ToutCoolingStage = New Units.Temperature(Tout, Units.Temperature.Unit.Celsius)
                         End If
                 End Select
 

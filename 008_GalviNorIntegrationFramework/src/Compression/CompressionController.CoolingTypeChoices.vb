@@ -39,11 +39,11 @@ Partial Public Class CompressionController
 
         ' Stage -2 is the same entry the oil cooler method reads. Without it, there is no link to
         ' warn about.
-        If Compressor.CompressorStage.ContainsKey(-2) = False Then Return 0
+        If Compressor.CompressorStage.ContainsKey(OILCOOLER_INDEX) = False Then Return 0
 
         ' The linked system is looked up in the model's equipment list, while the other methods
         ' search the room's list.
-        Dim Equ As BaseEquipment = CMod.Equipments.Find(Compressor.CompressorStage.Item(-2).CoolingSystemName)
+        Dim Equ As BaseEquipment = CMod.Equipments.Find(Compressor.CompressorStage.Item(OILCOOLER_INDEX).CoolingSystemName)
 
         If TypeOf Equ Is CoolingSystem Then
             CoolSys = DirectCast(Equ, CoolingSystem)
@@ -90,7 +90,7 @@ Partial Public Class CompressionController
 
         ' Stage -1 is the aftercooler entry every branch below reads. Without it, nothing is
         ' shown.
-        If Compressor.CompressorStage.ContainsKey(-1) = False Then Return
+        If Compressor.CompressorStage.ContainsKey(AFTERCOOLER_INDEX) = False Then Return
 
         Dim CMod As CompressionModel
 
@@ -118,15 +118,15 @@ Partial Public Class CompressionController
                 Case 0
                     ' Keeping the centralized link means the stage must stay Centralized, whatever
                     ' the combo showed.
-                    Compressor.CompressorStage.Item(-1).CoolingType = Parser.enumCoolingType.Centralized
-                    Cbo.SelectedItem = Parser.CompressorCoolingToString(Compressor.CompressorStage.Item(-1).CoolingType)
+                    Compressor.CompressorStage.Item(AFTERCOOLER_INDEX).CoolingType = Parser.enumCoolingType.Centralized
+                    Cbo.SelectedItem = Parser.CompressorCoolingToString(Compressor.CompressorStage.Item(AFTERCOOLER_INDEX).CoolingType)
                 Case 1
                     ' Keeps the new combo type and unlinks by overwriting the name with resource
                     ' string 903.
                     Compressor.CentralizedAftercoolerName = ResourcesUtil.GetString(903)
             End Select
 
-        ElseIf IsNullOrEmptyString(Compressor.CompressorStage.Item(-1).CoolingSystemName) = False Then
+        ElseIf IsNullOrEmptyString(Compressor.CompressorStage.Item(AFTERCOOLER_INDEX).CoolingSystemName) = False Then
             Dim PrevCompressorAftCoolType As String = ""
             ' The previous type comes from the compressor of the same name in the room. If none is
             ' found, it stays empty.
@@ -134,22 +134,22 @@ Partial Public Class CompressionController
             If Equ Is Nothing = False Then
                 If TypeOf Equ Is Compressor = True Then
                     PrevCompressorAftCoolType = Parser.CompressorCoolingToString( _
-                                DirectCast(Equ, Compressor).CompressorStage.Item(-1).CoolingType)
+                                DirectCast(Equ, Compressor).CompressorStage.Item(AFTERCOOLER_INDEX).CoolingType)
                 End If
             End If
 
             ' Here the stage is already Centralized while linked to a cooling system, so the
             ' choices are Air, Water, or keeping Centralized and unlinking.
-            If Compressor.CompressorStage.Item(-1).CoolingType = Parser.enumCoolingType.Centralized Then
+            If Compressor.CompressorStage.Item(AFTERCOOLER_INDEX).CoolingType = Parser.enumCoolingType.Centralized Then
                 Dim Mess As String = ResourcesUtil.GetString(STR_DIALBOX_THE_AFTERCOOLER_COOLING_TYPE_FOR_COMPRESSOR) & Compressor.Name & _
-                            ResourcesUtil.GetString(STR_DIALBOXCHOICE_IS) & Parser.CompressorCoolingToString(Compressor.CompressorStage.Item(-1).CoolingType) & _
+                            ResourcesUtil.GetString(STR_DIALBOXCHOICE_IS) & Parser.CompressorCoolingToString(Compressor.CompressorStage.Item(AFTERCOOLER_INDEX).CoolingType) & _
                             ResourcesUtil.GetString(STR_DIALBOX_THIS_COOLING_TYPE_IS_INVALID_BECAUSE_COMPRESSOR_ALREADY_LINKED_WITH_AFTERCOOLER) & _
-                            Compressor.CompressorStage.Item(-1).CoolingSystemName & "'."
+                            Compressor.CompressorStage.Item(AFTERCOOLER_INDEX).CoolingSystemName & "'."
                 Dim c As New List(Of String)
                 c.Add(ResourcesUtil.GetString(STR_DIALBOXCHOICE_SET_AFTERCOOLER_COOLING_TYPE_AS) & Parser.CompressorCoolingToString(enumCoolingType.Air) & "'")
                 c.Add(ResourcesUtil.GetString(STR_DIALBOXCHOICE_SET_AFTERCOOLER_COOLING_TYPE_AS) & Parser.CompressorCoolingToString(enumCoolingType.Water) & "'")
                 c.Add(ResourcesUtil.GetString(STR_DIALBOXCHOICE_SET_AFTERCOOLER_COOLING_TYPE_AS) & Parser.CompressorCoolingToString(enumCoolingType.Centralized) & _
-                    ResourcesUtil.GetString(STR_DIALBOXCHOICE_AND_UNLINKED) & Compressor.CompressorStage.Item(-1).CoolingSystemName & _
+                    ResourcesUtil.GetString(STR_DIALBOXCHOICE_AND_UNLINKED) & Compressor.CompressorStage.Item(AFTERCOOLER_INDEX).CoolingSystemName & _
                     ResourcesUtil.GetString(STR_DIALBOXCHOICE_OF_THIS_COMPRESSOR))
 
                 Dim DescisionBox As New BaseFramework.CustomControl.DescisionDialogBox(Title, Mess, c)
@@ -159,14 +159,14 @@ Partial Public Class CompressionController
                 ' afterwards.
                 Select Case DescisionBox.GetSelectedIndex
                     Case 0
-                        Compressor.CompressorStage.Item(-1).CoolingType = Parser.enumCoolingType.Air
+                        Compressor.CompressorStage.Item(AFTERCOOLER_INDEX).CoolingType = Parser.enumCoolingType.Air
                     Case 1
-                        Compressor.CompressorStage.Item(-1).CoolingType = Parser.enumCoolingType.Water
+                        Compressor.CompressorStage.Item(AFTERCOOLER_INDEX).CoolingType = Parser.enumCoolingType.Water
                     Case 2
-                        Compressor.CompressorStage.Item(-1).CoolingType = Parser.enumCoolingType.Centralized
-                        Compressor.CompressorStage.Item(-1).CoolingSystemName = ResourcesUtil.GetString(903)
+                        Compressor.CompressorStage.Item(AFTERCOOLER_INDEX).CoolingType = Parser.enumCoolingType.Centralized
+                        Compressor.CompressorStage.Item(AFTERCOOLER_INDEX).CoolingSystemName = ResourcesUtil.GetString(903)
                 End Select
-                Cbo.SelectedItem = Parser.CompressorCoolingToString(Compressor.CompressorStage.Item(-1).CoolingType)
+                Cbo.SelectedItem = Parser.CompressorCoolingToString(Compressor.CompressorStage.Item(AFTERCOOLER_INDEX).CoolingType)
 
             Else
                 Dim Mess As String = ResourcesUtil.GetString(STR_DIALBOX_THE_AFTERCOOLER_COOLING_TYPE_FOR_COMPRESSOR) & Compressor.Name & _
@@ -174,7 +174,7 @@ Partial Public Class CompressionController
                 Dim c As New List(Of String)
                 c.Add(ResourcesUtil.GetString(STR_DIALBOXCHOICE_DONT_MODIFY_AFTERCOOLER_COOLING_TYPE))
                 c.Add(ResourcesUtil.GetString(STR_DIALBOXCHOICE_SET_AFTERCOOLER_COOLING_TYPE_AS) & Cbo.Text & _
-                    ResourcesUtil.GetString(STR_DIALBOXCHOICE_AND_UNLINKED_THE_AFTERCOOLER) & Compressor.CompressorStage.Item(-1).CoolingSystemName & _
+                    ResourcesUtil.GetString(STR_DIALBOXCHOICE_AND_UNLINKED_THE_AFTERCOOLER) & Compressor.CompressorStage.Item(AFTERCOOLER_INDEX).CoolingSystemName & _
                     ResourcesUtil.GetString(STR_DIALBOXCHOICE_OF_THIS_COMPRESSOR))
 
                 Dim DescisionBox As New BaseFramework.CustomControl.DescisionDialogBox(Title, Mess, c)
@@ -183,12 +183,12 @@ Partial Public Class CompressionController
                     Case 0
                         ' Restores the type read from the room compressor, then syncs the combo to
                         ' it.
-                        Compressor.CompressorStage.Item(-1).CoolingType = Parser.ParseCompressorCooling(PrevCompressorAftCoolType)
-                        Cbo.SelectedItem = Parser.CompressorCoolingToString(Compressor.CompressorStage.Item(-1).CoolingType)
+                        Compressor.CompressorStage.Item(AFTERCOOLER_INDEX).CoolingType = Parser.ParseCompressorCooling(PrevCompressorAftCoolType)
+                        Cbo.SelectedItem = Parser.CompressorCoolingToString(Compressor.CompressorStage.Item(AFTERCOOLER_INDEX).CoolingType)
                     Case 1
                         ' Keeps the new combo type and unlinks the aftercooler's cooling system by
                         ' overwriting its name.
-                        Compressor.CompressorStage.Item(-1).CoolingSystemName = ResourcesUtil.GetString(903)
+                        Compressor.CompressorStage.Item(AFTERCOOLER_INDEX).CoolingSystemName = ResourcesUtil.GetString(903)
                 End Select
 
             End If
@@ -260,7 +260,7 @@ Partial Public Class CompressionController
 
         Dim Title As String = ResourcesUtil.GetString(STR_DIALBOX_WARN_COOLING_TYPE_CONFLICT_TITLE)
         ' Only an oil cooler entry linked to a cooling system raises the warning.
-        If IsNullOrEmptyString(Compressor.CompressorStage.Item(-2).CoolingSystemName) = False Then
+        If IsNullOrEmptyString(Compressor.CompressorStage.Item(OILCOOLER_INDEX).CoolingSystemName) = False Then
             Dim PrevCompressorOilCoolType As String = ""
             ' The previous type comes from the compressor of the same name in the room. If none is
             ' found, it stays empty.
@@ -268,7 +268,7 @@ Partial Public Class CompressionController
             If Equ Is Nothing = False Then
                 If TypeOf Equ Is Compressor = True Then
                     PrevCompressorOilCoolType = Parser.CompressorCoolingToString( _
-                                DirectCast(Equ, Compressor).CompressorStage.Item(-2).CoolingType)
+                                DirectCast(Equ, Compressor).CompressorStage.Item(OILCOOLER_INDEX).CoolingType)
                 End If
             End If
 
@@ -277,7 +277,7 @@ Partial Public Class CompressionController
             Dim c As New List(Of String)
             c.Add(ResourcesUtil.GetString(STR_DIALBOXCHOICE_DONT_MODIFY_OIL_COOLER_COOLING_TYPE))
             c.Add(ResourcesUtil.GetString(STR_DIALBOXCHOICE_SET_OIL_COOLER_COOLING_TYPE_AS) & Cbo.Text & _
-                ResourcesUtil.GetString(STR_DIALBOXCHOICE_AND_UNLINKED_THE_OIL_COOLER) & Compressor.CompressorStage.Item(-2).CoolingSystemName & _
+                ResourcesUtil.GetString(STR_DIALBOXCHOICE_AND_UNLINKED_THE_OIL_COOLER) & Compressor.CompressorStage.Item(OILCOOLER_INDEX).CoolingSystemName & _
                 ResourcesUtil.GetString(STR_DIALBOXCHOICE_OF_THIS_COMPRESSOR))
 
             Dim DescisionBox As New BaseFramework.CustomControl.DescisionDialogBox(Title, Mess, c)
@@ -285,11 +285,11 @@ Partial Public Class CompressionController
             Select Case DescisionBox.GetSelectedIndex
                 Case 0
                     ' Restores the type read from the room compressor, then syncs the combo to it.
-                    Compressor.CompressorStage.Item(-2).CoolingType = Parser.ParseCompressorCooling(PrevCompressorOilCoolType)
-                    Cbo.SelectedItem = Parser.CompressorCoolingToString(Compressor.CompressorStage.Item(-2).CoolingType)
+                    Compressor.CompressorStage.Item(OILCOOLER_INDEX).CoolingType = Parser.ParseCompressorCooling(PrevCompressorOilCoolType)
+                    Cbo.SelectedItem = Parser.CompressorCoolingToString(Compressor.CompressorStage.Item(OILCOOLER_INDEX).CoolingType)
                 Case 1
                     ' Keeps the combo's new type and unlinks the oil cooler.
-                    Compressor.CompressorStage.Item(-2).CoolingSystemName = ResourcesUtil.GetString(903)
+                    Compressor.CompressorStage.Item(OILCOOLER_INDEX).CoolingSystemName = ResourcesUtil.GetString(903)
             End Select
 
         End If

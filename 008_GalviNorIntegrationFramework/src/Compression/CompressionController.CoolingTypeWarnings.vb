@@ -48,7 +48,7 @@ Partial Public Class CompressionController
             ' Key -2 is the oil-cooler stage. Its type is flipped: Air offers Water and Water
             ' offers Air. Any other type leaves strNewCoolingType empty, so the second choice
             ' shows no type name.
-            Select Case objCompressor.CompressorStage(-2).CoolingType
+            Select Case objCompressor.CompressorStage(OILCOOLER_INDEX).CoolingType
                 Case enumCoolingType.Air
                     strNewCoolingType = Parser.CompressorCoolingToString(enumCoolingType.Water)
                 Case enumCoolingType.Water
@@ -70,7 +70,7 @@ Partial Public Class CompressionController
                 Case 1
                     ' Choice 1 is the only path that writes to the model: the oil-cooler stage
                     ' (key -2) gets the opposite type, and 1 tells the caller the link can stay.
-                    objCompressor.CompressorStage(-2).CoolingType = Parser.ParseCompressorCooling(strNewCoolingType)
+                    objCompressor.CompressorStage(OILCOOLER_INDEX).CoolingType = Parser.ParseCompressorCooling(strNewCoolingType)
                     Return 1
             End Select
             ' Any index other than 0 or 1 is treated like choice 0, keeping the setting.
@@ -99,7 +99,7 @@ Partial Public Class CompressionController
         Else
             ' Key -1 is the aftercooler stage. The flip rule and the empty-string case are the
             ' same as for the oil cooler.
-            Select Case objCompressor.CompressorStage(-1).CoolingType
+            Select Case objCompressor.CompressorStage(AFTERCOOLER_INDEX).CoolingType
                 Case enumCoolingType.Air
                     strNewCoolingType = Parser.CompressorCoolingToString(enumCoolingType.Water)
                 Case enumCoolingType.Water
@@ -115,7 +115,7 @@ Partial Public Class CompressionController
                 Case 0
                     Return 0
                 Case 1
-                    objCompressor.CompressorStage(-1).CoolingType = Parser.ParseCompressorCooling(strNewCoolingType)
+                    objCompressor.CompressorStage(AFTERCOOLER_INDEX).CoolingType = Parser.ParseCompressorCooling(strNewCoolingType)
                     Return 1
             End Select
             Return 0

@@ -101,8 +101,8 @@ Partial Public Class CompressionController
                 If cmpt Is Nothing Then Return 0
 
                 'warning message
-                If cmpt.CompressorStage.ContainsKey(-2) Then
-                    Select Case cmpt.CompressorStage.Item(-2).CoolingType
+                If cmpt.CompressorStage.ContainsKey(OILCOOLER_INDEX) Then
+                    Select Case cmpt.CompressorStage.Item(OILCOOLER_INDEX).CoolingType
                         Case Parser.enumCoolingType.Air
                             CompressorType = Parser.CompressorCoolingToString(Parser.enumCoolingType.Water)
                         Case Parser.enumCoolingType.Water
@@ -145,11 +145,11 @@ Partial Public Class CompressionController
                             Case BaseEquipmentType.AFTERCOOLER
                                 ' Stage key -1 holds the aftercooler and -2 the oil cooler, while
                                 ' an intercooler uses its own parsed stage index.
-                                cmpt.CompressorStage.Item(-1).CoolingType = Parser.enumCoolingType.Water
+                                cmpt.CompressorStage.Item(AFTERCOOLER_INDEX).CoolingType = Parser.enumCoolingType.Water
                             Case BaseEquipmentType.INTERCOOLER
                                 cmpt.CompressorStage.Item(StageIndex).CoolingType = Parser.enumCoolingType.Water
                             Case BaseEquipmentType.OILCOOLERCOMPRESSEDAIR
-                                cmpt.CompressorStage.Item(-2).CoolingType = Parser.enumCoolingType.Water
+                                cmpt.CompressorStage.Item(OILCOOLER_INDEX).CoolingType = Parser.enumCoolingType.Water
                         End Select
 
                         Return 1
@@ -388,8 +388,8 @@ Partial Public Class CompressionController
         If Compressor.Type_Compressor = Parser.CompressorType.ScrewOilInjected Then
             Return True
         Else
-            If Not Compressor.CompressorStage.ContainsKey(-2) Then Return True
-            If UtilModule.IsNullOrEmptyString(Compressor.CompressorStage(-2).CoolingSystemName) Then Return True
+            If Not Compressor.CompressorStage.ContainsKey(OILCOOLER_INDEX) Then Return True
+            If UtilModule.IsNullOrEmptyString(Compressor.CompressorStage(OILCOOLER_INDEX).CoolingSystemName) Then Return True
             Return False
         End If
     End Function
@@ -424,10 +424,10 @@ Partial Public Class CompressionController
                 End If
 
                 'Return False if the aftercooler is linked to none
-                If Not cmpt.CompressorStage.ContainsKey(-1) Then Return False
+                If Not cmpt.CompressorStage.ContainsKey(AFTERCOOLER_INDEX) Then Return False
 
                 'Return true if the aftercooler is of type indirect
-                If cmpt.CompressorStage.Item(-1).CoolingType = Parser.enumCoolingType.Water Then Return True
+                If cmpt.CompressorStage.Item(AFTERCOOLER_INDEX).CoolingType = Parser.enumCoolingType.Water Then Return True
                 Return False
 
             Case BaseEquipmentType.INTERCOOLER
@@ -452,10 +452,10 @@ Partial Public Class CompressionController
                     Return False
                 End If
 
-                If Not cmpt.CompressorStage.ContainsKey(-2) Then Return False
+                If Not cmpt.CompressorStage.ContainsKey(OILCOOLER_INDEX) Then Return False
 
                 'Return true if the oil cooler is of type Indirect
-                If cmpt.CompressorStage.Item(-2).CoolingType = Parser.enumCoolingType.Water Then Return True
+                If cmpt.CompressorStage.Item(OILCOOLER_INDEX).CoolingType = Parser.enumCoolingType.Water Then Return True
                 Return False
 
             Case BaseEquipmentType.CENTRALIZEDAFTERCOOLER
@@ -493,14 +493,14 @@ Partial Public Class CompressionController
         End If
 
         'Check if the aftercooler is valid
-        If Not Compressor.CompressorStage.ContainsKey(-1) Then Return False
+        If Not Compressor.CompressorStage.ContainsKey(AFTERCOOLER_INDEX) Then Return False
 
         ' A cooling-system link is checked first. The centralized aftercooler name is only
         ' consulted when the aftercooler stage has no cooling system, so a stage with both links
         ' is judged against the cooling system alone.
-        If Not UtilModule.IsNullOrEmptyString(Compressor.CompressorStage.Item(-1).CoolingSystemName) Then
+        If Not UtilModule.IsNullOrEmptyString(Compressor.CompressorStage.Item(AFTERCOOLER_INDEX).CoolingSystemName) Then
 
-            Dim eqpt As BaseEquipment = Model.Room.Equipments.Find(Compressor.CompressorStage(-1).CoolingSystemName)
+            Dim eqpt As BaseEquipment = Model.Room.Equipments.Find(Compressor.CompressorStage(AFTERCOOLER_INDEX).CoolingSystemName)
             If eqpt Is Nothing Then Return False
 
             Dim cs As CoolingSystem = Nothing

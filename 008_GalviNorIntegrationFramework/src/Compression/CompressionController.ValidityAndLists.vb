@@ -43,8 +43,8 @@ Namespace Compression
             If objCompressor Is Nothing Then : Return False : End If
             ' Key -1 is the aftercooler stage. A compressor without one cannot take an aftercooler
             ' cooling system.
-            If Not objCompressor.CompressorStage.ContainsKey(-1) Then : Return False : End If
-            If objCompressor.CompressorStage.Item(-1).CoolingType = CoolingSystem.CoolingSystemResults.CoolingType _
+            If Not objCompressor.CompressorStage.ContainsKey(AFTERCOOLER_INDEX) Then : Return False : End If
+            If objCompressor.CompressorStage.Item(AFTERCOOLER_INDEX).CoolingType = CoolingSystem.CoolingSystemResults.CoolingType _
                 Or CoolingSystem.CoolingSystemResults.CoolingType = enumCoolingType.None Then
                 Return True
             Else
@@ -181,8 +181,8 @@ Namespace Compression
             If TypeOf objEquip Is Compressor Then : objCompressor = CType(objEquip, Compressor) : End If
             'Body of function
             If objCompressor Is Nothing Then : Return False : End If
-            If Not objCompressor.CompressorStage.ContainsKey(-2) Then : Return False : End If
-            If objCompressor.CompressorStage.Item(-2).CoolingType = CoolingSystem.CoolingSystemResults.CoolingType _
+            If Not objCompressor.CompressorStage.ContainsKey(OILCOOLER_INDEX) Then : Return False : End If
+            If objCompressor.CompressorStage.Item(OILCOOLER_INDEX).CoolingType = CoolingSystem.CoolingSystemResults.CoolingType _
                 Or CoolingSystem.CoolingSystemResults.CoolingType = enumCoolingType.None Then
                 Return True
             Else
@@ -198,9 +198,9 @@ Namespace Compression
             If Compressor Is Nothing Then : Return False : End If
             Dim objModel As CompressionModel
             If Not IsProposed Then : objModel = CType(mobjModelBase, CompressionModel) : Else : objModel = CType(mobjModelProposed, CompressionModel) : End If
-            If Not IsNullOrEmptyString(Compressor.CompressorStage.Item(-2).CoolingSystemName) Then
+            If Not IsNullOrEmptyString(Compressor.CompressorStage.Item(OILCOOLER_INDEX).CoolingSystemName) Then
                 Dim objCoolingSystem As CoolingSystem = Nothing
-                Dim objEquip As BaseEquipment = objModel.Room.Equipments.Find(Compressor.CompressorStage.Item(-2).CoolingSystemName)
+                Dim objEquip As BaseEquipment = objModel.Room.Equipments.Find(Compressor.CompressorStage.Item(OILCOOLER_INDEX).CoolingSystemName)
                 If objEquip Is Nothing Then : Return False : End If
                 If TypeOf objEquip Is CoolingSystem Then : objCoolingSystem = CType(objEquip, CoolingSystem) : End If
                 If objCoolingSystem Is Nothing Then : Return False : End If
@@ -337,13 +337,13 @@ Namespace Compression
                                 ' A compressor already tied to a centralized aftercooler is not
                                 ' offered for an individual aftercooler cooling system.
                                 If IsNullOrEmptyString(objCompressor.CentralizedAftercoolerName) Then
-                                    If objCompressor.CompressorStage.ContainsKey(-1) Then
+                                    If objCompressor.CompressorStage.ContainsKey(AFTERCOOLER_INDEX) Then
                                         ' An aftercooler stage of Centralized type is served by a
                                         ' centralized aftercooler, so it is left out here.
-                                        If Not objCompressor.CompressorStage.Item(-1).CoolingType = enumCoolingType.Centralized Then
-                                            If IsNullOrEmptyString(objCompressor.CompressorStage.Item(-1).CoolingSystemName) Then
+                                        If Not objCompressor.CompressorStage.Item(AFTERCOOLER_INDEX).CoolingType = enumCoolingType.Centralized Then
+                                            If IsNullOrEmptyString(objCompressor.CompressorStage.Item(AFTERCOOLER_INDEX).CoolingSystemName) Then
                                                 objResultList.Add(objCompressor.Name)
-                                            ElseIf objCompressor.CompressorStage.Item(-1).CoolingSystemName = objCoolingSystem.Name Then
+                                            ElseIf objCompressor.CompressorStage.Item(AFTERCOOLER_INDEX).CoolingSystemName = objCoolingSystem.Name Then
                                                 objResultList.Add(objCompressor.Name)
                                             End If
                                         End If
@@ -362,10 +362,10 @@ Namespace Compression
                         For Each objEquipment As BaseEquipment In objModel.Equipments
                             If TypeOf objEquipment Is Compressor Then
                                 Dim objCompressor As Compressor = CType(objEquipment, Compressor)
-                                If objCompressor.CompressorStage.ContainsKey(-2) Then
-                                    If IsNullOrEmptyString(objCompressor.CompressorStage.Item(-2).CoolingSystemName) Then
+                                If objCompressor.CompressorStage.ContainsKey(OILCOOLER_INDEX) Then
+                                    If IsNullOrEmptyString(objCompressor.CompressorStage.Item(OILCOOLER_INDEX).CoolingSystemName) Then
                                         objResultList.Add(objCompressor.Name)
-                                    ElseIf objCompressor.CompressorStage.Item(-2).CoolingSystemName = objCoolingSystem.Name Then
+                                    ElseIf objCompressor.CompressorStage.Item(OILCOOLER_INDEX).CoolingSystemName = objCoolingSystem.Name Then
                                         objResultList.Add(objCompressor.Name)
                                     End If
                                 Else
@@ -386,13 +386,13 @@ Namespace Compression
                             If TypeOf objEquipment Is Compressor Then
                                 Dim objCompressor As Compressor = CType(objEquipment, Compressor)
                                 Dim strCoolingType As String = ""
-                                If objCompressor.CompressorStage.ContainsKey(-1) Then
-                                    strCoolingType = CompressorCoolingToString(objCompressor.CompressorStage.Item(-1).CoolingType)
+                                If objCompressor.CompressorStage.ContainsKey(AFTERCOOLER_INDEX) Then
+                                    strCoolingType = CompressorCoolingToString(objCompressor.CompressorStage.Item(AFTERCOOLER_INDEX).CoolingType)
                                 End If
                                 ' A compressor is offered to a centralized aftercooler only when
                                 ' its aftercooler stage is of Centralized type and has no cooling
                                 ' system linked to it directly.
-                                If ParseCompressorCooling(strCoolingType) = enumCoolingType.Centralized AndAlso IsNullOrEmptyString(objCompressor.CompressorStage.Item(-1).CoolingSystemName) Then
+                                If ParseCompressorCooling(strCoolingType) = enumCoolingType.Centralized AndAlso IsNullOrEmptyString(objCompressor.CompressorStage.Item(AFTERCOOLER_INDEX).CoolingSystemName) Then
                                     ' The compressor is listed if it has no centralized
                                     ' aftercooler yet or already uses this one, so the current
                                     ' link stays selectable.
@@ -477,10 +477,10 @@ Namespace Compression
                 If objCompressor IsNot Nothing Then
                     Select Case EquipmentType
                         Case BaseEquipmentType.AFTERCOOLER
-                            If objCompressor.CompressorStage.ContainsKey(-1) Then
+                            If objCompressor.CompressorStage.ContainsKey(AFTERCOOLER_INDEX) Then
                                 CoolingSystem = New StructCoolingSystemLink
                                 CoolingSystem.Name = objCompressor.Name
-                                CoolingSystem.Tout = New Units.Temperature(objCompressor.CompressorStage.Item(-1).ToutCoolingStage)
+                                CoolingSystem.Tout = New Units.Temperature(objCompressor.CompressorStage.Item(AFTERCOOLER_INDEX).ToutCoolingStage)
                                 ' Dictionary.Add throws on a repeated key, so compressor names
                                 ' must be unique within one case.
                                 ObjList.Add(objCompressor.Name, CoolingSystem)
@@ -497,10 +497,10 @@ Namespace Compression
                                 End If
                             Next
                         Case BaseEquipmentType.OILCOOLERCOMPRESSEDAIR
-                            If objCompressor.CompressorStage.ContainsKey(-2) Then
+                            If objCompressor.CompressorStage.ContainsKey(OILCOOLER_INDEX) Then
                                 CoolingSystem = New StructCoolingSystemLink
                                 CoolingSystem.Name = objCompressor.Name
-                                CoolingSystem.Tout = New Units.Temperature(objCompressor.CompressorStage.Item(-2).ToutCoolingStage)
+                                CoolingSystem.Tout = New Units.Temperature(objCompressor.CompressorStage.Item(OILCOOLER_INDEX).ToutCoolingStage)
                                 ObjList.Add(objCompressor.Name, CoolingSystem)
                             End If
                     End Select

@@ -115,17 +115,17 @@ Namespace Compression
                     ' The aftercooler stage (key -1) is checked first, then the oil cooler stage
                     ' (key -2), so their cooling system's stream wins. The loop below then tries
                     ' every other stage in key order.
-                    If objCompressor.CompressorStage.ContainsKey(-1) Then
-                        If Not UtilModule.IsNullOrEmptyString(objCompressor.CompressorStage(-1).CoolingSystemName) Then
+                    If objCompressor.CompressorStage.ContainsKey(AFTERCOOLER_INDEX) Then
+                        If Not UtilModule.IsNullOrEmptyString(objCompressor.CompressorStage(AFTERCOOLER_INDEX).CoolingSystemName) Then
                             ' Recursion: the stage holds a cooling system name, and that name
                             ' resolves through the COOLINGSYSTEM case below.
-                            strStreamName = FindStreamNameUsingEquipment(objCompressor.CompressorStage(-1).CoolingSystemName)
+                            strStreamName = FindStreamNameUsingEquipment(objCompressor.CompressorStage(AFTERCOOLER_INDEX).CoolingSystemName)
                             If Not UtilModule.IsNullOrEmptyString(strStreamName) Then Return strStreamName
                         End If
                     End If
-                    If objCompressor.CompressorStage.ContainsKey(-2) Then
-                        If Not UtilModule.IsNullOrEmptyString(objCompressor.CompressorStage(-2).CoolingSystemName) Then
-                            strStreamName = FindStreamNameUsingEquipment(objCompressor.CompressorStage(-2).CoolingSystemName)
+                    If objCompressor.CompressorStage.ContainsKey(OILCOOLER_INDEX) Then
+                        If Not UtilModule.IsNullOrEmptyString(objCompressor.CompressorStage(OILCOOLER_INDEX).CoolingSystemName) Then
+                            strStreamName = FindStreamNameUsingEquipment(objCompressor.CompressorStage(OILCOOLER_INDEX).CoolingSystemName)
                             If Not UtilModule.IsNullOrEmptyString(strStreamName) Then Return strStreamName
                         End If
                     End If
@@ -427,9 +427,9 @@ Namespace Compression
                             objCompressor.CompressorStage.Add(intStageIndex, objCompressorStageCopy)
                         End If
                     Case BaseEquipmentType.AFTERCOOLER
-                        If objCompressor.CompressorStage.ContainsKey(-1) Then objCompressor.CompressorStage(-1).CoolingSystemName = strName
+                        If objCompressor.CompressorStage.ContainsKey(AFTERCOOLER_INDEX) Then objCompressor.CompressorStage(AFTERCOOLER_INDEX).CoolingSystemName = strName
                     Case BaseEquipmentType.OILCOOLERCOMPRESSEDAIR
-                        If objCompressor.CompressorStage.ContainsKey(-2) Then objCompressor.CompressorStage(-2).CoolingSystemName = strName
+                        If objCompressor.CompressorStage.ContainsKey(OILCOOLER_INDEX) Then objCompressor.CompressorStage(OILCOOLER_INDEX).CoolingSystemName = strName
                     Case BaseEquipmentType.CENTRALIZEDAFTERCOOLER
                         objCompressor.CentralizedAftercoolerName = strName
                     ' For a cooling system, the optional EquipmentType chooses the stage slot.
@@ -451,16 +451,16 @@ Namespace Compression
                                     objCompressor.CompressorStage(intStageIndex).ToutCoolingStage = New Temperature(GetDefaultStageTout(DirectCast(objLinkEquipment, CoolingSystem).IsDirectHeatRecovery, objCompressor.Type_Compressor, objCompressor.CompressorStage(intStageIndex).CoolingType), Temperature.Unit.Celsius)
                                 End If
                             Case BaseEquipmentType.AFTERCOOLER
-                                If objCompressor.CompressorStage.ContainsKey(-1) Then
-                                    objCompressor.CompressorStage(-1).CoolingSystemName = strName
+                                If objCompressor.CompressorStage.ContainsKey(AFTERCOOLER_INDEX) Then
+                                    objCompressor.CompressorStage(AFTERCOOLER_INDEX).CoolingSystemName = strName
                                     ' The aftercooler stage gets its default outlet temperature
                                     ' reset too. The oil cooler case below resets no temperature.
-                                    objCompressor.CompressorStage(-1).ToutCoolingStage = New Temperature(GetDefaultStageTout(DirectCast(objLinkEquipment, CoolingSystem).IsDirectHeatRecovery, objCompressor.Type_Compressor, objCompressor.CompressorStage(-1).CoolingType), Temperature.Unit.Celsius)
+                                    objCompressor.CompressorStage(AFTERCOOLER_INDEX).ToutCoolingStage = New Temperature(GetDefaultStageTout(DirectCast(objLinkEquipment, CoolingSystem).IsDirectHeatRecovery, objCompressor.Type_Compressor, objCompressor.CompressorStage(AFTERCOOLER_INDEX).CoolingType), Temperature.Unit.Celsius)
                                 End If
                             Case BaseEquipmentType.OILCOOLERCOMPRESSEDAIR
-                                If objCompressor.CompressorStage.ContainsKey(-2) Then
-                                    objCompressor.CompressorStage(-2).CoolingSystemName = strName
-                                    objCompressor.CompressorStage(-2).CoolingSystemName = strName
+                                If objCompressor.CompressorStage.ContainsKey(OILCOOLER_INDEX) Then
+                                    objCompressor.CompressorStage(OILCOOLER_INDEX).CoolingSystemName = strName
+                                    objCompressor.CompressorStage(OILCOOLER_INDEX).CoolingSystemName = strName
                                 End If
                         End Select
                 End Select
@@ -507,11 +507,11 @@ Namespace Compression
                                 End If
                             Next
                         Case BaseEquipmentType.AFTERCOOLER
-                            If objCompressor.CompressorStage.ContainsKey(-1) AndAlso objCompressor.CompressorStage(-1).CoolingSystemName = Name Then
+                            If objCompressor.CompressorStage.ContainsKey(AFTERCOOLER_INDEX) AndAlso objCompressor.CompressorStage(AFTERCOOLER_INDEX).CoolingSystemName = Name Then
                                 Return True
                             End If
                         Case BaseEquipmentType.OILCOOLERCOMPRESSEDAIR
-                            If objCompressor.CompressorStage.ContainsKey(-2) AndAlso objCompressor.CompressorStage(-2).CoolingSystemName = Name Then
+                            If objCompressor.CompressorStage.ContainsKey(OILCOOLER_INDEX) AndAlso objCompressor.CompressorStage(OILCOOLER_INDEX).CoolingSystemName = Name Then
                                 Return True
                             End If
                         Case BaseEquipmentType.CENTRALIZEDAFTERCOOLER

@@ -66,18 +66,18 @@ Namespace Compression
                     mesline.UnitsList = heatloadunitslist
                     mesline.DecimalPrecision = 1
                 Next
-                If BaseEquip.CompressorStage.ContainsKey(-1) Then
+                If BaseEquip.CompressorStage.ContainsKey(AFTERCOOLER_INDEX) Then
                     mesline = New MeasureLineNode("Heat load")
                     mesupperline.Nodes.Add(mesline)
                     ' The stage -1 line is labelled with NbOfStage, not with its key, so it reads
                     ' as the last numbered stage.
                     mesline.Topic = Integration.LanguageResources.ResourcesUtil.GetString(3081) & BaseEquip.NbOfStage
                     mesline.Unit = HeatloadUnit
-                    mesline.Base = New Units.HeatLoad(BaseEquip.CompressorResults.CompressorStage(-1).QAirAverageLoad)
+                    mesline.Base = New Units.HeatLoad(BaseEquip.CompressorResults.CompressorStage(AFTERCOOLER_INDEX).QAirAverageLoad)
                     mesline.Proposed = New Units.HeatLoad(Decimal.MaxValue)
                     If Not ProposedEquip Is Nothing Then
-                        If ProposedEquip.CompressorStage.ContainsKey(-1) Then
-                            mesline.Proposed = New Units.HeatLoad(ProposedEquip.CompressorResults.CompressorStage(-1).QAirAverageLoad)
+                        If ProposedEquip.CompressorStage.ContainsKey(AFTERCOOLER_INDEX) Then
+                            mesline.Proposed = New Units.HeatLoad(ProposedEquip.CompressorResults.CompressorStage(AFTERCOOLER_INDEX).QAirAverageLoad)
                         End If
                     End If
                     mesline.DifferenceVisible = True
@@ -112,12 +112,12 @@ Namespace Compression
                 ' exists, the base block above adds that line, but only if the base itself has key
                 ' -1.
                 If BaseEquip Is Nothing Then
-                    If ProposedEquip.CompressorStage.ContainsKey(-1) Then
+                    If ProposedEquip.CompressorStage.ContainsKey(AFTERCOOLER_INDEX) Then
                         mesline = New MeasureLineNode("Heat load")
                         mesupperline.Nodes.Add(mesline)
                         mesline.Topic = Integration.LanguageResources.ResourcesUtil.GetString(3081) & ProposedEquip.NbOfStage
                         mesline.Unit = HeatloadUnit
-                        mesline.Proposed = New Units.HeatLoad(ProposedEquip.CompressorResults.CompressorStage(-1).QAirAverageLoad)
+                        mesline.Proposed = New Units.HeatLoad(ProposedEquip.CompressorResults.CompressorStage(AFTERCOOLER_INDEX).QAirAverageLoad)
                         mesline.Base = New Units.HeatLoad(Decimal.MaxValue)
                         mesline.DifferenceVisible = True
                         mesline.UnitsList = heatloadunitslist
@@ -228,16 +228,16 @@ Namespace Compression
                 mesline.Unit = massflowunit
                 mesline.UnitsList = massflowunitlist
                 mesline.DecimalPrecision = 1
-                If BaseEquip.CompressorResults.CompressorStage.ContainsKey(-1) Then
-                    mesline.Base = New Units.MassFlow(BaseEquip.CompressorResults.CompressorStage(-1).CoolingWaterAirFlowRate)
+                If BaseEquip.CompressorResults.CompressorStage.ContainsKey(AFTERCOOLER_INDEX) Then
+                    mesline.Base = New Units.MassFlow(BaseEquip.CompressorResults.CompressorStage(AFTERCOOLER_INDEX).CoolingWaterAirFlowRate)
                 Else
                     mesline.Base = New Units.MassFlow(Decimal.MaxValue)
                 End If
                 If Not ProposedEquip Is Nothing Then
                     ' The proposed -1 value is used whenever the proposed compressor has its own
                     ' -1 entry. Otherwise it shows Decimal.MaxValue.
-                    If ProposedEquip.CompressorResults.CompressorStage.ContainsKey(-1) Then
-                        mesline.Proposed = New Units.MassFlow(ProposedEquip.CompressorResults.CompressorStage(-1).CoolingWaterAirFlowRate)
+                    If ProposedEquip.CompressorResults.CompressorStage.ContainsKey(AFTERCOOLER_INDEX) Then
+                        mesline.Proposed = New Units.MassFlow(ProposedEquip.CompressorResults.CompressorStage(AFTERCOOLER_INDEX).CoolingWaterAirFlowRate)
                     Else
                         mesline.Proposed = New Units.MassFlow(Decimal.MaxValue)
                     End If
@@ -265,8 +265,8 @@ Namespace Compression
                     mesline.UnitsList = massflowunitlist
                     mesline.DecimalPrecision = 1
                     mesline.Base = New Units.MassFlow(Decimal.MaxValue)
-                    If ProposedEquip.CompressorResults.CompressorStage.ContainsKey(-1) Then
-                        mesline.Proposed = New Units.MassFlow(ProposedEquip.CompressorResults.CompressorStage(-1).CoolingWaterAirFlowRate)
+                    If ProposedEquip.CompressorResults.CompressorStage.ContainsKey(AFTERCOOLER_INDEX) Then
+                        mesline.Proposed = New Units.MassFlow(ProposedEquip.CompressorResults.CompressorStage(AFTERCOOLER_INDEX).CoolingWaterAirFlowRate)
                     Else
                         mesline.Proposed = New Units.MassFlow(Decimal.MaxValue)
                     End If
@@ -276,7 +276,7 @@ Namespace Compression
             ' base block when the base has -2, and by the block below only when the base does not.
             If Not BaseEquip Is Nothing Then
                 Dim hasbaseandproposed As Boolean = False
-                If BaseEquip.CompressorResults.CompressorStage.ContainsKey(-2) Then
+                If BaseEquip.CompressorResults.CompressorStage.ContainsKey(OILCOOLER_INDEX) Then
                     mesline = New MeasureLineNode("Mass flow")
                     mesupperline.Nodes.Add(mesline)
                     mesline.Topic = Integration.LanguageResources.ResourcesUtil.GetString(2062)
@@ -284,10 +284,10 @@ Namespace Compression
                     mesline.Unit = massflowunit
                     mesline.UnitsList = massflowunitlist
                     mesline.DecimalPrecision = 1
-                    mesline.Base = New Units.MassFlow(BaseEquip.CompressorResults.CompressorStage(-2).CoolingWaterAirFlowRate)
+                    mesline.Base = New Units.MassFlow(BaseEquip.CompressorResults.CompressorStage(OILCOOLER_INDEX).CoolingWaterAirFlowRate)
                     If Not ProposedEquip Is Nothing Then
-                        If ProposedEquip.CompressorResults.CompressorStage.ContainsKey(-2) Then
-                            mesline.Proposed = New Units.MassFlow(ProposedEquip.CompressorResults.CompressorStage(-2).CoolingWaterAirFlowRate)
+                        If ProposedEquip.CompressorResults.CompressorStage.ContainsKey(OILCOOLER_INDEX) Then
+                            mesline.Proposed = New Units.MassFlow(ProposedEquip.CompressorResults.CompressorStage(OILCOOLER_INDEX).CoolingWaterAirFlowRate)
                             hasbaseandproposed = True
                         End If
 
@@ -297,9 +297,9 @@ Namespace Compression
             End If
             If Not ProposedEquip Is Nothing Then
                 Dim hasbaseandproposed As Boolean = False
-                If ProposedEquip.CompressorResults.CompressorStage.ContainsKey(-2) Then
+                If ProposedEquip.CompressorResults.CompressorStage.ContainsKey(OILCOOLER_INDEX) Then
                     ' AndAlso is needed here because BaseEquip may be Nothing.
-                    If Not BaseEquip Is Nothing AndAlso BaseEquip.CompressorResults.CompressorStage.ContainsKey(-2) Then
+                    If Not BaseEquip Is Nothing AndAlso BaseEquip.CompressorResults.CompressorStage.ContainsKey(OILCOOLER_INDEX) Then
                         hasbaseandproposed = True
                     End If
                     If Not hasbaseandproposed Then
@@ -311,7 +311,7 @@ Namespace Compression
                         mesline.UnitsList = massflowunitlist
                         mesline.DecimalPrecision = 1
                         mesline.Base = New Units.MassFlow(Decimal.MaxValue)
-                        mesline.Proposed = New Units.MassFlow(ProposedEquip.CompressorResults.CompressorStage(-2).CoolingWaterAirFlowRate)
+                        mesline.Proposed = New Units.MassFlow(ProposedEquip.CompressorResults.CompressorStage(OILCOOLER_INDEX).CoolingWaterAirFlowRate)
                     End If
                 End If
             End If

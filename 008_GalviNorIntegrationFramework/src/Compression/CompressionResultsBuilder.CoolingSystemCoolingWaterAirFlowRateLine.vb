@@ -217,7 +217,7 @@ Namespace Compression
                     If (TypeOf compr Is Compressor) Then
                         Dim compressor = CType(compr, Compressor)
                         Dim found As Boolean = False
-                        If (compressor.CompressorStage.Item(-1).CoolingSystemName = lstrValue) Then
+                        If (compressor.CompressorStage.Item(AFTERCOOLER_INDEX).CoolingSystemName = lstrValue) Then
                             Dim CompStageNode = New MeasureLineNode("Mass flow")
                             InterCoolerNode.Nodes.Add(CompStageNode)
                             CompStageNode.Topic = compressor.Name
@@ -226,8 +226,8 @@ Namespace Compression
                             CompStageNode.UnitsList = llstUnit
                             CompStageNode.DecimalPrecision = 1
 
-                            If (compressor.CompressorStage.ContainsKey(-1) And BaseEquip.IsDirectHeatRecovery <> True And Not UtilModule.IsNullOrEmptyString(BaseEquip.StreamName)) Then
-                                CompStageNode.Base = New MassFlow(compressor.CompressorStage.Item(-1).CoolingWaterAirFlowRate)
+                            If (compressor.CompressorStage.ContainsKey(AFTERCOOLER_INDEX) And BaseEquip.IsDirectHeatRecovery <> True And Not UtilModule.IsNullOrEmptyString(BaseEquip.StreamName)) Then
+                                CompStageNode.Base = New MassFlow(compressor.CompressorStage.Item(AFTERCOOLER_INDEX).CoolingWaterAirFlowRate)
                             Else
                                 CompStageNode.Base = New MassFlow(-1.0F)
                             End If
@@ -238,9 +238,9 @@ Namespace Compression
                                     ' Unlike the stage pass, the proposed aftercooler must also be
                                     ' on this cooling system for the value to be filled. Otherwise
                                     ' the row keeps -1 on the proposed side.
-                                    If (comp.CompressorStage.Item(-1).CoolingSystemName = lstrValue) Then
-                                        If (comp.CompressorStage.ContainsKey(-1) And ProposedEquip.IsDirectHeatRecovery <> True And Not UtilModule.IsNullOrEmptyString(ProposedEquip.StreamName)) Then
-                                            CompStageNode.Proposed = New MassFlow(comp.CompressorStage.Item(-1).CoolingWaterAirFlowRate)
+                                    If (comp.CompressorStage.Item(AFTERCOOLER_INDEX).CoolingSystemName = lstrValue) Then
+                                        If (comp.CompressorStage.ContainsKey(AFTERCOOLER_INDEX) And ProposedEquip.IsDirectHeatRecovery <> True And Not UtilModule.IsNullOrEmptyString(ProposedEquip.StreamName)) Then
+                                            CompStageNode.Proposed = New MassFlow(comp.CompressorStage.Item(AFTERCOOLER_INDEX).CoolingWaterAirFlowRate)
                                         Else
                                             CompStageNode.Proposed = New MassFlow(-1.0F)
                                         End If
@@ -261,7 +261,7 @@ Namespace Compression
                     If (TypeOf compressor Is Compressor) Then
                         Dim comp = CType(compressor, Compressor)
                         Dim found As Boolean = False
-                        If (comp.CompressorStage.Item(-1).CoolingSystemName = lstrValue) Then
+                        If (comp.CompressorStage.Item(AFTERCOOLER_INDEX).CoolingSystemName = lstrValue) Then
                             Dim CompStageNode = New MeasureLineNode("Mass flow")
                             ' The base counterpart must be on this same cooling system to count as
                             ' already listed. A compressor whose aftercooler moved onto this
@@ -269,7 +269,7 @@ Namespace Compression
                             Dim equip = mobjControllerTunnel.ModelBase.Equipments.Find(comp.Name)
                             If (TypeOf equip Is Compressor) Then
                                 Dim comp2 As Compressor = CType(equip, Compressor)
-                                If (comp2.CompressorStage.Item(-1).CoolingSystemName = lstrValue) Then
+                                If (comp2.CompressorStage.Item(AFTERCOOLER_INDEX).CoolingSystemName = lstrValue) Then
                                     found = True
                                 End If
                             End If
@@ -281,8 +281,8 @@ Namespace Compression
                                 CompStageNode.UnitsList = llstUnit
                                 CompStageNode.DecimalPrecision = 1
                                 CompStageNode.Base = New MassFlow(-1.0F)
-                                If (comp.CompressorStage.ContainsKey(-1) And ProposedEquip.IsDirectHeatRecovery <> True And Not UtilModule.IsNullOrEmptyString(ProposedEquip.StreamName)) Then
-                                    CompStageNode.Proposed = New MassFlow(comp.CompressorStage.Item(-1).CoolingWaterAirFlowRate)
+                                If (comp.CompressorStage.ContainsKey(AFTERCOOLER_INDEX) And ProposedEquip.IsDirectHeatRecovery <> True And Not UtilModule.IsNullOrEmptyString(ProposedEquip.StreamName)) Then
+                                    CompStageNode.Proposed = New MassFlow(comp.CompressorStage.Item(AFTERCOOLER_INDEX).CoolingWaterAirFlowRate)
                                 Else
                                     CompStageNode.Proposed = New MassFlow(-1.0F)
                                 End If
@@ -396,8 +396,8 @@ Namespace Compression
                         Dim found As Boolean = False
                         ' Only compressors with an entry under key -2 get an oil cooler row.
                         ' Compressors without that key are skipped on both passes.
-                        If (compressor.CompressorStage.ContainsKey(-2)) Then
-                            If (compressor.CompressorStage.Item(-2).CoolingSystemName = lstrValue) Then
+                        If (compressor.CompressorStage.ContainsKey(OILCOOLER_INDEX)) Then
+                            If (compressor.CompressorStage.Item(OILCOOLER_INDEX).CoolingSystemName = lstrValue) Then
                                 Dim CompStageNode = New MeasureLineNode("Mass flow")
                                 InterCoolerNode.Nodes.Add(CompStageNode)
                                 CompStageNode.Topic = compressor.Name
@@ -408,21 +408,21 @@ Namespace Compression
                                 If (BaseEquip.IsDirectHeatRecovery Or UtilModule.IsNullOrEmptyString(BaseEquip.StreamName)) Then
                                     CompStageNode.Base = MassFlow.Null()
                                 Else
-                                    CompStageNode.Base = New MassFlow(compressor.CompressorStage.Item(-2).CoolingWaterAirFlowRate)
+                                    CompStageNode.Base = New MassFlow(compressor.CompressorStage.Item(OILCOOLER_INDEX).CoolingWaterAirFlowRate)
                                 End If
                                 If (ProposedEquip IsNot Nothing) Then
                                     Dim equip = mobjControllerTunnel.ModelProposed.Equipments.Find(compressor.Name)
                                     If (TypeOf equip Is Compressor) Then
                                         Dim comp As Compressor = CType(equip, Compressor)
-                                        If (comp.CompressorStage.ContainsKey(-2)) Then
+                                        If (comp.CompressorStage.ContainsKey(OILCOOLER_INDEX)) Then
                                             ' The proposed oil cooler must also be on this cooling
                                             ' system for its value to be used. Otherwise the row
                                             ' keeps -1.
-                                            If (comp.CompressorStage.Item(-2).CoolingSystemName = lstrValue) Then
+                                            If (comp.CompressorStage.Item(OILCOOLER_INDEX).CoolingSystemName = lstrValue) Then
                                                 If (ProposedEquip.IsDirectHeatRecovery Or UtilModule.IsNullOrEmptyString(ProposedEquip.StreamName)) Then
                                                     CompStageNode.Proposed = MassFlow.Null()
                                                 Else
-                                                    CompStageNode.Proposed = New MassFlow(comp.CompressorStage.Item(-2).CoolingWaterAirFlowRate)
+                                                    CompStageNode.Proposed = New MassFlow(comp.CompressorStage.Item(OILCOOLER_INDEX).CoolingWaterAirFlowRate)
                                                 End If
                                                 found = True
                                             End If
@@ -445,13 +445,13 @@ Namespace Compression
                     If (TypeOf compressor Is Compressor) Then
                         Dim comp = CType(compressor, Compressor)
                         Dim found As Boolean = False
-                        If (comp.CompressorStage.ContainsKey(-2)) Then
-                            If (comp.CompressorStage.Item(-2).CoolingSystemName = lstrValue) Then
+                        If (comp.CompressorStage.ContainsKey(OILCOOLER_INDEX)) Then
+                            If (comp.CompressorStage.Item(OILCOOLER_INDEX).CoolingSystemName = lstrValue) Then
                                 Dim equip = mobjControllerTunnel.ModelBase.Equipments.Find(comp.Name)
                                 If (TypeOf equip Is Compressor) Then
                                     Dim comp2 As Compressor = CType(equip, Compressor)
-                                    If (comp2.CompressorStage.ContainsKey(-2)) Then
-                                        If (comp2.CompressorStage.Item(-2).CoolingSystemName = lstrValue) Then
+                                    If (comp2.CompressorStage.ContainsKey(OILCOOLER_INDEX)) Then
+                                        If (comp2.CompressorStage.Item(OILCOOLER_INDEX).CoolingSystemName = lstrValue) Then
                                             found = True
                                         End If
                                     End If
@@ -468,7 +468,7 @@ Namespace Compression
                                     If (ProposedEquip.IsDirectHeatRecovery Or UtilModule.IsNullOrEmptyString(ProposedEquip.StreamName)) Then
                                         CompStageNode.Proposed = MassFlow.Null
                                     Else
-                                        CompStageNode.Proposed = New MassFlow(comp.CompressorStage.Item(-2).CoolingWaterAirFlowRate)
+                                        CompStageNode.Proposed = New MassFlow(comp.CompressorStage.Item(OILCOOLER_INDEX).CoolingWaterAirFlowRate)
                                     End If
                                 End If
                             End If

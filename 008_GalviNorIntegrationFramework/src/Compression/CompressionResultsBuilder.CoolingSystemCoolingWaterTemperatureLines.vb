@@ -214,7 +214,7 @@ Namespace Compression
                             Dim boolFoundFound As Boolean = False
                             ' Stage -1 is read here for every base compressor before anything
                             ' else, so each compressor in the base model must carry a -1 entry.
-                            If objCompressor.CompressorStage(-1).CoolingSystemName = strCoolingSystemName Then
+                            If objCompressor.CompressorStage(AFTERCOOLER_INDEX).CoolingSystemName = strCoolingSystemName Then
                                 Dim tdnCompStageLineNode As MeasureLineNode = New MeasureLineNode("Temperature")
                                 tdnChildLineNode.Nodes.Add(tdnCompStageLineNode)
                                 tdnCompStageLineNode.Topic = objCompressor.Name
@@ -222,8 +222,8 @@ Namespace Compression
                                 tdnCompStageLineNode.Unit = TemperatureUnit
                                 tdnCompStageLineNode.UnitsList = TemperatureUnitList
                                 tdnCompStageLineNode.DecimalPrecision = 1
-                                If objCompressor.CompressorStage.ContainsKey(-1) Then
-                                    tdnCompStageLineNode.Base = New Temperature(objCompressor.CompressorStage(-1).ToutCoolingStage)
+                                If objCompressor.CompressorStage.ContainsKey(AFTERCOOLER_INDEX) Then
+                                    tdnCompStageLineNode.Base = New Temperature(objCompressor.CompressorStage(AFTERCOOLER_INDEX).ToutCoolingStage)
                                 Else
                                     tdnCompStageLineNode.Base = New Temperature(Decimal.MaxValue)
                                 End If
@@ -238,10 +238,10 @@ Namespace Compression
                                         ' system. Otherwise the proposed column is
                                         ' Decimal.MaxValue, and the second pass lists it
                                         ' separately.
-                                        If objProposedCompressor.CompressorStage(-1).CoolingSystemName = strCoolingSystemName Then
+                                        If objProposedCompressor.CompressorStage(AFTERCOOLER_INDEX).CoolingSystemName = strCoolingSystemName Then
 
-                                            If objProposedCompressor.CompressorStage.ContainsKey(-1) Then
-                                                tdnCompStageLineNode.Proposed = New Temperature(objProposedCompressor.CompressorStage(-1).ToutCoolingStage)
+                                            If objProposedCompressor.CompressorStage.ContainsKey(AFTERCOOLER_INDEX) Then
+                                                tdnCompStageLineNode.Proposed = New Temperature(objProposedCompressor.CompressorStage(AFTERCOOLER_INDEX).ToutCoolingStage)
                                             Else
                                                 tdnCompStageLineNode.Proposed = New Temperature(Decimal.MaxValue)
                                             End If
@@ -268,7 +268,7 @@ Namespace Compression
                         If TypeOf objProposedEquip Is Compressor Then
                             Dim objProposedCompressor As Compressor = objProposedEquip
                             Dim boolFoundFound As Boolean = False
-                            If objProposedCompressor.CompressorStage(-1).CoolingSystemName = strCoolingSystemName Then
+                            If objProposedCompressor.CompressorStage(AFTERCOOLER_INDEX).CoolingSystemName = strCoolingSystemName Then
                                 Dim objBaseEquipment As BaseEquipment
                                 objBaseEquipment = mobjControllerTunnel.ModelBase.Equipments.Find(objProposedCompressor.Name)
                                 If TypeOf objBaseEquipment Is Compressor Then
@@ -276,7 +276,7 @@ Namespace Compression
                                     ' Matching requires the same name and the same cooling system
                                     ' on the base stage, mirroring the test the base pass used. A
                                     ' stage shown there is not added again.
-                                    If objCompressor.CompressorStage(-1).CoolingSystemName = strCoolingSystemName Then
+                                    If objCompressor.CompressorStage(AFTERCOOLER_INDEX).CoolingSystemName = strCoolingSystemName Then
                                         boolFoundFound = True
                                     End If
                                 End If
@@ -289,8 +289,8 @@ Namespace Compression
                                     tdnCompStageLineNode.UnitsList = TemperatureUnitList
                                     tdnCompStageLineNode.DecimalPrecision = 1
                                     tdnCompStageLineNode.Base = New Temperature(Decimal.MaxValue)
-                                    If objProposedCompressor.CompressorStage.ContainsKey(-1) Then
-                                        tdnCompStageLineNode.Proposed = New Temperature(objProposedCompressor.CompressorStage(-1).ToutCoolingStage)
+                                    If objProposedCompressor.CompressorStage.ContainsKey(AFTERCOOLER_INDEX) Then
+                                        tdnCompStageLineNode.Proposed = New Temperature(objProposedCompressor.CompressorStage(AFTERCOOLER_INDEX).ToutCoolingStage)
                                     Else
                                         tdnCompStageLineNode.Proposed = New Temperature(Decimal.MaxValue)
                                     End If
@@ -327,8 +327,8 @@ Namespace Compression
                         If TypeOf objBaseEquipment Is Compressor Then
                             Dim objCompressor As Compressor = objBaseEquipment
                             Dim boolFoundFound As Boolean = False
-                            If objCompressor.CompressorStage.ContainsKey(-2) Then
-                                If objCompressor.CompressorStage(-2).CoolingSystemName = strCoolingSystemName Then
+                            If objCompressor.CompressorStage.ContainsKey(OILCOOLER_INDEX) Then
+                                If objCompressor.CompressorStage(OILCOOLER_INDEX).CoolingSystemName = strCoolingSystemName Then
                                     Dim tdnCompStageLineNode As MeasureLineNode = New MeasureLineNode("Temperature")
                                     tdnChildLineNode.Nodes.Add(tdnCompStageLineNode)
                                     tdnCompStageLineNode.Topic = objCompressor.Name
@@ -336,7 +336,7 @@ Namespace Compression
                                     tdnCompStageLineNode.Unit = TemperatureUnit
                                     tdnCompStageLineNode.UnitsList = TemperatureUnitList
                                     tdnCompStageLineNode.DecimalPrecision = 1
-                                    tdnCompStageLineNode.Base = New Temperature(objCompressor.CompressorStage(-2).ToutCoolingStage)
+                                    tdnCompStageLineNode.Base = New Temperature(objCompressor.CompressorStage(OILCOOLER_INDEX).ToutCoolingStage)
                                     If Not ProposedEquip Is Nothing Then
                                         Dim objProposedEquipment As BaseEquipment
                                         objProposedEquipment = mobjControllerTunnel.ModelProposed.Equipments.Find(objCompressor.Name)
@@ -346,9 +346,9 @@ Namespace Compression
                                             ' compressor has a -2 stage on this same cooling
                                             ' system. Otherwise the proposed column gets
                                             ' Decimal.MaxValue.
-                                            If objProposedCompressor.CompressorStage.ContainsKey(-2) Then
-                                                If objProposedCompressor.CompressorStage(-2).CoolingSystemName = strCoolingSystemName Then
-                                                    tdnCompStageLineNode.Proposed = New Temperature(objProposedCompressor.CompressorStage(-2).ToutCoolingStage)
+                                            If objProposedCompressor.CompressorStage.ContainsKey(OILCOOLER_INDEX) Then
+                                                If objProposedCompressor.CompressorStage(OILCOOLER_INDEX).CoolingSystemName = strCoolingSystemName Then
+                                                    tdnCompStageLineNode.Proposed = New Temperature(objProposedCompressor.CompressorStage(OILCOOLER_INDEX).ToutCoolingStage)
                                                     boolFoundFound = True
                                                 End If
                                             End If
@@ -371,14 +371,14 @@ Namespace Compression
                         If TypeOf objProposedEquip Is Compressor Then
                             Dim objProposedCompressor As Compressor = objProposedEquip
                             Dim boolFoundFound As Boolean = False
-                            If objProposedCompressor.CompressorStage.ContainsKey(-2) Then
-                                If objProposedCompressor.CompressorStage(-2).CoolingSystemName = strCoolingSystemName Then
+                            If objProposedCompressor.CompressorStage.ContainsKey(OILCOOLER_INDEX) Then
+                                If objProposedCompressor.CompressorStage(OILCOOLER_INDEX).CoolingSystemName = strCoolingSystemName Then
                                     Dim objBaseEquipment As BaseEquipment
                                     objBaseEquipment = mobjControllerTunnel.ModelBase.Equipments.Find(objProposedCompressor.Name)
                                     If TypeOf objBaseEquipment Is Compressor Then
                                         Dim objCompressor As Compressor = objBaseEquipment
-                                        If objCompressor.CompressorStage.ContainsKey(-2) Then
-                                            If objCompressor.CompressorStage(-2).CoolingSystemName = strCoolingSystemName Then
+                                        If objCompressor.CompressorStage.ContainsKey(OILCOOLER_INDEX) Then
+                                            If objCompressor.CompressorStage(OILCOOLER_INDEX).CoolingSystemName = strCoolingSystemName Then
                                                 boolFoundFound = True
                                             End If
                                         End If
@@ -394,7 +394,7 @@ Namespace Compression
                                         ' These rows exist only in the proposed model, so the base
                                         ' column is always Decimal.MaxValue.
                                         tdnCompStageLineNode.Base = New Temperature(Decimal.MaxValue)
-                                        tdnCompStageLineNode.Proposed = New Temperature(objProposedCompressor.CompressorStage(-2).ToutCoolingStage)
+                                        tdnCompStageLineNode.Proposed = New Temperature(objProposedCompressor.CompressorStage(OILCOOLER_INDEX).ToutCoolingStage)
                                     End If
 
                                 End If

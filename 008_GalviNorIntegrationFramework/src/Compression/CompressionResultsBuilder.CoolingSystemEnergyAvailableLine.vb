@@ -218,7 +218,7 @@ Namespace Compression
                         Dim lblnFound As Boolean = False
                         ' Stage -1 carries the compressor's aftercooler load. A dictionary holds
                         ' at most one -1 entry, so the row topic is just the compressor name.
-                        If lobjcompresssor.CompressorStage.ContainsKey(-1) AndAlso lobjcompresssor.CompressorStage(-1).CoolingSystemName = lstr Then
+                        If lobjcompresssor.CompressorStage.ContainsKey(AFTERCOOLER_INDEX) AndAlso lobjcompresssor.CompressorStage(AFTERCOOLER_INDEX).CoolingSystemName = lstr Then
                             objYearNode = New MeasureLineNode("Heat load")
                             lobjLineNode.Nodes.Add(objYearNode)
                             objYearNode.Topic = lobjcompresssor.Name
@@ -226,8 +226,8 @@ Namespace Compression
                             objYearNode.Unit = lobjUnit
                             objYearNode.UnitsList = lstrUnitList
                             objYearNode.DecimalPrecision = 1
-                            If lobjcompresssor.CompressorStage.ContainsKey(-1) Then
-                                objYearNode.Base = New HeatLoad(lobjcompresssor.CompressorStage(-1).QAirAverageLoad)
+                            If lobjcompresssor.CompressorStage.ContainsKey(AFTERCOOLER_INDEX) Then
+                                objYearNode.Base = New HeatLoad(lobjcompresssor.CompressorStage(AFTERCOOLER_INDEX).QAirAverageLoad)
                             Else
                                 objYearNode.Base = New HeatLoad(Decimal.MaxValue)
                             End If
@@ -238,9 +238,9 @@ Namespace Compression
                                     ' Pairing requires the proposed compressor's -1 stage to feed
                                     ' the same cooling system. Otherwise this row keeps
                                     ' Decimal.MaxValue as its proposed value.
-                                    If lobjcompresssorProposed.CompressorStage.ContainsKey(-1) AndAlso lobjcompresssorProposed.CompressorStage(-1).CoolingSystemName = lstr Then
-                                        If lobjcompresssorProposed.CompressorStage.ContainsKey(-1) Then
-                                            objYearNode.Proposed = New HeatLoad(lobjcompresssorProposed.CompressorStage(-1).QAirAverageLoad)
+                                    If lobjcompresssorProposed.CompressorStage.ContainsKey(AFTERCOOLER_INDEX) AndAlso lobjcompresssorProposed.CompressorStage(AFTERCOOLER_INDEX).CoolingSystemName = lstr Then
+                                        If lobjcompresssorProposed.CompressorStage.ContainsKey(AFTERCOOLER_INDEX) Then
+                                            objYearNode.Proposed = New HeatLoad(lobjcompresssorProposed.CompressorStage(AFTERCOOLER_INDEX).QAirAverageLoad)
                                         Else
                                             objYearNode.Proposed = New HeatLoad(Decimal.MaxValue)
                                         End If
@@ -260,13 +260,13 @@ Namespace Compression
                     If TypeOf (lobjEquipment) Is Compressor Then
                         Dim lobjcompresssor As Compressor = DirectCast(lobjEquipment, Compressor)
                         Dim lblnFound As Boolean = False
-                        If lobjcompresssor.CompressorStage.ContainsKey(-1) AndAlso lobjcompresssor.CompressorStage(-1).CoolingSystemName = lstr Then
+                        If lobjcompresssor.CompressorStage.ContainsKey(AFTERCOOLER_INDEX) AndAlso lobjcompresssor.CompressorStage(AFTERCOOLER_INDEX).CoolingSystemName = lstr Then
                             ' A base compressor of the same name whose -1 stage feeds this system
                             ' already has a row from the first pass, so no second row is made.
                             Dim lobjCompBase As BaseEquipment = mobjControllerTunnel.ModelBase.Equipments.Find(lobjcompresssor.Name)
                             If TypeOf (lobjCompBase) Is Compressor Then
                                 Dim lobjcompresssorBase As Compressor = DirectCast(lobjCompBase, Compressor)
-                                If lobjcompresssorBase.CompressorStage.ContainsKey(-1) AndAlso lobjcompresssorBase.CompressorStage(-1).CoolingSystemName = lstr Then
+                                If lobjcompresssorBase.CompressorStage.ContainsKey(AFTERCOOLER_INDEX) AndAlso lobjcompresssorBase.CompressorStage(AFTERCOOLER_INDEX).CoolingSystemName = lstr Then
                                     lblnFound = True
                                 End If
                             End If
@@ -279,8 +279,8 @@ Namespace Compression
                                 objYearNode.UnitsList = lstrUnitList
                                 objYearNode.DecimalPrecision = 1
                                 objYearNode.Base = New HeatLoad(Decimal.MaxValue)
-                                If lobjcompresssor.CompressorStage.ContainsKey(-1) Then
-                                    objYearNode.Proposed = New HeatLoad(lobjcompresssor.CompressorStage(-1).QAirAverageLoad)
+                                If lobjcompresssor.CompressorStage.ContainsKey(AFTERCOOLER_INDEX) Then
+                                    objYearNode.Proposed = New HeatLoad(lobjcompresssor.CompressorStage(AFTERCOOLER_INDEX).QAirAverageLoad)
                                 Else
                                     objYearNode.Proposed = New HeatLoad(Decimal.MaxValue)
                                 End If
@@ -384,8 +384,8 @@ Namespace Compression
                         ' feeding this system. The value shown is
                         ' CompressorResults.EnergyAvailableInOil, not the stage's QAirAverageLoad.
                         ' Compressors without key -2 get no row on either pass.
-                        If lobjcompresssor.CompressorStage.ContainsKey(-2) Then
-                            If lobjcompresssor.CompressorStage(-2).CoolingSystemName = lstr Then
+                        If lobjcompresssor.CompressorStage.ContainsKey(OILCOOLER_INDEX) Then
+                            If lobjcompresssor.CompressorStage(OILCOOLER_INDEX).CoolingSystemName = lstr Then
                                 objYearNode = New MeasureLineNode("Heat load")
                                 lobjLineNode.Nodes.Add(objYearNode)
                                 objYearNode.Topic = lobjcompresssor.Name
@@ -398,8 +398,8 @@ Namespace Compression
                                     Dim lobjCompProposed As BaseEquipment = mobjControllerTunnel.ModelProposed.Equipments.Find(lobjcompresssor.Name)
                                     If TypeOf (lobjCompProposed) Is Compressor Then
                                         Dim lobjcompresssorProposed As Compressor = DirectCast(lobjCompProposed, Compressor)
-                                        If lobjcompresssorProposed.CompressorStage.ContainsKey(-2) Then
-                                            If lobjcompresssorProposed.CompressorStage(-2).CoolingSystemName = lstr Then
+                                        If lobjcompresssorProposed.CompressorStage.ContainsKey(OILCOOLER_INDEX) Then
+                                            If lobjcompresssorProposed.CompressorStage(OILCOOLER_INDEX).CoolingSystemName = lstr Then
                                                 objYearNode.Proposed = New HeatLoad(lobjcompresssorProposed.CompressorResults.EnergyAvailableInOil)
                                                 lblnFound = True
                                             End If
@@ -419,15 +419,15 @@ Namespace Compression
                     If TypeOf (lobjEquipment) Is Compressor Then
                         Dim lobjcompresssor As Compressor = DirectCast(lobjEquipment, Compressor)
                         Dim lblnFound As Boolean = False
-                        If lobjcompresssor.CompressorStage.ContainsKey(-2) Then
-                            If lobjcompresssor.CompressorStage(-2).CoolingSystemName = lstr Then
+                        If lobjcompresssor.CompressorStage.ContainsKey(OILCOOLER_INDEX) Then
+                            If lobjcompresssor.CompressorStage(OILCOOLER_INDEX).CoolingSystemName = lstr Then
                                 ' Same pairing rule as the first oil cooler pass: same name, key
                                 ' -2 present, and the same cooling system on the base side.
                                 Dim lobjCompBase As BaseEquipment = mobjControllerTunnel.ModelBase.Equipments.Find(lobjcompresssor.Name)
                                 If TypeOf (lobjCompBase) Is Compressor Then
                                     Dim lobjcompresssorBase As Compressor = DirectCast(lobjCompBase, Compressor)
-                                    If lobjcompresssorBase.CompressorStage.ContainsKey(-2) Then
-                                        If lobjcompresssorBase.CompressorStage(-2).CoolingSystemName = lstr Then
+                                    If lobjcompresssorBase.CompressorStage.ContainsKey(OILCOOLER_INDEX) Then
+                                        If lobjcompresssorBase.CompressorStage(OILCOOLER_INDEX).CoolingSystemName = lstr Then
                                             lblnFound = True
                                         End If
                                     End If

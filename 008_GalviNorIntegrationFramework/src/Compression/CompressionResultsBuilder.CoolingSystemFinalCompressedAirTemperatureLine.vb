@@ -206,7 +206,7 @@ Namespace Compression
                     If TypeOf (air_comp) Is Compressor Then
                         basecompressor = CType(air_comp, Compressor)
                         Dim IsProposedExisting As Boolean = False
-                        If basecompressor.CompressorStage(-1).CoolingSystemName = sCoolingSystem Then
+                        If basecompressor.CompressorStage(AFTERCOOLER_INDEX).CoolingSystemName = sCoolingSystem Then
                             ' This variable is reused for aftercooler and centralized-aftercooler
                             ' lines. Each use creates a new node, so earlier lines are not
                             ' changed.
@@ -223,7 +223,7 @@ Namespace Compression
                             If ProposedEquip IsNot Nothing Then
                                 Dim proposedcompressor As Compressor = TryCast(mobjControllerTunnel.ModelProposed.Equipments.Find(basecompressor.Name), Compressor)
                                 If TypeOf proposedcompressor Is Compressor Then
-                                    If proposedcompressor.CompressorStage(-1).CoolingSystemName = sCoolingSystem Then
+                                    If proposedcompressor.CompressorStage(AFTERCOOLER_INDEX).CoolingSystemName = sCoolingSystem Then
                                         CompressorAirTemperatureAfterIntercoolers_PL.Proposed = New Units.Temperature(proposedcompressor.TemperatureAfterAftercooler)
                                         IsProposedExisting = True
                                     End If
@@ -241,10 +241,10 @@ Namespace Compression
                     If TypeOf (air_comp) Is Compressor Then
                         proposedcompressor = CType(air_comp, Compressor)
                         Dim IsBaseExisting As Boolean = False
-                        If proposedcompressor.CompressorStage(-1).CoolingSystemName = sCoolingSystem Then
+                        If proposedcompressor.CompressorStage(AFTERCOOLER_INDEX).CoolingSystemName = sCoolingSystem Then
                             Dim basecompressor As Compressor = TryCast(mobjControllerTunnel.ModelBase.Equipments.Find(proposedcompressor.Name), Compressor)
                             If TypeOf basecompressor Is Compressor Then
-                                If basecompressor.CompressorStage(-1).CoolingSystemName = sCoolingSystem Then
+                                If basecompressor.CompressorStage(AFTERCOOLER_INDEX).CoolingSystemName = sCoolingSystem Then
                                     IsBaseExisting = True
                                 End If
                             End If

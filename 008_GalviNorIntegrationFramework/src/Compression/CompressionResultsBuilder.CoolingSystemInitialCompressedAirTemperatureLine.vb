@@ -240,7 +240,7 @@ Namespace Compression
 
                         Dim ProposedCompressorExist As Boolean = False
 
-                        If baseeq.CompressorStage.ContainsKey(-1) AndAlso baseeq.CompressorStage(-1).CoolingSystemName = coolingSystemName Then
+                        If baseeq.CompressorStage.ContainsKey(AFTERCOOLER_INDEX) AndAlso baseeq.CompressorStage(AFTERCOOLER_INDEX).CoolingSystemName = coolingSystemName Then
 
                             vline2 = New MeasureLineNode("Temperature")
                             vLines.Nodes.Add(vline2)
@@ -250,8 +250,8 @@ Namespace Compression
                             vline2.UnitsList = unitslist
                             vline2.DecimalPrecision = 1
 
-                            If baseeq.CompressorStage.ContainsKey(-1) Then
-                                vline2.Base = New Units.Temperature(baseeq.CompressorStage(-1).ToutPartLoad)
+                            If baseeq.CompressorStage.ContainsKey(AFTERCOOLER_INDEX) Then
+                                vline2.Base = New Units.Temperature(baseeq.CompressorStage(AFTERCOOLER_INDEX).ToutPartLoad)
                             Else
                                 vline2.Base = New Units.Temperature(Decimal.MaxValue)
                             End If
@@ -261,10 +261,10 @@ Namespace Compression
                                 If TypeOf (propeq) Is Compressor Then
 
                                     Dim prcompr As Compressor = CType(propeq, Compressor)
-                                    If prcompr.CompressorStage.ContainsKey(-1) AndAlso prcompr.CompressorStage(-1).CoolingSystemName = coolingSystemName Then
+                                    If prcompr.CompressorStage.ContainsKey(AFTERCOOLER_INDEX) AndAlso prcompr.CompressorStage(AFTERCOOLER_INDEX).CoolingSystemName = coolingSystemName Then
 
-                                        If prcompr.CompressorStage.ContainsKey(-1) Then
-                                            vline2.Proposed = New Units.Temperature(prcompr.CompressorStage(-1).ToutPartLoad)
+                                        If prcompr.CompressorStage.ContainsKey(AFTERCOOLER_INDEX) Then
+                                            vline2.Proposed = New Units.Temperature(prcompr.CompressorStage(AFTERCOOLER_INDEX).ToutPartLoad)
                                         Else
                                             vline2.Proposed = New Units.Temperature(Decimal.MaxValue)
                                         End If
@@ -297,14 +297,14 @@ Namespace Compression
 
                         Dim baseCompressorExist As Boolean = False
 
-                        If proeq.CompressorStage.ContainsKey(-1) AndAlso proeq.CompressorStage(-1).CoolingSystemName = coolingSystemName Then
+                        If proeq.CompressorStage.ContainsKey(AFTERCOOLER_INDEX) AndAlso proeq.CompressorStage(AFTERCOOLER_INDEX).CoolingSystemName = coolingSystemName Then
 
 
                             Dim beq As BaseEquipment = mobjControllerTunnel.ModelBase.Equipments.Find(proeq.Name)
                             If TypeOf (beq) Is Compressor Then
 
                                 Dim becompr As Compressor = CType(beq, Compressor)
-                                If becompr.CompressorStage.ContainsKey(-1) AndAlso becompr.CompressorStage(-1).CoolingSystemName = coolingSystemName Then
+                                If becompr.CompressorStage.ContainsKey(AFTERCOOLER_INDEX) AndAlso becompr.CompressorStage(AFTERCOOLER_INDEX).CoolingSystemName = coolingSystemName Then
                                     baseCompressorExist = True
                                 End If
 
@@ -321,8 +321,8 @@ Namespace Compression
                                 vline2.DecimalPrecision = 1
 
                                 vline2.Base = New Units.Temperature(Decimal.MaxValue)
-                                If proeq.CompressorStage.ContainsKey(-1) Then
-                                    vline2.Proposed = New Units.Temperature(proeq.CompressorStage(-1).ToutPartLoad)
+                                If proeq.CompressorStage.ContainsKey(AFTERCOOLER_INDEX) Then
+                                    vline2.Proposed = New Units.Temperature(proeq.CompressorStage(AFTERCOOLER_INDEX).ToutPartLoad)
                                 Else
                                     vline2.Proposed = New Units.Temperature(Decimal.MaxValue)
                                 End If

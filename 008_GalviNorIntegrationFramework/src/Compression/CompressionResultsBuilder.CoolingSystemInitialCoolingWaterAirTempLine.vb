@@ -231,7 +231,7 @@ Namespace Compression
                         Dim blnFound As Boolean = False
                         ' Only the stage under key -1 is considered here, giving at most one row
                         ' per compressor in this section.
-                        If objComp.CompressorStage.ContainsKey(-1) AndAlso objComp.CompressorStage(-1).CoolingSystemName = strCollingSystemName Then
+                        If objComp.CompressorStage.ContainsKey(AFTERCOOLER_INDEX) AndAlso objComp.CompressorStage(AFTERCOOLER_INDEX).CoolingSystemName = strCollingSystemName Then
                             Subpart = New MeasureLineNode("Temperature")
                             objPartOfLine.Nodes.Add(Subpart)
                             Subpart.Topic = objComp.Name
@@ -239,8 +239,8 @@ Namespace Compression
                             Subpart.Unit = objTempUnit
                             Subpart.UnitsList = objTempUnits
                             Subpart.DecimalPrecision = 1
-                            If objComp.CompressorStage.ContainsKey(-1) And blnBaseHR = False Then
-                                Subpart.Base = New Temperature(objComp.CompressorStage(-1).ToutCoolingStage)
+                            If objComp.CompressorStage.ContainsKey(AFTERCOOLER_INDEX) And blnBaseHR = False Then
+                                Subpart.Base = New Temperature(objComp.CompressorStage(AFTERCOOLER_INDEX).ToutCoolingStage)
                             Else : Subpart.Base = New Temperature()
                             End If
 
@@ -248,9 +248,9 @@ Namespace Compression
                                 Dim objProposedEquipParent As BaseEquipment = mobjControllerTunnel.ModelProposed.Equipments.Find(objComp.Name)
                                 If TypeOf objProposedEquipParent Is Compressor Then
                                     Dim objComp2 As Compressor = CType(objProposedEquipParent, Compressor)
-                                    If objComp2.CompressorStage.ContainsKey(-1) AndAlso objComp2.CompressorStage(-1).CoolingSystemName = strCollingSystemName Then
-                                        If objComp2.CompressorStage.ContainsKey(-1) And (blnProposedHR = False) Then
-                                            Subpart.Proposed = New Temperature(objComp2.CompressorStage(-1).ToutCoolingStage)
+                                    If objComp2.CompressorStage.ContainsKey(AFTERCOOLER_INDEX) AndAlso objComp2.CompressorStage(AFTERCOOLER_INDEX).CoolingSystemName = strCollingSystemName Then
+                                        If objComp2.CompressorStage.ContainsKey(AFTERCOOLER_INDEX) And (blnProposedHR = False) Then
+                                            Subpart.Proposed = New Temperature(objComp2.CompressorStage(AFTERCOOLER_INDEX).ToutCoolingStage)
                                         Else : Subpart.Proposed = New Temperature()
                                         End If
                                         ' Set even when heat recovery blanks the value, so the
@@ -275,7 +275,7 @@ Namespace Compression
                 For Each objEquip As BaseEquipment In mobjControllerTunnel.ModelProposed.Equipments
                     If TypeOf objEquip Is Compressor Then
                         Dim objComp As Compressor = CType(objEquip, Compressor)
-                        If objComp.CompressorStage.ContainsKey(-1) AndAlso objComp.CompressorStage(-1).CoolingSystemName = strCollingSystemName Then
+                        If objComp.CompressorStage.ContainsKey(AFTERCOOLER_INDEX) AndAlso objComp.CompressorStage(AFTERCOOLER_INDEX).CoolingSystemName = strCollingSystemName Then
                             Dim blnBaseEquipFound As Boolean = False
                             ' Rows are added in this pass only when no same-named base compressor
                             ' has its -1 stage on this cooling system; the Base value of such a
@@ -283,7 +283,7 @@ Namespace Compression
                             Dim objBaseEquipParent As BaseEquipment = mobjControllerTunnel.ModelBase.Equipments.Find(objComp.Name)
                             If Not BaseEquip Is Nothing AndAlso TypeOf objBaseEquipParent Is Compressor Then
                                 Dim objComp2 As Compressor = CType(objBaseEquipParent, Compressor)
-                                If objComp2.CompressorStage.ContainsKey(-1) AndAlso objComp2.CompressorStage(-1).CoolingSystemName = strCollingSystemName Then
+                                If objComp2.CompressorStage.ContainsKey(AFTERCOOLER_INDEX) AndAlso objComp2.CompressorStage(AFTERCOOLER_INDEX).CoolingSystemName = strCollingSystemName Then
                                     blnBaseEquipFound = True
                                 End If
                             End If
@@ -296,8 +296,8 @@ Namespace Compression
                                 Subpart.UnitsList = objTempUnits
                                 Subpart.DecimalPrecision = 1
                                 Subpart.Base = New Temperature()
-                                If objComp.CompressorStage.ContainsKey(-1) And (blnProposedHR = False) Then
-                                    Subpart.Proposed = New Temperature(objComp.CompressorStage(-1).ToutCoolingStage)
+                                If objComp.CompressorStage.ContainsKey(AFTERCOOLER_INDEX) And (blnProposedHR = False) Then
+                                    Subpart.Proposed = New Temperature(objComp.CompressorStage(AFTERCOOLER_INDEX).ToutCoolingStage)
                                 Else : Subpart.Proposed = New Temperature()
                                 End If
                             End If
@@ -419,8 +419,8 @@ Namespace Compression
                         Dim objComp As Compressor = CType(objEquip, Compressor)
                         Dim blnFound As Boolean = False
                         ' Compressors without a -2 stage add no row to this section.
-                        If objComp.CompressorStage.ContainsKey(-2) Then
-                            If objComp.CompressorStage(-2).CoolingSystemName = strCollingSystemName Then
+                        If objComp.CompressorStage.ContainsKey(OILCOOLER_INDEX) Then
+                            If objComp.CompressorStage(OILCOOLER_INDEX).CoolingSystemName = strCollingSystemName Then
                                 Subpart = New MeasureLineNode("Temperature")
                                 objPartOfLine.Nodes.Add(Subpart)
                                 Subpart.Topic = objComp.Name
@@ -430,18 +430,18 @@ Namespace Compression
                                 Subpart.DecimalPrecision = 1
                                 If blnBaseHR = True Then
                                     Subpart.Base = New Temperature()
-                                Else : Subpart.Base = New Temperature(objComp.CompressorStage(-2).ToutCoolingStage)
+                                Else : Subpart.Base = New Temperature(objComp.CompressorStage(OILCOOLER_INDEX).ToutCoolingStage)
                                 End If
 
                                 If Not ProposedEquip Is Nothing Then
                                     Dim objProposedEquipParent As BaseEquipment = mobjControllerTunnel.ModelProposed.Equipments.Find(objComp.Name)
                                     If TypeOf objProposedEquipParent Is Compressor Then
                                         Dim objComp2 As Compressor = CType(objProposedEquipParent, Compressor)
-                                        If objComp2.CompressorStage.ContainsKey(-2) Then
-                                            If objComp2.CompressorStage(-2).CoolingSystemName = strCollingSystemName Then
+                                        If objComp2.CompressorStage.ContainsKey(OILCOOLER_INDEX) Then
+                                            If objComp2.CompressorStage(OILCOOLER_INDEX).CoolingSystemName = strCollingSystemName Then
                                                 If blnProposedHR = True Then
                                                     Subpart.Proposed = New Temperature()
-                                                Else : Subpart.Proposed = New Temperature(objComp2.CompressorStage(-2).ToutCoolingStage)
+                                                Else : Subpart.Proposed = New Temperature(objComp2.CompressorStage(OILCOOLER_INDEX).ToutCoolingStage)
                                                 End If
                                                 ' Set even when heat recovery blanks the value, so
                                                 ' the proposed pass does not add a second row for
@@ -467,8 +467,8 @@ Namespace Compression
                 For Each objEquip As BaseEquipment In mobjControllerTunnel.ModelProposed.Equipments
                     If TypeOf objEquip Is Compressor Then
                         Dim objComp As Compressor = CType(objEquip, Compressor)
-                        If objComp.CompressorStage.ContainsKey(-2) Then
-                            If objComp.CompressorStage(-2).CoolingSystemName = strCollingSystemName Then
+                        If objComp.CompressorStage.ContainsKey(OILCOOLER_INDEX) Then
+                            If objComp.CompressorStage(OILCOOLER_INDEX).CoolingSystemName = strCollingSystemName Then
                                 Dim blnBaseEquipFound As Boolean = False
                                 ' Rows are added in this pass only when no same-named base
                                 ' compressor has a -2 stage on this cooling system; their Base
@@ -476,8 +476,8 @@ Namespace Compression
                                 Dim objBaseEquipParent As BaseEquipment = mobjControllerTunnel.ModelBase.Equipments.Find(objComp.Name)
                                 If TypeOf objBaseEquipParent Is Compressor Then
                                     Dim objComp2 As Compressor = CType(objBaseEquipParent, Compressor)
-                                    If objComp2.CompressorStage.ContainsKey(-2) Then
-                                        If objComp2.CompressorStage(-2).CoolingSystemName = strCollingSystemName Then
+                                    If objComp2.CompressorStage.ContainsKey(OILCOOLER_INDEX) Then
+                                        If objComp2.CompressorStage(OILCOOLER_INDEX).CoolingSystemName = strCollingSystemName Then
                                             blnBaseEquipFound = True
                                         End If
                                     End If
@@ -493,7 +493,7 @@ Namespace Compression
                                     Subpart.Base = New Temperature()
                                     If blnProposedHR = True Then
                                         Subpart.Proposed = New Temperature()
-                                    Else : Subpart.Proposed = New Temperature(objComp.CompressorStage(-2).ToutCoolingStage)
+                                    Else : Subpart.Proposed = New Temperature(objComp.CompressorStage(OILCOOLER_INDEX).ToutCoolingStage)
                                     End If
                                 End If
                             End If

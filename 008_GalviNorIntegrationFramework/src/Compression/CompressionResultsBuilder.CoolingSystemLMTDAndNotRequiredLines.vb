@@ -204,7 +204,7 @@ Namespace Compression
                             Dim l_Compressor As Compressor = CType(l_BaseEquip, Compressor)
                             Dim l_CoolingSystemFound As Boolean = False
 
-                            If l_Compressor.CompressorStage.ContainsKey(-1) AndAlso CType(l_Compressor.CompressorStage.Item(-1), CompressorStage).CoolingSystemName = l_CoolingSystemName Then
+                            If l_Compressor.CompressorStage.ContainsKey(AFTERCOOLER_INDEX) AndAlso CType(l_Compressor.CompressorStage.Item(AFTERCOOLER_INDEX), CompressorStage).CoolingSystemName = l_CoolingSystemName Then
                                 l_MeasureLineNode = New MeasureLineNode("Delta temperature")
                                 l_DTLMTDParentNode.Nodes.Add(l_MeasureLineNode)
 
@@ -213,7 +213,7 @@ Namespace Compression
                                 l_MeasureLineNode.Unit = l_DeltaTemperatureUnit
                                 l_MeasureLineNode.UnitsList = l_DeltaTemperatureList
                                 l_MeasureLineNode.DecimalPrecision = 1
-                                If l_Compressor.CompressorStage.ContainsKey(-1) Then
+                                If l_Compressor.CompressorStage.ContainsKey(AFTERCOOLER_INDEX) Then
                                     l_MeasureLineNode.Base = New DeltaTemperature(CType(mobjControllerTunnel.ModelBase.Room, CompressionRoom).CalculateLMTD(l_Compressor, BaseEquipmentType.AFTERCOOLER, l_IndexAftercooler))
                                 Else
                                     l_MeasureLineNode.Base = New DeltaTemperature(-1)
@@ -226,9 +226,9 @@ Namespace Compression
                                         ' The proposed value is set only when the same-named
                                         ' proposed compressor's aftercooler is on this cooling
                                         ' system. Otherwise the column is blanked below.
-                                        If l_ProposedCompressor.CompressorStage.ContainsKey(-1) AndAlso CType(l_ProposedCompressor.CompressorStage.Item(-1), CompressorStage).CoolingSystemName = l_CoolingSystemName Then
+                                        If l_ProposedCompressor.CompressorStage.ContainsKey(AFTERCOOLER_INDEX) AndAlso CType(l_ProposedCompressor.CompressorStage.Item(AFTERCOOLER_INDEX), CompressorStage).CoolingSystemName = l_CoolingSystemName Then
                                             'Display proposed values if cooling system is proposed
-                                            If l_ProposedCompressor.CompressorStage.ContainsKey(-1) Then
+                                            If l_ProposedCompressor.CompressorStage.ContainsKey(AFTERCOOLER_INDEX) Then
                                                 l_MeasureLineNode.Proposed = New DeltaTemperature(CType(mobjControllerTunnel.ModelProposed.Room, CompressionRoom).CalculateLMTD(l_ProposedCompressor, BaseEquipmentType.AFTERCOOLER, l_IndexAftercooler))
                                             Else
                                                 l_MeasureLineNode.Proposed = New DeltaTemperature(-1)
@@ -255,11 +255,11 @@ Namespace Compression
                         If TypeOf l_ProposedEquip Is Compressor Then
                             Dim l_Compressor As Compressor = CType(l_ProposedEquip, Compressor)
                             Dim l_CoolingSystemFound As Boolean = False
-                            If l_Compressor.CompressorStage.ContainsKey(-1) AndAlso CType(l_Compressor.CompressorStage.Item(-1), CompressorStage).CoolingSystemName = l_CoolingSystemName Then
+                            If l_Compressor.CompressorStage.ContainsKey(AFTERCOOLER_INDEX) AndAlso CType(l_Compressor.CompressorStage.Item(AFTERCOOLER_INDEX), CompressorStage).CoolingSystemName = l_CoolingSystemName Then
                                 Dim l_BaseEquip As BaseEquipment = mobjControllerTunnel.ModelBase.Equipments.Find(l_Compressor.Name)
                                 If TypeOf l_BaseEquip Is Compressor Then
                                     Dim l_BaseCompressor As Compressor = CType(l_BaseEquip, Compressor)
-                                    If l_BaseCompressor.CompressorStage.ContainsKey(-1) AndAlso CType(l_BaseCompressor.CompressorStage.Item(-1), CompressorStage).CoolingSystemName = l_CoolingSystemName Then
+                                    If l_BaseCompressor.CompressorStage.ContainsKey(AFTERCOOLER_INDEX) AndAlso CType(l_BaseCompressor.CompressorStage.Item(AFTERCOOLER_INDEX), CompressorStage).CoolingSystemName = l_CoolingSystemName Then
                                         l_CoolingSystemFound = True
                                     End If
                                 End If
@@ -277,7 +277,7 @@ Namespace Compression
                                     l_MeasureLineNode.UnitsList = l_DeltaTemperatureList
                                     l_MeasureLineNode.DecimalPrecision = 1
                                     l_MeasureLineNode.Base = New DeltaTemperature(-1)
-                                    If l_Compressor.CompressorStage.ContainsKey(-1) Then
+                                    If l_Compressor.CompressorStage.ContainsKey(AFTERCOOLER_INDEX) Then
                                         l_MeasureLineNode.Proposed = New DeltaTemperature(CType(mobjControllerTunnel.ModelProposed.Room, CompressionRoom).CalculateLMTD(l_Compressor, BaseEquipmentType.AFTERCOOLER, l_IndexAftercooler))
                                     Else
                                         l_MeasureLineNode.Proposed = New DeltaTemperature(-1)
@@ -379,8 +379,8 @@ Namespace Compression
                             Dim l_CoolingSystemFound As Boolean = False
                             ' ContainsKey(-2) is checked before the stage is read, so compressors
                             ' without an oil cooler stage are skipped on both sides.
-                            If l_Compressor.CompressorStage.ContainsKey(-2) Then
-                                If CType(l_Compressor.CompressorStage.Item(-2), CompressorStage).CoolingSystemName = l_CoolingSystemName Then
+                            If l_Compressor.CompressorStage.ContainsKey(OILCOOLER_INDEX) Then
+                                If CType(l_Compressor.CompressorStage.Item(OILCOOLER_INDEX), CompressorStage).CoolingSystemName = l_CoolingSystemName Then
                                     l_MeasureLineNode = New MeasureLineNode("Delta temperature")
                                     l_DTLMTDParentNode.Nodes.Add(l_MeasureLineNode)
 
@@ -397,8 +397,8 @@ Namespace Compression
                                         Dim l_ProposedEquip As BaseEquipment = mobjControllerTunnel.ModelProposed.Equipments.Find(l_Compressor.Name)
                                         If TypeOf l_ProposedEquip Is Compressor Then
                                             Dim l_ProposedCompressor As Compressor = CType(l_ProposedEquip, Compressor)
-                                            If l_ProposedCompressor.CompressorStage.ContainsKey(-2) Then
-                                                If CType(l_ProposedCompressor.CompressorStage.Item(-2), CompressorStage).CoolingSystemName = l_CoolingSystemName Then
+                                            If l_ProposedCompressor.CompressorStage.ContainsKey(OILCOOLER_INDEX) Then
+                                                If CType(l_ProposedCompressor.CompressorStage.Item(OILCOOLER_INDEX), CompressorStage).CoolingSystemName = l_CoolingSystemName Then
                                                     l_MeasureLineNode.Proposed = New DeltaTemperature(CType(mobjControllerTunnel.ModelProposed.Room, CompressionRoom).CalculateLMTD(l_ProposedCompressor, BaseEquipmentType.OILCOOLERCOMPRESSEDAIR, -3))
                                                     l_CoolingSystemFound = True
                                                 End If
@@ -424,13 +424,13 @@ Namespace Compression
                         If TypeOf l_ProposedEquip Is Compressor Then
                             Dim l_Compressor As Compressor = CType(l_ProposedEquip, Compressor)
                             Dim l_CoolingSystemFound As Boolean = False
-                            If l_Compressor.CompressorStage.ContainsKey(-2) Then
-                                If CType(l_Compressor.CompressorStage.Item(-2), CompressorStage).CoolingSystemName = l_CoolingSystemName Then
+                            If l_Compressor.CompressorStage.ContainsKey(OILCOOLER_INDEX) Then
+                                If CType(l_Compressor.CompressorStage.Item(OILCOOLER_INDEX), CompressorStage).CoolingSystemName = l_CoolingSystemName Then
                                     Dim l_BaseEquip As BaseEquipment = mobjControllerTunnel.ModelBase.Equipments.Find(l_Compressor.Name)
                                     If TypeOf l_BaseEquip Is Compressor Then
                                         Dim l_BaseCompressor As Compressor = CType(l_BaseEquip, Compressor)
-                                        If l_BaseCompressor.CompressorStage.ContainsKey(-2) Then
-                                            If CType(l_BaseCompressor.CompressorStage.Item(-2), CompressorStage).CoolingSystemName = l_CoolingSystemName Then
+                                        If l_BaseCompressor.CompressorStage.ContainsKey(OILCOOLER_INDEX) Then
+                                            If CType(l_BaseCompressor.CompressorStage.Item(OILCOOLER_INDEX), CompressorStage).CoolingSystemName = l_CoolingSystemName Then
                                                 l_CoolingSystemFound = True
                                             End If
                                         End If

@@ -74,8 +74,8 @@ Partial Public Class CompressionResultsBuilder
                     Dim bfound As Boolean = False
                     ' Compressors without a stage -2 entry are skipped, so the indexer on the next
                     ' line is only reached when the key exists.
-                    If baseComp.CompressorStage.ContainsKey(-2) Then
-                        If baseComp.CompressorStage(-2).CoolingSystemName = CstmName Then
+                    If baseComp.CompressorStage.ContainsKey(OILCOOLER_INDEX) Then
+                        If baseComp.CompressorStage(OILCOOLER_INDEX).CoolingSystemName = CstmName Then
                             lineController = New MeasureLineNode("Volumetric flow (liquid)")
                             lineParent.Nodes.Add(lineController)
                             lineController.Topic = baseComp.Name
@@ -90,8 +90,8 @@ Partial Public Class CompressionResultsBuilder
                                 ' test is False and bfound stays False.
                                 If TypeOf (propEquip) Is Compressor Then
                                     Dim propComp As Compressor = CType(propEquip, Compressor)
-                                    If propComp.CompressorStage.ContainsKey(-2) Then
-                                        If propComp.CompressorStage(-2).CoolingSystemName = CstmName Then
+                                    If propComp.CompressorStage.ContainsKey(OILCOOLER_INDEX) Then
+                                        If propComp.CompressorStage(OILCOOLER_INDEX).CoolingSystemName = CstmName Then
                                             lineController.Proposed = New VolumeFlowLiquid(propComp.CompressorResults.OilFlowRate)
                                             bfound = True
                                         End If
@@ -120,15 +120,15 @@ Partial Public Class CompressionResultsBuilder
                 If TypeOf (proposedEquipment) Is Compressor Then
                     Dim propComp As Compressor = CType(proposedEquipment, Compressor)
                     Dim bfound As Boolean = False
-                    If propComp.CompressorStage.ContainsKey(-2) Then
-                        If propComp.CompressorStage(-2).CoolingSystemName = CstmName Then
+                    If propComp.CompressorStage.ContainsKey(OILCOOLER_INDEX) Then
+                        If propComp.CompressorStage(OILCOOLER_INDEX).CoolingSystemName = CstmName Then
                             ' The match is by name, as in the first pass, so a renamed compressor
                             ' appears once as removed and once as added.
                             Dim baseEquipmentItem As BaseEquipment = mobjControllerTunnel.ModelBase.Equipments.Find(propComp.Name)
                             If TypeOf (baseEquipmentItem) Is Compressor Then
                                 Dim baseComp As Compressor = CType(baseEquipmentItem, Compressor)
-                                If baseComp.CompressorStage.ContainsKey(-2) Then
-                                    If baseComp.CompressorStage(-2).CoolingSystemName = CstmName Then
+                                If baseComp.CompressorStage.ContainsKey(OILCOOLER_INDEX) Then
+                                    If baseComp.CompressorStage(OILCOOLER_INDEX).CoolingSystemName = CstmName Then
                                         bfound = True
 
                                     End If

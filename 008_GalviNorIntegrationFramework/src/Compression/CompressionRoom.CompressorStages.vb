@@ -46,7 +46,7 @@ Namespace Compression
         Case CompressorType.ScrewOilInjected
           ' The -2 entry exists only for oil-injected screw compressors and starts water cooled;
           ' other types lose it.
-          If Not Compressor.CompressorStage.ContainsKey(-2) Then
+          If Not Compressor.CompressorStage.ContainsKey(OILCOOLER_INDEX) Then
             Dim stage As New CompressorStage()
             stage.CoolingSystemName = ""
             stage.Name = MyBase.Name
@@ -55,7 +55,7 @@ Namespace Compression
             Compressor.CompressorStage.Add(-2, stage)
           End If
         Case Else
-          If Compressor.CompressorStage.ContainsKey(-2) Then
+          If Compressor.CompressorStage.ContainsKey(OILCOOLER_INDEX) Then
             Compressor.CompressorStage.Remove(-2)
           End If
       End Select
@@ -117,11 +117,11 @@ Namespace Compression
       Next
 
       'AFTERCOOLER
-      If Compressor.CompressorStage.ContainsKey(-1) Then
+      If Compressor.CompressorStage.ContainsKey(AFTERCOOLER_INDEX) Then
         Dim CpStage As CompressorStage = CompressorStageWithCFM(Compressor, -1, Pout, Pin)
         If CpStage IsNot Nothing Then
           CpStage.Name = String.Concat(Compressor.Name, " (Aftercooler)")
-          Compressor.CompressorStage(-1) = CpStage
+          Compressor.CompressorStage(AFTERCOOLER_INDEX) = CpStage
         End If
 
 
@@ -129,11 +129,11 @@ Namespace Compression
 
       ' The oil cooler gets only its name and cooling flow; no thermodynamic calculation runs for
       ' key -2.
-      If Compressor.CompressorStage.ContainsKey(-2) Then
-        Dim cp As CompressorStage = Compressor.CompressorStage(-2)
+      If Compressor.CompressorStage.ContainsKey(OILCOOLER_INDEX) Then
+        Dim cp As CompressorStage = Compressor.CompressorStage(OILCOOLER_INDEX)
         cp.Name = String.Concat(Compressor.Name, ResourcesUtil.GetString(910))
         cp.CoolingWaterAirFlowRate = New MassFlow(Me.CoolingWaterOrAirOilcoolerFlowRate(Compressor), MassFlow.Unit.KiloPerMinute)
-        Compressor.CompressorStage(-2) = cp
+        Compressor.CompressorStage(OILCOOLER_INDEX) = cp
       End If
 
 

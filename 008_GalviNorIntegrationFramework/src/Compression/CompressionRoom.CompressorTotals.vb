@@ -257,7 +257,7 @@ Namespace Compression
                     ' Ambient Celsius + 273.15 gives Kelvin. Results are in metric units, and 0 is
                     ' returned when neither first-stage key 1 nor -1 exists.
                     Return AirFlowAverageLoad([Compressor], TryParse([Compressor].AmbientAirTemperature.Value(Temperature.Unit.Celsius)) + Zero_Celcius, Units.enumUnit.SI)
-                ElseIf ([Compressor].CompressorStage.ContainsKey(-1)) Then
+                ElseIf ([Compressor].CompressorStage.ContainsKey(AFTERCOOLER_INDEX)) Then
                     Return AirFlowAverageLoad([Compressor], TryParse([Compressor].AmbientAirTemperature.Value(Temperature.Unit.Celsius)) + Zero_Celcius, Units.enumUnit.SI)
                 Else
                     Return 0
@@ -276,7 +276,7 @@ Namespace Compression
                 ' Delivery is read in kg/s. It is 0 when no first stage is keyed 1 or -1.
                 If ([Compressor].CompressorStage.ContainsKey(1)) Then
                     Return compressorCapacity.Value(CType(Units.AbstractVolumeFlow.Unit.KiloPerSecond, GalviNor.Units.AMeasure.Unit))
-                ElseIf ([Compressor].CompressorStage.ContainsKey(-1)) Then
+                ElseIf ([Compressor].CompressorStage.ContainsKey(AFTERCOOLER_INDEX)) Then
                     Return compressorCapacity.Value(CType(Units.AbstractVolumeFlow.Unit.KiloPerSecond, GalviNor.Units.AMeasure.Unit))
                 Else
                     Return 0
@@ -322,10 +322,10 @@ Namespace Compression
                 ' ones under key 1. If the matching key is absent, the reference Tin stays 0, the
                 ' Decimal division throws, and the catch returns -1.
                 If ([Compressor].NbOfStage = 1) Then
-                    If ([Compressor].CompressorStage.ContainsKey(-1)) Then 'Always get first stage in case of 1 stage compressor
+                    If ([Compressor].CompressorStage.ContainsKey(AFTERCOOLER_INDEX)) Then 'Always get first stage in case of 1 stage compressor
 
-                        CompressorPinRef = [Compressor].CompressorStage(-1).Pin
-                        CompressorTinRef = [Compressor].CompressorStage(-1).Tin
+                        CompressorPinRef = [Compressor].CompressorStage(AFTERCOOLER_INDEX).Pin
+                        CompressorTinRef = [Compressor].CompressorStage(AFTERCOOLER_INDEX).Tin
                     End If
                 Else
                     If ([Compressor].CompressorStage.ContainsKey(1)) Then 'Always get first stage
@@ -370,8 +370,8 @@ Namespace Compression
                 Dim TinRef As Decimal = 0
 
                 If ([Compressor].NbOfStage = 1) Then
-                    If ([Compressor].CompressorStage.ContainsKey(-1)) Then 'Always get first stage in case of 1 stage compressor
-                        TinRef = [Compressor].CompressorStage(-1).Tin
+                    If ([Compressor].CompressorStage.ContainsKey(AFTERCOOLER_INDEX)) Then 'Always get first stage in case of 1 stage compressor
+                        TinRef = [Compressor].CompressorStage(AFTERCOOLER_INDEX).Tin
                     End If
                 Else
                     If ([Compressor].CompressorStage.ContainsKey(1)) Then 'Always get first stage

@@ -258,8 +258,8 @@ Namespace Compression
                                             CompressedAir_Energy_Ex = 0
                                         End If
 
-                                        HR_TempLimit = Compressor.CompressorStage(-2).ToutCoolingStage.Value(Temperature.Unit.Celsius)
-                                        HR_TempMaxLimit = (CompressedAir_Energy_Ex / (Compressor.CompressorStage(-2).ToutCoolingStage.Value(Temperature.Unit.Celsius) - HR_ToutWater.Value())) / Stream.Substance.Cp.Value(SpecificHeat.Unit.KiloJoulePerKilogramCelsius)
+                                        HR_TempLimit = Compressor.CompressorStage(OILCOOLER_INDEX).ToutCoolingStage.Value(Temperature.Unit.Celsius)
+                                        HR_TempMaxLimit = (CompressedAir_Energy_Ex / (Compressor.CompressorStage(OILCOOLER_INDEX).ToutCoolingStage.Value(Temperature.Unit.Celsius) - HR_ToutWater.Value())) / Stream.Substance.Cp.Value(SpecificHeat.Unit.KiloJoulePerKilogramCelsius)
 
                                         Total_LMTD += CalculateLMTD(Compressor, BaseEquipmentType.OILCOOLERCOMPRESSEDAIR, -2).Value(DeltaTemperature.Unit.Celsius) * Compressor.CompressorResults.EnergyAvailableInOil.Value(HeatLoad.Unit.KiloWatt)
                                         Total_Energy_Recovered += Compressor.CompressorResults.EnergyAvailableInOil.Value(HeatLoad.Unit.KiloWatt)

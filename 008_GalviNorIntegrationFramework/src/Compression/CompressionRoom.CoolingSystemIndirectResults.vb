@@ -121,11 +121,11 @@ Namespace Compression
                                 ' Key -1 is the stage looked up for an aftercooler entry. Key -2
                                 ' is used for an oilcooler, and an intercooler uses the item's own
                                 ' stage index.
-                                If compressor.CompressorStage.ContainsKey(-1) Then
+                                If compressor.CompressorStage.ContainsKey(AFTERCOOLER_INDEX) Then
                                     If Not UnitUtil.IsValidNumber(Results.CoolingWaterAirFlowRate) Then Results.CoolingWaterAirFlowRate = New MassFlow(0D, MassFlow.Unit.KiloPerMinute)
-                                    Results.CoolingWaterAirFlowRate = Results.CoolingWaterAirFlowRate.Add(compressor.CompressorStage(-1).CoolingWaterAirFlowRate)
+                                    Results.CoolingWaterAirFlowRate = Results.CoolingWaterAirFlowRate.Add(compressor.CompressorStage(AFTERCOOLER_INDEX).CoolingWaterAirFlowRate)
                                     If Not UnitUtil.IsValidNumber(Results.CoolingWaterAirFlowRateInAftercooler) Then Results.CoolingWaterAirFlowRateInAftercooler = New MassFlow(0D, MassFlow.Unit.KiloPerMinute)
-                                    Results.CoolingWaterAirFlowRateInAftercooler = Results.CoolingWaterAirFlowRateInAftercooler.Add(compressor.CompressorStage(-1).CoolingWaterAirFlowRate)
+                                    Results.CoolingWaterAirFlowRateInAftercooler = Results.CoolingWaterAirFlowRateInAftercooler.Add(compressor.CompressorStage(AFTERCOOLER_INDEX).CoolingWaterAirFlowRate)
                                 End If
                             End If
                         Case BaseEquipmentType.INTERCOOLER
@@ -143,11 +143,11 @@ Namespace Compression
                             eq = marrEquipments.Find(item.Name)
                             If TypeOf eq Is Compressor Then
                                 compressor = DirectCast(eq, Compressor)
-                                If compressor.CompressorStage.ContainsKey(-2) Then
+                                If compressor.CompressorStage.ContainsKey(OILCOOLER_INDEX) Then
                                     If Not UnitUtil.IsValidNumber(Results.CoolingWaterAirFlowRate) Then Results.CoolingWaterAirFlowRate = New MassFlow(0D, MassFlow.Unit.KiloPerMinute)
-                                    Results.CoolingWaterAirFlowRate = Results.CoolingWaterAirFlowRate.Add(compressor.CompressorStage(-2).CoolingWaterAirFlowRate)
+                                    Results.CoolingWaterAirFlowRate = Results.CoolingWaterAirFlowRate.Add(compressor.CompressorStage(OILCOOLER_INDEX).CoolingWaterAirFlowRate)
                                     If Not UnitUtil.IsValidNumber(Results.CoolingWaterAirFlowRateInOilcooler) Then Results.CoolingWaterAirFlowRateInOilcooler = New MassFlow(0D, MassFlow.Unit.KiloPerMinute)
-                                    Results.CoolingWaterAirFlowRateInOilcooler = Results.CoolingWaterAirFlowRateInOilcooler.Add(compressor.CompressorStage(-2).CoolingWaterAirFlowRate)
+                                    Results.CoolingWaterAirFlowRateInOilcooler = Results.CoolingWaterAirFlowRateInOilcooler.Add(compressor.CompressorStage(OILCOOLER_INDEX).CoolingWaterAirFlowRate)
                                 End If
                             End If
                         ' A centralized aftercooler adds its own flow to the aftercooler total,

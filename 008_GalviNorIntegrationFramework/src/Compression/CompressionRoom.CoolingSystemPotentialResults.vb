@@ -74,7 +74,7 @@ Namespace Compression
                         ' back on the compressor object. This method therefore changes the
                         ' compressors as well as Results.
                         Compressor.CompressorResults = CalculateCompressor(Compressor.Name)
-                        If Compressor.CompressorResults.CompressorStage.ContainsKey(-1) AndAlso Compressor.CompressorResults.CompressorStage.Item(-1).CoolingSystemName = CoolingSystem.Name Then
+                        If Compressor.CompressorResults.CompressorStage.ContainsKey(AFTERCOOLER_INDEX) AndAlso Compressor.CompressorResults.CompressorStage.Item(AFTERCOOLER_INDEX).CoolingSystemName = CoolingSystem.Name Then
                             ' One invalid compressor linked to this system marks the whole cooling
                             ' system invalid. The method then returns empty results instead of
                             ' partial sums. Results filled so far stay in the caller's variable,
@@ -83,38 +83,38 @@ Namespace Compression
                                 CoolingSystem.IsValid = False
                                 Return New CoolingSystemResults(Nothing)
                             End If
-                            If Compressor.CompressorStage.ContainsKey(-1) Then
+                            If Compressor.CompressorStage.ContainsKey(AFTERCOOLER_INDEX) Then
                                 ' Centralized-cooled aftercooler stages are skipped here.
                                 ' CentralizedAftercooler items linked to this system are summed in
                                 ' the next loop instead.
-                                If Compressor.CompressorStage.Item(-1).CoolingType <> BaseFramework.Parser.enumCoolingType.Centralized Then
-                                    Results.AddStructEquipmentItem(Compressor.Name, Compressor.CompressorStage.Item(-1).ToutCoolingStage.Value(Temperature.Unit.Kelvin), BaseEquipmentType.AFTERCOOLER, -1)
-                                    Results.CoolingType = Compressor.CompressorStage.Item(-1).CoolingType
+                                If Compressor.CompressorStage.Item(AFTERCOOLER_INDEX).CoolingType <> BaseFramework.Parser.enumCoolingType.Centralized Then
+                                    Results.AddStructEquipmentItem(Compressor.Name, Compressor.CompressorStage.Item(AFTERCOOLER_INDEX).ToutCoolingStage.Value(Temperature.Unit.Kelvin), BaseEquipmentType.AFTERCOOLER, -1)
+                                    Results.CoolingType = Compressor.CompressorStage.Item(AFTERCOOLER_INDEX).CoolingType
 
-                                    If IsValidNumber(Compressor.CompressorStage.Item(-1).CoolingWaterAirFlowRate) Then
+                                    If IsValidNumber(Compressor.CompressorStage.Item(AFTERCOOLER_INDEX).CoolingWaterAirFlowRate) Then
                                         ' Only a valid coolant flow replaces the MaxValue marker
                                         ' with 0 kg/min. The flow total therefore stays at the
                                         ' marker while no linked stage reports a flow.
                                         If Not IsValidNumber(Results.CoolingWaterAirFlowRateInAftercooler) Then Results.CoolingWaterAirFlowRateInAftercooler = New MassFlow(0, MassFlow.Unit.KiloPerMinute)
-                                        Results.CoolingWaterAirFlowRateInAftercooler = Results.CoolingWaterAirFlowRateInAftercooler.Add(Compressor.CompressorStage.Item(-1).CoolingWaterAirFlowRate)
+                                        Results.CoolingWaterAirFlowRateInAftercooler = Results.CoolingWaterAirFlowRateInAftercooler.Add(Compressor.CompressorStage.Item(AFTERCOOLER_INDEX).CoolingWaterAirFlowRate)
                                     End If
 
                                     If Results.EnergyAvailableInAftercooler.Equals(Decimal.MaxValue) Then
                                         Results.EnergyAvailableInAftercooler = New HeatLoad(0, HeatLoad.Unit.KiloWatt)
                                     End If
-                                    Results.EnergyAvailableInAftercooler = Results.EnergyAvailableInAftercooler.Add(Compressor.CompressorStage.Item(-1).QAirAverageLoad)
+                                    Results.EnergyAvailableInAftercooler = Results.EnergyAvailableInAftercooler.Add(Compressor.CompressorStage.Item(AFTERCOOLER_INDEX).QAirAverageLoad)
 
                                     'aftercooler
                                     If Compressor.Type_Compressor = BaseFramework.Parser.CompressorType.ScrewOilInjected Then
                                         CompressedAirMultTairSum += Compressor.CompressorDischargeTemperature.Value(Temperature.Unit.Kelvin) * Compressor.CompressorResults.AirDelivery.Value(MassFlow.Unit.KiloPerSecond) 'kg/s * K = kg*K/s
                                     Else
-                                        CompressedAirMultTairSum += Compressor.CompressorStage.Item(-1).ToutPartLoad.Value(Temperature.Unit.Kelvin) * Compressor.CompressorResults.AirDelivery.Value(MassFlow.Unit.KiloPerSecond) 'kg/s * K = kg*K/s
+                                        CompressedAirMultTairSum += Compressor.CompressorStage.Item(AFTERCOOLER_INDEX).ToutPartLoad.Value(Temperature.Unit.Kelvin) * Compressor.CompressorResults.AirDelivery.Value(MassFlow.Unit.KiloPerSecond) 'kg/s * K = kg*K/s
                                     End If
                                     CompressedAirMultAirMassSum += Compressor.CompressorResults.AirDelivery.Value(MassFlow.Unit.KiloPerSecond) * (Compressor.TemperatureAfterAftercooler.Value(Temperature.Unit.Celsius) + Zero_Celcius) 'kg/s * K
-                                    FinalEnergyAvailable += Compressor.CompressorStage.Item(-1).QAirAverageLoad.Value(HeatLoad.Unit.KiloWatt)
+                                    FinalEnergyAvailable += Compressor.CompressorStage.Item(AFTERCOOLER_INDEX).QAirAverageLoad.Value(HeatLoad.Unit.KiloWatt)
                                     FinalAirMassFlowIntercoolerSum += Compressor.CompressorResults.AirDelivery.Value(MassFlow.Unit.KiloPerSecond)
-                                    AftercoolerFinalTcwaMultMassSum += CoolingSystem.CoolingWaterAirTemp.Value(Temperature.Unit.Celsius) * Compressor.CompressorStage.Item(-1).CoolingWaterAirFlowRate.Value(MassFlow.Unit.KiloPerMinute)
-                                    AftercoolerInitialTcwaMultMassSum += (Compressor.CompressorStage.Item(-1).ToutCoolingStage.Value(Temperature.Unit.Celsius) + Zero_Celcius) * Compressor.CompressorStage.Item(-1).CoolingWaterAirFlowRate.Value(MassFlow.Unit.KiloPerMinute)
+                                    AftercoolerFinalTcwaMultMassSum += CoolingSystem.CoolingWaterAirTemp.Value(Temperature.Unit.Celsius) * Compressor.CompressorStage.Item(AFTERCOOLER_INDEX).CoolingWaterAirFlowRate.Value(MassFlow.Unit.KiloPerMinute)
+                                    AftercoolerInitialTcwaMultMassSum += (Compressor.CompressorStage.Item(AFTERCOOLER_INDEX).ToutCoolingStage.Value(Temperature.Unit.Celsius) + Zero_Celcius) * Compressor.CompressorStage.Item(AFTERCOOLER_INDEX).CoolingWaterAirFlowRate.Value(MassFlow.Unit.KiloPerMinute)
                                 End If
                             End If
                         End If
@@ -324,21 +324,21 @@ Namespace Compression
                         Dim Compressor As Compressor = DirectCast(be, Compressor)
 
                         Compressor.CompressorResults = CalculateCompressor(Compressor.Name)
-                        If Compressor.CompressorStage.ContainsKey(-2) Then
-                            If Compressor.CompressorStage.Item(-2).CoolingSystemName = CoolingSystem.Name Then
+                        If Compressor.CompressorStage.ContainsKey(OILCOOLER_INDEX) Then
+                            If Compressor.CompressorStage.Item(OILCOOLER_INDEX).CoolingSystemName = CoolingSystem.Name Then
                                 If Compressor.IsValid = False Then
                                     CoolingSystem.IsValid = False
                                     Return New CoolingSystemResults(Nothing)
                                 End If
-                                Results.AddStructEquipmentItem(Compressor.Name, Compressor.CompressorStage.Item(-2).ToutCoolingStage.Value(Temperature.Unit.Celsius), BaseEquipmentType.OILCOOLERCOMPRESSEDAIR, -2)
-                                Results.CoolingType = Compressor.CompressorStage.Item(-2).CoolingType
+                                Results.AddStructEquipmentItem(Compressor.Name, Compressor.CompressorStage.Item(OILCOOLER_INDEX).ToutCoolingStage.Value(Temperature.Unit.Celsius), BaseEquipmentType.OILCOOLERCOMPRESSEDAIR, -2)
+                                Results.CoolingType = Compressor.CompressorStage.Item(OILCOOLER_INDEX).CoolingType
 
                                 If Results.EnergyAvailableInOilcooler.Equals(Decimal.MaxValue) Then
                                     Results.EnergyAvailableInOilcooler = New HeatLoad(0, HeatLoad.Unit.KiloWatt)
                                 End If
                                 Results.EnergyAvailableInOilcooler = Results.EnergyAvailableInOilcooler.Add(Compressor.CompressorResults.EnergyAvailableInOil)
 
-                                AftercoolerInitialTcwaMultMassSum += (Compressor.CompressorStage.Item(-2).ToutCoolingStage.Value(Temperature.Unit.Kelvin) * Compressor.CompressorStage.Item(-2).CoolingWaterAirFlowRate.Value(MassFlow.Unit.KiloPerMinute))
+                                AftercoolerInitialTcwaMultMassSum += (Compressor.CompressorStage.Item(OILCOOLER_INDEX).ToutCoolingStage.Value(Temperature.Unit.Kelvin) * Compressor.CompressorStage.Item(OILCOOLER_INDEX).CoolingWaterAirFlowRate.Value(MassFlow.Unit.KiloPerMinute))
                                 ' Oil temperatures are weighted by volumetric oil flow in US
                                 ' gal/min, not by mass. With 4 gpm at 80 °C and 6 gpm at 90 °C,
                                 ' the sum is 320 + 540 = 860. Dividing by 10 gives 86 °C.
@@ -353,9 +353,9 @@ Namespace Compression
                                 If Results.OilFlowRate.Equals(Decimal.MaxValue) = True Then Results.OilFlowRate = New VolumeFlowLiquid(0, Density.OilDensity, VolumeFlowLiquid.Unit.USGallonPerMinute)
                                 Results.OilFlowRate = New VolumeFlowLiquid(Results.OilFlowRate.Value(VolumeFlowLiquid.Unit.USGallonPerMinute) + Compressor.CompressorResults.OilFlowRate.Value(VolumeFlowLiquid.Unit.USGallonPerMinute), Density.OilDensity, VolumeFlowLiquid.Unit.USGallonPerMinute)
                                 If Not IsValidNumber(Results.CoolingWaterAirFlowRateInOilcooler) Then Results.CoolingWaterAirFlowRateInOilcooler = New MassFlow(0, MassFlow.Unit.KiloPerMinute)
-                                Results.CoolingWaterAirFlowRateInOilcooler = Results.CoolingWaterAirFlowRateInOilcooler.Add(Compressor.CompressorStage.Item(-2).CoolingWaterAirFlowRate)
+                                Results.CoolingWaterAirFlowRateInOilcooler = Results.CoolingWaterAirFlowRateInOilcooler.Add(Compressor.CompressorStage.Item(OILCOOLER_INDEX).CoolingWaterAirFlowRate)
 
-                                AftercoolerFinalTcwaMultMassSum += CoolingSystem.CoolingWaterAirTemp.Value(Temperature.Unit.Celsius) * Compressor.CompressorStage.Item(-2).CoolingWaterAirFlowRate.Value(MassFlow.Unit.KiloPerMinute)
+                                AftercoolerFinalTcwaMultMassSum += CoolingSystem.CoolingWaterAirTemp.Value(Temperature.Unit.Celsius) * Compressor.CompressorStage.Item(OILCOOLER_INDEX).CoolingWaterAirFlowRate.Value(MassFlow.Unit.KiloPerMinute)
 
                             End If
                         End If

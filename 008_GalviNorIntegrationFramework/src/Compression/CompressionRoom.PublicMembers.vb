@@ -39,25 +39,25 @@ Namespace Compression
             Select Case StageType
                 Case BaseEquipmentType.AFTERCOOLER
                     'For Aftercooler LMTD just replace the delta with inlet and outlet temperature of streams
-                    If Not Compressor.CompressorStage.ContainsKey(-1) Then
+                    If Not Compressor.CompressorStage.ContainsKey(AFTERCOOLER_INDEX) Then
                         Return New DeltaTemperature(Decimal.MaxValue)
                     End If
-                    pdblWaterTin = Compressor.CompressorStage(-1).TinCoolingStage
-                    Return New DeltaTemperature(CalculateLMTD(Compressor.CompressorStage(-1).Tin, Compressor.TemperatureAfterAftercooler.Value(Units.Temperature.Unit.Celsius),
+                    pdblWaterTin = Compressor.CompressorStage(AFTERCOOLER_INDEX).TinCoolingStage
+                    Return New DeltaTemperature(CalculateLMTD(Compressor.CompressorStage(AFTERCOOLER_INDEX).Tin, Compressor.TemperatureAfterAftercooler.Value(Units.Temperature.Unit.Celsius),
                                                               pdblWaterTin,
-                                                              Compressor.CompressorStage(-1).ToutCoolingStage.Value(Units.Temperature.Unit.Celsius)),
+                                                              Compressor.CompressorStage(AFTERCOOLER_INDEX).ToutCoolingStage.Value(Units.Temperature.Unit.Celsius)),
                                                 Units.DeltaTemperature.Unit.Celsius)
 
                 ' The hot side runs from the compressor discharge temperature down to the oil
                 ' return temperature. The cooling outlet is read from stage -2.
                 Case BaseEquipmentType.OILCOOLERCOMPRESSEDAIR
-                    If Not Compressor.CompressorStage.ContainsKey(-2) Then
+                    If Not Compressor.CompressorStage.ContainsKey(OILCOOLER_INDEX) Then
                         Return New DeltaTemperature(Decimal.MaxValue)
                     End If
-                    pdblWaterTin = Compressor.CompressorStage(-2).TinCoolingStage
+                    pdblWaterTin = Compressor.CompressorStage(OILCOOLER_INDEX).TinCoolingStage
                     Return New DeltaTemperature(CalculateLMTD(Compressor.CompressorDischargeTemperature.Value(Units.Temperature.Unit.Celsius), Compressor.OilReturnTemperature.Value(Units.Temperature.Unit.Celsius),
                                                               pdblWaterTin,
-                                                              Compressor.CompressorStage(-2).ToutCoolingStage.Value(Units.Temperature.Unit.Celsius)),
+                                                              Compressor.CompressorStage(OILCOOLER_INDEX).ToutCoolingStage.Value(Units.Temperature.Unit.Celsius)),
                                                 Units.DeltaTemperature.Unit.Celsius)
 
                 Case BaseEquipmentType.INTERCOOLER

@@ -67,18 +67,18 @@ Namespace Compression
 
                             ' Only compressors that have a stage under key -1 add to the
                             ' aftercooler totals.
-                            If Compressor.CompressorStage.ContainsKey(-1) Then
+                            If Compressor.CompressorStage.ContainsKey(AFTERCOOLER_INDEX) Then
 
-                                CentralizedAftercoolerResults.EnergyAvailableInAir = CentralizedAftercoolerResults.EnergyAvailableInAir.Add(Compressor.CompressorStage(-1).QAirAverageLoad)
+                                CentralizedAftercoolerResults.EnergyAvailableInAir = CentralizedAftercoolerResults.EnergyAvailableInAir.Add(Compressor.CompressorStage(AFTERCOOLER_INDEX).QAirAverageLoad)
                                 CentralizedAftercoolerResults.CompressedAirFlowRate += Compressor.CompressorResults.AirDelivery.Value(MassFlow.Unit.KiloPerSecond)
 
-                                SumToutCpQAir += (Compressor.CompressorStage(-1).ToutFullLoad - Zero_Celcius) *
-                                    Compressor.CompressorStage(-1).QAirAverageLoad.Value(HeatLoad.Unit.KiloWatt)
-                                SumQAir += Compressor.CompressorStage(-1).QAirAverageLoad.Value(HeatLoad.Unit.KiloWatt)
+                                SumToutCpQAir += (Compressor.CompressorStage(AFTERCOOLER_INDEX).ToutFullLoad - Zero_Celcius) *
+                                    Compressor.CompressorStage(AFTERCOOLER_INDEX).QAirAverageLoad.Value(HeatLoad.Unit.KiloWatt)
+                                SumQAir += Compressor.CompressorStage(AFTERCOOLER_INDEX).QAirAverageLoad.Value(HeatLoad.Unit.KiloWatt)
                                 ' The outlet temperature is weighted by the same heat loads, so
                                 ' SumQAir is the denominator for both averages.
                                 SumCpDeltaT += Compressor.TemperatureAfterIntercoolers.Value(Temperature.Unit.Celsius) *
-                                    Compressor.CompressorStage(-1).QAirAverageLoad.Value(HeatLoad.Unit.KiloWatt)
+                                    Compressor.CompressorStage(AFTERCOOLER_INDEX).QAirAverageLoad.Value(HeatLoad.Unit.KiloWatt)
                             End If
                         End If
                     End If

@@ -84,9 +84,9 @@ Namespace Compression
 		Private Function IsAftercoolerLinkWith(ByRef Compressor As Compressor, ByVal Name As String) As Boolean
 			Try
 				If Compressor.CompressorStage Is Nothing Then Return False
-				If Not Compressor.CompressorStage.ContainsKey(-1) Then Return False
-				If IsNullOrEmptyString(Compressor.CompressorStage(-1).CoolingSystemName) Then Return False
-				If Compressor.CompressorStage(-1).CoolingSystemName <> Name Then Return False
+				If Not Compressor.CompressorStage.ContainsKey(AFTERCOOLER_INDEX) Then Return False
+				If IsNullOrEmptyString(Compressor.CompressorStage(AFTERCOOLER_INDEX).CoolingSystemName) Then Return False
+				If Compressor.CompressorStage(AFTERCOOLER_INDEX).CoolingSystemName <> Name Then Return False
 
 				Return True
 
@@ -100,9 +100,9 @@ Namespace Compression
 		Private Function IsOilcoolerLinkWith(ByRef Compressor As Compressor, ByVal Name As String) As Boolean
 			Try
 				If Compressor.CompressorStage Is Nothing Then Return False
-				If Not Compressor.CompressorStage.ContainsKey(-2) Then Return False
-				If IsNullOrEmptyString(Compressor.CompressorStage(-2).CoolingSystemName) Then Return False
-				If Compressor.CompressorStage(-2).CoolingSystemName <> Name Then Return False
+				If Not Compressor.CompressorStage.ContainsKey(OILCOOLER_INDEX) Then Return False
+				If IsNullOrEmptyString(Compressor.CompressorStage(OILCOOLER_INDEX).CoolingSystemName) Then Return False
+				If Compressor.CompressorStage(OILCOOLER_INDEX).CoolingSystemName <> Name Then Return False
 
 				Return True
 
@@ -115,14 +115,14 @@ Namespace Compression
 
 		Private Function MinTemperatureAfterAftercooler(ByRef Compressor As Compressor) As Decimal
 
-			If Not Compressor.CompressorStage.ContainsKey(-1) Then
+			If Not Compressor.CompressorStage.ContainsKey(AFTERCOOLER_INDEX) Then
 				Return Compressor.TemperatureAfterAftercooler.Value(Temperature.Unit.Celsius)
-			ElseIf IsNullOrEmptyString(Compressor.CompressorStage(-1).CoolingSystemName) Then
+			ElseIf IsNullOrEmptyString(Compressor.CompressorStage(AFTERCOOLER_INDEX).CoolingSystemName) Then
 				Return Compressor.TemperatureAfterAftercooler.Value(Temperature.Unit.Celsius)
 			Else
 				' A linked cooling system's inlet stream temperature takes precedence over the
 				' compressor setting, but only when it is valid.
-				Dim Tin As Decimal = GetCoolingSystemTinStream(Compressor.CompressorStage(-1).CoolingSystemName)
+				Dim Tin As Decimal = GetCoolingSystemTinStream(Compressor.CompressorStage(AFTERCOOLER_INDEX).CoolingSystemName)
 				If Not IsValidNumber(Tin) Then
 					Return Compressor.TemperatureAfterAftercooler.Value(Temperature.Unit.Celsius)
 				Else
@@ -163,12 +163,12 @@ Namespace Compression
 
 		Private Function MinTemperatureOilReturn(ByRef Compressor As Compressor) As Decimal
 
-			If Not Compressor.CompressorStage.ContainsKey(-2) Then
+			If Not Compressor.CompressorStage.ContainsKey(OILCOOLER_INDEX) Then
 				Return Compressor.OilReturnTemperature.Value(Temperature.Unit.Celsius)
-			ElseIf IsNullOrEmptyString(Compressor.CompressorStage(-2).CoolingSystemName) Then
+			ElseIf IsNullOrEmptyString(Compressor.CompressorStage(OILCOOLER_INDEX).CoolingSystemName) Then
 				Return Compressor.OilReturnTemperature.Value(Temperature.Unit.Celsius)
 			Else
-				Dim Tin As Decimal = GetCoolingSystemTinStream(Compressor.CompressorStage(-2).CoolingSystemName)
+				Dim Tin As Decimal = GetCoolingSystemTinStream(Compressor.CompressorStage(OILCOOLER_INDEX).CoolingSystemName)
 				If Not IsValidNumber(Tin) Then
 					Return Compressor.OilReturnTemperature.Value(Temperature.Unit.Celsius)
 				Else
@@ -386,9 +386,9 @@ Namespace Compression
 		Private Function AftercoolerStageTout(ByRef Compressor As Compressor) As Temperature
 			If Compressor Is Nothing Then Return New Temperature(Decimal.MaxValue)
 
-			If Not Compressor.CompressorStage.ContainsKey(-1) Then Return New Temperature(Decimal.MaxValue)
+			If Not Compressor.CompressorStage.ContainsKey(AFTERCOOLER_INDEX) Then Return New Temperature(Decimal.MaxValue)
 
-			Return Compressor.CompressorStage(-1).ToutPartLoad
+			Return Compressor.CompressorStage(AFTERCOOLER_INDEX).ToutPartLoad
 
 		End Function
 

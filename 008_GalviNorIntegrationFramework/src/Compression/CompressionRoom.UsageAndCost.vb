@@ -68,14 +68,14 @@ Namespace Compression
                 ' The stage stored under key -2 supplies the oil cooler's cooling type and
                 ' temperatures. If that key is missing, the lookup throws and the method returns
                 ' -1.
-                Select Case Compressor.CompressorStage.Item(-2).CoolingType
+                Select Case Compressor.CompressorStage.Item(OILCOOLER_INDEX).CoolingType
                     Case enumCoolingType.Water
-                        If IsValidDenominator(Compressor.CompressorStage.Item(-2).ToutCoolingStage.Value(Temperature.Unit.Celsius) - Cooling_Temperature(Compressor.CompressorStage.Item(-2))) Then
-                            Return ((QOilTotal(Compressor) / SpecificHeat.GenerateWaterCP().Value(SpecificHeat.Unit.KiloJoulePerKilogramCelsius)) / (Compressor.CompressorStage.Item(-2).ToutCoolingStage.Value(Temperature.Unit.Celsius) - Cooling_Temperature(Compressor.CompressorStage.Item(-2)))) * 60D
+                        If IsValidDenominator(Compressor.CompressorStage.Item(OILCOOLER_INDEX).ToutCoolingStage.Value(Temperature.Unit.Celsius) - Cooling_Temperature(Compressor.CompressorStage.Item(OILCOOLER_INDEX))) Then
+                            Return ((QOilTotal(Compressor) / SpecificHeat.GenerateWaterCP().Value(SpecificHeat.Unit.KiloJoulePerKilogramCelsius)) / (Compressor.CompressorStage.Item(OILCOOLER_INDEX).ToutCoolingStage.Value(Temperature.Unit.Celsius) - Cooling_Temperature(Compressor.CompressorStage.Item(OILCOOLER_INDEX)))) * 60D
                         End If
                     Case enumCoolingType.Air
-                        If IsValidDenominator(Compressor.CompressorStage.Item(-2).ToutCoolingStage.Value(Temperature.Unit.Celsius) - Cooling_Temperature(Compressor.CompressorStage.Item(-2))) Then
-                            Return ((QOilTotal(Compressor) / SpecificHeat.GenerateAirCP().Value(SpecificHeat.Unit.KiloJoulePerKilogramCelsius)) / (Compressor.CompressorStage.Item(-2).ToutCoolingStage.Value(Temperature.Unit.Celsius) - Cooling_Temperature(Compressor.CompressorStage.Item(-2)))) * 60D
+                        If IsValidDenominator(Compressor.CompressorStage.Item(OILCOOLER_INDEX).ToutCoolingStage.Value(Temperature.Unit.Celsius) - Cooling_Temperature(Compressor.CompressorStage.Item(OILCOOLER_INDEX))) Then
+                            Return ((QOilTotal(Compressor) / SpecificHeat.GenerateAirCP().Value(SpecificHeat.Unit.KiloJoulePerKilogramCelsius)) / (Compressor.CompressorStage.Item(OILCOOLER_INDEX).ToutCoolingStage.Value(Temperature.Unit.Celsius) - Cooling_Temperature(Compressor.CompressorStage.Item(OILCOOLER_INDEX)))) * 60D
                         End If
                 End Select
                 ' Returns 0, not -1, for any other cooling type or when the inlet and outlet

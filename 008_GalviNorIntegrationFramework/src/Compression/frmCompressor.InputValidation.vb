@@ -305,7 +305,7 @@ Namespace Compression
                                 ' OK keeps the new compressor type and sets the cooling system
                                 ' name of stage -2 to resource string 903. Any answer other than
                                 ' None or OK keeps the new type and leaves the stage as it was.
-                                mobjBaseEquip.CompressorStage(-2).CoolingSystemName = ResourcesUtil.GetString(903)
+                                mobjBaseEquip.CompressorStage(OILCOOLER_INDEX).CoolingSystemName = ResourcesUtil.GetString(903)
                         End Select
                     End If
                 End If
@@ -328,7 +328,7 @@ Namespace Compression
                                 cboProposedCompressorType.SelectedItem = SavedCompressorType
                                 mboolIsDisplayingInProposed = False
                             Case DialogResult.OK
-                                mobjProposedEquip.CompressorStage(-2).CoolingSystemName = ResourcesUtil.GetString(903)
+                                mobjProposedEquip.CompressorStage(OILCOOLER_INDEX).CoolingSystemName = ResourcesUtil.GetString(903)
                         End Select
                     End If
                 End If

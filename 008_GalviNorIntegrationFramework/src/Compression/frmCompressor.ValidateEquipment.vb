@@ -197,9 +197,9 @@ Partial Public Class frmCompressor
                 mobjBaseEquip.OperatingHours = -1
             End If
 
-            If mobjBaseEquip.CompressorStage.ContainsKey(-1) Then
-                Dim _comprStage As CompressorStage = mobjBaseEquip.CompressorStage(-1)
-                mobjBaseEquip.CompressorStage(-1) = _comprStage
+            If mobjBaseEquip.CompressorStage.ContainsKey(AFTERCOOLER_INDEX) Then
+                Dim _comprStage As CompressorStage = mobjBaseEquip.CompressorStage(AFTERCOOLER_INDEX)
+                mobjBaseEquip.CompressorStage(AFTERCOOLER_INDEX) = _comprStage
             End If
 
         Else
@@ -344,9 +344,9 @@ Partial Public Class frmCompressor
                 mobjProposedEquip.OperatingHours = -1
             End If
 
-            If mobjProposedEquip.CompressorStage.ContainsKey(-1) Then
-                Dim _comprStage As CompressorStage = mobjProposedEquip.CompressorStage(-1)
-                mobjProposedEquip.CompressorStage(-1) = _comprStage
+            If mobjProposedEquip.CompressorStage.ContainsKey(AFTERCOOLER_INDEX) Then
+                Dim _comprStage As CompressorStage = mobjProposedEquip.CompressorStage(AFTERCOOLER_INDEX)
+                mobjProposedEquip.CompressorStage(AFTERCOOLER_INDEX) = _comprStage
             End If
 
         End If
