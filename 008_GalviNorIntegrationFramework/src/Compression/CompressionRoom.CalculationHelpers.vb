@@ -26,7 +26,7 @@ Namespace Compression
             ' stop 20 % give 20 + 42 / 0.48 = 107.5 °C.
             Try
 
-                Dim _V_ = Average_Load(Compressor)
+                Dim AverageLoadPercent = Average_Load(Compressor)
 
                 If Not GalviNor.Units.UnitUtil.AreValidNumbers(New Units.AMeasure() {Tin, Tout, PowerFullLoad, _
                                       PowerPartLoad}) Then
@@ -42,10 +42,10 @@ Namespace Compression
                 ' the blowoff percentage. The result therefore stays at the value for that load
                 ' and does not follow the actual load.
                 If Compressor.Type_Compressor = Parser.CompressorType.Centrifugal And Compressor.ModulationStrategy = ModulationStrategy.InletVane_Blowoff Then
-                    If _V_ >= Compressor.BlowoffLoadPercentage Then 'Take the average of pwr
+                    If AverageLoadPercent >= Compressor.BlowoffLoadPercentage Then 'Take the average of pwr
                         Dim DT_stop = Tin.Value(Temperature.Unit.Celsius) + PowerPartLoad.[Value](CoolingLoad.Unit.KiloWatt) / _
                                        PowerFullLoad.[Value](CoolingLoad.Unit.KiloWatt) * (Tout.Value(Temperature.Unit.Celsius) - Tin.Value( _
-                                       Temperature.Unit.Celsius)) / ((_V_ / 100) * (1 - Compressor.PercentageTimeStop / 100))
+                                       Temperature.Unit.Celsius)) / ((AverageLoadPercent / 100) * (1 - Compressor.PercentageTimeStop / 100))
                         Return New Temperature(DT_stop, Temperature.Unit.Celsius)
                     Else
                         ' This is power at the blowoff percentage, not at the actual load, so it
@@ -61,10 +61,10 @@ Namespace Compression
                 ElseIf Compressor.Type_Compressor = Parser.CompressorType.Centrifugal And Compressor.ModulationStrategy = ModulationStrategy.InletVane_LowUnload Then
                     ' 70 % is the lower limit for centrifugal inlet-vane low-unload. Below it,
                     ' both power and load are fixed at 70.
-                    If _V_ >= 70 Then
+                    If AverageLoadPercent >= 70 Then
                         Dim DT_stop = Tin.Value(Temperature.Unit.Celsius) + PowerPartLoad.[Value](CoolingLoad.Unit.KiloWatt) / _
                                         PowerFullLoad.[Value](CoolingLoad.Unit.KiloWatt) * (Tout.Value(Temperature.Unit.Celsius) - Tin.Value( _
-                                        Temperature.Unit.Celsius)) / ((_V_ / 100) * (1 - Compressor.PercentageTimeStop / 100))
+                                        Temperature.Unit.Celsius)) / ((AverageLoadPercent / 100) * (1 - Compressor.PercentageTimeStop / 100))
                         Return New Temperature(DT_stop, Temperature.Unit.Celsius)
                     Else
                         Dim PowerAtLoad = PowerAverageLoad(Compressor, 70, Tin.Value( _
@@ -77,14 +77,14 @@ Namespace Compression
                     End If
                 ElseIf Compressor.Type_Compressor = Parser.CompressorType.ScrewOilInjected And (Compressor.ModulationStrategy = ModulationStrategy.TurnValve_LowUnload Or _
                                                                                                  Compressor.ModulationStrategy = ModulationStrategy.InletVane_LowUnload) And _
-                    _V_ >= 55 Then
+                    AverageLoadPercent >= 55 Then
                     Dim DT_stop = Tin.Value(Temperature.Unit.Celsius) + PowerPartLoad.[Value](CoolingLoad.Unit.KiloWatt) / _
                                         PowerFullLoad.[Value](CoolingLoad.Unit.KiloWatt) * (Tout.Value(Temperature.Unit.Celsius) - Tin.Value( _
-                                        Temperature.Unit.Celsius)) / ((_V_ / 100) * (1 - Compressor.PercentageTimeStop / 100))
+                                        Temperature.Unit.Celsius)) / ((AverageLoadPercent / 100) * (1 - Compressor.PercentageTimeStop / 100))
                     Return New Temperature(DT_stop, Temperature.Unit.Celsius)
                 ElseIf Compressor.Type_Compressor = Parser.CompressorType.ScrewOilInjected And (Compressor.ModulationStrategy = ModulationStrategy.TurnValve_LowUnload Or _
                                                                                                  Compressor.ModulationStrategy = ModulationStrategy.InletVane_LowUnload) And _
-                    _V_ < 55 Then
+                    AverageLoadPercent < 55 Then
                     ' Power is evaluated at 55 % and divided by 55 %, so all loads under 55 % give
                     ' the same outlet temperature.
                     Dim PowerAtLoad = PowerAverageLoad(Compressor, 55, Tin.Value( _
@@ -94,12 +94,12 @@ Namespace Compression
                             Temperature.Unit.Celsius) - Tin.Value(Temperature.Unit.Celsius)) / ((55D / _
                         100) * (1 - Compressor.PercentageTimeStop / 100))
                     Return New Temperature(DT_stop, Temperature.Unit.Celsius)
-                ElseIf Compressor.Type_Compressor = Parser.CompressorType.ScrewOilFree And Compressor.ModulationStrategy = ModulationStrategy.InletVane_LowUnload And _V_ >= 70 Then
+                ElseIf Compressor.Type_Compressor = Parser.CompressorType.ScrewOilFree And Compressor.ModulationStrategy = ModulationStrategy.InletVane_LowUnload And AverageLoadPercent >= 70 Then
                     Dim DT_stop = Tin.Value(Temperature.Unit.Celsius) + PowerPartLoad.[Value](CoolingLoad.Unit.KiloWatt) / _
                                             PowerFullLoad.[Value](CoolingLoad.Unit.KiloWatt) * (Tout.Value(Temperature.Unit.Celsius) - Tin.Value( _
-                                            Temperature.Unit.Celsius)) / ((_V_ / 100) * (1 - Compressor.PercentageTimeStop / 100))
+                                            Temperature.Unit.Celsius)) / ((AverageLoadPercent / 100) * (1 - Compressor.PercentageTimeStop / 100))
                     Return New Temperature(DT_stop, Temperature.Unit.Celsius)
-                ElseIf Compressor.Type_Compressor = Parser.CompressorType.ScrewOilFree And Compressor.ModulationStrategy = ModulationStrategy.InletVane_LowUnload And _V_ < 70 Then
+                ElseIf Compressor.Type_Compressor = Parser.CompressorType.ScrewOilFree And Compressor.ModulationStrategy = ModulationStrategy.InletVane_LowUnload And AverageLoadPercent < 70 Then
                     Dim PowerAtLoad = PowerAverageLoad(Compressor, 70, Tin.Value( _
                                                           Temperature.Unit.Kelvin), Tout.Value(Temperature.Unit.Kelvin), PressureRatio, StageIndex)
                     If Not UtilModule.AreValidNumbers(PowerAtLoad) Then Return New Temperature
@@ -110,7 +110,7 @@ Namespace Compression
                 Else
                     Dim DT_stop = Tin.Value(Temperature.Unit.Celsius) + PowerPartLoad.[Value](CoolingLoad.Unit.KiloWatt) / _
                                        PowerFullLoad.[Value](CoolingLoad.Unit.KiloWatt) * (Tout.Value(Temperature.Unit.Celsius) - Tin.Value( _
-                                       Temperature.Unit.Celsius)) / ((_V_ / 100) * (1 - Compressor.PercentageTimeStop / 100))
+                                       Temperature.Unit.Celsius)) / ((AverageLoadPercent / 100) * (1 - Compressor.PercentageTimeStop / 100))
                     Return New Temperature(DT_stop, Temperature.Unit.Celsius)
                 End If
             Catch ex As Exception
