@@ -84,9 +84,9 @@ Partial Public Class ucCompressorStage
             ' Results are recalculated from the room model before the stage is looked up. If the
             ' calculated stage list has no entry for StageIndex, the stage stays Nothing and
             ' UpdateControlStatus disables that side.
-            CType(mobjBaseCompressor, Compressor).CompressorResults = mobjController.ModelBase.Room.CalculateEquipment(mobjBaseCompressor.Name, BaseEquipmentType.COMPRESSORCOMPRESSEDAIR)
-            If CType(CType(CType(mobjBaseCompressor, Compressor).CompressorResults, CompressorResults).CompressorStage, SortedList(Of Integer, CompressorStage)).ContainsKey(StageIndex) Then
-                mobjBaseStage = CType(CType(CType(mobjBaseCompressor, Compressor).CompressorResults, CompressorResults).CompressorStage, SortedList(Of Integer, CompressorStage))(StageIndex)
+            mobjBaseCompressor.CompressorResults = mobjController.ModelBase.Room.CalculateEquipment(mobjBaseCompressor.Name, BaseEquipmentType.COMPRESSORCOMPRESSEDAIR)
+            If CType(mobjBaseCompressor.CompressorResults.CompressorStage, SortedList(Of Integer, CompressorStage)).ContainsKey(StageIndex) Then
+                mobjBaseStage = CType(mobjBaseCompressor.CompressorResults.CompressorStage, SortedList(Of Integer, CompressorStage))(StageIndex)
             End If
         End If
 
@@ -94,9 +94,9 @@ Partial Public Class ucCompressorStage
             mobjProposedCompressor = New Compressor(ProposedCompressor, True)
         End If
         If Not mobjProposedCompressor Is Nothing Then
-            CType(mobjProposedCompressor, Compressor).CompressorResults = mobjController.ModelProposed.Room.CalculateEquipment(mobjProposedCompressor.Name, BaseEquipmentType.COMPRESSORCOMPRESSEDAIR)
-            If CType(CType(CType(mobjProposedCompressor, Compressor).CompressorResults, CompressorResults).CompressorStage, SortedList(Of Integer, CompressorStage)).ContainsKey(StageIndex) Then
-                mobjProposedStage = CType(CType(CType(mobjProposedCompressor, Compressor).CompressorResults, CompressorResults).CompressorStage, SortedList(Of Integer, CompressorStage))(StageIndex)
+            mobjProposedCompressor.CompressorResults = mobjController.ModelProposed.Room.CalculateEquipment(mobjProposedCompressor.Name, BaseEquipmentType.COMPRESSORCOMPRESSEDAIR)
+            If CType(mobjProposedCompressor.CompressorResults.CompressorStage, SortedList(Of Integer, CompressorStage)).ContainsKey(StageIndex) Then
+                mobjProposedStage = CType(mobjProposedCompressor.CompressorResults.CompressorStage, SortedList(Of Integer, CompressorStage))(StageIndex)
             End If
         End If
 
@@ -300,23 +300,23 @@ Partial Public Class ucCompressorStage
             mboolIsDisplaying = True
             ' SelectedItem is set under mboolIsDisplaying so that SomethingChanged ignores these
             ' programmatic changes.
-            cboBaseCoolingType.SelectedItem = Parser.CompressorCoolingToString(CType(mobjBaseStage, CompressorStage).CoolingType)
+            cboBaseCoolingType.SelectedItem = Parser.CompressorCoolingToString(mobjBaseStage.CoolingType)
             ' An empty cooling system name is shown as the entry for string 903.
-            If IsNullOrEmptyString(CType(mobjBaseStage, CompressorStage).CoolingSystemName) Then
+            If IsNullOrEmptyString(mobjBaseStage.CoolingSystemName) Then
                 cboBaseCoolingSystem.SelectedItem = ResourcesUtil.GetString(903, LanguageSelection.Current)
             Else
-                cboBaseCoolingSystem.SelectedItem = CType(mobjBaseStage, CompressorStage).CoolingSystemName
+                cboBaseCoolingSystem.SelectedItem = mobjBaseStage.CoolingSystemName
             End If
             mboolIsDisplaying = False
         End If
 
         If Not mobjProposedStage Is Nothing Then
             mboolIsDisplaying = True
-            cboProposedCoolingType.SelectedItem = Parser.CompressorCoolingToString(CType(mobjProposedStage, CompressorStage).CoolingType)
-            If IsNullOrEmptyString(CType(mobjProposedStage, CompressorStage).CoolingSystemName) Then
+            cboProposedCoolingType.SelectedItem = Parser.CompressorCoolingToString(mobjProposedStage.CoolingType)
+            If IsNullOrEmptyString(mobjProposedStage.CoolingSystemName) Then
                 cboProposedCoolingSystem.SelectedItem = ResourcesUtil.GetString(903, LanguageSelection.Current)
             Else
-                cboProposedCoolingSystem.SelectedItem = CType(mobjProposedStage, CompressorStage).CoolingSystemName
+                cboProposedCoolingSystem.SelectedItem = mobjProposedStage.CoolingSystemName
             End If
             mboolIsDisplaying = False
         End If
@@ -330,9 +330,9 @@ Partial Public Class ucCompressorStage
 
         Dim LookForName As String = ""
         If Not mobjBaseCompressor Is Nothing Then
-            LookForName = CType(mobjBaseCompressor, Compressor).Name
+            LookForName = mobjBaseCompressor.Name
         ElseIf Not mobjProposedCompressor Is Nothing Then
-            LookForName = CType(mobjProposedCompressor, Compressor).Name
+            LookForName = mobjProposedCompressor.Name
         End If
 
         ' The base model is searched by the base compressor's name, or by the proposed one's if
@@ -344,8 +344,8 @@ Partial Public Class ucCompressorStage
 
             ' Unlike the constructor, this reads the results already stored on the found
             ' compressor and does not recalculate them.
-            If CType(CType(CType(mobjBaseCompressor, Compressor).CompressorResults, CompressorResults).CompressorStage, SortedList(Of Integer, CompressorStage)).ContainsKey(mintStageIndex) Then
-                mobjBaseStage = CType(CType(CType(mobjBaseCompressor, Compressor).CompressorResults, CompressorResults).CompressorStage, SortedList(Of Integer, CompressorStage))(mintStageIndex)
+            If CType(mobjBaseCompressor.CompressorResults.CompressorStage, SortedList(Of Integer, CompressorStage)).ContainsKey(mintStageIndex) Then
+                mobjBaseStage = CType(mobjBaseCompressor.CompressorResults.CompressorStage, SortedList(Of Integer, CompressorStage))(mintStageIndex)
             Else
                 mobjBaseStage = Nothing
             End If
@@ -370,9 +370,9 @@ Partial Public Class ucCompressorStage
 
         Dim LookForName As String = ""
         If Not mobjProposedCompressor Is Nothing Then
-            LookForName = CType(mobjProposedCompressor, Compressor).Name
+            LookForName = mobjProposedCompressor.Name
         ElseIf Not mobjBaseCompressor Is Nothing Then
-            LookForName = CType(mobjBaseCompressor, Compressor).Name
+            LookForName = mobjBaseCompressor.Name
         End If
 
         ' This mirrors RefreshBaseObject: the name comes from the proposed compressor first, with
@@ -381,8 +381,8 @@ Partial Public Class ucCompressorStage
         If TypeOf (obj) Is Compressor Then
             mobjProposedCompressor = New Compressor(obj)
 
-            If CType(CType(CType(mobjProposedCompressor, Compressor).CompressorResults, CompressorResults).CompressorStage, SortedList(Of Integer, CompressorStage)).ContainsKey(mintStageIndex) Then
-                mobjProposedStage = CType(CType(CType(mobjProposedCompressor, Compressor).CompressorResults, CompressorResults).CompressorStage, SortedList(Of Integer, CompressorStage))(mintStageIndex)
+            If CType(mobjProposedCompressor.CompressorResults.CompressorStage, SortedList(Of Integer, CompressorStage)).ContainsKey(mintStageIndex) Then
+                mobjProposedStage = CType(mobjProposedCompressor.CompressorResults.CompressorStage, SortedList(Of Integer, CompressorStage))(mintStageIndex)
             Else
                 mobjProposedStage = Nothing
             End If
@@ -407,7 +407,7 @@ Partial Public Class ucCompressorStage
 
             ' The list depends on the stage's cooling type, so it has to be rebuilt whenever the
             ' type changes.
-            SystemList = mobjController.GenerateCompressorStage_CoolingSystemList(CType(mobjBaseStage, CompressorStage).CoolingType, False)
+            SystemList = mobjController.GenerateCompressorStage_CoolingSystemList(mobjBaseStage.CoolingType, False)
 
             cboBaseCoolingSystem.Items.Clear()
             ' The order is fixed: string 902 first, string 903 second, then the systems returned
@@ -423,17 +423,17 @@ Partial Public Class ucCompressorStage
 
             ' Reselecting after Items.Clear must not count as a user change.
             mboolIsDisplaying = True
-            If IsNullOrEmptyString(CType(mobjBaseStage, CompressorStage).CoolingSystemName) Then
+            If IsNullOrEmptyString(mobjBaseStage.CoolingSystemName) Then
                 cboBaseCoolingSystem.SelectedItem = ResourcesUtil.GetString(903, LanguageSelection.Current)
             Else
-                cboBaseCoolingSystem.SelectedItem = CType(mobjBaseStage, CompressorStage).CoolingSystemName
+                cboBaseCoolingSystem.SelectedItem = mobjBaseStage.CoolingSystemName
             End If
             mboolIsDisplaying = False
         Else
             'PROPOSED
             If mobjProposedStage Is Nothing Then Exit Sub
 
-            SystemList = mobjController.GenerateCompressorStage_CoolingSystemList(CType(mobjProposedStage, CompressorStage).CoolingType, True)
+            SystemList = mobjController.GenerateCompressorStage_CoolingSystemList(mobjProposedStage.CoolingType, True)
             cboProposedCoolingSystem.Items.Clear()
             cboProposedCoolingSystem.Items.Add(ResourcesUtil.GetString(902, LanguageSelection.Current))
             cboProposedCoolingSystem.Items.Add(ResourcesUtil.GetString(903, LanguageSelection.Current))
@@ -442,10 +442,10 @@ Partial Public Class ucCompressorStage
             Next
             AdjustDropDownWidth(cboProposedCoolingSystem)
             mboolIsDisplaying = True
-            If IsNullOrEmptyString(CType(mobjProposedStage, CompressorStage).CoolingSystemName) Then
+            If IsNullOrEmptyString(mobjProposedStage.CoolingSystemName) Then
                 cboProposedCoolingSystem.SelectedItem = ResourcesUtil.GetString(903, LanguageSelection.Current)
             Else
-                cboProposedCoolingSystem.SelectedItem = CType(mobjProposedStage, CompressorStage).CoolingSystemName
+                cboProposedCoolingSystem.SelectedItem = mobjProposedStage.CoolingSystemName
             End If
             mboolIsDisplaying = False
         End If
@@ -490,10 +490,10 @@ Partial Public Class ucCompressorStage
         ' A stage with a system name shows the loupe, so the system can be opened. A stage without
         ' a name shows Edit. The combo text is only consulted when the stage or the compressor is
         ' missing.
-        If Not mobjBaseStage Is Nothing AndAlso Not IsNullOrEmptyString(CType(mobjBaseStage, CompressorStage).CoolingSystemName) Then
+        If Not mobjBaseStage Is Nothing AndAlso Not IsNullOrEmptyString(mobjBaseStage.CoolingSystemName) Then
             cmdBaseEdit.Visible = False
             cmdBaseShowCoolingSystem.Visible = True
-        ElseIf Not mobjBaseCompressor Is Nothing AndAlso Not mobjBaseStage Is Nothing AndAlso IsNullOrEmptyString(CType(mobjBaseStage, CompressorStage).CoolingSystemName) Then
+        ElseIf Not mobjBaseCompressor Is Nothing AndAlso Not mobjBaseStage Is Nothing AndAlso IsNullOrEmptyString(mobjBaseStage.CoolingSystemName) Then
             cmdBaseEdit.Visible = True
             cmdBaseShowCoolingSystem.Visible = False
         ElseIf cboBaseCoolingSystem.Text = ResourcesUtil.GetString(903, LanguageSelection.Current) Or IsNullOrEmptyString(cboBaseCoolingSystem.Text) Or cboBaseCoolingSystem.Text = ResourcesUtil.GetString(902, LanguageSelection.Current) Then
@@ -519,10 +519,10 @@ Partial Public Class ucCompressorStage
         cmdProposedShowCoolingSystem.Enabled = isEnabled
 
         ' These are the same rules for the proposed side.
-        If Not mobjProposedStage Is Nothing AndAlso Not IsNullOrEmptyString(CType(mobjProposedStage, CompressorStage).CoolingSystemName) Then
+        If Not mobjProposedStage Is Nothing AndAlso Not IsNullOrEmptyString(mobjProposedStage.CoolingSystemName) Then
             cmdProposedEdit.Visible = False
             cmdProposedShowCoolingSystem.Visible = True
-        ElseIf Not mobjProposedCompressor Is Nothing AndAlso Not mobjProposedStage Is Nothing AndAlso IsNullOrEmptyString(CType(mobjProposedStage, CompressorStage).CoolingSystemName) Then
+        ElseIf Not mobjProposedCompressor Is Nothing AndAlso Not mobjProposedStage Is Nothing AndAlso IsNullOrEmptyString(mobjProposedStage.CoolingSystemName) Then
             cmdProposedEdit.Visible = True
             cmdProposedShowCoolingSystem.Visible = False
         ElseIf cboProposedCoolingSystem.Text = ResourcesUtil.GetString(903, LanguageSelection.Current) Or IsNullOrEmptyString(cboProposedCoolingSystem.Text) Or cboProposedCoolingSystem.Text = ResourcesUtil.GetString(902, LanguageSelection.Current) Then
@@ -584,21 +584,21 @@ Partial Public Class ucCompressorStage
                 ' The stage was read from CompressorResults, but it is written into the
                 ' compressor's own CompressorStage list. If that list has no entry for the index,
                 ' the edit is not stored before the update.
-                If CType(mobjBaseCompressor, Compressor).CompressorStage.ContainsKey(mintStageIndex) Then
-                    CType(mobjBaseCompressor, Compressor).CompressorStage(mintStageIndex) = mobjBaseStage
+                If mobjBaseCompressor.CompressorStage.ContainsKey(mintStageIndex) Then
+                    mobjBaseCompressor.CompressorStage(mintStageIndex) = mobjBaseStage
                 End If
                 ' The second argument is False for base and True for proposed in every call in
                 ' this class.
-                mobjController.UpdateEquipment(New Compressor(CType(mobjBaseCompressor, Compressor), True), False, True)
+                mobjController.UpdateEquipment(New Compressor(mobjBaseCompressor, True), False, True)
                 mboolSomethingChanging = False
             Else
                 If mobjProposedStage Is Nothing Then Exit Sub
                 mboolSomethingChanging = True
                 ValidateCombobox(sender)
-                If CType(mobjProposedCompressor, Compressor).CompressorStage.ContainsKey(mintStageIndex) Then
-                    CType(mobjProposedCompressor, Compressor).CompressorStage(mintStageIndex) = mobjProposedStage
+                If mobjProposedCompressor.CompressorStage.ContainsKey(mintStageIndex) Then
+                    mobjProposedCompressor.CompressorStage(mintStageIndex) = mobjProposedStage
                 End If
-                mobjController.UpdateEquipment(New Compressor(CType(mobjProposedCompressor, Compressor), True), True, True)
+                mobjController.UpdateEquipment(New Compressor(mobjProposedCompressor, True), True, True)
                 mboolSomethingChanging = False
             End If
         End If
@@ -617,35 +617,35 @@ Partial Public Class ucCompressorStage
             If cb.Tag = "base" Then
                 ' The old type is kept as display text, so a cancel can restore both the model
                 ' value and the combo selection.
-                CoolingBckup = Parser.CompressorCoolingToString(CType(mobjBaseStage, CompressorStage).CoolingType)
+                CoolingBckup = Parser.CompressorCoolingToString(mobjBaseStage.CoolingType)
                 ' The cooling type is re-read from the type combo even when the change came from
                 ' the system combo.
-                CType(mobjBaseStage, CompressorStage).CoolingType = Parser.ParseCompressorCooling(cboBaseCoolingType.Text)
+                mobjBaseStage.CoolingType = Parser.ParseCompressorCooling(cboBaseCoolingType.Text)
 
 
                 If sender.Equals(cboBaseCoolingType) Then
                     ' The cooling system check runs first. The centralized aftercooler is only
                     ' checked when the system accepts the new type.
-                    If Not mobjController.IsCoolingTypeValidForCoolingSystem(CType(mobjBaseStage, CompressorStage), mobjController.ModelBase) Then
-                        Select Case mobjController.ShowCoolingTypeWarningBoxForCoolingSystem(CType(mobjBaseStage, CompressorStage), mintStageIndex)
+                    If Not mobjController.IsCoolingTypeValidForCoolingSystem(mobjBaseStage, mobjController.ModelBase) Then
+                        Select Case mobjController.ShowCoolingTypeWarningBoxForCoolingSystem(mobjBaseStage, mintStageIndex)
                             ' Return value 0 undoes the type change, and 1 keeps the type and
                             ' clears the system name. Any other value keeps the new type and the
                             ' current system.
                             Case 0 ' cancel 
-                                CType(mobjBaseStage, CompressorStage).CoolingType = Parser.ParseCompressorCooling(CoolingBckup)
+                                mobjBaseStage.CoolingType = Parser.ParseCompressorCooling(CoolingBckup)
                                 ' The combo is restored under mboolIsDisplaying so that the revert
                                 ' does not call SomethingChanged again.
                                 mboolIsDisplaying = True
                                 cboBaseCoolingType.SelectedItem = CoolingBckup
                                 mboolIsDisplaying = False
                             Case 1 ' revert system
-                                CType(mobjBaseStage, CompressorStage).CoolingSystemName = ""
+                                mobjBaseStage.CoolingSystemName = ""
                         End Select
                     Else
-                        If Not mobjController.IsCoolingTypeValidForCentralizedAftercooler(CType(mobjBaseStage, CompressorStage), mintStageIndex, CType(mobjBaseCompressor, Compressor).CentralizedAftercoolerName) Then
-                            Select Case mobjController.ShowCoolingTypeWarningBoxForCentralizedAftercooler(CType(mobjBaseStage, CompressorStage), CType(mobjBaseCompressor, Compressor).CentralizedAftercoolerName())
+                        If Not mobjController.IsCoolingTypeValidForCentralizedAftercooler(mobjBaseStage, mintStageIndex, mobjBaseCompressor.CentralizedAftercoolerName) Then
+                            Select Case mobjController.ShowCoolingTypeWarningBoxForCentralizedAftercooler(mobjBaseStage, mobjBaseCompressor.CentralizedAftercoolerName())
                                 Case 0 ' cancel 
-                                    CType(mobjBaseStage, CompressorStage).CoolingType = Parser.ParseCompressorCooling(CoolingBckup)
+                                    mobjBaseStage.CoolingType = Parser.ParseCompressorCooling(CoolingBckup)
                                     mboolIsDisplaying = True
                                     cboBaseCoolingType.SelectedItem = CoolingBckup
                                     mboolIsDisplaying = False
@@ -653,7 +653,7 @@ Partial Public Class ucCompressorStage
                                     ' This clears the name on the compressor, not on the stage.
                                     ' The UpdateEquipment call in SomethingChanged is what stores
                                     ' it.
-                                    CType(mobjBaseCompressor, Compressor).CentralizedAftercoolerName = ""
+                                    mobjBaseCompressor.CentralizedAftercoolerName = ""
                             End Select
                         End If
                     End If
@@ -662,60 +662,60 @@ Partial Public Class ucCompressorStage
                     ' string 902 creates a new one, and any other entry is taken as a system name.
                     Select Case cboBaseCoolingSystem.SelectedItem
                         Case ResourcesUtil.GetString(903, LanguageSelection.Current)
-                            CType(mobjBaseStage, CompressorStage).CoolingSystemName = ""
+                            mobjBaseStage.CoolingSystemName = ""
                         Case ResourcesUtil.GetString(902, LanguageSelection.Current)
                             ' When the stage is Air cooled, the new system is set to direct for
                             ' this side only. The stage name itself is assigned after the Select,
                             ' from the flags NewEquipment returned.
                             InputSelected = NewCoolingSystem()
-                            If CType(mobjBaseStage, CompressorStage).CoolingType = Parser.enumCoolingType.Air Then
+                            If mobjBaseStage.CoolingType = Parser.enumCoolingType.Air Then
                                 mobjController.SetCoolingSystemToDirect(InputSelected.Name, False)
                             End If
                         Case Else
-                            CType(mobjBaseStage, CompressorStage).CoolingSystemName = cboBaseCoolingSystem.Text
+                            mobjBaseStage.CoolingSystemName = cboBaseCoolingSystem.Text
                     End Select
                 End If
             Else
-                CoolingBckup = Parser.CompressorCoolingToString(CType(mobjProposedStage, CompressorStage).CoolingType)
+                CoolingBckup = Parser.CompressorCoolingToString(mobjProposedStage.CoolingType)
                 ' The proposed side repeats the base logic against ModelProposed and the proposed
                 ' compressor.
-                CType(mobjProposedStage, CompressorStage).CoolingType = Parser.ParseCompressorCooling(cboProposedCoolingType.Text)
+                mobjProposedStage.CoolingType = Parser.ParseCompressorCooling(cboProposedCoolingType.Text)
 
                 If sender.Equals(cboProposedCoolingType) Then
-                    If Not mobjController.IsCoolingTypeValidForCoolingSystem(CType(mobjProposedStage, CompressorStage), mobjController.ModelProposed) Then
-                        Select Case mobjController.ShowCoolingTypeWarningBoxForCoolingSystem(CType(mobjProposedStage, CompressorStage), mintStageIndex)
+                    If Not mobjController.IsCoolingTypeValidForCoolingSystem(mobjProposedStage, mobjController.ModelProposed) Then
+                        Select Case mobjController.ShowCoolingTypeWarningBoxForCoolingSystem(mobjProposedStage, mintStageIndex)
                             Case 0 ' cancel 
-                                CType(mobjProposedStage, CompressorStage).CoolingType = Parser.ParseCompressorCooling(CoolingBckup)
+                                mobjProposedStage.CoolingType = Parser.ParseCompressorCooling(CoolingBckup)
                                 mboolIsDisplaying = True
                                 cboProposedCoolingType.SelectedItem = CoolingBckup
                                 mboolIsDisplaying = False
                             Case 1 ' revert system
-                                CType(mobjProposedStage, CompressorStage).CoolingSystemName = ""
+                                mobjProposedStage.CoolingSystemName = ""
                         End Select
                     Else
-                        If Not mobjController.IsCoolingTypeValidForCentralizedAftercooler(CType(mobjProposedStage, CompressorStage), mintStageIndex, CType(mobjProposedCompressor, Compressor).CentralizedAftercoolerName) Then
-                            Select Case mobjController.ShowCoolingTypeWarningBoxForCentralizedAftercooler(CType(mobjProposedStage, CompressorStage), CType(mobjProposedCompressor, Compressor).CentralizedAftercoolerName)
+                        If Not mobjController.IsCoolingTypeValidForCentralizedAftercooler(mobjProposedStage, mintStageIndex, mobjProposedCompressor.CentralizedAftercoolerName) Then
+                            Select Case mobjController.ShowCoolingTypeWarningBoxForCentralizedAftercooler(mobjProposedStage, mobjProposedCompressor.CentralizedAftercoolerName)
                                 Case 0 ' cancel 
-                                    CType(mobjProposedStage, CompressorStage).CoolingType = Parser.ParseCompressorCooling(CoolingBckup)
+                                    mobjProposedStage.CoolingType = Parser.ParseCompressorCooling(CoolingBckup)
                                     mboolIsDisplaying = True
                                     cboProposedCoolingType.SelectedItem = CoolingBckup
                                     mboolIsDisplaying = False
                                 Case 1 ' revert CentralizedAftercoolerName
-                                    CType(mobjProposedCompressor, Compressor).CentralizedAftercoolerName = ""
+                                    mobjProposedCompressor.CentralizedAftercoolerName = ""
                             End Select
                         End If
                     End If
                 ElseIf sender.Equals(cboProposedCoolingSystem) Then
                     Select Case cboProposedCoolingSystem.SelectedItem
                         Case ResourcesUtil.GetString(903, LanguageSelection.Current)
-                            CType(mobjProposedStage, CompressorStage).CoolingSystemName = ""
+                            mobjProposedStage.CoolingSystemName = ""
                         Case ResourcesUtil.GetString(902, LanguageSelection.Current)
                             InputSelected = NewCoolingSystem()
-                            If CType(mobjProposedStage, CompressorStage).CoolingType = Parser.enumCoolingType.Air Then
+                            If mobjProposedStage.CoolingType = Parser.enumCoolingType.Air Then
                                 mobjController.SetCoolingSystemToDirect(InputSelected.Name, True)
                             End If
                         Case Else
-                            CType(mobjProposedStage, CompressorStage).CoolingSystemName = cboProposedCoolingSystem.Text
+                            mobjProposedStage.CoolingSystemName = cboProposedCoolingSystem.Text
                     End Select
                 End If
 
@@ -726,10 +726,10 @@ Partial Public Class ucCompressorStage
             ' both designs at once.
             If Not InputSelected.Equals(Nothing) Then
                 If InputSelected.IsBase Then
-                    If Not mobjBaseStage Is Nothing Then CType(mobjBaseStage, CompressorStage).CoolingSystemName = InputSelected.Name
+                    If Not mobjBaseStage Is Nothing Then mobjBaseStage.CoolingSystemName = InputSelected.Name
                 End If
                 If InputSelected.IsProposed Then
-                    If Not mobjProposedStage Is Nothing Then CType(mobjProposedStage, CompressorStage).CoolingSystemName = InputSelected.Name
+                    If Not mobjProposedStage Is Nothing Then mobjProposedStage.CoolingSystemName = InputSelected.Name
                 End If
             End If
         End If
@@ -776,13 +776,13 @@ Partial Public Class ucCompressorStage
             Form.ShowDialog()
             ' The compressor is written back however the dialog was closed. Unlike combo edits,
             ' the third argument is False here.
-            mobjController.UpdateEquipment(New Compressor(CType(mobjBaseCompressor, Compressor), True), False, False)
+            mobjController.UpdateEquipment(New Compressor(mobjBaseCompressor, True), False, False)
             Form.Dispose()
         ElseIf sender.Equals(cmdProposedEdit) Then
             Dim Form As New frmEditTemperature(mobjProposedCompressor, mintStageIndex, mobjController, True)
             AddHandler Form.Compressor_Validated, AddressOf ValidateError
             Form.ShowDialog()
-            mobjController.UpdateEquipment(New Compressor(CType(mobjProposedCompressor, Compressor), True), True, False)
+            mobjController.UpdateEquipment(New Compressor(mobjProposedCompressor, True), True, False)
             Form.Dispose()
         End If
     End Sub
