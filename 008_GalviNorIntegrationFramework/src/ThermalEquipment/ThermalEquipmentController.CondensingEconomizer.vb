@@ -57,7 +57,7 @@ Namespace ThermalEquipment
             Dim Furnace_EnergyBalance_EnergyAndGasStreamsInputs As New Direct_Furnace.FurnaceEnergyBalance_EnergyAndGasStreamsInputs
             Dim Furnace_FlueGasLosses As New Direct_Furnace.FurnaceLossesEvaluation
 
-            For Each Furnace As Direct_Furnace.IDirectFurnace In CType(Furnacemodel, ThermalEquipmentModel).Equipments.Filter(AddressOf Direct_Furnace.DirectFurnace.IsFilter)
+            For Each Furnace As Direct_Furnace.IDirectFurnace In Furnacemodel.Equipments.Filter(AddressOf Direct_Furnace.DirectFurnace.IsFilter)
                 If Furnace.EconomizerName.Equals(EconomizerName) Then
                     DirectContactFound = True
                     ' The mass balance must come first because the energy balances and flow rate
@@ -113,7 +113,7 @@ Namespace ThermalEquipment
 
             HRStream = GetHeatRecoveryStream(Economizer.StreamName, IsProposed)
 
-            For Each HRE As Economizer.IFurnaceEconomizer In CType(Furnacemodel, ThermalEquipmentModel).Equipments.Filter(AddressOf GalviNor.Integration.Framework.ThermalEquipment.Economizer.FurnaceEconomizer.IsFilter)
+            For Each HRE As Economizer.IFurnaceEconomizer In Furnacemodel.Equipments.Filter(AddressOf GalviNor.Integration.Framework.ThermalEquipment.Economizer.FurnaceEconomizer.IsFilter)
                 If HRE.NextEconomizer.Equals(EconomizerName) Then
                     DirectContactFound = True
                     ' Upstream units are found by their NextEconomizer pointing here and are

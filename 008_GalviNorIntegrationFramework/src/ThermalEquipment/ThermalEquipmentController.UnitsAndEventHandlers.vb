@@ -430,10 +430,10 @@ Namespace ThermalEquipment
         Private Sub DirectDryer_ObjectUpdated(ByVal sender As Object, ByVal e As UpdateEquipmentArg(Of Direct_Dryer.DirectDryer))
             If e.Index > -1 Then
                 If e.IsProposed Then
-                    mobjModelProposed.UpdateEquipment(DirectCast(e.Value, BaseEquipment))
+                    mobjModelProposed.UpdateEquipment(e.Value)
                     mobjModelProposed.Room.CalculateRoom()
                 Else
-                    mobjModelBase.UpdateEquipment(DirectCast(e.Value, BaseEquipment))
+                    mobjModelBase.UpdateEquipment(e.Value)
                     mobjModelBase.Room.CalculateRoom()
                 End If
 
@@ -449,10 +449,10 @@ Namespace ThermalEquipment
         Private Sub IndirectDryer_ObjectUpdated(ByVal Index As Integer, ByVal Value As Indirect_Dryer.IndirectDryer, ByVal IsProposed As Boolean)
             If Index > -1 Then
                 If IsProposed Then
-                    mobjModelProposed.UpdateEquipment(DirectCast(Value, BaseEquipment))
+                    mobjModelProposed.UpdateEquipment(Value)
                     mobjModelProposed.Room.CalculateRoom()
                 Else
-                    mobjModelBase.UpdateEquipment(DirectCast(Value, BaseEquipment))
+                    mobjModelBase.UpdateEquipment(Value)
                     mobjModelBase.Room.CalculateRoom()
                 End If
 
@@ -467,10 +467,10 @@ Namespace ThermalEquipment
         Private Sub IndirectFurnace_ObjectUpdated(ByVal Index As Integer, ByVal Value As Indirect_Furnace.IndirectFurnace, ByVal IsProposed As Boolean)
             If Index > -1 Then
                 If IsProposed Then
-                    mobjModelProposed.UpdateEquipment(DirectCast(Value, BaseEquipment))
+                    mobjModelProposed.UpdateEquipment(Value)
                     mobjModelProposed.Room.CalculateRoom()
                 Else
-                    mobjModelBase.UpdateEquipment(DirectCast(Value, BaseEquipment))
+                    mobjModelBase.UpdateEquipment(Value)
                     mobjModelBase.Room.CalculateRoom()
                 End If
 

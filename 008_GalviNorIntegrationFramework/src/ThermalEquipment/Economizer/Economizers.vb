@@ -23,7 +23,7 @@ Public Class Economizers
         For Each Economizer As IFurnaceEconomizer In Economizers
             If Economizer IsNot Nothing Then
                 ' CopyReferences is handed to each element's copy constructor.
-                Add(New FurnaceEconomizer(DirectCast(Economizer, IFurnaceEconomizer), CopyReferences))
+                Add(New FurnaceEconomizer(Economizer, CopyReferences))
             Else
                 ' Nothing entries are kept, so the copy has the same count and positions as the
                 ' source.
