@@ -378,8 +378,7 @@ Namespace ThermalEquipment
 
         Public Function GenerateHeatRecoveredResults() As AbstractLineNode
             ' Fixed row with dashes in place of values; nothing is calculated for it.
-            Dim stringlinenode As New StringLineNode("Heat recovered (disabled)", "kW", "-", "-", "-", 0)
-            Return stringlinenode
+            Return New StringLineNode("Heat recovered (disabled)", "kW", "-", "-", "-", 0)
 
         End Function
 
@@ -388,9 +387,8 @@ Namespace ThermalEquipment
         ''' Fixed row with dashes in place of values, like the heat recovered row.
         ''' </summary>
         Public Function GenerateEnergyRequiredForProcessingResults() As AbstractLineNode
-            Dim stringlinenode As New StringLineNode("Energy required for processing (disabled)", "kW", "-", "-", "-", 0)
+            Return New StringLineNode("Energy required for processing (disabled)", "kW", "-", "-", "-", 0)
 
-            Return stringlinenode
         End Function
 
 #End Region

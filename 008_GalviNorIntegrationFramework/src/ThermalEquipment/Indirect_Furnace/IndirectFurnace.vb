@@ -35,8 +35,7 @@ Public Class IndirectFurnace
 #Region "ICloneable Members"
     Public Overrides Function Clone() As Object
         ' The copy constructor builds a separate instance for the clone.
-        Dim cloneEquipment As New IndirectFurnace(Me)
-        Return cloneEquipment
+        Return New IndirectFurnace(Me)
     End Function
 #End Region
 End Class

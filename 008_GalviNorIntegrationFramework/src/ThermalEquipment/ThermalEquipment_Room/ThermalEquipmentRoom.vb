@@ -1173,8 +1173,7 @@ Namespace ThermalEquipment.ThermalEquipment_Room
             If Furnace Is Nothing Then Return New HeatLoad(-1)
 
             ' The radiation total is the wall total worked out by FurnaceLossesEvaluation.
-            Dim Result As HeatLoad = FurnaceLossesEvaluation.CalculateWallTotalLosses(Furnace)
-            Return Result
+            Return FurnaceLossesEvaluation.CalculateWallTotalLosses(Furnace)
 
         End Function
 #End Region
@@ -1252,8 +1251,7 @@ Namespace ThermalEquipment.ThermalEquipment_Room
         ''' <remarks></remarks>
         Public Shared Function CalculateDirectFurnaceEnergyAvailableInCoolingcircuit(ByVal LossesEvaluation As FurnaceLossesEvaluation) As HeatLoad
             ' LossesEvaluation must be set; it is read without a Nothing check.
-            Dim ResultE As New HeatLoad(LossesEvaluation.Losses_WaterCoolingSystem_Total, HeatLoad.Unit.KiloWatt)
-            Return ResultE
+            Return New HeatLoad(LossesEvaluation.Losses_WaterCoolingSystem_Total, HeatLoad.Unit.KiloWatt)
         End Function
 
 #End Region
