@@ -91,8 +91,8 @@ Public Class frmAdditionalMaterial
 
         ' The designer limit is 3. It is raised here to 5, one per material panel and the same as
         ' the five positions the refresh fills.
-        Me.txtBaseNbFossilFuel.Maximum = 5
-        Me.txtProposedNbFossilFuel.Maximum = 5
+        Me.txtBaseNbFossilFuel.Maximum = DirectFurnace.MAX_ADDITIONAL_MATERIAL
+        Me.txtProposedNbFossilFuel.Maximum = DirectFurnace.MAX_ADDITIONAL_MATERIAL
 
         AddEventHandlers()
 
@@ -109,7 +109,7 @@ Public Class frmAdditionalMaterial
     Private Sub AddBaseAdditionalMaterial()
         If mobjBaseDirectFurnace Is Nothing Then Exit Sub
 
-        If mobjBaseDirectFurnace.AdditionalMaterialInformations.Count < 5 Then
+        If mobjBaseDirectFurnace.AdditionalMaterialInformations.Count < DirectFurnace.MAX_ADDITIONAL_MATERIAL Then
             mobjBaseDirectFurnace.AdditionalMaterialInformations.Add(New DirectFurnaceAdditionalMaterialInformation)
             RefreshBase()
         End If
@@ -127,7 +127,7 @@ Public Class frmAdditionalMaterial
     Private Sub AddProposedAdditionalMaterial()
         If mobjProposedDirectFurnace Is Nothing Then Exit Sub
 
-        If mobjProposedDirectFurnace.AdditionalMaterialInformations.Count < 5 Then
+        If mobjProposedDirectFurnace.AdditionalMaterialInformations.Count < DirectFurnace.MAX_ADDITIONAL_MATERIAL Then
             mobjProposedDirectFurnace.AdditionalMaterialInformations.Add(New DirectFurnaceAdditionalMaterialInformation)
             RefreshProposed()
         End If
@@ -546,7 +546,7 @@ Public Class frmAdditionalMaterial
     Private Sub ucAdditionalMaterial_ObjectUpdated(ByVal sender As Object, ByVal e As AdditionalMaterialUpdateEventArgs)
         ' Only positions 0 to 4 are accepted, one per panel. Any other index is ignored and raises
         ' no validation event.
-        If (e.Index > -1) = False Or (e.Index >= 5) = True Then Exit Sub
+        If (e.Index > -1) = False Or (e.Index >= DirectFurnace.MAX_ADDITIONAL_MATERIAL) = True Then Exit Sub
         If e.IsProposed Then
             ' The value is written back only when the list still has that position, for example
             ' after the count was lowered. Validation is raised in either case.

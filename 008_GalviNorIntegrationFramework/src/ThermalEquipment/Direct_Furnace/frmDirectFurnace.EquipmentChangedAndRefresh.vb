@@ -367,10 +367,10 @@ Partial Public Class frmDirectFurnace
 			' The spinner shows at most 3. Setting a NumericUpDown Value outside Minimum..Maximum
 			' throws, so other counts display 3. For example, 5 burners show 3, and a count below
 			' Minimum also shows 3.
-			If mobjBaseDirectFurnace.Burners.Count >= txtBaseNbFossilFuel.Minimum And mobjBaseDirectFurnace.Burners.Count <= 3 Then
+			If mobjBaseDirectFurnace.Burners.Count >= txtBaseNbFossilFuel.Minimum And mobjBaseDirectFurnace.Burners.Count <= DirectFurnace.MAX_FUELS Then
 				txtBaseNbFossilFuel.Value = mobjBaseDirectFurnace.Burners.Count
 			Else
-				txtBaseNbFossilFuel.Value = 3
+				txtBaseNbFossilFuel.Value = DirectFurnace.MAX_FUELS
 			End If
 			chkBaseIsAirInjected.Checked = mobjBaseDirectFurnace.IsInjectingAir
 			chkBaseIsO2Injected.Checked = mobjBaseDirectFurnace.IsInjectingO2
@@ -404,10 +404,10 @@ Partial Public Class frmDirectFurnace
 			txtProposedDescription.Text = mobjProposedDirectFurnace.Description
 			txtProposedFurnaceTemperature.Text = UtilModule.FormatNumber(mobjProposedDirectFurnace.FurnaceTemperature.Value(TemperatureDefaultUnit), 0)
 			txtProposedOperatingHours.Text = UtilModule.FormatNumber(mobjProposedDirectFurnace.OperatingHours, 0)
-			If mobjProposedDirectFurnace.Burners.Count >= txtProposedNbFossilFuel.Minimum And mobjProposedDirectFurnace.Burners.Count <= 3 Then
+			If mobjProposedDirectFurnace.Burners.Count >= txtProposedNbFossilFuel.Minimum And mobjProposedDirectFurnace.Burners.Count <= DirectFurnace.MAX_FUELS Then
 				txtProposedNbFossilFuel.Value = mobjProposedDirectFurnace.Burners.Count
 			Else
-				txtProposedNbFossilFuel.Value = 3
+				txtProposedNbFossilFuel.Value = DirectFurnace.MAX_FUELS
 			End If
 			chkProposedIsAirInjected.Checked = mobjProposedDirectFurnace.IsInjectingAir
 			chkProposedIsO2Injected.Checked = mobjProposedDirectFurnace.IsInjectingO2
