@@ -6,7 +6,6 @@ Imports GalviNor.Integration.Framework.Boiler_Room.Boileroom_Common
 Imports GalviNor.Integration.Framework.Boiler_Room.Boilerroom_System
 Imports GalviNor.Combustion
 Imports GalviNor.Energy.Refrigeration.Compression.Components
-Imports unitsnet = GalviNor.Units
 
 Namespace ThermalEquipment.Direct_Furnace
     Partial Public Class frmDirectFurnace
@@ -31,9 +30,9 @@ Namespace ThermalEquipment.Direct_Furnace
             Dim cbo As BaseFramework.CustomControl.ucCoolCombobox = CType(sender, BaseFramework.CustomControl.ucCoolCombobox)
             ' With no item selected, SelectedItem is Nothing and the base unit is used. An item of
             ' another unit type makes CType throw.
-            Dim unit As unitsnet.SpecificHeat.Unit = CType(cbo.ComboBox1.SelectedItem, unitsnet.SpecificHeat.Unit)
+            Dim unit As Units.SpecificHeat.Unit = CType(cbo.ComboBox1.SelectedItem, Units.SpecificHeat.Unit)
             If unit Is Nothing Then
-                unit = unitsnet.SpecificHeat.Unit.BaseUnit
+                unit = Units.SpecificHeat.Unit.BaseUnit
             End If
             ' The controller stores the unit once for this field, so the base and proposed cases
             ' always show it in the same unit.
@@ -64,9 +63,9 @@ Namespace ThermalEquipment.Direct_Furnace
             If Not TypeOf sender Is BaseFramework.CustomControl.ucCoolCombobox Then Exit Sub
             mboolIsLoading = True
             Dim cbo As BaseFramework.CustomControl.ucCoolCombobox = CType(sender, BaseFramework.CustomControl.ucCoolCombobox)
-            Dim unit As unitsnet.LatentHeat.Unit = CType(cbo.ComboBox1.SelectedItem, unitsnet.LatentHeat.Unit)
+            Dim unit As Units.LatentHeat.Unit = CType(cbo.ComboBox1.SelectedItem, Units.LatentHeat.Unit)
             If unit Is Nothing Then
-                unit = unitsnet.LatentHeat.Unit.BaseUnit
+                unit = Units.LatentHeat.Unit.BaseUnit
             End If
             ' Reaction energy is stored as a LatentHeat unit, the same quantity type used for
             ' energy per amount of material.
@@ -92,8 +91,8 @@ Namespace ThermalEquipment.Direct_Furnace
 
             ' An empty selection falls back to the base temperature unit, as in the other
             ' handlers.
-            Dim unit As unitsnet.Temperature.Unit = CType(UcCoolWallsAverageTemperatureSurfaceUnit.ComboBox1.SelectedItem, unitsnet.Temperature.Unit)
-            If unit Is Nothing Then unit = unitsnet.Temperature.Unit.BaseUnit
+            Dim unit As Units.Temperature.Unit = CType(UcCoolWallsAverageTemperatureSurfaceUnit.ComboBox1.SelectedItem, Units.Temperature.Unit)
+            If unit Is Nothing Then unit = Units.Temperature.Unit.BaseUnit
 
             mobjController.SetDirectFurnaceUnits(enumDirectFurnace.WallsAverageTemperatureSurface, unit)
 
@@ -113,8 +112,8 @@ Namespace ThermalEquipment.Direct_Furnace
             If mboolIsLoading Then Exit Sub
             mboolIsLoading = True
 
-            Dim unit As unitsnet.Temperature.Unit = CType(UcCoolWallsAmbientTemperatureUnit.ComboBox1.SelectedItem, unitsnet.Temperature.Unit)
-            If unit Is Nothing Then unit = unitsnet.Temperature.Unit.BaseUnit
+            Dim unit As Units.Temperature.Unit = CType(UcCoolWallsAmbientTemperatureUnit.ComboBox1.SelectedItem, Units.Temperature.Unit)
+            If unit Is Nothing Then unit = Units.Temperature.Unit.BaseUnit
 
             mobjController.SetDirectFurnaceUnits(enumDirectFurnace.WallsAmbientTemperature, unit)
 
@@ -136,8 +135,8 @@ Namespace ThermalEquipment.Direct_Furnace
 
             ' The covering surface unit comes from the total average surface combo, and the
             ' controller stores it under WallsCoveringSurface.
-            Dim unit As unitsnet.Surface.Unit = CType(UcCoolWallsTotalAverageSurfaceUnit.ComboBox1.SelectedItem, unitsnet.Surface.Unit)
-            If unit Is Nothing Then unit = unitsnet.Surface.Unit.Baseunit
+            Dim unit As Units.Surface.Unit = CType(UcCoolWallsTotalAverageSurfaceUnit.ComboBox1.SelectedItem, Units.Surface.Unit)
+            If unit Is Nothing Then unit = Units.Surface.Unit.Baseunit
 
             mobjController.SetDirectFurnaceUnits(enumDirectFurnace.WallsCoveringSurface, unit)
 
@@ -161,8 +160,8 @@ Namespace ThermalEquipment.Direct_Furnace
             If Not TypeOf sender Is BaseFramework.CustomControl.ucCoolCombobox Then Exit Sub
             mboolIsLoading = True
             Dim cbo As BaseFramework.CustomControl.ucCoolCombobox = CType(sender, BaseFramework.CustomControl.ucCoolCombobox)
-            Dim unit As unitsnet.Surface.Unit = CType(cbo.ComboBox1.SelectedItem, unitsnet.Surface.Unit)
-            If unit Is Nothing Then unit = unitsnet.Surface.Unit.Baseunit
+            Dim unit As Units.Surface.Unit = CType(cbo.ComboBox1.SelectedItem, Units.Surface.Unit)
+            If unit Is Nothing Then unit = Units.Surface.Unit.Baseunit
 
             mobjController.SetDirectFurnaceUnits(enumDirectFurnace.OpeningSurface, unit)
 
@@ -186,8 +185,8 @@ Namespace ThermalEquipment.Direct_Furnace
             If Not TypeOf sender Is BaseFramework.CustomControl.ucCoolCombobox Then Exit Sub
             mboolIsLoading = True
             Dim cbo As BaseFramework.CustomControl.ucCoolCombobox = CType(sender, BaseFramework.CustomControl.ucCoolCombobox)
-            Dim unit As unitsnet.Temperature.Unit = CType(cbo.ComboBox1.SelectedItem, unitsnet.Temperature.Unit)
-            If unit Is Nothing Then unit = unitsnet.Temperature.Unit.BaseUnit
+            Dim unit As Units.Temperature.Unit = CType(cbo.ComboBox1.SelectedItem, Units.Temperature.Unit)
+            If unit Is Nothing Then unit = Units.Temperature.Unit.BaseUnit
 
             mobjController.SetDirectFurnaceUnits(enumDirectFurnace.OpeningTemperatureInside, unit)
 
@@ -208,8 +207,8 @@ Namespace ThermalEquipment.Direct_Furnace
             If Not TypeOf sender Is BaseFramework.CustomControl.ucCoolCombobox Then Exit Sub
             mboolIsLoading = True
             Dim cbo As BaseFramework.CustomControl.ucCoolCombobox = CType(sender, BaseFramework.CustomControl.ucCoolCombobox)
-            Dim unit As unitsnet.Temperature.Unit = CType(cbo.ComboBox1.SelectedItem, unitsnet.Temperature.Unit)
-            If unit Is Nothing Then unit = unitsnet.Temperature.Unit.BaseUnit
+            Dim unit As Units.Temperature.Unit = CType(cbo.ComboBox1.SelectedItem, Units.Temperature.Unit)
+            If unit Is Nothing Then unit = Units.Temperature.Unit.BaseUnit
             mobjController.SetDirectFurnaceUnits(enumDirectFurnace.OpeningAmbientTemperature, unit)
             mboolIsLoading = False
             If Not mobjBaseDirectFurnace Is Nothing Then
@@ -228,8 +227,8 @@ Namespace ThermalEquipment.Direct_Furnace
 
             ' Rated power is a HeatLoad quantity, and it shares that unit type with other energy
             ' sources.
-            Dim unit As unitsnet.HeatLoad.Unit = CType(ucCoolElectricRatedPowerUnit.ComboBox1.SelectedItem, unitsnet.HeatLoad.Unit)
-            If unit Is Nothing Then unit = unitsnet.HeatLoad.Unit.BaseUnit
+            Dim unit As Units.HeatLoad.Unit = CType(ucCoolElectricRatedPowerUnit.ComboBox1.SelectedItem, Units.HeatLoad.Unit)
+            If unit Is Nothing Then unit = Units.HeatLoad.Unit.BaseUnit
 
             mobjController.SetDirectFurnaceUnits(enumDirectFurnace.ElectricRatedPower, unit)
 
@@ -251,8 +250,8 @@ Namespace ThermalEquipment.Direct_Furnace
 
             ' Flow rate, pressure and superheat each have their own unit, and
             ' ValidateBaseOtherEnergySourcesInformation reads the same three combos.
-            Dim unit As unitsnet.MassFlow.Unit = CType(UcCoolSteamFlowrate.ComboBox1.SelectedItem, unitsnet.MassFlow.Unit)
-            If unit Is Nothing Then unit = unitsnet.MassFlow.Unit.BaseUnit
+            Dim unit As Units.MassFlow.Unit = CType(UcCoolSteamFlowrate.ComboBox1.SelectedItem, Units.MassFlow.Unit)
+            If unit Is Nothing Then unit = Units.MassFlow.Unit.BaseUnit
 
             mobjController.SetDirectFurnaceUnits(enumDirectFurnace.SteamFlowrate, unit)
 
@@ -272,8 +271,8 @@ Namespace ThermalEquipment.Direct_Furnace
             If mboolIsLoading Then Exit Sub
             mboolIsLoading = True
 
-            Dim unit As unitsnet.Pressure.Unit = CType(UcCoolSteamPressure.ComboBox1.SelectedItem, unitsnet.Pressure.Unit)
-            If unit Is Nothing Then unit = unitsnet.Pressure.Unit.Baseunit
+            Dim unit As Units.Pressure.Unit = CType(UcCoolSteamPressure.ComboBox1.SelectedItem, Units.Pressure.Unit)
+            If unit Is Nothing Then unit = Units.Pressure.Unit.Baseunit
 
             mobjController.SetDirectFurnaceUnits(enumDirectFurnace.SteamPressure, unit)
 
@@ -295,8 +294,8 @@ Namespace ThermalEquipment.Direct_Furnace
 
             ' Superheat is a temperature difference, so it uses DeltaTemperature, not Temperature.
             ' A change of 10 in Kelvin is a change of 10 in Celsius, with no offset.
-            Dim unit As unitsnet.DeltaTemperature.Unit = CType(UcCoolSteamSuperheat.ComboBox1.SelectedItem, unitsnet.DeltaTemperature.Unit)
-            If unit Is Nothing Then unit = unitsnet.DeltaTemperature.Unit.BaseUnit
+            Dim unit As Units.DeltaTemperature.Unit = CType(UcCoolSteamSuperheat.ComboBox1.SelectedItem, Units.DeltaTemperature.Unit)
+            If unit Is Nothing Then unit = Units.DeltaTemperature.Unit.BaseUnit
 
             mobjController.SetDirectFurnaceUnits(enumDirectFurnace.SteamSuperheat, unit)
 
@@ -316,8 +315,8 @@ Namespace ThermalEquipment.Direct_Furnace
             If mboolIsLoading Then Exit Sub
             mboolIsLoading = True
 
-            Dim unit As unitsnet.HeatLoad.Unit = CType(UcCoolOtherEnergyUnit.ComboBox1.SelectedItem, unitsnet.HeatLoad.Unit)
-            If unit Is Nothing Then unit = unitsnet.HeatLoad.Unit.BaseUnit
+            Dim unit As Units.HeatLoad.Unit = CType(UcCoolOtherEnergyUnit.ComboBox1.SelectedItem, Units.HeatLoad.Unit)
+            If unit Is Nothing Then unit = Units.HeatLoad.Unit.BaseUnit
 
             mobjController.SetDirectFurnaceUnits(enumDirectFurnace.OtherEnergySource, unit)
 
@@ -337,8 +336,8 @@ Namespace ThermalEquipment.Direct_Furnace
             If mboolIsLoading Then Exit Sub
             mboolIsLoading = True
 
-            Dim unit As unitsnet.Temperature.Unit = CType(UcCoolFluegasTemperature.ComboBox1.SelectedItem, unitsnet.Temperature.Unit)
-            If unit Is Nothing Then unit = unitsnet.Temperature.Unit.BaseUnit
+            Dim unit As Units.Temperature.Unit = CType(UcCoolFluegasTemperature.ComboBox1.SelectedItem, Units.Temperature.Unit)
+            If unit Is Nothing Then unit = Units.Temperature.Unit.BaseUnit
 
             ' The controller uses the FluegasTemperature_Form key for this field.
             mobjController.SetDirectFurnaceUnits(enumDirectFurnace.FluegasTemperature_Form, unit)
@@ -361,7 +360,7 @@ Namespace ThermalEquipment.Direct_Furnace
         ''' <param name="Unit">The new unit received from the child</param>
         ''' <param name="Tag">The position of the unit in the form; only positive positions are stored</param>
         ''' <remarks></remarks>
-        Private Sub ucLineNode_UnitChanged(ByVal Unit As unitsnet.AMeasure.Unit, ByVal Tag As Integer)
+        Private Sub ucLineNode_UnitChanged(ByVal Unit As Units.AMeasure.Unit, ByVal Tag As Integer)
             ' And evaluates both operands. Both are cheap here and have no side effects.
             If Not Unit Is Nothing And Tag > 0 Then
                 ' The unit is stored under DIRECTFURNANCE, keyed by the tag.
@@ -398,23 +397,23 @@ Namespace ThermalEquipment.Direct_Furnace
         Private Sub ValidateBaseOtherEnergySourcesInformation()
             ' Base and proposed read the same unit combos, so a value typed in either case is read
             ' in the one unit shown for that field.
-            Dim unitElectric As unitsnet.HeatLoad.Unit = CType(ucCoolElectricRatedPowerUnit.ComboBox1.SelectedItem, unitsnet.HeatLoad.Unit)
-            If unitElectric Is Nothing Then unitElectric = unitsnet.HeatLoad.Unit.BaseUnit
-            Dim unitSteamFlowrate As unitsnet.MassFlow.Unit = CType(UcCoolSteamFlowrate.ComboBox1.SelectedItem, unitsnet.MassFlow.Unit)
-            If unitSteamFlowrate Is Nothing Then unitSteamFlowrate = unitsnet.MassFlow.Unit.BaseUnit
-            Dim unitSteamPressure As unitsnet.Pressure.Unit = CType(UcCoolSteamPressure.ComboBox1.SelectedItem, unitsnet.Pressure.Unit)
-            If unitSteamPressure Is Nothing Then unitSteamPressure = unitsnet.Pressure.Unit.Baseunit
-            Dim unitSteamSuperHeat As unitsnet.DeltaTemperature.Unit = CType(UcCoolSteamSuperheat.ComboBox1.SelectedItem, unitsnet.DeltaTemperature.Unit)
-            If unitSteamSuperHeat Is Nothing Then unitSteamSuperHeat = unitsnet.DeltaTemperature.Unit.BaseUnit
-            Dim unitOtherEnergy As unitsnet.HeatLoad.Unit = CType(UcCoolOtherEnergyUnit.ComboBox1.SelectedItem, unitsnet.HeatLoad.Unit)
-            If unitOtherEnergy Is Nothing Then unitOtherEnergy = unitsnet.HeatLoad.Unit.BaseUnit
+            Dim unitElectric As Units.HeatLoad.Unit = CType(ucCoolElectricRatedPowerUnit.ComboBox1.SelectedItem, Units.HeatLoad.Unit)
+            If unitElectric Is Nothing Then unitElectric = Units.HeatLoad.Unit.BaseUnit
+            Dim unitSteamFlowrate As Units.MassFlow.Unit = CType(UcCoolSteamFlowrate.ComboBox1.SelectedItem, Units.MassFlow.Unit)
+            If unitSteamFlowrate Is Nothing Then unitSteamFlowrate = Units.MassFlow.Unit.BaseUnit
+            Dim unitSteamPressure As Units.Pressure.Unit = CType(UcCoolSteamPressure.ComboBox1.SelectedItem, Units.Pressure.Unit)
+            If unitSteamPressure Is Nothing Then unitSteamPressure = Units.Pressure.Unit.Baseunit
+            Dim unitSteamSuperHeat As Units.DeltaTemperature.Unit = CType(UcCoolSteamSuperheat.ComboBox1.SelectedItem, Units.DeltaTemperature.Unit)
+            If unitSteamSuperHeat Is Nothing Then unitSteamSuperHeat = Units.DeltaTemperature.Unit.BaseUnit
+            Dim unitOtherEnergy As Units.HeatLoad.Unit = CType(UcCoolOtherEnergyUnit.ComboBox1.SelectedItem, Units.HeatLoad.Unit)
+            If unitOtherEnergy Is Nothing Then unitOtherEnergy = Units.HeatLoad.Unit.BaseUnit
             ' TryParse sets value to 0 on failure, but the failure branches do not use it.
             Dim value As Decimal = 0
             ' TryParse uses the current culture, and empty text fails to parse.
             If Decimal.TryParse(txtBaseElectricRatedPower.Text, value) Then
-                mobjBaseDirectFurnace.ElectricRatedPower = New unitsnet.HeatLoad(value, unitElectric)
+                mobjBaseDirectFurnace.ElectricRatedPower = New Units.HeatLoad(value, unitElectric)
             Else
-                mobjBaseDirectFurnace.ElectricRatedPower = New unitsnet.HeatLoad(Decimal.MaxValue, unitElectric)
+                mobjBaseDirectFurnace.ElectricRatedPower = New Units.HeatLoad(Decimal.MaxValue, unitElectric)
             End If
             ' The percentage and efficiency fields are plain decimals with no unit, so they get
             ' the same Decimal.MaxValue treatment with no conversion.
@@ -424,19 +423,19 @@ Namespace ThermalEquipment.Direct_Furnace
                 mobjBaseDirectFurnace.ElectricRatedPowerPercentage = Decimal.MaxValue
             End If
             If Decimal.TryParse(txtBaseSteamFlowrate.Text, value) Then
-                mobjBaseDirectFurnace.SteamFlowRate = New unitsnet.MassFlow(value, unitSteamFlowrate)
+                mobjBaseDirectFurnace.SteamFlowRate = New Units.MassFlow(value, unitSteamFlowrate)
             Else
-                mobjBaseDirectFurnace.SteamFlowRate = New unitsnet.MassFlow(Decimal.MaxValue, unitSteamFlowrate)
+                mobjBaseDirectFurnace.SteamFlowRate = New Units.MassFlow(Decimal.MaxValue, unitSteamFlowrate)
             End If
             If Decimal.TryParse(txtBaseSteamPressure.Text, value) Then
-                mobjBaseDirectFurnace.SteamPressure = New unitsnet.Pressure(value, unitSteamPressure)
+                mobjBaseDirectFurnace.SteamPressure = New Units.Pressure(value, unitSteamPressure)
             Else
-                mobjBaseDirectFurnace.SteamPressure = New unitsnet.Pressure(Decimal.MaxValue, unitSteamPressure)
+                mobjBaseDirectFurnace.SteamPressure = New Units.Pressure(Decimal.MaxValue, unitSteamPressure)
             End If
             If Decimal.TryParse(txtBaseSteamSuperheat.Text, value) Then
-                mobjBaseDirectFurnace.SteamSuperheat = New unitsnet.DeltaTemperature(value, unitSteamSuperHeat)
+                mobjBaseDirectFurnace.SteamSuperheat = New Units.DeltaTemperature(value, unitSteamSuperHeat)
             Else
-                mobjBaseDirectFurnace.SteamSuperheat = New unitsnet.DeltaTemperature(Decimal.MaxValue, unitSteamSuperHeat)
+                mobjBaseDirectFurnace.SteamSuperheat = New Units.DeltaTemperature(Decimal.MaxValue, unitSteamSuperHeat)
             End If
             If Decimal.TryParse(txtBaseSteamProductionEfficiency.Text, value) Then
                 mobjBaseDirectFurnace.SteamEfficiency = value
@@ -444,9 +443,9 @@ Namespace ThermalEquipment.Direct_Furnace
                 mobjBaseDirectFurnace.SteamEfficiency = Decimal.MaxValue
             End If
             If Decimal.TryParse(txtBaseOtherEnergy.Text, value) Then
-                mobjBaseDirectFurnace.OtherEnergySources = New unitsnet.HeatLoad(value, unitOtherEnergy)
+                mobjBaseDirectFurnace.OtherEnergySources = New Units.HeatLoad(value, unitOtherEnergy)
             Else
-                mobjBaseDirectFurnace.OtherEnergySources = New unitsnet.HeatLoad(Decimal.MaxValue, unitOtherEnergy)
+                mobjBaseDirectFurnace.OtherEnergySources = New Units.HeatLoad(Decimal.MaxValue, unitOtherEnergy)
             End If
 
         End Sub
@@ -455,21 +454,21 @@ Namespace ThermalEquipment.Direct_Furnace
         ''' the proposed text boxes.
         ''' </summary>
         Private Sub ValidateProposedOtherEnergySourcesInformation()
-            Dim unitElectric As unitsnet.HeatLoad.Unit = CType(ucCoolElectricRatedPowerUnit.ComboBox1.SelectedItem, unitsnet.HeatLoad.Unit)
-            If unitElectric Is Nothing Then unitElectric = unitsnet.HeatLoad.Unit.BaseUnit
-            Dim unitSteamFlowrate As unitsnet.MassFlow.Unit = CType(UcCoolSteamFlowrate.ComboBox1.SelectedItem, unitsnet.MassFlow.Unit)
-            If unitSteamFlowrate Is Nothing Then unitSteamFlowrate = unitsnet.MassFlow.Unit.BaseUnit
-            Dim unitSteamPressure As unitsnet.Pressure.Unit = CType(UcCoolSteamPressure.ComboBox1.SelectedItem, unitsnet.Pressure.Unit)
-            If unitSteamPressure Is Nothing Then unitSteamPressure = unitsnet.Pressure.Unit.Baseunit
-            Dim unitSteamSuperHeat As unitsnet.DeltaTemperature.Unit = CType(UcCoolSteamSuperheat.ComboBox1.SelectedItem, unitsnet.DeltaTemperature.Unit)
-            If unitSteamSuperHeat Is Nothing Then unitSteamSuperHeat = unitsnet.DeltaTemperature.Unit.BaseUnit
-            Dim unitOtherEnergy As unitsnet.HeatLoad.Unit = CType(UcCoolOtherEnergyUnit.ComboBox1.SelectedItem, unitsnet.HeatLoad.Unit)
-            If unitOtherEnergy Is Nothing Then unitOtherEnergy = unitsnet.HeatLoad.Unit.BaseUnit
+            Dim unitElectric As Units.HeatLoad.Unit = CType(ucCoolElectricRatedPowerUnit.ComboBox1.SelectedItem, Units.HeatLoad.Unit)
+            If unitElectric Is Nothing Then unitElectric = Units.HeatLoad.Unit.BaseUnit
+            Dim unitSteamFlowrate As Units.MassFlow.Unit = CType(UcCoolSteamFlowrate.ComboBox1.SelectedItem, Units.MassFlow.Unit)
+            If unitSteamFlowrate Is Nothing Then unitSteamFlowrate = Units.MassFlow.Unit.BaseUnit
+            Dim unitSteamPressure As Units.Pressure.Unit = CType(UcCoolSteamPressure.ComboBox1.SelectedItem, Units.Pressure.Unit)
+            If unitSteamPressure Is Nothing Then unitSteamPressure = Units.Pressure.Unit.Baseunit
+            Dim unitSteamSuperHeat As Units.DeltaTemperature.Unit = CType(UcCoolSteamSuperheat.ComboBox1.SelectedItem, Units.DeltaTemperature.Unit)
+            If unitSteamSuperHeat Is Nothing Then unitSteamSuperHeat = Units.DeltaTemperature.Unit.BaseUnit
+            Dim unitOtherEnergy As Units.HeatLoad.Unit = CType(UcCoolOtherEnergyUnit.ComboBox1.SelectedItem, Units.HeatLoad.Unit)
+            If unitOtherEnergy Is Nothing Then unitOtherEnergy = Units.HeatLoad.Unit.BaseUnit
             Dim value As Decimal = 0
             If Decimal.TryParse(txtProposedElectricRatedPower.Text, value) Then
-                mobjProposedDirectFurnace.ElectricRatedPower = New unitsnet.HeatLoad(value, unitElectric)
+                mobjProposedDirectFurnace.ElectricRatedPower = New Units.HeatLoad(value, unitElectric)
             Else
-                mobjProposedDirectFurnace.ElectricRatedPower = New unitsnet.HeatLoad(Decimal.MaxValue, unitElectric)
+                mobjProposedDirectFurnace.ElectricRatedPower = New Units.HeatLoad(Decimal.MaxValue, unitElectric)
             End If
             If Decimal.TryParse(txtProposedElectricRatedPowerPercentage.Text, value) Then
                 mobjProposedDirectFurnace.ElectricRatedPowerPercentage = value
@@ -477,19 +476,19 @@ Namespace ThermalEquipment.Direct_Furnace
                 mobjProposedDirectFurnace.ElectricRatedPowerPercentage = Decimal.MaxValue
             End If
             If Decimal.TryParse(txtProposedSteamFlowrate.Text, value) Then
-                mobjProposedDirectFurnace.SteamFlowRate = New unitsnet.MassFlow(value, unitSteamFlowrate)
+                mobjProposedDirectFurnace.SteamFlowRate = New Units.MassFlow(value, unitSteamFlowrate)
             Else
-                mobjProposedDirectFurnace.SteamFlowRate = New unitsnet.MassFlow(Decimal.MaxValue, unitSteamFlowrate)
+                mobjProposedDirectFurnace.SteamFlowRate = New Units.MassFlow(Decimal.MaxValue, unitSteamFlowrate)
             End If
             If Decimal.TryParse(txtProposedSteamPressure.Text, value) Then
-                mobjProposedDirectFurnace.SteamPressure = New unitsnet.Pressure(value, unitSteamPressure)
+                mobjProposedDirectFurnace.SteamPressure = New Units.Pressure(value, unitSteamPressure)
             Else
-                mobjProposedDirectFurnace.SteamPressure = New unitsnet.Pressure(Decimal.MaxValue, unitSteamPressure)
+                mobjProposedDirectFurnace.SteamPressure = New Units.Pressure(Decimal.MaxValue, unitSteamPressure)
             End If
             If Decimal.TryParse(txtProposedSteamSuperheat.Text, value) Then
-                mobjProposedDirectFurnace.SteamSuperheat = New unitsnet.DeltaTemperature(value, unitSteamSuperHeat)
+                mobjProposedDirectFurnace.SteamSuperheat = New Units.DeltaTemperature(value, unitSteamSuperHeat)
             Else
-                mobjProposedDirectFurnace.SteamSuperheat = New unitsnet.DeltaTemperature(Decimal.MaxValue, unitSteamSuperHeat)
+                mobjProposedDirectFurnace.SteamSuperheat = New Units.DeltaTemperature(Decimal.MaxValue, unitSteamSuperHeat)
             End If
             If Decimal.TryParse(txtProposedSteamProductionEfficiency.Text, value) Then
                 mobjProposedDirectFurnace.SteamEfficiency = value
@@ -497,9 +496,9 @@ Namespace ThermalEquipment.Direct_Furnace
                 mobjProposedDirectFurnace.SteamEfficiency = Decimal.MaxValue
             End If
             If Decimal.TryParse(txtProposedOtherEnergy.Text, value) Then
-                mobjProposedDirectFurnace.OtherEnergySources = New unitsnet.HeatLoad(value, unitOtherEnergy)
+                mobjProposedDirectFurnace.OtherEnergySources = New Units.HeatLoad(value, unitOtherEnergy)
             Else
-                mobjProposedDirectFurnace.OtherEnergySources = New unitsnet.HeatLoad(Decimal.MaxValue, unitOtherEnergy)
+                mobjProposedDirectFurnace.OtherEnergySources = New Units.HeatLoad(Decimal.MaxValue, unitOtherEnergy)
             End If
         End Sub
 
@@ -511,14 +510,14 @@ Namespace ThermalEquipment.Direct_Furnace
             ' Humidity defaults to GramPerGramDry rather than a BaseUnit member.
             Dim unitAirAbsoluteHumidty As AirSteam.Units.Humidity.Unit = CType(UcCoolAirInjectionAbsoluteHumidity.ComboBox1.SelectedItem, AirSteam.Units.Humidity.Unit)
             If unitAirAbsoluteHumidty Is Nothing Then unitAirAbsoluteHumidty = AirSteam.Units.Humidity.Unit.GramPerGramDry
-            Dim unitAirInjectionTemperature As unitsnet.Temperature.Unit = CType(UcCoolAirInjectionTemperature.ComboBox1.SelectedItem, unitsnet.Temperature.Unit)
-            If unitAirInjectionTemperature Is Nothing Then unitAirInjectionTemperature = unitsnet.Temperature.Unit.BaseUnit
-            Dim unitAirInjectionFlowrate As unitsnet.MassFlow.Unit = CType(UcCoolAirInjectionFlowrate.ComboBox1.SelectedItem, unitsnet.MassFlow.Unit)
-            If unitAirInjectionFlowrate Is Nothing Then unitAirInjectionFlowrate = unitsnet.MassFlow.Unit.BaseUnit
-            Dim unitO2InjectionTemperature As unitsnet.Temperature.Unit = CType(UcCoolO2InjectionTemperature.ComboBox1.SelectedItem, unitsnet.Temperature.Unit)
-            If unitO2InjectionTemperature Is Nothing Then unitO2InjectionTemperature = unitsnet.Temperature.Unit.BaseUnit
-            Dim unitO2InjectionFlowrate As unitsnet.MassFlow.Unit = CType(UcCoolO2InjectionFlowrate.ComboBox1.SelectedItem, unitsnet.MassFlow.Unit)
-            If unitO2InjectionFlowrate Is Nothing Then unitO2InjectionFlowrate = unitsnet.MassFlow.Unit.BaseUnit
+            Dim unitAirInjectionTemperature As Units.Temperature.Unit = CType(UcCoolAirInjectionTemperature.ComboBox1.SelectedItem, Units.Temperature.Unit)
+            If unitAirInjectionTemperature Is Nothing Then unitAirInjectionTemperature = Units.Temperature.Unit.BaseUnit
+            Dim unitAirInjectionFlowrate As Units.MassFlow.Unit = CType(UcCoolAirInjectionFlowrate.ComboBox1.SelectedItem, Units.MassFlow.Unit)
+            If unitAirInjectionFlowrate Is Nothing Then unitAirInjectionFlowrate = Units.MassFlow.Unit.BaseUnit
+            Dim unitO2InjectionTemperature As Units.Temperature.Unit = CType(UcCoolO2InjectionTemperature.ComboBox1.SelectedItem, Units.Temperature.Unit)
+            If unitO2InjectionTemperature Is Nothing Then unitO2InjectionTemperature = Units.Temperature.Unit.BaseUnit
+            Dim unitO2InjectionFlowrate As Units.MassFlow.Unit = CType(UcCoolO2InjectionFlowrate.ComboBox1.SelectedItem, Units.MassFlow.Unit)
+            If unitO2InjectionFlowrate Is Nothing Then unitO2InjectionFlowrate = Units.MassFlow.Unit.BaseUnit
             Dim value As Decimal = 0
             Dim resetAirInjection As Boolean = False
             Dim resetO2Injection As Boolean = False
@@ -552,14 +551,14 @@ Namespace ThermalEquipment.Direct_Furnace
                 ' Temperature must be assigned before humidity, because the Humidity below is
                 ' built from AirInjectionTemperature.
                 If Decimal.TryParse(txtBaseAirInjectionTemperature.Text, value) Then
-                    mobjBaseDirectFurnace.AirInjectionTemperature = New unitsnet.Temperature(value, unitAirInjectionTemperature)
+                    mobjBaseDirectFurnace.AirInjectionTemperature = New Units.Temperature(value, unitAirInjectionTemperature)
                 Else
-                    mobjBaseDirectFurnace.AirInjectionTemperature = New unitsnet.Temperature(Decimal.MaxValue, unitAirInjectionTemperature)
+                    mobjBaseDirectFurnace.AirInjectionTemperature = New Units.Temperature(Decimal.MaxValue, unitAirInjectionTemperature)
                 End If
                 If Decimal.TryParse(txtBaseAirInjectionFlowrate.Text, value) Then
-                    mobjBaseDirectFurnace.AirInjectionFlowrate = New unitsnet.MassFlow(value, unitAirInjectionFlowrate)
+                    mobjBaseDirectFurnace.AirInjectionFlowrate = New Units.MassFlow(value, unitAirInjectionFlowrate)
                 Else
-                    mobjBaseDirectFurnace.AirInjectionFlowrate = New unitsnet.MassFlow(Decimal.MaxValue, unitAirInjectionFlowrate)
+                    mobjBaseDirectFurnace.AirInjectionFlowrate = New Units.MassFlow(Decimal.MaxValue, unitAirInjectionFlowrate)
                 End If
                 ' Absolute humidity is built with the injection temperature, so the humidity
                 ' depends on the temperature assigned just above.
@@ -574,15 +573,15 @@ Namespace ThermalEquipment.Direct_Furnace
             If mobjBaseDirectFurnace.IsInjectingO2 = True Then
 
                 If Decimal.TryParse(txtBaseO2InjectionTemperature.Text, value) Then
-                    mobjBaseDirectFurnace.O2InjectionTemperature = New unitsnet.Temperature(value, unitO2InjectionTemperature)
+                    mobjBaseDirectFurnace.O2InjectionTemperature = New Units.Temperature(value, unitO2InjectionTemperature)
                 Else
-                    mobjBaseDirectFurnace.O2InjectionTemperature = New unitsnet.Temperature(Decimal.MaxValue, unitO2InjectionTemperature)
+                    mobjBaseDirectFurnace.O2InjectionTemperature = New Units.Temperature(Decimal.MaxValue, unitO2InjectionTemperature)
                 End If
 
                 If Decimal.TryParse(txtBaseO2InjectionFlowrate.Text, value) Then
-                    mobjBaseDirectFurnace.O2InjectionFlowrate = New unitsnet.MassFlow(value, unitO2InjectionFlowrate)
+                    mobjBaseDirectFurnace.O2InjectionFlowrate = New Units.MassFlow(value, unitO2InjectionFlowrate)
                 Else
-                    mobjBaseDirectFurnace.O2InjectionFlowrate = New unitsnet.MassFlow(Decimal.MaxValue, unitO2InjectionFlowrate)
+                    mobjBaseDirectFurnace.O2InjectionFlowrate = New Units.MassFlow(Decimal.MaxValue, unitO2InjectionFlowrate)
                 End If
                 ' Purity is a plain decimal with no unit.
                 If Decimal.TryParse(txtBaseO2InjectionPurity.Text, value) Then
@@ -591,8 +590,8 @@ Namespace ThermalEquipment.Direct_Furnace
                     mobjBaseDirectFurnace.O2InjectionPurity = Decimal.MaxValue
                 End If
             Else
-                mobjBaseDirectFurnace.O2InjectionFlowrate = New unitsnet.MassFlow(Decimal.MaxValue, unitO2InjectionFlowrate)
-                mobjBaseDirectFurnace.O2InjectionTemperature = New unitsnet.Temperature(Decimal.MaxValue, unitO2InjectionTemperature)
+                mobjBaseDirectFurnace.O2InjectionFlowrate = New Units.MassFlow(Decimal.MaxValue, unitO2InjectionFlowrate)
+                mobjBaseDirectFurnace.O2InjectionTemperature = New Units.Temperature(Decimal.MaxValue, unitO2InjectionTemperature)
                 mobjBaseDirectFurnace.O2InjectionPurity = Decimal.MaxValue
             End If
 
