@@ -333,8 +333,8 @@ Namespace ThermalEquipment
             If objEconomizerBase Is Nothing And objEconomizerProposed Is Nothing Then Return Document
             ' The user lists are read from both rooms by name, even for a side that has no
             ' economizer of that name.
-            Dim L As ThermalEquipmentRoom = CType(mobjModelBase.Room, ThermalEquipmentRoom)
-            Dim P As ThermalEquipmentRoom = CType(mobjModelProposed.Room, ThermalEquipmentRoom)
+            Dim BaseRoom As ThermalEquipmentRoom = CType(mobjModelBase.Room, ThermalEquipmentRoom)
+            Dim ProposedRoom As ThermalEquipmentRoom = CType(mobjModelProposed.Room, ThermalEquipmentRoom)
 
             'Titre
             Dim strName As String = String.Format("{0} - {1} {2}", ResourcesUtil.GetString(STR_THERMALEQUIPMENT), ResourcesUtil.GetString(STR_ECONOMIZER), Name)
@@ -358,10 +358,10 @@ Namespace ThermalEquipment
             Dim IsLinkedToAtLeastOneFurnaceBase As Boolean = IsEconomizerLinkedToAtLeastOneFurnace(objEconomizerBase, False)
             Dim IsLinkedToAtLeastOneFurnaceProposed As Boolean = IsEconomizerLinkedToAtLeastOneFurnace(objEconomizerProposed, True)
 
-            Dim objLineOfFurnacesUsingFurnaceEconomizerBase As List(Of String) = L.FurnaceEconomizerUsers(Name)
-            Dim objLineOfFurnacesUsingFurnaceEconomizerProposed As List(Of String) = P.FurnaceEconomizerUsers(Name)
-            Dim objLineOfCondensingEconomizerUsingEconomizerBase As List(Of String) = L.CondensingEconomizerUsingEconomizer(Name)
-            Dim objLineOfCondensingEconomizerUsingEconomizerProposed As List(Of String) = P.CondensingEconomizerUsingEconomizer(Name)
+            Dim objLineOfFurnacesUsingFurnaceEconomizerBase As List(Of String) = BaseRoom.FurnaceEconomizerUsers(Name)
+            Dim objLineOfFurnacesUsingFurnaceEconomizerProposed As List(Of String) = ProposedRoom.FurnaceEconomizerUsers(Name)
+            Dim objLineOfCondensingEconomizerUsingEconomizerBase As List(Of String) = BaseRoom.CondensingEconomizerUsingEconomizer(Name)
+            Dim objLineOfCondensingEconomizerUsingEconomizerProposed As List(Of String) = ProposedRoom.CondensingEconomizerUsingEconomizer(Name)
 
             ' CType of Nothing gives Nothing, so a missing side reaches the calculation with no
             ' economizer, no stream and a False link flag.
