@@ -9,8 +9,8 @@ Imports GalviNor.Integration.Framework.Settings
 Imports GalviNor.Util.ErrorHandling
 Imports GalviNor.Integration.Framework.InstallationElements
 Imports System.Windows
-Imports Ribbon_Button
-Imports Glass_Button
+Imports RibbonStyle
+Imports Glass
 Imports GalviNor.CustomControls.Settings
 Imports GalaSoft.MvvmLight.Messaging
 Imports GalviNor.Integration.Framework.BaseFramework
