@@ -39,7 +39,7 @@ Namespace ThermalEquipment
             mlnThermalEquipmentResults.Topic = ResourcesUtil.GetString(STR_ENERGY_CONSUMPTION_RESULTS)
             mlnThermalEquipmentResults.Unit = GetThermalEquipmentResultsUnits(enumThermalEquipmentResults.EnergyConsumption)
             mlnThermalEquipmentResults.UnitsList = HeatLoad.Unit.BaseUnit.Grouping(0)
-            mlnThermalEquipmentResults.Tag = CInt(1)
+            mlnThermalEquipmentResults.Tag = 1
             ' The room-level total comes from the room's own calculation over the whole hashtable,
             ' not from summing the child rows. The parent and the children can therefore differ if
             ' the room counts equipment that the filter excludes.
@@ -60,7 +60,7 @@ Namespace ThermalEquipment
                 mlnDirectFurnaceResults.TopicLinked = True
                 mlnDirectFurnaceResults.Unit = GetThermalEquipmentResultsUnits(enumThermalEquipmentResults.EnergyConsumption)
                 mlnDirectFurnaceResults.UnitsList = HeatLoad.Unit.BaseUnit.Grouping(0)
-                mlnDirectFurnaceResults.Tag = CInt(1)
+                mlnDirectFurnaceResults.Tag = 1
 
 
                 ' A furnace with no entry in the base hashtable gets Decimal.MaxValue rather than
@@ -106,7 +106,7 @@ Namespace ThermalEquipment
                     mlnDirectFurnaceResults.TopicLinked = True
                     mlnDirectFurnaceResults.Unit = GetThermalEquipmentResultsUnits(enumThermalEquipmentResults.EnergyConsumption)
                     mlnDirectFurnaceResults.UnitsList = HeatLoad.Unit.BaseUnit.Grouping(0)
-                    mlnDirectFurnaceResults.Tag = CInt(1)
+                    mlnDirectFurnaceResults.Tag = 1
                     ' A furnace with no base counterpart shows Decimal.MaxValue on the base side,
                     ' the same value used wherever inputs are missing.
                     mlnDirectFurnaceResults.Base = New HeatLoad(Decimal.MaxValue)
@@ -237,7 +237,7 @@ Namespace ThermalEquipment
             mlnDirectFurnaceResults.Topic = ResourcesUtil.GetString(STR_FOSSIL_FUEL)
             mlnDirectFurnaceResults.Unit = GetThermalEquipmentResultsUnits(enumThermalEquipmentResults.EnergyConsumptionPerSource)
             mlnDirectFurnaceResults.UnitsList = HeatLoad.Unit.BaseUnit.Grouping(0)
-            mlnDirectFurnaceResults.Tag = CInt(1)
+            mlnDirectFurnaceResults.Tag = 1
 
             mobjHeatLoadBase = objDirectFurnaceRoom.CalculateTotalFossilFuelConsumption(HashTableEnergyBase)
             mobjHeatLoadProposed = objDirectFurnaceRoomProposed.CalculateTotalFossilFuelConsumption(HashTableEnergyProposed)
@@ -259,7 +259,7 @@ Namespace ThermalEquipment
             mlnDirectFurnaceResults.Topic = ResourcesUtil.GetString(STR_ELECTRICITY)
             mlnDirectFurnaceResults.Unit = GetThermalEquipmentResultsUnits(enumThermalEquipmentResults.EnergyConsumptionPerSource)
             mlnDirectFurnaceResults.UnitsList = HeatLoad.Unit.BaseUnit.Grouping(0)
-            mlnDirectFurnaceResults.Tag = CInt(1)
+            mlnDirectFurnaceResults.Tag = 1
 
             mobjHeatLoadBase = objDirectFurnaceRoom.CalculateTotalElectricityConsumption(HashTableEnergyBase)
             mobjHeatLoadProposed = objDirectFurnaceRoomProposed.CalculateTotalElectricityConsumption(HashTableEnergyProposed)
@@ -280,7 +280,7 @@ Namespace ThermalEquipment
             mlnDirectFurnaceResults.Topic = ResourcesUtil.GetString(STR_STEAM)
             mlnDirectFurnaceResults.Unit = GetThermalEquipmentResultsUnits(enumThermalEquipmentResults.EnergyConsumptionPerSource)
             mlnDirectFurnaceResults.UnitsList = HeatLoad.Unit.BaseUnit.Grouping(0)
-            mlnDirectFurnaceResults.Tag = CInt(1)
+            mlnDirectFurnaceResults.Tag = 1
 
             mobjHeatLoadBase = objDirectFurnaceRoom.CalculateTotalSteamConsumption(HashTableEnergyBase)
             mobjHeatLoadProposed = objDirectFurnaceRoomProposed.CalculateTotalSteamConsumption(HashTableEnergyProposed)
@@ -300,7 +300,7 @@ Namespace ThermalEquipment
             mlnDirectFurnaceResults.Topic = ResourcesUtil.GetString(STR_OTHER_FUELS)
             mlnDirectFurnaceResults.Unit = GetThermalEquipmentResultsUnits(enumThermalEquipmentResults.EnergyConsumptionPerSource)
             mlnDirectFurnaceResults.UnitsList = HeatLoad.Unit.BaseUnit.Grouping(0)
-            mlnDirectFurnaceResults.Tag = CInt(1)
+            mlnDirectFurnaceResults.Tag = 1
 
             mobjHeatLoadBase = objDirectFurnaceRoom.CalculateTotalOtherFuelConsumption(HashTableEnergyBase)
             mobjHeatLoadProposed = objDirectFurnaceRoomProposed.CalculateTotalOtherFuelConsumption(HashTableEnergyProposed)

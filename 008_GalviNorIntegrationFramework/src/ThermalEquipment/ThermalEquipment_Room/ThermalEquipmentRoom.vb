@@ -1924,7 +1924,7 @@ Namespace ThermalEquipment.ThermalEquipment_Room
                 ' gives $/yr. For example, 100 kW at 5 $/GJ and 80 % gives 100 × 5 × 1.25 ×
                 ' 31,536,000 / 1,000,000 = 19,710 $/yr. The year here is always the full 8760
                 ' hours, not the furnace's OperatingHours.
-                Result = (SteamEnergyUsage.Value(HeatLoad.Unit.KiloWatt) * FuelCost * (1 / CDec(Efficiency / 100)) * 3600 * 8760) / 1000000
+                Result = (SteamEnergyUsage.Value(HeatLoad.Unit.KiloWatt) * FuelCost * (1 / (Efficiency / 100)) * 3600 * 8760) / 1000000
 
                 Return Result
 
