@@ -145,8 +145,8 @@ Partial Public Class ThermalEquipmentController
         Dim ffmb As New Hashtable
         Dim ffmbBase As New Hashtable
 
-        Dim cmMassBalance As New Hashtable
-        Dim cmMassBalanceBase As New Hashtable
+        Dim fluegasFlowrate As New Hashtable
+        Dim fluegasFlowrateBase As New Hashtable
         Dim GasComSubstep As New Hashtable
         Dim GasComSubstepBase As New Hashtable
 
@@ -189,18 +189,18 @@ Partial Public Class ThermalEquipmentController
             End If
             GasComSubstepBase.Add(furnace.Name, gasCombstionSubsteps2)
 
-            Dim cmingredient2 = New FurnaceFluegasFlowrate
+            Dim fluegasFlowrate2 = New FurnaceFluegasFlowrate
             If (FurnaceFluegasFlowrate.IsInCache(furnace, False)) Then
-                cmingredient2 = FurnaceFluegasFlowrate.GetCachedValue(furnace, False)
+                fluegasFlowrate2 = FurnaceFluegasFlowrate.GetCachedValue(furnace, False)
             Else
-                cmingredient2.Calculations(furnace, ffmb2)
-                FurnaceFluegasFlowrate.SetCachedValue(furnace, False, cmingredient2)
+                fluegasFlowrate2.Calculations(furnace, ffmb2)
+                FurnaceFluegasFlowrate.SetCachedValue(furnace, False, fluegasFlowrate2)
             End If
-            cmMassBalanceBase.Add(furnace.Name, cmingredient2)
+            fluegasFlowrateBase.Add(furnace.Name, fluegasFlowrate2)
 
             ' Losses are never cached, so they are recomputed on every call.
             Dim furnacelossesValues = New FurnaceLossesEvaluation
-            furnacelossesValues.Furnace_Losses_FlueGasLosses_Calcs(furnace, ffmb2, cmingredient2)
+            furnacelossesValues.Furnace_Losses_FlueGasLosses_Calcs(furnace, ffmb2, fluegasFlowrate2)
             lossesBase.Add(furnace.Name, furnacelossesValues)
         Next
         End If
@@ -236,17 +236,17 @@ Partial Public Class ThermalEquipmentController
             End If
             GasComSubstep.Add(furnace.Name, gasCombstionSubsteps2)
 
-            Dim cmingredient2 = New FurnaceFluegasFlowrate
+            Dim fluegasFlowrate2 = New FurnaceFluegasFlowrate
             If (FurnaceFluegasFlowrate.IsInCache(furnace, True)) Then
-                cmingredient2 = FurnaceFluegasFlowrate.GetCachedValue(furnace, True)
+                fluegasFlowrate2 = FurnaceFluegasFlowrate.GetCachedValue(furnace, True)
             Else
-                cmingredient2.Calculations(furnace, ffmb2)
-                FurnaceFluegasFlowrate.SetCachedValue(furnace, True, cmingredient2)
+                fluegasFlowrate2.Calculations(furnace, ffmb2)
+                FurnaceFluegasFlowrate.SetCachedValue(furnace, True, fluegasFlowrate2)
             End If
-            cmMassBalance.Add(furnace.Name, cmingredient2)
+            fluegasFlowrate.Add(furnace.Name, fluegasFlowrate2)
 
             Dim furnacelossesValues = New FurnaceLossesEvaluation
-            furnacelossesValues.Furnace_Losses_FlueGasLosses_Calcs(furnace, ffmb2, cmingredient2)
+            furnacelossesValues.Furnace_Losses_FlueGasLosses_Calcs(furnace, ffmb2, fluegasFlowrate2)
             losses.Add(furnace.Name, furnacelossesValues)
         Next
         End If
@@ -260,8 +260,8 @@ Partial Public Class ThermalEquipmentController
         Result.LineEnergyAvailable = GenerateEnergyAvailableResults(CMMaterialsBase, CMMaterials, GasComSubstepBase, GasComSubstep, lossesBase, losses)
         Result.LineWallsLosses = GenerateWallsLossesResults(lossesBase, losses)
         Result.LineOpeningsLosses = GenerateOpeningsLossesResults(lossesBase, losses)
-        Result.LineCO2Emissions = GenerateCO2EmissionsResults(cmMassBalanceBase, cmMassBalance)
-        Result.LinespecificCO2Emissions = GenerateSpecificCO2EmissionsResults(cmMassBalanceBase, cmMassBalance, CMMaterialsBase, CMMaterials)
+        Result.LineCO2Emissions = GenerateCO2EmissionsResults(fluegasFlowrateBase, fluegasFlowrate)
+        Result.LinespecificCO2Emissions = GenerateSpecificCO2EmissionsResults(fluegasFlowrateBase, fluegasFlowrate, CMMaterialsBase, CMMaterials)
         Result.LineEnergyAnnualCost = GenerateEnergyAnnualCostResults(GasComSubstepBase, GasComSubstep)
         Result.LineEnergyAnnualCostPerSource = GenerateEnergyAnnualCostPerSourceResults(GasComSubstepBase, GasComSubstep)
         Result.LineSpecificEnergyConsumption = GenerateSpecificEnergyConsumptionResults(CMMaterialsBase, CMMaterials, GasComSubstepBase, GasComSubstep)
