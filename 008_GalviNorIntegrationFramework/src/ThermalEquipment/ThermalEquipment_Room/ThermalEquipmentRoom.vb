@@ -1112,9 +1112,7 @@ Namespace ThermalEquipment.ThermalEquipment_Room
 
             If FurnaceFlowrate Is Nothing Then Return -1
 
-            Dim Result As Decimal = -1
-            Result = FurnaceFlowrate.X_H2O_FlueGases_Dry * 100
-            Return Result
+            Return FurnaceFlowrate.X_H2O_FlueGases_Dry * 100
 
         End Function
 
