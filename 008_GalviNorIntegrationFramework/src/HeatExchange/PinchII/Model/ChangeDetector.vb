@@ -60,7 +60,6 @@ Namespace HeatExchange.PinchII.Model
                 If otherHotStream.StreamGroupId = hotStream.StreamGroupId AndAlso otherColdStream.StreamGroupId = coldStream.StreamGroupId Then
                     otherFromConnectorOriginal = CType(network.NetworkItems(otherExchanger.From), ExchangerConnector)
                     otherToConnectorOriginal = CType(network.NetworkItems(otherExchanger.To), ExchangerConnector)
-                    '#7662
                     If AreOnSameSplitLevelButDifferentBranch(hotStream, otherHotStream, network) _
                             Or AreOnSameSplitLevelButDifferentBranch(coldStream, otherColdStream, network) Then
                         ' Hot or cold streams on parallel branches of the same split are skipped,

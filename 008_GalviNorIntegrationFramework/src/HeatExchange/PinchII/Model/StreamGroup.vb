@@ -175,7 +175,7 @@ Namespace HeatExchange.PinchII.Model
                     ' segment, and without the flag it returns the first.
                     If searchUpIfEquals Then
                         'handle the last Segment differently (ins case temperature is the init and end temp of the same stream)
-                        'Do not change without testing per CES-658
+                        'Do not change without testing
                         If seg.Equals(_Segments.Last) Then
                             If Math.Round(seg.InitialTemperature.Value(TEMP_UNIT), 3) >= Math.Round(temperature.Value(TEMP_UNIT), 3) And
                                Math.Round(seg.FinalTemperature.Value(TEMP_UNIT), 3) <= Math.Round(temperature.Value(TEMP_UNIT), 3) Then
@@ -195,7 +195,7 @@ Namespace HeatExchange.PinchII.Model
                 Else
                     If searchUpIfEquals Then
                         'handle the last Segment differently (ins case temperature is the init and end temp of the same stream)
-                        'Do not change without testing per CES-658
+                        'Do not change without testing
                         If seg.Equals(_Segments.Last) Then
                             If Math.Round(seg.InitialTemperature.Value(TEMP_UNIT), 3) <= Math.Round(temperature.Value(TEMP_UNIT), 3) And
                                 Math.Round(seg.FinalTemperature.Value(TEMP_UNIT), 3) >= Math.Round(temperature.Value(TEMP_UNIT), 3) Then
