@@ -33,8 +33,7 @@ Namespace HeatExchange.PinchII.GoXam
 
             ' The base result is returned unchanged, so links route exactly as a plain GoXam Route
             ' would.
-            Dim bret As Boolean = MyBase.ComputePoints
-            Return bret
+            Return MyBase.ComputePoints
         End Function
 
         Private Shared Function GetAngle(ByVal x As Double, ByVal y As Double) As Double

@@ -420,8 +420,7 @@ Namespace HeatExchange.PinchII.Model
 #Region "Equality Methods"
 
         Public Overrides Function Clone() As Object
-            Dim dup = New EconomicsTool(Me)
-            Return dup
+            Return New EconomicsTool(Me)
         End Function
 
         Public Overrides Function Equals(other As Object) As Boolean

@@ -81,8 +81,7 @@ Public Class EffluentStreamGroup
     End Function
 
     Public Overrides Function GetHashCode() As Integer
-        Dim hash As Integer = MyBase.GetHashCode()
-        Return hash
+        Return MyBase.GetHashCode()
     End Function
 
     Private Sub RemoveEventHandlers()

@@ -55,8 +55,7 @@ Namespace HeatExchange.PinchII.Model
         ''' Uses only the base hash, which matches Equals deferring to the base.
         ''' </summary>
         Public Overrides Function GetHashCode() As Integer
-            Dim hash As Integer = MyBase.GetHashCode
-            Return hash
+            Return MyBase.GetHashCode
         End Function
 
         Public Overrides Function ToString() As String

@@ -55,8 +55,7 @@ Public Class EnergyLossConnector
     End Function
 
     Public Overrides Function GetHashCode() As Integer
-        Dim hash As Integer = MyBase.GetHashCode()
-        Return hash
+        Return MyBase.GetHashCode()
     End Function
 
 

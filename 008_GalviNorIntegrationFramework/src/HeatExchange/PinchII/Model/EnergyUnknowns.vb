@@ -147,8 +147,7 @@ Namespace HeatExchange.PinchII.Model
         ''' </returns>
         ''' <filterpriority>2</filterpriority>
         Public Overrides Function GetHashCode() As Integer
-            Dim hash As Integer = Value.GetHashCode()
-            Return hash
+            Return Value.GetHashCode()
         End Function
 
         Protected Overrides Function GetMask() As Short

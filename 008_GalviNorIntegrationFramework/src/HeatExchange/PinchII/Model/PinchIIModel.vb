@@ -169,8 +169,7 @@ Namespace HeatExchange.PinchII.Model
         End Sub
 
         Public Overrides Function ValidateAll(Optional ByVal ErrorStack As System.Collections.Generic.Stack(Of ValidationItem) = Nothing) As System.Collections.Generic.Stack(Of ValidationItem)
-            Dim v As Stack(Of ValidationItem) = Nothing
-            Return v
+            Return Nothing
         End Function
 
         ''' <summary>

@@ -3099,8 +3099,7 @@ Namespace HeatExchange.PinchII.Model
 
 #Region "Shared methods"
         Public Shared Function FindStreamLabelConnectorByStream(ByVal id As Guid, ByVal network As ADesignNetwork) As IStreamLabelConnector
-            Dim conn = CType(network.FindStreamLabelConnectorByStream(id), IStreamLabelConnector)
-            Return conn
+            Return network.FindStreamLabelConnectorByStream(id)
         End Function
 
         Private Shared Function CalculateScopeOld(ByVal units As IEnumerable(Of IUnit), _

@@ -23,8 +23,7 @@ Namespace HeatExchange.PinchII.NetworkForm.UI
         ''' Each call returns a new window rather than reusing one.
         ''' </summary>
         Public Function GetDialogView() As IDialogView Implements IDialogService.GetDialogView
-            Dim view As DialogView = New DialogView()
-            Return view
+            Return New DialogView()
         End Function
     End Class
 End Namespace
