@@ -602,8 +602,8 @@ Namespace HeatExchange.PinchII.Model
                         ' 0.5, segment 200→100 °C, exchanger 180→120 °C, hot pinch 145 °C: span
                         ' 180 − 145 = 35 °C, contribution 2 × 0.5 × 35 = 35 kW.
                         For Each stream As Stream In hotgroup.Segments
-                            tempIn = CType(stream.FinalTemperature, Units.Temperature).Value(Units.Temperature.Unit.Celsius)
-                            tempOut = CType(stream.InitialTemperature, Units.Temperature).Value(Units.Temperature.Unit.Celsius)
+                            tempIn = stream.FinalTemperature.Value(Units.Temperature.Unit.Celsius)
+                            tempOut = stream.InitialTemperature.Value(Units.Temperature.Unit.Celsius)
                             If tempOut > temperatureHotIn Then
                                 tempOut = temperatureHotIn
                             End If
@@ -622,7 +622,7 @@ Namespace HeatExchange.PinchII.Model
                                 ElseIf tempIn > tempOut Then
                                     Continue For
                                 Else
-                                    l_RemainingOverheadHot += ((CDec(stream.MCp.Value(Units.HeatCapacityFlowRate.Unit.KiloWattPerCelsius)) * hotSplitRatio) * (tempOut - tempIn))
+                                    l_RemainingOverheadHot += ((stream.MCp.Value(Units.HeatCapacityFlowRate.Unit.KiloWattPerCelsius) * hotSplitRatio) * (tempOut - tempIn))
                                 End If
 
                             End If
@@ -630,8 +630,8 @@ Namespace HeatExchange.PinchII.Model
                         ' The utility sum is floored at 0 kW.
                         l_RemainingOverheadHot = Math.Max(l_RemainingOverheadHot, 0)
                     Else
-                        tempIn = CType(hotgroup.FinalTemperature, Units.Temperature).Value(Units.Temperature.Unit.Celsius)
-                        tempOut = CType(hotgroup.InitialTemperature, Units.Temperature).Value(Units.Temperature.Unit.Celsius)
+                        tempIn = hotgroup.FinalTemperature.Value(Units.Temperature.Unit.Celsius)
+                        tempOut = hotgroup.InitialTemperature.Value(Units.Temperature.Unit.Celsius)
                         If tempOut > temperatureHotIn Then
                             tempOut = temperatureHotIn
                         End If
@@ -642,7 +642,7 @@ Namespace HeatExchange.PinchII.Model
                             tempIn = temperatureHotOut
                         End If
                         If tempOut > pinchTemp Then
-                            l_RemainingOverheadHot = Math.Max(((CDec(hotgroup.MCp.Value(Units.HeatCapacityFlowRate.Unit.KiloWattPerCelsius)) * hotSplitRatio) * (tempOut - tempIn)), 0)
+                            l_RemainingOverheadHot = Math.Max(((hotgroup.MCp.Value(Units.HeatCapacityFlowRate.Unit.KiloWattPerCelsius) * hotSplitRatio) * (tempOut - tempIn)), 0)
                         Else
                             l_RemainingOverheadHot = 0
                         End If
@@ -653,8 +653,8 @@ Namespace HeatExchange.PinchII.Model
                     ' to the pinch before the span is counted.
                     If hotgroup.Segments.Count > 1 Then
                         For Each stream As Stream In hotgroup.Segments
-                            tempIn = CType(stream.FinalTemperature, Units.Temperature).Value(Units.Temperature.Unit.Celsius)
-                            tempOut = CType(stream.InitialTemperature, Units.Temperature).Value(Units.Temperature.Unit.Celsius)
+                            tempIn = stream.FinalTemperature.Value(Units.Temperature.Unit.Celsius)
+                            tempOut = stream.InitialTemperature.Value(Units.Temperature.Unit.Celsius)
                             If tempOut > temperatureHotIn Then
                                 tempOut = temperatureHotIn
                             End If
@@ -670,7 +670,7 @@ Namespace HeatExchange.PinchII.Model
                                 If tempIn > tempOut Then
                                     Continue For
                                 Else
-                                    l_RemainingOverheadHot += ((CDec(stream.MCp.Value(Units.HeatCapacityFlowRate.Unit.KiloWattPerCelsius)) * hotSplitRatio) * (tempOut - tempIn))
+                                    l_RemainingOverheadHot += ((stream.MCp.Value(Units.HeatCapacityFlowRate.Unit.KiloWattPerCelsius) * hotSplitRatio) * (tempOut - tempIn))
                                 End If
 
                             End If
@@ -678,8 +678,8 @@ Namespace HeatExchange.PinchII.Model
                     Else
                         ' A single-segment group uses the group's own temperatures and MCp. It
                         ' contributes only when its clipped upper end is above the pinch.
-                        tempIn = CType(hotgroup.FinalTemperature, Units.Temperature).Value(Units.Temperature.Unit.Celsius)
-                        tempOut = CType(hotgroup.InitialTemperature, Units.Temperature).Value(Units.Temperature.Unit.Celsius)
+                        tempIn = hotgroup.FinalTemperature.Value(Units.Temperature.Unit.Celsius)
+                        tempOut = hotgroup.InitialTemperature.Value(Units.Temperature.Unit.Celsius)
                         If tempOut > temperatureHotIn Then
                             tempOut = temperatureHotIn
                         End If
@@ -690,7 +690,7 @@ Namespace HeatExchange.PinchII.Model
                             tempIn = temperatureHotOut
                         End If
                         If tempOut > pinchTemp Then
-                            l_RemainingOverheadHot = ((CDec(hotgroup.MCp.Value(Units.HeatCapacityFlowRate.Unit.KiloWattPerCelsius)) * hotSplitRatio) * (tempOut - tempIn))
+                            l_RemainingOverheadHot = ((hotgroup.MCp.Value(Units.HeatCapacityFlowRate.Unit.KiloWattPerCelsius) * hotSplitRatio) * (tempOut - tempIn))
                         End If
                     End If
                 End If
@@ -707,8 +707,8 @@ Namespace HeatExchange.PinchII.Model
                     'Check if cold stream group is a utility streamgroup
                     If coldGroup.Segments.Count > 1 Then
                         For Each stream As Stream In coldGroup.Segments
-                            tempIn = CType(stream.InitialTemperature, Units.Temperature).Value(Units.Temperature.Unit.Celsius)
-                            tempOut = CType(stream.FinalTemperature, Units.Temperature).Value(Units.Temperature.Unit.Celsius)
+                            tempIn = stream.InitialTemperature.Value(Units.Temperature.Unit.Celsius)
+                            tempOut = stream.FinalTemperature.Value(Units.Temperature.Unit.Celsius)
                             If tempOut > temperatureColdOut Then
                                 tempOut = temperatureColdOut
                             End If
@@ -728,14 +728,14 @@ Namespace HeatExchange.PinchII.Model
                             If tempIn > tempOut Then
                                 Continue For
                             Else
-                                l_RemainingOverheadCold += ((CDec(stream.MCp.Value(Units.HeatCapacityFlowRate.Unit.KiloWattPerCelsius)) * coldsplitRatio) * (tempOut - tempIn))
+                                l_RemainingOverheadCold += ((stream.MCp.Value(Units.HeatCapacityFlowRate.Unit.KiloWattPerCelsius) * coldsplitRatio) * (tempOut - tempIn))
                             End If
 
                         Next
                         l_RemainingOverheadCold = Math.Max(l_RemainingOverheadCold, 0)
                     Else
-                        tempIn = CType(coldGroup.InitialTemperature, Units.Temperature).Value(Units.Temperature.Unit.Celsius)
-                        tempOut = CType(coldGroup.FinalTemperature, Units.Temperature).Value(Units.Temperature.Unit.Celsius)
+                        tempIn = coldGroup.InitialTemperature.Value(Units.Temperature.Unit.Celsius)
+                        tempOut = coldGroup.FinalTemperature.Value(Units.Temperature.Unit.Celsius)
                         If tempOut > temperatureColdOut Then
                             tempOut = temperatureColdOut
                         End If
@@ -746,7 +746,7 @@ Namespace HeatExchange.PinchII.Model
                             tempOut = pinchTemp
                         End If
                         If tempIn < pinchTemp Then
-                            l_RemainingOverheadCold = Math.Max(((CDec(coldGroup.MCp.Value(Units.HeatCapacityFlowRate.Unit.KiloWattPerCelsius)) * coldsplitRatio) * (tempOut - tempIn)), 0)
+                            l_RemainingOverheadCold = Math.Max(((coldGroup.MCp.Value(Units.HeatCapacityFlowRate.Unit.KiloWattPerCelsius) * coldsplitRatio) * (tempOut - tempIn)), 0)
                         End If
                     End If
                 Else
@@ -756,8 +756,8 @@ Namespace HeatExchange.PinchII.Model
                     ' 80→150 °C, cold pinch 135 °C: span 150 − 135 = 15 °C, giving 22.5 kW.
                     If coldGroup.Segments.Count > 1 Then
                         For Each stream As Stream In coldGroup.Segments
-                            tempIn = CType(stream.InitialTemperature, Units.Temperature).Value(Units.Temperature.Unit.Celsius)
-                            tempOut = CType(stream.FinalTemperature, Units.Temperature).Value(Units.Temperature.Unit.Celsius)
+                            tempIn = stream.InitialTemperature.Value(Units.Temperature.Unit.Celsius)
+                            tempOut = stream.FinalTemperature.Value(Units.Temperature.Unit.Celsius)
                             If tempOut > temperatureColdOut Then
                                 tempOut = temperatureColdOut
                             End If
@@ -776,14 +776,14 @@ Namespace HeatExchange.PinchII.Model
                                 If tempIn > tempOut Then
                                     Continue For
                                 Else
-                                    l_RemainingOverheadCold += ((CDec(stream.MCp.Value(Units.HeatCapacityFlowRate.Unit.KiloWattPerCelsius)) * coldsplitRatio) * (tempOut - tempIn))
+                                    l_RemainingOverheadCold += ((stream.MCp.Value(Units.HeatCapacityFlowRate.Unit.KiloWattPerCelsius) * coldsplitRatio) * (tempOut - tempIn))
                                 End If
 
                             End If
                         Next
                     Else
-                        tempIn = CType(coldGroup.InitialTemperature, Units.Temperature).Value(Units.Temperature.Unit.Celsius)
-                        tempOut = CType(coldGroup.FinalTemperature, Units.Temperature).Value(Units.Temperature.Unit.Celsius)
+                        tempIn = coldGroup.InitialTemperature.Value(Units.Temperature.Unit.Celsius)
+                        tempOut = coldGroup.FinalTemperature.Value(Units.Temperature.Unit.Celsius)
                         If tempOut > temperatureColdOut Then
                             tempOut = temperatureColdOut
                         End If
@@ -794,7 +794,7 @@ Namespace HeatExchange.PinchII.Model
                             tempIn = pinchTemp
                         End If
                         If tempOut > pinchTemp Then
-                            l_RemainingOverheadCold = ((CDec(coldGroup.MCp.Value(Units.HeatCapacityFlowRate.Unit.KiloWattPerCelsius)) * coldsplitRatio) * (tempOut - tempIn))
+                            l_RemainingOverheadCold = ((coldGroup.MCp.Value(Units.HeatCapacityFlowRate.Unit.KiloWattPerCelsius) * coldsplitRatio) * (tempOut - tempIn))
                         End If
                     End If
                 End If
