@@ -260,8 +260,8 @@ Partial Public Class AnalyseGlobaleController
                         ' With no hot stream, or no valid temperatures for it, placeholder
                         ' temperatures of 1000/999 °C put the hot side above the pinch. The match
                         ' is then treated as hot utility.
-                        decHotStreamInitialTemperature = CType(1000, Decimal)
-                        decHotStreamFinalTemperature = CType(999, Decimal)
+                        decHotStreamInitialTemperature = HOT_DUMMY_STREAM_INITIAL_TEMPERATURE
+                        decHotStreamFinalTemperature = HOT_DUMMY_STREAM_FINAL_TEMPERATURE
                         blnIsHotUtilityUsed = True
                     End If
 
@@ -282,8 +282,8 @@ Partial Public Class AnalyseGlobaleController
                     Else
                         ' With no cold stream, or no valid temperatures for it, placeholder
                         ' temperatures of -100/-99 °C put the cold side below the pinch.
-                        decColdStreamInitialTemperature = CType(-100, Decimal)
-                        decColdStreamFinalTemperature = CType(-99, Decimal)
+                        decColdStreamInitialTemperature = COLD_DUMMY_STREAM_INITIAL_TEMPERATURE
+                        decColdStreamFinalTemperature = COLD_DUMMY_STREAM_FINAL_TEMPERATURE
 
                     End If
 

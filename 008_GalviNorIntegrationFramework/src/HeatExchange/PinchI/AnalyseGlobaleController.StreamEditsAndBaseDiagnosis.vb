@@ -233,8 +233,8 @@ Namespace HeatExchange.PinchI
                             ' A hot stream that is missing or has invalid temperatures gets fixed
                             ' temperatures of 1000 °C in and 999 °C out, and the exchanger counts
                             ' as a hot utility.
-                            ldecTheoricHotInputTemperature = 1000
-                            ldecTheoricHotOutputTemperature = 999
+                            ldecTheoricHotInputTemperature = HOT_DUMMY_STREAM_INITIAL_TEMPERATURE
+                            ldecTheoricHotOutputTemperature = HOT_DUMMY_STREAM_FINAL_TEMPERATURE
                             lboolIsHotUtility = True
                         End If
 
@@ -252,8 +252,8 @@ Namespace HeatExchange.PinchI
                         Else 'The cold utility is disconnected
                             ' A missing or invalid cold stream gets fixed temperatures of -100 °C
                             ' in and -99 °C out.
-                            ldecTheoricColdInputTemperature = -100
-                            ldecTheoricColdOutputTemperature = -99
+                            ldecTheoricColdInputTemperature = COLD_DUMMY_STREAM_INITIAL_TEMPERATURE
+                            ldecTheoricColdOutputTemperature = COLD_DUMMY_STREAM_FINAL_TEMPERATURE
                         End If
 
                         HasAirEffluent = False

@@ -163,8 +163,8 @@ Partial Public Class AnalyseGlobaleController
                     objExchanger.ColdFinalTemperature = objExchanger.HotFinalTemperature
                     objExchanger.ColdInitialTemperature = objExchanger.HotInitialTemperature
 
-                    objExchanger.HotInitialTemperature = 1000
-                    objExchanger.HotFinalTemperature = 999
+                    objExchanger.HotInitialTemperature = HOT_DUMMY_STREAM_INITIAL_TEMPERATURE
+                    objExchanger.HotFinalTemperature = HOT_DUMMY_STREAM_FINAL_TEMPERATURE
                     objExchanger.HotStreamName = ResourcesUtil.GetString(1101)
                 End If
             ElseIf lastFoundStream IsNot Nothing And Not objExchanger.IsInfoComplete Then
