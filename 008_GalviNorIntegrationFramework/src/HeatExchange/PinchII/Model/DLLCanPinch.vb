@@ -117,10 +117,10 @@ Namespace HeatExchange.PinchII.Model
             Dim PinchPoints As New List(Of PinchPoint), PPoint As PinchPoint
             Try
                 Const ek As Integer = 0
-                Dim hm As New Decimal(10000)
-                Dim co As New Decimal(-10000)
-                Dim ht As New Decimal(10000)
-                Dim cu As New Decimal(-10000)
+                Dim hm As New Decimal(HOTEST)
+                Dim co As New Decimal(COLDEST)
+                Dim ht As New Decimal(HOTEST)
+                Dim cu As New Decimal(COLDEST)
                 Dim dav, hmav, cou, htav As Decimal
                 Dim IsDavSeen, IsDavMin, IsCouMin, lv As Boolean, info As PinchStreamInfo
                 Dim DeletedStreamCount As Integer = 0
