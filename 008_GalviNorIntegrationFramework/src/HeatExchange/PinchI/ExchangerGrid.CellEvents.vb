@@ -56,38 +56,38 @@ Namespace HeatExchange.PinchI
                     If ProcessStream.IsUtility(Exchanger.HotFluidType) Then
                         ' Text is cleared as well as disabled, so a utility row never keeps
                         ' temperatures typed before its type changed.
-                        HxGrid.TableModel.Rows(Row).Cells(4).Text = ""
-                        HxGrid.TableModel.Rows(Row).Cells(5).Text = ""
+                        HxGrid.TableModel.Rows(Row).Cells(INDEX_DATA_WITHOUT_HOT_TIN).Text = ""
+                        HxGrid.TableModel.Rows(Row).Cells(INDEX_DATA_WITHOUT_HOT_TOUT).Text = ""
 
-                        HxGrid.TableModel.Rows(Row).Cells(4).Enabled = False
-                        HxGrid.TableModel.Rows(Row).Cells(5).Enabled = False
+                        HxGrid.TableModel.Rows(Row).Cells(INDEX_DATA_WITHOUT_HOT_TIN).Enabled = False
+                        HxGrid.TableModel.Rows(Row).Cells(INDEX_DATA_WITHOUT_HOT_TOUT).Enabled = False
 
-                        HxGrid.TableModel.Rows(Row).Cells(4).BackColor = mobjDisabledBackColor
-                        HxGrid.TableModel.Rows(Row).Cells(5).BackColor = mobjDisabledBackColor
+                        HxGrid.TableModel.Rows(Row).Cells(INDEX_DATA_WITHOUT_HOT_TIN).BackColor = mobjDisabledBackColor
+                        HxGrid.TableModel.Rows(Row).Cells(INDEX_DATA_WITHOUT_HOT_TOUT).BackColor = mobjDisabledBackColor
                     Else
-                        HxGrid.TableModel.Rows(Row).Cells(4).Enabled = True
-                        HxGrid.TableModel.Rows(Row).Cells(5).Enabled = True
+                        HxGrid.TableModel.Rows(Row).Cells(INDEX_DATA_WITHOUT_HOT_TIN).Enabled = True
+                        HxGrid.TableModel.Rows(Row).Cells(INDEX_DATA_WITHOUT_HOT_TOUT).Enabled = True
 
-                        HxGrid.TableModel.Rows(Row).Cells(4).BackColor = GalviNor.Util.Form.DefaultBehavior.DefaultBehavior.HOT_STREAM_COLOR
-                        HxGrid.TableModel.Rows(Row).Cells(5).BackColor = GalviNor.Util.Form.DefaultBehavior.DefaultBehavior.HOT_STREAM_COLOR
+                        HxGrid.TableModel.Rows(Row).Cells(INDEX_DATA_WITHOUT_HOT_TIN).BackColor = GalviNor.Util.Form.DefaultBehavior.DefaultBehavior.HOT_STREAM_COLOR
+                        HxGrid.TableModel.Rows(Row).Cells(INDEX_DATA_WITHOUT_HOT_TOUT).BackColor = GalviNor.Util.Form.DefaultBehavior.DefaultBehavior.HOT_STREAM_COLOR
                     End If
 
                     'Cold Stream
                     If ProcessStream.IsUtility(Exchanger.ColdFluidType) Then
-                        HxGrid.TableModel.Rows(Row).Cells(8).Text = ""
-                        HxGrid.TableModel.Rows(Row).Cells(9).Text = ""
+                        HxGrid.TableModel.Rows(Row).Cells(INDEX_DATA_WITHOUT_COLD_TIN).Text = ""
+                        HxGrid.TableModel.Rows(Row).Cells(INDEX_DATA_WITHOUT_COLD_TOUT).Text = ""
 
-                        HxGrid.TableModel.Rows(Row).Cells(8).Enabled = False
-                        HxGrid.TableModel.Rows(Row).Cells(9).Enabled = False
+                        HxGrid.TableModel.Rows(Row).Cells(INDEX_DATA_WITHOUT_COLD_TIN).Enabled = False
+                        HxGrid.TableModel.Rows(Row).Cells(INDEX_DATA_WITHOUT_COLD_TOUT).Enabled = False
 
-                        HxGrid.TableModel.Rows(Row).Cells(8).BackColor = mobjDisabledBackColor
-                        HxGrid.TableModel.Rows(Row).Cells(9).BackColor = mobjDisabledBackColor
+                        HxGrid.TableModel.Rows(Row).Cells(INDEX_DATA_WITHOUT_COLD_TIN).BackColor = mobjDisabledBackColor
+                        HxGrid.TableModel.Rows(Row).Cells(INDEX_DATA_WITHOUT_COLD_TOUT).BackColor = mobjDisabledBackColor
                     Else
-                        HxGrid.TableModel.Rows(Row).Cells(8).Enabled = True
-                        HxGrid.TableModel.Rows(Row).Cells(9).Enabled = True
+                        HxGrid.TableModel.Rows(Row).Cells(INDEX_DATA_WITHOUT_COLD_TIN).Enabled = True
+                        HxGrid.TableModel.Rows(Row).Cells(INDEX_DATA_WITHOUT_COLD_TOUT).Enabled = True
 
-                        HxGrid.TableModel.Rows(Row).Cells(8).BackColor = GalviNor.Util.Form.DefaultBehavior.DefaultBehavior.COLD_STREAM_COLOR
-                        HxGrid.TableModel.Rows(Row).Cells(9).BackColor = GalviNor.Util.Form.DefaultBehavior.DefaultBehavior.COLD_STREAM_COLOR
+                        HxGrid.TableModel.Rows(Row).Cells(INDEX_DATA_WITHOUT_COLD_TIN).BackColor = GalviNor.Util.Form.DefaultBehavior.DefaultBehavior.COLD_STREAM_COLOR
+                        HxGrid.TableModel.Rows(Row).Cells(INDEX_DATA_WITHOUT_COLD_TOUT).BackColor = GalviNor.Util.Form.DefaultBehavior.DefaultBehavior.COLD_STREAM_COLOR
                     End If
 
                 ' Layout with DTMin: the hot stream uses columns 4 to 6 and the cold stream 9 to
@@ -96,48 +96,48 @@ Namespace HeatExchange.PinchI
 
                     'Hot Stream
                     If ProcessStream.IsUtility(Exchanger.HotFluidType) Then
-                        HxGrid.TableModel.Rows(Row).Cells(4).Text = ""
-                        HxGrid.TableModel.Rows(Row).Cells(5).Text = ""
-                        HxGrid.TableModel.Rows(Row).Cells(6).Text = ""
+                        HxGrid.TableModel.Rows(Row).Cells(INDEX_DATA_WITH_HOT_TIN).Text = ""
+                        HxGrid.TableModel.Rows(Row).Cells(INDEX_DATA_WITH_HOT_TOUT).Text = ""
+                        HxGrid.TableModel.Rows(Row).Cells(INDEX_DATA_WITH_HOTDTMIN).Text = ""
 
-                        HxGrid.TableModel.Rows(Row).Cells(4).Enabled = False
-                        HxGrid.TableModel.Rows(Row).Cells(5).Enabled = False
-                        HxGrid.TableModel.Rows(Row).Cells(6).Enabled = False
+                        HxGrid.TableModel.Rows(Row).Cells(INDEX_DATA_WITH_HOT_TIN).Enabled = False
+                        HxGrid.TableModel.Rows(Row).Cells(INDEX_DATA_WITH_HOT_TOUT).Enabled = False
+                        HxGrid.TableModel.Rows(Row).Cells(INDEX_DATA_WITH_HOTDTMIN).Enabled = False
 
-                        HxGrid.TableModel.Rows(Row).Cells(4).BackColor = mobjDisabledBackColor
-                        HxGrid.TableModel.Rows(Row).Cells(5).BackColor = mobjDisabledBackColor
-                        HxGrid.TableModel.Rows(Row).Cells(6).BackColor = mobjDisabledBackColor
+                        HxGrid.TableModel.Rows(Row).Cells(INDEX_DATA_WITH_HOT_TIN).BackColor = mobjDisabledBackColor
+                        HxGrid.TableModel.Rows(Row).Cells(INDEX_DATA_WITH_HOT_TOUT).BackColor = mobjDisabledBackColor
+                        HxGrid.TableModel.Rows(Row).Cells(INDEX_DATA_WITH_HOTDTMIN).BackColor = mobjDisabledBackColor
                     Else
-                        HxGrid.TableModel.Rows(Row).Cells(4).Enabled = True
-                        HxGrid.TableModel.Rows(Row).Cells(5).Enabled = True
-                        HxGrid.TableModel.Rows(Row).Cells(6).Enabled = True
+                        HxGrid.TableModel.Rows(Row).Cells(INDEX_DATA_WITH_HOT_TIN).Enabled = True
+                        HxGrid.TableModel.Rows(Row).Cells(INDEX_DATA_WITH_HOT_TOUT).Enabled = True
+                        HxGrid.TableModel.Rows(Row).Cells(INDEX_DATA_WITH_HOTDTMIN).Enabled = True
 
-                        HxGrid.TableModel.Rows(Row).Cells(4).BackColor = GalviNor.Util.Form.DefaultBehavior.DefaultBehavior.HOT_STREAM_COLOR
-                        HxGrid.TableModel.Rows(Row).Cells(5).BackColor = GalviNor.Util.Form.DefaultBehavior.DefaultBehavior.HOT_STREAM_COLOR
-                        HxGrid.TableModel.Rows(Row).Cells(6).BackColor = GalviNor.Util.Form.DefaultBehavior.DefaultBehavior.HOT_STREAM_COLOR
+                        HxGrid.TableModel.Rows(Row).Cells(INDEX_DATA_WITH_HOT_TIN).BackColor = GalviNor.Util.Form.DefaultBehavior.DefaultBehavior.HOT_STREAM_COLOR
+                        HxGrid.TableModel.Rows(Row).Cells(INDEX_DATA_WITH_HOT_TOUT).BackColor = GalviNor.Util.Form.DefaultBehavior.DefaultBehavior.HOT_STREAM_COLOR
+                        HxGrid.TableModel.Rows(Row).Cells(INDEX_DATA_WITH_HOTDTMIN).BackColor = GalviNor.Util.Form.DefaultBehavior.DefaultBehavior.HOT_STREAM_COLOR
                     End If
 
                     'Cold Stream
                     If ProcessStream.IsUtility(Exchanger.ColdFluidType) Then
-                        HxGrid.TableModel.Rows(Row).Cells(9).Text = ""
-                        HxGrid.TableModel.Rows(Row).Cells(10).Text = ""
-                        HxGrid.TableModel.Rows(Row).Cells(11).Text = ""
+                        HxGrid.TableModel.Rows(Row).Cells(INDEX_DATA_WITH_COLD_TIN).Text = ""
+                        HxGrid.TableModel.Rows(Row).Cells(INDEX_DATA_WITH_COLD_TOUT).Text = ""
+                        HxGrid.TableModel.Rows(Row).Cells(INDEX_DATA_WITH_COLDDTMIN).Text = ""
 
-                        HxGrid.TableModel.Rows(Row).Cells(9).Enabled = False
-                        HxGrid.TableModel.Rows(Row).Cells(10).Enabled = False
-                        HxGrid.TableModel.Rows(Row).Cells(11).Enabled = False
+                        HxGrid.TableModel.Rows(Row).Cells(INDEX_DATA_WITH_COLD_TIN).Enabled = False
+                        HxGrid.TableModel.Rows(Row).Cells(INDEX_DATA_WITH_COLD_TOUT).Enabled = False
+                        HxGrid.TableModel.Rows(Row).Cells(INDEX_DATA_WITH_COLDDTMIN).Enabled = False
 
-                        HxGrid.TableModel.Rows(Row).Cells(9).BackColor = mobjDisabledBackColor
-                        HxGrid.TableModel.Rows(Row).Cells(10).BackColor = mobjDisabledBackColor
-                        HxGrid.TableModel.Rows(Row).Cells(11).BackColor = mobjDisabledBackColor
+                        HxGrid.TableModel.Rows(Row).Cells(INDEX_DATA_WITH_COLD_TIN).BackColor = mobjDisabledBackColor
+                        HxGrid.TableModel.Rows(Row).Cells(INDEX_DATA_WITH_COLD_TOUT).BackColor = mobjDisabledBackColor
+                        HxGrid.TableModel.Rows(Row).Cells(INDEX_DATA_WITH_COLDDTMIN).BackColor = mobjDisabledBackColor
                     Else
-                        HxGrid.TableModel.Rows(Row).Cells(9).Enabled = True
-                        HxGrid.TableModel.Rows(Row).Cells(10).Enabled = True
-                        HxGrid.TableModel.Rows(Row).Cells(11).Enabled = True
+                        HxGrid.TableModel.Rows(Row).Cells(INDEX_DATA_WITH_COLD_TIN).Enabled = True
+                        HxGrid.TableModel.Rows(Row).Cells(INDEX_DATA_WITH_COLD_TOUT).Enabled = True
+                        HxGrid.TableModel.Rows(Row).Cells(INDEX_DATA_WITH_COLDDTMIN).Enabled = True
 
-                        HxGrid.TableModel.Rows(Row).Cells(9).BackColor = GalviNor.Util.Form.DefaultBehavior.DefaultBehavior.COLD_STREAM_COLOR
-                        HxGrid.TableModel.Rows(Row).Cells(10).BackColor = GalviNor.Util.Form.DefaultBehavior.DefaultBehavior.COLD_STREAM_COLOR
-                        HxGrid.TableModel.Rows(Row).Cells(11).BackColor = GalviNor.Util.Form.DefaultBehavior.DefaultBehavior.COLD_STREAM_COLOR
+                        HxGrid.TableModel.Rows(Row).Cells(INDEX_DATA_WITH_COLD_TIN).BackColor = GalviNor.Util.Form.DefaultBehavior.DefaultBehavior.COLD_STREAM_COLOR
+                        HxGrid.TableModel.Rows(Row).Cells(INDEX_DATA_WITH_COLD_TOUT).BackColor = GalviNor.Util.Form.DefaultBehavior.DefaultBehavior.COLD_STREAM_COLOR
+                        HxGrid.TableModel.Rows(Row).Cells(INDEX_DATA_WITH_COLDDTMIN).BackColor = GalviNor.Util.Form.DefaultBehavior.DefaultBehavior.COLD_STREAM_COLOR
                     End If
 
             End Select
