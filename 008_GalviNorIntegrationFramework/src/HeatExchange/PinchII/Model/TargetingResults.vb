@@ -591,8 +591,8 @@ Namespace HeatExchange.PinchII.Model
             ' A new cleared instance is built on each call to act as the reference. Because the
             ' comparison goes through Equals(other), a result close enough to the cleared values
             ' under that comparison also counts as empty.
-            Dim TR_0 As New TargetingResults
-            If Value.Equals(TR_0) Then Return True
+            Dim clearedResults As New TargetingResults
+            If Value.Equals(clearedResults) Then Return True
             Return False
         End Function
         Public ReadOnly Property IsEmpty() As Boolean

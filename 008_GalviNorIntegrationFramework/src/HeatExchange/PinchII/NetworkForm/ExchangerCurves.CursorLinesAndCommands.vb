@@ -372,10 +372,10 @@ Partial Public Class ExchangerCurves
             cUnit = _UnitManager.DefaultHeatLoadUnit
             tUnit = _UnitManager.DefaultTemperatureUnit
         End If
-        Dim hlps As Integer = 0
+        Dim dutyDecimals As Integer = 0
         ' Only MMBTU/h duties are shown with four decimals; every other unit is rounded to whole
         ' numbers.
-        If cUnit.Symbol.Equals(HeatLoad.Unit.MMBTUPerHour.Symbol) Then hlps = 4
+        If cUnit.Symbol.Equals(HeatLoad.Unit.MMBTUPerHour.Symbol) Then dutyDecimals = 4
         _GraphWrapper.UnlightCCSerie(False)
         _GraphWrapper.HighlightCCSerie(pinchinfo.PinchPoints, False, cUnit, tUnit)
         Dim idx As Integer = -1
@@ -391,7 +391,7 @@ Partial Public Class ExchangerCurves
             If Not pinchinfo.StreamInfo.Stream Is Nothing Then
                 strTooltip = GetString(STR_STREAMS) & ": " & pinchinfo.StreamInfo.Stream.Name & Constants.CRLF
                 strTooltip = strTooltip & GetString(STR_DUTY) & ": " &
-                             FormatNumber(pinchinfo.StreamInfo.Duty.Value(cUnit), hlps) & cUnit.Symbol & Constants.CRLF
+                             FormatNumber(pinchinfo.StreamInfo.Duty.Value(cUnit), dutyDecimals) & cUnit.Symbol & Constants.CRLF
                 strTooltip = strTooltip & GetString(STR_INIT_TEMP) & ": " &
                              FormatNumber(pinchinfo.StreamInfo.Stream.InitialTemperature.Value(tUnit), 0) & tUnit.Symbol & Constants.CRLF &
                              GetString(STR_FINAL_TEMP) & ": " &
@@ -404,7 +404,7 @@ Partial Public Class ExchangerCurves
             ' Duty is shown only when the exchanger is also in the exchanger list.
             If Not idx.Equals(-1) Then
                 strTooltip = strTooltip & GetString(STR_DUTY) & ": " &
-                             FormatNumber(exch.Duty.Value(cUnit), hlps) & " " & cUnit.Symbol & Constants.CRLF
+                             FormatNumber(exch.Duty.Value(cUnit), dutyDecimals) & " " & cUnit.Symbol & Constants.CRLF
             End If
             strTooltip = strTooltip & GetString(STR_INIT_TEMP) & ": " &
                          FormatNumber(pinchinfo.StreamInfo.Stream.InitialTemperature.Value(tUnit), 0) & " " & tUnit.Symbol &

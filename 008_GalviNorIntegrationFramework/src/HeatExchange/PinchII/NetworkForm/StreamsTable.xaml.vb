@@ -201,7 +201,7 @@ Partial Public Class StreamsTable
                 ' matches the "Name", "MCp" and "Duty" checks below.
                 _ModifiedCellHeader = e.Column.SortMemberPath
 
-                Dim DGCLM As TextBox = Nothing
+                Dim editingTextBox As TextBox = Nothing
 
                 ' The editing element is either the TextBox itself or a Grid hosting one. The
                 ' first TextBox found is used.
@@ -209,7 +209,7 @@ Partial Public Class StreamsTable
                     For Each ctrl As Control In CType(e.EditingElement, Grid).Children
 
                         If TypeOf (ctrl) Is TextBox Then
-                            DGCLM = CType(ctrl, TextBox)
+                            editingTextBox = CType(ctrl, TextBox)
                             Exit For
                         End If
 
@@ -217,19 +217,19 @@ Partial Public Class StreamsTable
 
 
                 ElseIf TypeOf (e.EditingElement) Is TextBox Then
-                    DGCLM = CType(e.EditingElement, TextBox)
+                    editingTextBox = CType(e.EditingElement, TextBox)
 
                 End If
                 If _ModifiedCellHeader = NameOf(StreamGroup.Name) Then
                     Dim streamg As ProcessStreamGroup = TryCast(e.EditingElement.DataContext, ProcessStreamGroup)
                     If streamg IsNot Nothing Then
-                        If streamg.Name <> DGCLM.Text Then
+                        If streamg.Name <> editingTextBox.Text Then
                             ' A taken name cancels the edit and puts back the name stored in the
                             ' network model for this GUID.
-                            If Not Network.IsNameAvailable(DGCLM.Text, streamg) Then
+                            If Not Network.IsNameAvailable(editingTextBox.Text, streamg) Then
                                 e.Cancel = True
-                                MessageBox.Show(ResourcesUtil.GetString(STR_INVALID_NAME, DGCLM.Text))
-                                DGCLM.Text = Network.NetworkItems(streamg.GUID).Name
+                                MessageBox.Show(ResourcesUtil.GetString(STR_INVALID_NAME, editingTextBox.Text))
+                                editingTextBox.Text = Network.NetworkItems(streamg.GUID).Name
                             End If
                         End If
                     End If
@@ -240,7 +240,7 @@ Partial Public Class StreamsTable
                 ' the edit was cancelled.
                 If _Streams.Count = 1 Then
                     Dim be As BindingExpression
-                    be = DGCLM.GetBindingExpression(TextBox.TextProperty)
+                    be = editingTextBox.GetBindingExpression(TextBox.TextProperty)
                     If be IsNot Nothing AndAlso e.Cancel = False Then be.UpdateSource()
                 End If
                 If e.Cancel = False Then
