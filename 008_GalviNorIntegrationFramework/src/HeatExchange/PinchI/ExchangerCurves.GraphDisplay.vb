@@ -301,21 +301,21 @@ Namespace HeatExchange.PinchI
                     ' In stream mode the first entry whose Name and Index both match the list-box
                     ' selection wins, and the flags stop later duplicates from overriding it.
                     ' Matching on Index as well tells apart streams that share a name.
-                    Dim hihack1 As Boolean = False
-                    Dim hihack2 As Boolean = False
+                    Dim sourceFound As Boolean = False
+                    Dim targetFound As Boolean = False
                     For i As Integer = 0 To tmpStructCompositeCurveStreamInfoArray.Count - 1
 
-                        If hihack2 = False Then
+                        If targetFound = False Then
                             If tmpStructCompositeCurveStreamInfoArray(i).Name = targetBoxStreamName AndAlso tmpStructCompositeCurveStreamInfoArray(i).Index = intTarget Then
                                 intTarget = i
-                                hihack2 = True
+                                targetFound = True
                             End If
                         End If
 
-                        If hihack1 = False Then
+                        If sourceFound = False Then
                             If tmpStructCompositeCurveStreamInfoArray(i).Name = targetSelectionStreamName AndAlso tmpStructCompositeCurveStreamInfoArray(i).Index = intSource Then
                                 intSource = i
-                                hihack1 = True
+                                sourceFound = True
                             End If
                         End If
 

@@ -246,15 +246,15 @@ Public Class frmModuleGlobal
     ''' UpdatingFormName is not used.
     ''' </summary>
     Private Sub Controller_ModuleInformationUpdated(ByVal UpdatingFormName As String)
-        Dim asz As List(Of String)
+        Dim names As List(Of String)
 
-        asz = Me.mobjController.Generate_StreamNameList()
-        Me.ExchangerGrid.AllStreams = asz
-        Me.UnmatchedGrid.AllStreams = asz
+        names = Me.mobjController.Generate_StreamNameList()
+        Me.ExchangerGrid.AllStreams = names
+        Me.UnmatchedGrid.AllStreams = names
 
-        asz = Me.mobjController.Generate_HeatExchangerNameList
-        Me.ExchangerGrid.HeatExchangers = asz
-        Me.UnmatchedGrid.HeatExchangers = asz
+        names = Me.mobjController.Generate_HeatExchangerNameList
+        Me.ExchangerGrid.HeatExchangers = names
+        Me.UnmatchedGrid.HeatExchangers = names
 
         Me.RefreshControlStatus()
 

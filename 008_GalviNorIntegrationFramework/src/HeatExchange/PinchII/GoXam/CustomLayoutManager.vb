@@ -39,10 +39,10 @@ Namespace HeatExchange.PinchII.GoXam
 
         Public Sub PerformReLayout()
 
-            Dim bbb As Integer = 0
+            Dim layoutPass As Integer = 0
             ' Runs 11 passes (0 to 10 inclusive). Each vertical pass places groups using the sizes
             ' left by the previous tree pass.
-            For bbb = 0 To 10
+            For layoutPass = 0 To 10
 
                 Me.PerformVerticalLayout()
                 Me.PerformTreeLayout()
