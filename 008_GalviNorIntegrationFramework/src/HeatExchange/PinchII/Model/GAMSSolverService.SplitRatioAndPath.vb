@@ -3,7 +3,7 @@ Imports GalviNor.units
 Imports GalviNor.Util.Collections
 Imports GalviNor.Util.File
 Imports System.IO
-Imports gams.net.domestic
+Imports GAMS
 Imports Microsoft.Win32
 Imports GalviNor.Integration.Framework.HeatExchange.PinchII.Model.Services
 Imports GalviNor.Util
