@@ -26,7 +26,7 @@ Public Class ExchangerLMTDConverter
                 Exit For
             End If
         Next
-        'Bug 4381 : If we do not have an exchanger, it won't display a -1.0 like normal
+        'If we do not have an exchanger, it won't display a -1.0 like normal
         If (HRExchanger Is Nothing) Then Return FormatNumber(Decimal.MaxValue, 1)
         ' This check comes after the exchanger check. A missing unit delegate therefore only
         ' blanks the text when an exchanger is present.
