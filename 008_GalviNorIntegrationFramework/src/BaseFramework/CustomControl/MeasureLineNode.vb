@@ -469,8 +469,7 @@ Public Class StringLineNode
 #Region "GetHashCode"
         Public Overrides Function GetHashCode() As Integer
             ' Throws if any of the four strings has been set to Nothing.
-            Dim intHashCode As Integer = MyBase.GetHashCode Xor mstrBase.GetHashCode Xor mstrProposed.GetHashCode Xor mstrDifference.GetHashCode Xor mstrUnit.GetHashCode
-            Return intHashCode
+            Return MyBase.GetHashCode Xor mstrBase.GetHashCode Xor mstrProposed.GetHashCode Xor mstrDifference.GetHashCode Xor mstrUnit.GetHashCode
         End Function
 #End Region
 #End Region
