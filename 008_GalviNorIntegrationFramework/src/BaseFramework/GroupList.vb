@@ -15,7 +15,7 @@ Namespace BaseFramework
         If Not TypeOf other Is GroupList Then Return False
         If other Is Nothing Then Return False
 
-        Return MyBase.Equals(CType(other, Object))
+        Return MyBase.Equals(other)
     End Function
 
     Public Sub New()

@@ -331,13 +331,13 @@ Public Class CheckedCompressedAirList
                 'Si déjà dans la liste
                 ckName = cknNameDic(mcolAllItems(strName).Name)
                 For Each ctr As Control In SplitContainer2.Panel1.Controls
-                    If CType(ctr, Control).Tag = mcolAllItems(strName).Name Then
+                    If ctr.Tag = mcolAllItems(strName).Name Then
                         lbLoupe = CType(ctr, Label)
                         Exit For
                     End If
                 Next
                 For Each ctr As Control In SplitContainer2.Panel2.Controls
-                    If CType(ctr, Control).Tag = ckName.Tag Then
+                    If ctr.Tag = ckName.Tag Then
                         txbTemperature = ctr
                         Exit For
                     End If
