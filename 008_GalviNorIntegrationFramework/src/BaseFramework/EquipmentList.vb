@@ -4,7 +4,7 @@ Imports System.ComponentModel
 Namespace BaseFramework
 ''' <summary>
 ''' Typed view over a list of BaseEquipment. Each public member forwards to the base and casts the
-''' result to T. The private IungibleBehavior_ members send IList(Of T) and ISyncList(Of T) calls to
+''' result to T. The private IList_ members send IList(Of T) and ISyncList(Of T) calls to
 ''' these public overloads.
 ''' </summary>
 <CLSCompliant(True)> Public MustInherit Class EquipmentList(Of T)
@@ -55,14 +55,14 @@ Namespace BaseFramework
     Public Overloads Sub Add(ByVal item As T)
         MyBase.Add(item)
     End Sub
-    Private Overloads Sub IungibleBehavior_Add(ByVal item As T) Implements IList(Of T).Add, ISyncList(Of T).Add
+    Private Overloads Sub IList_Add(ByVal item As T) Implements IList(Of T).Add, ISyncList(Of T).Add
         Add(item)
     End Sub
 
     Public Overloads Sub Clear()
         MyBase.Clear()
     End Sub
-    Private Overloads Sub IungibleBehavior_Clear() Implements IList(Of T).Clear, ISyncList(Of T).Clear
+    Private Overloads Sub IList_Clear() Implements IList(Of T).Clear, ISyncList(Of T).Clear
         Clear()
     End Sub
 
@@ -75,7 +75,7 @@ Namespace BaseFramework
         MyBase.Insert(index, item)
     End Sub
 
-    Private Overloads Sub IungibleBehavior_Insert(ByVal index As Integer, ByVal item As T) Implements IList(Of T).Insert, ISyncList(Of T).Insert
+    Private Overloads Sub IList_Insert(ByVal index As Integer, ByVal item As T) Implements IList(Of T).Insert, ISyncList(Of T).Insert
         Insert(index, item)
     End Sub
 
@@ -83,7 +83,7 @@ Namespace BaseFramework
         MyBase.RemoveAt(index)
     End Sub
 
-    Private Overloads Sub IungibleBehavior_RemoveAt(ByVal index As Integer) Implements IList(Of T).RemoveAt, ISyncList(Of T).RemoveAt
+    Private Overloads Sub IList_RemoveAt(ByVal index As Integer) Implements IList(Of T).RemoveAt, ISyncList(Of T).RemoveAt
         RemoveAt(index)
     End Sub
 
@@ -97,7 +97,7 @@ Namespace BaseFramework
         Return MyBase.Contains(item)
     End Function
 
-    Private Overloads Function IungibleBehavior_Contains(ByVal item As T) As Boolean Implements IList(Of T).Contains, ISyncList(Of T).Contains
+    Private Overloads Function IList_Contains(ByVal item As T) As Boolean Implements IList(Of T).Contains, ISyncList(Of T).Contains
         Return Contains(item)
     End Function
 
@@ -106,7 +106,7 @@ Namespace BaseFramework
         Return MyBase.Remove(item)
     End Function
 
-    Private Overloads Function IungibleBehavior_Remove(ByVal item As T) As Boolean Implements IList(Of T).Remove, ISyncList(Of T).Remove
+    Private Overloads Function IList_Remove(ByVal item As T) As Boolean Implements IList(Of T).Remove, ISyncList(Of T).Remove
         Return Remove(item)
     End Function
 
@@ -132,7 +132,7 @@ Namespace BaseFramework
     Public Overloads Function IndexOf(ByVal item As T) As Integer
         Return MyBase.IndexOf(item)
     End Function
-    Private Overloads Function IungibleBehavior_IndexOf(ByVal item As T) As Integer Implements IList(Of T).IndexOf, ISyncList(Of T).IndexOf
+    Private Overloads Function IList_IndexOf(ByVal item As T) As Integer Implements IList(Of T).IndexOf, ISyncList(Of T).IndexOf
         Return IndexOf(item)
     End Function
     Public Overloads Function IndexOf(ByVal Name As String) As Integer
