@@ -1186,7 +1186,7 @@ Namespace GeneralInfo
             ' Resource 6405 is the same id as STR_ENERGY_DATA. Two keys that resolve to the same
             ' text would make Add throw.
             dicSampleImages.Add(GetString(1400), New ucToolBox.ToolBoxItem(BaseMainController.EquipmentTypetoImage(BaseEquipmentType.PLANTINFORMATION, enumImageSize._32x32pixel), True))
-            dicSampleImages.Add(GetString(6405), New ucToolBox.ToolBoxItem(BaseMainController.EquipmentTypetoImage(BaseEquipmentType.ENERGY_DATA, enumImageSize._32x32pixel), True))
+            dicSampleImages.Add(GetString(STR_ENERGY_DATA), New ucToolBox.ToolBoxItem(BaseMainController.EquipmentTypetoImage(BaseEquipmentType.ENERGY_DATA, enumImageSize._32x32pixel), True))
             dicSampleImages.Add(GetString(30002), New ucToolBox.ToolBoxItem(BaseMainController.EquipmentTypetoImage(BaseEquipmentType.RESULTS_SUMMARY, enumImageSize._32x32pixel), True))
 
             mobjControllerToolBox.Items = dicSampleImages
@@ -1214,7 +1214,7 @@ Namespace GeneralInfo
             Select Case ItemName.ToLower
                 Case GetString(1400).ToLower
                     ShowProjectInformation()
-                Case GetString(6405).ToLower
+                Case GetString(STR_ENERGY_DATA).ToLower
                     ShowEnergyData()
                 Case GetString(30002).ToLower
                     ShowProjectReport(Nothing, EventArgs.Empty)
