@@ -401,9 +401,9 @@ Namespace GeneralInfo
                 Case enumWaterUnit.CubicMeter
                     decWaterCost = WaterCost
                 Case enumWaterUnit.Litre
-                    decWaterCost = WaterCost * 1000
+                    decWaterCost = WaterCost * LITRE_PER_CUBIC_METER
                 Case enumWaterUnit.UsGallon
-                    decWaterCost = (WaterCost / 3.78D) * 1000
+                    decWaterCost = (WaterCost / USGALON_PER_LITRE) * LITRE_PER_CUBIC_METER
                 Case Else
 
             End Select
