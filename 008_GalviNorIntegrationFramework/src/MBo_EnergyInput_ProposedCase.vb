@@ -92,7 +92,7 @@ Public Class MBo_EnergyInput_ProposedCase
                                        ByVal ProposedFurnace As IDirectFurnace) As IDirectFurnace
         ' Every load percentage and energy source written below goes to this instance, which is
         ' the one returned. ProposedFurnace is never assigned to.
-        Dim mproposedFrnce As IDirectFurnace = New DirectFurnace(ProposedFurnace)
+        Dim objProposedCopy As IDirectFurnace = New DirectFurnace(ProposedFurnace)
 
         Dim ind_bur As Integer = 0
 
@@ -110,7 +110,7 @@ Public Class MBo_EnergyInput_ProposedCase
         burner_base = BaseFurnace.Burners(ind_bur)
         fuelProperties_base = CType(burner_base.Fuel.Properties, FuelProperties)
 
-        burner_proposed = mproposedFrnce.Burners(ind_bur)
+        burner_proposed = objProposedCopy.Burners(ind_bur)
         fuelProperties_proposed = CType(burner_proposed.Fuel.Properties, FuelProperties)
 
         Dim LHV_mass As Decimal
@@ -163,21 +163,21 @@ Public Class MBo_EnergyInput_ProposedCase
             FurnaceMassBalance.SetCachedValue(CType(ProposedFurnace, DirectFurnace), True, MassBalance_Proposed)
         End If
 
-        If FurnaceFluegasFlowrate.IsInCache(CType(mproposedFrnce, DirectFurnace), True) Then
-            FluegasFlowrate_Proposed = FurnaceFluegasFlowrate.GetCachedValue(CType(mproposedFrnce, DirectFurnace), True)
+        If FurnaceFluegasFlowrate.IsInCache(CType(objProposedCopy, DirectFurnace), True) Then
+            FluegasFlowrate_Proposed = FurnaceFluegasFlowrate.GetCachedValue(CType(objProposedCopy, DirectFurnace), True)
         Else
-            FluegasFlowrate_Proposed.Calculations(mproposedFrnce, MassBalance_Proposed)
-            FurnaceFluegasFlowrate.SetCachedValue(CType(mproposedFrnce, DirectFurnace), True, FluegasFlowrate_Proposed)
+            FluegasFlowrate_Proposed.Calculations(objProposedCopy, MassBalance_Proposed)
+            FurnaceFluegasFlowrate.SetCachedValue(CType(objProposedCopy, DirectFurnace), True, FluegasFlowrate_Proposed)
         End If
 
-        If FurnaceEnergyBalance_EnergyAndGasStreamsInputs.IsInCache(CType(mproposedFrnce, DirectFurnace), True) Then
-            EnergyStreams_Proposed = FurnaceEnergyBalance_EnergyAndGasStreamsInputs.GetCachedValue(CType(mproposedFrnce, DirectFurnace), True)
+        If FurnaceEnergyBalance_EnergyAndGasStreamsInputs.IsInCache(CType(objProposedCopy, DirectFurnace), True) Then
+            EnergyStreams_Proposed = FurnaceEnergyBalance_EnergyAndGasStreamsInputs.GetCachedValue(CType(objProposedCopy, DirectFurnace), True)
         Else
-            EnergyStreams_Proposed.FurnaceEnergyBalance_EnergyAndGasStreamsInputsCalcs(mproposedFrnce, MassBalance_Proposed)
-            FurnaceEnergyBalance_EnergyAndGasStreamsInputs.SetCachedValue(CType(mproposedFrnce, DirectFurnace), True, EnergyStreams_Proposed)
+            EnergyStreams_Proposed.FurnaceEnergyBalance_EnergyAndGasStreamsInputsCalcs(objProposedCopy, MassBalance_Proposed)
+            FurnaceEnergyBalance_EnergyAndGasStreamsInputs.SetCachedValue(CType(objProposedCopy, DirectFurnace), True, EnergyStreams_Proposed)
         End If
 
-        FlueGasLosses_Proposed.Furnace_Losses_FlueGasLosses_Calcs(mproposedFrnce, MassBalance_Proposed, FluegasFlowrate_Proposed)
+        FlueGasLosses_Proposed.Furnace_Losses_FlueGasLosses_Calcs(objProposedCopy, MassBalance_Proposed, FluegasFlowrate_Proposed)
 
         Dim energy_value_proposed As Decimal = 0.0
         Dim ElectricLoadPercentage_Proposed As Decimal = 0.0
@@ -211,7 +211,7 @@ Public Class MBo_EnergyInput_ProposedCase
         Dim massflowrate_base As Decimal
         ' Both flows are read in kg/s, so the ratio below has no unit.
         massflowrate_base = CType(BaseFurnace.FlowLoadIn, Units.AMeasure).Value(Units.MassFlow.Unit.KiloPerSecond)
-        massflowrate_proposed = CType(mproposedFrnce.FlowLoadIn, Units.AMeasure).Value(Units.MassFlow.Unit.KiloPerSecond)
+        massflowrate_proposed = CType(objProposedCopy.FlowLoadIn, Units.AMeasure).Value(Units.MassFlow.Unit.KiloPerSecond)
         ' When the base throughput is zero, the base total is carried over unchanged rather than
         ' divided by zero.
         If massflowrate_base = 0.0 Then
@@ -231,13 +231,13 @@ Public Class MBo_EnergyInput_ProposedCase
 
         ' Only the first of fossil fuel, electricity or other sources that applies is balanced. If
         ' none applies, the copy is returned with its loads unchanged.
-        If mproposedFrnce.IsUsingFossilFuels Then
+        If objProposedCopy.IsUsingFossilFuels Then
 
             'actual power of the additional burners
-            If mproposedFrnce.Burners.Count > 1 Then
+            If objProposedCopy.Burners.Count > 1 Then
 
-                temp_proposed = CType(mproposedFrnce.Burners(1).RatedPower, Units.AMeasure).Value(Units.HeatLoad.Unit.KiloWatt)
-                temp_base = mproposedFrnce.Burners(1).RatedPowerPercentage
+                temp_proposed = CType(objProposedCopy.Burners(1).RatedPower, Units.AMeasure).Value(Units.HeatLoad.Unit.KiloWatt)
+                temp_base = objProposedCopy.Burners(1).RatedPowerPercentage
 
                 ' A burner's actual power is its rated kW times its load percentage. For example,
                 ' 200 kW at 50% gives 100 kW.
@@ -245,10 +245,10 @@ Public Class MBo_EnergyInput_ProposedCase
 
                 Actual_Fossil_Fuel_Power = Actual_Fossil_Fuel_Power + Burner_Fossil_Fuel_Power
 
-                If mproposedFrnce.Burners.Count > 2 Then
+                If objProposedCopy.Burners.Count > 2 Then
 
-                    temp_proposed = CType(mproposedFrnce.Burners(2).RatedPower, Units.AMeasure).Value(Units.HeatLoad.Unit.KiloWatt)
-                    temp_base = mproposedFrnce.Burners(2).RatedPowerPercentage
+                    temp_proposed = CType(objProposedCopy.Burners(2).RatedPower, Units.AMeasure).Value(Units.HeatLoad.Unit.KiloWatt)
+                    temp_base = objProposedCopy.Burners(2).RatedPowerPercentage
 
                     Burner_Fossil_Fuel_Power = (temp_proposed * temp_base) / 100
 
@@ -303,16 +303,16 @@ Public Class MBo_EnergyInput_ProposedCase
                 ' When a proposed mass balance is already cached for this furnace, it is reused on
                 ' every pass instead of being recalculated. The flue gas, energy streams and
                 ' losses below are always recomputed.
-                If FurnaceMassBalance.IsInCache(CType(mproposedFrnce, DirectFurnace), True) Then
-                    MassBalance_Proposed = FurnaceMassBalance.GetCachedValue(CType(mproposedFrnce, DirectFurnace), True)
+                If FurnaceMassBalance.IsInCache(CType(objProposedCopy, DirectFurnace), True) Then
+                    MassBalance_Proposed = FurnaceMassBalance.GetCachedValue(CType(objProposedCopy, DirectFurnace), True)
                 Else
-                    MassBalance_Proposed.Calculate(mproposedFrnce)
-                    FurnaceMassBalance.SetCachedValue(CType(mproposedFrnce, DirectFurnace), True, MassBalance_Proposed)
+                    MassBalance_Proposed.Calculate(objProposedCopy)
+                    FurnaceMassBalance.SetCachedValue(CType(objProposedCopy, DirectFurnace), True, MassBalance_Proposed)
                 End If
-                FluegasFlowrate_Proposed.Calculations(mproposedFrnce, MassBalance_Proposed)
-                EnergyStreams_Proposed.FurnaceEnergyBalance_EnergyAndGasStreamsInputsCalcs(mproposedFrnce, MassBalance_Proposed)
+                FluegasFlowrate_Proposed.Calculations(objProposedCopy, MassBalance_Proposed)
+                EnergyStreams_Proposed.FurnaceEnergyBalance_EnergyAndGasStreamsInputsCalcs(objProposedCopy, MassBalance_Proposed)
 
-                FlueGasLosses_Proposed.Furnace_Losses_FlueGasLosses_Calcs(mproposedFrnce, MassBalance_Proposed, FluegasFlowrate_Proposed)
+                FlueGasLosses_Proposed.Furnace_Losses_FlueGasLosses_Calcs(objProposedCopy, MassBalance_Proposed, FluegasFlowrate_Proposed)
 
                 ' Keep the value from the last pass before it is overwritten, because the
                 ' convergence check compares the two.
@@ -365,7 +365,7 @@ Public Class MBo_EnergyInput_ProposedCase
             ' burner at ind_bur.
             mdecCombustionAirMassFlowrate_Proposed = MassBalance_Proposed.OxidizerHumidMassFlowRate(ind_bur)
             '---------------------------------------------------------------------------------------------------------------
-        ElseIf mproposedFrnce.IsUsingElectricity Then
+        ElseIf objProposedCopy.IsUsingElectricity Then
 
 
             mdecElectricEnergyIn_Proposed = mdecTotalEnergyIn_Proposed _
@@ -377,7 +377,7 @@ Public Class MBo_EnergyInput_ProposedCase
                 - EnergyStreams_Proposed.OtherEnergyPower _
                 - EnergyStreams_Proposed.SteamPower
 
-            energy_value_proposed = CType(mproposedFrnce.ElectricRatedPower, Units.AMeasure).Value(Units.HeatLoad.Unit.KiloWatt)
+            energy_value_proposed = CType(objProposedCopy.ElectricRatedPower, Units.AMeasure).Value(Units.HeatLoad.Unit.KiloWatt)
 
             ' A negative electric demand is clamped to a 0% load.
             If mdecElectricEnergyIn_Proposed < 0 Then
@@ -390,7 +390,7 @@ Public Class MBo_EnergyInput_ProposedCase
 
             ' The new percentage is written before the loop so that the first pass balances the
             ' furnace at this load.
-            mproposedFrnce.ElectricRatedPowerPercentage = ElectricLoadPercentage_Proposed
+            objProposedCopy.ElectricRatedPowerPercentage = ElectricLoadPercentage_Proposed
 
             'Update main energy Total based on difference in electric rated power percentage
             mdecCurrent_ElectricEnergyIn = (ElectricLoadPercentage_Proposed * energy_value_proposed) / 100
@@ -399,16 +399,16 @@ Public Class MBo_EnergyInput_ProposedCase
             intTotalIteration = 0
 
             Do While (Abs(mdecCurrent_Precision_ElectricEnergyIn) > MIN_PRECISION And intTotalIteration < MAX_ITER)
-                If FurnaceMassBalance.IsInCache(CType(mproposedFrnce, DirectFurnace), True) Then
-                    MassBalance_Proposed = FurnaceMassBalance.GetCachedValue(CType(mproposedFrnce, DirectFurnace), True)
+                If FurnaceMassBalance.IsInCache(CType(objProposedCopy, DirectFurnace), True) Then
+                    MassBalance_Proposed = FurnaceMassBalance.GetCachedValue(CType(objProposedCopy, DirectFurnace), True)
                 Else
-                    MassBalance_Proposed.Calculate(mproposedFrnce)
-                    FurnaceMassBalance.SetCachedValue(CType(mproposedFrnce, DirectFurnace), True, MassBalance_Proposed)
+                    MassBalance_Proposed.Calculate(objProposedCopy)
+                    FurnaceMassBalance.SetCachedValue(CType(objProposedCopy, DirectFurnace), True, MassBalance_Proposed)
                 End If
-                FluegasFlowrate_Proposed.Calculations(mproposedFrnce, MassBalance_Proposed)
-                EnergyStreams_Proposed.FurnaceEnergyBalance_EnergyAndGasStreamsInputsCalcs(mproposedFrnce, MassBalance_Proposed)
+                FluegasFlowrate_Proposed.Calculations(objProposedCopy, MassBalance_Proposed)
+                EnergyStreams_Proposed.FurnaceEnergyBalance_EnergyAndGasStreamsInputsCalcs(objProposedCopy, MassBalance_Proposed)
 
-                FlueGasLosses_Proposed.Furnace_Losses_FlueGasLosses_Calcs(mproposedFrnce, MassBalance_Proposed, FluegasFlowrate_Proposed)
+                FlueGasLosses_Proposed.Furnace_Losses_FlueGasLosses_Calcs(objProposedCopy, MassBalance_Proposed, FluegasFlowrate_Proposed)
 
                 mdecPrevious_ElectricEnergyIn = mdecCurrent_ElectricEnergyIn
 
@@ -442,12 +442,12 @@ Public Class MBo_EnergyInput_ProposedCase
 
                 ' The percentage is stored on the furnace after each pass so that the next balance
                 ' uses it.
-                mproposedFrnce.ElectricRatedPowerPercentage = ElectricLoadPercentage_Proposed
+                objProposedCopy.ElectricRatedPowerPercentage = ElectricLoadPercentage_Proposed
 
                 intTotalIteration += 1
             Loop
             '-----------------------------------------------------------------------------------------------------------------------------
-        ElseIf mproposedFrnce.IsUsingOtherEnergySources Then
+        ElseIf objProposedCopy.IsUsingOtherEnergySources Then
 
             mdecOtherEnergyIn_Proposed = mdecTotalEnergyIn_Proposed _
                 - (mdecHeatRecovery_Heat_CombustionAir_Proposed / EF_COMBUSTION) _
@@ -465,7 +465,7 @@ Public Class MBo_EnergyInput_ProposedCase
                 mdecOtherEnergyIn_Proposed = 0
             End If
 
-            mproposedFrnce.OtherEnergySources = New Units.HeatLoad(mdecOtherEnergyIn_Proposed)
+            objProposedCopy.OtherEnergySources = New Units.HeatLoad(mdecOtherEnergyIn_Proposed)
 
             ' Unlike the burner and electric branches, this loop compares the absolute kW value
             ' itself.
@@ -475,16 +475,16 @@ Public Class MBo_EnergyInput_ProposedCase
             intTotalIteration = 0
 
             Do While (Abs(mdecCurrent_Precision_OtherEnergyIn) > MIN_PRECISION And intTotalIteration < MAX_ITER)
-                If FurnaceMassBalance.IsInCache(CType(mproposedFrnce, DirectFurnace), True) Then
-                    MassBalance_Proposed = FurnaceMassBalance.GetCachedValue(CType(mproposedFrnce, DirectFurnace), True)
+                If FurnaceMassBalance.IsInCache(CType(objProposedCopy, DirectFurnace), True) Then
+                    MassBalance_Proposed = FurnaceMassBalance.GetCachedValue(CType(objProposedCopy, DirectFurnace), True)
                 Else
-                    MassBalance_Proposed.Calculate(mproposedFrnce)
-                    FurnaceMassBalance.SetCachedValue(CType(mproposedFrnce, DirectFurnace), True, MassBalance_Proposed)
+                    MassBalance_Proposed.Calculate(objProposedCopy)
+                    FurnaceMassBalance.SetCachedValue(CType(objProposedCopy, DirectFurnace), True, MassBalance_Proposed)
                 End If
-                FluegasFlowrate_Proposed.Calculations(mproposedFrnce, MassBalance_Proposed)
-                EnergyStreams_Proposed.FurnaceEnergyBalance_EnergyAndGasStreamsInputsCalcs(mproposedFrnce, MassBalance_Proposed)
+                FluegasFlowrate_Proposed.Calculations(objProposedCopy, MassBalance_Proposed)
+                EnergyStreams_Proposed.FurnaceEnergyBalance_EnergyAndGasStreamsInputsCalcs(objProposedCopy, MassBalance_Proposed)
 
-                FlueGasLosses_Proposed.Furnace_Losses_FlueGasLosses_Calcs(mproposedFrnce, MassBalance_Proposed, FluegasFlowrate_Proposed)
+                FlueGasLosses_Proposed.Furnace_Losses_FlueGasLosses_Calcs(objProposedCopy, MassBalance_Proposed, FluegasFlowrate_Proposed)
 
                 mdecPrevious_OtherEnergyIn = mdecCurrent_OtherEnergyIn
 
@@ -518,13 +518,13 @@ Public Class MBo_EnergyInput_ProposedCase
 
                 ' The furnace is updated on each pass so that the next mass and energy balance
                 ' includes this source.
-                mproposedFrnce.OtherEnergySources = New Units.HeatLoad(mdecOtherEnergyIn_Proposed, Units.HeatLoad.Unit.KiloWatt)
+                objProposedCopy.OtherEnergySources = New Units.HeatLoad(mdecOtherEnergyIn_Proposed, Units.HeatLoad.Unit.KiloWatt)
 
                 intTotalIteration += 1
             Loop
         End If
 
-        Return mproposedFrnce
+        Return objProposedCopy
     End Function
 
     ''' <summary>
