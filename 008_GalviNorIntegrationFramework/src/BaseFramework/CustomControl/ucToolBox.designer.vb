@@ -26,8 +26,8 @@ Partial Class ucToolBox
                         End If
                     Next
                     If FlowLayoutPanel1.InvokeRequired Then
-                        Dim cbbb As New DisposeCallback(AddressOf DisposeCB)
-                        Me.Invoke(cbbb, FlowLayoutPanel1)
+                        Dim cb As New DisposeCallback(AddressOf DisposeCB)
+                        Me.Invoke(cb, FlowLayoutPanel1)
                     Else
                         FlowLayoutPanel1.Dispose()
                     End If
