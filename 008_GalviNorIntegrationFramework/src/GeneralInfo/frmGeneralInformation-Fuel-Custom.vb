@@ -110,35 +110,35 @@ Partial Public Class frmGeneralInformation
         ' 2 has its checkbox at 151, buttons at 152 and labels at 155.
         Dim icmdEditTop As Integer = CInt(icmdTop - (1 * fltScale))
         Dim icmdCostTop As Integer = CInt(icmdTop + (3 * fltScale))
-        Dim vintYPosUnit As Integer = CInt(26 * fltScale)
+        Dim vintYPosUnit As Integer = CInt(MARGINVERTICALDISTANCE * fltScale)
         Dim objLocation As Point
 
-        objLocation = New Point(CInt(11 * fltScale), icmdEditTop + (OrdinalPosition * vintYPosUnit))
+        objLocation = New Point(CInt(CHKCUSTOMPOSITION * fltScale), icmdEditTop + (OrdinalPosition * vintYPosUnit))
         objCustomControl.chk.Location = objLocation
         objCustomControl.chk.Checked = CustomFuel.Selected
 
-        objLocation = New Point(CInt(26 * fltScale), icmdTop + (OrdinalPosition * vintYPosUnit))
+        objLocation = New Point(CInt(CMDCUSTOMPOSITION * fltScale), icmdTop + (OrdinalPosition * vintYPosUnit))
         objCustomControl.cmdEdit.Location = objLocation
 
-        objLocation = New Point(CInt(211 * fltScale), icmdTop + (OrdinalPosition * vintYPosUnit))
+        objLocation = New Point(CInt(CMDDELETECUSTOMPOSITION * fltScale), icmdTop + (OrdinalPosition * vintYPosUnit))
         objCustomControl.cmdDelete.Location = objLocation
 
-        objLocation = New Point(CInt(325 * fltScale), icmdCostTop + (OrdinalPosition * vintYPosUnit))
+        objLocation = New Point(CInt(TXTCUSTOMCOSTPOSITION * fltScale), icmdCostTop + (OrdinalPosition * vintYPosUnit))
         objCustomControl.lblCost.Location = objLocation
 
-        objLocation = New Point(CInt(241 * fltScale), icmdTop + (OrdinalPosition * vintYPosUnit))
+        objLocation = New Point(CInt(LBLXCUSTOMCOSTPOSITION * fltScale), icmdTop + (OrdinalPosition * vintYPosUnit))
         objCustomControl.cboUnits.Location = objLocation
 
-        objLocation = New Point(CInt(390 * fltScale), icmdCostTop + (OrdinalPosition * vintYPosUnit))
+        objLocation = New Point(CInt(TXTCUSTOMHHVPOSITION * fltScale), icmdCostTop + (OrdinalPosition * vintYPosUnit))
         objCustomControl.lblHHV.Location = objLocation
 
-        objLocation = New Point(CInt(534 * fltScale), icmdCostTop + (OrdinalPosition * vintYPosUnit))
+        objLocation = New Point(CInt(LBLCUSTOMLHVPOSITION * fltScale), icmdCostTop + (OrdinalPosition * vintYPosUnit))
         objCustomControl.lblLHV.Location = objLocation
 
-        objLocation = New Point(CInt(679 * fltScale), icmdCostTop + (OrdinalPosition * vintYPosUnit))
+        objLocation = New Point(CInt(LBLCUSTOMENERGYPOSITION * fltScale), icmdCostTop + (OrdinalPosition * vintYPosUnit))
         objCustomControl.lblEnergy.Location = objLocation
 
-        objLocation = New Point(CInt(765 * fltScale), icmdCostTop + (OrdinalPosition * vintYPosUnit))
+        objLocation = New Point(CInt(LBLCUSTOMCO2POSITION * fltScale), icmdCostTop + (OrdinalPosition * vintYPosUnit))
         objCustomControl.lblCO2.Location = objLocation
 
         ' CustomControls is a Structure, so Add stores a copy. FuelsIndex must be set before this

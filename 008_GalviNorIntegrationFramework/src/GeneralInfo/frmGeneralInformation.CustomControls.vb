@@ -92,15 +92,15 @@ Partial Public Class frmGeneralInformation
             lblCost.Name = "txtCost" & Name
             lblCost.Width = 59 * dpiFactor
             cboUnits.Name = "lblUnit" & Name
-            cboUnits.MinimumSize = New System.Drawing.Size(51 * dpiFactor, 21 * dpiFactor)
-            cboUnits.Size = New System.Drawing.Size(51 * dpiFactor, 21 * dpiFactor)
+            cboUnits.MinimumSize = New System.Drawing.Size(CBO_UNIT_WIDTH * dpiFactor, CBO_UNIT_HEIGHT * dpiFactor)
+            cboUnits.Size = New System.Drawing.Size(CBO_UNIT_WIDTH * dpiFactor, CBO_UNIT_HEIGHT * dpiFactor)
             ' The unit set fed to the combo box depends on whether the fuel has a density.
             If HasDensity Then
                 EnergyCost.FeedUnitsToComboBox(cboUnits.ComboBox1, 1, Nothing, True)
             Else
                 EnergyCost.FeedUnitsToComboBox(cboUnits.ComboBox1, 2, Nothing, True)
             End If
-            ucCoolCombobox.AdjustControlWidth(cboUnits, 51 * dpiFactor, 81 * dpiFactor)
+            ucCoolCombobox.AdjustControlWidth(cboUnits, CBO_UNIT_WIDTH * dpiFactor, 81 * dpiFactor)
             lblHHV.Name = "lblHHV" & Name
             lblHHV.AutoSize = True
             lblLHV.Name = "lblLHV" & Name
