@@ -112,7 +112,7 @@ Partial Class frmGeneralInformation
         Me.lblXMainActivity.Location = New System.Drawing.Point(6, 140)
         Me.lblXMainActivity.Name = "lblXMainActivity"
         Me.lblXMainActivity.Size = New System.Drawing.Size(66, 13)
-        Me.lblXMainActivity.TabIndex = CHKCUSTOMPOSITION
+        Me.lblXMainActivity.TabIndex = 11
         Me.lblXMainActivity.Text = "Main activity"
         '
         'cboLocation
@@ -892,7 +892,7 @@ Partial Class frmGeneralInformation
         Me.txtOil6Cost.Location = New System.Drawing.Point(TXTCUSTOMCOSTPOSITION, 164)
         Me.txtOil6Cost.Name = "txtOil6Cost"
         Me.txtOil6Cost.Size = New System.Drawing.Size(59, 20)
-        Me.txtOil6Cost.TabIndex = CHKCUSTOMPOSITION
+        Me.txtOil6Cost.TabIndex = 11
         '
         'txtOil2LowSulphurCost
         '
