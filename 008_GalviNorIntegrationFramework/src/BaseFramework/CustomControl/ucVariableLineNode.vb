@@ -17,9 +17,6 @@ Public Class ucVariableLineNode
     Private Const labelHeight = 13
     Private Const txtHeight = 20
     Private Const topicSpacing = 15
-    ''' <summary>
-    ''' The child row height at 737 and 750 is the literal 19, matching this value.
-    ''' </summary>
     Private Const defaultHeight As Integer = 19
 
     Public Enum VarLineNodeUnitStyle
@@ -594,7 +591,7 @@ Public Class ucVariableLineNode
                     ' Textboxes are never shorter than txtHeight (20) times the ratio, while
                     ' labels take ResultsHeight as is.
                     If _ResultsHeight < txtHeight Then
-                        txt.Size = New Size(_ResultsWidth * _RatioX, 20 * _RatioY)
+                        txt.Size = New Size(_ResultsWidth * _RatioX, txtHeight * _RatioY)
                     Else
                         txt.Size = New Size(_ResultsWidth * _RatioX, _ResultsHeight * _RatioY)
                     End If
@@ -660,7 +657,7 @@ Public Class ucVariableLineNode
                                 CurLine.ResultsPadding = _ResultsPadding * _RatioX
                                 CurLine.ResultsWidth = _ResultsWidth * _RatioX
                                 CurLine.Node = Node
-                                CurLine.Height = 19 * _RatioY
+                                CurLine.Height = defaultHeight * _RatioY
                                 RemoveHandler CurLine.UnitChanged, AddressOf RaiseUnitChanged
                                 AddHandler CurLine.UnitChanged, AddressOf RaiseUnitChanged
                                 ' The child redraws on resume only if this row is not itself
@@ -681,7 +678,7 @@ Public Class ucVariableLineNode
                     ' The Name must equal the key looked up when the row is expanded again, or a
                     ' duplicate row is created.
                     NewVarLine.Name = Node.Topic & RemoveSpecialCarac(Node.Topic)
-                    NewVarLine.Height = 19 * _RatioY
+                    NewVarLine.Height = defaultHeight * _RatioY
                     NewVarLine.MaximumSize = Me.MaximumSize
                     NewVarLine.MinimumSize = Me.MinimumSize
                     NewVarLine.UcCoolUnit.Size = New Size(_UnitWidth * _RatioX, _ResultsHeight * _RatioY)
