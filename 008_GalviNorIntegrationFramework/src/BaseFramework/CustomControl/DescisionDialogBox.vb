@@ -77,7 +77,7 @@ Public Class DescisionDialogBox
 
                ' One 17-pixel line per started block of 432 pixels of natural width, e.g. width
                ' 900 gives 900 \ 432 = 2, remainder 36, so 3 lines and a height of 51.
-               Dim Height As Integer = choiceButton.Width \ 432
+               Dim Height As Integer = choiceButton.Width \ MAX_WIDTH
                If (choiceButton.Width Mod MAX_WIDTH) > 0 Then
                   Height = Height + 1
                End If
