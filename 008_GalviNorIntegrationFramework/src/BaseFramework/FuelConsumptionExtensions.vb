@@ -19,7 +19,7 @@ Public Module FuelConsumptionExtensions
         Dim properties As FuelProperties = CType(Fuel.Properties.Clone(), FuelProperties)
         Dim HHV As LatentHeat = properties.CalculateHHV()
         If Units.UnitUtil.IsValidNumber(HHV) And Units.UnitUtil.IsValidNumber(Flow) Then
-            Dim fq As Decimal = Flow.Value(MassFlow.Unit.MetricTonPerYear) * 1000
+            Dim fq As Decimal = Flow.Value(MassFlow.Unit.MetricTonPerYear) * KILO_PER_TONS
             Return fq * HHV.Value(LatentHeat.Unit.KiloJouleKilo) '[kiloJoule/year]
         Else
             Return -1
