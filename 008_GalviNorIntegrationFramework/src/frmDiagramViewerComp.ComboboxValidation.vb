@@ -38,7 +38,7 @@ Partial Public Class frmDiagramViewerComp
                             cboBaseCompressorType.SelectedItem = CompressorType
                             mboolIsDisplayingInBase = False
                         Case 1
-                            mobjBaseEquip.CompressorStage(-2).CoolingSystemName = ResourcesUtil.GetString(903, LanguageSelection.Current)
+                            mobjBaseEquip.CompressorStage(-2).CoolingSystemName = ResourcesUtil.GetString(NONE_CAPTION, LanguageSelection.Current)
                     End Select
                 End If
             End If
@@ -89,13 +89,13 @@ Partial Public Class frmDiagramViewerComp
                 ' text is taken as a system name.
                 Select Case cboBaseCoolingSystem.SelectedItem
 
-                    Case ResourcesUtil.GetString(903, LanguageSelection.Current)
+                    Case ResourcesUtil.GetString(NONE_CAPTION, LanguageSelection.Current)
                         ' The stage name is stored on both the results stage and the equipment
                         ' stage. Every branch writes both so they stay equal.
                         mobjBaseEquip.CompressorResults.CompressorStage(mintStageIndex).CoolingSystemName = ""
                         mobjBaseEquip.CompressorStage(mintStageIndex).CoolingSystemName = ""
 
-                    Case ResourcesUtil.GetString(902, LanguageSelection.Current)
+                    Case ResourcesUtil.GetString(NEW_CAPTION, LanguageSelection.Current)
                         ' The new system is made direct when the stage is air cooled. It is linked
                         ' only if the controller reports it as base. Otherwise the stage keeps its
                         ' old link.
@@ -133,7 +133,7 @@ Partial Public Class frmDiagramViewerComp
                             cboBaseCompressorType.SelectedItem = CompressorType
                             mboolIsDisplayingInBase = False
                         Case 1
-                            mobjProposedEquip.CompressorStage(-2).CoolingSystemName = ResourcesUtil.GetString(903, LanguageSelection.Current)
+                            mobjProposedEquip.CompressorStage(-2).CoolingSystemName = ResourcesUtil.GetString(NONE_CAPTION, LanguageSelection.Current)
                     End Select
                 End If
             End If
@@ -183,11 +183,11 @@ Partial Public Class frmDiagramViewerComp
                 mintStageIndex = compressorCleList.Item(cboCoolerStage.SelectedIndex)
                 Select Case cboBaseCoolingSystem.SelectedItem
 
-                    Case ResourcesUtil.GetString(903, LanguageSelection.Current)
+                    Case ResourcesUtil.GetString(NONE_CAPTION, LanguageSelection.Current)
                         mobjProposedEquip.CompressorResults.CompressorStage(mintStageIndex).CoolingSystemName = ""
                         mobjProposedEquip.CompressorStage(mintStageIndex).CoolingSystemName = ""
 
-                    Case ResourcesUtil.GetString(902, LanguageSelection.Current)
+                    Case ResourcesUtil.GetString(NEW_CAPTION, LanguageSelection.Current)
                         cboChangeStruct = mobjCompressionController.NewEquipment(BaseEquipmentType.COOLINGSYSTEM, False)
                         If mobjProposedEquip.CompressorResults.CompressorStage(mintStageIndex).CoolingType = Parser.enumCoolingType.Air Then
                             ' Same rule as the base case: an air cooled stage gets a direct

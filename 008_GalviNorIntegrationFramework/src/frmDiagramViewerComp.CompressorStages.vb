@@ -191,14 +191,14 @@ Partial Public Class frmDiagramViewerComp
                 cboBaseCoolingSystem.Items.Clear()
                 ' These two fixed entries always come first, ahead of the generated cooling
                 ' systems, so an empty CoolingSystemName can select the none entry below.
-                cboBaseCoolingSystem.Items.Add(ResourcesUtil.GetString(902, LanguageSelection.Active)) 'precision
-                cboBaseCoolingSystem.Items.Add(ResourcesUtil.GetString(903, LanguageSelection.Active)) 'none
+                cboBaseCoolingSystem.Items.Add(ResourcesUtil.GetString(NEW_CAPTION, LanguageSelection.Active)) 'precision
+                cboBaseCoolingSystem.Items.Add(ResourcesUtil.GetString(NONE_CAPTION, LanguageSelection.Active)) 'none
                 For Each item As String In CoolingSystem
                     cboBaseCoolingSystem.Items.Add(item)
                 Next
                 AdjustDropDownWidth(cboBaseCoolingSystem)
                 If IsNullOrEmptyString(tmpControl.mobjBaseStage.CoolingSystemName) Then
-                    cboBaseCoolingSystem.SelectedItem = ResourcesUtil.GetString(903, LanguageSelection.Active) 'none
+                    cboBaseCoolingSystem.SelectedItem = ResourcesUtil.GetString(NONE_CAPTION, LanguageSelection.Active) 'none
                 Else
                     cboBaseCoolingSystem.SelectedItem = tmpControl.mobjBaseStage.CoolingSystemName
                 End If
@@ -275,14 +275,14 @@ Partial Public Class frmDiagramViewerComp
 
                 Dim CoolingSystem = mobjCompressionController.GenerateCompressorStage_CoolingSystemList(tmpControl.mobjProposedStage.CoolingType, True)
                 cboBaseCoolingSystem.Items.Clear()
-                cboBaseCoolingSystem.Items.Add(ResourcesUtil.GetString(902, LanguageSelection.Active)) 'precision
-                cboBaseCoolingSystem.Items.Add(ResourcesUtil.GetString(903, LanguageSelection.Active)) 'none
+                cboBaseCoolingSystem.Items.Add(ResourcesUtil.GetString(NEW_CAPTION, LanguageSelection.Active)) 'precision
+                cboBaseCoolingSystem.Items.Add(ResourcesUtil.GetString(NONE_CAPTION, LanguageSelection.Active)) 'none
                 For Each item As String In CoolingSystem
                     cboBaseCoolingSystem.Items.Add(item)
                 Next
                 AdjustDropDownWidth(cboBaseCoolingSystem)
                 If IsNullOrEmptyString(tmpControl.mobjProposedStage.CoolingSystemName) Then
-                    cboBaseCoolingSystem.SelectedItem = ResourcesUtil.GetString(903, LanguageSelection.Active) 'none
+                    cboBaseCoolingSystem.SelectedItem = ResourcesUtil.GetString(NONE_CAPTION, LanguageSelection.Active) 'none
                 Else
                     cboBaseCoolingSystem.SelectedItem = tmpControl.mobjProposedStage.CoolingSystemName
                 End If

@@ -27,7 +27,7 @@ Partial Public Class frmDiagramViewerComp
 
         ' The combo item is matched against the localized text of resource 903. The comparison
         ' only holds while the item and that resource come from the same language.
-        If cboBaseCoolingSystem.SelectedItem = ResourcesUtil.GetString(903) Then
+        If cboBaseCoolingSystem.SelectedItem = ResourcesUtil.GetString(NONE_CAPTION) Then
             cmdBaseEdit.Visible = True
             cmdBaseShowCoolingSystem.Visible = False
         Else

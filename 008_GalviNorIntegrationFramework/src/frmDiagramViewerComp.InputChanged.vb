@@ -192,7 +192,7 @@ Partial Public Class frmDiagramViewerComp
             ' Only errors whose name is this form's name followed by English resource string 900
             ' or 901 apply here, compared without regard to case. Errors for other forms leave the
             ' colours as reset above.
-            If item.Name.ToLower = (Me.Name & LanguageResources.ResourcesUtil.GetString(900, LanguageResources.LanguageSelection.English)).ToLower Or item.Name.ToLower = (Me.Name & LanguageResources.ResourcesUtil.GetString(901, LanguageResources.LanguageSelection.English)).ToLower Then
+            If item.Name.ToLower = (Me.Name & LanguageResources.ResourcesUtil.GetString(STR_BASE_BRACKETS, LanguageResources.LanguageSelection.English)).ToLower Or item.Name.ToLower = (Me.Name & LanguageResources.ResourcesUtil.GetString(STR_PROPOSED_BRACKETS, LanguageResources.LanguageSelection.English)).ToLower Then
                 ' IDs not listed here colour nothing.
                 Select Case item.PropertyID
                     Case 3

@@ -45,8 +45,8 @@ Partial Public Class frmDiagramViewerRef
             tmpStack.Push(errorItem)
             ' Only items whose name matches this form's name plus the suffix from resource 900 or
             ' 901 apply to this form. Both sides are lowered, so the match ignores case.
-            If errorItem.Name.ToLower = (Me.Name & ResourcesUtil.GetString(900, LanguageSelection.Current)).ToLower Or _
-               errorItem.Name.ToLower = (Me.Name & ResourcesUtil.GetString(901, LanguageSelection.Current)).ToLower Then
+            If errorItem.Name.ToLower = (Me.Name & ResourcesUtil.GetString(STR_BASE_BRACKETS, LanguageSelection.Current)).ToLower Or _
+               errorItem.Name.ToLower = (Me.Name & ResourcesUtil.GetString(STR_PROPOSED_BRACKETS, LanguageSelection.Current)).ToLower Then
                 ' Property IDs map one to one onto text boxes. An ID not listed here, such as 21
                 ' or 26, is skipped and leaves no field red.
                 Select Case errorItem.PropertyID
@@ -159,7 +159,7 @@ Partial Public Class frmDiagramViewerRef
                         ' oil cooler, which is set to the text of resource 903.
                         Case 1
                             'reset the other control that are incompatible to its default value
-                            mobjBaseEquip.OilCoolerName = ResourcesUtil.GetString(903, LanguageSelection.Current)
+                            mobjBaseEquip.OilCoolerName = ResourcesUtil.GetString(NONE_CAPTION, LanguageSelection.Current)
                     End Select
                 End If
 
@@ -179,7 +179,7 @@ Partial Public Class frmDiagramViewerRef
                         Case 1
                             'reset the other incompatible fields
                             'reset offending field to their default value
-                            mobjBaseEquip.OilCoolerName = ResourcesUtil.GetString(903, LanguageSelection.Current)
+                            mobjBaseEquip.OilCoolerName = ResourcesUtil.GetString(NONE_CAPTION, LanguageSelection.Current)
                     End Select
                 End If
 
@@ -198,9 +198,9 @@ Partial Public Class frmDiagramViewerRef
                         ' subcooler and supercharger. The oil cooler is left as it is.
                         Case 1
                             'reset the other incompatible fields
-                            mobjBaseEquip.DesuperheaterName = ResourcesUtil.GetString(903, LanguageSelection.Current)
-                            mobjBaseEquip.SubcoolerName = ResourcesUtil.GetString(903, LanguageSelection.Current)
-                            mobjBaseEquip.SuperchargerName = ResourcesUtil.GetString(903, LanguageSelection.Current)
+                            mobjBaseEquip.DesuperheaterName = ResourcesUtil.GetString(NONE_CAPTION, LanguageSelection.Current)
+                            mobjBaseEquip.SubcoolerName = ResourcesUtil.GetString(NONE_CAPTION, LanguageSelection.Current)
+                            mobjBaseEquip.SuperchargerName = ResourcesUtil.GetString(NONE_CAPTION, LanguageSelection.Current)
                     End Select
                 End If
             End If
@@ -239,7 +239,7 @@ Partial Public Class frmDiagramViewerRef
                             mboolIsDisplayingInBase = False
                         Case 1
                             'reset the other control that are incompatible to its default value
-                            mobjProposedEquip.OilCoolerName = ResourcesUtil.GetString(903, LanguageSelection.Current)
+                            mobjProposedEquip.OilCoolerName = ResourcesUtil.GetString(NONE_CAPTION, LanguageSelection.Current)
                     End Select
                 End If
             ElseIf sender.Equals(cboBaseOilCoolingType) Then
@@ -254,7 +254,7 @@ Partial Public Class frmDiagramViewerRef
                         Case 1
                             'reset the other incompatible fields
                             'reset offending field to their default value
-                            mobjProposedEquip.OilCoolerName = ResourcesUtil.GetString(903, LanguageSelection.Current)
+                            mobjProposedEquip.OilCoolerName = ResourcesUtil.GetString(NONE_CAPTION, LanguageSelection.Current)
                     End Select
                 End If
             ElseIf sender.Equals(cboBaseRefrigerant) Then
@@ -269,9 +269,9 @@ Partial Public Class frmDiagramViewerRef
                             mboolIsDisplayingInBase = False
                         Case 1
                             'reset the other incompatible fields
-                            mobjProposedEquip.DesuperheaterName = ResourcesUtil.GetString(903, LanguageSelection.Current)
-                            mobjProposedEquip.SubcoolerName = ResourcesUtil.GetString(903, LanguageSelection.Current)
-                            mobjProposedEquip.SuperchargerName = ResourcesUtil.GetString(903, LanguageSelection.Current)
+                            mobjProposedEquip.DesuperheaterName = ResourcesUtil.GetString(NONE_CAPTION, LanguageSelection.Current)
+                            mobjProposedEquip.SubcoolerName = ResourcesUtil.GetString(NONE_CAPTION, LanguageSelection.Current)
+                            mobjProposedEquip.SuperchargerName = ResourcesUtil.GetString(NONE_CAPTION, LanguageSelection.Current)
                     End Select
                 End If
             End If

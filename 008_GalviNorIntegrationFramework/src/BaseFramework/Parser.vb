@@ -547,7 +547,7 @@ Namespace BaseFramework
                 ' Unlike the other ToString functions, None and unknown values get resource 903
                 ' rather than an empty string. ParseCompressorCooling has no case for that text,
                 ' so it falls to Case Else and still returns None.
-                Case Else : Return ResourcesUtil.GetString(903)
+                Case Else : Return ResourcesUtil.GetString(NONE_CAPTION)
             End Select
         End Function
 

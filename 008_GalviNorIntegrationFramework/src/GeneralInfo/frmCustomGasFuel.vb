@@ -56,11 +56,11 @@ Public Class frmCustomGasFuel
     ''' </summary>
     Private Sub InitializePrototypeComboBox()
         cboPrototype.Items.Clear()
-        cboPrototype.Items.Add(ResourcesUtil.GetString(903))
+        cboPrototype.Items.Add(ResourcesUtil.GetString(BaseFramework.NONE_CAPTION))
         For Each NameString As String In Fuel.GasFuel.GeneratePrototypeNameList
             cboPrototype.Items.Add(NameString)
         Next
-        cboPrototype.SelectedItem = ResourcesUtil.GetString(903)
+        cboPrototype.SelectedItem = ResourcesUtil.GetString(BaseFramework.NONE_CAPTION)
         UtilModule.AdjustDropDownWidth(cboPrototype)
     End Sub
     ''' <summary>
@@ -478,10 +478,10 @@ Public Class frmCustomGasFuel
             If Fuel.GasFuel.ContainsKey(_Fuel.PrototypeID) Then
                 cboPrototype.SelectedItem = Fuel.GasFuel.GetPrototype(_Fuel.PrototypeID).Name
             Else
-                cboPrototype.SelectedItem = ResourcesUtil.GetString(903)
+                cboPrototype.SelectedItem = ResourcesUtil.GetString(BaseFramework.NONE_CAPTION)
             End If
         Else
-            cboPrototype.SelectedItem = ResourcesUtil.GetString(903)
+            cboPrototype.SelectedItem = ResourcesUtil.GetString(BaseFramework.NONE_CAPTION)
         End If
 
         Dim DensityUnitSelect As Units.Density.Unit = cboDensityUnit.ComboBox1.SelectedItem

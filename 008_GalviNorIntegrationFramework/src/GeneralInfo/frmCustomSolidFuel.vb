@@ -236,7 +236,7 @@ Public Class frmCustomSolidFuel
         ' default entry.
         If (_Fuel.PrototypeID.Equals(Guid.Empty)) Then
 
-            cboPrototype.SelectedItem = ResourcesUtil.GetString(903)
+            cboPrototype.SelectedItem = ResourcesUtil.GetString(NONE_CAPTION)
 
         Else
             Dim lPrototype As ISolidFuel
@@ -250,7 +250,7 @@ Public Class frmCustomSolidFuel
                 cboPrototype.SelectedItem = lPrototype.Name
                 cboCategory.SelectedItem = lPrototype.Category
             Else ' If it doesn't exist, then select the default entry
-                cboPrototype.SelectedItem = ResourcesUtil.GetString(903)
+                cboPrototype.SelectedItem = ResourcesUtil.GetString(NONE_CAPTION)
             End If
         End If
 
@@ -588,7 +588,7 @@ Public Class frmCustomSolidFuel
         cboPrototype.Items.Clear()
 
         'Add the default entry
-        cboPrototype.Items.Add(ResourcesUtil.GetString(903))
+        cboPrototype.Items.Add(ResourcesUtil.GetString(NONE_CAPTION))
 
         If (_Fuel Is Nothing) Then ' No fuel is selected, then all prototypes should be shown
             'Add Prototypes into the comboBox
@@ -596,7 +596,7 @@ Public Class frmCustomSolidFuel
                 cboPrototype.Items.Add(lName)
             Next
 
-            cboPrototype.SelectedItem = ResourcesUtil.GetString(903)
+            cboPrototype.SelectedItem = ResourcesUtil.GetString(NONE_CAPTION)
         Else ' Fuel is selected, show them
             'Add Prototypes into the comboBox
             For Each lName As String In SolidFuel.GenerateSolidCategoryPrototypeList(_Fuel.Category)
@@ -606,7 +606,7 @@ Public Class frmCustomSolidFuel
             If (Not IsNullOrEmptyString(_Fuel.Category)) Then
                 cboPrototype.SelectedItem = _Fuel.Category
             Else
-                cboPrototype.SelectedItem = ResourcesUtil.GetString(903)
+                cboPrototype.SelectedItem = ResourcesUtil.GetString(NONE_CAPTION)
             End If
         End If
 
@@ -1058,7 +1058,7 @@ Public Class frmCustomSolidFuel
 
         ' First add the default entry
         cboPrototype.Items.Add(
-            ResourcesUtil.GetString(903))
+            ResourcesUtil.GetString(NONE_CAPTION))
 
         Dim lPrototypes As IEnumerable(Of String) = _
             SolidFuel.GenerateSolidCategoryPrototypeList(CType(cboCategory.SelectedItem, String))
@@ -1073,7 +1073,7 @@ Public Class frmCustomSolidFuel
         Else
 
             'Select the default entry
-            cboPrototype.SelectedItem = ResourcesUtil.GetString(903)
+            cboPrototype.SelectedItem = ResourcesUtil.GetString(NONE_CAPTION)
         End If
         mboolIsLoading = False
     End Sub

@@ -155,7 +155,7 @@ Partial Public Class frmGeneralInformation
     Private Sub UpdateHelpInfo() Implements IHelpForm.UpdateHelpInfo
         ' The help file name is itself read as a string resource, so a language change can point
         ' F1 help at a different file.
-        HelpProvider1.HelpNamespace = GetString(20000)
+        HelpProvider1.HelpNamespace = GetString(BaseFramework.STR_HELP_FILE)
 
         '#Data Information Tab Page
         HelpProvider1.SetHelpNavigator(txtProjectName, HelpNavigator.Topic)

@@ -588,12 +588,12 @@ Public MustInherit Class AComplexUtilityController
         Dim arrErrorList As New Stack(Of ValidationItem)
         ' Each message goes into its own stack and AddErrorLog call. The -1 and
         ' BaseEquipmentType.NONE values are the same for both.
-        arrErrorList.Push(New ValidationItem(OldName & ResourcesUtil.GetString(900, LanguageSelection.Default), "", -1, BaseEquipmentType.NONE))
+        arrErrorList.Push(New ValidationItem(OldName & ResourcesUtil.GetString(STR_BASE_BRACKETS, LanguageSelection.Default), "", -1, BaseEquipmentType.NONE))
 
         _MainController.AddErrorLog(arrErrorList)
 
         arrErrorList = New Stack(Of ValidationItem)
-        arrErrorList.Push(New ValidationItem(OldName & ResourcesUtil.GetString(901, LanguageSelection.Default), "", -1, BaseEquipmentType.NONE))
+        arrErrorList.Push(New ValidationItem(OldName & ResourcesUtil.GetString(STR_PROPOSED_BRACKETS, LanguageSelection.Default), "", -1, BaseEquipmentType.NONE))
 
         _MainController.AddErrorLog(arrErrorList)
 

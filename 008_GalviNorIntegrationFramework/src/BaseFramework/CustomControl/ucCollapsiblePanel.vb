@@ -634,7 +634,7 @@ Public Class ucCollapsiblePanel
             ' contents. It is turned back on at expand only if the caller had enabled it.
             If mboolIsInitialyAutoSizing Then MyBase.AutoSize = False 'Set the AutoSize to False if it's the first call of collapse
 
-            ToolTip1.SetToolTip(cmdExpandCollapse, ResourcesUtil.GetString(904))
+            ToolTip1.SetToolTip(cmdExpandCollapse, ResourcesUtil.GetString(EXPAND_CAPTION))
             If IsCollapisble Then
                 cmdExpandCollapse.Image = IMAGE_ARROW_EXPAND
             Else

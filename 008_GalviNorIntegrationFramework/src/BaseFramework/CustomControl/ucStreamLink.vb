@@ -175,7 +175,7 @@ Category("Look and feel")> Public Property IsLabelVisible() As Boolean
         ' The list is rebuilt on every call. Entry 0 is always the localized resource string 902,
         ' followed by the streams in order.
         Me.cboStreams.Items.Clear()
-        Me.cboStreams.Items.Add(ResourcesUtil.GetString(902, LanguageSelection.Current))
+        Me.cboStreams.Items.Add(ResourcesUtil.GetString(NEW_CAPTION, LanguageSelection.Current))
         For Each str As String In Me.marrStreams
             Me.cboStreams.Items.Add(str)
         Next

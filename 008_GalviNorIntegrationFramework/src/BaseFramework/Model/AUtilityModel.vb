@@ -122,7 +122,7 @@ Public MustInherit Class AUtilityModel
                     If CType(item, HeatExchange.HeatRecovery.IHeatRecoveryEquipment).StreamName = Name Then
                         ' Equipment that pointed at the deleted stream gets the localized text of
                         ' resource 903 as its stream name.
-                        CType(item, HeatExchange.HeatRecovery.IHeatRecoveryEquipment).StreamName = LanguageResources.ResourcesUtil.GetString(903, LanguageResources.LanguageSelection.Current)
+                        CType(item, HeatExchange.HeatRecovery.IHeatRecoveryEquipment).StreamName = LanguageResources.ResourcesUtil.GetString(NONE_CAPTION, LanguageResources.LanguageSelection.Current)
                     End If
                 End If
             Next
@@ -133,7 +133,7 @@ Public MustInherit Class AUtilityModel
             For Each item As BaseEquipment In mobjRoom.Equipments
                 If TypeOf (item) Is HeatExchange.HeatRecovery.IHeatRecoveryEquipment Then
                     If CType(item, HeatExchange.HeatRecovery.IHeatRecoveryEquipment).StreamName = Stream.Name Then
-                        CType(item, HeatExchange.HeatRecovery.IHeatRecoveryEquipment).StreamName = LanguageResources.ResourcesUtil.GetString(903, LanguageResources.LanguageSelection.Current)
+                        CType(item, HeatExchange.HeatRecovery.IHeatRecoveryEquipment).StreamName = LanguageResources.ResourcesUtil.GetString(NONE_CAPTION, LanguageResources.LanguageSelection.Current)
                     End If
                 End If
             Next

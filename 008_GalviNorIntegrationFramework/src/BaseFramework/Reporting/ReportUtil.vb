@@ -965,13 +965,13 @@ Namespace BaseFramework.Reporting
                     'Handle some particular case
                     If TypeOf (node) Is StringLineNode Then
                         'Remove text in string if elligible
-                        If CType(node, StringLineNode).Base = ResourcesUtil.GetString(904) Then
+                        If CType(node, StringLineNode).Base = ResourcesUtil.GetString(EXPAND_CAPTION) Then
                             CType(node, StringLineNode).Base = ""
                         End If
-                        If CType(node, StringLineNode).Proposed = ResourcesUtil.GetString(904) Then
+                        If CType(node, StringLineNode).Proposed = ResourcesUtil.GetString(EXPAND_CAPTION) Then
                             CType(node, StringLineNode).Proposed = ""
                         End If
-                        If CType(node, StringLineNode).Difference = ResourcesUtil.GetString(904) Then
+                        If CType(node, StringLineNode).Difference = ResourcesUtil.GetString(EXPAND_CAPTION) Then
                             CType(node, StringLineNode).Difference = ""
                         End If
                     End If
