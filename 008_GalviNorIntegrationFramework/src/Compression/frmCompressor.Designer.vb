@@ -1619,7 +1619,7 @@ Partial Class frmCompressor
         Me.Label71.AutoSize = True
         Me.Label71.Location = New System.Drawing.Point(23, 3)
         Me.Label71.Name = "Label71"
-        Me.Label71.Size = New System.Drawing.Size(STR_COST_PER_YR, 13)
+        Me.Label71.Size = New System.Drawing.Size(109, 13)
         Me.Label71.TabIndex = 74
         Me.Label71.Text = "Percentage time stop"
         '

@@ -245,7 +245,7 @@ Partial Class frmWaterHeater
         Me.lblxHotwaterThermalOil.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.lblxHotwaterThermalOil.Location = New System.Drawing.Point(25, 73)
         Me.lblxHotwaterThermalOil.Name = "lblxHotwaterThermalOil"
-        Me.lblxHotwaterThermalOil.Size = New System.Drawing.Size(TOP_CP_IN, 13)
+        Me.lblxHotwaterThermalOil.Size = New System.Drawing.Size(138, 13)
         Me.lblxHotwaterThermalOil.TabIndex = 1
         Me.lblxHotwaterThermalOil.Text = "Hot water / Thermal oil"
         '
@@ -292,7 +292,7 @@ Partial Class frmWaterHeater
         '
         Me.lblXMakeupWaterTemperature.AutoSize = True
         Me.lblXMakeupWaterTemperature.ImeMode = System.Windows.Forms.ImeMode.NoControl
-        Me.lblXMakeupWaterTemperature.Location = New System.Drawing.Point(TOP_FUEL_TYPE, 3)
+        Me.lblXMakeupWaterTemperature.Location = New System.Drawing.Point(23, 3)
         Me.lblXMakeupWaterTemperature.Name = "lblXMakeupWaterTemperature"
         Me.lblXMakeupWaterTemperature.Size = New System.Drawing.Size(142, 13)
         Me.lblXMakeupWaterTemperature.TabIndex = 0
@@ -321,7 +321,7 @@ Partial Class frmWaterHeater
         Me.PanelFlowrate.Controls.Add(Me.lblXFlow)
         Me.PanelFlowrate.Controls.Add(Me.txtBaseFlow)
         Me.PanelFlowrate.Controls.Add(Me.txtProposedFlow)
-        Me.PanelFlowrate.Location = New System.Drawing.Point(2, TOP_TEMPERATURE_IN)
+        Me.PanelFlowrate.Location = New System.Drawing.Point(2, 91)
         Me.PanelFlowrate.Margin = New System.Windows.Forms.Padding(0)
         Me.PanelFlowrate.Name = "PanelFlowrate"
         Me.PanelFlowrate.Size = New System.Drawing.Size(751, 20)
@@ -357,7 +357,7 @@ Partial Class frmWaterHeater
         '
         Me.lblXFlow.AutoSize = True
         Me.lblXFlow.ImeMode = System.Windows.Forms.ImeMode.NoControl
-        Me.lblXFlow.Location = New System.Drawing.Point(TOP_FUEL_TYPE, 3)
+        Me.lblXFlow.Location = New System.Drawing.Point(23, 3)
         Me.lblXFlow.Name = "lblXFlow"
         Me.lblXFlow.Size = New System.Drawing.Size(52, 13)
         Me.lblXFlow.TabIndex = 0
@@ -422,7 +422,7 @@ Partial Class frmWaterHeater
         '
         Me.lblXOperatingHours.AutoSize = True
         Me.lblXOperatingHours.ImeMode = System.Windows.Forms.ImeMode.NoControl
-        Me.lblXOperatingHours.Location = New System.Drawing.Point(TOP_FUEL_TYPE, 3)
+        Me.lblXOperatingHours.Location = New System.Drawing.Point(23, 3)
         Me.lblXOperatingHours.Name = "lblXOperatingHours"
         Me.lblXOperatingHours.Size = New System.Drawing.Size(85, 13)
         Me.lblXOperatingHours.TabIndex = 0
@@ -451,7 +451,7 @@ Partial Class frmWaterHeater
         Me.PanelReturnPercentage.Controls.Add(Me.lblXReturnPercentage)
         Me.PanelReturnPercentage.Controls.Add(Me.txtBaseReturnPercentage)
         Me.PanelReturnPercentage.Controls.Add(Me.txtProposedReturnPercentage)
-        Me.PanelReturnPercentage.Location = New System.Drawing.Point(2, TOP_OPERATING_HOURS)
+        Me.PanelReturnPercentage.Location = New System.Drawing.Point(2, 209)
         Me.PanelReturnPercentage.Margin = New System.Windows.Forms.Padding(0)
         Me.PanelReturnPercentage.Name = "PanelReturnPercentage"
         Me.PanelReturnPercentage.Size = New System.Drawing.Size(751, 20)
@@ -487,7 +487,7 @@ Partial Class frmWaterHeater
         '
         Me.lblXReturnPercentage.AutoSize = True
         Me.lblXReturnPercentage.ImeMode = System.Windows.Forms.ImeMode.NoControl
-        Me.lblXReturnPercentage.Location = New System.Drawing.Point(TOP_FUEL_TYPE, 3)
+        Me.lblXReturnPercentage.Location = New System.Drawing.Point(23, 3)
         Me.lblXReturnPercentage.Name = "lblXReturnPercentage"
         Me.lblXReturnPercentage.Size = New System.Drawing.Size(108, 13)
         Me.lblXReturnPercentage.TabIndex = 0
@@ -515,7 +515,7 @@ Partial Class frmWaterHeater
         Me.PanelLoop.Controls.Add(Me.cboProposedHeatingType)
         Me.PanelLoop.Controls.Add(Me.cmdHelpBoilerCapacity)
         Me.PanelLoop.Controls.Add(Me.lblXHeatingType)
-        Me.PanelLoop.Location = New System.Drawing.Point(2, TOP_FUEL_TYPE)
+        Me.PanelLoop.Location = New System.Drawing.Point(2, 23)
         Me.PanelLoop.Margin = New System.Windows.Forms.Padding(0)
         Me.PanelLoop.Name = "PanelLoop"
         Me.PanelLoop.Size = New System.Drawing.Size(751, 22)
@@ -556,7 +556,7 @@ Partial Class frmWaterHeater
         '
         Me.lblXHeatingType.AutoSize = True
         Me.lblXHeatingType.ImeMode = System.Windows.Forms.ImeMode.NoControl
-        Me.lblXHeatingType.Location = New System.Drawing.Point(TOP_FUEL_TYPE, 3)
+        Me.lblXHeatingType.Location = New System.Drawing.Point(23, 3)
         Me.lblXHeatingType.Name = "lblXHeatingType"
         Me.lblXHeatingType.Size = New System.Drawing.Size(69, 13)
         Me.lblXHeatingType.TabIndex = 0
@@ -569,7 +569,7 @@ Partial Class frmWaterHeater
         Me.PanelCpIn.Controls.Add(Me.lblXFlowCpIn)
         Me.PanelCpIn.Controls.Add(Me.txtBaseCpIn)
         Me.PanelCpIn.Controls.Add(Me.txtProposedCpIn)
-        Me.PanelCpIn.Location = New System.Drawing.Point(2, TOP_CP_OUT)
+        Me.PanelCpIn.Location = New System.Drawing.Point(2, 161)
         Me.PanelCpIn.Margin = New System.Windows.Forms.Padding(0)
         Me.PanelCpIn.Name = "PanelCpIn"
         Me.PanelCpIn.Size = New System.Drawing.Size(751, 20)
@@ -605,7 +605,7 @@ Partial Class frmWaterHeater
         '
         Me.lblXFlowCpIn.AutoSize = True
         Me.lblXFlowCpIn.ImeMode = System.Windows.Forms.ImeMode.NoControl
-        Me.lblXFlowCpIn.Location = New System.Drawing.Point(TOP_FUEL_TYPE, 3)
+        Me.lblXFlowCpIn.Location = New System.Drawing.Point(23, 3)
         Me.lblXFlowCpIn.Name = "lblXFlowCpIn"
         Me.lblXFlowCpIn.Size = New System.Drawing.Size(172, 13)
         Me.lblXFlowCpIn.TabIndex = 0
@@ -635,7 +635,7 @@ Partial Class frmWaterHeater
         Me.PanelFuelType.Controls.Add(Me.lblXFuelType)
         Me.PanelFuelType.Controls.Add(Me.cboBaseFuelType)
         Me.PanelFuelType.Controls.Add(Me.cboProposedFuelType)
-        Me.PanelFuelType.Location = New System.Drawing.Point(2, TOP_LABELHEATER_TYPE)
+        Me.PanelFuelType.Location = New System.Drawing.Point(2, 47)
         Me.PanelFuelType.Margin = New System.Windows.Forms.Padding(0)
         Me.PanelFuelType.Name = "PanelFuelType"
         Me.PanelFuelType.Size = New System.Drawing.Size(751, 21)
@@ -694,7 +694,7 @@ Partial Class frmWaterHeater
         '
         Me.lblXFuelType.AutoSize = True
         Me.lblXFuelType.ImeMode = System.Windows.Forms.ImeMode.NoControl
-        Me.lblXFuelType.Location = New System.Drawing.Point(TOP_FUEL_TYPE, 4)
+        Me.lblXFuelType.Location = New System.Drawing.Point(23, 4)
         Me.lblXFuelType.Name = "lblXFuelType"
         Me.lblXFuelType.Size = New System.Drawing.Size(52, 13)
         Me.lblXFuelType.TabIndex = 0
@@ -727,7 +727,7 @@ Partial Class frmWaterHeater
         Me.PanelTemperatureIn.Controls.Add(Me.lblXFlowTemperatureIn)
         Me.PanelTemperatureIn.Controls.Add(Me.txtBaseTemperatureIn)
         Me.PanelTemperatureIn.Controls.Add(Me.txtProposedTemperatureIn)
-        Me.PanelTemperatureIn.Location = New System.Drawing.Point(2, TOP_TEMPERATURE_OUT)
+        Me.PanelTemperatureIn.Location = New System.Drawing.Point(2, 115)
         Me.PanelTemperatureIn.Margin = New System.Windows.Forms.Padding(0)
         Me.PanelTemperatureIn.Name = "PanelTemperatureIn"
         Me.PanelTemperatureIn.Size = New System.Drawing.Size(751, 20)
@@ -763,7 +763,7 @@ Partial Class frmWaterHeater
         '
         Me.lblXFlowTemperatureIn.AutoSize = True
         Me.lblXFlowTemperatureIn.ImeMode = System.Windows.Forms.ImeMode.NoControl
-        Me.lblXFlowTemperatureIn.Location = New System.Drawing.Point(TOP_FUEL_TYPE, 3)
+        Me.lblXFlowTemperatureIn.Location = New System.Drawing.Point(23, 3)
         Me.lblXFlowTemperatureIn.Name = "lblXFlowTemperatureIn"
         Me.lblXFlowTemperatureIn.Size = New System.Drawing.Size(103, 13)
         Me.lblXFlowTemperatureIn.TabIndex = 0
@@ -792,7 +792,7 @@ Partial Class frmWaterHeater
         Me.PanelCpOut.Controls.Add(Me.lblXFlowCpOut)
         Me.PanelCpOut.Controls.Add(Me.txtBaseCpOut)
         Me.PanelCpOut.Controls.Add(Me.txtProposedCpOut)
-        Me.PanelCpOut.Location = New System.Drawing.Point(2, TOP_MAKEUP_PERCENTAGE)
+        Me.PanelCpOut.Location = New System.Drawing.Point(2, 185)
         Me.PanelCpOut.Margin = New System.Windows.Forms.Padding(0)
         Me.PanelCpOut.Name = "PanelCpOut"
         Me.PanelCpOut.Size = New System.Drawing.Size(751, 20)
@@ -828,7 +828,7 @@ Partial Class frmWaterHeater
         '
         Me.lblXFlowCpOut.AutoSize = True
         Me.lblXFlowCpOut.ImeMode = System.Windows.Forms.ImeMode.NoControl
-        Me.lblXFlowCpOut.Location = New System.Drawing.Point(TOP_FUEL_TYPE, 3)
+        Me.lblXFlowCpOut.Location = New System.Drawing.Point(23, 3)
         Me.lblXFlowCpOut.Name = "lblXFlowCpOut"
         Me.lblXFlowCpOut.Size = New System.Drawing.Size(173, 13)
         Me.lblXFlowCpOut.TabIndex = 0
@@ -857,7 +857,7 @@ Partial Class frmWaterHeater
         Me.PanelTemperatureOut.Controls.Add(Me.lblXFlowTemperatureOut)
         Me.PanelTemperatureOut.Controls.Add(Me.txtBaseTemperatureOut)
         Me.PanelTemperatureOut.Controls.Add(Me.txtProposedTemperatureOut)
-        Me.PanelTemperatureOut.Location = New System.Drawing.Point(2, TOP_CP_IN)
+        Me.PanelTemperatureOut.Location = New System.Drawing.Point(2, 138)
         Me.PanelTemperatureOut.Margin = New System.Windows.Forms.Padding(0)
         Me.PanelTemperatureOut.Name = "PanelTemperatureOut"
         Me.PanelTemperatureOut.Size = New System.Drawing.Size(751, 20)
@@ -893,7 +893,7 @@ Partial Class frmWaterHeater
         '
         Me.lblXFlowTemperatureOut.AutoSize = True
         Me.lblXFlowTemperatureOut.ImeMode = System.Windows.Forms.ImeMode.NoControl
-        Me.lblXFlowTemperatureOut.Location = New System.Drawing.Point(TOP_FUEL_TYPE, 3)
+        Me.lblXFlowTemperatureOut.Location = New System.Drawing.Point(23, 3)
         Me.lblXFlowTemperatureOut.Name = "lblXFlowTemperatureOut"
         Me.lblXFlowTemperatureOut.Size = New System.Drawing.Size(102, 13)
         Me.lblXFlowTemperatureOut.TabIndex = 0
@@ -999,7 +999,7 @@ Partial Class frmWaterHeater
         '
         Me.lblXCombustionAirTemperature.AutoSize = True
         Me.lblXCombustionAirTemperature.ImeMode = System.Windows.Forms.ImeMode.NoControl
-        Me.lblXCombustionAirTemperature.Location = New System.Drawing.Point(TOP_FUEL_TYPE, 3)
+        Me.lblXCombustionAirTemperature.Location = New System.Drawing.Point(23, 3)
         Me.lblXCombustionAirTemperature.Name = "lblXCombustionAirTemperature"
         Me.lblXCombustionAirTemperature.Size = New System.Drawing.Size(141, 13)
         Me.lblXCombustionAirTemperature.TabIndex = 0
@@ -1064,7 +1064,7 @@ Partial Class frmWaterHeater
         '
         Me.lblXFluegasTemperature.AutoSize = True
         Me.lblXFluegasTemperature.ImeMode = System.Windows.Forms.ImeMode.NoControl
-        Me.lblXFluegasTemperature.Location = New System.Drawing.Point(TOP_FUEL_TYPE, 3)
+        Me.lblXFluegasTemperature.Location = New System.Drawing.Point(23, 3)
         Me.lblXFluegasTemperature.Name = "lblXFluegasTemperature"
         Me.lblXFluegasTemperature.Size = New System.Drawing.Size(133, 13)
         Me.lblXFluegasTemperature.TabIndex = 0
@@ -1120,7 +1120,7 @@ Partial Class frmWaterHeater
         '
         Me.lblXExcessAir.AutoSize = True
         Me.lblXExcessAir.ImeMode = System.Windows.Forms.ImeMode.NoControl
-        Me.lblXExcessAir.Location = New System.Drawing.Point(TOP_FUEL_TYPE, 4)
+        Me.lblXExcessAir.Location = New System.Drawing.Point(23, 4)
         Me.lblXExcessAir.Name = "lblXExcessAir"
         Me.lblXExcessAir.Size = New System.Drawing.Size(55, 13)
         Me.lblXExcessAir.TabIndex = 828
@@ -1182,7 +1182,7 @@ Partial Class frmWaterHeater
         Me.PanelAirHumidity.Controls.Add(Me.lblXRelativeHumidity)
         Me.PanelAirHumidity.Controls.Add(Me.txtBaseRelativeHumidity)
         Me.PanelAirHumidity.Controls.Add(Me.txtProposedRelativeHumidity)
-        Me.PanelAirHumidity.Location = New System.Drawing.Point(2, TOP_LABELHEATER_TYPE)
+        Me.PanelAirHumidity.Location = New System.Drawing.Point(2, 47)
         Me.PanelAirHumidity.Margin = New System.Windows.Forms.Padding(0)
         Me.PanelAirHumidity.Name = "PanelAirHumidity"
         Me.PanelAirHumidity.Size = New System.Drawing.Size(751, 20)
@@ -1218,7 +1218,7 @@ Partial Class frmWaterHeater
         '
         Me.lblXRelativeHumidity.AutoSize = True
         Me.lblXRelativeHumidity.ImeMode = System.Windows.Forms.ImeMode.NoControl
-        Me.lblXRelativeHumidity.Location = New System.Drawing.Point(TOP_FUEL_TYPE, 3)
+        Me.lblXRelativeHumidity.Location = New System.Drawing.Point(23, 3)
         Me.lblXRelativeHumidity.Name = "lblXRelativeHumidity"
         Me.lblXRelativeHumidity.Size = New System.Drawing.Size(89, 13)
         Me.lblXRelativeHumidity.TabIndex = 0
@@ -1325,7 +1325,7 @@ Partial Class frmWaterHeater
         '
         Me.lblXAmbientTemperature.AutoSize = True
         Me.lblXAmbientTemperature.ImeMode = System.Windows.Forms.ImeMode.NoControl
-        Me.lblXAmbientTemperature.Location = New System.Drawing.Point(TOP_FUEL_TYPE, 3)
+        Me.lblXAmbientTemperature.Location = New System.Drawing.Point(23, 3)
         Me.lblXAmbientTemperature.Name = "lblXAmbientTemperature"
         Me.lblXAmbientTemperature.Size = New System.Drawing.Size(109, 13)
         Me.lblXAmbientTemperature.TabIndex = 0
@@ -1390,7 +1390,7 @@ Partial Class frmWaterHeater
         '
         Me.lblXSurface.AutoSize = True
         Me.lblXSurface.ImeMode = System.Windows.Forms.ImeMode.NoControl
-        Me.lblXSurface.Location = New System.Drawing.Point(TOP_FUEL_TYPE, 3)
+        Me.lblXSurface.Location = New System.Drawing.Point(23, 3)
         Me.lblXSurface.Name = "lblXSurface"
         Me.lblXSurface.Size = New System.Drawing.Size(95, 13)
         Me.lblXSurface.TabIndex = 0
@@ -1466,7 +1466,7 @@ Partial Class frmWaterHeater
         '
         Me.lblXSurfaceTemperature.AutoSize = True
         Me.lblXSurfaceTemperature.ImeMode = System.Windows.Forms.ImeMode.NoControl
-        Me.lblXSurfaceTemperature.Location = New System.Drawing.Point(TOP_FUEL_TYPE, 3)
+        Me.lblXSurfaceTemperature.Location = New System.Drawing.Point(23, 3)
         Me.lblXSurfaceTemperature.Name = "lblXSurfaceTemperature"
         Me.lblXSurfaceTemperature.Size = New System.Drawing.Size(150, 13)
         Me.lblXSurfaceTemperature.TabIndex = 0
@@ -1532,7 +1532,7 @@ Partial Class frmWaterHeater
         '
         Me.lblXEmissivityFactor.AutoSize = True
         Me.lblXEmissivityFactor.ImeMode = System.Windows.Forms.ImeMode.NoControl
-        Me.lblXEmissivityFactor.Location = New System.Drawing.Point(TOP_FUEL_TYPE, 3)
+        Me.lblXEmissivityFactor.Location = New System.Drawing.Point(23, 3)
         Me.lblXEmissivityFactor.Name = "lblXEmissivityFactor"
         Me.lblXEmissivityFactor.Size = New System.Drawing.Size(53, 13)
         Me.lblXEmissivityFactor.TabIndex = 0
@@ -1622,7 +1622,7 @@ Partial Class frmWaterHeater
         Me.LineEfficiency.MinimumSize = New System.Drawing.Size(751, 0)
         Me.LineEfficiency.Name = "LineEfficiency"
         Me.LineEfficiency.Size = New System.Drawing.Size(751, 24)
-        Me.LineEfficiency.SpaceBetweenTxtBox = TOP_FUEL_TYPE
+        Me.LineEfficiency.SpaceBetweenTxtBox = 23
         Me.LineEfficiency.TabIndex = 0
         Me.LineEfficiency.TabStop = False
         Me.LineEfficiency.Topic = "Efficiency"
@@ -1643,7 +1643,7 @@ Partial Class frmWaterHeater
         Me.LineFuelConsumption.MinimumSize = New System.Drawing.Size(751, 0)
         Me.LineFuelConsumption.Name = "LineFuelConsumption"
         Me.LineFuelConsumption.Size = New System.Drawing.Size(751, 24)
-        Me.LineFuelConsumption.SpaceBetweenTxtBox = TOP_FUEL_TYPE
+        Me.LineFuelConsumption.SpaceBetweenTxtBox = 23
         Me.LineFuelConsumption.TabIndex = 1
         Me.LineFuelConsumption.TabStop = False
         Me.LineFuelConsumption.Topic = "Fuel consumption"
@@ -1664,7 +1664,7 @@ Partial Class frmWaterHeater
         Me.LineEnergyFlueGas.MinimumSize = New System.Drawing.Size(751, 0)
         Me.LineEnergyFlueGas.Name = "LineEnergyFlueGas"
         Me.LineEnergyFlueGas.Size = New System.Drawing.Size(751, 24)
-        Me.LineEnergyFlueGas.SpaceBetweenTxtBox = TOP_FUEL_TYPE
+        Me.LineEnergyFlueGas.SpaceBetweenTxtBox = 23
         Me.LineEnergyFlueGas.TabIndex = 2
         Me.LineEnergyFlueGas.TabStop = False
         Me.LineEnergyFlueGas.Topic = "Energy available in flue gas (Cooled to 20°C)"
@@ -1685,7 +1685,7 @@ Partial Class frmWaterHeater
         Me.LineCO2Emissions.MinimumSize = New System.Drawing.Size(751, 0)
         Me.LineCO2Emissions.Name = "LineCO2Emissions"
         Me.LineCO2Emissions.Size = New System.Drawing.Size(751, 24)
-        Me.LineCO2Emissions.SpaceBetweenTxtBox = TOP_FUEL_TYPE
+        Me.LineCO2Emissions.SpaceBetweenTxtBox = 23
         Me.LineCO2Emissions.TabIndex = 3
         Me.LineCO2Emissions.TabStop = False
         Me.LineCO2Emissions.Topic = "CO2 emissions"
@@ -1706,7 +1706,7 @@ Partial Class frmWaterHeater
         Me.LineAnnualFuelCost.MinimumSize = New System.Drawing.Size(751, 0)
         Me.LineAnnualFuelCost.Name = "LineAnnualFuelCost"
         Me.LineAnnualFuelCost.Size = New System.Drawing.Size(751, 24)
-        Me.LineAnnualFuelCost.SpaceBetweenTxtBox = TOP_FUEL_TYPE
+        Me.LineAnnualFuelCost.SpaceBetweenTxtBox = 23
         Me.LineAnnualFuelCost.TabIndex = 4
         Me.LineAnnualFuelCost.TabStop = False
         Me.LineAnnualFuelCost.Topic = "Annual fuel cost"
@@ -1727,7 +1727,7 @@ Partial Class frmWaterHeater
         Me.LineCondensate.MinimumSize = New System.Drawing.Size(751, 0)
         Me.LineCondensate.Name = "LineCondensate"
         Me.LineCondensate.Size = New System.Drawing.Size(751, 24)
-        Me.LineCondensate.SpaceBetweenTxtBox = TOP_FUEL_TYPE
+        Me.LineCondensate.SpaceBetweenTxtBox = 23
         Me.LineCondensate.TabIndex = 5
         Me.LineCondensate.TabStop = False
         Me.LineCondensate.Topic = "Condensat"
