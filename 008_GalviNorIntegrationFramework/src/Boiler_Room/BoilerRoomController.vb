@@ -538,17 +538,17 @@ Namespace Boiler_Room
 
             ' Type priority is boiler, deaerator, blowdown, economizer, flash condenser, water
             ' heater. The first type with any item wins.
-            If ShowRandomEquipement(BaseEquipmentType.BOILER) Then
+            If ShowFirstEquipment(BaseEquipmentType.BOILER) Then
                 Return
-            ElseIf ShowRandomEquipement(BaseEquipmentType.DEAERATOR) Then
+            ElseIf ShowFirstEquipment(BaseEquipmentType.DEAERATOR) Then
                 Return
-            ElseIf ShowRandomEquipement(BaseEquipmentType.BLOWDOWN) Then
+            ElseIf ShowFirstEquipment(BaseEquipmentType.BLOWDOWN) Then
                 Return
-            ElseIf ShowRandomEquipement(BaseEquipmentType.ECONOMIZER) Then
+            ElseIf ShowFirstEquipment(BaseEquipmentType.ECONOMIZER) Then
                 Return
-            ElseIf ShowRandomEquipement(BaseEquipmentType.FLASHCONDENSER) Then
+            ElseIf ShowFirstEquipment(BaseEquipmentType.FLASHCONDENSER) Then
                 Return
-            ElseIf ShowRandomEquipement(BaseEquipmentType.WATERHEATER) Then
+            ElseIf ShowFirstEquipment(BaseEquipmentType.WATERHEATER) Then
                 Return
             End If
         End Sub
@@ -557,7 +557,7 @@ Namespace Boiler_Room
         ''' Opens the first item of the given type, checking the base room before the proposed room.
         ''' Returns False when neither room has one.
         ''' </summary>
-        Private Function ShowRandomEquipement(ByVal EquipementType As BaseEquipmentType) As Boolean
+        Private Function ShowFirstEquipment(ByVal EquipementType As BaseEquipmentType) As Boolean
             Select Case EquipementType
                 Case BaseEquipmentType.BOILER
                     If mobjBoilerRoomProject.BaseBoilerroom IsNot Nothing Then

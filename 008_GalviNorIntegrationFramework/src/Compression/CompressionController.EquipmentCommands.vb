@@ -421,8 +421,8 @@ Namespace Compression
             Next
 
             ' Otherwise shows a compressor, or a cooling system when no compressor could be shown.
-            If Not Me.ShowRandomEquipement(BaseEquipmentType.COMPRESSORCOMPRESSEDAIR) Then
-                Me.ShowRandomEquipement(BaseEquipmentType.COOLINGSYSTEM)
+            If Not Me.ShowFirstEquipment(BaseEquipmentType.COMPRESSORCOMPRESSEDAIR) Then
+                Me.ShowFirstEquipment(BaseEquipmentType.COOLINGSYSTEM)
             End If
 
         End Sub

@@ -381,19 +381,19 @@ Partial Public Class RefrigerationController
 
         ' Types are tried in a fixed order, and the search stops at the first type for which a
         ' form is shown.
-        If ShowRandomEquipement(BaseEquipmentType.COMPRESSORREFRIGERATION) Then
+        If ShowFirstEquipment(BaseEquipmentType.COMPRESSORREFRIGERATION) Then
             Exit Sub
         End If
-        If ShowRandomEquipement(BaseEquipmentType.DESUPERHEATER) Then
+        If ShowFirstEquipment(BaseEquipmentType.DESUPERHEATER) Then
             Exit Sub
         End If
-        If ShowRandomEquipement(BaseEquipmentType.OILCOOLERREFRIGERATION) Then
+        If ShowFirstEquipment(BaseEquipmentType.OILCOOLERREFRIGERATION) Then
             Exit Sub
         End If
-        If ShowRandomEquipement(BaseEquipmentType.SUBCOOLER) Then
+        If ShowFirstEquipment(BaseEquipmentType.SUBCOOLER) Then
             Exit Sub
         End If
-        If ShowRandomEquipement(BaseEquipmentType.SUPERCHARGER) Then
+        If ShowFirstEquipment(BaseEquipmentType.SUPERCHARGER) Then
             Exit Sub
         End If
     End Sub

@@ -622,11 +622,11 @@ Public MustInherit Class AComplexUtilityController
     End Sub
 
     ''' <summary>
-    ''' Show a random equipment in the treeview. If not possible, return false
+    ''' Show the first equipment of the type in the treeview. If not possible, return false
     ''' </summary>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Protected Function ShowRandomEquipement(EquipementType As BaseEquipmentType) As Boolean
+    Protected Function ShowFirstEquipment(EquipementType As BaseEquipmentType) As Boolean
 
         ' The base case is searched before the proposed case, and the first match of the type
         ' wins. Returns False when neither case has that type.
