@@ -390,7 +390,7 @@ Module FileInspectionModule
                                                                      "<Tout>", "Supercharger", TEMPERATURE_PADDING_SUFFIX_CELSIUS, enumModuleType.Refrigeration)
     End Function
 
-#Region "BUG 1821 Enumeration DATA VERSIONING"
+#Region "Enumeration DATA VERSIONING"
     Public Sub ReplaceRefrigerationEnums_v0400C(Stream As Stream)
         Dim ModuleInfo As ModuleStreamInfo = GetModuleInformation(enumModuleType.Refrigeration, Stream)
         Dim ModuleString As String

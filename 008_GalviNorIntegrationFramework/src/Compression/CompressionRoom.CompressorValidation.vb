@@ -491,7 +491,7 @@ Partial Public Class CompressionRoom
                     Compressor.IsValid = False
 
                     'Added 'not isvalidnumber(avair)' so that this would only be checked along with things like AirLeak and does not
-                    'cause an error if the compressor does not have AirLeak. This may be part of the VB 6 error fix 286, but uncertain
+                    'cause an error if the compressor does not have AirLeak. This may be part of a VB 6 error fix, but uncertain
                 ElseIf Not UtilModule.IsValidNumber(avair) OrElse Compressor.UnregulatedAirUsage + avair <= MaxValue Then
 
                 Else

@@ -816,7 +816,7 @@ Public Class FurnaceEnergyBalance_ChargeMaterialAndAdditionalMaterial
                 End If
 
             Else
-                ' BUG 3603 : sensible energy to be calculated with moisture inlet and outlet
+                ' Sensible energy to be calculated with moisture inlet and outlet
                 ' Solid_2 Sensible - Energy [kW/(fraction of kg/sec)] { Dry charge in input - Mass flowrate * Cp IN * (Temperature out - Temperature IN) + Moisture - Mass flowrate * 4.18 * (Temperature out - Temperature IN) }
                 ' for non fusing
                 If UtilModule.AreValidNumbers(New Decimal() {mdecChargeMaterial_DryChargeInInput_MassFlowrate, decChargeMaterial_CpIn, mdecProduct_Moisture_MassFlowrate, decChargeMaterial_TemperatureOut_K, decChargeMaterial_TemperatureIn_K}) Then
@@ -845,7 +845,6 @@ Public Class FurnaceEnergyBalance_ChargeMaterialAndAdditionalMaterial
             ' Liquid Non-Fusing
             ' Moisture energy = 0
             ' Dry - Energy [kW/(fraction of kg/sec)] { Flow load OUT * Cp OUT * (Temperature OUT - 373.15) }
-            ' Refer to BUG 1018
             If UtilModule.AreValidNumbers(New Decimal() {decChargeMaterial_CpOut, decChargeMaterial_CpIn, decChargeMaterial_FlowrateIn_KgPerSec, decChargeMaterial_TemperatureOut_K, decChargeMaterial_TemperatureIn_K}) Then
                 ' The outlet temperature is higher than the maximum that can be retrieved from the data table.
                 ' Therefore in this case a fomula is given to determine the latent heat.
@@ -985,7 +984,7 @@ Public Class FurnaceEnergyBalance_ChargeMaterialAndAdditionalMaterial
                 End If
 
             Else
-                'BUG 4404 : Since non-fusing solid are always enter the system as slurry, the slurry shouldn't go into negative energy, because 
+                'Since non-fusing solid are always enter the system as slurry, the slurry shouldn't go into negative energy, because 
                 'when calculating the system's energy and the calculation is happening at higher temperature like 500 degrees, then our material suddenly
                 'go into ejecting a huge amount of energy which is not correct, so the formula for non-fusing solid needs to be fixed for those entering
                 'at lower temperature and slide to higher temperature for negative and positive energy changes
