@@ -424,14 +424,14 @@ Namespace HeatExchange.PinchII.GoXam
                 Next
 
                 'fill list of site and group
-                Dim dicoGuidZaldezaModel As New Dictionary(Of Guid, StreamGroupNode(Of Model.StreamGroup))
+                Dim streamGroupNodesByGuid As New Dictionary(Of Guid, StreamGroupNode(Of Model.StreamGroup))
                 ' Maps each group GUID to its node for StraightExchangerIComparer; a GUID
                 ' appearing twice in the model throws here.
                 For Each node As Node In currentModel.NodesSource
                     currentStreamGroupNode = TryCast(node, StreamGroupNode(Of Model.StreamGroup))
                     If currentStreamGroupNode IsNot Nothing Then
                         listOfStreamGroupNode.Add(currentStreamGroupNode)
-                        dicoGuidZaldezaModel.Add(currentStreamGroupNode.Data.GUID, currentStreamGroupNode)
+                        streamGroupNodesByGuid.Add(currentStreamGroupNode.Data.GUID, currentStreamGroupNode)
                     End If
                 Next
 
@@ -439,7 +439,7 @@ Namespace HeatExchange.PinchII.GoXam
                 ' handles exchangers in this order, so earlier ones claim levels first.
                 listOfExchangerInfosByMember.Clear()
                 For Each echanger As StraightExchangerHelperGroup In listOfStraightHelperGroup
-                    echanger.ListOfStraightExchangerHelper.Sort(New StraightExchangerIComparer(dicoGuidZaldezaModel))
+                    echanger.ListOfStraightExchangerHelper.Sort(New StraightExchangerIComparer(streamGroupNodesByGuid))
                     listOfExchangerInfosByMember.AddRange(echanger.ListOfStraightExchangerHelper)
                 Next
 
@@ -908,41 +908,41 @@ Namespace HeatExchange.PinchII.GoXam
 
             If IsMergingPoint(nextLinks(indice).ToNode, links) Then
                 Dim ancienneRef As Northwoods.GoXam.Node = Nothing
-                Dim NewPanDiafake As New NodeInfo
-                Dim NewPanDiafake2 As New NodeInfo
-                Dim ancientPanDia As NodeInfo = GetMemberWithNode(nextLinks(indice).ToNode, listOfMembers)
+                Dim fakeMemberAfterSplit As New NodeInfo
+                Dim fakeMemberBeforeMerge As New NodeInfo
+                Dim mergeMember As NodeInfo = GetMemberWithNode(nextLinks(indice).ToNode, listOfMembers)
                 Dim FromNodeOfFakeNodes As Northwoods.GoXam.Node = New Northwoods.GoXam.Node
                 If ColdStreamGroup Then
 
-                    NewPanDiafake.FakeNode = nextLinks(indice).ToNode
-                    NewPanDiafake.LevelX = pMembreDiagramme.LevelX - 1
-                    NewPanDiafake.LevelY = pMembreDiagramme.LevelY
-                    NewPanDiafake.IsFakeNode = True
-                    NewPanDiafake.NoFalseNode = 1
-                    NewPanDiafake.StreamId = TryCast(TryCast(nextLinks(indice).Data, StreamLink).Data, Model.Stream).GUID
+                    fakeMemberAfterSplit.FakeNode = nextLinks(indice).ToNode
+                    fakeMemberAfterSplit.LevelX = pMembreDiagramme.LevelX - 1
+                    fakeMemberAfterSplit.LevelY = pMembreDiagramme.LevelY
+                    fakeMemberAfterSplit.IsFakeNode = True
+                    fakeMemberAfterSplit.NoFalseNode = 1
+                    fakeMemberAfterSplit.StreamId = TryCast(TryCast(nextLinks(indice).Data, StreamLink).Data, Model.Stream).GUID
 
-                    NewPanDiafake2.FakeNode = nextLinks(indice).ToNode
-                    NewPanDiafake2.LevelX = ancientPanDia.LevelX + 1
-                    NewPanDiafake2.LevelY = ancientPanDia.LevelY
-                    NewPanDiafake2.IsFakeNode = True
-                    NewPanDiafake2.NoFalseNode = 2
-                    NewPanDiafake2.StreamId = TryCast(TryCast(nextLinks(indice).Data, StreamLink).Data, Model.Stream).GUID
+                    fakeMemberBeforeMerge.FakeNode = nextLinks(indice).ToNode
+                    fakeMemberBeforeMerge.LevelX = mergeMember.LevelX + 1
+                    fakeMemberBeforeMerge.LevelY = mergeMember.LevelY
+                    fakeMemberBeforeMerge.IsFakeNode = True
+                    fakeMemberBeforeMerge.NoFalseNode = 2
+                    fakeMemberBeforeMerge.StreamId = TryCast(TryCast(nextLinks(indice).Data, StreamLink).Data, Model.Stream).GUID
                     FromNodeOfFakeNodes = nextLinks(indice).ToNode
 
                 Else
-                    NewPanDiafake.FakeNode = nextLinks(indice).ToNode
-                    NewPanDiafake.LevelX = pMembreDiagramme.LevelX + 1
-                    NewPanDiafake.LevelY = pMembreDiagramme.LevelY
-                    NewPanDiafake.IsFakeNode = True
-                    NewPanDiafake.NoFalseNode = 1
-                    NewPanDiafake.StreamId = TryCast(TryCast(nextLinks(indice).Data, StreamLink).Data, Model.Stream).GUID
+                    fakeMemberAfterSplit.FakeNode = nextLinks(indice).ToNode
+                    fakeMemberAfterSplit.LevelX = pMembreDiagramme.LevelX + 1
+                    fakeMemberAfterSplit.LevelY = pMembreDiagramme.LevelY
+                    fakeMemberAfterSplit.IsFakeNode = True
+                    fakeMemberAfterSplit.NoFalseNode = 1
+                    fakeMemberAfterSplit.StreamId = TryCast(TryCast(nextLinks(indice).Data, StreamLink).Data, Model.Stream).GUID
 
-                    NewPanDiafake2.FakeNode = nextLinks(indice).ToNode
-                    NewPanDiafake2.LevelX = ancientPanDia.LevelX - 1
-                    NewPanDiafake2.LevelY = ancientPanDia.LevelY
-                    NewPanDiafake2.IsFakeNode = True
-                    NewPanDiafake2.NoFalseNode = 2
-                    NewPanDiafake2.StreamId = TryCast(TryCast(nextLinks(indice).Data, StreamLink).Data, Model.Stream).GUID
+                    fakeMemberBeforeMerge.FakeNode = nextLinks(indice).ToNode
+                    fakeMemberBeforeMerge.LevelX = mergeMember.LevelX - 1
+                    fakeMemberBeforeMerge.LevelY = mergeMember.LevelY
+                    fakeMemberBeforeMerge.IsFakeNode = True
+                    fakeMemberBeforeMerge.NoFalseNode = 2
+                    fakeMemberBeforeMerge.StreamId = TryCast(TryCast(nextLinks(indice).Data, StreamLink).Data, Model.Stream).GUID
 
                     FromNodeOfFakeNodes = pMembreDiagramme.Node
                 End If
@@ -955,23 +955,23 @@ Namespace HeatExchange.PinchII.GoXam
                 End If
 
                 If upDownFactor = 1 Then
-                    NewPanDiafake.LevelY = originY + ((nblevels1 / 2) + pairlevels) * upDownFactor
+                    fakeMemberAfterSplit.LevelY = originY + ((nblevels1 / 2) + pairlevels) * upDownFactor
                 Else
-                    NewPanDiafake.LevelY = originY + ((nblevels1 / 2) + impairLevels) * upDownFactor
+                    fakeMemberAfterSplit.LevelY = originY + ((nblevels1 / 2) + impairLevels) * upDownFactor
                 End If
 
-                NewPanDiafake2.LevelY = NewPanDiafake.LevelY
+                fakeMemberBeforeMerge.LevelY = fakeMemberAfterSplit.LevelY
                 ' The merge goes back on its split's row.
                 ancienneRef = _MergingWithSplittingPointDictionnary(nextLinks(indice).ToNode)
                 GetMemberWithNode(nextLinks(indice).ToNode, listOfMembers).LevelY = GetMemberWithNode(ancienneRef, listOfMembers).LevelY
 
-                listOfMembers.Add(NewPanDiafake)
-                listOfMembers.Add(NewPanDiafake2)
+                listOfMembers.Add(fakeMemberAfterSplit)
+                listOfMembers.Add(fakeMemberBeforeMerge)
 
                 'Fill the FakeNodeInfoWithFromNodeDictionnary
                 Dim listNodeInfos As New List(Of NodeInfo)
-                listNodeInfos.Add(NewPanDiafake)
-                listNodeInfos.Add(NewPanDiafake2)
+                listNodeInfos.Add(fakeMemberAfterSplit)
+                listNodeInfos.Add(fakeMemberBeforeMerge)
                 ' Registered under the lower-X end, which is the merge on cold groups and the
                 ' split on hot ones, so MoveNodes shifts the bends along with that node.
                 If _FakeNodeInfosWithFromNodeDictionnary.ContainsKey(FromNodeOfFakeNodes) = False Then
@@ -1521,26 +1521,26 @@ Namespace HeatExchange.PinchII.GoXam
             Return Nothing
         End Function
         Private Function GetMemberWithNodeFaux(pNode As Northwoods.GoXam.Node, ByRef listOfMembers As List(Of NodeInfo), UpOrDown As Integer) As NodeInfo
-            Dim Olive As NodeInfo = Nothing
-            Dim Tomate As NodeInfo = Nothing
+            Dim foundMember As NodeInfo = Nothing
+            Dim replacementMember As NodeInfo = Nothing
 
             For Each member As NodeInfo In listOfMembers
 
 
                 If member.Node IsNot Nothing Then
                     If member.Node.Equals(pNode) Then
-                        If Olive Is Nothing Then
-                            Olive = member
+                        If foundMember Is Nothing Then
+                            foundMember = member
                         End If
                     End If
                 Else
                     If member.FakeNode IsNot Nothing Then
                         If member.FakeNode.Equals(pNode) Then
-                            If Olive Is Nothing Then
-                                Olive = member
+                            If foundMember Is Nothing Then
+                                foundMember = member
                             Else
-                                If Math.Abs(Olive.LevelY) < Math.Abs(member.LevelY) Then
-                                    Olive = member
+                                If Math.Abs(foundMember.LevelY) < Math.Abs(member.LevelY) Then
+                                    foundMember = member
                                 End If
                             End If
 
@@ -1550,28 +1550,28 @@ Namespace HeatExchange.PinchII.GoXam
             Next
 
 
-            If Olive.FakeNode IsNot Nothing Then
-                If Olive.LevelY <> 1 And Olive.LevelY <> -1 Then
-                    If Olive.LevelY > 0 Then
-                        If FindMemberWithFakeNodeAndY(Olive.FakeNode, CInt(Olive.LevelY * -1), listOfMembers) Is Nothing Then
-                            Tomate = FindMemberWithFakeNodeAndY(Olive.FakeNode, CInt((Olive.LevelY - 1) * -1), listOfMembers)
-                            If Tomate Is Nothing And UpOrDown = -1 Then
-                                Tomate = GetLowestYNodeInfo(pNode, listOfMembers)
+            If foundMember.FakeNode IsNot Nothing Then
+                If foundMember.LevelY <> 1 And foundMember.LevelY <> -1 Then
+                    If foundMember.LevelY > 0 Then
+                        If FindMemberWithFakeNodeAndY(foundMember.FakeNode, CInt(foundMember.LevelY * -1), listOfMembers) Is Nothing Then
+                            replacementMember = FindMemberWithFakeNodeAndY(foundMember.FakeNode, CInt((foundMember.LevelY - 1) * -1), listOfMembers)
+                            If replacementMember Is Nothing And UpOrDown = -1 Then
+                                replacementMember = GetLowestYNodeInfo(pNode, listOfMembers)
                             End If
                         End If
                     Else
-                        Tomate = FindMemberWithFakeNodeAndY(Olive.FakeNode, CInt(Math.Abs(Olive.LevelY)), listOfMembers)
-                        If Tomate Is Nothing And UpOrDown = 1 Then
-                            Tomate = GetHighestYNodeInfo(pNode, listOfMembers)
+                        replacementMember = FindMemberWithFakeNodeAndY(foundMember.FakeNode, CInt(Math.Abs(foundMember.LevelY)), listOfMembers)
+                        If replacementMember Is Nothing And UpOrDown = 1 Then
+                            replacementMember = GetHighestYNodeInfo(pNode, listOfMembers)
                         End If
                     End If
                 End If
             End If
-            If Tomate IsNot Nothing Then
-                Olive = Tomate
+            If replacementMember IsNot Nothing Then
+                foundMember = replacementMember
             End If
 
-            Return Olive
+            Return foundMember
         End Function
         ''' <summary>
         ''' Smallest LevelY, first on ties; Nothing for an empty list.
@@ -1871,7 +1871,7 @@ Namespace HeatExchange.PinchII.GoXam
             Dim nblevelsSplitted As Integer = 0
             Dim nblevelsSplittedUp As Integer = 0
             Dim nblevelsSplitted2 As Integer = 0
-            Dim MyradsLink As List(Of Northwoods.GoXam.Link) = New List(Of Northwoods.GoXam.Link)()
+            Dim nonBypassLinks As List(Of Northwoods.GoXam.Link) = New List(Of Northwoods.GoXam.Link)()
             Dim currentStream As Model.Stream = Nothing
             Dim tupdate As StreamLink = Nothing
             'Retirer les liens Bypass de la liste des liens
@@ -1884,7 +1884,7 @@ Namespace HeatExchange.PinchII.GoXam
                     currentStream = TryCast(tupdate.Data, Model.Stream)
                     If currentStream IsNot Nothing Then
                         If currentStream.TrunkBranchOrBypass <> Model.TrunkBranchOrBypass.Bypass Then
-                            MyradsLink.Add(destinationLinksFromSplittingPoint(i))
+                            nonBypassLinks.Add(destinationLinksFromSplittingPoint(i))
                         End If
                     End If
                 End If
@@ -1893,12 +1893,12 @@ Namespace HeatExchange.PinchII.GoXam
             Next
 
             'Glouton qui trie , commence par faire le plus petit et finit par faire le plus grand 
-            MyradsLink.Sort(New LinkIComparer())
+            nonBypassLinks.Sort(New LinkIComparer())
             ' LinkIComparer sets the order in which branches are stacked, so it decides which
             ' branch lands nearest the trunk on each side.
-            For i As Integer = 0 To MyradsLink.Count() - 1
+            For i As Integer = 0 To nonBypassLinks.Count() - 1
 
-                Dim sortedStreamLink As StreamLink = TryCast(MyradsLink(i).Data, StreamLink)
+                Dim sortedStreamLink As StreamLink = TryCast(nonBypassLinks(i).Data, StreamLink)
                 If sortedStreamLink IsNot Nothing Then
                     Dim sortedStream As Model.Stream = TryCast(sortedStreamLink.Data, Model.Stream)
                     If sortedStream IsNot Nothing Then
@@ -1907,13 +1907,13 @@ Namespace HeatExchange.PinchII.GoXam
                         End If
                     End If
                 End If
-                nblevelsSplitted2 = GetNumberOfLevels(splittingNode, MyradsLink(i), links)
+                nblevelsSplitted2 = GetNumberOfLevels(splittingNode, nonBypassLinks(i), links)
 
 
                 ' Upper half when i < (n − 1) / 2, with real division. n = 2 sends branch 0 up and
                 ' 1 down. n = 3 sends 0 up and 1 and 2 down. n = 4 sends 0 and 1 up and 2 and 3
                 ' down.
-                If i < (MyradsLink.Count() - 1) / 2 Then
+                If i < (nonBypassLinks.Count() - 1) / 2 Then
                     upDownFactor = -1
                 Else
                     upDownFactor = 1
@@ -1921,27 +1921,27 @@ Namespace HeatExchange.PinchII.GoXam
                 End If
 
 
-                If MyradsLink(i).ToNode.Equals(correspondMergingNode) Then
-                    AddFakeNodes(i, MyradsLink, links, GetMemberWithNode(MyradsLink(i).FromNode, listOfMembers), listOfMembers, originY, upDownFactor, isColdStreamGroup, nblevelsSplitted, nblevelsSplittedUp, nblevelsSplitted2)
+                If nonBypassLinks(i).ToNode.Equals(correspondMergingNode) Then
+                    AddFakeNodes(i, nonBypassLinks, links, GetMemberWithNode(nonBypassLinks(i).FromNode, listOfMembers), listOfMembers, originY, upDownFactor, isColdStreamGroup, nblevelsSplitted, nblevelsSplittedUp, nblevelsSplitted2)
 
                 Else
                     secondaryLinks = New List(Of Northwoods.GoXam.Link)
-                    secondaryLinks.Add(MyradsLink(i))
+                    secondaryLinks.Add(nonBypassLinks(i))
 
                     While True
 
                         For j As Integer = secondaryLinks.Count() - 1 To 0 Step -1
 
                             ' Partie bypass : on retire les liens bypass
-                            Dim poutine As StreamLink = TryCast(secondaryLinks(j).Data, StreamLink)
-                            If poutine Is Nothing Then
+                            Dim secondaryStreamLink As StreamLink = TryCast(secondaryLinks(j).Data, StreamLink)
+                            If secondaryStreamLink Is Nothing Then
                                 Continue For
                             End If
-                            Dim context As Model.Stream = TryCast(poutine.Data, Model.Stream)
-                            If context Is Nothing Then
+                            Dim secondaryStream As Model.Stream = TryCast(secondaryStreamLink.Data, Model.Stream)
+                            If secondaryStream Is Nothing Then
                                 Continue For
                             End If
-                            If context.TrunkBranchOrBypass = Model.TrunkBranchOrBypass.Bypass Then
+                            If secondaryStream.TrunkBranchOrBypass = Model.TrunkBranchOrBypass.Bypass Then
 
                                 secondaryLinks.RemoveAt(j)
 
@@ -1961,14 +1961,14 @@ Namespace HeatExchange.PinchII.GoXam
                                 ' The row is half the branch's lanes, rounded up, past the lanes
                                 ' already used on this side. Example: going down with 3 lanes and
                                 ' 1 already used below gives originY + (2 + 1) = originY + 3.
-                                Dim tralala As Integer = nblevelsSplitted2
+                                Dim roundedUpLevels As Integer = nblevelsSplitted2
 
                                 If nblevelsSplitted2 Mod 2 = 1 Then
-                                    tralala = tralala + 1
+                                    roundedUpLevels = roundedUpLevels + 1
                                 End If
 
                                 If upDownFactor = 1 Then
-                                    GetMemberWithNode(secondaryLinks(0).ToNode, listOfMembers).LevelY = originY + ((tralala / 2) + nblevelsSplitted) * (upDownFactor)
+                                    GetMemberWithNode(secondaryLinks(0).ToNode, listOfMembers).LevelY = originY + ((roundedUpLevels / 2) + nblevelsSplitted) * (upDownFactor)
 
                                     ' With an even lane count and a nested split starting at this
                                     ' node, the row is moved by one before that split is laid out
@@ -1983,7 +1983,7 @@ Namespace HeatExchange.PinchII.GoXam
                                         End If
                                     End If
                                 Else
-                                    GetMemberWithNode(secondaryLinks(0).ToNode, listOfMembers).LevelY = originY + ((tralala / 2) + nblevelsSplittedUp) * (upDownFactor)
+                                    GetMemberWithNode(secondaryLinks(0).ToNode, listOfMembers).LevelY = originY + ((roundedUpLevels / 2) + nblevelsSplittedUp) * (upDownFactor)
 
                                     If nblevelsSplitted2 Mod 2 = 0 Then
                                         If IsSplittingPoint(secondaryLinks(0).ToNode, links) Then
@@ -2080,52 +2080,52 @@ Namespace HeatExchange.PinchII.GoXam
                         If IsMergingPoint(exhaustLinks(i).ToNode, links) Then
 
                             Dim ancienneRef As Northwoods.GoXam.Node = Nothing
-                            Dim NewPanDiafake As New NodeInfo
-                            Dim NewPanDiafake2 As New NodeInfo
-                            Dim ancientPanDia As NodeInfo = GetMemberWithNode(exhaustLinks(i).ToNode, listOfMembers)
+                            Dim fakeMemberAfterSplit As New NodeInfo
+                            Dim fakeMemberBeforeMerge As New NodeInfo
+                            Dim mergeMember As NodeInfo = GetMemberWithNode(exhaustLinks(i).ToNode, listOfMembers)
                             If coldStreamGroup Then
 
 
-                                NewPanDiafake.FakeNode = exhaustLinks(i).ToNode
-                                NewPanDiafake.LevelX = pMembreDiagramme.LevelX - 1
-                                NewPanDiafake.LevelY = pMembreDiagramme.LevelY
-                                NewPanDiafake.IsFakeNode = True
-                                NewPanDiafake.NoFalseNode = 1
-                                NewPanDiafake.StreamId = TryCast(TryCast(exhaustLinks(i).Data, StreamLink).Data, Model.Stream).GUID
+                                fakeMemberAfterSplit.FakeNode = exhaustLinks(i).ToNode
+                                fakeMemberAfterSplit.LevelX = pMembreDiagramme.LevelX - 1
+                                fakeMemberAfterSplit.LevelY = pMembreDiagramme.LevelY
+                                fakeMemberAfterSplit.IsFakeNode = True
+                                fakeMemberAfterSplit.NoFalseNode = 1
+                                fakeMemberAfterSplit.StreamId = TryCast(TryCast(exhaustLinks(i).Data, StreamLink).Data, Model.Stream).GUID
 
-                                NewPanDiafake2.FakeNode = exhaustLinks(i).ToNode
-                                NewPanDiafake2.LevelX = ancientPanDia.LevelX + 1
-                                NewPanDiafake2.LevelY = ancientPanDia.LevelY
-                                NewPanDiafake2.IsFakeNode = True
-                                NewPanDiafake2.NoFalseNode = 2
-                                NewPanDiafake2.StreamId = TryCast(TryCast(exhaustLinks(i).Data, StreamLink).Data, Model.Stream).GUID
+                                fakeMemberBeforeMerge.FakeNode = exhaustLinks(i).ToNode
+                                fakeMemberBeforeMerge.LevelX = mergeMember.LevelX + 1
+                                fakeMemberBeforeMerge.LevelY = mergeMember.LevelY
+                                fakeMemberBeforeMerge.IsFakeNode = True
+                                fakeMemberBeforeMerge.NoFalseNode = 2
+                                fakeMemberBeforeMerge.StreamId = TryCast(TryCast(exhaustLinks(i).Data, StreamLink).Data, Model.Stream).GUID
 
                             Else
-                                NewPanDiafake.FakeNode = exhaustLinks(i).ToNode
-                                NewPanDiafake.LevelX = pMembreDiagramme.LevelX + 1
-                                NewPanDiafake.LevelY = pMembreDiagramme.LevelY
-                                NewPanDiafake.IsFakeNode = True
-                                NewPanDiafake.NoFalseNode = 1
-                                NewPanDiafake.StreamId = TryCast(TryCast(exhaustLinks(i).Data, StreamLink).Data, Model.Stream).GUID
+                                fakeMemberAfterSplit.FakeNode = exhaustLinks(i).ToNode
+                                fakeMemberAfterSplit.LevelX = pMembreDiagramme.LevelX + 1
+                                fakeMemberAfterSplit.LevelY = pMembreDiagramme.LevelY
+                                fakeMemberAfterSplit.IsFakeNode = True
+                                fakeMemberAfterSplit.NoFalseNode = 1
+                                fakeMemberAfterSplit.StreamId = TryCast(TryCast(exhaustLinks(i).Data, StreamLink).Data, Model.Stream).GUID
 
-                                NewPanDiafake2.FakeNode = exhaustLinks(i).ToNode
-                                NewPanDiafake2.LevelX = ancientPanDia.LevelX - 1
-                                NewPanDiafake2.LevelY = ancientPanDia.LevelY
-                                NewPanDiafake2.IsFakeNode = True
-                                NewPanDiafake2.NoFalseNode = 2
-                                NewPanDiafake2.StreamId = TryCast(TryCast(exhaustLinks(i).Data, StreamLink).Data, Model.Stream).GUID
+                                fakeMemberBeforeMerge.FakeNode = exhaustLinks(i).ToNode
+                                fakeMemberBeforeMerge.LevelX = mergeMember.LevelX - 1
+                                fakeMemberBeforeMerge.LevelY = mergeMember.LevelY
+                                fakeMemberBeforeMerge.IsFakeNode = True
+                                fakeMemberBeforeMerge.NoFalseNode = 2
+                                fakeMemberBeforeMerge.StreamId = TryCast(TryCast(exhaustLinks(i).Data, StreamLink).Data, Model.Stream).GUID
 
                             End If
 
 
-                            NewPanDiafake.LevelY = originY + numberOfLevelsNoSplitBranch * upDownFactor + (nblevels \ 2) * upDownFactor + 1 * upDownFactor
-                            NewPanDiafake2.LevelY = originY + numberOfLevelsNoSplitBranch * upDownFactor + (nblevels \ 2) * upDownFactor + 1 * upDownFactor
+                            fakeMemberAfterSplit.LevelY = originY + numberOfLevelsNoSplitBranch * upDownFactor + (nblevels \ 2) * upDownFactor + 1 * upDownFactor
+                            fakeMemberBeforeMerge.LevelY = originY + numberOfLevelsNoSplitBranch * upDownFactor + (nblevels \ 2) * upDownFactor + 1 * upDownFactor
                             ancienneRef = _MergingWithSplittingPointDictionnary(exhaustLinks(i).ToNode)
                             GetMemberWithNode(exhaustLinks(i).ToNode, listOfMembers).LevelY = GetMemberWithNode(ancienneRef, listOfMembers).LevelY
 
                             'autre bout
-                            listOfMembers.Add(NewPanDiafake)
-                            listOfMembers.Add(NewPanDiafake2)
+                            listOfMembers.Add(fakeMemberAfterSplit)
+                            listOfMembers.Add(fakeMemberBeforeMerge)
                         End If
 
                         If nextEndingNode Is Nothing Then
@@ -2253,16 +2253,16 @@ Namespace HeatExchange.PinchII.GoXam
         ''' Looks the group up in the model on every call; an unknown GUID counts as hot.
         ''' </summary>
         Private Function IsStreamGroupCold(Group As Guid) As Boolean
-            Dim unSite As StreamGroupNode(Of Model.StreamGroup) = Nothing
+            Dim groupNode As StreamGroupNode(Of Model.StreamGroup) = Nothing
             Dim retour As Boolean = False
 
             For Each node As Node In Diagram.Model.NodesSource
-                unSite = TryCast(node, StreamGroupNode(Of Model.StreamGroup))
+                groupNode = TryCast(node, StreamGroupNode(Of Model.StreamGroup))
 
-                If unSite IsNot Nothing Then
-                    If unSite.Data IsNot Nothing Then
-                        If (TryCast(unSite.Data, Model.StreamGroup)).GUID = Group Then
-                            retour = (TryCast(unSite.Data, Model.StreamGroup)).IsHotColdOrUndefined = GalviNor.Integration.Framework.HeatExchange.Stream.HotColdOrUndefined.Cold
+                If groupNode IsNot Nothing Then
+                    If groupNode.Data IsNot Nothing Then
+                        If (TryCast(groupNode.Data, Model.StreamGroup)).GUID = Group Then
+                            retour = (TryCast(groupNode.Data, Model.StreamGroup)).IsHotColdOrUndefined = GalviNor.Integration.Framework.HeatExchange.Stream.HotColdOrUndefined.Cold
                             Return retour
                         End If
                     End If
