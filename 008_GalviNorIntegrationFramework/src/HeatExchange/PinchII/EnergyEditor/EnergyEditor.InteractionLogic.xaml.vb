@@ -498,7 +498,7 @@ Namespace HeatExchange.PinchII.EnergyEditor
             Dim labelUnit As String = ResourcesUtil.GetString(6102, ResourcesUtil.GetLanguage())
 
             sData &= labelUnit & vbTab & Me.UnknownCalculator.UnitName & Environment.NewLine
-            Dim semCerveau As String = ResourcesUtil.GetString(13049, ResourcesUtil.GetLanguage())
+            Dim labelDuty As String = ResourcesUtil.GetString(13049, ResourcesUtil.GetLanguage())
 
             Dim hotstream2 As String = ResourcesUtil.GetString(13103, ResourcesUtil.GetLanguage())
             Dim coldstream2 As String = ResourcesUtil.GetString(13104, ResourcesUtil.GetLanguage())
@@ -509,7 +509,7 @@ Namespace HeatExchange.PinchII.EnergyEditor
             Dim hotstream2Tin As String = ResourcesUtil.GetString(7218, ResourcesUtil.GetLanguage())
             Dim hotstream2Tout As String = ResourcesUtil.GetString(4100, ResourcesUtil.GetLanguage())
             Dim labelColdStream2 As String = ResourcesUtil.GetString(13106, ResourcesUtil.GetLanguage())
-            sData &= semCerveau & vbTab & Me.UnknownCalculator.Duty.CurrentUnitSymbol & vbTab & Me.UnknownCalculator.Duty.Value.ToString & Environment.NewLine
+            sData &= labelDuty & vbTab & Me.UnknownCalculator.Duty.CurrentUnitSymbol & vbTab & Me.UnknownCalculator.Duty.Value.ToString & Environment.NewLine
             ' A section is written only for a stream that GetHotStream or GetColdStream returns.
             If Me.UnknownCalculator.GetHotStream() IsNot Nothing Then
                 'Export hot stream info 

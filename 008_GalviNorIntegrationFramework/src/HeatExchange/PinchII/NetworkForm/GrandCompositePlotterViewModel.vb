@@ -82,12 +82,12 @@ Namespace HeatExchange.PinchII.NetworkForm
             ' The service fills the curve's points before the curve is wrapped for display.
             CalculatorService.PopulatePoints(curveList)
 
-            Dim plotssaa As CurveViewModel = New CurveViewModel(grandComposite)
+            Dim grandCompositeCurve As CurveViewModel = New CurveViewModel(grandComposite)
             ' This matches the DarkViolet that LegendItemViewModel assigns to the grand composite
             ' entry.
-            plotssaa.CurveColor = System.Windows.Media.Colors.DarkViolet
-            plotssaa.LineThickness = 2
-            Curves.Add(plotssaa)
+            grandCompositeCurve.CurveColor = System.Windows.Media.Colors.DarkViolet
+            grandCompositeCurve.LineThickness = 2
+            Curves.Add(grandCompositeCurve)
 
         End Sub
 

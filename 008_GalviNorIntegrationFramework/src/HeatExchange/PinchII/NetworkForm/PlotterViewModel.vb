@@ -434,24 +434,24 @@ Namespace HeatExchange.PinchII.NetworkForm
         ''' </summary>
         Public Sub OpenPrintPreview()
 
-            Dim regentedByteArray As System.Windows.Media.Imaging.RenderTargetBitmap = GetScreenshot()
+            Dim screenshot As System.Windows.Media.Imaging.RenderTargetBitmap = GetScreenshot()
 
             Dim encoder As System.Windows.Media.Imaging.BitmapEncoder = New System.Windows.Media.Imaging.PngBitmapEncoder()
             Dim memoryStream As New System.IO.MemoryStream
             ' Width and Height of a RenderTargetBitmap are in 1/96-inch units, so multiplying by
             ' this ratio gives pixels. For example, a 144 DPI screenshot gives a ratio of 1.5, and
             ' an 800 wide image becomes 1200 px.
-            Dim DpiRatio As Double = regentedByteArray.DpiX / 96
+            Dim DpiRatio As Double = screenshot.DpiX / 96
 
 
-            encoder.Frames.Add(System.Windows.Media.Imaging.BitmapFrame.Create(regentedByteArray))
+            encoder.Frames.Add(System.Windows.Media.Imaging.BitmapFrame.Create(screenshot))
             ' The WPF bitmap goes through PNG bytes to reach a System.Drawing image. The stream
             ' has to stay open while the image read by Image.FromStream is drawn, so it is
             ' disposed only after the resizing.
             encoder.Save(memoryStream)
 
             'Scale the bitmap
-            Dim scaledBM As New System.Drawing.Bitmap(Convert.ToInt32(regentedByteArray.Width * DpiRatio), Convert.ToInt32(regentedByteArray.Height * DpiRatio))
+            Dim scaledBM As New System.Drawing.Bitmap(Convert.ToInt32(screenshot.Width * DpiRatio), Convert.ToInt32(screenshot.Height * DpiRatio))
             Dim g As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(scaledBM)
 
             Using sourceImage As System.Drawing.Image = System.Drawing.Image.FromStream(memoryStream)
