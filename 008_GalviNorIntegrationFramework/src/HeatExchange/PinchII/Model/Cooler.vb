@@ -59,9 +59,7 @@ Public Class Cooler
     ''' Nothing is added to the base hash, so coolers that are equal here still hash alike.
     ''' </summary>
     Public Overrides Function GetHashCode() As Integer
-        Dim hash As Integer = MyBase.GetHashCode()
-
-        Return hash
+        Return MyBase.GetHashCode()
     End Function
 
     Public Overrides Function ToString() As String

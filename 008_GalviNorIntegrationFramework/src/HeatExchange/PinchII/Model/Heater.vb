@@ -49,9 +49,7 @@ Public Class Heater
 
 
     Public Overrides Function GetHashCode() As Integer
-        Dim hash As Integer = MyBase.GetHashCode()
-
-        Return hash
+        Return MyBase.GetHashCode()
     End Function
 
     Public Overrides Function ToString() As String

@@ -200,9 +200,7 @@ Public Class NetworkItemsDictionnary
         If Not ContainsKey(key) Then Return False
         Dim element As INetworkItem = Me(key)
 
-        Dim removed As Boolean = MyBase.Remove(key)
-
-        Return removed
+        Return MyBase.Remove(key)
 
     End Function
 

@@ -116,9 +116,7 @@ Namespace HeatExchange.PinchII.Model
         Public Overrides Function GetHashCode() As Integer
             ' Delegates to the base so groups equal under MyBase.Equals share a hash. Any field
             ' compared in Equals must be added here too.
-            Dim hash As Integer = MyBase.GetHashCode()
-
-            Return hash
+            Return MyBase.GetHashCode()
         End Function
 
         ''' <summary>Accesses values of this object using Microsoft defined syntax.</summary>

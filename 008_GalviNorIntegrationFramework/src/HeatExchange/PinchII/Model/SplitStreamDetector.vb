@@ -153,8 +153,7 @@ Namespace HeatExchange.PinchII.Model
                 If Not CanAddExchanger(clonedParentExchanger, net) Then
                     Return Nothing
                 End If
-                Dim splitOption As New RetrofitOption(net, RetrofitChanges.SplitStream, clonedParentExchanger.GUID)
-                Return splitOption
+                Return New RetrofitOption(net, RetrofitChanges.SplitStream, clonedParentExchanger.GUID)
 
             End If
         End Function

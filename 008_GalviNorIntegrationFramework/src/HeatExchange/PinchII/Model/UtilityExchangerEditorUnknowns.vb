@@ -135,9 +135,7 @@ Public Class UtilityExchangerEditorUnknowns
     End Function
 
     Public Overrides Function GetHashCode() As Integer
-        Dim hash As Integer = Value.GetHashCode()
-
-        Return hash
+        Return Value.GetHashCode()
 
     End Function
 
