@@ -468,7 +468,7 @@ Namespace HeatExchange.PinchII.GoXam
                 tempStreamLink = TryCast(pLink, StreamLink)
 
                 If tempStreamLink IsNot Nothing Then
-                    If CType(tempStreamLink, StreamLink).LabelNode = exchangerConnectorId Then
+                    If tempStreamLink.LabelNode = exchangerConnectorId Then
                         tempLink = tempStreamLink
 
                         Exit For

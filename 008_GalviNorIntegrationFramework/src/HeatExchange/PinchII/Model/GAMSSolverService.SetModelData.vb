@@ -472,11 +472,11 @@ Namespace HeatExchange.PinchII.Model
 					If CType(sg, PinchStream).IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Hot Then
 						IndexHotTrunk = Math.Max(NodeIndex, IndexHotTrunk)
 						'10/20/2017: Added the number of hot segment
-						MaxHotSeg = Math.Max(MaxHotSeg, CType(sg, StreamGroup).Segments.Count)
+						MaxHotSeg = Math.Max(MaxHotSeg, sg.Segments.Count)
 					ElseIf CType(sg, PinchStream).IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Cold Then
 						IndexColdTrunk = Math.Max(NodeIndex, IndexColdTrunk)
 						'11/26/2017: Added the number of cold segment
-						MaxColdSeg = Math.Max(MaxColdSeg, CType(sg, StreamGroup).Segments.Count)
+						MaxColdSeg = Math.Max(MaxColdSeg, sg.Segments.Count)
 					End If
 
 				End If
@@ -901,7 +901,7 @@ Namespace HeatExchange.PinchII.Model
 						IndexHotTrunk = Math.Max(NodeIndex, IndexHotTrunk)
 
 						'10/20/2017: Added the number of hot segment
-						MaxHotSeg = Math.Max(MaxHotSeg, CType(sg, StreamGroup).Segments.Count)
+						MaxHotSeg = Math.Max(MaxHotSeg, sg.Segments.Count)
 
 						firstkSet.AddRecord({sg.GUID.ToString(), "1"})
 
@@ -910,7 +910,7 @@ Namespace HeatExchange.PinchII.Model
 							'10/26/2017: Find the first node on each stream
 							firstimmSet.AddRecord({sg.GUID.ToString(), "1"})
 							'11/25/2017: Find the last node on each stream
-							lastimmSet.AddRecord({sg.GUID.ToString(), CType(sg, StreamGroup).Segments.Count.ToString()})
+							lastimmSet.AddRecord({sg.GUID.ToString(), sg.Segments.Count.ToString()})
 						End If
 
 						'06/06/2017: HTC value for a PF is different from ML
@@ -934,15 +934,15 @@ Namespace HeatExchange.PinchII.Model
 							' Segments are 1-based labels in the model and 0-based in the Segments
 							' list, hence m - 1. Example: 3 segments give smm {1,2,3}, smmp {1,2}
 							' and lastimm 3.
-							For m As Integer = 1 To CType(sg, StreamGroup).Segments.Count
+							For m As Integer = 1 To sg.Segments.Count
 
 								smmSet.AddRecord({sg.GUID.ToString(), m.ToString()})
-								TShmmParam.AddRecord({sg.GUID.ToString(), m.ToString()}).Value = CType(sgImmediateParent, StreamGroup).Segments(m - 1).InitialTemperature.Value(Units.Temperature.Unit.Kelvin)
-								TThmmParam.AddRecord({sg.GUID.ToString(), m.ToString()}).Value = CType(sgImmediateParent, StreamGroup).Segments(m - 1).FinalTemperature.Value(Units.Temperature.Unit.Kelvin)
-								cphsParam.AddRecord({sg.GUID.ToString(), m.ToString()}).Value = CType(sgImmediateParent, StreamGroup).Segments(m - 1).MCp.Value(Units.HeatCapacityFlowRate.Unit.KiloWattPerCelsius)
+								TShmmParam.AddRecord({sg.GUID.ToString(), m.ToString()}).Value = sgImmediateParent.Segments(m - 1).InitialTemperature.Value(Units.Temperature.Unit.Kelvin)
+								TThmmParam.AddRecord({sg.GUID.ToString(), m.ToString()}).Value = sgImmediateParent.Segments(m - 1).FinalTemperature.Value(Units.Temperature.Unit.Kelvin)
+								cphsParam.AddRecord({sg.GUID.ToString(), m.ToString()}).Value = sgImmediateParent.Segments(m - 1).MCp.Value(Units.HeatCapacityFlowRate.Unit.KiloWattPerCelsius)
 
 								'Everything but the last segment
-								If Not m = CType(sg, StreamGroup).Segments.Count Then
+								If Not m = sg.Segments.Count Then
 									smmpSet.AddRecord({sg.GUID.ToString(), m.ToString()})
 								End If
 							Next
@@ -963,7 +963,7 @@ Namespace HeatExchange.PinchII.Model
 
 
 						'11/26/2017: Add the number of cold segment
-						MaxColdSeg = Math.Max(MaxColdSeg, CType(sg, StreamGroup).Segments.Count)
+						MaxColdSeg = Math.Max(MaxColdSeg, sg.Segments.Count)
 
 						firstlSet.AddRecord({sg.GUID.ToString(), "1"})
 
@@ -972,7 +972,7 @@ Namespace HeatExchange.PinchII.Model
 							'11/26/2017: Find the first node on each stream
 							firstjnnSet.AddRecord({sg.GUID.ToString(), "1"})
 							'11/26/2017: Find the last node on each stream
-							lastjnnSet.AddRecord({sg.GUID.ToString(), CType(sg, StreamGroup).Segments.Count.ToString()})
+							lastjnnSet.AddRecord({sg.GUID.ToString(), sg.Segments.Count.ToString()})
 						End If
 
 						hcParam.AddRecord({sg.GUID.ToString()}).Value = Convert.ToDouble(CType(sg, PinchStream).Htc.Value(Units.HeatTransferCoefficient.Unit.KiloWattSquareMetreCelsius))
@@ -988,14 +988,14 @@ Namespace HeatExchange.PinchII.Model
 						Next
 
 						If ContainsSegmentation Then
-							For n As Integer = 1 To CType(sg, StreamGroup).Segments.Count
+							For n As Integer = 1 To sg.Segments.Count
 								snnSet.AddRecord({sg.GUID.ToString(), n.ToString()})
-								TScnnParam.AddRecord({sg.GUID.ToString(), n.ToString()}).Value = CType(sgImmediateParent, StreamGroup).Segments(n - 1).InitialTemperature.Value(Units.Temperature.Unit.Kelvin)
-								TTcnnParam.AddRecord({sg.GUID.ToString(), n.ToString()}).Value = CType(sgImmediateParent, StreamGroup).Segments(n - 1).FinalTemperature.Value(Units.Temperature.Unit.Kelvin)
-								cpcsParam.AddRecord({sg.GUID.ToString(), n.ToString()}).Value = CType(sgImmediateParent, StreamGroup).Segments(n - 1).MCp.Value(Units.HeatCapacityFlowRate.Unit.KiloWattPerCelsius)
+								TScnnParam.AddRecord({sg.GUID.ToString(), n.ToString()}).Value = sgImmediateParent.Segments(n - 1).InitialTemperature.Value(Units.Temperature.Unit.Kelvin)
+								TTcnnParam.AddRecord({sg.GUID.ToString(), n.ToString()}).Value = sgImmediateParent.Segments(n - 1).FinalTemperature.Value(Units.Temperature.Unit.Kelvin)
+								cpcsParam.AddRecord({sg.GUID.ToString(), n.ToString()}).Value = sgImmediateParent.Segments(n - 1).MCp.Value(Units.HeatCapacityFlowRate.Unit.KiloWattPerCelsius)
 
 								'Everything but the last segment
-								If Not n = CType(sg, StreamGroup).Segments.Count Then
+								If Not n = sg.Segments.Count Then
 									snnpSet.AddRecord({sg.GUID.ToString(), n.ToString()})
 								End If
 							Next
@@ -1078,13 +1078,13 @@ Namespace HeatExchange.PinchII.Model
 								'10/26/2017: Find the first node on each stream
 								firstrmmSet.AddRecord({elmt.GUID.ToString(), "1"})
 								'11/25/2017: Find the last node on each stream
-								lastmmrSet.AddRecord({elmt.GUID.ToString(), CType(strmGrp, StreamGroup).Segments.Count.ToString()})
+								lastmmrSet.AddRecord({elmt.GUID.ToString(), strmGrp.Segments.Count.ToString()})
 
 								' Every branch carries all segments of its parent stream group, so
 								' its segment sets run from 1 to the parent's segment count.
-								For m As Integer = 1 To CType(strmGrp, StreamGroup).Segments.Count
+								For m As Integer = 1 To strmGrp.Segments.Count
 									smmrSet.AddRecord({elmt.GUID.ToString(), m.ToString()})
-									If Not m = CType(strmGrp, StreamGroup).Segments.Count Then
+									If Not m = strmGrp.Segments.Count Then
 										smmprSet.AddRecord({elmt.GUID.ToString(), m.ToString()})
 									End If
 								Next
@@ -1180,11 +1180,11 @@ Namespace HeatExchange.PinchII.Model
 								'10/26/2017: Find the first node on each stream
 								firstsnnSet.AddRecord({elmt.GUID.ToString(), "1"})
 								'11/25/2017: Find the last node on each stream
-								lastnnsSet.AddRecord({elmt.GUID.ToString(), CType(strmGrp, StreamGroup).Segments.Count.ToString()})
+								lastnnsSet.AddRecord({elmt.GUID.ToString(), strmGrp.Segments.Count.ToString()})
 
-								For n As Integer = 1 To CType(strmGrp, StreamGroup).Segments.Count
+								For n As Integer = 1 To strmGrp.Segments.Count
 									snnsSet.AddRecord({elmt.GUID.ToString(), n.ToString()})
-									If Not n = CType(strmGrp, StreamGroup).Segments.Count Then
+									If Not n = strmGrp.Segments.Count Then
 										snnpsSet.AddRecord({elmt.GUID.ToString(), n.ToString()})
 									End If
 								Next

@@ -1467,21 +1467,21 @@ Namespace HeatExchange.PinchII.Model
                     If targetStreamSeg Is Nothing Then Return
                     If CType(segment, PinchStream).IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Hot Then
                         'Updating segment duty for options where the affected stream is on the hot side exchanger
-                        If targetStreamSeg.FinalTemperature > CType(segment, Stream).InitialTemperature Then
+                        If targetStreamSeg.FinalTemperature > segment.InitialTemperature Then
                             Continue For
-                        ElseIf targetStreamSeg.InitialTemperature < CType(segment, Stream).FinalTemperature Then
+                        ElseIf targetStreamSeg.InitialTemperature < segment.FinalTemperature Then
                             Continue For
                         End If
-                        streamCollisionInletTemprature = Math.Min(CType(segment, Stream).InitialTemperature.Value(Units.Temperature.Unit.Celsius), targetStreamSeg.InitialTemperature.Value(Units.Temperature.Unit.Celsius))
-                        streamCollisionOutletTemperatuer = Math.Max(CType(segment, Stream).FinalTemperature.Value(Units.Temperature.Unit.Celsius), targetStreamSeg.FinalTemperature.Value(Units.Temperature.Unit.Celsius))
+                        streamCollisionInletTemprature = Math.Min(segment.InitialTemperature.Value(Units.Temperature.Unit.Celsius), targetStreamSeg.InitialTemperature.Value(Units.Temperature.Unit.Celsius))
+                        streamCollisionOutletTemperatuer = Math.Max(segment.FinalTemperature.Value(Units.Temperature.Unit.Celsius), targetStreamSeg.FinalTemperature.Value(Units.Temperature.Unit.Celsius))
                     ElseIf CType(segment, PinchStream).IsHotColdOrUndefined = HeatExchange.Stream.HotColdOrUndefined.Cold Then
-                        If targetStreamSeg.FinalTemperature < CType(segment, Stream).InitialTemperature Then
+                        If targetStreamSeg.FinalTemperature < segment.InitialTemperature Then
                             Continue For
-                        ElseIf targetStreamSeg.InitialTemperature > CType(segment, Stream).FinalTemperature Then
+                        ElseIf targetStreamSeg.InitialTemperature > segment.FinalTemperature Then
                             Continue For
                         End If
-                        streamCollisionInletTemprature = Math.Min(CType(segment, Stream).FinalTemperature.Value(Units.Temperature.Unit.Celsius), targetStreamSeg.FinalTemperature.Value(Units.Temperature.Unit.Celsius))
-                        streamCollisionOutletTemperatuer = Math.Max(CType(segment, Stream).InitialTemperature.Value(Units.Temperature.Unit.Celsius), targetStreamSeg.InitialTemperature.Value(Units.Temperature.Unit.Celsius))
+                        streamCollisionInletTemprature = Math.Min(segment.FinalTemperature.Value(Units.Temperature.Unit.Celsius), targetStreamSeg.FinalTemperature.Value(Units.Temperature.Unit.Celsius))
+                        streamCollisionOutletTemperatuer = Math.Max(segment.InitialTemperature.Value(Units.Temperature.Unit.Celsius), targetStreamSeg.InitialTemperature.Value(Units.Temperature.Unit.Celsius))
                     End If
 
                     ' Example: segment duty 200 kW, MCp 2 kW/°C, split 0.4, overlap 150→100 °C:

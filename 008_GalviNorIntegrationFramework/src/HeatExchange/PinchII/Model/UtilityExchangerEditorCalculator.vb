@@ -939,7 +939,7 @@ Partial Public Class UtilityExchangerEditorCalculator
                     Return HeatTransferCoefficient.Null
                 End If
                 Dim uValue As Decimal = (1 / ((1 / hCoeffProcessStream) + (1 / hCoeffUtilityStream)))
-                Return New HeatTransferCoefficient(CType(uValue, Decimal), HeatTransferCoefficient.Unit.KiloWattSquareMetreCelsius)
+                Return New HeatTransferCoefficient(uValue, HeatTransferCoefficient.Unit.KiloWattSquareMetreCelsius)
             End If
         End If
     End Function

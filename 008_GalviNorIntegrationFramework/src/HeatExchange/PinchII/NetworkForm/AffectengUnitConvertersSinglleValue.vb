@@ -168,7 +168,7 @@ Namespace HeatExchange.PinchII.NetworkForm
             If network Is Nothing OrElse exchangerId = Guid.Empty OrElse measureUnit Is Nothing Then Return ""
             ' Exchangers on the targeting tool's ignore list show Decimal.MaxValue formatted by
             ' UtilModule.FormatNumber, not a computed load.
-            If DirectCast(network, ANetwork).TargetingTool.IgnoreList.Contains(exchangerId) Then Return UtilModule.FormatNumber(Decimal.MaxValue, 1, Nothing)
+            If network.TargetingTool.IgnoreList.Contains(exchangerId) Then Return UtilModule.FormatNumber(Decimal.MaxValue, 1, Nothing)
 
             'Convert the data
             measureConverter.DecimalPrecision = DecimalPrecision
@@ -332,7 +332,7 @@ Namespace HeatExchange.PinchII.NetworkForm
             If hotStream Is Nothing Then Return ""
 
             If TypeOf (hotStream) Is PinchStream Then
-                Return CType(hotStream, PinchStream).Name
+                Return hotStream.Name
             Else
                 Return ""
             End If

@@ -78,7 +78,7 @@ Namespace HeatExchange.PinchII.NetworkForm
 
             If istream Is Nothing Then Return String.Empty
             If TypeOf istream Is PinchStream Then
-                Return CType(istream, PinchStream).Name
+                Return istream.Name
             End If
             Return String.Empty
         End Function

@@ -90,7 +90,7 @@ Namespace HeatExchange.PinchII.NetworkForm
             If TypeOf coldStream Is PinchStream Then
                 'We are only allowed to change the temperature in Kelvin and in the unit definitions contained in the temperature group.
                 'This reduced our possibility. we have to convert from kelvin to kelvin our own way.
-                With CType(coldStream, PinchStream)
+                With coldStream
                     ' Display settings are copied onto the inner converter on every call, so later
                     ' changes to precision, symbol, equipment type or unit lookup apply.
                     _measureConverter.DecimalPrecision = Me.DecimalPrecision

@@ -93,7 +93,7 @@ Namespace HeatExchange.PinchII.NetworkForm
             If TypeOf coldStream Is PinchStream Then
                 'We are only allowed to change the temperature in Kelvin and in the unit definitions contained in the temperature group.
                 'This reduced our possibility. we have to convert from kelvin to kelvin our own way.
-                With CType(coldStream, PinchStream)
+                With coldStream
                     ' This converter's display settings are copied onto the inner
                     ' MeasureMultiConverter before every call, so changes made after construction
                     ' still apply.

@@ -123,7 +123,7 @@ Public Class HotStreamTOutConverter
         If stream Is Nothing Then Return New Object() {System.Windows.Data.Binding.DoNothing}
         If TypeOf (stream) Is UtilityStream Then Return New Object() {System.Windows.Data.Binding.DoNothing}
         ' The typed number is read in the bound unit, e.g. 120 with Fahrenheit becomes 120 °F.
-        DirectCast(stream, PinchStream).FinalTemperature = New GalviNor.Units.Temperature(_Temp, _Unit)
+        stream.FinalTemperature = New GalviNor.Units.Temperature(_Temp, _Unit)
         ' The temperature is set before the stream is handed back to the network, so the network
         ' receives the edited value.
         _Network.AddOrUpdateNetworkItem(stream)

@@ -199,7 +199,7 @@ Namespace HeatExchange.PinchII.NetworkForm
             ElseIf TypeOf (_Stream) Is UtilityStream Then
                 Return String.Empty
             ElseIf TypeOf (_Stream) Is PinchStream Then
-                Dim stream As PinchStream = CType(_Stream, PinchStream)
+                Dim stream As PinchStream = _Stream
                 ' The formatting settings are copied on every call, so changes to this converter's
                 ' properties reach the inner converter.
                 _MeasureConverter.DecimalPrecision = DecimalPrecision
@@ -234,7 +234,7 @@ Namespace HeatExchange.PinchII.NetworkForm
             If TypeOf _Stream Is UtilityStream Then
                 Return New Object() {Binding.DoNothing}
             End If
-            Dim pstream As PinchStream = CType(_Stream, PinchStream)
+            Dim pstream As PinchStream = _Stream
             pstream.DTMin = New DeltaTemperature(num, _Unit)
             ' The edited stream is handed back to the network so the change is recorded there, not
             ' only on the object.
@@ -401,7 +401,7 @@ Namespace HeatExchange.PinchII.NetworkForm
             If TypeOf _Stream Is UtilityStream Then
                 Return New Object() {Binding.DoNothing}
             End If
-            Dim p As PinchStream = CType(_Stream, PinchStream)
+            Dim p As PinchStream = _Stream
             p.InitialTemperature = New Temperature(num, _Unit)
             _Network.AddOrUpdateNetworkItem(CType(p, INetworkItem))
             Return New Object() {value}
@@ -476,7 +476,7 @@ Namespace HeatExchange.PinchII.NetworkForm
             If TypeOf _Stream Is UtilityStream Then
                 Return New Object() {Binding.DoNothing}
             End If
-            Dim p As PinchStream = CType(_Stream, PinchStream)
+            Dim p As PinchStream = _Stream
             ' This cast fails if the cached unit is not a temperature unit.
             p.FinalTemperature = New Temperature(num, CType(_Unit, Temperature.Unit))
             _Network.AddOrUpdateNetworkItem(CType(p, INetworkItem))
