@@ -176,7 +176,7 @@ Public Class HighlightManager
             ' RadioButton and Panel children are made transparent like labels. Only direct
             ' children get handlers, so grandchildren do not trigger highlighting.
             If TypeOf ChildControl Is Label Or TypeOf ChildControl Is RadioButton Or TypeOf ChildControl Is Panel Then
-                CType(ChildControl, Control).BackColor = Color.Transparent
+                ChildControl.BackColor = Color.Transparent
             End If
             AddHandler ChildControl.MouseEnter, AddressOf ChildControl_MouseEnter
             AddHandler ChildControl.MouseLeave, AddressOf ChildControl_MouseLeave

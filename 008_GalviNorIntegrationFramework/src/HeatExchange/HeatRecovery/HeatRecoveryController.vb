@@ -1436,7 +1436,7 @@ Namespace HeatExchange.HeatRecovery
                 If Not objCompressor Is Nothing Then
                     ' The compressor's operating hours cap the hours used for the cost with
                     ' recovery.
-                    intCogPeriode = CType(objCompressor, Compressor).OperatingHours
+                    intCogPeriode = objCompressor.OperatingHours
                 End If
 
                 ' The load with recovery is read in kW, like the load without recovery.
