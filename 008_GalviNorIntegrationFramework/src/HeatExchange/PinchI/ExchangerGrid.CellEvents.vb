@@ -421,7 +421,7 @@ Namespace HeatExchange.PinchI
             Select Case menumExchangerGridMode
 
                 Case enumExchangerGridMode.Data_WithoutDTMin
-                    If e.Column = 11 Then
+                    If e.Column = INDEX_DATA_WITHOUT_COMMENT Then
                         ' The comment is kept in the cell Tag rather than its text. Appending ""
                         ' turns a missing Tag into an empty string. The fixed prefix is stripped
                         ' before the text is offered for editing.
@@ -454,7 +454,7 @@ Namespace HeatExchange.PinchI
                 Case enumExchangerGridMode.Analysis
                     ' Analysis keeps its comment in column 6. The data layout without DTMin uses
                     ' column 11.
-                    If e.Column = 6 Then
+                    If e.Column = INDEX_ANALYSIS_COMMENT Then
                         Dim strComment As String = HxGrid.TableModel.Rows(e.Row).Cells(e.Column).Tag & ""
                         strComment = strComment.Replace("?           ", "")
 
@@ -504,7 +504,7 @@ Namespace HeatExchange.PinchI
 
 
                 Case enumExchangerGridMode.Data_WithoutDTMin
-                    If e.Column = 11 Then
+                    If e.Column = INDEX_DATA_WITHOUT_COMMENT Then
                         Cursor.Current = Cursors.Hand
                         HxGrid.Cursor = Cursors.Hand
                         Exit Sub
@@ -516,7 +516,7 @@ Namespace HeatExchange.PinchI
                         Exit Sub
                     End If
                 Case enumExchangerGridMode.Analysis
-                    If e.Column = 6 Then
+                    If e.Column = INDEX_ANALYSIS_COMMENT Then
                         Cursor.Current = Cursors.Hand
                         HxGrid.Cursor = Cursors.Hand
                         Exit Sub
@@ -536,7 +536,7 @@ Namespace HeatExchange.PinchI
             Select Case menumExchangerGridMode
 
                 Case enumExchangerGridMode.Data_WithoutDTMin
-                    If e.Column = 11 Then
+                    If e.Column = INDEX_DATA_WITHOUT_COMMENT Then
                         Cursor.Current = Cursors.Default
                         HxGrid.Cursor = Cursors.Default
                     End If
@@ -546,7 +546,7 @@ Namespace HeatExchange.PinchI
                         HxGrid.Cursor = Cursors.Default
                     End If
                 Case enumExchangerGridMode.Analysis
-                    If e.Column = 6 Then
+                    If e.Column = INDEX_ANALYSIS_COMMENT Then
                         Cursor.Current = Cursors.Default
                         HxGrid.Cursor = Cursors.Default
                     End If

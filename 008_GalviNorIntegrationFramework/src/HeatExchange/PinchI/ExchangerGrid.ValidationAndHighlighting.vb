@@ -508,7 +508,7 @@ Namespace HeatExchange.PinchI
 					CommentColumn = INDEX_DATA_WITH_COMMENT
 				Case enumExchangerGridMode.Data_WithoutDTMin
 					ColumnIndex = 1
-					CommentColumn = 11
+					CommentColumn = INDEX_DATA_WITHOUT_COMMENT
 				Case Else
 					Exit Sub
 			End Select
@@ -536,9 +536,9 @@ Namespace HeatExchange.PinchI
 				Case enumExchangerGridMode.Data_WithDTMin
 					CommentColumn = INDEX_DATA_WITH_COMMENT
 				Case enumExchangerGridMode.Data_WithoutDTMin
-					CommentColumn = 11
+					CommentColumn = INDEX_DATA_WITHOUT_COMMENT
 				Case enumExchangerGridMode.Analysis
-					CommentColumn = 6
+					CommentColumn = INDEX_ANALYSIS_COMMENT
 				' Extraction rows have no comment column and are left unchanged.
 				Case enumExchangerGridMode.Extraction
 					Exit Sub
