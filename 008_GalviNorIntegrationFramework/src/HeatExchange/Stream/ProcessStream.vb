@@ -524,18 +524,18 @@ Namespace HeatExchange.Stream
                     Select Case menumFluidType
                         Case StreamType.enumStreamType.BoilerFeedWater
                             Dim dblCondensateDuty As New HeatLoad(Decimal.MaxValue)
-                            Dim dblValue As structDivision
-                            For Each dblValue In Divisions
+                            Dim objDivision As structDivision
+                            For Each objDivision In Divisions
                                 ' For BoilerFeedWater, each stage other than FeedWater and
                                 ' HotUtility adds m·cp·(Tout − previous stage outlet) using its
                                 ' own flow. A stage with an invalid outlet, flow or inlet is
                                 ' skipped instead of failing the total.
-                                If Not dblValue.Name.Equals(Parser.HeatRecoveryStepToString(Parser.enumHeatRecoveryStep.FeedWater)) And
-                                   Not dblValue.Name.Equals(Parser.HeatRecoveryStepToString(Parser.enumHeatRecoveryStep.HotUtility)) AndAlso
-                                   UtilModule.AreValidNumbers({dblValue.TemperatureOut}) And
-                                   UnitUtil.AreValidNumbers({GetDivisionFlow(dblValue.Name), mdblSpecificHeat, GetPreviousDivisionTemperature(dblValue.Name)}) Then
-                                    dblDutyTotalDivisionHeatRecovery = dblDutyTotalDivisionHeatRecovery.Add({New HeatLoad(GetDivisionFlow(dblValue.Name), mdblSpecificHeat, dblValue.TemperatureOut, GetPreviousDivisionTemperature(dblValue.Name).Value(Temperature.Unit.Celsius))})
-                                ElseIf dblValue.Name.Equals(Parser.HeatRecoveryStepToString(Parser.enumHeatRecoveryStep.FeedWater)) Then
+                                If Not objDivision.Name.Equals(Parser.HeatRecoveryStepToString(Parser.enumHeatRecoveryStep.FeedWater)) And
+                                   Not objDivision.Name.Equals(Parser.HeatRecoveryStepToString(Parser.enumHeatRecoveryStep.HotUtility)) AndAlso
+                                   UtilModule.AreValidNumbers({objDivision.TemperatureOut}) And
+                                   UnitUtil.AreValidNumbers({GetDivisionFlow(objDivision.Name), mdblSpecificHeat, GetPreviousDivisionTemperature(objDivision.Name)}) Then
+                                    dblDutyTotalDivisionHeatRecovery = dblDutyTotalDivisionHeatRecovery.Add({New HeatLoad(GetDivisionFlow(objDivision.Name), mdblSpecificHeat, objDivision.TemperatureOut, GetPreviousDivisionTemperature(objDivision.Name).Value(Temperature.Unit.Celsius))})
+                                ElseIf objDivision.Name.Equals(Parser.HeatRecoveryStepToString(Parser.enumHeatRecoveryStep.FeedWater)) Then
                                     ' CondensateHeatRecovery is recomputed for each FeedWater
                                     ' stage found. An invalid result is left out of the sum.
                                     dblCondensateDuty = CondensateHeatRecovery()
@@ -584,9 +584,9 @@ Namespace HeatExchange.Stream
                             Dim intIndex As Integer = -1
                             ' Every division named FeedWater is evaluated and the last one found
                             ' sets the result. With none, the duty stays 0 kW.
-                            For Each dblValue As structDivision In Divisions
-                                If dblValue.Name.Equals(Parser.HeatRecoveryStepToString(Parser.enumHeatRecoveryStep.FeedWater)) Then
-                                    If UtilModule.IsValidNumber(dblValue.Flow) And UtilModule.IsValidNumber(dblValue.TemperatureOut) Then
+                            For Each objDivision As structDivision In Divisions
+                                If objDivision.Name.Equals(Parser.HeatRecoveryStepToString(Parser.enumHeatRecoveryStep.FeedWater)) Then
+                                    If UtilModule.IsValidNumber(objDivision.Flow) And UtilModule.IsValidNumber(objDivision.TemperatureOut) Then
                                         ' Condensate duty Q = cp·[m_fw·(Tout_fw − Tin) −
                                         ' m_stream·(Tprev − Tin)]. Tin is the stream inlet and
                                         ' Tprev is the outlet of the stage before the FeedWater
@@ -594,7 +594,7 @@ Namespace HeatExchange.Stream
                                         ' °C, stream 5 kg/s, inlet 20 °C, stage 1 at 40 °C gives
                                         ' (6·50 − 5·20)·4.18 = 836 kW. When FeedWater is stage 1,
                                         ' Tprev equals Tin and the second term is zero.
-                                        dblCondensateDuty = (dblValue.Flow * (dblValue.TemperatureOut - InitialTemperature.Value(Temperature.Unit.Celsius)) - FlowRate.Value(MassFlow.Unit.KiloPerSecond) * (GetPreviousDivisionTemperature(dblValue.Name) - InitialTemperature).Value(DeltaTemperature.Unit.Celsius)) * SpecificHeat.Value(SpecificHeat.Unit.KiloJoulePerKilogramCelsius)
+                                        dblCondensateDuty = (objDivision.Flow * (objDivision.TemperatureOut - InitialTemperature.Value(Temperature.Unit.Celsius)) - FlowRate.Value(MassFlow.Unit.KiloPerSecond) * (GetPreviousDivisionTemperature(objDivision.Name) - InitialTemperature).Value(DeltaTemperature.Unit.Celsius)) * SpecificHeat.Value(SpecificHeat.Unit.KiloJoulePerKilogramCelsius)
                                     Else
                                         Return New HeatLoad(Decimal.MaxValue)
                                     End If
