@@ -92,7 +92,7 @@ Public Module Mathemathics
         Dim BoundMargin As Decimal = 0.1
         ' The stop test is relative to |f| at the start value, so a start with large |f| loosens
         ' the tolerance.
-        Dim previousInitialValue As Decimal = f(initialValue, params)
+        Dim initialResidual As Decimal = f(initialValue, params)
 
         ' The start value is pulled inside the bounds by BoundMargin. An unset bound is skipped
         ' when it fails IsValidNumber.
@@ -100,7 +100,7 @@ Public Module Mathemathics
         ElseIf IsValidNumber(upperBound) AndAlso xTest > upperBound - BoundMargin Then : xTest = upperBound - BoundMargin
         End If
         Try
-            Do While p < itermax And Math.Abs(f(xTest, params)) > relativeTolerance * Math.Abs(previousInitialValue) + absoluteTolerance
+            Do While p < itermax And Math.Abs(f(xTest, params)) > relativeTolerance * Math.Abs(initialResidual) + absoluteTolerance
                 Dim yErr As Decimal = f(xTest, params)
                 Dim dErr As Decimal = d(xTest, params)
                 If Not AreValidNumbers(yErr, dErr) Then : Return Decimal.MaxValue
@@ -149,7 +149,7 @@ Public Module Mathemathics
         Dim loopCondition1 As Boolean = Math.Abs(dprev) > 0
         Dim loopCondition2 As Boolean = True
         Dim delta As Decimal = 1.0
-        Dim sigmainit As Decimal = 0.0
+        Dim reductionCount As Decimal = 0.0
         Dim deltanew As Decimal
         Dim vrdtotTemp As Decimal
         Dim sigma As Decimal
@@ -167,13 +167,13 @@ Public Module Mathemathics
                 delta = 1
                 vrdtotTemp = vrdtot + delta * deltanew
                 sigma = f(vrdtotTemp, params)
-                sigmainit = 0.0
+                reductionCount = 0.0
                 ' tempA is the slope of f² along the step at delta 0, that is 2 f f' times
                 ' deltanew.
                 tempA = 2 * rdtot * dprev * deltanew
                 ' This is the Armijo test: a trial delta is accepted once |f| drops to at most (1
                 ' - 0.0001 * delta) times the current |f|. At most 500 reductions are tried.
-                Do While Math.Abs(sigma) > (1 - alphaZERO * delta) * Math.Abs(rdtot) And sigmainit < gamma
+                Do While Math.Abs(sigma) > (1 - alphaZERO * delta) * Math.Abs(rdtot) And reductionCount < gamma
                     ' tempB fits a quadratic in delta to f² from its value, its slope and the
                     ' trial value. tempC is that quadratic's minimum.
                     tempB = (sigma ^ 2 - rdtot ^ 2 - tempA * delta) / delta ^ 2
@@ -190,7 +190,7 @@ Public Module Mathemathics
                     delta = deltaNext
                     vrdtotTemp = vrdtot + delta * deltanew
                     sigma = f(vrdtotTemp, params)
-                    sigmainit += 1
+                    reductionCount += 1
                 Loop
 
                 ' A line search that ends without meeting the Armijo test stops the outer loop.
