@@ -74,7 +74,7 @@ Namespace HeatExchange.Stream.Exchanger
             End If
             ' The flag is cleared even when the update later fails.
             JustBeenSwapped = False
-            Dim TotalMCp As Decimal = -1
+            Dim TotalFlowRate As Decimal = -1
             Dim TotalEnergyFromFlowRate As Decimal = -1
             Dim TotalEnergyFromFlowRateCp As Decimal = -1
             Dim HeatRecoveryStream As HeatRecoveryStream = Nothing
@@ -109,12 +109,12 @@ Namespace HeatExchange.Stream.Exchanger
                         Else
                             ' Totals start at -1. They are reset to 0 before the first
                             ' contribution when IsValidNumber rejects the starting value.
-                            If Not UtilModule.IsValidNumber(TotalMCp) Then
-                                TotalMCp = 0
+                            If Not UtilModule.IsValidNumber(TotalFlowRate) Then
+                                TotalFlowRate = 0
                             End If
-                            ' TotalMCp sums mass flow only, not m·Cp. It becomes both the outlet
+                            ' TotalFlowRate sums mass flow only, not m·Cp. It becomes both the outlet
                             ' flow and the divisor for the blended Cp.
-                            TotalMCp += FlowRate
+                            TotalFlowRate += FlowRate
                             If Not UtilModule.IsValidNumber(TotalEnergyFromFlowRate) Then
                                 TotalEnergyFromFlowRate = 0
                             End If
@@ -152,10 +152,10 @@ Namespace HeatExchange.Stream.Exchanger
                         ColdSide.Substance = New EmptySubstance
                         Return
                     Else
-                        If Not UtilModule.IsValidNumber(TotalMCp) Then
-                            TotalMCp = 0
+                        If Not UtilModule.IsValidNumber(TotalFlowRate) Then
+                            TotalFlowRate = 0
                         End If
-                        TotalMCp += FlowRate
+                        TotalFlowRate += FlowRate
                         If Not UtilModule.IsValidNumber(TotalEnergyFromFlowRate) Then
                             TotalEnergyFromFlowRate = 0
                         End If
@@ -167,7 +167,7 @@ Namespace HeatExchange.Stream.Exchanger
                     End If
                 End If
                 If StreamFound OrElse Me.Previous IsNot Nothing Then
-                    ColdSide.FlowRate = New Units.MassFlow(TotalMCp, Units.MassFlow.Unit.KiloPerSecond)
+                    ColdSide.FlowRate = New Units.MassFlow(TotalFlowRate, Units.MassFlow.Unit.KiloPerSecond)
                 Else
                     ColdSide.FlowRate = Units.MassFlow.Null
                 End If
@@ -182,8 +182,8 @@ Namespace HeatExchange.Stream.Exchanger
                 End If
                 ' The blended Cp is written onto the cold-side substance and replaces any Cp it
                 ' had.
-                If UtilModule.AreValidNumbers(TotalEnergyFromFlowRateCp, TotalMCp) And UtilModule.IsValidDenominator(TotalMCp) Then
-                    ColdSide.Substance.Cp = New Units.SpecificHeat(TotalEnergyFromFlowRateCp / TotalMCp, Units.SpecificHeat.Unit.KiloJoulePerKilogramCelsius)
+                If UtilModule.AreValidNumbers(TotalEnergyFromFlowRateCp, TotalFlowRate) And UtilModule.IsValidDenominator(TotalFlowRate) Then
+                    ColdSide.Substance.Cp = New Units.SpecificHeat(TotalEnergyFromFlowRateCp / TotalFlowRate, Units.SpecificHeat.Unit.KiloJoulePerKilogramCelsius)
                 Else
                     ColdSide.Substance.Cp = Units.SpecificHeat.Null
                 End If
