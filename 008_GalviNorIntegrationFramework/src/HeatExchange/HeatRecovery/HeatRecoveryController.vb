@@ -1400,7 +1400,7 @@ Namespace HeatExchange.HeatRecovery
                 ' match the $/GJ cost. Efficiency is a percentage, so it is divided by 100.
                 ' Example: 100 kW over 8000 h is 2880 GJ; at 10 $/GJ and 80 % that is 28,800 / 0.8
                 ' = 36,000 $.
-                Dim decHotUtilityCost As Decimal = Stream.testUtilityWithoutRecup.Value(HeatLoad.Unit.KiloWatt) * (Stream.UtilityOperatingHours * 3600 / 1000 / 1000) * decCostToUse / (Stream.UtilityEfficiency / 100)
+                Dim decHotUtilityCost As Decimal = Stream.HotUtilityUsageWithoutRecup.Value(HeatLoad.Unit.KiloWatt) * (Stream.UtilityOperatingHours * 3600 / 1000 / 1000) * decCostToUse / (Stream.UtilityEfficiency / 100)
 
                 'we need to get the hot utility price when there is cogeneration
                 Dim objCompressor As Compressor = Nothing
@@ -1440,7 +1440,7 @@ Namespace HeatExchange.HeatRecovery
                 End If
 
                 ' The load with recovery is read in kW, like the load without recovery.
-                Dim objDecTemp As Object = Stream.testUtilityWithRecup.Value(HeatLoad.Unit.KiloWatt)
+                Dim objDecTemp As Object = Stream.HotUtilityUsageWithRecup.Value(HeatLoad.Unit.KiloWatt)
                 ' The saved cost is the difference between two yearly costs. The first uses the
                 ' load without recovery. The second uses the load with recovery, over the shorter
                 ' of the stream's operating hours and the linked compressor's hours. Example: 100

@@ -406,7 +406,7 @@ Namespace HeatExchange.Stream
       Return hotUtilityConsumption
     End Function
 
-    Public Function testUtilityWithoutRecup() As HeatLoad
+    Public Function HotUtilityUsageWithoutRecup() As HeatLoad
       Dim hotUtilityConsumption As New HeatLoad(0, HeatLoad.Unit.KiloWatt)
       Dim node As LinkedListNode(Of AHRExchanger) = Exchangers.First
       Dim nodum As LinkedListNode(Of AHRExchanger) = Exchangers.First
@@ -420,7 +420,7 @@ Namespace HeatExchange.Stream
             ' temperature.
             Dim tHeatAvailable As Temperature = DirectCast(nodum.Value, HotUtilityExchanger).ColdSide.FinalTemperature
 
-            hotUtilityConsumption = hotUtilityConsumption.Add(DirectCast(nodum.Value, HotUtilityExchanger).test2(tHeatAvailable, tHeatRequired))
+            hotUtilityConsumption = hotUtilityConsumption.Add(DirectCast(nodum.Value, HotUtilityExchanger).ColdSideHeatLoad(tHeatAvailable, tHeatRequired))
           End If
         End If
         nodum = nodum.Next
@@ -428,7 +428,7 @@ Namespace HeatExchange.Stream
       Return hotUtilityConsumption
     End Function
 
-    Public Function testUtilityWithRecup() As HeatLoad
+    Public Function HotUtilityUsageWithRecup() As HeatLoad
       Dim hotUtilityConsumption As New HeatLoad(0, HeatLoad.Unit.KiloWatt)
       Dim node As LinkedListNode(Of AHRExchanger) = Exchangers.First
       Dim nodum As LinkedListNode(Of AHRExchanger) = Exchangers.First
@@ -440,7 +440,7 @@ Namespace HeatExchange.Stream
             ' temperature.
             Dim tHeatAvailable As Temperature = DirectCast(nodum.Value, HotUtilityExchanger).ColdSide.InitialTemperature
 
-            hotUtilityConsumption = hotUtilityConsumption.Add(DirectCast(nodum.Value, HotUtilityExchanger).test2(tHeatAvailable, tHeatRequired))
+            hotUtilityConsumption = hotUtilityConsumption.Add(DirectCast(nodum.Value, HotUtilityExchanger).ColdSideHeatLoad(tHeatAvailable, tHeatRequired))
           End If
         End If
         nodum = nodum.Next

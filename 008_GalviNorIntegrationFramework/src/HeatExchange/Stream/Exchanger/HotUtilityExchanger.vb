@@ -74,7 +74,7 @@ Namespace HeatExchange.Stream.Exchanger
         Public Function test1() As Units.HeatLoad
             Return New Units.HeatLoad(Me.ColdSide.FlowRate, Me.ColdSide.Substance.Cp, Me.ColdSide.FinalTemperature, MyBase.HotSide.FinalTemperature)
         End Function
-        Public Function test2(finalTemp As Units.Temperature, initialTemp As Units.Temperature) As Units.HeatLoad
+        Public Function ColdSideHeatLoad(finalTemp As Units.Temperature, initialTemp As Units.Temperature) As Units.HeatLoad
             Return New Units.HeatLoad(Me.ColdSide.FlowRate, Me.ColdSide.Substance.Cp, finalTemp, initialTemp)
         End Function
         ''' <summary>
