@@ -122,13 +122,13 @@ Partial Public Class ExchangerCurves
             ' In stream-only mode there are no exchangers, so the tooltip holds only the
             ' temperatures.
             If Not mobjController.IsStreamOnly Then
-               Dim decExchangerIndex As Integer = GetIndexOfExchanger(tmpStruct.Stream.ExchangerName)
+               Dim intExchangerIndex As Integer = GetIndexOfExchanger(tmpStruct.Stream.ExchangerName)
                strTT = ResourcesUtil.GetString(STR_EXCHANGER) + ": " + tmpStruct.Stream.ExchangerName + Constants.CRLF
                ' An exchanger name that is not found gives -1, and then the duty line is left out
                ' instead of indexing the list.
-               If Not decExchangerIndex.Equals(-1) Then
+               If Not intExchangerIndex.Equals(-1) Then
                   strTT &= ResourcesUtil.GetString(STR_DUTY) + ": " +
-                           Util.UtilModule.FormatNumber(marrExchangers(decExchangerIndex).Duty.Value(dhUnit), digits) +
+                           Util.UtilModule.FormatNumber(marrExchangers(intExchangerIndex).Duty.Value(dhUnit), digits) +
                            dhUnit.Symbol + Constants.CRLF
                End If
             End If
@@ -168,11 +168,11 @@ Partial Public Class ExchangerCurves
             ' zero.
             mobjGraphs.HighlightCCSerie(tmpStruct.PinchPoints, True, strSelectedStream, mdecHotStartingPoint)
             If Not mobjController.IsStreamOnly Then
-               Dim decExchangerIndex As Integer = GetIndexOfExchanger(tmpStruct.Stream.ExchangerName)
+               Dim intExchangerIndex As Integer = GetIndexOfExchanger(tmpStruct.Stream.ExchangerName)
                strTT = ResourcesUtil.GetString(STR_EXCHANGER) + ": " + tmpStruct.Stream.ExchangerName + Constants.CRLF
-               If Not decExchangerIndex.Equals(-1) Then
+               If Not intExchangerIndex.Equals(-1) Then
                   strTT &= ResourcesUtil.GetString(STR_DUTY) + ": " +
-                           Util.UtilModule.FormatNumber(marrExchangers(decExchangerIndex).Duty.Value(dhUnit), digits) +
+                           Util.UtilModule.FormatNumber(marrExchangers(intExchangerIndex).Duty.Value(dhUnit), digits) +
                            dhUnit.Symbol + Constants.CRLF
                End If
             End If
@@ -261,10 +261,10 @@ Partial Public Class ExchangerCurves
    End Sub
 
    Private Sub Key_Pressed(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
-      Dim decPressedChar As Char = e.KeyChar
+      Dim PressedChar As Char = e.KeyChar
       ' Enter commits the typed value: tbDTMin goes to the minimum-approach handler and every
       ' other box to the supertarget range.
-      If Asc(decPressedChar) = Keys.Enter Then
+      If Asc(PressedChar) = Keys.Enter Then
          e.Handled = True
          If sender.Equals(tbDTMin) Then
             DeltaTMinChanged()
@@ -276,7 +276,7 @@ Partial Public Class ExchangerCurves
          mboolIsLoading = True
          If TypeOf (sender) Is Control Then SelectNextControl(CType(sender, Control), True, True, True, True)
          mboolIsLoading = False
-      ElseIf Not UtilModule.IsValidDigit(decPressedChar) Then  'Inhibit unwanted characters.
+      ElseIf Not UtilModule.IsValidDigit(PressedChar) Then  'Inhibit unwanted characters.
          e.Handled = True
       End If
    End Sub
