@@ -1449,9 +1449,7 @@ Namespace HeatExchange.HeatRecovery
                 ' 60 × 14.4 × 10 / 0.8 = 10,800 $, so 25,200 $ is returned.
                 Dim decHotUtilityCogenPrice As Decimal = ((objDecTemp * (Math.Min(Stream.UtilityOperatingHours, intCogPeriode) * 3600 / 1000 / 1000) * decCostToUse) / (Stream.UtilityEfficiency / 100))
                 ' A positive difference means recovery lowers the yearly cost.
-                Dim decDiff As Decimal = decHotUtilityCost - decHotUtilityCogenPrice
-
-                Return (decDiff)
+                Return decHotUtilityCost - decHotUtilityCogenPrice
             Catch ex As Exception
                 ' The exception is recorded before the no-result value is returned.
                 ExceptionAppend(ex)
