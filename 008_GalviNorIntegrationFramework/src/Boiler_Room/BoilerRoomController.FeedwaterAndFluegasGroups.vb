@@ -222,8 +222,8 @@ Partial Public Class BoilerRoomController
         Dim TinlAvg As Decimal = 0 'Inlet temperature C running average
         Dim ToutAvg As Decimal = 0 'Outlet Temperature C running average
         Dim FlowNow As Decimal
-        Dim FlowAvg As Decimal = 0 'Flow running total
-        Dim Dave As HeatLoad = Nothing
+        Dim FlowTotal As Decimal = 0 'Flow running total
+        Dim DutyLoad As HeatLoad = Nothing
 
         'Calculate Tin & Tout Average along with flow
         For Each BoilerHeater As IBoiler In Room.Boilers
@@ -231,7 +231,7 @@ Partial Public Class BoilerRoomController
             ' contributes.
             If SelectedEquipments.Contains(BoilerHeater.Name) Then
                 FlowNow = BoilerHeater.BoilerAdjustedFeedWaterFlow.Value(MassFlow.Unit.KiloPerSecond)
-                FlowAvg += FlowNow
+                FlowTotal += FlowNow
                 ' The hot side cools from saturation steam temperature down to the feedwater
                 ' temperature, which is taken after the deaerator when one is present.
                 TinlAvg += BoilerHeater.SaturationSteamTemperature().Value(Temperature.Unit.Celsius) * FlowNow
@@ -246,15 +246,15 @@ Partial Public Class BoilerRoomController
         ' The averages are flow-weighted. Boilers at 2 kg/s with 180/105 °C and at 1 kg/s with
         ' 150/90 °C give 170 °C in and 100 °C out over 3 kg/s. With no selected flow both become 0
         ' instead of dividing by zero.
-        If FlowAvg > 0 Then
-            TinlAvg = TinlAvg / FlowAvg
-            ToutAvg = ToutAvg / FlowAvg
+        If FlowTotal > 0 Then
+            TinlAvg = TinlAvg / FlowTotal
+            ToutAvg = ToutAvg / FlowTotal
         Else
             TinlAvg = 0
             ToutAvg = 0
         End If
-        Dave = New HeatLoad(FlowAvg, SpecificHeat.GenerateWaterCP, TinlAvg, ToutAvg)
-        Exchanger.Duty = Dave.Value(HeatLoad.Unit.KiloWatt)
+        DutyLoad = New HeatLoad(FlowTotal, SpecificHeat.GenerateWaterCP, TinlAvg, ToutAvg)
+        Exchanger.Duty = DutyLoad.Value(HeatLoad.Unit.KiloWatt)
         Exchanger.HotInitialTemperature = TinlAvg
         Exchanger.HotFinalTemperature = ToutAvg
         Exchanger.IsExtractedExchanger = True
