@@ -137,9 +137,9 @@ Partial Public Class Boilerroom
 
             ' Names without a stream are skipped, but one invalid stream makes the whole total
             ' Null.
-            For Each txSandDockMainFeedwaterBlockName As String In Me.mobjController.HeatRecoveryTunnel.GenerateFeedwaterStreamNames(IsProposed)
+            For Each txFeedwaterStreamName As String In Me.mobjController.HeatRecoveryTunnel.GenerateFeedwaterStreamNames(IsProposed)
 
-                Dim txObjFeedwaterStream As FeedwaterStream = Me.mobjController.HeatRecoveryTunnel.GetFeedwaterStream(txSandDockMainFeedwaterBlockName, IsProposed)
+                Dim txObjFeedwaterStream As FeedwaterStream = Me.mobjController.HeatRecoveryTunnel.GetFeedwaterStream(txFeedwaterStreamName, IsProposed)
 
                 If Not txObjFeedwaterStream Is Nothing Then
                     'Only return one value, not array
@@ -181,9 +181,9 @@ Partial Public Class Boilerroom
 
             ' Same rules as the make-up total: missing streams are skipped, an invalid one gives
             ' Null, and no boilers gives -1.
-            For Each txSandDockMainFeedwaterBlockName In Me.mobjController.HeatRecoveryTunnel.GenerateFeedwaterStreamNames(IsProposed)
+            For Each txFeedwaterStreamName In Me.mobjController.HeatRecoveryTunnel.GenerateFeedwaterStreamNames(IsProposed)
 
-                Dim txObjFeedwaterStream As FeedwaterStream = Me.mobjController.HeatRecoveryTunnel.GetFeedwaterStream(txSandDockMainFeedwaterBlockName, IsProposed)
+                Dim txObjFeedwaterStream As FeedwaterStream = Me.mobjController.HeatRecoveryTunnel.GetFeedwaterStream(txFeedwaterStreamName, IsProposed)
                 If Not txObjFeedwaterStream Is Nothing Then
 
                     'Only return one value, not array
@@ -254,12 +254,12 @@ Partial Public Class Boilerroom
             Dim txDblTmp As Decimal = 0.0
             Dim txObjFeedwaterStream As FeedwaterStream
 
-            For Each txSandDockMainFeedwaterBlockName In Me.mobjController.HeatRecoveryTunnel.GenerateFeedwaterStreamNames(IsProposed)
-                txObjFeedwaterStream = Me.mobjController.HeatRecoveryTunnel.GetFeedwaterStream(txSandDockMainFeedwaterBlockName, IsProposed)
+            For Each txFeedwaterStreamName In Me.mobjController.HeatRecoveryTunnel.GenerateFeedwaterStreamNames(IsProposed)
+                txObjFeedwaterStream = Me.mobjController.HeatRecoveryTunnel.GetFeedwaterStream(txFeedwaterStreamName, IsProposed)
 
                 'Verify boiler room has a feedwater stream.
                 If Not txObjFeedwaterStream Is Nothing AndAlso txObjFeedwaterStream.IsValid Then
-                    txDblTmp = Me.FeedWaterTotalFlowRate(txSandDockMainFeedwaterBlockName, IsProposed).Value(MassFlow.Unit.KiloPerSecond)
+                    txDblTmp = Me.FeedWaterTotalFlowRate(txFeedwaterStreamName, IsProposed).Value(MassFlow.Unit.KiloPerSecond)
                     ' An invalid running sum returns a default MassFlow here, not MassFlow.Null as
                     ' the other totals do.
                     If Not UtilModule.AreValidNumbers(txDblRes, txDblTmp) Then Return New MassFlow
@@ -305,11 +305,11 @@ Partial Public Class Boilerroom
             Dim txDblRes As HeatLoad = New HeatLoad(Decimal.Zero, HeatLoad.Unit.KiloWatt)
             Dim txDblTmp As HeatLoad = New HeatLoad(Decimal.Zero, HeatLoad.Unit.KiloWatt)
 
-            For Each txSandDockMainFeedwaterBlockName In Me.mobjController.HeatRecoveryTunnel.GenerateFeedwaterStreamNames(IsProposed)
-                Dim txObjFeedwaterStream As FeedwaterStream = Me.mobjController.HeatRecoveryTunnel.GetFeedwaterStream(txSandDockMainFeedwaterBlockName, IsProposed)
+            For Each txFeedwaterStreamName In Me.mobjController.HeatRecoveryTunnel.GenerateFeedwaterStreamNames(IsProposed)
+                Dim txObjFeedwaterStream As FeedwaterStream = Me.mobjController.HeatRecoveryTunnel.GetFeedwaterStream(txFeedwaterStreamName, IsProposed)
                 'Verify boiler room has a feedwater stream.
                 If Not txObjFeedwaterStream Is Nothing AndAlso txObjFeedwaterStream.IsValid Then
-                    txDblTmp = Me.FeedWaterHeatRecovery(txSandDockMainFeedwaterBlockName, IsProposed)
+                    txDblTmp = Me.FeedWaterHeatRecovery(txFeedwaterStreamName, IsProposed)
                     If Not UnitUtil.AreValidNumbers(txDblRes, txDblTmp) Then Return HeatLoad.Null
                     txDblRes = txDblRes.Add(CType(txDblTmp, HeatLoad))
                 End If
@@ -362,8 +362,8 @@ Partial Public Class Boilerroom
 
         Try
 
-            For Each txSandDockMainFeedwaterBlockName As String In Me.mobjController.HeatRecoveryTunnel.GenerateFeedwaterStreamNames(IsProposed)
-                txObjFeedwaterStream = Me.mobjController.HeatRecoveryTunnel.GetFeedwaterStream(txSandDockMainFeedwaterBlockName, IsProposed)
+            For Each txFeedwaterStreamName As String In Me.mobjController.HeatRecoveryTunnel.GenerateFeedwaterStreamNames(IsProposed)
+                txObjFeedwaterStream = Me.mobjController.HeatRecoveryTunnel.GetFeedwaterStream(txFeedwaterStreamName, IsProposed)
 
                 'Verify boiler room has a feedwater stream.
                 If Not txObjFeedwaterStream Is Nothing Then

@@ -168,11 +168,11 @@ Namespace Boiler_Room.Boilerroom_System
             ' Cache entries are keyed by method name with the condensate temperature, flash
             ' condenser name and the room's GetHashCode(False) value. A stored 0 reads as a miss,
             ' so a true zero result is recalculated on every call.
-            Dim intVal As Decimal = marrDecimalCache.GetValue("FlashCondenserEnergy" & FlashTemperature1.Value(Temperature.Unit.Celsius).ToString(), FlashCondenser.Name, GetHashCode(False))
-            If Not intVal = 0.0 Then Return New HeatLoad(intVal, HeatLoad.Unit.KiloWatt)
+            Dim dblCachedValue As Decimal = marrDecimalCache.GetValue("FlashCondenserEnergy" & FlashTemperature1.Value(Temperature.Unit.Celsius).ToString(), FlashCondenser.Name, GetHashCode(False))
+            If Not dblCachedValue = 0.0 Then Return New HeatLoad(dblCachedValue, HeatLoad.Unit.KiloWatt)
 
             Try
-                Dim mypatm As Decimal = FlashCondenser.SteamFlow.Value(SteamProduction.Unit.MetricTonPerHour)
+                Dim mySteamFlow As Decimal = FlashCondenser.SteamFlow.Value(SteamProduction.Unit.MetricTonPerHour)
                 Dim mypsat As Decimal = 0.0
                 Dim TF = FlashCondenser.TemperatureBeforeFlash.Value(Temperature.Unit.Celsius)
                 Dim myhg As Decimal = 2257
@@ -191,7 +191,7 @@ Namespace Boiler_Room.Boilerroom_System
                 ' Steam flow is in t/h and the enthalpy drop is divided by 3.6 to give kW, since 1
                 ' t/h is 1000/3600 kg/s. For example, 2 t/h with a 2336 kJ/kg drop gives 2 × 2336
                 ' / 3.6 ≈ 1297.8 kW.
-                Energy = mypatm * (myhg - SteamProp.EnthalpyLiquidSaturated(FlashTemperature1.Value(Temperature.Unit.Celsius))) / 3.6
+                Energy = mySteamFlow * (myhg - SteamProp.EnthalpyLiquidSaturated(FlashTemperature1.Value(Temperature.Unit.Celsius))) / 3.6
 
                 'On peut reporter dans la variable globale
                 marrDecimalCache.SetValue("FlashCondenserEnergy" & FlashTemperature1.Value(Temperature.Unit.Celsius).ToString(), FlashCondenser.Name, GetHashCode(False), Energy)
@@ -445,8 +445,8 @@ Namespace Boiler_Room.Boilerroom_System
 
             ' Same cache rule as the flash condenser energy: a cached 0 is a miss, and the key is
             ' the method name, blowdown name and the room's GetHashCode(False) value.
-            Dim intVal As Decimal = marrDecimalCache.GetValue("BlowdownEnergyFlash", Blowdown.Name, GetHashCode(False))
-            If Not intVal = 0.0 Then Return New HeatLoad(intVal, HeatLoad.Unit.KiloWatt)
+            Dim dblCachedValue As Decimal = marrDecimalCache.GetValue("BlowdownEnergyFlash", Blowdown.Name, GetHashCode(False))
+            If Not dblCachedValue = 0.0 Then Return New HeatLoad(dblCachedValue, HeatLoad.Unit.KiloWatt)
 
             Try
                 Dim Energy As Decimal = 0.0

@@ -375,16 +375,16 @@ Partial Public Class Boilerroom
     Public Function RemainingEnergy_FlueGasCooledTo20(ByVal IsProposed As Boolean) As HeatLoad
         Try
             Dim dblTotal As Decimal = 0
-            Dim dblYKey As Integer = GetHashCode(False)
+            Dim intModelHash As Integer = GetHashCode(False)
             Dim dblValue As Decimal
 
             If marrBoilers.Count <= 0 Then
                 Return New HeatLoad(Decimal.MaxValue)
             End If
 
-            dblYKey = dblYKey Xor mobjController.HeatRecoveryTunnel.GetHeatRecoveryModelHashCode(IsProposed)
+            intModelHash = intModelHash Xor mobjController.HeatRecoveryTunnel.GetHeatRecoveryModelHashCode(IsProposed)
 
-            dblValue = marrDecimalCache.GetValue("RemainingEnergy_FlueGasCooledTo20", IsProposed.ToString(), dblYKey)
+            dblValue = marrDecimalCache.GetValue("RemainingEnergy_FlueGasCooledTo20", IsProposed.ToString(), intModelHash)
             If dblValue <> 0 Then
                 Return New HeatLoad(dblValue, HeatLoad.Unit.KiloWatt)
             End If
@@ -406,7 +406,7 @@ Partial Public Class Boilerroom
                 End If
             Next
 
-            marrDecimalCache.SetValue("RemainingEnergy_FlueGasCooledTo20", IsProposed.ToString(), dblYKey, dblTotal)
+            marrDecimalCache.SetValue("RemainingEnergy_FlueGasCooledTo20", IsProposed.ToString(), intModelHash, dblTotal)
 
             Return New HeatLoad(dblTotal, HeatLoad.Unit.KiloWatt)
         Catch ex As Exception
