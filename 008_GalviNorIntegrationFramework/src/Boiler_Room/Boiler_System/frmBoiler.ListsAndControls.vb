@@ -230,7 +230,7 @@ Namespace Boiler_Room.Boiler_System
             Dim actResultsBase As structBoilerActualResults = mobjController.BoilerCalculateActualResult(mobjBaseBoiler, False)
             Dim actResultsProposed As structBoilerActualResults = mobjController.BoilerCalculateActualResult(mobjProposedBoiler, True)
 
-            Dim test As New structBoilerLineNodes(actResultsBase, actResultsProposed, CType(mobjController, BoilerRoomController))
+            Dim results As New structBoilerLineNodes(actResultsBase, actResultsProposed, CType(mobjController, BoilerRoomController))
             If mobjBaseBoiler IsNot Nothing AndAlso actResultsBase.SteamTemperature IsNot Nothing Then
                 ' When the calculated steam temperature is not a valid number, the label shows the
                 ' boiler's saturation steam temperature instead, rounded to whole degrees.
@@ -250,7 +250,7 @@ Namespace Boiler_Room.Boiler_System
 
             ' If the new line nodes equal the cached ones, the result lines are not rebound. The
             ' wait cursor is only shown after this check.
-            If mstructResults.Equals(test) Then Exit Sub
+            If mstructResults.Equals(results) Then Exit Sub
 
             Me.Cursor = Cursors.WaitCursor
             ' Nodes are rebound only when the base or proposed result was recalculated. The cache
@@ -269,16 +269,16 @@ Namespace Boiler_Room.Boiler_System
                 LineCO2Emissions.SuspendLayout()
                 LineAnnualFuelCost.SuspendLayout()
                 LineSteamUsers.SuspendLayout()
-                LineBoilerFuelToSteamEfficiency.Node = test.BoilerFuelToSteamEfficiency
-                LineSteamProduction.Node = test.SteamProductionResults
-                LineFuelConsumption.Node = test.AnnualFuelConsumption
-                LineCombustionAirFlowRate.Node = test.CombustionAirFlowRate
-                LineEnergyFlueGas.Node = test.EnergyFlueGas
-                LineEnergyBlowdown.Node = test.EnergyBlowdown
-                LineSteamCost.Node = test.SteamCost
-                LineCO2Emissions.Node = test.CO2Emissions
-                LineAnnualFuelCost.Node = test.AnnualFuelCost
-                LineSteamUsers.Node = test.SteamUsers
+                LineBoilerFuelToSteamEfficiency.Node = results.BoilerFuelToSteamEfficiency
+                LineSteamProduction.Node = results.SteamProductionResults
+                LineFuelConsumption.Node = results.AnnualFuelConsumption
+                LineCombustionAirFlowRate.Node = results.CombustionAirFlowRate
+                LineEnergyFlueGas.Node = results.EnergyFlueGas
+                LineEnergyBlowdown.Node = results.EnergyBlowdown
+                LineSteamCost.Node = results.SteamCost
+                LineCO2Emissions.Node = results.CO2Emissions
+                LineAnnualFuelCost.Node = results.AnnualFuelCost
+                LineSteamUsers.Node = results.SteamUsers
                 'Refresh
                 LineBoilerFuelToSteamEfficiency.ResumeLayout(True)
                 LineSteamProduction.ResumeLayout(True)
@@ -291,7 +291,7 @@ Namespace Boiler_Room.Boiler_System
                 LineAnnualFuelCost.ResumeLayout(True)
                 LineSteamUsers.ResumeLayout(True)
             End If
-            mstructResults = test
+            mstructResults = results
             Me.Cursor = Cursors.Default
         End Sub
 

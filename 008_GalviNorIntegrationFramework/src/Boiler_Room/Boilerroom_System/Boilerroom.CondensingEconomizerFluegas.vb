@@ -49,7 +49,7 @@ Partial Public Class Boilerroom
         Dim HeatNeeded As New HeatLoad ' heat of stream to be heated by only condensing Economizer
         Dim NewTTMGS As New Temperature
         Dim ValidTemperatureTarget As New Temperature
-        Dim HeatReycploedFromExchanger As New HeatLoad
+        Dim HeatRecoveredFromExchanger As New HeatLoad
 
         FluegasDewPoint = FlueGasProperty.CalculateDewPoint()
         'set the values to the property
@@ -136,10 +136,10 @@ Partial Public Class Boilerroom
                 End If
 
                 ' Heat the dry part gives the stream between the handover point and the target.
-                HeatReycploedFromExchanger = New HeatLoad(If(heatEx IsNot Nothing, heatEx.ColdSide.FlowRate, ProcessStream.FlowRate), ProcessStream.Substance.Cp, ValidTargetTemperatureProcessStream, NewTTMGS)
+                HeatRecoveredFromExchanger = New HeatLoad(If(heatEx IsNot Nothing, heatEx.ColdSide.FlowRate, ProcessStream.FlowRate), ProcessStream.Substance.Cp, ValidTargetTemperatureProcessStream, NewTTMGS)
 
                 'dry part of the Economizer
-                HeatExchange = CalculateAirHeater.CalculHeatExchanger(FlueGasProperty.GasTemperature, FluegasDewPoint, HeatGained, New DeltaTemperature(5, DeltaTemperature.Unit.Celsius), NewTTMGS, ValidTargetTemperatureProcessStream, HeatReycploedFromExchanger, New DeltaTemperature(5, DeltaTemperature.Unit.Celsius))
+                HeatExchange = CalculateAirHeater.CalculHeatExchanger(FlueGasProperty.GasTemperature, FluegasDewPoint, HeatGained, New DeltaTemperature(5, DeltaTemperature.Unit.Celsius), NewTTMGS, ValidTargetTemperatureProcessStream, HeatRecoveredFromExchanger, New DeltaTemperature(5, DeltaTemperature.Unit.Celsius))
 
                 ' Heat the condensing part must give the stream between its inlet and the handover
                 ' point.
