@@ -493,7 +493,7 @@ Namespace Boiler_Room.Boilerroom_System
      arrNames(index) = marrEconomizers.NameList
     Case BaseFramework.BaseEquipmentType.WATERHEATER
      ' Water heaters always go to slot 6, whatever the value of WATERHEATER.
-     arrNames(6) = marrWaterHeaters.NameList
+     arrNames(WATER_HEATER_INDEX) = marrWaterHeaters.NameList
     Case BaseFramework.BaseEquipmentType.NONE
      ' NONE refreshes every collection. UpdateNames never passes NONE, so this does not recurse.
      UpdateNames()
