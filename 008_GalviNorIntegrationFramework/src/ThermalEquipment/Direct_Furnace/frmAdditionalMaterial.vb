@@ -342,9 +342,9 @@ Public Class frmAdditionalMaterial
             Exit Sub
         End If
 
-        Dim lht As Units.Temperature.Unit = CType(box.SelectedItem, Units.Temperature.Unit)
-        If lht Is Nothing Then lht = Units.Temperature.Unit.BaseUnit
-        mobjController.UnitManager.SetUnitFor(BaseEquipmentType.DIRECTFURNANCE, enumDirectFurnace.AdditionalMaterialFusingTemperature, lht)
+        Dim lUnit As Units.Temperature.Unit = CType(box.SelectedItem, Units.Temperature.Unit)
+        If lUnit Is Nothing Then lUnit = Units.Temperature.Unit.BaseUnit
+        mobjController.UnitManager.SetUnitFor(BaseEquipmentType.DIRECTFURNANCE, enumDirectFurnace.AdditionalMaterialFusingTemperature, lUnit)
 
         mboolIsLoading = False
 
@@ -367,9 +367,9 @@ Public Class frmAdditionalMaterial
             Exit Sub
         End If
 
-        Dim lht As Units.MassFlow.Unit = CType(box.SelectedItem, Units.MassFlow.Unit)
-        If lht Is Nothing Then lht = Units.MassFlow.Unit.BaseUnit
-        mobjController.UnitManager.SetUnitFor(BaseEquipmentType.DIRECTFURNANCE, enumDirectFurnace.AdditionalMaterialFlowrate, lht)
+        Dim lUnit As Units.MassFlow.Unit = CType(box.SelectedItem, Units.MassFlow.Unit)
+        If lUnit Is Nothing Then lUnit = Units.MassFlow.Unit.BaseUnit
+        mobjController.UnitManager.SetUnitFor(BaseEquipmentType.DIRECTFURNANCE, enumDirectFurnace.AdditionalMaterialFlowrate, lUnit)
 
         mboolIsLoading = False
 
@@ -393,9 +393,9 @@ Public Class frmAdditionalMaterial
             Exit Sub
         End If
 
-        Dim lht As Units.Temperature.Unit = CType(box.SelectedItem, Units.Temperature.Unit)
-        If lht Is Nothing Then lht = Units.Temperature.Unit.BaseUnit
-        mobjController.UnitManager.SetUnitFor(BaseEquipmentType.DIRECTFURNANCE, enumDirectFurnace.AdditionalMaterialTemperature, lht)
+        Dim lUnit As Units.Temperature.Unit = CType(box.SelectedItem, Units.Temperature.Unit)
+        If lUnit Is Nothing Then lUnit = Units.Temperature.Unit.BaseUnit
+        mobjController.UnitManager.SetUnitFor(BaseEquipmentType.DIRECTFURNANCE, enumDirectFurnace.AdditionalMaterialTemperature, lUnit)
 
         mboolIsLoading = False
 
@@ -418,9 +418,9 @@ Public Class frmAdditionalMaterial
             Exit Sub
         End If
 
-        Dim lht As Units.SpecificHeat.Unit = CType(box.SelectedItem, Units.SpecificHeat.Unit)
-        If lht Is Nothing Then lht = Units.SpecificHeat.Unit.BaseUnit
-        mobjController.UnitManager.SetUnitFor(BaseEquipmentType.DIRECTFURNANCE, enumDirectFurnace.AdditionalMaterialCp, lht)
+        Dim lUnit As Units.SpecificHeat.Unit = CType(box.SelectedItem, Units.SpecificHeat.Unit)
+        If lUnit Is Nothing Then lUnit = Units.SpecificHeat.Unit.BaseUnit
+        mobjController.UnitManager.SetUnitFor(BaseEquipmentType.DIRECTFURNANCE, enumDirectFurnace.AdditionalMaterialCp, lUnit)
 
         mboolIsLoading = False
 
