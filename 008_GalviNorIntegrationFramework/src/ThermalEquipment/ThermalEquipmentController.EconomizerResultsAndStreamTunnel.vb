@@ -474,10 +474,10 @@ Namespace ThermalEquipment
 
                     ' The combustion air stream is only traced here. It does not change the flow
                     ' that is returned.
-                    Dim CombAChr As FurnaceStreams.CombustionAirStream = Me.HeatRecoveryTunnel.GetCombustionAirStream(EquipmentName, IsProposed)
-                    If CombAChr IsNot Nothing Then
-                        If UnitUtil.IsValidNumber(CombAChr.HeatRecovered) Then
-                            WriteTrace("Combustion air stream HeatRecovered : " & GalviNor.Util.UtilModule.FormatNumber(CombAChr.HeatRecovered.Value(HeatLoad.Unit.KiloWatt), 2) & " kW")
+                    Dim lobjCombustionAirStream As FurnaceStreams.CombustionAirStream = Me.HeatRecoveryTunnel.GetCombustionAirStream(EquipmentName, IsProposed)
+                    If lobjCombustionAirStream IsNot Nothing Then
+                        If UnitUtil.IsValidNumber(lobjCombustionAirStream.HeatRecovered) Then
+                            WriteTrace("Combustion air stream HeatRecovered : " & GalviNor.Util.UtilModule.FormatNumber(lobjCombustionAirStream.HeatRecovered.Value(HeatLoad.Unit.KiloWatt), 2) & " kW")
                         Else
                             WriteTrace("Combustion air stream HeatRecovered : " & "Null")
                         End If

@@ -535,16 +535,16 @@ Namespace ThermalEquipment.Direct_Furnace
         Public Shared Function GenerateFurnaceOpeningLosses(ByVal Value As IDirectFurnace) As List(Of HeatLoad)
             Dim lstTagq_s_op As New List(Of HeatLoad)
             Dim tagq_s_op As HeatLoad = Nothing
-            Dim decTotalOpeningsLost As Decimal
+            Dim decOpeningLoss As Decimal
 
             If Value Is Nothing Then Return lstTagq_s_op
 
             If Value.HasOpenings Then
                 For Each Opening As IDirectFurnaceOpening In Value.Openings
-                    decTotalOpeningsLost = CalculateWallLosses_Radiation(Opening.TemperatureInside, Opening.AmbientTemperature, 1D, Opening.OpeningSurface).Value(HeatLoad.Unit.KiloWatt)
-                    If UtilModule.AreValidNumbers(New Decimal() {Opening.FormFactor, decTotalOpeningsLost}) Then
-                        decTotalOpeningsLost = (decTotalOpeningsLost) * Opening.FormFactor
-                        tagq_s_op = New HeatLoad(decTotalOpeningsLost, HeatLoad.Unit.KiloWatt)
+                    decOpeningLoss = CalculateWallLosses_Radiation(Opening.TemperatureInside, Opening.AmbientTemperature, 1D, Opening.OpeningSurface).Value(HeatLoad.Unit.KiloWatt)
+                    If UtilModule.AreValidNumbers(New Decimal() {Opening.FormFactor, decOpeningLoss}) Then
+                        decOpeningLoss = (decOpeningLoss) * Opening.FormFactor
+                        tagq_s_op = New HeatLoad(decOpeningLoss, HeatLoad.Unit.KiloWatt)
                     Else
                         ' A failed entry holds a Decimal.MaxValue marker, built without a unit
                         ' argument, unlike the kW entries.

@@ -40,21 +40,21 @@ Namespace ThermalEquipment.Economizer
     ''' 0.
     ''' </summary>
     Public Overrides Function ToString() As String
-        Dim sngOut As String = "[EnergyStage]{"
+        Dim strOut As String = "[EnergyStage]{"
         If Me.CalculateEnergy() IsNot Nothing Then
-            sngOut &= "Energy=" & UtilModule.FormatNumber(Me.CalculateEnergy().Value(HeatLoad.Unit.KiloWatt), 1, Nothing)
+            strOut &= "Energy=" & UtilModule.FormatNumber(Me.CalculateEnergy().Value(HeatLoad.Unit.KiloWatt), 1, Nothing)
         Else
-            sngOut &= "Energy=0"
+            strOut &= "Energy=0"
         End If
 
         If Me.Temperature IsNot Nothing Then
-            sngOut &= " Tampon=" & UtilModule.FormatNumber(Me.Temperature.Value(Units.Temperature.Unit.Celsius), 1, Nothing)
+            strOut &= " Tampon=" & UtilModule.FormatNumber(Me.Temperature.Value(Units.Temperature.Unit.Celsius), 1, Nothing)
         Else
-            sngOut &= " Tampon=0"
+            strOut &= " Tampon=0"
         End If
-        sngOut &= "}"
+        strOut &= "}"
 
-        Return sngOut
+        Return strOut
     End Function
 
     Public Function CalculateDewPoint() As Temperature
