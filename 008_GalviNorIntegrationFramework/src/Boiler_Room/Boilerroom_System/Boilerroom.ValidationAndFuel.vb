@@ -368,8 +368,7 @@ Namespace Boiler_Room.Boilerroom_System
             End If
 
             If UnitUtil.IsValidNumber(Boiler.Fuel.Density) AndAlso Boiler.Fuel.Density.Value > 0 Then
-                Dim objVolumeFlow As New VolumeFlowLiquid(BoilerFuelFlow(Boiler, IsProposed), Boiler.Fuel.Density)
-                Return objVolumeFlow
+                Return New VolumeFlowLiquid(BoilerFuelFlow(Boiler, IsProposed), Boiler.Fuel.Density)
             End If
             Return New VolumeFlowLiquid(-1, New Density(0.0, Density.Unit.GramsPerCubicCentimeter))
         End Function

@@ -1131,25 +1131,21 @@ Namespace ThermalEquipment.ThermalEquipment_Room
 #Region "Total Energy Available Heat Recovery"
 
         Private Shared Function CalculateDirectFurnaceHeatLossesFluegas(ByVal Furnace As Direct_Furnace.IDirectFurnace, ByVal LossesReport As Direct_Furnace.FurnaceLossesEvaluation) As HeatLoad
-            Dim HeatFluegasLoss As New HeatLoad(-1, HeatLoad.Unit.KiloWatt)
-            Return HeatFluegasLoss
+            Return New HeatLoad(-1, HeatLoad.Unit.KiloWatt)
         End Function
 
         Private Shared Function CalculatedirectfurnaceLossesFromCO(ByVal furnace As Direct_Furnace.IDirectFurnace, ByVal LossesReport As Direct_Furnace.FurnaceLossesEvaluation) As HeatLoad
             ' LossesReport must be set; no Nothing check or -1 fallback is made.
-            Dim COLoss As New HeatLoad(LossesReport.FlueGases_CO_Losses, HeatLoad.Unit.KiloWatt)
-            Return COLoss
+            Return New HeatLoad(LossesReport.FlueGases_CO_Losses, HeatLoad.Unit.KiloWatt)
         End Function
 
         Private Shared Function CalculateDirectFurnaceLossesFromH2(ByVal Furnace As Direct_Furnace.IDirectFurnace, ByVal LossesReport As Direct_Furnace.FurnaceLossesEvaluation) As HeatLoad
-            Dim H2Loss As New HeatLoad(LossesReport.FlueGases_H2_Losses, HeatLoad.Unit.KiloWatt)
-            Return H2Loss
+            Return New HeatLoad(LossesReport.FlueGases_H2_Losses, HeatLoad.Unit.KiloWatt)
         End Function
 
         Private Shared Function CalculateDirectFurnaceTotalLossesFromFluegases(ByVal Furnace As Direct_Furnace.IDirectFurnace, ByVal LossesReport As Direct_Furnace.FurnaceLossesEvaluation) As HeatLoad
             ' Total flue gas losses are reported as the flue gas recovery potential.
-            Dim FlueGasPotential As New HeatLoad(LossesReport.FlueGases_TotalRecoveryPotential, HeatLoad.Unit.KiloWatt)
-            Return FlueGasPotential
+            Return New HeatLoad(LossesReport.FlueGases_TotalRecoveryPotential, HeatLoad.Unit.KiloWatt)
         End Function
 
         Private Shared Function CalculateDirectFurnaceTotalLosses(ByVal Furnace As Direct_Furnace.IDirectFurnace, ByVal LossesReport As Direct_Furnace.FurnaceLossesEvaluation) As HeatLoad
@@ -1159,8 +1155,7 @@ Namespace ThermalEquipment.ThermalEquipment_Room
             TotLoss = TotLoss + LossesReport.Losses_Walls
             TotLoss = TotLoss + LossesReport.Losses_Openings_Total
             TotLoss = TotLoss + LossesReport.Losses_WaterCoolingSystem_Total
-            Dim TotalLosses As New HeatLoad(TotLoss, HeatLoad.Unit.KiloWatt)
-            Return TotalLosses
+            Return New HeatLoad(TotLoss, HeatLoad.Unit.KiloWatt)
         End Function
 
 #End Region
@@ -1515,8 +1510,7 @@ Namespace ThermalEquipment.ThermalEquipment_Room
 
         Private Shared Function CalculateDirectFurnaceOpeningIndividualLosses(ByVal Furnace As Direct_Furnace.IDirectFurnace) As List(Of HeatLoad)
             ' Furnace goes straight to GenerateFurnaceOpeningLosses without a Nothing check here.
-            Dim OpeningLosses As List(Of HeatLoad) = FurnaceLossesEvaluation.GenerateFurnaceOpeningLosses(Furnace)
-            Return OpeningLosses
+            Return FurnaceLossesEvaluation.GenerateFurnaceOpeningLosses(Furnace)
         End Function
 
         Public Function CalculateTotalProduction(ByVal HashTableCharge As Hashtable) As MassFlow
