@@ -314,9 +314,9 @@ Partial Public Class BoilerRoomController
         ' The room totals come from FuelUsageTPerYr(False/True) without a boiler argument,
         ' separately from the per-boiler rows below. The top row is therefore not formed by adding
         ' up the child rows.
-        parentLine.Base = Util.UtilModule.FormatNumber(CDec(mobjBoilerRoomProject.BaseBoilerroom.FuelUsageTPerYr(False)), iDecimalPrecision, Nothing)
-        parentLine.Proposed = Util.UtilModule.FormatNumber(CDec(mobjBoilerRoomProject.ProposedBoilerroom.FuelUsageTPerYr(True)), iDecimalPrecision, Nothing)
-        parentLine.Difference = Util.UtilModule.FormatDifferenceResults(CDec(mobjBoilerRoomProject.BaseBoilerroom.FuelUsageTPerYr(False)), CDec(mobjBoilerRoomProject.ProposedBoilerroom.FuelUsageTPerYr(True)), iDecimalPrecision)
+        parentLine.Base = Util.UtilModule.FormatNumber(mobjBoilerRoomProject.BaseBoilerroom.FuelUsageTPerYr(False), iDecimalPrecision, Nothing)
+        parentLine.Proposed = Util.UtilModule.FormatNumber(mobjBoilerRoomProject.ProposedBoilerroom.FuelUsageTPerYr(True), iDecimalPrecision, Nothing)
+        parentLine.Difference = Util.UtilModule.FormatDifferenceResults(mobjBoilerRoomProject.BaseBoilerroom.FuelUsageTPerYr(False), mobjBoilerRoomProject.ProposedBoilerroom.FuelUsageTPerYr(True), iDecimalPrecision)
 
         For Each oBaseBoiler In mobjBoilerRoomProject.BaseBoilerroom.Boilers
             FirstLevelItemMeasure = New StringLineNode

@@ -587,9 +587,9 @@ Namespace Boiler_Room.Boiler_System
             ' Blowdown is still 0 here because it is only set to 4 % further down. The
             ' UpdateSteamEnthalpie call at the end recomputes both enthalpies with the final
             ' blowdown rate.
-            mdblCapacity = New SteamProduction(30D, CType(SteamProductionEnthalpy(Temp), Decimal), SteamProduction.Unit.MetricTonPerHour)
-            mdblSteamProduced = New SteamProduction(25D, CType(SteamProductionEnthalpy(Temp), Decimal), SteamProduction.Unit.MetricTonPerHour)
-            mdblProcessSteamReduction = New SteamProduction(0D, CType(SteamProductionEnthalpy(Temp), Decimal), SteamProduction.Unit.MetricTonPerHour)
+            mdblCapacity = New SteamProduction(30D, SteamProductionEnthalpy(Temp), SteamProduction.Unit.MetricTonPerHour)
+            mdblSteamProduced = New SteamProduction(25D, SteamProductionEnthalpy(Temp), SteamProduction.Unit.MetricTonPerHour)
+            mdblProcessSteamReduction = New SteamProduction(0D, SteamProductionEnthalpy(Temp), SteamProduction.Unit.MetricTonPerHour)
             mboolIsPrimaryBoiler = False
             menumCombustionCombustionAir = enumCombustionAir.No : mdblCombustionAirTemp = New Temperature(25D, Temperature.Unit.Celsius)
             mdblBlowdownRate = 4D

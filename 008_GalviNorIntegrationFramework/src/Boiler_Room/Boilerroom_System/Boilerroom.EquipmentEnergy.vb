@@ -184,7 +184,7 @@ Namespace Boiler_Room.Boilerroom_System
                     ' The pressure is the saturation pressure 0.0001 °C below TF, so the point
                     ' (TF, psat) used for the vapour enthalpy sits just off the saturation line
                     ' rather than exactly on it.
-                    mypsat = SteamProp.SaturationPressure(CDec(TF) - 0.0001)
+                    mypsat = SteamProp.SaturationPressure(TF - 0.0001)
                 End If
                 Dim myvg = SteamProp.VolumeGasSaturatedSurCritic(TF)
                 myhg = SteamProp.Enthalpy(TF, mypsat, myvg)

@@ -253,7 +253,7 @@ Namespace Boiler_Room.Deaerator_System
         End Function
 
         Public Overrides Function GetHashCode() As Integer
-            Dim ldecHashcode As Integer = CDec(Me.SpecificValue).GetHashCode()
+            Dim ldecHashcode As Integer = Me.SpecificValue.GetHashCode()
             ldecHashcode = ldecHashcode Xor Name.GetHashCode Xor EquipmentType.GetHashCode
             ' In Visual Basic, + binds tighter than Xor, so 23 is added to the Boolean's hash
             ' before it is combined.

@@ -382,7 +382,7 @@ Public Class FlashCondenser
         intHash = intHash Xor mdblTemperatureBeforeFlash.GetHashCode
         ' + binds tighter than Xor, so the Boolean hash, 1 for True and 0 for False, is offset
         ' first. The hash is Xored with 24 when two-phase and with 23 otherwise.
-        intHash = CInt( intHash Xor mboolTwoPhaseFlow.GetHashCode + 23 )
+        intHash = intHash Xor mboolTwoPhaseFlow.GetHashCode + 23
         intHash = intHash Xor mdecCp.GetHashCode
         intHash = intHash Xor mdecFlowrate.GetHashCode
         intHash = intHash Xor mdecTin.GetHashCode

@@ -633,7 +633,7 @@ Namespace Boiler_Room.WaterHeater_System
                     ' temperatures in °C, weighted by ReturnPercentage. Makeup 20 °C, return 50 °C
                     ' and 60 % return give 20 × 0.4 + 50 × 0.6 = 38 °C. At 0 % the bound is simply
                     ' the makeup temperature.
-                    Dim temperatureMin = New Temperature(CDec(Me.mdecMakeupWaterTemperature.Value(Temperature.Unit.Celsius) * (1 - (Me.mdecReturnPercentage / 100)) + Me.mdecFlowTemperatureIn.Value(Temperature.Unit.Celsius) * (Me.mdecReturnPercentage / 100)), Temperature.Unit.Celsius)
+                    Dim temperatureMin = New Temperature(Me.mdecMakeupWaterTemperature.Value(Temperature.Unit.Celsius) * (1 - (Me.mdecReturnPercentage / 100)) + Me.mdecFlowTemperatureIn.Value(Temperature.Unit.Celsius) * (Me.mdecReturnPercentage / 100), Temperature.Unit.Celsius)
                     If Me.mdecflueGasFinalTemperature < temperatureMin Then
                         ErrorStack.Push(New ValidationItem(Me.Name & NameSuffix, ResourcesUtil.GetString(STR_INVALID_FLUEGAS_GREATERTHAN_TEMPERATUREIN), enumWaterHeater.FluegasFinalTemperature, BaseEquipmentType.WATERHEATER))
                         MyBase.IsValid = False

@@ -78,7 +78,7 @@ Namespace ThermalEquipment.Economizer
         ' flow times enthalpy, for example 2 kg/s times 150 gives 300 kW.
         If Me.Temperature IsNot Nothing Then
             If Me.Temperature > Temperature20 Then
-                Energy = CType(Me.Flow1.Value(MassFlow.Unit.KiloPerSecond) * objAirSteam.EnthalpyAbsoluteHumidity(Me.Temperature.Value(Temperature.Unit.Celsius), Me.Humidity), Decimal)
+                Energy = Me.Flow1.Value(MassFlow.Unit.KiloPerSecond) * objAirSteam.EnthalpyAbsoluteHumidity(Me.Temperature.Value(Temperature.Unit.Celsius), Me.Humidity)
 
             End If
 
@@ -105,9 +105,9 @@ Namespace ThermalEquipment.Economizer
             ' the outlet enthalpy uses relative humidity 1. Otherwise it uses the inlet humidity.
             ' Example: 300 kW in, 2 kg/s, outlet enthalpy 60 gives 300 - 120 = 180 kW.
             If T1 > TargetTemperature Then
-                Energy = CType(Me.CalculateEnergy().Value(HeatLoad.Unit.KiloWatt) - (Me.Flow1.Value(MassFlow.Unit.KiloPerSecond) * objAirSteam.EnthalpyRelativeHumidity(TargetTemperature.Value(Temperature.Unit.Celsius), CType(1, Decimal))), Decimal)
+                Energy = Me.CalculateEnergy().Value(HeatLoad.Unit.KiloWatt) - (Me.Flow1.Value(MassFlow.Unit.KiloPerSecond) * objAirSteam.EnthalpyRelativeHumidity(TargetTemperature.Value(Temperature.Unit.Celsius), CType(1, Decimal)))
             Else
-                Energy = CType(Me.CalculateEnergy().Value(HeatLoad.Unit.KiloWatt) - (Me.Flow1.Value(MassFlow.Unit.KiloPerSecond) * objAirSteam.EnthalpyAbsoluteHumidity(TargetTemperature.Value(Temperature.Unit.Celsius), Me.Humidity)), Decimal)
+                Energy = Me.CalculateEnergy().Value(HeatLoad.Unit.KiloWatt) - (Me.Flow1.Value(MassFlow.Unit.KiloPerSecond) * objAirSteam.EnthalpyAbsoluteHumidity(TargetTemperature.Value(Temperature.Unit.Celsius), Me.Humidity))
             End If
         End If
 
@@ -123,7 +123,7 @@ Namespace ThermalEquipment.Economizer
         ' Heat from the inlet temperature down to the dew point, where the gas is taken as
         ' saturated. This does not apply the 20 °C threshold of CalculateEnergy.
         If Me.Temperature > TDewPoint Then
-            Energy = CType(Me.Flow1.Value(MassFlow.Unit.KiloPerSecond) * (objAirSteam.EnthalpyAbsoluteHumidity(Me.Temperature.Value(Temperature.Unit.Celsius), Me.Humidity) - objAirSteam.EnthalpyRelativeHumidity(TDewPoint.Value(Temperature.Unit.Celsius), 1)), Decimal)
+            Energy = Me.Flow1.Value(MassFlow.Unit.KiloPerSecond) * (objAirSteam.EnthalpyAbsoluteHumidity(Me.Temperature.Value(Temperature.Unit.Celsius), Me.Humidity) - objAirSteam.EnthalpyRelativeHumidity(TDewPoint.Value(Temperature.Unit.Celsius), 1))
 
         End If
 
@@ -139,7 +139,7 @@ Namespace ThermalEquipment.Economizer
 
 
         ' Both ends are taken as saturated. A Value above the dew point yields a negative load.
-        Energy = CType(Me.Flow1.Value(MassFlow.Unit.KiloPerSecond) * (objAirSteam.EnthalpyRelativeHumidity(Me.CalculateDewPoint().Value(Temperature.Unit.Celsius), 1) - objAirSteam.EnthalpyRelativeHumidity(Value.Value(Temperature.Unit.Celsius), 1)), Decimal)
+        Energy = Me.Flow1.Value(MassFlow.Unit.KiloPerSecond) * (objAirSteam.EnthalpyRelativeHumidity(Me.CalculateDewPoint().Value(Temperature.Unit.Celsius), 1) - objAirSteam.EnthalpyRelativeHumidity(Value.Value(Temperature.Unit.Celsius), 1))
 
 
         Return New HeatLoad(Energy)
