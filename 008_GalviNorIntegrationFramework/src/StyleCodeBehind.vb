@@ -50,8 +50,8 @@ Partial Public Class StyleCodeBehind
                 ' The template must keep this nesting: Rectangle in Grid in Border in a
                 ' ContentPresenter inside a ContentControl whose Parent is a Popup. Any other
                 ' nesting yields Nothing at some step.
-                Dim nuts As Grid = TryCast(rect.Parent, Grid)
-                Dim borderContainer As Border = TryCast(nuts.Parent, Border)
+                Dim gridContainer As Grid = TryCast(rect.Parent, Grid)
+                Dim borderContainer As Border = TryCast(gridContainer.Parent, Border)
                 Dim contentPresenter As ContentPresenter = TryCast(borderContainer.TemplatedParent, ContentPresenter)
                 Dim contentControl As ContentControl = TryCast(contentPresenter.TemplatedParent, ContentControl)
                 Dim popup As Popup = TryCast(contentControl.Parent, Popup)
