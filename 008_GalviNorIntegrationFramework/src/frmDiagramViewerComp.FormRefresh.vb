@@ -26,21 +26,21 @@ Partial Public Class frmDiagramViewerComp
         If mobjProposedEquip IsNot Nothing Then
             mobjProposedEquip.CompressorResults = mobjModelProposed.Room.CalculateEquipment(Me.Name, BaseFramework.BaseEquipmentType.COMPRESSORCOMPRESSEDAIR)
         End If
-        Dim baseeq = mobjModelProposed.GetEquipment(compName)
+        Dim proposedModelEquip = mobjModelProposed.GetEquipment(compName)
 
         ' These two checks compare the previous proposed object with the one now in the model, so
         ' they must run before mobjProposedEquip is reassigned below. If a proposed compressor has
         ' appeared, the controls are enabled. If it has gone, they are reset and disabled.
-        If mobjProposedEquip Is Nothing And Not baseeq Is Nothing Then
+        If mobjProposedEquip Is Nothing And Not proposedModelEquip Is Nothing Then
             SetControlsEnableStatus(True)
-        ElseIf mobjProposedEquip IsNot Nothing And baseeq Is Nothing Then
+        ElseIf mobjProposedEquip IsNot Nothing And proposedModelEquip Is Nothing Then
             InitializeControls()
             SetControlsEnableStatus(False)
         End If
-        If baseeq IsNot Nothing Then
+        If proposedModelEquip IsNot Nothing Then
             ' A new Compressor is built from the model's equipment on every refresh, so the form
             ' never holds the previous refresh's object.
-            mobjProposedEquip = New Compression.Compressor(baseeq)
+            mobjProposedEquip = New Compression.Compressor(proposedModelEquip)
         Else
             mobjProposedEquip = Nothing
             ' With no proposed equipment, the stage display is refreshed here because RefreshForm
