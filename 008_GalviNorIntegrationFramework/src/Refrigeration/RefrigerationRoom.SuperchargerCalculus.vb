@@ -60,7 +60,7 @@ Partial Public Class RefrigerationRoom
             Dim Tliq_after_exch As Decimal = 0
             Dim Tcond_exit_subcool As Decimal = 0
             Dim Tcond_exit_subcool_ref_entre_liqu_cool As Decimal = 0
-            Dim Afterglow_Liquid_Tempe As Decimal = 0
+            Dim Liquid_Enthalpy As Decimal = 0
             Dim Ratio_refri_liquid_precool_refri_tota As Decimal = 0
             Dim Unit_Compr_Exit_Temp As Decimal = 0
             Dim Unit_Compr_Exit_Temp_Old As Decimal = 0
@@ -295,17 +295,17 @@ Partial Public Class RefrigerationRoom
 
 
                         If Not ischange Then
-                            Afterglow_Liquid_Tempe = RefrigerantProperties.Calculate(chargerResults.RefrigerantType, Liquid.KnownProperties.PressureTemperature, chargerResults.P2_RC, Release_vapor_enthalpy_hex2, Liquid.ThermoDynamicProperty.Enthalpy)
+                            Liquid_Enthalpy = RefrigerantProperties.Calculate(chargerResults.RefrigerantType, Liquid.KnownProperties.PressureTemperature, chargerResults.P2_RC, Release_vapor_enthalpy_hex2, Liquid.ThermoDynamicProperty.Enthalpy)
                         Else
                             ' The subcooled liquid state is used only when the stream-side limit,
                             ' Tin plus the approach, is below the saturation temperature.
                             If Tcond_exit_subcool < Release_vapor_enthalpy_hex2 Then
-                                Afterglow_Liquid_Tempe = RefrigerantProperties.Calculate(chargerResults.RefrigerantType, Liquid.KnownProperties.PressureTemperature, chargerResults.P2_RC, Tcond_exit_subcool, Liquid.ThermoDynamicProperty.Enthalpy)
+                                Liquid_Enthalpy = RefrigerantProperties.Calculate(chargerResults.RefrigerantType, Liquid.KnownProperties.PressureTemperature, chargerResults.P2_RC, Tcond_exit_subcool, Liquid.ThermoDynamicProperty.Enthalpy)
                             Else
-                                Afterglow_Liquid_Tempe = RefrigerantProperties.Calculate(chargerResults.RefrigerantType, Liquid.KnownProperties.PressureTemperature, chargerResults.P2_RC, Release_vapor_enthalpy_hex2, Liquid.ThermoDynamicProperty.Enthalpy)
+                                Liquid_Enthalpy = RefrigerantProperties.Calculate(chargerResults.RefrigerantType, Liquid.KnownProperties.PressureTemperature, chargerResults.P2_RC, Release_vapor_enthalpy_hex2, Liquid.ThermoDynamicProperty.Enthalpy)
                             End If
                         End If
-                        If UtilModule.IsValidDenominator(Tliq_after_exch - Afterglow_Liquid_Tempe) Then
+                        If UtilModule.IsValidDenominator(Tliq_after_exch - Liquid_Enthalpy) Then
                             ' Extra refrigerant flow needed so the mixed compressor and
                             ' desuperheater discharge is brought to saturation: total flow ×
                             ' (mixture enthalpy − saturated vapour enthalpy) / (saturated vapour −
@@ -313,7 +313,7 @@ Partial Public Class RefrigerationRoom
                             ' − 250) ≈ 1.06 kg/s, so M_Refrigerant_Total becomes about 4.06 kg/s.
                             ' If the denominator is invalid, the value from the previous pass (or
                             ' zero) is kept.
-                            Ratio_refri_liquid_precool_refri_tota = Q_Cond_unit_Totale * (Release_vapor_exit_enthalpy_hex3 - Tliq_after_exch) / (Tliq_after_exch - Afterglow_Liquid_Tempe) 'Ratio of refrigerant to liquid precooled
+                            Ratio_refri_liquid_precool_refri_tota = Q_Cond_unit_Totale * (Release_vapor_exit_enthalpy_hex3 - Tliq_after_exch) / (Tliq_after_exch - Liquid_Enthalpy) 'Ratio of refrigerant to liquid precooled
 
                         End If
                         chargerResults.M_Refrigerant_Total = Q_Cond_unit_Totale + Ratio_refri_liquid_precool_refri_tota
