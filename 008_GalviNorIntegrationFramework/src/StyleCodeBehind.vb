@@ -46,7 +46,7 @@ Partial Public Class StyleCodeBehind
                 Dim differenceY As Double = clickLocation.Y - position.Y
 
                 ' retrieve the popup and set its horizontal/vertical offset (left/top) per how much we actually moved the rect
-                Dim rect As Shapes.Rectangle = TryCast(CType(sender, Shapes.Rectangle), Shapes.Rectangle)
+                Dim rect As Shapes.Rectangle = CType(sender, Shapes.Rectangle)
                 ' The template must keep this nesting: Rectangle in Grid in Border in a
                 ' ContentPresenter inside a ContentControl whose Parent is a Popup. Any other
                 ' nesting yields Nothing at some step.
