@@ -924,9 +924,9 @@ Public Class frmCustomMixFuel
         FuelCtrl.txtPercentage.Width = TXTPERCENT_WIDTH
         FuelCtrl.txtPercentage.Anchor = AnchorStyles.Top Or AnchorStyles.Right
 
-        ' The remove button's y uses PERCENT_WIDTH (45): 45 + ordinal * 26, which is 97 for
+        ' The remove button's y is 45 + ordinal * 26, which is 97 for
         ' ordinal 2.
-        pt = New Point(CMDREMOVE_POSITION_LEFT, PERCENT_WIDTH + OrdinalPosition * MARGINVERTICALDISTANCE)
+        pt = New Point(CMDREMOVE_POSITION_LEFT, 45 + OrdinalPosition * MARGINVERTICALDISTANCE)
         FuelCtrl.cmdRemove.Location = pt
         FuelCtrl.cmdRemove.Width = CMDREMOVE_WIDTH
         FuelCtrl.cmdRemove.Anchor = AnchorStyles.Top Or AnchorStyles.Right
@@ -1008,7 +1008,7 @@ Public Class frmCustomMixFuel
         FuelCtrl.txtPercentage.Text = FormatNumber(FuelProperty.Flow.Value(myFlowUnit), 1)
         FuelCtrl.txtPercentage.Anchor = AnchorStyles.Top Or AnchorStyles.Right
 
-        pt = New Point(CMDREMOVE_POSITION_LEFT, PERCENT_WIDTH + OrdinalPosition * MARGINVERTICALDISTANCE)
+        pt = New Point(CMDREMOVE_POSITION_LEFT, 45 + OrdinalPosition * MARGINVERTICALDISTANCE)
         FuelCtrl.cmdRemove.Location = pt
         FuelCtrl.cmdRemove.Width = CMDREMOVE_WIDTH
         FuelCtrl.cmdRemove.Anchor = AnchorStyles.Top Or AnchorStyles.Right
