@@ -77,13 +77,13 @@ Public Class DescisionDialogBox
 
                ' One 17-pixel line per started block of 432 pixels of natural width, e.g. width
                ' 900 gives 900 \ 432 = 2, remainder 36, so 3 lines and a height of 51.
-               Dim Height As Integer = choiceButton.Width \ MAX_WIDTH
+               Dim LineCount As Integer = choiceButton.Width \ MAX_WIDTH
                If (choiceButton.Width Mod MAX_WIDTH) > 0 Then
-                  Height = Height + 1
+                  LineCount = LineCount + 1
                End If
                choiceButton.AutoSize = False
                choiceButton.Width = MAX_WIDTH
-               choiceButton.Height = Height * 17
+               choiceButton.Height = LineCount * 17
             End If
             ' The next button starts 5 pixels below this one, and the panel grows to enclose it
             ' plus 2 pixels.
