@@ -31,7 +31,7 @@ Namespace Compression
             rootNode = New MeasureLineNode("Mass flow")
             ' Reused for every compressor. It is reset before each check so a match from one
             ' compressor never carries over to the next.
-            Dim TempBool As Boolean = False
+            Dim IsLinkedToCoolingSystem As Boolean = False
 
             Dim tempName As String = ""
             ' The name used to match compressors in both models comes from the proposed cooling
@@ -76,24 +76,24 @@ Namespace Compression
                         Dim TempCompressor As Compressor = DirectCast(TempEquip, Compressor)
                         Dim TempProposedCompressor As BaseEquipment
                         Dim ReferenceFound As Boolean = False
-                        TempBool = False
+                        IsLinkedToCoolingSystem = False
                         'Check if the compressor point to the cooling system
                         If TempCompressor.CompressorStage.ContainsKey(CType(CompressorStageType.Main, Integer)) AndAlso TempCompressor.CompressorStage.Item(CompressorStageType.Main).CoolingSystemName = tempName Then
-                            TempBool = True
+                            IsLinkedToCoolingSystem = True
                         ElseIf TempCompressor.CompressorStage.ContainsKey(CType(CompressorStageType.Booster, Integer)) AndAlso TempCompressor.CompressorStage.Item(CompressorStageType.Booster).CoolingSystemName = tempName Then
-                            TempBool = True
+                            IsLinkedToCoolingSystem = True
                         Else
                             For Each StageKey As Integer In TempCompressor.CompressorStage.Keys
                                 ' Main and Booster were already tested above, so they are skipped
                                 ' here. Any other stage key, including an oil stage, can still
                                 ' produce a match.
                                 If StageKey <> CompressorStageType.Booster And StageKey <> CompressorStageType.Main Then
-                                    If TempCompressor.CompressorStage.Item(StageKey).CoolingSystemName = tempName Then TempBool = True
+                                    If TempCompressor.CompressorStage.Item(StageKey).CoolingSystemName = tempName Then IsLinkedToCoolingSystem = True
                                 End If
                             Next
                         End If
 
-                        If TempBool Then
+                        If IsLinkedToCoolingSystem Then
 
                             ' The leaf reuses the root's unit, unit list and two-decimal
                             ' precision, so child values line up with the summary value.
@@ -118,22 +118,22 @@ Namespace Compression
 
                                     Dim ProposedCompressor As Compressor = DirectCast(TempProposedCompressor, Compressor)
                                     'Check if the compressor point to the cooling system
-                                    TempBool = False
+                                    IsLinkedToCoolingSystem = False
                                     If ProposedCompressor.CompressorStage.ContainsKey(CType(CompressorStageType.Main, Integer)) AndAlso ProposedCompressor.CompressorStage.Item(CompressorStageType.Main).CoolingSystemName = tempName Then
-                                        TempBool = True
+                                        IsLinkedToCoolingSystem = True
                                     ElseIf ProposedCompressor.CompressorStage.ContainsKey(CType(CompressorStageType.Booster, Integer)) AndAlso ProposedCompressor.CompressorStage.Item(CompressorStageType.Booster).CoolingSystemName = tempName Then
-                                        TempBool = True
+                                        IsLinkedToCoolingSystem = True
                                     Else
                                         For Each StageKey As Integer In ProposedCompressor.CompressorStage.Keys
                                             If StageKey <> CompressorStageType.Booster And StageKey <> CompressorStageType.Main Then
-                                                If ProposedCompressor.CompressorStage.Item(StageKey).CoolingSystemName = tempName Then TempBool = True
+                                                If ProposedCompressor.CompressorStage.Item(StageKey).CoolingSystemName = tempName Then IsLinkedToCoolingSystem = True
                                             End If
                                         Next
                                     End If
 
                                     ' A proposed compressor that now points at another cooling
                                     ' system shows the marker instead of its air delivery.
-                                    If TempBool Then
+                                    If IsLinkedToCoolingSystem Then
                                         mainNode.Proposed = New MassFlow(ProposedCompressor.CompressorResults.AirDelivery)
 
                                     Else : mainNode.Proposed = New MassFlow(Decimal.MaxValue)
@@ -154,47 +154,47 @@ Namespace Compression
                         Dim TempProposedCompressor As Compressor = DirectCast(TempProposedEquip, Compressor)
                         Dim TempBaseCompressor As BaseEquipment
                         Dim ReferenceFound As Boolean = False
-                        TempBool = False
+                        IsLinkedToCoolingSystem = False
                         'Check if the compressor point to the cooling system
                         If TempProposedCompressor.CompressorStage.ContainsKey(CType(CompressorStageType.Main, Integer)) AndAlso TempProposedCompressor.CompressorStage.Item(CompressorStageType.Main).CoolingSystemName = tempName Then
-                            TempBool = True
+                            IsLinkedToCoolingSystem = True
                         ElseIf TempProposedCompressor.CompressorStage.ContainsKey(CType(CompressorStageType.Booster, Integer)) AndAlso TempProposedCompressor.CompressorStage.Item(CompressorStageType.Booster).CoolingSystemName = tempName Then
-                            TempBool = True
+                            IsLinkedToCoolingSystem = True
                         Else
                             For Each StageKey As Integer In TempProposedCompressor.CompressorStage.Keys
                                 If StageKey <> CompressorStageType.Booster And StageKey <> CompressorStageType.Main Then
-                                    If TempProposedCompressor.CompressorStage.Item(StageKey).CoolingSystemName = tempName Then TempBool = True
+                                    If TempProposedCompressor.CompressorStage.Item(StageKey).CoolingSystemName = tempName Then IsLinkedToCoolingSystem = True
                                 End If
                             Next
                         End If
 
                         ' Compressors also linked in the base case already received a leaf in the
                         ' first pass. Testing the base side here prevents a duplicate leaf.
-                        If TempBool Then
+                        If IsLinkedToCoolingSystem Then
                             'Check if new or cooling system change
                             TempBaseCompressor = mobjControllerTunnel.ModelBase.Equipments.Find(TempProposedCompressor.Name)
                             ' A leaf is added in this pass when the base model holds no
                             ' Compressor of the same name, or one that is not linked to this
                             ' cooling system.
-                            Dim TempBool2 As Boolean = False
+                            Dim IsBaseLinkedToCoolingSystem As Boolean = False
                             If TypeOf TempBaseCompressor Is Compressor Then
                                 Dim BaseCompressor As Compressor = DirectCast(TempBaseCompressor, Compressor)
                                 'Check if the compressor point to the cooling system
                                 If BaseCompressor.CompressorStage.ContainsKey(CType(CompressorStageType.Main, Integer)) AndAlso BaseCompressor.CompressorStage.Item(CompressorStageType.Main).CoolingSystemName = tempName Then
-                                    TempBool2 = True
+                                    IsBaseLinkedToCoolingSystem = True
                                 ElseIf BaseCompressor.CompressorStage.ContainsKey(CType(CompressorStageType.Booster, Integer)) AndAlso BaseCompressor.CompressorStage.Item(CompressorStageType.Booster).CoolingSystemName = tempName Then
-                                    TempBool2 = True
+                                    IsBaseLinkedToCoolingSystem = True
                                 Else
                                     For Each StageKey As Integer In BaseCompressor.CompressorStage.Keys
                                         If StageKey <> CompressorStageType.Booster And StageKey <> CompressorStageType.Main Then
-                                            If BaseCompressor.CompressorStage.Item(StageKey).CoolingSystemName = tempName Then TempBool2 = True
+                                            If BaseCompressor.CompressorStage.Item(StageKey).CoolingSystemName = tempName Then IsBaseLinkedToCoolingSystem = True
                                         End If
                                     Next
                                 End If
 
                             End If
 
-                            If Not TempBool2 Then
+                            If Not IsBaseLinkedToCoolingSystem Then
                                 'New reference add new compressor node
                                 mainNode = New MeasureLineNode("Mass flow")
                                 rootNode.Nodes.Add(mainNode)
