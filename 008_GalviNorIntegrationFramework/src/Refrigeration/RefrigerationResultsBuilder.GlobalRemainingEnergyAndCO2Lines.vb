@@ -27,27 +27,27 @@ Namespace Refrigeration
 
             ' Both rooms must be RefrigerationRoom instances, otherwise CType throws
             ' InvalidCastException before any row is built.
-            Dim TotalSuperheatBase As RU.HeatLoad = CType(CType(ModelBase.Room, RefrigerationRoom).RemainingEnergySuperheat(), Global.GalviNor.Units.HeatLoad)
-            Dim TotalSuperheatproposed As RU.HeatLoad = CType(CType(ModelProposed.Room, RefrigerationRoom).RemainingEnergySuperheat(), Global.GalviNor.Units.HeatLoad)
-            Dim TotalOilBase As RU.HeatLoad = CType(CType(ModelBase.Room, RefrigerationRoom).RemainingEnergyOil(), Global.GalviNor.Units.HeatLoad)
-            Dim TotalOilProposed As RU.HeatLoad = CType(CType(ModelProposed.Room, RefrigerationRoom).RemainingEnergyOil(), Global.GalviNor.Units.HeatLoad)
+            Dim TotalSuperheatBase As RU.HeatLoad = CType(ModelBase.Room, RefrigerationRoom).RemainingEnergySuperheat()
+            Dim TotalSuperheatproposed As RU.HeatLoad = CType(ModelProposed.Room, RefrigerationRoom).RemainingEnergySuperheat()
+            Dim TotalOilBase As RU.HeatLoad = CType(ModelBase.Room, RefrigerationRoom).RemainingEnergyOil()
+            Dim TotalOilProposed As RU.HeatLoad = CType(ModelProposed.Room, RefrigerationRoom).RemainingEnergyOil()
             Dim RemalEnergyAvailableBase, RemalEnergyAvailableProposed As RU.HeatLoad
 
             'Total
             If RU.UnitUtil.IsValidNumber(TotalSuperheatBase) And RU.UnitUtil.IsValidNumber(TotalOilBase) Then
                 ' The total is summed only when the superheat and oil totals are both valid
                 ' numbers.
-                RemalEnergyAvailableBase = CType(TotalSuperheatBase.Add(TotalOilBase), RU.HeatLoad)
+                RemalEnergyAvailableBase = TotalSuperheatBase.Add(TotalOilBase)
             Else
                 ' If either part is not a valid number, the total is the Decimal.MaxValue marker
                 ' rather than a partial sum. For example, superheat 12.0 with an invalid oil
                 ' figure yields the marker, not 12.0.
-                RemalEnergyAvailableBase = CType(New RU.HeatLoad(Decimal.MaxValue), RU.HeatLoad)
+                RemalEnergyAvailableBase = New RU.HeatLoad(Decimal.MaxValue)
             End If
             If RU.UnitUtil.IsValidNumber(TotalSuperheatproposed) And RU.UnitUtil.IsValidNumber(TotalOilProposed) Then
-                RemalEnergyAvailableProposed = CType(TotalSuperheatproposed.Add(TotalOilProposed), RU.HeatLoad)
+                RemalEnergyAvailableProposed = TotalSuperheatproposed.Add(TotalOilProposed)
             Else
-                RemalEnergyAvailableProposed = CType(New RU.HeatLoad(Decimal.MaxValue), RU.HeatLoad)
+                RemalEnergyAvailableProposed = New RU.HeatLoad(Decimal.MaxValue)
             End If
 
 
