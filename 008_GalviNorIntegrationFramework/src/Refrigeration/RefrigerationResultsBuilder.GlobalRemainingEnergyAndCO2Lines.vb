@@ -31,23 +31,23 @@ Namespace Refrigeration
             Dim TotalSuperheatproposed As RU.HeatLoad = CType(ModelProposed.Room, RefrigerationRoom).RemainingEnergySuperheat()
             Dim TotalOilBase As RU.HeatLoad = CType(ModelBase.Room, RefrigerationRoom).RemainingEnergyOil()
             Dim TotalOilProposed As RU.HeatLoad = CType(ModelProposed.Room, RefrigerationRoom).RemainingEnergyOil()
-            Dim RemalEnergyAvailableBase, RemalEnergyAvailableProposed As RU.HeatLoad
+            Dim RemainingEnergyAvailableBase, RemainingEnergyAvailableProposed As RU.HeatLoad
 
             'Total
             If RU.UnitUtil.IsValidNumber(TotalSuperheatBase) And RU.UnitUtil.IsValidNumber(TotalOilBase) Then
                 ' The total is summed only when the superheat and oil totals are both valid
                 ' numbers.
-                RemalEnergyAvailableBase = TotalSuperheatBase.Add(TotalOilBase)
+                RemainingEnergyAvailableBase = TotalSuperheatBase.Add(TotalOilBase)
             Else
                 ' If either part is not a valid number, the total is the Decimal.MaxValue marker
                 ' rather than a partial sum. For example, superheat 12.0 with an invalid oil
                 ' figure yields the marker, not 12.0.
-                RemalEnergyAvailableBase = New RU.HeatLoad(Decimal.MaxValue)
+                RemainingEnergyAvailableBase = New RU.HeatLoad(Decimal.MaxValue)
             End If
             If RU.UnitUtil.IsValidNumber(TotalSuperheatproposed) And RU.UnitUtil.IsValidNumber(TotalOilProposed) Then
-                RemalEnergyAvailableProposed = TotalSuperheatproposed.Add(TotalOilProposed)
+                RemainingEnergyAvailableProposed = TotalSuperheatproposed.Add(TotalOilProposed)
             Else
-                RemalEnergyAvailableProposed = New RU.HeatLoad(Decimal.MaxValue)
+                RemainingEnergyAvailableProposed = New RU.HeatLoad(Decimal.MaxValue)
             End If
 
 
@@ -56,9 +56,9 @@ Namespace Refrigeration
             LineNodeMainParent.Topic = LR.GetString(LanguageResources.ResourcesString.Heat_load, LanguageResources.LanguageSelection.Default)
             ' The totals are rebuilt in the summary display unit. The per-equipment rows below
             ' pass the equipment value without a unit.
-            LineNodeMainParent.Base = New RU.HeatLoad(RemalEnergyAvailableBase.Value(Unit), Unit)
+            LineNodeMainParent.Base = New RU.HeatLoad(RemainingEnergyAvailableBase.Value(Unit), Unit)
             LineNodeMainParent.BaseLinked = False
-            LineNodeMainParent.Proposed = New RU.HeatLoad(RemalEnergyAvailableProposed.Value(Unit), Unit)
+            LineNodeMainParent.Proposed = New RU.HeatLoad(RemainingEnergyAvailableProposed.Value(Unit), Unit)
             LineNodeMainParent.ProposedLinked = False
             LineNodeMainParent.DifferenceVisible = True
             LineNodeMainParent.UnitsList = UnitList
