@@ -85,10 +85,10 @@ Namespace Refrigeration
                     Dim decTotalHeatRecovery As Decimal = -1
                     For Each Equip As BaseEquipment In marrEquipments
                         If TypeOf Equip Is Oilcooler And Equip.IsValid Then
-                            Dim OIloODesuperheater As Oilcooler = DirectCast(Equip, Oilcooler)
-                            OIloODesuperheater.OilcoolerResults = OilcoolerCalculus(OIloODesuperheater.Name)
+                            Dim CurrentOilcooler As Oilcooler = DirectCast(Equip, Oilcooler)
+                            CurrentOilcooler.OilcoolerResults = OilcoolerCalculus(CurrentOilcooler.Name)
                             If Not IsValidNumber(decTotalHeatRecovery) Then decTotalHeatRecovery = 0
-                            If UnitUtil.IsValidNumber(OIloODesuperheater.HeatRecovery) = True Then decTotalHeatRecovery += OIloODesuperheater.HeatRecovery.Value(HeatLoad.Unit.KiloWatt)
+                            If UnitUtil.IsValidNumber(CurrentOilcooler.HeatRecovery) = True Then decTotalHeatRecovery += CurrentOilcooler.HeatRecovery.Value(HeatLoad.Unit.KiloWatt)
                         End If
                     Next
                     Return decTotalHeatRecovery
