@@ -91,7 +91,8 @@ Public Class SpecificConsumptionCompressedAir
         ''' </summary>
         Private Const KW_PER_100ACFM__TO__HP_PER_100SCFM As Decimal = 1.34102209D
         ''' <summary>
-        ''' Example: 10 kW/100ACFM × 0.04723100845 = 0.4723 kW/(m³/s); ToBaseUnit divides back.
+        ''' 100 ACFM is about 0.0472 m³/s. Example: 10 kW/100ACFM ÷ 0.04723100845 = 211.7 kW/(m³/s);
+        ''' ToBaseUnit multiplies back.
         ''' </summary>
         Private Const KW_PER_100ACFM__TO__KW_PER_SM3_PER_SEC As Decimal = 0.0472310084492873483166717449D
         Public Overrides ReadOnly Property AllUnits As IEnumerable(Of AUnit)
@@ -164,11 +165,11 @@ Public Class SpecificConsumptionCompressedAir
             End Sub
 
             Public Overrides Function FromBaseUnit(ByVal Value As System.Decimal) As System.Decimal
-                Return Value * KW_PER_100ACFM__TO__KW_PER_SM3_PER_SEC
+                Return Value / KW_PER_100ACFM__TO__KW_PER_SM3_PER_SEC
             End Function
 
             Public Overrides Function ToBaseUnit(ByVal Value As System.Decimal) As System.Decimal
-                Return Value / KW_PER_100ACFM__TO__KW_PER_SM3_PER_SEC
+                Return Value * KW_PER_100ACFM__TO__KW_PER_SM3_PER_SEC
             End Function
         End Class
     End Class

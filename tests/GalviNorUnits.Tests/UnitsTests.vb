@@ -20,6 +20,11 @@ Public Class UnitsTests
         Dim c As New EnergyCost(10D, EnergyCost.EnergyUnit.DollarPerGigaJoule)
         Assert.Equal(10.551D, Math.Round(c.Value(EnergyCost.EnergyUnit.DollarPerMMBtu), 3))
         Assert.Equal(10D, Math.Round(New EnergyCost(c.Value(EnergyCost.EnergyUnit.DollarPerMMBtu), EnergyCost.EnergyUnit.DollarPerMMBtu).Value(EnergyCost.EnergyUnit.DollarPerGigaJoule), 6))
+
+        ' 100 cfm is 0.0472 m³/s: 10 kW per 100 cfm is 211.7 kW per m³/s.
+        Dim a As New SpecificConsumptionCompressedAir(10D, SpecificConsumptionCompressedAir.Unit.KWPer100ACFM)
+        Assert.Equal(211.7D, Math.Round(a.Value(SpecificConsumptionCompressedAir.Unit.KWPerSm3PerSec), 1))
+        Assert.Equal(10D, Math.Round(New SpecificConsumptionCompressedAir(211.724D, SpecificConsumptionCompressedAir.Unit.KWPerSm3PerSec).Value(SpecificConsumptionCompressedAir.Unit.KWPer100ACFM), 3))
     End Sub
 
     <Fact>
