@@ -38,6 +38,8 @@ Public Class NumbersTests
         Dim d As SingleVariableFunction = Function(x, p) 2 * x
         Dim root As Decimal = SolveWithNewton(f, d, 1D, 0D, 10D, 2D)
         Assert.Equal(Math.Sqrt(2), CDbl(root), 8)
+        ' Newton with an Armijo line search, from the same start.
+        Assert.Equal(Math.Sqrt(2), CDbl(NewtonArmijo(f, d, 1D, 2D)), 8)
     End Sub
 
 End Class

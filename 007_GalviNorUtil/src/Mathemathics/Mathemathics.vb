@@ -201,7 +201,12 @@ Public Module Mathemathics
                 End If
 
                 tempD = vrdtotTemp
-                loopCondition1 = Math.Abs(d(tempD, params)) > 0
+                ' The step is taken: the next pass starts from the new iterate, its residual and
+                ' its derivative.
+                vrdtot = tempD
+                rdtot = sigma
+                dprev = d(tempD, params)
+                loopCondition1 = Math.Abs(dprev) > 0
                 itr += 1
             Loop
             If itr = itermax Then
