@@ -270,9 +270,8 @@ Public Module UtilModule
     ''' <returns>true/false</returns>
     ''' <remarks></remarks>
     Public Function AreNotNothing(ByVal ParamArray Objects() As Object) As Boolean
-        ' This is the negation of AreNothing. It returns True as soon as any one item is not
-        ' Nothing, and also returns True when the array itself is Nothing.
-        Return AreNothing(Objects) = False
+        ' True only when every item is not Nothing; an array that is itself Nothing gives False.
+        Return Objects IsNot Nothing AndAlso Array.TrueForAll(Objects, Function(item) item IsNot Nothing)
     End Function
 
     ''' <summary>

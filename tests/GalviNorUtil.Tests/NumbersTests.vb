@@ -16,6 +16,9 @@ Public Class NumbersTests
         Assert.Equal("---", UtilModule.FormatNumber(Decimal.MaxValue))
         Assert.Equal("0", UtilModule.FormatNumber(-0.04D))
         Assert.Equal(-1D, UtilModule.Parse("abc", -1D))
+        ' AreNotNothing holds only when every object is set.
+        Assert.True(UtilModule.AreNotNothing(1D, "a"))
+        Assert.False(UtilModule.AreNotNothing(1D, Nothing))
     End Sub
 
     <Fact>
