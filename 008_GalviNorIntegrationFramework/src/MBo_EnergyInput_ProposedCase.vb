@@ -260,11 +260,11 @@ Public Class MBo_EnergyInput_ProposedCase
             End If
 
             'total fossil fuel energy input at equipment
+            ' The burners' own power is what is solved for, so only the other sources are taken off.
             mdecFossilFuelEnergyIn_Total_Proposed = mdecTotalEnergyIn_Proposed _
                                                     - (mdecHeatRecovery_Heat_CombustionAir_Proposed / EF_COMBUSTION) _
                                                     - (mdecHeatRecovery_Heat_Charge_Proposed / EF_TRANSFER) _
                                                     - (mdecHeatRecovery_Heat_OtherAir_Proposed / EF_TRANSFER) _
-                                                    - EnergyStreams_Proposed.FossilFuelPower_Sum _
                                                     - EnergyStreams_Proposed.ElectricActualPower _
                                                     - EnergyStreams_Proposed.OtherEnergyPower _
                                                     - EnergyStreams_Proposed.SteamPower
@@ -332,7 +332,6 @@ Public Class MBo_EnergyInput_ProposedCase
                                                         - (mdecHeatRecovery_Heat_CombustionAir_Proposed / EF_COMBUSTION) _
                                                         - (mdecHeatRecovery_Heat_Charge_Proposed / EF_TRANSFER) _
                                                         - (mdecHeatRecovery_Heat_OtherAir_Proposed / EF_TRANSFER) _
-                                                        - EnergyStreams_Proposed.FossilFuelPower_Sum _
                                                         - EnergyStreams_Proposed.ElectricActualPower _
                                                         - EnergyStreams_Proposed.OtherEnergyPower _
                                                         - EnergyStreams_Proposed.SteamPower
