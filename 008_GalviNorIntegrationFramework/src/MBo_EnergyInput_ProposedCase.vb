@@ -359,6 +359,8 @@ Public Class MBo_EnergyInput_ProposedCase
                 intTotalIteration += 1
             Loop
 
+            ' The main burner's fuel flow in kg/s: its power in kW over the fuel's LHV in kJ/kg.
+            LHV_mass = burner_proposed.Fuel.LHV.Value(Units.LatentHeat.Unit.KiloJouleKilo)
             mdecFossilFuelMassFlowrate_Proposed = (mdecFurnace_BurnerLoadPercentage_Proposed * temp_proposed) / 100 / LHV_mass
             ' The combustion air flow comes from the last mass balance in the loop, for the main
             ' burner at ind_bur.

@@ -125,6 +125,22 @@ Public Class ThermalEquipmentTests
     End Sub
 
     <Fact>
+    Public Sub ProposedEnergyInput_MainBurnerFollowsTheProduct()
+        Dim objController As ThermalEquipmentController = Nothing
+        Dim objFurnace As DirectFurnace = NewFurnace(objController)
+        ' The proposed furnace makes 10 % more steel, so its burner (at 100 % in the base case) goes to 110 %.
+        Dim objProposed As New DirectFurnace(objFurnace)
+        objProposed.FlowLoadIn = New MassFlow(154D, MassFlow.Unit.MetricTonPerHour)
+        objProposed.FlowLoadOut = New MassFlow(154D, MassFlow.Unit.MetricTonPerHour)
+        objProposed.ValidateEquipment("")
+
+        Dim objMethod As Reflection.MethodInfo = GetType(Framework.MBo_EnergyInput_ProposedCase).GetMethod("UpdateEnergyInput", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Dim objResult As DirectFurnace = CType(objMethod.Invoke(New Framework.MBo_EnergyInput_ProposedCase(), {objFurnace, objProposed}), DirectFurnace)
+
+        Assert.Equal(110D, objResult.Burners(0).RatedPowerPercentage, 3)
+    End Sub
+
+    <Fact>
     Public Sub ShowEquipment_BuildsTheFurnaceAndEconomizerForms()
         Dim objController As ThermalEquipmentController = Nothing
         NewFurnace(objController)
