@@ -141,6 +141,18 @@ Public Class ThermalEquipmentTests
     End Sub
 
     <Fact>
+    Public Sub FurnaceLossesTree_OpeningsAndRadiationRowsHaveTheirOwnTags()
+        Dim objController As ThermalEquipmentController = Nothing
+        Dim objFurnace As DirectFurnace = NewFurnace(objController)
+        Dim objLosses As structDirectFurnaceLossesResults = CType(BaseModel(objController).Room, ThermalEquipmentRoom).DirectFurnaceCalculateLossesResults(objFurnace)
+
+        ' Each row's tag is the id its unit is read with: openings total, radiation, cooling circuits.
+        Dim objTree As New structDirectFurnaceFluegasesLineNodes(objLosses, objLosses, objController)
+        Assert.Equal({enumDirectFurnace.TotalLossesOpenings, enumDirectFurnace.TotalRadiationLosses, enumDirectFurnace.TotalCoolingCircuitLosses},
+                     objTree.TotalLosses.Nodes.Select(Function(n) CType(CType(n, MeasureLineNode).Tag, enumDirectFurnace)).ToArray())
+    End Sub
+
+    <Fact>
     Public Sub ShowEquipment_BuildsTheFurnaceAndEconomizerForms()
         Dim objController As ThermalEquipmentController = Nothing
         NewFurnace(objController)

@@ -75,7 +75,7 @@ Namespace ThermalEquipment.Direct_Furnace
             ThUnit = Controller.GetDirectFurnaceUnits(enumDirectFurnace.TotalLossesOpenings)
             mlncLosses = New MeasureLineNode(ResourcesUtil.GetString(STR_TOTAL_LOSSES_OPENINGS), ThUnit, BaseResults.TotalLossesOpenings, ProposedResults.TotalLossesOpenings, , "Heat load")
             mlncLosses.UnitsList = Units.HeatLoad.Unit.BaseUnit.Grouping(2)
-            mlncLosses.Tag = 125
+            mlncLosses.Tag = 123
 
             ' The per-opening unit is read once and used for every row in the loop.
             ThUnit = Controller.GetDirectFurnaceUnits(enumDirectFurnace.LosseOpening)
