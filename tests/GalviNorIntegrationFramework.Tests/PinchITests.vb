@@ -291,4 +291,23 @@ Public Class PinchITests
         Assert.Equal(3.3D, saved.SpecificHeat.Value(SpecificHeat.Unit.KiloJoulePerKilogramCelsius))
     End Sub
 
+    ''' <summary>
+    ''' The details dialog of an exchanger whose hot stream runs at 2 kg/s and cold stream at 4 kg/s shows those
+    ''' flow rates in the default mass-flow unit, the unit its labels name.
+    ''' </summary>
+    <Fact>
+    Public Sub ExchangerDetailsShowTheStreamsFlowRates()
+        Dim controller As New AnalyseGlobaleController(New MainController()) With {.UnitTesting = True}
+        Dim exchanger = NewExchanger("E1", 240, "H1", P, 170, 90, "C1", P, 80, 140)
+        exchanger.HotFlowrate = 2
+        exchanger.ColdFlowrate = 4
+        controller.AddNewExchanger(exchanger)
+        Dim unit = controller.DefaultUnits.Item(enumUnitType.massFlow)
+        Using form As New frmDetails(controller, "E1")
+            form.Show()
+            Assert.Equal(Util.UtilModule.FormatNumber(New MassFlow(2, MassFlow.Unit.KiloPerSecond).Value(unit), 1, Nothing), form.Controls.Find("lblHotFlowRate", True)(0).Text)
+            Assert.Equal(Util.UtilModule.FormatNumber(New MassFlow(4, MassFlow.Unit.KiloPerSecond).Value(unit), 1, Nothing), form.Controls.Find("lblColdFlowRate", True)(0).Text)
+        End Using
+    End Sub
+
 End Class

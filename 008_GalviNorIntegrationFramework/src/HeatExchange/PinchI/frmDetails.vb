@@ -97,7 +97,7 @@ Public Class frmDetails
                     lblHotInitialTemperature.Text = Util.UtilModule.FormatNumber(objStream.InitialTemperature.Value(mobjController.DefaultUnits.Item(Units.enumUnitType.Temperature)), 1, Nothing)
                     lblHotFinalTemperature.Text = Util.UtilModule.FormatNumber(objStream.FinalTemperature.Value(mobjController.DefaultUnits.Item(Units.enumUnitType.Temperature)), 1, Nothing)
                 End If
-                lblHotFlowRate.Text = Util.UtilModule.FormatNumber(Decimal.MaxValue, 1, Nothing)
+                lblHotFlowRate.Text = Util.UtilModule.FormatNumber(objStream.FlowRate.Value(mobjController.DefaultUnits.Item(Units.enumUnitType.massFlow)), 1, Nothing)
             End If
 
             'Retrieving cold stream info
@@ -111,7 +111,7 @@ Public Class frmDetails
                     lblColdInitialTemperature.Text = Util.UtilModule.FormatNumber(objStream.InitialTemperature.Value(mobjController.DefaultUnits.Item(Units.enumUnitType.Temperature)), 1, Nothing)
                     lblColdFinalTemperature.Text = Util.UtilModule.FormatNumber(objStream.FinalTemperature.Value(mobjController.DefaultUnits.Item(Units.enumUnitType.Temperature)), 1, Nothing)
                 End If
-                lblColdFlowRate.Text = Util.UtilModule.FormatNumber(Decimal.MaxValue, 1, Nothing)
+                lblColdFlowRate.Text = Util.UtilModule.FormatNumber(objStream.FlowRate.Value(mobjController.DefaultUnits.Item(Units.enumUnitType.massFlow)), 1, Nothing)
             End If
 
             'Retrieving stream units
