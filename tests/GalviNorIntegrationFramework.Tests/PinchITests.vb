@@ -310,4 +310,23 @@ Public Class PinchITests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' A ΔTmin of 15 committed with Enter in the data form while the controller holds no selected-stream
+    ''' collection reaches the controller.
+    ''' </summary>
+    <Fact>
+    Public Sub DataFormTakesDeltaTWithoutSelectedStreams()
+        Dim controller As New AnalyseGlobaleController(New MainController()) With {.UnitTesting = True}
+        SetGlobalDeltaT(controller, 10)
+        Using form As New frmModuleGlobal(controller)
+            form.Show()
+            controller.SelectedStreams = Nothing
+            Dim txtDT = CType(form.Controls.Find("txtDT", True)(0), TextBox)
+            txtDT.Text = "15"
+            Dim onKeyPress = GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+            onKeyPress.Invoke(txtDT, {New KeyPressEventArgs(ChrW(13))})
+            Assert.Equal(15D, controller.DeltaT.Value(controller.DefaultUnits.Item(enumUnitType.DeltaTemperature)))
+        End Using
+    End Sub
+
 End Class

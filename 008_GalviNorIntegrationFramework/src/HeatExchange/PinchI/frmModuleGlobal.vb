@@ -732,7 +732,7 @@ Public Class frmModuleGlobal
 
         ' Pinch results are discarded whenever no stream is selected, before the new ΔTmin is
         ' stored.
-        If Me.mobjController.SelectedStreams.Count <= 0 Then
+        If Me.mobjController.SelectedStreams IsNot Nothing AndAlso Me.mobjController.SelectedStreams.Count <= 0 Then
             mobjController.ClearPinchResults()
         End If
 
