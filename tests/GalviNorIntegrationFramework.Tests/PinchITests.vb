@@ -329,4 +329,26 @@ Public Class PinchITests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' The CanPinch result sheet: a row whose ΔT cell is not a number fails even though its hot pinch cell
+    ''' holds the accepted literal "threshold"; parsing stops there and the row is not kept.
+    ''' </summary>
+    <Fact>
+    Public Sub ExchangerResultsStopAtABadRowWithAThresholdPinch()
+        Dim book As New TestWorkbook()
+        Dim sheet = book.AddSheet("CanPinch DLL")
+        TestWorkbook.SetRow(sheet, 1, "Name", "DT", "Hot pinch", "Cold pinch", "Min hot", "Max cold", "Hot load", "Cold load", "Hot utility", "Cold utility", "Scope")
+        TestWorkbook.SetRow(sheet, 2, "E1", "ten", "threshold", "threshold", 20, 250, 330, 230, 0, 100, 0)
+        TestWorkbook.SetRow(sheet, 3, "E2", 10, 90, 80, 20, 250, 510, 470, 20, 60, 210)
+        Dim path = IO.Path.Combine(IO.Path.GetTempPath(), "pinch1-results-" & Guid.NewGuid().ToString("N") & ".xlsx")
+        book.Save(path)
+        Try
+            Dim parser As New ExcelParser.ExchangerResultParser(path)
+            Assert.False(parser.ParseFile())
+            Assert.Empty(parser.Results)
+        Finally
+            IO.File.Delete(path)
+        End Try
+    End Sub
+
 End Class

@@ -86,12 +86,11 @@ Public Class ExchangerResultParser
             xlsRange = CType(exchangerSheet.Cells(lineNumber, COL_HOTPINCH), Excel.Range)
             strNum = xlsRange.Value.ToString
             If Decimal.TryParse(strNum, decHotPinchTemp) = False Then
-                boolRetval = False
                 ' The literal "threshold" (any case) is accepted in place of a number.
                 ' Decimal.MinValue is stored as its marker, so code reading the result must check
                 ' for it before doing arithmetic.
-                If strNum.ToLower = "threshold" Then
-                    boolRetval = True
+                If strNum.ToLower <> "threshold" Then
+                    boolRetval = False
                 End If
                 structResult.HotPinchTemperature = Decimal.MinValue
             Else
@@ -102,9 +101,8 @@ Public Class ExchangerResultParser
             xlsRange = CType(exchangerSheet.Cells(lineNumber, COL_COLDPINCH), Excel.Range)
             strNum = xlsRange.Value.ToString
             If Decimal.TryParse(strNum, decColdPinchTemp) = False Then
-                boolRetval = False
-                If strNum.ToLower = "threshold" Then
-                    boolRetval = True
+                If strNum.ToLower <> "threshold" Then
+                    boolRetval = False
                 End If
                 structResult.ColdPinchTemperature = Decimal.MinValue
             Else
@@ -147,9 +145,8 @@ Public Class ExchangerResultParser
             xlsRange = CType(exchangerSheet.Cells(lineNumber, COL_HOTUTILITY), Excel.Range)
             strNum = xlsRange.Value.ToString
             If Decimal.TryParse(strNum, decHotUtil) = False Then
-                boolRetval = False
-                If strNum.ToLower = "threshold" Then
-                    boolRetval = True
+                If strNum.ToLower <> "threshold" Then
+                    boolRetval = False
                 End If
                 structResult.MinimumHotUtility = Decimal.MinValue
             Else
@@ -159,9 +156,8 @@ Public Class ExchangerResultParser
             xlsRange = CType(exchangerSheet.Cells(lineNumber, COL_COLDUTILITY), Excel.Range)
             strNum = xlsRange.Value.ToString
             If Decimal.TryParse(strNum, decColdUtil) = False Then
-                boolRetval = False
-                If strNum.ToLower = "threshold" Then
-                    boolRetval = True
+                If strNum.ToLower <> "threshold" Then
+                    boolRetval = False
                 End If
                 structResult.MinimumColdUtility = Decimal.MinValue
             Else
@@ -172,9 +168,8 @@ Public Class ExchangerResultParser
             xlsRange = CType(exchangerSheet.Cells(lineNumber, COL_SCOPE), Excel.Range)
             strNum = xlsRange.Value.ToString
             If Decimal.TryParse(strNum, decScope) = False Then
-                boolRetval = False
-                If strNum.ToLower = "threshold" Then
-                    boolRetval = True
+                If strNum.ToLower <> "threshold" Then
+                    boolRetval = False
                 End If
                 structResult.Scope = Decimal.MinValue
             Else
