@@ -400,4 +400,19 @@ Public Class PinchIITests
         Assert.NotEqual("", h1.Item("Htc"))
     End Sub
 
+    Private Class CompositePoints
+        Inherits NetworkForm.CompositePointsCalculatorService
+        Public Function Sanitize(points As IEnumerable(Of PinchPoint)) As List(Of PinchPoint)
+            Return SanitizePinchPoints(points, HeatLoad.Unit.KiloWatt, Temperature.Unit.Celsius)
+        End Function
+    End Class
+
+    ''' <summary>
+    ''' Cleaning the composite points of a network without streams gives no points.
+    ''' </summary>
+    <Fact>
+    Public Sub CleansAnEmptyListOfPinchPoints()
+        Assert.Empty(New CompositePoints().Sanitize(New List(Of PinchPoint)()))
+    End Sub
+
 End Class

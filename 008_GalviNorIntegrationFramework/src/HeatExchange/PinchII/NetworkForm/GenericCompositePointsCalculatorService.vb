@@ -74,8 +74,8 @@ Namespace HeatExchange.PinchII.NetworkForm
                 ' the requested unit when compared.
                 _ColdPinchTemperature = New Temperature(newDllCanPinch.ColdPinchTemperature, Temperature.Unit.Celsius)
 
-                ' This check is needed because SanitizePinchPoints reads the first item of its
-                ' result, so an empty list would throw there.
+                ' With no points, the list is left empty and the hot starting point keeps its
+                ' value.
                 If _PointList.Count > 0 Then
                     'Important : On trouve le premier point , ensuite on caclul le pinch
                     _HotStartingPoint = TrouverPremierPointChaud(_PointList)

@@ -156,9 +156,9 @@ Namespace HeatExchange.PinchII.NetworkForm
                 'on change le Minimum Hot utility en rapatriant le point le plus bas de la courbe chaude est changer la temperature 
                 newList.Item(IndexToStartFromHotCurve - 1).Courbe2XHot = New HeatLoad(0, HeatLoadUnit)
                 _HotStartingPoint = DirectCast(newList.Item(IndexToStartFromHotCurve - 1).Courbe2Y.Clone, Temperature)
-            ElseIf IndexToStartFromHotCurve = 0 Then
+            ElseIf IndexToStartFromHotCurve = 0 AndAlso newList.Count > 0 Then
                 ' When the first point already has a real hot load, it is forced to 0 instead. An
-                ' empty list reaches this branch and throws on Item(0).
+                ' empty list is returned empty.
                 _HotStartingPoint = DirectCast(newList.Item(IndexToStartFromHotCurve).Courbe2Y.Clone, Temperature)
                 newList.Item(IndexToStartFromHotCurve).Courbe2XHot = New HeatLoad(0, HeatLoadUnit)
             End If
