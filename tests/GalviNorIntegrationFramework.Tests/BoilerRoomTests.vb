@@ -73,6 +73,18 @@ Public Class BoilerRoomTests
     End Function
 
     <Fact>
+    Public Sub Rename_NewNameTakenAndOldNameFreed()
+        Dim objController As BoilerRoomController = Nothing
+        NewBoilerRoom(objController)
+        Dim objRoom As Boilerroom = objController.Project.BaseBoilerroom
+
+        objRoom.Rename("B1", "B2", Framework.BaseFramework.BaseEquipmentType.BOILER)
+
+        Assert.False(objRoom.IsValidName("B2"))
+        Assert.True(objRoom.IsValidName("B1"))
+    End Sub
+
+    <Fact>
     Public Sub SteamBoiler_EfficiencyLossesFuelCostAndCo2()
         Dim objController As BoilerRoomController = Nothing
         NewBoilerRoom(objController)

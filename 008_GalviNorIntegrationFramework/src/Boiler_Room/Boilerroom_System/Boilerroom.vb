@@ -330,8 +330,9 @@ Namespace Boiler_Room.Boilerroom_System
         End Function
 
         Public Sub Rename(ByVal Name As String, ByVal NewName As String, ByVal EquipmentType As BaseEquipmentType)
-            ' All name lists are refreshed first so they match the current equipment. NewName is
-            ' not checked here; callers check it with IsValidName.
+            ' All name lists are refreshed first so they match the current equipment, and again
+            ' after the rename so they hold NewName instead of Name. NewName is not checked here;
+            ' callers check it with IsValidName.
             UpdateNames()
             Dim BaseType As BaseEquipmentType = BaseEquipmentType.NONE
 
@@ -350,6 +351,7 @@ Namespace Boiler_Room.Boilerroom_System
                 Case EquipmentType.WATERHEATER
                     marrWaterHeaters.Rename(Name, NewName)
             End Select
+            UpdateNames()
 
         End Sub
 
