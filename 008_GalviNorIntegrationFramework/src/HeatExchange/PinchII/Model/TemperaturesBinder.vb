@@ -12,7 +12,7 @@ Namespace HeatExchange.PinchII.Model
         Inherits BaseEquipment
 
         ''' <summary>
-        ''' Chooses which side InitializeProperties copies from when it applies the binding. None
+        ''' Chooses which unit InitializeProperties fills when it applies the binding. None
         ''' pushes no temperature there. The event handlers below do not check this value.
         ''' </summary>
         Public Enum BindDirection
