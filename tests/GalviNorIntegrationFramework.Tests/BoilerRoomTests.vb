@@ -595,4 +595,28 @@ Public Class BoilerRoomTests
         objForm.Dispose()
     End Sub
 
+    ''' <summary>
+    ''' The equipment report of a hot-water heater that only the proposed room holds: the base
+    ''' column shows no values, the proposed column the heater's.
+    ''' </summary>
+    <Fact>
+    Public Sub HotWaterHeater_ReportOfAHeaterInTheProposedRoomOnly()
+        Dim objController As BoilerRoomController = Nothing
+        NewBoilerRoom(objController)
+        Dim objHeater As New WaterHeater("WH1") With {.ContentType = enumWaterHeaterContentType.Water}
+        objController.Project.ProposedBoilerroom.WaterHeaters.Add(objHeater)
+        Dim objDocument As New MigraDocCore.DocumentObjectModel.Document()
+        objDocument.AddSection()
+
+        objController.BuildEquipmentReport(objDocument, "WH1")
+
+        ' The input table's fuel row (after its heading and the heating type).
+        Dim objFuelRow As MigraDocCore.DocumentObjectModel.Tables.Row = objDocument.LastSection.Elements.OfType(Of MigraDocCore.DocumentObjectModel.Tables.Table)().First().Rows(2)
+        Dim lstCells As New List(Of String)
+        For intCell As Integer = 2 To 3
+            lstCells.Add(String.Concat(CType(objFuelRow.Cells(intCell).Elements(0), MigraDocCore.DocumentObjectModel.Paragraph).Elements.OfType(Of MigraDocCore.DocumentObjectModel.Text)().Select(Function(t) t.Content)))
+        Next
+        Assert.Equal({"---", objHeater.Fuel.Name}, lstCells)
+    End Sub
+
 End Class

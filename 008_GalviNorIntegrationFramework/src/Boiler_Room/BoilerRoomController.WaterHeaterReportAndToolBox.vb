@@ -100,8 +100,8 @@ Namespace Boiler_Room
             SystemsInputLines.Add(WaterheaterInputLine)
 
 
-            BaseParam = CType(baseWaterheater.Fuel, INameID).Name
-            PropParam = CType(PropWaterheater.Fuel, INameID).Name
+            BaseParam = If(baseWaterheater Is Nothing, "---", CType(baseWaterheater.Fuel, INameID).Name)
+            PropParam = If(PropWaterheater Is Nothing, "---", CType(PropWaterheater.Fuel, INameID).Name)
 
             WaterheaterInputLine = New InputLine(ResourcesUtil.GetString(1205), "", BaseParam, PropParam)
             SystemsInputLines.Add(WaterheaterInputLine)
@@ -110,28 +110,28 @@ Namespace Boiler_Room
             ' unit is set, the measure's base unit is used, so the symbol and value always match.
             Dim unt As AMeasure.Unit = mobjUnitManager.GetUnitFor(BaseEquipmentType.WATERHEATER, 25)
             If unt Is Nothing Then unt = MassFlow.Unit.BaseUnit
-            WaterheaterInputLine = New InputLine(ResourcesUtil.GetString(1306), unt.Symbol, UtilModule.FormatNumber(baseWaterheater.Flow.Value(unt), 1), UtilModule.FormatNumber(PropWaterheater.Flow.Value(unt), 1))
+            WaterheaterInputLine = New InputLine(ResourcesUtil.GetString(1306), unt.Symbol, UtilModule.FormatNumber(If(baseWaterheater Is Nothing, Decimal.MaxValue, baseWaterheater.Flow.Value(unt)), 1), UtilModule.FormatNumber(If(PropWaterheater Is Nothing, Decimal.MaxValue, PropWaterheater.Flow.Value(unt)), 1))
             SystemsInputLines.Add(WaterheaterInputLine)
 
             unt = mobjUnitManager.GetUnitFor(BaseEquipmentType.WATERHEATER, 3)
             If unt Is Nothing Then unt = Temperature.Unit.BaseUnit
-            WaterheaterInputLine = New InputLine(ResourcesUtil.GetString(1936), unt.Symbol, UtilModule.FormatNumber(baseWaterheater.FlowTemperatureReturn.Value(unt), 0), UtilModule.FormatNumber(PropWaterheater.FlowTemperatureReturn.Value(unt), 0))
+            WaterheaterInputLine = New InputLine(ResourcesUtil.GetString(1936), unt.Symbol, UtilModule.FormatNumber(If(baseWaterheater Is Nothing, Decimal.MaxValue, baseWaterheater.FlowTemperatureReturn.Value(unt)), 0), UtilModule.FormatNumber(If(PropWaterheater Is Nothing, Decimal.MaxValue, PropWaterheater.FlowTemperatureReturn.Value(unt)), 0))
             SystemsInputLines.Add(WaterheaterInputLine)
 
             unt = mobjUnitManager.GetUnitFor(BaseEquipmentType.WATERHEATER, 4)
             If unt Is Nothing Then unt = Temperature.Unit.BaseUnit
-            WaterheaterInputLine = New InputLine(ResourcesUtil.GetString(1937), unt.Symbol, UtilModule.FormatNumber(baseWaterheater.FlowTemperatureOut.Value(unt), 0), UtilModule.FormatNumber(PropWaterheater.FlowTemperatureOut.Value(unt), 0))
+            WaterheaterInputLine = New InputLine(ResourcesUtil.GetString(1937), unt.Symbol, UtilModule.FormatNumber(If(baseWaterheater Is Nothing, Decimal.MaxValue, baseWaterheater.FlowTemperatureOut.Value(unt)), 0), UtilModule.FormatNumber(If(PropWaterheater Is Nothing, Decimal.MaxValue, PropWaterheater.FlowTemperatureOut.Value(unt)), 0))
             SystemsInputLines.Add(WaterheaterInputLine)
 
-            WaterheaterInputLine = New InputLine(ResourcesUtil.GetString(1935), "%", UtilModule.FormatNumber(baseWaterheater.ReturnPercentage, 0), UtilModule.FormatNumber(PropWaterheater.ReturnPercentage, 2))
+            WaterheaterInputLine = New InputLine(ResourcesUtil.GetString(1935), "%", UtilModule.FormatNumber(If(baseWaterheater Is Nothing, Decimal.MaxValue, baseWaterheater.ReturnPercentage), 0), UtilModule.FormatNumber(If(PropWaterheater Is Nothing, Decimal.MaxValue, PropWaterheater.ReturnPercentage), 2))
             SystemsInputLines.Add(WaterheaterInputLine)
 
             unt = mobjUnitManager.GetUnitFor(BaseEquipmentType.WATERHEATER, 24)
             If unt Is Nothing Then unt = Temperature.Unit.BaseUnit
-            WaterheaterInputLine = New InputLine(ResourcesUtil.GetString(1934), unt.Symbol, UtilModule.FormatNumber(baseWaterheater.MakeupWaterTemperature.Value(unt), 0), UtilModule.FormatNumber(PropWaterheater.MakeupWaterTemperature.Value(unt), 0))
+            WaterheaterInputLine = New InputLine(ResourcesUtil.GetString(1934), unt.Symbol, UtilModule.FormatNumber(If(baseWaterheater Is Nothing, Decimal.MaxValue, baseWaterheater.MakeupWaterTemperature.Value(unt)), 0), UtilModule.FormatNumber(If(PropWaterheater Is Nothing, Decimal.MaxValue, PropWaterheater.MakeupWaterTemperature.Value(unt)), 0))
             SystemsInputLines.Add(WaterheaterInputLine)
 
-            WaterheaterInputLine = New InputLine(ResourcesUtil.GetString(1212), "h", UtilModule.FormatNumber(baseWaterheater.OperatingHours, 0), UtilModule.FormatNumber(PropWaterheater.OperatingHours, 0))
+            WaterheaterInputLine = New InputLine(ResourcesUtil.GetString(1212), "h", UtilModule.FormatNumber(If(baseWaterheater Is Nothing, Decimal.MaxValue, baseWaterheater.OperatingHours), 0), UtilModule.FormatNumber(If(PropWaterheater Is Nothing, Decimal.MaxValue, PropWaterheater.OperatingHours), 0))
             SystemsInputLines.Add(WaterheaterInputLine)
 
 
@@ -150,7 +150,7 @@ Namespace Boiler_Room
             ' If no humidity or temperature unit is configured, this row falls back to Celsius
             ' rather than to the base unit used by the other temperature rows.
             If unt Is Nothing Then unt = Temperature.Unit.Celsius
-            WaterheaterInputLine = New InputLine(ResourcesUtil.GetString(1214), unt.Symbol, UtilModule.FormatNumber(baseWaterheater.CombustionairTemperature.Value(unt), 0), UtilModule.FormatNumber(PropWaterheater.CombustionairTemperature.Value(unt), 0))
+            WaterheaterInputLine = New InputLine(ResourcesUtil.GetString(1214), unt.Symbol, UtilModule.FormatNumber(If(baseWaterheater Is Nothing, Decimal.MaxValue, baseWaterheater.CombustionairTemperature.Value(unt)), 0), UtilModule.FormatNumber(If(PropWaterheater Is Nothing, Decimal.MaxValue, PropWaterheater.CombustionairTemperature.Value(unt)), 0))
             SystemsInputLines.Add(WaterheaterInputLine)
 
             ' combustion air humidity
@@ -158,56 +158,57 @@ Namespace Boiler_Room
             If unt Is Nothing Then unt = AirSteam.Units.Humidity.Unit.BaseUnit
             ' The decimal places come from the unit itself. For example, a precision bonus of 3
             ' gives 2 decimals.
-            WaterheaterInputLine = New InputLine(ResourcesUtil.GetString(1215), unt.Symbol, UtilModule.FormatNumber(baseWaterheater.CombustionAirHumidity.Value(unt), unt.DecimalPrecisionBonus - 1), UtilModule.FormatNumber(PropWaterheater.CombustionAirHumidity.Value(unt), unt.DecimalPrecisionBonus - 1))
+            WaterheaterInputLine = New InputLine(ResourcesUtil.GetString(1215), unt.Symbol, UtilModule.FormatNumber(If(baseWaterheater Is Nothing, Decimal.MaxValue, baseWaterheater.CombustionAirHumidity.Value(unt)), unt.DecimalPrecisionBonus - 1), UtilModule.FormatNumber(If(PropWaterheater Is Nothing, Decimal.MaxValue, PropWaterheater.CombustionAirHumidity.Value(unt)), unt.DecimalPrecisionBonus - 1))
             SystemsInputLines.Add(WaterheaterInputLine)
 
-            ' Both columns follow the base heater's excess-air method, including the row label.
-            ' Method 0 reports excess air directly; any other method reports the flue-gas O2
-            ' percentage for both heaters.
-            If baseWaterheater.Combustion.ExcessAirCalculation = CType(0, ExcessAirCalculation) Then
-                WaterheaterInputLine = New InputLine(ExcessAirCalculationToString(CType(0, ExcessAirCalculation)), "%", UtilModule.FormatNumber(baseWaterheater.Combustion.ExcessAir, 2), UtilModule.FormatNumber(PropWaterheater.Combustion.ExcessAir, 2))
+            ' Both columns follow the base heater's excess-air method, including the row label (the
+            ' proposed heater's when there is no base heater). Method 0 reports excess air directly;
+            ' any other method reports the flue-gas O2 percentage for both heaters.
+            If If(baseWaterheater, PropWaterheater).Combustion.ExcessAirCalculation = CType(0, ExcessAirCalculation) Then
+                WaterheaterInputLine = New InputLine(ExcessAirCalculationToString(CType(0, ExcessAirCalculation)), "%", UtilModule.FormatNumber(If(baseWaterheater Is Nothing, Decimal.MaxValue, baseWaterheater.Combustion.ExcessAir), 2), UtilModule.FormatNumber(If(PropWaterheater Is Nothing, Decimal.MaxValue, PropWaterheater.Combustion.ExcessAir), 2))
             Else
-                WaterheaterInputLine = New InputLine(ExcessAirCalculationToString(baseWaterheater.Combustion.ExcessAirCalculation), "%", UtilModule.FormatNumber(baseWaterheater.Combustion.FlueGasO2Percentage, 2), UtilModule.FormatNumber(PropWaterheater.Combustion.FlueGasO2Percentage, 2))
+                WaterheaterInputLine = New InputLine(ExcessAirCalculationToString(If(baseWaterheater, PropWaterheater).Combustion.ExcessAirCalculation), "%", UtilModule.FormatNumber(If(baseWaterheater Is Nothing, Decimal.MaxValue, baseWaterheater.Combustion.FlueGasO2Percentage), 2), UtilModule.FormatNumber(If(PropWaterheater Is Nothing, Decimal.MaxValue, PropWaterheater.Combustion.FlueGasO2Percentage), 2))
             End If
 
             SystemsInputLines.Add(WaterheaterInputLine)
 
             unt = mobjUnitManager.GetUnitFor(BaseEquipmentType.WATERHEATER, 10)
             If unt Is Nothing Then unt = Temperature.Unit.BaseUnit
-            WaterheaterInputLine = New InputLine(ResourcesUtil.GetString(STR_FLUE_GAS_TEMP), unt.Symbol, UtilModule.FormatNumber(baseWaterheater.FlueGasFinalTemperature.Value(unt), 0), UtilModule.FormatNumber(PropWaterheater.FlueGasFinalTemperature.Value(unt), 0))
+            WaterheaterInputLine = New InputLine(ResourcesUtil.GetString(STR_FLUE_GAS_TEMP), unt.Symbol, UtilModule.FormatNumber(If(baseWaterheater Is Nothing, Decimal.MaxValue, baseWaterheater.FlueGasFinalTemperature.Value(unt)), 0), UtilModule.FormatNumber(If(PropWaterheater Is Nothing, Decimal.MaxValue, PropWaterheater.FlueGasFinalTemperature.Value(unt)), 0))
             SystemsInputLines.Add(WaterheaterInputLine)
 
             '========================================================
             ' Waterheater optional radiation informations
             '========================================================
-            If baseWaterheater.IsUsingOptionalRadiationInformation Then
+            If If(baseWaterheater, PropWaterheater).IsUsingOptionalRadiationInformation Then
                 'Create Table for Combustion operation
                 Document = ReportUtil.BuildTable_Input(Document, SystemsInputLines)
 
                 ' The combustion rows are written out here before the list is replaced. Without
                 ' this call they would be lost, because only the radiation rows reach the final
-                ' table below. When the base heater does not use radiation data, the combustion
-                ' rows stay in the list and that final table renders them instead.
+                ' table below. When the base heater (or, with no base heater, the proposed one) does
+                ' not use radiation data, the combustion rows stay in the list and that final table
+                ' renders them instead.
                 SystemsInputLines = New List(Of InputLine)
                 currentParagraph = Document.LastSection.AddParagraph(ResourcesUtil.GetString(1951), "Equipment sub section")
                 currentParagraph.AddLineBreak()
 
                 unt = mobjUnitManager.GetUnitFor(BaseEquipmentType.WATERHEATER, 11)
                 If unt Is Nothing Then unt = Surface.Unit.Baseunit
-                WaterheaterInputLine = New InputLine(ResourcesUtil.GetString(1948), unt.Symbol, UtilModule.FormatNumber(baseWaterheater.RadiationSurface.Value(unt), 1), UtilModule.FormatNumber(PropWaterheater.RadiationSurface.Value(unt), 1))
+                WaterheaterInputLine = New InputLine(ResourcesUtil.GetString(1948), unt.Symbol, UtilModule.FormatNumber(If(baseWaterheater Is Nothing, Decimal.MaxValue, baseWaterheater.RadiationSurface.Value(unt)), 1), UtilModule.FormatNumber(If(PropWaterheater Is Nothing, Decimal.MaxValue, PropWaterheater.RadiationSurface.Value(unt)), 1))
                 SystemsInputLines.Add(WaterheaterInputLine)
 
                 unt = mobjUnitManager.GetUnitFor(BaseEquipmentType.WATERHEATER, 12)
                 If unt Is Nothing Then unt = Temperature.Unit.BaseUnit
-                WaterheaterInputLine = New InputLine(ResourcesUtil.GetString(1949), unt.Symbol, UtilModule.FormatNumber(baseWaterheater.RadiationTemperature.Value(unt), 0), UtilModule.FormatNumber(PropWaterheater.RadiationTemperature.Value(unt), 0))
+                WaterheaterInputLine = New InputLine(ResourcesUtil.GetString(1949), unt.Symbol, UtilModule.FormatNumber(If(baseWaterheater Is Nothing, Decimal.MaxValue, baseWaterheater.RadiationTemperature.Value(unt)), 0), UtilModule.FormatNumber(If(PropWaterheater Is Nothing, Decimal.MaxValue, PropWaterheater.RadiationTemperature.Value(unt)), 0))
                 SystemsInputLines.Add(WaterheaterInputLine)
 
                 unt = mobjUnitManager.GetUnitFor(BaseEquipmentType.WATERHEATER, 26)
                 If unt Is Nothing Then unt = Temperature.Unit.BaseUnit
-                WaterheaterInputLine = New InputLine(ResourcesUtil.GetString(1958), unt.Symbol, UtilModule.FormatNumber(baseWaterheater.AmbiantTemperature.Value(unt), 0), UtilModule.FormatNumber(PropWaterheater.AmbiantTemperature.Value(unt), 0))
+                WaterheaterInputLine = New InputLine(ResourcesUtil.GetString(1958), unt.Symbol, UtilModule.FormatNumber(If(baseWaterheater Is Nothing, Decimal.MaxValue, baseWaterheater.AmbiantTemperature.Value(unt)), 0), UtilModule.FormatNumber(If(PropWaterheater Is Nothing, Decimal.MaxValue, PropWaterheater.AmbiantTemperature.Value(unt)), 0))
                 SystemsInputLines.Add(WaterheaterInputLine)
 
-                WaterheaterInputLine = New InputLine(ResourcesUtil.GetString(1950), "", UtilModule.FormatNumber(baseWaterheater.EmissivityFactor, 2), UtilModule.FormatNumber(PropWaterheater.EmissivityFactor, 2))
+                WaterheaterInputLine = New InputLine(ResourcesUtil.GetString(1950), "", UtilModule.FormatNumber(If(baseWaterheater Is Nothing, Decimal.MaxValue, baseWaterheater.EmissivityFactor), 2), UtilModule.FormatNumber(If(PropWaterheater Is Nothing, Decimal.MaxValue, PropWaterheater.EmissivityFactor), 2))
                 SystemsInputLines.Add(WaterheaterInputLine)
 
             End If
