@@ -619,4 +619,25 @@ Public Class BoilerRoomTests
         Assert.Equal({"---", objHeater.Fuel.Name}, lstCells)
     End Sub
 
+    ''' <summary>
+    ''' The boiler form's hash of the base feed water (FW1, in both rooms) follows the base room's
+    ''' make-up water, not the proposed room's.
+    ''' </summary>
+    <Fact>
+    Public Sub SteamBoiler_BaseFeedwaterHashFollowsTheBaseMakeUp()
+        Dim objController As BoilerRoomController = Nothing
+        NewBoilerRoom(objController)
+        Using AnswerName("FW1")
+            objController.AddNewFeedWater()
+        End Using
+        Dim objForm As frmBoiler = CType(LoadForm(objController, "B1"), frmBoiler)
+        Dim objFeedwater As Framework.HeatExchange.Stream.BoilerStreams.FeedwaterStream = objController.HeatRecoveryTunnel.GetFeedwaterStream("FW1", False)
+        Dim intHash As Integer = objForm.CalculateFeedwaterStreamHashCode(objFeedwater, False)
+
+        objController.HeatRecoveryTunnel.GetMakeUpStream(True, "", "FW1").InitialTemperature = New Temperature(20D, Temperature.Unit.Celsius)
+        Assert.Equal(intHash, objForm.CalculateFeedwaterStreamHashCode(objFeedwater, False))
+        objController.HeatRecoveryTunnel.GetMakeUpStream(False, "", "FW1").InitialTemperature = New Temperature(20D, Temperature.Unit.Celsius)
+        Assert.NotEqual(intHash, objForm.CalculateFeedwaterStreamHashCode(objFeedwater, False))
+    End Sub
+
 End Class

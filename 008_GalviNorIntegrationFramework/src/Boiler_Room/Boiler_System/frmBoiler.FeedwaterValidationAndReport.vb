@@ -281,7 +281,7 @@ Partial Public Class frmBoiler
                 ' The feedwater is compared with the form's own hash code and not with
                 ' GetHashCode. That hash covers the name, the makeup share and the temperatures of
                 ' the linked streams.
-                If Not mintProposedFeedwaterHashCode.Equals(Me.CalculateFeedwaterStreamHashCode(mobjProposedFeedwater)) Then
+                If Not mintProposedFeedwaterHashCode.Equals(Me.CalculateFeedwaterStreamHashCode(mobjProposedFeedwater, True)) Then
                     Return False
                 End If
             End If
@@ -333,7 +333,7 @@ Partial Public Class frmBoiler
                     Return False
                 End If
 
-                If Not mintBaseFeedwaterHashCode.Equals(Me.CalculateFeedwaterStreamHashCode(mobjBaseFeedwater)) Then
+                If Not mintBaseFeedwaterHashCode.Equals(Me.CalculateFeedwaterStreamHashCode(mobjBaseFeedwater, False)) Then
                     Return False
                 End If
             End If
@@ -358,22 +358,23 @@ Partial Public Class frmBoiler
     ''' Calculates the hash code value of the feedwater stream that is linked to a boiler or deaerator.
     ''' </summary>
     ''' <param name="Feedwater">Feedwater stream that is feeding the unit</param>
+    ''' <param name="IsProposed">The scenario of the feedwater, whose makeup and condensate streams are read</param>
     ''' <returns>A hash code value of the feedwater object.</returns>
     ''' <remarks>
     '''  If any property of the FeedWater (other than the FeedWater name, and its makeup) is changed, then at the time of the update of tunnle information, the event of the stream being updated by the tunnel will take carre of reinitializing the coomputational module. This means that re calculating the hash code when the feedwater is uopated will return the same hash code as the form.
     '''  The value of the makeups are not important. what they make up will be as important.
     ''' </remarks>
-    Public Function CalculateFeedwaterStreamHashCode(ByVal Feedwater As FeedwaterStream) As Integer
+    Public Function CalculateFeedwaterStreamHashCode(ByVal Feedwater As FeedwaterStream, ByVal IsProposed As Boolean) As Integer
         ' The linked streams are looked up by name through the tunnel, so the hash reflects the
         ' stream values held there.
         Dim objMakeupWater As MakeUpStream = Nothing
         If Not UtilModule.IsNullOrEmptyString(Feedwater.MakeUpName) Then
-            objMakeupWater = mobjController.HeatRecoveryTunnel.GetMakeUpStream(True, Feedwater.MakeUpName, Feedwater.Name)
+            objMakeupWater = mobjController.HeatRecoveryTunnel.GetMakeUpStream(IsProposed, Feedwater.MakeUpName, Feedwater.Name)
         End If
 
         Dim objCondensateReturn As CondensateReturnStream = Nothing
         If Not UtilModule.IsNullOrEmptyString(Feedwater.CondensateReturnName) Then
-            objCondensateReturn = mobjController.HeatRecoveryTunnel.GetCondensateReturnStream(True, Feedwater.CondensateReturnName, Feedwater.Name)
+            objCondensateReturn = mobjController.HeatRecoveryTunnel.GetCondensateReturnStream(IsProposed, Feedwater.CondensateReturnName, Feedwater.Name)
         End If
 
         ' The hash starts from the feedwater name, so renaming the feedwater changes the hash

@@ -281,7 +281,7 @@ Partial Public Class frmBoiler
                     mintBaseDeaeratorHashCode = -1
                 End If
                 If mobjBaseFeedwater IsNot Nothing Then
-                    mintBaseFeedwaterHashCode = CalculateFeedwaterStreamHashCode(mobjBaseFeedwater)
+                    mintBaseFeedwaterHashCode = CalculateFeedwaterStreamHashCode(mobjBaseFeedwater, False)
                 Else
                     mintBaseFeedwaterHashCode = -1
                 End If
@@ -438,7 +438,7 @@ Partial Public Class frmBoiler
                     mintProposedDeaeratorHashCode = -1
                 End If
                 If mobjProposedFeedwater IsNot Nothing Then
-                    mintProposedFeedwaterHashCode = CalculateFeedwaterStreamHashCode(mobjProposedFeedwater)
+                    mintProposedFeedwaterHashCode = CalculateFeedwaterStreamHashCode(mobjProposedFeedwater, True)
                 Else
                     mintProposedFeedwaterHashCode = -1
                 End If
