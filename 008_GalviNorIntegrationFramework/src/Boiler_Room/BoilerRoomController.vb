@@ -178,11 +178,11 @@ Namespace Boiler_Room
             mobjDockingManager = _MainController.DockingManager
 
             ' The unit manager made by Me.New is detached from the main controller before the
-            ' saved unit manager takes its place.
+            ' saved unit manager takes its place; without saved data it stays.
             If mobjUnitManager IsNot Nothing Then
                 mobjUnitManager.MainController = Nothing
             End If
-            mobjUnitManager = BoilerControllerData.UnitManager
+            If BoilerControllerData IsNot Nothing Then mobjUnitManager = BoilerControllerData.UnitManager
             CType(mobjUnitManager, BoilerUnitManager).IsInitialized = True
             If Project Is Nothing Then
                 UnitUtil.InitializeDefaultUnits()
@@ -191,7 +191,7 @@ Namespace Boiler_Room
 
 
             ' The expanded tree nodes come straight from the saved data.
-            marrExpandedTreeNodes = BoilerControllerData.ExpandedTreeNodes
+            If BoilerControllerData IsNot Nothing Then marrExpandedTreeNodes = BoilerControllerData.ExpandedTreeNodes
 
             ' Each restored room is pointed back at this controller. A hash snapshot of each room
             ' is stored here; both snapshots stay 0 when the matching room is absent.
