@@ -332,4 +332,14 @@ Public Class ThermalEquipmentTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Two stages alike but for the stage they feed, or for the stream's highest temperature, are not equal: their hash
+    ''' codes differ, so a set holding one must not find the other.
+    ''' </summary>
+    <Fact>
+    Public Sub FurnaceEconomizer_OtherNextStageOrMaxTemperature_NotEqual()
+        Assert.False(New FurnaceEconomizer("E1") With {.NextEconomizer = "E2"}.Equals(New FurnaceEconomizer("E1")))
+        Assert.False(New FurnaceEconomizer("E1") With {.StreamMaxTemperature = New Temperature(90D, Temperature.Unit.Celsius)}.Equals(New FurnaceEconomizer("E1")))
+    End Sub
+
 End Class

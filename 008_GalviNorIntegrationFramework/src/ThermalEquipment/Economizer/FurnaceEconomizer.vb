@@ -260,6 +260,8 @@ Namespace ThermalEquipment.Economizer
 
             If Not Me.menumEconomizerType.Equals(manager.EconomizerType) Then Return False
             If Not Me.mstrStreamName.Equals(manager.StreamName) Then Return False
+            If Not Me.mstrNextEconomizer.Equals(manager.NextEconomizer) Then Return False
+            If Not mdecStreamMaxTemperature.Equals(manager.StreamMaxTemperature) Then Return False
 
 
             If Not mdecCp.Equals(manager.Cp) Then Return False
