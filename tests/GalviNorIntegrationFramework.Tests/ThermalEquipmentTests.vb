@@ -342,4 +342,26 @@ Public Class ThermalEquipmentTests
         Assert.False(New FurnaceEconomizer("E1") With {.StreamMaxTemperature = New Temperature(90D, Temperature.Unit.Celsius)}.Equals(New FurnaceEconomizer("E1")))
     End Sub
 
+    ''' <summary>
+    ''' The furnace report's gas injection table for a furnace that injects air: the humidity row carries the
+    ''' humidity label, as the furnace form shows it, not the temperature row's.
+    ''' </summary>
+    <Fact>
+    Public Sub GasInjectionReport_AirHumidityRowHasItsOwnLabel()
+        Dim objController As ThermalEquipmentController = Nothing
+        Dim objFurnace As DirectFurnace = NewFurnace(objController)
+        objFurnace.IsInjectingAir = True
+        Dim objDocument As New MigraDocCore.DocumentObjectModel.Document()
+        objDocument.AddSection()
+
+        Dim objMethod As Reflection.MethodInfo = GetType(ThermalEquipmentController).GetMethod("GenerateGasInjectionReport", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+        Dim objArguments As Object() = {objDocument, objFurnace, Nothing, objController.UnitManager}
+        objMethod.Invoke(Nothing, objArguments)
+
+        Dim objTable As MigraDocCore.DocumentObjectModel.Tables.Table = CType(objDocument.LastSection.Elements.LastObject, MigraDocCore.DocumentObjectModel.Tables.Table)
+        ' Header, air injection heading, temperature, humidity, flow rate.
+        Dim objLabel As MigraDocCore.DocumentObjectModel.Paragraph = CType(objTable.Rows(3).Cells(0).Elements.LastObject, MigraDocCore.DocumentObjectModel.Paragraph)
+        Assert.Equal(ResourcesUtil.GetString(11030), CType(objLabel.Elements.LastObject, MigraDocCore.DocumentObjectModel.Text).Content)
+    End Sub
+
 End Class

@@ -75,7 +75,7 @@ Namespace ThermalEquipment
 
                     'Air Inject Absolute Humidity
                     Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, 19)
-                    InputLine = New BaseFramework.Reporting.InputLine(LanguageResources.ResourcesUtil.GetString(10095), Unit.Symbol, FormatNumber(Base.AirInjectionAbsoluteHumidity.Value(Unit), 0), "")
+                    InputLine = New BaseFramework.Reporting.InputLine(LanguageResources.ResourcesUtil.GetString(11030), Unit.Symbol, FormatNumber(Base.AirInjectionAbsoluteHumidity.Value(Unit), 0), "")
                     ListOfInputLines.Add(InputLine)
 
                     'Air Injection Flowrate
@@ -127,7 +127,7 @@ Namespace ThermalEquipment
 
                     'Air Inject Absolute Humidity
                     Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, 19)
-                    InputLine = New BaseFramework.Reporting.InputLine(LanguageResources.ResourcesUtil.GetString(10095), Unit.Symbol, "", FormatNumber(Proposed.AirInjectionAbsoluteHumidity.Value(Unit), 0))
+                    InputLine = New BaseFramework.Reporting.InputLine(LanguageResources.ResourcesUtil.GetString(11030), Unit.Symbol, "", FormatNumber(Proposed.AirInjectionAbsoluteHumidity.Value(Unit), 0))
                     ListOfInputLines.Add(InputLine)
 
                     'Air Injection Flowrate
@@ -179,7 +179,7 @@ Namespace ThermalEquipment
 
                     'Air Inject Absolute Humidity
                     Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, 19)
-                    InputLine = New BaseFramework.Reporting.InputLine(LanguageResources.ResourcesUtil.GetString(10095), Unit.Symbol, FormatNumber(Base.AirInjectionAbsoluteHumidity.Value(Unit), 0), "")
+                    InputLine = New BaseFramework.Reporting.InputLine(LanguageResources.ResourcesUtil.GetString(11030), Unit.Symbol, FormatNumber(Base.AirInjectionAbsoluteHumidity.Value(Unit), 0), "")
                     ListOfInputLines.Add(InputLine)
 
                     'Air Injection Flowrate
@@ -199,7 +199,7 @@ Namespace ThermalEquipment
 
                     'Air Inject Absolute Humidity
                     Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, 19)
-                    InputLine = New BaseFramework.Reporting.InputLine(LanguageResources.ResourcesUtil.GetString(10095), Unit.Symbol, "", FormatNumber(Proposed.AirInjectionAbsoluteHumidity.Value(Unit), 0))
+                    InputLine = New BaseFramework.Reporting.InputLine(LanguageResources.ResourcesUtil.GetString(11030), Unit.Symbol, "", FormatNumber(Proposed.AirInjectionAbsoluteHumidity.Value(Unit), 0))
                     ListOfInputLines.Add(InputLine)
 
                     'Air Injection Flowrate
@@ -221,7 +221,7 @@ Namespace ThermalEquipment
 
                     'Air Inject Absolute Humidity
                     Unit = UnitManager.GetUnitFor(BaseFramework.BaseEquipmentType.DIRECTFURNANCE, 19)
-                    InputLine = New BaseFramework.Reporting.InputLine(LanguageResources.ResourcesUtil.GetString(10095), Unit.Symbol, FormatNumber(Base.AirInjectionAbsoluteHumidity.Value(Unit), 0), FormatNumber(Proposed.AirInjectionAbsoluteHumidity.Value(Unit), 0))
+                    InputLine = New BaseFramework.Reporting.InputLine(LanguageResources.ResourcesUtil.GetString(11030), Unit.Symbol, FormatNumber(Base.AirInjectionAbsoluteHumidity.Value(Unit), 0), FormatNumber(Proposed.AirInjectionAbsoluteHumidity.Value(Unit), 0))
                     ListOfInputLines.Add(InputLine)
 
                     'Air Injection Flowrate
