@@ -322,4 +322,17 @@ Public Class CompressionTests
         Return lstBoxes
     End Function
 
+    <Fact>
+    Public Sub CentralizedAftercoolerLMTD_TakesItsCoolingInletTemperature()
+        Dim objController As CompressionController = Nothing
+        NewCompressedAir(objController)
+        Dim objRoom As CompressionRoom = CType(objController.ModelBase.Room, CompressionRoom)
+        ' Air from 80 to 32 degC, cooling water (no cooling system: its own 20 degC inlet) up to 45 degC.
+        Dim objAftercooler As New CentralizedAftercooler("CA1") With {
+            .CentralizedAftercoolerResults = New CentralizedAftercoolerResults With {.TinCentralizedAftercooler = New Temperature(80D, Temperature.Unit.Celsius)}}
+
+        Dim decExpected As Decimal = CDec((35D - 12D) / Math.Log(35D / 12D))
+        Assert.Equal(decExpected, objRoom.CalculateLMTD(objAftercooler).Value(DeltaTemperature.Unit.Celsius), 3)
+    End Sub
+
 End Class

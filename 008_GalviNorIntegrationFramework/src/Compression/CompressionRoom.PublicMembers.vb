@@ -91,9 +91,9 @@ Namespace Compression
             End If
 
             Dim pobjTemp As ProcessStream = Nothing
-            ' The cooling inlet passed to the LMTD is always 0 in this overload. Nothing in this
-            ' method reads a water inlet from the cooler.
-            Dim pdblWaterTin As Decimal = 0
+            ' The cooling inlet is the water or air temperature of the aftercooler's cooling
+            ' system, or its own initial temperature when it has none.
+            Dim pdblWaterTin As Decimal = CoolingTemperature(CentralizedAftercooler)
 
             'For Aftercooler LMTD just replace the delta with inlet and outlet temperature of streams
             Return New DeltaTemperature(CalculateLMTD(CentralizedAftercooler.TinCentralizedAftercooler.Value(Units.Temperature.Unit.Celsius), CentralizedAftercooler.CompressedAirTempAfterCA,
