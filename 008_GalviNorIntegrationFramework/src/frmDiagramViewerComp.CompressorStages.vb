@@ -108,18 +108,18 @@ Partial Public Class frmDiagramViewerComp
                         If mobjBaseEquip.CompressorResults.CompressorStage(stage) IsNot Nothing Then
                             compressorStageList.Add(mobjBaseEquip.CompressorResults.CompressorStage(stage))
                             compressorCleList.Add(stage)
-                        End If
 
-                        ' A cooler entry is listed for every key found, but the stage and key
-                        ' lists only take keys whose stage is not Nothing. The selected combo
-                        ' index is then used as an index into compressorCleList, so both must line
-                        ' up entry for entry.
-                        If stage = -2 Then
-                            cboCoolerStage.Items.Add("OilCooler")
-                        ElseIf stage = -1 Then
-                            cboCoolerStage.Items.Add("AfterCooler")
-                        Else
-                            cboCoolerStage.Items.Add("InterCooler" & stage)
+                            ' A cooler entry is listed only for a key whose stage is not Nothing,
+                            ' as the stage and key lists are. The selected combo index is then used
+                            ' as an index into compressorCleList, so both must line up entry for
+                            ' entry.
+                            If stage = -2 Then
+                                cboCoolerStage.Items.Add("OilCooler")
+                            ElseIf stage = -1 Then
+                                cboCoolerStage.Items.Add("AfterCooler")
+                            Else
+                                cboCoolerStage.Items.Add("InterCooler" & stage)
+                            End If
                         End If
 
 
@@ -216,13 +216,13 @@ Partial Public Class frmDiagramViewerComp
                         If mobjProposedEquip.CompressorResults.CompressorStage(stage) IsNot Nothing Then
                             compressorStageList.Add(mobjProposedEquip.CompressorResults.CompressorStage(stage))
                             compressorCleList.Add(stage)
-                        End If
-                        If stage = -2 Then
-                            cboCoolerStage.Items.Add("OilCooler")
-                        ElseIf stage = -1 Then
-                            cboCoolerStage.Items.Add("AfterCooler")
-                        Else
-                            cboCoolerStage.Items.Add("InterCooler" & stage)
+                            If stage = -2 Then
+                                cboCoolerStage.Items.Add("OilCooler")
+                            ElseIf stage = -1 Then
+                                cboCoolerStage.Items.Add("AfterCooler")
+                            Else
+                                cboCoolerStage.Items.Add("InterCooler" & stage)
+                            End If
                         End If
 
 
