@@ -179,4 +179,17 @@ Public Class HeatExchangeTests
         Assert.NotNull(objMain.ProcessStreamController.GetStream("S1", True))
     End Sub
 
+    ''' <summary>
+    ''' A feed water stream held without its make-up and condensate-return streams takes its new name.
+    ''' </summary>
+    <Fact>
+    Public Sub FeedwaterRename_WithoutItsMakeUpAndCondensateReturn()
+        Dim objController As HeatRecoveryController = New MainController().HeatRecoveryController
+        objController.UpdateEquipment(New Framework.HeatExchange.Stream.BoilerStreams.FeedwaterStream("FW1"), False)
+
+        objController.Rename("FW1", "FW2")
+
+        Assert.NotNull(objController.GetEquipment("FW2", False))
+    End Sub
+
 End Class

@@ -471,8 +471,8 @@ Namespace HeatExchange.HeatRecovery
 
                 RaiseEvent StreamRenamed(oldName, newName, mboolIsProposed)
 
-                Me.RenameEquipment(makeupToedit.Name, MakeUpStream.GenerateMakeUpName(newName))
-                Me.RenameEquipment(condensateReturnToEdit.Name, CondensateReturnStream.GenerateCondensateReturnName(newName))
+                If makeupToedit IsNot Nothing Then Me.RenameEquipment(makeupToedit.Name, MakeUpStream.GenerateMakeUpName(newName))
+                If condensateReturnToEdit IsNot Nothing Then Me.RenameEquipment(condensateReturnToEdit.Name, CondensateReturnStream.GenerateCondensateReturnName(newName))
             Else
                 stream.Name = newName
                 RaiseEvent StreamRenamed(oldName, newName, mboolIsProposed)
