@@ -192,4 +192,27 @@ Public Class HeatExchangeTests
         Assert.NotNull(objController.GetEquipment("FW2", False))
     End Sub
 
+    ''' <summary>
+    ''' A heat-recovery stream burning fuel oil no. 2, written by its own writer and read back.
+    ''' </summary>
+    <Fact>
+    Public Sub HeatRecoveryStreamOwnXml_ReadsBackItsFuel()
+        Dim objText As New System.Text.StringBuilder()
+        Using objWriter = System.Xml.XmlWriter.Create(objText)
+            objWriter.WriteStartElement("Streams")
+            Dim objSaved As New HeatRecoveryStream("HR1") With {.FuelType = GalviNor.Combustion.Fuel.Fuels.Oil2, .UtilityEfficiency = 75D}
+            objSaved.WriteXml(objWriter)
+            objWriter.WriteEndElement()
+        End Using
+        Dim objStream As New HeatRecoveryStream()
+
+        Using objReader = System.Xml.XmlReader.Create(New System.IO.StringReader(objText.ToString()))
+            objReader.MoveToContent()
+            objStream.ReadXml(objReader)
+        End Using
+
+        Assert.Equal(GalviNor.Combustion.Fuel.Fuels.Oil2.Name, objStream.FuelType.Name)
+        Assert.Equal(75D, objStream.UtilityEfficiency)
+    End Sub
+
 End Class

@@ -731,8 +731,8 @@ Namespace HeatExchange.Stream
               Case STR_FUELTYPE
                 If Not reader.IsEmptyElement Then
                   reader.Read()
-                  Dim fuelSerializer As New XmlSerializer(GetType(AFuel))
-                  _FuelType = fuelSerializer.Deserialize(reader)
+                  ' WriteXml stores the fuel by its name.
+                  If reader.HasValue Then _FuelType = Fuels.SearchFuel(reader.Value)
                   reader.Read()
                 End If
                 doRead = True
