@@ -215,4 +215,16 @@ Public Class HeatExchangeTests
         Assert.Equal(75D, objStream.UtilityEfficiency)
     End Sub
 
+    ''' <summary>
+    ''' The liquid list's fuel oil has the specific heat of the substance inventory's fuel oil.
+    ''' </summary>
+    <Fact>
+    Public Sub LiquidFluidList_FuelOilSpecificHeat()
+        Dim objFuelOil As Framework.HeatExchange.Stream.Substance.ASubstance = Framework.HeatExchange.Stream.Substance.SubstancesInventory.GetInventory().GetLiquidSubstance(Framework.HeatExchange.Stream.Substance.LiquidSubstance.enumLiquidSubstance.Fuel_oil)
+
+        Dim objListed As PhysicalProperty = ModuleStream.LiquidFluidList()(10)
+
+        Assert.Equal(objFuelOil.Cp.Value(SpecificHeat.Unit.KiloJoulePerKilogramCelsius), objListed.PropertyCoefficient.Value(SpecificHeat.Unit.KiloJoulePerKilogramCelsius))
+    End Sub
+
 End Class

@@ -306,7 +306,7 @@ Namespace HeatExchange.Stream
                  New PhysicalProperty(ResourcesUtil.GetString(STR_BENZOL), 1.75D),
                  New PhysicalProperty(ResourcesUtil.GetString(STR_CALCIUM_CHLORIDE), 3.05D),
                  New PhysicalProperty(ResourcesUtil.GetString(STR_ETHYLENE_GLYCOL), 2.21D),
-                 New PhysicalProperty(ResourcesUtil.GetString(STR_FUEL_OIL), 463.74D),
+                 New PhysicalProperty(ResourcesUtil.GetString(STR_FUEL_OIL), 1.67D),
                  New PhysicalProperty(ResourcesUtil.GetString(STR_GASOLINE), 2.21D),
                  New PhysicalProperty(ResourcesUtil.GetString(STR_GLYCERINE), 2.42D),
                  New PhysicalProperty(ResourcesUtil.GetString(STR_LIME_JUICE), 3.89D),
