@@ -415,4 +415,42 @@ Public Class PinchIITests
         Assert.Empty(New CompositePoints().Sanitize(New List(Of PinchPoint)()))
     End Sub
 
+    ''' <summary>
+    ''' The creator of the retrofit page for a two-stream design network with a heater and a cooler.
+    ''' </summary>
+    Private Shared Function CreateRetrofitCreator() As NetworkCreator
+        Dim network = CreateOriginalNetwork("Design")
+        Dim h1 = NewStream("H1", 170, 60, 3), c1 = NewStream("C1", 20, 135, 2)
+        network.AddOrUpdateNetworkItem(h1)
+        network.AddOrUpdateNetworkItem(c1)
+        AddUtilityExchanger(network, New Heater() With {.Name = "Heater"}, c1, NewUtility("Steam", StreamType.enumStreamType.HotUtility, 200, 199.9D))
+        AddUtilityExchanger(network, New Cooler() With {.Name = "Cooler"}, h1, NewUtility("Water", StreamType.enumStreamType.ColdUtility, 15, 15.1D))
+        Dim networks As New Networks()
+        networks.Add(network)
+        Dim creator As New NetworkCreator(Function(n) False, Function(n) TryCast(n, OriginalNetwork), Sub(n) Return, networks) With {
+            .Name = "Retrofit", .AnalysisType = AnalysisTypeUtil.AnalysisType.Design,
+            .RetrofitChanges = RetrofitChanges.AddExchanger, .InitialNetwork = network}
+        creator.PreparesBeforeRetrofitting()
+        Return creator
+    End Function
+
+    ''' <summary>
+    ''' The pinching exchangers search that cannot copy the GAMS model into its working folder (the folder
+    ''' is not there) reaches the caller instead of answering with no pinching exchangers.
+    ''' </summary>
+    <Fact>
+    Public Sub PinchingExchangersSearchReportsAFailedModelCopy()
+        Dim creator = CreateRetrofitCreator()
+        Dim service As New GAMSSolverService(creator.InitialNetworkForRetrofitOptions, creator)
+        Dim work = IO.Path.Combine(IO.Path.GetTempPath(), "pinch2-retrofit-" & Guid.NewGuid().ToString("N"))
+        Dim modelPath = Assert.Throws(Of IO.FileNotFoundException)(Sub() service.GetPinchingExchangers(work)).FileName.Replace("\"c, IO.Path.DirectorySeparatorChar)
+        IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(modelPath))
+        IO.File.WriteAllText(modelPath, "")
+        Try
+            Assert.Throws(Of IO.DirectoryNotFoundException)(Sub() service.GetPinchingExchangers(work))
+        Finally
+            IO.File.Delete(modelPath)
+        End Try
+    End Sub
+
 End Class

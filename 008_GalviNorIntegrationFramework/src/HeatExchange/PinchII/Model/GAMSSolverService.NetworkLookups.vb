@@ -849,7 +849,7 @@ Namespace HeatExchange.PinchII.Model
                 ' shows the message through its own error path.
                 Throw
             Catch ex As Exception
-                Dim result As String = ex.ToString
+                Throw
             Finally
                 ' _DB and _Opt are disposed. The workspace, checkpoint and job are only dropped.
                 ' Every call builds all of them again.
