@@ -453,4 +453,21 @@ Public Class PinchIITests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Solving a retrofit option without the GAMS model file reaches the caller, where the retrofit page
+    ''' shows it, instead of leaving the option unsolved in silence.
+    ''' </summary>
+    <Fact>
+    Public Sub SolvingAnOptionReportsAMissingModelFile()
+        Dim creator = CreateRetrofitCreator()
+        Dim work = IO.Path.Combine(IO.Path.GetTempPath(), "pinch2-retrofit-" & Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(work)
+        Try
+            Assert.Throws(Of IO.FileNotFoundException)(
+                Sub() Call New GAMSSolverService(creator.InitialNetworkForRetrofitOptions, creator).DefinesMissingInputs(work))
+        Finally
+            IO.Directory.Delete(work, True)
+        End Try
+    End Sub
+
 End Class

@@ -116,7 +116,7 @@ Namespace HeatExchange.PinchII.Model
 
         ''' <summary>
         ''' Runs the GAMS model for the current network and writes the solution back into it.
-        ''' Nothing is thrown to the caller, and a failure part-way leaves whatever was already
+        ''' A failure reaches the caller, and a failure part-way leaves whatever was already
         ''' written. An unaccepted solver status returns early with the network untouched.
         ''' </summary>
         Public Sub DefinesMissingInputs(ByVal workingDirectory As String)
@@ -135,8 +135,8 @@ Namespace HeatExchange.PinchII.Model
                 Else
                     sourceDir = app & PATH_WITHOUTSEGMENTATION
                 End If
-                ' The catch below absorbs this, so a missing model file means no solve and no
-                ' change to the network.
+                ' A missing model file means no solve and no change to the network: it reaches the
+                ' caller, and the retrofit page shows it through its own error path.
                 If Not File.Exists(sourceDir) Then Throw New FileNotFoundException()
 
                 'if not verified in Network, check now
@@ -525,8 +525,8 @@ Namespace HeatExchange.PinchII.Model
                 ' network to take the existing utility cost from.
                 Dim existingUtilityCost As Decimal = New Decimal(-1, -1, -1, False, 0)
                 If rootNetwork IsNot Nothing Then existingUtilityCost = rootNetwork.DesignComparisonsTool.CalculateResults.UtilityCost
-                ' The network must be a RetrofitNetwork. Otherwise the cast throws, the catch
-                ' absorbs it, and diagnosis, validation and results are skipped.
+                ' The network must be a RetrofitNetwork. Otherwise the cast throws to the caller,
+                ' and diagnosis, validation and results are skipped.
                 CType(_CurrentNetwork, RetrofitNetwork).ExistingAnnualUtilityCost = existingUtilityCost
 
                 ' Updating is restarted before diagnosis and validation so they see the written
@@ -551,7 +551,7 @@ Namespace HeatExchange.PinchII.Model
                 End If
 
             Catch ex As Exception
-                Dim s As String = ex.ToString()
+                Throw
             Finally
                 ' Finally runs on every exit, including the early status returns, and releases the
                 ' GAMS objects a second time if they were not already released.
