@@ -351,4 +351,24 @@ Public Class PinchITests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' An exchanger workbook whose global ΔTmin cell (row 1 of the duty column) is left empty is refused, as
+    ''' one whose cell holds text is.
+    ''' </summary>
+    <Fact>
+    Public Sub ExchangerSheetWithAnEmptyDeltaTIsRefused()
+        Dim book As New TestWorkbook()
+        Dim sheet = book.AddSheet("Heat Exchanger")
+        TestWorkbook.SetRow(sheet, 1, "Global DTmin")
+        TestWorkbook.SetRow(sheet, 3, "ID", "Name", "Duty", "Hot stream", "Type", "Tin", "Tout", "Cold stream", "Type", "Tin", "Tout", "Comments")
+        TestWorkbook.SetRow(sheet, 4, "E1", "H1-C1", 500, "H1", "P-L", 150, 100, "C1", "P-L", 40, 90, "process match")
+        Dim path = IO.Path.Combine(IO.Path.GetTempPath(), "pinch1-exchangers-" & Guid.NewGuid().ToString("N") & ".xlsx")
+        book.Save(path)
+        Try
+            Assert.False(New Framework.HeatExchange.ExchangerFileReducer(path).Reduce())
+        Finally
+            IO.File.Delete(path)
+        End Try
+    End Sub
+
 End Class

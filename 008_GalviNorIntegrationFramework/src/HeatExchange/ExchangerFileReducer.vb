@@ -171,7 +171,7 @@ Public Class ExchangerFileReducer
         Dim objRange As Excel.Range = CType(objWkSheet.Cells(intCtr, COL_DUTY), Excel.Range)
         ' DeltaT comes from row 1 in the duty column. A bad value only makes the result False, and
         ' the rows are still read.
-        If Not Decimal.TryParse(objRange.Value.ToString(), mdecDeltaT) Then resultat = False
+        If Not Decimal.TryParse(Convert.ToString(objRange.Value), mdecDeltaT) Then resultat = False
 
         ' Exchanger rows start at row 4.
         intCtr = 4

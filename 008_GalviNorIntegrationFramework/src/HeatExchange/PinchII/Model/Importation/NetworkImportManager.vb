@@ -940,7 +940,7 @@ StreamType.enumStreamType.ProcessSolid
 
                 Dim defaultDeltaT As Decimal
                 ' A non-numeric delta T returns the empty list before any row is read.
-                If Not Decimal.TryParse(range_.Value.ToString, defaultDeltaT) Then
+                If Not Decimal.TryParse(Convert.ToString(range_.Value), defaultDeltaT) Then
                     Return results
                 End If
 
