@@ -371,4 +371,24 @@ Public Class PinchITests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' The CanPinch result sheet: a named row whose cold load cell is left empty fails the parse and is not kept.
+    ''' </summary>
+    <Fact>
+    Public Sub ExchangerResultsStopAtARowWithAnEmptyNumber()
+        Dim book As New TestWorkbook()
+        Dim sheet = book.AddSheet("CanPinch DLL")
+        TestWorkbook.SetRow(sheet, 1, "Name", "DT", "Hot pinch", "Cold pinch", "Min hot", "Max cold", "Hot load", "Cold load", "Hot utility", "Cold utility", "Scope")
+        TestWorkbook.SetRow(sheet, 2, "E1", 10, 90, 80, 20, 250, 510, Nothing, 20, 60, 210)
+        Dim path = IO.Path.Combine(IO.Path.GetTempPath(), "pinch1-results-" & Guid.NewGuid().ToString("N") & ".xlsx")
+        book.Save(path)
+        Try
+            Dim parser As New ExcelParser.ExchangerResultParser(path)
+            Assert.False(parser.ParseFile())
+            Assert.Empty(parser.Results)
+        Finally
+            IO.File.Delete(path)
+        End Try
+    End Sub
+
 End Class

@@ -73,7 +73,7 @@ Public Class ExchangerResultParser
             ' the COM reference is left behind and the Excel process may stay running after Quit.
             intRetval = ReleaseComObject(xlsRange)
             xlsRange = CType(exchangerSheet.Cells(lineNumber, COL_DELTAT), Excel.Range)
-            strNum = xlsRange.Value.ToString
+            strNum = Convert.ToString(xlsRange.Value)
             If Decimal.TryParse(strNum, decDeltaT) = False Then
                 boolRetval = False
             Else
@@ -84,7 +84,7 @@ Public Class ExchangerResultParser
             intRetval = ReleaseComObject(xlsRange)
 
             xlsRange = CType(exchangerSheet.Cells(lineNumber, COL_HOTPINCH), Excel.Range)
-            strNum = xlsRange.Value.ToString
+            strNum = Convert.ToString(xlsRange.Value)
             If Decimal.TryParse(strNum, decHotPinchTemp) = False Then
                 ' The literal "threshold" (any case) is accepted in place of a number.
                 ' Decimal.MinValue is stored as its marker, so code reading the result must check
@@ -99,7 +99,7 @@ Public Class ExchangerResultParser
             intRetval = ReleaseComObject(xlsRange)
 
             xlsRange = CType(exchangerSheet.Cells(lineNumber, COL_COLDPINCH), Excel.Range)
-            strNum = xlsRange.Value.ToString
+            strNum = Convert.ToString(xlsRange.Value)
             If Decimal.TryParse(strNum, decColdPinchTemp) = False Then
                 If strNum.ToLower <> "threshold" Then
                     boolRetval = False
@@ -110,7 +110,7 @@ Public Class ExchangerResultParser
             End If
             intRetval = ReleaseComObject(xlsRange)
             xlsRange = CType(exchangerSheet.Cells(lineNumber, COL_MINHOTTEMP), Excel.Range)
-            strNum = xlsRange.Value.ToString
+            strNum = Convert.ToString(xlsRange.Value)
             If Decimal.TryParse(strNum, decMinTempHotUtil) = False Then
                 boolRetval = False
             Else
@@ -118,7 +118,7 @@ Public Class ExchangerResultParser
             End If
             intRetval = ReleaseComObject(xlsRange)
             xlsRange = CType(exchangerSheet.Cells(lineNumber, COL_MAXCOLDTEMP), Excel.Range)
-            strNum = xlsRange.Value.ToString
+            strNum = Convert.ToString(xlsRange.Value)
             If Decimal.TryParse(strNum, decMaxTempColdUtil) = False Then
                 boolRetval = False
             Else
@@ -126,7 +126,7 @@ Public Class ExchangerResultParser
             End If
             intRetval = ReleaseComObject(xlsRange)
             xlsRange = CType(exchangerSheet.Cells(lineNumber, COL_HOTSTREAMLOAD), Excel.Range)
-            strNum = xlsRange.Value.ToString
+            strNum = Convert.ToString(xlsRange.Value)
             If Decimal.TryParse(strNum, decHotLoad) = False Then
                 boolRetval = False
             Else
@@ -134,7 +134,7 @@ Public Class ExchangerResultParser
             End If
             intRetval = ReleaseComObject(xlsRange)
             xlsRange = CType(exchangerSheet.Cells(lineNumber, COL_COLDSTREAMLOAD), Excel.Range)
-            strNum = xlsRange.Value.ToString
+            strNum = Convert.ToString(xlsRange.Value)
             If Decimal.TryParse(strNum, decColdLoad) = False Then
                 boolRetval = False
             Else
@@ -143,7 +143,7 @@ Public Class ExchangerResultParser
             intRetval = ReleaseComObject(xlsRange)
 
             xlsRange = CType(exchangerSheet.Cells(lineNumber, COL_HOTUTILITY), Excel.Range)
-            strNum = xlsRange.Value.ToString
+            strNum = Convert.ToString(xlsRange.Value)
             If Decimal.TryParse(strNum, decHotUtil) = False Then
                 If strNum.ToLower <> "threshold" Then
                     boolRetval = False
@@ -154,7 +154,7 @@ Public Class ExchangerResultParser
             End If
             intRetval = ReleaseComObject(xlsRange)
             xlsRange = CType(exchangerSheet.Cells(lineNumber, COL_COLDUTILITY), Excel.Range)
-            strNum = xlsRange.Value.ToString
+            strNum = Convert.ToString(xlsRange.Value)
             If Decimal.TryParse(strNum, decColdUtil) = False Then
                 If strNum.ToLower <> "threshold" Then
                     boolRetval = False
@@ -166,7 +166,7 @@ Public Class ExchangerResultParser
             intRetval = ReleaseComObject(xlsRange)
 
             xlsRange = CType(exchangerSheet.Cells(lineNumber, COL_SCOPE), Excel.Range)
-            strNum = xlsRange.Value.ToString
+            strNum = Convert.ToString(xlsRange.Value)
             If Decimal.TryParse(strNum, decScope) = False Then
                 If strNum.ToLower <> "threshold" Then
                     boolRetval = False

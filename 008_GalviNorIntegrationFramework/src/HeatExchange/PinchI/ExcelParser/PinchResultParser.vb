@@ -96,31 +96,31 @@ Namespace HeatExchange.PinchI.ExcelParser
                 excelRange = excelWorksheet.Cells(currentRow, COL_DELTAT)
                 ' A value that is not a number ends parsing with False, and the results added
                 ' before that row stay in the list.
-                If Not Decimal.TryParse(excelRange.Value.ToString(), deltaT) Then Return False
+                If Not Decimal.TryParse(Convert.ToString(excelRange.Value), deltaT) Then Return False
                 result = ReleaseComObject(excelRange)
                 excelRange = excelWorksheet.Cells(currentRow, COL_HOTPINCH)
-                If Not Decimal.TryParse(excelRange.Value.ToString(), hotPinch) Then Return False
+                If Not Decimal.TryParse(Convert.ToString(excelRange.Value), hotPinch) Then Return False
                 result = ReleaseComObject(excelRange)
                 excelRange = excelWorksheet.Cells(currentRow, COL_COLDPINCH)
-                If Not Decimal.TryParse(excelRange.Value.ToString(), ColdPinch) Then Return False
+                If Not Decimal.TryParse(Convert.ToString(excelRange.Value), ColdPinch) Then Return False
                 result = ReleaseComObject(excelRange)
                 excelRange = excelWorksheet.Cells(currentRow, COL_MINHOTUTILITY)
-                If Not Decimal.TryParse(excelRange.Value.ToString(), MinHotUtility) Then Return False
+                If Not Decimal.TryParse(Convert.ToString(excelRange.Value), MinHotUtility) Then Return False
                 result = ReleaseComObject(excelRange)
                 excelRange = excelWorksheet.Cells(currentRow, COL_MINCOLDUTILITY)
-                If Not Decimal.TryParse(excelRange.Value.ToString(), MinColdUtility) Then Return False
+                If Not Decimal.TryParse(Convert.ToString(excelRange.Value), MinColdUtility) Then Return False
                 result = ReleaseComObject(excelRange)
                 excelRange = excelWorksheet.Cells(currentRow, COL_POTENTIAL)
-                If Not Decimal.TryParse(excelRange.Value.ToString(), potential) Then Return False
+                If Not Decimal.TryParse(Convert.ToString(excelRange.Value), potential) Then Return False
                 result = ReleaseComObject(excelRange)
                 excelRange = excelWorksheet.Cells(currentRow, COL_HEATRECOVERED)
-                If Not Decimal.TryParse(excelRange.Value.ToString(), heatRecovered) Then Return False
+                If Not Decimal.TryParse(Convert.ToString(excelRange.Value), heatRecovered) Then Return False
                 result = ReleaseComObject(excelRange)
                 excelRange = excelWorksheet.Cells(currentRow, COL_HOTSTREAMLOAD)
-                If Not Decimal.TryParse(excelRange.Value.ToString(), hotStreamLoad) Then Return False
+                If Not Decimal.TryParse(Convert.ToString(excelRange.Value), hotStreamLoad) Then Return False
                 result = ReleaseComObject(excelRange)
                 excelRange = excelWorksheet.Cells(currentRow, COL_COLDSTREAMLOAD)
-                If Not Decimal.TryParse(excelRange.Value.ToString(), coldStreamLoad) Then Return False
+                If Not Decimal.TryParse(Convert.ToString(excelRange.Value), coldStreamLoad) Then Return False
                 result = ReleaseComObject(excelRange)
                 ' The arguments follow the column constants from COL_NAME to COL_COLDSTREAMLOAD.
                 pinchResults = New ExcelParsing.structExpectedPinchResult(name, deltaT, hotPinch, ColdPinch, MinHotUtility, MinColdUtility, potential, heatRecovered, hotStreamLoad, coldStreamLoad)

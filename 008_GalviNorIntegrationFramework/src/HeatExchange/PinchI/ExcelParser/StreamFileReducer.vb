@@ -162,7 +162,7 @@ Namespace HeatExchange.PinchI.ExcelParser
                 Else
                     result = ReleaseComObject(excelRange)
                     excelRange = excelWorksheet.Cells(currentRow, COL_SUPPLYTEMPERATURE)
-                    value = excelRange.Value.ToString()
+                    value = Convert.ToString(excelRange.Value)
                     ' deltaTMin holds the supply temperature and deltaTMax holds the target
                     ' temperature.
                     If Not Decimal.TryParse(value, deltaTMin) Then
@@ -171,7 +171,7 @@ Namespace HeatExchange.PinchI.ExcelParser
                     End If
                     result = ReleaseComObject(excelRange)
                     excelRange = excelWorksheet.Cells(currentRow, COL_TARGETTEMPERATURE)
-                    value = excelRange.Value.ToString()
+                    value = Convert.ToString(excelRange.Value)
                     If Not Decimal.TryParse(value, deltaTMax) Then
                         StreamFileSucceeded = False
                         Exit While
@@ -179,7 +179,7 @@ Namespace HeatExchange.PinchI.ExcelParser
                 End If
                 result = ReleaseComObject(excelRange)
                 excelRange = excelWorksheet.Cells(currentRow, COL_HEATLOAD)
-                value = excelRange.Value.ToString()
+                value = Convert.ToString(excelRange.Value)
                 If Not Decimal.TryParse(value, HeatLoad) Then
                     result = ReleaseComObject(excelRange)
                     StreamFileSucceeded = False
@@ -193,7 +193,7 @@ Namespace HeatExchange.PinchI.ExcelParser
                 newStream = GenerateNewStream(streamName, Math.Round(deltaTMin, mintNbdigits), Math.Round(deltaTMax, mintNbdigits), Math.Round(HeatLoad, mintNbdigits), activity)
                 result = ReleaseComObject(excelRange)
                 excelRange = excelWorksheet.Cells(currentRow, COL_HEATRATE)
-                value = excelRange.Value.ToString()
+                value = Convert.ToString(excelRange.Value)
                 If Not Decimal.TryParse(value, shift_temperature) Then
                     result = ReleaseComObject(excelRange)
                     StreamFileSucceeded = False

@@ -1312,7 +1312,7 @@ StreamType.enumStreamType.ProcessSolid
 
                     ' The stream sheet reads Value rather than Text, so temperatures keep full
                     ' precision whatever the cell format. This differs from the exchanger sheet.
-                    scenario = range_.Value.ToString()
+                    scenario = Convert.ToString(range_.Value)
 
                     ' Unlike the exchanger sheet, a bad number on the Stream sheet fails only its
                     ' own row. The row records False, the cursor moves to that row's Activity
@@ -1329,7 +1329,7 @@ StreamType.enumStreamType.ProcessSolid
                     releasedCount = ReleaseComObject(range_)
                     range_ = CType(sheetObject_.Cells.Item(rowNb, COL_TARGETTEMPERATURE), Microsoft.Office.Interop.Excel.Range)
 
-                    scenario = range_.Value.ToString()
+                    scenario = Convert.ToString(range_.Value)
 
                     If (Not Decimal.TryParse(scenario, streamFinalTemperature_)) Then
                         results.Add(False)
@@ -1345,7 +1345,7 @@ StreamType.enumStreamType.ProcessSolid
 
 
                 range_ = CType(sheetObject_.Cells.Item(rowNb, COL_HEATLOAD), Microsoft.Office.Interop.Excel.Range)
-                scenario = range_.Value.ToString()
+                scenario = Convert.ToString(range_.Value)
                 If (Not Decimal.TryParse(scenario, streamHeatLoad)) Then
                     releasedCount = ReleaseComObject(range_)
                     results.Add(False)
