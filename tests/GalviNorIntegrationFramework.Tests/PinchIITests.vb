@@ -470,4 +470,16 @@ Public Class PinchIITests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Composite points whose cold loads fall 5, 3, 2 kW: both later points are marked -1, so the cold curve
+    ''' never goes back.
+    ''' </summary>
+    <Fact>
+    Public Sub CompositeColdLoadsNeverGoBack()
+        Dim points As New List(Of PinchPoint) From {New PinchPoint(10D, 50D, 5D), New PinchPoint(20D, 60D, 3D), New PinchPoint(30D, 70D, 2D)}
+        Dim cleaned = New CompositePoints().Sanitize(points)
+        Assert.Equal(-1D, cleaned(1).Courbe2XCold.Value)
+        Assert.Equal(-1D, cleaned(2).Courbe2XCold.Value)
+    End Sub
+
 End Class

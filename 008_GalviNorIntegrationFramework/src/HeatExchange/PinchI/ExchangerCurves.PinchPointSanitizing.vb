@@ -112,10 +112,10 @@ Partial Public Class ExchangerCurves
                 End If
             End If
 
-            ' Each X is compared with the value kept for the previous point, after that point's
-            ' own replacement. When the previous value passes IsValidNumber, a smaller X is marked
-            ' with MaxValue, so a curve read in order has no decreasing step. Example: previous
-            ' hot X 120 kW, current 80 kW, and the current one becomes MaxValue.
+            ' Each X is compared with the last X that was kept, after that point's own
+            ' replacement. When that value passes IsValidNumber, a smaller X is marked with
+            ' MaxValue, so a curve read in order has no decreasing step. Example: previous hot X
+            ' 120 kW, current 80 kW, and the current one becomes MaxValue.
             If UtilModule.IsValidNumber(decCold) AndAlso decCold > item.Courbe2XCold.Value(HeatLoad.Unit.KiloWatt) Then
                 item.Courbe2XCold = New HeatLoad(Decimal.MaxValue)
             End If
@@ -131,8 +131,8 @@ Partial Public Class ExchangerCurves
                 item.Courbe1Y = New GalviNor.Units.Temperature(0)
             End If
             arrSorted.Add(item)
-            decCold = item.Courbe2XCold.Value(HeatLoad.Unit.KiloWatt)
-            decHot = item.Courbe2XHot.Value(HeatLoad.Unit.KiloWatt)
+            If UtilModule.IsValidNumber(item.Courbe2XCold.Value(HeatLoad.Unit.KiloWatt)) Then decCold = item.Courbe2XCold.Value(HeatLoad.Unit.KiloWatt)
+            If UtilModule.IsValidNumber(item.Courbe2XHot.Value(HeatLoad.Unit.KiloWatt)) Then decHot = item.Courbe2XHot.Value(HeatLoad.Unit.KiloWatt)
         Next
 
         Dim i As Integer = 0

@@ -333,7 +333,7 @@ Partial Public Class ExchangerCurves
 
             ' Loads must not decrease along the list: when the previous value is a valid number
             ' and larger than this point's, the point is marked with Decimal.MaxValue. The
-            ' previous values are taken after these replacements.
+            ' previous values are the last ones kept: a marked point does not replace them.
             If IsValidNumber(PreviousColdValues) AndAlso PreviousColdValues > Pnt.Courbe2XCold.Value(HeatLoadUnit) Then Pnt.Courbe2XCold = New HeatLoad(Decimal.MaxValue)
             If IsValidNumber(PreviousHotValues) AndAlso PreviousHotValues > Pnt.Courbe2XHot.Value(HeatLoadUnit) Then Pnt.Courbe2XHot = New HeatLoad(Decimal.MaxValue)
             If UnitUtil.IsValidNumber(Pnt.Courbe1X) = False Then Pnt.Courbe1X = New HeatLoad(0, HeatLoadUnit)
@@ -341,8 +341,8 @@ Partial Public Class ExchangerCurves
 
             SanitizedPinchPoints.Add(Pnt)
 
-            PreviousColdValues = Pnt.Courbe2XCold.Value(HeatLoadUnit)
-            PreviousHotValues = Pnt.Courbe2XHot.Value(HeatLoadUnit)
+            If IsValidNumber(Pnt.Courbe2XCold.Value(HeatLoadUnit)) Then PreviousColdValues = Pnt.Courbe2XCold.Value(HeatLoadUnit)
+            If IsValidNumber(Pnt.Courbe2XHot.Value(HeatLoadUnit)) Then PreviousHotValues = Pnt.Courbe2XHot.Value(HeatLoadUnit)
         Next
 
         Dim iCnt As Integer = 0

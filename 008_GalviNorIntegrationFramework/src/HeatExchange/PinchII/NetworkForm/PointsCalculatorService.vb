@@ -108,10 +108,10 @@ Namespace HeatExchange.PinchII.NetworkForm
                 newList.Add(DirectCast(p.Clone, PinchPoint))
 
                 'on assigne comme valeur precedent si c'est une coordonnee valide des 2 stream
-                previousPointX2ColdValue = p.Courbe2XCold.Value(HeatLoadUnit)
-                ' Both previous values are taken after the replacements, so a point marked -1
-                ' becomes the reference for the next one.
-                previousPointX2HotValue = p.Courbe2XHot.Value(HeatLoadUnit)
+                ' A point marked -1 is not taken as the reference, so the next point is still
+                ' compared with the last X that was kept. Cold X values 5, 3, 2 give 5, -1, -1.
+                If p.Courbe2XCold.Value <> -1 Then previousPointX2ColdValue = p.Courbe2XCold.Value(HeatLoadUnit)
+                If p.Courbe2XHot.Value <> -1 Then previousPointX2HotValue = p.Courbe2XHot.Value(HeatLoadUnit)
             Next
 
             'Trouver le premier point chaud de la courbe composee (modifie)
