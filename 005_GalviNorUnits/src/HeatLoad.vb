@@ -76,9 +76,9 @@ Public Class HeatLoad
    End Sub
 
    Public Sub New(ByVal Flow As VolumeFlowLiquid, ByVal Cp As SpecificHeat, ByVal Delta As Temperature)
-      ' The Celsius reading of the Temperature is used as the difference, so a Kelvin or
-      ' Fahrenheit value is converted to °C first.
-      Me.New(New MassFlow(Flow), Cp, New DeltaTemperature(Delta(Temperature.Unit.Celsius), DeltaTemperature.Unit.Celsius))
+      ' The Temperature's reading in its own unit is the difference, in the delta unit of the
+      ' same symbol, so 10 K or 18 °F is a 10 °C rise (no scale offset is applied).
+      Me.New(New MassFlow(Flow), Cp, New DeltaTemperature(Delta.Value, CType(UnitUtil.SymbolToUnit(Delta.CurrentUnitSymbol, DeltaTemperature.Unit.BaseUnit), DeltaTemperature.Unit)))
    End Sub
 
 

@@ -84,4 +84,15 @@ Public Class UnitsTests
         Assert.Equal(2650D, Math.Round(objTotal.Enthalpie, 6))
     End Sub
 
+    ' A 10 K or 18 °F rise given as a Temperature is a 10 °C rise: 2 kg/s × 4.18 × 10 = 83.6 kW.
+    <Fact>
+    Public Sub HeatLoadFromVolumeFlowTakesTheRiseInItsOwnUnit()
+        Dim objFlow As New VolumeFlowLiquid(New MassFlow(2D, MassFlow.Unit.KiloPerSecond), New Density(1000D, Density.Unit.KiloPerCubicMeter))
+        Dim objCp As New SpecificHeat(4.18D, SpecificHeat.Unit.KiloJoulePerKilogramCelsius)
+
+        Assert.Equal(83.6D, Math.Round(New HeatLoad(objFlow, objCp, New Temperature(10D, Temperature.Unit.Celsius)).Value(HeatLoad.Unit.KiloWatt), 4))
+        Assert.Equal(83.6D, Math.Round(New HeatLoad(objFlow, objCp, New Temperature(10D, Temperature.Unit.Kelvin)).Value(HeatLoad.Unit.KiloWatt), 4))
+        Assert.Equal(83.6D, Math.Round(New HeatLoad(objFlow, objCp, New Temperature(18D, Temperature.Unit.Fahrenheit)).Value(HeatLoad.Unit.KiloWatt), 4))
+    End Sub
+
 End Class
