@@ -99,4 +99,14 @@ Public Class RefrigerantPropertiesTests
         Assert.InRange(CDbl(k), 0.025, 0.029)
     End Sub
 
+    ' The supercritical CO2 table read at its lowest pressure (1071 psi): between its 240 K and
+    ' 245 K rows (124.47 and 133.70 kJ/kg) the entropy lies halfway, and on the 240 K row it is
+    ' the tabulated 0.6929 kJ/kg.K.
+    <Fact>
+    Public Sub SupercriticalCarbonDioxideTableReadOnItsFirstPressureAndTemperature()
+        Dim s = Interpolation.InterpolationHelper.InterpolateR744SuperCricitalGeneric(1071, 129.085, 0, 4, 3)
+        Assert.InRange(s, 0.7109, 0.7129)
+        Assert.Equal(0.6929, Interpolation.InterpolationHelper.InterpolateR744SuperCricitalGeneric(1071, 124.47, 0, 4, 3), 4)
+    End Sub
+
 End Class

@@ -9,8 +9,8 @@ Public Class SuperCriticalInterpolationService
     Inherits InterpolationService
 
     ''' <summary>
-    ''' Finds the nearest X strictly below and above Xa. It keeps each W line present at both and
-    ''' takes its Y and Z at Xa, then interpolates Z on Ya between those lines.
+    ''' Finds the nearest X at or below Xa and the nearest X strictly above it. It keeps each W line
+    ''' present at both and takes its Y and Z at Xa, then interpolates Z on Ya between those lines.
     ''' </summary>
     Public Function DoubleInterpolate(ByVal Xa As Double, ByVal Ya As Double, ByVal listOfPoints As List(Of Point)) As Double
         Dim minX As Double = Double.MinValue
@@ -20,9 +20,9 @@ Public Class SuperCriticalInterpolationService
         Dim lineWidthList As New List(Of Double)
         Dim lineWidthCounter As Integer = 0
         For Each currentPoint As Point In listOfPoints
-            ' Strict comparisons, so a point exactly at Xa is never picked. With nothing below,
-            ' minX stays Double.MinValue.
-            If currentPoint.X > minX And currentPoint.X < Xa Then
+            ' A point exactly at Xa is taken as the lower X, never as the upper one. With nothing
+            ' at or below, minX stays Double.MinValue.
+            If currentPoint.X > minX And currentPoint.X <= Xa Then
                 minX = currentPoint.X
             End If
             If currentPoint.X < maxX And currentPoint.X > Xa Then
@@ -85,9 +85,10 @@ Public Class SuperCriticalInterpolationService
         lowerPoint = Nothing
         upperPoint = Nothing
         For Each currentPoint As Point In interpolatedPoints
-            ' Strict comparisons again. If no line lies below or above Ya, lowerPoint or
-            ' upperPoint stays Nothing and the Return throws NullReferenceException.
-            If currentPoint.Y > minY And currentPoint.Y < Ya Then
+            ' A line exactly at Ya is taken as the lower one. If no line lies at or below Ya, or
+            ' none above it, lowerPoint or upperPoint stays Nothing and the Return throws
+            ' NullReferenceException.
+            If currentPoint.Y > minY And currentPoint.Y <= Ya Then
                 minY = currentPoint.Y
                 lowerPoint = currentPoint
             End If
