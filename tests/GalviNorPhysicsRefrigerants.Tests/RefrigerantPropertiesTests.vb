@@ -99,6 +99,18 @@ Public Class RefrigerantPropertiesTests
         Assert.InRange(CDbl(k), 0.025, 0.029)
     End Sub
 
+    ' Supercritical CO2 at 10 MPa and 40 °C: the temperature found back from the table's enthalpy
+    ' or entropy is 40 °C, and the density from the enthalpy is the one at 40 °C.
+    <Fact>
+    Public Sub SupercriticalCarbonDioxideTemperatureFromEnthalpyOrEntropy()
+        Dim h = Gas.Calculator.CalculateProperty(Refrigerant.R744, Gas.KnownProperties.P_T, 10000D, 313.15D, Gas.ThermoDynamicProperty.Hg)
+        Dim s = Gas.Calculator.CalculateProperty(Refrigerant.R744, Gas.KnownProperties.P_T, 10000D, 313.15D, Gas.ThermoDynamicProperty.Sg)
+        Dim rho = Gas.Calculator.CalculateProperty(Refrigerant.R744, Gas.KnownProperties.P_T, 10000D, 313.15D, Gas.ThermoDynamicProperty.Rho)
+        Assert.InRange(CDbl(Gas.Calculator.CalculateProperty(Refrigerant.R744, Gas.KnownProperties.P_Hg, 10000D, h, Gas.ThermoDynamicProperty.T)), 312.65, 313.65)
+        Assert.InRange(CDbl(Gas.Calculator.CalculateProperty(Refrigerant.R744, Gas.KnownProperties.P_Sg, 10000D, s, Gas.ThermoDynamicProperty.T)), 312.65, 313.65)
+        Assert.InRange(CDbl(Gas.Calculator.CalculateProperty(Refrigerant.R744, Gas.KnownProperties.P_Hg, 10000D, h, Gas.ThermoDynamicProperty.Rho)), CDbl(rho) * 0.99, CDbl(rho) * 1.01)
+    End Sub
+
     ' The supercritical CO2 table read at its lowest pressure (1071 psi): between its 240 K and
     ' 245 K rows (124.47 and 133.70 kJ/kg) the entropy lies halfway, and on the 240 K row it is
     ' the tabulated 0.6929 kJ/kg.K.

@@ -59,8 +59,9 @@ Namespace Gas
                             PressureTemperatureZBrentBounds = ThermoDynamicProperty.T
                             ' The R744 test sits behind AndAlso, so the TryCast to R744 only runs
                             ' when the refrigerant is R744. At or above the supercritical lower
-                            ' bound no temperature is solved, and S or H is taken straight from
-                            ' the R744 fit further down.
+                            ' bound no temperature is solved: it is read from the supercritical
+                            ' table (psi, entropy), and S or H is taken straight from the R744 fit
+                            ' further down.
                             If (Refrigerant = Refrigerant.R744 AndAlso
                                     (Pressure >= TryCast(FilteredRefrigerantBestFit, R744).SuperCriticalRange.LowerBounds And
                                      KnownProperties = KnownProperties.P_Sg)) = False Then
@@ -71,6 +72,8 @@ Namespace Gas
                                 ' this pressure and that temperature plus the gas delta, using the
                                 ' entropy residual.
                                 Temperature = NewCalculator.ZBrent(KnownValue1, 0, KnownValue2, PressureTemperatureZBrentBounds, PressureZBrentBounds, FilteredRefrigerantBestFit, 52, AddressOf NewCalculator.EntropyGas)
+                            Else
+                                Temperature = CDec(Interpolation.InterpolationHelper.InterpolateR744SuperCricitalGeneric(CDbl(Util.kPaToPsi(Pressure)), CDbl(KnownValue2), 0, 3, 2))
                             End If
                         Case KnownProperties.P_Hg
                             Pressure = KnownValue1
@@ -81,6 +84,10 @@ Namespace Gas
                                 PressureZBrentBounds = NewCalculator.GetZBrentBounds(KnownProperties, FilteredRefrigerantBestFit, Pressure, Decimal.MaxValue, PressureTemperatureZBrentBounds)
                                 ' Same search as the P_Sg case, driven by the enthalpy residual.
                                 Temperature = NewCalculator.ZBrent(KnownValue1, 0, KnownValue2, PressureTemperatureZBrentBounds, PressureZBrentBounds, FilteredRefrigerantBestFit, 3, AddressOf NewCalculator.EnthalpyGas)
+                            Else
+                                ' Supercritical R744: the temperature is read from the table
+                                ' (psi, enthalpy), as for the entropy above.
+                                Temperature = CDec(Interpolation.InterpolationHelper.InterpolateR744SuperCricitalGeneric(CDbl(Util.kPaToPsi(Pressure)), CDbl(KnownValue2), 0, 4, 2))
                             End If
                         Case KnownProperties.T_Sg
                             PressureTemperatureZBrentBounds = ThermoDynamicProperty.TSatg
@@ -121,8 +128,9 @@ Namespace Gas
 
                     Select Case DesiredProperty
                         Case ThermoDynamicProperty.S
-                            ' Supercritical R744 with known enthalpy: Temperature was never
-                            ' solved, so entropy comes directly from pressure and enthalpy.
+                            ' Supercritical R744 with known enthalpy: Temperature was read from
+                            ' the table, not solved, and entropy comes directly from pressure and
+                            ' enthalpy.
                             If (Refrigerant = Refrigerant.R744 AndAlso
                                     (Pressure >= TryCast(FilteredRefrigerantBestFit, R744).SuperCriticalRange.LowerBounds And KnownProperties = KnownProperties.P_Hg)) = True Then
                                 Return (TryCast(FilteredRefrigerantBestFit, R744)).EntropyGasUsingEnthalpy(Pressure, KnownValue2)
