@@ -218,7 +218,9 @@ Partial Public Class MainController
     Public Sub OpenHXTool()
         Dim HXToolPath As String = System.Windows.Forms.Application.StartupPath & Path.DirectorySeparatorChar & "HXTool" & Path.DirectorySeparatorChar
         Dim HXToolFilename As String = "HXTool.exe"
-        Dim Arguments As String = "integration " & GetLanguageResources() & " " & GetWorkspacePath()
+        ' The workspace path is quoted so that a temp folder with spaces reaches the tool as one
+        ' argument.
+        Dim Arguments As String = "integration " & GetLanguageResources() & " """ & GetWorkspacePath() & """"
 
         If File.Exists(HXToolPath & HXToolFilename) Then
             Dim Filename As String = GetWorkspacePath() & Path.DirectorySeparatorChar & "Integration.hxt"

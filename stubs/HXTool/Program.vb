@@ -5,8 +5,8 @@ Module Program
 
     ''' <summary>
     ''' Checks the call the program makes: the word "integration", a culture (en-CA or fr-CA) and the
-    ''' workspace folder (the program does not quote it, so a path with spaces arrives in pieces and
-    ''' is joined again; the folder is made only once a project is made, opened or saved). Returns 0
+    ''' workspace folder (the program quotes it; a path that still arrives in pieces is joined
+    ''' again; the folder is made only once a project is made, opened or saved). Returns 0
     ''' for that call and 1 for any other, with a line on the console either way.
     ''' </summary>
     Function Main(ByVal Args() As String) As Integer
