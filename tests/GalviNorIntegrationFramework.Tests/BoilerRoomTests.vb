@@ -640,4 +640,14 @@ Public Class BoilerRoomTests
         Assert.NotEqual(intHash, objForm.CalculateFeedwaterStreamHashCode(objFeedwater, False))
     End Sub
 
+    ''' <summary>
+    ''' Two boiler economizers that differ only in their next stage or their stream's maximum
+    ''' temperature are not equal, as their hash codes differ.
+    ''' </summary>
+    <Fact>
+    Public Sub Economizer_OtherNextStageOrMaxTemperature_NotEqual()
+        Assert.False(New Economizer("E1") With {.EconomizerName = "E2"}.Equals(New Economizer("E1")))
+        Assert.False(New Economizer("E1") With {.StreamMaxTemperature = New Temperature(90D, Temperature.Unit.Celsius)}.Equals(New Economizer("E1")))
+    End Sub
+
 End Class

@@ -270,6 +270,10 @@ Public Class Economizer
             Return False
         ElseIf mstrStreamName.Equals(CompareTo.StreamName) = False Then
             Return False
+        ElseIf mstrNextEconomizer.Equals(CompareTo.EconomizerName) = False Then
+            Return False
+        ElseIf mdecStreamMaxTemperature.Equals(CompareTo.StreamMaxTemperature) = False Then
+            Return False
         ElseIf mdecCp.Equals(CompareTo.Cp) = False Then
             Return False
         ElseIf mdecFlueGasFlowrate.Equals(CompareTo.Flowrate) = False Then
