@@ -334,19 +334,7 @@ Public Class PinchIITests
     ''' </summary>
     <Fact>
     Public Sub RetrofitStopsWhereGamsCannotRun()
-        Dim network = CreateOriginalNetwork("Design")
-        Dim h1 = NewStream("H1", 170, 60, 3), c1 = NewStream("C1", 20, 135, 2)
-        network.AddOrUpdateNetworkItem(h1)
-        network.AddOrUpdateNetworkItem(c1)
-        AddUtilityExchanger(network, New Heater() With {.Name = "Heater"}, c1, NewUtility("Steam", StreamType.enumStreamType.HotUtility, 200, 199.9D))
-        AddUtilityExchanger(network, New Cooler() With {.Name = "Cooler"}, h1, NewUtility("Water", StreamType.enumStreamType.ColdUtility, 15, 15.1D))
-        Dim networks As New Networks()
-        networks.Add(network)
-        ' The root of an original network is itself, as the controller's GetRootNetwork gives.
-        Dim creator As New NetworkCreator(Function(n) False, Function(n) TryCast(n, OriginalNetwork), Sub(n) Return, networks) With {
-            .Name = "Retrofit", .AnalysisType = AnalysisTypeUtil.AnalysisType.Design,
-            .RetrofitChanges = RetrofitChanges.AddExchanger, .InitialNetwork = network}
-        creator.PreparesBeforeRetrofitting()
+        Dim creator = CreateRetrofitCreator()
         Dim work = IO.Path.Combine(IO.Path.GetTempPath(), "pinch2-retrofit-" & Guid.NewGuid().ToString("N"))
         IO.Directory.CreateDirectory(work)
         Dim modelPath As String = Nothing
@@ -427,6 +415,7 @@ Public Class PinchIITests
         AddUtilityExchanger(network, New Cooler() With {.Name = "Cooler"}, h1, NewUtility("Water", StreamType.enumStreamType.ColdUtility, 15, 15.1D))
         Dim networks As New Networks()
         networks.Add(network)
+        ' The root of an original network is itself, as the controller's GetRootNetwork gives.
         Dim creator As New NetworkCreator(Function(n) False, Function(n) TryCast(n, OriginalNetwork), Sub(n) Return, networks) With {
             .Name = "Retrofit", .AnalysisType = AnalysisTypeUtil.AnalysisType.Design,
             .RetrofitChanges = RetrofitChanges.AddExchanger, .InitialNetwork = network}
