@@ -294,6 +294,17 @@ Public Class RefrigerationTests
     End Sub
 
     <Fact>
+    Public Sub OilcoolerWithResults_IsFoundByTheSameOilcoolerNotYetWorkedOut()
+        Dim objWorkedOut As New Oilcooler("O1")
+        objWorkedOut.OilcoolerResults = New OilcoolerResults With {.Tdisch_rc = 80D, .ToutProcessStream = 40D, .T_final_oil = 40D, .TinProcessStream = 30D}
+        Dim objNew As New Oilcooler("O1")
+
+        Assert.True(objNew.Equals(objWorkedOut))
+        Assert.Equal(objNew.GetHashCode(), objWorkedOut.GetHashCode())
+        Assert.Contains(objNew, New HashSet(Of Oilcooler) From {objWorkedOut})
+    End Sub
+
+    <Fact>
     Public Sub Co2EmissionUnitPicks_AreKeptForTheCompressorSuperchargerAndSummary()
         Dim objController As RefrigerationController = NewRefrigeration()
         Dim objManager As Framework.BaseFramework.Controller.AUnitManager = objController.UnitManager

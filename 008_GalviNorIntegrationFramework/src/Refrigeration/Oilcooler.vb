@@ -564,7 +564,8 @@ Namespace Refrigeration
         End Function
 
         Public Overrides Function GetHashCode() As Integer
-            ' Combined with XOR. StreamName can never be Nothing here, because the setter and
+            ' Combined with XOR over the inputs Equals compares; the results are left out, as
+            ' Equals leaves them out. StreamName can never be Nothing here, because the setter and
             ' initializer store "".
             Dim HashCode As Integer = MyBase.GetHashCode() Xor _
                                 mdblDeltaTHX.GetHashCode() Xor _
@@ -573,10 +574,6 @@ Namespace Refrigeration
 
             If (Not mobjNTUCalculator Is Nothing) Then
                 HashCode = HashCode Xor mobjNTUCalculator.GetHashCode()
-            End If
-
-            If (Not mobjOilcoolerResults Is Nothing) Then
-                HashCode = HashCode Xor mobjOilcoolerResults.GetHashCode()
             End If
 
             Return (HashCode)
