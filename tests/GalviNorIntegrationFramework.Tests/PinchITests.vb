@@ -226,6 +226,41 @@ Public Class PinchITests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Opens a data form panel's full-screen grid with the panel's header button and closes it with OK; gives
+    ''' back the table of the closed dialog.
+    ''' </summary>
+    Private Shared Function OpenAndCloseFullScreen(form As Form, panel As String, table As String) As XPTable.Models.Table
+        Dim closed As XPTable.Models.Table = Nothing
+        Dim onClick = GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+        Using AnswerNextDialog(Sub(objForm As Form)
+                                   closed = CType(objForm.Controls.Find(table, True)(0), XPTable.Models.Table)
+                                   objForm.DialogResult = DialogResult.OK
+                               End Sub)
+            onClick.Invoke(form.Controls.Find(panel, True)(0).Controls.Find("cmdFullScreen", True)(0), {EventArgs.Empty})
+        End Using
+        Return closed
+    End Function
+
+    ''' <summary>
+    ''' The full-screen exchanger grid, opened and closed: an exchanger edit made afterwards that the controller
+    ''' finds out of range (E1's duty of 20,000,000 kW) no longer marks the closed grid.
+    ''' </summary>
+    <Fact>
+    Public Sub ClosedFullScreenGridsTakeNoMoreUpdates()
+        Dim controller As New AnalyseGlobaleController(New MainController()) With {.UnitTesting = True}
+        controller.AddNewExchanger(NewExchanger("E1", 240, "H1", P, 170, 90, "C1", P, 80, 140))
+        Using form As New frmModuleGlobal(controller)
+            form.Show()
+            Dim closed = OpenAndCloseFullScreen(form, "panelHeatExchangers", "HxGrid")
+            Assert.Equal("E1", closed.TableModel.Rows(0).Cells(1).Text)
+
+            controller.UpdateExchanger(NewExchanger("E1", 20000000, "H1", P, 170, 90, "C1", P, 80, 140))
+
+            Assert.NotEqual(GalviNor.Util.Constants.INVALID_FORECOLOR, closed.TableModel.Rows(0).Cells(2).ForeColor)
+        End Using
+    End Sub
+
     Private Shared Function NewSide(type As StreamType.enumStreamType, tin As Decimal, tout As Decimal, flow As Decimal, cp As Decimal) As ProcessStream
         Return New ProcessStream() With {.FluidType = type,
             .InitialTemperature = New Temperature(tin, Temperature.Unit.Celsius),

@@ -592,6 +592,9 @@ Public Class frmModuleGlobal
         ExchangerList.SetHeatExchangersCollection(mobjController.HeatExchangers, mobjController.AllStreams)
         Finisher.ShowDialog()
 
+        RemoveHandler mobjController.HeatExchangersUpdated, AddressOf ExchangerList.SetHeatExchangersCollection
+        RemoveHandler mobjController.ExchangerValidated, AddressOf ExchangerList.UpdateInvalidTextbox
+
     End Sub
 
     Private Sub ShowFullScreen_Streams()
