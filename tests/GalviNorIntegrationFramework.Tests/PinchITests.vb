@@ -243,8 +243,10 @@ Public Class PinchITests
     End Function
 
     ''' <summary>
-    ''' The full-screen exchanger grid, opened and closed: an exchanger edit made afterwards that the controller
-    ''' finds out of range (E1's duty of 20,000,000 kW) no longer marks the closed grid.
+    ''' The full-screen exchanger and stream grids, each opened and closed: an exchanger edit made afterwards
+    ''' that the controller finds out of range (E1's duty of 20,000,000 kW) no longer marks the closed exchanger
+    ''' grid; the controller's stream list and stream validation keep the form's own stream grid as listener, but
+    ''' not the closed one.
     ''' </summary>
     <Fact>
     Public Sub ClosedFullScreenGridsTakeNoMoreUpdates()
@@ -258,6 +260,24 @@ Public Class PinchITests
             controller.UpdateExchanger(NewExchanger("E1", 20000000, "H1", P, 170, 90, "C1", P, 80, 140))
 
             Assert.NotEqual(GalviNor.Util.Constants.INVALID_FORECOLOR, closed.TableModel.Rows(0).Cells(2).ForeColor)
+        End Using
+
+        controller = New AnalyseGlobaleController(New MainController()) With {.UnitTesting = True, .IsStreamOnly = True}
+        controller.AddNewUnmatchedStream(NewStream("S1", 170, 60, 3))
+        SetGlobalDeltaT(controller, 10)
+        Using form As New frmModuleGlobal(controller)
+            form.Show()
+            Dim closed As Control = OpenAndCloseFullScreen(form, "panelStreams", "StreamsGrid1")
+            Assert.Equal("S1", CType(closed, XPTable.Models.Table).TableModel.Rows(0).Cells(1).Text)
+            Do Until TypeOf closed Is StreamGrid
+                closed = closed.Parent
+            Loop
+
+            For Each name In {"StreamsUpdatedEvent", "UnmatchedStreamValidatedEvent"}
+                Dim handlers = CType(GetType(AnalyseGlobaleController).GetField(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(controller), [Delegate])
+                Assert.Contains(form.Controls.Find("UnmatchedGrid", True)(0), handlers.GetInvocationList().Select(Function(d) d.Target))
+                Assert.DoesNotContain(closed, handlers.GetInvocationList().Select(Function(d) d.Target))
+            Next
         End Using
     End Sub
 

@@ -622,6 +622,9 @@ Public Class frmModuleGlobal
         StreamList.SetUnmatchedStreams(mobjController.AllStreams)
         Finisher.ShowDialog()
 
+        RemoveHandler mobjController.StreamsUpdated, AddressOf StreamList.SetUnmatchedStreams
+        RemoveHandler mobjController.UnmatchedStreamValidated, AddressOf StreamList.UpdateInvalidTextbox
+
     End Sub
 
 #Region "Show sub form"
