@@ -227,6 +227,32 @@ Public Class PinchITests
     End Sub
 
     ''' <summary>
+    ''' The data form's exchanger grid in the per-stream ΔTmin layout (no global ΔTmin): E1's name cell opened
+    ''' and committed unchanged is taken without a message, and the editor closes.
+    ''' </summary>
+    <Fact>
+    Public Sub ExchangerGridWithStreamDeltaTTakesAnUnchangedName()
+        Dim controller As New AnalyseGlobaleController(New MainController()) With {.UnitTesting = True, .GlobalDeltaT = False}
+        controller.AddNewExchanger(NewExchanger("E1", 240, "H1", P, 170, 90, "C1", P, 80, 140))
+        Using form As New frmModuleGlobal(controller)
+            form.Show()
+            Dim grid = CType(form.Controls.Find("HxGrid", True)(0), XPTable.Models.Table)
+            Dim refused = False
+            Using AnswerNextDialog(Sub(objForm As Form)
+                                       refused = True
+                                       objForm.DialogResult = DialogResult.OK
+                                   End Sub)
+                grid.EditCell(0, 1)
+                grid.StopEditing()
+            End Using
+
+            Assert.False(refused)
+            Assert.False(grid.IsEditing)
+            Assert.NotNull(controller.HeatExchangers.Find("E1"))
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' Opens a data form panel's full-screen grid with the panel's header button and closes it with OK; gives
     ''' back the table of the closed dialog.
     ''' </summary>

@@ -323,8 +323,9 @@ Namespace HeatExchange.PinchI
 				Case enumExchangerGridMode.Data_WithDTMin
 					'exchanger name is valid
 					If Column = 1 Then
-						' In this mode no unchanged-name shortcut exists before the duplicate
-						' check.
+						' As without DTMin, an unchanged name is accepted before the duplicate
+						' check, since it would otherwise match itself in marrNames.
+						If OldName.Equals(Name) Then Return True
 						If Not IsValidExchangerName(Name) Then
 							MessageBox.Show(ResourcesUtil.GetString(STR_THIS_EXCHANGER_NAME_ALREADY_EXIST_SELECT_ANOTHER_NAME), ResourcesUtil.GetString(STR_MESSBOX_ERROR_RENAMING_HEAT_EXCHANGER_TITLE), MessageBoxButtons.OK, MessageBoxIcon.Error)
 							mboolIsLoading = True ' we don't want the system to treat that move as an update
