@@ -253,6 +253,30 @@ Public Class PinchITests
     End Sub
 
     ''' <summary>
+    ''' The data form's exchanger grid given an error stack that holds an error on E1's duty, then one on H2,
+    ''' a stream name (of E2) that no exchanger row bears: only E1's duty turns red.
+    ''' </summary>
+    <Fact>
+    Public Sub ExchangerGridMarksNoRowForAStreamNameError()
+        Dim controller As New AnalyseGlobaleController(New MainController()) With {.UnitTesting = True}
+        controller.AddNewExchanger(NewExchanger("E1", 240, "H1", P, 170, 90, "C1", P, 80, 140))
+        controller.AddNewExchanger(NewExchanger("E2", 180, "H2", P, 150, 30, "C2", P, 20, 110))
+        Using form As New frmModuleGlobal(controller)
+            form.Show()
+            Dim grid = CType(form.Controls.Find("HxGrid", True)(0), XPTable.Models.Table)
+            Dim errors As New Stack(Of ValidationItem)
+            errors.Push(New ValidationItem("H2", "Hot initial temperature is invalid.", enumSeverity.Errors, 3, BaseEquipmentType.ANALYSEGLOBALE))
+            errors.Push(New ValidationItem("E1", "Duty is invalid.", enumSeverity.Errors, 1, BaseEquipmentType.ANALYSEGLOBALE))
+
+            CType(form.Controls.Find("ExchangerGrid", True)(0), ExchangerGrid).UpdateInvalidTextbox(errors)
+
+            Dim e1 = grid.TableModel.Rows.Cast(Of XPTable.Models.Row)().Single(Function(r) r.Cells(1).Text = "E1")
+            Assert.Equal(GalviNor.Util.Constants.INVALID_FORECOLOR, e1.Cells(2).ForeColor)
+            Assert.NotEqual(GalviNor.Util.Constants.INVALID_FORECOLOR, e1.Cells(4).ForeColor)
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' Opens a data form panel's full-screen grid with the panel's header button and closes it with OK; gives
     ''' back the table of the closed dialog.
     ''' </summary>

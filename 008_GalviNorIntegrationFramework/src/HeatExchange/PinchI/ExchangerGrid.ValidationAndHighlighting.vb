@@ -42,6 +42,7 @@ Namespace HeatExchange.PinchI
 					' Keys that contain neither "h" nor "c" are taken as exchanger rows, and the
 					' key text is parsed as the row index. Keys with "h" or "c" belong to streams
 					' and are never matched here.
+					ExchangerIndex = -1
 					For Each item In marrNames.Keys
 						If Not item.Contains("h") AndAlso Not item.Contains("c") AndAlso marrNames(item).Equals(Current.Name) Then
 							Integer.TryParse(item, ExchangerIndex)
