@@ -941,6 +941,13 @@ StreamType.enumStreamType.ProcessSolid
                 Dim defaultDeltaT As Decimal
                 ' A non-numeric delta T returns the empty list before any row is read.
                 If Not Decimal.TryParse(Convert.ToString(range_.Value), defaultDeltaT) Then
+                    book.Close()
+                    releasedCount = ReleaseComObject(book)
+                    book = Nothing
+                    app.Quit()
+                    releasedCount = ReleaseComObject(app)
+                    app = Nothing
+                    COMCollect()
                     Return results
                 End If
 
