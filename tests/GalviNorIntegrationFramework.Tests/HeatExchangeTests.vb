@@ -227,4 +227,31 @@ Public Class HeatExchangeTests
         Assert.Equal(objFuelOil.Cp.Value(SpecificHeat.Unit.KiloJoulePerKilogramCelsius), objListed.PropertyCoefficient.Value(SpecificHeat.Unit.KiloJoulePerKilogramCelsius))
     End Sub
 
+    Private Shared Function NewExchangerStream(Tin As Decimal, Tout As Decimal) As ExchangerStream
+        Return New ExchangerStream("S1") With {
+            .InitialTemperature = New Temperature(Tin, Temperature.Unit.Celsius),
+            .FinalTemperature = New Temperature(Tout, Temperature.Unit.Celsius)}
+    End Function
+
+    ''' <summary>
+    ''' A stream that may not change state, copied onto another stream, gives it both its temperatures and
+    ''' its state: a cold stream 20 to 60 degC onto a hot one 80 to 40 degC, and a hot stream 300 to 200 degC
+    ''' onto a hot one 150 to 60 degC.
+    ''' </summary>
+    <Fact>
+    Public Sub StreamCopy_TakesBothTemperaturesOfAStreamThatMayNotChangeState()
+        For Each objCase As Decimal(,) In {New Decimal(,) {{80D, 40D}, {20D, 60D}}, New Decimal(,) {{150D, 60D}, {300D, 200D}}}
+            Dim objStream = NewExchangerStream(objCase(0, 0), objCase(0, 1))
+            Dim objOther = NewExchangerStream(objCase(1, 0), objCase(1, 1))
+            objOther.CanChangeState = False
+
+            Assert.True(objStream.CopyObjectProperties(objOther))
+
+            Assert.Equal(objCase(1, 0), objStream.InitialTemperature.Value(Temperature.Unit.Celsius))
+            Assert.Equal(objCase(1, 1), objStream.FinalTemperature.Value(Temperature.Unit.Celsius))
+            Assert.Equal(objOther.IsHotColdOrUndefined, objStream.IsHotColdOrUndefined)
+            Assert.False(objStream.CanChangeState)
+        Next
+    End Sub
+
 End Class

@@ -252,10 +252,10 @@ Namespace HeatExchange.Stream
 
         Public Overrides Function CopyObjectProperties(otherObject As Object) As Boolean
             Dim other As AStream = TryCast(otherObject, AStream) : If other Is Nothing Then Return False
-            ' CanChangeState is copied first so the temperature setters below apply the other
-            ' stream's rule. Temperatures are set before IsHotColdOrUndefined, so StateChanged
-            ' still checks them against this stream's current state.
-            Me.CanChangeState = other.CanChangeState
+            ' State changes are allowed while the temperatures are copied, so the other stream's
+            ' pair is not refused, one temperature at a time, against this stream's current state.
+            ' Its state and CanChangeState are copied after them.
+            Me.CanChangeState = True
 
             Me.CanBeDisplayed = other.CanBeDisplayed
             Me.FinalTemperature = other.FinalTemperature
@@ -264,6 +264,7 @@ Namespace HeatExchange.Stream
             Me.FlowRate = If(other.FlowRate Is Nothing, Nothing, other.FlowRate.Clone)
             Me.InitialTemperature = other.InitialTemperature
             Me.IsHotColdOrUndefined = other.IsHotColdOrUndefined
+            Me.CanChangeState = other.CanChangeState
             Me.Substance = If(other.Substance Is Nothing, Nothing, other.Substance.Clone)
             Me.StreamType = other.StreamType
             Me.SteamPressure = other.SteamPressure
