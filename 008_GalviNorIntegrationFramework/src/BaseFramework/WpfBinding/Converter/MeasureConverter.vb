@@ -437,6 +437,9 @@ Namespace BaseFramework.WpfBinding.Converter
                 Dim objExchanger As EquipmentExchanger = value
                 Dim objEquipment As BaseEquipment = objExchanger.Equipment
 
+                ' An exchanger whose equipment is not set yet has no image.
+                If objEquipment Is Nothing Then Return ""
+
                 ' Greyed only when the exchanger is unavailable for preheating and AlwaysInColor
                 ' is False.
                 If Not objExchanger.IsAvailableForPreheating() And Not mboolAlwaysInColor Then
