@@ -464,7 +464,12 @@ Namespace BaseFramework.WpfBinding.Converter
 
                         BtmSource.UriSource = New Uri(strTempFiles, UriKind.RelativeOrAbsolute)
 
+                        ' Read whole at EndInit, so the temp file is not needed after it.
+                        BtmSource.CacheOption = Windows.Media.Imaging.BitmapCacheOption.OnLoad
+
                         BtmSource.EndInit()
+
+                        System.IO.File.Delete(strTempFiles)
 
                         Return BtmSource
 
