@@ -2,7 +2,6 @@ Imports System.Windows.Input
 Imports System.Windows
 Imports GalaSoft.MvvmLight.Command
 Imports GalviNor.Integration.LanguageResources
-Imports Unit = GalviNor.Units.Temperature.Unit
 Imports GalviNor.Util
 Imports GalviNor.Util.Collections
 Imports GalviNor.Units
@@ -279,14 +278,14 @@ Namespace HeatExchange.PinchII.NetworkForm
 
                     If TmpStreamHot IsNot Nothing Or TmpSreamCold IsNot Nothing Then
                         If TmpStreamHot IsNot Nothing Then
-                            ' The third argument is the temperature span in Celsius, e.g. a hot
-                            ' stream going from 150 to 60 gives 90. A side the exchanger lacks
-                            ' stays a default PinchStreamInfo.
-                            StreamInfoHot = New Model.PinchStreamInfo(TmpStreamHot, TmpStreamHot.Duty, New DeltaTemperature(TmpStreamHot.InitialTemperature.Value(Unit.Celsius) - TmpStreamHot.FinalTemperature.Value(Unit.Celsius), UnitManager.DefaultDeltaTemperatureUnit), True)
+                            ' The third argument is the exchanger's DTmin on that side, by which
+                            ' the curve is shifted with individual contributions. A side the
+                            ' exchanger lacks stays a default PinchStreamInfo.
+                            StreamInfoHot = New Model.PinchStreamInfo(TmpStreamHot, TmpStreamHot.Duty, _Network.GetIUnitDTMin(TmpExchanger, True), True)
 
                         End If
                         If TmpSreamCold IsNot Nothing Then
-                            StreamInfoCold = New Model.PinchStreamInfo(TmpSreamCold, TmpSreamCold.Duty, New DeltaTemperature(TmpSreamCold.FinalTemperature.Value(Unit.Celsius) - TmpSreamCold.InitialTemperature.Value(Unit.Celsius), UnitManager.DefaultDeltaTemperatureUnit), False)
+                            StreamInfoCold = New Model.PinchStreamInfo(TmpSreamCold, TmpSreamCold.Duty, _Network.GetIUnitDTMin(TmpExchanger, False), False)
 
                         End If
 
