@@ -67,7 +67,7 @@ Namespace HeatExchange.PinchII.NetworkForm
             If utilityExchanger Is Nothing Then Return False
             ' Both values are rounded to one decimal before comparing. For example, 10.04 against
             ' 10.0 is not an improvement, while 10.06, which rounds to 10.1, is.
-            If UnitUtil.AreValidNumbers(utilityExchanger.OriginalDuty, utilityExchanger.Duty) AndAlso Math.Round(utilityExchanger.Duty.Value(Surface.Unit.SquareMetre), 1) > Math.Round(utilityExchanger.OriginalDuty.Value(Surface.Unit.SquareMetre), 1) Then Return True
+            If UnitUtil.AreValidNumbers(utilityExchanger.OriginalDuty, utilityExchanger.Duty) AndAlso Math.Round(utilityExchanger.Duty.Value(HeatLoad.Unit.KiloWatt), 1) > Math.Round(utilityExchanger.OriginalDuty.Value(HeatLoad.Unit.KiloWatt), 1) Then Return True
             Return False
         End Function
         Private Function IsDutyZero(ByVal utilityExchanger As Model.IExchanger)
