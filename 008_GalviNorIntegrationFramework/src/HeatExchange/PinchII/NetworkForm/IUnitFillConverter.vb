@@ -74,7 +74,7 @@ Namespace HeatExchange.PinchII.NetworkForm
             If utilityExchanger Is Nothing Then Return False
             ' A duty counts as zero once it rounds to 0.0 at one decimal. For example, 0.04 counts
             ' and 0.06 does not. A missing or invalid duty is never zero.
-            If UnitUtil.IsValidNumber(utilityExchanger.Duty) AndAlso (Math.Round(utilityExchanger.Duty.Value(Surface.Unit.SquareMetre), 1) = 0) Then Return True
+            If UnitUtil.IsValidNumber(utilityExchanger.Duty) AndAlso (Math.Round(utilityExchanger.Duty.Value(HeatLoad.Unit.KiloWatt), 1) = 0) Then Return True
             Return False
         End Function
         Private Function IsAreaImproved(ByVal exchanger As Model.IExchanger)
