@@ -167,19 +167,20 @@ Module FileInspectionModule
         ' string is returned then.
         If ModuleSize <= 0 Then Return ""
         ' The array declared with upper bound ModuleSize holds one byte more than is read.
-        ' Read leaves that byte at zero, and it is passed to ByteArrayToString along with the
-        ' section.
+        ' Read leaves that byte at zero, and it is decoded along with the section.
         Dim ByteArray(ModuleSize) As Byte
         If Stream.CanSeek Then
             Stream.Seek(ModuleCode.StartAddress, SeekOrigin.Begin)
             Stream.Read(ByteArray, 0, ModuleSize)
-            StringResult = UtilModule.ByteArrayToString(ByteArray)
+            ' The section is decoded as UTF-8, the encoding the project file is written and read
+            ' in, so text outside ASCII comes through whole.
+            StringResult = New UTF8Encoding().GetString(ByteArray)
         End If
         Stream.Flush()
         Return StringResult
     End Function
     Public Function StringToByteArray(Value As String) As Byte()
-        Dim EncodingInstance As New ASCIIEncoding()
+        Dim EncodingInstance As New UTF8Encoding()
         Return EncodingInstance.GetBytes(Value)
     End Function
     Private Sub SetModuleString(ModuleCode As ModuleStreamInfo, Stream As Stream, ModuleString As String)
@@ -192,7 +193,7 @@ Module FileInspectionModule
         If OldModuleSize <= 0 Then Exit Sub
         Dim ByteArray(OldModuleSize) As Byte
 
-        Dim NewModuleSize As Integer = ModuleString.Length
+        Dim NewModuleSize As Integer = StringToByteArray(ModuleString).Length
         Dim StringByteArray() As Byte = StringToByteArray(ModuleString)
         Dim ReadSize As Integer = -1
         If Stream.CanSeek Then
@@ -206,9 +207,8 @@ Module FileInspectionModule
                 Dim VerifString As String = UtilModule.ByteArrayToString(ByteArray)
             End If
             Stream.Seek(ModuleCode.StartAddress, SeekOrigin.Begin) 'Move to start of module
-            ' Exactly ModuleString.Length bytes are written. StringToByteArray gives one ASCII
-            ' byte per character, so the byte count equals the character count. Characters
-            ' outside ASCII are stored as '?'.
+            ' Exactly the section's UTF-8 bytes are written; a character outside ASCII takes
+            ' more than one byte, so NewModuleSize counts bytes, not characters.
             Stream.Write(StringByteArray, 0, NewModuleSize) 'Erase module
             ' The tail is written from one byte before the end of the new section, so the last
             ' character of ModuleString is overwritten. That character must be a spare one

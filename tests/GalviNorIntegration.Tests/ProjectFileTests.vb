@@ -207,6 +207,26 @@ Public Class ProjectFileTests
         Assert.True(blnEmptied)
     End Sub
 
+    ''' <summary>
+    ''' A project file of version 0.4.0.2387D is brought up to date in place: its stream temperatures take their unit,
+    ''' and a stream name with accented letters keeps them, as the file is written and read in UTF-8.
+    ''' </summary>
+    <Fact>
+    Public Sub OlderProjectUpgradedInPlaceKeepsAccentedStreamNames()
+        Dim strStreams As String = "<ProcessStreamController><BaseStreams><Name>Eau de séchage à 80 °C</Name><InitialTemperature>80</InitialTemperature></BaseStreams></ProcessStreamController>"
+        Dim bytFile As Byte() = System.Text.Encoding.UTF8.GetBytes("<?xml version=""1.0"" encoding=""utf-8""?><MainController>" & strStreams & "<VersionNumber>0.4.0.2387D</VersionNumber></MainController>")
+        Using objStream As New MemoryStream()
+            objStream.Write(bytFile, 0, bytFile.Length)
+
+            GetType(MainController).Assembly.GetType("GalviNor.Integration.FileInspectionModule").GetMethod("ReplaceStreamAndHeatRecoveryUnits").Invoke(Nothing, {objStream})
+
+            Dim strFile As String = System.Text.Encoding.UTF8.GetString(objStream.ToArray())
+            Assert.Contains("<Name>Eau de séchage à 80 °C</Name>", strFile)
+            Assert.Contains("<InitialTemperature><Value>80</Value><CurrentUnitDenotation>Celsius</CurrentUnitDenotation></InitialTemperature>", strFile)
+            Assert.EndsWith("</ProcessStreamController><VersionNumber>0.4.0.2387D</VersionNumber></MainController>", strFile)
+        End Using
+    End Sub
+
     Private Shared Function FindButton(objParent As Control, Text As String) As Button
         For Each objControl As Control In objParent.Controls
             If TypeOf objControl Is Button AndAlso objControl.Text.Replace("&", "") = Text Then Return CType(objControl, Button)
