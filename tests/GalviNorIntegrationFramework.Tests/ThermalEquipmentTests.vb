@@ -364,4 +364,17 @@ Public Class ThermalEquipmentTests
         Assert.Equal(ResourcesUtil.GetString(11030), CType(objLabel.Elements.LastObject, MigraDocCore.DocumentObjectModel.Text).Content)
     End Sub
 
+    ''' <summary>
+    ''' A unit manager made without a controller has no default units to build its lists from: it gives no unit for
+    ''' an economizer or a furnace field, as it gives none for a result, instead of throwing.
+    ''' </summary>
+    <Fact>
+    Public Sub UnitManagerWithoutController_GivesNoUnit()
+        Dim objManager As New ThermalEquipmentUnitManager()
+
+        Assert.Null(objManager.GetUnitFor(Framework.BaseFramework.BaseEquipmentType.FURNACEECONOMIZER, CInt(enumEconomizer.FluegasInletTemperature)))
+        Assert.Null(objManager.GetUnitFor(Framework.BaseFramework.BaseEquipmentType.DIRECTFURNANCE, CInt(enumDirectFurnace.FurnaceTemperature)))
+        Assert.Null(objManager.GetUnitFor(Framework.BaseFramework.BaseEquipmentType.THERMAL_EQUIPMENT, CInt(enumThermalEquipmentResults.Production)))
+    End Sub
+
 End Class

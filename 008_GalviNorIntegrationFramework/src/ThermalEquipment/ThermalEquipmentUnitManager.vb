@@ -417,8 +417,10 @@ Namespace ThermalEquipment
         ''' <param name="Field">[in] Specified field of the type of data is needed</param>
         Private Function GetFurnaceEconomizerUnit(ByVal Field As Economizer.enumEconomizer) As AMeasure.Unit
 
-            ' The list is built on first use from the controller's default units.
+            ' The list is built on first use from the controller's default units. Without a
+            ' controller it stays Nothing, and no unit is given.
             If marrFurnaceEconomizerUnit Is Nothing Then InitializeFurnaceEconomizerUnits()
+            If marrFurnaceEconomizerUnit Is Nothing Then Return Nothing
 
             Select Case Field
 
@@ -461,8 +463,10 @@ Namespace ThermalEquipment
         Private Function GetDirectFurnaceUnit(ByVal Field As Direct_Furnace.enumDirectFurnace) As AMeasure.Unit
 
             ' Only the fields list is tested. When it is Nothing, InitializeDirectFurnaceUnits
-            ' rebuilds both it and the humidity list.
+            ' rebuilds both it and the humidity list. Without a controller it stays Nothing, and
+            ' no unit is given.
             If marrDirectFurnaceFieldsUnit Is Nothing Then InitializeDirectFurnaceUnits()
+            If marrDirectFurnaceFieldsUnit Is Nothing Then Return Nothing
 
             Select Case Field
 
