@@ -192,7 +192,8 @@ Partial Public Class BoilerRoomController
         Document = ReportUtil.BuildTable_Input(Document, InputList)
         ' The combustion air rows are written only for a side whose IsUsingCombustion is set and
         ' whose Combustion exists. A side that fails either test gets placeholders. When both
-        ' sides fail, no heading is added here.
+        ' sides fail, no heading is added here, and InputList stays Nothing, so no table either.
+        InputList = Nothing
         If ((objBaseBoiler Is Nothing OrElse Not objBaseBoiler.IsUsingCombustion) _
             And (objProposedBoiler IsNot Nothing AndAlso objProposedBoiler.IsUsingCombustion AndAlso objProposedBoiler.Combustion IsNot Nothing)) Then
 
