@@ -193,8 +193,8 @@ Module FileInspectionModule
         If OldModuleSize <= 0 Then Exit Sub
         Dim ByteArray(OldModuleSize) As Byte
 
-        Dim NewModuleSize As Integer = StringToByteArray(ModuleString).Length
         Dim StringByteArray() As Byte = StringToByteArray(ModuleString)
+        Dim NewModuleSize As Integer = StringByteArray.Length
         Dim ReadSize As Integer = -1
         If Stream.CanSeek Then
             ' The tail starts at the '/' just after the '<' held at EndAddress.
