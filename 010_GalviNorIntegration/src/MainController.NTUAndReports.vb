@@ -258,10 +258,14 @@ Inherits BaseMainController
             ' checked first.
             System.Diagnostics.Process.Start(filename)
          Else
-            If MessageBox.Show(ResourcesUtil.GetString(STR_PDF_NOT_FOUND_MESSAGE), ResourcesUtil.GetString(STR_PDF_NOT_FOUND_HEADER), MessageBoxButtons.RetryCancel, MessageBoxIcon.Exclamation) = DialogResult.Retry Then
-               ' Retry starts the file again without checking the registry a second time.
-               System.Diagnostics.Process.Start(filename)
-            End If
+            Do While MessageBox.Show(ResourcesUtil.GetString(STR_PDF_NOT_FOUND_MESSAGE), ResourcesUtil.GetString(STR_PDF_NOT_FOUND_HEADER), MessageBoxButtons.RetryCancel, MessageBoxIcon.Exclamation) = DialogResult.Retry
+               ' Retry checks the registry again: the file is started once a viewer is registered,
+               ' else the message comes back.
+               If IsPDFRegistered() Then
+                  System.Diagnostics.Process.Start(filename)
+                  Exit Do
+               End If
+            Loop
          End If
       End If
 
