@@ -110,6 +110,9 @@ Namespace BaseFramework.WpfBinding.Converter
 
         Private mobjUnit As Units.AUnit
 
+        ' The measure's own unit last displayed when there is no fixed or managed unit.
+        Private mobjShownUnit As Units.AUnit
+
         ''' <summary>
         ''' This is the generic type of the measure to bind to the control.
         ''' </summary>
@@ -174,6 +177,7 @@ Namespace BaseFramework.WpfBinding.Converter
             ' With neither a fixed nor a managed unit, the measure's own current unit is used.
             If objUnit Is Nothing Then 'No Fix Unit
                 objUnit = SymbolToUnit(objMeasure.CurrentUnitSymbol, objMeasure.GetBaseUnit)
+                mobjShownUnit = objUnit
             End If
 
             ' The symbol is appended only when requested, with a leading space, as in "12.5 kW".
@@ -207,10 +211,11 @@ Namespace BaseFramework.WpfBinding.Converter
             ' example, "abc" is stored as Decimal.MaxValue.
             If Not Decimal.TryParse(strVal, decVal) Then decVal = Decimal.MaxValue
 
-            ' If no unit has been displayed yet, the typed number is read in the base unit. That
-            ' unit is kept for later calls.
+            ' Without a fixed or managed unit, the typed number is read in the measure's own unit
+            ' last displayed, or in the base unit if none was displayed yet. That unit is kept for
+            ' later calls.
             If mobjUnit Is Nothing And Not mobjDefaultMeasure Is Nothing Then 'Use base unit if needed
-                mobjUnit = mobjDefaultMeasure.GetBaseUnit
+                mobjUnit = If(mobjShownUnit, mobjDefaultMeasure.GetBaseUnit)
             End If
 
             ' Without a DefaultMeasure there is no template to fill. DoNothing leaves the source
